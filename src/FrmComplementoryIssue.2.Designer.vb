@@ -1,0 +1,56 @@
+Partial Class FrmComplementoryIssue
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents DtpToDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DtpFrDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Public WithEvents CmdSave As System.Windows.Forms.Button
+    Public WithEvents CmdView As System.Windows.Forms.Button
+    Public WithEvents CmdAdd As System.Windows.Forms.Button
+    Public WithEvents CmdDelete As System.Windows.Forms.Button
+    Public WithEvents CmdExit As System.Windows.Forms.Button
+    Public WithEvents cmdMain As System.Windows.Forms.Button
+    Friend WithEvents CmdBack As System.Windows.Forms.Button
+    Public WithEvents CmdEdit As System.Windows.Forms.Button
+    Friend WithEvents PanelSavMast As System.Windows.Forms.GroupBox
+    Friend WithEvents TxtTotPcs As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents TxtGrsWt As System.Windows.Forms.TextBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents TxtTotWt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtWt As System.Windows.Forms.TextBox
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents TxtTagNo As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTotGiftValue As System.Windows.Forms.TextBox
+    Friend WithEvents TxtGiftQty As System.Windows.Forms.TextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents LstGift As System.Windows.Forms.ListView
+    Friend WithEvents TxtRate As System.Windows.Forms.ComboBox
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents TxtAmount As System.Windows.Forms.TextBox
+    Friend WithEvents TxtPieces As System.Windows.Forms.TextBox
+    Friend WithEvents CmbSubProduct As System.Windows.Forms.ComboBox
+    Friend WithEvents CmbProduct As System.Windows.Forms.ComboBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents TxtTop As System.Windows.Forms.TextBox
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents CboCashCounter As System.Windows.Forms.ComboBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents TxtNo_Ins As System.Windows.Forms.TextBox
+    Friend WithEvents DtpRecDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents cboProject As System.Windows.Forms.ComboBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents CboBranch As System.Windows.Forms.ComboBox
+    Friend WithEvents PhotoPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents TxtPictPath As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBillNo As System.Windows.Forms.ComboBox
+End Class

@@ -1,0 +1,56 @@
+Partial Class FrmEstimate
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TabPStone As System.Windows.Forms.TabPage
+    Friend WithEvents TxtMakerP As System.Windows.Forms.TextBox
+    Friend WithEvents Label73 As System.Windows.Forms.Label
+    Friend WithEvents TxtStTaxsP As System.Windows.Forms.TextBox
+    Friend WithEvents TxtStAmtWOTaxP As System.Windows.Forms.TextBox
+    Friend WithEvents Label74 As System.Windows.Forms.Label
+    Friend WithEvents CboStSizeP As System.Windows.Forms.ComboBox
+    Friend WithEvents Label75 As System.Windows.Forms.Label
+    Friend WithEvents LstStP As System.Windows.Forms.ListView
+    Friend WithEvents ListView3 As System.Windows.Forms.ListView
+    Friend WithEvents CboStSubcodeP As System.Windows.Forms.ComboBox
+    Friend WithEvents TxtStAmtP As System.Windows.Forms.TextBox
+    Friend WithEvents Label76 As System.Windows.Forms.Label
+    Friend WithEvents TxtStRateP As System.Windows.Forms.TextBox
+    Friend WithEvents TxtStWtP As System.Windows.Forms.TextBox
+    Friend WithEvents TxtStPcsP As System.Windows.Forms.TextBox
+    Friend WithEvents Label77 As System.Windows.Forms.Label
+    Friend WithEvents CboPCWP As System.Windows.Forms.ComboBox
+    Friend WithEvents Label78 As System.Windows.Forms.Label
+    Friend WithEvents CboStProcodeP As System.Windows.Forms.ComboBox
+    Friend WithEvents Label79 As System.Windows.Forms.Label
+    Friend WithEvents Label80 As System.Windows.Forms.Label
+    Friend WithEvents Label81 As System.Windows.Forms.Label
+    Friend WithEvents Label82 As System.Windows.Forms.Label
+    Friend WithEvents Label83 As System.Windows.Forms.Label
+    Friend WithEvents Label84 As System.Windows.Forms.Label
+    Friend WithEvents Label85 As System.Windows.Forms.Label
+    Friend WithEvents Label86 As System.Windows.Forms.Label
+    Friend WithEvents Label87 As System.Windows.Forms.Label
+    Friend WithEvents Label88 As System.Windows.Forms.Label
+    Friend WithEvents Label89 As System.Windows.Forms.Label
+    Friend WithEvents Label90 As System.Windows.Forms.Label
+    Friend WithEvents TextBox10 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox11 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox12 As System.Windows.Forms.TextBox
+    Friend WithEvents Label91 As System.Windows.Forms.Label
+    Friend WithEvents Label92 As System.Windows.Forms.Label
+    Friend WithEvents Label93 As System.Windows.Forms.Label
+    Friend WithEvents Label94 As System.Windows.Forms.Label
+    Friend WithEvents Label95 As System.Windows.Forms.Label
+    Friend WithEvents Label96 As System.Windows.Forms.Label
+    Friend WithEvents TextBox13 As System.Windows.Forms.TextBox
+    Friend WithEvents CboPRemarks As System.Windows.Forms.ComboBox
+    Friend WithEvents CboViewTypeV As System.Windows.Forms.ComboBox
+    Friend WithEvents Label97 As System.Windows.Forms.Label
+    Friend WithEvents MsfTagedShow As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents CmbVendor As System.Windows.Forms.ComboBox
+    Friend WithEvents FrameChit As System.Windows.Forms.GroupBox
+    Friend WithEvents TxtSavNo As System.Windows.Forms.TextBox
+    Friend WithEvents TxtChitTotNos As System.Windows.Forms.TextBox
+    Friend WithEvents Label98 As System.Windows.Forms.Label
+    Friend WithEvents LstChit As System.Windows.Forms.ListView
+End Class

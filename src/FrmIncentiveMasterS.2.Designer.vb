@@ -1,0 +1,51 @@
+Partial Class FrmIncentiveMasterS
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents LstTagType As System.Windows.Forms.CheckedListBox
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents DtpDueDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents TxtSmith As System.Windows.Forms.TextBox
+    Friend WithEvents TxtMaxAmt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtMinAmt As System.Windows.Forms.TextBox
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents TxtMaxDWt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtMaxDPcs As System.Windows.Forms.TextBox
+    Friend WithEvents TxtMinDWt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtMinDpcs As System.Windows.Forms.TextBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents TxtMaxPcs As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents TxtMaxWt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtMinWt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtMinPcs As System.Windows.Forms.TextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Public WithEvents CmdSave As System.Windows.Forms.Button
+    Public WithEvents CmdView As System.Windows.Forms.Button
+    Public WithEvents CmdAdd As System.Windows.Forms.Button
+    Public WithEvents CmdEdit As System.Windows.Forms.Button
+    Public WithEvents CmdDelete As System.Windows.Forms.Button
+    Public WithEvents cmdMain As System.Windows.Forms.Button
+    Public WithEvents CmdExit As System.Windows.Forms.Button
+    Friend WithEvents SkTimer As System.Windows.Forms.Timer
+    Friend WithEvents LstAdd As System.Windows.Forms.ListView
+    Friend WithEvents TxtFrWt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtToWt As System.Windows.Forms.TextBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents LstProductGroup As System.Windows.Forms.ListView
+End Class

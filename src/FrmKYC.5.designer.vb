@@ -1,0 +1,54 @@
+Partial Class FrmKYC
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents TxtAge As System.Windows.Forms.TextBox
+    Friend WithEvents DtpDOB As System.Windows.Forms.DateTimePicker
+    Public WithEvents CboSeniorCitizen As System.Windows.Forms.ComboBox
+    Public WithEvents CboMinor As System.Windows.Forms.ComboBox
+    Public WithEvents CboMaritalStatus As System.Windows.Forms.ComboBox
+    Public WithEvents CboGender As System.Windows.Forms.ComboBox
+    Public WithEvents Label29 As System.Windows.Forms.Label
+    Public WithEvents Label28 As System.Windows.Forms.Label
+    Public WithEvents Label27 As System.Windows.Forms.Label
+    Public WithEvents Label26 As System.Windows.Forms.Label
+    Public WithEvents Label25 As System.Windows.Forms.Label
+    Public WithEvents Label24 As System.Windows.Forms.Label
+    Public WithEvents Label23 As System.Windows.Forms.Label
+    Public WithEvents Label22 As System.Windows.Forms.Label
+    Public WithEvents Label21 As System.Windows.Forms.Label
+    Public WithEvents Label20 As System.Windows.Forms.Label
+    Public WithEvents Label19 As System.Windows.Forms.Label
+    Public WithEvents Label18 As System.Windows.Forms.Label
+    Public WithEvents Label17 As System.Windows.Forms.Label
+    Public WithEvents Label16 As System.Windows.Forms.Label
+    Public WithEvents Label14 As System.Windows.Forms.Label
+    Public WithEvents Label13 As System.Windows.Forms.Label
+    Public WithEvents Label12 As System.Windows.Forms.Label
+    Public WithEvents Label11 As System.Windows.Forms.Label
+    Public WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents ChkSameAddress As System.Windows.Forms.CheckBox
+    Public WithEvents CboDPBankName As System.Windows.Forms.ComboBox
+    Public WithEvents CboBankName As System.Windows.Forms.ComboBox
+    Public WithEvents CboLocation As System.Windows.Forms.ComboBox
+    Public WithEvents CboDesignation As System.Windows.Forms.ComboBox
+    Public WithEvents TxtKYCNo As System.Windows.Forms.TextBox
+    Public WithEvents Label47 As System.Windows.Forms.Label
+    Public WithEvents ChkKycOnly As System.Windows.Forms.CheckBox
+    Public WithEvents CmdPrint As System.Windows.Forms.Button
+    Friend WithEvents SKOpenFileDialog As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents SKPrintDialog As System.Windows.Forms.PrintDialog
+    Friend WithEvents SKPrint As System.Drawing.Printing.PrintDocument
+    Friend WithEvents SKSaveFileDialog As System.Windows.Forms.SaveFileDialog
+    Public WithEvents TxtIFSCCode As System.Windows.Forms.TextBox
+    Public WithEvents TxtBankAcNo As System.Windows.Forms.TextBox
+    Public WithEvents Label48 As System.Windows.Forms.Label
+    Public WithEvents Label50 As System.Windows.Forms.Label
+    Friend WithEvents PhotoPicture1 As System.Windows.Forms.PictureBox
+    Friend WithEvents PhotoPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Public WithEvents cmdFile As System.Windows.Forms.Button
+    Public WithEvents cmdSnap As System.Windows.Forms.Button
+    Public WithEvents cmdphotoclear As System.Windows.Forms.Button
+    Public WithEvents cmdCamara As System.Windows.Forms.Button
+    Public WithEvents cmdCloseCamara As System.Windows.Forms.Button
+End Class

@@ -1,0 +1,61 @@
+Partial Class FrmMarketRate
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents CboMetalV As System.Windows.Forms.ComboBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents cmdView As System.Windows.Forms.Button
+    Friend WithEvents ChkActive As System.Windows.Forms.CheckBox
+    Friend WithEvents cmdExport As System.Windows.Forms.Button
+    Friend WithEvents cmdClose As System.Windows.Forms.Button
+    Friend WithEvents cmdPrint As System.Windows.Forms.Button
+    Friend WithEvents CboMetal As System.Windows.Forms.ComboBox
+    Friend WithEvents CboKarat As System.Windows.Forms.ComboBox
+    Friend WithEvents SkTimer As System.Windows.Forms.Timer
+    Friend WithEvents cmdSave As System.Windows.Forms.Button
+    Friend WithEvents Msf As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents CboTouchNet As System.Windows.Forms.ComboBox
+    Friend WithEvents CboBranch As System.Windows.Forms.ComboBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents TxtRate As System.Windows.Forms.TextBox
+    Friend WithEvents DtpBillDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents TxtSMS As System.Windows.Forms.TextBox
+    Public WithEvents cmdSMS As System.Windows.Forms.Button
+    Public WithEvents cmdRate As System.Windows.Forms.Button
+    Public WithEvents CmdSpecialView As System.Windows.Forms.Button
+    Public WithEvents cmdMaster As System.Windows.Forms.Button
+    Public WithEvents CmdViewS As System.Windows.Forms.Button
+    Friend WithEvents DtpToDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents DtpFrDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents TxtPortNo As System.Windows.Forms.TextBox
+    Friend WithEvents TxtNodeNo As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents DataProduct As System.Windows.Forms.DataGridView
+    Friend WithEvents MsfReport As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents DtpRecDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents LstStockType As System.Windows.Forms.ListView
+    Public WithEvents CmdChart As System.Windows.Forms.Button
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents Chart1 As System.Windows.Forms.DataVisualization.Charting.Chart
+    Friend WithEvents TxtCusCode As System.Windows.Forms.TextBox
+    Friend WithEvents C1FlexGrid1 As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents TxtCount As System.Windows.Forms.TextBox
+    Friend WithEvents PrintPreviewDialog1 As System.Windows.Forms.PrintPreviewDialog
+    Friend WithEvents SKPrintDialog As System.Windows.Forms.PrintDialog
+    Friend WithEvents SKPrint1 As System.Drawing.Printing.PrintDocument
+    Friend WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog
+    Friend WithEvents SKPrint As System.Drawing.Printing.PrintDocument
+
+End Class

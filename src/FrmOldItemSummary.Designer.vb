@@ -1,0 +1,244 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FrmOldItemSummary
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FrmOldItemSummary))
+        Me.ChkOpening = New System.Windows.Forms.CheckBox()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.CmdExit = New System.Windows.Forms.Button()
+        Me.CmdView = New System.Windows.Forms.Button()
+        Me.DtpToDate = New System.Windows.Forms.DateTimePicker()
+        Me.DtpFrDate = New System.Windows.Forms.DateTimePicker()
+        Me.Label8 = New System.Windows.Forms.Label()
+        Me.MsfReport = New C1.Win.C1FlexGrid.C1FlexGrid()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.CboOldItem = New System.Windows.Forms.ComboBox()
+        Me.Panel1 = New System.Windows.Forms.Panel()
+        Me.Label15 = New System.Windows.Forms.Label()
+        CType(Me.MsfReport, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.Panel1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'ChkOpening
+        '
+        Me.ChkOpening.AutoSize = True
+        Me.ChkOpening.Checked = True
+        Me.ChkOpening.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.ChkOpening.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!)
+        Me.ChkOpening.Location = New System.Drawing.Point(1149, 11)
+        Me.ChkOpening.Name = "ChkOpening"
+        Me.ChkOpening.Size = New System.Drawing.Size(78, 20)
+        Me.ChkOpening.TabIndex = 172
+        Me.ChkOpening.Text = "Opening"
+        Me.ChkOpening.UseVisualStyleBackColor = True
+        Me.ChkOpening.Visible = False
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Font = New System.Drawing.Font("Times New Roman", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label1.ForeColor = System.Drawing.Color.Blue
+        Me.Label1.Location = New System.Drawing.Point(594, 54)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(80, 24)
+        Me.Label1.TabIndex = 171
+        Me.Label1.Text = "To Date"
+        Me.Label1.Visible = False
+        '
+        'Label4
+        '
+        Me.Label4.AutoSize = True
+        Me.Label4.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label4.ForeColor = System.Drawing.Color.Blue
+        Me.Label4.Location = New System.Drawing.Point(594, 44)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(46, 13)
+        Me.Label4.TabIndex = 170
+        Me.Label4.Text = "To Date"
+        Me.Label4.Visible = False
+        '
+        'CmdExit
+        '
+        Me.CmdExit.BackColor = System.Drawing.Color.Transparent
+        Me.CmdExit.FlatAppearance.BorderColor = System.Drawing.Color.DeepSkyBlue
+        Me.CmdExit.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.CmdExit.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CmdExit.ForeColor = System.Drawing.Color.Blue
+        Me.CmdExit.Image = CType(resources.GetObject("CmdExit.Image"), System.Drawing.Image)
+        Me.CmdExit.Location = New System.Drawing.Point(1053, 6)
+        Me.CmdExit.Name = "CmdExit"
+        Me.CmdExit.Size = New System.Drawing.Size(92, 28)
+        Me.CmdExit.TabIndex = 169
+        Me.CmdExit.Text = "E&XIT"
+        Me.CmdExit.UseVisualStyleBackColor = False
+        '
+        'CmdView
+        '
+        Me.CmdView.BackColor = System.Drawing.Color.Transparent
+        Me.CmdView.FlatAppearance.BorderColor = System.Drawing.Color.DeepSkyBlue
+        Me.CmdView.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.CmdView.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CmdView.ForeColor = System.Drawing.Color.Blue
+        Me.CmdView.Image = CType(resources.GetObject("CmdView.Image"), System.Drawing.Image)
+        Me.CmdView.Location = New System.Drawing.Point(960, 6)
+        Me.CmdView.Name = "CmdView"
+        Me.CmdView.Size = New System.Drawing.Size(92, 28)
+        Me.CmdView.TabIndex = 168
+        Me.CmdView.Text = "&VIEW"
+        Me.CmdView.UseVisualStyleBackColor = False
+        '
+        'DtpToDate
+        '
+        Me.DtpToDate.CustomFormat = "dd/MMM/yyyy"
+        Me.DtpToDate.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DtpToDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.DtpToDate.Location = New System.Drawing.Point(355, 7)
+        Me.DtpToDate.Name = "DtpToDate"
+        Me.DtpToDate.Size = New System.Drawing.Size(142, 26)
+        Me.DtpToDate.TabIndex = 165
+        '
+        'DtpFrDate
+        '
+        Me.DtpFrDate.CustomFormat = "dd/MMM/yyyy"
+        Me.DtpFrDate.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DtpFrDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.DtpFrDate.Location = New System.Drawing.Point(170, 7)
+        Me.DtpFrDate.Name = "DtpFrDate"
+        Me.DtpFrDate.Size = New System.Drawing.Size(142, 26)
+        Me.DtpFrDate.TabIndex = 163
+        '
+        'Label8
+        '
+        Me.Label8.AutoSize = True
+        Me.Label8.BackColor = System.Drawing.Color.Transparent
+        Me.Label8.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label8.ForeColor = System.Drawing.Color.Blue
+        Me.Label8.Location = New System.Drawing.Point(320, 12)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(27, 16)
+        Me.Label8.TabIndex = 164
+        Me.Label8.Text = "TO"
+        '
+        'MsfReport
+        '
+        Me.MsfReport.AllowEditing = False
+        Me.MsfReport.ColumnInfo = "10,0,0,0,0,95,Columns:"
+        Me.MsfReport.Font = New System.Drawing.Font("Times New Roman", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.MsfReport.ForeColor = System.Drawing.Color.Black
+        Me.MsfReport.Location = New System.Drawing.Point(5, 48)
+        Me.MsfReport.Name = "MsfReport"
+        Me.MsfReport.Rows.DefaultSize = 19
+        Me.MsfReport.SelectionMode = C1.Win.C1FlexGrid.SelectionModeEnum.RowRange
+        Me.MsfReport.Size = New System.Drawing.Size(1234, 524)
+        Me.MsfReport.StyleInfo = resources.GetString("MsfReport.StyleInfo")
+        Me.MsfReport.TabIndex = 278
+        '
+        'Label6
+        '
+        Me.Label6.AutoSize = True
+        Me.Label6.BackColor = System.Drawing.Color.Transparent
+        Me.Label6.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label6.ForeColor = System.Drawing.Color.Blue
+        Me.Label6.Location = New System.Drawing.Point(115, 12)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(47, 16)
+        Me.Label6.TabIndex = 162
+        Me.Label6.Text = "FROM"
+        '
+        'CboOldItem
+        '
+        Me.CboOldItem.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.CboOldItem.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CboOldItem.FormattingEnabled = True
+        Me.CboOldItem.Location = New System.Drawing.Point(590, 7)
+        Me.CboOldItem.Name = "CboOldItem"
+        Me.CboOldItem.Size = New System.Drawing.Size(364, 26)
+        Me.CboOldItem.TabIndex = 167
+        '
+        'Panel1
+        '
+        Me.Panel1.BackColor = System.Drawing.Color.Transparent
+        Me.Panel1.Controls.Add(Me.ChkOpening)
+        Me.Panel1.Controls.Add(Me.Label1)
+        Me.Panel1.Controls.Add(Me.Label4)
+        Me.Panel1.Controls.Add(Me.CmdExit)
+        Me.Panel1.Controls.Add(Me.CmdView)
+        Me.Panel1.Controls.Add(Me.DtpToDate)
+        Me.Panel1.Controls.Add(Me.Label8)
+        Me.Panel1.Controls.Add(Me.DtpFrDate)
+        Me.Panel1.Controls.Add(Me.Label6)
+        Me.Panel1.Controls.Add(Me.CboOldItem)
+        Me.Panel1.Controls.Add(Me.Label15)
+        Me.Panel1.Location = New System.Drawing.Point(5, 3)
+        Me.Panel1.Name = "Panel1"
+        Me.Panel1.Size = New System.Drawing.Size(1234, 39)
+        Me.Panel1.TabIndex = 277
+        '
+        'Label15
+        '
+        Me.Label15.AutoSize = True
+        Me.Label15.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label15.ForeColor = System.Drawing.Color.Blue
+        Me.Label15.Location = New System.Drawing.Point(505, 12)
+        Me.Label15.Name = "Label15"
+        Me.Label15.Size = New System.Drawing.Size(79, 16)
+        Me.Label15.TabIndex = 166
+        Me.Label15.Text = "ITEM TYPE"
+        '
+        'FrmOldItemSummary
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackgroundImage = My.Resources.Resources._30
+        Me.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.ClientSize = New System.Drawing.Size(1244, 622)
+        Me.Controls.Add(Me.MsfReport)
+        Me.Controls.Add(Me.Panel1)
+        Me.DoubleBuffered = True
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.MaximizeBox = False
+        Me.Name = "FrmOldItemSummary"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "OLD ITEM SUMMARY"
+        CType(Me.MsfReport, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.Panel1.ResumeLayout(False)
+        Me.Panel1.PerformLayout()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents ChkOpening As System.Windows.Forms.CheckBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents CmdExit As System.Windows.Forms.Button
+    Friend WithEvents CmdView As System.Windows.Forms.Button
+    Friend WithEvents DtpToDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DtpFrDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents MsfReport As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents CboOldItem As System.Windows.Forms.ComboBox
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+End Class

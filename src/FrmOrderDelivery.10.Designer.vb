@@ -1,0 +1,539 @@
+Partial Class FrmOrderDelivery
+    Inherits System.Windows.Forms.Form
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponentPart10()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FrmOrderDelivery))
+        Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle
+        Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle
+        Dim DataGridViewCellStyle3 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle
+        Dim DataGridViewCellStyle4 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle
+        Dim DataGridViewCellStyle5 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle
+        Dim DataGridViewCellStyle6 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle
+        Me.Label195.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label195.ForeColor = System.Drawing.Color.Blue
+        Me.Label195.Location = New System.Drawing.Point(-2, 355)
+        Me.Label195.Name = "Label195"
+        Me.Label195.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label195.Size = New System.Drawing.Size(59, 16)
+        Me.Label195.TabIndex = 51
+        Me.Label195.Text = "Door No"
+        '
+        'Label196
+        '
+        Me.Label196.AutoSize = True
+        Me.Label196.BackColor = System.Drawing.Color.Transparent
+        Me.Label196.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label196.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label196.ForeColor = System.Drawing.Color.Blue
+        Me.Label196.Location = New System.Drawing.Point(-2, 328)
+        Me.Label196.Name = "Label196"
+        Me.Label196.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label196.Size = New System.Drawing.Size(29, 16)
+        Me.Label196.TabIndex = 48
+        Me.Label196.Text = "C/o"
+        '
+        'Label197
+        '
+        Me.Label197.AutoSize = True
+        Me.Label197.BackColor = System.Drawing.Color.Transparent
+        Me.Label197.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label197.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label197.ForeColor = System.Drawing.Color.Blue
+        Me.Label197.Location = New System.Drawing.Point(-2, 384)
+        Me.Label197.Name = "Label197"
+        Me.Label197.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label197.Size = New System.Drawing.Size(66, 16)
+        Me.Label197.TabIndex = 56
+        Me.Label197.Text = "Address1"
+        '
+        'Label198
+        '
+        Me.Label198.AutoSize = True
+        Me.Label198.BackColor = System.Drawing.Color.Transparent
+        Me.Label198.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label198.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label198.ForeColor = System.Drawing.Color.Blue
+        Me.Label198.Location = New System.Drawing.Point(-2, 414)
+        Me.Label198.Name = "Label198"
+        Me.Label198.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label198.Size = New System.Drawing.Size(66, 16)
+        Me.Label198.TabIndex = 57
+        Me.Label198.Text = "Address2"
+        '
+        'Label199
+        '
+        Me.Label199.AutoSize = True
+        Me.Label199.BackColor = System.Drawing.Color.Transparent
+        Me.Label199.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label199.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label199.ForeColor = System.Drawing.Color.Blue
+        Me.Label199.Location = New System.Drawing.Point(385, 296)
+        Me.Label199.Name = "Label199"
+        Me.Label199.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label199.Size = New System.Drawing.Size(64, 16)
+        Me.Label199.TabIndex = 60
+        Me.Label199.Text = "CusCode"
+        '
+        'Label200
+        '
+        Me.Label200.AutoSize = True
+        Me.Label200.BackColor = System.Drawing.Color.Transparent
+        Me.Label200.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label200.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label200.ForeColor = System.Drawing.Color.Blue
+        Me.Label200.Location = New System.Drawing.Point(292, 499)
+        Me.Label200.Name = "Label200"
+        Me.Label200.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label200.Size = New System.Drawing.Size(50, 16)
+        Me.Label200.TabIndex = 62
+        Me.Label200.Text = "PanNo"
+        '
+        'Label201
+        '
+        Me.Label201.AutoSize = True
+        Me.Label201.BackColor = System.Drawing.Color.Transparent
+        Me.Label201.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label201.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label201.ForeColor = System.Drawing.Color.Blue
+        Me.Label201.Location = New System.Drawing.Point(294, 471)
+        Me.Label201.Name = "Label201"
+        Me.Label201.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label201.Size = New System.Drawing.Size(47, 16)
+        Me.Label201.TabIndex = 58
+        Me.Label201.Text = "Phone"
+        '
+        'ChkAddressE
+        '
+        Me.ChkAddressE.AutoSize = True
+        Me.ChkAddressE.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.ChkAddressE.ForeColor = System.Drawing.Color.Blue
+        Me.ChkAddressE.Location = New System.Drawing.Point(-2, 295)
+        Me.ChkAddressE.Name = "ChkAddressE"
+        Me.ChkAddressE.Size = New System.Drawing.Size(78, 20)
+        Me.ChkAddressE.TabIndex = 518
+        Me.ChkAddressE.Text = "Address"
+        Me.ChkAddressE.UseVisualStyleBackColor = True
+        '
+        'C1FlexGrid2
+        '
+        Me.C1FlexGrid2.AllowEditing = False
+        Me.C1FlexGrid2.ColumnInfo = "10,1,0,0,0,115,Columns:"
+        Me.C1FlexGrid2.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.C1FlexGrid2.Location = New System.Drawing.Point(467, 90)
+        Me.C1FlexGrid2.Name = "C1FlexGrid2"
+        Me.C1FlexGrid2.Rows.DefaultSize = 23
+        Me.C1FlexGrid2.SelectionMode = C1.Win.C1FlexGrid.SelectionModeEnum.Row
+        Me.C1FlexGrid2.Size = New System.Drawing.Size(501, 520)
+        Me.C1FlexGrid2.StyleInfo = resources.GetString("C1FlexGrid2.StyleInfo")
+        Me.C1FlexGrid2.TabIndex = 195
+        Me.C1FlexGrid2.Visible = False
+        '
+        'FrameColl
+        '
+        Me.FrameColl.BackColor = System.Drawing.Color.Transparent
+        Me.FrameColl.Controls.Add(Me.DataSalView)
+        Me.FrameColl.Controls.Add(Me.DataColl)
+        Me.FrameColl.Location = New System.Drawing.Point(3, 0)
+        Me.FrameColl.Name = "FrameColl"
+        Me.FrameColl.Size = New System.Drawing.Size(1067, 129)
+        Me.FrameColl.TabIndex = 197
+        '
+        'DataSalView
+        '
+        Me.DataSalView.AllowUserToDeleteRows = False
+        Me.DataSalView.BackgroundColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.DataSalView.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.DataSalView.Location = New System.Drawing.Point(412, 6)
+        Me.DataSalView.MultiSelect = False
+        Me.DataSalView.Name = "DataSalView"
+        Me.DataSalView.ReadOnly = True
+        DataGridViewCellStyle1.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DataSalView.RowsDefaultCellStyle = DataGridViewCellStyle1
+        Me.DataSalView.Size = New System.Drawing.Size(595, 195)
+        Me.DataSalView.TabIndex = 88
+        '
+        'DataColl
+        '
+        Me.DataColl.AllowUserToDeleteRows = False
+        Me.DataColl.BackgroundColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.DataColl.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.DataColl.Location = New System.Drawing.Point(7, 6)
+        Me.DataColl.MultiSelect = False
+        Me.DataColl.Name = "DataColl"
+        Me.DataColl.ReadOnly = True
+        DataGridViewCellStyle2.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DataColl.RowsDefaultCellStyle = DataGridViewCellStyle2
+        Me.DataColl.Size = New System.Drawing.Size(400, 195)
+        Me.DataColl.TabIndex = 87
+        '
+        'cbosubProductv
+        '
+        Me.cbosubProductv.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cbosubProductv.FormattingEnabled = True
+        Me.cbosubProductv.Location = New System.Drawing.Point(349, 43)
+        Me.cbosubProductv.Name = "cbosubProductv"
+        Me.cbosubProductv.Size = New System.Drawing.Size(319, 24)
+        Me.cbosubProductv.TabIndex = 210
+        '
+        'CmbParty1
+        '
+        Me.CmbParty1.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CmbParty1.FormattingEnabled = True
+        Me.CmbParty1.Location = New System.Drawing.Point(718, 43)
+        Me.CmbParty1.Name = "CmbParty1"
+        Me.CmbParty1.Size = New System.Drawing.Size(249, 24)
+        Me.CmbParty1.TabIndex = 209
+        '
+        'Label202
+        '
+        Me.Label202.AutoSize = True
+        Me.Label202.ForeColor = System.Drawing.Color.Blue
+        Me.Label202.Location = New System.Drawing.Point(3, 11)
+        Me.Label202.Name = "Label202"
+        Me.Label202.Size = New System.Drawing.Size(37, 16)
+        Me.Label202.TabIndex = 206
+        Me.Label202.Text = "Date"
+        '
+        'TxtSearchBillNoTo
+        '
+        Me.TxtSearchBillNoTo.Location = New System.Drawing.Point(162, 45)
+        Me.TxtSearchBillNoTo.Name = "TxtSearchBillNoTo"
+        Me.TxtSearchBillNoTo.Size = New System.Drawing.Size(126, 22)
+        Me.TxtSearchBillNoTo.TabIndex = 205
+        '
+        'DtpViewTo
+        '
+        Me.DtpViewTo.CustomFormat = "dd/MMM/yyyy"
+        Me.DtpViewTo.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DtpViewTo.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.DtpViewTo.Location = New System.Drawing.Point(162, 6)
+        Me.DtpViewTo.Name = "DtpViewTo"
+        Me.DtpViewTo.Size = New System.Drawing.Size(126, 24)
+        Me.DtpViewTo.TabIndex = 204
+        '
+        'TxtToAmt
+        '
+        Me.TxtToAmt.Location = New System.Drawing.Point(861, 8)
+        Me.TxtToAmt.Name = "TxtToAmt"
+        Me.TxtToAmt.Size = New System.Drawing.Size(106, 22)
+        Me.TxtToAmt.TabIndex = 203
+        '
+        'TxtFrAmt
+        '
+        Me.TxtFrAmt.Location = New System.Drawing.Point(718, 8)
+        Me.TxtFrAmt.Name = "TxtFrAmt"
+        Me.TxtFrAmt.Size = New System.Drawing.Size(106, 22)
+        Me.TxtFrAmt.TabIndex = 202
+        '
+        'TxtSearchBillNo
+        '
+        Me.TxtSearchBillNo.Location = New System.Drawing.Point(40, 45)
+        Me.TxtSearchBillNo.Name = "TxtSearchBillNo"
+        Me.TxtSearchBillNo.Size = New System.Drawing.Size(126, 22)
+        Me.TxtSearchBillNo.TabIndex = 201
+        '
+        'Label203
+        '
+        Me.Label203.AutoSize = True
+        Me.Label203.ForeColor = System.Drawing.Color.Blue
+        Me.Label203.Location = New System.Drawing.Point(668, 48)
+        Me.Label203.Name = "Label203"
+        Me.Label203.Size = New System.Drawing.Size(45, 16)
+        Me.Label203.TabIndex = 199
+        Me.Label203.Text = "Name"
+        '
+        'Label204
+        '
+        Me.Label204.AutoSize = True
+        Me.Label204.ForeColor = System.Drawing.Color.Blue
+        Me.Label204.Location = New System.Drawing.Point(831, 11)
+        Me.Label204.Name = "Label204"
+        Me.Label204.Size = New System.Drawing.Size(25, 16)
+        Me.Label204.TabIndex = 98
+        Me.Label204.Text = "To"
+        '
+        'Label205
+        '
+        Me.Label205.AutoSize = True
+        Me.Label205.ForeColor = System.Drawing.Color.Blue
+        Me.Label205.Location = New System.Drawing.Point(668, 11)
+        Me.Label205.Name = "Label205"
+        Me.Label205.Size = New System.Drawing.Size(65, 16)
+        Me.Label205.TabIndex = 96
+        Me.Label205.Text = "Amt From"
+        '
+        'Label206
+        '
+        Me.Label206.AutoSize = True
+        Me.Label206.ForeColor = System.Drawing.Color.Blue
+        Me.Label206.Location = New System.Drawing.Point(0, 47)
+        Me.Label206.Name = "Label206"
+        Me.Label206.Size = New System.Drawing.Size(44, 16)
+        Me.Label206.TabIndex = 94
+        Me.Label206.Text = "BillNo"
+        '
+        'cbouser
+        '
+        Me.cbouser.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cbouser.FormattingEnabled = True
+        Me.cbouser.Location = New System.Drawing.Point(471, 6)
+        Me.cbouser.Name = "cbouser"
+        Me.cbouser.Size = New System.Drawing.Size(196, 24)
+        Me.cbouser.TabIndex = 91
+        '
+        'CboNode
+        '
+        Me.CboNode.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CboNode.FormattingEnabled = True
+        Me.CboNode.Location = New System.Drawing.Point(349, 6)
+        Me.CboNode.Name = "CboNode"
+        Me.CboNode.Size = New System.Drawing.Size(93, 24)
+        Me.CboNode.TabIndex = 89
+        '
+        'Label207
+        '
+        Me.Label207.AutoSize = True
+        Me.Label207.ForeColor = System.Drawing.Color.Blue
+        Me.Label207.Location = New System.Drawing.Point(292, 10)
+        Me.Label207.Name = "Label207"
+        Me.Label207.Size = New System.Drawing.Size(42, 16)
+        Me.Label207.TabIndex = 88
+        Me.Label207.Text = "Node"
+        '
+        'DtpView
+        '
+        Me.DtpView.CustomFormat = "dd/MMM/yyyy"
+        Me.DtpView.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DtpView.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.DtpView.Location = New System.Drawing.Point(40, 6)
+        Me.DtpView.Name = "DtpView"
+        Me.DtpView.Size = New System.Drawing.Size(126, 24)
+        Me.DtpView.TabIndex = 87
+        '
+        'DataView
+        '
+        Me.DataView.AllowUserToDeleteRows = False
+        Me.DataView.BackgroundColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.DataView.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.DataView.Location = New System.Drawing.Point(3, 210)
+        Me.DataView.Name = "DataView"
+        Me.DataView.ReadOnly = True
+        DataGridViewCellStyle3.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DataView.RowsDefaultCellStyle = DataGridViewCellStyle3
+        Me.DataView.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        Me.DataView.Size = New System.Drawing.Size(970, 437)
+        Me.DataView.TabIndex = 86
+        '
+        'Label208
+        '
+        Me.Label208.AutoSize = True
+        Me.Label208.ForeColor = System.Drawing.Color.Blue
+        Me.Label208.Location = New System.Drawing.Point(292, 48)
+        Me.Label208.Name = "Label208"
+        Me.Label208.Size = New System.Drawing.Size(54, 16)
+        Me.Label208.TabIndex = 92
+        Me.Label208.Text = "Product"
+        '
+        'Label209
+        '
+        Me.Label209.AutoSize = True
+        Me.Label209.ForeColor = System.Drawing.Color.Blue
+        Me.Label209.Location = New System.Drawing.Point(438, 11)
+        Me.Label209.Name = "Label209"
+        Me.Label209.Size = New System.Drawing.Size(37, 16)
+        Me.Label209.TabIndex = 90
+        Me.Label209.Text = "User"
+        '
+        'ComboBox5
+        '
+        Me.ComboBox5.FormattingEnabled = True
+        Me.ComboBox5.Location = New System.Drawing.Point(41, 80)
+        Me.ComboBox5.Name = "ComboBox5"
+        Me.ComboBox5.Size = New System.Drawing.Size(232, 24)
+        Me.ComboBox5.TabIndex = 211
+        '
+        'CboInspectionNo
+        '
+        Me.CboInspectionNo.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.CboInspectionNo.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CboInspectionNo.FormattingEnabled = True
+        Me.CboInspectionNo.Location = New System.Drawing.Point(488, 270)
+        Me.CboInspectionNo.Name = "CboInspectionNo"
+        Me.CboInspectionNo.Size = New System.Drawing.Size(259, 23)
+        Me.CboInspectionNo.TabIndex = 693
+        Me.CboInspectionNo.Visible = False
+        '
+        'SKPrintDialog
+        '
+        Me.SKPrintDialog.UseEXDialog = True
+        '
+        'PrintDialog1
+        '
+        Me.PrintDialog1.UseEXDialog = True
+        '
+        'OpenFileDialog1
+        '
+        Me.OpenFileDialog1.FileName = "OpenFileDialog1"
+        '
+        'MsfC
+        '
+        Me.MsfC.AllowUserToDeleteRows = False
+        Me.MsfC.BackgroundColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.MsfC.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.MsfC.Location = New System.Drawing.Point(320, 184)
+        Me.MsfC.MultiSelect = False
+        Me.MsfC.Name = "MsfC"
+        Me.MsfC.ReadOnly = True
+        DataGridViewCellStyle4.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.MsfC.RowsDefaultCellStyle = DataGridViewCellStyle4
+        Me.MsfC.Size = New System.Drawing.Size(595, 195)
+        Me.MsfC.TabIndex = 694
+        Me.MsfC.Visible = False
+        '
+        'MsfP
+        '
+        Me.MsfP.AllowUserToDeleteRows = False
+        Me.MsfP.BackgroundColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.MsfP.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.MsfP.Location = New System.Drawing.Point(328, 192)
+        Me.MsfP.MultiSelect = False
+        Me.MsfP.Name = "MsfP"
+        Me.MsfP.ReadOnly = True
+        DataGridViewCellStyle5.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.MsfP.RowsDefaultCellStyle = DataGridViewCellStyle5
+        Me.MsfP.Size = New System.Drawing.Size(595, 195)
+        Me.MsfP.TabIndex = 695
+        Me.MsfP.Visible = False
+        '
+        'MsfS
+        '
+        Me.MsfS.AllowUserToDeleteRows = False
+        Me.MsfS.BackgroundColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.MsfS.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.MsfS.Location = New System.Drawing.Point(336, 200)
+        Me.MsfS.MultiSelect = False
+        Me.MsfS.Name = "MsfS"
+        Me.MsfS.ReadOnly = True
+        DataGridViewCellStyle6.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.MsfS.RowsDefaultCellStyle = DataGridViewCellStyle6
+        Me.MsfS.Size = New System.Drawing.Size(595, 195)
+        Me.MsfS.TabIndex = 696
+        Me.MsfS.Visible = False
+        '
+        'PhotoPictureLogo2
+        '
+        Me.PhotoPictureLogo2.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.PhotoPictureLogo2.Image = CType(resources.GetObject("PhotoPictureLogo2.Image"), System.Drawing.Image)
+        Me.PhotoPictureLogo2.Location = New System.Drawing.Point(555, 220)
+        Me.PhotoPictureLogo2.Name = "PhotoPictureLogo2"
+        Me.PhotoPictureLogo2.Size = New System.Drawing.Size(132, 131)
+        Me.PhotoPictureLogo2.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
+        Me.PhotoPictureLogo2.TabIndex = 698
+        Me.PhotoPictureLogo2.TabStop = False
+        Me.PhotoPictureLogo2.Visible = False
+        '
+        'PhotoPictureLogo1
+        '
+        Me.PhotoPictureLogo1.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.PhotoPictureLogo1.Image = CType(resources.GetObject("PhotoPictureLogo1.Image"), System.Drawing.Image)
+        Me.PhotoPictureLogo1.Location = New System.Drawing.Point(547, 212)
+        Me.PhotoPictureLogo1.Name = "PhotoPictureLogo1"
+        Me.PhotoPictureLogo1.Size = New System.Drawing.Size(132, 131)
+        Me.PhotoPictureLogo1.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
+        Me.PhotoPictureLogo1.TabIndex = 697
+        Me.PhotoPictureLogo1.TabStop = False
+        Me.PhotoPictureLogo1.Visible = False
+        '
+        'FrmOrderDelivery
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackgroundImage = My.Resources.Resources._30
+        Me.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.ClientSize = New System.Drawing.Size(1234, 562)
+        Me.Controls.Add(Me.PhotoPictureLogo2)
+        Me.Controls.Add(Me.PhotoPictureLogo1)
+        Me.Controls.Add(Me.CboInspectionNo)
+        Me.Controls.Add(Me.FrameView)
+        Me.Controls.Add(Me.FirstFrame)
+        Me.Controls.Add(Me.MsfC)
+        Me.Controls.Add(Me.MsfP)
+        Me.Controls.Add(Me.MsfS)
+        Me.DoubleBuffered = True
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.MaximizeBox = False
+        Me.Name = "FrmOrderDelivery"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "ORDER DELIVERY"
+        Me.FirstFrame.ResumeLayout(False)
+        Me.FirstFrame.PerformLayout()
+        CType(Me.CusFlx1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.FrameDenomination.ResumeLayout(False)
+        Me.FrameDenomination.PerformLayout()
+        CType(Me.MsfChitWas, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.MsfChit, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.PanelFind.ResumeLayout(False)
+        Me.FrameBank.ResumeLayout(False)
+        Me.FrameBank.PerformLayout()
+        CType(Me.MsfOrder, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.GroupBox2.ResumeLayout(False)
+        Me.GroupBox2.PerformLayout()
+        Me.GroupBox4.ResumeLayout(False)
+        Me.GroupBox4.PerformLayout()
+        CType(Me.PhotoPictureLogo, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.GroupBox3.ResumeLayout(False)
+        Me.GroupBox3.PerformLayout()
+        CType(Me.MsfEstFill, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.FrameChit.ResumeLayout(False)
+        Me.FrameChit.PerformLayout()
+        Me.FrameCreditCard.ResumeLayout(False)
+        Me.FrameCreditCard.PerformLayout()
+        Me.FrameWastage.ResumeLayout(False)
+        CType(Me.MsfWastage, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.MsfSaProduct, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.PanelEstimate.ResumeLayout(False)
+        Me.PanelEstimate.PerformLayout()
+        CType(Me.cusflx, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.PanelOrder.ResumeLayout(False)
+        Me.PanelOrder.PerformLayout()
+        CType(Me.Msf, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.FrameFinal.ResumeLayout(False)
+        Me.GroupBox1.ResumeLayout(False)
+        Me.GroupBox1.PerformLayout()
+        Me.FrameCustomer.ResumeLayout(False)
+        Me.FrameCustomer.PerformLayout()
+        Me.Panel6.ResumeLayout(False)
+        Me.Panel6.PerformLayout()
+        CType(Me.PhotoPicture, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.TabEstimate.ResumeLayout(False)
+        Me.TabSA.ResumeLayout(False)
+        Me.TabSA.PerformLayout()
+        CType(Me.MsfSA, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.TabPU.ResumeLayout(False)
+        Me.TabPU.PerformLayout()
+        CType(Me.MsfPU, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.TabSR.ResumeLayout(False)
+        Me.TabSR.PerformLayout()
+        CType(Me.MsfSRDetails, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.MsfSR, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.FrameView.ResumeLayout(False)
+        Me.FrameView.PerformLayout()
+        Me.FrameCustomerE.ResumeLayout(False)
+        Me.FrameCustomerE.PerformLayout()
+        CType(Me.C1FlexGrid2, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.FrameColl.ResumeLayout(False)
+        CType(Me.DataSalView, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.DataColl, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.DataView, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.MsfC, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.MsfP, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.MsfS, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.PhotoPictureLogo2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.PhotoPictureLogo1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

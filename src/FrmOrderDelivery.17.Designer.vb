@@ -1,0 +1,55 @@
+Partial Class FrmOrderDelivery
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TxtCreditCardCharge As System.Windows.Forms.TextBox
+    Friend WithEvents TxtCreditCardCharges As System.Windows.Forms.TextBox
+    Friend WithEvents TxtCreditCardTotNos As System.Windows.Forms.TextBox
+    Friend WithEvents Label81 As System.Windows.Forms.Label
+    Friend WithEvents TxtCreditCardTotAmt As System.Windows.Forms.TextBox
+    Friend WithEvents Label82 As System.Windows.Forms.Label
+    Friend WithEvents Label83 As System.Windows.Forms.Label
+    Friend WithEvents TxtRoundOff As System.Windows.Forms.TextBox
+    Friend WithEvents ListView3 As System.Windows.Forms.ListView
+    Friend WithEvents LstCreditCard As System.Windows.Forms.ListView
+    Friend WithEvents Label84 As System.Windows.Forms.Label
+    Friend WithEvents TxtCreditCardNo As System.Windows.Forms.TextBox
+    Friend WithEvents TxtCreditCardAmt As System.Windows.Forms.TextBox
+    Friend WithEvents CboCreditCard As System.Windows.Forms.ComboBox
+    Friend WithEvents Label85 As System.Windows.Forms.Label
+    Friend WithEvents Label86 As System.Windows.Forms.Label
+    Friend WithEvents Label87 As System.Windows.Forms.Label
+    Friend WithEvents Label74 As System.Windows.Forms.Label
+    Friend WithEvents TxtBalance As System.Windows.Forms.TextBox
+    Friend WithEvents TxtAdvance As System.Windows.Forms.TextBox
+    Friend WithEvents Label70 As System.Windows.Forms.Label
+    Friend WithEvents TxtToBeBalance As System.Windows.Forms.TextBox
+    Friend WithEvents Label71 As System.Windows.Forms.Label
+    Friend WithEvents TxtCheque As System.Windows.Forms.TextBox
+    Friend WithEvents TxtCreditCard As System.Windows.Forms.TextBox
+    Friend WithEvents TxtChitCard As System.Windows.Forms.TextBox
+    Friend WithEvents TxtCreditBalance As System.Windows.Forms.TextBox
+    Friend WithEvents Label72 As System.Windows.Forms.Label
+    Friend WithEvents Label73 As System.Windows.Forms.Label
+    Friend WithEvents Label75 As System.Windows.Forms.Label
+    Friend WithEvents Label76 As System.Windows.Forms.Label
+    Friend WithEvents TxtCash As System.Windows.Forms.TextBox
+    Friend WithEvents Label77 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents CboCashCounter As System.Windows.Forms.ComboBox
+    Friend WithEvents CboOnlineType As System.Windows.Forms.ComboBox
+    Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents TxtAmount As System.Windows.Forms.TextBox
+    Friend WithEvents PhotoPictureLogo As System.Windows.Forms.PictureBox
+    Friend WithEvents TextBox3 As System.Windows.Forms.TextBox
+    Friend WithEvents Label92 As System.Windows.Forms.Label
+    Friend WithEvents TextBox4 As System.Windows.Forms.TextBox
+    Friend WithEvents Label93 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents TextBox17 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox18 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox19 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox21 As System.Windows.Forms.TextBox
+    Friend WithEvents Label116 As System.Windows.Forms.Label
+    Friend WithEvents Label117 As System.Windows.Forms.Label
+End Class

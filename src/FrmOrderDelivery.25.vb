@@ -1,0 +1,30 @@
+Partial Public Class FrmOrderDelivery
+    Inherits System.Windows.Forms.Form
+
+    Private Sub MsfSR_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MsfSR.KeyDown
+        If e.KeyCode = Keys.Delete Then
+            MsfSR.Rows.Remove(MsfSR.Row)
+        ElseIf e.KeyCode = Keys.Escape Then
+            TxtEstNos.Focus()
+            ' Hands the same Escape event to the estimate box's own handler.
+            TxtEstNos_KeyDown(TxtEstNos, e)
+        End If
+    End Sub
+
+    Private Sub CboSubProduct_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboSubProduct.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            cmdSR.Focus()
+        ElseIf e.KeyCode = Keys.F1 Then
+            ' isnull makes rows with no Active value count as active, so only rows marked 'N' are
+            ' left out.
+            CboSubProduct = conset.FillComboBoxNormal(CboSubProduct, "Select SubProName Name from SubProduct with (nolock) where isnull(Active,'')<>'N' Order by Name", conset.MainCon, "")
+            ' F4 drops down the list, and SendKeys reaches the combo box only because it still
+            ' holds focus here.
+            SendKeys.Send("{F4}")
+        End If
+    End Sub
+
+    Private Sub TxtEstNos_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtEstNos.Enter
+        BackColorSk(sender, 1)
+    End Sub
+End Class

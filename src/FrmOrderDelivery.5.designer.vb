@@ -1,0 +1,1000 @@
+Partial Class FrmOrderDelivery
+    Inherits System.Windows.Forms.Form
+#Region "Windows Form Designer generated code "
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponentPart5()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FrmOrderDelivery))
+        Me.PanelOrder.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(8, Byte), Integer))
+        Me.PanelOrder.Location = New System.Drawing.Point(29, 82)
+        Me.PanelOrder.Name = "PanelOrder"
+        Me.PanelOrder.Size = New System.Drawing.Size(25, 101)
+        Me.PanelOrder.TabIndex = 573
+        Me.PanelOrder.TabStop = False
+        Me.PanelOrder.Visible = False
+        '
+        'TxtBal
+        '
+        Me.TxtBal.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtBal.Enabled = False
+        Me.TxtBal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtBal.Location = New System.Drawing.Point(858, 16)
+        Me.TxtBal.Name = "TxtBal"
+        Me.TxtBal.Size = New System.Drawing.Size(93, 20)
+        Me.TxtBal.TabIndex = 426
+        Me.TxtBal.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'TxtDr
+        '
+        Me.TxtDr.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtDr.Enabled = False
+        Me.TxtDr.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtDr.Location = New System.Drawing.Point(710, 16)
+        Me.TxtDr.Name = "TxtDr"
+        Me.TxtDr.Size = New System.Drawing.Size(93, 20)
+        Me.TxtDr.TabIndex = 425
+        Me.TxtDr.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'TxtCr
+        '
+        Me.TxtCr.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtCr.Enabled = False
+        Me.TxtCr.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtCr.Location = New System.Drawing.Point(552, 16)
+        Me.TxtCr.Name = "TxtCr"
+        Me.TxtCr.Size = New System.Drawing.Size(93, 20)
+        Me.TxtCr.TabIndex = 424
+        Me.TxtCr.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'Label183
+        '
+        Me.Label183.AutoSize = True
+        Me.Label183.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label183.ForeColor = System.Drawing.Color.Blue
+        Me.Label183.Location = New System.Drawing.Point(801, 17)
+        Me.Label183.Name = "Label183"
+        Me.Label183.Size = New System.Drawing.Size(52, 15)
+        Me.Label183.TabIndex = 429
+        Me.Label183.Text = "Balance"
+        '
+        'Label184
+        '
+        Me.Label184.AutoSize = True
+        Me.Label184.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label184.ForeColor = System.Drawing.Color.Blue
+        Me.Label184.Location = New System.Drawing.Point(490, 17)
+        Me.Label184.Name = "Label184"
+        Me.Label184.Size = New System.Drawing.Size(55, 15)
+        Me.Label184.TabIndex = 427
+        Me.Label184.Text = "Receipts"
+        '
+        'Label185
+        '
+        Me.Label185.AutoSize = True
+        Me.Label185.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label185.ForeColor = System.Drawing.Color.Blue
+        Me.Label185.Location = New System.Drawing.Point(644, 17)
+        Me.Label185.Name = "Label185"
+        Me.Label185.Size = New System.Drawing.Size(61, 15)
+        Me.Label185.TabIndex = 428
+        Me.Label185.Text = "Payments"
+        '
+        'Msf
+        '
+        Me.Msf.BackColor = System.Drawing.Color.White
+        Me.Msf.BorderStyle = C1.Win.C1FlexGrid.Util.BaseControls.BorderStyleEnum.XpThemes
+        Me.Msf.ColumnInfo = "7,0,0,0,0,85,Columns:"
+        Me.Msf.FocusRect = C1.Win.C1FlexGrid.FocusRectEnum.Solid
+        Me.Msf.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Msf.Location = New System.Drawing.Point(6, 135)
+        Me.Msf.Name = "Msf"
+        Me.Msf.Rows.DefaultSize = 17
+        Me.Msf.SelectionMode = C1.Win.C1FlexGrid.SelectionModeEnum.Row
+        Me.Msf.Size = New System.Drawing.Size(987, 228)
+        Me.Msf.StyleInfo = resources.GetString("Msf.StyleInfo")
+        Me.Msf.TabIndex = 423
+        '
+        'Label182
+        '
+        Me.Label182.AutoSize = True
+        Me.Label182.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label182.ForeColor = System.Drawing.Color.Blue
+        Me.Label182.Location = New System.Drawing.Point(10, 105)
+        Me.Label182.Name = "Label182"
+        Me.Label182.Size = New System.Drawing.Size(63, 15)
+        Me.Label182.TabIndex = 422
+        Me.Label182.Text = "Date Filter"
+        '
+        'DtpToDate
+        '
+        Me.DtpToDate.CustomFormat = "dd/MMM/yyyy"
+        Me.DtpToDate.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DtpToDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.DtpToDate.Location = New System.Drawing.Point(224, 101)
+        Me.DtpToDate.Name = "DtpToDate"
+        Me.DtpToDate.Size = New System.Drawing.Size(132, 21)
+        Me.DtpToDate.TabIndex = 421
+        '
+        'DtpFrDate
+        '
+        Me.DtpFrDate.CustomFormat = "dd/MMM/yyyy"
+        Me.DtpFrDate.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DtpFrDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.DtpFrDate.Location = New System.Drawing.Point(86, 101)
+        Me.DtpFrDate.Name = "DtpFrDate"
+        Me.DtpFrDate.Size = New System.Drawing.Size(132, 21)
+        Me.DtpFrDate.TabIndex = 420
+        '
+        'CmbParty
+        '
+        Me.CmbParty.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.CmbParty.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CmbParty.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.CmbParty.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CmbParty.FormattingEnabled = True
+        Me.CmbParty.Location = New System.Drawing.Point(86, 55)
+        Me.CmbParty.Name = "CmbParty"
+        Me.CmbParty.Size = New System.Drawing.Size(270, 23)
+        Me.CmbParty.TabIndex = 418
+        '
+        'Label181
+        '
+        Me.Label181.AutoSize = True
+        Me.Label181.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label181.ForeColor = System.Drawing.Color.Blue
+        Me.Label181.Location = New System.Drawing.Point(18, 58)
+        Me.Label181.Name = "Label181"
+        Me.Label181.Size = New System.Drawing.Size(41, 15)
+        Me.Label181.TabIndex = 419
+        Me.Label181.Text = "Name"
+        '
+        'CboOrderNo
+        '
+        Me.CboOrderNo.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.CboOrderNo.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CboOrderNo.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.CboOrderNo.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CboOrderNo.FormattingEnabled = True
+        Me.CboOrderNo.Location = New System.Drawing.Point(86, 18)
+        Me.CboOrderNo.Name = "CboOrderNo"
+        Me.CboOrderNo.Size = New System.Drawing.Size(270, 23)
+        Me.CboOrderNo.TabIndex = 416
+        '
+        'Label180
+        '
+        Me.Label180.AutoSize = True
+        Me.Label180.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label180.ForeColor = System.Drawing.Color.Blue
+        Me.Label180.Location = New System.Drawing.Point(18, 21)
+        Me.Label180.Name = "Label180"
+        Me.Label180.Size = New System.Drawing.Size(54, 15)
+        Me.Label180.TabIndex = 417
+        Me.Label180.Text = "OrderNo"
+        '
+        'FrameFinal
+        '
+        Me.FrameFinal.BackColor = System.Drawing.Color.Transparent
+        Me.FrameFinal.Controls.Add(Me.GroupBox1)
+        Me.FrameFinal.Controls.Add(Me.FrameCustomer)
+        Me.FrameFinal.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(8, Byte), Integer))
+        Me.FrameFinal.Location = New System.Drawing.Point(0, -6)
+        Me.FrameFinal.Name = "FrameFinal"
+        Me.FrameFinal.Size = New System.Drawing.Size(42, 80)
+        Me.FrameFinal.TabIndex = 572
+        Me.FrameFinal.TabStop = False
+        Me.FrameFinal.Visible = False
+        '
+        'GroupBox1
+        '
+        Me.GroupBox1.Controls.Add(Me.LstCustomerThings)
+        Me.GroupBox1.Controls.Add(Me.CboCusSubProName)
+        Me.GroupBox1.Controls.Add(Me.CboCusProName)
+        Me.GroupBox1.Controls.Add(Me.TxtCusTotal)
+        Me.GroupBox1.Controls.Add(Me.TxtCusRemarks)
+        Me.GroupBox1.Controls.Add(Me.Label178)
+        Me.GroupBox1.Controls.Add(Me.DtpDueDate)
+        Me.GroupBox1.Controls.Add(Me.TxtCusStnPcs)
+        Me.GroupBox1.Controls.Add(Me.TxtCusStnWtGm)
+        Me.GroupBox1.Controls.Add(Me.Label168)
+        Me.GroupBox1.Controls.Add(Me.Label169)
+        Me.GroupBox1.Controls.Add(Me.TxtCusPcs)
+        Me.GroupBox1.Controls.Add(Me.TxtCusDiaPcs)
+        Me.GroupBox1.Controls.Add(Me.TxtCusGWt)
+        Me.GroupBox1.Controls.Add(Me.TxtCusDiaWtCt)
+        Me.GroupBox1.Controls.Add(Me.TxtCusValuation)
+        Me.GroupBox1.Controls.Add(Me.Label170)
+        Me.GroupBox1.Controls.Add(Me.Label171)
+        Me.GroupBox1.Controls.Add(Me.Label172)
+        Me.GroupBox1.Controls.Add(Me.Label173)
+        Me.GroupBox1.Controls.Add(Me.Label174)
+        Me.GroupBox1.Controls.Add(Me.Label175)
+        Me.GroupBox1.Controls.Add(Me.Label177)
+        Me.GroupBox1.Controls.Add(Me.Label179)
+        Me.GroupBox1.Controls.Add(Me.Label176)
+        Me.GroupBox1.Enabled = False
+        Me.GroupBox1.Location = New System.Drawing.Point(6, 10)
+        Me.GroupBox1.Name = "GroupBox1"
+        Me.GroupBox1.Size = New System.Drawing.Size(772, 415)
+        Me.GroupBox1.TabIndex = 517
+        Me.GroupBox1.TabStop = False
+        '
+        'LstCustomerThings
+        '
+        Me.LstCustomerThings.AllowColumnReorder = True
+        Me.LstCustomerThings.AllowDrop = True
+        Me.LstCustomerThings.AutoArrange = False
+        Me.LstCustomerThings.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.LstCustomerThings.BackgroundImageTiled = True
+        Me.LstCustomerThings.Font = New System.Drawing.Font("Courier New", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.LstCustomerThings.ForeColor = System.Drawing.Color.Black
+        Me.LstCustomerThings.FullRowSelect = True
+        Me.LstCustomerThings.GridLines = True
+        Me.LstCustomerThings.LabelEdit = True
+        Me.LstCustomerThings.Location = New System.Drawing.Point(3, 168)
+        Me.LstCustomerThings.MultiSelect = False
+        Me.LstCustomerThings.Name = "LstCustomerThings"
+        Me.LstCustomerThings.Size = New System.Drawing.Size(764, 240)
+        Me.LstCustomerThings.TabIndex = 518
+        Me.LstCustomerThings.UseCompatibleStateImageBehavior = False
+        Me.LstCustomerThings.View = System.Windows.Forms.View.Details
+        '
+        'CboCusSubProName
+        '
+        Me.CboCusSubProName.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.CboCusSubProName.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CboCusSubProName.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CboCusSubProName.FormattingEnabled = True
+        Me.CboCusSubProName.Location = New System.Drawing.Point(466, 20)
+        Me.CboCusSubProName.Name = "CboCusSubProName"
+        Me.CboCusSubProName.Size = New System.Drawing.Size(301, 23)
+        Me.CboCusSubProName.TabIndex = 407
+        '
+        'CboCusProName
+        '
+        Me.CboCusProName.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.CboCusProName.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CboCusProName.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CboCusProName.FormattingEnabled = True
+        Me.CboCusProName.Location = New System.Drawing.Point(71, 20)
+        Me.CboCusProName.Name = "CboCusProName"
+        Me.CboCusProName.Size = New System.Drawing.Size(308, 23)
+        Me.CboCusProName.TabIndex = 406
+        '
+        'TxtCusTotal
+        '
+        Me.TxtCusTotal.AcceptsReturn = True
+        Me.TxtCusTotal.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtCusTotal.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TxtCusTotal.Enabled = False
+        Me.TxtCusTotal.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtCusTotal.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.TxtCusTotal.Location = New System.Drawing.Point(645, 93)
+        Me.TxtCusTotal.MaxLength = 0
+        Me.TxtCusTotal.Name = "TxtCusTotal"
+        Me.TxtCusTotal.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.TxtCusTotal.Size = New System.Drawing.Size(122, 26)
+        Me.TxtCusTotal.TabIndex = 397
+        '
+        'TxtCusRemarks
+        '
+        Me.TxtCusRemarks.AcceptsReturn = True
+        Me.TxtCusRemarks.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtCusRemarks.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TxtCusRemarks.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtCusRemarks.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.TxtCusRemarks.Location = New System.Drawing.Point(71, 131)
+        Me.TxtCusRemarks.MaxLength = 0
+        Me.TxtCusRemarks.Name = "TxtCusRemarks"
+        Me.TxtCusRemarks.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.TxtCusRemarks.Size = New System.Drawing.Size(308, 26)
+        Me.TxtCusRemarks.TabIndex = 396
+        '
+        'Label178
+        '
+        Me.Label178.AutoSize = True
+        Me.Label178.BackColor = System.Drawing.Color.Transparent
+        Me.Label178.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label178.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label178.ForeColor = System.Drawing.Color.Blue
+        Me.Label178.Location = New System.Drawing.Point(384, 135)
+        Me.Label178.Name = "Label178"
+        Me.Label178.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label178.Size = New System.Drawing.Size(56, 15)
+        Me.Label178.TabIndex = 395
+        Me.Label178.Text = "DueDate"
+        '
+        'DtpDueDate
+        '
+        Me.DtpDueDate.CustomFormat = "dd/MMM/yyyy"
+        Me.DtpDueDate.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DtpDueDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.DtpDueDate.Location = New System.Drawing.Point(466, 131)
+        Me.DtpDueDate.Name = "DtpDueDate"
+        Me.DtpDueDate.Size = New System.Drawing.Size(301, 24)
+        Me.DtpDueDate.TabIndex = 394
+        '
+        'TxtCusStnPcs
+        '
+        Me.TxtCusStnPcs.AcceptsReturn = True
+        Me.TxtCusStnPcs.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtCusStnPcs.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TxtCusStnPcs.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtCusStnPcs.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.TxtCusStnPcs.Location = New System.Drawing.Point(71, 93)
+        Me.TxtCusStnPcs.MaxLength = 0
+        Me.TxtCusStnPcs.Name = "TxtCusStnPcs"
+        Me.TxtCusStnPcs.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.TxtCusStnPcs.Size = New System.Drawing.Size(122, 26)
+        Me.TxtCusStnPcs.TabIndex = 61
+        '
+        'TxtCusStnWtGm
+        '
+        Me.TxtCusStnWtGm.AcceptsReturn = True
+        Me.TxtCusStnWtGm.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtCusStnWtGm.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TxtCusStnWtGm.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtCusStnWtGm.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.TxtCusStnWtGm.Location = New System.Drawing.Point(257, 93)
+        Me.TxtCusStnWtGm.MaxLength = 0
+        Me.TxtCusStnWtGm.Name = "TxtCusStnWtGm"
+        Me.TxtCusStnWtGm.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.TxtCusStnWtGm.Size = New System.Drawing.Size(122, 26)
+        Me.TxtCusStnWtGm.TabIndex = 62
+        '
+        'Label168
+        '
+        Me.Label168.AutoSize = True
+        Me.Label168.BackColor = System.Drawing.Color.Transparent
+        Me.Label168.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label168.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label168.ForeColor = System.Drawing.Color.Blue
+        Me.Label168.Location = New System.Drawing.Point(8, 98)
+        Me.Label168.Name = "Label168"
+        Me.Label168.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label168.Size = New System.Drawing.Size(52, 15)
+        Me.Label168.TabIndex = 63
+        Me.Label168.Text = "Stn_Pcs"
+        '
+        'Label169
+        '
+        Me.Label169.AutoSize = True
+        Me.Label169.BackColor = System.Drawing.Color.Transparent
+        Me.Label169.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label169.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label169.ForeColor = System.Drawing.Color.Blue
+        Me.Label169.Location = New System.Drawing.Point(192, 98)
+        Me.Label169.Name = "Label169"
+        Me.Label169.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label169.Size = New System.Drawing.Size(66, 15)
+        Me.Label169.TabIndex = 64
+        Me.Label169.Text = "St_Wt_GM"
+        '
+        'TxtCusPcs
+        '
+        Me.TxtCusPcs.AcceptsReturn = True
+        Me.TxtCusPcs.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtCusPcs.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TxtCusPcs.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtCusPcs.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.TxtCusPcs.Location = New System.Drawing.Point(71, 55)
+        Me.TxtCusPcs.MaxLength = 0
+        Me.TxtCusPcs.Name = "TxtCusPcs"
+        Me.TxtCusPcs.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.TxtCusPcs.Size = New System.Drawing.Size(122, 26)
+        Me.TxtCusPcs.TabIndex = 59
+        '
+        'TxtCusDiaPcs
+        '
+        Me.TxtCusDiaPcs.AcceptsReturn = True
+        Me.TxtCusDiaPcs.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtCusDiaPcs.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TxtCusDiaPcs.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtCusDiaPcs.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.TxtCusDiaPcs.Location = New System.Drawing.Point(466, 55)
+        Me.TxtCusDiaPcs.MaxLength = 0
+        Me.TxtCusDiaPcs.Name = "TxtCusDiaPcs"
+        Me.TxtCusDiaPcs.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.TxtCusDiaPcs.Size = New System.Drawing.Size(122, 26)
+        Me.TxtCusDiaPcs.TabIndex = 41
+        '
+        'TxtCusGWt
+        '
+        Me.TxtCusGWt.AcceptsReturn = True
+        Me.TxtCusGWt.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtCusGWt.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TxtCusGWt.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtCusGWt.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.TxtCusGWt.Location = New System.Drawing.Point(257, 55)
+        Me.TxtCusGWt.MaxLength = 0
+        Me.TxtCusGWt.Name = "TxtCusGWt"
+        Me.TxtCusGWt.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.TxtCusGWt.Size = New System.Drawing.Size(122, 26)
+        Me.TxtCusGWt.TabIndex = 40
+        '
+        'TxtCusDiaWtCt
+        '
+        Me.TxtCusDiaWtCt.AcceptsReturn = True
+        Me.TxtCusDiaWtCt.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtCusDiaWtCt.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TxtCusDiaWtCt.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtCusDiaWtCt.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.TxtCusDiaWtCt.Location = New System.Drawing.Point(645, 55)
+        Me.TxtCusDiaWtCt.MaxLength = 0
+        Me.TxtCusDiaWtCt.Name = "TxtCusDiaWtCt"
+        Me.TxtCusDiaWtCt.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.TxtCusDiaWtCt.Size = New System.Drawing.Size(122, 26)
+        Me.TxtCusDiaWtCt.TabIndex = 45
+        '
+        'TxtCusValuation
+        '
+        Me.TxtCusValuation.AcceptsReturn = True
+        Me.TxtCusValuation.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtCusValuation.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TxtCusValuation.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtCusValuation.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.TxtCusValuation.Location = New System.Drawing.Point(466, 93)
+        Me.TxtCusValuation.MaxLength = 0
+        Me.TxtCusValuation.Name = "TxtCusValuation"
+        Me.TxtCusValuation.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.TxtCusValuation.Size = New System.Drawing.Size(122, 26)
+        Me.TxtCusValuation.TabIndex = 42
+        '
+        'Label170
+        '
+        Me.Label170.AutoSize = True
+        Me.Label170.BackColor = System.Drawing.Color.Transparent
+        Me.Label170.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label170.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label170.ForeColor = System.Drawing.Color.Blue
+        Me.Label170.Location = New System.Drawing.Point(8, 135)
+        Me.Label170.Name = "Label170"
+        Me.Label170.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label170.Size = New System.Drawing.Size(57, 15)
+        Me.Label170.TabIndex = 55
+        Me.Label170.Text = "Remarks"
+        '
+        'Label171
+        '
+        Me.Label171.AutoSize = True
+        Me.Label171.BackColor = System.Drawing.Color.Transparent
+        Me.Label171.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label171.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label171.ForeColor = System.Drawing.Color.Blue
+        Me.Label171.Location = New System.Drawing.Point(384, 98)
+        Me.Label171.Name = "Label171"
+        Me.Label171.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label171.Size = New System.Drawing.Size(58, 15)
+        Me.Label171.TabIndex = 54
+        Me.Label171.Text = "Valuation"
+        '
+        'Label172
+        '
+        Me.Label172.AutoSize = True
+        Me.Label172.BackColor = System.Drawing.Color.Transparent
+        Me.Label172.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label172.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label172.ForeColor = System.Drawing.Color.Blue
+        Me.Label172.Location = New System.Drawing.Point(384, 59)
+        Me.Label172.Name = "Label172"
+        Me.Label172.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label172.Size = New System.Drawing.Size(53, 15)
+        Me.Label172.TabIndex = 52
+        Me.Label172.Text = "Dia_Pcs"
+        '
+        'Label173
+        '
+        Me.Label173.AutoSize = True
+        Me.Label173.BackColor = System.Drawing.Color.Transparent
+        Me.Label173.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label173.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label173.ForeColor = System.Drawing.Color.Blue
+        Me.Label173.Location = New System.Drawing.Point(8, 22)
+        Me.Label173.Name = "Label173"
+        Me.Label173.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label173.Size = New System.Drawing.Size(60, 15)
+        Me.Label173.TabIndex = 51
+        Me.Label173.Text = "ProName"
+        '
+        'Label174
+        '
+        Me.Label174.AutoSize = True
+        Me.Label174.BackColor = System.Drawing.Color.Transparent
+        Me.Label174.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label174.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label174.ForeColor = System.Drawing.Color.Blue
+        Me.Label174.Location = New System.Drawing.Point(384, 22)
+        Me.Label174.Name = "Label174"
+        Me.Label174.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label174.Size = New System.Drawing.Size(82, 15)
+        Me.Label174.TabIndex = 48
+        Me.Label174.Text = "SubProName"
+        '
+        'Label175
+        '
+        Me.Label175.AutoSize = True
+        Me.Label175.BackColor = System.Drawing.Color.Transparent
+        Me.Label175.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label175.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label175.ForeColor = System.Drawing.Color.Blue
+        Me.Label175.Location = New System.Drawing.Point(192, 59)
+        Me.Label175.Name = "Label175"
+        Me.Label175.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label175.Size = New System.Drawing.Size(64, 15)
+        Me.Label175.TabIndex = 56
+        Me.Label175.Text = "GrsWeight"
+        '
+        'Label177
+        '
+        Me.Label177.AutoSize = True
+        Me.Label177.BackColor = System.Drawing.Color.Transparent
+        Me.Label177.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label177.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label177.ForeColor = System.Drawing.Color.Blue
+        Me.Label177.Location = New System.Drawing.Point(8, 59)
+        Me.Label177.Name = "Label177"
+        Me.Label177.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label177.Size = New System.Drawing.Size(44, 15)
+        Me.Label177.TabIndex = 60
+        Me.Label177.Text = "Pieces"
+        '
+        'Label179
+        '
+        Me.Label179.AutoSize = True
+        Me.Label179.BackColor = System.Drawing.Color.Transparent
+        Me.Label179.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label179.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label179.ForeColor = System.Drawing.Color.Blue
+        Me.Label179.Location = New System.Drawing.Point(599, 98)
+        Me.Label179.Name = "Label179"
+        Me.Label179.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label179.Size = New System.Drawing.Size(34, 15)
+        Me.Label179.TabIndex = 398
+        Me.Label179.Text = "Total"
+        '
+        'Label176
+        '
+        Me.Label176.AutoSize = True
+        Me.Label176.BackColor = System.Drawing.Color.Transparent
+        Me.Label176.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label176.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label176.ForeColor = System.Drawing.Color.Blue
+        Me.Label176.Location = New System.Drawing.Point(585, 59)
+        Me.Label176.Name = "Label176"
+        Me.Label176.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label176.Size = New System.Drawing.Size(62, 15)
+        Me.Label176.TabIndex = 57
+        Me.Label176.Text = "DiaWt_CT"
+        '
+        'FrameCustomer
+        '
+        Me.FrameCustomer.Controls.Add(Me.CboAddressSearch)
+        Me.FrameCustomer.Controls.Add(Me.TxtPanNo)
+        Me.FrameCustomer.Controls.Add(Me.TxtCusCode)
+        Me.FrameCustomer.Controls.Add(Me.LblAddress)
+        Me.FrameCustomer.Controls.Add(Me.TxtPhone)
+        Me.FrameCustomer.Controls.Add(Me.TxtAddress3)
+        Me.FrameCustomer.Controls.Add(Me.TxtAddress2)
+        Me.FrameCustomer.Controls.Add(Me.CboCity)
+        Me.FrameCustomer.Controls.Add(Me.CboArea)
+        Me.FrameCustomer.Controls.Add(Me.TxtAddress1)
+        Me.FrameCustomer.Controls.Add(Me.TxtDoorNo)
+        Me.FrameCustomer.Controls.Add(Me.TxtCo)
+        Me.FrameCustomer.Controls.Add(Me.TxtName)
+        Me.FrameCustomer.Controls.Add(Me.TxtPincode)
+        Me.FrameCustomer.Controls.Add(Me.TxtCellNo)
+        Me.FrameCustomer.Controls.Add(Me.LblCellNo)
+        Me.FrameCustomer.Controls.Add(Me.LblPincode)
+        Me.FrameCustomer.Controls.Add(Me.LblArea)
+        Me.FrameCustomer.Controls.Add(Me.LblDoorNo)
+        Me.FrameCustomer.Controls.Add(Me.LblCo)
+        Me.FrameCustomer.Controls.Add(Me.Label186)
+        Me.FrameCustomer.Controls.Add(Me.Label187)
+        Me.FrameCustomer.Controls.Add(Me.Label188)
+        Me.FrameCustomer.Controls.Add(Me.Label189)
+        Me.FrameCustomer.Controls.Add(Me.Label190)
+        Me.FrameCustomer.Controls.Add(Me.LblCity)
+        Me.FrameCustomer.Location = New System.Drawing.Point(116, 426)
+        Me.FrameCustomer.Name = "FrameCustomer"
+        Me.FrameCustomer.Size = New System.Drawing.Size(541, 250)
+        Me.FrameCustomer.TabIndex = 58
+        Me.FrameCustomer.TabStop = False
+        '
+        'CboAddressSearch
+        '
+        Me.CboAddressSearch.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CboAddressSearch.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CboAddressSearch.FormattingEnabled = True
+        Me.CboAddressSearch.Location = New System.Drawing.Point(0, 13)
+        Me.CboAddressSearch.Name = "CboAddressSearch"
+        Me.CboAddressSearch.Size = New System.Drawing.Size(60, 21)
+        Me.CboAddressSearch.TabIndex = 521
+        '
+        'TxtPanNo
+        '
+        Me.TxtPanNo.AcceptsReturn = True
+        Me.TxtPanNo.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtPanNo.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TxtPanNo.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtPanNo.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.TxtPanNo.Location = New System.Drawing.Point(335, 215)
+        Me.TxtPanNo.MaxLength = 0
+        Me.TxtPanNo.Name = "TxtPanNo"
+        Me.TxtPanNo.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.TxtPanNo.Size = New System.Drawing.Size(201, 26)
+        Me.TxtPanNo.TabIndex = 61
+        '
+        'TxtCusCode
+        '
+        Me.TxtCusCode.AcceptsReturn = True
+        Me.TxtCusCode.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtCusCode.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TxtCusCode.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtCusCode.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.TxtCusCode.Location = New System.Drawing.Point(443, 11)
+        Me.TxtCusCode.MaxLength = 0
+        Me.TxtCusCode.Name = "TxtCusCode"
+        Me.TxtCusCode.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.TxtCusCode.Size = New System.Drawing.Size(93, 26)
+        Me.TxtCusCode.TabIndex = 59
+        '
+        'LblAddress
+        '
+        Me.LblAddress.AutoSize = True
+        Me.LblAddress.BackColor = System.Drawing.Color.Transparent
+        Me.LblAddress.Cursor = System.Windows.Forms.Cursors.Default
+        Me.LblAddress.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.LblAddress.ForeColor = System.Drawing.Color.Blue
+        Me.LblAddress.Location = New System.Drawing.Point(174, 73)
+        Me.LblAddress.Name = "LblAddress"
+        Me.LblAddress.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.LblAddress.Size = New System.Drawing.Size(51, 15)
+        Me.LblAddress.TabIndex = 50
+        Me.LblAddress.Text = "Address"
+        '
+        'TxtPhone
+        '
+        Me.TxtPhone.AcceptsReturn = True
+        Me.TxtPhone.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtPhone.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TxtPhone.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtPhone.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.TxtPhone.Location = New System.Drawing.Point(335, 186)
+        Me.TxtPhone.MaxLength = 0
+        Me.TxtPhone.Name = "TxtPhone"
+        Me.TxtPhone.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.TxtPhone.Size = New System.Drawing.Size(201, 26)
+        Me.TxtPhone.TabIndex = 47
+        '
+        'TxtAddress3
+        '
+        Me.TxtAddress3.AcceptsReturn = True
+        Me.TxtAddress3.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtAddress3.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TxtAddress3.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtAddress3.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.TxtAddress3.Location = New System.Drawing.Point(60, 128)
+        Me.TxtAddress3.MaxLength = 0
+        Me.TxtAddress3.Name = "TxtAddress3"
+        Me.TxtAddress3.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.TxtAddress3.Size = New System.Drawing.Size(476, 26)
+        Me.TxtAddress3.TabIndex = 41
+        '
+        'TxtAddress2
+        '
+        Me.TxtAddress2.AcceptsReturn = True
+        Me.TxtAddress2.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtAddress2.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TxtAddress2.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtAddress2.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.TxtAddress2.Location = New System.Drawing.Point(60, 99)
+        Me.TxtAddress2.MaxLength = 0
+        Me.TxtAddress2.Name = "TxtAddress2"
+        Me.TxtAddress2.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.TxtAddress2.Size = New System.Drawing.Size(476, 26)
+        Me.TxtAddress2.TabIndex = 40
+        '
+        'CboCity
+        '
+        Me.CboCity.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.CboCity.Cursor = System.Windows.Forms.Cursors.Default
+        Me.CboCity.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CboCity.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.CboCity.Location = New System.Drawing.Point(335, 157)
+        Me.CboCity.Name = "CboCity"
+        Me.CboCity.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.CboCity.Size = New System.Drawing.Size(201, 26)
+        Me.CboCity.TabIndex = 44
+        '
+        'CboArea
+        '
+        Me.CboArea.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.CboArea.Cursor = System.Windows.Forms.Cursors.Default
+        Me.CboArea.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CboArea.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.CboArea.Location = New System.Drawing.Point(60, 157)
+        Me.CboArea.Name = "CboArea"
+        Me.CboArea.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.CboArea.Size = New System.Drawing.Size(231, 26)
+        Me.CboArea.TabIndex = 43
+        '
+        'TxtAddress1
+        '
+        Me.TxtAddress1.AcceptsReturn = True
+        Me.TxtAddress1.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtAddress1.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TxtAddress1.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtAddress1.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.TxtAddress1.Location = New System.Drawing.Point(233, 69)
+        Me.TxtAddress1.MaxLength = 0
+        Me.TxtAddress1.Name = "TxtAddress1"
+        Me.TxtAddress1.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.TxtAddress1.Size = New System.Drawing.Size(303, 26)
+        Me.TxtAddress1.TabIndex = 39
+        '
+        'TxtDoorNo
+        '
+        Me.TxtDoorNo.AcceptsReturn = True
+        Me.TxtDoorNo.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtDoorNo.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TxtDoorNo.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtDoorNo.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.TxtDoorNo.Location = New System.Drawing.Point(60, 69)
+        Me.TxtDoorNo.MaxLength = 0
+        Me.TxtDoorNo.Name = "TxtDoorNo"
+        Me.TxtDoorNo.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.TxtDoorNo.Size = New System.Drawing.Size(110, 26)
+        Me.TxtDoorNo.TabIndex = 38
+        '
+        'TxtCo
+        '
+        Me.TxtCo.AcceptsReturn = True
+        Me.TxtCo.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtCo.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TxtCo.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtCo.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.TxtCo.Location = New System.Drawing.Point(60, 40)
+        Me.TxtCo.MaxLength = 0
+        Me.TxtCo.Name = "TxtCo"
+        Me.TxtCo.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.TxtCo.Size = New System.Drawing.Size(476, 26)
+        Me.TxtCo.TabIndex = 37
+        '
+        'TxtName
+        '
+        Me.TxtName.AcceptsReturn = True
+        Me.TxtName.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtName.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TxtName.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtName.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.TxtName.Location = New System.Drawing.Point(60, 11)
+        Me.TxtName.MaxLength = 0
+        Me.TxtName.Name = "TxtName"
+        Me.TxtName.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.TxtName.Size = New System.Drawing.Size(328, 26)
+        Me.TxtName.TabIndex = 36
+        '
+        'TxtPincode
+        '
+        Me.TxtPincode.AcceptsReturn = True
+        Me.TxtPincode.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtPincode.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TxtPincode.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtPincode.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.TxtPincode.Location = New System.Drawing.Point(60, 186)
+        Me.TxtPincode.MaxLength = 0
+        Me.TxtPincode.Name = "TxtPincode"
+        Me.TxtPincode.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.TxtPincode.Size = New System.Drawing.Size(231, 26)
+        Me.TxtPincode.TabIndex = 45
+        '
+        'TxtCellNo
+        '
+        Me.TxtCellNo.AcceptsReturn = True
+        Me.TxtCellNo.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtCellNo.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TxtCellNo.Font = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtCellNo.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.TxtCellNo.Location = New System.Drawing.Point(60, 215)
+        Me.TxtCellNo.MaxLength = 0
+        Me.TxtCellNo.Name = "TxtCellNo"
+        Me.TxtCellNo.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.TxtCellNo.Size = New System.Drawing.Size(231, 26)
+        Me.TxtCellNo.TabIndex = 42
+        '
+        'LblCellNo
+        '
+        Me.LblCellNo.AutoSize = True
+        Me.LblCellNo.BackColor = System.Drawing.Color.Transparent
+        Me.LblCellNo.Cursor = System.Windows.Forms.Cursors.Default
+        Me.LblCellNo.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.LblCellNo.ForeColor = System.Drawing.Color.Blue
+        Me.LblCellNo.Location = New System.Drawing.Point(-2, 219)
+        Me.LblCellNo.Name = "LblCellNo"
+        Me.LblCellNo.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.LblCellNo.Size = New System.Drawing.Size(47, 15)
+        Me.LblCellNo.TabIndex = 55
+        Me.LblCellNo.Text = "Cell No"
+        '
+        'LblPincode
+        '
+        Me.LblPincode.AutoSize = True
+        Me.LblPincode.BackColor = System.Drawing.Color.Transparent
+        Me.LblPincode.Cursor = System.Windows.Forms.Cursors.Default
+        Me.LblPincode.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.LblPincode.ForeColor = System.Drawing.Color.Blue
+        Me.LblPincode.Location = New System.Drawing.Point(-2, 191)
+        Me.LblPincode.Name = "LblPincode"
+        Me.LblPincode.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.LblPincode.Size = New System.Drawing.Size(52, 15)
+        Me.LblPincode.TabIndex = 54
+        Me.LblPincode.Text = "Pincode"
+        '
+        'LblArea
+        '
+        Me.LblArea.AutoSize = True
+        Me.LblArea.BackColor = System.Drawing.Color.Transparent
+        Me.LblArea.Cursor = System.Windows.Forms.Cursors.Default
+        Me.LblArea.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.LblArea.ForeColor = System.Drawing.Color.Blue
+        Me.LblArea.Location = New System.Drawing.Point(-2, 162)
+        Me.LblArea.Name = "LblArea"
+        Me.LblArea.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.LblArea.Size = New System.Drawing.Size(32, 15)
+        Me.LblArea.TabIndex = 52
+        Me.LblArea.Text = "Area"
+        '
+        'LblDoorNo
+        '
+        Me.LblDoorNo.AutoSize = True
+        Me.LblDoorNo.BackColor = System.Drawing.Color.Transparent
+        Me.LblDoorNo.Cursor = System.Windows.Forms.Cursors.Default
+        Me.LblDoorNo.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.LblDoorNo.ForeColor = System.Drawing.Color.Blue
+        Me.LblDoorNo.Location = New System.Drawing.Point(-2, 74)
+        Me.LblDoorNo.Name = "LblDoorNo"
+        Me.LblDoorNo.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.LblDoorNo.Size = New System.Drawing.Size(53, 15)
+        Me.LblDoorNo.TabIndex = 51
+        Me.LblDoorNo.Text = "Door No"
+        '
+        'LblCo
+        '
+        Me.LblCo.AutoSize = True
+        Me.LblCo.BackColor = System.Drawing.Color.Transparent
+        Me.LblCo.Cursor = System.Windows.Forms.Cursors.Default
+        Me.LblCo.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.LblCo.ForeColor = System.Drawing.Color.Blue
+        Me.LblCo.Location = New System.Drawing.Point(-2, 47)
+        Me.LblCo.Name = "LblCo"
+        Me.LblCo.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.LblCo.Size = New System.Drawing.Size(25, 15)
+        Me.LblCo.TabIndex = 48
+        Me.LblCo.Text = "C/o"
+        '
+        'Label186
+        '
+        Me.Label186.AutoSize = True
+        Me.Label186.BackColor = System.Drawing.Color.Transparent
+        Me.Label186.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label186.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label186.ForeColor = System.Drawing.Color.Blue
+        Me.Label186.Location = New System.Drawing.Point(-2, 103)
+        Me.Label186.Name = "Label186"
+        Me.Label186.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label186.Size = New System.Drawing.Size(58, 15)
+        Me.Label186.TabIndex = 56
+        Me.Label186.Text = "Address1"
+        '
+        'Label187
+        '
+        Me.Label187.AutoSize = True
+        Me.Label187.BackColor = System.Drawing.Color.Transparent
+        Me.Label187.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label187.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label187.ForeColor = System.Drawing.Color.Blue
+        Me.Label187.Location = New System.Drawing.Point(-2, 133)
+        Me.Label187.Name = "Label187"
+        Me.Label187.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label187.Size = New System.Drawing.Size(58, 15)
+        Me.Label187.TabIndex = 57
+        Me.Label187.Text = "Address2"
+        '
+        'Label188
+        '
+        Me.Label188.AutoSize = True
+        Me.Label188.BackColor = System.Drawing.Color.Transparent
+        Me.Label188.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label188.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label188.ForeColor = System.Drawing.Color.Blue
+        Me.Label188.Location = New System.Drawing.Point(385, 15)
+        Me.Label188.Name = "Label188"
+        Me.Label188.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label188.Size = New System.Drawing.Size(57, 15)
+        Me.Label188.TabIndex = 60
+        Me.Label188.Text = "CusCode"
+        '
+        'Label189
+        '
+        Me.Label189.AutoSize = True
+        Me.Label189.BackColor = System.Drawing.Color.Transparent
+        Me.Label189.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label189.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label189.ForeColor = System.Drawing.Color.Blue
+        Me.Label189.Location = New System.Drawing.Point(292, 218)
+        Me.Label189.Name = "Label189"
+        Me.Label189.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label189.Size = New System.Drawing.Size(45, 15)
+        Me.Label189.TabIndex = 62
+        Me.Label189.Text = "PanNo"
+        '
+        'Label190
+        '
+        Me.Label190.AutoSize = True
+        Me.Label190.BackColor = System.Drawing.Color.Transparent
+        Me.Label190.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label190.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label190.ForeColor = System.Drawing.Color.Blue
+        Me.Label190.Location = New System.Drawing.Point(292, 190)
+        Me.Label190.Name = "Label190"
+        Me.Label190.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label190.Size = New System.Drawing.Size(43, 15)
+        Me.Label190.TabIndex = 58
+        Me.Label190.Text = "Phone"
+        '
+        'LblCity
+        '
+        Me.LblCity.AutoSize = True
+        Me.LblCity.BackColor = System.Drawing.Color.Transparent
+        Me.LblCity.Cursor = System.Windows.Forms.Cursors.Default
+        Me.LblCity.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.LblCity.ForeColor = System.Drawing.Color.Blue
+        Me.LblCity.Location = New System.Drawing.Point(292, 160)
+        Me.LblCity.Name = "LblCity"
+        Me.LblCity.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.LblCity.Size = New System.Drawing.Size(26, 15)
+        Me.LblCity.TabIndex = 53
+        Me.LblCity.Text = "City"
+        '
+        'TxtMaker
+        '
+        Me.TxtMaker.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.TxtMaker.Enabled = False
+        Me.TxtMaker.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TxtMaker.Location = New System.Drawing.Point(673, 285)
+        Me.TxtMaker.Name = "TxtMaker"
+        Me.TxtMaker.Size = New System.Drawing.Size(104, 20)
+        Me.TxtMaker.TabIndex = 588
+        Me.TxtMaker.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'Label192
+        '
+        Me.Label192.AutoSize = True
+        Me.Label192.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label192.ForeColor = System.Drawing.Color.Blue
+        Me.Label192.Location = New System.Drawing.Point(635, 287)
+        Me.Label192.Name = "Label192"
+        Me.Label192.Size = New System.Drawing.Size(42, 15)
+        Me.Label192.TabIndex = 589
+        Me.Label192.Text = "Maker"
+        '
+        'CboBranch
+        '
+        Me.CboBranch.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.CboBranch.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CboBranch.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.CboBranch.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.CboBranch.FormattingEnabled = True
+        Me.CboBranch.Location = New System.Drawing.Point(676, 89)
+        Me.CboBranch.Name = "CboBranch"
+        Me.CboBranch.Size = New System.Drawing.Size(67, 28)
+        Me.CboBranch.TabIndex = 586
+        Me.CboBranch.Visible = False
+        '
+        'Label191
+        '
+        Me.Label191.AutoSize = True
+        Me.Label191.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label191.ForeColor = System.Drawing.Color.Blue
+        Me.Label191.Location = New System.Drawing.Point(676, 70)
+        Me.Label191.Name = "Label191"
+    End Sub
+#End Region
+End Class

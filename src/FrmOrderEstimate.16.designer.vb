@@ -1,0 +1,51 @@
+Partial Class FrmOrderEstimate
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TxtSavNo As System.Windows.Forms.TextBox
+    Friend WithEvents TxtChitTotNos As System.Windows.Forms.TextBox
+    Friend WithEvents Label78 As System.Windows.Forms.Label
+    Friend WithEvents LstChit As System.Windows.Forms.ListView
+    Friend WithEvents TxtSlipNo As System.Windows.Forms.TextBox
+    Friend WithEvents TxtChitTotAmt As System.Windows.Forms.TextBox
+    Friend WithEvents Label79 As System.Windows.Forms.Label
+    Friend WithEvents Label88 As System.Windows.Forms.Label
+    Friend WithEvents Label89 As System.Windows.Forms.Label
+    Friend WithEvents Label90 As System.Windows.Forms.Label
+    Friend WithEvents FrameCreditCard As System.Windows.Forms.GroupBox
+    Friend WithEvents TxtCreditCardCharge As System.Windows.Forms.TextBox
+    Friend WithEvents TxtCreditCardCharges As System.Windows.Forms.TextBox
+    Friend WithEvents TxtCreditCardTotNos As System.Windows.Forms.TextBox
+    Friend WithEvents Label81 As System.Windows.Forms.Label
+    Friend WithEvents TxtCreditCardTotAmt As System.Windows.Forms.TextBox
+    Friend WithEvents Label82 As System.Windows.Forms.Label
+    Friend WithEvents Label83 As System.Windows.Forms.Label
+    Friend WithEvents TxtRoundOff As System.Windows.Forms.TextBox
+    Friend WithEvents ListView3 As System.Windows.Forms.ListView
+    Friend WithEvents LstCreditCard As System.Windows.Forms.ListView
+    Friend WithEvents Label84 As System.Windows.Forms.Label
+    Friend WithEvents TxtCreditCardNo As System.Windows.Forms.TextBox
+    Friend WithEvents TxtCreditCardAmt As System.Windows.Forms.TextBox
+    Friend WithEvents CboCreditCard As System.Windows.Forms.ComboBox
+    Friend WithEvents Label85 As System.Windows.Forms.Label
+    Friend WithEvents Label86 As System.Windows.Forms.Label
+    Friend WithEvents Label87 As System.Windows.Forms.Label
+    Friend WithEvents Label74 As System.Windows.Forms.Label
+    Friend WithEvents TxtBalance As System.Windows.Forms.TextBox
+    Friend WithEvents TxtAdvance As System.Windows.Forms.TextBox
+    Friend WithEvents Label70 As System.Windows.Forms.Label
+    Friend WithEvents TxtToBeBalance As System.Windows.Forms.TextBox
+    Friend WithEvents Label71 As System.Windows.Forms.Label
+    Friend WithEvents TxtCheque As System.Windows.Forms.TextBox
+    Friend WithEvents TxtCreditCard As System.Windows.Forms.TextBox
+    Friend WithEvents TxtChitCard As System.Windows.Forms.TextBox
+    Friend WithEvents TxtCreditBalance As System.Windows.Forms.TextBox
+    Friend WithEvents Label72 As System.Windows.Forms.Label
+    Friend WithEvents Label73 As System.Windows.Forms.Label
+    Friend WithEvents Label75 As System.Windows.Forms.Label
+    Friend WithEvents Label76 As System.Windows.Forms.Label
+    Friend WithEvents TxtCash As System.Windows.Forms.TextBox
+    Friend WithEvents Label77 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents CboCashCounter As System.Windows.Forms.ComboBox
+End Class

@@ -1,0 +1,66 @@
+Partial Class FrmOtherIssue
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents DtpToDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DtpFrDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents CmbParty As System.Windows.Forms.ComboBox
+    Friend WithEvents Label181 As System.Windows.Forms.Label
+    Friend WithEvents CboOrderNo As System.Windows.Forms.ComboBox
+    Friend WithEvents Label180 As System.Windows.Forms.Label
+    Friend WithEvents FrameFinal As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents LstCustomerThings As System.Windows.Forms.ListView
+    Friend WithEvents CboCusSubProName As System.Windows.Forms.ComboBox
+    Friend WithEvents CboCusProName As System.Windows.Forms.ComboBox
+    Public WithEvents TxtCusTotal As System.Windows.Forms.TextBox
+    Public WithEvents TxtCusRemarks As System.Windows.Forms.TextBox
+    Public WithEvents Label178 As System.Windows.Forms.Label
+    Friend WithEvents DtpDueDate As System.Windows.Forms.DateTimePicker
+    Public WithEvents TxtCusStnPcs As System.Windows.Forms.TextBox
+    Public WithEvents TxtCusStnWtGm As System.Windows.Forms.TextBox
+    Public WithEvents Label168 As System.Windows.Forms.Label
+    Public WithEvents Label169 As System.Windows.Forms.Label
+    Public WithEvents TxtCusPcs As System.Windows.Forms.TextBox
+    Public WithEvents TxtCusDiaPcs As System.Windows.Forms.TextBox
+    Public WithEvents TxtCusGWt As System.Windows.Forms.TextBox
+    Public WithEvents TxtCusDiaWtCt As System.Windows.Forms.TextBox
+    Public WithEvents TxtCusValuation As System.Windows.Forms.TextBox
+    Public WithEvents Label170 As System.Windows.Forms.Label
+    Public WithEvents Label171 As System.Windows.Forms.Label
+    Public WithEvents Label172 As System.Windows.Forms.Label
+    Public WithEvents Label173 As System.Windows.Forms.Label
+    Public WithEvents Label174 As System.Windows.Forms.Label
+    Public WithEvents Label175 As System.Windows.Forms.Label
+    Public WithEvents Label177 As System.Windows.Forms.Label
+    Public WithEvents Label179 As System.Windows.Forms.Label
+    Public WithEvents Label176 As System.Windows.Forms.Label
+    Friend WithEvents FrameCustomer As System.Windows.Forms.GroupBox
+    Friend WithEvents CboAddressSearch As System.Windows.Forms.ComboBox
+    Public WithEvents TxtPanNo As System.Windows.Forms.TextBox
+    Public WithEvents TxtCusCode As System.Windows.Forms.TextBox
+    Public WithEvents LblAddress As System.Windows.Forms.Label
+    Public WithEvents TxtPhone As System.Windows.Forms.TextBox
+    Public WithEvents TxtAddress3 As System.Windows.Forms.TextBox
+    Public WithEvents TxtAddress2 As System.Windows.Forms.TextBox
+    Public WithEvents CboCity As System.Windows.Forms.ComboBox
+    Public WithEvents CboArea As System.Windows.Forms.ComboBox
+    Public WithEvents TxtAddress1 As System.Windows.Forms.TextBox
+    Public WithEvents TxtDoorNo As System.Windows.Forms.TextBox
+    Public WithEvents TxtCo As System.Windows.Forms.TextBox
+    Public WithEvents TxtName As System.Windows.Forms.TextBox
+    Public WithEvents TxtPincode As System.Windows.Forms.TextBox
+    Public WithEvents TxtCellNo As System.Windows.Forms.TextBox
+    Public WithEvents LblCellNo As System.Windows.Forms.Label
+    Public WithEvents LblPincode As System.Windows.Forms.Label
+    Public WithEvents LblArea As System.Windows.Forms.Label
+    Public WithEvents LblDoorNo As System.Windows.Forms.Label
+    Public WithEvents LblCo As System.Windows.Forms.Label
+    Public WithEvents Label186 As System.Windows.Forms.Label
+    Public WithEvents Label187 As System.Windows.Forms.Label
+    Public WithEvents Label188 As System.Windows.Forms.Label
+    Public WithEvents Label189 As System.Windows.Forms.Label
+    Public WithEvents Label190 As System.Windows.Forms.Label
+    Public WithEvents LblCity As System.Windows.Forms.Label
+    Friend WithEvents TxtMaker As System.Windows.Forms.TextBox
+
+End Class

@@ -1,0 +1,28 @@
+Partial Public Class FrmOtherIssue
+    Inherits System.Windows.Forms.Form
+
+    Private Sub MsfSR_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MsfSR.KeyDown
+        If e.KeyCode = Keys.Delete Then
+            MsfSR.Rows.Remove(MsfSR.Row)
+        ElseIf e.KeyCode = Keys.Escape Then
+            TxtEstNos.Focus()
+            ' Hands the same Escape event on so the estimate-number box runs its own key handling.
+            TxtEstNos_KeyDown(TxtEstNos, e)
+        End If
+    End Sub
+
+    Private Sub CboSubProduct_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboSubProduct.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            cmdSR.Focus()
+        ElseIf e.KeyCode = Keys.F1 Then
+            ' Only sub-products with Active = 'N' are hidden; a null Active still lists.
+            CboSubProduct = FillComboBoxNormal(CboSubProduct, "Select SubProName Name from SubProduct with (nolock) where isnull(Active,'')<>'N' Order by Name", MainCon, "")
+            ' F4 opens the combo's drop-down, so the reloaded list shows at once.
+            SendKeys.Send("{F4}")
+        End If
+    End Sub
+
+    Private Sub TxtEstNos_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtEstNos.Enter
+        BackColorSk(sender, 1)
+    End Sub
+End Class

@@ -1,0 +1,49 @@
+Partial Class FrmReOrderLevelJewellers
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ChkNewFormat As System.Windows.Forms.CheckBox
+    Friend WithEvents LstProduct As System.Windows.Forms.ListView
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents LstColour As System.Windows.Forms.ListView
+    Friend WithEvents LstStyle As System.Windows.Forms.ListView
+    Friend WithEvents LstDesigner As System.Windows.Forms.ListView
+    Friend WithEvents LstBranch As System.Windows.Forms.ListView
+    Friend WithEvents LstBrand As System.Windows.Forms.ListView
+    Friend WithEvents LstDesign As System.Windows.Forms.ListView
+    Friend WithEvents LstStockGroup As System.Windows.Forms.ListView
+    Friend WithEvents LstSize As System.Windows.Forms.ListView
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents LstProductGroup As System.Windows.Forms.ListView
+    Friend WithEvents LstSubProduct As System.Windows.Forms.ListView
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents TableLayoutPanel3 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents DtpToDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents ChkMinPcs As System.Windows.Forms.CheckBox
+    Public WithEvents CmdExit As System.Windows.Forms.Button
+    Public WithEvents CmdView As System.Windows.Forms.Button
+    Friend WithEvents TxtMaxPcs As System.Windows.Forms.TextBox
+    Friend WithEvents TxtToWt As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents TxtFrWt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtRange As System.Windows.Forms.TextBox
+    Friend WithEvents TxtMinPcs As System.Windows.Forms.TextBox
+    Public WithEvents CmdSave As System.Windows.Forms.Button
+    Public WithEvents CmdAdd As System.Windows.Forms.Button
+    Public WithEvents CmdReport As System.Windows.Forms.Button
+    Friend WithEvents ChkStock As System.Windows.Forms.CheckBox
+    Friend WithEvents ChkMaxPcs As System.Windows.Forms.CheckBox
+    Friend WithEvents ChkOrder As System.Windows.Forms.CheckBox
+End Class

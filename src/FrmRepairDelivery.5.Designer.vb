@@ -1,0 +1,4 @@
+Partial Class FrmRepairDelivery
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,50 @@
+Partial Class FrmRepairEstimate
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TxtApCharges As System.Windows.Forms.TextBox
+    Friend WithEvents TxtNetWt As System.Windows.Forms.TextBox
+    Public WithEvents TxtPanNo As System.Windows.Forms.TextBox
+    Friend WithEvents MsfSaProduct As C1.Win.C1FlexGrid.C1FlexGrid
+    Public WithEvents TxtAddress3 As System.Windows.Forms.TextBox
+    Public WithEvents TxtAddress2 As System.Windows.Forms.TextBox
+    Friend WithEvents TxtWeight As System.Windows.Forms.TextBox
+    Public WithEvents CboCity As System.Windows.Forms.ComboBox
+    Public WithEvents TxtAddress1 As System.Windows.Forms.TextBox
+    Public WithEvents TxtDoorNo As System.Windows.Forms.TextBox
+    Friend WithEvents MsfSA As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents CboBranch As System.Windows.Forms.ComboBox
+    Friend WithEvents CboCashCounter As System.Windows.Forms.ComboBox
+    Public WithEvents TxtCusCode As System.Windows.Forms.TextBox
+    Public WithEvents LblAddress As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Public WithEvents TxtPhone As System.Windows.Forms.TextBox
+    Public WithEvents CboArea As System.Windows.Forms.ComboBox
+    Friend WithEvents TxtRemarks As System.Windows.Forms.TextBox
+    Friend WithEvents TxtAdvance As System.Windows.Forms.TextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Public WithEvents TxtCo As System.Windows.Forms.TextBox
+    Public WithEvents TxtName As System.Windows.Forms.TextBox
+    Public WithEvents TxtPincode As System.Windows.Forms.TextBox
+    Public WithEvents TxtCellNo As System.Windows.Forms.TextBox
+    Public WithEvents LblCellNo As System.Windows.Forms.Label
+    Public WithEvents LblPincode As System.Windows.Forms.Label
+    Public WithEvents LblArea As System.Windows.Forms.Label
+    Public WithEvents LblDoorNo As System.Windows.Forms.Label
+    Public WithEvents LblCo As System.Windows.Forms.Label
+    Public WithEvents Label186 As System.Windows.Forms.Label
+    Public WithEvents Label187 As System.Windows.Forms.Label
+    Public WithEvents Label188 As System.Windows.Forms.Label
+    Public WithEvents Label189 As System.Windows.Forms.Label
+    Public WithEvents Label190 As System.Windows.Forms.Label
+    Public WithEvents LblCity As System.Windows.Forms.Label
+    Friend WithEvents CboAddressSearch As System.Windows.Forms.ComboBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents Button5 As System.Windows.Forms.Button
+    Friend WithEvents DtpBillDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents LstAddress As System.Windows.Forms.ListBox
+    Friend WithEvents TxtNames As System.Windows.Forms.TextBox
+    Friend WithEvents TxtEstTime As System.Windows.Forms.TextBox
+    Friend WithEvents TxtStaffName As System.Windows.Forms.TextBox
+End Class

@@ -1,0 +1,55 @@
+Partial Class FrmSales
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents CboCashExchange As System.Windows.Forms.ComboBox
+    Friend WithEvents FrameWastage As System.Windows.Forms.Panel
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents LblProduct As System.Windows.Forms.Label
+    Friend WithEvents MsfWastage As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents Button6 As System.Windows.Forms.Button
+    Friend WithEvents DtpSRToDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DtpSRFrDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents cmdSR As System.Windows.Forms.Button
+    Friend WithEvents CboSubProduct As System.Windows.Forms.ComboBox
+    Friend WithEvents Label67 As System.Windows.Forms.Label
+    Friend WithEvents Label69 As System.Windows.Forms.Label
+    Friend WithEvents Label68 As System.Windows.Forms.Label
+    Friend WithEvents MsfSRDetails As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents TxtTSalDiaAmtSR As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTSalDiaWtSR As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTSalStAmtSR As System.Windows.Forms.TextBox
+    Friend WithEvents TxtSalAmtWODiaStSr As System.Windows.Forms.TextBox
+    Friend WithEvents TxtEstNos As System.Windows.Forms.TextBox
+    Friend WithEvents Label91 As System.Windows.Forms.Label
+    Friend WithEvents MsfEstFill As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents FrameChit As System.Windows.Forms.GroupBox
+    Friend WithEvents TxtSavNo As System.Windows.Forms.TextBox
+    Friend WithEvents TxtChitTotNos As System.Windows.Forms.TextBox
+    Friend WithEvents Label78 As System.Windows.Forms.Label
+    Friend WithEvents LstChit As System.Windows.Forms.ListView
+    Friend WithEvents TxtSlipNo As System.Windows.Forms.TextBox
+    Friend WithEvents TxtChitTotAmt As System.Windows.Forms.TextBox
+    Friend WithEvents Label79 As System.Windows.Forms.Label
+    Friend WithEvents Label88 As System.Windows.Forms.Label
+    Friend WithEvents Label89 As System.Windows.Forms.Label
+    Friend WithEvents Label90 As System.Windows.Forms.Label
+    Friend WithEvents FrameCreditCard As System.Windows.Forms.GroupBox
+    Friend WithEvents TxtCreditCardCharge As System.Windows.Forms.TextBox
+    Friend WithEvents TxtCreditCardCharges As System.Windows.Forms.TextBox
+    Friend WithEvents TxtCreditCardTotNos As System.Windows.Forms.TextBox
+    Friend WithEvents Label81 As System.Windows.Forms.Label
+    Friend WithEvents TxtCreditCardTotAmt As System.Windows.Forms.TextBox
+    Friend WithEvents Label82 As System.Windows.Forms.Label
+    Friend WithEvents Label83 As System.Windows.Forms.Label
+    Friend WithEvents TxtRoundOff As System.Windows.Forms.TextBox
+    Friend WithEvents ListView3 As System.Windows.Forms.ListView
+    Friend WithEvents LstCreditCard As System.Windows.Forms.ListView
+    Friend WithEvents Label84 As System.Windows.Forms.Label
+    Friend WithEvents TxtCreditCardNo As System.Windows.Forms.TextBox
+    Friend WithEvents TxtCreditCardAmt As System.Windows.Forms.TextBox
+    Friend WithEvents CboCreditCard As System.Windows.Forms.ComboBox
+    Friend WithEvents Label85 As System.Windows.Forms.Label
+    Friend WithEvents Label86 As System.Windows.Forms.Label
+    Friend WithEvents Label87 As System.Windows.Forms.Label
+End Class

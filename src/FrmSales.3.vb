@@ -1,0 +1,3 @@
+Partial Public Class FrmSales
+    Inherits System.Windows.Forms.Form
+End Class

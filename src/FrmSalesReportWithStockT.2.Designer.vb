@@ -1,0 +1,55 @@
+Partial Class FrmSalesReportWithStockT
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents FrameHUID As System.Windows.Forms.Panel
+    Friend WithEvents ChkTotal As System.Windows.Forms.CheckBox
+    Friend WithEvents ChkTax As System.Windows.Forms.CheckBox
+    Friend WithEvents ChkAmount As System.Windows.Forms.CheckBox
+    Friend WithEvents ChkQty As System.Windows.Forms.CheckBox
+    Public WithEvents CmdExit As System.Windows.Forms.Button
+    Public WithEvents CmdView As System.Windows.Forms.Button
+    Friend WithEvents Label51 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label46 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents DtpToDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents DtpFrDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents TableLayoutPanel4 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents DtpTmpDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents SkTimer As System.Windows.Forms.Timer
+    Friend WithEvents DtpStock As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents ChkBranch As System.Windows.Forms.CheckBox
+    Friend WithEvents ChkNilSales As System.Windows.Forms.CheckBox
+    Friend WithEvents ChkWithNilSales As System.Windows.Forms.CheckBox
+    Friend WithEvents CboDepartment As System.Windows.Forms.ComboBox
+    Friend WithEvents CboDesign As System.Windows.Forms.ComboBox
+    Friend WithEvents CboStyle As System.Windows.Forms.ComboBox
+    Friend WithEvents CboDivision As System.Windows.Forms.ComboBox
+    Friend WithEvents CboTagType As System.Windows.Forms.ComboBox
+    Friend WithEvents CboColour As System.Windows.Forms.ComboBox
+    Friend WithEvents CboPCounter As System.Windows.Forms.ComboBox
+    Friend WithEvents CboSize As System.Windows.Forms.ComboBox
+    Friend WithEvents CboSalesMan As System.Windows.Forms.ComboBox
+    Friend WithEvents ChkSalesMan As System.Windows.Forms.CheckBox
+    Friend WithEvents ChkDivision As System.Windows.Forms.CheckBox
+    Friend WithEvents ChkDate As System.Windows.Forms.CheckBox
+    Friend WithEvents ChkInvoiceDetails As System.Windows.Forms.CheckBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents TableLayoutPanel2 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents MsfReport As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents CboBranch As System.Windows.Forms.ListView
+    Friend WithEvents LstMetal As System.Windows.Forms.ListView
+    Friend WithEvents LstSubProName As System.Windows.Forms.ListView
+    Friend WithEvents LstProName As System.Windows.Forms.ListView
+    Friend WithEvents RadioDealer As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioProduct As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioProductDealer As System.Windows.Forms.RadioButton
+    Friend WithEvents LstDealer As System.Windows.Forms.ListView
+End Class

@@ -1,0 +1,51 @@
+Partial Class FrmSavClosing
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents TxtEstNo As System.Windows.Forms.TextBox
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Public WithEvents CmdSave As System.Windows.Forms.Button
+    Public WithEvents CmdView As System.Windows.Forms.Button
+    Public WithEvents CmdAdd As System.Windows.Forms.Button
+    Public WithEvents CmdEdit As System.Windows.Forms.Button
+    Friend WithEvents LblTrans As System.Windows.Forms.Label
+    Public WithEvents CmdDelete As System.Windows.Forms.Button
+    Public WithEvents CmdExit As System.Windows.Forms.Button
+    Public WithEvents cmdMain As System.Windows.Forms.Button
+    Friend WithEvents CmdBack As System.Windows.Forms.Button
+    Public WithEvents cmdChangeScheme As System.Windows.Forms.Button
+    Friend WithEvents DataGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents DtpMaturity As System.Windows.Forms.DateTimePicker
+    Friend WithEvents TxtAdjtAmt As System.Windows.Forms.TextBox
+    Friend WithEvents LstCloseDetails As System.Windows.Forms.ListView
+    Friend WithEvents SKPrint As System.Drawing.Printing.PrintDocument
+    Friend WithEvents PanelChange As System.Windows.Forms.Panel
+    Friend WithEvents CmbCSavNo As System.Windows.Forms.ComboBox
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents cbohome As System.Windows.Forms.ComboBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents TxtCRemarks As System.Windows.Forms.TextBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents TxtcIntAmount As System.Windows.Forms.TextBox
+    Friend WithEvents TxtcAmount As System.Windows.Forms.TextBox
+    Friend WithEvents TxtcInterestPer As System.Windows.Forms.TextBox
+    Friend WithEvents TxtcMonths As System.Windows.Forms.TextBox
+    Friend WithEvents CboChangeScheme As System.Windows.Forms.ComboBox
+    Friend WithEvents txtinterest As System.Windows.Forms.TextBox
+    Friend WithEvents lblUserCode As System.Windows.Forms.Label
+    Friend WithEvents lblUserName As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents TxtTotalAmt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTotalWt As System.Windows.Forms.TextBox
+    Friend WithEvents LblDubReason1 As System.Windows.Forms.Label
+    Friend WithEvents PhotoPicture As System.Windows.Forms.PictureBox
+    Public WithEvents cmdPwdClear As System.Windows.Forms.Button
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents DataProduct As System.Windows.Forms.DataGridView
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,53 @@
+Partial Class frmSavNewSavings
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TxtNoInsTmpTot As System.Windows.Forms.TextBox
+    Friend WithEvents TxtWeightTmpTot As System.Windows.Forms.TextBox
+    Friend WithEvents TxtRateTmpTot As System.Windows.Forms.TextBox
+    Friend WithEvents TxtAmountTmpTot As System.Windows.Forms.TextBox
+    Friend WithEvents Label72 As System.Windows.Forms.Label
+    Friend WithEvents FrameBank As System.Windows.Forms.GroupBox
+    Friend WithEvents CboChequeBank As System.Windows.Forms.ComboBox
+    Friend WithEvents LstSales As System.Windows.Forms.ListView
+    Friend WithEvents LstPurStone As System.Windows.Forms.ListView
+    Friend WithEvents LstPurchase As System.Windows.Forms.ListView
+    Friend WithEvents LstCollection As System.Windows.Forms.ListView
+    Friend WithEvents DtpChqDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents TxtBankTotNos As System.Windows.Forms.TextBox
+    Friend WithEvents Label109 As System.Windows.Forms.Label
+    Friend WithEvents TxtBankTotAmt As System.Windows.Forms.TextBox
+    Friend WithEvents Label110 As System.Windows.Forms.Label
+    Friend WithEvents LstBank As System.Windows.Forms.ListView
+    Friend WithEvents Label111 As System.Windows.Forms.Label
+    Friend WithEvents TxtChqNo As System.Windows.Forms.TextBox
+    Friend WithEvents TxtChqAmt As System.Windows.Forms.TextBox
+    Friend WithEvents Label112 As System.Windows.Forms.Label
+    Friend WithEvents Label113 As System.Windows.Forms.Label
+    Friend WithEvents TxtBankCharge As System.Windows.Forms.TextBox
+    Friend WithEvents Label114 As System.Windows.Forms.Label
+    Friend WithEvents Label115 As System.Windows.Forms.Label
+    Friend WithEvents Label217 As System.Windows.Forms.Label
+    Friend WithEvents FrameCollection As System.Windows.Forms.Panel
+    Friend WithEvents TxtCheque As System.Windows.Forms.TextBox
+    Friend WithEvents TxtCreditCard As System.Windows.Forms.TextBox
+    Friend WithEvents TxtCash As System.Windows.Forms.TextBox
+    Friend WithEvents Label73 As System.Windows.Forms.Label
+    Friend WithEvents Label75 As System.Windows.Forms.Label
+    Friend WithEvents Label77 As System.Windows.Forms.Label
+    Friend WithEvents FrameCreditCard As System.Windows.Forms.GroupBox
+    Friend WithEvents TxtCreditCardCharge As System.Windows.Forms.TextBox
+    Friend WithEvents TxtCreditCardCharges As System.Windows.Forms.TextBox
+    Friend WithEvents TxtCreditCardTotNos As System.Windows.Forms.TextBox
+    Friend WithEvents Label81 As System.Windows.Forms.Label
+    Friend WithEvents TxtCreditCardTotAmt As System.Windows.Forms.TextBox
+    Friend WithEvents Label82 As System.Windows.Forms.Label
+    Friend WithEvents Label83 As System.Windows.Forms.Label
+    Friend WithEvents TxtRoundOff As System.Windows.Forms.TextBox
+    Friend WithEvents ListView3 As System.Windows.Forms.ListView
+    Friend WithEvents LstCreditCard As System.Windows.Forms.ListView
+    Friend WithEvents Label84 As System.Windows.Forms.Label
+    Friend WithEvents TxtCreditCardNo As System.Windows.Forms.TextBox
+    Friend WithEvents TxtCreditCardAmt As System.Windows.Forms.TextBox
+    Friend WithEvents CboCreditCard As System.Windows.Forms.ComboBox
+    Friend WithEvents Label85 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,52 @@
+Partial Class FrmSavTrialBalance
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents CmdOk As System.Windows.Forms.Button
+    Friend WithEvents TxtCurRAmt As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents TxtCurIAmt As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents TxtCurIWt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtCurRWt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBalIAmt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtOpIAmt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBalRAmt As System.Windows.Forms.TextBox
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents TxtOpIwt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBalIWt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtOpRAmt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBalRWt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtOpRWt As System.Windows.Forms.TextBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents SKPrint As System.Drawing.Printing.PrintDocument
+    Friend WithEvents SKPrintDialog As System.Windows.Forms.PrintDialog
+    Public WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents TxtAmount As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Public WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents TxtQuery As System.Windows.Forms.TextBox
+    Friend WithEvents Msf As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents SkTimer As System.Windows.Forms.Timer
+    Friend WithEvents CboProject As System.Windows.Forms.ListView
+    Friend WithEvents DtpFrDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents LstReport As System.Windows.Forms.ListView
+    Friend WithEvents chkbetweendateonly As System.Windows.Forms.CheckBox
+    Friend WithEvents DtpToDate As System.Windows.Forms.DateTimePicker
+    Public WithEvents CmdExit As System.Windows.Forms.Button
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents ChkSavBreakUp As System.Windows.Forms.CheckBox
+    Friend WithEvents chkweight As System.Windows.Forms.CheckBox
+    Friend WithEvents CboBranch As System.Windows.Forms.ListView
+    Friend WithEvents MsfReport As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents ChkGroupWiseBreakUp As System.Windows.Forms.CheckBox
+    Public WithEvents CboGroup As System.Windows.Forms.ComboBox
+    Public WithEvents Label32 As System.Windows.Forms.Label
+    Public WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents ChkSchemeBreakUp As System.Windows.Forms.CheckBox
+    Public WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents ChkSubGroup As System.Windows.Forms.CheckBox
+End Class

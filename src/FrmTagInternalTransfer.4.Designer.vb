@@ -1,0 +1,53 @@
+Partial Class FrmTagInternalTransfer
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents CboLot As System.Windows.Forms.ComboBox
+    Friend WithEvents ChkMultyTag As System.Windows.Forms.CheckBox
+    Friend WithEvents TxtOrdLine As System.Windows.Forms.TextBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label49 As System.Windows.Forms.Label
+    Friend WithEvents CboBranch As System.Windows.Forms.ComboBox
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents CboProName As System.Windows.Forms.ComboBox
+    Friend WithEvents Label50 As System.Windows.Forms.Label
+    Friend WithEvents Label51 As System.Windows.Forms.Label
+    Friend WithEvents TxtIGICt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtIGIRate As System.Windows.Forms.TextBox
+    Friend WithEvents TxtIGIAmount As System.Windows.Forms.TextBox
+    Friend WithEvents Label52 As System.Windows.Forms.Label
+    Friend WithEvents Label55 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents TxtSalRate As System.Windows.Forms.TextBox
+    Friend WithEvents Label56 As System.Windows.Forms.Label
+    Friend WithEvents Label54 As System.Windows.Forms.Label
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents Label53 As System.Windows.Forms.Label
+    Friend WithEvents Label57 As System.Windows.Forms.Label
+    Friend WithEvents DtpDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents lblUserName As System.Windows.Forms.Label
+    Friend WithEvents SKOpenFileDialog As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents MsfOrder As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents FrameView As System.Windows.Forms.Panel
+    Friend WithEvents LblOperator As System.Windows.Forms.Label
+    Friend WithEvents Msf As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents ChkDefaultHUID As System.Windows.Forms.CheckBox
+    Friend WithEvents TxtPrintFormat As System.Windows.Forms.TextBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Public WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents ChkManualTag As System.Windows.Forms.CheckBox
+    Friend WithEvents TxtTotDiaWtGm As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTotStWtGm As System.Windows.Forms.TextBox
+    Friend WithEvents TxtPurCost1 As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTotDiaWtTot As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTotStWtTot As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTotDiaWtCt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTotStWtCt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTotDiaPcs As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTotStPcs As System.Windows.Forms.TextBox
+    Friend WithEvents TxtLotWt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtPlusWt As System.Windows.Forms.TextBox
+End Class

@@ -1,0 +1,52 @@
+Partial Class FrmTagPCUpdate
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents SkTimer As System.Windows.Forms.Timer
+    Friend WithEvents SKPrintB As System.Drawing.Printing.PrintDocument
+    Friend WithEvents SKPrint As System.Drawing.Printing.PrintDocument
+    Friend WithEvents SKPrintDialog As System.Windows.Forms.PrintDialog
+    Friend WithEvents SKOpenFileDialog As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents FrameLot As System.Windows.Forms.Panel
+    Friend WithEvents Label89 As System.Windows.Forms.Label
+    Friend WithEvents CboSubProduct As System.Windows.Forms.ComboBox
+    Friend WithEvents Label88 As System.Windows.Forms.Label
+    Friend WithEvents CboProduct As System.Windows.Forms.ComboBox
+    Friend WithEvents RadioWOFixLot As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioFixLot As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioAllLot As System.Windows.Forms.RadioButton
+    Public WithEvents CmdAdd As System.Windows.Forms.Button
+    Friend WithEvents TxtTagNoLot As System.Windows.Forms.TextBox
+    Friend WithEvents Label87 As System.Windows.Forms.Label
+    Friend WithEvents MsfPurchaseDetails As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents TxtLotTotAmountSele As System.Windows.Forms.TextBox
+    Friend WithEvents Label86 As System.Windows.Forms.Label
+    Friend WithEvents TxtLotTotAmount As System.Windows.Forms.TextBox
+    Friend WithEvents Label85 As System.Windows.Forms.Label
+    Friend WithEvents TxtLotTotWeightSele As System.Windows.Forms.TextBox
+    Friend WithEvents Label84 As System.Windows.Forms.Label
+    Friend WithEvents TxtLotTotPcsSele As System.Windows.Forms.TextBox
+    Friend WithEvents Label83 As System.Windows.Forms.Label
+    Friend WithEvents TxtLotTotWeight As System.Windows.Forms.TextBox
+    Friend WithEvents Label80 As System.Windows.Forms.Label
+    Friend WithEvents TxtLotTotPcs As System.Windows.Forms.TextBox
+    Friend WithEvents Label78 As System.Windows.Forms.Label
+    Friend WithEvents MsfTaged As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents Label82 As System.Windows.Forms.Label
+    Friend WithEvents CboTypeLot As System.Windows.Forms.ComboBox
+    Friend WithEvents TxtRateLot As System.Windows.Forms.TextBox
+    Friend WithEvents Label81 As System.Windows.Forms.Label
+    Friend WithEvents Label79 As System.Windows.Forms.Label
+    Friend WithEvents TxtPurityLot As System.Windows.Forms.TextBox
+    Friend WithEvents TxtHMLot As System.Windows.Forms.TextBox
+    Friend WithEvents TxtMCLot As System.Windows.Forms.TextBox
+    Friend WithEvents TxtWasLot As System.Windows.Forms.TextBox
+    Friend WithEvents Label75 As System.Windows.Forms.Label
+    Friend WithEvents CboMCLot As System.Windows.Forms.ComboBox
+    Friend WithEvents CboWasLot As System.Windows.Forms.ComboBox
+    Friend WithEvents CboHMLot As System.Windows.Forms.ComboBox
+    Friend WithEvents Label76 As System.Windows.Forms.Label
+    Friend WithEvents Label77 As System.Windows.Forms.Label
+    Friend WithEvents Label63 As System.Windows.Forms.Label
+    Friend WithEvents Label60 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,54 @@
+Partial Class FrmTagedMinusReport
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ChkDesigner As System.Windows.Forms.CheckBox
+    Friend WithEvents Label42 As System.Windows.Forms.Label
+    Friend WithEvents Label45 As System.Windows.Forms.Label
+    Friend WithEvents FrameHUID As System.Windows.Forms.Panel
+    Friend WithEvents RadioWOHUID As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioHUID As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioHUIDAll As System.Windows.Forms.RadioButton
+    Friend WithEvents TxtTagID As System.Windows.Forms.TextBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents ChkProductWiseSummary As System.Windows.Forms.CheckBox
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents RadioStockDate As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioPlusDate As System.Windows.Forms.RadioButton
+    Friend WithEvents CboAge As System.Windows.Forms.ComboBox
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents TxtAge As System.Windows.Forms.TextBox
+    Friend WithEvents CboOrderNo As System.Windows.Forms.ComboBox
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents CboBranch As System.Windows.Forms.ListView
+    Friend WithEvents CboIBranch As System.Windows.Forms.ListView
+    Friend WithEvents TxtPictPath As System.Windows.Forms.TextBox
+    Friend WithEvents Msf As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents MsfReport As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents FrameView As System.Windows.Forms.Panel
+    Friend WithEvents MsfExDetails As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents LblOperator As System.Windows.Forms.Label
+    Friend WithEvents PhotoPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents Tbl1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents DtpTmpDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents TableLayoutPanel4 As System.Windows.Forms.TableLayoutPanel
+    Public WithEvents CmdView As System.Windows.Forms.Button
+    Public WithEvents CmdExit As System.Windows.Forms.Button
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents Tbl2 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents DateTimePicker1 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents Label46 As System.Windows.Forms.Label
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents SkTimer As System.Windows.Forms.Timer
+    Friend WithEvents LstProductGroup As System.Windows.Forms.ListView
+    Friend WithEvents LstStockGroup As System.Windows.Forms.ListView
+    Friend WithEvents LstMetal As System.Windows.Forms.ListView
+    Friend WithEvents LstSubProName As System.Windows.Forms.ListView
+    Friend WithEvents LstProName As System.Windows.Forms.ListView
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents Label50 As System.Windows.Forms.Label
+    Friend WithEvents Label51 As System.Windows.Forms.Label
+    Friend WithEvents ChkBranchWise As CheckBox
+End Class

@@ -1,0 +1,53 @@
+Partial Class FrmTagedPlusReport
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents TxtGrsWt As System.Windows.Forms.TextBox
+    Friend WithEvents DtpToDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents TxtToTagNo As System.Windows.Forms.TextBox
+    Friend WithEvents lblRno As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents Label48 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label47 As System.Windows.Forms.Label
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents CmbParty As System.Windows.Forms.ComboBox
+    Friend WithEvents LstType As System.Windows.Forms.ListView
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents Chksummary As System.Windows.Forms.CheckBox
+    Friend WithEvents ChkDesigner As System.Windows.Forms.CheckBox
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents FrameHUID As System.Windows.Forms.Panel
+    Friend WithEvents ChkSizeWise As System.Windows.Forms.CheckBox
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents CboOrderNo As System.Windows.Forms.ComboBox
+    Friend WithEvents CboBranch As System.Windows.Forms.ListView
+    Friend WithEvents CboBranchFrom As System.Windows.Forms.ListView
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents Label50 As System.Windows.Forms.Label
+    Friend WithEvents CboStockBranchTo As System.Windows.Forms.ListView
+    Friend WithEvents Label51 As System.Windows.Forms.Label
+    Friend WithEvents SkTimer As System.Windows.Forms.Timer
+    Friend WithEvents DtpTmpDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents TableLayoutPanel4 As System.Windows.Forms.TableLayoutPanel
+    Public WithEvents CmdView As System.Windows.Forms.Button
+    Public WithEvents CmdExit As System.Windows.Forms.Button
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents Tbl1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents LstProductGroup As System.Windows.Forms.ListView
+    Friend WithEvents LstStockGroup As System.Windows.Forms.ListView
+    Friend WithEvents LstSubProName As System.Windows.Forms.ListView
+    Friend WithEvents LstProName As System.Windows.Forms.ListView
+    Friend WithEvents Label52 As System.Windows.Forms.Label
+    Friend WithEvents Label53 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,5 @@
+''' <summary>
+''' Pairs with the designer partial, which declares every control and its layout.
+''' </summary>
+Public Class FrmTest
+End Class

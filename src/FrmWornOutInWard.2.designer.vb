@@ -1,0 +1,52 @@
+Partial Class FrmWornOutInWard
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents RadioBill As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioDate As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioSubProduct As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioProduct As System.Windows.Forms.RadioButton
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents CboStockGroup As System.Windows.Forms.ComboBox
+    Friend WithEvents Msf As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents SKPrintDialog As System.Windows.Forms.PrintDialog
+    Friend WithEvents SKSaveFileDialog As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents CboProductGroup As System.Windows.Forms.ComboBox
+    Friend WithEvents SKPrintB As System.Drawing.Printing.PrintDocument
+    Friend WithEvents Label50 As System.Windows.Forms.Label
+    Friend WithEvents CboTransport As System.Windows.Forms.ComboBox
+    Friend WithEvents Label137 As System.Windows.Forms.Label
+    Friend WithEvents DtpLRDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents TxtLRNO As System.Windows.Forms.TextBox
+    Friend WithEvents Label67 As System.Windows.Forms.Label
+    Friend WithEvents ChkSelPurRate As System.Windows.Forms.CheckBox
+    Friend WithEvents CmbParty As System.Windows.Forms.ComboBox
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents TxtTagNo As System.Windows.Forms.TextBox
+    Friend WithEvents ChkSummary As System.Windows.Forms.CheckBox
+    Friend WithEvents FrameView As System.Windows.Forms.Panel
+    Friend WithEvents LblHelp As System.Windows.Forms.Label
+    Friend WithEvents TxtPictPath As System.Windows.Forms.TextBox
+    Friend WithEvents PhotoPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents CboDivision As System.Windows.Forms.ComboBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label46 As System.Windows.Forms.Label
+    Friend WithEvents CboDepartment As System.Windows.Forms.ComboBox
+    Friend WithEvents cboMetal As System.Windows.Forms.ComboBox
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents TxtBarTagNo As System.Windows.Forms.TextBox
+    Friend WithEvents SKOpenFileDialog As System.Windows.Forms.OpenFileDialog
+    Public WithEvents CmdView As System.Windows.Forms.Button
+    Public WithEvents CmdExit As System.Windows.Forms.Button
+    Friend WithEvents SKPrint As System.Drawing.Printing.PrintDocument
+    Friend WithEvents TxtNode_Id As System.Windows.Forms.TextBox
+    Friend WithEvents Label49 As System.Windows.Forms.Label
+    Friend WithEvents TxtFrTagNo As System.Windows.Forms.TextBox
+    Friend WithEvents Label42 As System.Windows.Forms.Label
+    Friend WithEvents DtpFrDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents SKPrint1 As System.Drawing.Printing.PrintDocument
+    Friend WithEvents Label45 As System.Windows.Forms.Label
+    Friend WithEvents CboSize As System.Windows.Forms.ComboBox
+    Friend WithEvents TxtWasPcs As System.Windows.Forms.TextBox
+End Class

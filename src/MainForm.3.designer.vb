@@ -1,0 +1,53 @@
+Partial Class MainForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MnuPartlySalesReport As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuBranchMark As System.Windows.Forms.MenuItem
+    Friend WithEvents SRRMessages As System.Windows.Forms.NotifyIcon
+    Friend WithEvents MnuPurSalCompareReport As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuDepartment As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuDesignation As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem9 As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuStockStatement As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuTempNodeId As System.Windows.Forms.MenuItem
+    Friend WithEvents StatusBarPanel8 As System.Windows.Forms.StatusBarPanel
+    Friend WithEvents MnuDayAbstruct As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuOtherIssue As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSalesReport As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuGSTReports As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuGSTR1 As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuGSTR2 As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuGSTR3 As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuHSNSummary As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSalesTaxWise As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuTrialBalanceNormal As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuTrialBalanceGroup As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuFinalAccount As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem6 As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuOutStandingReceipts As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuToBeReceipts As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSalesReports As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuPurchaseReports As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuCustomerReports As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuStaffReports As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuToBeReport As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuOtherIssueReport As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuOrderReportAll As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuOrderReportWODelivered As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSmithReceiptBalanceReceipt As System.Windows.Forms.MenuItem
+    Friend WithEvents TxtFile As System.Windows.Forms.TextBox
+    Friend WithEvents CboDatabase As System.Windows.Forms.ListView
+    Friend WithEvents MnuRepairReportAll As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuRepairReportWODelivered As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuLotCompareReport As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuDailyTransaction As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSmithJournal As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuStockInWardReport As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuStockOutWardReport As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem7 As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuAddress As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuNameWise As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSofWise As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuCofWise As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuDoorNoWise As System.Windows.Forms.MenuItem
+End Class

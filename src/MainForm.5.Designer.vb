@@ -1,0 +1,50 @@
+Partial Class MainForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MnuSavingsTran As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuNewSavings As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSavingsTransaction As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuEstSavClosing As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSavingsClosing As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSavTransactionEdit As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSavingsOnlineAccept As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem10 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem15 As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuComplementory As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuComplementoryReceipt As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuComplementoryIssue As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem14 As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSavings As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuScheme As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuFixedSchemeBonusMaster As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuGiftFixMaster As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuDrawDenomination As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuComplementoryReport As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuGiftIssues As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem18 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSavingsReport As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSavingsDailyTransaction As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSavingsClosed As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuAbstructReport As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSavingsCustomerLedger As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuDatabaseTransfer As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSalesReportsNew As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSalesReportSalesManDivision As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuLineMaster As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuAgentMaster As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuCashSales As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSavingsPendingDueReport As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSavingsNameWiseReport As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuAgeWiseReport As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSmithLedger As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuCustomerDetailsMaster As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuWastageMasterMinMax As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuEstimateReport As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuBarcodeSplit As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuDeletedReportS As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuApprovalIssue As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuApprovalReceipt As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuApprovalReport As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuGSTJournal As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuMainReport As System.Windows.Forms.MenuItem
+End Class

@@ -1,0 +1,44 @@
+Partial Class MainForm
+    Inherits System.Windows.Forms.Form
+    Friend WithEvents DtpToDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DtpFinancialYearToDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DtpFinancialYearFrDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents LinkLabel1 As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel2 As System.Windows.Forms.LinkLabel
+    Friend WithEvents LblProcess As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents MsfTaged As C1.Win.C1FlexGrid.C1FlexGrid
+    Public WithEvents Picture1 As System.Windows.Forms.Panel
+    Friend WithEvents MnuPurchasePlusMinus As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuIncentiveMaster As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuStockUpDate As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuStyleMaster As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuCustomerMaster As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuVendorMaster As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuPurchase As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuCounter As System.Windows.Forms.MenuItem
+    Friend WithEvents TblBottom As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents LblLincense1 As System.Windows.Forms.Label
+    Friend WithEvents LblRelease As System.Windows.Forms.Label
+    Friend WithEvents LinkLabel3 As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel4 As System.Windows.Forms.LinkLabel
+    Friend WithEvents TblTop As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents LblBranchName As System.Windows.Forms.Label
+    Friend WithEvents LblUserName1 As System.Windows.Forms.Label
+    Friend WithEvents LblDateTime1 As System.Windows.Forms.Label
+    Friend WithEvents TblRight As System.Windows.Forms.TableLayoutPanel
+    Public WithEvents TblRcmd15 As System.Windows.Forms.Button
+    Public WithEvents TblRcmd14 As System.Windows.Forms.Button
+    Public WithEvents TblRcmd13 As System.Windows.Forms.Button
+    Public WithEvents TblRcmd12 As System.Windows.Forms.Button
+    Public WithEvents TblRcmd11 As System.Windows.Forms.Button
+    Public WithEvents TblRcmd10 As System.Windows.Forms.Button
+    Public WithEvents TblRcmd9 As System.Windows.Forms.Button
+    Public WithEvents TblRcmd8 As System.Windows.Forms.Button
+    Public WithEvents TblRcmd7 As System.Windows.Forms.Button
+    Public WithEvents TblRcmd6 As System.Windows.Forms.Button
+    Public WithEvents TblRcmd5 As System.Windows.Forms.Button
+    Public WithEvents TblRcmd4 As System.Windows.Forms.Button
+    Public WithEvents TblRcmd3 As System.Windows.Forms.Button
+    Public WithEvents TblRcmd2 As System.Windows.Forms.Button
+End Class

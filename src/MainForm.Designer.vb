@@ -1,0 +1,51 @@
+Partial Class MainForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MnuMetal As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuKarat As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuStockType As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuStockGroup As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuProductGroup As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuProductSubGroup As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuProduct As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuListOfInventory As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSize As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuDiamondStoneRateMaster As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuStockTypeSetting As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuOldItem As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuROL As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSmithWastage As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuOpeningStock As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem16 As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuEXIT As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSalesSummary As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSalesByTimeSummary As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSalesSectionWise As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSalesSectionWiseSummary As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSalesReturnDetails As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuPurchaseDetails As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuCustomerFollowUps As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuCustomerTransaction As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuCustomerSummary As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuCustomerDetail As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuCustomerTurnOverSummary As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuCustomerTurnOverDetail As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuStaffSummary As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuStaffDetail As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuStaffTurnOverSummary As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuStaffTurnOverDetail As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem123 As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuDayBook As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuLedgerReport As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuCashCounterSummary As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuCashCounterDetail As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem93 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem94 As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuOpeningStockSmith As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuInventoryReports As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuStockSummary As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSectionWiseStockSummary As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuSectionWiseStockQtySummary As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuStockDetail As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem152 As System.Windows.Forms.MenuItem
+End Class

@@ -1,0 +1,50 @@
+Partial Class TransactionRecFrm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TxtRndOff As System.Windows.Forms.TextBox
+    Friend WithEvents Label66 As System.Windows.Forms.Label
+    Friend WithEvents TxtFilters As System.Windows.Forms.TextBox
+    Friend WithEvents ChkRecIss As System.Windows.Forms.CheckBox
+    Friend WithEvents PhotoPictureLogo As System.Windows.Forms.PictureBox
+    Friend WithEvents TxtTcs As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTcsPer As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTotTcs As System.Windows.Forms.TextBox
+    Friend WithEvents Label67 As System.Windows.Forms.Label
+    Friend WithEvents TxtCreditDays As System.Windows.Forms.TextBox
+    Friend WithEvents FrameOutStanding As System.Windows.Forms.Panel
+    Friend WithEvents Label134 As System.Windows.Forms.Label
+    Friend WithEvents TxtCredit As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox25 As System.Windows.Forms.TextBox
+    Friend WithEvents Label68 As System.Windows.Forms.Label
+    Friend WithEvents TextBox26 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox27 As System.Windows.Forms.TextBox
+    Friend WithEvents Label69 As System.Windows.Forms.Label
+    Friend WithEvents Label70 As System.Windows.Forms.Label
+    Friend WithEvents MsfOutStanding As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents CboTranNo As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox3 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label71 As System.Windows.Forms.Label
+    Friend WithEvents Label72 As System.Windows.Forms.Label
+    Friend WithEvents Label73 As System.Windows.Forms.Label
+    Friend WithEvents TxtTds As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTdsPer As System.Windows.Forms.TextBox
+    Friend WithEvents Label74 As System.Windows.Forms.Label
+    Friend WithEvents TxtTotTds As System.Windows.Forms.TextBox
+    Public WithEvents CmdLot As System.Windows.Forms.Button
+    Friend WithEvents FrameLot As System.Windows.Forms.Panel
+    Friend WithEvents TxtRateLot As System.Windows.Forms.TextBox
+    Friend WithEvents Label81 As System.Windows.Forms.Label
+    Friend WithEvents Label79 As System.Windows.Forms.Label
+    Friend WithEvents TxtPurityLot As System.Windows.Forms.TextBox
+    Friend WithEvents TxtHMLot As System.Windows.Forms.TextBox
+    Friend WithEvents TxtMCLot As System.Windows.Forms.TextBox
+    Friend WithEvents TxtWasLot As System.Windows.Forms.TextBox
+    Friend WithEvents Label75 As System.Windows.Forms.Label
+    Friend WithEvents CboMCLot As System.Windows.Forms.ComboBox
+    Friend WithEvents CboWasLot As System.Windows.Forms.ComboBox
+    Friend WithEvents CboHMLot As System.Windows.Forms.ComboBox
+    Friend WithEvents Label76 As System.Windows.Forms.Label
+    Friend WithEvents Label77 As System.Windows.Forms.Label
+    Friend WithEvents Label82 As System.Windows.Forms.Label
+    Friend WithEvents CboTypeLot As System.Windows.Forms.ComboBox
+End Class

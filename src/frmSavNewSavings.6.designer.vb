@@ -1,0 +1,51 @@
+Partial Class frmSavNewSavings
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents TxtY As System.Windows.Forms.TextBox
+    Public WithEvents cmdPictureUpdate As System.Windows.Forms.Button
+    Friend WithEvents TxtPictPath As System.Windows.Forms.TextBox
+    Friend WithEvents TxtX As System.Windows.Forms.TextBox
+    Friend WithEvents cbocollectiontype As System.Windows.Forms.ComboBox
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents cboDubSavNo As System.Windows.Forms.ComboBox
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents TxtBankcharges As System.Windows.Forms.TextBox
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Public WithEvents cmdPwdClear As System.Windows.Forms.Button
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Public WithEvents cmdPictSet As System.Windows.Forms.Button
+    Public WithEvents cmdphotoclear As System.Windows.Forms.Button
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents TxtPortNo As System.Windows.Forms.TextBox
+    Friend WithEvents TxtNodeNo As System.Windows.Forms.TextBox
+    Friend WithEvents cbohome As System.Windows.Forms.ComboBox
+    Friend WithEvents lblUserCode As System.Windows.Forms.Label
+    Friend WithEvents TxtInterestPer As System.Windows.Forms.TextBox
+    Friend WithEvents TxtIntAmount As System.Windows.Forms.TextBox
+    Public WithEvents cmdCamara As System.Windows.Forms.Button
+    Public WithEvents cmdFile As System.Windows.Forms.Button
+    Friend WithEvents PhotoPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents DtpChDate As System.Windows.Forms.DateTimePicker
+    Public WithEvents cmdSnap As System.Windows.Forms.Button
+    Friend WithEvents CboIntroducer As System.Windows.Forms.ComboBox
+    Friend WithEvents CmdName As System.Windows.Forms.Button
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents TxtChDDNo As System.Windows.Forms.TextBox
+    Friend WithEvents TxtSRate As System.Windows.Forms.TextBox
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents TxtGRate As System.Windows.Forms.TextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents DtpRecDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents SKPrintDialog As System.Windows.Forms.PrintDialog
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents SKOpenFileDialog As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents SKPrint As Drawing.Printing.PrintDocument
+    Friend WithEvents SKSaveFileDialog As System.Windows.Forms.SaveFileDialog
+End Class

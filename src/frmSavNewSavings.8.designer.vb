@@ -1,0 +1,53 @@
+Partial Class frmSavNewSavings
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents PanelSavMaster As System.Windows.Forms.Panel
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents CboScheme As System.Windows.Forms.ComboBox
+    Friend WithEvents CboBranch As System.Windows.Forms.ComboBox
+    Friend WithEvents PanelColMode As System.Windows.Forms.Panel
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents CboCashCounter As System.Windows.Forms.ComboBox
+    Friend WithEvents LstAdd As System.Windows.Forms.ListView
+    Public WithEvents cmdNewAddress As System.Windows.Forms.Button
+    Friend WithEvents cusflx As System.Windows.Forms.ListView
+    Friend WithEvents LstAll As System.Windows.Forms.ListView
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Txtmonths As System.Windows.Forms.TextBox
+    Public WithEvents cmdNew As System.Windows.Forms.Button
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Public WithEvents cmdfocus As System.Windows.Forms.Button
+    Public WithEvents cmdlostfocus As System.Windows.Forms.Button
+    Public WithEvents cmdCloseCamara As System.Windows.Forms.Button
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents ChkRestrict As System.Windows.Forms.CheckBox
+    Friend WithEvents CboMacSavNo As System.Windows.Forms.ComboBox
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents ChkBalance As System.Windows.Forms.CheckBox
+    Public WithEvents CmdExit As System.Windows.Forms.Button
+    Public WithEvents cmdMain As System.Windows.Forms.Button
+    Friend WithEvents CmdBack As System.Windows.Forms.Button
+    Public WithEvents CmdSave As System.Windows.Forms.Button
+    Public WithEvents CmdView As System.Windows.Forms.Button
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Public WithEvents CmdAdd As System.Windows.Forms.Button
+    Public WithEvents CmdDelete As System.Windows.Forms.Button
+    Public WithEvents CmdEdit As System.Windows.Forms.Button
+    Friend WithEvents SkTimer As System.Windows.Forms.Timer
+    Friend WithEvents TxtCellSearch As System.Windows.Forms.TextBox
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Public WithEvents cmdCell As System.Windows.Forms.Button
+    Friend WithEvents PhotoSignature1 As System.Windows.Forms.PictureBox
+    Friend WithEvents PhotoSignature As System.Windows.Forms.PictureBox
+    Public WithEvents cmdSignclear As System.Windows.Forms.Button
+    Public WithEvents cmdSignSnap As System.Windows.Forms.Button
+    Public WithEvents cmdSignCamara As System.Windows.Forms.Button
+    Public WithEvents cmdSignFile As System.Windows.Forms.Button
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Public WithEvents cmdSignCloseCamara As System.Windows.Forms.Button
+    Friend WithEvents TxtAmount As System.Windows.Forms.ComboBox
+    Friend WithEvents ChkGift As System.Windows.Forms.CheckBox
+End Class

@@ -1,0 +1,49 @@
+Partial Class frmSavNewSavings
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents DtpEDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents PhotoPictureLogo As System.Windows.Forms.PictureBox
+    Friend WithEvents FrameSelfClose As System.Windows.Forms.Panel
+    Friend WithEvents TxtGTotal As System.Windows.Forms.TextBox
+    Friend WithEvents TxtGNetWt As System.Windows.Forms.TextBox
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Friend WithEvents TxtGGrsWt As System.Windows.Forms.TextBox
+    Friend WithEvents Label42 As System.Windows.Forms.Label
+    Friend WithEvents TxtGPcs As System.Windows.Forms.TextBox
+    Friend WithEvents Label43 As System.Windows.Forms.Label
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents TxtAmt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtRate As System.Windows.Forms.TextBox
+    Friend WithEvents Label46 As System.Windows.Forms.Label
+    Friend WithEvents TxtPureWt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtPurity As System.Windows.Forms.TextBox
+    Friend WithEvents Label47 As System.Windows.Forms.Label
+    Friend WithEvents TxtNetWt As System.Windows.Forms.TextBox
+    Friend WithEvents Label48 As System.Windows.Forms.Label
+    Friend WithEvents TxtLessWt As System.Windows.Forms.TextBox
+    Friend WithEvents Label49 As System.Windows.Forms.Label
+    Friend WithEvents TxtGrosswt As System.Windows.Forms.TextBox
+    Friend WithEvents Label51 As System.Windows.Forms.Label
+    Friend WithEvents TxtDetails As System.Windows.Forms.TextBox
+    Friend WithEvents Label52 As System.Windows.Forms.Label
+    Friend WithEvents TxtPieces As System.Windows.Forms.TextBox
+    Friend WithEvents Label53 As System.Windows.Forms.Label
+    Friend WithEvents C1FlexGrid3 As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents Label56 As System.Windows.Forms.Label
+    Friend WithEvents Label57 As System.Windows.Forms.Label
+    Friend WithEvents TxtGPureWt As System.Windows.Forms.TextBox
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Public WithEvents CmdPrint As System.Windows.Forms.Button
+    Friend WithEvents LblLineName As System.Windows.Forms.Label
+    Friend WithEvents CboBank As System.Windows.Forms.ComboBox
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents CboStaff As System.Windows.Forms.ComboBox
+    Friend WithEvents CboRemain As System.Windows.Forms.ComboBox
+    Friend WithEvents Label54 As System.Windows.Forms.Label
+    Friend WithEvents Label45 As System.Windows.Forms.Label
+    Friend WithEvents CboRecdType As System.Windows.Forms.ComboBox
+    Friend WithEvents lblMaturityDates As System.Windows.Forms.Label
+    Friend WithEvents _c1BarCode As C1.Win.C1BarCode.C1BarCode
+    Friend WithEvents ChkNewCustomer As System.Windows.Forms.CheckBox
+End Class

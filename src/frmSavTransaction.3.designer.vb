@@ -1,0 +1,50 @@
+Partial Class frmSavTransaction
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TxtAmount As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents TxtAutoUpdatedAmt As System.Windows.Forms.TextBox
+    Friend WithEvents LstAdd As System.Windows.Forms.ListView
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents CboCashCounter As System.Windows.Forms.ComboBox
+    Friend WithEvents Txtmonths As System.Windows.Forms.TextBox
+    Friend WithEvents dtpprintdate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents CmdName As System.Windows.Forms.Button
+    Friend WithEvents SKTimer As System.Windows.Forms.Timer
+    Friend WithEvents TxtNodeNo As System.Windows.Forms.TextBox
+    Friend WithEvents TxtPortNo As System.Windows.Forms.TextBox
+    Friend WithEvents CboBranch As System.Windows.Forms.ComboBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents CboManualAgentName As System.Windows.Forms.ComboBox
+    Friend WithEvents SKOpenFileDialog As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents TxtSRate As System.Windows.Forms.TextBox
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents TxtManualRecNo As System.Windows.Forms.TextBox
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents DateTimePicker2 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents CboSavNo As System.Windows.Forms.ComboBox
+    Friend WithEvents TxtGRate As System.Windows.Forms.TextBox
+    Friend WithEvents DateTimePicker1 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents cmdTrnFileSaveTran As System.Windows.Forms.Button
+    Friend WithEvents TxtTop As System.Windows.Forms.TextBox
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents TxtOper_Pass As System.Windows.Forms.TextBox
+    Friend WithEvents TxtRecNo As System.Windows.Forms.TextBox
+    Friend WithEvents DtpRecDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents PanelSavMast As System.Windows.Forms.Panel
+    Friend WithEvents DataGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents PhotoPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents lblUserName As System.Windows.Forms.Label
+    Public WithEvents cmdfocus As System.Windows.Forms.Button
+    Friend WithEvents DataProduct As System.Windows.Forms.DataGridView
+    Public WithEvents cmdlostfocus As System.Windows.Forms.Button
+    Friend WithEvents lblUserCode As System.Windows.Forms.Label
+    Friend WithEvents PanelColMode As System.Windows.Forms.Panel
+End Class

@@ -1,0 +1,49 @@
+Partial Class frmSavTransaction
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TxtAdvance As System.Windows.Forms.TextBox
+    Friend WithEvents Label74 As System.Windows.Forms.Label
+    Friend WithEvents TxtCheque As System.Windows.Forms.TextBox
+    Friend WithEvents TxtCreditCard As System.Windows.Forms.TextBox
+    Friend WithEvents TxtCash As System.Windows.Forms.TextBox
+    Friend WithEvents Label73 As System.Windows.Forms.Label
+    Friend WithEvents Label75 As System.Windows.Forms.Label
+    Friend WithEvents Label77 As System.Windows.Forms.Label
+    Friend WithEvents MsfAdvance As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents FrameBank As System.Windows.Forms.GroupBox
+    Friend WithEvents CboChequeBank As System.Windows.Forms.ComboBox
+    Friend WithEvents LstSales As System.Windows.Forms.ListView
+    Friend WithEvents LstPurStone As System.Windows.Forms.ListView
+    Friend WithEvents LstPurchase As System.Windows.Forms.ListView
+    Friend WithEvents LstCollection As System.Windows.Forms.ListView
+    Friend WithEvents DtpChqDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents TxtBankTotNos As System.Windows.Forms.TextBox
+    Friend WithEvents Label109 As System.Windows.Forms.Label
+    Friend WithEvents TxtBankTotAmt As System.Windows.Forms.TextBox
+    Friend WithEvents Label110 As System.Windows.Forms.Label
+    Friend WithEvents LstBank As System.Windows.Forms.ListView
+    Friend WithEvents Label111 As System.Windows.Forms.Label
+    Friend WithEvents CboBank As System.Windows.Forms.ComboBox
+    Friend WithEvents TxtChqNo As System.Windows.Forms.TextBox
+    Friend WithEvents TxtChqAmt As System.Windows.Forms.TextBox
+    Friend WithEvents Label112 As System.Windows.Forms.Label
+    Friend WithEvents Label113 As System.Windows.Forms.Label
+    Friend WithEvents TxtBankCharge As System.Windows.Forms.TextBox
+    Friend WithEvents Label114 As System.Windows.Forms.Label
+    Friend WithEvents Label115 As System.Windows.Forms.Label
+    Friend WithEvents Label217 As System.Windows.Forms.Label
+    Friend WithEvents TxtBankchargesOld As System.Windows.Forms.TextBox
+    Friend WithEvents FrameCreditCard As System.Windows.Forms.GroupBox
+    Friend WithEvents TxtCreditCardCharge As System.Windows.Forms.TextBox
+    Friend WithEvents TxtCreditCardCharges As System.Windows.Forms.TextBox
+    Friend WithEvents TxtCreditCardTotNos As System.Windows.Forms.TextBox
+    Friend WithEvents Label81 As System.Windows.Forms.Label
+    Friend WithEvents TxtCreditCardTotAmt As System.Windows.Forms.TextBox
+    Friend WithEvents Label82 As System.Windows.Forms.Label
+    Friend WithEvents Label83 As System.Windows.Forms.Label
+    Friend WithEvents TxtRoundOff As System.Windows.Forms.TextBox
+    Friend WithEvents ListView3 As System.Windows.Forms.ListView
+    Friend WithEvents LstCreditCard As System.Windows.Forms.ListView
+    Friend WithEvents Label84 As System.Windows.Forms.Label
+    Friend WithEvents TxtCreditCardNo As System.Windows.Forms.TextBox
+End Class

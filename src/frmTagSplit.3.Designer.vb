@@ -1,0 +1,52 @@
+Partial Class frmTagSplit
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TxtPictName As System.Windows.Forms.TextBox
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Public WithEvents cmdFile As System.Windows.Forms.Button
+    Public WithEvents cmdSnap As System.Windows.Forms.Button
+    Public WithEvents cmdphotoclear As System.Windows.Forms.Button
+    Public WithEvents cmdCamara As System.Windows.Forms.Button
+    Public WithEvents cmdCloseCamara As System.Windows.Forms.Button
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents CboSettings As System.Windows.Forms.ComboBox
+    Friend WithEvents CboCertificate As System.Windows.Forms.ComboBox
+    Friend WithEvents PhotoPicture1 As System.Windows.Forms.PictureBox
+    Friend WithEvents PhotoPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Friend WithEvents CboDesiner As System.Windows.Forms.ComboBox
+    Friend WithEvents TxtBarTagNo As System.Windows.Forms.TextBox
+    Friend WithEvents TxtDealerTagID As System.Windows.Forms.TextBox
+    Friend WithEvents TxtRemarks As System.Windows.Forms.ComboBox
+    Friend WithEvents Label47 As System.Windows.Forms.Label
+    Friend WithEvents Label48 As System.Windows.Forms.Label
+    Friend WithEvents MsfTaged As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents Label54 As System.Windows.Forms.Label
+    Friend WithEvents MsfTagedShow As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents ChkManualTag As System.Windows.Forms.CheckBox
+    Friend WithEvents CboPCounter As System.Windows.Forms.ComboBox
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents TxtRate As System.Windows.Forms.TextBox
+    Friend WithEvents Label43 As System.Windows.Forms.Label
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents TxtTotDiaWt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTotDiaAmt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTotStAmt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTotStWt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBalPcs As System.Windows.Forms.TextBox
+    Friend WithEvents TxtPlusPcs As System.Windows.Forms.TextBox
+    Friend WithEvents TxtLotPcs As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTagNo As System.Windows.Forms.TextBox
+End Class

@@ -1,0 +1,56 @@
+Partial Class frmTagSplit
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents SKSaveFileDialog As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents SkTimer As System.Windows.Forms.Timer
+    Friend WithEvents SKOpenFileDialog As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents DataProduct As System.Windows.Forms.DataGridView
+    Friend WithEvents MsfOrder As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents Msf As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents LblOperator As System.Windows.Forms.Label
+    Friend WithEvents FrameView As System.Windows.Forms.Panel
+    Friend WithEvents LblTrans As System.Windows.Forms.Label
+    Friend WithEvents lblUserCode As System.Windows.Forms.Label
+    Public WithEvents Button1 As System.Windows.Forms.Button
+    Public WithEvents cmdMain As System.Windows.Forms.Button
+    Friend WithEvents imgAdd As System.Windows.Forms.PictureBox
+    Friend WithEvents imgEdit As System.Windows.Forms.PictureBox
+    Friend WithEvents imgExit As System.Windows.Forms.PictureBox
+    Friend WithEvents imgView As System.Windows.Forms.PictureBox
+    Friend WithEvents lblView As System.Windows.Forms.Label
+    Friend WithEvents lblExit As System.Windows.Forms.Label
+    Friend WithEvents lblnew As System.Windows.Forms.Label
+    Friend WithEvents imgDelete As System.Windows.Forms.PictureBox
+    Friend WithEvents lbledit As System.Windows.Forms.Label
+    Friend WithEvents imgSave As System.Windows.Forms.PictureBox
+    Friend WithEvents lbldelete As System.Windows.Forms.Label
+    Friend WithEvents lblSave As System.Windows.Forms.Label
+    Public WithEvents CmdAdd As System.Windows.Forms.Button
+    Public WithEvents CmdSave As System.Windows.Forms.Button
+    Public WithEvents CmdEdit As System.Windows.Forms.Button
+    Public WithEvents CmdDelete As System.Windows.Forms.Button
+    Friend WithEvents Label42 As System.Windows.Forms.Label
+    Friend WithEvents TxtOper_Pass As System.Windows.Forms.TextBox
+    Public WithEvents CmdExit As System.Windows.Forms.Button
+    Public WithEvents CmdView As System.Windows.Forms.Button
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label56 As System.Windows.Forms.Label
+    Friend WithEvents TxtSalRate As System.Windows.Forms.TextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label55 As System.Windows.Forms.Label
+    Friend WithEvents Label53 As System.Windows.Forms.Label
+    Friend WithEvents Label52 As System.Windows.Forms.Label
+    Friend WithEvents TxtIGIAmount As System.Windows.Forms.TextBox
+    Friend WithEvents TxtIGIRate As System.Windows.Forms.TextBox
+    Friend WithEvents TxtIGICt As System.Windows.Forms.TextBox
+    Friend WithEvents Label51 As System.Windows.Forms.Label
+    Friend WithEvents Label50 As System.Windows.Forms.Label
+    Friend WithEvents CboProName As System.Windows.Forms.ComboBox
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents CboBranch As System.Windows.Forms.ComboBox
+    Friend WithEvents Label49 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents TxtOrdLine As System.Windows.Forms.TextBox
+End Class

@@ -1,0 +1,60 @@
+Partial Class frmTaged
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TxtGrsWt As System.Windows.Forms.TextBox
+    Friend WithEvents CboBranch As System.Windows.Forms.ComboBox
+    Friend WithEvents LstAdd As System.Windows.Forms.ListView
+    Friend WithEvents lblRno As System.Windows.Forms.Label
+    Friend WithEvents TxtTotDiaWtGm As System.Windows.Forms.TextBox
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents lblUserName As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents TxtTotStWtGm As System.Windows.Forms.TextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents TxtTotDiaWtTot As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTotStWtTot As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTotDiaWtCt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTotStWtCt As System.Windows.Forms.TextBox
+    Friend WithEvents SKSaveFileDialog As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents TxtTotDiaPcs As System.Windows.Forms.TextBox
+    Friend WithEvents SkTimer As System.Windows.Forms.Timer
+    Friend WithEvents TxtTotStPcs As System.Windows.Forms.TextBox
+    Friend WithEvents TxtLotWt As System.Windows.Forms.TextBox
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents TxtPlusWt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtPictPath As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBalWt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTagNo As System.Windows.Forms.TextBox
+    Friend WithEvents ChkManualTag As System.Windows.Forms.CheckBox
+    Friend WithEvents TxtLotPcs As System.Windows.Forms.TextBox
+    Friend WithEvents TxtPlusPcs As System.Windows.Forms.TextBox
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents TxtBalPcs As System.Windows.Forms.TextBox
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents TxtTotStWt As System.Windows.Forms.TextBox
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents Label46 As System.Windows.Forms.Label
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents TxtTotStAmt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTotDiaAmt As System.Windows.Forms.TextBox
+
+End Class

@@ -1,0 +1,57 @@
+Partial Class frmTagedPCUpDate
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents TxtHMper As System.Windows.Forms.TextBox
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents Label43 As System.Windows.Forms.Label
+    Friend WithEvents TxtRate As System.Windows.Forms.TextBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Public WithEvents CmdView As System.Windows.Forms.Button
+    Public WithEvents CmdExit As System.Windows.Forms.Button
+    Friend WithEvents LblTrans As System.Windows.Forms.Label
+    Friend WithEvents TxtOper_Pass As System.Windows.Forms.TextBox
+    Friend WithEvents Label42 As System.Windows.Forms.Label
+    Public WithEvents CmdDelete As System.Windows.Forms.Button
+    Public WithEvents CmdEdit As System.Windows.Forms.Button
+    Public WithEvents CmdSave As System.Windows.Forms.Button
+    Public WithEvents CmdAdd As System.Windows.Forms.Button
+    Friend WithEvents lblSave As System.Windows.Forms.Label
+    Friend WithEvents lbldelete As System.Windows.Forms.Label
+    Friend WithEvents imgSave As System.Windows.Forms.PictureBox
+    Friend WithEvents lbledit As System.Windows.Forms.Label
+    Friend WithEvents imgDelete As System.Windows.Forms.PictureBox
+    Friend WithEvents lblnew As System.Windows.Forms.Label
+    Friend WithEvents lblExit As System.Windows.Forms.Label
+    Friend WithEvents lblView As System.Windows.Forms.Label
+    Friend WithEvents imgView As System.Windows.Forms.PictureBox
+    Friend WithEvents imgExit As System.Windows.Forms.PictureBox
+    Friend WithEvents imgEdit As System.Windows.Forms.PictureBox
+    Friend WithEvents imgAdd As System.Windows.Forms.PictureBox
+    Public WithEvents cmdMain As System.Windows.Forms.Button
+    Public WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents lblUserCode As System.Windows.Forms.Label
+    Friend WithEvents TxtDealerTagID As System.Windows.Forms.TextBox
+    Friend WithEvents TxtRemarks As System.Windows.Forms.ComboBox
+    Friend WithEvents TxtBarTagNo As System.Windows.Forms.TextBox
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents CboDesiner As System.Windows.Forms.ComboBox
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Friend WithEvents DataProduct As System.Windows.Forms.DataGridView
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents PhotoPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents PhotoPicture1 As System.Windows.Forms.PictureBox
+    Friend WithEvents CboCertificate As System.Windows.Forms.ComboBox
+    Friend WithEvents CboSettings As System.Windows.Forms.ComboBox
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Public WithEvents cmdFile As System.Windows.Forms.Button
+    Public WithEvents cmdSnap As System.Windows.Forms.Button
+End Class
