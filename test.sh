@@ -1,0 +1,21 @@
+#!/usr/bin/env bash
+# Builds the program, its stubs and the tests, then runs the tests under Mono and Xvfb.
+set -euo pipefail
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+dotnet build tests/OBVITO.Tests.vbproj -nologo -v q
+runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
+mkdir -p tests/results
+set +e
+xvfb-run -a mono "$runner" tests/bin/Debug/net48/OBVITO.Tests.dll -noshadow -parallel none -xml tests/results/results.xml
+rc=$?
+set -e
+python3 - <<'PY'
+import xml.etree.ElementTree as ET
+r = ET.parse('tests/results/results.xml').getroot()
+p = sum(int(a.get('passed', 0)) for a in r.iter('assembly'))
+f = sum(int(a.get('failed', 0)) + int(a.get('errors', 0) or 0) for a in r.iter('assembly'))
+s = sum(int(a.get('skipped', 0)) for a in r.iter('assembly'))
+print(f"{p} passed, {f} failed, {s} skipped")
+PY
+exit $rc
