@@ -3,6 +3,9 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
+# The SQL Server replacement over MariaDB, and the databases from src/Database.
+if [ -x stubs/SqlServer/start.sh ]; then stubs/SqlServer/start.sh; fi
+if [ -x src/Database/load.sh ]; then src/Database/load.sh; fi
 dotnet build tests/OBVITO.Tests.vbproj -nologo -v q
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 mkdir -p tests/results
