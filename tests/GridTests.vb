@@ -68,6 +68,9 @@ Public Class GridTests
         g(2, "WEIGHT") = 2.25D
         Assert.Equal(2.25D, t.Rows(1)("Weight"))
         Assert.Throws(Of ArgumentException)(Sub() g(1, "Rate") = 1)
+        g.RemoveItem(1)
+        g(1, "Weight") = 9D
+        Assert.Equal(9D, t.Rows(1)("Weight"))
         g.DataSource = Nothing
         Assert.Equal(1, g.Rows.Count)
     End Sub

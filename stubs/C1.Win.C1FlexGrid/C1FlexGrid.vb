@@ -28,6 +28,7 @@ Namespace C1.Win.C1FlexGrid
         Private _borderStyle As Util.BaseControls.BorderStyleEnum = Util.BaseControls.BorderStyleEnum.Fixed3D
         Private _structureRow As Row
         Private _structureCol As Column
+        Private _scrollDirty As Boolean
 
         ' Editing state.
         Private _editor As Control
@@ -150,11 +151,23 @@ Namespace C1.Win.C1FlexGrid
             LayoutChanged()
         End Sub
 
+        ''' <summary>Keeps the scroll position inside the grid; the scroll bars follow at the next paint.</summary>
         Friend Sub LayoutChanged()
             _topRow = Math.Max(_rows.Fixed, Math.Min(_topRow, _rows.Count - 1))
             _leftCol = Math.Max(_cols.Fixed, Math.Min(_leftCol, _cols.Count - 1))
-            UpdateScrollBars()
+            _scrollDirty = True
             Invalidate()
+        End Sub
+
+        ''' <summary>After the fixed count changes, a grid still at its first scrollable cell moves to the new first one.</summary>
+        Friend Sub FixedChanged(rows As Boolean, oldFixed As Integer, newFixed As Integer)
+            If rows Then
+                If _row = oldFixed Then _row = Math.Min(newFixed, _rows.Count - 1)
+                If _topRow = oldFixed Then _topRow = newFixed
+            Else
+                If _col = oldFixed Then _col = Math.Min(newFixed, _cols.Count - 1)
+                If _leftCol = oldFixed Then _leftCol = newFixed
+            End If
         End Sub
 
         ''' <summary>Reads the designer's column layout: count, fixed count, default width, then per-column settings.</summary>
@@ -298,11 +311,10 @@ Namespace C1.Win.C1FlexGrid
         Private Sub SetCellValue(row As Integer, col As Integer, value As Object)
             Dim r As Row = CheckCell(row, col)
             If TypeOf value Is DBNull Then value = Nothing
-            If _table IsNot Nothing AndAlso row >= _rows.Fixed AndAlso col >= _cols.Fixed Then
-                Dim tr As Integer = row - _rows.Fixed
-                Dim tc As Integer = _table.Columns.IndexOf(_cols(col).Name)
-                If tr < _table.Rows.Count AndAlso tc >= 0 Then
-                    _table.Rows(tr)(tc) = If(value Is Nothing OrElse (TypeOf value Is String AndAlso CStr(value) = "" AndAlso _table.Columns(tc).DataType IsNot GetType(String)), DBNull.Value, value)
+            If r.DataRow IsNot Nothing AndAlso r.DataRow.RowState <> DataRowState.Deleted AndAlso r.DataRow.RowState <> DataRowState.Detached Then
+                Dim tc As Integer = r.DataRow.Table.Columns.IndexOf(_cols(col).Name)
+                If tc >= 0 Then
+                    r.DataRow(tc) = If(value Is Nothing OrElse (TypeOf value Is String AndAlso CStr(value) = "" AndAlso r.DataRow.Table.Columns(tc).DataType IsNot GetType(String)), DBNull.Value, value)
                 End If
             End If
             Dim old As Object = r.Values(col)
@@ -351,6 +363,9 @@ Namespace C1.Win.C1FlexGrid
                     _cols.Count = fixedCols
                     _cols.Count = fixedCols + _table.Columns.Count
                     _rows.Count = fixedRows + _table.Rows.Count
+                    For r As Integer = 0 To _table.Rows.Count - 1
+                        _rows(fixedRows + r).DataRow = _table.Rows(r)
+                    Next
                     For c As Integer = 0 To _table.Columns.Count - 1
                         Dim dc As DataColumn = _table.Columns(c)
                         Dim col As Column = _cols(fixedCols + c)
@@ -484,25 +499,30 @@ Namespace C1.Win.C1FlexGrid
             Invalidate()
         End Sub
 
+        ''' <summary>Scrolls so that the cell is in view.</summary>
         Private Sub EnsureVisible(row As Integer, col As Integer)
             Dim top As Integer = _topRow, left As Integer = _leftCol
-            If row >= _rows.Fixed Then
+            If row >= _rows.Fixed AndAlso row < _rows.Count Then
                 If row < top Then top = row
                 Dim avail As Integer = ViewHeight() - FixedHeight()
-                Do While top < row AndAlso SumHeights(top, row) > avail
-                    top += 1
+                Dim t As Integer = row, used As Integer = _rows(row).HeightDisplay
+                Do While t - 1 >= _rows.Fixed AndAlso used + _rows(t - 1).HeightDisplay <= avail
+                    t -= 1 : used += _rows(t).HeightDisplay
                 Loop
+                If top < t Then top = t
             End If
-            If col >= _cols.Fixed Then
+            If col >= _cols.Fixed AndAlso col < _cols.Count Then
                 If col < left Then left = col
                 Dim avail As Integer = ViewWidth() - FixedWidth()
-                Do While left < col AndAlso SumWidths(left, col) > avail
-                    left += 1
+                Dim t As Integer = col, used As Integer = _cols(col).WidthDisplay
+                Do While t - 1 >= _cols.Fixed AndAlso used + _cols(t - 1).WidthDisplay <= avail
+                    t -= 1 : used += _cols(t).WidthDisplay
                 Loop
+                If left < t Then left = t
             End If
             If top <> _topRow OrElse left <> _leftCol Then
                 _topRow = top : _leftCol = left
-                UpdateScrollBars()
+                _scrollDirty = True
                 Invalidate()
             End If
         End Sub
@@ -653,6 +673,7 @@ Namespace C1.Win.C1FlexGrid
         End Function
 
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
+            If _scrollDirty Then _scrollDirty = False : UpdateScrollBars()
             Dim g As Graphics = e.Graphics
             Dim vw As Integer = ViewWidth(), vh As Integer = ViewHeight()
             g.Clear(SystemColors.AppWorkspace)

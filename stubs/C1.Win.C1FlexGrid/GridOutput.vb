@@ -81,6 +81,9 @@ Namespace C1.Win.C1FlexGrid
             Dim doc As PrintDocument = _printer.PrintDocument
             doc.DocumentName = docName
             _printFlags = flags : _printHeader = If(header, "") : _printFooter = If(footer, "")
+            ' With no printer installed (as on a machine without a print system) nothing can be
+            ' printed or previewed: the grid prints nothing and says so by returning False.
+            If Not doc.PrinterSettings.IsValid Then Return False
             If (flags And PrintGridFlags.ShowPageSetupDialog) <> 0 Then
                 Using d As New PageSetupDialog With {.Document = doc}
                     If d.ShowDialog() <> DialogResult.OK Then Return False

@@ -288,6 +288,8 @@ Namespace C1.Win.C1FlexGrid
         Friend Grid As C1FlexGrid
         Friend ReadOnly Values As New List(Of Object)
         Friend ReadOnly CellStyles As New Dictionary(Of Column, CellStyle)
+        ''' <summary>The bound table's row that this row shows, if any.</summary>
+        Friend DataRow As DataRow
         Private _height As Integer = -1
         Private _visible As Boolean = True
         Private _style As CellStyle
@@ -522,6 +524,7 @@ Namespace C1.Win.C1FlexGrid
             Set(value As Integer)
                 If value < 0 Then value = 0
                 If value > Count Then Count = value
+                _grid.FixedChanged(True, _fixed, value)
                 _fixed = value
                 _grid.StructureChanged()
             End Set
@@ -602,6 +605,7 @@ Namespace C1.Win.C1FlexGrid
             Set(value As Integer)
                 If value < 0 Then value = 0
                 If value > Count Then Count = value
+                _grid.FixedChanged(False, _fixed, value)
                 _fixed = value
                 _grid.StructureChanged()
             End Set
