@@ -401,7 +401,10 @@ Namespace C1.Win.C1FlexGrid
             Return s
         End Function
 
-        ''' <summary>The style the cell is drawn with: grid, column, row and cell settings in that order.</summary>
+        ''' <summary>
+        ''' The style the cell is drawn with: grid, column (its fixed alignment in fixed cells), row
+        ''' and cell settings in that order.
+        ''' </summary>
         Public Function GetCellStyleDisplay(row As Integer, col As Integer) As CellStyle
             Dim r As Row = CheckCell(row, col)
             Dim c As Column = _cols(col)
@@ -418,9 +421,9 @@ Namespace C1.Win.C1FlexGrid
                 If c.Format <> "" Then s.FormatSet = c.Format
                 If c.StyleOrNothing IsNot Nothing Then c.StyleOrNothing.ApplyTo(s)
                 If c.AlignSet.HasValue Then s.AlignSet = c.AlignSet
-                If r.Style IsNot Nothing Then r.Style.ApplyTo(s)
-                If r.AlignSet.HasValue Then s.AlignSet = r.AlignSet
             End If
+            If r.Style IsNot Nothing Then r.Style.ApplyTo(s)
+            If r.AlignSet.HasValue Then s.AlignSet = r.AlignSet
             Dim own As CellStyle = Nothing
             If r.CellStyles.TryGetValue(c, own) Then own.ApplyTo(s)
             Return s
@@ -438,7 +441,7 @@ Namespace C1.Win.C1FlexGrid
             If style Is Nothing Then style = GetCellStyleDisplay(row, col)
             Dim f As String = style.Format
             If f <> "" AndAlso TypeOf v Is IFormattable Then Return DirectCast(v, IFormattable).ToString(f, Nothing)
-            If f <> "" AndAlso TypeOf v Is String AndAlso IsNumeric(v) Then Return CDbl(v).ToString(f)
+            If TypeOf v Is Date AndAlso CDate(v).TimeOfDay = TimeSpan.Zero Then Return CDate(v).ToShortDateString()
             Return v.ToString()
         End Function
 #End Region
@@ -931,8 +934,17 @@ Namespace C1.Win.C1FlexGrid
             ed.BringToFront()
             ed.Focus()
             Dim tb As TextBoxBase = TryCast(ed, TextBoxBase)
+            Dim cb As ComboBox = TryCast(ed, ComboBox)
             If tb IsNot Nothing Then
                 If firstChar.HasValue Then tb.SelectionStart = tb.TextLength Else tb.SelectAll()
+            ElseIf cb IsNot Nothing AndAlso firstChar.HasValue Then
+                ' A typed key picks the first item starting with it, or starts the text of an editable list.
+                If cb.DropDownStyle = ComboBoxStyle.DropDownList Then
+                    Dim i As Integer = cb.FindString(firstChar.Value.ToString())
+                    If i >= 0 Then cb.SelectedIndex = i
+                Else
+                    cb.Text = firstChar.Value.ToString() : cb.SelectionStart = 1
+                End If
             End If
             Return True
         End Function
