@@ -123,6 +123,22 @@ Public Class GridTests
     End Sub
 
     <Fact>
+    Public Sub FocusingTheGridFromKeyDownEditCommitsTheTypedValue()
+        Dim g As TypingGrid = EditGrid(New List(Of String))
+        Dim seen As Object = "unset"
+        AddHandler g.KeyDownEdit, Sub(s, e)
+                                      If e.KeyCode <> Keys.Enter Then Return
+                                      g.Focus()
+                                      seen = g(g.Row, g.Col)
+                                  End Sub
+        g.Type("7"c)
+        g.PressInEditor(Keys.Enter)
+        Assert.Equal("7", seen)
+        Assert.Null(g.Editor)
+        Assert.Equal(1, g.Row)
+    End Sub
+
+    <Fact>
     Public Sub SaveExcelWritesAWorkbookThatReadsBack()
         Dim g As New C1.Win.C1FlexGrid.C1FlexGrid()
         g.Cols.Fixed = 0 : g.Cols.Count = 3 : g.Rows.Count = 3

@@ -494,8 +494,17 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
+        ''' <summary>Scrolls, at most so far that the last rows fill the view.</summary>
         Private Sub ScrollTo(top As Integer, left As Integer)
-            _topRow = Math.Max(_rows.Fixed, Math.Min(top, _rows.Count - 1))
+            Dim maxTop As Integer = _rows.Count - 1
+            If maxTop >= _rows.Fixed Then
+                Dim avail As Integer = ViewHeight() - FixedHeight()
+                Dim used As Integer = _rows(maxTop).HeightDisplay
+                Do While maxTop - 1 >= _rows.Fixed AndAlso used + _rows(maxTop - 1).HeightDisplay <= avail
+                    maxTop -= 1 : used += _rows(maxTop).HeightDisplay
+                Loop
+            End If
+            _topRow = Math.Max(_rows.Fixed, Math.Min(top, maxTop))
             _leftCol = Math.Max(_cols.Fixed, Math.Min(left, _cols.Count - 1))
             If _editor IsNot Nothing Then FinishEditing(False)
             UpdateScrollBars()
@@ -888,6 +897,20 @@ Namespace C1.Win.C1FlexGrid
                 Return _editor
             End Get
         End Property
+
+        ''' <summary>
+        ''' Focusing the grid while a cell is being edited ends the editing first (the screens
+        ''' focus the grid from their editing handlers and then read the cell).
+        ''' </summary>
+        Public Shadows Function Focus() As Boolean
+            If _editor IsNot Nothing AndAlso Not _finishing Then FinishEditing(False)
+            Return MyBase.Focus()
+        End Function
+
+        Protected Overrides Sub OnGotFocus(e As EventArgs)
+            If _editor IsNot Nothing AndAlso Not _finishing Then FinishEditing(False)
+            MyBase.OnGotFocus(e)
+        End Sub
 
         Private Function CanEdit(row As Integer, col As Integer) As Boolean
             Return AllowEditing AndAlso row >= _rows.Fixed AndAlso col >= _cols.Fixed AndAlso row < _rows.Count AndAlso
