@@ -6,6 +6,9 @@
 Imports System.Data.Common
 Imports System.Data.SqlClient
 
+' The tests check the connection-string translation directly.
+<Assembly: Runtime.CompilerServices.InternalsVisibleTo("OBVITO.Tests")>
+
 Namespace ADODB
 
     Public Enum CursorLocationEnum
