@@ -154,6 +154,7 @@ Public Class Session
         Try
             My = New MySqlConnection(Program.MariaDb)
             My.Open()
+            Exec("SET NAMES utf8mb4 COLLATE utf8mb4_unicode_ci")
             Exec("SET SESSION sql_mode='NO_ENGINE_SUBSTITUTION,NO_BACKSLASH_ESCAPES'")
             Exec("SET SESSION TRANSACTION ISOLATION LEVEL READ UNCOMMITTED")
             My.ChangeDatabase(db.ToLowerInvariant())

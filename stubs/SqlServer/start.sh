@@ -32,6 +32,7 @@ lower_case_table_names=1
 character-set-server=utf8mb4
 collation-server=utf8mb4_unicode_ci
 innodb_strict_mode=0
+innodb_autoinc_lock_mode=0
 sql_mode=NO_ENGINE_SUBSTITUTION
 log_bin_trust_function_creators=1
 max_allowed_packet=256M
