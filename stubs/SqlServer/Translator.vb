@@ -221,6 +221,7 @@ Public Class Translator
             Case TypeOf f Is QuerySpecification : Return QuerySpec(CType(f, QuerySpecification))
             Case TypeOf f Is BinaryQueryExpression : Return UnionExpr(CType(f, BinaryQueryExpression))
             Case TypeOf f Is SelectScalarExpression : Return SelectElement(CType(f, SelectScalarExpression))
+            Case TypeOf f Is SelectStarExpression : Return SelectStar(CType(f, SelectStarExpression))
             Case TypeOf f Is FunctionCall : Return Func(CType(f, FunctionCall))
             Case TypeOf f Is CastCall
                 Dim c = CType(f, CastCall)
@@ -941,6 +942,33 @@ Public Class Translator
         Return e
     End Function
 
+    ''' <summary>A bare * beside other columns: MariaDB wants it qualified, one table.* for each table of the FROM clause.</summary>
+    Private Function SelectStar(s As SelectStarExpression) As String
+        Dim spec = TryCast(Parent(), QuerySpecification)
+        If s.Qualifier IsNot Nothing OrElse spec Is Nothing OrElse spec.SelectElements.Count < 2 OrElse spec.FromClause Is Nothing Then Return Generic(s)
+        Dim names As New List(Of String)
+        Dim visit As Action(Of TableReference) = Nothing
+        visit = Sub(r)
+                    Select Case True
+                        Case TypeOf r Is NamedTableReference
+                            Dim t = CType(r, NamedTableReference)
+                            names.Add(If(t.Alias?.Value, t.SchemaObject.BaseIdentifier.Value))
+                        Case TypeOf r Is JoinTableReference
+                            visit(CType(r, JoinTableReference).FirstTableReference)
+                            visit(CType(r, JoinTableReference).SecondTableReference)
+                        Case TypeOf r Is JoinParenthesisTableReference
+                            visit(CType(r, JoinParenthesisTableReference).Join)
+                        Case TypeOf r Is TableReferenceWithAlias AndAlso CType(r, TableReferenceWithAlias).Alias IsNot Nothing
+                            names.Add(CType(r, TableReferenceWithAlias).Alias.Value)
+                    End Select
+                End Sub
+        For Each r In spec.FromClause.TableReferences
+            visit(r)
+        Next
+        If names.Count = 0 Then Return Generic(s)
+        Return String.Join(", ", names.Select(Function(n) Q(n) & ".*"))
+    End Function
+
     ' ---------------- data changes ----------------
 
     Private Function TargetTable(r As TableReference) As NamedTableReference
@@ -1028,6 +1056,25 @@ Public Class Translator
         For Each r In refs
             visit(r)
         Next
+        If found Is Nothing AndAlso single1 Then
+            ' The one reference to the same table, even under an alias, is the target.
+            Dim same As New List(Of NamedTableReference)
+            Dim collect As Action(Of TableReference) = Nothing
+            collect = Sub(r)
+                          If TypeOf r Is NamedTableReference Then
+                              If String.Equals(CType(r, NamedTableReference).SchemaObject.BaseIdentifier.Value, name, StringComparison.OrdinalIgnoreCase) Then same.Add(CType(r, NamedTableReference))
+                          ElseIf TypeOf r Is JoinTableReference Then
+                              collect(CType(r, JoinTableReference).FirstTableReference)
+                              collect(CType(r, JoinTableReference).SecondTableReference)
+                          ElseIf TypeOf r Is JoinParenthesisTableReference Then
+                              collect(CType(r, JoinParenthesisTableReference).Join)
+                          End If
+                      End Sub
+            For Each r In refs
+                collect(r)
+            Next
+            If same.Count = 1 Then found = same(0)
+        End If
         Return found
     End Function
 
