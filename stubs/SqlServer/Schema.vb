@@ -99,6 +99,7 @@ End Module
 Public Class ColInfo
     Public Name As String
     Public DataType As String
+    Public ColumnType As String
     Public Kind As Kind
     Public Identity As Boolean
 End Class
@@ -139,13 +140,13 @@ Public Class SchemaCache
         Dim cols As List(Of ColInfo) = Nothing
         If _tables.TryGetValue(key, cols) Then Return cols
         cols = New List(Of ColInfo)
-        Using c As New MySqlCommand("SELECT COLUMN_NAME, DATA_TYPE, EXTRA FROM information_schema.COLUMNS WHERE TABLE_SCHEMA=@db AND TABLE_NAME=@t ORDER BY ORDINAL_POSITION", _s.My)
+        Using c As New MySqlCommand("SELECT COLUMN_NAME, DATA_TYPE, EXTRA, COLUMN_TYPE FROM information_schema.COLUMNS WHERE TABLE_SCHEMA=@db AND TABLE_NAME=@t ORDER BY ORDINAL_POSITION", _s.My)
             c.Parameters.AddWithValue("@db", db.ToLowerInvariant())
             c.Parameters.AddWithValue("@t", table.ToLowerInvariant())
             Using r = c.ExecuteReader()
                 While r.Read()
                     cols.Add(New ColInfo With {.Name = r.GetString(0), .DataType = r.GetString(1), .Kind = KindOf(r.GetString(1)),
-                             .Identity = r.GetString(2).Contains("auto_increment", StringComparison.OrdinalIgnoreCase)})
+                             .Identity = r.GetString(2).Contains("auto_increment", StringComparison.OrdinalIgnoreCase), .ColumnType = r.GetString(3)})
                 End While
             End Using
         End Using

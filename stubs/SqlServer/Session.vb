@@ -422,8 +422,8 @@ Public Class Session
                     Case TypeOf st Is DeleteStatement : cmd = CmdDelete : counts = True
                     Case TypeOf st Is SelectStatement : cmd = If(CType(st, SelectStatement).Into Is Nothing, CmdSelect, CmdInsert) : counts = True
                 End Select
-                For Each sql In stmts
-                    RunMaria(sql, vars, cmd, counts)
+                For i = 0 To stmts.Count - 1
+                    RunMaria(stmts(i), vars, cmd, counts AndAlso i = 0)
                 Next
                 If t.ChangesSchema Then SchemaCache.Bump()
         End Select

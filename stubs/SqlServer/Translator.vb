@@ -89,7 +89,13 @@ Public Class Translator
                  TypeOf st Is DropViewStatement, TypeOf st Is TruncateTableStatement
                 ChangesSchema = True
         End Select
-        Return New List(Of String) From {Emit(st)}
+        Dim sql As New List(Of String) From {Emit(st)}
+        Dim sel = TryCast(st, SelectStatement)
+        If sel IsNot Nothing AndAlso sel.Into IsNot Nothing Then
+            Dim carry = IdentityCarry(sel)
+            If carry IsNot Nothing Then sql.Add(carry)
+        End If
+        Return sql
     End Function
 
     Public Function Predicate(p As BooleanExpression) As String
@@ -883,6 +889,30 @@ Public Class Translator
         Return "CREATE TABLE " & TableName(s.Into) & " AS " & q
     End Function
 
+    ''' <summary>As SQL Server does, SELECT … INTO from one table keeps the identity column it selects as it stands.</summary>
+    Public Function IdentityCarry(s As SelectStatement) As String
+        Dim spec = TryCast(s.QueryExpression, QuerySpecification)
+        If spec Is Nothing OrElse spec.FromClause Is Nothing OrElse spec.FromClause.TableReferences.Count <> 1 OrElse spec.GroupByClause IsNot Nothing OrElse spec.UniqueRowFilter = UniqueRowFilter.Distinct Then Return Nothing
+        Dim t = TryCast(spec.FromClause.TableReferences(0), NamedTableReference)
+        If t Is Nothing Then Return Nothing
+        Dim cols = _s.Columns.Columns(DbOf(t.SchemaObject), t.SchemaObject.BaseIdentifier.Value)
+        Dim ident = cols?.FirstOrDefault(Function(c) c.Identity)
+        If ident Is Nothing Then Return Nothing
+        Dim kept As String = Nothing
+        For Each e In spec.SelectElements
+            If TypeOf e Is SelectStarExpression Then
+                kept = ident.Name
+            ElseIf TypeOf e Is SelectScalarExpression Then
+                Dim c = TryCast(CType(e, SelectScalarExpression).Expression, ColumnReferenceExpression)
+                If c IsNot Nothing AndAlso c.MultiPartIdentifier IsNot Nothing AndAlso String.Equals(c.MultiPartIdentifier.Identifiers.Last().Value, ident.Name, StringComparison.OrdinalIgnoreCase) Then
+                    kept = If(CType(e, SelectScalarExpression).ColumnName?.Value, ident.Name)
+                End If
+            End If
+        Next
+        If kept Is Nothing Then Return Nothing
+        Return "ALTER TABLE " & TableName(s.Into) & " MODIFY " & Q(kept) & " " & ident.ColumnType & " NOT NULL AUTO_INCREMENT, ADD KEY (" & Q(kept) & ")"
+    End Function
+
     Private Function QuerySpec(q As QuerySpecification) As String
         PushScope(q.FromClause?.TableReferences)
         Try
@@ -935,6 +965,8 @@ Public Class Translator
             e = If(idx >= 0 AndAlso idx < kinds.Count, Coerce(kinds(idx), s.Expression), Emit(s.Expression))
         ElseIf _selectInto AndAlso TypeOf s.Expression Is NullLiteral Then
             e = "CAST(NULL AS INT)"
+        ElseIf _selectInto AndAlso TypeOf s.Expression Is StringLiteral AndAlso CType(s.Expression, StringLiteral).Value = "" Then
+            e = "CAST('' AS CHAR(1))"
         Else
             e = Emit(s.Expression)
         End If
