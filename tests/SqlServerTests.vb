@@ -214,6 +214,12 @@ Public Class SqlServerTests
         Assert.Equal(2, dt.Rows.Count)
         Assert.Equal(GetType(DateTime), dt.Columns("RDate").DataType)
         Assert.Equal(GetType(Decimal), dt.Columns("Paid").DataType)
+        ' An empty string column still takes one character, and a selected identity column stays one.
+        Exec("select *, '' Sele into " & SqlServerFixture.Rep & ".Dbo.SKOutAll1234 from Outstanding", SqlServerFixture.Tran)
+        Exec("update SKOutAll1234 set Sele='Y' insert into SKOutAll1234 (CusCode) values (5)", SqlServerFixture.Rep)
+        dt = Table("select Rno, Sele from SKOutAll1234 order by Rno", SqlServerFixture.Rep)
+        Assert.Equal("Y", dt.Rows(0)("Sele"))
+        Assert.Equal(4, Convert.ToInt32(dt.Rows(3)("Rno")))
     End Sub
 
     <Fact>

@@ -266,7 +266,12 @@ Public Class TdsWriter
                 End If
             Case &H6A ' DECIMALN
                 If isNull Then [Byte](0) : Return
-                Dim d = Convert.ToDecimal(v)
+                Dim d As Decimal
+                Try
+                    d = Convert.ToDecimal(v, Globalization.CultureInfo.InvariantCulture)
+                Catch ex As OverflowException
+                    [Byte](0) : Return
+                End Try
                 d = Math.Round(d, Math.Min(c.Scale, 28), MidpointRounding.AwayFromZero)
                 Dim bits = Decimal.GetBits(d)
                 Dim mag = New BigInteger(CUInt(bits(0))) + (New BigInteger(CUInt(bits(1))) << 32) + (New BigInteger(CUInt(bits(2))) << 64)
@@ -288,6 +293,8 @@ Public Class TdsWriter
                 Else
                     dt = Convert.ToDateTime(v)
                 End If
+                ' SQL Server's datetime starts in 1753; MariaDB's zero dates go out as NULL.
+                If dt.Year < 1753 Then [Byte](0) : Return
                 Dim days = CInt((dt.Date - New DateTime(1900, 1, 1)).TotalDays)
                 Dim ticks = CLng(Math.Round(dt.TimeOfDay.TotalMilliseconds * 0.3))
                 If ticks >= 25920000 Then ticks = 25919999
