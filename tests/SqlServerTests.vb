@@ -264,6 +264,11 @@ Public Class SqlServerTests
             cmd.ExecuteNonQuery()
         End Using
         Assert.Equal(New DateTime(2025, 6, 9), Scalar("select RDate from SKPar1234", SqlServerFixture.Rep))
+        ' Backslashes and quotes come back as they went in, in values and in literals.
+        Using con = Open(), cmd As New SqlCommand("select @Path + '|C:\x'", con)
+            cmd.Parameters.AddWithValue("@Path", "D:\back\it's")
+            Assert.Equal("D:\back\it's|C:\x", cmd.ExecuteScalar())
+        End Using
     End Sub
 
     <Fact>

@@ -30,7 +30,7 @@ Public Module Program
         Dim b As New MySqlConnectionStringBuilder(maria) With {
             .AllowUserVariables = True, .ConvertZeroDateTime = True, .GuidFormat = MySqlGuidFormat.None,
             .DefaultCommandTimeout = 0, .CharacterSet = "utf8mb4", .TreatTinyAsBoolean = True,
-            .IgnoreCommandTransaction = True, .AllowLoadLocalInfile = False, .UseAffectedRows = False}
+            .IgnoreCommandTransaction = True, .AllowLoadLocalInfile = False, .UseAffectedRows = False, .NoBackslashEscapes = True}
         MariaDb = b.ConnectionString
         MariaHost = b.Server : MariaPort = CInt(b.Port) : MariaUser = b.UserID : MariaPassword = b.Password
         HelperFunctions.Install(MariaDb)
