@@ -58,10 +58,14 @@ Public Class Session
             _client.NoDelay = True
             _tds = New TdsStream(_client.GetStream())
             _w = New TdsWriter(_tds)
+            ' A reader thread takes the client's messages, so that an attention or a closed
+            ' connection can stop the MariaDB query that is running.
+            Dim reader As New Threading.Thread(AddressOf ReadLoop) With {.IsBackground = True}
+            reader.Start()
             Do
-                Dim type As Byte, status As Byte
-                Dim data = _tds.ReadMessage(type, status)
-                If data Is Nothing Then Exit Do
+                Dim msg = _inbox.Take()
+                If msg.Data Is Nothing Then Exit Do
+                Dim type = msg.Type, status = msg.Status, data = msg.Data
                 If (status And StatusResetConnection) <> 0 Then ResetSession((status And StatusResetSkipTran) <> 0)
                 Select Case type
                     Case PktPrelogin : PreLogin()
@@ -75,6 +79,7 @@ Public Class Session
                     Case PktRpc : Rpc(data)
                     Case PktTransMgr : TransMgr(data)
                     Case PktAttention
+                        _attention = False
                         _w.Done(&HFD, DoneAttn, 0, 0)
                         _w.EndMessage()
                     Case Else
@@ -94,6 +99,35 @@ Public Class Session
             Catch
             End Try
             _client.Close()
+        End Try
+    End Sub
+
+    Private ReadOnly _inbox As New Concurrent.BlockingCollection(Of (Type As Byte, Status As Byte, Data As Byte()))
+    Private _running As MySqlCommand
+    Private _attention As Boolean
+
+    Private Sub ReadLoop()
+        Try
+            Do
+                Dim type As Byte, status As Byte
+                Dim data = _tds.ReadMessage(type, status)
+                If data Is Nothing OrElse type = PktAttention Then
+                    _attention = True
+                    Try
+                        _running?.Cancel()
+                    Catch
+                    End Try
+                End If
+                _inbox.Add((type, status, data))
+                If data Is Nothing Then Exit Do
+            Loop
+        Catch
+            _attention = True
+            Try
+                _running?.Cancel()
+            Catch
+            End Try
+            _inbox.Add((0, 0, Nothing))
         End Try
     End Sub
 
@@ -286,6 +320,9 @@ Public Class Session
         Dim failed = False
         Try
             RunBatch(sql, vars)
+        Catch ex As Exception When _attention
+            ' Cancelled by the client: the attention that follows gets its acknowledgement.
+            _running = Nothing
         Catch ex As TsqlException
             failed = True
             _w.ErrorToken(ex.Number, 1, ex.Severity, ex.Message, Program.ServerName, 1)
@@ -337,6 +374,9 @@ Public Class Session
         Dim script = TryCast(parser.Parse(New StringReader(sql), errors), TSqlScript)
         If errors IsNot Nothing AndAlso errors.Count > 0 Then
             Dim e = errors(0)
+            If Text.RegularExpressions.Regex.IsMatch(sql, "^\s*(create|alter)\s+view\s+[^\s(]*\.[^\s(]*\.", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+                Throw New TsqlException(166, "'CREATE/ALTER VIEW' does not allow specifying the database name as a prefix to the object name.", 15)
+            End If
             Dim near = NearText(sql, e.Offset)
             Throw New TsqlException(102, $"Incorrect syntax near '{near}'.", 15)
         End If
@@ -454,6 +494,8 @@ Public Class Session
         Using c As New MySqlCommand(sql, My)
             c.CommandTimeout = 0
             AddParams(c, vars)
+            _running = c
+            If _attention Then Throw New OperationCanceledException()
             Using rdr = c.ExecuteReader()
                 Dim hadRows = False
                 Do
@@ -488,6 +530,7 @@ Public Class Session
                     End If
                 End If
             End Using
+            _running = Nothing
         End Using
     End Sub
 
@@ -504,6 +547,9 @@ Public Class Session
                 Case t Is GetType(Byte) : c.TdsType = &H26 : c.Length = 1
                 Case t Is GetType(SByte), t Is GetType(Short) : c.TdsType = &H26 : c.Length = 2
                 Case t Is GetType(UShort), t Is GetType(Integer) : c.TdsType = &H26 : c.Length = 4
+                Case t Is GetType(Long) AndAlso String.IsNullOrEmpty(sc.BaseTableName)
+                    ' COUNT(*) and CAST(… AS INT) are int in SQL Server; MariaDB makes them BIGINT.
+                    c.TdsType = &H26 : c.Length = 4
                 Case t Is GetType(UInteger), t Is GetType(Long) : c.TdsType = &H26 : c.Length = 8
                 Case t Is GetType(ULong)
                     c.TdsType = &H6A : c.Precision = 20 : c.Scale = 0

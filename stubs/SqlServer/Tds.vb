@@ -251,7 +251,7 @@ Public Class TdsWriter
                 Select Case c.Length
                     Case 1 : [Byte](CByte(l And &HFF))
                     Case 2 : UShort16(CInt(l And &HFFFF))
-                    Case 4 : Int32(CInt(l))
+                    Case 4 : Int32(CInt(Math.Max(Math.Min(l, Integer.MaxValue), Integer.MinValue)))
                     Case Else : Int64(l)
                 End Select
             Case &H68 ' BITN
