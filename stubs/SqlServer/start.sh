@@ -33,6 +33,7 @@ character-set-server=utf8mb4
 collation-server=utf8mb4_unicode_ci
 innodb_strict_mode=0
 innodb_autoinc_lock_mode=0
+lock_wait_timeout=60
 sql_mode=NO_ENGINE_SUBSTITUTION
 log_bin_trust_function_creators=1
 max_allowed_packet=256M
