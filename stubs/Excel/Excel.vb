@@ -2,13 +2,14 @@
 ' it only late-bound through CreateObject("Excel.Application"): Mono's CreateObject has no COM and
 ' instead makes the class whose ProgId attribute (or, lacking one, whose full name) is the ProgId,
 ' looking through the calling assembly and every .dll and .exe in the program's folder. This class
-' is found that way because the OBVITO build copies Excel.dll beside the program.
+' is found that way because the OBVITO build copies Excel.dll beside the program. Its namespace is
+' not "Excel", which would clash with the file alias "Imports Excel = ..." in FrmWornOutInWard.5.
 ' It only lets the code run: Workbooks.Open and Visible show nothing, SaveAs writes nothing; the
 ' sheets keep the cell values written to them, because the coloured export (conset
 ' FlexGridToExcelColor) reads them back.
 Imports System.Runtime.InteropServices
 
-Namespace Excel
+Namespace ExcelStandIn
 
     <ProgId("Excel.Application")>
     Public Class Application
