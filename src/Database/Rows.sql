@@ -1,0 +1,77 @@
+-- The rows a new installation starts with. load.sh runs this script on the MAIN database
+-- after Main.sql and Tran.sql, with $(COMPCODE), $(TRANDB), $(YEARCODE), $(FRDATE) and
+-- $(NODEID) taken from the program's settings. A row is added only when it is missing.
+-- The rights rows (SecurityMast, ButViews) are written by the start, not here.
+
+-- Code is used as a one-row table (select getdate() ... from .dbo.Code); its columns are the
+-- next-number counters for customers, KYC and subproducts.
+if not exists (select * from Code)
+insert into Code (cuscode,KYCNo,SubCode) values (0,0,0)
+GO
+
+-- The branch of this company code: MainForm.Load reads its name by compcode, and the screens
+-- list the active branches and take DEFAULTBRANCHCODE as theirs.
+if not exists (select * from Branch where compcode='$(COMPCODE)')
+insert into Branch (BranchCode,Branch,compcode,active,BranchOrder) values (1,'MAIN BRANCH','$(COMPCODE)','Y',1)
+GO
+
+if not exists (select * from PARAMCONTROL where ParamCode='DEFAULTBRANCHCODE')
+insert into PARAMCONTROL (ParamCode,ParamLong) values ('DEFAULTBRANCHCODE',1)
+GO
+
+-- The first user. The login asks only for the password: admin.
+if not exists (select * from Operator where Oper_Code=1)
+insert into Operator (Oper_Code,OperName,Oper_ShName,operpass,AUser,OperLevel,active) values (1,'ADMIN','ADMIN','admin','Y','Y','Y')
+GO
+
+-- Masters the screens fill their lists from and that no screen of the program adds to.
+if not exists (select * from Metal)
+insert into Metal (MetalCode,MetalName,Metal_Code,MetalOrder,Active) values ('G','GOLD',1,1,'Y')
+GO
+if not exists (select * from Metal where MetalCode='S')
+insert into Metal (MetalCode,MetalName,Metal_Code,MetalOrder,Active) values ('S','SILVER',2,2,'Y')
+GO
+
+if not exists (select * from Category)
+insert into Category (CategoryCode,CategoryName,Category,Tax,PTax,Active) values ('G','GOLD ORNAMENTS','GOLD ORNAMENTS',3,3,'Y')
+GO
+if not exists (select * from Category where CategoryCode='S')
+insert into Category (CategoryCode,CategoryName,Category,Tax,PTax,Active) values ('S','SILVER ORNAMENTS','SILVER ORNAMENTS',3,3,'Y')
+GO
+
+-- The screens look up this workstation's cash counter by Node_ID (the last four characters of
+-- the SKID environment variable) and close when there is none.
+if not exists (select * from CashCounter where node_id='$(NODEID)')
+insert into CashCounter (CashCounterCode,CashCounterName,node_id,BranchCode,Active) values ('C1','COUNTER 1','$(NODEID)',1,'Y')
+GO
+
+if not exists (select * from PROJECT where ProjectCode=1)
+insert into PROJECT (ProjectCode,ProjectName,Active) values (1,'GENERAL','Y')
+GO
+if not exists (select * from PROJECT where ProjectCode=4)
+insert into PROJECT (ProjectCode,ProjectName,Active) values (4,'JEWELLERY','Y')
+GO
+
+-- The year's control row: not locked, every counter at zero. Saves wait for Lok<>'Y', then
+-- take the next numbers from it; YearControl goes into the bill numbers.
+if not exists (select * from $(TRANDB).dbo.BControl)
+insert into $(TRANDB).dbo.BControl (Lok,YearControl,RefNo,LotNo,EstNo,SuspRecNo,SuspIssNo,SuspRetNo,SuspVendorRecNo,MeltingNo,
+ OutStandIssueNo,OutStandReceiptNo,OutStandTransferIssueNo,OutStandTransferReceiptNo,RepairDeliveryEstNo,OrderDeliveryEstNo,
+ SOrdIssNO,SOrdRecNo,SRepIssNO,SRepRecNo,DPurIssNo,DPurIssAPNo,DPurIssBRNo,DPurIssOTNo,DPurIssPUNo,DPurIssRENo,DPurIssSANo,
+ DPurRecNo,DPurRecAPNo,DPurRecBRNo,DPurRecOTNo,DPurRecPRNo,DPurRecPUNo,DPurRecRENo,DPurRecSANo,DPurRetNo,GiftIssueNo,PoNo,
+ SeperateNo,TranNo,BranchIssueNo,CreditorJournalNo,InternalStkIssNo,otherissueno,ReOrderNo,SalesNo,ExchangingNo,AssemblyNo)
+values ('N','$(YEARCODE)',0,0,0,0,0,0,0,0,
+ 0,0,0,0,0,0,
+ 0,0,0,0,0,0,0,0,0,0,0,
+ 0,0,0,0,0,0,0,0,0,0,0,
+ 0,0,0,0,0,0,0,0,0,0)
+GO
+
+-- The business day the screens date their entries with (the latest CurDate per project):
+-- the first day of the financial year.
+if not exists (select * from $(TRANDB).dbo.DateSession where ProjectCode=4)
+insert into $(TRANDB).dbo.DateSession (ProjectCode,CurDate) values (4,'$(FRDATE)')
+GO
+if not exists (select * from $(TRANDB).dbo.DateSession where ProjectCode=1)
+insert into $(TRANDB).dbo.DateSession (ProjectCode,CurDate) values (1,'$(FRDATE)')
+GO

@@ -1,0 +1,12 @@
+#!/usr/bin/env bash
+# Creates the program's databases that the SQL Server replacement lacks and runs the schema
+# scripts in this folder through it: Main.sql on <compcode>MAIN, Tran.sql on the year's TRAN
+# database and on BACK, Rows.sql for the rows a new installation starts with. The names come
+# from the program's settings (src/jewellers.txt, src/YEAR.TXT) or the same defaults.
+# Running it again does no harm. Server, user and password: SQLSERVER (127.0.0.1,14330),
+# SQLUSER (sa), SQLPASS (obvito).
+set -euo pipefail
+here="$(cd "$(dirname "$0")" && pwd)"
+dotnet build "$here/Loader/Loader.vbproj" -nologo -v q >/dev/null
+MONO_IOMAP=all mono "$here/Loader/bin/Debug/net48/SchemaLoader.exe" "$here" "$here/.." \
+  "${SQLSERVER:-127.0.0.1,14330}" "${SQLUSER:-sa}" "${SQLPASS:-obvito}"
