@@ -799,7 +799,11 @@ CREATE TABLE SecurityMast (
     active varchar(1) NULL,
     Access varchar(1) NULL,
     visible varchar(1) NULL,
-    MnuPass varchar(50) NULL
+    MnuPass varchar(50) NULL,
+    AddCnt int NULL,
+    EditCnt int NULL,
+    DeleteCnt int NULL,
+    ViewCnt int NULL
 )
 GO
 

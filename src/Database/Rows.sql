@@ -59,12 +59,12 @@ insert into $(TRANDB).dbo.BControl (Lok,YearControl,RefNo,LotNo,EstNo,SuspRecNo,
  OutStandIssueNo,OutStandReceiptNo,OutStandTransferIssueNo,OutStandTransferReceiptNo,RepairDeliveryEstNo,OrderDeliveryEstNo,
  SOrdIssNO,SOrdRecNo,SRepIssNO,SRepRecNo,DPurIssNo,DPurIssAPNo,DPurIssBRNo,DPurIssOTNo,DPurIssPUNo,DPurIssRENo,DPurIssSANo,
  DPurRecNo,DPurRecAPNo,DPurRecBRNo,DPurRecOTNo,DPurRecPRNo,DPurRecPUNo,DPurRecRENo,DPurRecSANo,DPurRetNo,GiftIssueNo,PoNo,
- SeperateNo,TranNo,BranchIssueNo,CreditorJournalNo,InternalStkIssNo,otherissueno,ReOrderNo,SalesNo,ExchangingNo,AssemblyNo)
+ SeperateNo,TranNo,BranchIssueNo,CreditorJournalNo,InternalStkIssNo,otherissueno,ReOrderNo,SalesNo,ExchangingNo,AssemblyNo,AdvanceNo,AdvanceRetNo)
 values ('N','$(YEARCODE)',0,0,0,0,0,0,0,0,
  0,0,0,0,0,0,
  0,0,0,0,0,0,0,0,0,0,0,
  0,0,0,0,0,0,0,0,0,0,0,
- 0,0,0,0,0,0,0,0,0,0)
+ 0,0,0,0,0,0,0,0,0,0,0,0)
 GO
 
 -- The business day the screens date their entries with (the latest CurDate per project):

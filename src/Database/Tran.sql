@@ -100,7 +100,9 @@ CREATE TABLE BControl (
     ExchangingNo int NULL,
     AssemblyNo int NULL,
     SOrdRecNo int NULL,
-    SRepRecNo int NULL
+    SRepRecNo int NULL,
+    AdvanceNo int NULL,
+    AdvanceRetNo int NULL
 )
 GO
 
