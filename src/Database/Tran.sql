@@ -5172,6 +5172,7 @@ CREATE TABLE TagStone (
     TrayUpStaff int NULL,
     TrayUpTime varchar(20) NULL,
     Colourcode int NULL,
+    Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     TmpRno int NULL,
     LRNo varchar(50) NULL,
     No_Bags int NULL,
