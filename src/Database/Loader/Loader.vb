@@ -29,8 +29,8 @@ Module Loader
         If File.Exists(f) Then
             Dim l() As String = File.ReadAllLines(f)
             If l.Length > 1 Then
-                frDate = CDate(Trim(Mid(Trim(l(0)), 13)))
-                toDate = CDate(Trim(Mid(Trim(l(1)), 13)))
+                frDate = ReadDate(Trim(Mid(Trim(l(0)), 13)))
+                toDate = ReadDate(Trim(Mid(Trim(l(1)), 13)))
             End If
         End If
         Dim yearCode As String = frDate.ToString("yy") & toDate.ToString("yy")
@@ -55,6 +55,13 @@ Module Loader
         RunScript(Path.Combine(dbDir, "Rows.sql"), vars("MAINDB"), vars)
         Console.WriteLine("Databases " & vars("MAINDB") & ", " & vars("TRANDB") & ", " & vars("BACKDB") & ", " & vars("REPTRANDB") & " are ready.")
         Return 0
+    End Function
+
+    ' YEAR.TXT holds dates as dd/MMM/yyyy (01/Apr/2026), whatever the machine's culture.
+    Private Function ReadDate(ByVal s As String) As Date
+        Dim d As Date
+        If Date.TryParseExact(s, "dd/MMM/yyyy", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) Then Return d
+        Return CDate(s)
     End Function
 
     Private Sub CreateDatabase(ByVal db As String)
