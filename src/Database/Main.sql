@@ -28,7 +28,9 @@ CREATE TABLE BankMaster (
     Active varchar(1) NULL,
     flag varchar(100) NULL,
     CommPer decimal(20,3) NULL,
-    Commission decimal(20,2) NULL
+    Commission decimal(20,2) NULL,
+    CommissionAcCode int NULL,
+    Code int NULL
 )
 GO
 
@@ -105,7 +107,9 @@ CREATE TABLE Category (
     PurRetTaxCode int NULL,
     SalesNo int NULL,
     SalRetTaxCode int NULL,
-    SalReturnCode int NULL
+    SalReturnCode int NULL,
+    SalesCode int NULL,
+    SalTaxCode int NULL
 )
 GO
 
@@ -252,7 +256,8 @@ CREATE TABLE Customer (
     IDProof varchar(100) NULL,
     Jewellers varchar(1) NULL,
     Loan varchar(1) NULL,
-    upstaff int NULL
+    upstaff int NULL,
+    Metals varchar(100) NULL
 )
 GO
 
@@ -332,7 +337,10 @@ CREATE TABLE DrawFixMaster (
     Closed varchar(1) NULL,
     de varchar(1) NULL,
     DrawDate datetime NULL,
-    schemecode int NULL
+    schemecode int NULL,
+    Ins_Amount decimal(20,2) NULL,
+    No_Ins int NULL,
+    Draw_Amount decimal(20,2) NULL
 )
 GO
 
@@ -438,7 +446,9 @@ CREATE TABLE HMMCWastage (
     YearControl varchar(50) NULL,
     edi varchar(1) NULL,
     updated datetime NULL,
-    uptime varchar(20) NULL
+    uptime varchar(20) NULL,
+    RatePlusPer decimal(20,3) NULL,
+    RatePlus decimal(20,3) NULL
 )
 GO
 
@@ -590,7 +600,8 @@ CREATE TABLE Params (
     issBRANCH varchar(100) NULL,
     Religion varchar(100) NULL,
     code int NULL,
-    District varchar(100) NULL
+    District varchar(100) NULL,
+    PinCode varchar(100) NULL
 )
 GO
 
@@ -765,7 +776,8 @@ CREATE TABLE Scheme (
     SeperateRecNo varchar(100) NULL,
     HomeColl varchar(100) NULL,
     SchemeOrder int NULL,
-    ShName varchar(100) NULL
+    ShName varchar(100) NULL,
+    DrawScheme varchar(100) NULL
 )
 GO
 

@@ -354,7 +354,9 @@ GO
 if not exists (select name from sysobjects where name='ComplementTrans' and type='U')
 CREATE TABLE ComplementTrans (
     de varchar(1) NULL,
-    SavNo varchar(50) NULL
+    SavNo varchar(50) NULL,
+    RecIssNo int NULL,
+    TranDate datetime NULL
 )
 GO
 
@@ -1339,7 +1341,13 @@ CREATE TABLE EstSavTran (
     Transfered varchar(1) NULL,
     AdjtDate datetime NULL,
     Adjtupdated datetime NULL,
-    Adjtuptime varchar(20) NULL
+    Adjtuptime varchar(20) NULL,
+    SchemeCode int NULL,
+    Amount decimal(20,2) NULL,
+    Weight decimal(20,3) NULL,
+    Rate decimal(20,2) NULL,
+    PrnRemarks varchar(500) NULL,
+    BonusWt decimal(20,3) NULL
 )
 GO
 
@@ -1410,7 +1418,8 @@ CREATE TABLE GiftTrans (
     TagId varchar(50) NULL,
     updated datetime NULL,
     upstaff int NULL,
-    uptime varchar(20) NULL
+    uptime varchar(20) NULL,
+    GiftIssueDate datetime NULL
 )
 GO
 
@@ -4474,7 +4483,9 @@ CREATE TABLE SavMaster (
     SavNoPre varchar(50) NULL,
     Remarks varchar(500) NULL,
     Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY,
-    SavNoNew varchar(50) NULL
+    SavNoNew varchar(50) NULL,
+    Nominee varchar(100) NULL,
+    NomineeType varchar(100) NULL
 )
 GO
 
@@ -4878,6 +4889,28 @@ CREATE TABLE Taged (
     ITransPort varchar(100) NULL,
     StnWt decimal(20,3) NULL,
     WholeSale3 decimal(20,2) NULL,
+    Certificate varchar(100) NULL,
+    StoneLine int NULL,
+    DiamondPcs decimal(20,3) NULL,
+    StonePcs decimal(20,3) NULL,
+    StnWtCt decimal(20,3) NULL,
+    StnWtGm decimal(20,3) NULL,
+    DiaWtGm decimal(20,3) NULL,
+    DiaWt decimal(20,3) NULL,
+    StockBranch int NULL,
+    StockTime varchar(20) NULL,
+    StockCompCode varchar(50) NULL,
+    TransDate datetime NULL,
+    TransTime varchar(20) NULL,
+    TransYearControl varchar(50) NULL,
+    TransRecIssNo int NULL,
+    TransRefNo int NULL,
+    BRecdDate datetime NULL,
+    BRecdTime varchar(20) NULL,
+    BRecdYearControl varchar(50) NULL,
+    BRecdRecIssNo int NULL,
+    BRecdRefNo int NULL,
+    ISendRefNo int NULL,
     TmpRno int NULL,
     LRNo varchar(50) NULL,
     No_Bags int NULL,
@@ -5071,7 +5104,9 @@ CREATE TABLE TagedPC (
     uptime varchar(20) NULL,
     Wasfix decimal(20,3) NULL,
     Waspcs decimal(20,3) NULL,
-    YearControl varchar(50) NULL
+    YearControl varchar(50) NULL,
+    StockRecIssNo int NULL,
+    Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY
 )
 GO
 
