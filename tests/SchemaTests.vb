@@ -7,7 +7,8 @@ Imports System.Data.SqlClient
 ' 01/Apr/2026 - 31/Mar/2027.
 Public Class SchemaTests
 
-    Private Const Server As String = "Data Source=127.0.0.1,14330;User ID=sa;Password=obvito;Initial Catalog="
+    ' The port is that of stubs/SqlServer/start.sh: OBVITO_SQL_PORT, else 14330.
+    Private Shared ReadOnly Server As String = "Data Source=127.0.0.1," & If(Environment.GetEnvironmentVariable("OBVITO_SQL_PORT"), "14330") & ";User ID=sa;Password=obvito;Initial Catalog="
     Private Const MainDb As String = "DDDDDMAIN"
     Private Const TranDb As String = "DDDDD2627"
 
