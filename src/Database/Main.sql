@@ -525,6 +525,41 @@ CREATE TABLE Metal (
 )
 GO
 
+if not exists (select name from sysobjects where name='NonConversation' and type='U')
+CREATE TABLE NonConversation (
+    de varchar(1) NULL,
+    RecIssNo int NULL,
+    RDate datetime NULL,
+    BillNo varchar(50) NULL,
+    Branch int NULL,
+    RefNo int NULL,
+    YearControl varchar(50) NULL,
+    RecIss varchar(1) NULL,
+    dedated datetime NULL,
+    DESTAFF int NULL,
+    DEtime varchar(20) NULL,
+    Transfered varchar(1) NULL,
+    EntryPoint varchar(100) NULL,
+    Remarks varchar(500) NULL,
+    CashCounterCode varchar(50) NULL,
+    Category varchar(100) NULL,
+    CusName varchar(100) NULL,
+    MobileNo varchar(50) NULL,
+    Node_Id varchar(50) NULL,
+    Product varchar(100) NULL,
+    Weight decimal(20,3) NULL,
+    BillDate datetime NULL,
+    CusCode decimal(20,0) NULL,
+    edi varchar(1) NULL,
+    flag varchar(100) NULL,
+    ProjectCode int NULL,
+    SalesMan int NULL,
+    updated datetime NULL,
+    upstaff int NULL,
+    uptime varchar(20) NULL
+)
+GO
+
 if not exists (select name from sysobjects where name='OldItem' and type='U')
 CREATE TABLE OldItem (
     Active varchar(1) NULL,
@@ -610,7 +645,8 @@ CREATE TABLE PCounter (
     CounterCode int NULL,
     counter varchar(100) NULL,
     active varchar(1) NULL,
-    PCounterCode int NULL
+    PCounterCode int NULL,
+    PCounter varchar(100) NULL
 )
 GO
 
@@ -961,5 +997,40 @@ CREATE TABLE VendorProduct (
     SubCode int NULL,
     Active varchar(1) NULL,
     de varchar(1) NULL
+)
+GO
+
+if not exists (select name from sysobjects where name='WalkInRegister' and type='U')
+CREATE TABLE WalkInRegister (
+    RecIssNo int NULL,
+    de varchar(1) NULL,
+    BillNo varchar(50) NULL,
+    Branch int NULL,
+    RDate datetime NULL,
+    YearControl varchar(50) NULL,
+    EntryTime datetime NULL,
+    RefNo int NULL,
+    RecIss varchar(1) NULL,
+    Remarks varchar(500) NULL,
+    dedated datetime NULL,
+    DESTAFF int NULL,
+    DEtime varchar(20) NULL,
+    FamilyInd varchar(1) NULL,
+    Nos int NULL,
+    Purchased varchar(1) NULL,
+    Transfered varchar(1) NULL,
+    VisitType varchar(100) NULL,
+    CashCounterCode varchar(50) NULL,
+    EntryPoint varchar(100) NULL,
+    Node_ID varchar(50) NULL,
+    EntryDate datetime NULL,
+    BillDate datetime NULL,
+    CusCode decimal(20,0) NULL,
+    edi varchar(1) NULL,
+    flag varchar(100) NULL,
+    ProjectCode int NULL,
+    updated datetime NULL,
+    upstaff int NULL,
+    uptime varchar(20) NULL
 )
 GO

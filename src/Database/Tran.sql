@@ -958,7 +958,9 @@ CREATE TABLE EstJewelCustRecd (
     updated datetime NULL,
     upstaff int NULL,
     uptime varchar(20) NULL,
-    Weight decimal(20,3) NULL
+    Weight decimal(20,3) NULL,
+    BillNo varchar(50) NULL,
+    IntLineSet int NULL
 )
 GO
 
@@ -3165,7 +3167,8 @@ CREATE TABLE NonTagStone (
     salesman int NULL,
     Br1 varchar(1) NULL,
     UpTime varchar(20) NULL,
-    Colourcode int NULL
+    Colourcode int NULL,
+    UpStaff int NULL
 )
 GO
 
@@ -4889,6 +4892,7 @@ CREATE TABLE Taged (
     ITransPort varchar(100) NULL,
     StnWt decimal(20,3) NULL,
     WholeSale3 decimal(20,2) NULL,
+    UpStaff int NULL,
     Certificate varchar(100) NULL,
     StoneLine int NULL,
     DiamondPcs decimal(20,3) NULL,
@@ -5207,6 +5211,7 @@ CREATE TABLE TagStone (
     TrayUpStaff int NULL,
     TrayUpTime varchar(20) NULL,
     Colourcode int NULL,
+    UpStaff int NULL,
     Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     TmpRno int NULL,
     LRNo varchar(50) NULL,
