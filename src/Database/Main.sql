@@ -971,7 +971,8 @@ CREATE TABLE SubProduct (
     BCKUP varchar(1) NULL,
     Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     Rate decimal(20,2) NULL,
-    unit varchar(100) NULL
+    unit varchar(100) NULL,
+    BulkRate decimal(20,2) NULL
 )
 GO
 

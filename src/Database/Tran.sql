@@ -571,7 +571,8 @@ CREATE TABLE DPurchase (
     SettYearControl varchar(50) NULL,
     SRate decimal(20,2) NULL,
     STaxCode int NULL,
-    Transport varchar(100) NULL
+    Transport varchar(100) NULL,
+    Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY
 )
 GO
 
@@ -730,7 +731,8 @@ CREATE TABLE DPurchaseL (
     SettYearControl varchar(50) NULL,
     SRate decimal(20,2) NULL,
     STaxCode int NULL,
-    Transport varchar(100) NULL
+    Transport varchar(100) NULL,
+    Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY
 )
 GO
 
@@ -2591,7 +2593,8 @@ CREATE TABLE LotTrans (
     PRecIssNo int NULL,
     PRefNo int NULL,
     PYearControl varchar(50) NULL,
-    TagId varchar(50) NULL
+    TagId varchar(50) NULL,
+    IntLineSet int NULL
 )
 GO
 
