@@ -858,7 +858,8 @@ CREATE TABLE Estimate (
     AmtBeforeDisc decimal(20,2) NULL,
     Discount decimal(20,2) NULL,
     TaxBeforeDisc decimal(20,2) NULL,
-    TotalBeforeDisc decimal(20,2) NULL
+    TotalBeforeDisc decimal(20,2) NULL,
+    Type int NULL
 )
 GO
 
