@@ -103,6 +103,8 @@ Public Class SqlServerTests
         Assert.Equal("Big", dt.Rows(0)("Size"))
         Assert.Equal("Anand", dt.Rows(1)("CusName"))
         Assert.Equal("98401", dt.Rows(1)("Cell"))
+        ' ISNULL takes its first argument's type, so '' beside a number is 0.
+        Assert.Equal(0D, CDec(Scalar("select isnull(sum(case when CusCode=9 then Amount end),'') from Customer")))
     End Sub
 
     <Fact>

@@ -596,6 +596,16 @@ Public Class Translator
         Return Emit(e)
     End Function
 
+    Private Function AsNumber(e As ScalarExpression) As String
+        Dim lit = TryCast(e, StringLiteral)
+        If lit IsNot Nothing Then
+            Dim d As Decimal
+            If lit.Value.Trim() = "" Then Return "0"
+            If Decimal.TryParse(lit.Value.Trim(), NumberStyles.Float, CultureInfo.InvariantCulture, d) Then Return d.ToString(CultureInfo.InvariantCulture)
+        End If
+        Return "(" & Emit(e) & " + 0)"
+    End Function
+
     Private Function Coerce(k As Kind, e As ScalarExpression) As String
         If k = Kind.Dt Then Return AsDate(e)
         Return Emit(e)
@@ -700,7 +710,12 @@ Public Class Translator
         Dim name = f.FunctionName.Value.ToUpperInvariant()
         Select Case name
             Case "ISNULL"
-                If a.Count = 2 AndAlso ExprKind(a(0)) = Kind.Dt Then Return "IFNULL(" & Emit(a(0)) & ", " & AsDate(a(1)) & ")"
+                Dim k0 = If(a.Count = 2, ExprKind(a(0)), Kind.Unknown)
+                If k0 = Kind.Dt Then Return "IFNULL(" & Emit(a(0)) & ", " & AsDate(a(1)) & ")"
+                If (k0 = Kind.Int OrElse k0 = Kind.Num) AndAlso ExprKind(a(1)) = Kind.Str Then
+                    ' ISNULL takes the type of its first argument: '' beside a number is 0.
+                    Return "IFNULL(" & Emit(a(0)) & ", " & AsNumber(a(1)) & ")"
+                End If
                 Return "IFNULL(" & Args(a) & ")"
             Case "GETDATE", "SYSDATETIME" : Return "NOW(3)"
             Case "GETUTCDATE" : Return "UTC_TIMESTAMP(3)"
