@@ -151,7 +151,7 @@ Public Class SqlServerTests
         Assert.Equal("09/Jun/2025", r("C"))
         Assert.Equal("Jun-2025", r("D"))
         Assert.Equal(100.5D, CDec(r("E")))
-        Assert.Equal(101L, Convert.ToInt64(r("F")))
+        Assert.Equal(100L, Convert.ToInt64(r("F")))
         Assert.Equal("1", r("G"))
         Assert.Equal("09 Jun 2025", r("H"))
     End Sub

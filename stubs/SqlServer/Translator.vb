@@ -544,7 +544,7 @@ Public Class Translator
     Private Function FuncKind(f As FunctionCall) As Kind
         Dim a = f.Parameters
         Select Case f.FunctionName.Value.ToUpperInvariant()
-            Case "ISNULL", "MAX", "MIN", "ABS", "ROUND", "FLOOR", "CEILING"
+            Case "ISNULL", "MAX", "MIN", "ABS", "ROUND", "FLOOR", "CEILING", "SUM"
                 If a.Count = 0 Then Return Kind.Unknown
                 Dim k = ExprKind(a(0))
                 If k = Kind.Unknown AndAlso f.FunctionName.Value.ToUpperInvariant() = "ISNULL" AndAlso a.Count > 1 Then k = ExprKind(a(1))
@@ -553,7 +553,7 @@ Public Class Translator
                 Return Kind.Dt
             Case "LEN", "CHARINDEX", "DATEDIFF", "YEAR", "MONTH", "DAY", "DATEPART", "COUNT", "ISNUMERIC", "ISDATE", "OBJECT_ID", "COLUMNPROPERTY", "DATALENGTH", "ASCII"
                 Return Kind.Int
-            Case "SUM", "AVG", "POWER", "SQRT"
+            Case "AVG", "POWER", "SQRT"
                 Return Kind.Num
             Case "SUBSTRING", "LEFT", "RIGHT", "LTRIM", "RTRIM", "REPLACE", "UPPER", "LOWER", "DATENAME", "QUOTENAME", "PARSENAME", "STR", "SPACE", "REPLICATE", "CHAR", "DB_NAME", "REVERSE", "NCHAR", "TRIM", "CONCAT"
                 Return Kind.Str
@@ -821,7 +821,10 @@ Public Class Translator
             If k = Kind.Str OrElse TypeOf e Is StringLiteral Then Return "CAST(" & AsDate(e) & " AS " & CastType(dt) & ")"
             Return "CAST(" & Emit(e) & " AS " & CastType(dt) & ")"
         End If
-        Return "CAST(" & Emit(e) & " AS " & CastType(dt) & ")"
+        Dim target2 = CastType(dt)
+        ' SQL Server cuts the fraction off when it makes an integer; MariaDB would round it.
+        If target2 = "SIGNED" AndAlso k <> Kind.Int Then Return "CAST(TRUNCATE(" & Emit(e) & ", 0) AS SIGNED)"
+        Return "CAST(" & Emit(e) & " AS " & target2 & ")"
     End Function
 
     Private Function Binary(b As BinaryExpression) As String
