@@ -196,6 +196,8 @@ Public Module ErrorMap
             Case 1091 : Return New TsqlException(4902, $"Cannot find the object '{q}' because it does not exist or you do not have permissions.")
             Case 1061 : Return New TsqlException(1913, $"The operation failed because an index or statistics with name '{q}' already exists.")
             Case 1365 : Return New TsqlException(8134, "Divide by zero error encountered.")
+            Case 1242 : Return New TsqlException(512, "Subquery returned more than 1 value. This is not permitted when the subquery follows =, !=, <, <= , >, >= or when the subquery is used as an expression.")
+            Case 1690, 1264 : Return New TsqlException(8115, "Arithmetic overflow error converting expression to data type.")
             Case 1109 : Return New TsqlException(4104, $"The multi-part identifier ""{q}"" could not be bound.")
             Case 1096 : Return New TsqlException(263, "Must specify table to select from.")
             Case 1247 : Return New TsqlException(207, $"Invalid column name '{q}'.")
