@@ -355,5 +355,9 @@ Public Class SqlServerTests
         Assert.Equal(208, SqlError("select * from NoSuchTable").Number)
         Assert.Equal(2627, SqlError("insert into Customer (CusCode,CusName) values (1,'again')").Number)
         Assert.Equal(207, SqlError("select NoSuchColumn from Customer").Number)
+        ' A duplicate key ends its statement only; the rest of the batch still runs.
+        Exec("Create Table SKDup1234 (K int primary key)", SqlServerFixture.Rep)
+        Assert.Equal(2627, SqlError("insert into SKDup1234 values (1) insert into SKDup1234 values (1) insert into SKDup1234 values (2)", SqlServerFixture.Rep).Number)
+        Assert.Equal(2, Convert.ToInt32(Scalar("select count(*) from SKDup1234", SqlServerFixture.Rep)))
     End Sub
 End Class

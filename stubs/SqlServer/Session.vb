@@ -314,12 +314,18 @@ Public Class Session
 
     ' ---------------- running T-SQL ----------------
 
+    ' Errors that end only the statement they happen in.
+    Private Shared ReadOnly StatementLevel As New HashSet(Of Integer) From {2627, 2601, 515, 8152, 245, 512, 8134, 8115}
+    Private _failed As Boolean
+
     Private Sub Request(sql As String, vars As Dictionary(Of String, SqlVar), rpc As Boolean)
         _rpc = rpc
         _pending = False
+        _failed = False
         Dim failed = False
         Try
             RunBatch(sql, vars)
+            failed = _failed
         Catch ex As Exception When _attention
             ' Cancelled by the client: the attention that follows gets its acknowledgement.
             _running = Nothing
@@ -382,7 +388,14 @@ Public Class Session
         End If
         For Each b In script.Batches
             For Each st In b.Statements
-                RunStatement(st, vars)
+                Try
+                    RunStatement(st, vars)
+                Catch ex As MySqlException When Not _attention AndAlso StatementLevel.Contains(ErrorMap.FromMySql(ex).Number)
+                    ' As on SQL Server, these errors end the statement and the batch goes on.
+                    SendError(ex)
+                    StatementDone(DoneError, 0, 0)
+                    _failed = True
+                End Try
             Next
         Next
     End Sub
