@@ -89,7 +89,13 @@ Public Class Translator
                  TypeOf st Is DropViewStatement, TypeOf st Is TruncateTableStatement
                 ChangesSchema = True
         End Select
-        Return New List(Of String) From {Emit(st)}
+        Dim sql As New List(Of String) From {Emit(st)}
+        Dim sel = TryCast(st, SelectStatement)
+        If sel IsNot Nothing AndAlso sel.Into IsNot Nothing Then
+            Dim carry = IdentityCarry(sel)
+            If carry IsNot Nothing Then sql.Add(carry)
+        End If
+        Return sql
     End Function
 
     Public Function Predicate(p As BooleanExpression) As String
@@ -221,6 +227,7 @@ Public Class Translator
             Case TypeOf f Is QuerySpecification : Return QuerySpec(CType(f, QuerySpecification))
             Case TypeOf f Is BinaryQueryExpression : Return UnionExpr(CType(f, BinaryQueryExpression))
             Case TypeOf f Is SelectScalarExpression : Return SelectElement(CType(f, SelectScalarExpression))
+            Case TypeOf f Is SelectStarExpression : Return SelectStar(CType(f, SelectStarExpression))
             Case TypeOf f Is FunctionCall : Return Func(CType(f, FunctionCall))
             Case TypeOf f Is CastCall
                 Dim c = CType(f, CastCall)
@@ -537,7 +544,7 @@ Public Class Translator
     Private Function FuncKind(f As FunctionCall) As Kind
         Dim a = f.Parameters
         Select Case f.FunctionName.Value.ToUpperInvariant()
-            Case "ISNULL", "MAX", "MIN", "ABS", "ROUND", "FLOOR", "CEILING"
+            Case "ISNULL", "MAX", "MIN", "ABS", "ROUND", "FLOOR", "CEILING", "SUM"
                 If a.Count = 0 Then Return Kind.Unknown
                 Dim k = ExprKind(a(0))
                 If k = Kind.Unknown AndAlso f.FunctionName.Value.ToUpperInvariant() = "ISNULL" AndAlso a.Count > 1 Then k = ExprKind(a(1))
@@ -546,7 +553,7 @@ Public Class Translator
                 Return Kind.Dt
             Case "LEN", "CHARINDEX", "DATEDIFF", "YEAR", "MONTH", "DAY", "DATEPART", "COUNT", "ISNUMERIC", "ISDATE", "OBJECT_ID", "COLUMNPROPERTY", "DATALENGTH", "ASCII"
                 Return Kind.Int
-            Case "SUM", "AVG", "POWER", "SQRT"
+            Case "AVG", "POWER", "SQRT"
                 Return Kind.Num
             Case "SUBSTRING", "LEFT", "RIGHT", "LTRIM", "RTRIM", "REPLACE", "UPPER", "LOWER", "DATENAME", "QUOTENAME", "PARSENAME", "STR", "SPACE", "REPLICATE", "CHAR", "DB_NAME", "REVERSE", "NCHAR", "TRIM", "CONCAT"
                 Return Kind.Str
@@ -587,6 +594,16 @@ Public Class Translator
         End If
         If ExprKind(e) = Kind.Str Then Return "obvito_tsql.todate(" & Emit(e) & ")"
         Return Emit(e)
+    End Function
+
+    Private Function AsNumber(e As ScalarExpression) As String
+        Dim lit = TryCast(e, StringLiteral)
+        If lit IsNot Nothing Then
+            Dim d As Decimal
+            If lit.Value.Trim() = "" Then Return "0"
+            If Decimal.TryParse(lit.Value.Trim(), NumberStyles.Float, CultureInfo.InvariantCulture, d) Then Return d.ToString(CultureInfo.InvariantCulture)
+        End If
+        Return "(" & Emit(e) & " + 0)"
     End Function
 
     Private Function Coerce(k As Kind, e As ScalarExpression) As String
@@ -693,7 +710,12 @@ Public Class Translator
         Dim name = f.FunctionName.Value.ToUpperInvariant()
         Select Case name
             Case "ISNULL"
-                If a.Count = 2 AndAlso ExprKind(a(0)) = Kind.Dt Then Return "IFNULL(" & Emit(a(0)) & ", " & AsDate(a(1)) & ")"
+                Dim k0 = If(a.Count = 2, ExprKind(a(0)), Kind.Unknown)
+                If k0 = Kind.Dt Then Return "IFNULL(" & Emit(a(0)) & ", " & AsDate(a(1)) & ")"
+                If (k0 = Kind.Int OrElse k0 = Kind.Num) AndAlso ExprKind(a(1)) = Kind.Str Then
+                    ' ISNULL takes the type of its first argument: '' beside a number is 0.
+                    Return "IFNULL(" & Emit(a(0)) & ", " & AsNumber(a(1)) & ")"
+                End If
                 Return "IFNULL(" & Args(a) & ")"
             Case "GETDATE", "SYSDATETIME" : Return "NOW(3)"
             Case "GETUTCDATE" : Return "UTC_TIMESTAMP(3)"
@@ -799,7 +821,10 @@ Public Class Translator
             If k = Kind.Str OrElse TypeOf e Is StringLiteral Then Return "CAST(" & AsDate(e) & " AS " & CastType(dt) & ")"
             Return "CAST(" & Emit(e) & " AS " & CastType(dt) & ")"
         End If
-        Return "CAST(" & Emit(e) & " AS " & CastType(dt) & ")"
+        Dim target2 = CastType(dt)
+        ' SQL Server cuts the fraction off when it makes an integer; MariaDB would round it.
+        If target2 = "SIGNED" AndAlso k <> Kind.Int Then Return "CAST(TRUNCATE(" & Emit(e) & ", 0) AS SIGNED)"
+        Return "CAST(" & Emit(e) & " AS " & target2 & ")"
     End Function
 
     Private Function Binary(b As BinaryExpression) As String
@@ -882,6 +907,30 @@ Public Class Translator
         Return "CREATE TABLE " & TableName(s.Into) & " AS " & q
     End Function
 
+    ''' <summary>As SQL Server does, SELECT … INTO from one table keeps the identity column it selects as it stands.</summary>
+    Public Function IdentityCarry(s As SelectStatement) As String
+        Dim spec = TryCast(s.QueryExpression, QuerySpecification)
+        If spec Is Nothing OrElse spec.FromClause Is Nothing OrElse spec.FromClause.TableReferences.Count <> 1 OrElse spec.GroupByClause IsNot Nothing OrElse spec.UniqueRowFilter = UniqueRowFilter.Distinct Then Return Nothing
+        Dim t = TryCast(spec.FromClause.TableReferences(0), NamedTableReference)
+        If t Is Nothing Then Return Nothing
+        Dim cols = _s.Columns.Columns(DbOf(t.SchemaObject), t.SchemaObject.BaseIdentifier.Value)
+        Dim ident = cols?.FirstOrDefault(Function(c) c.Identity)
+        If ident Is Nothing Then Return Nothing
+        Dim kept As String = Nothing
+        For Each e In spec.SelectElements
+            If TypeOf e Is SelectStarExpression Then
+                kept = ident.Name
+            ElseIf TypeOf e Is SelectScalarExpression Then
+                Dim c = TryCast(CType(e, SelectScalarExpression).Expression, ColumnReferenceExpression)
+                If c IsNot Nothing AndAlso c.MultiPartIdentifier IsNot Nothing AndAlso String.Equals(c.MultiPartIdentifier.Identifiers.Last().Value, ident.Name, StringComparison.OrdinalIgnoreCase) Then
+                    kept = If(CType(e, SelectScalarExpression).ColumnName?.Value, ident.Name)
+                End If
+            End If
+        Next
+        If kept Is Nothing Then Return Nothing
+        Return "ALTER TABLE " & TableName(s.Into) & " MODIFY " & Q(kept) & " " & ident.ColumnType & " NOT NULL AUTO_INCREMENT, ADD KEY (" & Q(kept) & ")"
+    End Function
+
     Private Function QuerySpec(q As QuerySpecification) As String
         PushScope(q.FromClause?.TableReferences)
         Try
@@ -934,11 +983,40 @@ Public Class Translator
             e = If(idx >= 0 AndAlso idx < kinds.Count, Coerce(kinds(idx), s.Expression), Emit(s.Expression))
         ElseIf _selectInto AndAlso TypeOf s.Expression Is NullLiteral Then
             e = "CAST(NULL AS INT)"
+        ElseIf _selectInto AndAlso TypeOf s.Expression Is StringLiteral AndAlso CType(s.Expression, StringLiteral).Value = "" Then
+            e = "CAST('' AS CHAR(1))"
         Else
             e = Emit(s.Expression)
         End If
         If s.ColumnName IsNot Nothing Then Return e & " AS " & Q(s.ColumnName.Value)
         Return e
+    End Function
+
+    ''' <summary>A bare * beside other columns: MariaDB wants it qualified, one table.* for each table of the FROM clause.</summary>
+    Private Function SelectStar(s As SelectStarExpression) As String
+        Dim spec = TryCast(Parent(), QuerySpecification)
+        If s.Qualifier IsNot Nothing OrElse spec Is Nothing OrElse spec.SelectElements.Count < 2 OrElse spec.FromClause Is Nothing Then Return Generic(s)
+        Dim names As New List(Of String)
+        Dim visit As Action(Of TableReference) = Nothing
+        visit = Sub(r)
+                    Select Case True
+                        Case TypeOf r Is NamedTableReference
+                            Dim t = CType(r, NamedTableReference)
+                            names.Add(If(t.Alias?.Value, t.SchemaObject.BaseIdentifier.Value))
+                        Case TypeOf r Is JoinTableReference
+                            visit(CType(r, JoinTableReference).FirstTableReference)
+                            visit(CType(r, JoinTableReference).SecondTableReference)
+                        Case TypeOf r Is JoinParenthesisTableReference
+                            visit(CType(r, JoinParenthesisTableReference).Join)
+                        Case TypeOf r Is TableReferenceWithAlias AndAlso CType(r, TableReferenceWithAlias).Alias IsNot Nothing
+                            names.Add(CType(r, TableReferenceWithAlias).Alias.Value)
+                    End Select
+                End Sub
+        For Each r In spec.FromClause.TableReferences
+            visit(r)
+        Next
+        If names.Count = 0 Then Return Generic(s)
+        Return String.Join(", ", names.Select(Function(n) Q(n) & ".*"))
     End Function
 
     ' ---------------- data changes ----------------
@@ -1028,6 +1106,25 @@ Public Class Translator
         For Each r In refs
             visit(r)
         Next
+        If found Is Nothing AndAlso single1 Then
+            ' The one reference to the same table, even under an alias, is the target.
+            Dim same As New List(Of NamedTableReference)
+            Dim collect As Action(Of TableReference) = Nothing
+            collect = Sub(r)
+                          If TypeOf r Is NamedTableReference Then
+                              If String.Equals(CType(r, NamedTableReference).SchemaObject.BaseIdentifier.Value, name, StringComparison.OrdinalIgnoreCase) Then same.Add(CType(r, NamedTableReference))
+                          ElseIf TypeOf r Is JoinTableReference Then
+                              collect(CType(r, JoinTableReference).FirstTableReference)
+                              collect(CType(r, JoinTableReference).SecondTableReference)
+                          ElseIf TypeOf r Is JoinParenthesisTableReference Then
+                              collect(CType(r, JoinParenthesisTableReference).Join)
+                          End If
+                      End Sub
+            For Each r In refs
+                collect(r)
+            Next
+            If same.Count = 1 Then found = same(0)
+        End If
         Return found
     End Function
 
