@@ -103,6 +103,8 @@ Public Class SqlServerTests
         Assert.Equal("Big", dt.Rows(0)("Size"))
         Assert.Equal("Anand", dt.Rows(1)("CusName"))
         Assert.Equal("98401", dt.Rows(1)("Cell"))
+        ' ISNULL takes its first argument's type, so '' beside a number is 0.
+        Assert.Equal(0D, CDec(Scalar("select isnull(sum(case when CusCode=9 then Amount end),'') from Customer")))
     End Sub
 
     <Fact>
@@ -149,7 +151,7 @@ Public Class SqlServerTests
         Assert.Equal("09/Jun/2025", r("C"))
         Assert.Equal("Jun-2025", r("D"))
         Assert.Equal(100.5D, CDec(r("E")))
-        Assert.Equal(101L, Convert.ToInt64(r("F")))
+        Assert.Equal(100L, Convert.ToInt64(r("F")))
         Assert.Equal("1", r("G"))
         Assert.Equal("09 Jun 2025", r("H"))
     End Sub
@@ -353,5 +355,9 @@ Public Class SqlServerTests
         Assert.Equal(208, SqlError("select * from NoSuchTable").Number)
         Assert.Equal(2627, SqlError("insert into Customer (CusCode,CusName) values (1,'again')").Number)
         Assert.Equal(207, SqlError("select NoSuchColumn from Customer").Number)
+        ' A duplicate key ends its statement only; the rest of the batch still runs.
+        Exec("Create Table SKDup1234 (K int primary key)", SqlServerFixture.Rep)
+        Assert.Equal(2627, SqlError("insert into SKDup1234 values (1) insert into SKDup1234 values (1) insert into SKDup1234 values (2)", SqlServerFixture.Rep).Number)
+        Assert.Equal(2, Convert.ToInt32(Scalar("select count(*) from SKDup1234", SqlServerFixture.Rep)))
     End Sub
 End Class

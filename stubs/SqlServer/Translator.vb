@@ -544,7 +544,7 @@ Public Class Translator
     Private Function FuncKind(f As FunctionCall) As Kind
         Dim a = f.Parameters
         Select Case f.FunctionName.Value.ToUpperInvariant()
-            Case "ISNULL", "MAX", "MIN", "ABS", "ROUND", "FLOOR", "CEILING"
+            Case "ISNULL", "MAX", "MIN", "ABS", "ROUND", "FLOOR", "CEILING", "SUM"
                 If a.Count = 0 Then Return Kind.Unknown
                 Dim k = ExprKind(a(0))
                 If k = Kind.Unknown AndAlso f.FunctionName.Value.ToUpperInvariant() = "ISNULL" AndAlso a.Count > 1 Then k = ExprKind(a(1))
@@ -553,7 +553,7 @@ Public Class Translator
                 Return Kind.Dt
             Case "LEN", "CHARINDEX", "DATEDIFF", "YEAR", "MONTH", "DAY", "DATEPART", "COUNT", "ISNUMERIC", "ISDATE", "OBJECT_ID", "COLUMNPROPERTY", "DATALENGTH", "ASCII"
                 Return Kind.Int
-            Case "SUM", "AVG", "POWER", "SQRT"
+            Case "AVG", "POWER", "SQRT"
                 Return Kind.Num
             Case "SUBSTRING", "LEFT", "RIGHT", "LTRIM", "RTRIM", "REPLACE", "UPPER", "LOWER", "DATENAME", "QUOTENAME", "PARSENAME", "STR", "SPACE", "REPLICATE", "CHAR", "DB_NAME", "REVERSE", "NCHAR", "TRIM", "CONCAT"
                 Return Kind.Str
@@ -594,6 +594,16 @@ Public Class Translator
         End If
         If ExprKind(e) = Kind.Str Then Return "obvito_tsql.todate(" & Emit(e) & ")"
         Return Emit(e)
+    End Function
+
+    Private Function AsNumber(e As ScalarExpression) As String
+        Dim lit = TryCast(e, StringLiteral)
+        If lit IsNot Nothing Then
+            Dim d As Decimal
+            If lit.Value.Trim() = "" Then Return "0"
+            If Decimal.TryParse(lit.Value.Trim(), NumberStyles.Float, CultureInfo.InvariantCulture, d) Then Return d.ToString(CultureInfo.InvariantCulture)
+        End If
+        Return "(" & Emit(e) & " + 0)"
     End Function
 
     Private Function Coerce(k As Kind, e As ScalarExpression) As String
@@ -700,7 +710,12 @@ Public Class Translator
         Dim name = f.FunctionName.Value.ToUpperInvariant()
         Select Case name
             Case "ISNULL"
-                If a.Count = 2 AndAlso ExprKind(a(0)) = Kind.Dt Then Return "IFNULL(" & Emit(a(0)) & ", " & AsDate(a(1)) & ")"
+                Dim k0 = If(a.Count = 2, ExprKind(a(0)), Kind.Unknown)
+                If k0 = Kind.Dt Then Return "IFNULL(" & Emit(a(0)) & ", " & AsDate(a(1)) & ")"
+                If (k0 = Kind.Int OrElse k0 = Kind.Num) AndAlso ExprKind(a(1)) = Kind.Str Then
+                    ' ISNULL takes the type of its first argument: '' beside a number is 0.
+                    Return "IFNULL(" & Emit(a(0)) & ", " & AsNumber(a(1)) & ")"
+                End If
                 Return "IFNULL(" & Args(a) & ")"
             Case "GETDATE", "SYSDATETIME" : Return "NOW(3)"
             Case "GETUTCDATE" : Return "UTC_TIMESTAMP(3)"
@@ -806,7 +821,10 @@ Public Class Translator
             If k = Kind.Str OrElse TypeOf e Is StringLiteral Then Return "CAST(" & AsDate(e) & " AS " & CastType(dt) & ")"
             Return "CAST(" & Emit(e) & " AS " & CastType(dt) & ")"
         End If
-        Return "CAST(" & Emit(e) & " AS " & CastType(dt) & ")"
+        Dim target2 = CastType(dt)
+        ' SQL Server cuts the fraction off when it makes an integer; MariaDB would round it.
+        If target2 = "SIGNED" AndAlso k <> Kind.Int Then Return "CAST(TRUNCATE(" & Emit(e) & ", 0) AS SIGNED)"
+        Return "CAST(" & Emit(e) & " AS " & target2 & ")"
     End Function
 
     Private Function Binary(b As BinaryExpression) As String
