@@ -478,7 +478,12 @@ Public Class Session
                 For i = 0 To stmts.Count - 1
                     RunMaria(stmts(i), vars, cmd, counts AndAlso i = 0)
                 Next
-                If t.ChangesSchema Then SchemaCache.Bump()
+                If t.ChangesSchema Then
+                    SchemaCache.Bump()
+                    ' MariaDB commits an open transaction before DDL; the rest of the client's
+                    ' transaction goes on in a new one.
+                    If _inTran Then Exec("START TRANSACTION")
+                End If
         End Select
     End Sub
 
