@@ -284,13 +284,20 @@ Public Class Session
         End If
         r.U16() ' option flags
         Dim pars As New List(Of (String, SqlVar))
-        While Not r.AtEnd
-            Dim b = r.Data(r.Pos)
-            If b = &H80 OrElse b = &HFF OrElse b = &HFE Then Exit While
-            Dim pname = r.BVarChar()
-            r.U8() ' status
-            pars.Add((pname, TdsParams.ReadValue(r)))
-        End While
+        Try
+            While Not r.AtEnd
+                Dim b = r.Data(r.Pos)
+                If b = &H80 OrElse b = &HFF OrElse b = &HFE Then Exit While
+                Dim pname = r.BVarChar()
+                r.U8() ' status
+                pars.Add((pname, TdsParams.ReadValue(r)))
+            End While
+        Catch ex As TsqlException
+            _w.ErrorToken(ex.Number, 1, ex.Severity, ex.Message, Program.ServerName, 1)
+            _w.Done(&HFE, DoneError, &HE0, 0)
+            _w.EndMessage()
+            Return
+        End Try
         Dim vars As New Dictionary(Of String, SqlVar)(StringComparer.OrdinalIgnoreCase)
         If procName.Equals("sp_executesql", StringComparison.OrdinalIgnoreCase) AndAlso pars.Count > 0 Then
             Dim stmt = Convert.ToString(pars(0).Item2.Value)
