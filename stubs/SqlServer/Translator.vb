@@ -138,8 +138,13 @@ Public Class Translator
         Return If(i >= 0, _parents(i), Nothing)
     End Function
 
+    ' Fragments written differently where their parent needs it (for example CASE results).
+    Private ReadOnly _override As New Dictionary(Of TSqlFragment, String)
+
     Private Function Emit(f As TSqlFragment) As String
         If f Is Nothing Then Return ""
+        Dim o As String = Nothing
+        If _override.TryGetValue(f, o) Then Return o
         _parents.Add(f)
         Try
             Dim r = Special(f)
@@ -253,6 +258,7 @@ Public Class Translator
                     If(dt, AsDate(b.SecondExpression), Emit(b.SecondExpression)) & " AND " & If(dt, AsDate(b.ThirdExpression), Emit(b.ThirdExpression))
             Case TypeOf f Is InPredicate : Return InPred(CType(f, InPredicate))
             Case TypeOf f Is ExistsPredicate : Return "EXISTS " & Emit(CType(f, ExistsPredicate).Subquery)
+            Case TypeOf f Is CaseExpression : Return CaseExpr(CType(f, CaseExpression))
             Case TypeOf f Is GlobalVariableExpression
                 Select Case CType(f, GlobalVariableExpression).Name.ToUpperInvariant()
                     Case "@@ROWCOUNT" : Return "ROW_COUNT()"
@@ -519,26 +525,46 @@ Public Class Translator
                 Finally
                     PopScope()
                 End Try
-            Case TypeOf e Is SearchedCaseExpression
-                Dim c = CType(e, SearchedCaseExpression)
-                For Each w In c.WhenClauses
-                    Dim k = ExprKind(w.ThenExpression)
-                    If k <> Kind.Unknown Then Return k
-                Next
-                Return ExprKind(c.ElseExpression)
-            Case TypeOf e Is SimpleCaseExpression
-                Dim c = CType(e, SimpleCaseExpression)
-                For Each w In c.WhenClauses
-                    Dim k = ExprKind(w.ThenExpression)
-                    If k <> Kind.Unknown Then Return k
-                Next
-                Return ExprKind(c.ElseExpression)
+            Case TypeOf e Is CaseExpression
+                Return CaseKind(CaseResults(CType(e, CaseExpression)))
             Case TypeOf e Is CoalesceExpression : Return ExprKind(CType(e, CoalesceExpression).Expressions(0))
             Case TypeOf e Is NullIfExpression : Return ExprKind(CType(e, NullIfExpression).FirstExpression)
             Case TypeOf e Is IIfCall : Return ExprKind(CType(e, IIfCall).ThenExpression)
             Case TypeOf e Is ParameterlessCall : Return Kind.Dt
         End Select
         Return Kind.Unknown
+    End Function
+
+    Private Shared Function CaseResults(c As CaseExpression) As List(Of ScalarExpression)
+        Dim list As New List(Of ScalarExpression)
+        If TypeOf c Is SearchedCaseExpression Then
+            list.AddRange(CType(c, SearchedCaseExpression).WhenClauses.Select(Function(w) w.ThenExpression))
+        ElseIf TypeOf c Is SimpleCaseExpression Then
+            list.AddRange(CType(c, SimpleCaseExpression).WhenClauses.Select(Function(w) w.ThenExpression))
+        End If
+        If c.ElseExpression IsNot Nothing Then list.Add(c.ElseExpression)
+        Return list
+    End Function
+
+    ''' <summary>As SQL Server types a CASE: the result of highest precedence (date, then numbers, then strings).</summary>
+    Private Function CaseKind(results As List(Of ScalarExpression)) As Kind
+        Dim kinds = results.Select(Function(r) ExprKind(r)).ToList()
+        For Each k In {Kind.Dt, Kind.Num, Kind.Int, Kind.Str}
+            If kinds.Contains(k) Then Return k
+        Next
+        Return Kind.Unknown
+    End Function
+
+    Private Function CaseExpr(c As CaseExpression) As String
+        Dim results = CaseResults(c)
+        Dim k = CaseKind(results)
+        If k <> Kind.Str AndAlso k <> Kind.Unknown Then
+            ' String results beside numbers or dates take that type, as SQL Server converts them.
+            For Each r In results
+                If ExprKind(r) = Kind.Str Then _override(r) = If(k = Kind.Dt, AsDate(r), AsNumber(r))
+            Next
+        End If
+        Return Generic(c)
     End Function
 
     Private Function FuncKind(f As FunctionCall) As Kind
@@ -591,6 +617,14 @@ Public Class Translator
             Dim d = ParseDate(CType(inner, StringLiteral).Value)
             If d.HasValue Then Return "TIMESTAMP'" & d.Value.ToString("yyyy-MM-dd HH:mm:ss.fff", CultureInfo.InvariantCulture) & "'"
             Return Emit(e)
+        End If
+        If TypeOf inner Is VariableReference Then
+            ' A string parameter's value is known now: it goes in as the date it reads as.
+            Dim v As SqlVar = Nothing
+            If _vars.TryGetValue(CType(inner, VariableReference).Name, v) AndAlso v.Kind = Kind.Str AndAlso TypeOf v.Value Is String Then
+                Dim d = ParseDate(CStr(v.Value))
+                If d.HasValue Then Return "TIMESTAMP'" & d.Value.ToString("yyyy-MM-dd HH:mm:ss.fff", CultureInfo.InvariantCulture) & "'"
+            End If
         End If
         If ExprKind(e) = Kind.Str Then Return "obvito_tsql.todate(" & Emit(e) & ")"
         Return Emit(e)
