@@ -105,6 +105,8 @@ Public Class SqlServerTests
         Assert.Equal("98401", dt.Rows(1)("Cell"))
         ' ISNULL takes its first argument's type, so '' beside a number is 0.
         Assert.Equal(0D, CDec(Scalar("select isnull(sum(case when CusCode=9 then Amount end),'') from Customer")))
+        ' CASE takes its numeric result's type, so its '' is 0 too.
+        Assert.Equal(0D, CDec(Scalar("select case when CusCode=1 then '' else Amount end from Customer where CusCode=1")))
     End Sub
 
     <Fact>
