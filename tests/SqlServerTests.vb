@@ -9,8 +9,11 @@ Public Class SqlServerFixture
     Public Const Tran As String = "SQLT2627"
     Public Const Rep As String = "SQLTREP"
 
+    ' The port of stubs/SqlServer/start.sh: OBVITO_SQL_PORT, or 14330.
+    Public Shared ReadOnly Port As String = If(Environment.GetEnvironmentVariable("OBVITO_SQL_PORT"), "14330")
+
     Public Shared Function Str(db As String) As String
-        Return "Data Source=127.0.0.1,14330;Initial Catalog=" & db & ";User ID=sa;Password=obvito"
+        Return "Data Source=127.0.0.1," & Port & ";Initial Catalog=" & db & ";User ID=sa;Password=obvito"
     End Function
 
     Public Sub New()
@@ -86,7 +89,7 @@ Public Class SqlServerTests
     <Fact>
     Public Sub WrongPasswordIsRefused()
         Dim ex = Assert.Throws(Of SqlException)(Sub()
-                                                     Using con As New SqlConnection("Data Source=127.0.0.1,14330;Initial Catalog=master;User ID=sa;Password=wrong;Pooling=false")
+                                                     Using con As New SqlConnection("Data Source=127.0.0.1," & SqlServerFixture.Port & ";Initial Catalog=master;User ID=sa;Password=wrong;Pooling=false")
                                                          con.Open()
                                                      End Using
                                                  End Sub)
