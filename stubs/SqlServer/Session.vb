@@ -535,10 +535,11 @@ Public Class Session
                             For i = 0 To cols.Count - 1
                                 Try
                                     values(i) = rdr.GetValue(i)
-                                Catch ex As InvalidCastException
-                                    values(i) = DBNull.Value
                                 Catch ex As OverflowException
                                     values(i) = rdr.GetString(i)
+                                Catch ex As Exception When Not TypeOf ex Is MySqlException
+                                    ' A value MySqlConnector cannot read (such as a date with a zero month).
+                                    values(i) = DBNull.Value
                                 End Try
                             Next
                             _w.Row(cols, values)
