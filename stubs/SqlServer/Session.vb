@@ -565,7 +565,7 @@ Public Class Session
         Dim schema = rdr.GetColumnSchema()
         For i = 0 To rdr.FieldCount - 1
             Dim sc = schema(i)
-            Dim c As New TdsColumn With {.Name = rdr.GetName(i)}
+            Dim c As New TdsColumn With {.Name = rdr.GetName(i), .Nullable = sc.AllowDBNull.GetValueOrDefault(True), .Identity = sc.IsAutoIncrement.GetValueOrDefault()}
             Dim t = rdr.GetFieldType(i)
             Dim size = If(sc.ColumnSize, 0)
             Select Case True

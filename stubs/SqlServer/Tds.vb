@@ -215,7 +215,8 @@ Public Class TdsWriter
         UShort16(cols.Count)
         For Each c In cols
             Int32(0)                      ' user type
-            UShort16(&H1 Or &H8)          ' nullable, updatable unknown
+            ' Nullable, then either identity (read-only) or updatable-unknown, as SQL Server flags them.
+            UShort16(If(c.Nullable, &H1, 0) Or If(c.Identity, &H10, &H8))
             [Byte](c.TdsType)
             Select Case c.TdsType
                 Case &H26, &H68, &H6D, &H6F
@@ -353,6 +354,8 @@ Public Class TdsColumn
     Public Precision As Integer
     Public Scale As Integer
     Public Plp As Boolean
+    Public Nullable As Boolean = True
+    Public Identity As Boolean
 End Class
 
 ''' <summary>Reads the little-endian fields of a request.</summary>
