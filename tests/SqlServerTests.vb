@@ -207,6 +207,14 @@ Public Class SqlServerTests
         Assert.Equal(GetType(Boolean), dt.Columns("Active").DataType)
         Assert.Equal("gold", dt.Rows(0)("Remarks"))
         Assert.Equal("09/Jun/2025", Format(dt.Rows(0)("JDate"), "dd/MMM/yyyy"))
+        ' The schema table tells identity and NOT NULL columns, as the ADODB stub's field attributes need.
+        Using con = Open(SqlServerFixture.Tran), cmd As New SqlCommand("select * from Outstanding where 1=2", con), rdr = cmd.ExecuteReader()
+            Dim schema = rdr.GetSchemaTable()
+            Assert.True(CBool(schema.Rows(0)("IsIdentity")))
+            Assert.False(CBool(schema.Rows(0)("AllowDBNull")))
+            Assert.False(CBool(schema.Rows(1)("IsIdentity")))
+            Assert.True(CBool(schema.Rows(1)("AllowDBNull")))
+        End Using
     End Sub
 
     ' ---------------- data changes ----------------

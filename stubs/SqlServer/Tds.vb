@@ -217,6 +217,11 @@ Public Class TdsWriter
             Int32(0)                      ' user type
             ' Nullable, then either identity (read-only) or updatable-unknown, as SQL Server flags them.
             UShort16(If(c.Nullable, &H1, 0) Or If(c.Identity, &H10, &H8))
+            If c.Fixed <> 0 Then
+                [Byte](c.Fixed)
+                BVarChar(c.Name)
+                Continue For
+            End If
             [Byte](c.TdsType)
             Select Case c.TdsType
                 Case &H26, &H68, &H6D, &H6F
@@ -244,6 +249,20 @@ Public Class TdsWriter
 
     Private Sub WriteValue(c As TdsColumn, v As Object)
         Dim isNull = v Is Nothing OrElse TypeOf v Is DBNull
+        If c.Fixed <> 0 Then
+            ' A NOT NULL number or date goes as SQL Server's fixed-length type: no length byte.
+            Dim mark = _buf.Length
+            WriteValue(New TdsColumn With {.TdsType = c.TdsType, .Length = c.Length}, If(isNull, 0, v))
+            Dim data = _buf.ToArray()
+            Dim valueLen = CInt(data.Length - mark - 1)
+            _buf.SetLength(mark)
+            If valueLen > 0 Then
+                _buf.Write(data, CInt(mark) + 1, valueLen)
+            Else
+                _buf.Write(New Byte(c.Length - 1) {}, 0, c.Length)
+            End If
+            Return
+        End If
         Select Case c.TdsType
             Case &H26 ' INTN
                 If isNull Then [Byte](0) : Return
@@ -356,6 +375,19 @@ Public Class TdsColumn
     Public Plp As Boolean
     Public Nullable As Boolean = True
     Public Identity As Boolean
+    ''' <summary>The fixed-length type code for a NOT NULL int, bit, float or datetime; 0 for the others.</summary>
+    Public ReadOnly Property Fixed As Byte
+        Get
+            If Nullable Then Return 0
+            Select Case TdsType
+                Case &H26 : Return If(Length = 1, &H30, If(Length = 2, &H34, If(Length = 4, &H38, &H7F)))
+                Case &H68 : Return &H32
+                Case &H6D : Return If(Length = 4, &H3B, &H3E)
+                Case &H6F : Return &H3D
+            End Select
+            Return 0
+        End Get
+    End Property
 End Class
 
 ''' <summary>Reads the little-endian fields of a request.</summary>
