@@ -9,8 +9,11 @@ Public Class SqlServerFixture
     Public Const Tran As String = "SQLT2627"
     Public Const Rep As String = "SQLTREP"
 
+    ' The port of stubs/SqlServer/start.sh: OBVITO_SQL_PORT, or 14330.
+    Public Shared ReadOnly Port As String = If(Environment.GetEnvironmentVariable("OBVITO_SQL_PORT"), "14330")
+
     Public Shared Function Str(db As String) As String
-        Return "Data Source=127.0.0.1,14330;Initial Catalog=" & db & ";User ID=sa;Password=obvito"
+        Return "Data Source=127.0.0.1," & Port & ";Initial Catalog=" & db & ";User ID=sa;Password=obvito"
     End Function
 
     Public Sub New()
@@ -86,7 +89,7 @@ Public Class SqlServerTests
     <Fact>
     Public Sub WrongPasswordIsRefused()
         Dim ex = Assert.Throws(Of SqlException)(Sub()
-                                                     Using con As New SqlConnection("Data Source=127.0.0.1,14330;Initial Catalog=master;User ID=sa;Password=wrong;Pooling=false")
+                                                     Using con As New SqlConnection("Data Source=127.0.0.1," & SqlServerFixture.Port & ";Initial Catalog=master;User ID=sa;Password=wrong;Pooling=false")
                                                          con.Open()
                                                      End Using
                                                  End Sub)
@@ -105,6 +108,8 @@ Public Class SqlServerTests
         Assert.Equal("98401", dt.Rows(1)("Cell"))
         ' ISNULL takes its first argument's type, so '' beside a number is 0.
         Assert.Equal(0D, CDec(Scalar("select isnull(sum(case when CusCode=9 then Amount end),'') from Customer")))
+        ' CASE takes its numeric result's type, so its '' is 0 too.
+        Assert.Equal(0D, CDec(Scalar("select case when CusCode=1 then '' else Amount end from Customer where CusCode=1")))
     End Sub
 
     <Fact>
@@ -202,6 +207,14 @@ Public Class SqlServerTests
         Assert.Equal(GetType(Boolean), dt.Columns("Active").DataType)
         Assert.Equal("gold", dt.Rows(0)("Remarks"))
         Assert.Equal("09/Jun/2025", Format(dt.Rows(0)("JDate"), "dd/MMM/yyyy"))
+        ' The schema table tells identity and NOT NULL columns, as the ADODB stub's field attributes need.
+        Using con = Open(SqlServerFixture.Tran), cmd As New SqlCommand("select * from Outstanding where 1=2", con), rdr = cmd.ExecuteReader()
+            Dim schema = rdr.GetSchemaTable()
+            Assert.True(CBool(schema.Rows(0)("IsIdentity")))
+            Assert.False(CBool(schema.Rows(0)("AllowDBNull")))
+            Assert.False(CBool(schema.Rows(1)("IsIdentity")))
+            Assert.True(CBool(schema.Rows(1)("AllowDBNull")))
+        End Using
     End Sub
 
     ' ---------------- data changes ----------------

@@ -284,13 +284,20 @@ Public Class Session
         End If
         r.U16() ' option flags
         Dim pars As New List(Of (String, SqlVar))
-        While Not r.AtEnd
-            Dim b = r.Data(r.Pos)
-            If b = &H80 OrElse b = &HFF OrElse b = &HFE Then Exit While
-            Dim pname = r.BVarChar()
-            r.U8() ' status
-            pars.Add((pname, TdsParams.ReadValue(r)))
-        End While
+        Try
+            While Not r.AtEnd
+                Dim b = r.Data(r.Pos)
+                If b = &H80 OrElse b = &HFF OrElse b = &HFE Then Exit While
+                Dim pname = r.BVarChar()
+                r.U8() ' status
+                pars.Add((pname, TdsParams.ReadValue(r)))
+            End While
+        Catch ex As TsqlException
+            _w.ErrorToken(ex.Number, 1, ex.Severity, ex.Message, Program.ServerName, 1)
+            _w.Done(&HFE, DoneError, &HE0, 0)
+            _w.EndMessage()
+            Return
+        End Try
         Dim vars As New Dictionary(Of String, SqlVar)(StringComparer.OrdinalIgnoreCase)
         If procName.Equals("sp_executesql", StringComparison.OrdinalIgnoreCase) AndAlso pars.Count > 0 Then
             Dim stmt = Convert.ToString(pars(0).Item2.Value)
@@ -478,7 +485,12 @@ Public Class Session
                 For i = 0 To stmts.Count - 1
                     RunMaria(stmts(i), vars, cmd, counts AndAlso i = 0)
                 Next
-                If t.ChangesSchema Then SchemaCache.Bump()
+                If t.ChangesSchema Then
+                    SchemaCache.Bump()
+                    ' MariaDB commits an open transaction before DDL; the rest of the client's
+                    ' transaction goes on in a new one.
+                    If _inTran Then Exec("START TRANSACTION")
+                End If
         End Select
     End Sub
 
@@ -523,10 +535,11 @@ Public Class Session
                             For i = 0 To cols.Count - 1
                                 Try
                                     values(i) = rdr.GetValue(i)
-                                Catch ex As InvalidCastException
-                                    values(i) = DBNull.Value
                                 Catch ex As OverflowException
                                     values(i) = rdr.GetString(i)
+                                Catch ex As Exception When Not TypeOf ex Is MySqlException
+                                    ' A value MySqlConnector cannot read (such as a date with a zero month).
+                                    values(i) = DBNull.Value
                                 End Try
                             Next
                             _w.Row(cols, values)
@@ -552,7 +565,7 @@ Public Class Session
         Dim schema = rdr.GetColumnSchema()
         For i = 0 To rdr.FieldCount - 1
             Dim sc = schema(i)
-            Dim c As New TdsColumn With {.Name = rdr.GetName(i)}
+            Dim c As New TdsColumn With {.Name = rdr.GetName(i), .Nullable = sc.AllowDBNull.GetValueOrDefault(True), .Identity = sc.IsAutoIncrement.GetValueOrDefault()}
             Dim t = rdr.GetFieldType(i)
             Dim size = If(sc.ColumnSize, 0)
             Select Case True
