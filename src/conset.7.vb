@@ -145,7 +145,7 @@ Partial Module conset
     ''' STRSTR must return columns named Name and Code. The default entry, if given, goes first in
     ''' upper case with no backtick or code, so callers splitting on the backtick must allow for it.
     ''' </summary>
-    Public Function FillComboBox(ByVal combo As ComboBox, ByVal STRSTR As String, ByVal STRDATA As SqlConnection, ByVal DEFAULTNAME As String) As ComboBox
+    Public Function FillComboBox(ByVal combo As ComboBox, ByVal STRSTR As String, ByVal STRDATA As SqlConnection, Optional ByVal DEFAULTNAME As String = "") As ComboBox
         Dim rsMetal As SqlDataReader
         Dim i As Integer = 0
         With combo
@@ -166,7 +166,7 @@ Partial Module conset
         End With
         Return combo
     End Function
-    Public Function FillComboBox1(ByVal combo As ComboBox, ByVal STRSTR As String, ByVal STRDATA As SqlConnection, ByVal DEFAULTNAME As String, ByVal StringValue As Integer) As ComboBox
+    Public Function FillComboBox1(ByVal combo As ComboBox, ByVal STRSTR As String, ByVal STRDATA As SqlConnection, Optional ByVal DEFAULTNAME As String = "", Optional ByVal StringValue As Integer = 0) As ComboBox
         Dim rsMetal As SqlDataReader
         Dim i As Integer = 0
         With combo

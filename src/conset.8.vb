@@ -4,7 +4,7 @@ Option Explicit On
 Imports System.Data.SqlClient
 Partial Module conset
 
-    Public Function FillListView(ByVal ListView As ListView, ByVal StrWidth As Integer, ByVal STRSTR As String, ByVal STRDATA As SqlClient.SqlConnection, ByVal DEFAULTNAME As String) As ListView
+    Public Function FillListView(ByVal ListView As ListView, ByVal StrWidth As Integer, ByVal STRSTR As String, ByVal STRDATA As SqlClient.SqlConnection, Optional ByVal DEFAULTNAME As String = "") As ListView
         Dim I As Integer
         Dim J As Integer
         Dim ITM1 As ListViewItem
