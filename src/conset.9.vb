@@ -201,6 +201,12 @@ ErrCon:
     ''' operator's password. False when the server cannot be reached or the login is given up.
     ''' </summary>
     Public Function SKStart() As Boolean
+        SKStartSettings()
+        If DbAttach = False Then Return False
+        Return SKLoginShow()
+    End Function
+
+    Public Sub SKStartSettings()
         SKCurDir = CurDir()
         compcode = SKSettingLine("jewellers.txt", 1)
         FrDate = CDate(SKSettingLine("YEAR.TXT", 1))
@@ -208,9 +214,7 @@ ErrCon:
         dirr = SKSettingLine("YEAR.TXT", 3)
         If Len(Trim(Environ("SKID"))) >= 4 Then Node_ID = Mid(Trim(Environ("SKID")), Len(Trim(Environ("SKID"))) - 3)
         consett(True)
-        If DbAttach = False Then Return False
-        Return SKLoginShow()
-    End Function
+    End Sub
 
     ''' <summary>
     ''' The login prompt: the password dialog FrmMsgBox, asked again after a wrong password. An

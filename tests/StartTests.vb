@@ -1,0 +1,150 @@
+Imports System.Data.SqlClient
+Imports OBVITO
+
+' The start (conset.SKStart and its parts, MainForm's menu and MenuVisible) against the databases
+' that src/Database/load.sh creates from the shipped settings (company DDDDD, year 2026-27) and
+' the first user's rights (src/Database/Rights.sql; password admin). Everything runs behind the
+' licence check: the start is set up as the program sets it up, without MainForm.Load.
+Public Class StartTests
+
+    Private Const Master As String = "Data Source=127.0.0.1,14330;User ID=sa;Password=obvito;Initial Catalog="
+
+    ''' <summary>
+    ''' What the start sets up before the main window: the settings in the program's folder (the
+    ''' tests' output folder holds the shipped ones), the connections and, with a password, the
+    ''' signed-in user. Other tests may begin from here.
+    ''' </summary>
+    Public Shared Function Start(Optional ByVal Password As String = "admin") As Boolean
+        ChDir(AppDomain.CurrentDomain.BaseDirectory)
+        conset.UserCode = 0 : conset.UserName = ""
+        conset.SKStartSettings()
+        If Password = "" Then Return conset.DbAttach
+        Return conset.SKLogin(Password)
+    End Function
+
+    ''' <summary>A fresh main window (default instance), as the start makes it.</summary>
+    Private Shared Function NewMainForm() As MainForm
+        Global.OBVITO.My.MyProject.Forms.MainForm = Nothing
+        Return conset.frmSKSUNMAIN
+    End Function
+
+    Private Shared Function Scalar(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter) As Object
+        Using con As New SqlConnection(Master & db)
+            con.Open()
+            Dim cmd As New SqlCommand(sql, con)
+            cmd.Parameters.AddRange(params)
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub LoginAcceptsTheRightPasswordAndRefusesAWrongOne()
+        NewMainForm()
+        Assert.True(Start(""))
+        Dim logins As Integer = CInt(Scalar("DDDDDMAIN", "select count(*) from OperatorLog where Oper_Code=1 and INOUT='I'"))
+
+        Assert.False(conset.SKLogin("wrong"))
+        Assert.Equal(0.0, conset.UserCode)
+        Assert.Equal("", conset.frmSKSUNMAIN.lblUserName.Text)
+        Assert.Equal(logins, CInt(Scalar("DDDDDMAIN", "select count(*) from OperatorLog where Oper_Code=1 and INOUT='I'")))
+
+        ' The password is taken as the approval screens take it, from the keys: case does not count.
+        Assert.True(conset.SKLogin("Admin"))
+        Assert.Equal(1.0, conset.UserCode)
+        Assert.Equal("ADMIN", conset.UserName)
+        Assert.Equal("1", conset.frmSKSUNMAIN.lblusercode.Text)
+        Assert.Equal("ADMIN", conset.frmSKSUNMAIN.LBLUSERNAME.Text)
+        ' The log row that the logout's 'O' row pairs with, and the operator marked logged in.
+        Assert.Equal(logins + 1, CInt(Scalar("DDDDDMAIN", "select count(*) from OperatorLog where Oper_Code=1 and INOUT='I'")))
+        Assert.Equal("Y", CStr(Scalar("DDDDDMAIN", "select Lok from Operator where Oper_Code=1")))
+    End Sub
+
+    <Fact>
+    Public Sub ConsettGivesConnectionStringsThatReachTheReplacement()
+        NewMainForm()
+        Assert.True(Start(""))
+        Assert.Equal("DDDDDMAIN", conset.MAINDB)
+        Assert.Equal("DDDDD2627", conset.TRANDB)
+        Assert.Equal("DDDDDBK2026", conset.BACKDB)
+        Assert.Equal("DDDDDREP", conset.RepTranDB)
+        ' No database of the year before exists, so none is named.
+        Assert.Equal("", conset.PYTranDB)
+        ' A branch server swapped into the template as the estimate and branch screens do it.
+        Dim branchMain As String = Replace(conset.TmpStrConnectionString, "=!=" & Trim(conset.server), "127.0.0.1,14330")
+        Dim branchTran As String = Replace(conset.BranchTranStr, "=!=" & Trim(conset.server), "127.0.0.1,14330")
+        For Each c In {({conset.MainStr, "DDDDDMAIN"}), ({conset.TranStr, "DDDDD2627"}), ({conset.BackStr, "DDDDDBK2026"}),
+                       ({conset.RepTranStr, "DDDDDREP"}), ({conset.HeadMainStr, "DDDDDMAIN"}), ({branchMain, "DDDDDMAIN"}), ({branchTran, "DDDDD2627"})}
+            Using con As New SqlConnection(c(0))
+                con.Open()
+                Assert.Equal(c(1), CStr(New SqlCommand("select db_name()", con).ExecuteScalar()), ignoreCase:=True)
+            End Using
+        Next
+        ' The shared connections answer through the program's own reader.
+        Dim rd As SqlDataReader = conset.SKDATA("select getdate() CurDate from .dbo.Code with (nolock)", conset.MainCon)
+        Assert.True(rd.Read())
+        rd.Close()
+        Assert.Equal(Date.Today, conset.ServerDate)
+        Assert.Equal(New Date(2026, 4, 1), conset.frmSKSUNMAIN.DtpFinancialYearFrDate.Value.Date)
+    End Sub
+
+    <Fact>
+    Public Sub MenuVisibleHidesTheItemsTheUserHasNoRightsTo()
+        Dim f As MainForm = NewMainForm()
+        Assert.True(Start(""))
+        Using con As New SqlConnection(Master & "DDDDDMAIN")
+            con.Open()
+            Dim cmd As New SqlCommand("delete from SecurityMast where Oper_Code=77", con)
+            cmd.ExecuteNonQuery()
+            cmd.CommandText = "insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('MnuTransaction',77,'Y','Y','Y'),('MnuSales',77,'Y','Y','Y'),('MnuEstimate',77,'Y','Y','N'),('MnuReport',77,'Y','Y','y ')"
+            cmd.ExecuteNonQuery()
+        End Using
+        Try
+            conset.MenuVisible(77)
+            Assert.True(f.MnuTransaction.Visible)
+            Assert.True(f.MnuSales.Visible)
+            Assert.False(f.MnuEstimate.Visible)       ' a row, but not visible
+            Assert.False(f.MnuCashSales.Visible)      ' no row
+            Assert.False(f.MnuTools.Visible)          ' no row: the whole menu goes
+            Assert.True(f.MnuReport.Visible)          ' "y " counts as Y
+            Assert.False(f.MnuSalesReports.Visible)   ' but its items have no rows
+        Finally
+            Using con As New SqlConnection(Master & "DDDDDMAIN")
+                con.Open()
+                Call New SqlCommand("delete from SecurityMast where Oper_Code=77", con).ExecuteNonQuery()
+            End Using
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheStartReachesTheMainWindowWithTheUserSet()
+        Dim f As MainForm = NewMainForm()
+        ChDir(AppDomain.CurrentDomain.BaseDirectory)
+        conset.UserCode = 0
+        ' The operator types the password into the login dialog and presses Enter.
+        Dim answer As New Timer With {.Interval = 300}
+        AddHandler answer.Tick, Sub()
+                                    Dim box As FrmMsgBox = Global.OBVITO.My.MyProject.Forms.FrmMsgBox
+                                    If box.Visible Then
+                                        answer.Stop()
+                                        box.TxtInput.Text = "admin"
+                                        conset.MsgReturn = box.TxtInput.Text
+                                        box.Close()
+                                    End If
+                                End Sub
+        answer.Start()
+        Assert.True(conset.SKStart())
+        answer.Dispose()
+        Assert.Equal(1.0, conset.UserCode)
+        ' MainForm.Load next hides the menu items the user has no rights to; the first user has all.
+        conset.MenuVisible(conset.UserCode)
+        Assert.Same(f.SKMainMenu, f.Menu)
+        Assert.True(f.IsMdiContainer)
+        Assert.Equal(11, f.SKMainMenu.MenuItems.Count)
+        Assert.True(f.MnuTransaction.Visible And f.MnuSales.Visible And f.MnuReport.Visible And f.MnuSalesReports.Visible)
+        Assert.Equal("MnuSales", f.MnuSales.Tag)
+        Assert.Equal("Sales", f.MnuSales.Text)
+        Assert.Equal(9, f.SKBotMenu.Panels.Count)
+        Assert.Equal("1", f.lblUserCode.Text)
+        Assert.Equal("ADMIN", f.lblUserName.Text)
+    End Sub
+End Class
