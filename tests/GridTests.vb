@@ -68,6 +68,9 @@ Public Class GridTests
         g(2, "WEIGHT") = 2.25D
         Assert.Equal(2.25D, t.Rows(1)("Weight"))
         Assert.Throws(Of ArgumentException)(Sub() g(1, "Rate") = 1)
+        g.RemoveItem(1)
+        g(1, "Weight") = 9D
+        Assert.Equal(9D, t.Rows(1)("Weight"))
         g.DataSource = Nothing
         Assert.Equal(1, g.Rows.Count)
     End Sub
@@ -117,6 +120,22 @@ Public Class GridTests
         g.PressInEditor(Keys.Enter)
         Assert.Null(g.Editor)
         Assert.Equal("ABC", g(1, 1))
+    End Sub
+
+    <Fact>
+    Public Sub FocusingTheGridFromKeyDownEditCommitsTheTypedValue()
+        Dim g As TypingGrid = EditGrid(New List(Of String))
+        Dim seen As Object = "unset"
+        AddHandler g.KeyDownEdit, Sub(s, e)
+                                      If e.KeyCode <> Keys.Enter Then Return
+                                      g.Focus()
+                                      seen = g(g.Row, g.Col)
+                                  End Sub
+        g.Type("7"c)
+        g.PressInEditor(Keys.Enter)
+        Assert.Equal("7", seen)
+        Assert.Null(g.Editor)
+        Assert.Equal(1, g.Row)
     End Sub
 
     <Fact>
