@@ -53,6 +53,7 @@ Module Loader
         RunScript(Path.Combine(dbDir, "Tran.sql"), vars("TRANDB"), vars)
         RunScript(Path.Combine(dbDir, "Tran.sql"), vars("BACKDB"), vars)
         RunScript(Path.Combine(dbDir, "Rows.sql"), vars("MAINDB"), vars)
+        RunScript(Path.Combine(dbDir, "Rights.sql"), vars("MAINDB"), vars)
         Console.WriteLine("Databases " & vars("MAINDB") & ", " & vars("TRANDB") & ", " & vars("BACKDB") & ", " & vars("REPTRANDB") & " are ready.")
         Return 0
     End Function
