@@ -11,15 +11,39 @@ Public Class StartTests
 
     ''' <summary>
     ''' What the start sets up before the main window: the settings in the program's folder (the
-    ''' tests' output folder holds the shipped ones), the connections and, with a password, the
-    ''' signed-in user. Other tests may begin from here.
+    ''' tests' output folder holds the shipped ones, SKID names the workstation), the connections
+    ''' and, with a password, the signed-in user.
     ''' </summary>
     Public Shared Function Start(Optional ByVal Password As String = "admin") As Boolean
         ChDir(AppDomain.CurrentDomain.BaseDirectory)
+        If Len(Trim(Environ("SKID"))) < 4 Then Environment.SetEnvironmentVariable("SKID", "TEST0001")
         conset.UserCode = 0 : conset.UserName = ""
         conset.SKStartSettings()
         If Password = "" Then Return conset.DbAttach
         Return conset.SKLogin(Password)
+    End Function
+
+    ''' <summary>
+    ''' The start up to a shown main window, behind the licence check: Start, then what
+    ''' MainForm.Load does besides the licence (rights, workstation, branch), and the main window
+    ''' shown without its Load. The screens' constructors show MainForm; as it is shown already,
+    ''' its Load does not run. Tests of the screens begin here and open a screen as its menu
+    ''' handler does.
+    ''' </summary>
+    Public Shared Function MainWindow() As MainForm
+        Dim f As MainForm = NewMainForm()
+        Assert.True(Start())
+        conset.ComputerName = Environment.MachineName
+        conset.ComputerID = Replace(Replace(Replace(Trim(conset.ComputerName), "-", ""), ".", ""), " ", "")
+        conset.MenuVisible(conset.UserCode)
+        Dim rd As SqlDataReader = conset.SKDATA("Select Branch from .dbo.Branch with (nolock) where compcode='" & Replace(UCase(Trim(conset.compcode)), "'", "''") & "'", conset.MainCon)
+        If rd.Read Then conset.DefaultBranchName = CStr(rd.Item("Branch") & "")
+        rd.Close()
+        Dim load As Reflection.MethodInfo = GetType(MainForm).GetMethod("mainform_Load", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        RemoveHandler f.Load, CType([Delegate].CreateDelegate(GetType(EventHandler), f, load), EventHandler)
+        f.Show()
+        f.Picture1.Visible = False
+        Return f
     End Function
 
     ''' <summary>A fresh main window (default instance), as the start makes it.</summary>
@@ -146,5 +170,17 @@ Public Class StartTests
         Assert.Equal(9, f.SKBotMenu.Panels.Count)
         Assert.Equal("1", f.lblUserCode.Text)
         Assert.Equal("ADMIN", f.lblUserName.Text)
+    End Sub
+
+    <Fact>
+    Public Sub AJoinedMenuItemOpensItsScreen()
+        Dim f As MainForm = MainWindow()
+        ' One of the items that had a screen but no handler.
+        f.MnuOldItemSummary.PerformClick()
+        Dim screen As FrmOldItemSummary = Global.OBVITO.My.MyProject.Forms.FrmOldItemSummary
+        Assert.True(screen.Visible)
+        Assert.Same(f, screen.MdiParent)
+        Assert.False(f.Picture1.Visible)
+        screen.Close()
     End Sub
 End Class
