@@ -218,7 +218,7 @@ ErrCon:
 
     ''' <summary>
     ''' The login prompt: the password dialog FrmMsgBox, asked again after a wrong password. An
-    ''' empty answer (Esc or closing the dialog) gives up and returns False.
+    ''' empty answer (Enter on an empty box, or the dialog closed) gives up and returns False.
     ''' </summary>
     Public Function SKLoginShow() As Boolean
         SKLoginShow = False
