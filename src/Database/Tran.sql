@@ -571,7 +571,8 @@ CREATE TABLE DPurchase (
     SettYearControl varchar(50) NULL,
     SRate decimal(20,2) NULL,
     STaxCode int NULL,
-    Transport varchar(100) NULL
+    Transport varchar(100) NULL,
+    Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY
 )
 GO
 
@@ -730,7 +731,8 @@ CREATE TABLE DPurchaseL (
     SettYearControl varchar(50) NULL,
     SRate decimal(20,2) NULL,
     STaxCode int NULL,
-    Transport varchar(100) NULL
+    Transport varchar(100) NULL,
+    Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY
 )
 GO
 
@@ -856,7 +858,8 @@ CREATE TABLE Estimate (
     AmtBeforeDisc decimal(20,2) NULL,
     Discount decimal(20,2) NULL,
     TaxBeforeDisc decimal(20,2) NULL,
-    TotalBeforeDisc decimal(20,2) NULL
+    TotalBeforeDisc decimal(20,2) NULL,
+    Type int NULL
 )
 GO
 
@@ -958,7 +961,9 @@ CREATE TABLE EstJewelCustRecd (
     updated datetime NULL,
     upstaff int NULL,
     uptime varchar(20) NULL,
-    Weight decimal(20,3) NULL
+    Weight decimal(20,3) NULL,
+    BillNo varchar(50) NULL,
+    IntLineSet int NULL
 )
 GO
 
@@ -2589,7 +2594,8 @@ CREATE TABLE LotTrans (
     PRecIssNo int NULL,
     PRefNo int NULL,
     PYearControl varchar(50) NULL,
-    TagId varchar(50) NULL
+    TagId varchar(50) NULL,
+    IntLineSet int NULL
 )
 GO
 
@@ -3165,7 +3171,8 @@ CREATE TABLE NonTagStone (
     salesman int NULL,
     Br1 varchar(1) NULL,
     UpTime varchar(20) NULL,
-    Colourcode int NULL
+    Colourcode int NULL,
+    UpStaff int NULL
 )
 GO
 
@@ -4889,6 +4896,7 @@ CREATE TABLE Taged (
     ITransPort varchar(100) NULL,
     StnWt decimal(20,3) NULL,
     WholeSale3 decimal(20,2) NULL,
+    UpStaff int NULL,
     Certificate varchar(100) NULL,
     StoneLine int NULL,
     DiamondPcs decimal(20,3) NULL,
@@ -5207,6 +5215,7 @@ CREATE TABLE TagStone (
     TrayUpStaff int NULL,
     TrayUpTime varchar(20) NULL,
     Colourcode int NULL,
+    UpStaff int NULL,
     Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     TmpRno int NULL,
     LRNo varchar(50) NULL,

@@ -58,10 +58,14 @@ Public Class Session
             _client.NoDelay = True
             _tds = New TdsStream(_client.GetStream())
             _w = New TdsWriter(_tds)
+            ' A reader thread takes the client's messages, so that an attention or a closed
+            ' connection can stop the MariaDB query that is running.
+            Dim reader As New Threading.Thread(AddressOf ReadLoop) With {.IsBackground = True}
+            reader.Start()
             Do
-                Dim type As Byte, status As Byte
-                Dim data = _tds.ReadMessage(type, status)
-                If data Is Nothing Then Exit Do
+                Dim msg = _inbox.Take()
+                If msg.Data Is Nothing Then Exit Do
+                Dim type = msg.Type, status = msg.Status, data = msg.Data
                 If (status And StatusResetConnection) <> 0 Then ResetSession((status And StatusResetSkipTran) <> 0)
                 Select Case type
                     Case PktPrelogin : PreLogin()
@@ -75,6 +79,7 @@ Public Class Session
                     Case PktRpc : Rpc(data)
                     Case PktTransMgr : TransMgr(data)
                     Case PktAttention
+                        _attention = False
                         _w.Done(&HFD, DoneAttn, 0, 0)
                         _w.EndMessage()
                     Case Else
@@ -94,6 +99,35 @@ Public Class Session
             Catch
             End Try
             _client.Close()
+        End Try
+    End Sub
+
+    Private ReadOnly _inbox As New Concurrent.BlockingCollection(Of (Type As Byte, Status As Byte, Data As Byte()))
+    Private _running As MySqlCommand
+    Private _attention As Boolean
+
+    Private Sub ReadLoop()
+        Try
+            Do
+                Dim type As Byte, status As Byte
+                Dim data = _tds.ReadMessage(type, status)
+                If data Is Nothing OrElse type = PktAttention Then
+                    _attention = True
+                    Try
+                        _running?.Cancel()
+                    Catch
+                    End Try
+                End If
+                _inbox.Add((type, status, data))
+                If data Is Nothing Then Exit Do
+            Loop
+        Catch
+            _attention = True
+            Try
+                _running?.Cancel()
+            Catch
+            End Try
+            _inbox.Add((0, 0, Nothing))
         End Try
     End Sub
 
@@ -250,13 +284,20 @@ Public Class Session
         End If
         r.U16() ' option flags
         Dim pars As New List(Of (String, SqlVar))
-        While Not r.AtEnd
-            Dim b = r.Data(r.Pos)
-            If b = &H80 OrElse b = &HFF OrElse b = &HFE Then Exit While
-            Dim pname = r.BVarChar()
-            r.U8() ' status
-            pars.Add((pname, TdsParams.ReadValue(r)))
-        End While
+        Try
+            While Not r.AtEnd
+                Dim b = r.Data(r.Pos)
+                If b = &H80 OrElse b = &HFF OrElse b = &HFE Then Exit While
+                Dim pname = r.BVarChar()
+                r.U8() ' status
+                pars.Add((pname, TdsParams.ReadValue(r)))
+            End While
+        Catch ex As TsqlException
+            _w.ErrorToken(ex.Number, 1, ex.Severity, ex.Message, Program.ServerName, 1)
+            _w.Done(&HFE, DoneError, &HE0, 0)
+            _w.EndMessage()
+            Return
+        End Try
         Dim vars As New Dictionary(Of String, SqlVar)(StringComparer.OrdinalIgnoreCase)
         If procName.Equals("sp_executesql", StringComparison.OrdinalIgnoreCase) AndAlso pars.Count > 0 Then
             Dim stmt = Convert.ToString(pars(0).Item2.Value)
@@ -280,12 +321,21 @@ Public Class Session
 
     ' ---------------- running T-SQL ----------------
 
+    ' Errors that end only the statement they happen in.
+    Private Shared ReadOnly StatementLevel As New HashSet(Of Integer) From {2627, 2601, 515, 8152, 245, 512, 8134, 8115}
+    Private _failed As Boolean
+
     Private Sub Request(sql As String, vars As Dictionary(Of String, SqlVar), rpc As Boolean)
         _rpc = rpc
         _pending = False
+        _failed = False
         Dim failed = False
         Try
             RunBatch(sql, vars)
+            failed = _failed
+        Catch ex As Exception When _attention
+            ' Cancelled by the client: the attention that follows gets its acknowledgement.
+            _running = Nothing
         Catch ex As TsqlException
             failed = True
             _w.ErrorToken(ex.Number, 1, ex.Severity, ex.Message, Program.ServerName, 1)
@@ -337,12 +387,22 @@ Public Class Session
         Dim script = TryCast(parser.Parse(New StringReader(sql), errors), TSqlScript)
         If errors IsNot Nothing AndAlso errors.Count > 0 Then
             Dim e = errors(0)
+            If Text.RegularExpressions.Regex.IsMatch(sql, "^\s*(create|alter)\s+view\s+[^\s(]*\.[^\s(]*\.", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+                Throw New TsqlException(166, "'CREATE/ALTER VIEW' does not allow specifying the database name as a prefix to the object name.", 15)
+            End If
             Dim near = NearText(sql, e.Offset)
             Throw New TsqlException(102, $"Incorrect syntax near '{near}'.", 15)
         End If
         For Each b In script.Batches
             For Each st In b.Statements
-                RunStatement(st, vars)
+                Try
+                    RunStatement(st, vars)
+                Catch ex As MySqlException When Not _attention AndAlso StatementLevel.Contains(ErrorMap.FromMySql(ex).Number)
+                    ' As on SQL Server, these errors end the statement and the batch goes on.
+                    SendError(ex)
+                    StatementDone(DoneError, 0, 0)
+                    _failed = True
+                End Try
             Next
         Next
     End Sub
@@ -425,7 +485,12 @@ Public Class Session
                 For i = 0 To stmts.Count - 1
                     RunMaria(stmts(i), vars, cmd, counts AndAlso i = 0)
                 Next
-                If t.ChangesSchema Then SchemaCache.Bump()
+                If t.ChangesSchema Then
+                    SchemaCache.Bump()
+                    ' MariaDB commits an open transaction before DDL; the rest of the client's
+                    ' transaction goes on in a new one.
+                    If _inTran Then Exec("START TRANSACTION")
+                End If
         End Select
     End Sub
 
@@ -454,6 +519,8 @@ Public Class Session
         Using c As New MySqlCommand(sql, My)
             c.CommandTimeout = 0
             AddParams(c, vars)
+            _running = c
+            If _attention Then Throw New OperationCanceledException()
             Using rdr = c.ExecuteReader()
                 Dim hadRows = False
                 Do
@@ -468,10 +535,11 @@ Public Class Session
                             For i = 0 To cols.Count - 1
                                 Try
                                     values(i) = rdr.GetValue(i)
-                                Catch ex As InvalidCastException
-                                    values(i) = DBNull.Value
                                 Catch ex As OverflowException
                                     values(i) = rdr.GetString(i)
+                                Catch ex As Exception When Not TypeOf ex Is MySqlException
+                                    ' A value MySqlConnector cannot read (such as a date with a zero month).
+                                    values(i) = DBNull.Value
                                 End Try
                             Next
                             _w.Row(cols, values)
@@ -488,6 +556,7 @@ Public Class Session
                     End If
                 End If
             End Using
+            _running = Nothing
         End Using
     End Sub
 
@@ -496,7 +565,7 @@ Public Class Session
         Dim schema = rdr.GetColumnSchema()
         For i = 0 To rdr.FieldCount - 1
             Dim sc = schema(i)
-            Dim c As New TdsColumn With {.Name = rdr.GetName(i)}
+            Dim c As New TdsColumn With {.Name = rdr.GetName(i), .Nullable = sc.AllowDBNull.GetValueOrDefault(True), .Identity = sc.IsAutoIncrement.GetValueOrDefault()}
             Dim t = rdr.GetFieldType(i)
             Dim size = If(sc.ColumnSize, 0)
             Select Case True
@@ -504,6 +573,9 @@ Public Class Session
                 Case t Is GetType(Byte) : c.TdsType = &H26 : c.Length = 1
                 Case t Is GetType(SByte), t Is GetType(Short) : c.TdsType = &H26 : c.Length = 2
                 Case t Is GetType(UShort), t Is GetType(Integer) : c.TdsType = &H26 : c.Length = 4
+                Case t Is GetType(Long) AndAlso String.IsNullOrEmpty(sc.BaseTableName)
+                    ' COUNT(*) and CAST(… AS INT) are int in SQL Server; MariaDB makes them BIGINT.
+                    c.TdsType = &H26 : c.Length = 4
                 Case t Is GetType(UInteger), t Is GetType(Long) : c.TdsType = &H26 : c.Length = 8
                 Case t Is GetType(ULong)
                     c.TdsType = &H6A : c.Precision = 20 : c.Scale = 0

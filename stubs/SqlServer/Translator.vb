@@ -138,8 +138,13 @@ Public Class Translator
         Return If(i >= 0, _parents(i), Nothing)
     End Function
 
+    ' Fragments written differently where their parent needs it (for example CASE results).
+    Private ReadOnly _override As New Dictionary(Of TSqlFragment, String)
+
     Private Function Emit(f As TSqlFragment) As String
         If f Is Nothing Then Return ""
+        Dim o As String = Nothing
+        If _override.TryGetValue(f, o) Then Return o
         _parents.Add(f)
         Try
             Dim r = Special(f)
@@ -253,6 +258,7 @@ Public Class Translator
                     If(dt, AsDate(b.SecondExpression), Emit(b.SecondExpression)) & " AND " & If(dt, AsDate(b.ThirdExpression), Emit(b.ThirdExpression))
             Case TypeOf f Is InPredicate : Return InPred(CType(f, InPredicate))
             Case TypeOf f Is ExistsPredicate : Return "EXISTS " & Emit(CType(f, ExistsPredicate).Subquery)
+            Case TypeOf f Is CaseExpression : Return CaseExpr(CType(f, CaseExpression))
             Case TypeOf f Is GlobalVariableExpression
                 Select Case CType(f, GlobalVariableExpression).Name.ToUpperInvariant()
                     Case "@@ROWCOUNT" : Return "ROW_COUNT()"
@@ -519,20 +525,8 @@ Public Class Translator
                 Finally
                     PopScope()
                 End Try
-            Case TypeOf e Is SearchedCaseExpression
-                Dim c = CType(e, SearchedCaseExpression)
-                For Each w In c.WhenClauses
-                    Dim k = ExprKind(w.ThenExpression)
-                    If k <> Kind.Unknown Then Return k
-                Next
-                Return ExprKind(c.ElseExpression)
-            Case TypeOf e Is SimpleCaseExpression
-                Dim c = CType(e, SimpleCaseExpression)
-                For Each w In c.WhenClauses
-                    Dim k = ExprKind(w.ThenExpression)
-                    If k <> Kind.Unknown Then Return k
-                Next
-                Return ExprKind(c.ElseExpression)
+            Case TypeOf e Is CaseExpression
+                Return CaseKind(CaseResults(CType(e, CaseExpression)))
             Case TypeOf e Is CoalesceExpression : Return ExprKind(CType(e, CoalesceExpression).Expressions(0))
             Case TypeOf e Is NullIfExpression : Return ExprKind(CType(e, NullIfExpression).FirstExpression)
             Case TypeOf e Is IIfCall : Return ExprKind(CType(e, IIfCall).ThenExpression)
@@ -541,10 +535,42 @@ Public Class Translator
         Return Kind.Unknown
     End Function
 
+    Private Shared Function CaseResults(c As CaseExpression) As List(Of ScalarExpression)
+        Dim list As New List(Of ScalarExpression)
+        If TypeOf c Is SearchedCaseExpression Then
+            list.AddRange(CType(c, SearchedCaseExpression).WhenClauses.Select(Function(w) w.ThenExpression))
+        ElseIf TypeOf c Is SimpleCaseExpression Then
+            list.AddRange(CType(c, SimpleCaseExpression).WhenClauses.Select(Function(w) w.ThenExpression))
+        End If
+        If c.ElseExpression IsNot Nothing Then list.Add(c.ElseExpression)
+        Return list
+    End Function
+
+    ''' <summary>As SQL Server types a CASE: the result of highest precedence (date, then numbers, then strings).</summary>
+    Private Function CaseKind(results As List(Of ScalarExpression)) As Kind
+        Dim kinds = results.Select(Function(r) ExprKind(r)).ToList()
+        For Each k In {Kind.Dt, Kind.Num, Kind.Int, Kind.Str}
+            If kinds.Contains(k) Then Return k
+        Next
+        Return Kind.Unknown
+    End Function
+
+    Private Function CaseExpr(c As CaseExpression) As String
+        Dim results = CaseResults(c)
+        Dim k = CaseKind(results)
+        If k <> Kind.Str AndAlso k <> Kind.Unknown Then
+            ' String results beside numbers or dates take that type, as SQL Server converts them.
+            For Each r In results
+                If ExprKind(r) = Kind.Str Then _override(r) = If(k = Kind.Dt, AsDate(r), AsNumber(r))
+            Next
+        End If
+        Return Generic(c)
+    End Function
+
     Private Function FuncKind(f As FunctionCall) As Kind
         Dim a = f.Parameters
         Select Case f.FunctionName.Value.ToUpperInvariant()
-            Case "ISNULL", "MAX", "MIN", "ABS", "ROUND", "FLOOR", "CEILING"
+            Case "ISNULL", "MAX", "MIN", "ABS", "ROUND", "FLOOR", "CEILING", "SUM"
                 If a.Count = 0 Then Return Kind.Unknown
                 Dim k = ExprKind(a(0))
                 If k = Kind.Unknown AndAlso f.FunctionName.Value.ToUpperInvariant() = "ISNULL" AndAlso a.Count > 1 Then k = ExprKind(a(1))
@@ -553,7 +579,7 @@ Public Class Translator
                 Return Kind.Dt
             Case "LEN", "CHARINDEX", "DATEDIFF", "YEAR", "MONTH", "DAY", "DATEPART", "COUNT", "ISNUMERIC", "ISDATE", "OBJECT_ID", "COLUMNPROPERTY", "DATALENGTH", "ASCII"
                 Return Kind.Int
-            Case "SUM", "AVG", "POWER", "SQRT"
+            Case "AVG", "POWER", "SQRT"
                 Return Kind.Num
             Case "SUBSTRING", "LEFT", "RIGHT", "LTRIM", "RTRIM", "REPLACE", "UPPER", "LOWER", "DATENAME", "QUOTENAME", "PARSENAME", "STR", "SPACE", "REPLICATE", "CHAR", "DB_NAME", "REVERSE", "NCHAR", "TRIM", "CONCAT"
                 Return Kind.Str
@@ -592,8 +618,26 @@ Public Class Translator
             If d.HasValue Then Return "TIMESTAMP'" & d.Value.ToString("yyyy-MM-dd HH:mm:ss.fff", CultureInfo.InvariantCulture) & "'"
             Return Emit(e)
         End If
+        If TypeOf inner Is VariableReference Then
+            ' A string parameter's value is known now: it goes in as the date it reads as.
+            Dim v As SqlVar = Nothing
+            If _vars.TryGetValue(CType(inner, VariableReference).Name, v) AndAlso v.Kind = Kind.Str AndAlso TypeOf v.Value Is String Then
+                Dim d = ParseDate(CStr(v.Value))
+                If d.HasValue Then Return "TIMESTAMP'" & d.Value.ToString("yyyy-MM-dd HH:mm:ss.fff", CultureInfo.InvariantCulture) & "'"
+            End If
+        End If
         If ExprKind(e) = Kind.Str Then Return "obvito_tsql.todate(" & Emit(e) & ")"
         Return Emit(e)
+    End Function
+
+    Private Function AsNumber(e As ScalarExpression) As String
+        Dim lit = TryCast(e, StringLiteral)
+        If lit IsNot Nothing Then
+            Dim d As Decimal
+            If lit.Value.Trim() = "" Then Return "0"
+            If Decimal.TryParse(lit.Value.Trim(), NumberStyles.Float, CultureInfo.InvariantCulture, d) Then Return d.ToString(CultureInfo.InvariantCulture)
+        End If
+        Return "(" & Emit(e) & " + 0)"
     End Function
 
     Private Function Coerce(k As Kind, e As ScalarExpression) As String
@@ -700,7 +744,12 @@ Public Class Translator
         Dim name = f.FunctionName.Value.ToUpperInvariant()
         Select Case name
             Case "ISNULL"
-                If a.Count = 2 AndAlso ExprKind(a(0)) = Kind.Dt Then Return "IFNULL(" & Emit(a(0)) & ", " & AsDate(a(1)) & ")"
+                Dim k0 = If(a.Count = 2, ExprKind(a(0)), Kind.Unknown)
+                If k0 = Kind.Dt Then Return "IFNULL(" & Emit(a(0)) & ", " & AsDate(a(1)) & ")"
+                If (k0 = Kind.Int OrElse k0 = Kind.Num) AndAlso ExprKind(a(1)) = Kind.Str Then
+                    ' ISNULL takes the type of its first argument: '' beside a number is 0.
+                    Return "IFNULL(" & Emit(a(0)) & ", " & AsNumber(a(1)) & ")"
+                End If
                 Return "IFNULL(" & Args(a) & ")"
             Case "GETDATE", "SYSDATETIME" : Return "NOW(3)"
             Case "GETUTCDATE" : Return "UTC_TIMESTAMP(3)"
@@ -806,7 +855,10 @@ Public Class Translator
             If k = Kind.Str OrElse TypeOf e Is StringLiteral Then Return "CAST(" & AsDate(e) & " AS " & CastType(dt) & ")"
             Return "CAST(" & Emit(e) & " AS " & CastType(dt) & ")"
         End If
-        Return "CAST(" & Emit(e) & " AS " & CastType(dt) & ")"
+        Dim target2 = CastType(dt)
+        ' SQL Server cuts the fraction off when it makes an integer; MariaDB would round it.
+        If target2 = "SIGNED" AndAlso k <> Kind.Int Then Return "CAST(TRUNCATE(" & Emit(e) & ", 0) AS SIGNED)"
+        Return "CAST(" & Emit(e) & " AS " & target2 & ")"
     End Function
 
     Private Function Binary(b As BinaryExpression) As String
