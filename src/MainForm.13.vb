@@ -1,0 +1,79 @@
+Partial Public Class MainForm
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Menu items whose screens are in the program but had no handler. Each opens its screen the
+    ''' way the other menu handlers do: hide Picture1, VISIBLES, then show or bring forward the
+    ''' default instance.
+    ''' </summary>
+    Public Sub MnuCustomerTurnOverSummary_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCustomerTurnOverSummary.Click
+        Picture1.Visible = False
+        VISIBLES()
+        If FrmCustomerTurnOverSummary.Visible = False Then
+            FrmCustomerTurnOverSummary.Show()
+        Else
+            FrmCustomerTurnOverSummary.WindowState = FormWindowState.Normal
+            FrmCustomerTurnOverSummary.BringToFront()
+        End If
+    End Sub
+    Public Sub MnuCustomerVisitReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCustomerVisitReport.Click
+        Picture1.Visible = False
+        VISIBLES()
+        If FrmCustomerVisitReport.Visible = False Then
+            FrmCustomerVisitReport.Show()
+        Else
+            FrmCustomerVisitReport.WindowState = FormWindowState.Normal
+            FrmCustomerVisitReport.BringToFront()
+        End If
+    End Sub
+    Public Sub MnuOldItemSummary_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuOldItemSummary.Click
+        Picture1.Visible = False
+        VISIBLES()
+        If FrmOldItemSummary.Visible = False Then
+            FrmOldItemSummary.Show()
+        Else
+            FrmOldItemSummary.WindowState = FormWindowState.Normal
+            FrmOldItemSummary.BringToFront()
+        End If
+    End Sub
+    Public Sub MnuOrderReportWODelivered_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuOrderReportWODelivered.Click
+        Picture1.Visible = False
+        VISIBLES()
+        If FrmOrderWODelivered.Visible = False Then
+            FrmOrderWODelivered.Show()
+        Else
+            FrmOrderWODelivered.WindowState = FormWindowState.Normal
+            FrmOrderWODelivered.BringToFront()
+        End If
+    End Sub
+    Public Sub MnuOtherIssueReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuOtherIssueReport.Click
+        Picture1.Visible = False
+        VISIBLES()
+        If FrmOtherIssueReport.Visible = False Then
+            FrmOtherIssueReport.Show()
+        Else
+            FrmOtherIssueReport.WindowState = FormWindowState.Normal
+            FrmOtherIssueReport.BringToFront()
+        End If
+    End Sub
+    Public Sub MnuRepairReportWODelivered_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuRepairReportWODelivered.Click
+        Picture1.Visible = False
+        VISIBLES()
+        If FrmRepairWODelivered.Visible = False Then
+            FrmRepairWODelivered.Show()
+        Else
+            FrmRepairWODelivered.WindowState = FormWindowState.Normal
+            FrmRepairWODelivered.BringToFront()
+        End If
+    End Sub
+    Public Sub MnuSmithSummary_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSmithSummary.Click
+        Picture1.Visible = False
+        VISIBLES()
+        If FrmSmithBalance.Visible = False Then
+            FrmSmithBalance.Show()
+        Else
+            FrmSmithBalance.WindowState = FormWindowState.Normal
+            FrmSmithBalance.BringToFront()
+        End If
+    End Sub
+End Class
