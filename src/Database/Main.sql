@@ -109,7 +109,9 @@ CREATE TABLE Category (
     SalRetTaxCode int NULL,
     SalReturnCode int NULL,
     SalesCode int NULL,
-    SalTaxCode int NULL
+    SalTaxCode int NULL,
+    OutWardCode int NULL,
+    OutWardTaxCode int NULL
 )
 GO
 
@@ -307,7 +309,9 @@ CREATE TABLE DiscMaster (
     DiscFlag varchar(100) NULL,
     Discount decimal(20,2) NULL,
     CRDRCode int NULL,
-    RefNo int NULL
+    RefNo int NULL,
+    MinPcs decimal(20,3) NULL,
+    MaxPcs decimal(20,3) NULL
 )
 GO
 
@@ -448,7 +452,8 @@ CREATE TABLE HMMCWastage (
     updated datetime NULL,
     uptime varchar(20) NULL,
     RatePlusPer decimal(20,3) NULL,
-    RatePlus decimal(20,3) NULL
+    RatePlus decimal(20,3) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -690,7 +695,8 @@ CREATE TABLE Product (
     SaleBillGenerate varchar(100) NULL,
     SaleReturnBillGenerate varchar(100) NULL,
     StockGroupCode int NULL,
-    stone varchar(1) NULL
+    stone varchar(1) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -715,7 +721,11 @@ GO
 if not exists (select name from sysobjects where name='PurchaseRateSettings' and type='U')
 CREATE TABLE PurchaseRateSettings (
     Metal_code int NULL,
-    StockTypecode int NULL
+    StockTypecode int NULL,
+    CPR_Per decimal(20,3) NULL,
+    CPR_Rate decimal(20,2) NULL,
+    EPR_Per decimal(20,3) NULL,
+    EPR_Rate decimal(20,2) NULL
 )
 GO
 
@@ -782,7 +792,8 @@ GO
 if not exists (select name from sysobjects where name='SalesRateSettings' and type='U')
 CREATE TABLE SalesRateSettings (
     karat_code int NULL,
-    Metal_code int NULL
+    Metal_code int NULL,
+    Percentage decimal(20,3) NULL
 )
 GO
 
@@ -899,7 +910,8 @@ CREATE TABLE SmithHMMCWastage (
     TagType int NULL,
     updated datetime NULL,
     uptime varchar(20) NULL,
-    YearControl varchar(50) NULL
+    YearControl varchar(50) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -972,7 +984,8 @@ CREATE TABLE SubProduct (
     Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     Rate decimal(20,2) NULL,
     unit varchar(100) NULL,
-    BulkRate decimal(20,2) NULL
+    BulkRate decimal(20,2) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 

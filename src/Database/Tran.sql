@@ -47,7 +47,9 @@ CREATE TABLE Authentication (
     YearControl varchar(50) NULL,
     AcceptYN varchar(1) NULL,
     InsertTime varchar(20) NULL,
-    RequestTo varchar(100) NULL
+    RequestTo varchar(100) NULL,
+    AcceptOper_Code int NULL,
+    RejectReason varchar(500) NULL
 )
 GO
 
@@ -102,7 +104,8 @@ CREATE TABLE BControl (
     SOrdRecNo int NULL,
     SRepRecNo int NULL,
     AdvanceNo int NULL,
-    AdvanceRetNo int NULL
+    AdvanceRetNo int NULL,
+    TestingNo int NULL
 )
 GO
 
@@ -412,7 +415,38 @@ CREATE TABLE DeliveryChallan (
     BillNo varchar(50) NULL,
     Branch int NULL,
     InvDate datetime NULL,
-    LotNo int NULL
+    LotNo int NULL,
+    Pieces decimal(20,3) NULL,
+    Weight decimal(20,3) NULL,
+    LessWeight decimal(20,3) NULL,
+    NetWeight decimal(20,3) NULL,
+    Purity decimal(20,3) NULL,
+    Rate decimal(20,2) NULL,
+    WasPer decimal(20,3) NULL,
+    WasGm decimal(20,3) NULL,
+    WasPcs decimal(20,3) NULL,
+    WasFix decimal(20,3) NULL,
+    Wastage decimal(20,3) NULL,
+    McPer decimal(20,3) NULL,
+    McGm decimal(20,2) NULL,
+    McPcs decimal(20,3) NULL,
+    McFix decimal(20,2) NULL,
+    MakCharge decimal(20,2) NULL,
+    HMPer decimal(20,3) NULL,
+    HMGm decimal(20,2) NULL,
+    HMPcs decimal(20,3) NULL,
+    HMFix decimal(20,2) NULL,
+    Hallmark varchar(100) NULL,
+    Others decimal(20,2) NULL,
+    OthRemarks varchar(500) NULL,
+    PCG varchar(100) NULL,
+    ThreadWeight decimal(20,3) NULL,
+    Remarks varchar(500) NULL,
+    BillDate datetime NULL,
+    IntLineSet int NULL,
+    ProjectCode int NULL,
+    UpStaff int NULL,
+    Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY
 )
 GO
 
@@ -572,7 +606,8 @@ CREATE TABLE DPurchase (
     SRate decimal(20,2) NULL,
     STaxCode int NULL,
     Transport varchar(100) NULL,
-    Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY
+    Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    RecIssType varchar(100) NULL
 )
 GO
 
@@ -925,7 +960,9 @@ CREATE TABLE EstimateStone (
     updated datetime NULL,
     upstaff int NULL,
     uptime varchar(20) NULL,
-    Discount decimal(20,2) NULL
+    Discount decimal(20,2) NULL,
+    StockDate datetime NULL,
+    PlusDate datetime NULL
 )
 GO
 
@@ -1447,7 +1484,8 @@ CREATE TABLE IncSecMaster (
     TargetWtPerPerson decimal(20,3) NULL,
     updated datetime NULL,
     upstaff varchar(100) NULL,
-    uptime varchar(20) NULL
+    uptime varchar(20) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -1461,7 +1499,8 @@ CREATE TABLE IncSecMastOP (
     Transfered varchar(1) NULL,
     updated datetime NULL,
     upstaff varchar(100) NULL,
-    uptime varchar(20) NULL
+    uptime varchar(20) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -1475,7 +1514,8 @@ CREATE TABLE IncSecMastPG (
     Transfered varchar(1) NULL,
     updated datetime NULL,
     upstaff varchar(100) NULL,
-    uptime varchar(20) NULL
+    uptime varchar(20) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -1891,7 +1931,8 @@ CREATE TABLE JewelOrder (
     WasPer decimal(20,3) NULL,
     DeliveryUpStaff int NULL,
     SINode_Id varchar(50) NULL,
-    TaxType varchar(100) NULL
+    TaxType varchar(100) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -2001,7 +2042,8 @@ CREATE TABLE JewelOrderEst (
     AmtBeforeDisc decimal(20,2) NULL,
     DeliveryWeight decimal(20,3) NULL,
     TotalBeforeDisc decimal(20,2) NULL,
-    Advance decimal(20,2) NULL
+    Advance decimal(20,2) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -2354,7 +2396,8 @@ CREATE TABLE LoanCal (
     de varchar(1) NULL,
     Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     TransferedDate datetime NULL,
-    TransferedTime varchar(20) NULL
+    TransferedTime varchar(20) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -2369,7 +2412,8 @@ CREATE TABLE LoanDetails (
     de varchar(1) NULL,
     Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     TransferedDate datetime NULL,
-    TransferedTime varchar(20) NULL
+    TransferedTime varchar(20) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -2384,7 +2428,8 @@ CREATE TABLE LoanDetailsL (
     de varchar(1) NULL,
     Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     TransferedDate datetime NULL,
-    TransferedTime varchar(20) NULL
+    TransferedTime varchar(20) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -2398,7 +2443,8 @@ CREATE TABLE LoanMaster (
     Transfered varchar(1) NULL,
     Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     TransferedDate datetime NULL,
-    TransferedTime varchar(20) NULL
+    TransferedTime varchar(20) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -2412,7 +2458,8 @@ CREATE TABLE LoanSelfCloseDetails (
     de varchar(1) NULL,
     Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     TransferedDate datetime NULL,
-    TransferedTime varchar(20) NULL
+    TransferedTime varchar(20) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -2436,7 +2483,8 @@ CREATE TABLE LoanTran (
     TCusCode decimal(20,0) NULL,
     Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     TransferedDate datetime NULL,
-    TransferedTime varchar(20) NULL
+    TransferedTime varchar(20) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -2458,7 +2506,8 @@ CREATE TABLE LoanTranL (
     de varchar(1) NULL,
     Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     TransferedDate datetime NULL,
-    TransferedTime varchar(20) NULL
+    TransferedTime varchar(20) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -2565,7 +2614,8 @@ CREATE TABLE Lot (
     StnWtCt decimal(20,3) NULL,
     StnWtGm decimal(20,3) NULL,
     TotalPC decimal(20,2) NULL,
-    LotIntLineSet int NULL
+    LotIntLineSet int NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -2712,7 +2762,8 @@ CREATE TABLE MeltingTrans (
     DeTime varchar(20) NULL,
     Transfered varchar(1) NULL,
     SettBillNo varchar(50) NULL,
-    SettBranch int NULL
+    SettBranch int NULL,
+    IntLineSet int NULL
 )
 GO
 
@@ -3172,7 +3223,16 @@ CREATE TABLE NonTagStone (
     Br1 varchar(1) NULL,
     UpTime varchar(20) NULL,
     Colourcode int NULL,
-    UpStaff int NULL
+    UpStaff int NULL,
+    Rate decimal(20,2) NULL,
+    PurRate decimal(20,2) NULL
+)
+GO
+
+-- Read with the other branch tables for the list of received form types.
+if not exists (select name from sysobjects where name='NonOutstandingBranch' and type='U')
+CREATE TABLE NonOutstandingBranch (
+    FormType varchar(100) NULL
 )
 GO
 
@@ -3453,7 +3513,8 @@ CREATE TABLE OthIssue (
     TagStoneAmt decimal(20,2) NULL,
     TagStonePcs decimal(20,3) NULL,
     taxbeforedisc decimal(20,2) NULL,
-    UpStaff int NULL
+    UpStaff int NULL,
+    Br1 varchar(1) NULL
 )
 GO
 
@@ -3581,7 +3642,13 @@ CREATE TABLE OutStanding (
     credit decimal(20,2) NULL,
     Days int NULL,
     Remarks1 varchar(500) NULL,
-    TranType varchar(100) NULL
+    TranType varchar(100) NULL,
+    AdjtRefNo int NULL,
+    AdjtRecIssNo int NULL,
+    AdjtDated datetime NULL,
+    AdjtUpTime varchar(20) NULL,
+    AdjtUpDated datetime NULL,
+    AdjtYearControl varchar(50) NULL
 )
 GO
 
@@ -3658,7 +3725,13 @@ CREATE TABLE OutStandingBranch (
     BRecdBranch varchar(50) NULL,
     BRecdCompCode varchar(50) NULL,
     BRecdDate datetime NULL,
-    BRecdTime varchar(20) NULL
+    BRecdTime varchar(20) NULL,
+    AdjtRefNo int NULL,
+    AdjtRecIssNo int NULL,
+    AdjtDated datetime NULL,
+    AdjtUpTime varchar(20) NULL,
+    AdjtUpDated datetime NULL,
+    AdjtYearControl varchar(50) NULL
 )
 GO
 
@@ -3679,7 +3752,11 @@ CREATE TABLE OutStandingTOBE (
     Edi varchar(1) NULL,
     Edidated datetime NULL,
     EdiStaff int NULL,
-    EdiTime varchar(20) NULL
+    EdiTime varchar(20) NULL,
+    BillNo varchar(50) NULL,
+    RecIss varchar(1) NULL,
+    Amount decimal(20,2) NULL,
+    Weight decimal(20,3) NULL
 )
 GO
 
@@ -3870,7 +3947,8 @@ CREATE TABLE PurchaseOrder (
     MetalType varchar(100) NULL,
     Node_Id varchar(50) NULL,
     updated datetime NULL,
-    uptime varchar(20) NULL
+    uptime varchar(20) NULL,
+    IntLineSet int NULL
 )
 GO
 
@@ -3887,7 +3965,8 @@ CREATE TABLE ReportsTest (
     RGrsWt decimal(20,3) NULL,
     RNetWt decimal(20,3) NULL,
     RTotal decimal(20,3) NULL,
-    RecIssNo int NULL
+    RecIssNo int NULL,
+    UpStaff int NULL
 )
 GO
 
@@ -4051,7 +4130,10 @@ CREATE TABLE Sales (
     SizeName varchar(100) NULL,
     StockTypeOrder int NULL,
     SubProName varchar(100) NULL,
-    VehicleNo varchar(50) NULL
+    VehicleNo varchar(50) NULL,
+    Br1 varchar(1) NULL,
+    PurRate decimal(20,2) NULL,
+    Home varchar(100) NULL
 )
 GO
 
@@ -4228,7 +4310,20 @@ CREATE TABLE SalesStone (
     DiamondAmt decimal(20,2) NULL,
     DiaStnWtGm decimal(20,3) NULL,
     SEstNo int NULL,
-    StoneAmt decimal(20,2) NULL
+    StoneAmt decimal(20,2) NULL,
+    DueDate datetime NULL,
+    OrderNo varchar(50) NULL,
+    TagNo int NULL,
+    Home varchar(100) NULL,
+    EstNo int NULL,
+    CategoryCode varchar(50) NULL,
+    SalesCode int NULL,
+    STaxCode int NULL,
+    Counter int NULL,
+    SizeCode int NULL,
+    TagType int NULL,
+    Certificate varchar(100) NULL,
+    PC decimal(20,2) NULL
 )
 GO
 
@@ -5226,7 +5321,13 @@ CREATE TABLE TagStone (
     TransPort varchar(100) NULL,
     SendRefNo int NULL,
     TransBranch int NULL,
-    TransCompCode varchar(50) NULL
+    TransCompCode varchar(50) NULL,
+    BR1 varchar(1) NULL,
+    Type varchar(1) NULL,
+    PCG varchar(100) NULL,
+    Rate decimal(20,2) NULL,
+    StSizeCode int NULL,
+    StTagType int NULL
 )
 GO
 
@@ -5418,7 +5519,13 @@ CREATE TABLE Testing (
     CertificateNo varchar(50) NULL,
     CusCode decimal(20,0) NULL,
     Procode int NULL,
-    SubCode int NULL
+    SubCode int NULL,
+    ConPurity decimal(20,3) NULL,
+    ExchangedAmount decimal(20,2) NULL,
+    LessWeight decimal(20,3) NULL,
+    MakCharge decimal(20,2) NULL,
+    Others decimal(20,2) NULL,
+    PureWeight decimal(20,3) NULL
 )
 GO
 
