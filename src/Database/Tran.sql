@@ -4701,13 +4701,14 @@ CREATE TABLE SavTranL (
 )
 GO
 
+-- The savings machine import inserts its rows by position (values without a column list).
 if not exists (select name from sysobjects where name='SavTranMac' and type='U')
 CREATE TABLE SavTranMac (
-    Amount decimal(20,2) NULL,
-    mactime varchar(20) NULL,
     RecDate datetime NULL,
+    Savno varchar(50) NULL,
+    Amount decimal(20,2) NULL,
     RecIssNo int NULL,
-    Savno varchar(50) NULL
+    mactime varchar(20) NULL
 )
 GO
 
