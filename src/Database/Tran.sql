@@ -1074,7 +1074,8 @@ CREATE TABLE EstSales (
     DealerTagId varchar(50) NULL,
     DiamondTax decimal(20,2) NULL,
     StoneTax decimal(20,2) NULL,
-    taxbeforedisc decimal(20,2) NULL
+    taxbeforedisc decimal(20,2) NULL,
+    ProCode int NULL
 )
 GO
 
@@ -1932,7 +1933,12 @@ CREATE TABLE JewelOrder (
     DeliveryUpStaff int NULL,
     SINode_Id varchar(50) NULL,
     TaxType varchar(100) NULL,
-    BR1 varchar(1) NULL
+    BR1 varchar(1) NULL,
+    UpTime varchar(20) NULL,
+    SerNo int NULL,
+    SEstNo int NULL,
+    BillRemarks varchar(500) NULL,
+    TagType int NULL
 )
 GO
 
@@ -2043,7 +2049,13 @@ CREATE TABLE JewelOrderEst (
     DeliveryWeight decimal(20,3) NULL,
     TotalBeforeDisc decimal(20,2) NULL,
     Advance decimal(20,2) NULL,
-    BR1 varchar(1) NULL
+    BR1 varchar(1) NULL,
+    UpTime varchar(20) NULL,
+    SerNo int NULL,
+    SEstNo int NULL,
+    BillRemarks varchar(500) NULL,
+    TagType int NULL,
+    UpStaff int NULL
 )
 GO
 
@@ -2101,7 +2113,8 @@ CREATE TABLE JewelOrderEstStone (
     Total decimal(20,2) NULL,
     TotalBeforeDisc decimal(20,2) NULL,
     WasGm decimal(20,3) NULL,
-    Advance decimal(20,2) NULL
+    Advance decimal(20,2) NULL,
+    SEstNo int NULL
 )
 GO
 
@@ -2152,7 +2165,8 @@ CREATE TABLE JewelOrderStone (
     Tax decimal(20,2) NULL,
     DeliveryUpStaff int NULL,
     Procode int NULL,
-    SalesMan int NULL
+    SalesMan int NULL,
+    SEstNo int NULL
 )
 GO
 
@@ -3577,7 +3591,10 @@ CREATE TABLE OthIssueStone (
     WasGm decimal(20,3) NULL,
     WasPcs decimal(20,3) NULL,
     WasPer decimal(20,3) NULL,
-    Wastage decimal(20,3) NULL
+    Wastage decimal(20,3) NULL,
+    ProCode int NULL,
+    TagType int NULL,
+    SalesMan int NULL
 )
 GO
 
