@@ -3018,7 +3018,8 @@ CREATE TABLE NONTAGEDBranch (
     LRDate datetime NULL,
     LRNo varchar(50) NULL,
     No_Bags int NULL,
-    TransPort varchar(100) NULL
+    TransPort varchar(100) NULL,
+    TransBranch int NULL
 )
 GO
 
@@ -3313,7 +3314,8 @@ CREATE TABLE NONTAGSTONEBranch (
     BRecdCompCode varchar(50) NULL,
     RDate datetime NULL,
     AuditStaff int NULL,
-    AuditTime varchar(20) NULL
+    AuditTime varchar(20) NULL,
+    TransBranch int NULL
 )
 GO
 
@@ -5041,7 +5043,8 @@ CREATE TABLE Taged (
     TransPort varchar(100) NULL,
     SendRefNo int NULL,
     TransBranch int NULL,
-    TransCompCode varchar(50) NULL
+    TransCompCode varchar(50) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -5103,7 +5106,8 @@ CREATE TABLE TagedBranch (
     LRNo varchar(50) NULL,
     No_Bags int NULL,
     PurRate decimal(20,2) NULL,
-    TransPort varchar(100) NULL
+    TransPort varchar(100) NULL,
+    TransBranch int NULL
 )
 GO
 
@@ -5412,7 +5416,8 @@ CREATE TABLE TagStoneBranch (
     BRecdCompCode varchar(50) NULL,
     RDate datetime NULL,
     AuditStaff int NULL,
-    AuditTime varchar(20) NULL
+    AuditTime varchar(20) NULL,
+    TransBranch int NULL
 )
 GO
 
