@@ -446,7 +446,9 @@ CREATE TABLE DeliveryChallan (
     IntLineSet int NULL,
     ProjectCode int NULL,
     UpStaff int NULL,
-    Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY
+    Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    UpDated datetime NULL,
+    UpTime varchar(20) NULL
 )
 GO
 
@@ -3240,7 +3242,8 @@ CREATE TABLE NonTagStone (
     Colourcode int NULL,
     UpStaff int NULL,
     Rate decimal(20,2) NULL,
-    PurRate decimal(20,2) NULL
+    PurRate decimal(20,2) NULL,
+    Remarks varchar(500) NULL
 )
 GO
 
@@ -4215,7 +4218,12 @@ CREATE TABLE SalesReturn (
     BillNo varchar(50) NULL,
     returncash varchar(100) NULL,
     SubCode int NULL,
-    TcusCode decimal(20,0) NULL
+    TcusCode decimal(20,0) NULL,
+    Pieces decimal(20,3) NULL,
+    Free varchar(1) NULL,
+    MRP decimal(20,2) NULL,
+    Rate decimal(20,2) NULL,
+    Total decimal(20,2) NULL
 )
 GO
 
@@ -5561,7 +5569,25 @@ CREATE TABLE TravelsBill (
     yearcontrol varchar(50) NULL,
     BillNo varchar(50) NULL,
     schemecode int NULL,
-    upstaff int NULL
+    upstaff int NULL,
+    OrderNo varchar(50) NULL,
+    OrderDate datetime NULL,
+    AcNonAc varchar(100) NULL,
+    StartPlace varchar(100) NULL,
+    EndPlace varchar(100) NULL,
+    FrKm decimal(20,2) NULL,
+    ToKm decimal(20,2) NULL,
+    Km decimal(20,2) NULL,
+    StartAmt decimal(20,2) NULL,
+    Amount decimal(20,2) NULL,
+    ExAmount decimal(20,2) NULL,
+    DriverBata decimal(20,2) NULL,
+    TollGateAmt decimal(20,2) NULL,
+    Halt decimal(20,2) NULL,
+    Extras decimal(20,2) NULL,
+    OilAmt decimal(20,2) NULL,
+    CashCounterCode varchar(50) NULL,
+    UpTime varchar(20) NULL
 )
 GO
 
