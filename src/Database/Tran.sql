@@ -1722,7 +1722,9 @@ CREATE TABLE InWardTrans (
     CrSalesMan int NULL,
     DiamondPcs decimal(20,3) NULL,
     RefSalesMan int NULL,
-    UpDated datetime NULL
+    UpDated datetime NULL,
+    Transport decimal(20,0) NULL,
+    TagType int NULL
 )
 GO
 
@@ -1808,7 +1810,9 @@ CREATE TABLE InWardTransStone (
     CrSalesMan int NULL,
     DiamondPcs decimal(20,3) NULL,
     RefSalesMan int NULL,
-    UpDated datetime NULL
+    UpDated datetime NULL,
+    Transport decimal(20,0) NULL,
+    TagType int NULL
 )
 GO
 
@@ -3851,7 +3855,10 @@ CREATE TABLE OutWardTrans (
     WasPer decimal(20,3) NULL,
     Wastage decimal(20,3) NULL,
     DiamondPcs decimal(20,3) NULL,
-    TransBranch int NULL
+    TransBranch int NULL,
+    Transport decimal(20,0) NULL,
+    SalesMan int NULL,
+    TagType int NULL
 )
 GO
 
@@ -3923,7 +3930,11 @@ CREATE TABLE OutWardTransStone (
     WasPer decimal(20,3) NULL,
     Wastage decimal(20,3) NULL,
     DiamondPcs decimal(20,3) NULL,
-    TransBranch int NULL
+    TransBranch int NULL,
+    Transport decimal(20,0) NULL,
+    SalesMan int NULL,
+    StoneSubCode int NULL,
+    TagType int NULL
 )
 GO
 
