@@ -205,7 +205,8 @@ CREATE TABLE Collection (
     CusName varchar(100) NULL,
     DiffAmt decimal(20,2) NULL,
     Schemecode int NULL,
-    SerNo int NULL
+    SerNo int NULL,
+    TranType varchar(100) NULL
 )
 GO
 
@@ -1077,7 +1078,8 @@ CREATE TABLE EstSales (
     DiamondTax decimal(20,2) NULL,
     StoneTax decimal(20,2) NULL,
     taxbeforedisc decimal(20,2) NULL,
-    ProCode int NULL
+    ProCode int NULL,
+    TagType int NULL
 )
 GO
 
@@ -1147,7 +1149,12 @@ CREATE TABLE EstSalesStone (
     WasGm decimal(20,3) NULL,
     WasPcs decimal(20,3) NULL,
     WasPer decimal(20,3) NULL,
-    Wastage decimal(20,3) NULL
+    Wastage decimal(20,3) NULL,
+    BillNo varchar(50) NULL,
+    ProCode int NULL,
+    StoneSubCode int NULL,
+    SalesMan int NULL,
+    TagType int NULL
 )
 GO
 
@@ -3603,7 +3610,8 @@ CREATE TABLE OthIssueStone (
     Wastage decimal(20,3) NULL,
     ProCode int NULL,
     TagType int NULL,
-    SalesMan int NULL
+    SalesMan int NULL,
+    StoneSubCode int NULL
 )
 GO
 
