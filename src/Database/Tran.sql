@@ -437,7 +437,7 @@ CREATE TABLE DeliveryChallan (
     HMGm decimal(20,2) NULL,
     HMPcs decimal(20,3) NULL,
     HMFix decimal(20,2) NULL,
-    Hallmark varchar(100) NULL,
+    Hallmark decimal(20,3) NULL,
     Others decimal(20,2) NULL,
     OthRemarks varchar(500) NULL,
     PCG varchar(100) NULL,
