@@ -78,4 +78,5 @@ Partial Class FrmSectionWiseStockSummary
     Friend WithEvents TxtTotDiaAmt As System.Windows.Forms.TextBox
     Friend WithEvents Label16 As System.Windows.Forms.Label
     Friend WithEvents TxtTotStAmt As System.Windows.Forms.TextBox
+    Private components As System.ComponentModel.IContainer
 End Class

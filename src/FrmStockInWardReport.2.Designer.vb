@@ -40,4 +40,46 @@ Partial Class FrmStockInWardReport
     Friend WithEvents TxtMCpcs As System.Windows.Forms.TextBox
     Friend WithEvents TxtMCfix As System.Windows.Forms.TextBox
     Friend WithEvents TxtMCper As System.Windows.Forms.TextBox
+    Friend WithEvents ChkSpecial As System.Windows.Forms.CheckBox
+    Friend WithEvents DataColl As System.Windows.Forms.DataGridView
+    Friend WithEvents DataSalView As System.Windows.Forms.DataGridView
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label136 As System.Windows.Forms.Label
+    Friend WithEvents Label137 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label47 As System.Windows.Forms.Label
+    Friend WithEvents Label48 As System.Windows.Forms.Label
+    Friend WithEvents Label50 As System.Windows.Forms.Label
+    Friend WithEvents Label67 As System.Windows.Forms.Label
+    Friend WithEvents MsfC As System.Windows.Forms.DataGridView
+    Friend WithEvents MsfP As System.Windows.Forms.DataGridView
+    Friend WithEvents MsfS As System.Windows.Forms.DataGridView
+    Friend WithEvents MsfSales As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents PhotoPictureLogo As System.Windows.Forms.PictureBox
+    Friend WithEvents RadioBill As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioDate As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioProduct As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioSubProduct As System.Windows.Forms.RadioButton
+    Friend WithEvents SKOpenFileDialog As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents SKPrint As System.Drawing.Printing.PrintDocument
+    Friend WithEvents SKPrint1 As System.Drawing.Printing.PrintDocument
+    Friend WithEvents SKPrint2 As System.Drawing.Printing.PrintDocument
+    Friend WithEvents SKSalPrint As System.Drawing.Printing.PrintDocument
+    Friend WithEvents SKSaveFileDialog As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents TxtPcs As System.Windows.Forms.TextBox
+    Friend WithEvents lblRno As System.Windows.Forms.Label
+    Private components As System.ComponentModel.IContainer
 End Class

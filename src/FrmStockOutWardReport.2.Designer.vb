@@ -38,4 +38,5 @@ Partial Class FrmStockOutWardReport
     Friend WithEvents TxtMCpcs As System.Windows.Forms.TextBox
     Friend WithEvents TxtMCfix As System.Windows.Forms.TextBox
     Friend WithEvents TxtMCper As System.Windows.Forms.TextBox
+    Private components As System.ComponentModel.IContainer
 End Class

@@ -76,4 +76,5 @@ Partial Class FrmStockStatement
     Friend WithEvents CboLot As System.Windows.Forms.ComboBox
     Friend WithEvents Label18 As System.Windows.Forms.Label
     Friend WithEvents TxtOrdRepNo As System.Windows.Forms.TextBox
+    Private components As System.ComponentModel.IContainer
 End Class

@@ -82,4 +82,5 @@ Partial Class FrmStockSummary
     Friend WithEvents CboTagType As System.Windows.Forms.ComboBox
     Friend WithEvents Label12 As System.Windows.Forms.Label
     Friend WithEvents CboPCounter As System.Windows.Forms.ComboBox
+    Private components As System.ComponentModel.IContainer
 End Class

@@ -43,4 +43,9 @@ Partial Class FrmTagedPlusReport
     Friend WithEvents Label6 As System.Windows.Forms.Label
     Friend WithEvents Label9 As System.Windows.Forms.Label
     Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents ChkBranchWise As System.Windows.Forms.CheckBox
+    Friend WithEvents ChkProductWiseSummary As System.Windows.Forms.CheckBox
+    Friend WithEvents Label54 As System.Windows.Forms.Label
+    Friend WithEvents Label55 As System.Windows.Forms.Label
+    Private components As System.ComponentModel.IContainer
 End Class

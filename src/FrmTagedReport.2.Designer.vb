@@ -47,4 +47,5 @@ Partial Class FrmTagedReport
     Friend WithEvents Label39 As System.Windows.Forms.Label
     Friend WithEvents Label40 As System.Windows.Forms.Label
     Friend WithEvents Label41 As System.Windows.Forms.Label
+    Private components As System.ComponentModel.IContainer
 End Class
