@@ -1,0 +1,218 @@
+Imports System.Data.SqlClient
+Imports OBVITO
+
+' The stock reports (area K) behind the licence check: each screen is opened as its menu handler
+' opens it, on tags of a branch and masters made for the test alone (codes from a per-run base),
+' so other tests' rows do not count.
+Public Class StockReportTests
+
+    Private Const Master As String = "Data Source=127.0.0.1,14330;User ID=sa;Password=obvito;Initial Catalog="
+    Private Shared ReadOnly Base As Integer = FreeCode()
+
+    ''' <summary>A code above every branch, stock type, stock group, product group, product, section and sub-product code.</summary>
+    Private Shared Function FreeCode() As Integer
+        Using con As New SqlConnection(Master & "DDDDDMAIN")
+            con.Open()
+            Dim sql As String = "select max(c) from (select max(BranchCode) c from Branch union all select max(StockTypeCode) from StockType union all select max(StockGroupCode) from StockGroup union all select max(Productgroupcode) from ProductGroup union all select max(Procode) from Product union all select max(SubCode) from SubProduct union all select max(Sectioncode) from SectionMaster union all select 700000) x"
+            Return CInt(New SqlCommand(sql, con).ExecuteScalar()) + 100
+        End Using
+    End Function
+
+    Private Shared Sub Exec(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter)
+        Using con As New SqlConnection(Master & db)
+            con.Open()
+            Dim cmd As New SqlCommand(sql, con)
+            cmd.Parameters.AddRange(params)
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A branch, and a chain stock type > stock group (in a section) > product group > product >
+    ''' sub-product under GOLD, all named after the code; returns the sub-product code.
+    ''' </summary>
+    Private Shared Function Masters(ByVal Code As Integer) As Integer
+        Exec("DDDDDMAIN", "insert into Branch (BranchCode,Branch,active,compcode) values (@c,@n,'Y','DDDDD')", New SqlParameter("@c", Code), New SqlParameter("@n", "BR" & Code))
+        Exec("DDDDDMAIN", "insert into StockType (StockTypeCode,Metal_Code,StockType,Active) values (@c,1,@n,'Y')", New SqlParameter("@c", Code), New SqlParameter("@n", "ST" & Code))
+        Exec("DDDDDMAIN", "insert into StockGroup (StockGroupCode,StockTypeCode,StockGroup,Active) values (@c,@c,@n,'Y')", New SqlParameter("@c", Code), New SqlParameter("@n", "SG" & Code))
+        Exec("DDDDDMAIN", "insert into SectionMaster (Sectioncode,SectionName,Active) values (@c,@n,'Y')", New SqlParameter("@c", Code), New SqlParameter("@n", "SEC" & Code))
+        Exec("DDDDDMAIN", "insert into SectionDetail (SectionCode,StockGroupCode) values (@c,@c)", New SqlParameter("@c", Code))
+        Exec("DDDDDMAIN", "insert into ProductGroup (Productgroupcode,StockGroupCode,ProductGroup,Active) values (@c,@c,@n,'Y')", New SqlParameter("@c", Code), New SqlParameter("@n", "PG" & Code))
+        Exec("DDDDDMAIN", "insert into Product (Procode,ProductGroupCode,ProName,Active) values (@c,@c,@n,'Y')", New SqlParameter("@c", Code), New SqlParameter("@n", "PR" & Code))
+        Exec("DDDDDMAIN", "insert into SubProduct (SubCode,Procode,SubProName,SubShName,Active) values (@c,@c,@n,@n,'Y')", New SqlParameter("@c", Code), New SqlParameter("@n", "SP" & Code))
+        Return Code
+    End Function
+
+    Private Shared Sub Tag(ByVal Branch As Integer, ByVal SubCode As Integer, ByVal RDate As Date, ByVal IDate As Object, ByVal Pieces As Double,
+                           ByVal Grs As Double, ByVal Net As Double, Optional ByVal De As String = "")
+        Exec("DDDDD2627", "insert into Taged (TagId,Branch,SubCode,Procode,RDate,IDate,Pieces,GrsWeight,NetWeight,RateID,de) values (@t,@b,@s,@s,@r,@i,@p,@g,@n,100,@d)",
+             New SqlParameter("@t", "K" & SubCode & "-" & RDate.ToString("MMdd") & "-" & Pieces), New SqlParameter("@b", Branch), New SqlParameter("@s", SubCode),
+             New SqlParameter("@r", RDate), New SqlParameter("@i", If(IDate, DBNull.Value)), New SqlParameter("@p", Pieces),
+             New SqlParameter("@g", Grs), New SqlParameter("@n", Net), New SqlParameter("@d", De))
+    End Sub
+
+    ''' <summary>
+    ''' Tags of one product: one in stock before May and sold in May, two pieces received in May,
+    ''' and three that do not count: one received after May, one sold before May, one deleted.
+    ''' </summary>
+    Private Shared Function StockOfMay(ByVal Code As Integer) As Integer
+        Masters(Code)
+        Tag(Code, Code, #4/10/2026#, #5/10/2026#, 1, 10, 9)
+        Tag(Code, Code, #5/5/2026#, Nothing, 2, 5.5, 5)
+        Tag(Code, Code, #6/5/2026#, Nothing, 4, 40, 40)
+        Tag(Code, Code, #4/1/2026#, #4/20/2026#, 8, 80, 80)
+        Tag(Code, Code, #5/6/2026#, Nothing, 16, 160, 160, "Y")
+        Return Code
+    End Function
+
+    Private Shared Function Row(ByVal Grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal Name As String) As Integer
+        For r As Integer = 1 To Grid.Rows.Count - 1
+            If CStr(Grid.Item(r, "Name") & "") = Name Then Return r
+        Next
+        Return -1
+    End Function
+
+    Private Shared Sub AssertMay(ByVal Grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal r As Integer, ByVal Wt As Double, ByVal RWt As Double)
+        Assert.True(r > 0)
+        Dim Expected As Double() = {1, Wt, 100, 2, RWt, 200, 1, Wt, 100, 2, RWt, 200}
+        For c As Integer = 0 To 11
+            Assert.Equal(Expected(c), CDbl(Grid.Item(r, c + 3)), 3)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub StockSummaryShowsOpeningReceiptIssueAndClosingOfTheBranch()
+        Dim Code As Integer = StockOfMay(Base + 0)
+        Dim f As MainForm = StartTests.MainWindow()
+        f.Picture1.Visible = False
+        f.VISIBLES()
+        Dim s As FrmStockSummary = Global.OBVITO.My.MyProject.Forms.FrmStockSummary
+        s.Show()
+        Try
+            s.CboBranch.Text = "BR" & Code & "`" & Code
+            s.cboMetal.Text = "ALL"
+            s.CboWeight.Text = "GRSWEIGHT"
+            s.DtpFrDate.Value = #5/1/2026# : s.DtpToDate.Value = #5/31/2026#
+            s.CmdView.PerformClick()
+            ' The product group's row, its metal's total and the grand total.
+            Assert.Equal(4, s.Msf.Rows.Count)
+            Dim r As Integer = Row(s.Msf, "PG" & Code)
+            Assert.Equal("GOLD", s.Msf.Item(r, "Group"))
+            AssertMay(s.Msf, r, 10, 5.5)
+            Assert.Equal("GOLD TOTAL", s.Msf.Item(r + 1, "Name"))
+            Assert.Equal("GRAND TOTAL", s.Msf.Item(r + 2, "Name"))
+            Assert.Equal(5.5, CDbl(s.Msf.Item(r + 2, "BalWt")), 3)
+            Assert.Equal(0, CInt(s.Msf.Item(r + 2, "Rno")))
+        Finally
+            s.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub StockSummaryWeighsByTheChosenWeightAndHidesNilRowsUnlessAsked()
+        Dim Code As Integer = StockOfMay(Base + 10)
+        ' A second product group whose only tag was sold before May: nothing in any column.
+        Dim Nil As Integer = Masters(Base + 11)
+        Tag(Code, Nil, #4/1/2026#, #4/2/2026#, 1, 1, 1)
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim s As FrmStockSummary = Global.OBVITO.My.MyProject.Forms.FrmStockSummary
+        s.Show()
+        Try
+            s.CboBranch.Text = "BR" & Code & "`" & Code
+            s.CboWeight.Text = "NETWEIGHT"
+            s.DtpFrDate.Value = #5/1/2026# : s.DtpToDate.Value = #5/31/2026#
+            s.ChkNil.Checked = False
+            s.CmdView.PerformClick()
+            AssertMay(s.Msf, Row(s.Msf, "PG" & Code), 9, 5)
+            Assert.Equal(-1, Row(s.Msf, "PG" & Nil))
+            s.ChkNil.Checked = True
+            s.CmdView.PerformClick()
+            Assert.True(Row(s.Msf, "PG" & Nil) > 0)
+        Finally
+            s.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SectionWiseStockSummaryShowsTheStockGroupsOfTheChosenSection()
+        Dim Code As Integer = StockOfMay(Base + 20)
+        Dim f As MainForm = StartTests.MainWindow()
+        f.Picture1.Visible = False
+        f.VISIBLES()
+        Dim s As FrmSectionWiseStockSummary = Global.OBVITO.My.MyProject.Forms.FrmSectionWiseStockSummary
+        s.Show()
+        Try
+            s.CboBranch.Text = "BR" & Code & "`" & Code
+            s.CboSectionName.Text = "SEC" & Code
+            s.DtpFrDate.Value = #5/1/2026# : s.DtpToDate.Value = #5/31/2026#
+            s.CmdView.PerformClick()
+            Dim r As Integer = Row(s.Msf, "SG" & Code)
+            Assert.Equal("SEC" & Code, s.Msf.Item(r, "Group"))
+            AssertMay(s.Msf, r, 10, 5.5)
+            ' Another section has none of these tags.
+            s.CboSectionName.Text = "SEC" & Code & "X"
+            s.CmdView.PerformClick()
+            Assert.Equal(1, s.Msf.Rows.Count)
+        Finally
+            s.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub StockStatementGroupsTheCheckedBranchesAsTicked()
+        Dim Code As Integer = StockOfMay(Base + 30)
+        Dim f As MainForm = StartTests.MainWindow()
+        f.Picture1.Visible = False
+        f.VISIBLES()
+        Dim s As FrmStockStatement = Global.OBVITO.My.MyProject.Forms.FrmStockStatement
+        s.Show()
+        Try
+            For Each it As ListViewItem In s.CboBranch.Items
+                it.Checked = it.Text.EndsWith("`" & Code)
+            Next
+            s.CboWeight.Text = "GRSWEIGHT"
+            s.DtpFrDate.Value = #5/1/2026# : s.DtpToDate.Value = #5/31/2026#
+            s.ChkStockType.Checked = True
+            s.CmdView.PerformClick()
+            Dim r As Integer = Row(s.Msf, "ST" & Code)
+            Assert.Equal("GOLD", s.Msf.Item(r, "Group"))
+            AssertMay(s.Msf, r, 10, 5.5)
+            ' The branch-wise break-up heads the rows with the branch instead of the metal.
+            s.ChkStockType.Checked = False : s.ChkProductGroup.Checked = False : s.ChkSubProduct.Checked = True
+            s.ChkBranchWiseBreakUp.Checked = True
+            s.CmdView.PerformClick()
+            r = Row(s.Msf, "SP" & Code)
+            Assert.Equal("BR" & Code, s.Msf.Item(r, "Group"))
+        Finally
+            s.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TreeViewBarcodedSummaryTotalsTheTagsReceivedInThePeriod()
+        Dim Code As Integer = StockOfMay(Base + 40)
+        Dim f As MainForm = StartTests.MainWindow()
+        f.Picture1.Visible = False : f.VISIBLES()
+        Dim s As FrmTreeViewReports = Global.OBVITO.My.MyProject.Forms.FrmTreeViewReports
+        s.Show()
+        Try
+            s.RadioBarcodedSummary.Checked = True
+            s.CboBranch.Text = "BR" & Code
+            s.DtpFrDate.Value = #5/1/2026# : s.DtpToDate.Value = #5/31/2026#
+            s.TxtFrWt.Text = "" : s.TxtToWt.Text = ""
+            s.CmdView.PerformClick()
+            Dim g As C1.Win.C1FlexGrid.C1FlexGrid = s.MsfReport
+            Dim r As Integer = -1
+            For i As Integer = 0 To g.Rows.Count - 1
+                If CStr(g.Item(i, 0) & "") = "SP" & Code Then r = i
+            Next
+            ' Only the two pieces received in May that are not deleted.
+            Assert.True(r > 0)
+            Assert.Equal(2.0, CDbl(g.Item(r, 1)))
+            Assert.Equal("5.500", g.Item(r, 2))
+            Assert.Equal("Grand Total", g.Item(g.Rows.Count - 1, 0))
+        Finally
+            s.Close()
+        End Try
+    End Sub
+End Class
