@@ -45,7 +45,7 @@ Public Class StockReportTests
 
     Private Shared Sub Tag(ByVal Branch As Integer, ByVal SubCode As Integer, ByVal RDate As Date, ByVal IDate As Object, ByVal Pieces As Double,
                            ByVal Grs As Double, ByVal Net As Double, Optional ByVal De As String = "")
-        Exec("DDDDD2627", "insert into Taged (TagId,Branch,SubCode,Procode,RDate,IDate,Pieces,GrsWeight,NetWeight,RateID,de) values (@t,@b,@s,@s,@r,@i,@p,@g,@n,100,@d)",
+        Exec("DDDDD2627", "insert into Taged (TagId,Branch,IBranch,SubCode,Procode,RDate,IDate,Pieces,GrsWeight,NetWeight,RateID,de) values (@t,@b,@b,@s,@s,@r,@i,@p,@g,@n,100,@d)",
              New SqlParameter("@t", "K" & SubCode & "-" & RDate.ToString("MMdd") & "-" & Pieces), New SqlParameter("@b", Branch), New SqlParameter("@s", SubCode),
              New SqlParameter("@r", RDate), New SqlParameter("@i", If(IDate, DBNull.Value)), New SqlParameter("@p", Pieces),
              New SqlParameter("@g", Grs), New SqlParameter("@n", Net), New SqlParameter("@d", De))
@@ -213,6 +213,60 @@ Public Class StockReportTests
             Assert.Equal("Grand Total", g.Item(g.Rows.Count - 1, 0))
         Finally
             s.Close()
+        End Try
+    End Sub
+    ''' <summary>The rows of a tag report's grid that list a tag (Sno 10), as TagId.</summary>
+    Private Shared Function TagsListed(ByVal Grid As C1.Win.C1FlexGrid.C1FlexGrid) As List(Of String)
+        Dim Tags As New List(Of String)
+        For r As Integer = 1 To Grid.Rows.Count - 1
+            If Val(Grid.Item(r, "Sno") & "") = 10 Then Tags.Add(CStr(Grid.Item(r, "TagId")))
+        Next
+        Return Tags
+    End Function
+
+    <Fact>
+    Public Sub StockMinusReportListsTheTagsIssuedFromTheBranchInThePeriod()
+        Dim Code As Integer = StockOfMay(Base + 50)
+        Dim f As MainForm = StartTests.MainWindow()
+        f.Picture1.Visible = False : f.VISIBLES()
+        Dim s As FrmTagedMinusReport = Global.OBVITO.My.MyProject.Forms.FrmTagedMinusReport
+        s.Show()
+        Try
+            For Each it As ListViewItem In s.CboIBranch.Items
+                it.Checked = it.Text.EndsWith("`" & Code)
+            Next
+            s.DtpFrDate.Value = #5/1/2026# : s.DtpToDate.Value = #5/31/2026#
+            s.CmdView.PerformClick()
+            Assert.Equal({"K" & Code & "-0410-1"}, TagsListed(s.Msf).ToArray)
+            Dim Last As Integer = s.Msf.Rows.Count - 1
+            Assert.Equal("GRAND TOTAL", s.Msf.Item(Last, "SubProName"))
+            Assert.Equal(10.0, CDbl(s.Msf.Item(Last, "GrsWeight")), 3)
+        Finally
+            s.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub StockPlusReportListsTheTagsReceivedInTheBranchInThePeriod()
+        Dim Code As Integer = StockOfMay(Base + 60)
+        Dim f As MainForm = StartTests.MainWindow()
+        f.Picture1.Visible = False : f.VISIBLES()
+        Dim p As FrmTagedPlusReport = Global.OBVITO.My.MyProject.Forms.FrmTagedPlusReport
+        p.Show()
+        Try
+            Assert.Same(f, p.MdiParent)
+            For Each it As ListViewItem In p.CboBranch.Items
+                it.Checked = it.Text.EndsWith("`" & Code)
+            Next
+            p.DtpFrDate.Value = #5/1/2026# : p.DtpToDate.Value = #5/31/2026#
+            p.CmdView.PerformClick()
+            ' Not the deleted tag, nor those received before or after May.
+            Assert.Equal({"K" & Code & "-0505-2"}, TagsListed(p.Msf).ToArray)
+            Dim Last As Integer = p.Msf.Rows.Count - 1
+            Assert.Equal("GRAND TOTAL", p.Msf.Item(Last, "SubProName"))
+            Assert.Equal(2.0, CDbl(p.Msf.Item(Last, "Pieces")), 3)
+        Finally
+            p.Close()
         End Try
     End Sub
 End Class
