@@ -30,14 +30,14 @@ Partial Public Class FrmStockInWardReport
         End If
     End Sub
 
-    Private Sub TxtPcs_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtPcs_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtPcs.Enter
         BackColorSk(sender, 1)
     End Sub
 
     ''' <summary>
     ''' Enter moves through OrdRepNo, RateId, gross, less, net, rate and then total stone weight.
     ''' </summary>
-    Private Sub TxtPcs_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtPcs_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtPcs.KeyDown
         If e.KeyCode = Keys.Enter Then
             TxtOrdRepNo.Focus()
         End If
@@ -63,11 +63,11 @@ Partial Public Class FrmStockInWardReport
         End If
     End Sub
 
-    Private Sub TxtGrsWt_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtGrsWt_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtGrsWt.Enter
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub TxtGrsWt_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtGrsWt_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtGrsWt.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' Val gives 0 for blank or non-numeric text, so such input leaves the box empty.
             If Val(TxtGrsWt.Text) = 0 Then
@@ -81,11 +81,11 @@ Partial Public Class FrmStockInWardReport
         End If
     End Sub
 
-    Private Sub TxtLessWt_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtLessWt_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtLessWt.Enter
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub TxtLessWt_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtLessWt_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtLessWt.KeyDown
         If e.KeyCode = Keys.Enter Then
             If Val(TxtLessWt.Text) = 0 Then
                 TxtLessWt.Text = ""
@@ -99,17 +99,17 @@ Partial Public Class FrmStockInWardReport
         End If
     End Sub
 
-    Private Sub TxtNetWt_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtNetWt_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtNetWt.Enter
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub TxtNetWt_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtNetWt_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtNetWt.KeyDown
         If e.KeyCode = Keys.Enter Then
             TxtRate.Focus()
         End If
     End Sub
 
-    Private Sub TxtWasPer_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtWasPer_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtWasPer.KeyDown
         If e.KeyCode = Keys.Enter Then
         ElseIf e.KeyCode = Keys.F1 Then
             ' F1 reloads tag types and drops only those with active = 'N', so a null active is

@@ -53,7 +53,7 @@ Partial Public Class FrmStockInWardReport
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub TxtLessWt_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtLessWt_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtLessWt.Leave
         BackColorSk(sender, 0)
     End Sub
 
@@ -85,7 +85,7 @@ Partial Public Class FrmStockInWardReport
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub TxtNetWt_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtNetWt_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtNetWt.Leave
         BackColorSk(sender, 0)
     End Sub
 
@@ -129,7 +129,7 @@ Partial Public Class FrmStockInWardReport
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub TxtToTagNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtToTagNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtToTagNo.KeyDown
         ' After the to-tag number, Enter moves to the branch box.
         If e.KeyCode = Keys.Enter Then CboBranch.Focus()
     End Sub
@@ -230,10 +230,10 @@ Partial Public Class FrmStockInWardReport
         If e.KeyCode = Keys.Enter Then DtpToDate.Focus()
     End Sub
 
-    Private Sub DtpToDate_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DtpToDate_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles DtpToDate.Enter
     End Sub
 
-    Private Sub DtpToDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub DtpToDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpToDate.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' View stays unavailable until Enter on the to-date has loaded the lot list, so a
             ' report always follows a lot list built from the current date range.
@@ -276,7 +276,7 @@ Partial Public Class FrmStockInWardReport
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub SkTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SkTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SkTimer.Tick
         ' The licence counts as expired once the main screen's from-date is later than its
         ' to-date; equal dates still pass.
         If MainForm.DtpFrDate.Value > MainForm.DtpToDate.Value Then

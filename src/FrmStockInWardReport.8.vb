@@ -61,7 +61,7 @@ Partial Public Class FrmStockInWardReport
 
     End Sub
 
-    Private Sub CboBranch_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CboBranch_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CboBranch.SelectedIndexChanged
 
     End Sub
 
@@ -148,7 +148,7 @@ Partial Public Class FrmStockInWardReport
     ''' <summary>
     ''' With a tag number entered, focus skips the branch and goes back to the from date.
     ''' </summary>
-    Private Sub TxtLRNO_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtLRNO_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtLRNO.KeyDown
         If e.KeyCode = Keys.Enter Then
             If Trim(TxtTagNo.Text) <> "" Then
                 DtpFrDate.Focus()
@@ -158,11 +158,11 @@ Partial Public Class FrmStockInWardReport
         End If
     End Sub
 
-    Private Sub CboTransport_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboTransport_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboTransport.Enter
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub CboTransport_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CboTransport_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboTransport.KeyDown
         If e.KeyCode = Keys.Enter Then
             DtpLRDate.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
@@ -175,20 +175,20 @@ Partial Public Class FrmStockInWardReport
         End If
     End Sub
 
-    Private Sub CboTransport_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboTransport_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboTransport.Leave
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub TxtLRNO_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtLRNO_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtLRNO.Enter
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub TxtLRNO_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtLRNO_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtLRNO.Leave
 
         BackColorSk(sender, 0)
 
     End Sub
-    Private Sub DtpLRDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub DtpLRDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpLRDate.KeyDown
         If e.KeyCode = Keys.Enter Then TxtLRNO.Focus()
     End Sub
     Private Sub cboMetal_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboMetal.Enter
@@ -221,11 +221,11 @@ Partial Public Class FrmStockInWardReport
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub CboStockGroup_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboStockGroup_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboStockGroup.Enter
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub CboStockGroup_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CboStockGroup_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboStockGroup.KeyDown
         If e.KeyCode = Keys.Enter Then
             Dim SqlStr As String = ""
             ' A typed stock group takes priority. If it has no backtick, no filter is added and
@@ -259,15 +259,15 @@ Partial Public Class FrmStockInWardReport
         End If
     End Sub
 
-    Private Sub CboStockGroup_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboStockGroup_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboStockGroup.Leave
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub CboProductGroup_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboProductGroup_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboProductGroup.Enter
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub CboProductGroup_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CboProductGroup_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboProductGroup.KeyDown
         If e.KeyCode = Keys.Enter Then
             Dim SqlStr As String = ""
             ' The product list narrows by the most specific choice made: product group first, then
@@ -319,7 +319,7 @@ Partial Public Class FrmStockInWardReport
         End If
     End Sub
 
-    Private Sub CboProductGroup_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboProductGroup_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboProductGroup.Leave
         BackColorSk(sender, 0)
     End Sub
 

@@ -27,4 +27,9 @@ Partial Public Class FrmStockInWardReport
             Str.backcolor = Color.White
         End If
     End Sub
+
+    ' View builds the report of the period into the grid.
+    Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
+        SplReport()
+    End Sub
 End Class

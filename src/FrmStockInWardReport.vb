@@ -4,7 +4,7 @@ Partial Public Class FrmStockInWardReport
     Friend WithEvents DtpToDate As System.Windows.Forms.DateTimePicker
     Friend WithEvents SkTimer As System.Windows.Forms.Timer
 
-    Private Sub FrmStockInWardReport_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FrmStockInWardReport_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Width = 1020
         Me.Height = 685
         ' Lets the form see F1 and F4 before the focused control does, which the lot and grid

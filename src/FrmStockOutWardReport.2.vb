@@ -1,7 +1,7 @@
 Partial Public Class FrmStockOutWardReport
     Inherits System.Windows.Forms.Form
 
-    Private Sub FrmStockOutWardReport_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FrmStockOutWardReport_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Width = 1020
         Me.Height = 685
         ' This lets the form see key presses, such as the F1 and F4 hinted below, before the

@@ -101,7 +101,7 @@ Partial Public Class FrmStockOutWardReport
             TxtRate.Focus()
         End If
     End Sub
-    Private Sub TxtWasPer_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtWasPer_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtWasPer.KeyDown
         If e.KeyCode = Keys.Enter Then Exit Sub
         ' Only F1 reloads the tag types; types whose active is 'N' are left out, a null active is
         ' kept, and the list is ordered by Type.

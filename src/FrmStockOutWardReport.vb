@@ -69,7 +69,7 @@ Partial Public Class FrmStockOutWardReport
     ''' each time and any user resize is lost. KeyPreview lets the form see key presses before the
     ''' focused control does.
     ''' </summary>
-    Private Sub FrmStockOutWardReport_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FrmStockOutWardReport_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Me.Width = 1024 : Me.Height = 768
         Me.KeyPreview = True
     End Sub
@@ -78,7 +78,7 @@ Partial Public Class FrmStockOutWardReport
     ''' Exit only minimizes the form, so it stays open and keeps its filter values;
     ''' VFrmStockOutWardReport is left set because the form still exists.
     ''' </summary>
-    Private Sub CmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdExit.Click
         ' Picture1 is made visible before ViewSet runs, in the same order as the close handler, so
         ' both paths leave the main window the same way.
         MainForm.Picture1.Visible = True
@@ -90,7 +90,7 @@ Partial Public Class FrmStockOutWardReport
     ''' Only a real close clears VFrmStockOutWardReport, which is the one difference from the exit
     ''' path.
     ''' </summary>
-    Private Sub FrmStockOutWardReport_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub FrmStockOutWardReport_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         MainForm.Picture1.Visible = True
         VFrmStockOutWardReport = False
         MainForm.ViewSet()

@@ -269,4 +269,79 @@ Public Class StockReportTests
             p.Close()
         End Try
     End Sub
+    ''' <summary>Answers No to every message box the screen shows while Run runs, and returns their texts.</summary>
+    Private Shared Function Answering(ByVal Run As Action) As List(Of String)
+        Dim Seen As New List(Of String)
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each fm As Form In Application.OpenForms
+                                   If fm.GetType.Name.Contains("MessageBox") Then
+                                       Dim txt As String = ""
+                                       For Each fi As Reflection.FieldInfo In fm.GetType.GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                           If fi.FieldType Is GetType(String) Then txt &= CStr(fi.GetValue(fm)) & " "
+                                       Next
+                                       Seen.Add(fm.Text & ": " & txt)
+                                       fm.DialogResult = DialogResult.No
+                                       fm.Close()
+                                       Exit For
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            Run()
+        Finally
+            t.Dispose()
+        End Try
+        Return Seen
+    End Function
+
+    ''' <summary>A transfer of three pieces in May and one of five in June, in and out of the branch.</summary>
+    Private Shared Function Transfers(ByVal Code As Integer) As Integer
+        Masters(Code)
+        For Each t In {"InWardTrans", "OutWardTrans"}
+            Exec("DDDDD2627", "insert into " & t & " (RDate,Branch,TransBranch,SubCode,ProCode,Metal,Pieces,Weight,NetWeight,RecIss,RecIssNo,RefNo,YearControl,de) values ('2026-05-10',@b,@b,@b,@b,'G',3,12,11,'I',77,77,'2627',''),('2026-06-10',@b,@b,@b,@b,'G',5,50,50,'I',78,78,'2627','')", New SqlParameter("@b", Code))
+        Next
+        Return Code
+    End Function
+
+    Private Shared Sub AssertTransfersOfMay(ByVal Grid As C1.Win.C1FlexGrid.C1FlexGrid)
+        Assert.Equal(3, Grid.Rows.Count)
+        Assert.Equal(77.0, CDbl(Grid.Item(1, "VoucherNo")))
+        Assert.Equal(12.0, CDbl(Grid.Item(1, "GrsWeight")), 3)
+        Assert.Equal("TOTAL", Grid.Item(2, "Particulars"))
+        Assert.Equal(3.0, CDbl(Grid.Item(2, "Pieces")), 3)
+    End Sub
+
+    <Fact>
+    Public Sub StockInwardReportListsTheInwardsOfTheBranchInThePeriod()
+        Dim Code As Integer = Transfers(Base + 80)
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim s As FrmStockInWardReport = Global.OBVITO.My.MyProject.Forms.FrmStockInWardReport
+        s.Show()
+        Try
+            s.CboBranch.Text = "BR" & Code & "`" & Code
+            s.DtpFrDate.Value = #5/1/2026# : s.DtpToDate.Value = #5/31/2026#
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
+            AssertTransfersOfMay(s.Msf)
+        Finally
+            s.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub StockOutwardReportListsTheOutwardsOfTheBranchInThePeriod()
+        Dim Code As Integer = Transfers(Base + 90)
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim o As FrmStockOutWardReport = Global.OBVITO.My.MyProject.Forms.FrmStockOutWardReport
+        o.Show()
+        Try
+            o.CboBranch.Text = "BR" & Code & "`" & Code
+            o.DtpFrDate.Value = #5/1/2026# : o.DtpToDate.Value = #5/31/2026#
+            Assert.Empty(Answering(Sub() o.CmdView.PerformClick()))
+            AssertTransfersOfMay(o.Msf)
+        Finally
+            o.Close()
+        End Try
+    End Sub
 End Class

@@ -1679,7 +1679,10 @@ CREATE TABLE InWardTrans (
     CrSalesMan int NULL,
     DiamondPcs decimal(20,3) NULL,
     RefSalesMan int NULL,
-    UpDated datetime NULL
+    UpDated datetime NULL,
+    Transport varchar(100) NULL,
+    TagType int NULL,
+    StoneSubcode int NULL
 )
 GO
 
@@ -1765,7 +1768,9 @@ CREATE TABLE InWardTransStone (
     CrSalesMan int NULL,
     DiamondPcs decimal(20,3) NULL,
     RefSalesMan int NULL,
-    UpDated datetime NULL
+    UpDated datetime NULL,
+    Transport varchar(100) NULL,
+    TagType int NULL
 )
 GO
 
@@ -3752,7 +3757,11 @@ CREATE TABLE OutWardTrans (
     WasPer decimal(20,3) NULL,
     Wastage decimal(20,3) NULL,
     DiamondPcs decimal(20,3) NULL,
-    TransBranch int NULL
+    TransBranch int NULL,
+    Transport varchar(100) NULL,
+    TagType int NULL,
+    SalesMan int NULL,
+    StoneSubcode int NULL
 )
 GO
 
@@ -3824,7 +3833,11 @@ CREATE TABLE OutWardTransStone (
     WasPer decimal(20,3) NULL,
     Wastage decimal(20,3) NULL,
     DiamondPcs decimal(20,3) NULL,
-    TransBranch int NULL
+    TransBranch int NULL,
+    Transport varchar(100) NULL,
+    TagType int NULL,
+    SalesMan int NULL,
+    StoneSubcode int NULL
 )
 GO
 
