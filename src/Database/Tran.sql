@@ -1731,7 +1731,8 @@ CREATE TABLE InWardTrans (
     RefSalesMan int NULL,
     UpDated datetime NULL,
     Transport decimal(20,0) NULL,
-    TagType int NULL
+    TagType int NULL,
+    StoneSubcode int NULL
 )
 GO
 
@@ -3866,7 +3867,8 @@ CREATE TABLE OutWardTrans (
     TransBranch int NULL,
     Transport decimal(20,0) NULL,
     SalesMan int NULL,
-    TagType int NULL
+    TagType int NULL,
+    StoneSubcode int NULL
 )
 GO
 
