@@ -117,4 +117,38 @@ Partial Public Class FrmComplementoryReport
     Private Sub cboMetal_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboMetal.Leave
         Call BackColorSk(sender, 0)
     End Sub
+
+    ''' <summary>Pattern 1 marks the focused control aqua; any other value sets it white again.</summary>
+    Public Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+        If Pattern = 1 Then
+            Str.backcolor = Color.Aqua
+        Else
+            Str.backcolor = Color.White
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The page heading of the 80-column print: printer set-up codes, the report name and dates,
+    ''' then the grid's header row in the same widths as the body lines of P80col.
+    ''' </summary>
+    Private Sub CompanyHead()
+        Dim Head(20) As String
+        Dim Line As String = "-----------------------------------------------------------------------------------------------------------------------------------------"
+        PrintLine(1, Chr(27) + "C" + Chr(71))
+        PrintLine(1, Chr(27) + Chr(18))
+        PrintLine(1, Chr(27) + Chr(106) + Chr(180))
+        PrintLine(1, Chr(27) + Chr(106) + Chr(90))
+        PrintLine(1, Chr(27) + Chr(14) + "COMPLEMENTORY REPORT FROM " & Format(DtpFrDate.Value, "dd/MMM/yyyy") & " TO " & Format(DtpToDate.Value, "dd/MMM/yyyy"))
+        PrintLine(1, Chr(27) + Chr(18) + "Date: " & Now.ToString)
+        PrintLine(1, Chr(27) + Chr(15))
+        With Msf
+            Head(0) = LSet(.Item(0, 2) & "", 26)
+            For I As Integer = 3 To 14
+                Head(I - 2) = RSet(.Item(0, I) & "", IIf(I = 14, 11, IIf(I Mod 3 = 0, 7, 10)))
+            Next
+        End With
+        PrintLine(1, Line)
+        PrintLine(1, Head(0) & Space(1) & Head(1) & Head(2) & Head(3) & Head(4) & Head(5) & Head(6) & Head(7) & Head(8) & Head(9) & Head(10) & Head(11) & Head(12))
+        PrintLine(1, Line)
+    End Sub
 End Class

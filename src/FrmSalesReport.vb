@@ -37,7 +37,14 @@ Partial Public Class FrmSalesReport
     Friend WithEvents CboDesigner As System.Windows.Forms.ComboBox
     Friend WithEvents DtpStockDate As System.Windows.Forms.DateTimePicker
 
-    Private Sub FrmSalesReport_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Public Sub New()
+        InitializeComponent()
+        ' Opens inside the main window, as the sibling report screens do.
+        Me.MdiParent = MainForm
+        MainForm.Show()
+    End Sub
+
+    Private Sub FrmSalesReport_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Me.Width = 1024
         Me.Height = 768
         Me.KeyPreview = True
@@ -51,13 +58,13 @@ Partial Public Class FrmSalesReport
         MainForm.ViewSet()
     End Sub
 
-    Private Sub FrmSalesReport_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub FrmSalesReport_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         MainForm.Picture1.Visible = True
         conset.VFrmSalesReport = False
         MainForm.ViewSet()
     End Sub
 
-    Private Sub FrmSalesReport_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FrmSalesReport_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Width = 1020
         Me.Height = 685
         Me.KeyPreview = True

@@ -88,7 +88,7 @@ Partial Public Class FrmSalesReportSalesManWise
                 EstTranDB = SKPARAMCONTROL("ESTIMATESERVER", "ParamText") & "." & EstTranDB
                 ' This appends the last four characters of TRANDB: server 'SRV', code 'EST' and
                 ' TRANDB 'XYZ0107' give 'SRV.EST0107.Dbo.'.
-                EstTranDB = EstTranDB & Mid(Trim(TRANDB), Len(Trim(TRANDB)) - 3) & ".Dbo."
+                EstTranDB = EstTranDB & Mid(Trim(conset.TRANDB), Len(Trim(conset.TRANDB)) - 3) & ".Dbo."
             End If
         End If
 
@@ -507,16 +507,16 @@ Partial Public Class FrmSalesReportSalesManWise
                     ' The savings database name for these codes is 'SRR11' plus the two-character
                     ' pieces of TRANDB at positions 6 and 8. Each piece passes through Val, so
                     ' leading zeros drop: TRANDB 'ABCDE0708' gives 'SRR1178'.
-                    SSG = "SRR11" & Val(Mid(TRANDB, 6, 2)) & Val(Mid(TRANDB, 8, 2))
+                    SSG = "SRR11" & Val(Mid(conset.TRANDB, 6, 2)) & Val(Mid(conset.TRANDB, 8, 2))
                 ElseIf UCase(Trim(compcode)) = "SRRV0" Then
-                    SSG = TRANDB
+                    SSG = conset.TRANDB
                 ElseIf UCase(Trim(compcode)) = "SRRA1" Or UCase(Trim(compcode)) = "EEEEE" Then
                     ' This uses the same build as above with 'SRRA1' as the prefix.
-                    SSG = "SRRA1" & Val(Mid(TRANDB, 6, 2)) & Val(Mid(TRANDB, 8, 2))
+                    SSG = "SRRA1" & Val(Mid(conset.TRANDB, 6, 2)) & Val(Mid(conset.TRANDB, 8, 2))
                 Else
                     ' The remaining listed codes read SavMaster and SavTran from the transaction
                     ' database itself.
-                    SSG = TRANDB
+                    SSG = conset.TRANDB
                 End If
                 SKCLEAR("SKSalComRep" & Trim(Node_ID), TranCon)
                 ' Commission on RecIss 'I' rows. Tagged weight (TagID not blank) is multiplied by
