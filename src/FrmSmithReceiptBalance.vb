@@ -61,14 +61,6 @@ Partial Public Class FrmSmithReceiptBalance
     ''' can fail. Round, imported from System.Math, rounds halves to even by default: Round(2.5) is
     ''' 2 and Round(3.5) is 4.
     ''' </summary>
-    Dim TotWt As Double
-    Dim TotPureWt As Double
-    Dim TotConWt As Double
-    Dim OpeAmt As Double
-    Dim TotAmt As Double
-    Dim TotStnWt As Double
-    Dim TotNetWt As Double
-    Dim TotQty As Double
     Dim SaveYN As Boolean
     ''' <summary>
     ''' The same Double rounding applies to the print amounts. When a printed total must equal the
@@ -85,7 +77,7 @@ Partial Public Class FrmSmithReceiptBalance
     ''' NullReferenceException.
     ''' </summary>
     Dim PrnBillNo As String, PrnBillType As String, PrnYearControl As String, PrnBillDate As String, PrnMetalType As String, CusName As String
-    Dim UpTime As String, PrnBtype As String
+    Dim PrnBtype As String
     ''' <summary>
     ''' Same Nothing starting value as above. These stay Nothing until first assigned.
     ''' </summary>
@@ -95,8 +87,6 @@ Partial Public Class FrmSmithReceiptBalance
     ''' <summary>
     ''' EntMode starts at 0 until it is assigned.
     ''' </summary>
-    Dim EntMode As Integer
-    Dim IntLineSet As Integer
     Dim StartLine As Integer
     Dim PlusRate As Double, PlusRatePer As Double
     ''' <summary>
@@ -148,7 +138,6 @@ Partial Public Class FrmSmithReceiptBalance
     Dim Wastage As Double
     Dim HM As Double
     Dim Mc As Double
-    Dim r As Integer
     Dim FindResult As String
     Dim cuspurity As Double
     ''' <summary>

@@ -1,7 +1,7 @@
 Partial Public Class FrmWornOutInWard
     Inherits System.Windows.Forms.Form
 
-    Private Sub FrmWornOutInWard_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FrmWornOutInWard_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Width = 1020
         Me.Height = 685
         ' KeyPreview lets the form see keys before the focused control, so the F1 and F4 shortcuts

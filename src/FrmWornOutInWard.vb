@@ -52,7 +52,7 @@ Partial Public Class FrmWornOutInWard
     ''' Runs on every activation, so the 1024 by 768 size is put back each time the form regains
     ''' focus, undoing any resize made while it was open.
     ''' </summary>
-    Private Sub FrmWornOutInWard_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FrmWornOutInWard_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         Me.Width = 1024
         Me.Height = 768
         ' Lets the form see key presses before the focused control does.
@@ -75,7 +75,7 @@ Partial Public Class FrmWornOutInWard
     ''' Does the same hand-back to MainForm as the exit button, for when the form is actually closed
     ''' rather than minimized.
     ''' </summary>
-    Private Sub FrmWornOutInWard_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub FrmWornOutInWard_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         MainForm.Picture1.Visible = True
         MainForm.ViewSet()
     End Sub
