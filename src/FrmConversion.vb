@@ -139,7 +139,7 @@ Public Class FrmConversion
         If Trim(TxtSchPrefix.Text) = "" Then MsgBox("Invalid SchemePrefix") : Exit Sub
         If Val(TxtSchemeCode.Text) <= 0 Then MsgBox("Invalid SchemeCode") : Exit Sub
 
-        If MsgBox("Scheme PRefix : " + Trim(Me.TxtSchPrefix.Text) + "    Amount : " & Val(Me.TxtAmount.Text) & " Are You UpDate Conversion", MsgBoxStyle.Default + MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton2, "R.Anand") = MsgBoxResult.No Then Exit Sub
+        If MsgBox("Scheme PRefix : " + Trim(Me.TxtSchPrefix.Text) + "    Amount : " & Val(Me.TxtAmount.Text) & " Are You UpDate Conversion", MsgBoxStyle.DefaultButton1 + MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton2, "R.Anand") = MsgBoxResult.No Then Exit Sub
 
 
         ' Both pickers start at today. DtpDate stays fixed as the cut-off for receipt dates, while

@@ -1,7 +1,7 @@
 Partial Public Class FrmDayAbstruct
     Inherits System.Windows.Forms.Form
 
-    Private Sub FrmDayAbstruct_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FrmDayAbstruct_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Me.Width = MainForm.Width - 20
         Me.Height = MainForm.Height - 85
         Dim l, t As Integer

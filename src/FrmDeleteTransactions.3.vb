@@ -151,7 +151,7 @@ Partial Public Class FrmDeleteTransactions
                 Exit Sub
             End If
             If MsgBox("Are You Confirm ReSet", MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2) = MsgBoxResult.Yes Then
-                ReSetNos()
+                ReSetNo()
             End If
         End If
     End Sub

@@ -7,7 +7,6 @@ Partial Public Class frmDiamondStoneRateMaster
     ''' </summary>
     Dim chk As Boolean
     Dim procode As String
-    Dim ProductfilterD As String
 
     ''' <summary>
     ''' Rebuilds the rate grid from HMMCWastage through a per-node work table. StrStr1 carries extra

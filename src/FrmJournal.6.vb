@@ -1,0 +1,78 @@
+Partial Public Class FrmJournal
+    Inherits System.Windows.Forms.Form
+
+    Public Sub BackColorSk(ByVal Str As Object, ByVal Pattern As Integer)
+        If Pattern = 1 Then
+            Str.backcolor = Color.Aqua
+        Else
+            Str.backcolor = Color.White
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The screen opens for a new voucher: the accounts project (4), the ledgers for the debit
+    ''' account and the branches are loaded, then Cls sets the date and the grid.
+    ''' </summary>
+    Private Sub FrmJournal_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        Me.KeyPreview = True
+        cboProject = FillComboBox(cboProject, "select ProjectName Name,ProjectCode Code from Project with (nolock) where ProjectCode=4", MainCon, "")
+        CboBank = FillComboBox1(CboBank, "Select CusName Name,CusCode Code From Customer where CusCode in(Select CusCode from " & TRANDB & ".Dbo.AcHeadMaster where isnull(de,'')<>'Y' ) and isnull(de,'')<>'Y' order by CusName", MainCon, "", 1)
+        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(active,'')<>'N' order by Branch", MainCon, "")
+        RadioNew.Checked = True
+        Cls()
+    End Sub
+
+    Private Sub RadioNew_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioNew.Click
+        MsfShow.Visible = False
+        Cls()
+    End Sub
+
+    Private Sub CmdAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdAdd.Click
+        RadioNew.Checked = True
+        RadioNew_Click(RadioNew, e)
+    End Sub
+
+    Private Sub CmdView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdView.Click
+        RadioShow.Checked = True
+        RadioShow_Click(RadioShow, e)
+    End Sub
+
+    Private Sub CmdExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdExit.Click
+        MainForm.Picture1.Visible = True
+        Me.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Enter (and the call from Cls with conset.E1, which stands for Enter) moves on to the
+    ''' branch, or the debit account when the branch is set; F1 lists every active counter.
+    ''' </summary>
+    Private Sub CboCashCounter_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboCashCounter.KeyDown
+        If e Is Nothing OrElse e.KeyCode = Keys.Enter Then
+            If CboBranch.Items.Count > 0 And Trim(CboBranch.Text) = "" Then CboBranch.Text = CboBranch.Items(0)
+            CboBank.Focus()
+        ElseIf e.KeyCode = Keys.F1 Then
+            CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' order by Name", MainCon, "")
+            If CboCashCounter.Items.Count > 0 Then CboCashCounter.Text = CboCashCounter.Items(0)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Saves the checked voucher (Collection rows of entry point JOURNAL, see
+    ''' conset.SaveAccountsVoucher); in modify mode the voucher picked in the Show list is replaced.
+    ''' </summary>
+    Private Sub SAV()
+        If MsgBox(IIf(RadioModify.Checked, "Do You Want Modify Changes", "Do You Want Save"), MsgBoxStyle.YesNo + MsgBoxStyle.Question, "T.Anand") <> MsgBoxResult.Yes Then Exit Sub
+        Dim Branch As Integer = CInt(Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))))
+        If Branch = 0 Then Branch = CInt(Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))))
+        Dim ModifyRow As C1.Win.C1FlexGrid.C1FlexGrid = Nothing
+        If RadioModify.Checked And MsfShow.Rows.Count > 1 And MsfShow.Row > 0 Then ModifyRow = MsfShow
+        Dim No As Long = SaveAccountsVoucher("JOURNAL", "JOU", Msf, Val(Trim(Mid(CboBank.Text, InStr(Trim(CboBank.Text), "`") + 1))),
+                                             Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), Branch, DtpDate.Value, ModifyRow)
+        If No = 0 Then Exit Sub
+        TxtRecIssNo.Text = No
+        MsgBox("Saved Journal No : " & No, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "T.Anand")
+        RadioNew.Checked = True
+        MsfShow.Visible = False
+        Cls()
+    End Sub
+End Class
