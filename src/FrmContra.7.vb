@@ -75,4 +75,54 @@ Partial Public Class FrmContra
         MsfShow.Visible = False
         Cls()
     End Sub
+
+    ''' <summary>Closes the screen when no date session was found (Cls sets DateValid).</summary>
+    Private Sub SkTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SkTimer.Tick
+        If DateValid = False Then Me.Close()
+    End Sub
+
+    ''' <summary>
+    ''' The account picker (MsfSaProduct, filled by FillAc): Enter puts the highlighted ledger on
+    ''' the current line (name in column 1, code in 11) and moves on, to the customer ID for the
+    ''' customer account and to the staff otherwise; Escape closes it.
+    ''' </summary>
+    Private Sub MsfSaProduct_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MsfSaProduct.KeyDown
+        If e.KeyCode = Keys.Escape Then MsfSaProduct.Visible = False : Exit Sub
+        If e.KeyCode = Keys.Enter Then
+            If MsfSaProduct.Row < 1 Then Exit Sub
+            Msf.Item(Msf.Row, 1) = MsfSaProduct.Item(MsfSaProduct.Row, 1) & ""
+            Msf.Item(Msf.Row, 11) = Val(MsfSaProduct.Item(MsfSaProduct.Row, 3) & "")
+            MsfSaProduct.Visible = False
+            Msf.Col = IIf(Val(Msf.Item(Msf.Row, 11) & "") = 547.00004, 2, 5)
+            Msf.Focus()
+        End If
+    End Sub
+
+    Private Sub CboSASubName_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboSASubName.Click
+        FillAc()
+    End Sub
+
+    Private Sub CboSASubName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboSASubName.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            If MsfSaProduct.Visible = True Then MsfSaProduct_KeyDown(MsfSaProduct, e)
+        ElseIf e.KeyCode = Keys.Down Then
+            If MsfSaProduct.Visible = True Then MsfSaProduct.Focus()
+        End If
+    End Sub
+
+    Private Sub CboSASubName_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles CboSASubName.KeyPress
+        If e.KeyChar = Chr(13) Or e.KeyChar = Chr(27) Then Exit Sub
+        If MsfSaProduct.Visible = False Then FillAc()
+    End Sub
+
+    ''' <summary>Typing selects the first ledger whose name starts with the text (any case).</summary>
+    Private Sub CboSASubName_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboSASubName.TextChanged
+        If Trim(CboSASubName.Text) <> "" And MsfSaProduct.Visible = True Then
+            With MsfSaProduct
+                For i As Integer = 1 To .Rows.Count - 1
+                    If UCase(CboSASubName.Text) = UCase(Mid(Trim(.Item(i, 1) & ""), 1, Len(CboSASubName.Text))) Then .Row = i : .Col = 1 : Exit For
+                Next
+            End With
+        End If
+    End Sub
 End Class

@@ -78,11 +78,11 @@ Partial Public Class FrmJournal
         End If
 
     End Sub
-    Private Sub CboCashCounter_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboCashCounter_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboCashCounter.Enter
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub CboBranch_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboBranch_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboBranch.Enter
         BackColorSk(sender, 1)
         SendKeys.Send("{F4}")
     End Sub

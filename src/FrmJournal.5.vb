@@ -85,10 +85,10 @@ Partial Public Class FrmJournal
 
     End Sub
 
-    Private Sub CboStaff_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboStaff_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboStaff.Click
         Msf_MouseDoubleClick(Msf, e)
     End Sub
-    Private Sub CboStaff_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CboStaff_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboStaff.KeyDown
         If e.KeyCode = Keys.Enter Then
             If MsfStaff.Visible = True Then
                 MsfStaff_KeyDown(MsfStaff, e)
@@ -100,7 +100,7 @@ Partial Public Class FrmJournal
             MsfStaff.Focus()
         End If
     End Sub
-    Private Sub CboStaff_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub CboStaff_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles CboStaff.KeyPress
         If e.KeyChar = Chr(Keys.Enter) Then
             CboStaff_KeyDown(CboStaff, E1)
         ElseIf e.KeyChar = Chr(Keys.Escape) Then
@@ -110,7 +110,7 @@ Partial Public Class FrmJournal
             If MsfStaff.Visible = False Then FillStaff()
         End If
     End Sub
-    Private Sub CboStaff_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboStaff_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboStaff.TextChanged
         If Trim(CboStaff.Text) <> "" And MsfStaff.Visible = True Then
             Dim I As Integer = 0
             With MsfStaff

@@ -18,6 +18,11 @@ Partial Public Class FrmJournal
         cboProject = FillComboBox(cboProject, "select ProjectName Name,ProjectCode Code from Project with (nolock) where ProjectCode=4", MainCon, "")
         CboBank = FillComboBox1(CboBank, "Select CusName Name,CusCode Code From Customer where CusCode in(Select CusCode from " & TRANDB & ".Dbo.AcHeadMaster where isnull(de,'')<>'Y' ) and isnull(de,'')<>'Y' order by CusName", MainCon, "", 1)
         CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(active,'')<>'N' order by Branch", MainCon, "")
+        ' The voucher's debit account is debited (DEBIT, the default) or credited (CREDIT); a
+        ' voucher of a negative total shows as CREDIT when it is read back.
+        CboTranType.Items.Clear()
+        CboTranType.Items.Add("CREDIT")
+        CboTranType.Items.Add("DEBIT")
         RadioNew.Checked = True
         Cls()
     End Sub
@@ -67,12 +72,62 @@ Partial Public Class FrmJournal
         Dim ModifyRow As C1.Win.C1FlexGrid.C1FlexGrid = Nothing
         If RadioModify.Checked And MsfShow.Rows.Count > 1 And MsfShow.Row > 0 Then ModifyRow = MsfShow
         Dim No As Long = SaveAccountsVoucher("JOURNAL", "JOU", Msf, Val(Trim(Mid(CboBank.Text, InStr(Trim(CboBank.Text), "`") + 1))),
-                                             Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), Branch, DtpDate.Value, ModifyRow)
+                                             Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), Branch, DtpDate.Value, ModifyRow, CboTranType.Text = CboTranType.Items(0))
         If No = 0 Then Exit Sub
         TxtRecIssNo.Text = No
         MsgBox("Saved Journal No : " & No, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "T.Anand")
         RadioNew.Checked = True
         MsfShow.Visible = False
         Cls()
+    End Sub
+
+    ''' <summary>Closes the screen when no date session was found (Cls sets DateValid).</summary>
+    Private Sub SkTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SkTimer.Tick
+        If DateValid = False Then Me.Close()
+    End Sub
+
+    ''' <summary>
+    ''' The account picker (MsfSaProduct, filled by FillAc): Enter puts the highlighted ledger on
+    ''' the current line (name in column 1, code in 11) and moves on, to the customer ID for the
+    ''' customer account and to the staff otherwise; Escape closes it.
+    ''' </summary>
+    Private Sub MsfSaProduct_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MsfSaProduct.KeyDown
+        If e.KeyCode = Keys.Escape Then MsfSaProduct.Visible = False : Exit Sub
+        If e.KeyCode = Keys.Enter Then
+            If MsfSaProduct.Row < 1 Then Exit Sub
+            Msf.Item(Msf.Row, 1) = MsfSaProduct.Item(MsfSaProduct.Row, 1) & ""
+            Msf.Item(Msf.Row, 11) = Val(MsfSaProduct.Item(MsfSaProduct.Row, 3) & "")
+            MsfSaProduct.Visible = False
+            Msf.Col = IIf(Val(Msf.Item(Msf.Row, 11) & "") = 547.00004, 2, 5)
+            Msf.Focus()
+        End If
+    End Sub
+
+    Private Sub CboSASubName_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboSASubName.Click
+        FillAc()
+    End Sub
+
+    Private Sub CboSASubName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboSASubName.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            If MsfSaProduct.Visible = True Then MsfSaProduct_KeyDown(MsfSaProduct, e)
+        ElseIf e.KeyCode = Keys.Down Then
+            If MsfSaProduct.Visible = True Then MsfSaProduct.Focus()
+        End If
+    End Sub
+
+    Private Sub CboSASubName_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles CboSASubName.KeyPress
+        If e.KeyChar = Chr(13) Or e.KeyChar = Chr(27) Then Exit Sub
+        If MsfSaProduct.Visible = False Then FillAc()
+    End Sub
+
+    ''' <summary>Typing selects the first ledger whose name starts with the text (any case).</summary>
+    Private Sub CboSASubName_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboSASubName.TextChanged
+        If Trim(CboSASubName.Text) <> "" And MsfSaProduct.Visible = True Then
+            With MsfSaProduct
+                For i As Integer = 1 To .Rows.Count - 1
+                    If UCase(CboSASubName.Text) = UCase(Mid(Trim(.Item(i, 1) & ""), 1, Len(CboSASubName.Text))) Then .Row = i : .Col = 1 : Exit For
+                Next
+            End With
+        End If
     End Sub
 End Class

@@ -9,13 +9,15 @@ Partial Module conset
     ''' row IntLine 9999 (RecIss 'I') of the total on the debit account. Lines on the staff
     ''' (429.00004) or customer (547.00004) accounts also write an OutStanding row (RecIss 'I',
     ''' IntLines = the line) on the staff's or customer's own code with the next due date (8).
-    ''' ModifyRow, when given, is the Show list row being modified: its voucher keeps its numbers
+    ''' Reverse (the journal's first transaction type) turns the sides round: the lines are 'I'
+    ''' (their OutStanding rows 'R') and the 9999 row 'R'. ModifyRow, when given, is the Show list row being modified: its voucher keeps its numbers
     ''' and its old rows are marked deleted (DelReason EDIT). Returns the voucher number, or 0
     ''' when nothing was saved.
     ''' </summary>
     Public Function SaveAccountsVoucher(ByVal EntryPoint As String, ByVal Prefix As String, ByVal Msf As C1.Win.C1FlexGrid.C1FlexGrid,
                                         ByVal DebitCode As Double, ByVal CashCounterCode As String, ByVal Branch As Integer,
-                                        ByVal RDate As Date, ByVal ModifyRow As C1.Win.C1FlexGrid.C1FlexGrid) As Long
+                                        ByVal RDate As Date, ByVal ModifyRow As C1.Win.C1FlexGrid.C1FlexGrid,
+                                        Optional ByVal Reverse As Boolean = False) As Long
         Dim Con As New SqlConnection(TranStr)
         Dim Tr As SqlTransaction = Nothing
         Try
@@ -77,7 +79,7 @@ Partial Module conset
                 Cmd.Parameters.AddWithValue("@SalesMan", Val(Msf.Item(i, 13) & ""))
                 Cmd.Parameters.AddWithValue("@Remarks", Trim(Msf.Item(i, 6) & ""))
                 Cmd.Parameters.AddWithValue("@Amount", Math.Round(Amount, 2))
-                Cmd.Parameters.AddWithValue("@RecIss", "R")
+                Cmd.Parameters.AddWithValue("@RecIss", IIf(Reverse, "I", "R"))
                 Cmd.Parameters.AddWithValue("@ChqNo", Trim(Msf.Item(i, 9) & ""))
                 Cmd.Parameters.AddWithValue("@ChqDate", IIf(SKDate(Trim(Msf.Item(i, 10) & "")), VoucherDate(Msf.Item(i, 10)), DBNull.Value))
                 Cmd.CommandText = "insert into Collection(EntryPoint,BillNo,RefNo,RecIssNo,YearControl,Branch,RDate,CashCounterCode,Node_Id,Flag,BillType,ProjectCode,IntLine,CusCode,AgainstCusCode,TCusCode,SalesMan,Remarks,Amount,RecIss,ChqNo,ChqDate,AuditDate,updated,uptime,upstaff,edi,de)" &
@@ -86,7 +88,7 @@ Partial Module conset
                 If AcCode = 429.00004 Or AcCode = 547.00004 Then
                     Cmd.Parameters("@CusCode").Value = IIf(AcCode = 429.00004, Val(Msf.Item(i, 14) & ""), Val(Msf.Item(i, 12) & ""))
                     Cmd.Parameters.AddWithValue("@DueDate", IIf(SKDate(Trim(Msf.Item(i, 8) & "")), VoucherDate(Msf.Item(i, 8)), DBNull.Value))
-                    Cmd.Parameters("@RecIss").Value = "I"
+                    Cmd.Parameters("@RecIss").Value = IIf(Reverse, "R", "I")
                     Cmd.CommandText = "insert into OutStanding(EntryPoint,BillNo,RefNo,RecIssNo,YearControl,Branch,RDate,CashCounterCode,Node_Id,Flag,ProjectCode,IntLines,CusCode,AgainstCusCode,SalesMan,Remarks,Amount,RecIss,ChqNo,ChqDate,DueDate,updated,uptime,upstaff,edi,de)" &
                         " values (@EntryPoint,@BillNo,@RefNo,@RecIssNo,@YearControl,@Branch,@RDate,@CashCounterCode,@Node_Id,'C',4,@IntLine,@CusCode,@AgainstCusCode,@SalesMan,@Remarks,@Amount,@RecIss,@ChqNo,@ChqDate,@DueDate,@Today,@Time,@UpStaff,'N','N')"
                     Cmd.ExecuteNonQuery()
@@ -97,8 +99,9 @@ Partial Module conset
             AddVoucherRow(Cmd, EntryPoint, BillNo, RefNo, RecIssNo, YearControl, Branch, RDate, CashCounterCode, Stamp, Now1)
             Cmd.Parameters.AddWithValue("@CusCode", DebitCode)
             Cmd.Parameters.AddWithValue("@Amount", Math.Round(Total, 2))
+            Cmd.Parameters.AddWithValue("@RecIss", IIf(Reverse, "R", "I"))
             Cmd.CommandText = "insert into Collection(EntryPoint,BillNo,RefNo,RecIssNo,YearControl,Branch,RDate,CashCounterCode,Node_Id,Flag,BillType,ProjectCode,IntLine,CusCode,Amount,RecIss,AuditDate,updated,uptime,upstaff,edi,de)" &
-                " values (@EntryPoint,@BillNo,@RefNo,@RecIssNo,@YearControl,@Branch,@RDate,@CashCounterCode,@Node_Id,'C',@EntryPoint,4,9999,@CusCode,@Amount,'I',@Today,@Today,@Time,@UpStaff,'N','N')"
+                " values (@EntryPoint,@BillNo,@RefNo,@RecIssNo,@YearControl,@Branch,@RDate,@CashCounterCode,@Node_Id,'C',@EntryPoint,4,9999,@CusCode,@Amount,@RecIss,@Today,@Today,@Time,@UpStaff,'N','N')"
             Cmd.ExecuteNonQuery()
             Tr.Commit()
             Return RecIssNo

@@ -71,12 +71,12 @@ Partial Public Class frmHmcharges
             End If
         End With
     End Sub
-    Private Sub LstAdd_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LstAdd_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles LstAdd.Enter
         BackColorSk(sender, 1)
     End Sub
-    Private Sub LstAdd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub LstAdd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LstAdd.KeyDown
     End Sub
-    Private Sub LstAdd_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LstAdd_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LstAdd.Leave
     End Sub
     Private Sub TxtFrWt_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtFrWt.Leave
         BackColorSk(sender)
@@ -252,28 +252,28 @@ Partial Public Class frmHmcharges
     End Sub
     Private Sub CboWas_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CboWas.SelectedIndexChanged
     End Sub
-    Private Sub ListBranch_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ListBranch_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListBranch.Enter
         BackColorSk(sender, 1)
     End Sub
-    Private Sub ListParty_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ListParty_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListParty.Enter
         BackColorSk(sender, 1)
     End Sub
     Private Sub ListProduct_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListProduct.Enter
         BackColorSk(sender, 1)
     End Sub
-    Private Sub ListSize_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ListSize_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListSize.Enter
         BackColorSk(sender, 1)
     End Sub
     Private Sub ListSubProduct_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListSubProduct.Enter
         BackColorSk(sender, 1)
     End Sub
-    Private Sub ListTagType_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ListTagType_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListTagType.Enter
         BackColorSk(sender, 1)
     End Sub
-    Private Sub ListBranch_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ListBranch_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListBranch.Leave
         BackColorSk(sender, 1)
     End Sub
-    Private Sub ListParty_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ListParty_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListParty.Leave
         BackColorSk(sender, 1)
     End Sub
     Private Sub ListProduct_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ListProduct.KeyDown
@@ -282,13 +282,13 @@ Partial Public Class frmHmcharges
         BackColorSk(sender, 1)
 
     End Sub
-    Private Sub ListSize_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ListSize_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListSize.Leave
         BackColorSk(sender, 1)
     End Sub
     Private Sub ListSubProduct_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListSubProduct.Leave
         BackColorSk(sender, 1)
     End Sub
-    Private Sub ListTagType_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ListTagType_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListTagType.Leave
         BackColorSk(sender, 1)
     End Sub
     Private Sub ChkStockUpDate_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChkStockUpDate.Enter

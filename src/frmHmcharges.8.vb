@@ -22,7 +22,7 @@ Partial Public Class frmHmcharges
 
     End Sub
 
-    Private Sub LstBranch_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LstBranch_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LstBranch.SelectedIndexChanged
 
     End Sub
 
@@ -163,11 +163,11 @@ Partial Public Class frmHmcharges
         End With
     End Sub
 
-    Private Sub LstBranch_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LstBranch_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles LstBranch.Enter
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub LstBranch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub LstBranch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LstBranch.KeyDown
         If e.KeyCode = Keys.Enter Then
             Dim I As Integer = 0
             Dim lvs As ListView
@@ -203,7 +203,7 @@ Partial Public Class frmHmcharges
     ''' <summary>
     ''' Same rule as the sub-product list: leaving with nothing checked falls back to ALL BRANCH.
     ''' </summary>
-    Private Sub LstBranch_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LstBranch_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LstBranch.Leave
         BackColorSk(sender, 0)
         chk = False
         With LstBranch
@@ -215,10 +215,10 @@ Partial Public Class frmHmcharges
     End Sub
 
 
-    Private Sub LstMetal_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LstMetal_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles LstMetal.Enter
         BackColorSk(sender, 1)
     End Sub
-    Private Sub LstMetal_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub LstMetal_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LstMetal.KeyDown
         If e.KeyCode = Keys.Enter Then
             MetalFilter = ""
             With LstMetal
@@ -272,7 +272,7 @@ Partial Public Class frmHmcharges
     ''' Rebuilds MetalFilter the same way as the Enter key does. It warns when nothing is picked but
     ''' does not stop focus leaving.
     ''' </summary>
-    Private Sub LstMetal_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LstMetal_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LstMetal.Leave
         MetalFilter = ""
         With LstMetal
             If .Items(0).Checked = True Then
