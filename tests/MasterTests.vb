@@ -1,0 +1,291 @@
+Imports System.Data.SqlClient
+Imports System.Reflection
+Imports System.Linq
+Imports OBVITO
+
+''' <summary>
+''' What the masters, utilities and accounts tests share: SQL against the shared databases,
+''' calling a screen's own handlers, and answering the message boxes the screens show.
+''' </summary>
+Friend Module MuaScreens
+    Private Const Server As String = "Data Source=127.0.0.1,14330;User ID=sa;Password=obvito;Initial Catalog="
+
+    Public Function Exec(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter) As Integer
+        Using con As New SqlConnection(Server & db)
+            con.Open()
+            Dim cmd As New SqlCommand(sql, con)
+            cmd.Parameters.AddRange(params)
+            Return cmd.ExecuteNonQuery()
+        End Using
+    End Function
+
+    Public Function Scalar(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter) As Object
+        Using con As New SqlConnection(Server & db)
+            con.Open()
+            Dim cmd As New SqlCommand(sql, con)
+            cmd.Parameters.AddRange(params)
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
+
+    Public Function Rows(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter) As DataTable
+        Using con As New SqlConnection(Server & db)
+            Dim da As New SqlDataAdapter(sql, con)
+            da.SelectCommand.Parameters.AddRange(params)
+            Dim t As New DataTable
+            da.Fill(t)
+            Return t
+        End Using
+    End Function
+
+    Public Function P(ByVal name As String, ByVal value As Object) As SqlParameter
+        Return New SqlParameter(name, value)
+    End Function
+
+    ''' <summary>A number no other test run uses, for codes and names of the test's own rows.</summary>
+    Public Function Unique() As Integer
+        Return 700000 + CInt((DateTime.UtcNow.Ticks \ 10000) Mod 290000)
+    End Function
+
+    ''' <summary>Calls a screen's own (private) handler or routine.</summary>
+    Public Function Run(ByVal screen As Object, ByVal name As String, ParamArray args() As Object) As Object
+        Dim m As MethodInfo = screen.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.IgnoreCase)
+        Try
+            Return m.Invoke(screen, args)
+        Catch ex As TargetInvocationException
+            Throw ex.InnerException
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Opens a screen as its MainForm menu handler does (the handler files are not in the build
+    ''' yet): the picture hidden, VISIBLES, then Show, or restore and bring to front.
+    ''' </summary>
+    Public Sub OpenAsMenu(ByVal f As MainForm, ByVal screen As Form)
+        f.Picture1.Visible = False
+        f.VISIBLES()
+        If screen.Visible = False Then
+            screen.Show()
+        Else
+            screen.WindowState = FormWindowState.Normal
+            screen.BringToFront()
+        End If
+    End Sub
+
+    Public Function Enter() As KeyEventArgs
+        Return New KeyEventArgs(Keys.Enter)
+    End Function
+
+    ''' <summary>
+    ''' Answers each message box that opens with the next of the given buttons (the last one
+    ''' again when they run out) and keeps the messages' captions and texts. Dispose stops it.
+    ''' </summary>
+    Public Class Answers
+        Implements IDisposable
+        Private ReadOnly Buttons() As String
+        Private ReadOnly T As New Timer With {.Interval = 100}
+        Public ReadOnly Shown As New List(Of String)
+
+        Public Sub New(ParamArray buttons() As String)
+            Me.Buttons = buttons
+            AddHandler T.Tick, AddressOf Tick
+            T.Start()
+        End Sub
+
+        Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
+            For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                If Not f.Visible Then Continue For
+                If f.GetType().Name.IndexOf("MessageBox", StringComparison.OrdinalIgnoreCase) < 0 Then Continue For
+                Dim text As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                Shown.Add(If(text Is Nothing, f.Text, CStr(text.GetValue(f))))
+                Dim want As String = Buttons(Math.Min(Shown.Count - 1, Buttons.Length - 1))
+                Dim b As Button = FindButton(f, want)
+                If b Is Nothing Then b = FindButton(f, "OK")
+                If b IsNot Nothing Then b.PerformClick() Else f.Close()
+            Next
+        End Sub
+
+        Private Function FindButton(ByVal c As Control, ByVal text As String) As Button
+            For Each child As Control In c.Controls
+                If TypeOf child Is Button AndAlso String.Equals(child.Text.Replace("&", ""), text, StringComparison.OrdinalIgnoreCase) Then Return CType(child, Button)
+                Dim inner As Button = FindButton(child, text)
+                If inner IsNot Nothing Then Return inner
+            Next
+            Return Nothing
+        End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            T.Stop()
+            T.Dispose()
+        End Sub
+    End Class
+End Module
+
+' The masters: discount, staff incentive and diamond/stone wastage rates, each opened from its
+' menu item behind the licence check and saved through its own keys.
+Public Class MasterTests
+
+    Private Shared Function CheckOnly(ByVal lst As ListView, ByVal code As Integer) As Boolean
+        Dim found As Boolean = False
+        For Each it As ListViewItem In lst.Items
+            it.Checked = Val(Mid(it.Text, InStr(it.Text, "`") + 1)) = code And InStr(it.Text, "`") > 0
+            found = found Or it.Checked
+        Next
+        Return found
+    End Function
+
+    Private Shared Function CheckOnly(ByVal lst As CheckedListBox, ByVal code As Integer) As Boolean
+        Dim found As Boolean = False
+        For i As Integer = 0 To lst.Items.Count - 1
+            Dim hit As Boolean = InStr(lst.Items(i), "`") > 0 AndAlso Val(Mid(lst.Items(i), InStr(lst.Items(i), "`") + 1)) = code
+            lst.SetItemChecked(i, hit)
+            found = found Or hit
+        Next
+        Return found
+    End Function
+
+    <Fact>
+    Public Sub DiscountMasterSavesASlabAndRetiresTheOldOne()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        Dim range As String = "T" & code
+        Exec("DDDDDMAIN", "insert into SubProduct (SubCode,Procode,SubProName,Active) values (@c,1,@n,'Y'); insert into RangeMaster (Active,RangeCode,RangeName,FromWeight,ToWeight,RangeValue) values ('Y',@c,@r,0,100,1)",
+             P("@c", code), P("@n", "DISC TEST " & code), P("@r", range))
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmDiscountMaster)
+            Dim screen As FrmDiscountMaster = Global.OBVITO.My.MyProject.Forms.FrmDiscountMaster
+            Assert.True(screen.Visible)
+            screen.LstSubProduct = conset.FillListView(screen.LstSubProduct, 550, "select SubProName Name,SubCode Code from SubProduct where SubCode=" & code, conset.MainCon, "ALL")
+            Assert.True(CheckOnly(screen.LstSubProduct, code))
+            Assert.True(CheckOnly(screen.LstBranch, 1))
+            screen.TxtRange.Text = range
+            screen.TxtFrWt.Text = "1" : screen.TxtToWt.Text = "5"
+            screen.CboDisc.Text = "%"
+            screen.TxtMaxPcs.Text = "4"
+            Using New Answers("Yes")
+                Run(screen, "TxtMaxPcs_KeyDown", screen.TxtMaxPcs, Enter())
+            End Using
+            Dim t As DataTable = Rows("DDDDDMAIN", "select * from DiscMaster where SubCode=@c and isnull(de,'')<>'Y'", P("@c", code))
+            Assert.Equal(1, t.Rows.Count)
+            Assert.Equal(1, CInt(t.Rows(0)("Branch")))
+            Assert.Equal(code, CInt(t.Rows(0)("Ranges")))
+            Assert.Equal(4D, CDec(t.Rows(0)("Discount")))
+            Assert.Equal("%", CStr(t.Rows(0)("DiscFlag")))
+            Assert.Equal(5D, CDec(t.Rows(0)("ToWeight")))
+
+            ' The same range again replaces the slab: the first is marked deleted.
+            screen.TxtFrWt.Text = "1" : screen.TxtToWt.Text = "6"
+            screen.CboDisc.Text = "GM"
+            screen.TxtMaxPcs.Text = "150"
+            Using New Answers("Yes")
+                Run(screen, "TxtMaxPcs_KeyDown", screen.TxtMaxPcs, Enter())
+            End Using
+            t = Rows("DDDDDMAIN", "select * from DiscMaster where SubCode=@c order by rno", P("@c", code))
+            Assert.Equal(2, t.Rows.Count)
+            Assert.Equal("Y", CStr(t.Rows(0)("de")))
+            Assert.Equal("N", CStr(t.Rows(1)("de")))
+            Assert.Equal(150D, CDec(t.Rows(1)("Discount")))
+            Assert.Equal("GM", CStr(t.Rows(1)("DiscFlag")))
+            screen.Close()
+        Finally
+            Exec("DDDDDMAIN", "delete from DiscMaster where SubCode=@c; delete from SubProduct where SubCode=@c; delete from RangeMaster where RangeCode=@c", P("@c", code))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DiscountMasterRefusesAnUnknownRange()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmDiscountMaster)
+        Dim screen As FrmDiscountMaster = Global.OBVITO.My.MyProject.Forms.FrmDiscountMaster
+        screen.TxtRange.Text = "NO SUCH RANGE " & code
+        screen.TxtMaxPcs.Text = "4"
+        Dim box As New Answers("OK")
+        Using box
+            Run(screen, "TxtMaxPcs_KeyDown", screen.TxtMaxPcs, Enter())
+        End Using
+        Assert.Equal({"Range Master Invalid"}, box.Shown.ToArray())
+        Assert.Equal(0, CInt(Scalar("DDDDDMAIN", "select count(*) from DiscMaster where isnull(Ranges,0)=@c", P("@c", code))))
+        screen.Close()
+    End Sub
+
+    <Fact>
+    Public Sub IncentiveMasterSavesTheIncentiveOfEachChosenSubProduct()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        Exec("DDDDDMAIN", "insert into SubProduct (SubCode,Procode,SubProName,Active) values (@c,1,@n,'Y'),(@c+1,1,@n,'Y')", P("@c", code), P("@n", "INC TEST " & code))
+        Try
+            Using New Answers("OK")
+                OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmIncentiveMasterS)
+            End Using
+            Dim screen As FrmIncentiveMasterS = Global.OBVITO.My.MyProject.Forms.FrmIncentiveMasterS
+            Assert.True(screen.Visible)
+            screen.chkProductBaseIncentive.Checked = False
+            screen.LstSubProduct = conset.FillListView(screen.LstSubProduct, 220, "select SubProName Name,SubCode Code from SubProduct where SubCode in(" & code & "," & code + 1 & ")", conset.MainCon, "ALL")
+            screen.LstSubProduct.Items(0).Checked = True
+            Assert.True(CheckOnly(screen.LstBranch, 1))
+            screen.CboType.Text = "GM"
+            screen.TxtValue.Text = "12.5"
+            Using New Answers("Yes")
+                Run(screen, "TxtValue_KeyDown", screen.TxtValue, Enter())
+            End Using
+            Dim t As DataTable = Rows("DDDDDMAIN", "select * from IncentiveMaster where SubCode in(@c,@c+1) and isnull(de,'')<>'Y' order by SubCode", P("@c", code))
+            Assert.Equal(2, t.Rows.Count)
+            For Each r As DataRow In t.Rows
+                Assert.Equal(12.5D, CDec(r("Amount")))
+                Assert.Equal("GM", CStr(r("IncType")))
+                Assert.Equal(1, CInt(r("Branch")))
+            Next
+            Assert.Equal(CInt(t.Rows(0)("RefNo")), CInt(t.Rows(1)("RefNo")))
+            screen.Close()
+        Finally
+            Exec("DDDDDMAIN", "delete from IncentiveMaster where SubCode in(@c,@c+1); delete from SubProduct where SubCode in(@c,@c+1)", P("@c", code))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DiamondStoneRateMasterSavesTheRateAndRetiresAnOverlappingOne()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        Exec("DDDDDMAIN", "insert into SubProduct (SubCode,Procode,SubProName,Active) values (@c,1,@n,'Y'); insert into Customer (CusCode,CusName) values (@c,'FIXWASTAGE'); insert into TagType (TagTypeCode,Type,Active) values (@c,@n,'Y')",
+             P("@c", code), P("@n", "DSR TEST " & code))
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.frmDiamondStoneRateMaster)
+            Dim screen As frmDiamondStoneRateMaster = Global.OBVITO.My.MyProject.Forms.frmDiamondStoneRateMaster
+            Assert.True(screen.Visible)
+            screen.LstParty = conset.FillCheckedListBox(screen.LstParty, "select CusName Name,CusCode Code from Customer where CusCode=" & code, conset.MainCon, "ALL PARTY")
+            screen.LstSubProduct = conset.FillCheckedListBox(screen.LstSubProduct, "select SubProName Name,SubCode Code from SubProduct where SubCode=" & code, conset.MainCon, "ALL")
+            screen.LstSize = conset.FillCheckedListBox(screen.LstSize, "select 'NONE' Name,0 Code", conset.MainCon, "ALL")
+            screen.LstTagType = conset.FillCheckedListBox(screen.LstTagType, "select Type Name,TagTypeCode Code from TagType where TagTypeCode=" & code, conset.MainCon, "")
+            Assert.True(CheckOnly(screen.LstParty, code))
+            Assert.True(CheckOnly(screen.LstSubProduct, code))
+            Assert.True(CheckOnly(screen.LstSize, 0))
+            Assert.True(CheckOnly(screen.LstBranch, 1))
+            Assert.True(CheckOnly(screen.LstTagType, code))
+            screen.TxtFrWt.Text = "0.5" : screen.TxtToWt.Text = "2"
+            screen.TxtWasPer.Text = "8" : screen.TxtMCgm.Text = "150" : screen.TxtRate.Text = "0"
+            screen.ChkStockUpDate.Checked = False
+            Using New Answers("Yes", "OK")
+                Run(screen, "ChkStockUpDate_KeyDown", screen.ChkStockUpDate, Enter())
+            End Using
+            ' A second rate from 1.5 overlaps the first, which is retired.
+            screen.TxtFrWt.Text = "1.5" : screen.TxtToWt.Text = "3"
+            screen.TxtWasPer.Text = "9"
+            Using New Answers("Yes", "OK")
+                Run(screen, "ChkStockUpDate_KeyDown", screen.ChkStockUpDate, Enter())
+            End Using
+            Dim t As DataTable = Rows("DDDDDMAIN", "select * from HMMCWastage where SubCode=@c order by rno", P("@c", code))
+            Assert.Equal(2, t.Rows.Count)
+            Assert.Equal("Y", CStr(t.Rows(0)("de")))
+            Assert.Equal("N", CStr(t.Rows(1)("de")))
+            Assert.Equal(9D, CDec(t.Rows(1)("WasPer")))
+            Assert.Equal(150D, CDec(t.Rows(1)("Mcgm")))
+            Assert.Equal(code, CInt(t.Rows(1)("cuscode")))
+            Assert.Equal(code, CInt(t.Rows(1)("tagtype")))
+            Assert.Equal(1, CInt(t.Rows(1)("Procode")))
+            screen.Close()
+        Finally
+            Exec("DDDDDMAIN", "delete from HMMCWastage where SubCode=@c; delete from SubProduct where SubCode=@c; delete from Customer where CusCode=@c; delete from TagType where TagTypeCode=@c", P("@c", code))
+        End Try
+    End Sub
+End Class
