@@ -101,9 +101,9 @@ Public Class FrmSavCustomerLedger
         ' recorded in ReturnSet.
         VFrmSavCustomerLedger = False
         If ReturnSet = "SAVABSTRUCT" Then
-            MainForm.MnuAbstructReport_Click(MainForm.MnuAbstructReport, SKClick)
+            MainForm.MnuAbstructReport.PerformClick()
         ElseIf ReturnSet = "SAVCLOSEDREP" Then
-            MainForm.MnuSavingsClosed_Click(MainForm.MnuSavingsClosed, SKClick)
+            MainForm.MnuSavingsClosed.PerformClick()
         End If
     End Sub
 
