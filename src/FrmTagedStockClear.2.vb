@@ -228,7 +228,7 @@ Partial Public Class FrmTagedStockClear
             End If
             ' The default photo is loaded before the tag's own photo is looked up, so it stays on
             ' screen whenever that lookup fails or finds nothing.
-            PhotoPicture.Load(conset.SKCurDir() & "\" & "lantalor.jpg")
+            PhotoPicture.Load(conset.SKCurDir & "\" & "lantalor.jpg")
             Dim StrPicture As String = Trim(.Item(.Row, "PictPath") & "")
             If Not Trim(StrPicture) = "" Then
                 ' Dir returns an empty string when the file is not in the picture folder. In that
@@ -237,10 +237,10 @@ Partial Public Class FrmTagedStockClear
                 If Not B = "" Then
                     PhotoPicture.Load(Trim(Me.TxtPictPath.Text) & "\" & Trim(StrPicture))
                 Else
-                    PhotoPicture.Load(conset.SKCurDir() & "\" & "lantalor.jpg")
+                    PhotoPicture.Load(conset.SKCurDir & "\" & "lantalor.jpg")
                 End If
             Else
-                PhotoPicture.Load(conset.SKCurDir() & "\" & "lantalor.jpg")
+                PhotoPicture.Load(conset.SKCurDir & "\" & "lantalor.jpg")
             End If
         End With
     End Sub

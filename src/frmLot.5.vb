@@ -256,10 +256,10 @@ Partial Public Class frmLot
             End If
         End With
     End Sub
-    Private Sub CboWasLot_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CboWasLot_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CboWasLot.Enter
         Call BackColorSk(sender, 1)
     End Sub
-    Private Sub CboWasLot_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CboWasLot_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboWasLot.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' An empty wastage type keeps focus here, and Enter does not move on to TxtWasLot.
             If Trim(CboWasLot.Text) = "" Then
@@ -269,10 +269,10 @@ Partial Public Class frmLot
             TxtWasLot.Focus()
         End If
     End Sub
-    Private Sub CboWasLot_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CboWasLot_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CboWasLot.Leave
         Call BackColorSk(sender, 0)
     End Sub
-    Private Sub CboWasLot_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CboWasLot_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CboWasLot.SelectedIndexChanged
     End Sub
     Private Sub CboMCLot_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CboMCLot.Enter
         Call BackColorSk(sender, 1)

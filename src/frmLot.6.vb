@@ -28,11 +28,11 @@ Partial Public Class frmLot
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub CboHMLot_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboHMLot_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboHMLot.Enter
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub CboHMLot_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CboHMLot_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboHMLot.KeyDown
         If e.KeyCode = Keys.Enter Then
             If Trim(CboHMLot.Text) = "" Then
                 MsgBox("Fill HM Type")
@@ -42,7 +42,7 @@ Partial Public Class frmLot
         End If
     End Sub
 
-    Private Sub CboHMLot_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboHMLot_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboHMLot.Leave
         BackColorSk(sender, 0)
     End Sub
 
@@ -74,25 +74,25 @@ Partial Public Class frmLot
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub TxtHMLot_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtHMLot_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtHMLot.Enter
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub TxtHMLot_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtHMLot_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtHMLot.KeyDown
         If e.KeyCode = Keys.Enter Then
             TxtPurityLot.Focus()
         End If
     End Sub
 
-    Private Sub TxtHMLot_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtHMLot_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtHMLot.Leave
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub TxtPurityLot_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtPurityLot_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtPurityLot.Enter
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub TxtPurityLot_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtPurityLot_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtPurityLot.KeyDown
         If e.KeyCode = Keys.Enter Then
             If Val(TxtPurityLot.Text) <= 0 Then
                 ' Purity of zero or less asks for confirmation; No keeps focus in the purity box.
@@ -104,13 +104,13 @@ Partial Public Class frmLot
         End If
     End Sub
 
-    Private Sub TxtPurityLot_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtPurityLot_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtPurityLot.Leave
         BackColorSk(sender, 0)
     End Sub
-    Private Sub TxtRateLot_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtRateLot_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtRateLot.Enter
         BackColorSk(sender, 1)
     End Sub
-    Private Sub TxtRateLot_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtRateLot_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtRateLot.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' Each blank type stops the calculation and moves focus to that combo, in this order.
             If Trim(CboTypeLot.Text) = "" Then
@@ -231,15 +231,15 @@ Partial Public Class frmLot
         End If
     End Sub
 
-    Private Sub TxtRateLot_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtRateLot_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtRateLot.Leave
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub CboCategory_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboCategory_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboCategory.Enter
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub CboCategory_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CboCategory_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboCategory.KeyDown
         If e.KeyCode = 13 Then
             ' For these company codes a category is required; elsewhere a blank category lists
             ' suppliers of every category.
@@ -260,7 +260,7 @@ Partial Public Class frmLot
         End If
     End Sub
 
-    Private Sub CboCategory_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboCategory_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboCategory.Leave
         BackColorSk(sender, 0)
     End Sub
 
