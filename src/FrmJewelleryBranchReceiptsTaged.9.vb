@@ -150,7 +150,7 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
         Con.Open()
         Return Cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
-    Private Sub cmdShow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdShow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdShow.Click
         FillView()
     End Sub
 
@@ -251,10 +251,10 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
 
     End Sub
 
-    Private Sub MsfView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MsfView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MsfView.Click
     End Sub
 
-    Private Sub MsfView_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub MsfView_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MsfView.KeyDown
         If e.KeyCode = Keys.Escape Then
             PrintProductSummary = False
             MsfView.Visible = False

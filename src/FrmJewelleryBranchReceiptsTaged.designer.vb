@@ -1,5 +1,30 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class FrmJewelleryBranchReceiptsTaged
     Inherits System.Windows.Forms.Form
+    Private components As System.ComponentModel.IContainer
+    Friend WithEvents TxtSeleAmount As System.Windows.Forms.TextBox
+    Friend WithEvents MsfSales As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents TxtSeleNetWt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtSeleGrsWt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtSelePcs As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTotAmount As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTotNetWt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTotGrsWt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTotPcs As System.Windows.Forms.TextBox
+    Friend WithEvents Label54 As System.Windows.Forms.Label
+    Friend WithEvents cmdShow As System.Windows.Forms.Button
+    Friend WithEvents SKPrint2 As System.Drawing.Printing.PrintDocument
+    Friend WithEvents SKSalPrint As System.Drawing.Printing.PrintDocument
+    Friend WithEvents SKPrint1 As System.Drawing.Printing.PrintDocument
+    Friend WithEvents SKPrint As System.Drawing.Printing.PrintDocument
+    Friend WithEvents SKOpenFileDialog As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents SKSaveFileDialog As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents PhotoPictureLogo As System.Windows.Forms.PictureBox
+    Friend WithEvents MsfP As System.Windows.Forms.DataGridView
+    Friend WithEvents MsfS As System.Windows.Forms.DataGridView
+    Friend WithEvents MsfC As System.Windows.Forms.DataGridView
+    Friend WithEvents DataSalView As System.Windows.Forms.DataGridView
+    Friend WithEvents DataColl As System.Windows.Forms.DataGridView
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  

@@ -107,7 +107,7 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
             TxtRate.Focus()
         End If
     End Sub
-    Private Sub TxtWasPer_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtWasPer_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtWasPer.KeyDown
         If e.KeyCode = Keys.Enter Then
             Exit Sub
         End If

@@ -73,7 +73,7 @@ Partial Public Class FrmPurSalesCompareReport
             ' The 0 and Null columns keep the row shape the comparison report reads. Rows with a
             ' null or 0 maker are left out, and there is one row per maker and vendor name.
             SqlStr = "select 0 TCusCode,Null CustomerName,0 ProCode,0 SubCode,Null ProName,Null SubProName,Null RDate,maker,VendorName" & _
-                     ",sum(PQty) PurQty,sum(SalQty) SalQty,sum(PAmount) PurAmount,sum(SalAmount) SalAmount into SKSalPurComp from SKVSALESREP" & Trim(Node_ID) & " "
+                     ",sum(PQty) PurQty,sum(SalQty) SalQty,sum(PAmount) PurAmount,sum(SalAmount) SalAmount into SKSalPurComp from " & RepTranDB & ".Dbo.SKVSALESREP" & Trim(Node_ID) & " "
             SqlStr = SqlStr & " where isnull(maker,0)<>0 group by maker,VendorName "
             If SKCREATE(SqlStr, TranCon) = True Then
                 StockFilter = "VENDORWISEPURSALCOMPARE"

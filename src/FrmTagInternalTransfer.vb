@@ -108,14 +108,6 @@ Partial Public Class FrmTagInternalTransfer
     Dim b As String
     Dim Flag As String
     Dim StrBranchDataTransfer11 As String
-    ''' <summary>
-    ''' One As clause after a list makes all four names Double. Being Public, they can be read and
-    ''' changed from outside this form on any instance of it.
-    ''' </summary>
-    Public EditCnt As Double
-    Public DeleteCnt As Double
-    Public ViewCnt As Double
-
     Dim EntMode As Integer
     Dim SkCon As String
     Dim StrColumn As String

@@ -12,7 +12,7 @@ Partial Public Class TransactionRecFrm
     ''' handling also works while a grid or text box has focus. Setting it again on each activation
     ''' has no further effect.
     ''' </summary>
-    Private Sub TransactionRecFrm_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TransactionRecFrm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         Me.KeyPreview = True
     End Sub
 End Class

@@ -18,7 +18,7 @@ Partial Public Class frmTaged
     ''' Activated runs every time this form regains focus, not only on first show, so each step
     ''' below is reapplied on every switch back to it.
     ''' </summary>
-    Private Sub frmTaged_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmTaged_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ' The fixed 1020 by 555 size is set again on each activation, so any resize by the user is
         ' undone.
         Me.Width = 1020
@@ -38,7 +38,7 @@ Partial Public Class frmTaged
 
     End Sub
 
-    Private Sub frmTaged_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub frmTaged_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
 
 
     End Sub

@@ -9,7 +9,7 @@ Partial Public Class frmTagedPCUpDate
     ''' Reapplies the fixed 1020 x 555 size, key preview and operator labels, so any resize or state
     ''' change made earlier is reset here.
     ''' </summary>
-    Private Sub frmTagedPCUpDate_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmTagedPCUpDate_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         Me.Width = 1020
         Me.Height = 555
         ' Lets the form see key presses before the focused control does.
@@ -24,7 +24,7 @@ Partial Public Class frmTagedPCUpDate
         VisibleSep()
     End Sub
 
-    Private Sub frmTagedPCUpDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub frmTagedPCUpDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
 
     End Sub
 
