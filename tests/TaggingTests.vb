@@ -77,6 +77,23 @@ Public Class TaggingTests
         Return f.Text
     End Function
 
+    ''' <summary>
+    ''' The screens load their default photo as SKCurDir &amp; "\sksun.jpg". Mono maps backslashes for
+    ''' managed file access (MONO_IOMAP), but the picture itself is opened by native GDI+, which
+    ''' takes the name as it is; on Linux that names a file "net48\sksun.jpg" in the folder above.
+    ''' The blank placeholders are copied under those names too.
+    ''' </summary>
+    Friend Shared Sub PhotosForNativeGdi()
+        Dim dir As String = conset.SKCurDir.TrimEnd("/"c)
+        For Each name As String In {"sksun.jpg", "lantalor.jpg"}
+            Dim target As String = IO.Path.GetDirectoryName(dir) & "/" & IO.Path.GetFileName(dir) & "\" & name
+            ' cp, as managed file access would map the backslash back to a folder separator.
+            Using cp As Process = Process.Start(New ProcessStartInfo("cp", "-n '" & dir & "/" & name & "' '" & target & "'") With {.UseShellExecute = False})
+                cp.WaitForExit()
+            End Using
+        Next
+    End Sub
+
     ''' <summary>Calls a screen's own (private) handler or routine.</summary>
     Friend Shared Sub Invoke(ByVal target As Object, ByVal name As String, ParamArray args() As Object)
         Dim m As Reflection.MethodInfo = target.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.IgnoreCase)
@@ -84,7 +101,7 @@ Public Class TaggingTests
         Try
             m.Invoke(target, args)
         Catch ex As Reflection.TargetInvocationException
-            Throw ex.InnerException
+            System.Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex.InnerException).Throw()
         End Try
     End Sub
 
@@ -191,6 +208,52 @@ Public Class TaggingTests
             Assert.Equal(4.0, Val(rep.Msf.Item(row, "PurQty")))
             Assert.Equal(2.0, Val(rep.Msf.Item(row, "SalQty")))
             rep.Close()
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    ' ---- FrmTagedScan: stock check by scanning tags into trays ----
+
+    ''' <summary>An unsold tag of branch 1 in TRAN.</summary>
+    Friend Shared Sub NewTag(ByVal tag As String, ByVal code As Integer, ByVal grs As Decimal, ByVal net As Decimal)
+        Exec(conset.TRANDB, "insert into Taged (TagId,Procode,SubCode,Pieces,GrsWeight,NetWeight,LessWeight,Branch,RDate,De,LotNo) values (@t,@c,@c,1,@g,@n,@g-@n,1,@d,'N',1)",
+             P("@t", tag), P("@c", code), P("@g", grs), P("@n", net), P("@d", New Date(2026, 5, 2)))
+    End Sub
+
+    <Fact>
+    Public Sub StockCheckScanPutsTheTagInTheTrayAndRefusesASecondScan()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = NewCode()
+        NewProduct(code, "SCANTEST" & code)
+        Dim tag As String = "SC" & code
+        NewTag(tag, code, 6.5D, 6.1D)
+        Dim tray As Integer = code Mod 1000000 + 1
+        PhotosForNativeGdi()
+        Dim Forms = Global.OBVITO.My.MyProject.Forms
+        Forms.FrmTagedScan.Show()
+        Dim f As FrmTagedScan = Forms.FrmTagedScan
+        Try
+            f.TxtTrayNo.Text = CStr(tray)
+            f.TxtTagNo.Text = tag
+            Dim seen As List(Of String) = Answering(Function(t) DialogResult.OK, Sub() Key(f, "TxtTagNo_KeyDown", f.TxtTagNo, Keys.Enter))
+            Assert.Empty(seen)
+            Assert.Equal(CDec(tray), CDec(Scalar(conset.TRANDB, "select TrayNo from Taged where TagId=@t", P("@t", tag))))
+            Assert.Equal(2, f.MsfAdd.Rows.Count)
+            Assert.Equal(tag, CStr(f.MsfAdd.Item(1, 1)))
+            Assert.Equal(6.5, Val(f.MsfAdd.Item(1, 3)))
+            Assert.Equal("SCANTEST" & code & " SUB", CStr(f.MsfAdd.Item(1, 9)))
+            ' The tray's totals.
+            Key(f, "TxtTrayNo_KeyDown", f.TxtTrayNo, Keys.Enter)
+            Assert.Equal(6.1, Val(f.TxtTrayTotNetWt.Text))
+            ' A tag already in a tray is refused with the tray it is in.
+            f.CmdDelete.PerformClick()
+            f.TxtTagNo.Text = tag
+            seen = Answering(Function(t) DialogResult.OK, Sub() Key(f, "TxtTagNo_KeyDown", f.TxtTagNo, Keys.Enter))
+            Assert.Single(seen)
+            Assert.Contains("Already Scaned", seen(0))
+            Assert.Contains("TrayNo " & tray, seen(0))
+            Assert.Equal(1, f.MsfAdd.Rows.Count)
         Finally
             f.Close()
         End Try
