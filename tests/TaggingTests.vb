@@ -259,4 +259,56 @@ Public Class TaggingTests
         End Try
     End Sub
 
+    ' ---- FrmTagedStockClear: tags issued between two dates ----
+
+    <Fact>
+    Public Sub StockRefreshListsTheTagsIssuedBetweenTheDates()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = NewCode()
+        NewProduct(code, "CLRTEST" & code)
+        Dim tag As String = "CL" & code
+        NewTag(tag, code, 9.25D, 9D)
+        Dim issued As New Date(2026, 7, 20)
+        Exec(conset.TRANDB, "update Taged set IDate=@d,IBranch=1,IRefNo=5,RecIssNo=7,IType='SA',IYearControl='2627',IUpTime=@d where TagId=@t", P("@d", issued), P("@t", tag))
+        ' MnuStockUpDate_Click
+        main.Picture1.Visible = False
+        Dim Forms = Global.OBVITO.My.MyProject.Forms
+        If Forms.FrmTagedStockClear.Visible = False Then
+            Forms.FrmTagedStockClear.Show()
+        Else
+            Forms.FrmTagedStockClear.WindowState = FormWindowState.Normal
+            Forms.FrmTagedStockClear.BringToFront()
+        End If
+        Dim f As FrmTagedStockClear = Forms.FrmTagedStockClear
+        Try
+            f.DtpFrDate.Value = issued.AddDays(-1)
+            f.DtpToDate.Value = issued
+            f.TxtTagID.Text = tag
+            ' Without an issuing branch the screen asks for one.
+            Dim seen As List(Of String) = Answering(Function(t) DialogResult.OK, Sub() Invoke(f, "CmdView_Click", f.CmdView, EventArgs.Empty))
+            Assert.Equal({"Branch Name Empty"}, seen.ToArray())
+            For Each it As ListViewItem In f.CboIBranch.Items
+                If it.Text.EndsWith("`1") Then it.Checked = True
+            Next
+            seen = Answering(Function(t) DialogResult.OK, Sub() Invoke(f, "CmdView_Click", f.CmdView, EventArgs.Empty))
+            Assert.Empty(seen)
+            Dim row As Integer = -1
+            For r As Integer = 1 To f.Msf.Rows.Count - 1
+                If CStr(f.Msf.Item(r, "TagId") & "") = tag AndAlso Val(f.Msf.Item(r, "Sno")) = 10 Then row = r
+            Next
+            Assert.True(row > 0)
+            Assert.Equal(9.25, Val(f.Msf.Item(row, "GrsWeight")))
+            Assert.Equal("CLRTEST" & code & " SUB", CStr(f.Msf.Item(row, "SubProName")))
+            ' A day after the issue the tag is not listed.
+            f.DtpFrDate.Value = issued.AddDays(1)
+            f.DtpToDate.Value = issued.AddDays(1)
+            Invoke(f, "CmdView_Click", f.CmdView, EventArgs.Empty)
+            For r As Integer = 1 To f.Msf.Rows.Count - 1
+                Assert.NotEqual(tag, CStr(f.Msf.Item(r, "TagId") & ""))
+            Next
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
 End Class
