@@ -824,6 +824,7 @@ Partial Class FrmJewelleryBranchReceiptsTaged
         '
         Me.cboOnlineType.BackColor = System.Drawing.Color.FromArgb(CType(CType(243, Byte), Integer), CType(CType(249, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.cboOnlineType.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboOnlineType.Items.AddRange(New Object() {"INWARD", "CONSIGNMENT SALES", "CONSIGNMENT SALES RETURN"})
         Me.cboOnlineType.FlatStyle = System.Windows.Forms.FlatStyle.Popup
         Me.cboOnlineType.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cboOnlineType.FormattingEnabled = True

@@ -311,4 +311,30 @@ Public Class TaggingTests
         End Try
     End Sub
 
+    ' ---- FrmJewelleryBranchReceiptsTaged: branch receipts ----
+
+    <Fact>
+    Public Sub BranchReceiptsViewAsksForTheReceiptTypeAndTheSendingBranch()
+        Dim main As MainForm = StartTests.MainWindow()
+        ' MnuBranchReceipt_Click
+        If conset.VersionCheck(conset.compcode) = False Then Exit Sub
+        main.Picture1.Visible = False
+        Dim Forms = Global.OBVITO.My.MyProject.Forms
+        If Forms.FrmJewelleryBranchReceiptsTaged.Visible = False Then Forms.FrmJewelleryBranchReceiptsTaged.Show() Else Forms.FrmJewelleryBranchReceiptsTaged.WindowState = FormWindowState.Normal
+        Dim f As FrmJewelleryBranchReceiptsTaged = Forms.FrmJewelleryBranchReceiptsTaged
+        Try
+            f.cboOnlineType.Text = ""
+            Dim seen As List(Of String) = Answering(Function(t) DialogResult.OK, Sub() f.CmdView.PerformClick())
+            Assert.Equal({"Invalid Receipt Type"}, seen.ToArray())
+            f.cboOnlineType.Text = "INWARD"
+            If f.CboCashCounter.Items.Count = 0 Then f.CboCashCounter.Items.Add("COUNTER`C1")
+            f.CboCashCounter.SelectedIndex = 0
+            f.CboBranch.Text = "NO BRANCH"
+            seen = Answering(Function(t) DialogResult.OK, Sub() f.CmdView.PerformClick())
+            Assert.Equal({"Invalid Branch Selection"}, seen.ToArray())
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
 End Class
