@@ -7,7 +7,7 @@ Partial Public Class frmTaged
     Inherits System.Windows.Forms.Form
 
     Private Sub TxtOrdLine_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtOrdLine.Enter
-        BackColorSk(sender)
+        BackColorSk(sender, 1)
     End Sub
     Private Sub TxtOrdLine_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtOrdLine.KeyDown
         If e.KeyCode = Keys.Enter Then
@@ -32,7 +32,7 @@ Partial Public Class frmTaged
     End Sub
 
     Private Sub TxtIGICt_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtIGICt.Enter
-        BackColorSk(sender)
+        BackColorSk(sender, 1)
     End Sub
 
     Private Sub TxtIGICt_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtIGICt.KeyDown
@@ -71,7 +71,7 @@ Partial Public Class frmTaged
     End Sub
 
     Private Sub TxtIGIRate_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtIGIRate.Enter
-        BackColorSk(sender)
+        BackColorSk(sender, 1)
     End Sub
 
     Private Sub TxtIGIRate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtIGIRate.KeyDown
