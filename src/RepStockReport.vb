@@ -1,54 +1,26 @@
-''' <summary>
-''' The stock report viewer. The calling screen fills a work table, sets conset.StockFilter to
-''' the report it built and conset.ReportOrder to its sort, writes the heading into LblHead and
-''' LblReportName, and clicks CmdReport, which reads the work table into the grid with a total
-''' row.
-''' </summary>
-Public Class RepStockReport
-
-    Public Sub New()
-        InitializeComponent()
-        Me.MdiParent = MainForm
-    End Sub
+' RepStockReport: the stock report viewer that FrmPurSalesCompareReport and FrmLotCompare open.
+' The callers build the work table and set StockFilter and ReportOrder (module conset), then call
+' CmdReport_Click; the report lists that work table's rows in the order given.
+Imports System.Data.SqlClient
+Partial Public Class RepStockReport
+    Inherits System.Windows.Forms.Form
 
     Public Sub CmdReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdReport.Click
-        Dim Str As String = ""
-        Select Case UCase(Trim(StockFilter))
+        Dim Table As String
+        Select Case Trim(StockFilter)
             Case "VENDORWISEPURSALCOMPARE"
-                ' SKSalPurComp: one row per vendor with the pieces and amount purchased and sold.
-                Str = "select VendorName,PurQty,SalQty,PurAmount,SalAmount from SKSalPurComp " & ReportOrder
+                ' Purchase and sales per supplier (maker), built into SKSalPurComp by the caller.
+                Table = "SKSalPurComp"
             Case Else
                 Exit Sub
         End Select
-        Dim dt As New DataTable
-        Dim ada As New SqlClient.SqlDataAdapter(Str, TranCon)
-        ada.Fill(dt)
-        With Msf
-            .DataSource = Nothing
-            .Rows.Count = 1 : .Cols.Count = dt.Columns.Count + 1
-            .Cols(0).Width = 40
-            For C As Integer = 0 To dt.Columns.Count - 1
-                .Item(0, C + 1) = dt.Columns(C).ColumnName
-            Next
-            Dim Tot(dt.Columns.Count - 1) As Double
-            For R As Integer = 0 To dt.Rows.Count - 1
-                .Rows.Count += 1
-                .Item(.Rows.Count - 1, 0) = R + 1
-                For C As Integer = 0 To dt.Columns.Count - 1
-                    .Item(.Rows.Count - 1, C + 1) = dt.Rows(R).Item(C) & ""
-                    If IsNumeric(dt.Rows(R).Item(C) & "") Then Tot(C) += Val(dt.Rows(R).Item(C) & "")
-                Next
-            Next
-            .Rows.Count += 1
-            .Item(.Rows.Count - 1, 1) = "TOTAL"
-            For C As Integer = 1 To dt.Columns.Count - 1
-                .Item(.Rows.Count - 1, C + 1) = Tot(C)
-            Next
-            .Cols(1).Width = 250
-        End With
+        Dim Dt As New DataTable
+        Dim Da As New SqlDataAdapter("select VendorName,Maker,PurQty,SalQty,PurAmount,SalAmount from " & Table & " " & ReportOrder, TranCon)
+        Da.Fill(Dt)
+        Msf.DataSource = Dt
     End Sub
 
-    Private Sub CmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdExit.Click
+    Private Sub CmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdClose.Click
         Me.Close()
     End Sub
 End Class
