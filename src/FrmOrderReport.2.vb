@@ -13,7 +13,7 @@ Partial Public Class FrmOrderReport
     ''' maximize by the user is undone whenever focus comes back. The fixed size is 1250 by 600
     ''' pixels.
     ''' </summary>
-    Private Sub FrmOrderReport_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FrmOrderReport_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Me.Width = 1250
         Me.Height = 600
         ' A maximized or minimized form is returned to a normal window, so the fixed width and

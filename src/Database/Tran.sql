@@ -2110,7 +2110,18 @@ CREATE TABLE JewelOrderStone (
     Tax decimal(20,2) NULL,
     DeliveryUpStaff int NULL,
     Procode int NULL,
-    SalesMan int NULL
+    SalesMan int NULL,
+    DueDate datetime NULL,
+    SRDate datetime NULL,
+    TagID varchar(50) NULL,
+    DiaStnWt decimal(20,3) NULL,
+    DiaStnWtCt decimal(20,3) NULL,
+    DiaStnWtGm decimal(20,3) NULL,
+    DiamondAmt decimal(20,2) NULL,
+    StoneAmt decimal(20,2) NULL,
+    Total decimal(20,2) NULL,
+    BillType varchar(100) NULL,
+    SmithCode int NULL
 )
 GO
 
