@@ -2128,7 +2128,17 @@ CREATE TABLE JewelOrderEstStone (
     TotalBeforeDisc decimal(20,2) NULL,
     WasGm decimal(20,3) NULL,
     Advance decimal(20,2) NULL,
-    SEstNo int NULL
+    SEstNo int NULL,
+    DueDate datetime NULL,
+    SRDate datetime NULL,
+    TagID varchar(50) NULL,
+    DiaStnWt decimal(20,3) NULL,
+    DiaStnWtCt decimal(20,3) NULL,
+    DiaStnWtGm decimal(20,3) NULL,
+    DiamondAmt decimal(20,2) NULL,
+    StoneAmt decimal(20,2) NULL,
+    BillType varchar(100) NULL,
+    SmithCode int NULL
 )
 GO
 
@@ -2180,7 +2190,18 @@ CREATE TABLE JewelOrderStone (
     DeliveryUpStaff int NULL,
     Procode int NULL,
     SalesMan int NULL,
-    SEstNo int NULL
+    SEstNo int NULL,
+    DueDate datetime NULL,
+    SRDate datetime NULL,
+    TagID varchar(50) NULL,
+    DiaStnWt decimal(20,3) NULL,
+    DiaStnWtCt decimal(20,3) NULL,
+    DiaStnWtGm decimal(20,3) NULL,
+    DiamondAmt decimal(20,2) NULL,
+    StoneAmt decimal(20,2) NULL,
+    Total decimal(20,2) NULL,
+    BillType varchar(100) NULL,
+    SmithCode int NULL
 )
 GO
 
