@@ -9,6 +9,7 @@ if [ -x src/Database/load.sh ]; then src/Database/load.sh; fi
 dotnet build tests/OBVITO.Tests.vbproj -nologo -v q
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 mkdir -p tests/results
+rm -f tests/results/results.xml
 set +e
 xvfb-run -a mono "$runner" tests/bin/Debug/net48/OBVITO.Tests.dll -noshadow -parallel none -xml tests/results/results.xml
 rc=$?

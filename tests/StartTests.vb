@@ -43,8 +43,34 @@ Public Class StartTests
         RemoveHandler f.Load, CType([Delegate].CreateDelegate(GetType(EventHandler), f, load), EventHandler)
         f.Show()
         f.Picture1.Visible = False
+        StartWatchdog()
         Return f
     End Function
+
+    Private Shared Watchdog As Timer
+
+    ''' <summary>
+    ''' Under Xvfb nobody answers a message box that a test does not expect, and the whole run
+    ''' would wait there. One left open for 20 seconds is answered No, and its text written out.
+    ''' </summary>
+    Private Shared Sub StartWatchdog()
+        If Watchdog IsNot Nothing Then Watchdog.Dispose()
+        Dim seen As New Dictionary(Of Form, Date)
+        Watchdog = New Timer With {.Interval = 1000}
+        AddHandler Watchdog.Tick, Sub()
+                                      For Each box As Form In Application.OpenForms
+                                          If box.GetType().Name.Contains("MessageBox") AndAlso box.Visible Then
+                                              If Not seen.ContainsKey(box) Then seen(box) = Now
+                                              If Now.Subtract(seen(box)).TotalSeconds > 20 Then
+                                                  Console.WriteLine("Unanswered message box closed: " & box.Text)
+                                                  box.DialogResult = DialogResult.No
+                                              End If
+                                              Exit For
+                                          End If
+                                      Next
+                                  End Sub
+        Watchdog.Start()
+    End Sub
 
     ''' <summary>A fresh main window (default instance), as the start makes it.</summary>
     Private Shared Function NewMainForm() As MainForm
