@@ -600,10 +600,10 @@ Partial Module conset
     Public FrDate As Date
     Public ToDate As Date, ServerDate As Date
     ''' <summary>
-    ''' E1 and SKClick are Nothing until assigned. Passing one of them to a handler that reads its
-    ''' members would throw.
+    ''' E1 stands for the Enter key when a handler is called directly. SKClick is Nothing until
+    ''' assigned.
     ''' </summary>
-    Public E1 As EventArgs
+    Public E1 As EventArgs = New KeyEventArgs(Keys.Enter)
     Public SKClick As EventArgs
 #End Region
 
