@@ -337,4 +337,84 @@ Public Class TaggingTests
         End Try
     End Sub
 
+    ' ---- FrmTagInternalTransfer: a tag moved to another sub-product ----
+
+    <Fact>
+    Public Sub InternalTransferMovesTheTagToTheOtherSubProduct()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = NewCode()
+        NewProduct(code, "ITFROM" & code)
+        Dim target As Integer = NewCode()
+        NewProduct(target, "ITTO" & target)
+        Dim tag As String = "IT" & code
+        NewTag(tag, code, 7.5D, 7.25D)
+        Exec(conset.TRANDB, "update Taged set LotNo=0 where TagId=@t", P("@t", tag))
+        ' The screens hand E1 on to the key handlers they re-enter as though Enter was pressed
+        ' (TxtTagNo_KeyDown: "F3 and F6 re-enter this handler with E1").
+        conset.E1 = New KeyEventArgs(Keys.Enter)
+        ' MnuBarcodeInternalTransfer_Click
+        main.Picture1.Visible = False
+        Dim Forms = Global.OBVITO.My.MyProject.Forms
+        If Not Forms.FrmTagInternalTransfer.Visible Then Forms.FrmTagInternalTransfer.Show() Else Forms.FrmTagInternalTransfer.WindowState = FormWindowState.Normal
+        Dim f As FrmTagInternalTransfer = Forms.FrmTagInternalTransfer
+        f.AddCnt = Val(conset.SKAllowCnt("MnuBarcodeInternalTransfer", Val(main.lblUserCode.Text), "AddCnt"))
+        PhotosForNativeGdi()
+        Try
+            f.CmdAdd.PerformClick()
+            f.TxtTagNo.Text = tag
+            Answering(Function(t) DialogResult.OK, Sub() Key(f, "TxtTagNo_KeyDown", f.TxtTagNo, Keys.Enter))
+            Assert.Equal(7.5, Val(f.TxtGrsWt.Text))
+            f.CboSubProductTo.Text = "ITTO" & target & " SUB`" & target
+            Key(f, "CboSubProductTo_KeyDown", f.CboSubProductTo, Keys.Enter)
+            Assert.Equal(2, f.MsfTransfer.Rows.Count)
+            Assert.Equal(tag, CStr(f.MsfTransfer.Item(1, 1)))
+            Assert.Equal("7.500", f.TxtGrsWtTot.Text)
+            ' Escape saves; the label print is declined.
+            Dim seen As List(Of String) = Answering(Function(t) If(t.Contains("Do You Want Save"), DialogResult.Yes, DialogResult.No),
+                                                    Sub() Key(f, "TxtTagNo_KeyDown", f.TxtTagNo, Keys.Escape))
+            Assert.Contains(seen, Function(t) t.Contains("Internal Transfer Success"))
+            ' The old tag row is issued as an internal transfer, and the tag stands again in stock
+            ' under the new sub-product.
+            Assert.Equal("ISI", CStr(Scalar(conset.TRANDB, "select IType from Taged where TagId=@t and SubCode=@c", P("@t", tag), P("@c", code))))
+            Assert.Equal(1, CInt(Scalar(conset.TRANDB, "select count(*) from Taged where TagId=@t and SubCode=@s and IDate is null and isnull(De,'')<>'Y'", P("@t", tag), P("@s", target))))
+            Assert.Equal(7.5D, CDec(Scalar(conset.TRANDB, "select GrsWeight from Taged where TagId=@t and SubCode=@s", P("@t", tag), P("@s", target))))
+            Assert.Equal(CDec(target), CDec(Scalar(conset.TRANDB, "select ProCode from Taged where TagId=@t and SubCode=@s", P("@t", tag), P("@s", target))))
+        Finally
+            conset.E1 = Nothing
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub InternalTransferRefusesATagWithoutATargetSubProduct()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = NewCode()
+        NewProduct(code, "ITNONE" & code)
+        Dim tag As String = "IN" & code
+        NewTag(tag, code, 3D, 3D)
+        Exec(conset.TRANDB, "update Taged set LotNo=0 where TagId=@t", P("@t", tag))
+        conset.E1 = New KeyEventArgs(Keys.Enter)
+        main.Picture1.Visible = False
+        Dim Forms = Global.OBVITO.My.MyProject.Forms
+        If Not Forms.FrmTagInternalTransfer.Visible Then Forms.FrmTagInternalTransfer.Show() Else Forms.FrmTagInternalTransfer.WindowState = FormWindowState.Normal
+        Dim f As FrmTagInternalTransfer = Forms.FrmTagInternalTransfer
+        PhotosForNativeGdi()
+        Try
+            f.CmdAdd.PerformClick()
+            f.TxtTagNo.Text = tag
+            Answering(Function(t) DialogResult.OK, Sub() Key(f, "TxtTagNo_KeyDown", f.TxtTagNo, Keys.Enter))
+            f.CboSubProductTo.Text = "NOTHING"
+            Dim seen As List(Of String) = Answering(Function(t) DialogResult.OK, Sub() Key(f, "CboSubProductTo_KeyDown", f.CboSubProductTo, Keys.Enter))
+            Assert.Equal({"Invalid SubProduct Name To"}, seen.ToArray())
+            Assert.Equal(1, f.MsfTransfer.Rows.Count)
+            ' With nothing on the list, Escape saves nothing.
+            seen = Answering(Function(t) DialogResult.OK, Sub() Key(f, "TxtTagNo_KeyDown", f.TxtTagNo, Keys.Escape))
+            Assert.Equal({"No Record Found"}, seen.ToArray())
+            Assert.Equal(0, CInt(Scalar(conset.TRANDB, "select count(*) from Taged where TagId=@t and IDate is not null", P("@t", tag))))
+        Finally
+            conset.E1 = Nothing
+            f.Close()
+        End Try
+    End Sub
+
 End Class

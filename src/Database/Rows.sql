@@ -17,6 +17,9 @@ GO
 
 if not exists (select * from PARAMCONTROL where ParamCode='DEFAULTBRANCHCODE')
 insert into PARAMCONTROL (ParamCode,ParamLong) values ('DEFAULTBRANCHCODE',1)
+-- IGICHARGESSUBCODE: the tagging screens read it as a number on load; 0 = no IGI charge sub-product.
+if not exists (select * from PARAMCONTROL where ParamCode='IGICHARGESSUBCODE')
+insert into PARAMCONTROL (ParamCode,ParamLong) values ('IGICHARGESSUBCODE',0)
 GO
 
 -- The first user. The login asks only for the password: admin.
