@@ -16,8 +16,8 @@ Partial Public Class frmTagedPCUpDate
         Me.KeyPreview = True
         ' Reading through the default My.Forms instance creates a fresh main form if none exists,
         ' and these labels would then show its design-time text.
-        lblUserName.Text = My.Forms.frmSKSUNMAIN.LBLUSERNAME.Text
-        lblUserCode.Text = My.Forms.frmSKSUNMAIN.lblusercode.Text
+        lblUserName.Text = frmSKSUNMAIN.LBLUSERNAME.Text
+        lblUserCode.Text = frmSKSUNMAIN.lblusercode.Text
         ' Comes after the size is set, so a maximized or minimized form goes back to the normal
         ' state at 1020 x 555.
         Me.WindowState = FormWindowState.Normal
