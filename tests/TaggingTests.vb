@@ -417,4 +417,54 @@ Public Class TaggingTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub InternalTransferTakesTheTagsPickedInTheBulkBarcodeList()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = NewCode()
+        NewProduct(code, "BKFROM" & code)
+        Dim target As Integer = NewCode()
+        NewProduct(target, "BKTO" & target)
+        Dim tags As String() = {"BA" & code, "BB" & code}
+        For Each t As String In tags
+            NewTag(t, code, 2D, 2D)
+            Exec(conset.TRANDB, "update Taged set LotNo=0 where TagId=@t", P("@t", t))
+        Next
+        conset.E1 = New KeyEventArgs(Keys.Enter)
+        main.Picture1.Visible = False
+        Dim Forms = Global.OBVITO.My.MyProject.Forms
+        If Not Forms.FrmTagInternalTransfer.Visible Then Forms.FrmTagInternalTransfer.Show() Else Forms.FrmTagInternalTransfer.WindowState = FormWindowState.Normal
+        Dim f As FrmTagInternalTransfer = Forms.FrmTagInternalTransfer
+        PhotosForNativeGdi()
+        ' The operator scans both tags and a tag that is not in stock into the bulk list, then Ok.
+        Dim scanner As New Timer With {.Interval = 200}
+        AddHandler scanner.Tick, Sub()
+                                     Dim bulk As FrmBarcodeBulk = Nothing
+                                     For Each o As Form In Application.OpenForms
+                                         If TypeOf o Is FrmBarcodeBulk AndAlso o.Visible Then bulk = CType(o, FrmBarcodeBulk)
+                                     Next
+                                     If bulk Is Nothing Then Exit Sub
+                                     scanner.Stop()
+                                     For Each t As String In {tags(0), "NOSUCH" & code, tags(1)}
+                                         bulk.TxtTagNo.Text = t
+                                         Key(bulk, "TxtTagNo_KeyDown", bulk.TxtTagNo, Keys.Enter)
+                                     Next
+                                     bulk.CmdOk.PerformClick()
+                                 End Sub
+        Try
+            f.CmdAdd.PerformClick()
+            f.CboSubProductTo.Text = "BKTO" & target & " SUB`" & target
+            scanner.Start()
+            Dim seen As List(Of String) = Answering(Function(t) If(t.Contains("Multy Barcode"), DialogResult.Yes, DialogResult.OK), Sub() Key(f, "TxtTagNo_KeyDown", f.TxtTagNo, Keys.F3))
+            Assert.Single(seen, Function(t) t = "Invalid TagNo")
+            Assert.Equal(3, f.MsfTransfer.Rows.Count)
+            Assert.Equal(tags(0), CStr(f.MsfTransfer.Item(1, 1)))
+            Assert.Equal(tags(1), CStr(f.MsfTransfer.Item(2, 1)))
+            Assert.Equal(CDbl(target), Val(f.MsfTransfer.Item(2, 12)))
+        Finally
+            scanner.Dispose()
+            conset.E1 = Nothing
+            f.Close()
+        End Try
+    End Sub
+
 End Class
