@@ -157,6 +157,7 @@ Partial Public Class frmTagedPCUpDate
             MsgBox("Date Session Failed")
             Me.Close()
         End If
+        DsDate.Close()
         ' Records which lot list is showing: RE here, AS from Button2.
         Flag = "RE"
         Dim Sqlcon As New SqlConnection

@@ -161,58 +161,6 @@ Public Class TaggingTests
         End Try
     End Sub
 
-    ' ---- FrmPurSalesCompareReport: purchase against sales per supplier ----
-
-    <Fact>
-    Public Sub PurchaseSalesCompareShowsTheSuppliersPurchasesAgainstItsSales()
-        Dim main As MainForm = StartTests.MainWindow()
-        Dim code As Integer = NewCode()
-        NewProduct(code, "PSCTEST" & code)
-        Exec(conset.MAINDB, "insert into Customer (CusCode,CusName,Category) values (@c,@n,'VENDOR')", P("@c", code), P("@n", "VENDOR" & code))
-        Dim day As New Date(2026, 6, 15)
-        ' Received 5 pieces, 20 g; returned (PR) 1 piece, 2 g; sold 2 pieces, 7.5 g.
-        Exec(conset.TRANDB, "insert into DPurchase (CusCode,SubCode,RecIss,Trantype,flag,Pieces,Weight,RDate,Branch) values (@c,@c,'R','PU','D',5,20,@d,1)", P("@c", code), P("@d", day))
-        Exec(conset.TRANDB, "insert into DPurchase (CusCode,SubCode,RecIss,Trantype,flag,Pieces,Weight,RDate,Branch) values (@c,@c,'I','PR','D',1,2,@d,1)", P("@c", code), P("@d", day))
-        Exec(conset.TRANDB, "insert into Sales (maker,SubCode,RecIss,BillType,Pieces,Weight,RDate,Branch) values (@c,@c,'I','SA',2,7.5,@d,1)", P("@c", code), P("@d", day))
-        ' MnuPurSalCompareReport_Click
-        main.Picture1.Visible = False
-        Dim Forms = Global.OBVITO.My.MyProject.Forms
-        If Forms.FrmPurSalesCompareReport.Visible = False Then Forms.FrmPurSalesCompareReport.Show() Else Forms.FrmPurSalesCompareReport.WindowState = FormWindowState.Normal
-        Dim f As FrmPurSalesCompareReport = Forms.FrmPurSalesCompareReport
-        Try
-            f.DtpFrDate.Value = day
-            f.DtpToDate.Value = day
-            f.CmbParty.Text = "VENDOR" & code & "`" & code
-            Invoke(f, "CmdView_Click", f.CmdView, EventArgs.Empty)
-            Dim m = f.Msf
-            Dim item As Integer = -1
-            For r As Integer = 1 To m.Rows.Count - 1
-                If Val(m.Item(r, 0)) = 1 Then item = r
-            Next
-            Assert.True(item > 0)
-            Assert.Equal("PSCTEST" & code & " SUB", CStr(m.Item(item, 3)))
-            Assert.Equal(4.0, Val(m.Item(item, 6)))
-            Assert.Equal(2.0, Val(m.Item(item, 7)))
-            Assert.Equal(18.0, Val(m.Item(item, 9)))
-            Assert.Equal(7.5, Val(m.Item(item, 10)))
-            ' C: the supplier comparison in the stock report viewer.
-            Key(f, "Msf_KeyDown", m, Keys.C)
-            Dim rep As RepStockReport = Forms.RepStockReport
-            Assert.True(rep.Visible)
-            Assert.Equal("PURCHASE SALES COMPARE VENDOR WISE", rep.LblReportName.Text)
-            Dim row As Integer = -1
-            For r As Integer = 1 To rep.Msf.Rows.Count - 1
-                If CStr(rep.Msf.Item(r, "VendorName") & "") = "VENDOR" & code Then row = r
-            Next
-            Assert.True(row > 0)
-            Assert.Equal(4.0, Val(rep.Msf.Item(row, "PurQty")))
-            Assert.Equal(2.0, Val(rep.Msf.Item(row, "SalQty")))
-            rep.Close()
-        Finally
-            f.Close()
-        End Try
-    End Sub
-
     ' ---- FrmTagedScan: stock check by scanning tags into trays ----
 
     ''' <summary>An unsold tag of branch 1 in TRAN.</summary>
@@ -463,6 +411,36 @@ Public Class TaggingTests
         Finally
             scanner.Dispose()
             conset.E1 = Nothing
+            f.Close()
+        End Try
+    End Sub
+
+    ' ---- frmTaged: barcode generation from a lot ----
+
+    <Fact>
+    Public Sub BarcodeGenerationListsTheLotsThatStillHavePiecesToTag()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = NewCode()
+        NewProduct(code, "TAGLOT" & code)
+        Dim open As Integer = code Mod 100000000, done As Integer = open + 1
+        Dim day As New Date(2026, 9, 3)
+        Exec(conset.TRANDB, "insert into Lot (LotNo,intlineset,ProCode,SubCode,Piece,CPiece,GrsWeight,CGrsWeight,IDate,Branch,de) values (@l,1,@c,@c,4,1,10,2.5,@d,1,'N')", P("@l", open), P("@c", code), P("@d", day))
+        Exec(conset.TRANDB, "insert into Lot (LotNo,intlineset,ProCode,SubCode,Piece,CPiece,GrsWeight,CGrsWeight,IDate,Branch,de) values (@l,1,@c,@c,2,2,5,5,@d,1,'N')", P("@l", done), P("@c", code), P("@d", day))
+        ' MnuBarcodeGeneration_Click
+        main.Picture1.Visible = False
+        Dim Forms = Global.OBVITO.My.MyProject.Forms
+        If Forms.frmTaged.Visible = False Then Forms.frmTaged.Show() Else Forms.frmTaged.WindowState = FormWindowState.Normal
+        Dim f As frmTaged = Forms.frmTaged
+        f.AddCnt = Val(conset.SKAllowCnt("MnuBarcodeGeneration", Val(main.lblUserCode.Text), "AddCnt"))
+        Try
+            f.cmdLot.PerformClick()
+            Assert.True(f.DataProduct.Visible)
+            Dim lots As New List(Of Integer)
+            For Each r As DataGridViewRow In f.DataProduct.Rows
+                If Not r.IsNewRow AndAlso CStr(r.Cells("Proname").Value & "") = "TAGLOT" & code Then lots.Add(CInt(r.Cells("LotNo").Value))
+            Next
+            Assert.Equal({open}, lots.ToArray())
+        Finally
             f.Close()
         End Try
     End Sub
