@@ -91,4 +91,12 @@ Partial Public Class FrmBarcodeBulk
         Tags.Rows.Clear()
         CmdOk_Click(CmdOk, e)
     End Sub
+
+    ''' <summary>
+    ''' The dialog is only hidden when it closes; it lets go of the screen that opened it here, so
+    ''' that disposing it later (or finalizing it) does not lay out that screen again.
+    ''' </summary>
+    Private Sub FrmBarcodeBulk_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        Me.Owner = Nothing
+    End Sub
 End Class
