@@ -135,7 +135,7 @@ Partial Public Class FrmGiftIssueT
                 With DataProduct
                     ' The old binding is dropped before rebinding so that the grid builds its
                     ' columns afresh.
-                    .DataSource = ""
+                    .DataSource = Nothing
                     .DataSource = TranDs.Tables("SKSavTranl" & Node_ID)
                     ' Widths go by position and follow the select order: No, RDate, Amount,
                     ' Weight, Rate, Flag.

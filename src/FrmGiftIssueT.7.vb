@@ -141,7 +141,7 @@ Partial Public Class FrmGiftIssueT
             With DataProduct
                 ' The grid is unbound before rebinding so the previous account's columns are
                 ' dropped. The widths below follow the column order of the query.
-                .DataSource = ""
+                .DataSource = Nothing
                 .DataSource = dataset.Tables("SKSavTranl" & Node_ID)
                 .Columns(0).Width = 25
                 .Columns(1).Width = 75

@@ -6,9 +6,11 @@ Partial Public Class FrmGiftIssueT
     Dim StrNonTag As String = ""
     Dim StockCategoryRep As Object = "N"
     Dim cuspurity As Double = 0.0
-    Public Con As New OleDbConnection
+    ' Not made here: this screen never uses them, and Mono's OleDb cannot make a connection or
+    ' a command builder (it throws, and so does the finalizer of the half-made object).
+    Public Con As OleDbConnection
     Public Ada1 As New OleDbDataAdapter
-    Public cmd1 As New OleDbCommandBuilder
+    Public cmd1 As OleDbCommandBuilder
     Public Dt1 As New DataTable
 
 
@@ -307,7 +309,7 @@ TransLok:
         End If
 
     End Sub
-    Private Sub TxtNoIns_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtNoIns_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtNoIns.Enter
         BackColorSk(sender, 1)
     End Sub
 End Class

@@ -1,7 +1,7 @@
 Partial Public Class FrmGiftIssueT
     Inherits System.Windows.Forms.Form
 
-    Private Sub TxtNoIns_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtNoIns_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtNoIns.KeyDown
         ' Only Enter (key code 13) runs the lookup; other keys do nothing here.
         If e.KeyCode = 13 Then
             Dim DrSch As SqlClient.SqlDataReader
@@ -32,7 +32,7 @@ Partial Public Class FrmGiftIssueT
         End If
     End Sub
 
-    Private Sub TxtNoIns_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtNoIns_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtNoIns.Leave
         BackColorSk(sender, 0)
     End Sub
 

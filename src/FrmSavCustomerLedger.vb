@@ -68,9 +68,11 @@ Public Class FrmSavCustomerLedger
     Dim cond As Integer
     Dim Printformats As Integer
     Dim TempValue As String
-    Public Con As New OleDbConnection
+    ' Not made here: this screen never uses them, and Mono's OleDb cannot make a connection or
+    ' a command builder (it throws, and so does the finalizer of the half-made object).
+    Public Con As OleDbConnection
     Public Ada1 As New OleDbDataAdapter
-    Public cmd1 As New OleDbCommandBuilder
+    Public cmd1 As OleDbCommandBuilder
     Public Dt1 As New DataTable
     Public Row As DataRow
     Private Shared R1 As Integer
@@ -524,7 +526,7 @@ Public Class FrmSavCustomerLedger
             Dim ds As New DataSet()
             da.Fill(ds, "SKSavTranl" & Node_ID)
             With DataProduct
-                .DataSource = ""
+                .DataSource = Nothing
                 .DataSource = ds.Tables("SKSavTranl" & Node_ID)
                 ' These indexes follow the select list: 0 No, 1 RDate, 2 Amount, 3 Weight, 4 Rate,
                 ' 5 Flag, 6 RecIssNo, ... 13 RefNo, 14 Rno, 15 TotWt, 16 UpStaff, 17 schemecode,

@@ -4711,7 +4711,8 @@ CREATE TABLE SavTran (
     EdiDated datetime NULL,
     EdiStaff int NULL,
     EdiTime varchar(20) NULL,
-    Remarks1 varchar(500) NULL
+    Remarks1 varchar(500) NULL,
+    Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY
 )
 GO
 
@@ -4766,7 +4767,8 @@ CREATE TABLE SavTranL (
     EdiDated datetime NULL,
     EdiStaff int NULL,
     EdiTime varchar(20) NULL,
-    Remarks1 varchar(500) NULL
+    Remarks1 varchar(500) NULL,
+    Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY
 )
 GO
 

@@ -1,0 +1,232 @@
+Imports System.Data.SqlClient
+Imports OBVITO
+
+' Area V, savings schemes and gifts: each screen opened as its menu handler opens it, behind the
+' licence check (StartTests.MainWindow), against the shared databases DDDDD*. Every test makes its
+' own scheme, customer and savings account with unique codes and reads back only its own rows.
+Public Class SavingsTests
+
+    Private Const Master As String = "Data Source=127.0.0.1,14330;User ID=sa;Password=obvito;Initial Catalog="
+    Private Shared ReadOnly Rnd As New Random()
+
+    Private Shared Function Exec(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter) As Object
+        Using con As New SqlConnection(Master & db)
+            con.Open()
+            Dim cmd As New SqlCommand(sql, con)
+            cmd.Parameters.AddRange(params)
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
+
+    Private Shared Function P(ByVal name As String, ByVal value As Object) As SqlParameter
+        Return New SqlParameter(name, value)
+    End Function
+
+    ''' <summary>The account code a parameter names (the savings codes the screens post under),
+    ''' set to the given value when the installation has none yet.</summary>
+    Private Shared Function Code(ByVal param As String, ByVal value As Integer) As Integer
+        Exec(conset.MAINDB, "if not exists (select * from ParamControl where paramcode=@c) insert into ParamControl (paramcode,paramlong) values (@c,@v)", P("@c", param), P("@v", value))
+        Return CInt(Exec(conset.MAINDB, "select paramlong from ParamControl where paramcode=@c", P("@c", param)))
+    End Function
+
+    ''' <summary>A scheme, a customer and an open savings account of it joined on the day given,
+    ''' with one receipt a month of the amount given under the savings code.</summary>
+    Private Class Account
+        Public Scheme As Integer, SchemeName As String, CusCode As Long, SavNo As String, CusName As String
+        Public SavCode As Integer, BonusCode As Integer, DiffCode As Integer
+        Public Sub New(ByVal joined As Date, ByVal amount As Decimal, ByVal receipts As Integer)
+            SavCode = Code("SAVINGSCODE", 9101) : BonusCode = Code("SAVINGSBONUSCODE", 9102) : DiffCode = Code("SAVINGSDIFFCODE", 9103)
+            SyncLock Rnd
+                Scheme = Rnd.Next(100000, 900000) : CusCode = Rnd.Next(100000000, 900000000)
+            End SyncLock
+            SchemeName = "VSCHEME " & Scheme : CusName = "V CUSTOMER " & CusCode : SavNo = "V" & Scheme
+            Exec(conset.MAINDB, "insert into Scheme (schemecode,SchemeName,Active,No_Ins,WeightCash,Ins_Amount,YearControl) values (@s,@n,'Y',11,'C',@a,'2627')", P("@s", Scheme), P("@n", SchemeName), P("@a", amount))
+            Exec(conset.MAINDB, "insert into Customer (cuscode,CusName,Cell,City) values (@c,@n,'9000000001','MADURAI')", P("@c", CusCode), P("@n", CusName))
+            Exec(conset.TRANDB, "insert into SavMaster (SavNo,SchemeCode,Cuscode,branch,Jdate,Amount,AgentCode,de,closed) values (@v,@s,@c,1,@j,@a,0,'N','N')", P("@v", SavNo), P("@s", Scheme), P("@c", CusCode), P("@j", joined), P("@a", amount))
+            For i As Integer = 1 To receipts
+                AddReceipt(joined.AddMonths(i - 1), amount, i, SavCode, "")
+            Next
+        End Sub
+        Public Sub AddReceipt(ByVal day As Date, ByVal amount As Decimal, ByVal no As Integer, ByVal account As Integer, ByVal remarks As String)
+            Exec(conset.TRANDB, "insert into SavTran (SavNo,schemecode,RecDate,Amount,Weight,RecIss,CusCode,TCuscode,Branch,RecIssNo,No_Ins,Remarks,Flag,de,UpDated,UpTime) values (@v,@s,@d,@a,0,'R',@k,@c,1,@r,@n,@m,'C','N',@d,'10:00:00')",
+                 P("@v", SavNo), P("@s", Scheme), P("@d", day), P("@a", amount), P("@k", account), P("@c", CusCode), P("@r", 800000 + no), P("@n", no), P("@m", remarks))
+        End Sub
+    End Class
+
+    Private Shared Sub Check(ByVal list As ListView, ByVal code As Long)
+        For Each item As ListViewItem In list.Items
+            item.Checked = Val(Mid(item.Text, InStr(item.Text, "`") + 1)) = code And InStr(item.Text, "`") > 0
+        Next
+    End Sub
+
+    ''' <summary>Chooses an entry of a list box as the operator does, adding it when the list
+    ''' lacks it.</summary>
+    Private Shared Sub Pick(ByVal box As ComboBox, ByVal entry As String)
+        If Not box.Items.Contains(entry) Then box.Items.Add(entry)
+        box.SelectedItem = entry
+    End Sub
+
+    Private Shared Function FindRow(ByVal grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal col As Integer, ByVal text As String) As Integer
+        For r As Integer = 0 To grid.Rows.Count - 1
+            If Trim(grid.Item(r, col) & "") = text Then Return r
+        Next
+        Return -1
+    End Function
+
+    ' ---- Savings customer ledger (MnuSavingsCustomerLedger) ----
+
+    Private Shared Function OpenLedger(ByVal f As MainForm) As FrmSavCustomerLedger
+        TaggingTests.PhotosForNativeGdi()
+        f.Picture1.Visible = False
+        f.VISIBLES()
+        Dim screen As FrmSavCustomerLedger = Global.OBVITO.My.MyProject.Forms.FrmSavCustomerLedger
+        If screen.Visible = False Then screen.Show() Else screen.WindowState = FormWindowState.Normal : screen.BringToFront()
+        Return screen
+    End Function
+
+    <Fact>
+    Public Sub LedgerListsTheInstalmentsOfASavingsNumberWithTheirTotals()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 6, 5), 1500D, 3)
+        Dim screen As FrmSavCustomerLedger = OpenLedger(f)
+        Try
+            screen.CboSavNo.Text = acc.SavNo
+            screen.CboSavNo_KeyDown(screen.CboSavNo, New KeyEventArgs(Keys.Enter))
+            Assert.Equal(3, screen.DataProduct.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+            Assert.Equal("3", screen.TxtTotIns.Text)
+            Assert.Equal("4500.00", screen.TxtTotAmount.Text)
+            Assert.Contains(acc.SchemeName, screen.CboScheme.Text)
+            Assert.Equal(acc.CusName, screen.LstAdd.Columns(0).Text)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub LedgerTotalsLeaveOutBonusRowsAndTheClosingEntry()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 5, 2), 1000D, 2)
+        ' A bonus row shows in the ledger but is not an instalment; nor is the closing entry.
+        acc.AddReceipt(New Date(2026, 7, 2), 1000D, 3, acc.BonusCode, "")
+        acc.AddReceipt(New Date(2026, 7, 3), 2000D, 4, acc.SavCode, "Savings Closed")
+        Dim screen As FrmSavCustomerLedger = OpenLedger(f)
+        Try
+            screen.CboSavNo.Text = acc.SavNo
+            screen.CboSavNo_KeyDown(screen.CboSavNo, New KeyEventArgs(Keys.Enter))
+            Assert.Equal(4, screen.DataProduct.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+            Assert.Equal("2", screen.TxtTotIns.Text)
+            Assert.Equal("2000.00", screen.TxtTotAmount.Text)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    ' ---- Savings daily transaction report (MnuSavingsDailyTransaction) ----
+
+    <Fact>
+    Public Sub DailyTransactionListsTheReceiptsOfTheSchemeInTheDateRange()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 8, 10), 2500D, 3)   ' receipts on 10 Aug, Sep, Oct
+        f.Picture1.Visible = False
+        f.VISIBLES()
+        Dim screen As frmSavingsDailyTransaction = Global.OBVITO.My.MyProject.Forms.frmSavingsDailyTransaction
+        screen.Show()
+        Try
+            Check(screen.CboScheme, acc.Scheme)
+            Check(screen.CboBranch, 1)
+            screen.DtpFrDate.Value = New Date(2026, 9, 1)
+            screen.DtpToDate.Value = New Date(2026, 10, 31)
+            screen.CmdOk.PerformClick()
+            Dim g As C1.Win.C1FlexGrid.C1FlexGrid = screen.MsfReport
+            Dim head As Integer = FindRow(g, 0, acc.SchemeName)
+            Assert.True(head > 0)
+            ' Only the two receipts inside the range, then the scheme's total.
+            Assert.Equal(acc.SavNo, g.Item(head + 1, 0))
+            Assert.Equal("10/Sep/2026", g.Item(head + 1, 2))
+            Assert.Equal("2500.00", g.Item(head + 1, 3))
+            Assert.Equal(acc.CusName, g.Item(head + 1, 6))
+            Assert.Equal("10/Oct/2026", g.Item(head + 2, 2))
+            Assert.Equal("TOTAL", g.Item(head + 3, 0))
+            Assert.Equal("5000.00", g.Item(head + 3, 3))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    ' ---- Savings abstract report (MnuAbstructReport) ----
+
+    <Fact>
+    Public Sub AbstractCountsTheSchemesAccountsBookedAndRunning()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 9, 15), 1000D, 1)
+        f.Picture1.Visible = False
+        f.VISIBLES()
+        Dim screen As frmSavingsAbstruct = Global.OBVITO.My.MyProject.Forms.frmSavingsAbstruct
+        screen.Show()
+        Try
+            Check(screen.CboScheme, acc.Scheme)
+            Check(screen.CboBranch, 1)
+            screen.DtpFrDate.Value = New Date(2026, 9, 1)
+            screen.DtpToDate.Value = New Date(2026, 9, 30)
+            screen.ChkAbstruct.Checked = True
+            TaggingTests.Answering(Function(t) DialogResult.No, Sub() screen.CmdOk.PerformClick())
+            Dim g As C1.Win.C1FlexGrid.C1FlexGrid = screen.MsfReport
+            Dim row As Integer = FindRow(g, 0, acc.SchemeName)
+            Assert.True(row > 0)
+            Assert.Equal("1", Trim(g.Item(row, 2) & ""))   ' booked by the shop, no agent
+            Assert.Equal("1", Trim(g.Item(row, 5) & ""))   ' still running at the end of the range
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    ' ---- Savings gift issue (MnuGiftIssueNew) ----
+
+    Private Shared Function OpenGiftIssue(ByVal f As MainForm) As FrmGiftIssueT
+        TaggingTests.PhotosForNativeGdi()
+        f.Picture1.Visible = False
+        f.VISIBLES()
+        Dim screen As FrmGiftIssueT = Global.OBVITO.My.MyProject.Forms.FrmGiftIssueT
+        screen.Show()
+        Return screen
+    End Function
+
+    <Fact>
+    Public Sub GiftIssueSavesAGiftRowForTheSavingsNumber()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 20), 1000D, 4)
+        Dim before As Integer = CInt(Exec(conset.TRANDB, "select GiftIssueNo from BControl"))
+        Dim screen As FrmGiftIssueT = OpenGiftIssue(f)
+        Try
+            Pick(screen.CboCashCounter, "COUNTER 1`C1")
+            screen.CboSavNo.Text = acc.SavNo
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.Yes, Sub() TaggingTests.Key(screen, "CboSavNo_KeyDown", screen.CboSavNo, Keys.Enter))
+            Assert.Contains("Issue No : " & (before + 1), seen)
+            Assert.Equal(1, CInt(Exec(conset.TRANDB, "select count(*) from GiftTrans where Savno=@v and SchemeCode=@s and isnull(de,'')<>'Y' and RecIss='I'", P("@v", acc.SavNo), P("@s", acc.Scheme))))
+            Assert.Equal(CDec(acc.CusCode), CDec(Exec(conset.TRANDB, "select CusCode from GiftTrans where Savno=@v", P("@v", acc.SavNo))))
+            Assert.Equal(before + 1, CInt(Exec(conset.TRANDB, "select RecIssNo from GiftTrans where Savno=@v", P("@v", acc.SavNo))))
+            ' The screen is ready for the next issue.
+            Assert.Equal(0, screen.LstSavings.Items.Count)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub GiftIssueRefusesASecondGiftForTheSameSavingsNumber()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 21), 1000D, 2)
+        Exec(conset.TRANDB, "insert into GiftTrans (Savno,SchemeCode,No_Ins,TranDate,RecIss,de) values (@v,@s,0,'2026-05-01','I','N')", P("@v", acc.SavNo), P("@s", acc.Scheme))
+        Dim screen As FrmGiftIssueT = OpenGiftIssue(f)
+        Try
+            Pick(screen.CboCashCounter, "COUNTER 1`C1")
+            screen.CboSavNo.Text = acc.SavNo
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "CboSavNo_KeyDown", screen.CboSavNo, Keys.Enter))
+            Assert.Contains("This Savings No " & acc.SavNo & " Already Gift Issue On 01/May/2026", seen)
+            Assert.Equal(1, CInt(Exec(conset.TRANDB, "select count(*) from GiftTrans where Savno=@v", P("@v", acc.SavNo))))
+            Assert.Equal(0, screen.LstSavings.Items.Count)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+End Class
