@@ -129,6 +129,8 @@ Public Class SavingsTests
         Dim acc As New Account(New Date(2026, 8, 10), 2500D, 3)   ' receipts on 10 Aug, Sep, Oct
         f.Picture1.Visible = False
         f.VISIBLES()
+        ' As at the head office: the branch list holds every branch.
+        conset.HeadOffice = True
         Dim screen As frmSavingsDailyTransaction = Global.OBVITO.My.MyProject.Forms.frmSavingsDailyTransaction
         screen.Show()
         Try
@@ -150,6 +152,7 @@ Public Class SavingsTests
             Assert.Equal("5000.00", g.Item(head + 3, 3))
         Finally
             screen.Close()
+            conset.HeadOffice = False
         End Try
     End Sub
 
@@ -161,6 +164,8 @@ Public Class SavingsTests
         Dim acc As New Account(New Date(2026, 9, 15), 1000D, 1)
         f.Picture1.Visible = False
         f.VISIBLES()
+        ' As at the head office: the branch list holds every branch.
+        conset.HeadOffice = True
         Dim screen As frmSavingsAbstruct = Global.OBVITO.My.MyProject.Forms.frmSavingsAbstruct
         screen.Show()
         Try
@@ -177,6 +182,7 @@ Public Class SavingsTests
             Assert.Equal("1", Trim(g.Item(row, 5) & ""))   ' still running at the end of the range
         Finally
             screen.Close()
+            conset.HeadOffice = False
         End Try
     End Sub
 
