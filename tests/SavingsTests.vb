@@ -121,6 +121,21 @@ Public Class SavingsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub LedgerRefusesASavingsNumberNoYearHolds()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As FrmSavCustomerLedger = OpenLedger(f)
+        Try
+            screen.CboSavNo.Text = "VNONE" & TaggingTests.NewCode()
+            ' Not in this year's database, and there is no database of the year before to look in.
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CboSavNo_KeyDown(screen.CboSavNo, New KeyEventArgs(Keys.Enter)))
+            Assert.Equal({"Invalid Savings No"}, seen.ToArray())
+            Assert.Equal("", screen.TxtTotAmount.Text)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
     ' ---- Savings daily transaction report (MnuSavingsDailyTransaction) ----
 
     <Fact>
@@ -180,6 +195,36 @@ Public Class SavingsTests
             Assert.True(row > 0)
             Assert.Equal("1", Trim(g.Item(row, 2) & ""))   ' booked by the shop, no agent
             Assert.Equal("1", Trim(g.Item(row, 5) & ""))   ' still running at the end of the range
+        Finally
+            screen.Close()
+            conset.HeadOffice = False
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AbstractCountsAnAccountClosedInTheRangeAsClosedNotRunning()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 15), 1000D, 1)
+        Exec(conset.TRANDB, "update SavMaster set closed='Y',closeddate='2026-09-20' where SavNo=@v", P("@v", acc.SavNo))
+        f.Picture1.Visible = False
+        f.VISIBLES()
+        conset.HeadOffice = True
+        Dim screen As frmSavingsAbstruct = Global.OBVITO.My.MyProject.Forms.frmSavingsAbstruct
+        screen.Show()
+        Try
+            Check(screen.CboScheme, acc.Scheme)
+            Check(screen.CboBranch, 1)
+            screen.DtpFrDate.Value = New Date(2026, 9, 1)
+            screen.DtpToDate.Value = New Date(2026, 9, 30)
+            screen.ChkAbstruct.Checked = True
+            TaggingTests.Answering(Function(t) DialogResult.No, Sub() screen.CmdOk.PerformClick())
+            Dim g As C1.Win.C1FlexGrid.C1FlexGrid = screen.MsfReport
+            Dim row As Integer = FindRow(g, 0, acc.SchemeName)
+            Assert.True(row > 0)
+            Assert.Equal("1", Trim(g.Item(row, 1) & ""))   ' open when the range began
+            Assert.Equal("", Trim(g.Item(row, 2) & ""))    ' not booked in the range
+            Assert.Equal("1", Trim(g.Item(row, 4) & ""))   ' closed in the range
+            Assert.Equal("", Trim(g.Item(row, 5) & ""))    ' so no longer running
         Finally
             screen.Close()
             conset.HeadOffice = False
