@@ -280,4 +280,26 @@ Public Class SavingsTests
             screen.Close()
         End Try
     End Sub
+    <Fact>
+    Public Sub GiftIssueViewListsTheIssuesOfTheBranchInTheRange()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 22), 1000D, 1)
+        Exec(conset.TRANDB, "insert into GiftTrans (Savno,SchemeCode,No_Ins,TranDate,RecIss,Branch,Pieces,Amount,RecIssNo,RefNo,de) values (@v,@s,0,'2026-06-14','I',1,1,0,7,7,'N')", P("@v", acc.SavNo), P("@s", acc.Scheme))
+        Exec(conset.TRANDB, "insert into GiftTrans (Savno,SchemeCode,No_Ins,TranDate,RecIss,Branch,Pieces,Amount,RecIssNo,RefNo,de) values (@v,@s,0,'2026-06-14','I',1,1,0,8,8,'Y')", P("@v", acc.SavNo & "D"), P("@s", acc.Scheme))
+        Dim screen As FrmGiftIssueT = OpenGiftIssue(f)
+        Try
+            screen.DtpFrDate.Value = New Date(2026, 6, 14)
+            screen.DtpToDate.Value = New Date(2026, 6, 14)
+            screen.CmdView.PerformClick()
+            Dim g As C1.Win.C1FlexGrid.C1FlexGrid = screen.Msf
+            Assert.True(g.Visible)
+            Dim row As Integer = FindRow(g, 1, acc.SavNo)
+            Assert.True(row > 0)
+            Assert.Equal(acc.SchemeName, g.Item(row, "SchemeName"))
+            Assert.Equal(-1, FindRow(g, 1, acc.SavNo & "D"))        ' a deleted issue is left out
+            Assert.Equal("TOTAL", g.Item(g.Rows.Count - 1, "SubProName"))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
 End Class
