@@ -45,7 +45,7 @@ GO
 -- The screens look up this workstation's cash counter by Node_ID (the last four characters of
 -- the SKID environment variable) and close when there is none.
 if not exists (select * from CashCounter where node_id='$(NODEID)')
-insert into CashCounter (CashCounterCode,CashCounterName,node_id,BranchCode,Active) values ('C1','COUNTER 1','$(NODEID)',1,'Y')
+insert into CashCounter (CashCounterCode,CashCounterName,Cashcounter,node_id,BranchCode,Active) values ('C1','COUNTER 1','COUNTER 1','$(NODEID)',1,'Y')
 GO
 
 if not exists (select * from PROJECT where ProjectCode=1)
