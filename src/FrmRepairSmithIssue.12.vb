@@ -1,0 +1,195 @@
+Imports System.Data.SqlClient
+Partial Public Class FrmRepairSmithIssue
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Opens the screen as the order issue screen opens: the session date of project 4, this
+    ''' workstation's branch and cash counter, the smith categories, then a new entry.
+    ''' </summary>
+    Private Sub FrmRepairSmithIssue_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        Dim DRData As SqlDataReader
+        Me.Width = 1250 : Me.Height = 600
+        SkTimer.Enabled = True
+        DRData = SKDATA("Select Max(CurDate) Dates from DateSession where ProjectCode=4", TranCon)
+        If DRData.Read Then
+            If Trim(DRData.Item("Dates") & "") <> "" Then
+                DtpBillDate.Value = Format(DRData.Item("Dates"), "dd/MMM/yyyy")
+                DateValid = True
+            Else
+                MsgBox("Date Session Failed") : DateValid = False
+            End If
+        Else
+            MsgBox("Date Session Failed") : Me.Close()
+        End If
+        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Replace(Trim(Node_ID), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
+        CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id='" & Replace(Trim(Node_ID), "'", "''") & "'", MainCon, "")
+        CboCategory = FillComboBoxNormal(CboCategory, "Select Distinct Category Name from Customer where isnull(de,'')<>'Y' and CusCode in(Select CusCode from " & TRANDB & ".Dbo.AcHeadMaster where isnull(de,'')<>'Y') Order by Name", MainCon, "")
+        RadioNew.PerformClick()
+    End Sub
+
+    Private Sub SkTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SkTimer.Tick
+        If My.Forms.MainForm.DtpFrDate.Value > My.Forms.MainForm.DtpToDate.Value Then
+            SkTimer.Enabled = False
+            MsgBox("License Expired")
+            End
+        End If
+    End Sub
+
+    Private Sub VisibleSep()
+        For Each f As Form In Application.OpenForms
+            If Trim(f.Tag) <> "mainform" And Trim(f.Name) <> Me.Name Then
+                f.WindowState = FormWindowState.Minimized
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Totals of the issue grid: weight (column 4) and net weight (column 6).</summary>
+    Private Sub Calc()
+        TxtWeight.Text = "" : TxtNetWt.Text = ""
+        With MsfSA
+            For I As Integer = 1 To .Rows.Count - 1
+                TxtWeight.Text = Format(Val(TxtWeight.Text) + Val(.Item(I, 4) & ""), "0.000")
+                TxtNetWt.Text = Format(Val(TxtNetWt.Text) + Val(.Item(I, 6) & ""), "0.000")
+            Next
+        End With
+    End Sub
+
+    ''' <summary>Numbers the visible rows 1, 2, ... in column 0 and moves to the last row.</summary>
+    Private Sub SnoFill(ByVal MsfFill As C1.Win.C1FlexGrid.C1FlexGrid)
+        Dim OldSno As Integer = 0
+        With MsfFill
+            For Cnt As Integer = 1 To .Rows.Count - 1
+                If .Rows(Cnt).Visible = True Then
+                    OldSno = OldSno + 1
+                    .Item(Cnt, 0) = OldSno
+                End If
+            Next
+            .Row = .Rows.Count - 1
+            .Col = 1
+            MsfFill.Focus()
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Enter (or a call with no key, as the new entry makes it) takes the chosen counter and moves
+    ''' on to the smith's category; an empty counter is refused.
+    ''' </summary>
+    Private Sub CboCashCounter_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboCashCounter.KeyDown
+        If e Is Nothing OrElse e.KeyCode = Keys.Enter Then
+            If Trim(CboCashCounter.Text) <> "" Then
+                CboCategory.Focus()
+            Else
+                MsgBox("Please Fill CashCounter")
+                CboCashCounter.Focus()
+            End If
+        End If
+    End Sub
+
+    ''' <summary>The slip's heading on file number 1 (open for output): company, address, title.</summary>
+    Private Sub CompanyHead()
+        PrintLine(1, ChrW(14) & conset.COM & ChrW(18))
+        For Each s As String In {conset.add1, conset.area, conset.city, conset.phone}
+            If Trim(s) <> "" Then PrintLine(1, Chr(27) & Chr(18) & Trim(s))
+        Next
+        PrintLine(1, Chr(27) & Chr(18) & "REPAIR ISSUE TO SMITH  No : " & Val(TxtRecIssNo.Text) & "  Date : " & Format(DtpBillDate.Value, "dd/MMM/yyyy"))
+        PrintLine(1, "")
+    End Sub
+
+    ''' <summary>
+    ''' Saves the grid as one repair issue to the smith, as the order issue screen saves its issue:
+    ''' the next free issue number (BControl.SRepIssNO), one JewelRepairSmith line ('REPAIR SMITH
+    ''' ISSUE', RecIss 'I') for each row with a weight, and each repair's JewelOrder line marked
+    ''' issued to the smith (SIDate, SmithCode and the issue's number, RefNo and year), all in one
+    ''' transaction. The view, the delete and the smith receipt read these rows back.
+    ''' </summary>
+    Private Sub save()
+        Dim I, J As Integer
+        Dim BillCon As SqlConnection = Nothing
+        Dim trans As SqlTransaction = Nothing
+        Dim SqlCmd As SqlCommand
+        Dim dbread1, DbRead As SqlDataReader
+        Dim YearCode As String
+        Dim REFNO As Double = 0
+        If Val(MainForm.lblUserCode.Text) = 0 Then
+            MsgBox("Invalid User Please Login In Estimate Menu") : Exit Sub
+        End If
+        If Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) <= 0 Then MsgBox("Invalid Branch") : Exit Sub
+        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) <= 0 Then MsgBox("Invalid Smith") : Exit Sub
+        cuscode = 0
+        EntMode = 1
+        DtpBillDate.Value = Format(DtpBillDate.Value, "dd/MMM/yyyy")
+        If MsgBox("Do You Want Save", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "T.ARUN") <> MsgBoxResult.Yes Then Exit Sub
+
+        Dim FlxGrid As C1.Win.C1FlexGrid.C1FlexGrid = MsfSA
+        I = 0
+        Try
+            dbread1 = SKDATA("Select * from BControl", TranCon)
+            TxtRecIssNo.Text = 0
+            REFNO = 1
+            If dbread1.Read Then
+                If dbread1.Item("RefNo") Is DBNull.Value = False Then REFNO = Val(dbread1.Item("RefNo")) + 1
+                If dbread1.Item("SRepIssNO") Is DBNull.Value = False Then TxtRecIssNo.Text = Val(dbread1.Item("SRepIssNO"))
+            End If
+            If dbread1.IsClosed = False Then dbread1.Close()
+
+            YearCode = ""
+            BillCon = New SqlConnection(TranStr)
+            BillCon.Open()
+            SqlCmd = New SqlCommand("select * from Bcontrol", BillCon)
+            dbread1 = SqlCmd.ExecuteReader
+            If dbread1.Read = True Then YearCode = IIf(dbread1.Item("YearControl") & "" = "", "", dbread1.Item("YearControl"))
+            If dbread1.IsClosed = False Then dbread1.Close()
+            trans = BillCon.BeginTransaction
+            I = 1
+            SqlCmd.Transaction = trans
+            ' The next number no repair issue of this year uses yet.
+            Do
+                TxtRecIssNo.Text = Val(TxtRecIssNo.Text) + 1
+                DbRead = SKDATA("Select * from JewelRepairSmith with (nolock) where RecIssNo=" & Val(TxtRecIssNo.Text) & " and EntryPoint='REPAIR SMITH ISSUE' and YearControl='" & Replace(YearCode, "'", "''") & "'", TranCon)
+                Dim used As Boolean = DbRead.Read
+                DbRead.Close()
+                If Not used Then Exit Do
+            Loop
+            SqlCmd.CommandText = "update Bcontrol set SRepIssNO=" & Val(TxtRecIssNo.Text) & ",RefNo=" & REFNO
+            SqlCmd.ExecuteNonQuery()
+
+            Dim Smith As Double = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+            Dim Branch As Double = Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))
+            Dim Counter As String = Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1))
+            For J = 1 To FlxGrid.Rows.Count - 1
+                If Val(FlxGrid.Item(J, 4) & "") <> 0 Then
+                    SqlCmd.Parameters.Clear()
+                    SqlCmd.Parameters.AddWithValue("@OrderNo", Trim(FlxGrid.Item(J, 14) & ""))
+                    SqlCmd.Parameters.AddWithValue("@Remarks", Trim(FlxGrid.Item(J, 7) & ""))
+                    SqlCmd.Parameters.AddWithValue("@Categorycode", Trim(FlxGrid.Item(J, 13) & ""))
+                    SqlCmd.Parameters.AddWithValue("@Metal", Trim(FlxGrid.Item(J, 12) & ""))
+                    SqlCmd.Parameters.AddWithValue("@DueDate", Format(CDate(IIf(IsDate(FlxGrid.Item(J, 9) & ""), FlxGrid.Item(J, 9), DtpDueDate.Value)), "dd/MMM/yyyy"))
+                    SqlCmd.Parameters.AddWithValue("@BillNo", "RI" & Counter & Val(TxtRecIssNo.Text) & "-" & YearCode & Branch)
+                    SqlCmd.Parameters.AddWithValue("@YearControl", YearCode & "")
+                    SqlCmd.Parameters.AddWithValue("@Node_Id", Trim(Node_ID))
+                    SqlCmd.Parameters.AddWithValue("@CashCounterCode", Counter)
+                    SqlCmd.Parameters.AddWithValue("@RDate", DtpBillDate.Value.Date)
+                    SqlCmd.Parameters.AddWithValue("@Updated", Now.Date)
+
+                    StrColumn = "CusCode,RDate,BillDate,EstDate,BillNo,OrderNo,TagNo,Home,Weight,LessWeight,NetWeight,Pieces,Wastage,Makcharge,HM,ProCode,SubCode,IntlineSet,StoneLine,SalesMan,BillType,Remarks,Rate,Categorycode,Amount,Tax,Total,Grate,Srate,Metal,RefNo,TCusCode,RecIssNo,YearControl,Node_Id,CashCounterCode,Branch,ProjectCode,upStaff,updated,uptime,edi,de,EntryPoint,DueDate,RecIss"
+                    StrInsert = Smith & ",@RDate,@RDate,@RDate,@BillNo,@OrderNo,0,''," & Format(Val(FlxGrid.Item(J, 4) & ""), "0.000") & "," & Format(Val(FlxGrid.Item(J, 5) & ""), "0.000") & "," & Format(Val(FlxGrid.Item(J, 6) & ""), "0.000") & "," & Format(Val(FlxGrid.Item(J, 3) & ""), "0.000") & ",0,0,0," & Val(FlxGrid.Item(J, 10) & "") & "," & Val(FlxGrid.Item(J, 11) & "") & "," & J & "," & Val(FlxGrid.Item(J, 15) & "") & "," & Val(SalManCod) & ",'RE',@Remarks,0,@Categorycode,0,0,0," & Format(Val(ServerGRate), "0.00") & "," & Format(Val(ServerSRate), "0.00") & ",@Metal," & REFNO & "," & cuscode & "," & Val(TxtRecIssNo.Text) & ",@YearControl,@Node_Id,@CashCounterCode," & Branch & ",4," & Val(MainForm.lblUserCode.Text) & ",@Updated,'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "','N','N','REPAIR SMITH ISSUE',@DueDate,'I'"
+                    SqlCmd.CommandText = "insert into JewelRepairSmith(" & StrColumn & ") values (" & StrInsert & ")"
+                    SqlCmd.ExecuteNonQuery()
+                    SqlCmd.CommandText = "Update JewelOrder set Transfered='',SDueDate=@DueDate,SIDate=@RDate,SmithCode=" & Smith & _
+                                         ",SIRecIssNo=" & Val(TxtRecIssNo.Text) & ",SIRefNo=" & REFNO & ",SIYearControl=@YearControl,SICashcounter=@CashCounterCode,SINode_Id=@Node_Id,SIStaff=" & Val(MainForm.lblUserCode.Text) & _
+                                         " where OrderNo=@OrderNo and isnull(de,'')<>'Y' and Stoneline=" & Val(FlxGrid.Item(J, 15) & "") & " and isnull(SIDate,'')='' "
+                    SqlCmd.ExecuteNonQuery()
+                End If
+            Next
+            trans.Commit()
+        Catch ex As Exception
+            If I = 1 Then trans.Rollback()
+            MsgBox(ex.Message) : Exit Sub
+        Finally
+            If BillCon IsNot Nothing Then BillCon.Close()
+        End Try
+        MsgBox("Saved Repair Issue No  " & TxtRecIssNo.Text, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "T.Arun")
+        RadioNew.Focus()
+        RadioNew_Click(RadioNew, SKClick)
+    End Sub
+End Class
