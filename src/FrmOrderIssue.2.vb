@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Partial Public Class FrmOrderIssue
     Inherits System.Windows.Forms.Form
 
-    Private Sub FrmOrderIssue_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FrmOrderIssue_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim DRData As SqlDataReader
         Me.Width = 1250 : Me.Height = 600
         SkTimer.Enabled = True
@@ -27,7 +27,7 @@ Partial Public Class FrmOrderIssue
         ' Raises the button's Click event so its handler runs as if the user had chosen it.
         RadioNew.PerformClick()
     End Sub
-    Private Sub SkTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SkTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SkTimer.Tick
     End Sub
     Private Sub VisibleSep()
         For Each f As Form In Application.OpenForms

@@ -7,7 +7,7 @@ Partial Public Class FrmOrderIssue
 #Region "Tranceiver Variables"
 #End Region
 
-    Private Sub MsfSaProduct_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub MsfSaProduct_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MsfSaProduct.KeyDown
         Dim K, Row, LastRow As Integer
         With MsfSaProduct
             If e.KeyCode = Keys.Escape Then MsfSaProduct.Visible = False : Exit Sub
@@ -73,13 +73,13 @@ Partial Public Class FrmOrderIssue
             End If
         End With
     End Sub
-    Private Sub CboSASubName_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboSASubName_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboSASubName.Click
         FillProduct()
     End Sub
-    Private Sub CmbParty_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CmbParty_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbParty.Enter
         BackColorSk(sender, 1)
     End Sub
-    Private Sub CmbParty_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CmbParty_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CmbParty.KeyDown
         If e.KeyCode = Keys.Enter Then
             Dim OpInput As String
             'Customer And Owner Amoint

@@ -16,11 +16,11 @@ Partial Public Class FrmOrderIssue
         End If
     End Sub
 
-    Private Sub CmbParty_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CmbParty_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmbParty.Leave
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub CboSASubName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CboSASubName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboSASubName.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' Enter and Down reach the lookup grid only while it is shown.
             If MsfSaProduct.Visible = True Then MsfSaProduct_KeyDown(MsfSaProduct, e)
@@ -101,14 +101,14 @@ Partial Public Class FrmOrderIssue
         End With
     End Sub
 
-    Private Sub CboSASubName_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub CboSASubName_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles CboSASubName.KeyPress
 
     End Sub
 
-    Private Sub CboSASubName_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CboSASubName_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CboSASubName.TextChanged
     End Sub
 
-    Private Sub MsfSA_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub MsfSA_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MsfSA.KeyDown
         With MsfSA
             ' Enter on a grid with only its header adds the first data row.
             If e.KeyCode = Keys.Enter And .Rows.Count = 1 Then
@@ -157,7 +157,7 @@ Partial Public Class FrmOrderIssue
         End With
     End Sub
 
-    Private Sub MsfSA_KeyDownEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyEditEventArgs)
+    Private Sub MsfSA_KeyDownEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyEditEventArgs) Handles MsfSA.KeyDownEdit
         With MsfSA
             ' Enter pressed while a cell is being edited goes through the same moves as Enter on
             ' the grid.
@@ -172,22 +172,22 @@ Partial Public Class FrmOrderIssue
         End With
     End Sub
 
-    Private Sub MsfSA_KeyPressEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyPressEditEventArgs)
+    Private Sub MsfSA_KeyPressEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles MsfSA.KeyPressEdit
         With MsfSA
             If .Col = 82 Then
             End If
         End With
     End Sub
 
-    Private Sub MsfSA_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub MsfSA_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MsfSA.MouseDoubleClick
         FillProduct()
     End Sub
 
-    Private Sub TxtStaffName_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtStaffName_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtStaffName.Enter
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub TxtStaffName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtStaffName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtStaffName.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' Resetting first means a failed lookup leaves the code at 0.
             SalManCod = 0
@@ -216,18 +216,18 @@ Partial Public Class FrmOrderIssue
         End If
     End Sub
 
-    Private Sub TxtStaffName_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtStaffName_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtStaffName.Leave
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub TxtStaffName_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TxtStaffName_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtStaffName.TextChanged
 
     End Sub
 
-    Private Sub MsfSA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MsfSA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MsfSA.Click
     End Sub
 
-    Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
         ' The staff member is looked up again at save time and not taken from the earlier Enter
         ' check. Edits to the name after that check cannot slip through with an old code.
         SalManCod = 0
@@ -277,7 +277,7 @@ Partial Public Class FrmOrderIssue
 
     End Sub
 
-    Private Sub RadioNew_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioNew_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioNew.CheckedChanged
 
     End Sub
 End Class

@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Partial Public Class FrmOrderIssue
     Inherits System.Windows.Forms.Form
 
-    Private Sub RadioNew_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RadioNew_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioNew.Click
         Dim Dr, DR1 As SqlDataReader
 
         EntMode = 1
@@ -117,25 +117,25 @@ Partial Public Class FrmOrderIssue
         CboCategory.Focus()
     End Sub
 
-    Private Sub MsfSaProduct_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MsfSaProduct_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MsfSaProduct.Click
 
 
     End Sub
 
-    Private Sub CmbParty_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CmbParty_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbParty.SelectedIndexChanged
 
     End Sub
 
-    Private Sub MsfSA_RowColChange(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MsfSA_RowColChange(ByVal sender As Object, ByVal e As System.EventArgs) Handles MsfSA.RowColChange
         Calc()
     End Sub
 
 
-    Private Sub RadioModify_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RadioModify_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioModify.Click
         FillView()
     End Sub
 
-    Private Sub RadioShow_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RadioShow_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioShow.Click
         FillView()
     End Sub
 

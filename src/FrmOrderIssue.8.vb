@@ -10,7 +10,7 @@ Partial Public Class FrmOrderIssue
     ''' block are drawn again on each page. Progress between calls is kept only in StartLine,
     ''' StartLinePur, SalesP, PURCHASE and the Prn* running totals, and none of these is reset here.
     ''' </summary>
-    Private Sub SKPrint_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs)
+    Private Sub SKPrint_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles SKPrint.PrintPage
         Dim PRect As Pen
         Dim StringF As StringFormat
         Dim StringFR As StringFormat

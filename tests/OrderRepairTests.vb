@@ -84,13 +84,13 @@ Public Class OrderRepairTests
         End Sub
     End Class
 
-    ''' <summary>A repair booked and not yet with a smith (JewelOrder, order number JR...).</summary>
-    Private Shared Sub BookRepair(ByVal no As Integer, ByVal day As Date, Optional ByVal weight As Double = 3.2)
+    ''' <summary>A repair (order number JR...) or an order (JO...) booked and not yet with a smith.</summary>
+    Private Shared Sub BookRepair(ByVal no As Integer, ByVal day As Date, Optional ByVal weight As Double = 3.2, Optional ByVal prefix As String = "JR")
         ' Its own product and item, named after the number.
         Exec("DDDDDMAIN", "insert into Product (ProCode,ProName) values (@n,@p)", P("@n", no), P("@p", "RP" & no))
         Exec("DDDDDMAIN", "insert into SubProduct (SubCode,ProCode,SubShName,SubProName) values (@n,@n,@s,@p)", P("@n", no), P("@s", "RS" & no), P("@p", "RING " & no))
         Exec("DDDDD2627", "insert into JewelOrder (OrderNo,RecIssNo,BillNo,RDate,DueDate,Metal,Weight,NetWeight,LessWeight,Pieces,Amount,Total,RecIss,StoneLine,TCusCode,Branch,SubCode,ProCode,Remarks,YearControl,RefNo) values (@o,@n,@o,@d,@d,'GOLD',@w,@w,0,1,700,700,'R',1,0,1,@n,@n,'POLISH','2627',1)",
-             P("@o", "JR" & no), P("@n", no), P("@d", day), P("@w", weight))
+             P("@o", prefix & no), P("@n", no), P("@d", day), P("@w", weight))
     End Sub
 
     ''' <summary>Opens a screen as its menu handler does (Picture1 hidden, VISIBLES, Show).</summary>
@@ -186,6 +186,41 @@ Public Class OrderRepairTests
             Assert.Equal(1, a.Shown.Count)
         End Using
         Assert.Equal(0, CInt(Exec("DDDDD2627", "select count(*) from JewelRepairSmith where OrderNo=@o", P("@o", "JR" & no))))
+        screen.Close()
+    End Sub
+
+    ' ---- FrmOrderIssue (MnuOrderIssue) ---------------------------------------------------------
+
+    <Fact>
+    Public Sub OrderIssueToSmithMarksTheOrderIssued()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim no As Integer = Unique(), smith As Integer = 800000 + no Mod 100000
+        BookRepair(no, New Date(2026, 6, 6), 5.5, "JO")
+        ' The order issue saves only once the cash account (CASHCODE) is set.
+        Exec("DDDDDMAIN", "if not exists (select * from PARAMCONTROL where ParamCode='CASHCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('CASHCODE',1)")
+        Dim screen As FrmOrderIssue
+        ' The screen tells the session date as it opens.
+        Using a As New Answers("OK")
+            screen = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderIssue)
+        End Using
+        ' The operator opens the list of orders not yet with a smith and picks this one.
+        screen.MsfSA.Rows.Count = 2 : screen.MsfSA.Row = 1 : screen.MsfSA.Col = 1
+        Run(screen, "CboSASubName_Click", screen.CboSASubName, EventArgs.Empty)
+        Dim pick As Integer = -1
+        For i As Integer = 1 To screen.MsfSaProduct.Rows.Count - 1
+            If CStr(screen.MsfSaProduct.Item(i, "OrderNo")) = "JO" & no Then pick = i
+        Next
+        Assert.True(pick > 0)
+        screen.MsfSaProduct.Item(pick, 1) = "Y"
+        Run(screen, "MsfSaProduct_KeyDown", screen.MsfSaProduct, Enter())
+        screen.CboBranch.Text = screen.CboBranch.Items(0)
+        screen.CmbParty.Text = "SMITH `" & smith
+        screen.TxtStaffName.Text = "ADMIN"
+        Using a As New Answers("Yes", "No")
+            screen.cmdSave.PerformClick()
+        End Using
+        Dim issueNo As Integer = CInt(Exec("DDDDD2627", "select RecIssNo from JewelRepairSmith where OrderNo=@o and EntryPoint='ORDER SMITH ISSUE' and RecIss='I' and CusCode=@s and Weight=5.5 and BillNo like 'SI%'", P("@o", "JO" & no), P("@s", smith)))
+        Assert.Equal(smith, CInt(Exec("DDDDD2627", "select SmithCode from JewelOrder where OrderNo=@o and SIRecIssNo=@i and SIDate is not null", P("@o", "JO" & no), P("@i", issueNo))))
         screen.Close()
     End Sub
 End Class
