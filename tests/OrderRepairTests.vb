@@ -223,4 +223,40 @@ Public Class OrderRepairTests
         Assert.Equal(smith, CInt(Exec("DDDDD2627", "select SmithCode from JewelOrder where OrderNo=@o and SIRecIssNo=@i and SIDate is not null", P("@o", "JO" & no), P("@i", issueNo))))
         screen.Close()
     End Sub
+
+    ' ---- FrmRepairSmithReceipt (MnuRepairReceipt) ---------------------------------------------
+
+    <Fact>
+    Public Sub RepairReceiptFromSmithMarksTheRepairReceivedAndCreditsTheSmith()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim no As Integer = Unique(), smith As Integer = 800000 + no Mod 100000
+        BookRepair(no, New Date(2026, 6, 7))
+        Exec("DDDDD2627", "update JewelOrder set SIDate='2026-06-08',SmithCode=@s where OrderNo=@o", P("@s", smith), P("@o", "JR" & no))
+        Dim screen As FrmRepairSmithReceipt = Open(f, Global.OBVITO.My.MyProject.Forms.FrmRepairSmithReceipt)
+        screen.RadioNew.Checked = True
+        screen.RadioNew.PerformClick()
+        screen.TxtRepairNo.Text = CStr(no)
+        Run(screen, "TxtRepairNo_KeyDown", screen.TxtRepairNo, Enter())
+        Assert.Equal(2, screen.MsfSaProduct.Rows.Count)
+        screen.MsfSaProduct.Item(1, 1) = "Y"
+        Run(screen, "MsfSaProduct_KeyDown", screen.MsfSaProduct, Enter())
+        ' The item comes back 3.250 g: 0.050 g added; the smith charges 150 making, the customer 400.
+        Dim r As Integer = screen.MsfSA.Rows.Count - 1
+        Assert.Equal("JR" & no, screen.MsfSA.Item(r, 14))
+        screen.MsfSA.Item(r, 6) = "3.250" : screen.MsfSA.Item(r, 22) = "0.050" : screen.MsfSA.Item(r, 23) = "0.050"
+        screen.MsfSA.Item(r, 24) = "150" : screen.MsfSA.Item(r, 25) = "400" : screen.MsfSA.Item(r, 26) = "0"
+        screen.MsfSA.Item(r, 27) = "150" : screen.MsfSA.Item(r, 30) = "100" : screen.MsfSA.Item(r, 31) = "0.050"
+        screen.CboBranch.Text = screen.CboBranch.Items(0)
+        screen.CmbParty.Text = "SMITH `" & smith
+        screen.TxtStaffName.Text = "ADMIN"
+        Using a As New Answers("Yes", "OK")
+            screen.cmdSave.PerformClick()
+        End Using
+        Dim recNo As Integer = CInt(Exec("DDDDD2627", "select RecIssNo from JewelRepairSmith where OrderNo=@o and EntryPoint='REPAIR SMITH RECEIPT' and RecIss='R' and CusCode=@s and NetWeight=3.25 and TagGrsWeight=0.05 and MakCharge=150 and Amount=150", P("@o", "JR" & no), P("@s", smith)))
+        ' The repair is received, with what the repair estimate and delivery read back.
+        Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from JewelOrder where OrderNo=@o and SRRecIssNo=@i and SRDate is not null and TagGrsWeight=3.25 and TagNetWeight=0.05 and PC=150 and Amount=400", P("@o", "JR" & no), P("@i", recNo))))
+        ' The smith is credited with the amount and the pure weight.
+        Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from DPurchase where CusCode=@s and RecIssNo=@i and RecIss='R' and Amount=150 and PureWeight=0.05 and ConvertString='WC' and EntryPoint='REPAIR SMITH RECEIPT'", P("@s", smith), P("@i", recNo))))
+        screen.Close()
+    End Sub
 End Class
