@@ -259,4 +259,37 @@ Public Class OrderRepairTests
         Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from DPurchase where CusCode=@s and RecIssNo=@i and RecIss='R' and Amount=150 and PureWeight=0.05 and ConvertString='WC' and EntryPoint='REPAIR SMITH RECEIPT'", P("@s", smith), P("@i", recNo))))
         screen.Close()
     End Sub
+
+    ' ---- FrmOrderSmithReceipt (MnuOrderReceipt) -----------------------------------------------
+
+    <Fact>
+    Public Sub OrderReceiptFromSmithMarksTheOrderReceivedAndCreditsTheSmith()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim no As Integer = Unique(), smith As Integer = 800000 + no Mod 100000
+        BookRepair(no, New Date(2026, 6, 9), 8, "JO")
+        Exec("DDDDD2627", "update JewelOrder set SIDate='2026-06-10',SmithCode=@s where OrderNo=@o", P("@s", smith), P("@o", "JO" & no))
+        Dim screen As FrmOrderSmithReceipt = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderSmithReceipt)
+        screen.RadioNew.Checked = True
+        screen.RadioNew.PerformClick()
+        screen.TxtOrderNo.Text = CStr(no)
+        Run(screen, "TxtOrderNo_KeyDown", screen.TxtOrderNo, Enter())
+        Assert.Equal(2, screen.MsfSaProduct.Rows.Count)
+        screen.MsfSaProduct.Item(1, 1) = "Y"
+        Run(screen, "MsfSaProduct_KeyDown", screen.MsfSaProduct, Enter())
+        ' The made item weighs 8.400 g: 0.400 g wastage; 900 making to the smith.
+        Dim r As Integer = screen.MsfSA.Rows.Count - 1
+        Assert.Equal("JO" & no, screen.MsfSA.Item(r, 14))
+        screen.MsfSA.Item(r, 6) = "8.400" : screen.MsfSA.Item(r, 21) = "0.400" : screen.MsfSA.Item(r, 23) = "0.400"
+        screen.MsfSA.Item(r, 24) = "900" : screen.MsfSA.Item(r, 26) = "0" : screen.MsfSA.Item(r, 27) = "900"
+        screen.CboBranch.Text = screen.CboBranch.Items(0)
+        screen.CmbParty.Text = "SMITH `" & smith
+        screen.TxtStaffName.Text = "ADMIN"
+        Using a As New Answers("Yes", "OK")
+            screen.cmdSave.PerformClick()
+        End Using
+        Dim recNo As Integer = CInt(Exec("DDDDD2627", "select RecIssNo from JewelRepairSmith where OrderNo=@o and EntryPoint='ORDER SMITH RECEIPT' and RecIss='R' and CusCode=@s and NetWeight=8.4 and Wastage=0.4 and Amount=900", P("@o", "JO" & no), P("@s", smith)))
+        Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from JewelOrder where OrderNo=@o and SRRecIssNo=@i and SRDate is not null and TagGrsWeight=8.4 and Wastage=0.4", P("@o", "JO" & no), P("@i", recNo))))
+        Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from DPurchase where CusCode=@s and RecIssNo=@i and Amount=900 and PureWeight=0.4 and EntryPoint='ORDER SMITH RECEIPT'", P("@s", smith), P("@i", recNo))))
+        screen.Close()
+    End Sub
 End Class

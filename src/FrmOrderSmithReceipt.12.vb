@@ -1,0 +1,193 @@
+Imports System.Data.SqlClient
+Partial Public Class FrmOrderSmithReceipt
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Opens the screen as the order issue screen opens: this workstation's branch and cash
+    ''' counter, then a new entry (which takes the session date).
+    ''' </summary>
+    Private Sub FrmOrderSmithReceipt_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        Me.Width = 1250 : Me.Height = 600
+        SkTimer.Enabled = True
+        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Replace(Trim(Node_ID), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
+        CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id='" & Replace(Trim(Node_ID), "'", "''") & "'", MainCon, "")
+        RadioNew.PerformClick()
+    End Sub
+
+    Private Sub SkTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SkTimer.Tick
+        If My.Forms.MainForm.DtpFrDate.Value > My.Forms.MainForm.DtpToDate.Value Then
+            SkTimer.Enabled = False
+            MsgBox("License Expired")
+            End
+        End If
+    End Sub
+
+    Private Sub VisibleSep()
+        For Each f As Form In Application.OpenForms
+            If Trim(f.Tag) <> "mainform" And Trim(f.Name) <> Me.Name Then
+                f.WindowState = FormWindowState.Minimized
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Totals of the receipt grid: weight sent (column 4), weight received (column 6) and the
+    ''' amount due to the smith (column 27).
+    ''' </summary>
+    Private Sub Calc()
+        TxtWeight.Text = "" : TxtNetWt.Text = "" : TxtApCharges.Text = ""
+        With MsfSA
+            For I As Integer = 1 To .Rows.Count - 1
+                TxtWeight.Text = Format(Val(TxtWeight.Text) + Val(.Item(I, 4) & ""), "0.000")
+                TxtNetWt.Text = Format(Val(TxtNetWt.Text) + Val(.Item(I, 6) & ""), "0.000")
+                TxtApCharges.Text = Format(Val(TxtApCharges.Text) + Val(.Item(I, 27) & ""), "0.00")
+            Next
+        End With
+    End Sub
+
+    ''' <summary>Numbers the visible rows 1, 2, ... in column 0 and moves to the last row.</summary>
+    Private Sub SnoFill(ByVal MsfFill As C1.Win.C1FlexGrid.C1FlexGrid)
+        Dim OldSno As Integer = 0
+        With MsfFill
+            For Cnt As Integer = 1 To .Rows.Count - 1
+                If .Rows(Cnt).Visible = True Then
+                    OldSno = OldSno + 1
+                    .Item(Cnt, 0) = OldSno
+                End If
+            Next
+            .Row = .Rows.Count - 1
+            .Col = 1
+            MsfFill.Focus()
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Enter (or a call with no key, as the new entry makes it) takes the chosen counter and moves
+    ''' on to the smith; an empty counter is refused.
+    ''' </summary>
+    Private Sub CboCashCounter_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboCashCounter.KeyDown
+        If e Is Nothing OrElse e.KeyCode = Keys.Enter Then
+            If Trim(CboCashCounter.Text) <> "" Then
+                CmbParty.Focus()
+            Else
+                MsgBox("Please Fill CashCounter")
+                CboCashCounter.Focus()
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Saves the grid as one receipt from the smith of repaired items, as the repair issue saves:
+    ''' the next free receipt number (BControl.SOrdRecNO); for each row with a weight a
+    ''' JewelRepairSmith line ('ORDER SMITH RECEIPT', RecIss 'R': weight sent and received,
+    ''' wastage, added weight, making, customer charge, rate, amount, the smith's purity) and the
+    ''' repair's JewelOrder line marked received (SRDate and the receipt's number, RefNo and year;
+    ''' received weight, wastage, added weight, making as PC and the customer charge as Amount, as
+    ''' the repair estimate reads them back); and one DPurchase row crediting the smith with the
+    ''' amount and pure weight (ConvertString 'WC', as the smith balance reads it); all in one
+    ''' transaction. The delete takes these rows back by the same keys.
+    ''' </summary>
+    Private Sub save()
+        Dim I, J As Integer
+        Dim BillCon As SqlConnection = Nothing
+        Dim trans As SqlTransaction = Nothing
+        Dim SqlCmd As SqlCommand
+        Dim dbread1, DbRead As SqlDataReader
+        Dim YearCode As String
+        Dim REFNO As Double = 0
+        If Val(MainForm.lblUserCode.Text) = 0 Then
+            MsgBox("Invalid User Please Login In Estimate Menu") : Exit Sub
+        End If
+        If Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) <= 0 Then MsgBox("Invalid Branch") : Exit Sub
+        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) <= 0 Then MsgBox("Invalid Smith") : Exit Sub
+        EntMode = 1
+        DtpBillDate.Value = Format(DtpBillDate.Value, "dd/MMM/yyyy")
+        If MsgBox("Do You Want Save", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "T.ARUN") <> MsgBoxResult.Yes Then Exit Sub
+
+        Dim FlxGrid As C1.Win.C1FlexGrid.C1FlexGrid = MsfSA
+        I = 0
+        Try
+            dbread1 = SKDATA("Select * from BControl", TranCon)
+            TxtRecIssNo.Text = 0
+            REFNO = 1
+            If dbread1.Read Then
+                If dbread1.Item("RefNo") Is DBNull.Value = False Then REFNO = Val(dbread1.Item("RefNo")) + 1
+                If dbread1.Item("SOrdRecNO") Is DBNull.Value = False Then TxtRecIssNo.Text = Val(dbread1.Item("SOrdRecNO"))
+            End If
+            If dbread1.IsClosed = False Then dbread1.Close()
+
+            YearCode = ""
+            BillCon = New SqlConnection(TranStr)
+            BillCon.Open()
+            SqlCmd = New SqlCommand("select * from Bcontrol", BillCon)
+            dbread1 = SqlCmd.ExecuteReader
+            If dbread1.Read = True Then YearCode = IIf(dbread1.Item("YearControl") & "" = "", "", dbread1.Item("YearControl"))
+            If dbread1.IsClosed = False Then dbread1.Close()
+            trans = BillCon.BeginTransaction
+            I = 1
+            SqlCmd.Transaction = trans
+            Do
+                TxtRecIssNo.Text = Val(TxtRecIssNo.Text) + 1
+                DbRead = SKDATA("Select * from JewelRepairSmith with (nolock) where RecIssNo=" & Val(TxtRecIssNo.Text) & " and EntryPoint='ORDER SMITH RECEIPT' and YearControl='" & Replace(YearCode, "'", "''") & "'", TranCon)
+                Dim used As Boolean = DbRead.Read
+                DbRead.Close()
+                If Not used Then Exit Do
+            Loop
+            SqlCmd.CommandText = "update Bcontrol set SOrdRecNO=" & Val(TxtRecIssNo.Text) & ",RefNo=" & REFNO
+            SqlCmd.ExecuteNonQuery()
+
+            Dim Smith As Double = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+            Dim Branch As Double = Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))
+            Dim Counter As String = Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1))
+            Dim TotAmount, TotPure, TotWeight As Double
+            Dim Common As String = ",@BillNo,@YearControl,@Node_Id,@CashCounterCode,@RDate," & REFNO & "," & Val(TxtRecIssNo.Text) & "," & Branch & "," & Smith & ",4," & Val(MainForm.lblUserCode.Text) & ",@Updated,'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "','N','N','ORDER SMITH RECEIPT','R'"
+            Dim CommonCols As String = ",BillNo,YearControl,Node_Id,CashCounterCode,RDate,RefNo,RecIssNo,Branch,CusCode,ProjectCode,upStaff,updated,uptime,edi,de,EntryPoint,RecIss"
+            SqlCmd.Parameters.AddWithValue("@BillNo", "OR" & Counter & Val(TxtRecIssNo.Text) & "-" & YearCode & Branch)
+            SqlCmd.Parameters.AddWithValue("@YearControl", YearCode & "")
+            SqlCmd.Parameters.AddWithValue("@Node_Id", Trim(Node_ID))
+            SqlCmd.Parameters.AddWithValue("@CashCounterCode", Counter)
+            SqlCmd.Parameters.AddWithValue("@RDate", DtpBillDate.Value.Date)
+            SqlCmd.Parameters.AddWithValue("@Updated", Now.Date)
+            SqlCmd.Parameters.AddWithValue("@OrderNo", "")
+            SqlCmd.Parameters.AddWithValue("@Remarks", "")
+            SqlCmd.Parameters.AddWithValue("@Categorycode", "")
+            SqlCmd.Parameters.AddWithValue("@Metal", "")
+            For J = 1 To FlxGrid.Rows.Count - 1
+                If Val(FlxGrid.Item(J, 4) & "") <> 0 Then
+                    SqlCmd.Parameters("@OrderNo").Value = Trim(FlxGrid.Item(J, 14) & "")
+                    SqlCmd.Parameters("@Remarks").Value = Trim(FlxGrid.Item(J, 7) & "")
+                    SqlCmd.Parameters("@Categorycode").Value = Trim(FlxGrid.Item(J, 13) & "")
+                    SqlCmd.Parameters("@Metal").Value = Trim(FlxGrid.Item(J, 12) & "")
+                    Dim Wastage As Double = Val(FlxGrid.Item(J, 21) & ""), AddWt As Double = Val(FlxGrid.Item(J, 22) & "")
+                    Dim Making As Double = Val(FlxGrid.Item(J, 24) & ""), Charge As Double = Val(FlxGrid.Item(J, 25) & "")
+                    Dim Rate As Double = Val(FlxGrid.Item(J, 26) & ""), Amount As Double = Val(FlxGrid.Item(J, 27) & "")
+                    Dim Purity As Double = 100, PureWt As Double = Val(FlxGrid.Item(J, 23) & "")
+                    TotAmount += Amount : TotPure += PureWt : TotWeight += Val(FlxGrid.Item(J, 6) & "")
+
+                    StrColumn = "OrderNo,StoneLine,IntlineSet,ProCode,SubCode,Metal,Categorycode,Remarks,Pieces,Weight,LessWeight,NetWeight,Wastage,TagGrsWeight,MakCharge,Others,Rate,Amount,Total,Purity,SalesMan,BillType,DueDate,BillDate" & CommonCols
+                    StrInsert = "@OrderNo," & Val(FlxGrid.Item(J, 15) & "") & "," & J & "," & Val(FlxGrid.Item(J, 10) & "") & "," & Val(FlxGrid.Item(J, 11) & "") & ",@Metal,@Categorycode,@Remarks," & _
+                                Format(Val(FlxGrid.Item(J, 3) & ""), "0.000") & "," & Format(Val(FlxGrid.Item(J, 4) & ""), "0.000") & "," & Format(Val(FlxGrid.Item(J, 5) & ""), "0.000") & "," & Format(Val(FlxGrid.Item(J, 6) & ""), "0.000") & "," & _
+                                Format(Wastage, "0.000") & "," & Format(AddWt, "0.000") & "," & Format(Making, "0.00") & "," & Format(Charge, "0.00") & "," & Format(Rate, "0.00") & "," & Format(Amount, "0.00") & "," & Format(Amount, "0.00") & "," & Format(Purity, "0.000") & "," & _
+                                Val(SalManCod) & ",'RE',@RDate,@RDate" & Common
+                    SqlCmd.CommandText = "insert into JewelRepairSmith(" & StrColumn & ") values (" & StrInsert & ")"
+                    SqlCmd.ExecuteNonQuery()
+                    SqlCmd.CommandText = "Update JewelOrder set Transfered='',SRDate=@RDate,SRRecIssNo=" & Val(TxtRecIssNo.Text) & ",SRRefNo=" & REFNO & ",SRYearControl=@YearControl," & _
+                                         "TagGrsWeight=" & Format(Val(FlxGrid.Item(J, 6) & ""), "0.000") & ",TagNetWeight=" & Format(AddWt, "0.000") & ",Wastage=" & Format(Wastage, "0.000") & ",PC=" & Format(Making, "0.00") & ",Amount=" & Format(Charge, "0.00") & _
+                                         " where OrderNo=@OrderNo and isnull(de,'')<>'Y' and Stoneline=" & Val(FlxGrid.Item(J, 15) & "") & " and isnull(SRDate,'')='' "
+                    SqlCmd.ExecuteNonQuery()
+                End If
+            Next
+            SqlCmd.CommandText = "insert into DPurchase(Amount,PureWeight,Weight,ConvertString,flag,BillType" & CommonCols & ") values (" & Format(TotAmount, "0.00") & "," & Format(TotPure, "0.000") & "," & Format(TotWeight, "0.000") & ",'WC','RS','RE'" & Common & ")"
+            SqlCmd.ExecuteNonQuery()
+            trans.Commit()
+        Catch ex As Exception
+            If I = 1 Then trans.Rollback()
+            MsgBox(ex.Message) : Exit Sub
+        Finally
+            If BillCon IsNot Nothing Then BillCon.Close()
+        End Try
+        MsgBox("Saved Order Receipt No  " & TxtRecIssNo.Text, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "T.Arun")
+        RadioNew.Focus()
+        RadioNew_Click(RadioNew, SKClick)
+    End Sub
+End Class
