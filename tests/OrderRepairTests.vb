@@ -292,4 +292,32 @@ Public Class OrderRepairTests
         Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from DPurchase where CusCode=@s and RecIssNo=@i and Amount=900 and PureWeight=0.4 and EntryPoint='ORDER SMITH RECEIPT'", P("@s", smith), P("@i", recNo))))
         screen.Close()
     End Sub
+
+    ' ---- FrmRepairSmithIssueMulty (MnuRepairReIssue) -----------------------------------------
+
+    <Fact>
+    Public Sub RepairReIssueSendsAReceivedRepairBackToASmith()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim no As Integer = Unique(), smith As Integer = 800000 + no Mod 100000
+        BookRepair(no, New Date(2026, 6, 11))
+        Exec("DDDDD2627", "update JewelOrder set SIDate='2026-06-12',SRDate='2026-06-13',SmithCode=1,TagGrsWeight=3.3 where OrderNo=@o", P("@o", "JR" & no))
+        Dim screen As FrmRepairSmithIssueMulty = Open(f, Global.OBVITO.My.MyProject.Forms.FrmRepairSmithIssueMulty)
+        screen.RadioNew.Checked = True
+        screen.RadioNew.PerformClick()
+        screen.TxtRepairNo.Text = CStr(no)
+        Run(screen, "TxtRepairNo_KeyDown", screen.TxtRepairNo, Enter())
+        Assert.Equal(2, screen.MsfSaProduct.Rows.Count)
+        screen.MsfSaProduct.Item(1, 1) = "Y"
+        Run(screen, "MsfSaProduct_KeyDown", screen.MsfSaProduct, Enter())
+        screen.CboBranch.Text = screen.CboBranch.Items(0)
+        screen.CmbParty.Text = "SMITH `" & smith
+        screen.TxtStaffName.Text = "ADMIN"
+        Using a As New Answers("Yes", "OK")
+            screen.cmdSave.PerformClick()
+        End Using
+        Dim issueNo As Integer = CInt(Exec("DDDDD2627", "select RecIssNo from JewelRepairSmith where OrderNo=@o and EntryPoint='REPAIR SMITH ISSUE MULTY' and RecIss='I' and CusCode=@s and Weight=3.3", P("@o", "JR" & no), P("@s", smith)))
+        ' The weight received back goes out; the repair is with the new smith, no longer received.
+        Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from JewelOrder where OrderNo=@o and SmithCode=@s and SIRecIssNo=@i and SRDate is null", P("@o", "JR" & no), P("@s", smith), P("@i", issueNo))))
+        screen.Close()
+    End Sub
 End Class
