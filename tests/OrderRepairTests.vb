@@ -320,4 +320,16 @@ Public Class OrderRepairTests
         Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from JewelOrder where OrderNo=@o and SmithCode=@s and SIRecIssNo=@i and SRDate is null", P("@o", "JR" & no), P("@s", smith), P("@i", issueNo))))
         screen.Close()
     End Sub
+
+    ' ---- FrmRepairShop (MnuShopRepairIssue) ----------------------------------------------------
+
+    <Fact>
+    Public Sub ShopRepairScreenOpensWithItsLayout()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As FrmRepairShop = Open(f, Global.OBVITO.My.MyProject.Forms.FrmRepairShop)
+        Assert.True(screen.Visible)
+        Assert.Equal("REPAIR SHOP", screen.Text)
+        Assert.Same(screen.FrameCustomer, screen.TxtCusCode.Parent)
+        screen.Close()
+    End Sub
 End Class
