@@ -121,6 +121,14 @@ Public Class SqlServerTests
     End Sub
 
     <Fact>
+    Public Sub UnionOrderByNamesAColumnTheFirstSelectAliases()
+        ' As FrmRepairReport sends it: the first select lists RecIssNo as OrderNo, and ORDER BY names RecIssNo.
+        Dim dt = Table("select C.CusCode Code, CusName from Customer C union all select CusCode Code, 'Z' from Customer where CusCode=1 order by CusCode desc, CusName")
+        Assert.Equal({3, 2, 1, 1}, dt.Rows.Cast(Of DataRow)().Select(Function(r) Convert.ToInt32(r("Code"))).ToArray())
+        Assert.Equal("Z", dt.Rows(3)("CusName"))
+    End Sub
+
+    <Fact>
     Public Sub NamesAcrossDatabasesResolve()
         Dim db = SqlServerFixture.Main
         Assert.Equal(3, Convert.ToInt32(Scalar("select count(*) from " & db & ".dbo.Customer")))

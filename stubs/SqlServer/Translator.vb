@@ -14,7 +14,7 @@ Public Class Translator
     Private ReadOnly _scopes As New List(Of List(Of ScopeTable))
     Private ReadOnly _parents As New List(Of TSqlFragment)
     Private _selectInto As Boolean
-    Private _unionOrder As Boolean
+    Private _unionOrder As QuerySpecification
     Private ReadOnly _coerce As New Dictionary(Of QuerySpecification, List(Of Kind))
     Public ChangesSchema As Boolean
 
@@ -359,9 +359,23 @@ Public Class Translator
         End If
         If c.MultiPartIdentifier Is Nothing Then Return Generic(c)
         Dim ids = c.MultiPartIdentifier.Identifiers.Select(Function(i) i.Value).ToList()
-        If _unionOrder Then Return Q(ids.Last())
+        If _unionOrder IsNot Nothing Then
+            ' A union's ORDER BY column that is no output name but that the first select lists under an
+            ' alias (RecIssNo in "select RecIssNo BillNo ... order by RecIssNo") is named by that alias.
+            Dim els = _unionOrder.SelectElements.OfType(Of SelectScalarExpression)().Where(Function(x) x.ColumnName IsNot Nothing).ToList()
+            Dim el = If(els.Any(Function(x) String.Equals(x.ColumnName.Value, ids.Last(), StringComparison.OrdinalIgnoreCase)), Nothing,
+                        els.FirstOrDefault(Function(x) SameColumn(TryCast(x.Expression, ColumnReferenceExpression), ids)))
+            Return Q(If(el?.ColumnName.Value, ids.Last()))
+        End If
         If ids.Count > 2 Then ids = ids.Skip(ids.Count - 2).ToList()
         Return String.Join(".", ids.Select(Function(i) Q(i)))
+    End Function
+
+    Private Shared Function SameColumn(c As ColumnReferenceExpression, ids As List(Of String)) As Boolean
+        If c?.MultiPartIdentifier Is Nothing Then Return False
+        Dim other = c.MultiPartIdentifier.Identifiers.Select(Function(i) i.Value).ToList()
+        Dim n = Math.Min(other.Count, ids.Count)
+        Return other.Skip(other.Count - n).SequenceEqual(ids.Skip(ids.Count - n), StringComparer.OrdinalIgnoreCase)
     End Function
 
     ' ---------------- scopes and kinds ----------------
@@ -1001,9 +1015,9 @@ Public Class Translator
         If b.All Then sb.Append("ALL ")
         sb.Append(Emit(b.SecondQueryExpression))
         If b.OrderByClause IsNot Nothing Then
-            _unionOrder = True
+            _unionOrder = FirstSpec(b)
             sb.Append(" " & Emit(b.OrderByClause))
-            _unionOrder = False
+            _unionOrder = Nothing
         End If
         Return sb.ToString()
     End Function
