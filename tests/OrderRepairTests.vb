@@ -106,7 +106,7 @@ Public Class OrderRepairTests
 
     ' ---- FrmRepairReport -------------------------------------------------------------------
 
-    <Fact(Skip:="The SQL Server replacement does not yet take a union's ORDER BY on a column the first select renames (order by RecIssNo): the report's create fails there")>
+    <Fact>
     Public Sub RepairReportListsAnUndeliveredRepairBookedInThePeriod()
         Dim f As MainForm = StartTests.MainWindow()
         Dim no As Integer = Unique()
