@@ -13,6 +13,80 @@ Partial Class FrmSalesSummary
         End Try
     End Sub
 
+    ' The controls the layout below creates (declarations as FrmStockSummary, its near copy, has them).
+    Friend WithEvents Label46 As System.Windows.Forms.Label
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents ChkHome As System.Windows.Forms.CheckBox
+    Friend WithEvents ChkSummary As System.Windows.Forms.CheckBox
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents Label51 As System.Windows.Forms.Label
+    Friend WithEvents FrameView As System.Windows.Forms.Panel
+    Friend WithEvents ChkNil As System.Windows.Forms.CheckBox
+    Friend WithEvents LblHelp As System.Windows.Forms.Label
+    Friend WithEvents PhotoPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents RadioInspOnly As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioInsp As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioAll As System.Windows.Forms.RadioButton
+    Public WithEvents CmdView As System.Windows.Forms.Button
+    Public WithEvents CmdExit As System.Windows.Forms.Button
+    Friend WithEvents TxtNode_Id As System.Windows.Forms.TextBox
+    Friend WithEvents Label49 As System.Windows.Forms.Label
+    Friend WithEvents TxtFrTagNo As System.Windows.Forms.TextBox
+    Friend WithEvents Label45 As System.Windows.Forms.Label
+    Friend WithEvents CboSize As System.Windows.Forms.ComboBox
+    Friend WithEvents TxtWasPcs As System.Windows.Forms.TextBox
+    Friend WithEvents TxtWasFix As System.Windows.Forms.TextBox
+    Friend WithEvents TxtWasPer As System.Windows.Forms.TextBox
+    Friend WithEvents TxtWasgm As System.Windows.Forms.TextBox
+    Friend WithEvents TxtHMpcs As System.Windows.Forms.TextBox
+    Friend WithEvents TxtHMfix As System.Windows.Forms.TextBox
+    Friend WithEvents TxtHMper As System.Windows.Forms.TextBox
+    Friend WithEvents TxtHMgm As System.Windows.Forms.TextBox
+    Friend WithEvents TxtMCpcs As System.Windows.Forms.TextBox
+    Friend WithEvents TxtMCfix As System.Windows.Forms.TextBox
+    Friend WithEvents TxtMCper As System.Windows.Forms.TextBox
+    Friend WithEvents TxtMCgm As System.Windows.Forms.TextBox
+    Friend WithEvents TxtTotStWt As System.Windows.Forms.TextBox
+    Friend WithEvents Label43 As System.Windows.Forms.Label
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents TxtTotDiaWt As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents TxtPurCost As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Friend WithEvents TxtBalPcs As System.Windows.Forms.TextBox
+    Friend WithEvents TxtPlusPcs As System.Windows.Forms.TextBox
+    Friend WithEvents TxtLotPcs As System.Windows.Forms.TextBox
+    Friend WithEvents TxtBalWt As System.Windows.Forms.TextBox
+    Friend WithEvents TxtPlusWt As System.Windows.Forms.TextBox
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents TxtLotWt As System.Windows.Forms.TextBox
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents CboSubProName As System.Windows.Forms.ComboBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents CboProName As System.Windows.Forms.ComboBox
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents TxtOrdRepNo As System.Windows.Forms.TextBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents TxtTotDiaAmt As System.Windows.Forms.TextBox
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents AutoScaleDimensions As System.Drawing.SizeF
+    Friend WithEvents ClientSize As System.Drawing.Size
+
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 

@@ -47,10 +47,11 @@ Public Class SalesReportTests
 
     ''' <summary>A sale (RecIss I) or sales return (R) line of sub-product n in branch n.</summary>
     Friend Shared Sub Sale(ByVal n As Integer, ByVal bill As Integer, ByVal day As Date, ByVal pcs As Double, ByVal wt As Double, ByVal amount As Double,
-                           Optional ByVal recIss As String = "I", Optional ByVal salesMan As Integer = 0, Optional ByVal upTime As String = "10:30:00")
-        Exec("DDDDD2627", "insert into Sales (RecIss,RDate,SubCode,Procode,Branch,Pieces,Weight,NetWeight,Amount,Tax,Total,RecIssNo,BillNo,Metal,SalesMan,RefNo,YearControl,EntryPoint,UpTime) " &
-             "values (@ri,@d,@n,@n,@n,@p,@w,@w,@a,0,@a,@b,@bn,'G',@sm,@b,'2627','SALES',@t)",
-             P("@ri", recIss), P("@d", day), P("@n", n), P("@p", pcs), P("@w", wt), P("@a", amount), P("@b", bill), P("@bn", "B" & bill), P("@sm", salesMan), P("@t", upTime))
+                           Optional ByVal recIss As String = "I", Optional ByVal salesMan As Integer = 0, Optional ByVal upTime As String = "10:30:00",
+                           Optional ByVal billType As String = "SA")
+        Exec("DDDDD2627", "insert into Sales (RecIss,RDate,SubCode,Procode,Branch,Pieces,Weight,NetWeight,Amount,Tax,Total,Discount,RecIssNo,BillNo,BillType,Metal,SalesMan,RefNo,YearControl,EntryPoint,UpTime) " &
+             "values (@ri,@d,@n,@n,@n,@p,@w,@w,@a,0,@a,0,@b,@bn,@bt,'G',@sm,@b,'2627','SALES',@t)",
+             P("@ri", recIss), P("@d", day), P("@n", n), P("@p", pcs), P("@w", wt), P("@a", amount), P("@b", bill), P("@bn", "B" & bill), P("@bt", billType), P("@sm", salesMan), P("@t", upTime))
     End Sub
 
     ''' <summary>The grid rows with a cell in column col equal to text.</summary>
@@ -61,6 +62,36 @@ Public Class SalesReportTests
         Next
         Return rows
     End Function
+
+    ''' <summary>
+    ''' Answers the program's message boxes while a screen runs: records each text and presses OK,
+    ''' or No where the box asks Yes/No.
+    ''' </summary>
+    Private Class Boxes
+        Implements IDisposable
+        Public ReadOnly Texts As New List(Of String)
+        Private WithEvents Ticker As New Timer With {.Interval = 150}
+        Public Sub New()
+            Ticker.Start()
+        End Sub
+        Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
+            For Each f As Form In Application.OpenForms
+                If f.GetType.Name = "MessageBoxForm" AndAlso f.Visible Then
+                    Dim field As Reflection.FieldInfo = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                    Texts.Add(If(field Is Nothing, f.Text, CStr(field.GetValue(f))))
+                    Dim yesNo As Boolean = False
+                    For Each c As Control In f.Controls
+                        If TypeOf c Is Button AndAlso c.Text.Replace("&", "") = "Yes" Then yesNo = True
+                    Next
+                    f.DialogResult = If(yesNo, DialogResult.No, DialogResult.OK)
+                    Exit For
+                End If
+            Next
+        End Sub
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Ticker.Stop() : Ticker.Dispose()
+        End Sub
+    End Class
 
     ' ---- FrmSalesSectionWise -------------------------------------------------------------------
 
@@ -89,6 +120,132 @@ Public Class SalesReportTests
         Assert.NotEmpty(RowsWith(screen.Msf, 0, "BR" & n))
         Assert.NotEmpty(RowsWith(screen.Msf, 0, "SEC" & n))
         Assert.NotEmpty(RowsWith(screen.Msf, 0, "SG" & n))
+        screen.Close()
+    End Sub
+
+    ' ---- FrmSalesSectionWiseSummary ------------------------------------------------------------
+
+    <Fact>
+    Public Sub SectionWiseSummaryTotalsEachProductAndNetsReturnsWhenAsked()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim name As String = Item(n)
+        Dim day As New Date(2026, 5, 12)
+        Sale(n, n, day, 2, 10.5, 60000)
+        Sale(n, n + 1, day, 1, 4.25, 25000)
+        Sale(n, n + 2, day, 1, 3, 18000, recIss:="R", billType:="SR")
+        ' As MnuSalesSectionWiseSummary_Click opens it.
+        f.Picture1.Visible = False : f.VISIBLES()
+        Dim screen As FrmSalesSectionWiseSummary = Global.OBVITO.My.MyProject.Forms.FrmSalesSectionWiseSummary
+        screen.Show()
+        screen.DtpFrDate.Value = day : screen.DtpToDate.Value = day
+        screen.CboBranch.Text = "BR" & n & "`" & n
+        screen.CmdView.PerformClick()
+        Dim lines As List(Of Integer) = RowsWith(screen.Msf, 0, name)
+        Assert.Equal(1, lines.Count)
+        Assert.Equal("3", CStr(screen.Msf(lines(0), 1)))
+        Assert.Equal("14.750", CStr(screen.Msf(lines(0), 2)))
+        ' With sales returns ticked the return is taken off the product's line.
+        screen.ChkSR.Checked = True
+        screen.CmdView.PerformClick()
+        lines = RowsWith(screen.Msf, 0, name)
+        Assert.Equal(1, lines.Count)
+        Assert.Equal("2", CStr(screen.Msf(lines(0), 1)))
+        Assert.Equal("11.750", CStr(screen.Msf(lines(0), 2)))
+        screen.Close()
+    End Sub
+
+    ' ---- FrmSalesTimeBySummary -----------------------------------------------------------------
+
+    <Fact(Skip:="The SQL Server replacement adds a date and a time string (rdate+uptime) as numbers, where SQL Server converts the string to a time and adds it")>
+    Public Sub TimeBySummaryCountsOnlyTheSalesBilledWithinTheHours()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Item(n)
+        Dim day As New Date(2026, 5, 13)
+        Sale(n, n, day, 2, 10.5, 60000, upTime:="10:30:00")
+        Sale(n, n + 1, day, 1, 4.25, 25000, upTime:="16:15:00")
+        ' As MnuSalesByTimeSummary_Click opens it.
+        f.Picture1.Visible = False : f.VISIBLES()
+        Dim screen As FrmSalesTimeBySummary = Global.OBVITO.My.MyProject.Forms.FrmSalesTimeBySummary
+        screen.Show()
+        screen.DtpFrDate.Value = day.AddHours(10) : screen.DtpToDate.Value = day.AddHours(11)
+        screen.CboBranch.Text = "BR" & n & "`" & n
+        screen.CmdView.PerformClick()
+        Dim lines As List(Of Integer) = RowsWith(screen.Msf, 1, "ST" & n)
+        Assert.Equal(1, lines.Count)
+        Assert.Equal("2", CStr(screen.Msf(lines(0), 2)))
+        Assert.Equal("10.500", CStr(screen.Msf(lines(0), 3)))
+        ' The whole day takes in the afternoon bill too.
+        screen.DtpToDate.Value = day.AddHours(23)
+        screen.CmdView.PerformClick()
+        lines = RowsWith(screen.Msf, 1, "ST" & n)
+        Assert.Equal("3", CStr(screen.Msf(lines(0), 2)))
+        screen.Close()
+    End Sub
+
+    ' ---- FrmSalesReportSalesManWise ------------------------------------------------------------
+
+    ''' <summary>As MnuSalesReportSalesManDivision_Click opens it when "New Format" is answered No.</summary>
+    Private Shared Function OpenSalesManWise(ByVal f As MainForm) As FrmSalesReportSalesManWise
+        f.Picture1.Visible = False : f.VISIBLES()
+        Dim screen As FrmSalesReportSalesManWise = Global.OBVITO.My.MyProject.Forms.FrmSalesReportSalesManWise
+        screen.Show()
+        Return screen
+    End Function
+
+    <Fact>
+    Public Sub SalesManWiseGivesEachSalesManHisSales()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim name As String = Item(n)
+        Exec("DDDDDMAIN", "insert into Operator (Oper_Code,Oper_ShName,OperName,active) values (@n,@s,@s,'Y')", P("@n", n), P("@s", "SM" & n))
+        Dim day As New Date(2026, 5, 14)
+        Sale(n, n, day, 2, 10.5, 60000, salesMan:=n)
+        Sale(n, n + 1, day, 1, 4.25, 25000, salesMan:=n)
+        Dim added As Boolean = CInt(Exec("DDDDDMAIN", "select count(*) from ParamControl where ParamCode='SAVINGSCODE'")) = 0
+        If added Then Exec("DDDDDMAIN", "insert into ParamControl (ParamCode,ParamLong) values ('SAVINGSCODE',1)")
+        ' At the head office the branch list holds every branch (a branch sees only its own).
+        conset.HeadOffice = True
+        Try
+            Dim screen As FrmSalesReportSalesManWise = OpenSalesManWise(f)
+            screen.DtpFrDate.Value = day : screen.DtpToDate.Value = day
+            screen.CboBranch.Items.Add("BR" & n & "`" & n).Checked = True
+            screen.ChkSalesMan.Checked = True
+            Using boxes As New Boxes
+                ' Answered No: the plain report, not the commission one.
+                screen.CmdView.PerformClick()
+                Assert.Equal({"Do You Want Commission Report"}, boxes.Texts.ToArray())
+            End Using
+            Dim man As List(Of Integer) = RowsWith(screen.Msf, 5, "SM" & n)
+            Assert.Equal(1, man.Count)
+            Assert.Equal(3.0, Val(screen.Msf(man(0), 6)))
+            Assert.Equal(14.75, Val(screen.Msf(man(0), 7)))
+            ' The item's line, its details marked HOME (sold without a tag).
+            Dim item As List(Of Integer) = RowsWith(screen.Msf, 4, name)
+            Assert.Equal(1, item.Count)
+            Assert.Equal(name & "(HOME)", CStr(screen.Msf(item(0), 5)))
+            Assert.Equal(85000.0, Val(screen.Msf(item(0), 13)))
+            screen.Close()
+        Finally
+            conset.HeadOffice = False
+            If added Then Exec("DDDDDMAIN", "delete from ParamControl where ParamCode='SAVINGSCODE'")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SalesManWiseAsksForTheSavingsCodeFirst()
+        Dim f As MainForm = StartTests.MainWindow()
+        If CInt(Exec("DDDDDMAIN", "select count(*) from ParamControl where ParamCode='SAVINGSCODE'")) > 0 Then Return
+        conset.HeadOffice = True
+        Dim screen As FrmSalesReportSalesManWise = OpenSalesManWise(f)
+        conset.HeadOffice = False
+        screen.Msf.Rows.Count = 0
+        Using boxes As New Boxes
+            screen.CmdView.PerformClick()
+            Assert.Contains("Please Set SAVINGSCODE in ParamControl", boxes.Texts)
+        End Using
+        Assert.Equal(0, screen.Msf.Rows.Count)
         screen.Close()
     End Sub
 End Class
