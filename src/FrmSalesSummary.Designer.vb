@@ -84,8 +84,6 @@ Partial Class FrmSalesSummary
     Friend WithEvents Label15 As System.Windows.Forms.Label
     Friend WithEvents TxtTotDiaAmt As System.Windows.Forms.TextBox
     Friend WithEvents Label16 As System.Windows.Forms.Label
-    Friend WithEvents AutoScaleDimensions As System.Drawing.SizeF
-    Friend WithEvents ClientSize As System.Drawing.Size
 
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer

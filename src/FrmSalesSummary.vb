@@ -84,7 +84,7 @@ Partial Public Class FrmSalesSummary
 
     End Sub
 
-    Private Sub CmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdExit.Click
         Call Me.Close()
     End Sub
     Private Sub FrmSalesSummary_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed

@@ -248,4 +248,59 @@ Public Class SalesReportTests
         Assert.Equal(0, screen.Msf.Rows.Count)
         screen.Close()
     End Sub
+
+    ' ---- FrmSalesSummary -----------------------------------------------------------------------
+
+    <Fact>
+    Public Sub SalesSummarySumsTheDaysSalesPerSectionWithReturnsAndPurchasesWhenTicked()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Item(n)
+        Dim day As New Date(2026, 5, 15)
+        Sale(n, n, day, 2, 10.5, 60000)
+        Sale(n, n + 1, day, 1, 4.25, 25000)
+        Sale(n, n + 2, day, 1, 3, 18000, recIss:="R", billType:="SR")
+        Sale(n, n + 3, day, 1, 8, 40000, recIss:="R", billType:="PU")
+        ' As MnuSalesSummary_Click opens it.
+        f.Picture1.Visible = False : f.VISIBLES()
+        Dim screen As FrmSalesSummary = Global.OBVITO.My.MyProject.Forms.FrmSalesSummary
+        screen.Show()
+        screen.DtpFrDate.Value = day : screen.DtpToDate.Value = day
+        For Each it As ListViewItem In screen.CboBranch.Items
+            it.Checked = False
+        Next
+        screen.CboBranch.Items.Add("BR" & n & "`" & n).Checked = True
+        screen.CmdView.PerformClick()
+        Dim lines As List(Of Integer) = RowsWith(screen.Msf, 2, "SEC" & n)
+        Assert.Equal(1, lines.Count)
+        Assert.Equal("SALES", CStr(screen.Msf(lines(0), 1)))
+        Assert.Equal("2", CStr(screen.Msf(lines(0), 3)))
+        Assert.Equal("3", CStr(screen.Msf(lines(0), 4)))
+        Assert.Equal("85000.00", CStr(screen.Msf(lines(0), 9)))
+        ' Returns and purchases come in as their own lines when ticked.
+        screen.ChkSR.Checked = True : screen.ChkPurchase.Checked = True
+        screen.CmdView.PerformClick()
+        lines = RowsWith(screen.Msf, 2, "SEC" & n)
+        Assert.Equal({"SALES", "SALES RETURN", "PURCHASE"}, lines.Select(Function(r) CStr(screen.Msf(r, 1))).ToArray())
+        Assert.Equal("3.000", CStr(screen.Msf(lines(1), 5)))
+        Assert.Equal("40000.00", CStr(screen.Msf(lines(2), 9)))
+        Assert.Single(RowsWith(screen.Msf, 1, "PURCHASE TOTAL"))
+        screen.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SalesSummaryWantsABranch()
+        Dim f As MainForm = StartTests.MainWindow()
+        f.Picture1.Visible = False : f.VISIBLES()
+        Dim screen As FrmSalesSummary = Global.OBVITO.My.MyProject.Forms.FrmSalesSummary
+        screen.Show()
+        For Each it As ListViewItem In screen.CboBranch.Items
+            it.Checked = False
+        Next
+        Using boxes As New Boxes
+            screen.CmdView.PerformClick()
+            Assert.Equal({"Invalid Branch Selection"}, boxes.Texts.ToArray())
+        End Using
+        screen.Close()
+    End Sub
 End Class
