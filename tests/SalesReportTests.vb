@@ -303,4 +303,40 @@ Public Class SalesReportTests
         End Using
         screen.Close()
     End Sub
+
+    ' ---- FrmSalesReport ------------------------------------------------------------------------
+
+    <Fact>
+    Public Sub SalesReportSumsEachItemsSalesLessReturnsUnderItsMetal()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim name As String = Item(n)
+        Dim day As New Date(2026, 5, 16)
+        Sale(n, n, day, 2, 10.5, 60000)
+        Sale(n, n + 1, day, 1, 4.25, 25000)
+        Sale(n, n + 2, day, 1, 3, 18000, recIss:="R", billType:="SR")
+        ' As MnuSalesReport_Click opens it, at the head office (which lists every branch).
+        f.Picture1.Visible = False : f.VISIBLES()
+        conset.HeadOffice = True
+        Dim screen As FrmSalesReport = Global.OBVITO.My.MyProject.Forms.FrmSalesReport
+        screen.Show()
+        conset.HeadOffice = False
+        Assert.Same(f, screen.MdiParent)
+        screen.DtpFrDate.Value = day : screen.DtpToDate.Value = day
+        For Each it As ListViewItem In screen.CboBranch.Items
+            it.Checked = False
+        Next
+        screen.CboBranch.Items.Add("BR" & n & "`" & n).Checked = True
+        screen.ChkStock.Checked = False
+        screen.CmdView.PerformClick()
+        Dim lines As List(Of Integer) = RowsWith(screen.Msf, 4, name)
+        Assert.Equal(1, lines.Count)
+        Assert.Equal("GOLD", CStr(screen.Msf(lines(0), 1)))
+        Assert.Equal("2.0", CStr(screen.Msf(lines(0), 6)))
+        Assert.Equal("11.750", CStr(screen.Msf(lines(0), 7)))
+        Assert.Equal("67000.00", CStr(screen.Msf(lines(0), 13)))
+        Dim grand As List(Of Integer) = RowsWith(screen.Msf, 4, "GRAND TOTAL")
+        Assert.Equal("67000.00", CStr(screen.Msf(grand(0), 13)))
+        screen.Close()
+    End Sub
 End Class
