@@ -263,7 +263,7 @@ Partial Public Class FrmMainReport
             Vstr11 = Vstr11 & " Group by Branch,BillNo "
         Next
 
-        Vstr1 = Vstr1 & " order by RecIssNo "
+        Vstr1 = Vstr1 & " order by OrderNo "
 
         If SKCREATE(Vstr1, TranCon) = False Then
             MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Mohan") : Exit Sub
@@ -383,7 +383,7 @@ Partial Public Class FrmMainReport
             Vstr11 = Vstr11 + TCuscodeT
             Vstr11 = Vstr11 & " Group by Branch,isnull(Metal,'') "
         Next
-        Vstr1 = Vstr1 & " order by RecIssNo "
+        Vstr1 = Vstr1 & " order by OrderNo "
 
         If SKCREATE(Vstr1, TranCon) = False Then
             MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Mohan") : Exit Sub

@@ -339,4 +339,52 @@ Public Class SalesReportTests
         Assert.Equal("67000.00", CStr(screen.Msf(grand(0), 13)))
         screen.Close()
     End Sub
+
+    ' ---- FrmMainReport -------------------------------------------------------------------------
+
+    <Fact>
+    Public Sub MainReportBuildsThePeriodsAbstractAndShowsItInTheViewer()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim name As String = Item(n)
+        Dim day As New Date(2026, 5, 18)
+        Sale(n, n, day, 2, 10.5, 60000)
+        ' A tag received before the period and sold in it, and one received in it and kept.
+        Exec("DDDDD2627", "insert into Taged (TagId,SubCode,Procode,Branch,Pieces,GrsWeight,NetWeight,RateID,RDate,IDate) values (@t,@n,@n,@n,1,5,5,1000,@r,@i)",
+             P("@t", "A" & n), P("@n", n), P("@r", day.AddDays(-10)), P("@i", day))
+        Exec("DDDDD2627", "insert into Taged (TagId,SubCode,Procode,Branch,Pieces,GrsWeight,NetWeight,RateID,RDate) values (@t,@n,@n,@n,1,7,7,1000,@r)",
+             P("@t", "B" & n), P("@n", n), P("@r", day))
+        ' As MnuMainReport_Click opens it.
+        f.Picture1.Visible = False : f.VISIBLES()
+        Dim screen As FrmMainReport = Global.OBVITO.My.MyProject.Forms.FrmMainReport
+        screen.Show()
+        screen.DtpFrDate.Value = day : screen.DtpToDate.Value = day
+        For Each it As ListViewItem In screen.CboBranch.Items
+            it.Checked = False
+        Next
+        screen.CboBranch.Items.Add("BR" & n & "`" & n).Checked = True
+        Using boxes As New Boxes
+            screen.CmdView.PerformClick()
+            Assert.Empty(boxes.Texts)
+        End Using
+        Dim viewer As RepBranchIssueReport = Global.OBVITO.My.MyProject.Forms.RepBranchIssueReport
+        Assert.True(viewer.Visible)
+        Assert.Equal("MAIN REPORT [BR" & n & "] FROM 18/05/2026 - 18/05/2026", viewer.LblDate.Text)
+        Assert.Contains("SKMainSalSum", viewer.CboPart.Items.Cast(Of String)())
+        Assert.Equal("SKMainSalSum", viewer.CboPart.Text)
+        Assert.Equal(60000.0, Val(viewer.Msf(1, "Total")))
+        ' The stock summary part (per metal, the screen's summary being ticked): the old tag opens
+        ' the day and is issued, the new one received and kept.
+        viewer.CboPart.Text = "SKMAINStockSum"
+        Dim line As Integer = -1
+        For r As Integer = 1 To viewer.Msf.Rows.Count - 1
+            If Val(viewer.Msf(r, "Branch")) = n Then line = r
+        Next
+        Assert.True(line > 0)
+        Assert.Equal({1.0, 1.0, 1.0, 1.0}, {Val(viewer.Msf(line, "OpPieces")), Val(viewer.Msf(line, "RPieces")), Val(viewer.Msf(line, "IPieces")), Val(viewer.Msf(line, "BalPieces"))})
+        Assert.Equal("GOLD", CStr(viewer.Msf(line, "Details")))
+        Assert.Equal(7.0, Val(viewer.Msf(line, "BalGrsWeight")))
+        viewer.Close()
+        screen.Close()
+    End Sub
 End Class
