@@ -387,4 +387,51 @@ Public Class SalesReportTests
         viewer.Close()
         screen.Close()
     End Sub
+
+    ' ---- FrmSalesReportWithStockT --------------------------------------------------------------
+
+    <Fact>
+    Public Sub SalesReportWithStockBreaksTheSalesUpByBranch()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim name As String = Item(n)
+        Dim day As New Date(2026, 5, 19)
+        Sale(n, n, day, 2, 10.5, 60000)
+        Sale(n, n + 1, day, 1, 4.25, 25000)
+        ' As MnuSalesReportWithStock_Click opens it, at the head office (which lists every branch).
+        f.Picture1.Visible = False : f.VISIBLES()
+        conset.HeadOffice = True
+        Dim screen As FrmSalesReportWithStockT = Global.OBVITO.My.MyProject.Forms.FrmSalesReportWithStockT
+        screen.Show()
+        conset.HeadOffice = False
+        screen.DtpFrDate.Value = day : screen.DtpToDate.Value = day
+        For Each it As ListViewItem In screen.CboBranch.Items
+            it.Checked = False
+        Next
+        screen.CboBranch.Items.Add("BR" & n & "`" & n).Checked = True
+        screen.DtpStock.Checked = False
+        screen.ChkBranch.Checked = True
+        Using boxes As New Boxes
+            screen.CmdView.PerformClick()
+            Assert.Equal({"Do Youn Want  Summary"}, boxes.Texts.ToArray())
+        End Using
+        Dim g As C1.Win.C1FlexGrid.C1FlexGrid = screen.MsfReport
+        ' The branch's QTY and AMOUNT columns, headed by its name and code.
+        Dim qty As Integer = -1, amount As Integer = -1
+        For c As Integer = 0 To g.Cols.Count - 1
+            For r As Integer = 2 To g.Rows.Fixed - 1
+                If CStr(g(r - 1, c) & "") = CStr(n) And CStr(g(r, c) & "") = "QTY" Then qty = c
+                If CStr(g(r - 1, c) & "") = CStr(n) And CStr(g(r, c) & "") = "AMOUNT" Then amount = c
+            Next
+        Next
+        Assert.True(qty > 0 And amount > 0)
+        Dim line As Integer = -1
+        For r As Integer = g.Rows.Fixed To g.Rows.Count - 1
+            If CStr(g(r, 4) & "") = name Or CStr(g(r, 5) & "") = name Then line = r
+        Next
+        Assert.True(line > 0)
+        Assert.Equal(3.0, Val(g(line, qty)))
+        Assert.Equal(85000.0, Val(g(line, amount)))
+        screen.Close()
+    End Sub
 End Class
