@@ -157,7 +157,7 @@ Public Class SalesReportTests
 
     ' ---- FrmSalesTimeBySummary -----------------------------------------------------------------
 
-    <Fact(Skip:="The SQL Server replacement adds a date and a time string (rdate+uptime) as numbers, where SQL Server converts the string to a time and adds it")>
+    <Fact>
     Public Sub TimeBySummaryCountsOnlyTheSalesBilledWithinTheHours()
         Dim f As MainForm = StartTests.MainWindow()
         Dim n As Integer = Unique()

@@ -157,6 +157,16 @@ Public Class SqlServerTests
     End Sub
 
     <Fact>
+    Public Sub PlusAddsATimeStringToADate()
+        ' As FrmSalesTimeBySummary filters on rdate+uptime: the string is read as a time of day.
+        Dim dt = Table("select RDate + '14:5:9' T, '10:30' + RDate U, (select count(*) from Outstanding where RDate + '10:30' between '10/Jun/2025   10:00  AM' and '10/Jun/2025   11:00  AM') C, RDate + Transfered W from Outstanding where RecIss='I'", SqlServerFixture.Tran)
+        Assert.Equal(New DateTime(2025, 6, 10, 14, 5, 9), dt.Rows(0)("T"))
+        Assert.Equal(New DateTime(2025, 6, 10, 10, 30, 0), dt.Rows(0)("U"))
+        Assert.Equal(1, Convert.ToInt32(dt.Rows(0)("C")))
+        Assert.Equal(DBNull.Value, dt.Rows(0)("W"))
+    End Sub
+
+    <Fact>
     Public Sub ConvertAndCast()
         Dim r = Table("select CONVERT(varchar, JDate, 103) A, CONVERT(VARCHAR(10), JDate, 103) B, REPLACE(CONVERT(VARCHAR(11), JDate, 106), ' ', '/') C, CONVERT(VARCHAR(3), DATENAME(MM, JDate), 100) + '-' + cast(Year(JDate) as CHAR(4)) D, cast(Amount as decimal(15,2)) E, cast(Amount as int) F, cast(CusCode as varchar(10)) G, CONVERT(VARCHAR(11), JDate, 113) H from Customer where CusCode=1").Rows(0)
         Assert.Equal("09/06/2025", r("A"))

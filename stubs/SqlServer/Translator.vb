@@ -882,6 +882,9 @@ Public Class Translator
             Case BinaryExpressionType.Add
                 If IsConcat(ka, kb) Then Return "CONCAT(" & a & ", " & c & ")"
                 If ka = Kind.Dt AndAlso (kb = Kind.Int OrElse kb = Kind.Num) Then Return "DATE_ADD(" & a & ", INTERVAL " & c & " DAY)"
+                ' SQL Server reads the string beside a date as a time on 1900-01-01 and adds it.
+                If ka = Kind.Dt AndAlso kb = Kind.Str Then Return "ADDTIME(" & a & ", CAST(" & c & " AS TIME))"
+                If ka = Kind.Str AndAlso kb = Kind.Dt Then Return "ADDTIME(" & c & ", CAST(" & a & " AS TIME))"
                 Return a & " + " & c
             Case BinaryExpressionType.Subtract
                 If ka = Kind.Dt AndAlso (kb = Kind.Int OrElse kb = Kind.Num) Then Return "DATE_SUB(" & a & ", INTERVAL " & c & " DAY)"
