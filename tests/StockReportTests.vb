@@ -344,4 +344,24 @@ Public Class StockReportTests
             o.Close()
         End Try
     End Sub
+    <Fact>
+    Public Sub StockDetailListsTheTagsInStockAtTheToDate()
+        Dim Code As Integer = StockOfMay(Base + 100)
+        Dim f As MainForm = StartTests.MainWindow()
+        f.Picture1.Visible = False : f.VISIBLES()
+        Dim s As FrmTagedReport = Global.OBVITO.My.MyProject.Forms.FrmTagedReport
+        s.Show()
+        Try
+            For Each it As ListViewItem In s.CboBranch.Items
+                it.Checked = it.Text.EndsWith("`" & Code)
+            Next
+            s.DtpToDate.Value = #5/31/2026#
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
+            ' Only the tag received in May and still held: not those sold in April or May, the
+            ' one received in June, nor the deleted one.
+            Assert.Equal({"K" & Code & "-0505-2"}, TagsListed(s.Msf).ToArray)
+        Finally
+            s.Close()
+        End Try
+    End Sub
 End Class
