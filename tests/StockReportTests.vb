@@ -364,4 +364,40 @@ Public Class StockReportTests
             s.Close()
         End Try
     End Sub
+    ''' <summary>The tree view's report for the option, on the branch of the test, in May.</summary>
+    Private Shared Function TreeReport(ByVal Code As Integer, ByVal Opt As Func(Of FrmTreeViewReports, RadioButton)) As List(Of String)
+        Dim f As MainForm = StartTests.MainWindow()
+        f.Picture1.Visible = False : f.VISIBLES()
+        Dim s As FrmTreeViewReports = Global.OBVITO.My.MyProject.Forms.FrmTreeViewReports
+        s.Show()
+        Try
+            Opt(s).Checked = True
+            s.CboBranch.Text = "BR" & Code
+            s.DtpFrDate.Value = #5/1/2026# : s.DtpToDate.Value = #5/31/2026#
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
+            Dim Rows As New List(Of String)
+            For r As Integer = 0 To s.MsfReport.Rows.Count - 1
+                Rows.Add(s.MsfReport.Item(r, 0) & "|" & s.MsfReport.Item(r, 1) & "|" & s.MsfReport.Item(r, 3) & "|" & s.MsfReport.Item(r, 5))
+            Next
+            Return Rows
+        Finally
+            s.Close()
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub TreeViewStockDetailListsTheTagsHeldUnderTheirGroups()
+        Dim Code As Integer = StockOfMay(Base + 110)
+        Dim Rows As List(Of String) = TreeReport(Code, Function(s) s.RadioStockDetail)
+        Assert.Contains("K" & Code & "-0505-2|SP" & Code & "|2|5.000", Rows)
+        Assert.Equal("|Grand Total|2|5.000", Rows(Rows.Count - 1))
+    End Sub
+
+    <Fact>
+    Public Sub TreeViewStockSummaryTotalsTheTagsHeldPerProduct()
+        Dim Code As Integer = StockOfMay(Base + 120)
+        Dim Rows As List(Of String) = TreeReport(Code, Function(s) s.RadioStockSummary)
+        Assert.Contains("|SP" & Code & "|2|5.000", Rows)
+        Assert.Equal("|Grand Total|2|5.000", Rows(Rows.Count - 1))
+    End Sub
 End Class
