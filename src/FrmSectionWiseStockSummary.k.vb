@@ -7,7 +7,6 @@ Partial Public Class FrmSectionWiseStockSummary
     ''' branch.
     ''' </summary>
     Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
-        If DtpFrDate.Value.Date > DtpToDate.Value.Date Then MsgBox("Invalid Date Range") : DtpFrDate.Focus() : Exit Sub
         Dim Branch As String = SKPickCode(CboBranch.Text)
         Dim Section As String = IIf(UCase(Trim(CboSectionName.Text)) = "ALL", "", Trim(CboSectionName.Text))
         SKStockSummaryGrid(Msf, "SECTION", "STOCKGROUP", IIf(Branch = "", "", Val(Branch)), "", Section,

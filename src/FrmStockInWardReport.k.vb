@@ -32,4 +32,11 @@ Partial Public Class FrmStockInWardReport
     Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
         SplReport()
     End Sub
+
+    ' The screen opens inside the main window, as the other stock reports do.
+    Public Sub New()
+        InitializeComponent()
+        Me.MdiParent = MainForm
+        MainForm.Show()
+    End Sub
 End Class

@@ -8,7 +8,6 @@ Partial Public Class FrmStockStatement
     ''' break-up.
     ''' </summary>
     Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
-        If DtpFrDate.Value.Date > DtpToDate.Value.Date Then MsgBox("Invalid Date Range") : DtpFrDate.Focus() : Exit Sub
         Dim Branches As String = ""
         For i As Integer = 0 To CboBranch.Items.Count - 1
             If CboBranch.Items(i).Checked = True AndAlso InStr(CboBranch.Items(i).Text, "`") > 0 Then

@@ -6,7 +6,6 @@ Partial Public Class FrmStockSummary
     ''' the tags in the period, per product group under each metal, in the weight CboWeight names.
     ''' </summary>
     Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
-        If DtpFrDate.Value.Date > DtpToDate.Value.Date Then MsgBox("Invalid Date Range") : DtpFrDate.Focus() : Exit Sub
         Dim Branch As String = SKPickCode(CboBranch.Text)
         SKStockSummaryGrid(Msf, "METAL", "PRODUCTGROUP", IIf(Branch = "", "", Val(Branch)), SKPickCode(cboMetal.Text), "",
                            DtpFrDate.Value, DtpToDate.Value, CboWeight.Text, ChkNil.Checked)

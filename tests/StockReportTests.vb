@@ -247,6 +247,24 @@ Public Class StockReportTests
     End Sub
 
     <Fact>
+    Public Sub StockMinusReportStopsWithoutAnIssueBranch()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim s As FrmTagedMinusReport = Global.OBVITO.My.MyProject.Forms.FrmTagedMinusReport
+        s.Show()
+        Try
+            For Each it As ListViewItem In s.CboIBranch.Items
+                it.Checked = False
+            Next
+            Dim Messages As List(Of String) = Answering(Sub() s.CmdView.PerformClick())
+            Assert.Single(Messages)
+            Assert.Contains("Branch Name Empty", Messages(0))
+            Assert.False(s.FrameView.Visible)
+        Finally
+            s.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub StockPlusReportListsTheTagsReceivedInTheBranchInThePeriod()
         Dim Code As Integer = StockOfMay(Base + 60)
         Dim f As MainForm = StartTests.MainWindow()
