@@ -418,4 +418,29 @@ Public Class StockReportTests
         Assert.Contains("|SP" & Code & "|2|5.000", Rows)
         Assert.Equal("|Grand Total|2|5.000", Rows(Rows.Count - 1))
     End Sub
+    <Fact>
+    Public Sub ReOrderLevelListsTheSavedLevelsOfTheCheckedBranch()
+        Dim Code As Integer = Masters(Base + 130)
+        Dim Other As Integer = Masters(Base + 131)
+        Exec("DDDDDMAIN", "insert into ReOrder (SubCode,Branch,Ranges,FromWeight,ToWeight,MinPcs,MaxPcs,de) values (@c,@c,1,2,4,3,9,''),(@c,@c,1,4,8,1,2,'Y'),(@c,@o,1,2,4,5,5,'')",
+             New SqlParameter("@c", Code), New SqlParameter("@o", Other))
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim s As FrmReOrderLevelJewellers = Global.OBVITO.My.MyProject.Forms.FrmReOrderLevelJewellers
+        s.Show()
+        Try
+            For Each it As ListViewItem In s.LstBranch.Items
+                it.Checked = it.Text.EndsWith("`" & Code)
+            Next
+            Dim KeyDown As Reflection.MethodInfo = GetType(FrmReOrderLevelJewellers).GetMethod("LstBranch_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Assert.Empty(Answering(Sub() KeyDown.Invoke(s, {s.LstBranch, New KeyEventArgs(Keys.Enter)})))
+            ' Only the live level of the branch: not the deleted one, nor the other branch's.
+            Assert.Equal(2, s.Msf.Rows.Count)
+            Assert.Equal("SP" & Code, s.Msf.Item(1, "SubProductName"))
+            Assert.Equal("BR" & Code, s.Msf.Item(1, "BranchName"))
+            Assert.Equal(9.0, CDbl(s.Msf.Item(1, "MaxPcs")))
+            Assert.Equal(1, CInt(s.Msf.Item(1, 0)))
+        Finally
+            s.Close()
+        End Try
+    End Sub
 End Class
