@@ -2,102 +2,76 @@
 Partial Class RepStockReport
     Inherits System.Windows.Forms.Form
 
-    'Form overrides dispose to clean up the component list.
-    <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        Try
-            If disposing AndAlso components IsNot Nothing Then
-                components.Dispose()
-            End If
-        Finally
-            MyBase.Dispose(disposing)
-        End Try
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
     End Sub
 
-    'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
+    Friend WithEvents LblHead As System.Windows.Forms.Label
+    Friend WithEvents LblReportName As System.Windows.Forms.Label
+    Friend WithEvents CmdReport As System.Windows.Forms.Button
+    Friend WithEvents CmdClose As System.Windows.Forms.Button
+    Friend WithEvents Msf As C1.Win.C1FlexGrid.C1FlexGrid
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.LblHead = New System.Windows.Forms.Label()
-        Me.LblReportName = New System.Windows.Forms.Label()
-        Me.CmdReport = New System.Windows.Forms.Button()
-        Me.CmdExit = New System.Windows.Forms.Button()
-        Me.Msf = New C1.Win.C1FlexGrid.C1FlexGrid()
-        CType(Me.Msf, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.LblHead = New System.Windows.Forms.Label
+        Me.LblReportName = New System.Windows.Forms.Label
+        Me.CmdReport = New System.Windows.Forms.Button
+        Me.CmdClose = New System.Windows.Forms.Button
+        Me.Msf = New C1.Win.C1FlexGrid.C1FlexGrid
         Me.SuspendLayout()
         '
         'LblHead
         '
-        Me.LblHead.Dock = System.Windows.Forms.DockStyle.Top
-        Me.LblHead.Font = New System.Drawing.Font("Times New Roman", 14.25!, System.Drawing.FontStyle.Bold)
-        Me.LblHead.ForeColor = System.Drawing.Color.Maroon
+        Me.LblHead.Font = New System.Drawing.Font("Verdana", 12.0!, System.Drawing.FontStyle.Bold)
+        Me.LblHead.Location = New System.Drawing.Point(12, 9)
         Me.LblHead.Name = "LblHead"
-        Me.LblHead.Size = New System.Drawing.Size(800, 28)
-        Me.LblHead.TabIndex = 0
+        Me.LblHead.Size = New System.Drawing.Size(760, 24)
         Me.LblHead.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'LblReportName
         '
-        Me.LblReportName.Dock = System.Windows.Forms.DockStyle.Top
-        Me.LblReportName.Font = New System.Drawing.Font("Times New Roman", 12.0!, System.Drawing.FontStyle.Bold)
-        Me.LblReportName.ForeColor = System.Drawing.Color.Blue
+        Me.LblReportName.Font = New System.Drawing.Font("Verdana", 9.75!, System.Drawing.FontStyle.Bold)
+        Me.LblReportName.Location = New System.Drawing.Point(12, 36)
         Me.LblReportName.Name = "LblReportName"
-        Me.LblReportName.Size = New System.Drawing.Size(800, 24)
-        Me.LblReportName.TabIndex = 1
+        Me.LblReportName.Size = New System.Drawing.Size(760, 20)
         Me.LblReportName.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'CmdReport
         '
-        Me.CmdReport.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.CmdReport.Location = New System.Drawing.Point(610, 462)
+        Me.CmdReport.Location = New System.Drawing.Point(616, 530)
         Me.CmdReport.Name = "CmdReport"
-        Me.CmdReport.Size = New System.Drawing.Size(85, 30)
-        Me.CmdReport.TabIndex = 3
+        Me.CmdReport.Size = New System.Drawing.Size(75, 25)
         Me.CmdReport.Text = "&Report"
-        Me.CmdReport.UseVisualStyleBackColor = True
         '
-        'CmdExit
+        'CmdClose
         '
-        Me.CmdExit.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.CmdExit.Location = New System.Drawing.Point(703, 462)
-        Me.CmdExit.Name = "CmdExit"
-        Me.CmdExit.Size = New System.Drawing.Size(85, 30)
-        Me.CmdExit.TabIndex = 4
-        Me.CmdExit.Text = "E&xit"
-        Me.CmdExit.UseVisualStyleBackColor = True
+        Me.CmdClose.Location = New System.Drawing.Point(697, 530)
+        Me.CmdClose.Name = "CmdClose"
+        Me.CmdClose.Size = New System.Drawing.Size(75, 25)
+        Me.CmdClose.Text = "&Close"
         '
         'Msf
         '
-        Me.Msf.AllowEditing = False
-        Me.Msf.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
-            Or System.Windows.Forms.AnchorStyles.Left) _
-            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Msf.Location = New System.Drawing.Point(8, 58)
+        Me.Msf.Location = New System.Drawing.Point(12, 62)
         Me.Msf.Name = "Msf"
-        Me.Msf.Size = New System.Drawing.Size(784, 396)
-        Me.Msf.TabIndex = 2
+        Me.Msf.Size = New System.Drawing.Size(760, 460)
         '
         'RepStockReport
         '
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(800, 500)
-        Me.Controls.Add(Me.Msf)
-        Me.Controls.Add(Me.CmdExit)
-        Me.Controls.Add(Me.CmdReport)
-        Me.Controls.Add(Me.LblReportName)
+        Me.ClientSize = New System.Drawing.Size(784, 562)
         Me.Controls.Add(Me.LblHead)
-        Me.KeyPreview = True
+        Me.Controls.Add(Me.LblReportName)
+        Me.Controls.Add(Me.Msf)
+        Me.Controls.Add(Me.CmdReport)
+        Me.Controls.Add(Me.CmdClose)
         Me.Name = "RepStockReport"
         Me.Text = "Stock Report"
-        CType(Me.Msf, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents LblHead As System.Windows.Forms.Label
-    Friend WithEvents LblReportName As System.Windows.Forms.Label
-    Friend WithEvents CmdReport As System.Windows.Forms.Button
-    Friend WithEvents CmdExit As System.Windows.Forms.Button
-    Friend WithEvents Msf As C1.Win.C1FlexGrid.C1FlexGrid
 End Class
