@@ -93,7 +93,7 @@ Public Class StockReportTests
             s.cboMetal.Text = "ALL"
             s.CboWeight.Text = "GRSWEIGHT"
             s.DtpFrDate.Value = #5/1/2026# : s.DtpToDate.Value = #5/31/2026#
-            s.CmdView.PerformClick()
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
             ' The product group's row, its metal's total and the grand total.
             Assert.Equal(4, s.Msf.Rows.Count)
             Dim r As Integer = Row(s.Msf, "PG" & Code)
@@ -122,11 +122,11 @@ Public Class StockReportTests
             s.CboWeight.Text = "NETWEIGHT"
             s.DtpFrDate.Value = #5/1/2026# : s.DtpToDate.Value = #5/31/2026#
             s.ChkNil.Checked = False
-            s.CmdView.PerformClick()
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
             AssertMay(s.Msf, Row(s.Msf, "PG" & Code), 9, 5)
             Assert.Equal(-1, Row(s.Msf, "PG" & Nil))
             s.ChkNil.Checked = True
-            s.CmdView.PerformClick()
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
             Assert.True(Row(s.Msf, "PG" & Nil) > 0)
         Finally
             s.Close()
@@ -145,13 +145,13 @@ Public Class StockReportTests
             s.CboBranch.Text = "BR" & Code & "`" & Code
             s.CboSectionName.Text = "SEC" & Code
             s.DtpFrDate.Value = #5/1/2026# : s.DtpToDate.Value = #5/31/2026#
-            s.CmdView.PerformClick()
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
             Dim r As Integer = Row(s.Msf, "SG" & Code)
             Assert.Equal("SEC" & Code, s.Msf.Item(r, "Group"))
             AssertMay(s.Msf, r, 10, 5.5)
             ' Another section has none of these tags.
             s.CboSectionName.Text = "SEC" & Code & "X"
-            s.CmdView.PerformClick()
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
             Assert.Equal(1, s.Msf.Rows.Count)
         Finally
             s.Close()
@@ -173,14 +173,14 @@ Public Class StockReportTests
             s.CboWeight.Text = "GRSWEIGHT"
             s.DtpFrDate.Value = #5/1/2026# : s.DtpToDate.Value = #5/31/2026#
             s.ChkStockType.Checked = True
-            s.CmdView.PerformClick()
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
             Dim r As Integer = Row(s.Msf, "ST" & Code)
             Assert.Equal("GOLD", s.Msf.Item(r, "Group"))
             AssertMay(s.Msf, r, 10, 5.5)
             ' The branch-wise break-up heads the rows with the branch instead of the metal.
             s.ChkStockType.Checked = False : s.ChkProductGroup.Checked = False : s.ChkSubProduct.Checked = True
             s.ChkBranchWiseBreakUp.Checked = True
-            s.CmdView.PerformClick()
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
             r = Row(s.Msf, "SP" & Code)
             Assert.Equal("BR" & Code, s.Msf.Item(r, "Group"))
         Finally
@@ -200,7 +200,7 @@ Public Class StockReportTests
             s.CboBranch.Text = "BR" & Code
             s.DtpFrDate.Value = #5/1/2026# : s.DtpToDate.Value = #5/31/2026#
             s.TxtFrWt.Text = "" : s.TxtToWt.Text = ""
-            s.CmdView.PerformClick()
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
             Dim g As C1.Win.C1FlexGrid.C1FlexGrid = s.MsfReport
             Dim r As Integer = -1
             For i As Integer = 0 To g.Rows.Count - 1
@@ -236,7 +236,7 @@ Public Class StockReportTests
                 it.Checked = it.Text.EndsWith("`" & Code)
             Next
             s.DtpFrDate.Value = #5/1/2026# : s.DtpToDate.Value = #5/31/2026#
-            s.CmdView.PerformClick()
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
             Assert.Equal({"K" & Code & "-0410-1"}, TagsListed(s.Msf).ToArray)
             Dim Last As Integer = s.Msf.Rows.Count - 1
             Assert.Equal("GRAND TOTAL", s.Msf.Item(Last, "SubProName"))
@@ -277,7 +277,7 @@ Public Class StockReportTests
                 it.Checked = it.Text.EndsWith("`" & Code)
             Next
             p.DtpFrDate.Value = #5/1/2026# : p.DtpToDate.Value = #5/31/2026#
-            p.CmdView.PerformClick()
+            Assert.Empty(Answering(Sub() p.CmdView.PerformClick()))
             ' Not the deleted tag, nor those received before or after May.
             Assert.Equal({"K" & Code & "-0505-2"}, TagsListed(p.Msf).ToArray)
             Dim Last As Integer = p.Msf.Rows.Count - 1
