@@ -32,7 +32,7 @@ Public Class StockReportTests
     ''' sub-product under GOLD, all named after the code; returns the sub-product code.
     ''' </summary>
     Private Shared Function Masters(ByVal Code As Integer) As Integer
-        Exec("DDDDDMAIN", "insert into Branch (BranchCode,Branch,active,compcode) values (@c,@n,'Y','DDDDD')", New SqlParameter("@c", Code), New SqlParameter("@n", "BR" & Code))
+        Exec("DDDDDMAIN", "insert into Branch (BranchCode,Branch,active,compcode) values (@c,@n,'Y',NULL)", New SqlParameter("@c", Code), New SqlParameter("@n", "BR" & Code))
         Exec("DDDDDMAIN", "insert into StockType (StockTypeCode,Metal_Code,StockType,Active) values (@c,1,@n,'Y')", New SqlParameter("@c", Code), New SqlParameter("@n", "ST" & Code))
         Exec("DDDDDMAIN", "insert into StockGroup (StockGroupCode,StockTypeCode,StockGroup,Active) values (@c,@c,@n,'Y')", New SqlParameter("@c", Code), New SqlParameter("@n", "SG" & Code))
         Exec("DDDDDMAIN", "insert into SectionMaster (Sectioncode,SectionName,Active) values (@c,@n,'Y')", New SqlParameter("@c", Code), New SqlParameter("@n", "SEC" & Code))
