@@ -62,6 +62,7 @@ Partial Public Class FrmContra
     ''' </summary>
     Private Sub SAV()
         If MsgBox(IIf(RadioModify.Checked, "Do You Want Modify Changes", "Do You Want Save"), MsgBoxStyle.YesNo + MsgBoxStyle.Question, "T.Anand") <> MsgBoxResult.Yes Then Exit Sub
+        If Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)) = "" Then MsgBox("Fill CashCounter") : CboCashCounter.Focus() : Exit Sub
         Dim Branch As Integer = CInt(Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))))
         If Branch = 0 Then Branch = CInt(Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))))
         Dim ModifyRow As C1.Win.C1FlexGrid.C1FlexGrid = Nothing

@@ -81,13 +81,13 @@ Partial Module conset
                 Cmd.Parameters.AddWithValue("@Amount", Math.Round(Amount, 2))
                 Cmd.Parameters.AddWithValue("@RecIss", IIf(Reverse, "I", "R"))
                 Cmd.Parameters.AddWithValue("@ChqNo", Trim(Msf.Item(i, 9) & ""))
-                Cmd.Parameters.AddWithValue("@ChqDate", IIf(SKDate(Trim(Msf.Item(i, 10) & "")), VoucherDate(Msf.Item(i, 10)), DBNull.Value))
+                Cmd.Parameters.AddWithValue("@ChqDate", If(SKDate(Trim(Msf.Item(i, 10) & "")), CObj(VoucherDate(Msf.Item(i, 10))), DBNull.Value))
                 Cmd.CommandText = "insert into Collection(EntryPoint,BillNo,RefNo,RecIssNo,YearControl,Branch,RDate,CashCounterCode,Node_Id,Flag,BillType,ProjectCode,IntLine,CusCode,AgainstCusCode,TCusCode,SalesMan,Remarks,Amount,RecIss,ChqNo,ChqDate,AuditDate,updated,uptime,upstaff,edi,de)" &
                     " values (@EntryPoint,@BillNo,@RefNo,@RecIssNo,@YearControl,@Branch,@RDate,@CashCounterCode,@Node_Id,'C',@EntryPoint,4,@IntLine,@CusCode,@AgainstCusCode,@TCusCode,@SalesMan,@Remarks,@Amount,@RecIss,@ChqNo,@ChqDate,@Today,@Today,@Time,@UpStaff,'N','N')"
                 Cmd.ExecuteNonQuery()
                 If AcCode = 429.00004 Or AcCode = 547.00004 Then
                     Cmd.Parameters("@CusCode").Value = IIf(AcCode = 429.00004, Val(Msf.Item(i, 14) & ""), Val(Msf.Item(i, 12) & ""))
-                    Cmd.Parameters.AddWithValue("@DueDate", IIf(SKDate(Trim(Msf.Item(i, 8) & "")), VoucherDate(Msf.Item(i, 8)), DBNull.Value))
+                    Cmd.Parameters.AddWithValue("@DueDate", If(SKDate(Trim(Msf.Item(i, 8) & "")), CObj(VoucherDate(Msf.Item(i, 8))), DBNull.Value))
                     Cmd.Parameters("@RecIss").Value = IIf(Reverse, "R", "I")
                     Cmd.CommandText = "insert into OutStanding(EntryPoint,BillNo,RefNo,RecIssNo,YearControl,Branch,RDate,CashCounterCode,Node_Id,Flag,ProjectCode,IntLines,CusCode,AgainstCusCode,SalesMan,Remarks,Amount,RecIss,ChqNo,ChqDate,DueDate,updated,uptime,upstaff,edi,de)" &
                         " values (@EntryPoint,@BillNo,@RefNo,@RecIssNo,@YearControl,@Branch,@RDate,@CashCounterCode,@Node_Id,'C',4,@IntLine,@CusCode,@AgainstCusCode,@SalesMan,@Remarks,@Amount,@RecIss,@ChqNo,@ChqDate,@DueDate,@Today,@Time,@UpStaff,'N','N')"

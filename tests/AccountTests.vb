@@ -1,0 +1,204 @@
+Imports System.Data.SqlClient
+Imports OBVITO
+
+' The accounts screens: contra and journal vouchers (save, show, read back) and the day
+' abstract, each opened as its menu handler opens it, behind the licence check.
+Public Class AccountTests
+
+    ''' <summary>Two ledgers of the test's own (cash/bank when Bank is set) and a staff customer.</summary>
+    Private Shared Sub Ledgers(ByVal code As Integer, ByVal bank As Boolean)
+        Exec("DDDDDMAIN", "insert into Customer (CusCode,CusName,de) values (@c,@n1,'N'),(@c+1,@n2,'N'),(@c+2,@n3,'N')",
+             P("@c", code), P("@n1", "ZZ DEBIT " & code), P("@n2", "ZZ CREDIT " & code), P("@n3", "ZZ STAFF " & code))
+        Exec("DDDDD2627", "insert into AcHeadMaster (cuscode,de,AcSubGroup,cusname) values (@c,'N',@g,'D'),(@c+1,'N',@g,'C')",
+             P("@c", code), P("@g", If(bank, "BANK", "EXPENSES")))
+        Exec("DDDDDMAIN", "insert into CashCounter (CashCounterCode,CashcounterName,Cashcounter,Active,BranchCode) values (@k,@n,@n,'Y',1)", P("@k", "T" & code), P("@n", "ZZ COUNTER " & code))
+    End Sub
+
+    Private Shared Sub DropLedgers(ByVal code As Integer)
+        Exec("DDDDD2627", "delete from Collection where CusCode in(@c,@c+1) or AgainstCusCode=@c; delete from OutStanding where CusCode=@c+2 or AgainstCusCode=@c; delete from AcHeadMaster where cuscode in(@c,@c+1)", P("@c", code))
+        Exec("DDDDDMAIN", "delete from Customer where CusCode in(@c,@c+1,@c+2); delete from CashCounter where CashCounterCode=@k", P("@c", code), P("@k", "T" & code))
+    End Sub
+
+    Private Shared Sub Pick(ByVal box As ComboBox, ByVal codeEnd As String)
+        For Each it As Object In box.Items
+            If CStr(it).EndsWith(codeEnd) Then box.Text = CStr(it) : Return
+        Next
+        Throw New Xunit.Sdk.XunitException(codeEnd & " is not listed")
+    End Sub
+
+    ''' <summary>One voucher line as the account and staff pickers leave it.</summary>
+    Private Shared Sub Line(ByVal msf As C1.Win.C1FlexGrid.C1FlexGrid, ByVal row As Integer, ByVal account As Double, ByVal amount As Double, ByVal staffCusCode As Integer)
+        If msf.Rows.Count <= row Then msf.Rows.Count = row + 1
+        msf.Item(row, 1) = "LEDGER"
+        msf.Item(row, 5) = "ADMIN"
+        msf.Item(row, 6) = "TEST LINE " & row
+        msf.Item(row, 7) = amount
+        msf.Item(row, 8) = "15/05/2026"
+        msf.Item(row, 11) = account
+        msf.Item(row, 13) = 1
+        msf.Item(row, 14) = staffCusCode
+    End Sub
+
+    <Fact>
+    Public Sub ContraSavesTheVoucherAndShowsItBack()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        Ledgers(code, True)
+        Try
+            Dim screen As FrmContra = Global.OBVITO.My.MyProject.Forms.FrmContra
+            OpenAsMenu(f, screen)
+            Assert.True(screen.Visible)
+            ' F1 on the counter lists every active counter.
+            Run(screen, "CboCashCounter_KeyDown", screen.CboCashCounter, New KeyEventArgs(Keys.F1))
+            Pick(screen.CboCashCounter, "`T" & code)
+            Pick(screen.CboBank, "`" & code)
+            Line(screen.Msf, 1, code + 1, 500, code + 2)
+            screen.Msf.Item(1, 9) = "CHQ" & code
+            screen.Msf.Item(1, 10) = "14/05/2026"
+            Dim box As New Answers("Yes", "OK")
+            Using box
+                Run(screen, "cmdSave_Click", screen.cmdSave, EventArgs.Empty)
+            End Using
+            Dim t As DataTable = Rows("DDDDD2627", "select * from Collection where EntryPoint='CONTRA' and (CusCode=@c+1 or CusCode=@c) and isnull(de,'')<>'Y' order by intline", P("@c", code))
+            Assert.Equal(2, t.Rows.Count)
+            Assert.Equal(1, CInt(t.Rows(0)("intline")))
+            Assert.Equal("R", CStr(t.Rows(0)("RecIss")))
+            Assert.Equal(500D, CDec(t.Rows(0)("Amount")))
+            Assert.Equal(CDec(code), CDec(t.Rows(0)("AgainstCusCode")))
+            Assert.Equal("CHQ" & code, CStr(t.Rows(0)("ChqNo")))
+            Assert.Equal(New Date(2026, 5, 14), CDate(t.Rows(0)("ChqDate")))
+            Assert.Equal(9999, CInt(t.Rows(1)("intline")))
+            Assert.Equal("I", CStr(t.Rows(1)("RecIss")))
+            Assert.Equal(CDec(code), CDec(t.Rows(1)("CusCode")))
+            Assert.Equal(CStr(t.Rows(0)("BillNo")), CStr(t.Rows(1)("BillNo")))
+            ' A plain ledger writes no outstanding row.
+            Assert.Equal(0, CInt(Scalar("DDDDD2627", "select count(*) from OutStanding where AgainstCusCode=@c", P("@c", code))))
+
+            ' Show lists the voucher; picking it reads its line back into the grid.
+            Dim shown As New Answers("OK")
+            Using shown
+                Run(screen, "RadioShow_Click", screen.RadioShow, EventArgs.Empty)
+                Dim found As Integer = -1
+                For r As Integer = 1 To screen.MsfShow.Rows.Count - 1
+                    If CStr(screen.MsfShow.Item(r, "BillNos") & "") = CStr(t.Rows(0)("BillNo")) Then found = r
+                Next
+                Assert.True(found > 0)
+                Assert.Equal(500.0, Val(screen.MsfShow.Item(found, "Amount") & ""))
+                screen.MsfShow.Row = found
+                Run(screen, "FillDatas")
+            End Using
+            Assert.Empty(shown.Shown)
+            Assert.Equal(2, screen.Msf.Rows.Count)
+            Assert.Equal(500.0, Val(screen.Msf.Item(1, 7) & ""))
+            Assert.Equal(CDbl(code + 1), Val(screen.Msf.Item(1, 11) & ""))
+            Assert.Equal("TEST LINE 1", CStr(screen.Msf.Item(1, 6)))
+            screen.Close()
+        Finally
+            DropLedgers(code)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ContraRefusesTheSameAccountOnBothSides()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        Ledgers(code, True)
+        Try
+            Dim screen As FrmContra = Global.OBVITO.My.MyProject.Forms.FrmContra
+            OpenAsMenu(f, screen)
+            ' F1 on the counter lists every active counter.
+            Run(screen, "CboCashCounter_KeyDown", screen.CboCashCounter, New KeyEventArgs(Keys.F1))
+            Pick(screen.CboCashCounter, "`T" & code)
+            Pick(screen.CboBank, "`" & code)
+            Line(screen.Msf, 1, code, 200, code + 2)
+            Dim box As New Answers("OK")
+            Using box
+                Run(screen, "cmdSave_Click", screen.cmdSave, EventArgs.Empty)
+            End Using
+            Assert.Equal({"Debit And Credit Account Same"}, box.Shown.ToArray())
+            Assert.Equal(0, CInt(Scalar("DDDDD2627", "select count(*) from Collection where CusCode=@c or AgainstCusCode=@c", P("@c", code))))
+            screen.Close()
+        Finally
+            DropLedgers(code)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub JournalCreditTurnsTheSidesAndWritesTheStaffOutstanding()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        Ledgers(code, False)
+        Try
+            Dim screen As FrmJournal = Global.OBVITO.My.MyProject.Forms.FrmJournal
+            OpenAsMenu(f, screen)
+            Assert.True(screen.Visible)
+            Assert.Equal("DEBIT", screen.CboTranType.Text)
+            ' F1 on the counter lists every active counter.
+            Run(screen, "CboCashCounter_KeyDown", screen.CboCashCounter, New KeyEventArgs(Keys.F1))
+            Pick(screen.CboCashCounter, "`T" & code)
+            Pick(screen.CboBank, "`" & code)
+            screen.CboTranType.Text = "CREDIT"
+            Line(screen.Msf, 1, code + 1, 300, code + 2)
+            ' The staff account: its line is also owed by the staff member (customer code + 2).
+            Line(screen.Msf, 2, 429.00004, 120, code + 2)
+            Dim box As New Answers("Yes", "OK")
+            Using box
+                Run(screen, "cmdSave_Click", screen.cmdSave, EventArgs.Empty)
+            End Using
+            Dim head As DataTable = Rows("DDDDD2627", "select * from Collection where EntryPoint='JOURNAL' and CusCode=@c and intline=9999", P("@c", code))
+            Assert.Equal(1, head.Rows.Count)
+            Assert.Equal("R", CStr(head.Rows(0)("RecIss")))
+            Assert.Equal(420D, CDec(head.Rows(0)("Amount")))
+            Dim bill As String = CStr(head.Rows(0)("BillNo"))
+            Dim lines As DataTable = Rows("DDDDD2627", "select * from Collection where EntryPoint='JOURNAL' and BillNo=@b and intline<>9999 order by intline", P("@b", bill))
+            Assert.Equal(2, lines.Rows.Count)
+            Assert.Equal("I", CStr(lines.Rows(0)("RecIss")))
+            Assert.Equal(300D, CDec(lines.Rows(0)("Amount")))
+            Dim owed As DataTable = Rows("DDDDD2627", "select * from OutStanding where CusCode=@s and BillNo=@b", P("@s", code + 2), P("@b", bill))
+            Assert.Equal(1, owed.Rows.Count)
+            Assert.Equal("R", CStr(owed.Rows(0)("RecIss")))
+            Assert.Equal(120D, CDec(owed.Rows(0)("Amount")))
+            Assert.Equal(2, CInt(owed.Rows(0)("intlines")))
+            Assert.Equal(New Date(2026, 5, 15), CDate(owed.Rows(0)("DueDate")))
+        Finally
+            Exec("DDDDD2627", "delete from Collection where EntryPoint='JOURNAL' and BillNo in(select BillNo from OutStanding where CusCode=@s)", P("@s", code + 2))
+            DropLedgers(code)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DayAbstractSumsTheCollectionByMode()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        Dim flag As String = "Z" & (code Mod 10000)
+        Dim day As New Date(2026, 6, 1 + code Mod 28)
+        Exec("DDDDD2627", "insert into Collection (Flag,rdate,RecIss,de,Amount,Branch,BillNo,EntryPoint) values (@f,@d,'I','N',700,1,@b,'TEST'),(@f,@d,'I','N',50,1,@b,'TEST'),(@f,@d,'R','N',200,1,@b,'TEST'),(@f,@d,'I','Y',999,1,@b,'TEST')",
+             P("@f", flag), P("@d", day), P("@b", "DAY" & code))
+        Try
+            Dim screen As FrmDayAbstruct = Global.OBVITO.My.MyProject.Forms.FrmDayAbstruct
+            OpenAsMenu(f, screen)
+            Assert.True(screen.Visible)
+            screen.DtpFrDate.Value = day
+            screen.DtpToDate.Value = day
+            screen.ChkCollectionOnly.Checked = True
+            screen.ChkChitCreditCardBreakUp.Checked = False
+            For Each it As ListViewItem In screen.CboBranch.Items
+                it.Checked = InStr(it.Text, "`") > 0 AndAlso Val(Mid(it.Text, InStr(it.Text, "`") + 1)) = 1
+            Next
+            screen.CmdView.Enabled = True
+            Run(screen, "CmdView_Click", screen.CmdView, EventArgs.Empty)
+            Dim row As Integer = -1
+            For r As Integer = 1 To screen.Msf.Rows.Count - 1
+                If CStr(screen.Msf.Item(r, 1) & "") = flag Then row = r
+            Next
+            Assert.True(row > 0)
+            Assert.Equal(750.0, Val(screen.Msf.Item(row, 2) & ""))
+            Assert.Equal(200.0, Val(screen.Msf.Item(row, 3) & ""))
+            Assert.Equal(550.0, Val(screen.Msf.Item(row, 4) & ""))
+            Assert.Equal("COLLECTION TOTAL", CStr(screen.Msf.Item(screen.Msf.Rows.Count - 1, 1)))
+            screen.Close()
+        Finally
+            Exec("DDDDD2627", "delete from Collection where BillNo=@b", P("@b", "DAY" & code))
+        End Try
+    End Sub
+End Class
