@@ -1,7 +1,7 @@
 Partial Public Class FrmSavTrialBalance
     Inherits System.Windows.Forms.Form
 
-    Private Sub ChkTransaction_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ChkTransaction_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChkTransaction.CheckedChanged
 
     End Sub
 
@@ -9,11 +9,11 @@ Partial Public Class FrmSavTrialBalance
 
     End Sub
 
-    Private Sub ChkTransaction_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ChkTransaction_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChkTransaction.Enter
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub ChkTransaction_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub ChkTransaction_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ChkTransaction.KeyDown
         ' Only Enter moves focus on; other keys keep their usual checkbox behaviour.
         If e.KeyCode = Keys.Enter Then
             DtpFrDate.Focus()
@@ -21,7 +21,7 @@ Partial Public Class FrmSavTrialBalance
 
     End Sub
 
-    Private Sub ChkTransaction_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ChkTransaction_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChkTransaction.Leave
         BackColorSk(sender, 2)
     End Sub
 
