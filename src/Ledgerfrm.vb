@@ -64,7 +64,9 @@ Partial Public Class Ledgerfrm
     ''' balance so far (credit less debit); a total row, and the closing balance as Cr or Dr.
     ''' </summary>
     Public Sub CmdOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdOk.Click
-        Dim Code As Double = Val(Trim(Mid(CmbLedger.Text, InStr(Trim(CmbLedger.Text), "`") + 1)))
+        ' FillComboBoxSet1 binds the ledgers: the name shows and the value is "`code".
+        Dim Ledger As String = IIf(CmbLedger.SelectedValue Is Nothing, CmbLedger.Text, CmbLedger.SelectedValue & "")
+        Dim Code As Double = Val(Trim(Mid(Ledger, InStr(Trim(Ledger), "`") + 1)))
         If Code = 0 Then MsgBox("Invalid Ledger") : CmbLedger.Focus() : Exit Sub
         Dim Filter As String = " where isnull(de,'')<>'Y' and CusCode=@Code"
         Dim Branches As String = CheckedCodes(CboBranch), Projects As String = CheckedCodes(CboProject)

@@ -201,4 +201,52 @@ Public Class AccountTests
             Exec("DDDDD2627", "delete from Collection where BillNo=@b", P("@b", "DAY" & code))
         End Try
     End Sub
+
+    <Fact>
+    Public Sub LedgerListsTheOpeningAndThePeriodWithARunningBalance()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        Ledgers(code, False)
+        Exec("DDDDD2627", "insert into Collection (CusCode,rdate,RecIss,de,Amount,Branch,BillNo,EntryPoint,Remarks) values " &
+             "(@c,'2026-04-02','R','N',1000,1,'L1','TEST','BEFORE'),(@c,'2026-04-12','I','N',300,1,'L2','TEST','PAID'),(@c,'2026-04-15','R','N',50,1,'L3','TEST','BACK'),(@c,'2026-04-16','R','Y',999,1,'L4','TEST','DELETED')",
+             P("@c", code))
+        Try
+            Dim screen As Ledgerfrm = Global.OBVITO.My.MyProject.Forms.Ledgerfrm
+            Using New Answers("OK")
+                OpenAsMenu(f, screen)
+            End Using
+            Assert.True(screen.Visible)
+            ' As the trial balance opens it on an account row.
+            screen.CmbLedger = conset.FillComboBoxSet1(screen.CmbLedger, "select (select CusName from DDDDDMAIN.dbo.customer where cuscode =a.cuscode) Name,CusCode code from AcHeadMaster a where isnull(de,'')<>'Y' and a.CusCode=" & code, conset.TranCon, "", 1)
+            screen.DtpFrDate.Value = New Date(2026, 4, 10)
+            screen.DtpToDate.Value = New Date(2026, 4, 30)
+            screen.ChkOpening.Checked = True
+            screen.DtpToDate_KeyDown(screen.DtpToDate, conset.E1)
+            Dim box As New Answers("OK")
+            Using box
+                screen.CmdOk_Click(screen.CmdOk, conset.E1)
+            End Using
+            Assert.Empty(box.Shown)
+            With screen.Msf
+                Assert.Equal(5, .Rows.Count)
+                Assert.Equal("OPENING BALANCE", CStr(.Item(1, 3)))
+                Assert.Equal(1000.0, Val(.Item(1, 6) & ""))
+                Assert.Equal("L2", CStr(.Item(2, 2)))
+                Assert.Equal(300.0, Val(.Item(2, 5) & ""))
+                Assert.Equal(700.0, Val(.Item(2, 6) & ""))
+                Assert.Equal(750.0, Val(.Item(3, 6) & ""))
+                Assert.Equal("TOTAL", CStr(.Item(4, 3)))
+            End With
+            Assert.Equal("Closing Balance : 750.00 Cr", screen.LblBalance.Text)
+
+            ' Between the dates only: no opening, the balance of the period alone.
+            screen.ChkOpening.Checked = False
+            screen.CmdOk_Click(screen.CmdOk, conset.E1)
+            Assert.Equal(4, screen.Msf.Rows.Count)
+            Assert.Equal("Closing Balance : 250.00 Dr", screen.LblBalance.Text)
+            screen.Close()
+        Finally
+            DropLedgers(code)
+        End Try
+    End Sub
 End Class
