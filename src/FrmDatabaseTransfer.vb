@@ -8,7 +8,7 @@ Partial Public Class FrmDatabaseTransfer
     ''' "Count" column with a live row count for each listed table. Everything runs on the UI
     ''' thread, so the form stays busy until the closing message appears.
     ''' </summary>
-    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
 
 FromDatabase1:
         Dim FromDataBaseStr As String = ""

@@ -53,7 +53,8 @@ Friend Module MuaScreens
         Try
             Return m.Invoke(screen, args)
         Catch ex As TargetInvocationException
-            Throw ex.InnerException
+            Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex.InnerException).Throw()
+            Throw
         End Try
     End Function
 
