@@ -47,7 +47,9 @@ CREATE TABLE Authentication (
     YearControl varchar(50) NULL,
     AcceptYN varchar(1) NULL,
     InsertTime varchar(20) NULL,
-    RequestTo varchar(100) NULL
+    RequestTo varchar(100) NULL,
+    AcceptOper_Code int NULL,
+    RejectReason varchar(500) NULL
 )
 GO
 
@@ -102,7 +104,8 @@ CREATE TABLE BControl (
     SOrdRecNo int NULL,
     SRepRecNo int NULL,
     AdvanceNo int NULL,
-    AdvanceRetNo int NULL
+    AdvanceRetNo int NULL,
+    TestingNo int NULL
 )
 GO
 
@@ -202,7 +205,8 @@ CREATE TABLE Collection (
     CusName varchar(100) NULL,
     DiffAmt decimal(20,2) NULL,
     Schemecode int NULL,
-    SerNo int NULL
+    SerNo int NULL,
+    TranType varchar(100) NULL
 )
 GO
 
@@ -412,7 +416,40 @@ CREATE TABLE DeliveryChallan (
     BillNo varchar(50) NULL,
     Branch int NULL,
     InvDate datetime NULL,
-    LotNo int NULL
+    LotNo int NULL,
+    Pieces decimal(20,3) NULL,
+    Weight decimal(20,3) NULL,
+    LessWeight decimal(20,3) NULL,
+    NetWeight decimal(20,3) NULL,
+    Purity decimal(20,3) NULL,
+    Rate decimal(20,2) NULL,
+    WasPer decimal(20,3) NULL,
+    WasGm decimal(20,3) NULL,
+    WasPcs decimal(20,3) NULL,
+    WasFix decimal(20,3) NULL,
+    Wastage decimal(20,3) NULL,
+    McPer decimal(20,3) NULL,
+    McGm decimal(20,2) NULL,
+    McPcs decimal(20,3) NULL,
+    McFix decimal(20,2) NULL,
+    MakCharge decimal(20,2) NULL,
+    HMPer decimal(20,3) NULL,
+    HMGm decimal(20,2) NULL,
+    HMPcs decimal(20,3) NULL,
+    HMFix decimal(20,2) NULL,
+    Hallmark decimal(20,3) NULL,
+    Others decimal(20,2) NULL,
+    OthRemarks varchar(500) NULL,
+    PCG varchar(100) NULL,
+    ThreadWeight decimal(20,3) NULL,
+    Remarks varchar(500) NULL,
+    BillDate datetime NULL,
+    IntLineSet int NULL,
+    ProjectCode int NULL,
+    UpStaff int NULL,
+    Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    UpDated datetime NULL,
+    UpTime varchar(20) NULL
 )
 GO
 
@@ -572,7 +609,8 @@ CREATE TABLE DPurchase (
     SRate decimal(20,2) NULL,
     STaxCode int NULL,
     Transport varchar(100) NULL,
-    Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY
+    Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    RecIssType varchar(100) NULL
 )
 GO
 
@@ -925,7 +963,9 @@ CREATE TABLE EstimateStone (
     updated datetime NULL,
     upstaff int NULL,
     uptime varchar(20) NULL,
-    Discount decimal(20,2) NULL
+    Discount decimal(20,2) NULL,
+    StockDate datetime NULL,
+    PlusDate datetime NULL
 )
 GO
 
@@ -1037,7 +1077,9 @@ CREATE TABLE EstSales (
     DealerTagId varchar(50) NULL,
     DiamondTax decimal(20,2) NULL,
     StoneTax decimal(20,2) NULL,
-    taxbeforedisc decimal(20,2) NULL
+    taxbeforedisc decimal(20,2) NULL,
+    ProCode int NULL,
+    TagType int NULL
 )
 GO
 
@@ -1107,7 +1149,12 @@ CREATE TABLE EstSalesStone (
     WasGm decimal(20,3) NULL,
     WasPcs decimal(20,3) NULL,
     WasPer decimal(20,3) NULL,
-    Wastage decimal(20,3) NULL
+    Wastage decimal(20,3) NULL,
+    BillNo varchar(50) NULL,
+    ProCode int NULL,
+    StoneSubCode int NULL,
+    SalesMan int NULL,
+    TagType int NULL
 )
 GO
 
@@ -1447,7 +1494,8 @@ CREATE TABLE IncSecMaster (
     TargetWtPerPerson decimal(20,3) NULL,
     updated datetime NULL,
     upstaff varchar(100) NULL,
-    uptime varchar(20) NULL
+    uptime varchar(20) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -1461,7 +1509,8 @@ CREATE TABLE IncSecMastOP (
     Transfered varchar(1) NULL,
     updated datetime NULL,
     upstaff varchar(100) NULL,
-    uptime varchar(20) NULL
+    uptime varchar(20) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -1475,7 +1524,8 @@ CREATE TABLE IncSecMastPG (
     Transfered varchar(1) NULL,
     updated datetime NULL,
     upstaff varchar(100) NULL,
-    uptime varchar(20) NULL
+    uptime varchar(20) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -1679,7 +1729,10 @@ CREATE TABLE InWardTrans (
     CrSalesMan int NULL,
     DiamondPcs decimal(20,3) NULL,
     RefSalesMan int NULL,
-    UpDated datetime NULL
+    UpDated datetime NULL,
+    Transport decimal(20,0) NULL,
+    TagType int NULL,
+    StoneSubcode int NULL
 )
 GO
 
@@ -1765,7 +1818,9 @@ CREATE TABLE InWardTransStone (
     CrSalesMan int NULL,
     DiamondPcs decimal(20,3) NULL,
     RefSalesMan int NULL,
-    UpDated datetime NULL
+    UpDated datetime NULL,
+    Transport decimal(20,0) NULL,
+    TagType int NULL
 )
 GO
 
@@ -1891,7 +1946,13 @@ CREATE TABLE JewelOrder (
     WasPer decimal(20,3) NULL,
     DeliveryUpStaff int NULL,
     SINode_Id varchar(50) NULL,
-    TaxType varchar(100) NULL
+    TaxType varchar(100) NULL,
+    BR1 varchar(1) NULL,
+    UpTime varchar(20) NULL,
+    SerNo int NULL,
+    SEstNo int NULL,
+    BillRemarks varchar(500) NULL,
+    TagType int NULL
 )
 GO
 
@@ -2001,7 +2062,14 @@ CREATE TABLE JewelOrderEst (
     AmtBeforeDisc decimal(20,2) NULL,
     DeliveryWeight decimal(20,3) NULL,
     TotalBeforeDisc decimal(20,2) NULL,
-    Advance decimal(20,2) NULL
+    Advance decimal(20,2) NULL,
+    BR1 varchar(1) NULL,
+    UpTime varchar(20) NULL,
+    SerNo int NULL,
+    SEstNo int NULL,
+    BillRemarks varchar(500) NULL,
+    TagType int NULL,
+    UpStaff int NULL
 )
 GO
 
@@ -2059,7 +2127,18 @@ CREATE TABLE JewelOrderEstStone (
     Total decimal(20,2) NULL,
     TotalBeforeDisc decimal(20,2) NULL,
     WasGm decimal(20,3) NULL,
-    Advance decimal(20,2) NULL
+    Advance decimal(20,2) NULL,
+    SEstNo int NULL,
+    DueDate datetime NULL,
+    SRDate datetime NULL,
+    TagID varchar(50) NULL,
+    DiaStnWt decimal(20,3) NULL,
+    DiaStnWtCt decimal(20,3) NULL,
+    DiaStnWtGm decimal(20,3) NULL,
+    DiamondAmt decimal(20,2) NULL,
+    StoneAmt decimal(20,2) NULL,
+    BillType varchar(100) NULL,
+    SmithCode int NULL
 )
 GO
 
@@ -2110,7 +2189,19 @@ CREATE TABLE JewelOrderStone (
     Tax decimal(20,2) NULL,
     DeliveryUpStaff int NULL,
     Procode int NULL,
-    SalesMan int NULL
+    SalesMan int NULL,
+    SEstNo int NULL,
+    DueDate datetime NULL,
+    SRDate datetime NULL,
+    TagID varchar(50) NULL,
+    DiaStnWt decimal(20,3) NULL,
+    DiaStnWtCt decimal(20,3) NULL,
+    DiaStnWtGm decimal(20,3) NULL,
+    DiamondAmt decimal(20,2) NULL,
+    StoneAmt decimal(20,2) NULL,
+    Total decimal(20,2) NULL,
+    BillType varchar(100) NULL,
+    SmithCode int NULL
 )
 GO
 
@@ -2354,7 +2445,8 @@ CREATE TABLE LoanCal (
     de varchar(1) NULL,
     Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     TransferedDate datetime NULL,
-    TransferedTime varchar(20) NULL
+    TransferedTime varchar(20) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -2369,7 +2461,8 @@ CREATE TABLE LoanDetails (
     de varchar(1) NULL,
     Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     TransferedDate datetime NULL,
-    TransferedTime varchar(20) NULL
+    TransferedTime varchar(20) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -2384,7 +2477,8 @@ CREATE TABLE LoanDetailsL (
     de varchar(1) NULL,
     Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     TransferedDate datetime NULL,
-    TransferedTime varchar(20) NULL
+    TransferedTime varchar(20) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -2398,7 +2492,8 @@ CREATE TABLE LoanMaster (
     Transfered varchar(1) NULL,
     Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     TransferedDate datetime NULL,
-    TransferedTime varchar(20) NULL
+    TransferedTime varchar(20) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -2412,7 +2507,8 @@ CREATE TABLE LoanSelfCloseDetails (
     de varchar(1) NULL,
     Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     TransferedDate datetime NULL,
-    TransferedTime varchar(20) NULL
+    TransferedTime varchar(20) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -2436,7 +2532,8 @@ CREATE TABLE LoanTran (
     TCusCode decimal(20,0) NULL,
     Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     TransferedDate datetime NULL,
-    TransferedTime varchar(20) NULL
+    TransferedTime varchar(20) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -2458,7 +2555,8 @@ CREATE TABLE LoanTranL (
     de varchar(1) NULL,
     Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     TransferedDate datetime NULL,
-    TransferedTime varchar(20) NULL
+    TransferedTime varchar(20) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -2565,7 +2663,8 @@ CREATE TABLE Lot (
     StnWtCt decimal(20,3) NULL,
     StnWtGm decimal(20,3) NULL,
     TotalPC decimal(20,2) NULL,
-    LotIntLineSet int NULL
+    LotIntLineSet int NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -2712,7 +2811,8 @@ CREATE TABLE MeltingTrans (
     DeTime varchar(20) NULL,
     Transfered varchar(1) NULL,
     SettBillNo varchar(50) NULL,
-    SettBranch int NULL
+    SettBranch int NULL,
+    IntLineSet int NULL
 )
 GO
 
@@ -2953,7 +3053,8 @@ CREATE TABLE NONTAGEDBranch (
     LRDate datetime NULL,
     LRNo varchar(50) NULL,
     No_Bags int NULL,
-    TransPort varchar(100) NULL
+    TransPort varchar(100) NULL,
+    TransBranch int NULL
 )
 GO
 
@@ -3172,7 +3273,17 @@ CREATE TABLE NonTagStone (
     Br1 varchar(1) NULL,
     UpTime varchar(20) NULL,
     Colourcode int NULL,
-    UpStaff int NULL
+    UpStaff int NULL,
+    Rate decimal(20,2) NULL,
+    PurRate decimal(20,2) NULL,
+    Remarks varchar(500) NULL
+)
+GO
+
+-- Read with the other branch tables for the list of received form types.
+if not exists (select name from sysobjects where name='NonOutstandingBranch' and type='U')
+CREATE TABLE NonOutstandingBranch (
+    FormType varchar(100) NULL
 )
 GO
 
@@ -3239,7 +3350,8 @@ CREATE TABLE NONTAGSTONEBranch (
     BRecdCompCode varchar(50) NULL,
     RDate datetime NULL,
     AuditStaff int NULL,
-    AuditTime varchar(20) NULL
+    AuditTime varchar(20) NULL,
+    TransBranch int NULL
 )
 GO
 
@@ -3453,7 +3565,8 @@ CREATE TABLE OthIssue (
     TagStoneAmt decimal(20,2) NULL,
     TagStonePcs decimal(20,3) NULL,
     taxbeforedisc decimal(20,2) NULL,
-    UpStaff int NULL
+    UpStaff int NULL,
+    Br1 varchar(1) NULL
 )
 GO
 
@@ -3516,7 +3629,11 @@ CREATE TABLE OthIssueStone (
     WasGm decimal(20,3) NULL,
     WasPcs decimal(20,3) NULL,
     WasPer decimal(20,3) NULL,
-    Wastage decimal(20,3) NULL
+    Wastage decimal(20,3) NULL,
+    ProCode int NULL,
+    TagType int NULL,
+    SalesMan int NULL,
+    StoneSubCode int NULL
 )
 GO
 
@@ -3581,7 +3698,13 @@ CREATE TABLE OutStanding (
     credit decimal(20,2) NULL,
     Days int NULL,
     Remarks1 varchar(500) NULL,
-    TranType varchar(100) NULL
+    TranType varchar(100) NULL,
+    AdjtRefNo int NULL,
+    AdjtRecIssNo int NULL,
+    AdjtDated datetime NULL,
+    AdjtUpTime varchar(20) NULL,
+    AdjtUpDated datetime NULL,
+    AdjtYearControl varchar(50) NULL
 )
 GO
 
@@ -3658,7 +3781,13 @@ CREATE TABLE OutStandingBranch (
     BRecdBranch varchar(50) NULL,
     BRecdCompCode varchar(50) NULL,
     BRecdDate datetime NULL,
-    BRecdTime varchar(20) NULL
+    BRecdTime varchar(20) NULL,
+    AdjtRefNo int NULL,
+    AdjtRecIssNo int NULL,
+    AdjtDated datetime NULL,
+    AdjtUpTime varchar(20) NULL,
+    AdjtUpDated datetime NULL,
+    AdjtYearControl varchar(50) NULL
 )
 GO
 
@@ -3679,7 +3808,11 @@ CREATE TABLE OutStandingTOBE (
     Edi varchar(1) NULL,
     Edidated datetime NULL,
     EdiStaff int NULL,
-    EdiTime varchar(20) NULL
+    EdiTime varchar(20) NULL,
+    BillNo varchar(50) NULL,
+    RecIss varchar(1) NULL,
+    Amount decimal(20,2) NULL,
+    Weight decimal(20,3) NULL
 )
 GO
 
@@ -3752,7 +3885,11 @@ CREATE TABLE OutWardTrans (
     WasPer decimal(20,3) NULL,
     Wastage decimal(20,3) NULL,
     DiamondPcs decimal(20,3) NULL,
-    TransBranch int NULL
+    TransBranch int NULL,
+    Transport decimal(20,0) NULL,
+    SalesMan int NULL,
+    TagType int NULL,
+    StoneSubcode int NULL
 )
 GO
 
@@ -3824,7 +3961,11 @@ CREATE TABLE OutWardTransStone (
     WasPer decimal(20,3) NULL,
     Wastage decimal(20,3) NULL,
     DiamondPcs decimal(20,3) NULL,
-    TransBranch int NULL
+    TransBranch int NULL,
+    Transport decimal(20,0) NULL,
+    SalesMan int NULL,
+    StoneSubCode int NULL,
+    TagType int NULL
 )
 GO
 
@@ -3870,7 +4011,8 @@ CREATE TABLE PurchaseOrder (
     MetalType varchar(100) NULL,
     Node_Id varchar(50) NULL,
     updated datetime NULL,
-    uptime varchar(20) NULL
+    uptime varchar(20) NULL,
+    IntLineSet int NULL
 )
 GO
 
@@ -3887,7 +4029,8 @@ CREATE TABLE ReportsTest (
     RGrsWt decimal(20,3) NULL,
     RNetWt decimal(20,3) NULL,
     RTotal decimal(20,3) NULL,
-    RecIssNo int NULL
+    RecIssNo int NULL,
+    UpStaff int NULL
 )
 GO
 
@@ -4051,7 +4194,10 @@ CREATE TABLE Sales (
     SizeName varchar(100) NULL,
     StockTypeOrder int NULL,
     SubProName varchar(100) NULL,
-    VehicleNo varchar(50) NULL
+    VehicleNo varchar(50) NULL,
+    Br1 varchar(1) NULL,
+    PurRate decimal(20,2) NULL,
+    Home varchar(100) NULL
 )
 GO
 
@@ -4114,7 +4260,12 @@ CREATE TABLE SalesReturn (
     BillNo varchar(50) NULL,
     returncash varchar(100) NULL,
     SubCode int NULL,
-    TcusCode decimal(20,0) NULL
+    TcusCode decimal(20,0) NULL,
+    Pieces decimal(20,3) NULL,
+    Free varchar(1) NULL,
+    MRP decimal(20,2) NULL,
+    Rate decimal(20,2) NULL,
+    Total decimal(20,2) NULL
 )
 GO
 
@@ -4228,7 +4379,20 @@ CREATE TABLE SalesStone (
     DiamondAmt decimal(20,2) NULL,
     DiaStnWtGm decimal(20,3) NULL,
     SEstNo int NULL,
-    StoneAmt decimal(20,2) NULL
+    StoneAmt decimal(20,2) NULL,
+    DueDate datetime NULL,
+    OrderNo varchar(50) NULL,
+    TagNo int NULL,
+    Home varchar(100) NULL,
+    EstNo int NULL,
+    CategoryCode varchar(50) NULL,
+    SalesCode int NULL,
+    STaxCode int NULL,
+    Counter int NULL,
+    SizeCode int NULL,
+    TagType int NULL,
+    Certificate varchar(100) NULL,
+    PC decimal(20,2) NULL
 )
 GO
 
@@ -4606,13 +4770,14 @@ CREATE TABLE SavTranL (
 )
 GO
 
+-- The savings machine import inserts its rows by position (values without a column list).
 if not exists (select name from sysobjects where name='SavTranMac' and type='U')
 CREATE TABLE SavTranMac (
-    Amount decimal(20,2) NULL,
-    mactime varchar(20) NULL,
     RecDate datetime NULL,
+    Savno varchar(50) NULL,
+    Amount decimal(20,2) NULL,
     RecIssNo int NULL,
-    Savno varchar(50) NULL
+    mactime varchar(20) NULL
 )
 GO
 
@@ -4928,7 +5093,8 @@ CREATE TABLE Taged (
     TransPort varchar(100) NULL,
     SendRefNo int NULL,
     TransBranch int NULL,
-    TransCompCode varchar(50) NULL
+    TransCompCode varchar(50) NULL,
+    BR1 varchar(1) NULL
 )
 GO
 
@@ -4990,7 +5156,8 @@ CREATE TABLE TagedBranch (
     LRNo varchar(50) NULL,
     No_Bags int NULL,
     PurRate decimal(20,2) NULL,
-    TransPort varchar(100) NULL
+    TransPort varchar(100) NULL,
+    TransBranch int NULL
 )
 GO
 
@@ -5226,7 +5393,13 @@ CREATE TABLE TagStone (
     TransPort varchar(100) NULL,
     SendRefNo int NULL,
     TransBranch int NULL,
-    TransCompCode varchar(50) NULL
+    TransCompCode varchar(50) NULL,
+    BR1 varchar(1) NULL,
+    Type varchar(1) NULL,
+    PCG varchar(100) NULL,
+    Rate decimal(20,2) NULL,
+    StSizeCode int NULL,
+    StTagType int NULL
 )
 GO
 
@@ -5293,7 +5466,8 @@ CREATE TABLE TagStoneBranch (
     BRecdCompCode varchar(50) NULL,
     RDate datetime NULL,
     AuditStaff int NULL,
-    AuditTime varchar(20) NULL
+    AuditTime varchar(20) NULL,
+    TransBranch int NULL
 )
 GO
 
@@ -5418,7 +5592,13 @@ CREATE TABLE Testing (
     CertificateNo varchar(50) NULL,
     CusCode decimal(20,0) NULL,
     Procode int NULL,
-    SubCode int NULL
+    SubCode int NULL,
+    ConPurity decimal(20,3) NULL,
+    ExchangedAmount decimal(20,2) NULL,
+    LessWeight decimal(20,3) NULL,
+    MakCharge decimal(20,2) NULL,
+    Others decimal(20,2) NULL,
+    PureWeight decimal(20,3) NULL
 )
 GO
 
@@ -5431,7 +5611,25 @@ CREATE TABLE TravelsBill (
     yearcontrol varchar(50) NULL,
     BillNo varchar(50) NULL,
     schemecode int NULL,
-    upstaff int NULL
+    upstaff int NULL,
+    OrderNo varchar(50) NULL,
+    OrderDate datetime NULL,
+    AcNonAc varchar(100) NULL,
+    StartPlace varchar(100) NULL,
+    EndPlace varchar(100) NULL,
+    FrKm decimal(20,2) NULL,
+    ToKm decimal(20,2) NULL,
+    Km decimal(20,2) NULL,
+    StartAmt decimal(20,2) NULL,
+    Amount decimal(20,2) NULL,
+    ExAmount decimal(20,2) NULL,
+    DriverBata decimal(20,2) NULL,
+    TollGateAmt decimal(20,2) NULL,
+    Halt decimal(20,2) NULL,
+    Extras decimal(20,2) NULL,
+    OilAmt decimal(20,2) NULL,
+    CashCounterCode varchar(50) NULL,
+    UpTime varchar(20) NULL
 )
 GO
 
