@@ -20,7 +20,7 @@ Partial Public Class FrmAssembling
         ' When this screen was opened from lot closing, closing it returns the user there by
         ' raising that menu item's click.
         If RetformID = "LOTCLOSING" Then
-            MainForm.MnuLotClosing_Click(MainForm.MnuLotClosing, SKClick)
+            MainForm.MnuLotClosing.PerformClick()
         End If
     End Sub
 

@@ -108,7 +108,7 @@ Partial Public Class FrmExchanging
         cls()
         ' The server date is only a fallback. It is replaced by the latest session date for
         ' project 4, and it stays, with a message, when no session date exists.
-        DtpBillDate.Value = Format(ServerDate(), "dd/MMM/yyyy")
+        DtpBillDate.Value = Format(ServerDate, "dd/MMM/yyyy")
         ' If BControl has no row or ExChangingNo is null, the proposed number starts from 0 and
         ' becomes 1.
         TxtRecIssNo.Text = 0

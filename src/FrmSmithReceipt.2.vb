@@ -1,10 +1,10 @@
 Partial Public Class FrmSmithReceipt
     Inherits System.Windows.Forms.Form
 
-    Dim AddCnt As Double = 0.0
-    Dim EditCnt As Double = 0.0
-    Dim DeleteCnt As Double = 0.0
-    Dim ViewCnt As Double = 0.0
+    Public AddCnt As Double = 0.0
+    Public EditCnt As Double = 0.0
+    Public DeleteCnt As Double = 0.0
+    Public ViewCnt As Double = 0.0
     Dim StrEstimate As String = ""
     Dim r As Integer = 0
 

@@ -100,6 +100,7 @@ CREATE TABLE BControl (
     ExchangingNo int NULL,
     AssemblyNo int NULL,
     SOrdRecNo int NULL,
+    TestingNo int NULL,
     SRepRecNo int NULL,
     AdvanceNo int NULL,
     AdvanceRetNo int NULL

@@ -1,0 +1,176 @@
+Imports System.Data.SqlClient
+Imports OBVITO
+
+''' <summary>
+''' Answers the message boxes a job shows while it runs (they block under Xvfb): a box with a Yes
+''' button takes the next reply given (No when none is left), any other box is dismissed. The
+''' texts shown are kept for the test to check.
+''' </summary>
+Friend Class Dialogs
+    Implements IDisposable
+
+    Public ReadOnly Texts As New List(Of String)
+    Private ReadOnly Replies As New Queue(Of DialogResult)
+    Private WithEvents Ticker As New Timer With {.Interval = 150}
+
+    Public Sub New(ByVal ParamArray replies() As DialogResult)
+        For Each r As DialogResult In replies
+            Me.Replies.Enqueue(r)
+        Next
+        Ticker.Start()
+    End Sub
+
+    Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
+        For Each f As Form In Application.OpenForms
+            If f.GetType.Name = "MessageBoxForm" AndAlso f.Visible Then
+                Dim field As Reflection.FieldInfo = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Texts.Add(If(field Is Nothing, f.Text, CStr(field.GetValue(f))))
+                Dim yesNo As Boolean = False
+                For Each c As Control In f.Controls
+                    If TypeOf c Is Button AndAlso c.Text.Replace("&", "") = "Yes" Then yesNo = True
+                Next
+                If yesNo Then
+                    f.DialogResult = If(Replies.Count > 0, Replies.Dequeue(), DialogResult.No)
+                Else
+                    f.DialogResult = DialogResult.OK
+                End If
+                Exit For
+            End If
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ticker.Stop()
+        Ticker.Dispose()
+    End Sub
+End Class
+
+''' <summary>Reads and writes the shared databases for the screens' tests.</summary>
+Friend Module Db
+    Public Const Server As String = "Data Source=127.0.0.1,14330;User ID=sa;Password=obvito;Initial Catalog="
+
+    Public Function Rows(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter) As DataTable
+        Using con As New SqlConnection(Server & db)
+            con.Open()
+            Dim cmd As New SqlCommand(sql, con)
+            cmd.Parameters.AddRange(params)
+            Dim t As New DataTable
+            t.Load(cmd.ExecuteReader())
+            Return t
+        End Using
+    End Function
+
+    Public Function Scalar(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter) As Object
+        Using con As New SqlConnection(Server & db)
+            con.Open()
+            Dim cmd As New SqlCommand(sql, con)
+            cmd.Parameters.AddRange(params)
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
+
+    Public Sub Exec(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter)
+        Using con As New SqlConnection(Server & db)
+            con.Open()
+            Dim cmd As New SqlCommand(sql, con)
+            cmd.Parameters.AddRange(params)
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ''' <summary>Calls a screen's own (private) handler as its event would.</summary>
+    Public Sub Raise(ByVal screen As Object, ByVal handler As String, ByVal sender As Object, ByVal e As EventArgs)
+        screen.GetType.GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(screen, New Object() {sender, e})
+    End Sub
+
+    Public Function P(ByVal name As String, ByVal value As Object) As SqlParameter
+        Return New SqlParameter(name, value)
+    End Function
+
+    ''' <summary>A number no other test run has used, for codes the test owns.</summary>
+    Public Function UniqueCode() As Long
+        Threading.Thread.Sleep(2)
+        Return 100000000L + (DateTime.UtcNow.Ticks \ 10000L) Mod 800000000L
+    End Function
+
+    ''' <summary>
+    ''' The workstation's cash counter by the name the screens list it under (the seeded row
+    ''' carries only CashCounterName).
+    ''' </summary>
+    Public Sub CashCounterNamed()
+        Exec("DDDDDMAIN", "update CashCounter set CashCounter=CashCounterName where node_id=@n and isnull(CashCounter,'')=''", P("@n", Right(Trim(Environ("SKID")), 4)))
+    End Sub
+
+    ''' <summary>
+    ''' The first user's add/edit/delete/view counts on a menu item (the seeded rights carry none,
+    ''' and the count-gated screens refuse to save without them).
+    ''' </summary>
+    Public Sub AllowCounts(ByVal menu As String, ByVal count As Integer)
+        Exec("DDDDDMAIN", "update SecurityMast set AddCnt=@c,EditCnt=@c,DeleteCnt=@c,ViewCnt=@c where Oper_Code=1 and controlcode=@m", P("@c", count), P("@m", menu))
+    End Sub
+
+    ''' <summary>A smith (account) of the test's own, as the party box lists it: "Name`Code".</summary>
+    Public Function NewSmith(ByVal code As Long) As String
+        Exec("DDDDDMAIN", "insert into Customer (cuscode,CusName,de) values (@c,@n,'N')", P("@c", code), P("@n", "SMITH " & code))
+        Return "SMITH " & code & "`" & code
+    End Function
+End Module
+
+' Smith (goldsmith) issue and receipt screens, opened as their menu handlers open them, behind the
+' licence check (StartTests.MainWindow).
+Public Class SmithTests
+
+    ''' <summary>FrmSmithReceipt as MnuSmithReceipt_Click opens it, with the user's rights.</summary>
+    Private Shared Function OpenSmithReceipt(ByVal f As MainForm) As FrmSmithReceipt
+        f.Picture1.Visible = False
+        f.VISIBLES()
+        Dim screen As FrmSmithReceipt = Global.OBVITO.My.MyProject.Forms.FrmSmithReceipt
+        If screen.Visible = False Then screen.Show() Else screen.WindowState = FormWindowState.Normal : screen.BringToFront()
+        screen.AddCnt = Val(conset.SKAllowCnt("MnuSmithReceipt", Val(f.lblUserCode.Text), "AddCnt"))
+        screen.EditCnt = Val(conset.SKAllowCnt("MnuSmithReceipt", Val(f.lblUserCode.Text), "EditCnt"))
+        screen.DeleteCnt = Val(conset.SKAllowCnt("MnuSmithReceipt", Val(f.lblUserCode.Text), "DeleteCnt"))
+        screen.ViewCnt = Val(conset.SKAllowCnt("MnuSmithReceipt", Val(f.lblUserCode.Text), "ViewCnt"))
+        Return screen
+    End Function
+
+    <Fact>
+    Public Sub SmithReceiptSavesTheItemsReceivedFromTheSmith()
+        Dim d As New Dialogs(DialogResult.Yes)
+        Dim f As MainForm = StartTests.MainWindow()
+        CashCounterNamed()
+        AllowCounts("MnuSmithReceipt", 1)
+        Dim screen As FrmSmithReceipt = OpenSmithReceipt(f)
+        Dim code As Long = UniqueCode()
+        Dim subCode As Long = code Mod 100000000L
+        Dim before As Integer = CInt(Scalar("DDDDD2627", "select isnull(SuspIssNo,0) from BControl"))
+        screen.CmbParty.Text = NewSmith(code)
+        screen.TxtRemarks.Text = "T" & code
+        With screen.Msf
+            .Rows.Count = 2
+            .Item(1, 2) = 3 : .Item(1, 3) = 10.5 : .Item(1, 4) = 0.5 : .Item(1, 5) = 10
+            .Item(1, 8) = 91.6 : .Item(1, 11) = 9.16 : .Item(1, 16) = subCode
+        End With
+        screen.cmdSave.PerformClick()
+        d.Dispose()
+
+        Dim t As DataTable = Rows("DDDDD2627", "select * from DPurchase where EntryPoint='SMITH RECEIPT' and SubCode=@s and Remarks=@r order by Flag", P("@s", subCode), P("@r", "T" & code))
+        Assert.Equal(2, t.Rows.Count)
+        ' The smith's side: received from the smith into stock ...
+        Dim smith As DataRow = t.Rows(0)
+        Assert.Equal("D", smith("Flag"))
+        Assert.Equal("R", smith("RecIss"))
+        Assert.Equal(CDec(code), CDec(smith("CusCode")))
+        Assert.Equal(10.5D, CDec(smith("Weight")))
+        Assert.Equal(10D, CDec(smith("NetWeight")))
+        Assert.Equal("MF", smith("TranType"))
+        ' ... and the purchase side issued against the smith, under the same bill.
+        Dim purchase As DataRow = t.Rows(1)
+        Assert.Equal("P", purchase("Flag"))
+        Assert.Equal("I", purchase("RecIss"))
+        Assert.Equal(CDec(code), CDec(purchase("AgainstCusCode")))
+        Assert.Equal(smith("BillNo"), purchase("BillNo"))
+        Assert.Equal(before + 1, CInt(smith("RecIssNo")))
+        Assert.Equal(before + 1, CInt(Scalar("DDDDD2627", "select SuspIssNo from BControl")))
+        screen.Close()
+    End Sub
+End Class
