@@ -173,4 +173,39 @@ Public Class SmithTests
         Assert.Equal(before + 1, CInt(Scalar("DDDDD2627", "select SuspIssNo from BControl")))
         screen.Close()
     End Sub
+    <Fact>
+    Public Sub SmithReturnSavesTheItemsReturnedToTheSmith()
+        Dim d As New Dialogs(DialogResult.Yes)
+        Dim f As MainForm = StartTests.MainWindow()
+        CashCounterNamed()
+        ' As MnuSmithReturn_Click opens it.
+        f.Picture1.Visible = False
+        f.VISIBLES()
+        Dim screen As FrmSmithReturn = Global.OBVITO.My.MyProject.Forms.FrmSmithReturn
+        If screen.Visible = False Then screen.Show() Else screen.WindowState = FormWindowState.Normal : screen.BringToFront()
+        Dim code As Long = UniqueCode()
+        Dim subCode As Long = code Mod 100000000L
+        Dim before As Integer = CInt(Val(Scalar("DDDDD2627", "select isnull(SuspRetNo,0) from BControl") & ""))
+        screen.CmbParty.Text = NewSmith(code)
+        screen.TxtRemarks.Text = "R" & code
+        With screen.Msf
+            .Rows.Count = 2
+            .Item(1, 2) = 1 : .Item(1, 3) = 4.25 : .Item(1, 5) = 4.25 : .Item(1, 8) = 91.6 : .Item(1, 11) = 3.893 : .Item(1, 16) = subCode
+        End With
+        screen.cmdSave.PerformClick()
+        d.Dispose()
+
+        Dim t As DataTable = Rows("DDDDD2627", "select * from DPurchase where EntryPoint='SMITH RETUEN' and SubCode=@s and Remarks=@r order by Flag", P("@s", subCode), P("@r", "R" & code))
+        Assert.Equal(2, t.Rows.Count)
+        ' Issued back to the smith, and received on the purchase side, under one bill.
+        Assert.Equal("D", t.Rows(0)("Flag"))
+        Assert.Equal("I", t.Rows(0)("RecIss"))
+        Assert.Equal(CDec(code), CDec(t.Rows(0)("CusCode")))
+        Assert.Equal(4.25D, CDec(t.Rows(0)("Weight")))
+        Assert.Equal("P", t.Rows(1)("Flag"))
+        Assert.Equal("R", t.Rows(1)("RecIss"))
+        Assert.Equal(t.Rows(0)("BillNo"), t.Rows(1)("BillNo"))
+        Assert.Equal(before + 1, CInt(t.Rows(0)("RecIssNo")))
+        screen.Close()
+    End Sub
 End Class
