@@ -70,4 +70,37 @@ Public Class OldGoldTests
         Next
         screen.Close()
     End Sub
+    <Fact>
+    Public Sub WornOutInwardViewListsTheInwardOfTheDates()
+        Dim d As New Dialogs()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim no As Long = UniqueCode() Mod 1000000000L
+        Exec("DDDDD2627", "insert into DPurchase (de,RDate,BillNo,RecIssNo,RefNo,YearControl,Branch,TransBranch,EntryPoint,Flag,RecIss,Pieces,Weight,NetWeight,LessWeight) values ('N','2026-05-17',@b,@n,@n,'2627',1,1,'WORNOUT INWARD','D','R',2,12.5,12.25,0.25)", P("@b", "WO" & no), P("@n", no))
+        ' As MnuWornOutInWard_Click opens it.
+        f.Picture1.Visible = False
+        f.VISIBLES()
+        Dim screen As FrmWornOutInWard = Global.OBVITO.My.MyProject.Forms.FrmWornOutInWard
+        If screen.Visible = False Then screen.Show() Else screen.WindowState = FormWindowState.Normal : screen.BringToFront()
+        screen.DtpFrDate.Value = New Date(2026, 5, 17)
+        screen.DtpToDate.Value = New Date(2026, 5, 17)
+        ' Worn-out inward entries (not the special purchase ones), line by line.
+        screen.ChkSpecial.Checked = False
+        screen.ChkSummary.Checked = False
+        screen.CmdView.PerformClick()
+        d.Dispose()
+
+        Dim found As Integer = -1
+        With screen.Msf
+            For r As Integer = 1 To .Rows.Count - 1
+                If Val(.Item(r, "VoucherNo") & "") = no Then found = r
+            Next
+            Assert.True(found > 0, "the inward entry is listed")
+            Assert.Equal(12.5, Val(.Item(found, "GrsWeight") & ""))
+            Assert.Equal(12.25, Val(.Item(found, "NetWeight") & ""))
+            Assert.Equal(2.0, Val(.Item(found, "Pieces") & ""))
+            ' The last row totals the day.
+            Assert.Equal("TOTAL", Trim(.Item(.Rows.Count - 1, "Particulars") & ""))
+        End With
+        screen.Close()
+    End Sub
 End Class
