@@ -103,4 +103,32 @@ Public Class OldGoldTests
         End With
         screen.Close()
     End Sub
+    <Fact>
+    Public Sub TestingWithoutATestedWeightIsRefusedAndTakesNoNumber()
+        Dim d As New Dialogs(DialogResult.Yes)
+        Dim f As MainForm = StartTests.MainWindow()
+        CashCounterNamed()
+        Dim no As Long = UniqueCode() Mod 1000000000L
+        Dim bill As String = NewMelt(no)
+        Dim screen As FrmTesting = OpenTesting(f)
+        Dim before As Integer = CInt(Val(Scalar("DDDDD2627", "select isnull(TestingNo,0) from BControl") & ""))
+        screen.CboMetal.Text = "GOLD"
+        screen.TxtMeltingNo.Text = ""
+        Raise(screen, "TxtMeltingNo_KeyDown", screen.TxtMeltingNo, New KeyEventArgs(Keys.Enter))
+        With screen.MsfMeltNo
+            For r As Integer = 1 To .Rows.Count - 1
+                If CStr(.Item(r, "BillNo")) = bill Then .Row = r
+            Next
+        End With
+        Raise(screen, "MsfMeltNo_KeyDown", screen.MsfMeltNo, New KeyEventArgs(Keys.Enter))
+        ' The grid has a line but no testing weight.
+        screen.Msf.Rows.Count = 2
+        screen.Msf.Item(1, 10) = "C" & no
+        screen.cmdSave.PerformClick()
+        d.Dispose()
+        Assert.Contains("Invalid Testing Weight", d.Texts)
+        Assert.Equal(0, CInt(Scalar("DDDDD2627", "select count(*) from Testing where BillNo=@b", P("@b", bill))))
+        Assert.Equal(before, CInt(Val(Scalar("DDDDD2627", "select isnull(TestingNo,0) from BControl") & "")))
+        screen.Close()
+    End Sub
 End Class

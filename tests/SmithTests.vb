@@ -208,4 +208,54 @@ Public Class SmithTests
         Assert.Equal(before + 1, CInt(t.Rows(0)("RecIssNo")))
         screen.Close()
     End Sub
+    <Fact>
+    Public Sub SmithReceiptIsRefusedWithoutTheRightToAdd()
+        Dim d As New Dialogs(DialogResult.Yes)
+        Dim f As MainForm = StartTests.MainWindow()
+        CashCounterNamed()
+        AllowCounts("MnuSmithReceipt", 0)
+        Try
+            Dim screen As FrmSmithReceipt = OpenSmithReceipt(f)
+            Dim code As Long = UniqueCode()
+            Dim before As Integer = CInt(Scalar("DDDDD2627", "select isnull(SuspIssNo,0) from BControl"))
+            screen.CmbParty.Text = NewSmith(code)
+            screen.TxtRemarks.Text = "T" & code
+            With screen.Msf
+                .Rows.Count = 2
+                .Item(1, 3) = 10.5 : .Item(1, 5) = 10 : .Item(1, 16) = code Mod 100000000L
+            End With
+            screen.cmdSave.PerformClick()
+            d.Dispose()
+            Assert.Contains("You Are Not Authorised for Add", d.Texts)
+            Assert.Equal(0, CInt(Scalar("DDDDD2627", "select count(*) from DPurchase where Remarks=@r", P("@r", "T" & code))))
+            Assert.Equal(before, CInt(Scalar("DDDDD2627", "select isnull(SuspIssNo,0) from BControl")))
+            screen.Close()
+        Finally
+            AllowCounts("MnuSmithReceipt", 1)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SmithReturnIsRefusedForAPartyThatIsNotAnAccount()
+        Dim d As New Dialogs(DialogResult.Yes)
+        Dim f As MainForm = StartTests.MainWindow()
+        CashCounterNamed()
+        f.Picture1.Visible = False
+        f.VISIBLES()
+        Dim screen As FrmSmithReturn = Global.OBVITO.My.MyProject.Forms.FrmSmithReturn
+        If screen.Visible = False Then screen.Show() Else screen.WindowState = FormWindowState.Normal : screen.BringToFront()
+        Dim code As Long = UniqueCode()
+        ' A name typed without choosing an account from the list carries no code.
+        screen.CmbParty.Text = "SMITH " & code
+        screen.TxtRemarks.Text = "R" & code
+        With screen.Msf
+            .Rows.Count = 2
+            .Item(1, 3) = 4.25 : .Item(1, 5) = 4.25 : .Item(1, 16) = code Mod 100000000L
+        End With
+        screen.cmdSave.PerformClick()
+        d.Dispose()
+        Assert.Contains("Invalid Party Name", d.Texts)
+        Assert.Equal(0, CInt(Scalar("DDDDD2627", "select count(*) from DPurchase where Remarks=@r", P("@r", "R" & code))))
+        screen.Close()
+    End Sub
 End Class
