@@ -45,11 +45,15 @@ Friend Class Dialogs
     End Sub
 End Class
 
-''' <summary>Reads and writes the shared databases for the screens' tests.</summary>
-Friend Module Db
-    Public Const Server As String = "Data Source=127.0.0.1,14330;User ID=sa;Password=obvito;Initial Catalog="
+''' <summary>
+''' What the smith and old-gold tests share: SQL against the shared databases, the rows a test
+''' owns, and calling a screen's own handlers. (A base class, so the names do not clash with
+''' other parts' test modules.)
+''' </summary>
+Public MustInherit Class GoScreens
+    Protected Const Server As String = "Data Source=127.0.0.1,14330;User ID=sa;Password=obvito;Initial Catalog="
 
-    Public Function Rows(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter) As DataTable
+    Protected Shared Function Rows(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter) As DataTable
         Using con As New SqlConnection(Server & db)
             con.Open()
             Dim cmd As New SqlCommand(sql, con)
@@ -60,7 +64,7 @@ Friend Module Db
         End Using
     End Function
 
-    Public Function Scalar(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter) As Object
+    Protected Shared Function Scalar(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter) As Object
         Using con As New SqlConnection(Server & db)
             con.Open()
             Dim cmd As New SqlCommand(sql, con)
@@ -69,7 +73,7 @@ Friend Module Db
         End Using
     End Function
 
-    Public Sub Exec(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter)
+    Protected Shared Sub Exec(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter)
         Using con As New SqlConnection(Server & db)
             con.Open()
             Dim cmd As New SqlCommand(sql, con)
@@ -79,16 +83,16 @@ Friend Module Db
     End Sub
 
     ''' <summary>Calls a screen's own (private) handler as its event would.</summary>
-    Public Sub Raise(ByVal screen As Object, ByVal handler As String, ByVal sender As Object, ByVal e As EventArgs)
+    Protected Shared Sub Raise(ByVal screen As Object, ByVal handler As String, ByVal sender As Object, ByVal e As EventArgs)
         screen.GetType.GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(screen, New Object() {sender, e})
     End Sub
 
-    Public Function P(ByVal name As String, ByVal value As Object) As SqlParameter
+    Protected Shared Function P(ByVal name As String, ByVal value As Object) As SqlParameter
         Return New SqlParameter(name, value)
     End Function
 
     ''' <summary>A number no other test run has used, for codes the test owns.</summary>
-    Public Function UniqueCode() As Long
+    Protected Shared Function UniqueCode() As Long
         Threading.Thread.Sleep(2)
         Return 100000000L + (DateTime.UtcNow.Ticks \ 10000L) Mod 800000000L
     End Function
@@ -97,7 +101,7 @@ Friend Module Db
     ''' The workstation's cash counter by the name the screens list it under (the seeded row
     ''' carries only CashCounterName).
     ''' </summary>
-    Public Sub CashCounterNamed()
+    Protected Shared Sub CashCounterNamed()
         Exec("DDDDDMAIN", "update CashCounter set CashCounter=CashCounterName where node_id=@n and isnull(CashCounter,'')=''", P("@n", Right(Trim(Environ("SKID")), 4)))
     End Sub
 
@@ -105,20 +109,21 @@ Friend Module Db
     ''' The first user's add/edit/delete/view counts on a menu item (the seeded rights carry none,
     ''' and the count-gated screens refuse to save without them).
     ''' </summary>
-    Public Sub AllowCounts(ByVal menu As String, ByVal count As Integer)
+    Protected Shared Sub AllowCounts(ByVal menu As String, ByVal count As Integer)
         Exec("DDDDDMAIN", "update SecurityMast set AddCnt=@c,EditCnt=@c,DeleteCnt=@c,ViewCnt=@c where Oper_Code=1 and controlcode=@m", P("@c", count), P("@m", menu))
     End Sub
 
     ''' <summary>A smith (account) of the test's own, as the party box lists it: "Name`Code".</summary>
-    Public Function NewSmith(ByVal code As Long) As String
+    Protected Shared Function NewSmith(ByVal code As Long) As String
         Exec("DDDDDMAIN", "insert into Customer (cuscode,CusName,de) values (@c,@n,'N')", P("@c", code), P("@n", "SMITH " & code))
         Return "SMITH " & code & "`" & code
     End Function
-End Module
+End Class
 
 ' Smith (goldsmith) issue and receipt screens, opened as their menu handlers open them, behind the
 ' licence check (StartTests.MainWindow).
 Public Class SmithTests
+    Inherits GoScreens
 
     ''' <summary>FrmSmithReceipt as MnuSmithReceipt_Click opens it, with the user's rights.</summary>
     Private Shared Function OpenSmithReceipt(ByVal f As MainForm) As FrmSmithReceipt
