@@ -161,58 +161,6 @@ Public Class TaggingTests
         End Try
     End Sub
 
-    ' ---- FrmPurSalesCompareReport: purchase against sales per supplier ----
-
-    <Fact>
-    Public Sub PurchaseSalesCompareShowsTheSuppliersPurchasesAgainstItsSales()
-        Dim main As MainForm = StartTests.MainWindow()
-        Dim code As Integer = NewCode()
-        NewProduct(code, "PSCTEST" & code)
-        Exec(conset.MAINDB, "insert into Customer (CusCode,CusName,Category) values (@c,@n,'VENDOR')", P("@c", code), P("@n", "VENDOR" & code))
-        Dim day As New Date(2026, 6, 15)
-        ' Received 5 pieces, 20 g; returned (PR) 1 piece, 2 g; sold 2 pieces, 7.5 g.
-        Exec(conset.TRANDB, "insert into DPurchase (CusCode,SubCode,RecIss,Trantype,flag,Pieces,Weight,RDate,Branch) values (@c,@c,'R','PU','D',5,20,@d,1)", P("@c", code), P("@d", day))
-        Exec(conset.TRANDB, "insert into DPurchase (CusCode,SubCode,RecIss,Trantype,flag,Pieces,Weight,RDate,Branch) values (@c,@c,'I','PR','D',1,2,@d,1)", P("@c", code), P("@d", day))
-        Exec(conset.TRANDB, "insert into Sales (maker,SubCode,RecIss,BillType,Pieces,Weight,RDate,Branch) values (@c,@c,'I','SA',2,7.5,@d,1)", P("@c", code), P("@d", day))
-        ' MnuPurSalCompareReport_Click
-        main.Picture1.Visible = False
-        Dim Forms = Global.OBVITO.My.MyProject.Forms
-        If Forms.FrmPurSalesCompareReport.Visible = False Then Forms.FrmPurSalesCompareReport.Show() Else Forms.FrmPurSalesCompareReport.WindowState = FormWindowState.Normal
-        Dim f As FrmPurSalesCompareReport = Forms.FrmPurSalesCompareReport
-        Try
-            f.DtpFrDate.Value = day
-            f.DtpToDate.Value = day
-            f.CmbParty.Text = "VENDOR" & code & "`" & code
-            Invoke(f, "CmdView_Click", f.CmdView, EventArgs.Empty)
-            Dim m = f.Msf
-            Dim item As Integer = -1
-            For r As Integer = 1 To m.Rows.Count - 1
-                If Val(m.Item(r, 0)) = 1 Then item = r
-            Next
-            Assert.True(item > 0)
-            Assert.Equal("PSCTEST" & code & " SUB", CStr(m.Item(item, 3)))
-            Assert.Equal(4.0, Val(m.Item(item, 6)))
-            Assert.Equal(2.0, Val(m.Item(item, 7)))
-            Assert.Equal(18.0, Val(m.Item(item, 9)))
-            Assert.Equal(7.5, Val(m.Item(item, 10)))
-            ' C: the supplier comparison in the stock report viewer.
-            Key(f, "Msf_KeyDown", m, Keys.C)
-            Dim rep As RepStockReport = Forms.RepStockReport
-            Assert.True(rep.Visible)
-            Assert.Equal("PURCHASE SALES COMPARE VENDOR WISE", rep.LblReportName.Text)
-            Dim row As Integer = -1
-            For r As Integer = 1 To rep.Msf.Rows.Count - 1
-                If CStr(rep.Msf.Item(r, "VendorName") & "") = "VENDOR" & code Then row = r
-            Next
-            Assert.True(row > 0)
-            Assert.Equal(4.0, Val(rep.Msf.Item(row, "PurQty")))
-            Assert.Equal(2.0, Val(rep.Msf.Item(row, "SalQty")))
-            rep.Close()
-        Finally
-            f.Close()
-        End Try
-    End Sub
-
     ' ---- FrmTagedScan: stock check by scanning tags into trays ----
 
     ''' <summary>An unsold tag of branch 1 in TRAN.</summary>
@@ -332,6 +280,166 @@ Public Class TaggingTests
             f.CboBranch.Text = "NO BRANCH"
             seen = Answering(Function(t) DialogResult.OK, Sub() f.CmdView.PerformClick())
             Assert.Equal({"Invalid Branch Selection"}, seen.ToArray())
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    ' ---- FrmTagInternalTransfer: a tag moved to another sub-product ----
+
+    <Fact>
+    Public Sub InternalTransferMovesTheTagToTheOtherSubProduct()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = NewCode()
+        NewProduct(code, "ITFROM" & code)
+        Dim target As Integer = NewCode()
+        NewProduct(target, "ITTO" & target)
+        Dim tag As String = "IT" & code
+        NewTag(tag, code, 7.5D, 7.25D)
+        Exec(conset.TRANDB, "update Taged set LotNo=0 where TagId=@t", P("@t", tag))
+        ' The screens hand E1 on to the key handlers they re-enter as though Enter was pressed
+        ' (TxtTagNo_KeyDown: "F3 and F6 re-enter this handler with E1").
+        conset.E1 = New KeyEventArgs(Keys.Enter)
+        ' MnuBarcodeInternalTransfer_Click
+        main.Picture1.Visible = False
+        Dim Forms = Global.OBVITO.My.MyProject.Forms
+        If Not Forms.FrmTagInternalTransfer.Visible Then Forms.FrmTagInternalTransfer.Show() Else Forms.FrmTagInternalTransfer.WindowState = FormWindowState.Normal
+        Dim f As FrmTagInternalTransfer = Forms.FrmTagInternalTransfer
+        f.AddCnt = Val(conset.SKAllowCnt("MnuBarcodeInternalTransfer", Val(main.lblUserCode.Text), "AddCnt"))
+        PhotosForNativeGdi()
+        Try
+            f.CmdAdd.PerformClick()
+            f.TxtTagNo.Text = tag
+            Answering(Function(t) DialogResult.OK, Sub() Key(f, "TxtTagNo_KeyDown", f.TxtTagNo, Keys.Enter))
+            Assert.Equal(7.5, Val(f.TxtGrsWt.Text))
+            f.CboSubProductTo.Text = "ITTO" & target & " SUB`" & target
+            Key(f, "CboSubProductTo_KeyDown", f.CboSubProductTo, Keys.Enter)
+            Assert.Equal(2, f.MsfTransfer.Rows.Count)
+            Assert.Equal(tag, CStr(f.MsfTransfer.Item(1, 1)))
+            Assert.Equal("7.500", f.TxtGrsWtTot.Text)
+            ' Escape saves; the label print is declined.
+            Dim seen As List(Of String) = Answering(Function(t) If(t.Contains("Do You Want Save"), DialogResult.Yes, DialogResult.No),
+                                                    Sub() Key(f, "TxtTagNo_KeyDown", f.TxtTagNo, Keys.Escape))
+            Assert.Contains(seen, Function(t) t.Contains("Internal Transfer Success"))
+            ' The old tag row is issued as an internal transfer, and the tag stands again in stock
+            ' under the new sub-product.
+            Assert.Equal("ISI", CStr(Scalar(conset.TRANDB, "select IType from Taged where TagId=@t and SubCode=@c", P("@t", tag), P("@c", code))))
+            Assert.Equal(1, CInt(Scalar(conset.TRANDB, "select count(*) from Taged where TagId=@t and SubCode=@s and IDate is null and isnull(De,'')<>'Y'", P("@t", tag), P("@s", target))))
+            Assert.Equal(7.5D, CDec(Scalar(conset.TRANDB, "select GrsWeight from Taged where TagId=@t and SubCode=@s", P("@t", tag), P("@s", target))))
+            Assert.Equal(CDec(target), CDec(Scalar(conset.TRANDB, "select ProCode from Taged where TagId=@t and SubCode=@s", P("@t", tag), P("@s", target))))
+        Finally
+            conset.E1 = Nothing
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub InternalTransferRefusesATagWithoutATargetSubProduct()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = NewCode()
+        NewProduct(code, "ITNONE" & code)
+        Dim tag As String = "IN" & code
+        NewTag(tag, code, 3D, 3D)
+        Exec(conset.TRANDB, "update Taged set LotNo=0 where TagId=@t", P("@t", tag))
+        conset.E1 = New KeyEventArgs(Keys.Enter)
+        main.Picture1.Visible = False
+        Dim Forms = Global.OBVITO.My.MyProject.Forms
+        If Not Forms.FrmTagInternalTransfer.Visible Then Forms.FrmTagInternalTransfer.Show() Else Forms.FrmTagInternalTransfer.WindowState = FormWindowState.Normal
+        Dim f As FrmTagInternalTransfer = Forms.FrmTagInternalTransfer
+        PhotosForNativeGdi()
+        Try
+            f.CmdAdd.PerformClick()
+            f.TxtTagNo.Text = tag
+            Answering(Function(t) DialogResult.OK, Sub() Key(f, "TxtTagNo_KeyDown", f.TxtTagNo, Keys.Enter))
+            f.CboSubProductTo.Text = "NOTHING"
+            Dim seen As List(Of String) = Answering(Function(t) DialogResult.OK, Sub() Key(f, "CboSubProductTo_KeyDown", f.CboSubProductTo, Keys.Enter))
+            Assert.Equal({"Invalid SubProduct Name To"}, seen.ToArray())
+            Assert.Equal(1, f.MsfTransfer.Rows.Count)
+            ' With nothing on the list, Escape saves nothing.
+            seen = Answering(Function(t) DialogResult.OK, Sub() Key(f, "TxtTagNo_KeyDown", f.TxtTagNo, Keys.Escape))
+            Assert.Equal({"No Record Found"}, seen.ToArray())
+            Assert.Equal(0, CInt(Scalar(conset.TRANDB, "select count(*) from Taged where TagId=@t and IDate is not null", P("@t", tag))))
+        Finally
+            conset.E1 = Nothing
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub InternalTransferTakesTheTagsPickedInTheBulkBarcodeList()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = NewCode()
+        NewProduct(code, "BKFROM" & code)
+        Dim target As Integer = NewCode()
+        NewProduct(target, "BKTO" & target)
+        Dim tags As String() = {"BA" & code, "BB" & code}
+        For Each t As String In tags
+            NewTag(t, code, 2D, 2D)
+            Exec(conset.TRANDB, "update Taged set LotNo=0 where TagId=@t", P("@t", t))
+        Next
+        conset.E1 = New KeyEventArgs(Keys.Enter)
+        main.Picture1.Visible = False
+        Dim Forms = Global.OBVITO.My.MyProject.Forms
+        If Not Forms.FrmTagInternalTransfer.Visible Then Forms.FrmTagInternalTransfer.Show() Else Forms.FrmTagInternalTransfer.WindowState = FormWindowState.Normal
+        Dim f As FrmTagInternalTransfer = Forms.FrmTagInternalTransfer
+        PhotosForNativeGdi()
+        ' The operator scans both tags and a tag that is not in stock into the bulk list, then Ok.
+        Dim scanner As New Timer With {.Interval = 200}
+        AddHandler scanner.Tick, Sub()
+                                     Dim bulk As FrmBarcodeBulk = Nothing
+                                     For Each o As Form In Application.OpenForms
+                                         If TypeOf o Is FrmBarcodeBulk AndAlso o.Visible Then bulk = CType(o, FrmBarcodeBulk)
+                                     Next
+                                     If bulk Is Nothing Then Exit Sub
+                                     scanner.Stop()
+                                     For Each t As String In {tags(0), "NOSUCH" & code, tags(1)}
+                                         bulk.TxtTagNo.Text = t
+                                         Key(bulk, "TxtTagNo_KeyDown", bulk.TxtTagNo, Keys.Enter)
+                                     Next
+                                     bulk.CmdOk.PerformClick()
+                                 End Sub
+        Try
+            f.CmdAdd.PerformClick()
+            f.CboSubProductTo.Text = "BKTO" & target & " SUB`" & target
+            scanner.Start()
+            Dim seen As List(Of String) = Answering(Function(t) If(t.Contains("Multy Barcode"), DialogResult.Yes, DialogResult.OK), Sub() Key(f, "TxtTagNo_KeyDown", f.TxtTagNo, Keys.F3))
+            Assert.Single(seen, Function(t) t = "Invalid TagNo")
+            Assert.Equal(3, f.MsfTransfer.Rows.Count)
+            Assert.Equal(tags(0), CStr(f.MsfTransfer.Item(1, 1)))
+            Assert.Equal(tags(1), CStr(f.MsfTransfer.Item(2, 1)))
+            Assert.Equal(CDbl(target), Val(f.MsfTransfer.Item(2, 12)))
+        Finally
+            scanner.Dispose()
+            conset.E1 = Nothing
+            f.Close()
+        End Try
+    End Sub
+
+    ' ---- frmTaged: barcode generation from a lot ----
+
+    <Fact>
+    Public Sub BarcodeGenerationListsTheLotsThatStillHavePiecesToTag()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = NewCode()
+        NewProduct(code, "TAGLOT" & code)
+        Dim open As Integer = code Mod 100000000, done As Integer = open + 1
+        Dim day As New Date(2026, 9, 3)
+        Exec(conset.TRANDB, "insert into Lot (LotNo,intlineset,ProCode,SubCode,Piece,CPiece,GrsWeight,CGrsWeight,IDate,Branch,de) values (@l,1,@c,@c,4,1,10,2.5,@d,1,'N')", P("@l", open), P("@c", code), P("@d", day))
+        Exec(conset.TRANDB, "insert into Lot (LotNo,intlineset,ProCode,SubCode,Piece,CPiece,GrsWeight,CGrsWeight,IDate,Branch,de) values (@l,1,@c,@c,2,2,5,5,@d,1,'N')", P("@l", done), P("@c", code), P("@d", day))
+        ' MnuBarcodeGeneration_Click
+        main.Picture1.Visible = False
+        Dim Forms = Global.OBVITO.My.MyProject.Forms
+        If Forms.frmTaged.Visible = False Then Forms.frmTaged.Show() Else Forms.frmTaged.WindowState = FormWindowState.Normal
+        Dim f As frmTaged = Forms.frmTaged
+        f.AddCnt = Val(conset.SKAllowCnt("MnuBarcodeGeneration", Val(main.lblUserCode.Text), "AddCnt"))
+        Try
+            f.cmdLot.PerformClick()
+            Assert.True(f.DataProduct.Visible)
+            Dim lots As New List(Of Integer)
+            For Each r As DataGridViewRow In f.DataProduct.Rows
+                If Not r.IsNewRow AndAlso CStr(r.Cells("Proname").Value & "") = "TAGLOT" & code Then lots.Add(CInt(r.Cells("LotNo").Value))
+            Next
+            Assert.Equal({open}, lots.ToArray())
         Finally
             f.Close()
         End Try

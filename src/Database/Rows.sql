@@ -17,6 +17,9 @@ GO
 
 if not exists (select * from PARAMCONTROL where ParamCode='DEFAULTBRANCHCODE')
 insert into PARAMCONTROL (ParamCode,ParamLong) values ('DEFAULTBRANCHCODE',1)
+-- IGICHARGESSUBCODE: the tagging screens read it as a number on load; 0 = no IGI charge sub-product.
+if not exists (select * from PARAMCONTROL where ParamCode='IGICHARGESSUBCODE')
+insert into PARAMCONTROL (ParamCode,ParamLong) values ('IGICHARGESSUBCODE',0)
 GO
 
 -- The first user. The login asks only for the password: admin.
@@ -42,7 +45,7 @@ GO
 -- The screens look up this workstation's cash counter by Node_ID (the last four characters of
 -- the SKID environment variable) and close when there is none.
 if not exists (select * from CashCounter where node_id='$(NODEID)')
-insert into CashCounter (CashCounterCode,CashCounterName,node_id,BranchCode,Active) values ('C1','COUNTER 1','$(NODEID)',1,'Y')
+insert into CashCounter (CashCounterCode,CashCounterName,Cashcounter,node_id,BranchCode,Active) values ('C1','COUNTER 1','COUNTER 1','$(NODEID)',1,'Y')
 GO
 
 if not exists (select * from PROJECT where ProjectCode=1)
