@@ -150,4 +150,16 @@ Partial Public Class FrmTesting
             Msf.Focus()
         End If
     End Sub
+    ' Modify lists the saved entries to pick one from, as Show does.
+    Private Sub RadioModify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioModify.Click
+        RadioShow_Click(sender, e)
+    End Sub
+
+    Private Sub MsfShow_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MsfShow.KeyPress
+        e.Handled = True
+    End Sub
+
+    Private Sub SkTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SkTimer.Tick
+        TxtEstTime.Text = Date.Now.ToLongTimeString
+    End Sub
 End Class

@@ -50,4 +50,12 @@ Partial Public Class FrmWornOutInWard
     Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
         Call SplReport()
     End Sub
+    ' Entering a field colours it and leaving clears it, as the screen's other fields do.
+    Private Sub FocusColour(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboBranch.Enter, CboPCounter.Enter, CboProName.Enter, CboSize.Enter, CboSubProName.Enter, TxtBalPcs.Enter, TxtWasgm.Enter
+        BackColorSk(sender, 1)
+    End Sub
+
+    Private Sub FocusColourOff(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtGrsWt.Leave, TxtPcs.Leave, TxtRate.Leave
+        BackColorSk(sender, 0)
+    End Sub
 End Class
