@@ -140,127 +140,151 @@ Public Class SmithTests
 
     <Fact>
     Public Sub SmithReceiptSavesTheItemsReceivedFromTheSmith()
-        Dim d As New Dialogs(DialogResult.Yes)
-        Dim f As MainForm = StartTests.MainWindow()
-        CashCounterNamed()
-        AllowCounts("MnuSmithReceipt", 1)
-        Dim screen As FrmSmithReceipt = OpenSmithReceipt(f)
-        Dim code As Long = UniqueCode()
-        Dim subCode As Long = code Mod 100000000L
-        Dim before As Integer = CInt(Scalar("DDDDD2627", "select isnull(SuspIssNo,0) from BControl"))
-        screen.CmbParty.Text = NewSmith(code)
-        screen.TxtRemarks.Text = "T" & code
-        With screen.Msf
-            .Rows.Count = 2
-            .Item(1, 2) = 3 : .Item(1, 3) = 10.5 : .Item(1, 4) = 0.5 : .Item(1, 5) = 10
-            .Item(1, 8) = 91.6 : .Item(1, 11) = 9.16 : .Item(1, 16) = subCode
-        End With
-        screen.cmdSave.PerformClick()
-        d.Dispose()
-
-        Dim t As DataTable = Rows("DDDDD2627", "select * from DPurchase where EntryPoint='SMITH RECEIPT' and SubCode=@s and Remarks=@r order by Flag", P("@s", subCode), P("@r", "T" & code))
-        Assert.Equal(2, t.Rows.Count)
-        ' The smith's side: received from the smith into stock ...
-        Dim smith As DataRow = t.Rows(0)
-        Assert.Equal("D", smith("Flag"))
-        Assert.Equal("R", smith("RecIss"))
-        Assert.Equal(CDec(code), CDec(smith("CusCode")))
-        Assert.Equal(10.5D, CDec(smith("Weight")))
-        Assert.Equal(10D, CDec(smith("NetWeight")))
-        Assert.Equal("MF", smith("TranType"))
-        ' ... and the purchase side issued against the smith, under the same bill.
-        Dim purchase As DataRow = t.Rows(1)
-        Assert.Equal("P", purchase("Flag"))
-        Assert.Equal("I", purchase("RecIss"))
-        Assert.Equal(CDec(code), CDec(purchase("AgainstCusCode")))
-        Assert.Equal(smith("BillNo"), purchase("BillNo"))
-        Assert.Equal(before + 1, CInt(smith("RecIssNo")))
-        Assert.Equal(before + 1, CInt(Scalar("DDDDD2627", "select SuspIssNo from BControl")))
-        screen.Close()
-    End Sub
-    <Fact>
-    Public Sub SmithReturnSavesTheItemsReturnedToTheSmith()
-        Dim d As New Dialogs(DialogResult.Yes)
-        Dim f As MainForm = StartTests.MainWindow()
-        CashCounterNamed()
-        ' As MnuSmithReturn_Click opens it.
-        f.Picture1.Visible = False
-        f.VISIBLES()
-        Dim screen As FrmSmithReturn = Global.OBVITO.My.MyProject.Forms.FrmSmithReturn
-        If screen.Visible = False Then screen.Show() Else screen.WindowState = FormWindowState.Normal : screen.BringToFront()
-        Dim code As Long = UniqueCode()
-        Dim subCode As Long = code Mod 100000000L
-        Dim before As Integer = CInt(Val(Scalar("DDDDD2627", "select isnull(SuspRetNo,0) from BControl") & ""))
-        screen.CmbParty.Text = NewSmith(code)
-        screen.TxtRemarks.Text = "R" & code
-        With screen.Msf
-            .Rows.Count = 2
-            .Item(1, 2) = 1 : .Item(1, 3) = 4.25 : .Item(1, 5) = 4.25 : .Item(1, 8) = 91.6 : .Item(1, 11) = 3.893 : .Item(1, 16) = subCode
-        End With
-        screen.cmdSave.PerformClick()
-        d.Dispose()
-
-        Dim t As DataTable = Rows("DDDDD2627", "select * from DPurchase where EntryPoint='SMITH RETUEN' and SubCode=@s and Remarks=@r order by Flag", P("@s", subCode), P("@r", "R" & code))
-        Assert.Equal(2, t.Rows.Count)
-        ' Issued back to the smith, and received on the purchase side, under one bill.
-        Assert.Equal("D", t.Rows(0)("Flag"))
-        Assert.Equal("I", t.Rows(0)("RecIss"))
-        Assert.Equal(CDec(code), CDec(t.Rows(0)("CusCode")))
-        Assert.Equal(4.25D, CDec(t.Rows(0)("Weight")))
-        Assert.Equal("P", t.Rows(1)("Flag"))
-        Assert.Equal("R", t.Rows(1)("RecIss"))
-        Assert.Equal(t.Rows(0)("BillNo"), t.Rows(1)("BillNo"))
-        Assert.Equal(before + 1, CInt(t.Rows(0)("RecIssNo")))
-        screen.Close()
-    End Sub
-    <Fact>
-    Public Sub SmithReceiptIsRefusedWithoutTheRightToAdd()
-        Dim d As New Dialogs(DialogResult.Yes)
-        Dim f As MainForm = StartTests.MainWindow()
-        CashCounterNamed()
-        AllowCounts("MnuSmithReceipt", 0)
-        Try
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            AllowCounts("MnuSmithReceipt", 1)
             Dim screen As FrmSmithReceipt = OpenSmithReceipt(f)
             Dim code As Long = UniqueCode()
+            Dim subCode As Long = code Mod 100000000L
             Dim before As Integer = CInt(Scalar("DDDDD2627", "select isnull(SuspIssNo,0) from BControl"))
             screen.CmbParty.Text = NewSmith(code)
             screen.TxtRemarks.Text = "T" & code
             With screen.Msf
                 .Rows.Count = 2
-                .Item(1, 3) = 10.5 : .Item(1, 5) = 10 : .Item(1, 16) = code Mod 100000000L
+                .Item(1, 2) = 3 : .Item(1, 3) = 10.5 : .Item(1, 4) = 0.5 : .Item(1, 5) = 10
+                .Item(1, 8) = 91.6 : .Item(1, 11) = 9.16 : .Item(1, 16) = subCode
             End With
             screen.cmdSave.PerformClick()
-            d.Dispose()
-            Assert.Contains("You Are Not Authorised for Add", d.Texts)
-            Assert.Equal(0, CInt(Scalar("DDDDD2627", "select count(*) from DPurchase where Remarks=@r", P("@r", "T" & code))))
-            Assert.Equal(before, CInt(Scalar("DDDDD2627", "select isnull(SuspIssNo,0) from BControl")))
+
+            Dim t As DataTable = Rows("DDDDD2627", "select * from DPurchase where EntryPoint='SMITH RECEIPT' and SubCode=@s and Remarks=@r order by Flag", P("@s", subCode), P("@r", "T" & code))
+            Assert.Equal(2, t.Rows.Count)
+            ' The smith's side: received from the smith into stock ...
+            Dim smith As DataRow = t.Rows(0)
+            Assert.Equal("D", smith("Flag"))
+            Assert.Equal("R", smith("RecIss"))
+            Assert.Equal(CDec(code), CDec(smith("CusCode")))
+            Assert.Equal(10.5D, CDec(smith("Weight")))
+            Assert.Equal(10D, CDec(smith("NetWeight")))
+            Assert.Equal("MF", smith("TranType"))
+            ' ... and the purchase side issued against the smith, under the same bill.
+            Dim purchase As DataRow = t.Rows(1)
+            Assert.Equal("P", purchase("Flag"))
+            Assert.Equal("I", purchase("RecIss"))
+            Assert.Equal(CDec(code), CDec(purchase("AgainstCusCode")))
+            Assert.Equal(smith("BillNo"), purchase("BillNo"))
+            Assert.Equal(before + 1, CInt(smith("RecIssNo")))
+            Assert.Equal(before + 1, CInt(Scalar("DDDDD2627", "select SuspIssNo from BControl")))
             screen.Close()
-        Finally
-            AllowCounts("MnuSmithReceipt", 1)
-        End Try
+        End Using
+    End Sub
+    <Fact>
+    Public Sub SmithReturnSavesTheItemsReturnedToTheSmith()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            ' As MnuSmithReturn_Click opens it.
+            f.Picture1.Visible = False
+            f.VISIBLES()
+            Dim screen As FrmSmithReturn = Global.OBVITO.My.MyProject.Forms.FrmSmithReturn
+            If screen.Visible = False Then screen.Show() Else screen.WindowState = FormWindowState.Normal : screen.BringToFront()
+            Dim code As Long = UniqueCode()
+            Dim subCode As Long = code Mod 100000000L
+            Dim before As Integer = CInt(Val(Scalar("DDDDD2627", "select isnull(SuspRetNo,0) from BControl") & ""))
+            screen.CmbParty.Text = NewSmith(code)
+            screen.TxtRemarks.Text = "R" & code
+            With screen.Msf
+                .Rows.Count = 2
+                .Item(1, 2) = 1 : .Item(1, 3) = 4.25 : .Item(1, 5) = 4.25 : .Item(1, 8) = 91.6 : .Item(1, 11) = 3.893 : .Item(1, 16) = subCode
+            End With
+            screen.cmdSave.PerformClick()
+
+            Dim t As DataTable = Rows("DDDDD2627", "select * from DPurchase where EntryPoint='SMITH RETUEN' and SubCode=@s and Remarks=@r order by Flag", P("@s", subCode), P("@r", "R" & code))
+            Assert.Equal(2, t.Rows.Count)
+            ' Issued back to the smith, and received on the purchase side, under one bill.
+            Assert.Equal("D", t.Rows(0)("Flag"))
+            Assert.Equal("I", t.Rows(0)("RecIss"))
+            Assert.Equal(CDec(code), CDec(t.Rows(0)("CusCode")))
+            Assert.Equal(4.25D, CDec(t.Rows(0)("Weight")))
+            Assert.Equal("P", t.Rows(1)("Flag"))
+            Assert.Equal("R", t.Rows(1)("RecIss"))
+            Assert.Equal(t.Rows(0)("BillNo"), t.Rows(1)("BillNo"))
+            Assert.Equal(before + 1, CInt(t.Rows(0)("RecIssNo")))
+            screen.Close()
+        End Using
+    End Sub
+    <Fact>
+    Public Sub SmithReceiptIsRefusedWithoutTheRightToAdd()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            AllowCounts("MnuSmithReceipt", 0)
+            Try
+                Dim screen As FrmSmithReceipt = OpenSmithReceipt(f)
+                Dim code As Long = UniqueCode()
+                Dim before As Integer = CInt(Scalar("DDDDD2627", "select isnull(SuspIssNo,0) from BControl"))
+                screen.CmbParty.Text = NewSmith(code)
+                screen.TxtRemarks.Text = "T" & code
+                With screen.Msf
+                    .Rows.Count = 2
+                    .Item(1, 3) = 10.5 : .Item(1, 5) = 10 : .Item(1, 16) = code Mod 100000000L
+                End With
+                screen.cmdSave.PerformClick()
+                Assert.Contains("You Are Not Authorised for Add", d.Texts)
+                Assert.Equal(0, CInt(Scalar("DDDDD2627", "select count(*) from DPurchase where Remarks=@r", P("@r", "T" & code))))
+                Assert.Equal(before, CInt(Scalar("DDDDD2627", "select isnull(SuspIssNo,0) from BControl")))
+                screen.Close()
+            Finally
+                AllowCounts("MnuSmithReceipt", 1)
+            End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub SmithReturnIsRefusedForAPartyThatIsNotAnAccount()
-        Dim d As New Dialogs(DialogResult.Yes)
-        Dim f As MainForm = StartTests.MainWindow()
-        CashCounterNamed()
-        f.Picture1.Visible = False
-        f.VISIBLES()
-        Dim screen As FrmSmithReturn = Global.OBVITO.My.MyProject.Forms.FrmSmithReturn
-        If screen.Visible = False Then screen.Show() Else screen.WindowState = FormWindowState.Normal : screen.BringToFront()
-        Dim code As Long = UniqueCode()
-        ' A name typed without choosing an account from the list carries no code.
-        screen.CmbParty.Text = "SMITH " & code
-        screen.TxtRemarks.Text = "R" & code
-        With screen.Msf
-            .Rows.Count = 2
-            .Item(1, 3) = 4.25 : .Item(1, 5) = 4.25 : .Item(1, 16) = code Mod 100000000L
-        End With
-        screen.cmdSave.PerformClick()
-        d.Dispose()
-        Assert.Contains("Invalid Party Name", d.Texts)
-        Assert.Equal(0, CInt(Scalar("DDDDD2627", "select count(*) from DPurchase where Remarks=@r", P("@r", "R" & code))))
-        screen.Close()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            f.Picture1.Visible = False
+            f.VISIBLES()
+            Dim screen As FrmSmithReturn = Global.OBVITO.My.MyProject.Forms.FrmSmithReturn
+            If screen.Visible = False Then screen.Show() Else screen.WindowState = FormWindowState.Normal : screen.BringToFront()
+            Dim code As Long = UniqueCode()
+            ' A name typed without choosing an account from the list carries no code.
+            screen.CmbParty.Text = "SMITH " & code
+            screen.TxtRemarks.Text = "R" & code
+            With screen.Msf
+                .Rows.Count = 2
+                .Item(1, 3) = 4.25 : .Item(1, 5) = 4.25 : .Item(1, 16) = code Mod 100000000L
+            End With
+            screen.cmdSave.PerformClick()
+            Assert.Contains("Invalid Party Name", d.Texts)
+            Assert.Equal(0, CInt(Scalar("DDDDD2627", "select count(*) from DPurchase where Remarks=@r", P("@r", "R" & code))))
+            screen.Close()
+        End Using
+    End Sub
+    <Fact>
+    Public Sub SmithReceiptAgainstBalanceRefusesACashLineWithoutAnAccount()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            ' The screen has no menu handler yet (MnuSmithReceiptBalanceReceipt); it opens as the
+            ' other smith screens do.
+            f.Picture1.Visible = False
+            f.VISIBLES()
+            Dim screen As FrmSmithReceiptBalance = Global.OBVITO.My.MyProject.Forms.FrmSmithReceiptBalance
+            If screen.Visible = False Then screen.Show() Else screen.WindowState = FormWindowState.Normal : screen.BringToFront()
+            Dim code As Long = UniqueCode()
+            screen.CmbParty.Text = NewSmith(code)
+            With screen.MsfAmount
+                .Rows.Count = 2
+                .Item(1, 2) = 5000   ' an amount, but no account in column 5
+            End With
+            screen.cmdSave.PerformClick()
+            Assert.Contains("Invalid A/c at Line 1", d.Texts)
+            Assert.Contains("Not Tally", d.Texts)
+            Assert.Equal(0, CInt(Scalar("DDDDD2627", "select count(*) from DPurchase where CusCode=@c", P("@c", code))))
+            screen.Close()
+        End Using
     End Sub
 End Class
