@@ -35,6 +35,75 @@ Public Class OrderRepairTests
         Return n
     End Function
 
+    ''' <summary>Runs one of the screen's own (private) handlers, as its control would.</summary>
+    Private Shared Sub Run(ByVal screen As Object, ByVal name As String, ParamArray args() As Object)
+        screen.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(screen, args)
+    End Sub
+
+    Private Shared Function Enter() As KeyEventArgs
+        Return New KeyEventArgs(Keys.Enter)
+    End Function
+
+    ''' <summary>
+    ''' Answers the message boxes the screen shows, in order, by pressing the button with the given
+    ''' caption ("Yes", "No", "OK"); Shown collects the answers given.
+    ''' </summary>
+    Private NotInheritable Class Answers
+        Implements IDisposable
+        Private ReadOnly _timer As New Timer With {.Interval = 200}
+        Private ReadOnly _answers As New Queue(Of String)
+        Public ReadOnly Shown As New List(Of String)
+        Public Sub New(ParamArray answers() As String)
+            For Each a In answers : _answers.Enqueue(a) : Next
+            AddHandler _timer.Tick, AddressOf Tick
+            _timer.Start()
+        End Sub
+        Private Sub Tick(sender As Object, e As EventArgs)
+            For Each frm As Form In Application.OpenForms
+                If frm.Visible AndAlso frm.GetType().Name.Contains("MessageBox") Then
+                    Dim want As String = If(_answers.Count > 0, _answers.Peek(), "OK")
+                    For Each b As Button In Buttons(frm)
+                        If Replace(b.Text, "&", "") = want Then
+                            If _answers.Count > 0 Then _answers.Dequeue()
+                            Shown.Add(want)
+                            b.PerformClick()
+                            Return
+                        End If
+                    Next
+                End If
+            Next
+        End Sub
+        Private Shared Iterator Function Buttons(ByVal c As Control) As IEnumerable(Of Button)
+            For Each child As Control In c.Controls
+                If TypeOf child Is Button Then Yield CType(child, Button)
+                For Each b In Buttons(child) : Yield b : Next
+            Next
+        End Function
+        Public Sub Dispose() Implements IDisposable.Dispose
+            _timer.Stop() : _timer.Dispose()
+        End Sub
+    End Class
+
+    ''' <summary>A repair (order number JR...) or an order (JO...) booked and not yet with a smith.</summary>
+    Private Shared Sub BookRepair(ByVal no As Integer, ByVal day As Date, Optional ByVal weight As Double = 3.2, Optional ByVal prefix As String = "JR")
+        ' Its own product and item, named after the number.
+        Exec("DDDDDMAIN", "insert into Product (ProCode,ProName) values (@n,@p)", P("@n", no), P("@p", "RP" & no))
+        Exec("DDDDDMAIN", "insert into SubProduct (SubCode,ProCode,SubShName,SubProName) values (@n,@n,@s,@p)", P("@n", no), P("@s", "RS" & no), P("@p", "RING " & no))
+        Exec("DDDDD2627", "insert into JewelOrder (OrderNo,RecIssNo,BillNo,RDate,DueDate,Metal,Weight,NetWeight,LessWeight,Pieces,Amount,Total,RecIss,StoneLine,TCusCode,Branch,SubCode,ProCode,Remarks,YearControl,RefNo) values (@o,@n,@o,@d,@d,'GOLD',@w,@w,0,1,700,700,'R',1,0,1,@n,@n,'POLISH','2627',1)",
+             P("@o", prefix & no), P("@n", no), P("@d", day), P("@w", weight))
+    End Sub
+
+    ''' <summary>Opens a screen as its menu handler does (Picture1 hidden, VISIBLES, Show).</summary>
+    Private Shared Function Open(Of T As Form)(ByVal f As MainForm, ByVal screen As T) As T
+        f.Picture1.Visible = False : f.VISIBLES()
+        If screen.Visible = False Then
+            screen.Show()
+        Else
+            screen.WindowState = FormWindowState.Normal : screen.BringToFront()
+        End If
+        Return screen
+    End Function
+
     ' ---- FrmRepairReport -------------------------------------------------------------------
 
     <Fact>
@@ -53,6 +122,214 @@ Public Class OrderRepairTests
         screen.CmdOK.PerformClick()
         Assert.Equal(1, GridRowsWith(screen.Msf, "OrderNo", CStr(no)))
         Assert.Equal(1, GridRowsWith(screen.Msf, "CusName", "BOOKING"))
+        screen.Close()
+    End Sub
+
+    ' ---- FrmRepairSmithIssue (MnuRepairIssue) ------------------------------------------------
+
+    Private Shared Function PickRepairsForSmith(ByVal f As MainForm, ByVal no As Integer, ByVal smith As Integer) As FrmRepairSmithIssue
+        Dim screen As FrmRepairSmithIssue = Open(f, Global.OBVITO.My.MyProject.Forms.FrmRepairSmithIssue)
+        screen.RadioNew.Checked = True
+        screen.RadioNew.PerformClick()
+        screen.TxtRepairNo.Text = CStr(no)
+        Run(screen, "TxtRepairNo_KeyDown", screen.TxtRepairNo, Enter())
+        Assert.Equal(2, screen.MsfSaProduct.Rows.Count)
+        screen.MsfSaProduct.Item(1, 1) = "Y"
+        Run(screen, "MsfSaProduct_KeyDown", screen.MsfSaProduct, Enter())
+        ' The operator picks this workstation's branch, the smith and the staff.
+        Assert.Equal(1, screen.CboBranch.Items.Count)
+        screen.CboBranch.Text = screen.CboBranch.Items(0)
+        screen.CmbParty.Text = "SMITH `" & smith
+        screen.TxtStaffName.Text = "ADMIN"
+        Return screen
+    End Function
+
+    <Fact>
+    Public Sub RepairIssueToSmithMarksTheRepairIssuedAndShowsTheIssue()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim no As Integer = Unique(), smith As Integer = 800000 + no Mod 100000
+        BookRepair(no, New Date(2026, 6, 4))
+        Dim screen As FrmRepairSmithIssue = PickRepairsForSmith(f, no, smith)
+        Assert.Equal("JR" & no, screen.MsfSA.Item(1, 14))
+        Assert.Equal("3.200", screen.TxtWeight.Text)
+        Using a As New Answers("Yes", "OK")
+            screen.cmdSave.PerformClick()
+        End Using
+        Dim issueNo As Integer = CInt(Exec("DDDDD2627", "select RecIssNo from JewelRepairSmith where OrderNo=@o and EntryPoint='REPAIR SMITH ISSUE' and RecIss='I' and CusCode=@s and Weight=3.2", P("@o", "JR" & no), P("@s", smith)))
+        Assert.Equal(smith, CInt(Exec("DDDDD2627", "select SmithCode from JewelOrder where OrderNo=@o and SIRecIssNo=@i and SIDate is not null", P("@o", "JR" & no), P("@i", issueNo))))
+        ' The next number is proposed for the next issue.
+        Assert.Equal(CStr(issueNo + 1), screen.TxtRecIssNo.Text)
+        ' Show lists the issue; choosing it loads its items back.
+        screen.RadioShow.Checked = True
+        screen.RadioShow.PerformClick()
+        Dim row As Integer = -1
+        For i As Integer = 1 To screen.MsfView.Rows.Count - 1
+            If CInt(screen.MsfView.Item(i, "BillNo")) = issueNo Then row = i
+        Next
+        Assert.True(row > 0)
+        screen.MsfView.Row = row
+        Assert.Equal("JR" & no, screen.MsfSA.Item(1, 14))
+        Assert.Equal("RING " & no, screen.MsfSA.Item(1, 2))
+        screen.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RepairIssueRefusesARepairAlreadyWithASmith()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim no As Integer = Unique(), smith As Integer = 800000 + no Mod 100000
+        BookRepair(no, New Date(2026, 6, 5))
+        Dim screen As FrmRepairSmithIssue = PickRepairsForSmith(f, no, smith)
+        ' Meanwhile another workstation issues it.
+        Exec("DDDDD2627", "update JewelOrder set SIDate='2026-06-05',SmithCode=1 where OrderNo=@o", P("@o", "JR" & no))
+        Using a As New Answers("OK")
+            screen.cmdSave.PerformClick()
+            Assert.Equal(1, a.Shown.Count)
+        End Using
+        Assert.Equal(0, CInt(Exec("DDDDD2627", "select count(*) from JewelRepairSmith where OrderNo=@o", P("@o", "JR" & no))))
+        screen.Close()
+    End Sub
+
+    ' ---- FrmOrderIssue (MnuOrderIssue) ---------------------------------------------------------
+
+    <Fact>
+    Public Sub OrderIssueToSmithMarksTheOrderIssued()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim no As Integer = Unique(), smith As Integer = 800000 + no Mod 100000
+        BookRepair(no, New Date(2026, 6, 6), 5.5, "JO")
+        ' The order issue saves only once the cash account (CASHCODE) is set.
+        Exec("DDDDDMAIN", "if not exists (select * from PARAMCONTROL where ParamCode='CASHCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('CASHCODE',1)")
+        Dim screen As FrmOrderIssue
+        ' The screen tells the session date as it opens.
+        Using a As New Answers("OK")
+            screen = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderIssue)
+        End Using
+        ' The operator opens the list of orders not yet with a smith and picks this one.
+        screen.MsfSA.Rows.Count = 2 : screen.MsfSA.Row = 1 : screen.MsfSA.Col = 1
+        Run(screen, "CboSASubName_Click", screen.CboSASubName, EventArgs.Empty)
+        Dim pick As Integer = -1
+        For i As Integer = 1 To screen.MsfSaProduct.Rows.Count - 1
+            If CStr(screen.MsfSaProduct.Item(i, "OrderNo")) = "JO" & no Then pick = i
+        Next
+        Assert.True(pick > 0)
+        screen.MsfSaProduct.Item(pick, 1) = "Y"
+        Run(screen, "MsfSaProduct_KeyDown", screen.MsfSaProduct, Enter())
+        screen.CboBranch.Text = screen.CboBranch.Items(0)
+        screen.CmbParty.Text = "SMITH `" & smith
+        screen.TxtStaffName.Text = "ADMIN"
+        Using a As New Answers("Yes", "No")
+            screen.cmdSave.PerformClick()
+        End Using
+        Dim issueNo As Integer = CInt(Exec("DDDDD2627", "select RecIssNo from JewelRepairSmith where OrderNo=@o and EntryPoint='ORDER SMITH ISSUE' and RecIss='I' and CusCode=@s and Weight=5.5 and BillNo like 'SI%'", P("@o", "JO" & no), P("@s", smith)))
+        Assert.Equal(smith, CInt(Exec("DDDDD2627", "select SmithCode from JewelOrder where OrderNo=@o and SIRecIssNo=@i and SIDate is not null", P("@o", "JO" & no), P("@i", issueNo))))
+        screen.Close()
+    End Sub
+
+    ' ---- FrmRepairSmithReceipt (MnuRepairReceipt) ---------------------------------------------
+
+    <Fact>
+    Public Sub RepairReceiptFromSmithMarksTheRepairReceivedAndCreditsTheSmith()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim no As Integer = Unique(), smith As Integer = 800000 + no Mod 100000
+        BookRepair(no, New Date(2026, 6, 7))
+        Exec("DDDDD2627", "update JewelOrder set SIDate='2026-06-08',SmithCode=@s where OrderNo=@o", P("@s", smith), P("@o", "JR" & no))
+        Dim screen As FrmRepairSmithReceipt = Open(f, Global.OBVITO.My.MyProject.Forms.FrmRepairSmithReceipt)
+        screen.RadioNew.Checked = True
+        screen.RadioNew.PerformClick()
+        screen.TxtRepairNo.Text = CStr(no)
+        Run(screen, "TxtRepairNo_KeyDown", screen.TxtRepairNo, Enter())
+        Assert.Equal(2, screen.MsfSaProduct.Rows.Count)
+        screen.MsfSaProduct.Item(1, 1) = "Y"
+        Run(screen, "MsfSaProduct_KeyDown", screen.MsfSaProduct, Enter())
+        ' The item comes back 3.250 g: 0.050 g added; the smith charges 150 making, the customer 400.
+        Dim r As Integer = screen.MsfSA.Rows.Count - 1
+        Assert.Equal("JR" & no, screen.MsfSA.Item(r, 14))
+        screen.MsfSA.Item(r, 6) = "3.250" : screen.MsfSA.Item(r, 22) = "0.050" : screen.MsfSA.Item(r, 23) = "0.050"
+        screen.MsfSA.Item(r, 24) = "150" : screen.MsfSA.Item(r, 25) = "400" : screen.MsfSA.Item(r, 26) = "0"
+        screen.MsfSA.Item(r, 27) = "150" : screen.MsfSA.Item(r, 30) = "100" : screen.MsfSA.Item(r, 31) = "0.050"
+        screen.CboBranch.Text = screen.CboBranch.Items(0)
+        screen.CmbParty.Text = "SMITH `" & smith
+        screen.TxtStaffName.Text = "ADMIN"
+        Using a As New Answers("Yes", "OK")
+            screen.cmdSave.PerformClick()
+        End Using
+        Dim recNo As Integer = CInt(Exec("DDDDD2627", "select RecIssNo from JewelRepairSmith where OrderNo=@o and EntryPoint='REPAIR SMITH RECEIPT' and RecIss='R' and CusCode=@s and NetWeight=3.25 and TagGrsWeight=0.05 and MakCharge=150 and Amount=150", P("@o", "JR" & no), P("@s", smith)))
+        ' The repair is received, with what the repair estimate and delivery read back.
+        Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from JewelOrder where OrderNo=@o and SRRecIssNo=@i and SRDate is not null and TagGrsWeight=3.25 and TagNetWeight=0.05 and PC=150 and Amount=400", P("@o", "JR" & no), P("@i", recNo))))
+        ' The smith is credited with the amount and the pure weight.
+        Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from DPurchase where CusCode=@s and RecIssNo=@i and RecIss='R' and Amount=150 and PureWeight=0.05 and ConvertString='WC' and EntryPoint='REPAIR SMITH RECEIPT'", P("@s", smith), P("@i", recNo))))
+        screen.Close()
+    End Sub
+
+    ' ---- FrmOrderSmithReceipt (MnuOrderReceipt) -----------------------------------------------
+
+    <Fact>
+    Public Sub OrderReceiptFromSmithMarksTheOrderReceivedAndCreditsTheSmith()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim no As Integer = Unique(), smith As Integer = 800000 + no Mod 100000
+        BookRepair(no, New Date(2026, 6, 9), 8, "JO")
+        Exec("DDDDD2627", "update JewelOrder set SIDate='2026-06-10',SmithCode=@s where OrderNo=@o", P("@s", smith), P("@o", "JO" & no))
+        Dim screen As FrmOrderSmithReceipt = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderSmithReceipt)
+        screen.RadioNew.Checked = True
+        screen.RadioNew.PerformClick()
+        screen.TxtOrderNo.Text = CStr(no)
+        Run(screen, "TxtOrderNo_KeyDown", screen.TxtOrderNo, Enter())
+        Assert.Equal(2, screen.MsfSaProduct.Rows.Count)
+        screen.MsfSaProduct.Item(1, 1) = "Y"
+        Run(screen, "MsfSaProduct_KeyDown", screen.MsfSaProduct, Enter())
+        ' The made item weighs 8.400 g: 0.400 g wastage; 900 making to the smith.
+        Dim r As Integer = screen.MsfSA.Rows.Count - 1
+        Assert.Equal("JO" & no, screen.MsfSA.Item(r, 14))
+        screen.MsfSA.Item(r, 6) = "8.400" : screen.MsfSA.Item(r, 21) = "0.400" : screen.MsfSA.Item(r, 23) = "0.400"
+        screen.MsfSA.Item(r, 24) = "900" : screen.MsfSA.Item(r, 26) = "0" : screen.MsfSA.Item(r, 27) = "900"
+        screen.CboBranch.Text = screen.CboBranch.Items(0)
+        screen.CmbParty.Text = "SMITH `" & smith
+        screen.TxtStaffName.Text = "ADMIN"
+        Using a As New Answers("Yes", "OK")
+            screen.cmdSave.PerformClick()
+        End Using
+        Dim recNo As Integer = CInt(Exec("DDDDD2627", "select RecIssNo from JewelRepairSmith where OrderNo=@o and EntryPoint='ORDER SMITH RECEIPT' and RecIss='R' and CusCode=@s and NetWeight=8.4 and Wastage=0.4 and Amount=900", P("@o", "JO" & no), P("@s", smith)))
+        Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from JewelOrder where OrderNo=@o and SRRecIssNo=@i and SRDate is not null and TagGrsWeight=8.4 and Wastage=0.4", P("@o", "JO" & no), P("@i", recNo))))
+        Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from DPurchase where CusCode=@s and RecIssNo=@i and Amount=900 and PureWeight=0.4 and EntryPoint='ORDER SMITH RECEIPT'", P("@s", smith), P("@i", recNo))))
+        screen.Close()
+    End Sub
+
+    ' ---- FrmRepairSmithIssueMulty (MnuRepairReIssue) -----------------------------------------
+
+    <Fact>
+    Public Sub RepairReIssueSendsAReceivedRepairBackToASmith()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim no As Integer = Unique(), smith As Integer = 800000 + no Mod 100000
+        BookRepair(no, New Date(2026, 6, 11))
+        Exec("DDDDD2627", "update JewelOrder set SIDate='2026-06-12',SRDate='2026-06-13',SmithCode=1,TagGrsWeight=3.3 where OrderNo=@o", P("@o", "JR" & no))
+        Dim screen As FrmRepairSmithIssueMulty = Open(f, Global.OBVITO.My.MyProject.Forms.FrmRepairSmithIssueMulty)
+        screen.RadioNew.Checked = True
+        screen.RadioNew.PerformClick()
+        screen.TxtRepairNo.Text = CStr(no)
+        Run(screen, "TxtRepairNo_KeyDown", screen.TxtRepairNo, Enter())
+        Assert.Equal(2, screen.MsfSaProduct.Rows.Count)
+        screen.MsfSaProduct.Item(1, 1) = "Y"
+        Run(screen, "MsfSaProduct_KeyDown", screen.MsfSaProduct, Enter())
+        screen.CboBranch.Text = screen.CboBranch.Items(0)
+        screen.CmbParty.Text = "SMITH `" & smith
+        screen.TxtStaffName.Text = "ADMIN"
+        Using a As New Answers("Yes", "OK")
+            screen.cmdSave.PerformClick()
+        End Using
+        Dim issueNo As Integer = CInt(Exec("DDDDD2627", "select RecIssNo from JewelRepairSmith where OrderNo=@o and EntryPoint='REPAIR SMITH ISSUE MULTY' and RecIss='I' and CusCode=@s and Weight=3.3", P("@o", "JR" & no), P("@s", smith)))
+        ' The weight received back goes out; the repair is with the new smith, no longer received.
+        Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from JewelOrder where OrderNo=@o and SmithCode=@s and SIRecIssNo=@i and SRDate is null", P("@o", "JR" & no), P("@s", smith), P("@i", issueNo))))
+        screen.Close()
+    End Sub
+
+    ' ---- FrmRepairShop (MnuShopRepairIssue) ----------------------------------------------------
+
+    <Fact>
+    Public Sub ShopRepairScreenOpensWithItsLayout()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As FrmRepairShop = Open(f, Global.OBVITO.My.MyProject.Forms.FrmRepairShop)
+        Assert.True(screen.Visible)
+        Assert.Equal("REPAIR SHOP", screen.Text)
+        Assert.Same(screen.FrameCustomer, screen.TxtCusCode.Parent)
         screen.Close()
     End Sub
 End Class

@@ -121,6 +121,14 @@ Public Class SqlServerTests
     End Sub
 
     <Fact>
+    Public Sub UnionOrderByNamesAColumnTheFirstSelectAliases()
+        ' As FrmRepairReport sends it: the first select lists RecIssNo as OrderNo, and ORDER BY names RecIssNo.
+        Dim dt = Table("select C.CusCode Code, CusName from Customer C union all select CusCode Code, 'Z' from Customer where CusCode=1 order by CusCode desc, CusName")
+        Assert.Equal({3, 2, 1, 1}, dt.Rows.Cast(Of DataRow)().Select(Function(r) Convert.ToInt32(r("Code"))).ToArray())
+        Assert.Equal("Z", dt.Rows(3)("CusName"))
+    End Sub
+
+    <Fact>
     Public Sub NamesAcrossDatabasesResolve()
         Dim db = SqlServerFixture.Main
         Assert.Equal(3, Convert.ToInt32(Scalar("select count(*) from " & db & ".dbo.Customer")))
@@ -146,6 +154,16 @@ Public Class SqlServerTests
         Assert.Equal(DBNull.Value, dt.Rows(1)("J"))
         Assert.Equal(101.5D, CDec(dt.Rows(0)("N")))
         Assert.Equal("098400", dt.Rows(0)("Z"))
+    End Sub
+
+    <Fact>
+    Public Sub PlusAddsATimeStringToADate()
+        ' As FrmSalesTimeBySummary filters on rdate+uptime: the string is read as a time of day.
+        Dim dt = Table("select RDate + '14:5:9' T, '10:30' + RDate U, (select count(*) from Outstanding where RDate + '10:30' between '10/Jun/2025   10:00  AM' and '10/Jun/2025   11:00  AM') C, RDate + Transfered W from Outstanding where RecIss='I'", SqlServerFixture.Tran)
+        Assert.Equal(New DateTime(2025, 6, 10, 14, 5, 9), dt.Rows(0)("T"))
+        Assert.Equal(New DateTime(2025, 6, 10, 10, 30, 0), dt.Rows(0)("U"))
+        Assert.Equal(1, Convert.ToInt32(dt.Rows(0)("C")))
+        Assert.Equal(DBNull.Value, dt.Rows(0)("W"))
     End Sub
 
     <Fact>

@@ -93,7 +93,7 @@ Public Class StockReportTests
             s.cboMetal.Text = "ALL"
             s.CboWeight.Text = "GRSWEIGHT"
             s.DtpFrDate.Value = #5/1/2026# : s.DtpToDate.Value = #5/31/2026#
-            s.CmdView.PerformClick()
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
             ' The product group's row, its metal's total and the grand total.
             Assert.Equal(4, s.Msf.Rows.Count)
             Dim r As Integer = Row(s.Msf, "PG" & Code)
@@ -122,11 +122,11 @@ Public Class StockReportTests
             s.CboWeight.Text = "NETWEIGHT"
             s.DtpFrDate.Value = #5/1/2026# : s.DtpToDate.Value = #5/31/2026#
             s.ChkNil.Checked = False
-            s.CmdView.PerformClick()
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
             AssertMay(s.Msf, Row(s.Msf, "PG" & Code), 9, 5)
             Assert.Equal(-1, Row(s.Msf, "PG" & Nil))
             s.ChkNil.Checked = True
-            s.CmdView.PerformClick()
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
             Assert.True(Row(s.Msf, "PG" & Nil) > 0)
         Finally
             s.Close()
@@ -145,13 +145,13 @@ Public Class StockReportTests
             s.CboBranch.Text = "BR" & Code & "`" & Code
             s.CboSectionName.Text = "SEC" & Code
             s.DtpFrDate.Value = #5/1/2026# : s.DtpToDate.Value = #5/31/2026#
-            s.CmdView.PerformClick()
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
             Dim r As Integer = Row(s.Msf, "SG" & Code)
             Assert.Equal("SEC" & Code, s.Msf.Item(r, "Group"))
             AssertMay(s.Msf, r, 10, 5.5)
             ' Another section has none of these tags.
             s.CboSectionName.Text = "SEC" & Code & "X"
-            s.CmdView.PerformClick()
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
             Assert.Equal(1, s.Msf.Rows.Count)
         Finally
             s.Close()
@@ -173,14 +173,14 @@ Public Class StockReportTests
             s.CboWeight.Text = "GRSWEIGHT"
             s.DtpFrDate.Value = #5/1/2026# : s.DtpToDate.Value = #5/31/2026#
             s.ChkStockType.Checked = True
-            s.CmdView.PerformClick()
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
             Dim r As Integer = Row(s.Msf, "ST" & Code)
             Assert.Equal("GOLD", s.Msf.Item(r, "Group"))
             AssertMay(s.Msf, r, 10, 5.5)
             ' The branch-wise break-up heads the rows with the branch instead of the metal.
             s.ChkStockType.Checked = False : s.ChkProductGroup.Checked = False : s.ChkSubProduct.Checked = True
             s.ChkBranchWiseBreakUp.Checked = True
-            s.CmdView.PerformClick()
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
             r = Row(s.Msf, "SP" & Code)
             Assert.Equal("BR" & Code, s.Msf.Item(r, "Group"))
         Finally
@@ -200,7 +200,7 @@ Public Class StockReportTests
             s.CboBranch.Text = "BR" & Code
             s.DtpFrDate.Value = #5/1/2026# : s.DtpToDate.Value = #5/31/2026#
             s.TxtFrWt.Text = "" : s.TxtToWt.Text = ""
-            s.CmdView.PerformClick()
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
             Dim g As C1.Win.C1FlexGrid.C1FlexGrid = s.MsfReport
             Dim r As Integer = -1
             For i As Integer = 0 To g.Rows.Count - 1
@@ -236,11 +236,29 @@ Public Class StockReportTests
                 it.Checked = it.Text.EndsWith("`" & Code)
             Next
             s.DtpFrDate.Value = #5/1/2026# : s.DtpToDate.Value = #5/31/2026#
-            s.CmdView.PerformClick()
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
             Assert.Equal({"K" & Code & "-0410-1"}, TagsListed(s.Msf).ToArray)
             Dim Last As Integer = s.Msf.Rows.Count - 1
             Assert.Equal("GRAND TOTAL", s.Msf.Item(Last, "SubProName"))
             Assert.Equal(10.0, CDbl(s.Msf.Item(Last, "GrsWeight")), 3)
+        Finally
+            s.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub StockMinusReportStopsWithoutAnIssueBranch()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim s As FrmTagedMinusReport = Global.OBVITO.My.MyProject.Forms.FrmTagedMinusReport
+        s.Show()
+        Try
+            For Each it As ListViewItem In s.CboIBranch.Items
+                it.Checked = False
+            Next
+            Dim Messages As List(Of String) = Answering(Sub() s.CmdView.PerformClick())
+            Assert.Single(Messages)
+            Assert.Contains("Branch Name Empty", Messages(0))
+            Assert.False(s.FrameView.Visible)
         Finally
             s.Close()
         End Try
@@ -259,7 +277,7 @@ Public Class StockReportTests
                 it.Checked = it.Text.EndsWith("`" & Code)
             Next
             p.DtpFrDate.Value = #5/1/2026# : p.DtpToDate.Value = #5/31/2026#
-            p.CmdView.PerformClick()
+            Assert.Empty(Answering(Sub() p.CmdView.PerformClick()))
             ' Not the deleted tag, nor those received before or after May.
             Assert.Equal({"K" & Code & "-0505-2"}, TagsListed(p.Msf).ToArray)
             Dim Last As Integer = p.Msf.Rows.Count - 1
@@ -342,6 +360,87 @@ Public Class StockReportTests
             AssertTransfersOfMay(o.Msf)
         Finally
             o.Close()
+        End Try
+    End Sub
+    <Fact>
+    Public Sub StockDetailListsTheTagsInStockAtTheToDate()
+        Dim Code As Integer = StockOfMay(Base + 100)
+        Dim f As MainForm = StartTests.MainWindow()
+        f.Picture1.Visible = False : f.VISIBLES()
+        Dim s As FrmTagedReport = Global.OBVITO.My.MyProject.Forms.FrmTagedReport
+        s.Show()
+        Try
+            For Each it As ListViewItem In s.CboBranch.Items
+                it.Checked = it.Text.EndsWith("`" & Code)
+            Next
+            s.DtpToDate.Value = #5/31/2026#
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
+            ' Only the tag received in May and still held: not those sold in April or May, the
+            ' one received in June, nor the deleted one.
+            Assert.Equal({"K" & Code & "-0505-2"}, TagsListed(s.Msf).ToArray)
+        Finally
+            s.Close()
+        End Try
+    End Sub
+    ''' <summary>The tree view's report for the option, on the branch of the test, in May.</summary>
+    Private Shared Function TreeReport(ByVal Code As Integer, ByVal Opt As Func(Of FrmTreeViewReports, RadioButton)) As List(Of String)
+        Dim f As MainForm = StartTests.MainWindow()
+        f.Picture1.Visible = False : f.VISIBLES()
+        Dim s As FrmTreeViewReports = Global.OBVITO.My.MyProject.Forms.FrmTreeViewReports
+        s.Show()
+        Try
+            Opt(s).Checked = True
+            s.CboBranch.Text = "BR" & Code
+            s.DtpFrDate.Value = #5/1/2026# : s.DtpToDate.Value = #5/31/2026#
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
+            Dim Rows As New List(Of String)
+            For r As Integer = 0 To s.MsfReport.Rows.Count - 1
+                Rows.Add(s.MsfReport.Item(r, 0) & "|" & s.MsfReport.Item(r, 1) & "|" & s.MsfReport.Item(r, 3) & "|" & s.MsfReport.Item(r, 5))
+            Next
+            Return Rows
+        Finally
+            s.Close()
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub TreeViewStockDetailListsTheTagsHeldUnderTheirGroups()
+        Dim Code As Integer = StockOfMay(Base + 110)
+        Dim Rows As List(Of String) = TreeReport(Code, Function(s) s.RadioStockDetail)
+        Assert.Contains("K" & Code & "-0505-2|SP" & Code & "|2|5.000", Rows)
+        Assert.Equal("|Grand Total|2|5.000", Rows(Rows.Count - 1))
+    End Sub
+
+    <Fact>
+    Public Sub TreeViewStockSummaryTotalsTheTagsHeldPerProduct()
+        Dim Code As Integer = StockOfMay(Base + 120)
+        Dim Rows As List(Of String) = TreeReport(Code, Function(s) s.RadioStockSummary)
+        Assert.Contains("|SP" & Code & "|2|5.000", Rows)
+        Assert.Equal("|Grand Total|2|5.000", Rows(Rows.Count - 1))
+    End Sub
+    <Fact>
+    Public Sub ReOrderLevelListsTheSavedLevelsOfTheCheckedBranch()
+        Dim Code As Integer = Masters(Base + 130)
+        Dim Other As Integer = Masters(Base + 131)
+        Exec("DDDDDMAIN", "insert into ReOrder (SubCode,Branch,Ranges,FromWeight,ToWeight,MinPcs,MaxPcs,de) values (@c,@c,1,2,4,3,9,''),(@c,@c,1,4,8,1,2,'Y'),(@c,@o,1,2,4,5,5,'')",
+             New SqlParameter("@c", Code), New SqlParameter("@o", Other))
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim s As FrmReOrderLevelJewellers = Global.OBVITO.My.MyProject.Forms.FrmReOrderLevelJewellers
+        s.Show()
+        Try
+            For Each it As ListViewItem In s.LstBranch.Items
+                it.Checked = it.Text.EndsWith("`" & Code)
+            Next
+            Dim KeyDown As Reflection.MethodInfo = GetType(FrmReOrderLevelJewellers).GetMethod("LstBranch_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Assert.Empty(Answering(Sub() KeyDown.Invoke(s, {s.LstBranch, New KeyEventArgs(Keys.Enter)})))
+            ' Only the live level of the branch: not the deleted one, nor the other branch's.
+            Assert.Equal(2, s.Msf.Rows.Count)
+            Assert.Equal("SP" & Code, s.Msf.Item(1, "SubProductName"))
+            Assert.Equal("BR" & Code, s.Msf.Item(1, "BranchName"))
+            Assert.Equal(9.0, CDbl(s.Msf.Item(1, "MaxPcs")))
+            Assert.Equal(1, CInt(s.Msf.Item(1, 0)))
+        Finally
+            s.Close()
         End Try
     End Sub
 End Class

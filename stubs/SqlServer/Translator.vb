@@ -14,7 +14,7 @@ Public Class Translator
     Private ReadOnly _scopes As New List(Of List(Of ScopeTable))
     Private ReadOnly _parents As New List(Of TSqlFragment)
     Private _selectInto As Boolean
-    Private _unionOrder As Boolean
+    Private _unionOrder As QuerySpecification
     Private ReadOnly _coerce As New Dictionary(Of QuerySpecification, List(Of Kind))
     Public ChangesSchema As Boolean
 
@@ -359,9 +359,23 @@ Public Class Translator
         End If
         If c.MultiPartIdentifier Is Nothing Then Return Generic(c)
         Dim ids = c.MultiPartIdentifier.Identifiers.Select(Function(i) i.Value).ToList()
-        If _unionOrder Then Return Q(ids.Last())
+        If _unionOrder IsNot Nothing Then
+            ' A union's ORDER BY column that is no output name but that the first select lists under an
+            ' alias (RecIssNo in "select RecIssNo BillNo ... order by RecIssNo") is named by that alias.
+            Dim els = _unionOrder.SelectElements.OfType(Of SelectScalarExpression)().Where(Function(x) x.ColumnName IsNot Nothing).ToList()
+            Dim el = If(els.Any(Function(x) String.Equals(x.ColumnName.Value, ids.Last(), StringComparison.OrdinalIgnoreCase)), Nothing,
+                        els.FirstOrDefault(Function(x) SameColumn(TryCast(x.Expression, ColumnReferenceExpression), ids)))
+            Return Q(If(el?.ColumnName.Value, ids.Last()))
+        End If
         If ids.Count > 2 Then ids = ids.Skip(ids.Count - 2).ToList()
         Return String.Join(".", ids.Select(Function(i) Q(i)))
+    End Function
+
+    Private Shared Function SameColumn(c As ColumnReferenceExpression, ids As List(Of String)) As Boolean
+        If c?.MultiPartIdentifier Is Nothing Then Return False
+        Dim other = c.MultiPartIdentifier.Identifiers.Select(Function(i) i.Value).ToList()
+        Dim n = Math.Min(other.Count, ids.Count)
+        Return other.Skip(other.Count - n).SequenceEqual(ids.Skip(ids.Count - n), StringComparer.OrdinalIgnoreCase)
     End Function
 
     ' ---------------- scopes and kinds ----------------
@@ -868,6 +882,9 @@ Public Class Translator
             Case BinaryExpressionType.Add
                 If IsConcat(ka, kb) Then Return "CONCAT(" & a & ", " & c & ")"
                 If ka = Kind.Dt AndAlso (kb = Kind.Int OrElse kb = Kind.Num) Then Return "DATE_ADD(" & a & ", INTERVAL " & c & " DAY)"
+                ' SQL Server reads the string beside a date as a time on 1900-01-01 and adds it.
+                If ka = Kind.Dt AndAlso kb = Kind.Str Then Return "ADDTIME(" & a & ", CAST(" & c & " AS TIME))"
+                If ka = Kind.Str AndAlso kb = Kind.Dt Then Return "ADDTIME(" & c & ", CAST(" & a & " AS TIME))"
                 Return a & " + " & c
             Case BinaryExpressionType.Subtract
                 If ka = Kind.Dt AndAlso (kb = Kind.Int OrElse kb = Kind.Num) Then Return "DATE_SUB(" & a & ", INTERVAL " & c & " DAY)"
@@ -1001,9 +1018,9 @@ Public Class Translator
         If b.All Then sb.Append("ALL ")
         sb.Append(Emit(b.SecondQueryExpression))
         If b.OrderByClause IsNot Nothing Then
-            _unionOrder = True
+            _unionOrder = FirstSpec(b)
             sb.Append(" " & Emit(b.OrderByClause))
-            _unionOrder = False
+            _unionOrder = Nothing
         End If
         Return sb.ToString()
     End Function
