@@ -349,6 +349,14 @@ Public Class SalesReportTests
         Dim name As String = Item(n)
         Dim day As New Date(2026, 5, 18)
         Sale(n, n, day, 2, 10.5, 60000)
+        ' The savings accounts the report reads, where the database has none yet.
+        Dim added As New List(Of String)
+        For Each code As String In {"SAVINGSCODE", "SAVINGSBONUSCODE", "SAVINGSDIFFCODE"}
+            If CInt(Exec("DDDDDMAIN", "select count(*) from ParamControl where ParamCode=@c", P("@c", code))) = 0 Then
+                Exec("DDDDDMAIN", "insert into ParamControl (ParamCode,ParamLong) values (@c,@v)", P("@c", code), P("@v", 9101 + added.Count))
+                added.Add(code)
+            End If
+        Next
         ' A tag received before the period and sold in it, and one received in it and kept.
         Exec("DDDDD2627", "insert into Taged (TagId,SubCode,Procode,Branch,Pieces,GrsWeight,NetWeight,RateID,RDate,IDate) values (@t,@n,@n,@n,1,5,5,1000,@r,@i)",
              P("@t", "A" & n), P("@n", n), P("@r", day.AddDays(-10)), P("@i", day))
@@ -386,6 +394,9 @@ Public Class SalesReportTests
         Assert.Equal(7.0, Val(viewer.Msf(line, "BalGrsWeight")))
         viewer.Close()
         screen.Close()
+        For Each code As String In added
+            Exec("DDDDDMAIN", "delete from ParamControl where ParamCode=@c", P("@c", code))
+        Next
     End Sub
 
     ' ---- FrmSalesReportWithStockT --------------------------------------------------------------
