@@ -7,11 +7,14 @@ export MONO_IOMAP=all
 if [ -x stubs/SqlServer/start.sh ]; then stubs/SqlServer/start.sh; fi
 if [ -x src/Database/load.sh ]; then src/Database/load.sh; fi
 dotnet build tests/OBVITO.Tests.vbproj -nologo -v q
-runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
+# The runner runs from the tests' folder without an app domain of its own: the tests find the
+# program's settings there, and no domain unload finalizes the screens' forms at the end.
+out=tests/bin/Debug/net48
+cp ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/* "$out/"
 mkdir -p tests/results
 rm -f tests/results/results.xml
 set +e
-xvfb-run -a mono "$runner" tests/bin/Debug/net48/OBVITO.Tests.dll -noshadow -parallel none -xml tests/results/results.xml
+(cd "$out" && xvfb-run -a mono xunit.console.exe OBVITO.Tests.dll -noshadow -noappdomain -parallel none -xml ../../../results/results.xml)
 rc=$?
 set -e
 python3 - <<'PY'
