@@ -119,7 +119,10 @@ Public Class OrderRepairTests
         screen.Show()
         screen.DtpFrDate.Value = day : screen.DtpToDate.Value = day
         screen.RadioWODelivered.Checked = True
-        screen.CmdOK.PerformClick()
+        Using boxes As New Answers("OK")
+            screen.CmdOK.PerformClick()
+            Assert.Equal({"OK"}, boxes.Shown.ToArray())
+        End Using
         Assert.Equal(1, GridRowsWith(screen.Msf, "OrderNo", CStr(no)))
         Assert.Equal(1, GridRowsWith(screen.Msf, "CusName", "BOOKING"))
         screen.Close()

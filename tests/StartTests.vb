@@ -62,7 +62,7 @@ Public Class StartTests
                                           If box.GetType().Name.Contains("MessageBox") AndAlso box.Visible Then
                                               If Not seen.ContainsKey(box) Then seen(box) = Now
                                               If Now.Subtract(seen(box)).TotalSeconds > 20 Then
-                                                  Console.WriteLine("Unanswered message box closed: " & box.Text)
+                                                  Console.WriteLine("Unanswered message box closed: " & TaggingTests.BoxText(box))
                                                   box.DialogResult = DialogResult.No
                                               End If
                                               Exit For

@@ -67,7 +67,7 @@ Public Class TaggingTests
     End Function
 
     ''' <summary>The message of a message box form (Mono keeps it in a private field).</summary>
-    Private Shared Function BoxText(ByVal f As Form) As String
+    Friend Shared Function BoxText(ByVal f As Form) As String
         For Each fi As Reflection.FieldInfo In f.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
             If fi.FieldType Is GetType(String) AndAlso fi.Name.ToLower().Contains("text") Then
                 Dim v As Object = fi.GetValue(f)
