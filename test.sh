@@ -13,10 +13,9 @@ out=tests/bin/Debug/net48
 cp ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/* "$out/"
 mkdir -p tests/results
 rm -f tests/results/results.xml
-set +e
-(cd "$out" && xvfb-run -a mono xunit.console.exe OBVITO.Tests.dll -noshadow -noappdomain -parallel none -xml ../../../results/results.xml)
-rc=$?
-set -e
+# The results file is written once every test has run. Mono may still end the process with an
+# error afterwards, while it finalizes the screens' forms; the results file decides.
+(cd "$out" && xvfb-run -a mono xunit.console.exe OBVITO.Tests.dll -noshadow -noappdomain -parallel none -xml ../../../results/results.xml) || true
 python3 - <<'PY'
 import xml.etree.ElementTree as ET
 r = ET.parse('tests/results/results.xml').getroot()
@@ -24,5 +23,5 @@ p = sum(int(a.get('passed', 0)) for a in r.iter('assembly'))
 f = sum(int(a.get('failed', 0)) + int(a.get('errors', 0) or 0) for a in r.iter('assembly'))
 s = sum(int(a.get('skipped', 0)) for a in r.iter('assembly'))
 print(f"{p} passed, {f} failed, {s} skipped")
+raise SystemExit(1 if f or not p else 0)
 PY
-exit $rc
