@@ -10,7 +10,8 @@ dotnet build tests/OBVITO.Tests.vbproj -nologo -v q
 # The runner runs from the tests' folder without an app domain of its own: the tests find the
 # program's settings there, and no domain unload finalizes the screens' forms at the end.
 out=tests/bin/Debug/net48
-cp ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/* "$out/"
+pkgs=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
+cp "$pkgs"/xunit.runner.console/2.9.3/tools/net472/* "$out/"
 mkdir -p tests/results
 rm -f tests/results/results.xml
 # The results file is written once every test has run. Mono may still end the process with an
