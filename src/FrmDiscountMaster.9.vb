@@ -11,15 +11,6 @@ Partial Public Class FrmDiscountMaster
         End If
     End Sub
 
-    ''' <summary>Codes after the backtick of the checked items from index 1 (all of them when item 0 is checked).</summary>
-    Private Function CheckedCodes(ByVal Lst As ListView) As List(Of Integer)
-        Dim Codes As New List(Of Integer)
-        For i As Integer = 1 To Lst.Items.Count - 1
-            If Lst.Items(i).Checked Or Lst.Items(0).Checked Then Codes.Add(CInt(Val(Trim(Mid(Lst.Items(i).Text, InStr(Trim(Lst.Items(i).Text), "`") + 1)))))
-        Next
-        Return Codes
-    End Function
-
     ''' <summary>
     ''' Saves one discount slab (from/to weight, range, discount type and value) for every chosen
     ''' sub-product, branch and size (no size, item "NO", gives size 0) into DiscMaster, in one

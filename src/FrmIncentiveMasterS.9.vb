@@ -11,16 +11,6 @@ Partial Public Class FrmIncentiveMasterS
         End If
     End Sub
 
-    ''' <summary>Codes after the backtick of the checked items from index 1 (all when item 0 is checked).</summary>
-    Private Function CheckedCodes(ByVal Lst As ListView) As List(Of Integer)
-        Dim Codes As New List(Of Integer)
-        If Lst.Items.Count = 0 Then Return Codes
-        For i As Integer = 1 To Lst.Items.Count - 1
-            If Lst.Items(i).Checked Or Lst.Items(0).Checked Then Codes.Add(CInt(Val(Trim(Mid(Lst.Items(i).Text, InStr(Trim(Lst.Items(i).Text), "`") + 1)))))
-        Next
-        Return Codes
-    End Function
-
     ''' <summary>
     ''' Saves the staff incentive (type and value) for every chosen branch and sub-product, or
     ''' product when the incentive is product based, into IncentiveMaster in one transaction: the

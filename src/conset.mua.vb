@@ -2,6 +2,18 @@ Imports System.Data.SqlClient
 Partial Module conset
 
     ''' <summary>
+    ''' Codes after the backtick of a list's checked items from index 1 (all of them when item 0,
+    ''' "ALL", is checked), as the discount and incentive masters save them.
+    ''' </summary>
+    Public Function CheckedCodes(ByVal Lst As ListView) As List(Of Integer)
+        Dim Codes As New List(Of Integer)
+        For i As Integer = 1 To Lst.Items.Count - 1
+            If Lst.Items(i).Checked Or Lst.Items(0).Checked Then Codes.Add(CInt(Val(Trim(Mid(Lst.Items(i).Text, InStr(Trim(Lst.Items(i).Text), "`") + 1)))))
+        Next
+        Return Codes
+    End Function
+
+    ''' <summary>
     ''' Saves an accounts voucher of the contra and journal screens into Collection (TRANDB), in
     ''' the shape their Show list and FillDatas read back: one row per grid line (IntLine 1..n,
     ''' RecIss 'R') on the line's credit account (column 11) against the debit account, with the
