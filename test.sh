@@ -1,5 +1,6 @@
 #!/usr/bin/env bash
 # Builds the program, its stubs and the tests, then runs the tests under Mono and Xvfb.
+# Arguments go to the xunit runner (for example -class MasterTests, -method MasterTests.X).
 set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
@@ -16,7 +17,7 @@ mkdir -p tests/results
 rm -f tests/results/results.xml
 # The results file is written once every test has run. Mono may still end the process with an
 # error afterwards, while it finalizes the screens' forms; the results file decides.
-(cd "$out" && xvfb-run -a mono xunit.console.exe OBVITO.Tests.dll -noshadow -noappdomain -parallel none -xml ../../../results/results.xml) || true
+(cd "$out" && xvfb-run -a mono xunit.console.exe OBVITO.Tests.dll -noshadow -noappdomain -parallel none -xml ../../../results/results.xml "$@") || true
 python3 - <<'PY'
 import xml.etree.ElementTree as ET
 r = ET.parse('tests/results/results.xml').getroot()
