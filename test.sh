@@ -1,6 +1,6 @@
 #!/usr/bin/env bash
 # Builds the program, its stubs and the tests, then runs the tests under Mono and Xvfb.
-# Arguments go to the xunit runner (for example -class MasterTests, -method MasterTests.X).
+# Arguments go to the xunit runner (for example -class OBVITO.Tests.MasterTests).
 set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
