@@ -4,7 +4,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
     Inherits System.Windows.Forms.Form
 
     Private Sub CmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdSave.Click
-
+        SAVE()
     End Sub
 
     Private Sub RecPrint()

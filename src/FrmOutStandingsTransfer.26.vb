@@ -19,7 +19,7 @@ Partial Public Class FrmOutStandingsTransfer
                 MsgTitle = "M.Ravindran"
                 MsgShow = "2"
                 MsgFocus = "1"
-                FrmMsgBox1.ShowDialog()
+                FrmMsgBox.ShowDialog()
                 If MsgReturn = "Yes" Then RecPrint()
             End With
         ElseIf e.KeyCode = Keys.F4 Then

@@ -2,7 +2,7 @@ Partial Public Class FrmOutStandingsTransfer
     Inherits System.Windows.Forms.Form
 
     Private Sub CmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdSave.Click
-
+        SAVE()
     End Sub
 
     Private Sub RecPrint()

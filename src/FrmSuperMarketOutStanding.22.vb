@@ -16,7 +16,7 @@ Partial Public Class FrmSuperMarketOutStanding
             PrintLine(1, "BillDate" & Space(4) & ":" & Format(DataV("RDate", DataV.CurrentRow.Index).Value, "dd/MMM/yyyy"))
             FileClose(1)
             MsgReturn = "No" : MsgMessage = "Do You Want Print ?" : MsgTitle = "M.Raman" : MsgShow = "2" : MsgFocus = "1"
-            FrmMsgBox1.ShowDialog()
+            FrmMsgBox.ShowDialog()
             If MsgReturn = "Yes" Then RecPrint()
             DataV = Nothing
         ElseIf e.KeyCode = Keys.F4 Then

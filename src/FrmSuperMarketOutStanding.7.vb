@@ -4,6 +4,7 @@ Partial Public Class FrmSuperMarketOutStanding
     Inherits System.Windows.Forms.Form
 
     Private Sub CmdSave_Click(sender As System.Object, e As System.EventArgs) Handles CmdSave.Click
+        SAVE()
     End Sub
     ''' <summary>
     ''' Company code picks the route: trimmed and upper-cased, so " srraq " matches "SRRAQ". Three
