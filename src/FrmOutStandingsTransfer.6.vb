@@ -826,7 +826,7 @@ Again:
                             StrColumn = StrColumn & "TCusCode,"
                             StrInsert = StrInsert & "" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                             StrColumn = StrColumn & "AgainstCusCode,"
-                            StrInsert = StrInsert & "" & Val(Trim(LstAdd.Items(0).SubItems(1).Text)) & ","
+                            StrInsert = StrInsert & "" & Val(.Item(Row, 8)) & ","
                             StrColumn = StrColumn & "RefNo,"
                             StrInsert = StrInsert & "" & RefNumTran & ","
                             StrColumn = StrColumn & "RecIssNo,"

@@ -18,7 +18,21 @@ Partial Public Class FrmOutStandingsTransfer
     Dim StrProjectCode As Double, StrAgainstCode As Double
     Dim TRANS As SqlTransaction
     Dim reccount As Integer, ReportPageNo As Integer
-    Dim TransferCompCode As String = ""
+
+    ''' <summary>
+    ''' The company of the branch the outstanding goes to, written as TransCompCode: the receiving
+    ''' branch (FrmOutstandingsTransferReceived) takes the rows whose TransCompCode is its own.
+    ''' </summary>
+    Private ReadOnly Property TransferCompCode As String
+        Get
+            Using Con As New SqlConnection(MainStr)
+                Con.Open()
+                Dim Cmd As New SqlCommand("Select compcode from Branch where BranchCode=@Branch", Con)
+                Cmd.Parameters.AddWithValue("@Branch", CInt(Val(Trim(Mid(CboBranchTo.Text, InStr(Trim(CboBranchTo.Text), "`") + 1)))))
+                Return UCase(Trim(Cmd.ExecuteScalar() & ""))
+            End Using
+        End Get
+    End Property
 
     ''' <summary>Enter goes on from the branch to the party's branch.</summary>
     Private Sub CboBranch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboBranch.KeyDown

@@ -249,4 +249,71 @@ Public Class AccountTests
             DropLedgers(code)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A party (code) owing a bill of 1000 at branch 1, a second branch (code) of the same
+    ''' company, and the discount account that the outstanding saves ask for.
+    ''' </summary>
+    Private Shared Sub OwingParty(ByVal code As Integer)
+        Exec("DDDDDMAIN", "insert into Customer (CusCode,CusName,de) values (@c,@n,'N'); insert into Branch (BranchCode,Branch,compcode,active) values (@c,@b,'DDDDD','Y')",
+             P("@c", code), P("@n", "ZZ PARTY " & code), P("@b", "ZZ BRANCH " & code))
+        Exec("DDDDDMAIN", "if not exists (select * from ParamControl where ParamCode='DISCOUNTCODE') insert into ParamControl (ParamCode,ParamLong) values ('DISCOUNTCODE',9)")
+        Exec("DDDDD2627", "insert into OutStanding (CusCode,Branch,BillNo,RecIss,Amount,RDate,BillDate,ProjectCode,RecIssNo,refno,yearcontrol,de,AgainstCusCode) values (@c,1,@b,'I',1000,'2026-04-01','2026-04-01',4,1,1,'A','N',0)",
+             P("@c", code), P("@b", "OB" & code))
+    End Sub
+
+    Private Shared Sub DropOwingParty(ByVal code As Integer)
+        Exec("DDDDD2627", "delete from OutStanding where CusCode=@c; delete from OutStandingBranch where CusCode=@c; delete from Collection where CusCode=@c or TCusCode=@c", P("@c", code))
+        Exec("DDDDDMAIN", "delete from Customer where CusCode=@c; delete from Branch where BranchCode=@c", P("@c", code))
+    End Sub
+
+    <Fact>
+    Public Sub OutstandingTransferMovesTheBillToTheOtherBranch()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        OwingParty(code)
+        Try
+            Dim screen As FrmOutStandingsTransfer = Global.OBVITO.My.MyProject.Forms.FrmOutStandingsTransfer
+            OpenAsMenu(f, screen)
+            Assert.True(screen.Visible)
+            Run(screen, "CmdAdd_Click", screen.CmdAdd, EventArgs.Empty)
+            ' Nothing taken from the bills yet.
+            Dim refused As New Answers("OK")
+            Using refused
+                Run(screen, "CmdSave_Click", screen.CmdSave, EventArgs.Empty)
+            End Using
+            Assert.Equal({"Amount Not Tally"}, refused.Shown.ToArray())
+            screen.CboColl.Text = "OUTSTANDING"
+            screen.CmbParty.Text = "ZZ PARTY " & code & "`" & code
+            Run(screen, "CmbParty_KeyDown", screen.CmbParty, Enter())
+            Assert.Equal(2, screen.Msf.Rows.Count)
+            Assert.Equal("OB" & code, CStr(screen.Msf.Item(1, 7)))
+            Assert.Equal(-1000.0, Val(screen.Msf.Item(1, 5) & ""))
+            ' Enter on the bill takes its whole balance.
+            screen.Msf.Row = 1
+            Run(screen, "Msf_KeyDown", screen.Msf, Enter())
+            Assert.Equal(1000.0, Val(screen.TxtAmount.Text))
+            Run(screen, "CboBranchTo_KeyDown", screen.CboBranchTo, New KeyEventArgs(Keys.F1))
+            Pick(screen.CboBranchTo, "`" & code)
+            Dim box As New Answers("Yes", "Yes", "OK", "No")
+            Using box
+                Run(screen, "CmdSave_Click", screen.CmdSave, EventArgs.Empty)
+            End Using
+            ' The bill is settled here and owed at the other branch, which is told the company.
+            Dim here As DataTable = Rows("DDDDD2627", "select * from OutStanding where CusCode=@c and isnull(de,'')<>'Y' and BType='TROU'", P("@c", code))
+            Assert.Equal(1, here.Rows.Count)
+            Assert.Equal("R", CStr(here.Rows(0)("RecIss")))
+            Assert.Equal(1000D, CDec(here.Rows(0)("Amount")))
+            Assert.Equal("OB" & code, CStr(here.Rows(0)("BillNo")))
+            Dim there As DataTable = Rows("DDDDD2627", "select * from OutStandingBranch where CusCode=@c and isnull(de,'')<>'Y'", P("@c", code))
+            Assert.Equal(1, there.Rows.Count)
+            Assert.Equal(code, CInt(there.Rows(0)("TransBranch")))
+            Assert.Equal("DDDDD", CStr(there.Rows(0)("TransCompCode")))
+            Assert.Equal("TROU", CStr(there.Rows(0)("TransType")))
+            Assert.Equal(0D, CDec(Scalar("DDDDD2627", "select sum(case when RecIss='R' then Amount else -Amount end) from OutStanding where CusCode=@c and isnull(de,'')<>'Y'", P("@c", code))))
+            screen.Close()
+        Finally
+            DropOwingParty(code)
+        End Try
+    End Sub
 End Class
