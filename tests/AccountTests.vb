@@ -316,4 +316,49 @@ Public Class AccountTests
             DropOwingParty(code)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub OutstandingInternalTransferTurnsTheBillIntoAnAdvance()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        OwingParty(code)
+        Exec("DDDDDMAIN", "if not exists (select * from ParamControl where ParamCode='ADVANCECODE') insert into ParamControl (ParamCode,ParamLong) values ('ADVANCECODE',8)")
+        Try
+            Dim screen As FrmOutStandingsInternalTransfer = Global.OBVITO.My.MyProject.Forms.FrmOutStandingsInternalTransfer
+            OpenAsMenu(f, screen)
+            Assert.True(screen.Visible)
+            Run(screen, "CmdAdd_Click", screen.CmdAdd, EventArgs.Empty)
+            screen.CboColl.Text = "OUTSTANDING"
+            screen.CboCollTo.Text = "ADVANCE"
+            ' Nothing taken from the bills yet.
+            Dim refused As New Answers("OK")
+            Using refused
+                Run(screen, "CmdSave_Click", screen.CmdSave, EventArgs.Empty)
+            End Using
+            Assert.Equal({"Amount Not Tally"}, refused.Shown.ToArray())
+            screen.CmbParty.Text = "ZZ PARTY " & code & "`" & code
+            Run(screen, "CmbParty_KeyDown", screen.CmbParty, Enter())
+            Assert.Equal(2, screen.Msf.Rows.Count)
+            screen.Msf.Row = 1
+            Run(screen, "Msf_KeyDown", screen.Msf, Enter())
+            Assert.Equal(1000.0, Val(screen.TxtAmount.Text))
+            Run(screen, "CboBranchTo_KeyDown", screen.CboBranchTo, New KeyEventArgs(Keys.F1))
+            Pick(screen.CboBranchTo, "`1")
+            Dim box As New Answers("Yes", "Yes", "OK", "No")
+            Using box
+                Run(screen, "CmdSave_Click", screen.CmdSave, EventArgs.Empty)
+            End Using
+            ' The bill is settled and the party holds its amount as an advance on the advance account.
+            Assert.Equal(0D, CDec(Scalar("DDDDD2627", "select sum(case when RecIss='R' then Amount else -Amount end) from OutStanding where CusCode=@c and BillNo=@b and isnull(de,'')<>'Y'", P("@c", code), P("@b", "OB" & code))))
+            Dim advance As DataTable = Rows("DDDDD2627", "select * from OutStanding where CusCode=@c and Flag='AD' and isnull(de,'')<>'Y'", P("@c", code))
+            Assert.Equal(1, advance.Rows.Count)
+            Assert.Equal(1000D, CDec(advance.Rows(0)("Amount")))
+            Assert.Equal("TRAD", CStr(advance.Rows(0)("BType")))
+            Assert.Equal(8D, CDec(advance.Rows(0)("AgainstCusCode")))
+            Assert.Equal(1000D, CDec(Scalar("DDDDD2627", "select Amount from Collection where TCusCode=@c and CusCode=8 and RecIss='I' and isnull(de,'')<>'Y'", P("@c", code))))
+            screen.Close()
+        Finally
+            DropOwingParty(code)
+        End Try
+    End Sub
 End Class
