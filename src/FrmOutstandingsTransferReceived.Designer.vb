@@ -677,6 +677,7 @@ Partial Class FrmOutstandingsTransferReceived
         Me.cboOnlineType.FlatStyle = System.Windows.Forms.FlatStyle.Popup
         Me.cboOnlineType.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cboOnlineType.FormattingEnabled = True
+        Me.cboOnlineType.Items.AddRange(New Object() {"OUTSTANDING", "ADVANCE", "ORDERADVANCE", "WORN OUT"})
         Me.cboOnlineType.Location = New System.Drawing.Point(533, 8)
         Me.cboOnlineType.Name = "cboOnlineType"
         Me.cboOnlineType.Size = New System.Drawing.Size(312, 24)

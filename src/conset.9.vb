@@ -113,6 +113,8 @@ Partial Module conset
             MainForm.DtpFinancialYearToDate.Value = ToDate
         End If
         MainCon.Close()
+        ' The screens take DEFAULTBRANCHCODE as this installation's branch (DefaultBranch).
+        DefaultBranch = Val(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))
         DbAttach = True
         Exit Sub
 ErrCon:

@@ -361,4 +361,59 @@ Public Class AccountTests
             DropOwingParty(code)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub OutstandingTransferReceivedBooksTheBillHere()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        ' Another branch of the company sent party code+1's bill here (branch 1); code+2 is the
+        ' account head that takes it.
+        Dim server As Object = Scalar("DDDDDMAIN", "select ServerName from Branch where BranchCode=1")
+        Exec("DDDDDMAIN", "insert into Branch (BranchCode,Branch,compcode,active,ServerName) values (@c,@b,'DDDDD','Y',@s); update Branch set ServerName=@s where BranchCode=1; insert into Customer (CusCode,CusName,de) values (@c+1,@n1,'N'),(@c+2,@n2,'N')" &
+             "; if not exists (select * from ParamControl where ParamCode='ESTIMATECODE') insert into ParamControl (ParamCode,ParamText) values ('ESTIMATECODE','')",
+             P("@c", code), P("@b", "ZZ BRANCH " & code), P("@s", conset.server), P("@n1", "ZZ PARTY " & code), P("@n2", "ZZ HEAD " & code))
+        Exec("DDDDD2627", "insert into AcHeadMaster (cuscode,de,cusname) values (@c+2,'N','D'); insert into OutStandingBranch (CusCode,Branch,TransBranch,CompCode,TransCompCode,TransType,BillNo,RecIss,Amount,RDate,BillDate,ProjectCode,RecIssNo,refno,yearcontrol,de) values (@c+1,@c,1,'DDDDD','DDDDD','TROU',@b,'I',1000,'2026-04-01','2026-04-01',4,1,1,'A','N')",
+             P("@c", code), P("@b", "OB" & code))
+        Try
+            Dim screen As FrmOutstandingsTransferReceived = Global.OBVITO.My.MyProject.Forms.FrmOutstandingsTransferReceived
+            OpenAsMenu(f, screen)
+            Assert.True(screen.Visible)
+            ' No receipt type chosen yet.
+            Dim refused As New Answers("OK")
+            Using refused
+                Run(screen, "CmdView_Click", screen.CmdView, EventArgs.Empty)
+            End Using
+            Assert.Equal({"Invalid Receipt Type"}, refused.Shown.ToArray())
+            screen.cboOnlineType.Text = "OUTSTANDING"
+            Run(screen, "cboOnlineType_KeyDown", screen.cboOnlineType, Enter())
+            Assert.EndsWith("`1", screen.CboToBranch.Text)
+            Run(screen, "CboToBranch_KeyDown", screen.CboToBranch, Enter())
+            Pick(screen.CboBranch, "`" & code)
+            screen.DtpFrDate.Value = New Date(2026, 4, 1)
+            screen.DtpToDate.Value = New Date(2026, 4, 1)
+            Run(screen, "CmdView_Click", screen.CmdView, EventArgs.Empty)
+            Assert.Equal(3, screen.Msf.Rows.Count)
+            Assert.Equal("OB" & code, CStr(screen.Msf.Item(1, "BillNo")))
+            Run(screen, "CmbPartyP_KeyDown", screen.CmbPartyP, New KeyEventArgs(Keys.F1))
+            Pick(screen.CmbPartyP, "`" & (code + 2))
+            Dim box As New Answers("Yes", "OK")
+            Using box
+                Run(screen, "CmbPartyP_KeyDown", screen.CmbPartyP, Enter())
+            End Using
+            Assert.Equal("UpDate Over", box.Shown.Last())
+            ' The party owes the bill at this branch now, the account head holds it, and the
+            ' sender's row is marked received.
+            Dim here As DataTable = Rows("DDDDD2627", "select * from OutStanding where CusCode=@c+1 and Branch=1 and isnull(de,'')<>'Y'", P("@c", code))
+            Assert.Equal(1, here.Rows.Count)
+            Assert.Equal("BR", CStr(here.Rows(0)("BType")))
+            Assert.Equal("I", CStr(here.Rows(0)("RecIss")))
+            Assert.Equal(1000D, CDec(here.Rows(0)("Amount")))
+            Assert.Equal(1000D, CDec(Scalar("DDDDD2627", "select Amount from Collection where CusCode=@c+2 and EntryPoint='TransferRecd(OUTSTANDING)'", P("@c", code))))
+            Assert.True(CInt(Scalar("DDDDD2627", "select isnull(BRecdRefNo,0) from OutStandingBranch where CusCode=@c+1", P("@c", code))) > 0)
+            screen.Close()
+        Finally
+            Exec("DDDDDMAIN", "delete from Branch where BranchCode=@c; update Branch set ServerName=@s where BranchCode=1; delete from Customer where CusCode in(@c+1,@c+2)", P("@c", code), P("@s", server))
+            Exec("DDDDD2627", "delete from AcHeadMaster where CusCode=@c+2; delete from OutStandingBranch where CusCode=@c+1; delete from OutStanding where CusCode in(@c+1,@c+2); delete from Collection where CusCode in(@c+1,@c+2)", P("@c", code))
+        End Try
+    End Sub
 End Class

@@ -280,6 +280,19 @@ Public Class SqlServerTests
     End Sub
 
     <Fact>
+    Public Sub UpdateFromANoLockTableIsNotBlockedByAnotherTransaction()
+        Exec("Create Table SKNoLockT (CusCode int, Flag varchar(1)); insert into SKNoLockT values (3,''),(4,''); Create Table SKNoLockS (CusCode int)", SqlServerFixture.Tran)
+        ' Another connection's open transaction has just written the row the update joins to.
+        Using writer = Open(SqlServerFixture.Tran), tr = writer.BeginTransaction(), cmd As New SqlCommand("insert into SKNoLockS values (3)", writer, tr)
+            cmd.ExecuteNonQuery()
+            Assert.Equal(1, Exec("Update SKNoLockT set Flag='Y' from SKNoLockT T, SKNoLockS S with (nolock) where S.CusCode=T.CusCode", SqlServerFixture.Tran))
+            tr.Rollback()
+        End Using
+        Assert.Equal("Y", Scalar("select Flag from SKNoLockT where CusCode=3", SqlServerFixture.Tran))
+        Assert.Equal("", Scalar("select Flag from SKNoLockT where CusCode=4", SqlServerFixture.Tran))
+    End Sub
+
+    <Fact>
     Public Sub ParameterizedQuery()
         Using con = Open(), cmd As New SqlCommand("select CusName, JDate from Customer where CusName=@Name and JDate<=@Date and Amount>@Amt", con)
             cmd.Parameters.AddWithValue("@Name", "ravi")

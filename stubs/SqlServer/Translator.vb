@@ -1184,6 +1184,7 @@ Public Class Translator
         Dim tableCols = _s.Columns.Columns(DbOf(target.SchemaObject), target.SchemaObject.BaseIdentifier.Value)
         Dim qualifier As String = Nothing
         Dim tables As String
+        Dim nolockOthers As String = Nothing
         If spec.FromClause Is Nothing Then
             PushScope(Nothing, target)
             tables = TableName(target.SchemaObject)
@@ -1195,6 +1196,16 @@ Public Class Translator
                 tableCols = _s.Columns.Columns(DbOf(found.SchemaObject), found.SchemaObject.BaseIdentifier.Value)
                 qualifier = If(found.Alias?.Value, found.SchemaObject.BaseIdentifier.Value)
                 tables = String.Join(", ", refs.Select(Function(r) Emit(r)))
+                ' SQL Server reads a WITH (NOLOCK) table without locks; MariaDB locks every row a
+                ' multi-table UPDATE reads, so another open transaction's rows would block it. When
+                ' the other tables are all NOLOCK and the new values come from the target alone,
+                ' they go into an EXISTS, which this session's READ UNCOMMITTED reads unlocked.
+                Dim others = refs.Where(Function(r) r IsNot found).ToList()
+                If refs.Contains(found) AndAlso others.Count > 0 AndAlso others.All(Function(r) NoLockBeside(r, found)) AndAlso
+                   spec.SetClauses.All(Function(sc) TypeOf sc Is AssignmentSetClause AndAlso ReadsOnly(CType(sc, AssignmentSetClause).NewValue, qualifier)) Then
+                    nolockOthers = String.Join(", ", others.Select(Function(r) Emit(r)))
+                    tables = TableName(found.SchemaObject) & " AS " & Q(qualifier)
+                End If
             Else
                 PushScope(refs, target)
                 qualifier = target.SchemaObject.BaseIdentifier.Value
@@ -1217,11 +1228,35 @@ Public Class Translator
                 sets.Add(lhs & " = " & value)
             Next
             Dim where = If(spec.WhereClause Is Nothing, "", " " & Emit(spec.WhereClause))
+            If nolockOthers IsNot Nothing Then Return "UPDATE " & tables & " SET " & String.Join(", ", sets) & " WHERE EXISTS (SELECT 1 FROM " & nolockOthers & where & ")"
             Return "UPDATE " & tables & " SET " & String.Join(", ", sets) & where
         Finally
             PopScope()
         End Try
     End Function
+
+    ''' <summary>A table other than the target, read WITH (NOLOCK).</summary>
+    Private Shared Function NoLockBeside(r As TableReference, target As NamedTableReference) As Boolean
+        Dim t = TryCast(r, NamedTableReference)
+        Return t IsNot Nothing AndAlso t.TableHints.Any(Function(h) h.HintKind = TableHintKind.NoLock) AndAlso
+            Not String.Equals(t.SchemaObject.BaseIdentifier.Value, target.SchemaObject.BaseIdentifier.Value, StringComparison.OrdinalIgnoreCase)
+    End Function
+
+    ''' <summary>True when every column the value names is qualified by the target.</summary>
+    Private Shared Function ReadsOnly(value As ScalarExpression, qualifier As String) As Boolean
+        Dim cols As New ColumnRefs
+        value.Accept(cols)
+        Return cols.Found.All(Function(c) c.MultiPartIdentifier IsNot Nothing AndAlso c.MultiPartIdentifier.Identifiers.Count > 1 AndAlso
+            String.Equals(c.MultiPartIdentifier.Identifiers(c.MultiPartIdentifier.Identifiers.Count - 2).Value, qualifier, StringComparison.OrdinalIgnoreCase))
+    End Function
+
+    Private Class ColumnRefs
+        Inherits TSqlFragmentVisitor
+        Public ReadOnly Found As New List(Of ColumnReferenceExpression)
+        Public Overrides Sub Visit(node As ColumnReferenceExpression)
+            Found.Add(node)
+        End Sub
+    End Class
 
     Private Function Delete(spec As DeleteSpecification) As String
         Dim target = TargetTable(spec.Target)
