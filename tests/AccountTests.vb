@@ -416,4 +416,49 @@ Public Class AccountTests
             Exec("DDDDD2627", "delete from AcHeadMaster where CusCode=@c+2; delete from OutStandingBranch where CusCode=@c+1; delete from OutStanding where CusCode in(@c+1,@c+2); delete from Collection where CusCode in(@c+1,@c+2)", P("@c", code))
         End Try
     End Sub
+
+    <Fact>
+    Public Sub OutstandingReceiptSettlesTheBillInCash()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        OwingParty(code)
+        Exec("DDDDDMAIN", "if not exists (select * from ParamControl where ParamCode='CASHCODE') insert into ParamControl (ParamCode,ParamLong) values ('CASHCODE',7)")
+        Try
+            Dim screen As FrmSuperMarketOutStanding = Global.OBVITO.My.MyProject.Forms.FrmSuperMarketOutStanding
+            OpenAsMenu(f, screen)
+            Assert.True(screen.Visible)
+            Run(screen, "CmdAdd_Click", screen.CmdAdd, EventArgs.Empty)
+            ' No party chosen yet (the date question first).
+            Dim refused As New Answers("Yes", "OK")
+            Using refused
+                Run(screen, "CmdSave_Click", screen.CmdSave, EventArgs.Empty)
+            End Using
+            Assert.Equal("Invalid Party Name", refused.Shown.Last())
+            screen.CboColl.Text = "CASH"
+            screen.CmbParty.Text = "ZZ PARTY " & code & "`" & code
+            Run(screen, "CmbParty_KeyDown", screen.CmbParty, Enter())
+            Assert.Equal(2, screen.Msf.Rows.Count)
+            screen.Msf.Row = 1
+            Run(screen, "Msf_KeyDown", screen.Msf, Enter())
+            Assert.Equal(1000.0, Val(screen.TxtAmount.Text))
+            ' F1 on the discount puts the cash line in the payment list.
+            Run(screen, "TxtDiscount_KeyDown", screen.TxtDiscount, New KeyEventArgs(Keys.F1))
+            Assert.Equal(1, screen.LstAdd.Items.Count)
+            Dim box As New Answers("Yes", "Yes", "OK", "No")
+            Using box
+                Run(screen, "CmdSave_Click", screen.CmdSave, EventArgs.Empty)
+            End Using
+            Assert.StartsWith("ReceiptNo", box.Shown(2))
+            ' The bill is paid off, and the cash account received the amount from the party.
+            Dim paid As DataTable = Rows("DDDDD2627", "select * from OutStanding where CusCode=@c and RecIss='R' and isnull(de,'')<>'Y'", P("@c", code))
+            Assert.Equal(1, paid.Rows.Count)
+            Assert.Equal("OB" & code, CStr(paid.Rows(0)("BillNo")))
+            Assert.Equal("OutStandingReceipts", CStr(paid.Rows(0)("EntryPoint")))
+            Assert.Equal(0D, CDec(Scalar("DDDDD2627", "select sum(case when RecIss='R' then Amount else -Amount end) from OutStanding where CusCode=@c and isnull(de,'')<>'Y'", P("@c", code))))
+            Assert.Equal(1000D, CDec(Scalar("DDDDD2627", "select Amount from Collection where CusCode=7 and TCusCode=@c and RecIss='I' and isnull(de,'')<>'Y'", P("@c", code))))
+            screen.Close()
+        Finally
+            DropOwingParty(code)
+        End Try
+    End Sub
 End Class
