@@ -461,4 +461,80 @@ Public Class AccountTests
             DropOwingParty(code)
         End Try
     End Sub
+
+    ''' <summary>The row whose account code (column 0 or 5) is code.</summary>
+    Private Shared Function ReportRow(ByVal msf As C1.Win.C1FlexGrid.C1FlexGrid, ByVal col As Integer, ByVal code As Integer) As Integer
+        For r As Integer = 1 To msf.Rows.Count - 1
+            If Val(msf.Item(r, col) & "") = code Then Return r
+        Next
+        Return -1
+    End Function
+
+    <Fact>
+    Public Sub FinalAccountPlacesEachLedgerAndBalancesTheSides()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        Exec("DDDDDMAIN", "insert into Customer (CusCode,CusName,de) values (@c,'ZZ SALES','N'),(@c+1,'ZZ RENT','N'),(@c+2,'ZZ TILL','N')", P("@c", code))
+        Exec("DDDDD2627", "insert into AcHeadMaster (cuscode,de,AcSubGroup) values (@c,'N','SALES ACCOUNTS'),(@c+1,'N','EXPENSES-INDIRECT'),(@c+2,'N','CASH-IN-HAND');" &
+             "insert into Collection (CusCode,rdate,RecIss,de,Amount,Branch,ProjectCode,BillNo,EntryPoint) values (@c,'2026-04-10','R','N',5000,1,4,@b,'TEST'),(@c+1,'2026-04-10','I','N',1200,1,4,@b,'TEST'),(@c+2,'2026-04-10','I','N',3800,1,4,@b,'TEST'),(@c+2,'2026-04-11','I','Y',999,1,4,@b,'TEST')",
+             P("@c", code), P("@b", "FA" & code))
+        Try
+            Dim screen As FrmFinalAc = Global.OBVITO.My.MyProject.Forms.FrmFinalAc
+            OpenAsMenu(f, screen)
+            Assert.True(screen.Visible)
+            Dim refused As New Answers("OK")
+            Using refused
+                Run(screen, "CmdOk_Click", screen.CmdOk, EventArgs.Empty)
+            End Using
+            Assert.Equal({"Invalid Branch"}, refused.Shown.ToArray())
+            For Each it As ListViewItem In screen.CboBranch.Items
+                it.Checked = it.Text.EndsWith("`1")
+            Next
+            screen.CboProject.Items(0).Checked = True
+            screen.DtpFrDate.Value = New Date(2026, 4, 1)
+            screen.DtpToDate.Value = New Date(2026, 4, 30)
+            screen.TxtCloStock.Text = "250"
+            Run(screen, "CmdOk_Click", screen.CmdOk, EventArgs.Empty)
+            With screen.MsfReport
+                ' Sales on the trading account's credit side, rent on the profit and loss debit
+                ' side, the till among the balance sheet's assets; the deleted row counts nowhere.
+                Dim sales As Integer = ReportRow(screen.MsfReport, 5, code)
+                Assert.Equal(5000.0, Val(.Item(sales, 4) & ""))
+                Assert.Equal("ZZ SALES", CStr(.Item(sales, 3)))
+                Dim rent As Integer = ReportRow(screen.MsfReport, 0, code + 1)
+                Assert.Equal(1200.0, Val(.Item(rent, 2) & ""))
+                Assert.True(rent > sales)
+                Dim till As Integer = ReportRow(screen.MsfReport, 5, code + 2)
+                Assert.Equal(3800.0, Val(.Item(till, 4) & ""))
+                Assert.True(till > rent)
+                Dim heads As New List(Of String), totals As Integer = 0
+                For r As Integer = 1 To .Rows.Count - 1
+                    If CStr(.Item(r, 3) & "") = "CLOSING STOCK [M]" Then Assert.Equal(250.0, Val(.Item(r, 4) & ""))
+                    If CStr(.Item(r, 1) & "") = "TOTAL" Then
+                        totals += 1
+                        Assert.Equal(Val(.Item(r, 2) & ""), Val(.Item(r, 4) & ""))
+                    End If
+                    If CStr(.Item(r, 1) & "").EndsWith("ACCOUNT") Or CStr(.Item(r, 1) & "") = "BALANCE SHEET" Then heads.Add(CStr(.Item(r, 1)))
+                Next
+                Assert.Equal({"TRADING ACCOUNT", "PROFIT AND LOSS ACCOUNT", "BALANCE SHEET"}, heads.ToArray())
+                Assert.Equal(3, totals)
+            End With
+            ' With STOCK, the tags' stock at the screen's rates takes the manual figures' place.
+            screen.ChkStock.Checked = True
+            screen.TxtGoldRate.Text = "5000"
+            Dim box As New Answers("OK")
+            Using box
+                Run(screen, "CmdOk_Click", screen.CmdOk, EventArgs.Empty)
+            End Using
+            Assert.Empty(box.Shown)
+            For r As Integer = 1 To screen.MsfReport.Rows.Count - 1
+                Assert.DoesNotContain("[M]", CStr(screen.MsfReport.Item(r, 3) & "") & CStr(screen.MsfReport.Item(r, 1) & ""))
+            Next
+            Assert.Equal(5000.0, Val(screen.MsfReport.Item(ReportRow(screen.MsfReport, 5, code), 4) & ""))
+            screen.Close()
+        Finally
+            Exec("DDDDD2627", "delete from Collection where BillNo=@b; delete from AcHeadMaster where cuscode in(@c,@c+1,@c+2)", P("@c", code), P("@b", "FA" & code))
+            Exec("DDDDDMAIN", "delete from Customer where CusCode in(@c,@c+1,@c+2)", P("@c", code))
+        End Try
+    End Sub
 End Class
