@@ -502,11 +502,11 @@ Partial Public Class MainForm
     Private Sub MnuAccountsReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuAccountsReport.Click
         Picture1.Visible = False
         VISIBLES()
-        If FrmLedger.Visible = False Then
-            FrmLedger.Show()
+        If Ledgerfrm.Visible = False Then
+            Ledgerfrm.Show()
         Else
-            FrmLedger.WindowState = FormWindowState.Normal
-            FrmLedger.BringToFront()
+            Ledgerfrm.WindowState = FormWindowState.Normal
+            Ledgerfrm.BringToFront()
         End If
     End Sub
 

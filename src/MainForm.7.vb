@@ -284,7 +284,7 @@ Partial Public Class MainForm
 
     Sub MnuTrialBalanceGroup_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuTrialBalanceGroup.Click
         Picture1.Visible = False : Call VISIBLES()
-        If FrmTrialBalances.Visible = False Then : FrmTrialBalances.Show() : Else : FrmTrialBalances.WindowState = FormWindowState.Normal : FrmTrialBalances.BringToFront() : End If
+        If FrmSavTrialBalance.Visible = False Then : FrmSavTrialBalance.Show() : Else : FrmSavTrialBalance.WindowState = FormWindowState.Normal : FrmSavTrialBalance.BringToFront() : End If
     End Sub
 
     Sub MnuFinalAccount_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuFinalAccount.Click

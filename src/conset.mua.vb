@@ -21,7 +21,7 @@ Partial Module conset
     ''' row IntLine 9999 (RecIss 'I') of the total on the debit account. Lines on the staff
     ''' (429.00004) or customer (547.00004) accounts also write an OutStanding row (RecIss 'I',
     ''' IntLines = the line) on the staff's or customer's own code with the next due date (8).
-    ''' Reverse (the journal's first transaction type) turns the sides round: the lines are 'I'
+    ''' Flag is the rows' Flag ('C' for contra and journal). Reverse (the journal's first transaction type) turns the sides round: the lines are 'I'
     ''' (their OutStanding rows 'R') and the 9999 row 'R'. ModifyRow, when given, is the Show list row being modified: its voucher keeps its numbers
     ''' and its old rows are marked deleted (DelReason EDIT). Returns the voucher number, or 0
     ''' when nothing was saved.
@@ -29,7 +29,7 @@ Partial Module conset
     Public Function SaveAccountsVoucher(ByVal EntryPoint As String, ByVal Prefix As String, ByVal Msf As C1.Win.C1FlexGrid.C1FlexGrid,
                                         ByVal DebitCode As Double, ByVal CashCounterCode As String, ByVal Branch As Integer,
                                         ByVal RDate As Date, ByVal ModifyRow As C1.Win.C1FlexGrid.C1FlexGrid,
-                                        Optional ByVal Reverse As Boolean = False) As Long
+                                        Optional ByVal Reverse As Boolean = False, Optional ByVal Flag As String = "C") As Long
         Dim Con As New SqlConnection(TranStr)
         Dim Tr As SqlTransaction = Nothing
         Try
@@ -83,7 +83,7 @@ Partial Module conset
                 Total += Amount
                 Dim AcCode As Double = Val(Msf.Item(i, 11) & "")
                 Cmd.Parameters.Clear()
-                AddVoucherRow(Cmd, EntryPoint, BillNo, RefNo, RecIssNo, YearControl, Branch, RDate, CashCounterCode, Stamp, Now1)
+                AddVoucherRow(Cmd, EntryPoint, BillNo, RefNo, RecIssNo, YearControl, Branch, RDate, CashCounterCode, Stamp, Now1, Flag)
                 Cmd.Parameters.AddWithValue("@IntLine", Line)
                 Cmd.Parameters.AddWithValue("@CusCode", AcCode)
                 Cmd.Parameters.AddWithValue("@AgainstCusCode", DebitCode)
@@ -95,25 +95,25 @@ Partial Module conset
                 Cmd.Parameters.AddWithValue("@ChqNo", Trim(Msf.Item(i, 9) & ""))
                 Cmd.Parameters.AddWithValue("@ChqDate", If(SKDate(Trim(Msf.Item(i, 10) & "")), CObj(VoucherDate(Msf.Item(i, 10))), DBNull.Value))
                 Cmd.CommandText = "insert into Collection(EntryPoint,BillNo,RefNo,RecIssNo,YearControl,Branch,RDate,CashCounterCode,Node_Id,Flag,BillType,ProjectCode,IntLine,CusCode,AgainstCusCode,TCusCode,SalesMan,Remarks,Amount,RecIss,ChqNo,ChqDate,AuditDate,updated,uptime,upstaff,edi,de)" &
-                    " values (@EntryPoint,@BillNo,@RefNo,@RecIssNo,@YearControl,@Branch,@RDate,@CashCounterCode,@Node_Id,'C',@EntryPoint,4,@IntLine,@CusCode,@AgainstCusCode,@TCusCode,@SalesMan,@Remarks,@Amount,@RecIss,@ChqNo,@ChqDate,@Today,@Today,@Time,@UpStaff,'N','N')"
+                    " values (@EntryPoint,@BillNo,@RefNo,@RecIssNo,@YearControl,@Branch,@RDate,@CashCounterCode,@Node_Id,@Flag,@EntryPoint,4,@IntLine,@CusCode,@AgainstCusCode,@TCusCode,@SalesMan,@Remarks,@Amount,@RecIss,@ChqNo,@ChqDate,@Today,@Today,@Time,@UpStaff,'N','N')"
                 Cmd.ExecuteNonQuery()
                 If AcCode = 429.00004 Or AcCode = 547.00004 Then
                     Cmd.Parameters("@CusCode").Value = IIf(AcCode = 429.00004, Val(Msf.Item(i, 14) & ""), Val(Msf.Item(i, 12) & ""))
                     Cmd.Parameters.AddWithValue("@DueDate", If(SKDate(Trim(Msf.Item(i, 8) & "")), CObj(VoucherDate(Msf.Item(i, 8))), DBNull.Value))
                     Cmd.Parameters("@RecIss").Value = IIf(Reverse, "R", "I")
                     Cmd.CommandText = "insert into OutStanding(EntryPoint,BillNo,RefNo,RecIssNo,YearControl,Branch,RDate,CashCounterCode,Node_Id,Flag,ProjectCode,IntLines,CusCode,AgainstCusCode,SalesMan,Remarks,Amount,RecIss,ChqNo,ChqDate,DueDate,updated,uptime,upstaff,edi,de)" &
-                        " values (@EntryPoint,@BillNo,@RefNo,@RecIssNo,@YearControl,@Branch,@RDate,@CashCounterCode,@Node_Id,'C',4,@IntLine,@CusCode,@AgainstCusCode,@SalesMan,@Remarks,@Amount,@RecIss,@ChqNo,@ChqDate,@DueDate,@Today,@Time,@UpStaff,'N','N')"
+                        " values (@EntryPoint,@BillNo,@RefNo,@RecIssNo,@YearControl,@Branch,@RDate,@CashCounterCode,@Node_Id,@Flag,4,@IntLine,@CusCode,@AgainstCusCode,@SalesMan,@Remarks,@Amount,@RecIss,@ChqNo,@ChqDate,@DueDate,@Today,@Time,@UpStaff,'N','N')"
                     Cmd.ExecuteNonQuery()
                 End If
             Next
             If Line = 0 Then Tr.Rollback() : Return 0
             Cmd.Parameters.Clear()
-            AddVoucherRow(Cmd, EntryPoint, BillNo, RefNo, RecIssNo, YearControl, Branch, RDate, CashCounterCode, Stamp, Now1)
+            AddVoucherRow(Cmd, EntryPoint, BillNo, RefNo, RecIssNo, YearControl, Branch, RDate, CashCounterCode, Stamp, Now1, Flag)
             Cmd.Parameters.AddWithValue("@CusCode", DebitCode)
             Cmd.Parameters.AddWithValue("@Amount", Math.Round(Total, 2))
             Cmd.Parameters.AddWithValue("@RecIss", IIf(Reverse, "R", "I"))
             Cmd.CommandText = "insert into Collection(EntryPoint,BillNo,RefNo,RecIssNo,YearControl,Branch,RDate,CashCounterCode,Node_Id,Flag,BillType,ProjectCode,IntLine,CusCode,Amount,RecIss,AuditDate,updated,uptime,upstaff,edi,de)" &
-                " values (@EntryPoint,@BillNo,@RefNo,@RecIssNo,@YearControl,@Branch,@RDate,@CashCounterCode,@Node_Id,'C',@EntryPoint,4,9999,@CusCode,@Amount,@RecIss,@Today,@Today,@Time,@UpStaff,'N','N')"
+                " values (@EntryPoint,@BillNo,@RefNo,@RecIssNo,@YearControl,@Branch,@RDate,@CashCounterCode,@Node_Id,@Flag,@EntryPoint,4,9999,@CusCode,@Amount,@RecIss,@Today,@Today,@Time,@UpStaff,'N','N')"
             Cmd.ExecuteNonQuery()
             Tr.Commit()
             Return RecIssNo
@@ -128,7 +128,7 @@ Partial Module conset
 
     Private Sub AddVoucherRow(ByVal Cmd As SqlCommand, ByVal EntryPoint As String, ByVal BillNo As String, ByVal RefNo As Double, ByVal RecIssNo As Long,
                               ByVal YearControl As String, ByVal Branch As Integer, ByVal RDate As Date, ByVal CashCounterCode As String,
-                              ByVal Stamp As String, ByVal Now1 As Date)
+                              ByVal Stamp As String, ByVal Now1 As Date, ByVal Flag As String)
         Cmd.Parameters.AddWithValue("@EntryPoint", EntryPoint)
         Cmd.Parameters.AddWithValue("@BillNo", BillNo)
         Cmd.Parameters.AddWithValue("@RefNo", RefNo)
@@ -138,6 +138,7 @@ Partial Module conset
         Cmd.Parameters.AddWithValue("@RDate", RDate.Date)
         Cmd.Parameters.AddWithValue("@CashCounterCode", CashCounterCode)
         Cmd.Parameters.AddWithValue("@Node_Id", Trim(Node_ID))
+        Cmd.Parameters.AddWithValue("@Flag", Flag)
         Cmd.Parameters.AddWithValue("@Today", Now1.Date)
         Cmd.Parameters.AddWithValue("@Time", Stamp)
         Cmd.Parameters.AddWithValue("@UpStaff", CInt(Val(frmSKSUNMAIN.lblusercode.Text)))

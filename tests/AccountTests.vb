@@ -537,4 +537,100 @@ Public Class AccountTests
             Exec("DDDDDMAIN", "delete from Customer where CusCode in(@c,@c+1,@c+2)", P("@c", code))
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A cash account (code), a bank account (code+1), an income ledger (code+2) and a party
+    ''' (code+3) of the test's own.
+    ''' </summary>
+    Private Shared Sub VoucherAccounts(ByVal code As Integer)
+        Exec("DDDDDMAIN", "insert into Customer (CusCode,CusName,de) values (@c,@n0,'N'),(@c+1,@n1,'N'),(@c+2,@n2,'N'),(@c+3,@n3,'N')",
+             P("@c", code), P("@n0", "ZZ CASH " & code), P("@n1", "ZZ BANK " & code), P("@n2", "ZZ INCOME " & code), P("@n3", "ZZ PARTY " & code))
+        Exec("DDDDD2627", "insert into AcHeadMaster (cuscode,de,AcSubGroup) values (@c,'N','CASH-IN-HAND'),(@c+1,'N','BANK ACCOUNTS'),(@c+2,'N','INCOMES-INDIRECT')", P("@c", code))
+    End Sub
+
+    Private Shared Sub DropVoucherAccounts(ByVal code As Integer)
+        Exec("DDDDD2627", "delete from Collection where CusCode between @c and @c+3 or TCusCode=@c+3; delete from OutStanding where CusCode=@c+3; delete from AcHeadMaster where cuscode between @c and @c+3", P("@c", code))
+        Exec("DDDDDMAIN", "delete from Customer where CusCode between @c and @c+3", P("@c", code))
+    End Sub
+
+    ''' <summary>One voucher line entered and the voucher saved, as the screen's buttons do; the messages shown.</summary>
+    Private Shared Function SaveVoucher(ByVal screen As FrmVoucher, ByVal type As String, ByVal account As Integer, ByVal ledger As Integer, ByVal amount As Double, Optional ByVal party As Integer = 0) As List(Of String)
+        screen.CboType.Text = type
+        Pick(screen.CboAccount, "`" & account)
+        Pick(screen.CboLedger, "`" & ledger)
+        If party <> 0 Then
+            Run(screen, "Field_KeyDown", screen.CboParty, New KeyEventArgs(Keys.F1))
+            Pick(screen.CboParty, "`" & party)
+        End If
+        screen.TxtAmount.Text = CStr(amount)
+        screen.TxtRemarks.Text = "TEST " & type
+        screen.TxtChqNo.Text = "CHQ" & ledger
+        Run(screen, "CmdAdd_Click", screen.CmdAdd, EventArgs.Empty)
+        Dim box As New Answers("Yes", "OK")
+        Using box
+            Run(screen, "CmdSave_Click", screen.CmdSave, EventArgs.Empty)
+        End Using
+        Return box.Shown
+    End Function
+
+    ''' <summary>The ledger of an account over the test's day, as the ledger screen shows its closing balance.</summary>
+    Private Shared Function LedgerBalance(ByVal f As MainForm, ByVal account As Integer) As String
+        Dim ledger As Ledgerfrm = Global.OBVITO.My.MyProject.Forms.Ledgerfrm
+        Using New Answers("OK")
+            OpenAsMenu(f, ledger)
+        End Using
+        ledger.CmbLedger = conset.FillComboBoxSet1(ledger.CmbLedger, "select (select CusName from DDDDDMAIN.dbo.customer where cuscode =a.cuscode) Name,CusCode code from AcHeadMaster a where isnull(de,'')<>'Y' and a.CusCode=" & account, conset.TranCon, "", 1)
+        ledger.DtpFrDate.Value = conset.ServerDate
+        ledger.DtpToDate.Value = conset.ServerDate
+        ledger.CmdOk_Click(ledger.CmdOk, conset.E1)
+        Dim text As String = ledger.LblBalance.Text
+        ledger.Close()
+        Return text
+    End Function
+
+    <Fact>
+    Public Sub CashReceiptIsReadBackByTheLedgerAndTheDayBook()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        VoucherAccounts(code)
+        Try
+            Dim screen As FrmReceipts = Global.OBVITO.My.MyProject.Forms.FrmReceipts
+            OpenAsMenu(f, screen)
+            Assert.True(screen.Visible)
+            Dim refused As New Answers("OK")
+            Using refused
+                Run(screen, "CmdAdd_Click", screen.CmdAdd, EventArgs.Empty)
+            End Using
+            Assert.Equal({"Invalid Ledger"}, refused.Shown.ToArray())
+            Dim shown As List(Of String) = SaveVoucher(screen, "RECEIPT", code, code + 2, 750)
+            Assert.StartsWith("Voucher No", shown.Last())
+            Dim lines As DataTable = Rows("DDDDD2627", "select * from Collection where EntryPoint='RECEIPTS' and CusCode in(@c,@c+2) order by IntLine", P("@c", code))
+            Assert.Equal(2, lines.Rows.Count)
+            Assert.Equal("R", CStr(lines.Rows(0)("RecIss")))
+            Assert.Equal(750D, CDec(lines.Rows(0)("Amount")))
+            Assert.Equal(CDec(code + 2), CDec(lines.Rows(0)("CusCode")))
+            Assert.Equal("I", CStr(lines.Rows(1)("RecIss")))
+            Assert.Equal(CDec(code), CDec(lines.Rows(1)("CusCode")))
+            Assert.Equal("CA", CStr(lines.Rows(1)("Flag")))
+            screen.Close()
+            Assert.Equal("Closing Balance : 750.00 Cr", LedgerBalance(f, code + 2))
+            Assert.Equal("Closing Balance : 750.00 Dr", LedgerBalance(f, code))
+
+            ' The day book lists both sides of the voucher.
+            Dim book As frmCashBook = Global.OBVITO.My.MyProject.Forms.frmCashBook
+            OpenAsMenu(f, book)
+            Run(book, "CmdView_Click", book.CmdView, EventArgs.Empty)
+            Dim bill As String = CStr(lines.Rows(0)("BillNo"))
+            Dim debit As Double = 0, credit As Double = 0
+            For r As Integer = 1 To book.Msf.Rows.Count - 1
+                If CStr(book.Msf.Item(r, "BillNo") & "") = bill Then debit += Val(book.Msf.Item(r, "Debit") & "") : credit += Val(book.Msf.Item(r, "Credit") & "")
+            Next
+            Assert.Equal(750.0, debit)
+            Assert.Equal(750.0, credit)
+            Assert.Equal("TOTAL", CStr(book.Msf.Item(book.Msf.Rows.Count - 1, "Account")))
+            book.Close()
+        Finally
+            DropVoucherAccounts(code)
+        End Try
+    End Sub
 End Class
