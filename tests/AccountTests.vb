@@ -633,4 +633,101 @@ Public Class AccountTests
             DropVoucherAccounts(code)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub BankPaymentCarriesTheChequeAndIsReadBackByTheLedger()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        VoucherAccounts(code)
+        Try
+            Dim screen As FrmPayments = Global.OBVITO.My.MyProject.Forms.FrmPayments
+            OpenAsMenu(f, screen)
+            screen.CboAccount.Text = ""
+            Dim refused As New Answers("OK")
+            Using refused
+                Run(screen, "CmdSave_Click", screen.CmdSave, EventArgs.Empty)
+            End Using
+            Assert.Equal({"Invalid Account"}, refused.Shown.ToArray())
+            Assert.StartsWith("Voucher No", SaveVoucher(screen, "PAYMENT", code + 1, code + 2, 300).Last())
+            ' A payment: the ledger debited with the cheque, the bank credited; the payment report's entry point.
+            Dim line As DataRow = Rows("DDDDD2627", "select * from Collection where CusCode=@c+2", P("@c", code)).Rows(0)
+            Assert.Equal("I", CStr(line("RecIss")))
+            Assert.Equal("PAYMENTS", CStr(line("EntryPoint")))
+            Assert.Equal("CHQ" & (code + 2), CStr(line("ChqNo")))
+            Assert.Equal("R", CStr(Scalar("DDDDD2627", "select RecIss from Collection where CusCode=@c+1 and IntLine=9999", P("@c", code))))
+            screen.Close()
+            Assert.Equal("Closing Balance : 300.00 Cr", LedgerBalance(f, code + 1))
+        Finally
+            DropVoucherAccounts(code)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AdvanceReceiptLeavesTheCustomerAnAdvance()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        VoucherAccounts(code)
+        Exec("DDDDDMAIN", "if not exists (select * from ParamControl where ParamCode='ADVANCECODE') insert into ParamControl (ParamCode,ParamLong) values ('ADVANCECODE',8)")
+        Dim advance As Integer = CInt(Scalar("DDDDDMAIN", "select ParamLong from ParamControl where ParamCode='ADVANCECODE'"))
+        Dim added As Integer = Exec("DDDDDMAIN", "if not exists (select * from Customer where CusCode=@a) insert into Customer (CusCode,CusName,de) values (@a,'ADVANCE','N')", P("@a", advance))
+        Try
+            Dim screen As FrmAdvanceReceipt = Global.OBVITO.My.MyProject.Forms.FrmAdvanceReceipt
+            OpenAsMenu(f, screen)
+            ' A line without its customer.
+            Pick(screen.CboLedger, "`" & advance)
+            screen.TxtAmount.Text = "500"
+            Dim refused As New Answers("OK")
+            Using refused
+                Run(screen, "CmdAdd_Click", screen.CmdAdd, EventArgs.Empty)
+            End Using
+            Assert.Equal({"Invalid Party"}, refused.Shown.ToArray())
+            Assert.StartsWith("Voucher No", SaveVoucher(screen, "RECEIPT", code, advance, 500, code + 3).Last())
+            Dim owed As DataRow = Rows("DDDDD2627", "select * from OutStanding where CusCode=@c+3", P("@c", code)).Rows(0)
+            Assert.Equal("AD", CStr(owed("Flag")))
+            Assert.Equal("R", CStr(owed("RecIss")))
+            Assert.Equal(500D, CDec(owed("Amount")))
+            Assert.Equal(CDec(advance), CDec(owed("AgainstCusCode")))
+            Assert.Equal(CStr(owed("BillNo")), CStr(Scalar("DDDDD2627", "select BillNo from Collection where CusCode=@a and TCusCode=@c+3", P("@a", advance), P("@c", code))))
+            screen.Close()
+        Finally
+            Exec("DDDDD2627", "delete from Collection where TCusCode=@c+3 or (CusCode=@c and EntryPoint='ADVANCE')", P("@c", code))
+            If added > 0 Then Exec("DDDDDMAIN", "delete from Customer where CusCode=@a", P("@a", advance))
+            DropVoucherAccounts(code)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CreditAndDebitNotesMoveThePartysOutstanding()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        VoucherAccounts(code)
+        Try
+            Dim credit As FrmCreditNote = Global.OBVITO.My.MyProject.Forms.FrmCreditNote
+            OpenAsMenu(f, credit)
+            ' The party cannot stand on both sides.
+            Pick(credit.CboAccount, "`" & (code + 3))
+            credit.Msf.Rows.Count = 2 : credit.Msf.Item(1, 11) = code + 3 : credit.Msf.Item(1, 7) = 10 : credit.TxtTotal.Text = "10"
+            Dim refused As New Answers("OK")
+            Using refused
+                Run(credit, "CmdSave_Click", credit.CmdSave, EventArgs.Empty)
+            End Using
+            Assert.Equal({"Debit And Credit Account Same"}, refused.Shown.ToArray())
+            Run(credit, "CmdClear_Click", credit.CmdClear, EventArgs.Empty)
+            Assert.StartsWith("Voucher No", SaveVoucher(credit, "CREDIT NOTE", code + 3, code + 2, 100).Last())
+            credit.Close()
+            Dim debit As FrmDebitNote = Global.OBVITO.My.MyProject.Forms.FrmDebitNote
+            OpenAsMenu(f, debit)
+            Assert.StartsWith("Voucher No", SaveVoucher(debit, "DEBIT NOTE", code + 3, code + 2, 40).Last())
+            debit.Close()
+            ' The credit note lessens what the party owes (R), the debit note adds to it (I).
+            Dim owed As DataTable = Rows("DDDDD2627", "select * from OutStanding where CusCode=@c+3 order by Flag", P("@c", code))
+            Assert.Equal(2, owed.Rows.Count)
+            Assert.Equal("CN", CStr(owed.Rows(0)("Flag"))) : Assert.Equal("R", CStr(owed.Rows(0)("RecIss"))) : Assert.Equal(100D, CDec(owed.Rows(0)("Amount")))
+            Assert.Equal("DN", CStr(owed.Rows(1)("Flag"))) : Assert.Equal("I", CStr(owed.Rows(1)("RecIss"))) : Assert.Equal(40D, CDec(owed.Rows(1)("Amount")))
+            ' The ledger: debited 100 by the credit note, credited 40 by the debit note.
+            Assert.Equal("Closing Balance : 60.00 Dr", LedgerBalance(f, code + 2))
+        Finally
+            DropVoucherAccounts(code)
+        End Try
+    End Sub
 End Class
