@@ -730,4 +730,78 @@ Public Class AccountTests
             DropVoucherAccounts(code)
         End Try
     End Sub
+
+    ''' <summary>The report's row whose column col holds text.</summary>
+    Private Shared Function RowOf(ByVal msf As C1.Win.C1FlexGrid.C1FlexGrid, ByVal col As String, ByVal text As String) As Integer
+        For r As Integer = 1 To msf.Rows.Count - 1
+            If CStr(msf.Item(r, col) & "") = text Then Return r
+        Next
+        Throw New Xunit.Sdk.XunitException(text & " is not listed")
+    End Function
+
+    ''' <summary>A report screen opened, set to the test's branch and day, and viewed.</summary>
+    Private Shared Function View(Of T As FrmPeriodReport)(ByVal f As MainForm, ByVal screen As T, ByVal code As Integer, ByVal day As Date) As T
+        OpenAsMenu(f, screen)
+        Pick(screen.CboBranch, "`" & code)
+        screen.DtpFrDate.Value = day
+        screen.DtpToDate.Value = day
+        Run(screen, "CmdView_Click", screen.CmdView, EventArgs.Empty)
+        Return screen
+    End Function
+
+    <Fact>
+    Public Sub GstReturnsAndHsnSummaryShowTheSaleAndThePurchase()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        Dim day As New Date(2026, 5, 10)
+        ' A branch of the test's own, with a sale of 10000 at 3% (HSN 7108 from the product's
+        ' short name) to a registered customer and a purchase of 4000 at 3%.
+        Exec("DDDDDMAIN", "insert into Branch (BranchCode,Branch,compcode,active) values (@c,@b,'DDDDD','Y'); insert into Customer (CusCode,CusName,GstNos,de) values (@c,'ZZ BUYER','33GST' + cast(@c as varchar(10)),'N'),(@c+1,'ZZ SELLER','','N');" &
+             "insert into Product (Procode,ProName,ShName) values (@c,'ZZ GOLD','7108'); insert into SubProduct (SubCode,Procode) values (@c,@c)", P("@c", code), P("@b", "ZZ BRANCH " & code))
+        Exec("DDDDD2627", "insert into Sales (RecIss,RDate,de,Branch,BillNo,TCusCode,SubCode,Pieces,Weight,Amount,Tax,TaxPer) values ('I',@d,'N',@c,@s,@c,@c,1,5,10000,300,3);" &
+             "insert into DPurchase (RecIss,RDate,de,Branch,BillNo,CusCode,Amount,Tax,TaxPer) values ('R',@d,'N',@c,@p,@c+1,4000,120,3)", P("@c", code), P("@d", day), P("@s", "S" & code), P("@p", "P" & code))
+        Try
+            Using box As New Answers("OK")
+                ' Nothing in a day with no bills.
+                Dim empty As FrmGSTR1 = Global.OBVITO.My.MyProject.Forms.FrmGSTR1
+                View(f, empty, code, day.AddDays(1))
+                Assert.Equal({"No Records"}, box.Shown.ToArray())
+                empty.Close()
+            End Using
+            Dim g1 As C1.Win.C1FlexGrid.C1FlexGrid = View(f, Global.OBVITO.My.MyProject.Forms.FrmGSTR1, code, day).Msf
+            With g1
+                Dim r As Integer = RowOf(g1, "BillNo", "S" & code)
+                Assert.Equal("33GST" & code, CStr(.Item(r, "GSTIN")))
+                Assert.Equal(10000.0, Val(.Item(r, "Taxable") & ""))
+                Assert.Equal(150.0, Val(.Item(r, "CGST") & ""))
+                Assert.Equal(10300.0, Val(.Item(r, "Total") & ""))
+            End With
+            Dim g2 As C1.Win.C1FlexGrid.C1FlexGrid = View(f, Global.OBVITO.My.MyProject.Forms.FrmGSTR2, code, day).Msf
+            With g2
+                Dim r As Integer = RowOf(g2, "BillNo", "P" & code)
+                Assert.Equal("ZZ SELLER", CStr(.Item(r, "Party")))
+                Assert.Equal(120.0, Val(.Item(r, "Tax") & ""))
+            End With
+            Dim g3 As C1.Win.C1FlexGrid.C1FlexGrid = View(f, Global.OBVITO.My.MyProject.Forms.FrmGSTR3, code, day).Msf
+            With g3
+                Assert.Equal(300.0, Val(.Item(RowOf(g3, "Particulars", "OUTWARD SUPPLIES"), "Tax") & ""))
+                Assert.Equal(120.0, Val(.Item(RowOf(g3, "Particulars", "INPUT TAX CREDIT"), "Tax") & ""))
+                Assert.Equal(180.0, Val(.Item(RowOf(g3, "Particulars", "TAX PAYABLE"), "Tax") & ""))
+            End With
+            Dim g4 As C1.Win.C1FlexGrid.C1FlexGrid = View(f, Global.OBVITO.My.MyProject.Forms.FrmHSNSummary, code, day).Msf
+            With g4
+                Dim r As Integer = RowOf(g4, "HSN", "7108")
+                Assert.Equal(5.0, Val(.Item(r, "Weight") & ""))
+                Assert.Equal(150.0, Val(.Item(r, "SGST") & ""))
+                Assert.Equal("TOTAL", CStr(.Item(.Rows.Count - 1, "HSN")))
+            End With
+            Dim g5 As C1.Win.C1FlexGrid.C1FlexGrid = View(f, Global.OBVITO.My.MyProject.Forms.FrmSalesReportsT, code, day).Msf
+            With g5
+                Assert.Equal(10000.0, Val(.Item(RowOf(g5, "TaxPer", "3.000"), "Taxable") & ""))
+            End With
+        Finally
+            Exec("DDDDD2627", "delete from Sales where BillNo=@s; delete from DPurchase where BillNo=@p", P("@s", "S" & code), P("@p", "P" & code))
+            Exec("DDDDDMAIN", "delete from Branch where BranchCode=@c; delete from Customer where CusCode in(@c,@c+1); delete from Product where Procode=@c; delete from SubProduct where SubCode=@c", P("@c", code))
+        End Try
+    End Sub
 End Class
