@@ -629,6 +629,22 @@ Public Class AccountTests
             Assert.Equal(750.0, credit)
             Assert.Equal("TOTAL", CStr(book.Msf.Item(book.Msf.Rows.Count - 1, "Account")))
             book.Close()
+
+            ' The trial balance, which reads each branch's database on the branch's server: the
+            ' income credited, the till debited.
+            Dim trial As FrmSavTrialBalance = Global.OBVITO.My.MyProject.Forms.FrmSavTrialBalance
+            OpenAsMenu(f, trial)
+            Exec("DDDDDMAIN", "update Branch set ServerName=@s where compcode='DDDDD' and ServerName is null", P("@s", conset.server))
+            Try
+                Run(trial, "CmdOk_Click", trial.CmdOk, EventArgs.Empty)
+            Finally
+                Exec("DDDDDMAIN", "update Branch set ServerName=null where compcode='DDDDD' and ServerName=@s", P("@s", conset.server))
+            End Try
+            With trial.MsfReport
+                Assert.Equal(750.0, Val(.Item(ReportRow(trial.MsfReport, .Cols("cuscode").Index, code + 2), "CreditAmt") & ""))
+                Assert.Equal(750.0, Val(.Item(ReportRow(trial.MsfReport, .Cols("cuscode").Index, code), "DebitAmt") & ""))
+            End With
+            trial.Close()
         Finally
             DropVoucherAccounts(code)
         End Try

@@ -280,6 +280,12 @@ Public Class SqlServerTests
     End Sub
 
     <Fact>
+    Public Sub DecimalWhoseLowWordHasItsTopBitSet()
+        ' 855751.00000 is 85575100000 at scale 5, whose low 32 bits are above 2^31.
+        Assert.Equal(855751D, CDec(Scalar("select cast(855751.00000 as decimal(20,5))")))
+    End Sub
+
+    <Fact>
     Public Sub UpdateFromANoLockTableIsNotBlockedByAnotherTransaction()
         Exec("Create Table SKNoLockT (CusCode int, Flag varchar(1)); insert into SKNoLockT values (3,''),(4,''); Create Table SKNoLockS (CusCode int)", SqlServerFixture.Tran)
         ' Another connection's open transaction has just written the row the update joins to.

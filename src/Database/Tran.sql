@@ -16,18 +16,9 @@ CREATE TABLE AcHeadMaster (
     Metals varchar(100) NULL,
     AcSubGroup varchar(100) NULL,
     DealerSeal varchar(100) NULL,
-    RecIss varchar(1) NULL,
-    Amount decimal(20,2) NULL,
-    Pureweight decimal(20,3) NULL,
     AcSubLedgroup varchar(100) NULL,
-    ConvertString varchar(500) NULL,
     cusname varchar(100) NULL,
-    Rdate datetime NULL,
-    Category varchar(100) NULL,
-    billno varchar(50) NULL,
-    RecIssNo int NULL,
-    Refno int NULL,
-    yearcontrol varchar(50) NULL
+    Category varchar(100) NULL
 )
 GO
 
