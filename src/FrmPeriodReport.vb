@@ -30,7 +30,7 @@ Partial Public Class FrmPeriodReport
         LblFilter.Text = FilterName
         LblFilter.Visible = FilterSql <> "" : CboFilter.Visible = FilterSql <> ""
         If FilterSql <> "" Then
-            CboFilter = FillComboBox1(CboFilter, FilterSql, MainCon, "ALL", 1)
+            CboFilter = FillComboBox1(CboFilter, FilterSql, MainCon, "ALL", 0)
             CboFilter.Text = CboFilter.Items(0)
         End If
         DtpFrDate.Value = ServerDate

@@ -554,13 +554,14 @@ Public Class AccountTests
     End Sub
 
     ''' <summary>One voucher line entered and the voucher saved, as the screen's buttons do; the messages shown.</summary>
-    Private Shared Function SaveVoucher(ByVal screen As FrmVoucher, ByVal type As String, ByVal account As Integer, ByVal ledger As Integer, ByVal amount As Double, Optional ByVal party As Integer = 0) As List(Of String)
+    Private Shared Function SaveVoucher(ByVal screen As FrmVoucher, ByVal type As String, ByVal account As Integer, ByVal ledger As Integer, ByVal amount As Double, Optional ByVal party As Integer = 0, Optional ByVal bill As String = "") As List(Of String)
         screen.CboType.Text = type
         Pick(screen.CboAccount, "`" & account)
         Pick(screen.CboLedger, "`" & ledger)
         If party <> 0 Then
             Run(screen, "Field_KeyDown", screen.CboParty, New KeyEventArgs(Keys.F1))
             Pick(screen.CboParty, "`" & party)
+            If bill <> "" Then screen.CboBill.Text = bill
         End If
         screen.TxtAmount.Text = CStr(amount)
         screen.TxtRemarks.Text = "TEST " & type
@@ -818,6 +819,118 @@ Public Class AccountTests
         Finally
             Exec("DDDDD2627", "delete from Sales where BillNo=@s; delete from DPurchase where BillNo=@p", P("@s", "S" & code), P("@p", "P" & code))
             Exec("DDDDDMAIN", "delete from Branch where BranchCode=@c; delete from Customer where CusCode in(@c,@c+1); delete from Product where Procode=@c; delete from SubProduct where SubCode=@c", P("@c", code))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub GstJournalPutsTheTaxOnALineOfItsOwn()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        VoucherAccounts(code)
+        Exec("DDDDD2627", "insert into AcHeadMaster (cuscode,de,AcSubGroup) values (@c+3,'N','DUTIES AND TAXES')", P("@c", code))
+        Try
+            Dim tax As Double = CDbl(Scalar("DDDDD2627", "select top 1 CusCode from AcHeadMaster where isnull(de,'')<>'Y' and AcSubGroup='DUTIES AND TAXES' order by CusCode"))
+            Dim screen As FrmJournalGST = Global.OBVITO.My.MyProject.Forms.FrmJournalGST
+            OpenAsMenu(f, screen)
+            Pick(screen.CboLedger, "`" & (code + 2))
+            Dim refused As New Answers("OK")
+            Using refused
+                Run(screen, "CmdAdd_Click", screen.CmdAdd, EventArgs.Empty)
+            End Using
+            Assert.Equal({"Invalid Amount"}, refused.Shown.ToArray())
+            screen.TxtTaxPer.Text = "3"
+            Assert.StartsWith("Voucher No", SaveVoucher(screen, "DEBIT", code, code + 2, 1000).Last())
+            ' DEBIT: the account debited with 1030, the ledger credited 1000 and the tax account 30.
+            Dim bill As String = CStr(Scalar("DDDDD2627", "select BillNo from Collection where CusCode=@c and IntLine=9999", P("@c", code)))
+            Dim lines As DataTable = Rows("DDDDD2627", "select * from Collection where BillNo=@b and EntryPoint='GST JOURNAL' order by IntLine", P("@b", bill))
+            Assert.Equal(3, lines.Rows.Count)
+            Assert.Equal(1000D, CDec(lines.Rows(0)("Amount")))
+            Assert.Equal(CDec(tax), CDec(lines.Rows(1)("CusCode")))
+            Assert.Equal(30D, CDec(lines.Rows(1)("Amount")))
+            Assert.Equal("R", CStr(lines.Rows(1)("RecIss")))
+            Assert.Equal(1030D, CDec(lines.Rows(2)("Amount")))
+            Assert.Equal("I", CStr(lines.Rows(2)("RecIss")))
+            screen.Close()
+        Finally
+            Exec("DDDDD2627", "delete from Collection where EntryPoint='GST JOURNAL' and BillNo in(select BillNo from (select BillNo from Collection where CusCode=@c) x)", P("@c", code))
+            DropVoucherAccounts(code)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub OutstandingGeneralAndPaymentSettleThePartysBills()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        VoucherAccounts(code)
+        ' The party owes a bill of 1000 and is owed one of 400.
+        Exec("DDDDD2627", "insert into OutStanding (CusCode,Branch,BillNo,RecIss,Amount,RDate,ProjectCode,de) values (@c+3,1,@s,'I',1000,'2026-04-01',4,'N'),(@c+3,1,@p,'R',400,'2026-04-01',4,'N')",
+             P("@c", code), P("@s", "OS" & code), P("@p", "OP" & code))
+        Try
+            Dim general As FrmOutStandingMulty = Global.OBVITO.My.MyProject.Forms.FrmOutStandingMulty
+            OpenAsMenu(f, general)
+            ' A party line without a party.
+            Pick(general.CboLedger, "`" & (code + 2))
+            general.TxtAmount.Text = "1000"
+            Dim refused As New Answers("OK")
+            Using refused
+                Run(general, "CmdAdd_Click", general.CmdAdd, EventArgs.Empty)
+            End Using
+            Assert.Equal({"Invalid Party"}, refused.Shown.ToArray())
+            Run(general, "Field_KeyDown", general.CboParty, New KeyEventArgs(Keys.F1))
+            Pick(general.CboParty, "`" & (code + 3))
+            Assert.Equal({"OP" & code, "OS" & code}, general.CboBill.Items.Cast(Of Object).Select(Function(x) CStr(x)).ToArray())
+            Assert.StartsWith("Voucher No", SaveVoucher(general, "RECEIPT", code, code + 2, 1000, code + 3, "OS" & code).Last())
+            general.Close()
+            Dim payment As FrmOutStandingPayment = Global.OBVITO.My.MyProject.Forms.FrmOutStandingPayment
+            OpenAsMenu(f, payment)
+            Assert.StartsWith("Voucher No", SaveVoucher(payment, "PAYMENT", code, code + 2, 400, code + 3, "OP" & code).Last())
+            payment.Close()
+            ' Both bills are settled; the cash took 1000 in and paid 400 out.
+            Assert.Equal(0, CInt(Scalar("DDDDD2627", "select count(*) from (select BillNo from OutStanding where CusCode=@c+3 and isnull(de,'')<>'Y' group by BillNo having sum(case when RecIss='R' then Amount else -Amount end)<>0) x", P("@c", code))))
+            Assert.Equal("OutStandingGeneral", CStr(Scalar("DDDDD2627", "select EntryPoint from OutStanding where CusCode=@c+3 and BillNo=@s and RecIss='R'", P("@c", code), P("@s", "OS" & code))))
+            Assert.Equal(600D, CDec(Scalar("DDDDD2627", "select sum(case when RecIss='I' then Amount else -Amount end) from Collection where CusCode=@c", P("@c", code))))
+        Finally
+            DropVoucherAccounts(code)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CashReportsListTheCountersReceipt()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        VoucherAccounts(code)
+        Dim counter As String = CStr(Scalar("DDDDDMAIN", "select top 1 CashCounterCode from CashCounter where isnull(Active,'')<>'N' order by CashCounterCode"))
+        Exec("DDDDD2627", "insert into Collection (CusCode,TCusCode,rdate,RecIss,de,Amount,Branch,BillNo,EntryPoint,CashCounterCode,IntLine,RefNo) values (@c,0,@d,'I','N',750,1,@b,'RECEIPTS',@k,9999,1),(@c+2,@c+3,@d,'R','N',750,1,@b,'RECEIPTS',@k,1,1)",
+             P("@c", code), P("@d", conset.ServerDate), P("@b", "RC" & code), P("@k", counter))
+        Try
+            Dim receipts As FrmReceiptReport = Global.OBVITO.My.MyProject.Forms.FrmReceiptReport
+            OpenAsMenu(f, receipts)
+            Pick(receipts.CboFilter, "`" & counter)
+            Run(receipts, "CmdView_Click", receipts.CmdView, EventArgs.Empty)
+            Dim r As Integer = RowOf(receipts.Msf, "BillNo", "RC" & code)
+            Assert.Equal("ZZ PARTY " & code, CStr(receipts.Msf.Item(r, "Party")))
+            Assert.Equal(750.0, Val(receipts.Msf.Item(r, "Amount") & ""))
+            receipts.Close()
+            Dim detail As FrmCashCounterDetail = Global.OBVITO.My.MyProject.Forms.FrmCashCounterDetail
+            OpenAsMenu(f, detail)
+            Run(detail, "CmdView_Click", detail.CmdView, EventArgs.Empty)
+            Assert.Equal(750.0, Val(detail.Msf.Item(RowOf(detail.Msf, "BillNo", "RC" & code), "Receipt") & ""))
+            detail.Close()
+            Dim kinds As FrmCashCounterTransactions = Global.OBVITO.My.MyProject.Forms.FrmCashCounterTransactions
+            OpenAsMenu(f, kinds)
+            ' To before From.
+            kinds.DtpFrDate.Value = conset.ServerDate.AddDays(1)
+            Dim refused As New Answers("OK")
+            Using refused
+                Run(kinds, "CmdView_Click", kinds.CmdView, EventArgs.Empty)
+            End Using
+            Assert.Equal({"Invalid Date"}, refused.Shown.ToArray())
+            kinds.DtpFrDate.Value = conset.ServerDate
+            Run(kinds, "CmdView_Click", kinds.CmdView, EventArgs.Empty)
+            Assert.True(Val(kinds.Msf.Item(RowOf(kinds.Msf, "EntryPoint", "RECEIPTS"), "Receipt") & "") >= 750)
+            kinds.Close()
+        Finally
+            DropVoucherAccounts(code)
         End Try
     End Sub
 End Class
