@@ -941,4 +941,110 @@ NewPrint:
         ' file is already closed by this point.
         Shell(SKCurDir & "\OutStandPrint.Bat")
     End Sub
+
+    ' The fields' focus colours, and the changes that nothing further hangs on.
+    Private Sub Field_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboFilter.Enter, CboOthers.Enter, CboPBranch.Enter, TxtFilter.Enter, TxtOthers.Enter, TxtPartySearch.Enter, TxtTDS.Enter
+        BackColorSk(sender, 1)
+    End Sub
+
+    Private Sub Field_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboFilter.Leave, CboOthers.Leave, TxtFilter.Leave, TxtOthers.Leave, TxtPartySearch.Leave, TxtTDS.Leave
+        BackColorSk(sender, 0)
+    End Sub
+
+    Private Sub Field_Changed(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboOthers.SelectedIndexChanged, MsfSpecial.Click, TxtFilter.TextChanged, TxtOthers.TextChanged, TxtPartySearch.TextChanged, TxtTDS.TextChanged, CboNode.SelectedIndexChanged
+    End Sub
+
+    ''' <summary>Enter takes the filter's value; a new kind of filter clears it.</summary>
+    Private Sub CboFilter_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboFilter.KeyDown
+        If e.KeyCode = Keys.Enter Then TxtFilter.Focus()
+    End Sub
+
+    Private Sub CboFilter_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboFilter.SelectedIndexChanged
+        TxtFilter.Text = ""
+    End Sub
+
+    ''' <summary>Enter views the receipts with the filter.</summary>
+    Private Sub TxtFilter_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtFilter.KeyDown
+        If e.KeyCode = Keys.Enter Then CmdView_Click(CmdView, SKClick)
+    End Sub
+
+    ''' <summary>Enter goes on from the TDS to the other deduction.</summary>
+    Private Sub TxtTDS_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtTDS.KeyDown
+        If e.KeyCode = Keys.Enter Then TxtOthers.Focus()
+    End Sub
+
+    ''' <summary>Enter asks for the other deduction's account when there is one, else goes on to the discount.</summary>
+    Private Sub TxtOthers_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtOthers.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            If Val(TxtOthers.Text) <> 0 Then CboOthers.Focus() Else TxtDiscount.Focus()
+        End If
+    End Sub
+
+    ''' <summary>F1 lists the account heads for the other deduction; Enter goes on to the discount.</summary>
+    Private Sub CboOthers_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboOthers.KeyDown
+        If e.KeyCode = Keys.F1 Then
+            CboOthers = FillComboBox1(CboOthers, "Select CusName Name,CusCode Code From Customer where CusCode in(Select CusCode from " & TRANDB & ".Dbo.AcHeadMaster where isnull(de,'')<>'Y') and isnull(de,'')<>'Y' order by CusName", MainCon, "", 1)
+        ElseIf e.KeyCode = Keys.Enter Then
+            TxtDiscount.Focus()
+        End If
+    End Sub
+
+    ''' <summary>Enter looks the party up by the ID or cell typed here, as the party box does.</summary>
+    Private Sub TxtPartySearch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtPartySearch.KeyDown
+        If e.KeyCode = Keys.Enter And Trim(TxtPartySearch.Text) <> "" Then
+            CmbParty.Text = Trim(TxtPartySearch.Text)
+            CmbParty_KeyDown(CmbParty, e)
+        End If
+    End Sub
+
+    ''' <summary>Escape closes the month-wise abstract.</summary>
+    Private Sub MsfSpecial_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MsfSpecial.KeyDown
+        If e.KeyCode = Keys.Escape Then MsfSpecial.Visible = False
+    End Sub
+
+    ' The view's fields one after the other, each viewing again, as the outstanding transfer's do.
+    Private Sub DtpView_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpView.KeyDown
+        If e.KeyCode = Keys.Enter Then DtpViewTo.Focus()
+    End Sub
+
+    Private Sub DtpViewTo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpViewTo.KeyDown
+        If e.KeyCode = Keys.Enter Then CmdView_Click(CmdView, SKClick) : CboNode.Focus()
+    End Sub
+
+    Private Sub CboNode_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboNode.KeyDown
+        If e.KeyCode = Keys.Enter Then CmdView_Click(CmdView, SKClick) : cbouser.Focus()
+    End Sub
+
+    Private Sub cbouser_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cbouser.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            CmdView_Click(CmdView, SKClick)
+            TxtSearchBillNo.Focus()
+        ElseIf e.KeyCode = Keys.F1 Then
+            cbouser = FillComboBox1(cbouser, "select OperName Name,Oper_Code code from Operator where isnull(active,'')<>'N' order by OperName", MainCon, "ALL", 1)
+        End If
+    End Sub
+
+    Private Sub TxtSearchBillNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtSearchBillNo.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            TxtSearchBillNoTo.Text = TxtSearchBillNo.Text
+            CmdView_Click(CmdView, SKClick)
+            TxtFrAmt.Focus()
+        End If
+    End Sub
+
+    Private Sub TxtFrAmt_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtFrAmt.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            TxtToAmt.Text = TxtFrAmt.Text
+            CmdView_Click(CmdView, SKClick)
+        End If
+    End Sub
+
+    ''' <summary>Enter goes on to the project; F1 lists the issuing branches (PARAMS).</summary>
+    Private Sub CboPBranch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboPBranch.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            cboProject.Focus()
+        ElseIf e.KeyCode = Keys.F1 Then
+            CboPBranch = FillComboBox1(CboPBranch, "select issBRANCH Name,code Code from PARAMS where ISNULL(issBRANCH,'')<>'' and isnull(Active,'')<>'N' Order By issBRANCH", MainCon, "ALL", 1)
+        End If
+    End Sub
 End Class

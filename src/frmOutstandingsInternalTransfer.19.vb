@@ -316,7 +316,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
         C1FlexGrid2.Col = 0
     End Sub
 
-    Private Sub C1FlexGrid2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub C1FlexGrid2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles C1FlexGrid2.KeyDown
         ' Escape closes the bill view and hands focus back to Msf.
         If e.KeyCode = Keys.Escape Then
             C1FlexGrid2.Visible = False
