@@ -26,4 +26,32 @@ Partial Module conset
             Cmd.ExecuteNonQuery()
         End Using
     End Sub
+
+    ''' <summary>
+    ''' Deletes the accounts voucher of a Show list row (RefNo, BillNo, BillNos, YearControl,
+    ''' Branch), as SaveAccountsVoucher replaces one: its Collection and OutStanding rows are
+    ''' marked deleted (DelReason DELETE) with the user and the time.
+    ''' </summary>
+    Public Function DeleteAccountsVoucher(ByVal EntryPoint As String, ByVal ShowRow As C1.Win.C1FlexGrid.C1FlexGrid) As Boolean
+        Dim r As Integer = ShowRow.Row
+        If r < 1 OrElse Trim(ShowRow.Item(r, "BillNos") & "") = "" Then Return False
+        Using Con As New SqlConnection(TranStr)
+            Con.Open()
+            Dim Cmd As New SqlCommand("", Con)
+            Cmd.Parameters.AddWithValue("@RefNo", Val(ShowRow.Item(r, "RefNo") & ""))
+            Cmd.Parameters.AddWithValue("@BillNo", Trim(ShowRow.Item(r, "BillNos") & ""))
+            Cmd.Parameters.AddWithValue("@YearControl", Trim(ShowRow.Item(r, "YearControl") & ""))
+            Cmd.Parameters.AddWithValue("@Branch", CInt(Val(ShowRow.Item(r, "Branch") & "")))
+            Cmd.Parameters.AddWithValue("@RecIssNo", CLng(Val(ShowRow.Item(r, "BillNo") & "")))
+            Cmd.Parameters.AddWithValue("@EntryPoint", EntryPoint)
+            Cmd.Parameters.AddWithValue("@DeStaff", CInt(Val(frmSKSUNMAIN.lblusercode.Text)))
+            Cmd.Parameters.AddWithValue("@Today", Now.Date)
+            Cmd.Parameters.AddWithValue("@Time", Now.Hour & ":" & Now.Minute & ":" & Now.Second)
+            For Each T As String In New String() {"Collection", "OutStanding"}
+                Cmd.CommandText = "update " & T & " set de='Y',DelReason='DELETE',Transfered='',DeStaff=@DeStaff,DeDated=@Today,DeTime=@Time where isnull(de,'')<>'Y' and EntryPoint=@EntryPoint and RefNo=@RefNo and BillNo=@BillNo and isnull(YearControl,'')=@YearControl and Branch=@Branch and RecIssNo=@RecIssNo"
+                Cmd.ExecuteNonQuery()
+            Next
+        End Using
+        Return True
+    End Function
 End Module

@@ -92,6 +92,22 @@ Public Class AccountTests
             Assert.Equal(500.0, Val(screen.Msf.Item(1, 7) & ""))
             Assert.Equal(CDbl(code + 1), Val(screen.Msf.Item(1, 11) & ""))
             Assert.Equal("TEST LINE 1", CStr(screen.Msf.Item(1, 6)))
+
+            ' Delete takes the picked voucher out.
+            Using New Answers("OK")
+                Run(screen, "RadioShow_Click", screen.RadioShow, EventArgs.Empty)
+            End Using
+            screen.RadioShow.Checked = True
+            For r As Integer = 1 To screen.MsfShow.Rows.Count - 1
+                If CStr(screen.MsfShow.Item(r, "BillNos") & "") = CStr(t.Rows(0)("BillNo")) Then screen.MsfShow.Row = r
+            Next
+            Dim deleted As New Answers("Yes", "OK")
+            Using deleted
+                Run(screen, "Button3_Click", screen.Button3, EventArgs.Empty)
+            End Using
+            Assert.Contains("Deleted", deleted.Shown)
+            Assert.Equal(0, CInt(Scalar("DDDDD2627", "select count(*) from Collection where EntryPoint='CONTRA' and BillNo=@b and isnull(de,'')<>'Y'", P("@b", CStr(t.Rows(0)("BillNo"))))))
+            Assert.Equal("DELETE", CStr(Scalar("DDDDD2627", "select top 1 DelReason from Collection where EntryPoint='CONTRA' and BillNo=@b", P("@b", CStr(t.Rows(0)("BillNo"))))))
             screen.Close()
         Finally
             DropLedgers(code)
