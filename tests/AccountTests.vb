@@ -949,4 +949,50 @@ Public Class AccountTests
             DropVoucherAccounts(code)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub DailyTransactionReportsSumTheDaysSalesPurchasesAndCollections()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        Dim day As New Date(2026, 5, 20)
+        Exec("DDDDDMAIN", "insert into Branch (BranchCode,Branch,compcode,active) values (@c,@b,'DDDDD','Y')", P("@c", code), P("@b", "ZZ BRANCH " & code))
+        Exec("DDDDD2627", "insert into Sales (RecIss,RDate,de,Branch,BillNo,Pieces,Weight,NetWeight,Amount,Tax) values ('I',@d,'N',@c,@s,2,10,9,20000,600),('I',@d,'Y',@c,@s,1,1,1,999,0);" &
+             "insert into DPurchase (RecIss,RDate,de,Branch,BillNo,Pieces,Weight,NetWeight,Amount,Tax) values ('R',@d,'N',@c,@p,1,4,4,8000,0);" &
+             "insert into Collection (Flag,RDate,RecIss,de,Amount,Branch,BillNo) values ('C',@d,'R','N',5000,@c,@s),('Q',@d,'R','N',15600,@c,@s)",
+             P("@c", code), P("@d", day), P("@s", "S" & code), P("@p", "P" & code))
+        Try
+            Dim screen As FrmDailyTransactionReports = Global.OBVITO.My.MyProject.Forms.FrmDailyTransactionReports
+            OpenAsMenu(f, screen)
+            For Each it As ListViewItem In screen.CboBranch.Items
+                it.Checked = False
+            Next
+            Dim refused As New Answers("OK")
+            Using refused
+                Run(screen, "CmdView_Click", screen.CmdView, EventArgs.Empty)
+            End Using
+            Assert.Equal({"Invalid Branch"}, refused.Shown.ToArray())
+            For Each it As ListViewItem In screen.CboBranch.Items
+                it.Checked = it.Text.EndsWith("`" & code)
+            Next
+            screen.DtpFrDate.Value = day : screen.DtpToDate.Value = day
+            screen.ChkSalesBill.Checked = True : screen.ChkPurchaseBill.Checked = True : screen.ChkSalesNetWeight.Checked = True
+            screen.CboCollType.Text = "ALL"
+            Run(screen, "CmdView_Click", screen.CmdView, EventArgs.Empty)
+            With screen.Msf
+                Assert.Equal(20600.0, Val(.Item(RowOf(screen.Msf, "Type", "SALES"), "Amount") & ""))
+                Assert.Equal(9.0, Val(.Item(RowOf(screen.Msf, "Type", "SALES"), "Weight") & ""))
+                Assert.Equal(8000.0, Val(.Item(RowOf(screen.Msf, "Type", "PURCHASE"), "Amount") & ""))
+                Assert.Equal(5000.0, Val(.Item(RowOf(screen.Msf, "Type", "COLLECTION C"), "Amount") & ""))
+                Assert.Equal(15600.0, Val(.Item(RowOf(screen.Msf, "Type", "COLLECTION Q"), "Amount") & ""))
+            End With
+            ' Cash alone.
+            screen.CboCollType.Text = "CASH"
+            Run(screen, "CmdView_Click", screen.CmdView, EventArgs.Empty)
+            Assert.Throws(Of Xunit.Sdk.XunitException)(Function() RowOf(screen.Msf, "Type", "COLLECTION Q"))
+            screen.Close()
+        Finally
+            Exec("DDDDD2627", "delete from Sales where BillNo=@s; delete from DPurchase where BillNo=@p; delete from Collection where BillNo=@s", P("@s", "S" & code), P("@p", "P" & code))
+            Exec("DDDDDMAIN", "delete from Branch where BranchCode=@c", P("@c", code))
+        End Try
+    End Sub
 End Class
