@@ -117,7 +117,7 @@ Partial Public Class FrmOutstandingsTransferReceived
         End If
     End Sub
 
-    Private Sub TxtWasPer_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtWasPer_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtWasPer.KeyDown
         If e.KeyCode = Keys.Enter Then
         ElseIf e.KeyCode = Keys.F1 Then
             ' F1 reloads tag types, leaving out rows whose active flag is 'N'.
