@@ -169,11 +169,11 @@ Partial Public Class frmTaged
 
                     With MsfTaged
                         Dim qrytaged As String = ""
-                        ' Items come from both TagedPC and NonTagedPC for this lot and line set,
+                        ' Items come from both Taged and NonTaged for this lot and line set,
                         ' skipping deleted rows and rows flagged STKI. Sno is a blank placeholder
                         ' filled in below.
-                        qrytaged = "select Null Sno,TagID,Pieces,GrsWeight,LessWeight,NetWeight,RateID,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) ProductName,convert(varchar,RDate,103) PlusDate,RDate,stockdate,stocktime from TagedPC D where isnull(flag,'') not in('STKI') and isnull(de,'')<>'Y' and LotNo=" & Val(CboLot.Text) & " and LotIntLineSet=" & Val(lblRno.Text) & " "
-                        qrytaged = qrytaged & " union all select Null Sno,TagID,Pieces,GrsWeight,LessWeight,NetWeight,RateID,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) ProductName,convert(varchar,RDate,103) PlusDate,RDate,stockdate,stocktime from NonTagedPC D where isnull(flag,'') not in('STKI') and isnull(de,'')<>'Y' and LotNo=" & Val(CboLot.Text) & " and LotIntLineSet=" & Val(lblRno.Text) & " "
+                        qrytaged = "select Null Sno,TagID,Pieces,GrsWeight,LessWeight,NetWeight,RateID,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) ProductName,convert(varchar,RDate,103) PlusDate,RDate,stockdate,stocktime from Taged D where isnull(flag,'') not in('STKI') and isnull(de,'')<>'Y' and LotNo=" & Val(CboLot.Text) & " and LotIntLineSet=" & Val(lblRno.Text) & " "
+                        qrytaged = qrytaged & " union all select Null Sno,TagID,Pieces,GrsWeight,LessWeight,NetWeight,RateID,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) ProductName,convert(varchar,RDate,103) PlusDate,RDate,stockdate,stocktime from NonTaged D where isnull(flag,'') not in('STKI') and isnull(de,'')<>'Y' and LotNo=" & Val(CboLot.Text) & " and LotIntLineSet=" & Val(lblRno.Text) & " "
                         ' This ORDER BY covers both tables, so items appear by RDate, then stock
                         ' date and time, whichever table they come from.
                         qrytaged = qrytaged & " Order by RDate,stockdate,stocktime,TagId,ProductName"
@@ -199,8 +199,8 @@ Partial Public Class frmTaged
                     ' when the lot turns out to be over or missing.
                     With MsfTaged
                         Dim qrytaged As String = ""
-                        qrytaged = "select Null Sno,TagID,Pieces,GrsWeight,LessWeight,NetWeight,RateID,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) ProductName,convert(varchar,RDate,103) PlusDate,RDate,stockdate,stocktime from TagedPC D where isnull(flag,'') not in('STKI') and isnull(de,'')<>'Y' and LotNo=" & Val(CboLot.Text) & " and LotIntLineSet=" & Val(lblRno.Text) & " "
-                        qrytaged = qrytaged & " union all select Null Sno,TagID,Pieces,GrsWeight,LessWeight,NetWeight,RateID,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) ProductName,convert(varchar,RDate,103) PlusDate,RDate,stockdate,stocktime from NonTagedPC D where isnull(flag,'') not in('STKI') and isnull(de,'')<>'Y' and LotNo=" & Val(CboLot.Text) & " and LotIntLineSet=" & Val(lblRno.Text) & " "
+                        qrytaged = "select Null Sno,TagID,Pieces,GrsWeight,LessWeight,NetWeight,RateID,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) ProductName,convert(varchar,RDate,103) PlusDate,RDate,stockdate,stocktime from Taged D where isnull(flag,'') not in('STKI') and isnull(de,'')<>'Y' and LotNo=" & Val(CboLot.Text) & " and LotIntLineSet=" & Val(lblRno.Text) & " "
+                        qrytaged = qrytaged & " union all select Null Sno,TagID,Pieces,GrsWeight,LessWeight,NetWeight,RateID,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) ProductName,convert(varchar,RDate,103) PlusDate,RDate,stockdate,stocktime from NonTaged D where isnull(flag,'') not in('STKI') and isnull(de,'')<>'Y' and LotNo=" & Val(CboLot.Text) & " and LotIntLineSet=" & Val(lblRno.Text) & " "
                         qrytaged = qrytaged & " Order by RDate,stockdate,stocktime,TagId,ProductName"
                         Dim ConTaged As New SqlConnection
                         ConTaged.ConnectionString = TranStr
@@ -752,5 +752,272 @@ ERR1:
         TxtStPcs.Text = "" : TxtStWt.Text = "" : TxtStRate.Text = "" : TxtStAmt.Text = ""
         TxtTotStWt.Text = "" : TxtTotStAmt.Text = "" : TxtTotDiaWt.Text = "" : TxtTotDiaAmt.Text = ""
         LstAdd.Items.Clear()
+    End Sub
+    Private Sub CmdSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdSave.Click
+        save()
+    End Sub
+
+    ''' <summary>
+    ''' Saves the tag on screen from the loaded lot line: a new tag (EntMode 1; several with
+    ''' ChkMultyTag) into Taged, or NonTaged when the sub-product is not tagged, its stones (LstAdd)
+    ''' into TagStone or NonTagStone, and adds its pieces, weights and stone figures to the lot
+    ''' line's completed totals, as CmdDelete_Click takes them off. The tag number is the product's
+    ''' TagNo counter (at least 100000) plus one, after the product's TagPre, unless ChkManualTag
+    ''' asks for it. An edit (EntMode 2, the tag loaded by TxtTagNo) marks the old rows deleted
+    ''' (Edi R), writes them anew under the same TagID and TagNo, and moves the lot totals by the
+    ''' difference.
+    ''' </summary>
+    Private Sub save()
+        If EntMode = 2 Then
+            If EditCnt <= 0 Then MsgBox("You Are Not Authorised for Edit") : Exit Sub
+        ElseIf AddCnt <= 0 Then
+            MsgBox("You Are Not Authorised for Add") : Exit Sub
+        End If
+        Calc()
+        TxtNetWt.Text = Format(Val(TxtGrsWt.Text) - Val(TxtLessWt.Text), "0.000")
+        If Val(CboLot.Text) = 0 Or Val(lblRno.Text) = 0 Then MsgBox("Invalid LotNo") : CboLot.Focus() : Exit Sub
+        If Val(TxtPcs.Text) <= 0 Then MsgBox("Invalid Pieces") : TxtPcs.Focus() : Exit Sub
+        If CodePart(CboProName.Text) = 0 Then MsgBox("Invalid ProName") : Exit Sub
+        If CodePart(CboSubProName.Text) = 0 Then MsgBox("Invalid SubProName") : Exit Sub
+        If CodePart(CboBranch.Text) = 0 Then MsgBox("Invalid Branch") : Exit Sub
+        If Val(lblUserCode.Text) = 0 Then MsgBox("Invalid User") : Exit Sub
+        Dim MCon As New SqlConnection(MainStr)
+        MCon.Open()
+        Dim Look As New SqlCommand("select SizeCode from SizeMaster where SizeName=@SizeName", MCon)
+        Look.Parameters.AddWithValue("@SizeName", Trim(CboSize.Text))
+        Dim SizeCode As Integer = Val(Look.ExecuteScalar() & "")
+        If SizeCode = 0 Then MCon.Close() : MsgBox("Invalid Size") : CboSize.Focus() : Exit Sub
+        Dim ProductWise As Boolean = UCase(Trim(SKPARAMCONTROL("TAGNOGENERATEPRODUCTWISE", "PARAMTEXT"))) <> "N"
+        Dim MultyBatchTag As Integer = 1
+        If EntMode = 1 And ChkMultyTag.Checked Then MultyBatchTag = Math.Max(1, Val(InputBox("Enter the No Of Tags", "S.Solsatro")))
+        If MsgBox(IIf(EntMode = 2, "Do You Want UpDate?", "Do You Want Save?"), MsgBoxStyle.YesNo + MsgBoxStyle.Question, "S.Solsatro") <> MsgBoxResult.Yes Then MCon.Close() : Exit Sub
+
+        Dim ProCode As Integer = CodePart(CboProName.Text), SubCode As Integer = CodePart(CboSubProName.Text)
+        Dim Branch As Integer = CodePart(CboBranch.Text)
+        Look.CommandText = "select isnull(Taged,''),isnull(EanCode,'') from SubProduct where SubCode=@SubCode"
+        Look.Parameters.AddWithValue("@SubCode", SubCode)
+        Dim Rd As SqlDataReader = Look.ExecuteReader()
+        Dim EanCode As String = ""
+        Taged = False
+        If Rd.Read Then Taged = UCase(Trim(Rd(0))) = "Y" : EanCode = UCase(Trim(Rd(1)))
+        Rd.Close()
+        Look.CommandText = "select isnull(TagPre,''),isnull(TagNo,0),(select isnull(max(TagNo),0) from Product),isnull((select CompCode from Branch where BranchCode=@Branch),'') from Product where ProCode=@ProCode"
+        Look.Parameters.AddWithValue("@ProCode", ProCode)
+        Look.Parameters.AddWithValue("@Branch", Branch)
+        Rd = Look.ExecuteReader()
+        Dim TagPre As String = "", TagNo As Double = 0, CompanyCode As String = UCase(Trim(compcode))
+        If Rd.Read Then
+            TagPre = UCase(Trim(Rd(0)))
+            TagNo = IIf(ProductWise, Rd(1), Rd(2))
+            If Trim(Rd(3)) <> "" Then CompanyCode = UCase(Trim(Rd(3)))
+        End If
+        Rd.Close()
+        If TagNo < 100000 Then TagNo = 100000
+
+        Dim Con As New SqlConnection(TranStr), Tr As SqlTransaction = Nothing
+        Dim Saved As String = ""
+        Try
+            Con.Open()
+            Tr = Con.BeginTransaction()
+            Dim Cmd As New SqlCommand("select isnull(RefNo,0)+1,isnull(YearControl,'') from BControl", Con, Tr)
+            Rd = Cmd.ExecuteReader()
+            Dim RefNo As Double = 1, YearControl As String = ""
+            If Rd.Read Then RefNo = Rd(0) : YearControl = Rd(1)
+            Rd.Close()
+            Cmd.CommandText = "update BControl set RefNo=@RefNo"
+            Cmd.Parameters.AddWithValue("@RefNo", RefNo)
+            Cmd.ExecuteNonQuery()
+            Dim Now1 As Date = Now, UpTime As String = Now1.Hour & ":" & Now1.Minute & ":" & Now1.Second
+            Dim OldTagNo As Double = 0, TagId As String = ""
+            If EntMode = 2 Then
+                ' The old rows stay, marked deleted, as CmdDelete_Click leaves them.
+                Cmd.Parameters.Clear()
+                Cmd.Parameters.AddWithValue("@TagId", UCase(Trim(TxtTagNo.Text)))
+                Cmd.Parameters.AddWithValue("@LotNo", Val(CboLot.Text))
+                Cmd.Parameters.AddWithValue("@Line", Val(lblRno.Text))
+                Cmd.Parameters.AddWithValue("@Staff", Val(lblUserCode.Text))
+                Cmd.Parameters.AddWithValue("@Today", Now1.Date)
+                Cmd.Parameters.AddWithValue("@Time", UpTime)
+                Cmd.CommandText = "select max(TagNo) from (select TagNo from Taged where TagId=@TagId and isnull(idate,'')='' and isnull(de,'')<>'Y' and isnull(LotNo,0)=@LotNo and isnull(Lotintlineset,0)=@Line union all select TagNo from NonTaged where TagId=@TagId and isnull(idate,'')='' and isnull(de,'')<>'Y' and isnull(LotNo,0)=@LotNo and isnull(Lotintlineset,0)=@Line) T"
+                OldTagNo = Val(Cmd.ExecuteScalar() & "")
+                For Each T As String In New String() {"Taged", "TagStone", "NonTaged", "NonTagStone"}
+                    Cmd.CommandText = "update " & T & " set Transfered='',Edi='R',De='Y',DeStaff=@Staff,DeDated=@Today,DeTime=@Time where TagId=@TagId and isnull(idate,'')='' and isnull(de,'')<>'Y' and isnull(LotNo,0)=@LotNo and isnull(Lotintlineset,0)=@Line"
+                    Cmd.ExecuteNonQuery()
+                Next
+            End If
+            For Tag As Integer = 1 To IIf(Taged, MultyBatchTag, 1)
+                If EntMode = 2 Then
+                    TagId = UCase(Trim(TxtTagNo.Text)) : TagNo = OldTagNo
+                ElseIf Not Taged Then
+                    ' An untagged item is stocked under its sub-product's EAN code, or the product's
+                    ' prefix and the sub-product code.
+                    TagId = IIf(EanCode <> "", EanCode, TagPre & SubCode) : TagNo = Val(TagId)
+                Else
+                    Do
+                        If ChkManualTag.Checked Then
+                            TagId = UCase(Trim(InputBox("Enter The Number", "S.Solsatro")))
+                            If TagId = "" Then Tr.Rollback() : MsgBox("Invalid TagNo", MsgBoxStyle.Critical, "S.Solsatro") : Exit Sub
+                        Else
+                            TagNo += 1
+                            TagId = TagPre & TagNo
+                        End If
+                        Cmd.Parameters.Clear()
+                        Cmd.Parameters.AddWithValue("@TagId", TagId)
+                        Cmd.CommandText = "select count(*) from (select TagId from Taged where TagId=@TagId and isnull(de,'')<>'Y' union all select TagId from TagStone where TagId=@TagId and isnull(de,'')<>'Y' union all select TagId from NonTaged where TagId=@TagId and isnull(de,'')<>'Y' union all select TagId from NonTagStone where TagId=@TagId and isnull(de,'')<>'Y') T"
+                        If Val(Cmd.ExecuteScalar() & "") = 0 Then Exit Do
+                        If ChkManualTag.Checked Then MsgBox("This TagID " & TagId & " Already Exist")
+                    Loop
+                    If ChkManualTag.Checked Then
+                        TagNo = Val(TagId)
+                    Else
+                        Dim Pro As New SqlCommand("update Product set TagNo=@TagNo where ProCode=@ProCode", MCon)
+                        Pro.Parameters.AddWithValue("@TagNo", TagNo)
+                        Pro.Parameters.AddWithValue("@ProCode", ProCode)
+                        Pro.ExecuteNonQuery()
+                    End If
+                End If
+                Dim StockBranchTo As Integer = IIf(CodePart(CboBranchTo.Text) > 0, CodePart(CboBranchTo.Text), Branch)
+                Dim Row As New Dictionary(Of String, Object) From {
+                    {"RDate", DtpDate.Value.Date}, {"Maker", CodePart(CboDesiner.Text)}, {"GrsWeight", Val(TxtGrsWt.Text)},
+                    {"NetWeight", Val(TxtNetWt.Text)}, {"LessWeight", Val(TxtLessWt.Text)}, {"Pieces", Val(TxtPcs.Text)},
+                    {"Rate", Val(TxtSalRate.Text)}, {"MCFix", Val(TxtMCfix.Text)}, {"MCGm", Val(TxtMCgm.Text)},
+                    {"MCPcs", Val(TxtMCpcs.Text)}, {"MCPer", Val(TxtMCper.Text)}, {"HMFix", Val(TxtHMfix.Text)},
+                    {"HMGm", Val(TxtHMgm.Text)}, {"HMPcs", Val(TxtHMpcs.Text)}, {"HMPer", Val(TxtHMper.Text)},
+                    {"WasFix", Val(TxtWasFix.Text)}, {"WasGm", Val(TxtWasgm.Text)}, {"WasPcs", Val(TxtWasPcs.Text)},
+                    {"WasPer", Val(TxtWasPer.Text)}, {"RateID", Val(TxtRateId.Text)}, {"PurRate", PurRate}, {"PRG", PRG},
+                    {"PWasPer", PWasPer}, {"PWasfix", PWasFix}, {"PWasgm", PWasGM}, {"PWaspcs", PWasPcs},
+                    {"PMcPer", PMCPer}, {"PMcfix", PMCFix}, {"PMcgm", PMCGM}, {"PMcpcs", PMCPcs},
+                    {"PHMPer", PHMPer}, {"PHMfix", PHMFix}, {"PHMgm", PHMGM}, {"PHMpcs", PHMPcs},
+                    {"PRate", PRate}, {"PPurity", PPurity}, {"MarketRate", Val(TxtRate.Text)},
+                    {"Counter", CodePart(CboPCounter.Text)}, {"TagType", CodePart(CboTagType.Text)},
+                    {"UpStaff", Val(lblUserCode.Text)}, {"Edi", "N"}, {"de", "N"}, {"Transfered", ""},
+                    {"StoneAmt", Val(TxtTotStAmt.Text)}, {"DiamondAmt", Val(TxtTotDiaAmt.Text)},
+                    {"StoneWt", Val(TxtTotStWt.Text)}, {"DiamondWt", Val(TxtTotDiaWt.Text)},
+                    {"DiaWt", Val(TxtTotDiaWtTot.Text)}, {"DiaWtCt", Val(TxtTotDiaWtCt.Text)}, {"DiaWtGm", Val(TxtTotDiaWtGm.Text)},
+                    {"StnWt", Val(TxtTotStWtTot.Text)}, {"StnWtCt", Val(TxtTotStWtCt.Text)}, {"StnWtGm", Val(TxtTotStWtGm.Text)},
+                    {"StonePcs", Val(TxtTotStPcs.Text)}, {"DiamondPcs", Val(TxtTotDiaPcs.Text)},
+                    {"LotNo", Val(CboLot.Text)}, {"Lotintlineset", Val(lblRno.Text)},
+                    {"OrderRepairNo", UCase(Trim(TxtOrdRepNo.Text))}, {"StoneLine", Val(TxtOrdLine.Text)},
+                    {"Node_Id", Node_ID}, {"Branch", Branch}, {"StockBranchTo", StockBranchTo},
+                    {"Procode", ProCode}, {"SubCode", SubCode}, {"SizeCode", SizeCode},
+                    {"OpenCloseSet", UCase(Mid(Trim(CboSettings.Text), 1, 1))}, {"Certificate", UCase(Mid(Trim(CboCertificate.Text), 1, 1))},
+                    {"Flag", Trim(Flag)}, {"reciss", "R"}, {"Remarks", Trim(TxtRemarks.Text)},
+                    {"StockDate", DtpDate.Value.Date}, {"StockTime", UpTime}, {"StockBranch", Branch}, {"Stockrefno", RefNo}, {"StockYearControl", YearControl},
+                    {"CompCode", CompanyCode}, {"StockCompCode", CompanyCode}, {"TagId", TagId}, {"TagNo", TagNo}, {"DealerTagID", Trim(TxtDealerTagID.Text)},
+                    {"PictPath", TagId & "_" & Branch & Format(DtpDate.Value, "ddMMyyyy") & ".Jpg"}}
+                If Taged Then Row.Add("CertificateNo", Trim(TxtCertificateNo.Text)) : Row.Add("StyleNo", Trim(TxtStyle.Text))
+                InsertRow(Cmd, IIf(Taged, "Taged", "NonTaged"), Row)
+                For Each It As ListViewItem In LstAdd.Items
+                    InsertRow(Cmd, IIf(Taged, "TagStone", "NonTagStone"), New Dictionary(Of String, Object) From {
+                        {"RDate", DtpDate.Value.Date}, {"Maker", CodePart(CboDesiner.Text)},
+                        {"Pieces", Val(It.SubItems(3).Text)}, {"GrsWeight", Val(It.SubItems(4).Text)},
+                        {"Rate", Val(It.SubItems(5).Text)}, {"PCG", Trim(It.SubItems(6).Text)}, {"Amount", Val(It.SubItems(7).Text)},
+                        {"StoneProcode", Val(It.SubItems(8).Text)}, {"StoneSubCode", Val(It.SubItems(9).Text)},
+                        {"DiaStone", Trim(It.SubItems(10).Text)}, {"StTagType", Val(It.SubItems(11).Text)},
+                        {"StSizeCode", Val(It.SubItems(12).Text)}, {"DiaStnWt", Val(It.SubItems(13).Text)},
+                        {"DiaStnWtCt", Val(It.SubItems(14).Text)}, {"DiaStnWtGM", Val(It.SubItems(15).Text)},
+                        {"Counter", CodePart(CboPCounter.Text)}, {"TagType", CodePart(CboTagType.Text)},
+                        {"UpStaff", Val(lblUserCode.Text)}, {"Node_Id", Node_ID}, {"Edi", "N"}, {"de", "N"}, {"Transfered", ""},
+                        {"LotNo", Val(CboLot.Text)}, {"LotIntLineSet", Val(lblRno.Text)},
+                        {"OrderRepairNo", UCase(Trim(TxtOrdRepNo.Text))}, {"Branch", Branch}, {"StockBranchTo", StockBranchTo},
+                        {"Procode", ProCode}, {"SubCode", SubCode}, {"SizeCode", SizeCode},
+                        {"OpenCloseSet", UCase(Mid(Trim(CboSettings.Text), 1, 1))}, {"TagID", TagId},
+                        {"DealerTagID", Trim(TxtDealerTagID.Text)}, {"Remarks", Trim(TxtRemarks.Text)},
+                        {"Flag", Trim(Flag)}, {"RecIss", "R"}, {"TagNo", TagNo}})
+                Next
+                ' The lot line's completed totals, as CmdDelete_Click takes them off again; an edit
+                ' takes off the figures the tag was loaded with.
+                Dim Was As Integer = IIf(EntMode = 2, 1, 0)
+                Dim Moves As New Dictionary(Of String, Double) From {
+                    {"CPiece", Val(TxtPcs.Text) - Was * EPcS}, {"DiaCPiece", Val(TxtTotDiaPcs.Text) - Was * ETotDiaPcs},
+                    {"stnCPiece", Val(TxtTotStPcs.Text) - Was * ETotStPcs}, {"CGrsWeight", Val(TxtGrsWt.Text) - Was * EGrsWt},
+                    {"CNetWeight", Val(TxtNetWt.Text) - Was * ENetWt}, {"CAmount", Val(TxtRateId.Text) * Val(TxtPcs.Text) - Was * ERateId * EPcS},
+                    {"CStnWtCt", Val(TxtTotStWtCt.Text) - Was * ETotStWtCt}, {"CDiaWtCt", Val(TxtTotDiaWtCt.Text) - Was * ETotDiaWtCt},
+                    {"CStnWtGm", Val(TxtTotStWtGm.Text) - Was * ETotStWtGm}, {"CDiaWtGm", Val(TxtTotDiaWtGm.Text) - Was * ETotDiaWtGm},
+                    {"CStnWt", Val(TxtTotStWtTot.Text) - Was * ETotStWtTot}, {"CDiaWt", Val(TxtTotDiaWtTot.Text) - Was * ETotDiaWtTot},
+                    {"stnCGrsWeight", Val(TxtTotStWt.Text) - Was * ETotStWt}, {"stnCNetWeight", Val(TxtTotStWt.Text) - Was * ETotStWt},
+                    {"stnCAmount", Val(TxtTotStAmt.Text) - Was * ETotStAmt}, {"diaCGrsWeight", Val(TxtTotDiaWt.Text) - Was * ETotDiaWt},
+                    {"diaCNetWeight", Val(TxtTotDiaWt.Text) - Was * ETotDiaWt}, {"diaCAmount", Val(TxtTotDiaAmt.Text) - Was * ETotDiaAmt}}
+                Cmd.Parameters.Clear()
+                Cmd.CommandText = "update Lot set Transfered=''"
+                For Each Column As String In Moves.Keys
+                    Cmd.CommandText = Cmd.CommandText & "," & Column & "=isnull(" & Column & ",0)+@" & Column
+                    Cmd.Parameters.AddWithValue("@" & Column, Moves(Column))
+                Next
+                Cmd.CommandText = Cmd.CommandText & " where LotNo=@LotNo and IntLineSet=@Line"
+                Cmd.Parameters.AddWithValue("@LotNo", Val(CboLot.Text))
+                Cmd.Parameters.AddWithValue("@Line", Val(lblRno.Text))
+                Cmd.ExecuteNonQuery()
+                Saved = Saved & IIf(Saved = "", "", ",") & TagId
+            Next
+            Tr.Commit()
+        Catch ex As Exception
+            If Tr IsNot Nothing AndAlso Tr.Connection IsNot Nothing Then Tr.Rollback()
+            MsgBox(ex.Message)
+            Exit Sub
+        Finally
+            Con.Close()
+            MCon.Close()
+        End Try
+        MsgBox("Saved TagNo  " & Saved, MsgBoxStyle.Information, "S.Solsatro")
+        Dim LotNo As String = CboLot.Text, Line As String = lblRno.Text
+        CmdAdd_Click(CmdAdd, SKClick)
+        CboLot.Text = LotNo : lblRno.Text = Line
+        CboLot_KeyDown(CboLot, E1)
+    End Sub
+
+    ''' <summary>
+    ''' The screen's start, as the internal transfer screen (its sibling) starts: the charge,
+    ''' setting and certificate lists, the working date of the tagging session, the user, the
+    ''' picture folder, the branch transfer flags the deletes clear, and a new entry.
+    ''' </summary>
+    Private Sub frmTaged_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Me.KeyPreview = True
+        TxtPort.Text = UCase(Trim(SKPARAMCONTROL("WEIGHTTRANSFERPORT", "ParamText")))
+        If Trim(TxtPort.Text) = "" Then TxtPort.Text = "COM1"
+        For Each Cbo As ComboBox In New ComboBox() {CboWas, CboMC, CboHm}
+            Cbo.Items.Clear()
+            Cbo.Items.AddRange(New Object() {"%", "GM", "FIX", "PCS", "NO"})
+            Cbo.Text = Cbo.Items(0)
+        Next
+        CboSettings.Items.Clear() : CboSettings.Items.AddRange(New Object() {"NONE", "OPEN", "CLOSE"}) : CboSettings.Text = "NONE"
+        CboCertificate.Items.Clear() : CboCertificate.Items.AddRange(New Object() {"NO", "YES"}) : CboCertificate.Text = "NO"
+        CboPRG.Items.Clear() : CboPRG.Items.AddRange(New Object() {"PIECES", "GRAM", "RATE"})
+        Dim Rs As SqlDataReader = SKDATA("Select Max(CurDate) Dates from DateSession where ProjectCode=4", TranCon)
+        If Rs.Read AndAlso Trim(Rs("Dates") & "") <> "" Then
+            DtpDate.Value = Format(Rs("Dates"), "dd/MMM/yyyy")
+            DateValid = True
+        Else
+            MsgBox("Date Session Failed")
+            DateValid = False
+        End If
+        Rs.Close()
+        lblUserName.Text = frmSKSUNMAIN.LBLUSERNAME.Text
+        lblUserCode.Text = frmSKSUNMAIN.lblusercode.Text
+        DtpDate.Enabled = SKAccess("SK24", Val(Trim(frmSKSUNMAIN.lblusercode.Text)))
+        TxtPictPath.Text = SKPARAMCONTROL("TAGEDPICTPATH", "PARAMTEXT")
+        IGIChargesSubCode = Val(SKPARAMCONTROL("IGICHARGESSUBCODE", "PARAMLONG"))
+        SubProductWiseWastage = UCase(Trim(SKPARAMCONTROL("SUBPRODUCTWISEWASTAGE", "PARAMTEXT"))) = "Y"
+        AlpNumericTag = UCase(Trim(SKPARAMCONTROL("ALPHANUMERICTAG", "PARAMTEXT"))) = "Y"
+        StrBranchDataTransfer11 = ""
+        Rs = SKDATA("Select BranchCode from Branch Order by BranchCode", MainCon)
+        While Rs.Read
+            If Val(Rs("BranchCode") & "") <> 0 Then StrBranchDataTransfer11 = StrBranchDataTransfer11 & "BR" & Val(Rs("BranchCode") & "") & "='',"
+        End While
+        Rs.Close()
+        CmdAdd.PerformClick()
+    End Sub
+
+    ''' <summary>Enter lists the stone's sub-products, F1 the stones; Esc saves the tag.</summary>
+    Private Sub CboStProcode_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboStProcode.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            If Trim(CboStProcode.Text) = "" Then MsgBox("Invalid Stone Name") : Exit Sub
+            CboStSubcode = FillComboBox1(CboStSubcode, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('D','T') and procode=" & Val(Trim(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))) & " order by SubProName", MainCon, "", 1)
+            CboStSubcode.Focus()
+        ElseIf e.KeyCode = Keys.F1 Then
+            CboStProcode = FillComboBox1(CboStProcode, "select ProName Name,ProCode Code from Product where isnull(active,'')<>'N' and isnull(metal,'') in('T','D') order by ProName", MainCon, "", 1)
+        ElseIf e.KeyCode = Keys.Escape Then
+            save()
+        End If
     End Sub
 End Class

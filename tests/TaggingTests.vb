@@ -297,9 +297,6 @@ Public Class TaggingTests
         Dim tag As String = "IT" & code
         NewTag(tag, code, 7.5D, 7.25D)
         Exec(conset.TRANDB, "update Taged set LotNo=0 where TagId=@t", P("@t", tag))
-        ' The screens hand E1 on to the key handlers they re-enter as though Enter was pressed
-        ' (TxtTagNo_KeyDown: "F3 and F6 re-enter this handler with E1").
-        conset.E1 = New KeyEventArgs(Keys.Enter)
         ' MnuBarcodeInternalTransfer_Click
         main.Picture1.Visible = False
         Dim Forms = Global.OBVITO.My.MyProject.Forms
@@ -328,7 +325,6 @@ Public Class TaggingTests
             Assert.Equal(7.5D, CDec(Scalar(conset.TRANDB, "select GrsWeight from Taged where TagId=@t and SubCode=@s", P("@t", tag), P("@s", target))))
             Assert.Equal(CDec(target), CDec(Scalar(conset.TRANDB, "select ProCode from Taged where TagId=@t and SubCode=@s", P("@t", tag), P("@s", target))))
         Finally
-            conset.E1 = Nothing
             f.Close()
         End Try
     End Sub
@@ -341,7 +337,6 @@ Public Class TaggingTests
         Dim tag As String = "IN" & code
         NewTag(tag, code, 3D, 3D)
         Exec(conset.TRANDB, "update Taged set LotNo=0 where TagId=@t", P("@t", tag))
-        conset.E1 = New KeyEventArgs(Keys.Enter)
         main.Picture1.Visible = False
         Dim Forms = Global.OBVITO.My.MyProject.Forms
         If Not Forms.FrmTagInternalTransfer.Visible Then Forms.FrmTagInternalTransfer.Show() Else Forms.FrmTagInternalTransfer.WindowState = FormWindowState.Normal
@@ -360,7 +355,6 @@ Public Class TaggingTests
             Assert.Equal({"No Record Found"}, seen.ToArray())
             Assert.Equal(0, CInt(Scalar(conset.TRANDB, "select count(*) from Taged where TagId=@t and IDate is not null", P("@t", tag))))
         Finally
-            conset.E1 = Nothing
             f.Close()
         End Try
     End Sub
@@ -377,7 +371,6 @@ Public Class TaggingTests
             NewTag(t, code, 2D, 2D)
             Exec(conset.TRANDB, "update Taged set LotNo=0 where TagId=@t", P("@t", t))
         Next
-        conset.E1 = New KeyEventArgs(Keys.Enter)
         main.Picture1.Visible = False
         Dim Forms = Global.OBVITO.My.MyProject.Forms
         If Not Forms.FrmTagInternalTransfer.Visible Then Forms.FrmTagInternalTransfer.Show() Else Forms.FrmTagInternalTransfer.WindowState = FormWindowState.Normal
@@ -410,7 +403,6 @@ Public Class TaggingTests
             Assert.Equal(CDbl(target), Val(f.MsfTransfer.Item(2, 12)))
         Finally
             scanner.Dispose()
-            conset.E1 = Nothing
             f.Close()
         End Try
     End Sub
@@ -440,6 +432,76 @@ Public Class TaggingTests
                 If Not r.IsNewRow AndAlso CStr(r.Cells("Proname").Value & "") = "TAGLOT" & code Then lots.Add(CInt(r.Cells("LotNo").Value))
             Next
             Assert.Equal({open}, lots.ToArray())
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    ''' <summary>A tagged sub-product with a tag prefix of its own, a size and a lot line of 3 pieces, 12 g.</summary>
+    Friend Shared Function NewLotToTag(ByVal code As Integer, ByVal name As String) As Integer
+        NewProduct(code, name)
+        Exec(conset.MAINDB, "update Product set TagPre=@p where ProCode=@c", P("@p", "T" & code & "-"), P("@c", code))
+        Exec(conset.MAINDB, "update SubProduct set Taged='Y' where SubCode=@c", P("@c", code))
+        Exec(conset.MAINDB, "insert into SizeMaster (SizeCode,SizeName,active) values (@c,@n,'Y')", P("@c", code), P("@n", "SZ" & code))
+        Dim lot As Integer = code Mod 100000000
+        Exec(conset.TRANDB, "insert into Lot (LotNo,intlineset,ProCode,SubCode,Piece,GrsWeight,NetWeight,IDate,Branch,Maker,MetalCode,de) values (@l,1,@c,@c,3,12,11.5,@d,1,@c,'GOLD','N')",
+             P("@l", lot), P("@c", code), P("@d", New Date(2026, 9, 3)))
+        Return lot
+    End Function
+
+    ''' <summary>Barcode generation opened as MnuBarcodeGeneration opens it, with its rights.</summary>
+    Friend Shared Function OpenBarcodeGeneration(ByVal main As MainForm) As frmTaged
+        Dim f As frmTaged = Global.OBVITO.My.MyProject.Forms.frmTaged
+        OpenAsMenu(main, f)
+        Exec(conset.MAINDB, "update SecurityMast set AddCnt=1,EditCnt=1 where Oper_Code=1 and controlcode='MnuBarcodeGeneration'")
+        f.AddCnt = Val(conset.SKAllowCnt("MnuBarcodeGeneration", Val(main.lblUserCode.Text), "AddCnt"))
+        f.EditCnt = Val(conset.SKAllowCnt("MnuBarcodeGeneration", Val(main.lblUserCode.Text), "EditCnt"))
+        Return f
+    End Function
+
+    ''' <summary>Loads the lot line, fills one piece of the given weight and saves it as a tag.</summary>
+    Friend Shared Sub TagFromLot(ByVal f As frmTaged, ByVal lot As Integer, ByVal code As Integer, ByVal grs As String)
+        f.CboLot.Text = CStr(lot)
+        f.lblRno.Text = "1"
+        Key(f, "CboLot_KeyDown", f.CboLot, Keys.Enter)
+        f.CboProName.Text = "P`" & code
+        f.CboSubProName.Text = "S`" & code
+        f.CboBranch.Text = "MAIN BRANCH`1"
+        f.CboSize.Text = "SZ" & code
+        f.TxtPcs.Text = "1"
+        f.TxtGrsWt.Text = grs
+        f.TxtLessWt.Text = "0.25"
+        Using a As New Answers("Yes", "OK")
+            f.CmdSave.PerformClick()
+            Assert.Contains(a.Shown, Function(t) t.StartsWith("Saved TagNo"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BarcodeGenerationSavesTheTagAndAddsItToTheLotLine()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = NewCode()
+        Dim lot As Integer = NewLotToTag(code, "TAGSAVE" & code)
+        Dim f As frmTaged = OpenBarcodeGeneration(main)
+        Try
+            TagFromLot(f, lot, code, "4.5")
+            Dim tag As DataRow = Rows(conset.TRANDB, "select * from Taged where LotNo=@l and isnull(de,'')<>'Y'", P("@l", lot)).Rows(0)
+            Assert.Equal("T" & code & "-100001", tag("TagId"))
+            Assert.Equal(4.25D, CDec(tag("NetWeight")))
+            Assert.Equal(CDec(code), CDec(tag("SizeCode")))
+            Assert.Equal(100001D, CDec(Scalar(conset.MAINDB, "select TagNo from Product where ProCode=@c", P("@c", code))))
+            Dim l As DataRow = Rows(conset.TRANDB, "select CPiece,CGrsWeight,CNetWeight from Lot where LotNo=@l", P("@l", lot)).Rows(0)
+            Assert.Equal({1D, 4.5D, 4.25D}, {CDec(l(0)), CDec(l(1)), CDec(l(2))})
+            ' The lot is loaded again, with the tag in its list and 2 pieces left.
+            Assert.Equal("2", f.TxtBalPcs.Text)
+            Assert.Equal("T" & code & "-100001", CStr(f.MsfTaged.Item(1, "TagID")))
+            ' A tag without pieces is refused.
+            f.CboLot.Text = CStr(lot) : f.lblRno.Text = "1"
+            Using a As New Answers("OK")
+                f.CmdSave.PerformClick()
+                Assert.Equal({"Invalid Pieces"}, a.Shown.ToArray())
+            End Using
+            Assert.Equal(1, CInt(Scalar(conset.TRANDB, "select count(*) from Taged where LotNo=@l", P("@l", lot))))
         Finally
             f.Close()
         End Try

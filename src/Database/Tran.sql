@@ -5669,3 +5669,9 @@ CREATE TABLE WalkInRegister (
     uptime varchar(20) NULL
 )
 GO
+
+-- Area i15 (tagging, purchase and branch transfer): the untagged stock keeps the stock time,
+-- branch and company as the tags do; barcode generation lists and writes them.
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='NonTaged' and COLUMN_NAME='StockTime')
+ALTER TABLE NonTaged ADD StockTime varchar(20) NULL, StockBranch int NULL, StockCompCode varchar(50) NULL
+GO
