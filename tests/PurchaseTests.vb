@@ -57,4 +57,58 @@ Public Class PurchaseTests
         End Try
     End Sub
 
+    ' ---- TransactionRecFrm: ornament receipt from a supplier ----
+
+    ''' <summary>A supplier (customer and account head) and a product of a purchase category, both "Name`Code".</summary>
+    Friend Shared Sub NewSupplier(ByVal code As Integer)
+        TaggingTests.Exec(conset.MAINDB, "insert into Customer (CusCode,CusName,Category) values (@c,@n,'SMITH')", TaggingTests.P("@c", code), TaggingTests.P("@n", "SUPPLIER" & code))
+        TaggingTests.Exec(conset.TRANDB, "insert into AcHeadMaster (CusCode,Metals,de) values (@c,'GOLD','N')", TaggingTests.P("@c", code))
+        TaggingTests.NewProduct(code, "ORN" & code)
+        TaggingTests.Exec(conset.MAINDB, "insert into Category (Categorycode,CategoryName,PurchaseCode,PurTaxCode) values (@c,@c,1,2)", TaggingTests.P("@c", "C" & code))
+        TaggingTests.Exec(conset.MAINDB, "update Product set Category=@c where ProCode=@p", TaggingTests.P("@c", "C" & code), TaggingTests.P("@p", code))
+    End Sub
+
+    <Fact>
+    Public Sub OrnamentReceiptSavesTheLinesAndTheBillOfTheSupplier()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = TaggingTests.NewCode()
+        NewSupplier(code)
+        ' MnuOrnamentMetalEntry_Click
+        Dim f As TransactionRecFrm = Global.OBVITO.My.MyProject.Forms.TransactionRecFrm
+        OpenAsMenu(main, f)
+        Try
+            ' Nothing is saved without a party.
+            Using a As New Answers("OK")
+                TaggingTests.Key(f, "CmbProduct_KeyDown", f.CmbProduct, Keys.Escape)
+                Assert.Equal({"Invalid Party Name"}, a.Shown.ToArray())
+            End Using
+            f.CmbParty.Text = "SUPPLIER" & code & "`" & code
+            f.CboTrantype.Text = "PURCHASE`PU"
+            f.TxtBillNo.Text = "INV" & code
+            f.CmbProduct.Text = "ORN" & code & "`" & code
+            f.CmbSubProduct.Text = "ORN" & code & " SUB`" & code
+            f.TxtPieces.Text = "2" : f.TxtWeight.Text = "10" : f.TxtNetWt.Text = "10"
+            f.TxtPurity.Text = "91.6" : f.TxtPureWeight.Text = "9.16"
+            f.TxtRate.Text = "50" : f.TxtAmount.Text = "458" : f.TxtTotal.Text = "458"
+            TaggingTests.Key(f, "TxtRemarks_KeyDown", f.TxtRemarks, Keys.Enter)
+            Assert.Equal(1, f.LstAdd.Items.Count)
+            Using a As New Answers("Yes", "OK", "No")
+                TaggingTests.Key(f, "CmbProduct_KeyDown", f.CmbProduct, Keys.Escape)
+                Assert.Contains(a.Shown, Function(t) t.StartsWith("Receipt No : "))
+            End Using
+            Dim d As DataRow = Rows(conset.TRANDB, "select * from DPurchase where CusCode=@c", P("@c", code)).Rows(0)
+            Assert.Equal({"R", "D", "ORNAMENTS RECEIPTS / ISSUE", "PU", "INV" & code}, {d("RecIss"), d("flag"), d("EntryPoint"), d("Trantype"), d("InvoiceNo")})
+            Assert.Equal({2D, 10D, 9.16D, 458D}, {CDec(d("Pieces")), CDec(d("Weight")), CDec(d("PureWeight")), CDec(d("TotalAmt"))})
+            Assert.Equal(CDbl(d("RecIssNo")), CDbl(Scalar(conset.TRANDB, "select DPurRecNo from BControl")))
+            Assert.Equal(458D, CDec(Scalar(conset.TRANDB, "select sum(Amount) from OutStanding where CusCode=@c and RecIss='R' and BillNo=@b", P("@c", code), P("@b", d("BillNo")))))
+            ' The entry as FrmSmithDetails opens it: the view narrowed to it.
+            f.TxtFilters.Text = " and isnull(D.CusCode,0)=" & code & " "
+            f.CmdView_Click(f.CmdView, EventArgs.Empty)
+            Assert.Equal("SUPPLIER" & code, CStr(f.Msf.Item(1, "CusName")))
+            Assert.Equal(458.0, Val(f.Msf.Item(1, "BalanceAmt")))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
 End Class
