@@ -124,9 +124,6 @@ Partial Public Class frmTagSplit
     Private SavNos As String
     Private SavNosS As String
 
-    Public EditCnt As Double
-    Public DeleteCnt As Double
-    Public ViewCnt As Double
 
     ''' <summary>
     ''' SplitNetWt and SplitLessWt are Public Doubles, readable and writable from outside the form,

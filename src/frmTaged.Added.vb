@@ -738,7 +738,6 @@ ERR1:
     Private Sub lblnew_Click(ByVal sender As Object, ByVal e As EventArgs) Handles lblnew.Click
         EntMode = 1
         emp()
-        TxtTagNo.Text = ""
         If StrPass = True Then CboLot.Focus() Else TxtOper_Pass.Focus()
     End Sub
 

@@ -507,4 +507,47 @@ Public Class TaggingTests
         End Try
     End Sub
 
+    ' ---- frmTagSplit: one tag split in two ----
+
+    <Fact>
+    Public Sub TagSplitReplacesTheTagByTheNewTagsOfTheSameLot()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = NewCode()
+        Dim lot As Integer = NewLotToTag(code, "SPLIT" & code)
+        Dim tag As String = "SPL" & code
+        Exec(conset.TRANDB, "insert into Taged (TagId,LotNo,Lotintlineset,Procode,SubCode,SizeCode,Pieces,GrsWeight,LessWeight,NetWeight,Branch,RDate,Flag,de) values (@t,@l,1,@c,@c,@c,2,10,0.5,9.5,1,@d,'RE','N')",
+             P("@t", tag), P("@l", lot), P("@c", code), P("@d", New Date(2026, 9, 3)))
+        Exec(conset.TRANDB, "update Lot set CPiece=2,CGrsWeight=10,CNetWeight=9.5 where LotNo=@l", P("@l", lot))
+        ' MnuBarcodeSplit_Click
+        Dim f As frmTagSplit = Global.OBVITO.My.MyProject.Forms.frmTagSplit
+        OpenAsMenu(main, f)
+        Try
+            f.TxtTagNo.Text = tag
+            Using New Answers("OK")
+                Key(f, "TxtTagNo_KeyDown", f.TxtTagNo, Keys.Enter)
+            End Using
+            Assert.Equal(10.0, Val(f.TxtGrsWt.Text))
+            Dim g = f.MsfSplitWeight
+            g.Item(1, 1) = 1 : g.Item(1, 2) = 6 : g.Item(1, 3) = 0.5
+            ' The parts must weigh what the tag weighs.
+            Using a As New Answers("OK")
+                f.CmdSave.PerformClick()
+                Assert.Equal({"Split Grs Weight 6.000 Grs Weight 10.000 Not Tally"}, a.Shown.ToArray())
+            End Using
+            g.Item(2, 1) = 1 : g.Item(2, 2) = 4
+            Using New Answers("Yes", "OK")
+                f.CmdSave.PerformClick()
+            End Using
+            Assert.Equal("SPLIT", CStr(Scalar(conset.TRANDB, "select DelReason from Taged where TagId=@t and de='Y'", P("@t", tag))))
+            Dim parts As DataTable = Rows(conset.TRANDB, "select TagId,Pieces,GrsWeight,NetWeight from Taged where LotNo=@l and isnull(de,'')<>'Y' order by TagId", P("@l", lot))
+            Assert.Equal({"T" & code & "-100001", "T" & code & "-100002"}, {parts.Rows(0)(0), parts.Rows(1)(0)})
+            Assert.Equal({5.5D, 4D}, {CDec(parts.Rows(0)("NetWeight")), CDec(parts.Rows(1)("NetWeight"))})
+            Dim l As DataRow = Rows(conset.TRANDB, "select CPiece,CGrsWeight,CNetWeight from Lot where LotNo=@l", P("@l", lot)).Rows(0)
+            Assert.Equal({2D, 10D, 9.5D}, {CDec(l(0)), CDec(l(1)), CDec(l(2))})
+            Assert.Equal("T" & code & "-100001,T" & code & "-100002", f.TxtSplitTagID.Text)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
 End Class
