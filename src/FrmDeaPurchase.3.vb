@@ -7,7 +7,7 @@ Partial Public Class FrmDeaPurchase
 #Region "Event"
 
 #Region "ButtonEvent"
-    Private Sub cmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdView.Click
         Frame1.Visible = False
         FrameView.Visible = True
         Call cmdViewV_Click(cmdViewV, e)
@@ -15,47 +15,47 @@ Partial Public Class FrmDeaPurchase
 #End Region
 #Region "KeyPressEvent"
 #Region "TransType"
-    Private Sub CboTrantype_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CboTrantype_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboTrantype.KeyDown
         ' Swallowing the key events keeps the keyboard from changing this value.
         e.Handled = True
     End Sub
-    Private Sub CboTrantype_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub CboTrantype_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles CboTrantype.KeyPress
         e.Handled = True
     End Sub
-    Private Sub CboTrantype_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CboTrantype_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CboTrantype.SelectedIndexChanged
     End Sub
 #End Region
 #Region "RecIssueType"
-    Private Sub CboRecIss_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CboRecIss_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboRecIss.KeyDown
         e.Handled = True
     End Sub
-    Private Sub CboRecIss_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub CboRecIss_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles CboRecIss.KeyPress
         e.Handled = True
     End Sub
-    Private Sub CboRecIss_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CboRecIss_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CboRecIss.SelectedIndexChanged
 
     End Sub
 #End Region
 #Region "Receipt/Issue No"
-    Private Sub TxtRecIssNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtRecIssNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtRecIssNo.KeyDown
         e.Handled = True
     End Sub
-    Private Sub TxtRecIssNo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtRecIssNo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtRecIssNo.KeyPress
         e.Handled = True
     End Sub
-    Private Sub TxtRecIssNo_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TxtRecIssNo_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtRecIssNo.TextChanged
 
     End Sub
 #End Region
 #Region "Save Click"
-    Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
         Dim IntFlag As Integer = 0
         Call Calc()
         Call SAVE()
     End Sub
 #End Region
 #Region "Exit Click"
-    Private Sub cmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExit.Click
         ' The form is minimized rather than closed, so it stays loaded.
         Me.WindowState = FormWindowState.Minimized
         MainForm.ViewSet()
@@ -64,16 +64,16 @@ Partial Public Class FrmDeaPurchase
 #End Region
 #Region "ReportView"
 #Region "Exit Click"
-    Private Sub cmdExitV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdExitV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExitV.Click
         Frame1.Visible = True
         FrameView.Visible = False
     End Sub
 #End Region
 #Region "PartyName"
-    Private Sub CmbPartyv_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CmbPartyv_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbPartyv.Enter
         Call BackColorSk(sender, 1)
     End Sub
-    Private Sub CmbPartyv_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CmbPartyv_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CmbPartyv.KeyDown
         ' Enter moves focus from supplier to from-date, then to to-date, then to the view button.
         If e.KeyCode = Keys.Enter Then
             DtpFrDate.Focus()
@@ -101,26 +101,26 @@ Partial Public Class FrmDeaPurchase
             CBO = Nothing
         End If
     End Sub
-    Private Sub CmbPartyv_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CmbPartyv_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbPartyv.Leave
         Call BackColorSk(sender, 0)
     End Sub
-    Private Sub CmbPartyv_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CmbPartyv_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmbPartyv.SelectedIndexChanged
     End Sub
 #End Region
 #Region "Dates"
 #Region "DtpFrDate"
-    Private Sub DtpFrDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub DtpFrDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpFrDate.KeyDown
         If e.KeyCode = Keys.Enter Then DtpToDate.Focus()
     End Sub
-    Private Sub DtpFrDate_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DtpFrDate_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DtpFrDate.ValueChanged
 
     End Sub
 #End Region
 #Region "DtpToDate"
-    Private Sub DtpToDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub DtpToDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpToDate.KeyDown
         If e.KeyCode = Keys.Enter Then cmdViewV.Focus()
     End Sub
-    Private Sub DtpToDate_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DtpToDate_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DtpToDate.ValueChanged
 
     End Sub
 #End Region
@@ -130,7 +130,7 @@ Partial Public Class FrmDeaPurchase
     ''' Rebuilds this node's report table, then reads it back with a totals row appended. The
     ''' Node_ID suffix gives each node its own table in RepTranDB.
     ''' </summary>
-    Private Sub cmdViewV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdViewV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdViewV.Click
         Dim CON As SqlConnection
         Dim CMD As SqlDataAdapter
         Dim SKDS As DataSet

@@ -12,7 +12,7 @@ Imports Microsoft.VisualBasic
 Partial Public Class FrmDeaPurchase
     Inherits System.Windows.Forms.Form
 
-    Private Sub MsfView_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub MsfView_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MsfView.KeyDown
         Dim rs As SqlDataReader = Nothing
         Dim QryStr As String = ""
 

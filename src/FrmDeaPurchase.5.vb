@@ -7,7 +7,7 @@ Partial Public Class FrmDeaPurchase
     Public WithEvents cmdExit As System.Windows.Forms.Button
 
 #Region "Shortcut Keys"
-    Private Sub Msf_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub Msf_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Msf.KeyDown
         With Msf
             ' Calc runs after the removal so it only counts the remaining rows.
             If e.KeyCode = Keys.Delete Then
@@ -21,10 +21,10 @@ Partial Public Class FrmDeaPurchase
     End Sub
 #End Region
 
-    Private Sub TxtSearch_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtSearch_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtSearch.Enter
         BackColorSk(sender, 1)
     End Sub
-    Private Sub TxtSearch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtSearch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtSearch.KeyDown
         If e.KeyCode = Keys.Down Then
             With DataProducts
                 If .RowCount > 1 Then
@@ -183,13 +183,13 @@ Partial Public Class FrmDeaPurchase
             VFrmItemMaster = True
         End If
     End Sub
-    Private Sub TxtSearch_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtSearch_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtSearch.KeyPress
         ' Typed letters arrive in upper case before they reach the text, so searches use
         ' upper-case input.
         e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
     End Sub
 
-    Private Sub TxtSearch_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtSearch_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtSearch.Leave
         TxtSearch.BackColor = Color.White
         BackColorSk(sender, 0)
     End Sub
@@ -197,7 +197,7 @@ Partial Public Class FrmDeaPurchase
     ''' This runs on every edit, including text set from code. Clearing "*" to "" re-enters once,
     ''' takes the same branch and stops.
     ''' </summary>
-    Private Sub TxtSearch_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtSearch_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtSearch.TextChanged
         Dim P As Integer = 0
         Dim LastPosition As Integer
         Dim SS As String
@@ -271,7 +271,7 @@ Partial Public Class FrmDeaPurchase
             End With
         End If
     End Sub
-    Private Sub DataProducts_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub DataProducts_KeyDown(sender As Object, e As KeyEventArgs) Handles DataProducts.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' The combo receives "name`code", e.g. "RING`12". An empty code becomes 0 through Val.
             CmbSubProduct.Text = Trim(DataProducts.Item("SubProName", DataProducts.CurrentRow.Index).Value & "") & "`" & Val(DataProducts.Item("SubCode", DataProducts.CurrentRow.Index).Value & "")

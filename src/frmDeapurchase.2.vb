@@ -4,7 +4,7 @@ Imports System.Data.SqlClient
 Partial Public Class FrmDeaPurchase
     Inherits System.Windows.Forms.Form
 
-    Private Sub cmdAdd_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub cmdAdd_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdAdd.Click
         Dim RsCode As SqlDataReader
         Dim billno As Long
         Dim BillBlank As Boolean
@@ -195,7 +195,7 @@ Partial Public Class FrmDeaPurchase
         TxtOpeGWt.Text = ""
     End Sub
 
-    Private Sub CmbParty_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CmbParty_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbParty.Enter
         ' Pattern 1 marks the party box in aqua while it has focus.
         Call BackColorSk((sender), 1)
     End Sub

@@ -111,4 +111,45 @@ Public Class PurchaseTests
         End Try
     End Sub
 
+    ' ---- FrmDeaPurchase: dealer purchase ----
+
+    <Fact>
+    Public Sub DealerPurchaseSavesThePartysRowAndItsPurchaseAccountRow()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = TaggingTests.NewCode()
+        NewSupplier(code)
+        TaggingTests.Exec(conset.MAINDB, "if not exists (select * from PARAMCONTROL where ParamCode='CASHCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('CASHCODE',1)")
+        ' MnuPurchase_Click
+        Dim f As FrmDeaPurchase = Global.OBVITO.My.MyProject.Forms.FrmDeaPurchase
+        OpenAsMenu(main, f)
+        Try
+            f.CmbParty.Text = "SUPPLIER" & code & "`" & code
+            TaggingTests.Key(f, "CmbParty_KeyDown", f.CmbParty, Keys.Enter)
+            Assert.Equal("0.000", f.TxtOpeGWt.Text)
+            f.TxtBillNo.Text = "DP" & code
+            ' A line needs pieces or a weight.
+            f.CmbSubProduct.Text = "ORN" & code & " SUB`" & code
+            TaggingTests.Key(f, "CmbSubProduct_KeyDown", f.CmbSubProduct, Keys.Enter)
+            Using a As New Answers("OK")
+                TaggingTests.Key(f, "TxtWeight_KeyDown", f.TxtWeight, Keys.Enter)
+                Assert.Equal({"Invalid Weight"}, a.Shown.ToArray())
+            End Using
+            f.TxtPieces.Text = "3" : f.TxtWeight.Text = "15.5"
+            TaggingTests.Key(f, "TxtWeight_KeyDown", f.TxtWeight, Keys.Enter)
+            Assert.Equal("15.500", f.TxtCloWt.Text)
+            Using a As New Answers("Yes", "OK")
+                f.cmdSave.PerformClick()
+                Assert.Contains(a.Shown, Function(t) t.StartsWith("Receipt No : "))
+            End Using
+            Dim lines As DataTable = Rows(conset.TRANDB, "select CusCode,AgainstCusCode,SubCode,Pieces,Weight,RecIss,EntryPoint from DPurchase where InvoiceNo=@b and isnull(de,'')<>'Y' order by AgainstCusCode", P("@b", "DP" & code))
+            Assert.Equal(2, lines.Rows.Count)
+            ' The party's receipt, and the same line on the category's purchase account against the party.
+            Assert.Equal({CDbl(code), 15.5, 3.0}, {CDbl(lines.Rows(0)("CusCode")), CDbl(lines.Rows(0)("Weight")), CDbl(lines.Rows(0)("Pieces"))})
+            Assert.Equal({1.0, CDbl(code)}, {CDbl(lines.Rows(1)("CusCode")), CDbl(lines.Rows(1)("AgainstCusCode"))})
+            Assert.Equal("DEAPURCHASE", lines.Rows(0)("EntryPoint"))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
 End Class
