@@ -257,7 +257,7 @@ L1:
                 ' that every colon lines up.
                 FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
                 PrintLine(1, "RefNo" & Space(7) & ":" & Val(RefNo))
-                PrintLine(1, "RecIssNo" & Space(4) & ":PO" & Val(Bno) & "-" & G_YearUpdate & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))))
+                PrintLine(1, "RecIssNo" & Space(4) & ":" & Val(Bno))
                 PrintLine(1, "BillType" & Space(4) & ":I")
                 PrintLine(1, "YearControl" & Space(1) & ":" & Trim(G_YearUpdate))
                 PrintLine(1, "BillDate" & Space(4) & ":" & Format(DtpBillDate.Value, "dd/MMM/yyyy"))

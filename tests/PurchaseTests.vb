@@ -152,4 +152,54 @@ Public Class PurchaseTests
         End Try
     End Sub
 
+    ' ---- FrmJewelleryPurchaseOrder: purchase order and its print ----
+
+    <Fact>
+    Public Sub PurchaseOrderSavesTheBranchQuantitiesAndPrintsThroughTheReportViewer()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = TaggingTests.NewCode()
+        NewSupplier(code)
+        ' The order has a quantity column for each active branch (BQty<code>); other tests' branches sit out.
+        Dim others As DataTable = Rows(conset.MAINDB, "select BranchCode from Branch where BranchCode<>1 and isnull(active,'')<>'N'")
+        TaggingTests.Exec(conset.MAINDB, "update Branch set active='N' where BranchCode<>1 and isnull(active,'')<>'N'")
+        Dim f As FrmJewelleryPurchaseOrder = Global.OBVITO.My.MyProject.Forms.FrmJewelleryPurchaseOrder
+        Try
+            ' MnuPurchaseOrder_Click
+            Using New Answers("OK")
+                OpenAsMenu(main, f)
+            End Using
+            f.CboMetal.Text = "GOLD"
+            Dim g = f.Msf
+            g.Item(2, 1) = "ORN" & code & " SUB" : g.Item(2, 2) = code : g.Item(2, 3) = code : g.Item(2, 4) = "C" & code : g.Item(2, 6) = 2.5
+            g.Item(2, 9) = 4
+            Run(f, "CalM")
+            Assert.Equal("4", f.TxtTotQty.Text)
+            f.CmbParty.Text = "SUPPLIER" & code & "`" & code
+            f.CboDelivery.Text = "SUPPLIER" & code & "`" & code
+            f.CboStaff.Text = "ADMIN`1"
+            ' No order without its manager.
+            Using a As New Answers("OK")
+                TaggingTests.Key(f, "CboManager_KeyDown", f.CboManager, Keys.Enter)
+                Assert.Equal({"Invalid Manager"}, a.Shown.ToArray())
+            End Using
+            f.CboManager.Text = "ADMIN`1"
+            Using New Answers("Yes", "Yes", "OK")
+                TaggingTests.Key(f, "CboManager_KeyDown", f.CboManager, Keys.Enter)
+            End Using
+            Dim po As DataRow = Rows(conset.TRANDB, "select * from PurchaseOrder where CusCode=@c", P("@c", code)).Rows(0)
+            Assert.Equal({4D, 2.5D, 10D, 4D}, {CDec(po("Pieces")), CDec(po("Weight")), CDec(po("TotWeight")), CDec(po("BQty1"))})
+            Assert.Equal(CDbl(po("RecIssNo")), CDbl(Scalar(conset.TRANDB, "select PONO from BControl")))
+            ' The print: the order's lines in the report viewer.
+            Dim rep As RepBranchIssueReport = Global.OBVITO.My.MyProject.Forms.RepBranchIssueReport
+            Assert.Equal("PURCHASEORDERS", rep.LblReportName.Text)
+            Assert.Equal("ORN" & code & " SUB", CStr(rep.Msf.Item(1, "SubProName")))
+            rep.Close()
+        Finally
+            f.Close()
+            For Each b As DataRow In others.Rows
+                TaggingTests.Exec(conset.MAINDB, "update Branch set active='Y' where BranchCode=@b", P("@b", b(0)))
+            Next
+        End Try
+    End Sub
+
 End Class
