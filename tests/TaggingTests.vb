@@ -550,4 +550,60 @@ Public Class TaggingTests
         End Try
     End Sub
 
+    ' ---- FrmJewelleryBranchIssueT and FrmJewelleryBranchSendTaged: tags marked and sent to a branch ----
+
+    <Fact>
+    Public Sub TagsMarkedForABranchAreSentThereForItsReceipt()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = NewCode()
+        NewLotToTag(code, "BRMARK" & code)
+        Dim tag As String = "BM" & code
+        Exec(conset.TRANDB, "insert into Taged (TagId,TagNo,Procode,SubCode,Pieces,GrsWeight,NetWeight,Branch,RDate,CompCode,de) values (@t,1,@c,@c,1,8.5,8,1,@d,@k,'N')",
+             P("@t", tag), P("@c", code), P("@d", New Date(2026, 9, 3)), P("@k", conset.compcode))
+        Exec(conset.MAINDB, "insert into Branch (BranchCode,Branch,compcode,active) values (@c,@n,@k,'Y')", P("@c", code), P("@n", "BR" & code), P("@k", conset.compcode))
+        Dim Forms = Global.OBVITO.My.MyProject.Forms
+        Try
+            ' MnuBranchMark_Click
+            Dim m As FrmJewelleryBranchIssueT = Forms.FrmJewelleryBranchIssueT
+            OpenAsMenu(main, m)
+            m.TxtTagNo.Text = "NOSUCH" & code
+            Using a As New Answers("OK")
+                Key(m, "TxtTagNo_KeyDown", m.TxtTagNo, Keys.Enter)
+                Assert.Equal({"Invalid TagNo"}, a.Shown.ToArray())
+            End Using
+            m.TxtTagNo.Text = tag
+            Key(m, "TxtTagNo_KeyDown", m.TxtTagNo, Keys.Enter)
+            m.CboToBranch.SelectedIndex = m.CboToBranch.FindString("BR" & code)
+            m.TxtLRNO.Text = "LR" & code
+            Using a As New Answers("OK")
+                m.cmdSave.PerformClick()
+                Assert.Equal({"Marked 1 Tags for BR" & code}, a.Shown.ToArray())
+            End Using
+            m.Close()
+            Assert.Equal(CDbl(code), CDbl(Scalar(conset.TRANDB, "select TransBranch from Taged where TagId=@t", P("@t", tag))))
+            ' MnuBranchIssue_Click
+            Dim s As FrmJewelleryBranchSendTaged = Forms.FrmJewelleryBranchSendTaged
+            OpenAsMenu(main, s)
+            s.CboBranch.Text = "MAIN BRANCH`1"
+            s.CboToBranch.Text = "BR" & code & "`" & code
+            s.CmdView.PerformClick()
+            Assert.Equal(tag, CStr(s.Msf.Item(1, "TagId")))
+            Using a As New Answers("Yes", "OK")
+                s.CmdSave.PerformClick()
+                Assert.Contains(a.Shown, Function(t) t.StartsWith("Issue No : "))
+            End Using
+            s.Close()
+            Dim issued As DataRow = Rows(conset.TRANDB, "select IType,RecIssNo,SendRefNo from Taged where TagId=@t", P("@t", tag)).Rows(0)
+            Assert.Equal("BI", issued("IType"))
+            Assert.Equal(CDbl(issued("RecIssNo")), CDbl(Scalar(conset.TRANDB, "select BranchIssueNo from BControl")))
+            ' What the receiving branch's screen reads: sent, not received, a branch issue between the two companies.
+            Dim sent As DataRow = Rows(conset.TRANDB, "select * from TagedBranch where TAGID=@t", P("@t", tag)).Rows(0)
+            Assert.Equal({"BI", "LR" & code, conset.compcode, conset.compcode}, {sent("Itype"), sent("LRNo"), sent("CompCode"), sent("TransCompCode")})
+            Assert.Equal(CDbl(issued("SendRefNo")), CDbl(sent("SendRefNo")))
+            Assert.True(IsDBNull(sent("BRecdRefNo")))
+        Finally
+            Exec(conset.MAINDB, "update Branch set active='N' where BranchCode=@c", P("@c", code))
+        End Try
+    End Sub
+
 End Class
