@@ -118,7 +118,7 @@ Public Class TaggingTests
     ' ---- frmLot: lot creation ----
 
     <Fact>
-    Public Sub LotCreationSavesTheListedRowsAsOneNewLot()
+    Public Sub LotMadeTaggedAndClosedPutsItsTagsInTheStockReport()
         Dim main As MainForm = StartTests.MainWindow()
         Dim code As Integer = NewCode()
         NewProduct(code, "LOTTEST" & code)
@@ -156,6 +156,49 @@ Public Class TaggingTests
             Assert.Equal(12.25D, CDec(Scalar(conset.TRANDB, "select NetWeight from Lot where LotNo=@l", P("@l", lotNo))))
             Assert.Equal(CDbl(code), CDbl(Scalar(conset.TRANDB, "select Maker from Lot where LotNo=@l", P("@l", lotNo))))
             Assert.Equal("GOLD", CStr(Scalar(conset.TRANDB, "select MetalCode from Lot where LotNo=@l", P("@l", lotNo))))
+            f.Close()
+            ' MnuLotClosing_Click: a lot whose pieces are not all tagged stays open.
+            Dim c As FrmLotClosing = Global.OBVITO.My.MyProject.Forms.FrmLotClosing
+            OpenAsMenu(main, c)
+            Dim CloseLot = Function() As List(Of String)
+                               c.CmdView.PerformClick()
+                               For r As Integer = 1 To c.Msf.Rows.Count - 1
+                                   If Val(c.Msf.Item(r, "LotNo") & "") = lotNo Then c.Msf.Row = r
+                               Next
+                               Using a As New Answers("Yes", "OK")
+                                   c.CmdSave.PerformClick()
+                                   Return a.Shown
+                               End Using
+                           End Function
+            Assert.Equal({"Lot Not Tagged Fully, Balance Pieces 3"}, CloseLot().ToArray())
+            ' MnuBarcodeGeneration_Click: the three pieces tagged as one tag.
+            Exec(conset.MAINDB, "update Product set TagPre=@p where ProCode=@c", P("@p", "L" & code & "-"), P("@c", code))
+            Exec(conset.MAINDB, "update SubProduct set Taged='Y' where SubCode=@c", P("@c", code))
+            Exec(conset.MAINDB, "insert into SizeMaster (SizeCode,SizeName,active) values (@c,@n,'Y')", P("@c", code), P("@n", "SZ" & code))
+            Dim tagging As frmTaged = OpenBarcodeGeneration(main)
+            TagFromLot(tagging, lotNo, code, "3", "12.3")
+            tagging.Close()
+            Assert.Equal({"Do You Want Close Lot No : " & lotNo, "Lot Closed : " & lotNo}, CloseLot().ToArray())
+            c.Close()
+            Assert.Equal("Y", CStr(Scalar(conset.TRANDB, "select Completed from Lot where LotNo=@l", P("@l", lotNo))))
+            ' The 0.2 g left untagged goes to LotTrans.
+            Assert.Equal(0.2D, CDec(Scalar(conset.TRANDB, "select GrsWeight from LotTrans where LotNo=@l and BType='LOTCLOSE'", P("@l", lotNo))))
+            ' MnuStockDetail_Click: the tag in the branch's stock.
+            Dim rep As FrmTagedReport = Global.OBVITO.My.MyProject.Forms.FrmTagedReport
+            OpenAsMenu(main, rep)
+            For Each it As ListViewItem In rep.CboBranch.Items
+                it.Checked = it.Text.EndsWith("`1")
+            Next
+            rep.DtpToDate.Value = DateTime.Today.AddYears(2)
+            Using New Answers("OK")
+                rep.CmdView.PerformClick()
+            End Using
+            Dim listed As New List(Of String)
+            For r As Integer = 1 To rep.Msf.Rows.Count - 1
+                listed.Add(CStr(rep.Msf.Item(r, "TagId") & ""))
+            Next
+            rep.Close()
+            Assert.Contains("L" & code & "-100001", listed)
         Finally
             f.Close()
         End Try
@@ -459,8 +502,8 @@ Public Class TaggingTests
         Return f
     End Function
 
-    ''' <summary>Loads the lot line, fills one piece of the given weight and saves it as a tag.</summary>
-    Friend Shared Sub TagFromLot(ByVal f As frmTaged, ByVal lot As Integer, ByVal code As Integer, ByVal grs As String)
+    ''' <summary>Loads the lot line, fills the pieces and weight and saves them as a tag.</summary>
+    Friend Shared Sub TagFromLot(ByVal f As frmTaged, ByVal lot As Integer, ByVal code As Integer, ByVal pcs As String, ByVal grs As String)
         f.CboLot.Text = CStr(lot)
         f.lblRno.Text = "1"
         Key(f, "CboLot_KeyDown", f.CboLot, Keys.Enter)
@@ -468,7 +511,7 @@ Public Class TaggingTests
         f.CboSubProName.Text = "S`" & code
         f.CboBranch.Text = "MAIN BRANCH`1"
         f.CboSize.Text = "SZ" & code
-        f.TxtPcs.Text = "1"
+        f.TxtPcs.Text = pcs
         f.TxtGrsWt.Text = grs
         f.TxtLessWt.Text = "0.25"
         Using a As New Answers("Yes", "OK")
@@ -484,7 +527,7 @@ Public Class TaggingTests
         Dim lot As Integer = NewLotToTag(code, "TAGSAVE" & code)
         Dim f As frmTaged = OpenBarcodeGeneration(main)
         Try
-            TagFromLot(f, lot, code, "4.5")
+            TagFromLot(f, lot, code, "1", "4.5")
             Dim tag As DataRow = Rows(conset.TRANDB, "select * from Taged where LotNo=@l and isnull(de,'')<>'Y'", P("@l", lot)).Rows(0)
             Assert.Equal("T" & code & "-100001", tag("TagId"))
             Assert.Equal(4.25D, CDec(tag("NetWeight")))
