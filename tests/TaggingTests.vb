@@ -134,6 +134,9 @@ Public Class TaggingTests
         Dim f As frmLot = Forms.frmLot
         Try
             Invoke(f, "CmdAdd_Click", f.CmdAdd, EventArgs.Empty)
+            ' The lot's smith must be one.
+            f.CboDesiner.Text = "NOBODY`" & code
+            Assert.Equal({"Desiner does not Exist"}, Answering(Function(t) DialogResult.OK, Sub() Key(f, "CboDesiner_KeyDown", f.CboDesiner, Keys.Enter)).ToArray())
             f.CboProName.Text = "LOTTEST" & code & "`" & code
             f.CboSubProName.Text = "LOTTEST" & code & " SUB`" & code
             f.CboBranch.Text = "MAIN BRANCH`1"
@@ -628,6 +631,10 @@ Public Class TaggingTests
             Dim s As FrmJewelleryBranchSendTaged = Forms.FrmJewelleryBranchSendTaged
             OpenAsMenu(main, s)
             s.CboBranch.Text = "MAIN BRANCH`1"
+            Using a As New Answers("OK")
+                s.CmdView.PerformClick()
+                Assert.Equal({"Invalid Branch"}, a.Shown.ToArray())
+            End Using
             s.CboToBranch.Text = "BR" & code & "`" & code
             s.CmdView.PerformClick()
             Assert.Equal(tag, CStr(s.Msf.Item(1, "TagId")))
