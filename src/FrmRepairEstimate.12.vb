@@ -9,12 +9,12 @@ Partial Public Class FrmRepairEstimate
 
     End Sub
 
-    Private Sub TxtRepairNo_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtRepairNo_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtRepairNo.Enter
 
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub TxtRepairNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtRepairNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtRepairNo.KeyDown
         If e.KeyCode = Keys.Enter Then
 
             ' A line is added only when the estimate grid holds at most one row, so pressing Enter
@@ -39,14 +39,14 @@ Partial Public Class FrmRepairEstimate
         End If
     End Sub
 
-    Private Sub TxtRepairNo_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtRepairNo_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtRepairNo.Leave
         BackColorSk(sender, 0)
     End Sub
 
     ''' <summary>
     ''' Same steps as pressing Enter in the box; keep the two in step.
     ''' </summary>
-    Private Sub TxtRepairNo_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TxtRepairNo_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TxtRepairNo.MouseDoubleClick
 
         If MsfSA.Rows.Count <= 1 Then
             MsfSA.Rows.Count = MsfSA.Rows.Count + 1

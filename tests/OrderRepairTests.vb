@@ -324,6 +324,99 @@ Public Class OrderRepairTests
         screen.Close()
     End Sub
 
+    ' ---- FrmRepairEstimate (MnuRepairEstimate) and FrmRepairDelivery (MnuRepairDelivery) ------
+
+    ''' <summary>A repair booked for its own customer, received back from the smith (3.300 g).</summary>
+    Private Shared Function ReadyRepair(ByVal no As Integer, ByVal day As Date) As Integer
+        Dim cus As Integer = 700000 + no Mod 290000
+        Exec("DDDDDMAIN", "insert into Customer (cuscode,CusName,de) values (@c,@n,'N')", P("@c", cus), P("@n", "REPAIR CUSTOMER " & no))
+        BookRepair(no, day)
+        Exec("DDDDD2627", "update JewelOrder set TCusCode=@c,SIDate=@d,SRDate=@d,SmithCode=1,TagGrsWeight=3.3,TagNetWeight=0.1 where OrderNo=@o", P("@c", cus), P("@d", day), P("@o", "JR" & no))
+        Exec("DDDDDMAIN", "if not exists (select * from PARAMCONTROL where ParamCode='CASHCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('CASHCODE',1)")
+        Exec("DDDDDMAIN", "if not exists (select * from PARAMCONTROL where ParamCode='REPAIRCHARGESCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('REPAIRCHARGESCODE',1)")
+        Return cus
+    End Function
+
+    ''' <summary>Picks the repair by its number into the screen's grid and charges 400 less 50 discount.</summary>
+    Private Shared Sub PickRepairAndCharge(ByVal screen As Form, ByVal no As Integer)
+        Dim sa As C1.Win.C1FlexGrid.C1FlexGrid = CType(screen.Controls.Find("MsfSA", True)(0), C1.Win.C1FlexGrid.C1FlexGrid)
+        Dim pick As C1.Win.C1FlexGrid.C1FlexGrid = CType(screen.Controls.Find("MsfSaProduct", True)(0), C1.Win.C1FlexGrid.C1FlexGrid)
+        screen.Controls.Find("TxtRepairNo", True)(0).Text = CStr(no)
+        Run(screen, "TxtRepairNo_KeyDown", Nothing, Enter())
+        Assert.Equal(2, pick.Rows.Count)
+        pick.Item(1, 1) = "Y"
+        Run(screen, "MsfSaProduct_KeyDown", pick, Enter())
+        Dim r As Integer = sa.Rows.Count - 1
+        Assert.Equal("JR" & no, sa.Item(r, 14))
+        Assert.Equal("3.300", sa.Item(r, 6))
+        sa.Item(r, 25) = "400" : sa.Item(r, 27) = "400" : sa.Item(r, 28) = "50"
+    End Sub
+
+    <Fact>
+    Public Sub RepairEstimateCopiesTheRepairAndRecordsItsCharges()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim no As Integer = Unique()
+        Dim cus As Integer = ReadyRepair(no, New Date(2026, 6, 14))
+        Dim screen As FrmRepairEstimate = Open(f, Global.OBVITO.My.MyProject.Forms.FrmRepairEstimate)
+        PickRepairAndCharge(screen, no)
+        Assert.Equal(CStr(cus), screen.TxtCusCode.Text)
+        Using a As New Answers("Yes", "No")
+            screen.cmdSave.PerformClick()
+        End Using
+        Dim estNo As Integer = CInt(Exec("DDDDD2627", "select RecIssNo from JewelRepairSmithEst where OrderNo=@o and EntryPoint='REPAIR DELIVERY ESTIMATE' and CusCode=@c and Amount=350 and Discount=50 and BillNo like 'RD%'", P("@o", "JR" & no), P("@c", cus)))
+        Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from JewelOrderEst where OrderNo=@o and Delivered='Y' and DeliveryNo=@e and Total=350 and DeliveryWeight=3.3", P("@o", "JR" & no), P("@e", estNo))))
+        ' The repair itself is still to deliver.
+        Assert.Equal(0, CInt(Exec("DDDDD2627", "select count(*) from JewelOrder where OrderNo=@o and DeliveryDate is not null", P("@o", "JR" & no))))
+        ' Show lists the estimate.
+        screen.RadioShow.Checked = True
+        screen.RadioShow.PerformClick()
+        Dim listed As Boolean = False
+        For i As Integer = 1 To screen.MsfView.Rows.Count - 1
+            If CInt(screen.MsfView.Item(i, "BillNo")) = estNo Then listed = True
+        Next
+        Assert.True(listed)
+        screen.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RepairEstimateRefusesAnEmptyGrid()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As FrmRepairEstimate = Open(f, Global.OBVITO.My.MyProject.Forms.FrmRepairEstimate)
+        screen.TxtCusCode.Text = "1"
+        Using a As New MuaScreens.Answers("OK")
+            screen.cmdSave.PerformClick()
+            Assert.Contains("Invalid Details", a.Shown)
+        End Using
+        screen.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RepairDeliveryDeliversTheRepairTakesTheAdvanceAndTheCash()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim no As Integer = Unique()
+        Dim cus As Integer = ReadyRepair(no, New Date(2026, 6, 15))
+        ' 100 was paid in advance against the repair's bill.
+        Exec("DDDDD2627", "insert into OutStanding (BillNo,OrderNo,CusCode,Amount,Weight,RecIss,RDate,de) values (@o,@o,@c,100,0,'R','2026-06-15','N')", P("@o", "JR" & no), P("@c", cus))
+        Dim screen As FrmRepairDelivery = Open(f, Global.OBVITO.My.MyProject.Forms.FrmRepairDelivery)
+        PickRepairAndCharge(screen, no)
+        Assert.Equal("100.00", screen.TxtAdvance.Text)
+        Using a As New Answers("Yes", "No")
+            screen.cmdSave.PerformClick()
+        End Using
+        Dim del As DataTable = Rows("DDDDD2627", "select DeliveryNo,DeliveryRefNo,DeliveryBillNo from JewelOrder where OrderNo=@o and Delivered='Y' and DeliveryDate is not null and Total=350", P("@o", "JR" & no))
+        Assert.Equal(1, del.Rows.Count)
+        Dim delNo As Integer = CInt(del.Rows(0)("DeliveryNo")), refNo As Integer = CInt(del.Rows(0)("DeliveryRefNo"))
+        Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from JewelRepairSmith where OrderNo=@o and EntryPoint='REPAIR DELIVERY' and RecIssNo=@n and RefNo=@r and Total=350 and BillNo=@b", P("@o", "JR" & no), P("@n", delNo), P("@r", refNo), P("@b", del.Rows(0)("DeliveryBillNo")))))
+        ' The advance is used up; the balance of 250 is taken in cash.
+        Assert.Equal(0D, CDec(Exec("DDDDD2627", "select sum(case when RecIss='R' then Amount else -Amount end) from OutStanding where BillNo=@o and isnull(de,'')<>'Y'", P("@o", "JR" & no))))
+        Assert.Equal(250D, CDec(Exec("DDDDD2627", "select Amount from Collection where Flag='C' and RecIssNo=@n and RefNo=@r and TCusCode=@c", P("@n", delNo), P("@r", refNo), P("@c", cus))))
+        ' Show lists the delivery, newest first.
+        screen.RadioShow.Checked = True
+        screen.RadioShow.PerformClick()
+        Assert.Equal(delNo, CInt(screen.MsfView.Item(1, "BillNo")))
+        screen.Close()
+    End Sub
+
     ' ---- FrmRepairShop (MnuShopRepairIssue) ----------------------------------------------------
 
     <Fact>
