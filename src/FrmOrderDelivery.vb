@@ -195,8 +195,6 @@ Partial Public Class FrmOrderDelivery
     Private PrnBillNo, PrnBillType, PrnYearControl, PrnBillDate, PrnBillUpDate, PrnBillUpTime As String
     Private App_Journal_No As String
 
-    Private StrEstServer As String
-    Private StrEstTranDB As String
     Private OrderNo As String
     Private SRRef As String
     Private StrDueDate As String
@@ -217,7 +215,6 @@ Partial Public Class FrmOrderDelivery
     Private IntLineSet As Integer
     Private StartLine As Integer
     Private StockBranch As Integer
-    Private PRollNo As Integer
     Private PrintCashDenomination As Integer
     Private TaxSCnt As Integer
     Private TaxPCnt As Integer

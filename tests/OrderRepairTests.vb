@@ -417,6 +417,66 @@ Public Class OrderRepairTests
         screen.Close()
     End Sub
 
+    ' ---- FrmOrderDelivery (MnuOrderDelivery) --------------------------------------------------
+
+    <Fact>
+    Public Sub OrderDeliveryBillsTheOrderTakesTheAdvanceAndTheCash()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim no As Integer = Unique()
+        Dim cus As Integer = ReadyRepair(no, New Date(2026, 6, 16))
+        Exec("DDDDDMAIN", "update Customer set Oper_ShName=@s where cuscode=@c", P("@s", "OC" & no), P("@c", cus))
+        Exec("DDDDD2627", "update JewelOrder set OrderNo=@j,BillNo=@j where OrderNo=@o", P("@j", "JO" & no), P("@o", "JR" & no))
+        Exec("DDDDD2627", "insert into OutStanding (BillNo,OrderNo,CusCode,Amount,Weight,RecIss,RDate,de) values (@o,@o,@c,2000,0,'R','2026-06-16','N')", P("@o", "JO" & no), P("@c", cus))
+        Dim screen As FrmOrderDelivery
+        Using a As New MuaScreens.Answers("OK")
+            screen = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderDelivery)
+        End Using
+        ' The order is called up by its number and picked.
+        screen.TxtOrderNo.Text = "JO" & no
+        Run(screen, "TxtOrderNo_KeyDown", screen.TxtOrderNo, Enter())
+        Assert.Equal(2, screen.MsfOrder.Rows.Count)
+        screen.MsfOrder.Row = 1
+        Run(screen, "MsfOrder_KeyDown", screen.MsfOrder, Enter())
+        Assert.Equal("OC" & no, screen.TxtCusID.Text)
+        ' The made item, as the tag entry fills its line: 8.400 g at 6000, 3% tax.
+        With screen.MsfSA
+            .Item(1, 3) = "8.400" : .Item(1, 5) = "8.400" : .Item(1, 6) = "1" : .Item(1, 10) = "RP" & no & "`" & no : .Item(1, 11) = "RING " & no & "`" & no
+            .Item(1, 34) = "6000" : .Item(1, 36) = "50400" : .Item(1, 37) = "3" : .Item(1, 38) = "1512" : .Item(1, 39) = "51912" : .Item(1, 42) = "GOLD"
+            .Item(1, 46) = "I" : .Item(1, 76) = "1" : .Item(1, 94) = "51912"
+        End With
+        ' Leaving the grid totals the bill: the advance of 2000 comes off, the rest is cash.
+        Run(screen, "MsfSalEstimate_KeyDown", screen.MsfSA, New KeyEventArgs(Keys.Escape))
+        Assert.Equal("2000.00", screen.TxtAdvance.Text)
+        Assert.Equal("49912.00", screen.TxtCash.Text)
+        Run(screen, "TxtCash_KeyDown", screen.TxtCash, Enter())
+        screen.CboBranch.Text = screen.CboBranch.Items(0)
+        Using a As New Answers("Yes", "No")
+            screen.cmdSave.PerformClick()
+        End Using
+        Dim bill As DataTable = Rows("DDDDD2627", "select RecIssNo,RefNo from Sales where OrderNo=@o and EntryPoint='ORDER DELIVERY' and RecIss='I' and Total=51912 and NetWeight=8.4 and TCusCode=@c", P("@o", "JO" & no), P("@c", cus))
+        Assert.Equal(1, bill.Rows.Count)
+        Dim billNo As Integer = CInt(bill.Rows(0)("RecIssNo")), refNo As Integer = CInt(bill.Rows(0)("RefNo"))
+        Assert.Equal(49912D, CDec(Exec("DDDDD2627", "select Amount from Collection where Flag='C' and RecIssNo=@n and RefNo=@r", P("@n", billNo), P("@r", refNo))))
+        Assert.Equal(2000D, CDec(Exec("DDDDD2627", "select Amount from Collection where Flag='OR' and RecIssNo=@n and RefNo=@r", P("@n", billNo), P("@r", refNo))))
+        Assert.Equal(0D, CDec(Exec("DDDDD2627", "select sum(case when RecIss='R' then Amount else -Amount end) from OutStanding where BillNo=@o and isnull(de,'')<>'Y'", P("@o", "JO" & no))))
+        Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from JewelOrder where OrderNo=@o and Delivered='Y' and DeliveryNo=@n and DeliveryRefNo=@r", P("@o", "JO" & no), P("@n", billNo), P("@r", refNo))))
+        screen.Close()
+    End Sub
+
+    <Fact>
+    Public Sub OrderDeliveryRefusesABillWithoutItsCustomer()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As FrmOrderDelivery
+        Using a As New MuaScreens.Answers("OK")
+            screen = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderDelivery)
+        End Using
+        Using a As New MuaScreens.Answers("OK")
+            screen.cmdSave.PerformClick()
+            Assert.Contains("Invalid Customer", a.Shown)
+        End Using
+        screen.Close()
+    End Sub
+
     ' ---- FrmRepairShop (MnuShopRepairIssue) ----------------------------------------------------
 
     <Fact>
