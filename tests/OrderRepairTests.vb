@@ -104,6 +104,21 @@ Public Class OrderRepairTests
         Return screen
     End Function
 
+    ''' <summary>The status and advance the order report (FrmOrderReport, all orders) shows for an order booked on day.</summary>
+    Private Shared Function OrderReportRow(ByVal f As MainForm, ByVal orderNo As Integer, ByVal day As Date) As String
+        Dim all As FrmOrderReport = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderReport)
+        all.DtpFrDate.Value = day : all.DtpToDate.Value = day : all.RadioAll.Checked = True
+        Using a As New MuaScreens.Answers("OK")
+            all.CmdOK.PerformClick()
+        End Using
+        Dim found As String = ""
+        For i As Integer = 1 To all.Msf.Rows.Count - 1
+            If Trim(CStr(all.Msf.Item(i, "OrderNo") & "")) = CStr(orderNo) Then found = Trim(CStr(all.Msf.Item(i, "Status") & "")) & " " & Val(all.Msf.Item(i, "Adv_Amt") & "")
+        Next
+        all.Close()
+        Return found
+    End Function
+
     ' ---- FrmRepairReport -------------------------------------------------------------------
 
     <Fact>
@@ -225,6 +240,7 @@ Public Class OrderRepairTests
         Dim issueNo As Integer = CInt(Exec("DDDDD2627", "select RecIssNo from JewelRepairSmith where OrderNo=@o and EntryPoint='ORDER SMITH ISSUE' and RecIss='I' and CusCode=@s and Weight=5.5 and BillNo like 'SI%'", P("@o", "JO" & no), P("@s", smith)))
         Assert.Equal(smith, CInt(Exec("DDDDD2627", "select SmithCode from JewelOrder where OrderNo=@o and SIRecIssNo=@i and SIDate is not null", P("@o", "JO" & no), P("@i", issueNo))))
         screen.Close()
+        Assert.Equal("SMITH 0", OrderReportRow(f, no, New Date(2026, 6, 6)))
     End Sub
 
     ' ---- FrmRepairSmithReceipt (MnuRepairReceipt) ---------------------------------------------
@@ -294,6 +310,7 @@ Public Class OrderRepairTests
         Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from JewelOrder where OrderNo=@o and SRRecIssNo=@i and SRDate is not null and TagGrsWeight=8.4 and Wastage=0.4", P("@o", "JO" & no), P("@i", recNo))))
         Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from DPurchase where CusCode=@s and RecIssNo=@i and Amount=900 and PureWeight=0.4 and EntryPoint='ORDER SMITH RECEIPT'", P("@s", smith), P("@i", recNo))))
         screen.Close()
+        Assert.Equal("READY 0", OrderReportRow(f, no, New Date(2026, 6, 9)))
     End Sub
 
     ' ---- FrmRepairSmithIssueMulty (MnuRepairReIssue) -----------------------------------------
@@ -461,6 +478,7 @@ Public Class OrderRepairTests
         Assert.Equal(0D, CDec(Exec("DDDDD2627", "select sum(case when RecIss='R' then Amount else -Amount end) from OutStanding where BillNo=@o and isnull(de,'')<>'Y'", P("@o", "JO" & no))))
         Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from JewelOrder where OrderNo=@o and Delivered='Y' and DeliveryNo=@n and DeliveryRefNo=@r", P("@o", "JO" & no), P("@n", billNo), P("@r", refNo))))
         screen.Close()
+        Assert.Equal("DELIVERED 0", OrderReportRow(f, no, New Date(2026, 6, 16)))
     End Sub
 
     <Fact>
@@ -475,6 +493,90 @@ Public Class OrderRepairTests
             Assert.Contains("Invalid Customer", a.Shown)
         End Using
         screen.Close()
+    End Sub
+
+    ' ---- FrmOrderBooking, FrmOrderAdvance and the order reports ---------------------------------
+
+    <Fact>
+    Public Sub OrderBookedWithAdvancesShowsInTheOrderReports()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim no As Integer = Unique(), cus As Integer = 700000 + Unique() Mod 290000
+        Exec("DDDDDMAIN", "insert into Customer (cuscode,CusName,Oper_ShName,de) values (@c,@n,@s,'N')", P("@c", cus), P("@n", "ORDER CUSTOMER " & no), P("@s", "OB" & no))
+        Exec("DDDDDMAIN", "insert into Product (ProCode,ProName,Metal) values (@n,@p,'G')", P("@n", no), P("@p", "OP" & no))
+        Exec("DDDDDMAIN", "insert into SubProduct (SubCode,ProCode,SubProName) values (@n,@n,@p)", P("@n", no), P("@p", "CHAIN " & no))
+        Exec("DDDDDMAIN", "if not exists (select * from PARAMCONTROL where ParamCode='CASHCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('CASHCODE',1)")
+        Dim booking As FrmOrderBooking = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderBooking)
+        booking.TxtCusID.Text = "OB" & no
+        Run(booking, "TxtCusID_KeyDown", booking.TxtCusID, Enter())
+        Assert.Equal("ORDER CUSTOMER " & no, booking.LblCusName.Text)
+        With booking.MsfSA
+            .Item(1, 1) = "CHAIN " & no & "`" & no : .Item(1, 2) = "1" : .Item(1, 3) = "10.500" : .Item(1, 4) = "0.500" : .Item(1, 6) = "6000" : .Item(1, 8) = "24 INCH"
+            .Row = 1 : .Col = 6
+            Run(booking, "MsfSA_KeyDown", booking.MsfSA, Enter())
+            Assert.Equal("10.000", .Item(1, 5)) : Assert.Equal("60000.00", .Item(1, 7))
+        End With
+        booking.TxtAdvance.Text = "1000"
+        Using a As New Answers("Yes", "OK")
+            booking.cmdSave.PerformClick()
+        End Using
+        Dim order As DataTable = Rows("DDDDD2627", "select RecIssNo,OrderNo,RDate from JewelOrder where TCusCode=@c and OrderNo like 'JO%' and RecIss='R' and Weight=10.5 and NetWeight=10 and Amount=60000 and Metal='G' and Remarks='24 INCH'", P("@c", cus))
+        Assert.Equal(1, order.Rows.Count)
+        Dim orderNo As Integer = CInt(order.Rows(0)("RecIssNo")), day As Date = CDate(order.Rows(0)("RDate"))
+        Assert.Equal(0.5D, CDec(Exec("DDDDD2627", "select DiaStnWt from JewelOrderStone where OrderNo=@o", P("@o", order.Rows(0)("OrderNo")))))
+        ' A second advance against the order number.
+        Dim advance As FrmOrderAdvance = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderAdvance)
+        advance.TxtOrderNo.Text = CStr(orderNo)
+        Run(advance, "TxtOrderNo_KeyDown", advance.TxtOrderNo, Enter())
+        Assert.Equal(1, advance.Msf.Rows.Count - 1)
+        advance.TxtAmount.Text = "500"
+        Using a As New Answers("Yes", "OK")
+            advance.cmdSave.PerformClick()
+        End Using
+        Assert.Equal(1500D, CDec(Exec("DDDDD2627", "select sum(case when RecIss='R' then Amount else -Amount end) from OutStanding where OrderNo=@o and isnull(de,'')<>'Y'", P("@o", order.Rows(0)("OrderNo")))))
+        Assert.Equal(1500D, CDec(Exec("DDDDD2627", "select sum(Amount) from Collection where Flag='C' and TCusCode=@c", P("@c", cus))))
+        advance.Close()
+        ' The booking report lists it with the advance held; the order report shows it booked.
+        Dim report As FrmOrderBookingReport = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderBookingReport)
+        report.DtpFrDate.Value = day : report.DtpToDate.Value = day
+        report.CmdView.PerformClick()
+        Dim row As Integer = -1
+        For i As Integer = 1 To report.Msf.Rows.Count - 1
+            If CInt(report.Msf.Item(i, "OrderNo")) = orderNo Then row = i
+        Next
+        Assert.True(row > 0)
+        Assert.Equal(1500D, CDec(report.Msf.Item(row, "Advance")))
+        report.Close()
+        Assert.Equal("BOOKING 1500", OrderReportRow(f, orderNo, day))
+        booking.Close()
+    End Sub
+
+    <Fact>
+    Public Sub OrderScreensRefuseAMissingCustomerOrderOrDate()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim booking As FrmOrderBooking = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderBooking)
+        booking.MsfSA.Item(1, 3) = "5"
+        Using a As New MuaScreens.Answers("OK")
+            booking.cmdSave.PerformClick()
+            Assert.Contains("Invalid Customer", a.Shown)
+        End Using
+        booking.Close()
+        Dim advance As FrmOrderAdvance = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderAdvance)
+        advance.TxtOrderNo.Text = "JO-NONE"
+        Using a As New MuaScreens.Answers("OK")
+            Run(advance, "TxtOrderNo_KeyDown", advance.TxtOrderNo, Enter())
+            advance.TxtAmount.Text = "100"
+            advance.cmdSave.PerformClick()
+            Assert.Equal({"Invalid Order No", "Invalid Order No"}, a.Shown.ToArray())
+        End Using
+        Assert.True(advance.Visible)
+        advance.Close()
+        Dim delivered As FrmOrderDeliveredReport = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderDeliveredReport)
+        delivered.DtpFrDate.Value = New Date(2026, 7, 2) : delivered.DtpToDate.Value = New Date(2026, 7, 1)
+        Using a As New MuaScreens.Answers("OK")
+            delivered.CmdView.PerformClick()
+            Assert.Contains("Invalid Date", a.Shown)
+        End Using
+        delivered.Close()
     End Sub
 
     ' ---- FrmRepairShop (MnuShopRepairIssue) ----------------------------------------------------
