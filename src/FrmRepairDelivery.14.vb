@@ -12,7 +12,7 @@ Partial Public Class FrmRepairDelivery
     ''' receipt use CntPoint * 20 + TopS, so the same value means a different height depending on
     ''' which multiplier follows it.
     ''' </summary>
-    Private Sub SKPrint1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint1.PrintPage
+    Private Sub SKPrint1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint1.PrintPage, SKPrint.PrintPage
         Dim PrintText As String = ""
         Dim ShowAdd As Boolean = False
         Dim ShopSettingTransPrint As SqlDataReader

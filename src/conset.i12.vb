@@ -45,4 +45,38 @@ Partial Module conset
         Return Dt
     End Function
 
+    ''' <summary>
+    ''' The lines of the bill chosen in a repair or order screen's Show list (its BillNos, RefNo and
+    ''' RDate) from JewelRepairSmith, back into the screen's item grid in the columns the repair
+    ''' screens share (product, weights, work, repair and order numbers, wastage, added weight, the
+    ''' two charge columns named by Charges, rate, amount, discount). Returns the bill's party.
+    ''' </summary>
+    Public Function ShowRepairSmithBill(ByVal View As C1.Win.C1FlexGrid.C1FlexGrid, ByVal Grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal Charges As String) As Double
+        Dim Da As New SqlDataAdapter("select (select top 1 SubShName from " & MAINDB & ".Dbo.SubProduct where SubCode=E.SubCode) SubShName,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=E.SubCode) SubProName," &
+                                     "(select top 1 RecIssNo from JewelOrder where OrderNo=E.OrderNo) RepairNo," & Charges & ",E.* from JewelRepairSmith E where isnull(de,'')<>'Y' and BillNo=@BillNo and isnull(RefNo,0)=@RefNo and RDate=@RDate order by IntlineSet", TranStr)
+        Da.SelectCommand.Parameters.AddWithValue("@BillNo", View.Item(View.Row, "BillNos") & "")
+        Da.SelectCommand.Parameters.AddWithValue("@RefNo", Val(View.Item(View.Row, "RefNo") & ""))
+        Da.SelectCommand.Parameters.AddWithValue("@RDate", CDate(View.Item(View.Row, "RDate")).Date)
+        Dim Dt As New DataTable
+        Da.Fill(Dt)
+        Dim Party As Double = 0
+        Grid.Rows.Count = 1
+        For Each R As DataRow In Dt.Rows
+            Grid.Rows.Count += 1
+            Dim I As Integer = Grid.Rows.Count - 1
+            Dim Cells() As Object = {I, R("SubShName") & "", R("SubProName") & "", Val(R("Pieces") & ""), Format(Val(R("Weight") & ""), "0.000"), Format(Val(R("LessWeight") & ""), "0.000"), Format(Val(R("NetWeight") & ""), "0.000"),
+                                     R("Remarks") & "", Val(R("RepairNo") & ""), R("DueDate"), Val(R("ProCode") & ""), Val(R("SubCode") & ""), R("Metal") & "", R("Categorycode") & "", R("OrderNo") & "", Val(R("StoneLine") & "")}
+            For C As Integer = 0 To Cells.Length - 1
+                Grid.Item(I, C) = Cells(C)
+            Next
+            Grid.Item(I, 21) = Format(Val(R("Wastage") & ""), "0.000") : Grid.Item(I, 22) = Format(Val(R("TagGrsWeight") & ""), "0.000")
+            Grid.Item(I, 23) = Format(Val(R("Wastage") & "") + Val(R("TagGrsWeight") & ""), "0.000")
+            Grid.Item(I, 24) = Format(Val(R(3) & ""), "0.00") : Grid.Item(I, 25) = Format(Val(R(4) & ""), "0.00")
+            Grid.Item(I, 26) = Format(Val(R("Rate") & ""), "0.00") : Grid.Item(I, 27) = Format(Val(R("Amount") & "") + Val(R("Discount") & ""), "0.00")
+            If Grid.Cols.Count > 28 And Grid.Item(0, 28) & "" = "Discount" Then Grid.Item(I, 28) = Format(Val(R("Discount") & ""), "0.00")
+            Party = Val(R("CusCode") & "")
+        Next
+        Return Party
+    End Function
+
 End Module

@@ -431,6 +431,11 @@ Public Class OrderRepairTests
         screen.RadioShow.Checked = True
         screen.RadioShow.PerformClick()
         Assert.Equal(delNo, CInt(screen.MsfView.Item(1, "BillNo")))
+        ' Choosing it brings its lines back.
+        screen.MsfView.Row = 1
+        Assert.Equal("JR" & no, screen.MsfSA.Item(1, 14))
+        Assert.Equal("400.00", screen.MsfSA.Item(1, 27))
+        Assert.Equal(CStr(cus), screen.TxtCusCode.Text)
         screen.Close()
     End Sub
 
