@@ -122,7 +122,7 @@ Partial Public Class FrmOrderDelivery
             Cmd.Parameters.AddWithValue("@Updated", Now.Date)
             Cmd.Parameters.AddWithValue("@UpTime", Now.Hour & ":" & Now.Minute & ":" & Now.Second)
             Cmd.Parameters.AddWithValue("@OrderNo", Trim(TxtOrderNo.Text))
-            For Each P As String In {"@TagId", "@BillType", "@OpenCloseSet", "@DealerTagID", "@Remarks", "@Categorycode", "@Metal", "@TaxType", "@BillRemarks", "@RecIss", "@Flag", "@ChqNo", "@Remarks1", "@SavNo"}
+            For Each P As String In {"@TagId", "@BillType", "@OpenCloseSet", "@DealerTagID", "@Remarks", "@Categorycode", "@Metal", "@TaxType", "@BillRemarks", "@RecIss"}
                 Cmd.Parameters.AddWithValue(P, "")
             Next
             Cmd.Parameters("@TaxType").Value = Trim(CboTaxType.Text)
@@ -158,39 +158,15 @@ Partial Public Class FrmOrderDelivery
                 Next
             Next
 
-            ' The payments: (account, amount, flag, receipt/issue, cheque or card no., bank, savings no.)
-            Dim Pays As New List(Of Object())
-            For Each It As ListViewItem In LstCollection.Items
-                Pays.Add({It.SubItems(1).Text, It.SubItems(2).Text, It.SubItems(3).Text, It.SubItems(4).Text, "", "", ""})
-            Next
-            For Each Lst As ListView In {LstCreditCard, LstBank}
-                For Each It As ListViewItem In Lst.Items
-                    Pays.Add({It.SubItems(8).Text, It.SubItems(2).Text, It.SubItems(10).Text, It.SubItems(3).Text, It.SubItems(4).Text, It.SubItems(1).Text, ""})
-                Next
-            Next
-            For Each It As ListViewItem In LstChit.Items
-                Pays.Add({It.SubItems(8).Text, It.SubItems(2).Text, "CH", It.SubItems(3).Text, "", It.SubItems(6).Text, It.SubItems(1).Text})
-                Cmd.Parameters("@SavNo").Value = Trim(It.SubItems(1).Text)
-                Cmd.CommandText = "update SavMaster set Transfered='',OnLineAdjt='Y',OnBranch=" & Branch & ",OnRecIssNo=" & RecIssNo & ",OnRefNo=" & RefNo & ",OnUpDated=@Updated,OnYearControl=@YearControl,OnNode_Id=@Node_Id where isnull(de,'')<>'Y' and isnull(OnRefNo,0)=0 and SavNo=@SavNo"
-                Cmd.ExecuteNonQuery()
-            Next
             Dim Advance As Double = Val(TxtAdvance.Text)
+            Dim Extra As New List(Of Object())
             If Advance > 0 Then
-                Pays.Add({Val(SKPARAMCONTROL("CASHCODE", "ParamLong")), Advance, "OR", "I", "", "", ""})
+                Extra.Add({Val(SKPARAMCONTROL("CASHCODE", "ParamLong")), Advance, "OR", "I"})
                 Cmd.CommandText = "insert into OutStanding(Amount,Weight,CusCode,RecIss,BillNo,YearControl,Node_Id,CashCounterCode,RDate,RefNo,RecIssNo,Branch,upStaff,updated,uptime,edi,de,EntryPoint,OrderNo) select " & Format(Advance, "0.00") & ",0," & Val(TxtCusCode.Text) & ",'I'," &
                                   "(select top 1 BillNo from JewelOrder where OrderNo=@OrderNo),@YearControl,@Node_Id,@CashCounterCode,@RDate," & RefNo & "," & RecIssNo & "," & Branch & "," & Val(lblUserCode.Text) & ",@Updated,@UpTime,'N','N','ORDER DELIVERY',@OrderNo"
                 Cmd.ExecuteNonQuery()
             End If
-            For Each Pay As Object() In Pays
-                If Val(Pay(1)) = 0 Then Continue For
-                Cmd.Parameters("@Flag").Value = Trim(Pay(2))
-                Cmd.Parameters("@RecIss").Value = Trim(Pay(3))
-                Cmd.Parameters("@ChqNo").Value = Trim(Pay(4))
-                Cmd.Parameters("@Remarks1").Value = Trim(Pay(5))
-                Cmd.Parameters("@SavNo").Value = Trim(Pay(6))
-                Cmd.CommandText = "insert into Collection(CusCode,Amount,Flag,RecIss,ChqNo,Remarks1,SavNo,BillType,ProjectCode" & CommonCols & ") values (" & Val(Pay(0)) & "," & Format(Val(Pay(1)), "0.00") & ",@Flag,@RecIss,@ChqNo,@Remarks1,@SavNo,'OD',4" & Common & ")"
-                Cmd.ExecuteNonQuery()
-            Next
+            SaveBillPayments(Cmd, LstCollection, LstCreditCard, LstBank, LstChit, Extra, "OD", ",ProjectCode" & CommonCols, ",4" & Common, Branch, RecIssNo, RefNo)
 
             Cmd.CommandText = "Update JewelOrder set Transfered='',Delivered='Y',DeliveryDate=@RDate,DeliveryNo=" & RecIssNo & ",DeliveryBillNo=@BillNo,DeliveryRefNo=" & RefNo & ",DeliveryYearControl=@YearControl," &
                               "DeliveryBranch=" & Branch & ",DeliveryCashCounterCode=@CashCounterCode,DeliveryNode_ID=@Node_Id,DeliveryUpStaff=" & Val(lblUserCode.Text) & " where OrderNo=@OrderNo and isnull(de,'')<>'Y' and isnull(DeliveryDate,'')=''"

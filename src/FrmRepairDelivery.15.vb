@@ -97,8 +97,8 @@ Partial Public Class FrmRepairDelivery
     ''' repair's JewelOrder line marked delivered (DeliveryNo, DeliveryBillNo, DeliveryRefNo,
     ''' DeliveryDate, DeliveryYearControl, DeliveryBranch, counter, node and staff; the charge
     ''' and discount); the advance taken against the repair (an OutStanding issue of the repair's
-    ''' bill, and a Collection row 'OR') and the balance in cash (Collection 'C'); all in one
-    ''' transaction.
+    ''' bill, and a Collection row 'OR') and the tenders as SaveBillPayments writes them (the
+    ''' balance in cash where none were entered); all in one transaction.
     ''' </summary>
     Private Sub save()
         Dim BillCon As SqlConnection = Nothing
@@ -181,11 +181,11 @@ Partial Public Class FrmRepairDelivery
                                   Replace(Common, ",@BillNo,", ",(select top 1 BillNo from JewelOrder where OrderNo=@OrderNo),")
                 Cmd.ExecuteNonQuery()
             End If
-            For Each Part As KeyValuePair(Of String, Double) In {New KeyValuePair(Of String, Double)("OR", Advance), New KeyValuePair(Of String, Double)("C", Total - Advance)}
-                If Part.Value <= 0 Then Continue For
-                Cmd.CommandText = "insert into Collection(Flag,Amount,CusCode,TCusCode,OrderNo,RecIss,BillType" & CommonCols & ") values ('" & Part.Key & "'," & Format(Part.Value, "0.00") & "," & CashCode & "," & Val(TxtCusCode.Text) & ",@OrderNo,'I','RE'" & Common & ")"
-                Cmd.ExecuteNonQuery()
-            Next
+            ' The tenders entered (cash, cards, cheques, chits) or, where none were, the balance in cash.
+            Dim Extra As New List(Of Object())
+            If Advance > 0 Then Extra.Add({CashCode, Advance, "OR", "I"})
+            If LstCollection.Items.Count + LstCreditCard.Items.Count + LstBank.Items.Count + LstChit.Items.Count = 0 Then Extra.Add({CashCode, Total - Advance, "C", "I"})
+            SaveBillPayments(Cmd, LstCollection, LstCreditCard, LstBank, LstChit, Extra, "RE", CommonCols & ",TCusCode,OrderNo", Common & "," & Val(TxtCusCode.Text) & ",@OrderNo", Branch, Val(TxtRecIssNo.Text), RefNo)
             Trans.Commit()
         Catch ex As Exception
             If Begun Then Trans.Rollback()

@@ -79,4 +79,50 @@ Partial Module conset
         Return Party
     End Function
 
+    ''' <summary>
+    ''' The payments of a bill into Collection, as the bill screens' Show, print and delete read
+    ''' them: the tenders of LstCollection (account, amount, flag, receipt/issue), the cards and
+    ''' cheques (account, amount, flag, receipt/issue, number, bank) and the savings chits ('CH',
+    ''' their SavMaster marked adjusted to this bill), then Extra (account, amount, flag,
+    ''' receipt/issue). Cols and Vals are the rest of each row (bill, date, numbers, branch...);
+    ''' Cmd is the caller's open command and carries @Updated, @YearControl and @Node_Id.
+    ''' </summary>
+    Public Sub SaveBillPayments(ByVal Cmd As SqlCommand, ByVal LstCollection As ListView, ByVal LstCreditCard As ListView, ByVal LstBank As ListView, ByVal LstChit As ListView, ByVal Extra As List(Of Object()),
+                                ByVal BillType As String, ByVal Cols As String, ByVal Vals As String, ByVal Branch As Double, ByVal RecIssNo As Double, ByVal RefNo As Double)
+        Dim Pays As New List(Of Object())
+        For Each It As ListViewItem In LstCollection.Items
+            Pays.Add({It.SubItems(1).Text, It.SubItems(2).Text, It.SubItems(3).Text, It.SubItems(4).Text, "", "", ""})
+        Next
+        For Each Lst As ListView In {LstCreditCard, LstBank}
+            For Each It As ListViewItem In Lst.Items
+                Pays.Add({It.SubItems(8).Text, It.SubItems(2).Text, It.SubItems(10).Text, It.SubItems(3).Text, It.SubItems(4).Text, It.SubItems(1).Text, ""})
+            Next
+        Next
+        For Each P As String In {"@PayFlag", "@PayRecIss", "@PayChqNo", "@PayBank", "@PaySavNo"}
+            Cmd.Parameters.AddWithValue(P, "")
+        Next
+        For Each It As ListViewItem In LstChit.Items
+            Pays.Add({It.SubItems(8).Text, It.SubItems(2).Text, "CH", It.SubItems(3).Text, "", It.SubItems(6).Text, It.SubItems(1).Text})
+            Cmd.Parameters("@PaySavNo").Value = Trim(It.SubItems(1).Text)
+            Cmd.CommandText = "update SavMaster set Transfered='',OnLineAdjt='Y',OnBranch=" & Branch & ",OnRecIssNo=" & RecIssNo & ",OnRefNo=" & RefNo & ",OnUpDated=@Updated,OnYearControl=@YearControl,OnNode_Id=@Node_Id where isnull(de,'')<>'Y' and isnull(OnRefNo,0)=0 and SavNo=@PaySavNo"
+            Cmd.ExecuteNonQuery()
+        Next
+        For Each Pay As Object() In Extra
+            Pays.Add({Pay(0), Pay(1), Pay(2), Pay(3), "", "", ""})
+        Next
+        For Each Pay As Object() In Pays
+            If Val(Pay(1)) = 0 Then Continue For
+            Cmd.Parameters("@PayFlag").Value = Trim(Pay(2))
+            Cmd.Parameters("@PayRecIss").Value = Trim(Pay(3))
+            Cmd.Parameters("@PayChqNo").Value = Trim(Pay(4))
+            Cmd.Parameters("@PayBank").Value = Trim(Pay(5))
+            Cmd.Parameters("@PaySavNo").Value = Trim(Pay(6))
+            Cmd.CommandText = "insert into Collection(CusCode,Amount,Flag,RecIss,ChqNo,Remarks1,SavNo,BillType" & Cols & ") values (" & Val(Pay(0)) & "," & Format(Val(Pay(1)), "0.00") & ",@PayFlag,@PayRecIss,@PayChqNo,@PayBank,@PaySavNo,'" & BillType & "'" & Vals & ")"
+            Cmd.ExecuteNonQuery()
+        Next
+        For Each P As String In {"@PayFlag", "@PayRecIss", "@PayChqNo", "@PayBank", "@PaySavNo"}
+            Cmd.Parameters.RemoveAt(P)
+        Next
+    End Sub
+
 End Module
