@@ -6,22 +6,7 @@ Imports OBVITO
 ' numbers and reads back only those.
 Public Class OrderRepairTests
 
-    Private Const Master As String = "Data Source=127.0.0.1,14330;User ID=sa;Password=obvito;Initial Catalog="
-
-    Private Shared Function Exec(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter) As Object
-        Using con As New SqlConnection(Master & db)
-            con.Open()
-            Dim cmd As New SqlCommand(sql, con)
-            cmd.Parameters.AddRange(params)
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
-
-    Private Shared Function P(ByVal name As String, ByVal value As Object) As SqlParameter
-        Return New SqlParameter(name, value)
-    End Function
-
-    ''' <summary>A number no other test run uses, for order and bill numbers.</summary>
+    ''' <summary>A number no other run of these tests uses for ten days, for order, bill and product numbers.</summary>
     Private Shared Function Unique() As Integer
         Return CInt((DateTime.UtcNow.Ticks \ 10000) Mod 900000000) + 1000
     End Function
@@ -35,72 +20,18 @@ Public Class OrderRepairTests
         Return n
     End Function
 
-    ''' <summary>Runs one of the screen's own (private) handlers, as its control would.</summary>
-    Private Shared Sub Run(ByVal screen As Object, ByVal name As String, ParamArray args() As Object)
-        screen.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(screen, args)
-    End Sub
-
-    Private Shared Function Enter() As KeyEventArgs
-        Return New KeyEventArgs(Keys.Enter)
-    End Function
-
-    ''' <summary>
-    ''' Answers the message boxes the screen shows, in order, by pressing the button with the given
-    ''' caption ("Yes", "No", "OK"); Shown collects the answers given.
-    ''' </summary>
-    Private NotInheritable Class Answers
-        Implements IDisposable
-        Private ReadOnly _timer As New Timer With {.Interval = 200}
-        Private ReadOnly _answers As New Queue(Of String)
-        Public ReadOnly Shown As New List(Of String)
-        Public Sub New(ParamArray answers() As String)
-            For Each a In answers : _answers.Enqueue(a) : Next
-            AddHandler _timer.Tick, AddressOf Tick
-            _timer.Start()
-        End Sub
-        Private Sub Tick(sender As Object, e As EventArgs)
-            For Each frm As Form In Application.OpenForms
-                If frm.Visible AndAlso frm.GetType().Name.Contains("MessageBox") Then
-                    Dim want As String = If(_answers.Count > 0, _answers.Peek(), "OK")
-                    For Each b As Button In Buttons(frm)
-                        If Replace(b.Text, "&", "") = want Then
-                            If _answers.Count > 0 Then _answers.Dequeue()
-                            Shown.Add(want)
-                            b.PerformClick()
-                            Return
-                        End If
-                    Next
-                End If
-            Next
-        End Sub
-        Private Shared Iterator Function Buttons(ByVal c As Control) As IEnumerable(Of Button)
-            For Each child As Control In c.Controls
-                If TypeOf child Is Button Then Yield CType(child, Button)
-                For Each b In Buttons(child) : Yield b : Next
-            Next
-        End Function
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _timer.Stop() : _timer.Dispose()
-        End Sub
-    End Class
-
     ''' <summary>A repair (order number JR...) or an order (JO...) booked and not yet with a smith.</summary>
     Private Shared Sub BookRepair(ByVal no As Integer, ByVal day As Date, Optional ByVal weight As Double = 3.2, Optional ByVal prefix As String = "JR")
         ' Its own product and item, named after the number.
-        Exec("DDDDDMAIN", "insert into Product (ProCode,ProName) values (@n,@p)", P("@n", no), P("@p", "RP" & no))
-        Exec("DDDDDMAIN", "insert into SubProduct (SubCode,ProCode,SubShName,SubProName) values (@n,@n,@s,@p)", P("@n", no), P("@s", "RS" & no), P("@p", "RING " & no))
-        Exec("DDDDD2627", "insert into JewelOrder (OrderNo,RecIssNo,BillNo,RDate,DueDate,Metal,Weight,NetWeight,LessWeight,Pieces,Amount,Total,RecIss,StoneLine,TCusCode,Branch,SubCode,ProCode,Remarks,YearControl,RefNo) values (@o,@n,@o,@d,@d,'GOLD',@w,@w,0,1,700,700,'R',1,0,1,@n,@n,'POLISH','2627',1)",
+        Scalar("DDDDDMAIN", "insert into Product (ProCode,ProName) values (@n,@p)", P("@n", no), P("@p", "RP" & no))
+        Scalar("DDDDDMAIN", "insert into SubProduct (SubCode,ProCode,SubShName,SubProName) values (@n,@n,@s,@p)", P("@n", no), P("@s", "RS" & no), P("@p", "RING " & no))
+        Scalar("DDDDD2627", "insert into JewelOrder (OrderNo,RecIssNo,BillNo,RDate,DueDate,Metal,Weight,NetWeight,LessWeight,Pieces,Amount,Total,RecIss,StoneLine,TCusCode,Branch,SubCode,ProCode,Remarks,YearControl,RefNo) values (@o,@n,@o,@d,@d,'GOLD',@w,@w,0,1,700,700,'R',1,0,1,@n,@n,'POLISH','2627',1)",
              P("@o", prefix & no), P("@n", no), P("@d", day), P("@w", weight))
     End Sub
 
-    ''' <summary>Opens a screen as its menu handler does (Picture1 hidden, VISIBLES, Show).</summary>
+    ''' <summary>Opens a screen as its menu handler does (OpenAsMenu) and hands it back.</summary>
     Private Shared Function Open(Of T As Form)(ByVal f As MainForm, ByVal screen As T) As T
-        f.Picture1.Visible = False : f.VISIBLES()
-        If screen.Visible = False Then
-            screen.Show()
-        Else
-            screen.WindowState = FormWindowState.Normal : screen.BringToFront()
-        End If
+        OpenAsMenu(f, screen)
         Return screen
     End Function
 
@@ -108,7 +39,7 @@ Public Class OrderRepairTests
     Private Shared Function OrderReportRow(ByVal f As MainForm, ByVal orderNo As Integer, ByVal day As Date) As String
         Dim all As FrmOrderReport = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderReport)
         all.DtpFrDate.Value = day : all.DtpToDate.Value = day : all.RadioAll.Checked = True
-        Using a As New MuaScreens.Answers("OK")
+        Using a As New Answers("OK")
             all.CmdOK.PerformClick()
         End Using
         Dim found As String = ""
@@ -126,7 +57,7 @@ Public Class OrderRepairTests
         Dim f As MainForm = StartTests.MainWindow()
         Dim no As Integer = Unique()
         Dim day As New Date(2026, 6, 3)
-        Exec("DDDDD2627", "insert into JewelOrder (OrderNo,RecIssNo,BillNo,RDate,Metal,Weight,Pieces,Amount,Total,RecIss,StoneLine,TCusCode,Branch) values (@o,@n,@o,@d,'GOLD',4.5,1,700,700,'R',1,0,1)",
+        Scalar("DDDDD2627", "insert into JewelOrder (OrderNo,RecIssNo,BillNo,RDate,Metal,Weight,Pieces,Amount,Total,RecIss,StoneLine,TCusCode,Branch) values (@o,@n,@o,@d,'GOLD',4.5,1,700,700,'R',1,0,1)",
              P("@o", "JR" & no), P("@n", no), P("@d", day))
         ' As MnuRepairReportAll would open it (the menu item has no handler yet).
         f.Picture1.Visible = False : f.VISIBLES()
@@ -136,7 +67,7 @@ Public Class OrderRepairTests
         screen.RadioWODelivered.Checked = True
         Using boxes As New Answers("OK")
             screen.CmdOK.PerformClick()
-            Assert.Equal({"OK"}, boxes.Shown.ToArray())
+            Assert.Single(boxes.Shown)
         End Using
         Assert.Equal(1, GridRowsWith(screen.Msf, "OrderNo", CStr(no)))
         Assert.Equal(1, GridRowsWith(screen.Msf, "CusName", "BOOKING"))
@@ -173,8 +104,8 @@ Public Class OrderRepairTests
         Using a As New Answers("Yes", "OK")
             screen.cmdSave.PerformClick()
         End Using
-        Dim issueNo As Integer = CInt(Exec("DDDDD2627", "select RecIssNo from JewelRepairSmith where OrderNo=@o and EntryPoint='REPAIR SMITH ISSUE' and RecIss='I' and CusCode=@s and Weight=3.2", P("@o", "JR" & no), P("@s", smith)))
-        Assert.Equal(smith, CInt(Exec("DDDDD2627", "select SmithCode from JewelOrder where OrderNo=@o and SIRecIssNo=@i and SIDate is not null", P("@o", "JR" & no), P("@i", issueNo))))
+        Dim issueNo As Integer = CInt(Scalar("DDDDD2627", "select RecIssNo from JewelRepairSmith where OrderNo=@o and EntryPoint='REPAIR SMITH ISSUE' and RecIss='I' and CusCode=@s and Weight=3.2", P("@o", "JR" & no), P("@s", smith)))
+        Assert.Equal(smith, CInt(Scalar("DDDDD2627", "select SmithCode from JewelOrder where OrderNo=@o and SIRecIssNo=@i and SIDate is not null", P("@o", "JR" & no), P("@i", issueNo))))
         ' The next number is proposed for the next issue.
         Assert.Equal(CStr(issueNo + 1), screen.TxtRecIssNo.Text)
         ' Show lists the issue; choosing it loads its items back.
@@ -198,12 +129,12 @@ Public Class OrderRepairTests
         BookRepair(no, New Date(2026, 6, 5))
         Dim screen As FrmRepairSmithIssue = PickRepairsForSmith(f, no, smith)
         ' Meanwhile another workstation issues it.
-        Exec("DDDDD2627", "update JewelOrder set SIDate='2026-06-05',SmithCode=1 where OrderNo=@o", P("@o", "JR" & no))
+        Scalar("DDDDD2627", "update JewelOrder set SIDate='2026-06-05',SmithCode=1 where OrderNo=@o", P("@o", "JR" & no))
         Using a As New Answers("OK")
             screen.cmdSave.PerformClick()
             Assert.Equal(1, a.Shown.Count)
         End Using
-        Assert.Equal(0, CInt(Exec("DDDDD2627", "select count(*) from JewelRepairSmith where OrderNo=@o", P("@o", "JR" & no))))
+        Assert.Equal(0, CInt(Scalar("DDDDD2627", "select count(*) from JewelRepairSmith where OrderNo=@o", P("@o", "JR" & no))))
         screen.Close()
     End Sub
 
@@ -215,7 +146,7 @@ Public Class OrderRepairTests
         Dim no As Integer = Unique(), smith As Integer = 800000 + no Mod 100000
         BookRepair(no, New Date(2026, 6, 6), 5.5, "JO")
         ' The order issue saves only once the cash account (CASHCODE) is set.
-        Exec("DDDDDMAIN", "if not exists (select * from PARAMCONTROL where ParamCode='CASHCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('CASHCODE',1)")
+        Scalar("DDDDDMAIN", "if not exists (select * from PARAMCONTROL where ParamCode='CASHCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('CASHCODE',1)")
         Dim screen As FrmOrderIssue
         ' The screen tells the session date as it opens.
         Using a As New Answers("OK")
@@ -237,8 +168,8 @@ Public Class OrderRepairTests
         Using a As New Answers("Yes", "No")
             screen.cmdSave.PerformClick()
         End Using
-        Dim issueNo As Integer = CInt(Exec("DDDDD2627", "select RecIssNo from JewelRepairSmith where OrderNo=@o and EntryPoint='ORDER SMITH ISSUE' and RecIss='I' and CusCode=@s and Weight=5.5 and BillNo like 'SI%'", P("@o", "JO" & no), P("@s", smith)))
-        Assert.Equal(smith, CInt(Exec("DDDDD2627", "select SmithCode from JewelOrder where OrderNo=@o and SIRecIssNo=@i and SIDate is not null", P("@o", "JO" & no), P("@i", issueNo))))
+        Dim issueNo As Integer = CInt(Scalar("DDDDD2627", "select RecIssNo from JewelRepairSmith where OrderNo=@o and EntryPoint='ORDER SMITH ISSUE' and RecIss='I' and CusCode=@s and Weight=5.5 and BillNo like 'SI%'", P("@o", "JO" & no), P("@s", smith)))
+        Assert.Equal(smith, CInt(Scalar("DDDDD2627", "select SmithCode from JewelOrder where OrderNo=@o and SIRecIssNo=@i and SIDate is not null", P("@o", "JO" & no), P("@i", issueNo))))
         screen.Close()
         Assert.Equal("SMITH 0", OrderReportRow(f, no, New Date(2026, 6, 6)))
     End Sub
@@ -250,7 +181,7 @@ Public Class OrderRepairTests
         Dim f As MainForm = StartTests.MainWindow()
         Dim no As Integer = Unique(), smith As Integer = 800000 + no Mod 100000
         BookRepair(no, New Date(2026, 6, 7))
-        Exec("DDDDD2627", "update JewelOrder set SIDate='2026-06-08',SmithCode=@s where OrderNo=@o", P("@s", smith), P("@o", "JR" & no))
+        Scalar("DDDDD2627", "update JewelOrder set SIDate='2026-06-08',SmithCode=@s where OrderNo=@o", P("@s", smith), P("@o", "JR" & no))
         Dim screen As FrmRepairSmithReceipt = Open(f, Global.OBVITO.My.MyProject.Forms.FrmRepairSmithReceipt)
         screen.RadioNew.Checked = True
         screen.RadioNew.PerformClick()
@@ -271,11 +202,11 @@ Public Class OrderRepairTests
         Using a As New Answers("Yes", "OK")
             screen.cmdSave.PerformClick()
         End Using
-        Dim recNo As Integer = CInt(Exec("DDDDD2627", "select RecIssNo from JewelRepairSmith where OrderNo=@o and EntryPoint='REPAIR SMITH RECEIPT' and RecIss='R' and CusCode=@s and NetWeight=3.25 and TagGrsWeight=0.05 and MakCharge=150 and Amount=150", P("@o", "JR" & no), P("@s", smith)))
+        Dim recNo As Integer = CInt(Scalar("DDDDD2627", "select RecIssNo from JewelRepairSmith where OrderNo=@o and EntryPoint='REPAIR SMITH RECEIPT' and RecIss='R' and CusCode=@s and NetWeight=3.25 and TagGrsWeight=0.05 and MakCharge=150 and Amount=150", P("@o", "JR" & no), P("@s", smith)))
         ' The repair is received, with what the repair estimate and delivery read back.
-        Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from JewelOrder where OrderNo=@o and SRRecIssNo=@i and SRDate is not null and TagGrsWeight=3.25 and TagNetWeight=0.05 and PC=150 and Amount=400", P("@o", "JR" & no), P("@i", recNo))))
+        Assert.Equal(1, CInt(Scalar("DDDDD2627", "select count(*) from JewelOrder where OrderNo=@o and SRRecIssNo=@i and SRDate is not null and TagGrsWeight=3.25 and TagNetWeight=0.05 and PC=150 and Amount=400", P("@o", "JR" & no), P("@i", recNo))))
         ' The smith is credited with the amount and the pure weight.
-        Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from DPurchase where CusCode=@s and RecIssNo=@i and RecIss='R' and Amount=150 and PureWeight=0.05 and ConvertString='WC' and EntryPoint='REPAIR SMITH RECEIPT'", P("@s", smith), P("@i", recNo))))
+        Assert.Equal(1, CInt(Scalar("DDDDD2627", "select count(*) from DPurchase where CusCode=@s and RecIssNo=@i and RecIss='R' and Amount=150 and PureWeight=0.05 and ConvertString='WC' and EntryPoint='REPAIR SMITH RECEIPT'", P("@s", smith), P("@i", recNo))))
         screen.Close()
     End Sub
 
@@ -286,7 +217,7 @@ Public Class OrderRepairTests
         Dim f As MainForm = StartTests.MainWindow()
         Dim no As Integer = Unique(), smith As Integer = 800000 + no Mod 100000
         BookRepair(no, New Date(2026, 6, 9), 8, "JO")
-        Exec("DDDDD2627", "update JewelOrder set SIDate='2026-06-10',SmithCode=@s where OrderNo=@o", P("@s", smith), P("@o", "JO" & no))
+        Scalar("DDDDD2627", "update JewelOrder set SIDate='2026-06-10',SmithCode=@s where OrderNo=@o", P("@s", smith), P("@o", "JO" & no))
         Dim screen As FrmOrderSmithReceipt = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderSmithReceipt)
         screen.RadioNew.Checked = True
         screen.RadioNew.PerformClick()
@@ -306,9 +237,9 @@ Public Class OrderRepairTests
         Using a As New Answers("Yes", "OK")
             screen.cmdSave.PerformClick()
         End Using
-        Dim recNo As Integer = CInt(Exec("DDDDD2627", "select RecIssNo from JewelRepairSmith where OrderNo=@o and EntryPoint='ORDER SMITH RECEIPT' and RecIss='R' and CusCode=@s and NetWeight=8.4 and Wastage=0.4 and Amount=900", P("@o", "JO" & no), P("@s", smith)))
-        Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from JewelOrder where OrderNo=@o and SRRecIssNo=@i and SRDate is not null and TagGrsWeight=8.4 and Wastage=0.4", P("@o", "JO" & no), P("@i", recNo))))
-        Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from DPurchase where CusCode=@s and RecIssNo=@i and Amount=900 and PureWeight=0.4 and EntryPoint='ORDER SMITH RECEIPT'", P("@s", smith), P("@i", recNo))))
+        Dim recNo As Integer = CInt(Scalar("DDDDD2627", "select RecIssNo from JewelRepairSmith where OrderNo=@o and EntryPoint='ORDER SMITH RECEIPT' and RecIss='R' and CusCode=@s and NetWeight=8.4 and Wastage=0.4 and Amount=900", P("@o", "JO" & no), P("@s", smith)))
+        Assert.Equal(1, CInt(Scalar("DDDDD2627", "select count(*) from JewelOrder where OrderNo=@o and SRRecIssNo=@i and SRDate is not null and TagGrsWeight=8.4 and Wastage=0.4", P("@o", "JO" & no), P("@i", recNo))))
+        Assert.Equal(1, CInt(Scalar("DDDDD2627", "select count(*) from DPurchase where CusCode=@s and RecIssNo=@i and Amount=900 and PureWeight=0.4 and EntryPoint='ORDER SMITH RECEIPT'", P("@s", smith), P("@i", recNo))))
         screen.Close()
         Assert.Equal("READY 0", OrderReportRow(f, no, New Date(2026, 6, 9)))
     End Sub
@@ -320,7 +251,7 @@ Public Class OrderRepairTests
         Dim f As MainForm = StartTests.MainWindow()
         Dim no As Integer = Unique(), smith As Integer = 800000 + no Mod 100000
         BookRepair(no, New Date(2026, 6, 11))
-        Exec("DDDDD2627", "update JewelOrder set SIDate='2026-06-12',SRDate='2026-06-13',SmithCode=1,TagGrsWeight=3.3 where OrderNo=@o", P("@o", "JR" & no))
+        Scalar("DDDDD2627", "update JewelOrder set SIDate='2026-06-12',SRDate='2026-06-13',SmithCode=1,TagGrsWeight=3.3 where OrderNo=@o", P("@o", "JR" & no))
         Dim screen As FrmRepairSmithIssueMulty = Open(f, Global.OBVITO.My.MyProject.Forms.FrmRepairSmithIssueMulty)
         screen.RadioNew.Checked = True
         screen.RadioNew.PerformClick()
@@ -335,9 +266,9 @@ Public Class OrderRepairTests
         Using a As New Answers("Yes", "OK")
             screen.cmdSave.PerformClick()
         End Using
-        Dim issueNo As Integer = CInt(Exec("DDDDD2627", "select RecIssNo from JewelRepairSmith where OrderNo=@o and EntryPoint='REPAIR SMITH ISSUE MULTY' and RecIss='I' and CusCode=@s and Weight=3.3", P("@o", "JR" & no), P("@s", smith)))
+        Dim issueNo As Integer = CInt(Scalar("DDDDD2627", "select RecIssNo from JewelRepairSmith where OrderNo=@o and EntryPoint='REPAIR SMITH ISSUE MULTY' and RecIss='I' and CusCode=@s and Weight=3.3", P("@o", "JR" & no), P("@s", smith)))
         ' The weight received back goes out; the repair is with the new smith, no longer received.
-        Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from JewelOrder where OrderNo=@o and SmithCode=@s and SIRecIssNo=@i and SRDate is null", P("@o", "JR" & no), P("@s", smith), P("@i", issueNo))))
+        Assert.Equal(1, CInt(Scalar("DDDDD2627", "select count(*) from JewelOrder where OrderNo=@o and SmithCode=@s and SIRecIssNo=@i and SRDate is null", P("@o", "JR" & no), P("@s", smith), P("@i", issueNo))))
         screen.Close()
     End Sub
 
@@ -346,11 +277,11 @@ Public Class OrderRepairTests
     ''' <summary>A repair booked for its own customer, received back from the smith (3.300 g).</summary>
     Private Shared Function ReadyRepair(ByVal no As Integer, ByVal day As Date) As Integer
         Dim cus As Integer = 700000 + no Mod 290000
-        Exec("DDDDDMAIN", "insert into Customer (cuscode,CusName,de) values (@c,@n,'N')", P("@c", cus), P("@n", "REPAIR CUSTOMER " & no))
+        Scalar("DDDDDMAIN", "insert into Customer (cuscode,CusName,de) values (@c,@n,'N')", P("@c", cus), P("@n", "REPAIR CUSTOMER " & no))
         BookRepair(no, day)
-        Exec("DDDDD2627", "update JewelOrder set TCusCode=@c,SIDate=@d,SRDate=@d,SmithCode=1,TagGrsWeight=3.3,TagNetWeight=0.1 where OrderNo=@o", P("@c", cus), P("@d", day), P("@o", "JR" & no))
-        Exec("DDDDDMAIN", "if not exists (select * from PARAMCONTROL where ParamCode='CASHCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('CASHCODE',1)")
-        Exec("DDDDDMAIN", "if not exists (select * from PARAMCONTROL where ParamCode='REPAIRCHARGESCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('REPAIRCHARGESCODE',1)")
+        Scalar("DDDDD2627", "update JewelOrder set TCusCode=@c,SIDate=@d,SRDate=@d,SmithCode=1,TagGrsWeight=3.3,TagNetWeight=0.1 where OrderNo=@o", P("@c", cus), P("@d", day), P("@o", "JR" & no))
+        Scalar("DDDDDMAIN", "if not exists (select * from PARAMCONTROL where ParamCode='CASHCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('CASHCODE',1)")
+        Scalar("DDDDDMAIN", "if not exists (select * from PARAMCONTROL where ParamCode='REPAIRCHARGESCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('REPAIRCHARGESCODE',1)")
         Return cus
     End Function
 
@@ -380,10 +311,10 @@ Public Class OrderRepairTests
         Using a As New Answers("Yes", "No")
             screen.cmdSave.PerformClick()
         End Using
-        Dim estNo As Integer = CInt(Exec("DDDDD2627", "select RecIssNo from JewelRepairSmithEst where OrderNo=@o and EntryPoint='REPAIR DELIVERY ESTIMATE' and CusCode=@c and Amount=350 and Discount=50 and BillNo like 'RD%'", P("@o", "JR" & no), P("@c", cus)))
-        Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from JewelOrderEst where OrderNo=@o and Delivered='Y' and DeliveryNo=@e and Total=350 and DeliveryWeight=3.3", P("@o", "JR" & no), P("@e", estNo))))
+        Dim estNo As Integer = CInt(Scalar("DDDDD2627", "select RecIssNo from JewelRepairSmithEst where OrderNo=@o and EntryPoint='REPAIR DELIVERY ESTIMATE' and CusCode=@c and Amount=350 and Discount=50 and BillNo like 'RD%'", P("@o", "JR" & no), P("@c", cus)))
+        Assert.Equal(1, CInt(Scalar("DDDDD2627", "select count(*) from JewelOrderEst where OrderNo=@o and Delivered='Y' and DeliveryNo=@e and Total=350 and DeliveryWeight=3.3", P("@o", "JR" & no), P("@e", estNo))))
         ' The repair itself is still to deliver.
-        Assert.Equal(0, CInt(Exec("DDDDD2627", "select count(*) from JewelOrder where OrderNo=@o and DeliveryDate is not null", P("@o", "JR" & no))))
+        Assert.Equal(0, CInt(Scalar("DDDDD2627", "select count(*) from JewelOrder where OrderNo=@o and DeliveryDate is not null", P("@o", "JR" & no))))
         ' Show lists the estimate.
         screen.RadioShow.Checked = True
         screen.RadioShow.PerformClick()
@@ -400,7 +331,7 @@ Public Class OrderRepairTests
         Dim f As MainForm = StartTests.MainWindow()
         Dim screen As FrmRepairEstimate = Open(f, Global.OBVITO.My.MyProject.Forms.FrmRepairEstimate)
         screen.TxtCusCode.Text = "1"
-        Using a As New MuaScreens.Answers("OK")
+        Using a As New Answers("OK")
             screen.cmdSave.PerformClick()
             Assert.Contains("Invalid Details", a.Shown)
         End Using
@@ -413,7 +344,7 @@ Public Class OrderRepairTests
         Dim no As Integer = Unique()
         Dim cus As Integer = ReadyRepair(no, New Date(2026, 6, 15))
         ' 100 was paid in advance against the repair's bill.
-        Exec("DDDDD2627", "insert into OutStanding (BillNo,OrderNo,CusCode,Amount,Weight,RecIss,RDate,de) values (@o,@o,@c,100,0,'R','2026-06-15','N')", P("@o", "JR" & no), P("@c", cus))
+        Scalar("DDDDD2627", "insert into OutStanding (BillNo,OrderNo,CusCode,Amount,Weight,RecIss,RDate,de) values (@o,@o,@c,100,0,'R','2026-06-15','N')", P("@o", "JR" & no), P("@c", cus))
         Dim screen As FrmRepairDelivery = Open(f, Global.OBVITO.My.MyProject.Forms.FrmRepairDelivery)
         PickRepairAndCharge(screen, no)
         Assert.Equal("100.00", screen.TxtAdvance.Text)
@@ -423,10 +354,10 @@ Public Class OrderRepairTests
         Dim del As DataTable = Rows("DDDDD2627", "select DeliveryNo,DeliveryRefNo,DeliveryBillNo from JewelOrder where OrderNo=@o and Delivered='Y' and DeliveryDate is not null and Total=350", P("@o", "JR" & no))
         Assert.Equal(1, del.Rows.Count)
         Dim delNo As Integer = CInt(del.Rows(0)("DeliveryNo")), refNo As Integer = CInt(del.Rows(0)("DeliveryRefNo"))
-        Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from JewelRepairSmith where OrderNo=@o and EntryPoint='REPAIR DELIVERY' and RecIssNo=@n and RefNo=@r and Total=350 and BillNo=@b", P("@o", "JR" & no), P("@n", delNo), P("@r", refNo), P("@b", del.Rows(0)("DeliveryBillNo")))))
+        Assert.Equal(1, CInt(Scalar("DDDDD2627", "select count(*) from JewelRepairSmith where OrderNo=@o and EntryPoint='REPAIR DELIVERY' and RecIssNo=@n and RefNo=@r and Total=350 and BillNo=@b", P("@o", "JR" & no), P("@n", delNo), P("@r", refNo), P("@b", del.Rows(0)("DeliveryBillNo")))))
         ' The advance is used up; the balance of 250 is taken in cash.
-        Assert.Equal(0D, CDec(Exec("DDDDD2627", "select sum(case when RecIss='R' then Amount else -Amount end) from OutStanding where BillNo=@o and isnull(de,'')<>'Y'", P("@o", "JR" & no))))
-        Assert.Equal(250D, CDec(Exec("DDDDD2627", "select Amount from Collection where Flag='C' and RecIssNo=@n and RefNo=@r and TCusCode=@c", P("@n", delNo), P("@r", refNo), P("@c", cus))))
+        Assert.Equal(0D, CDec(Scalar("DDDDD2627", "select sum(case when RecIss='R' then Amount else -Amount end) from OutStanding where BillNo=@o and isnull(de,'')<>'Y'", P("@o", "JR" & no))))
+        Assert.Equal(250D, CDec(Scalar("DDDDD2627", "select Amount from Collection where Flag='C' and RecIssNo=@n and RefNo=@r and TCusCode=@c", P("@n", delNo), P("@r", refNo), P("@c", cus))))
         ' Show lists the delivery, newest first.
         screen.RadioShow.Checked = True
         screen.RadioShow.PerformClick()
@@ -446,11 +377,11 @@ Public Class OrderRepairTests
         Dim f As MainForm = StartTests.MainWindow()
         Dim no As Integer = Unique()
         Dim cus As Integer = ReadyRepair(no, New Date(2026, 6, 16))
-        Exec("DDDDDMAIN", "update Customer set Oper_ShName=@s where cuscode=@c", P("@s", "OC" & no), P("@c", cus))
-        Exec("DDDDD2627", "update JewelOrder set OrderNo=@j,BillNo=@j where OrderNo=@o", P("@j", "JO" & no), P("@o", "JR" & no))
-        Exec("DDDDD2627", "insert into OutStanding (BillNo,OrderNo,CusCode,Amount,Weight,RecIss,RDate,de) values (@o,@o,@c,2000,0,'R','2026-06-16','N')", P("@o", "JO" & no), P("@c", cus))
+        Scalar("DDDDDMAIN", "update Customer set Oper_ShName=@s where cuscode=@c", P("@s", "OC" & no), P("@c", cus))
+        Scalar("DDDDD2627", "update JewelOrder set OrderNo=@j,BillNo=@j where OrderNo=@o", P("@j", "JO" & no), P("@o", "JR" & no))
+        Scalar("DDDDD2627", "insert into OutStanding (BillNo,OrderNo,CusCode,Amount,Weight,RecIss,RDate,de) values (@o,@o,@c,2000,0,'R','2026-06-16','N')", P("@o", "JO" & no), P("@c", cus))
         Dim screen As FrmOrderDelivery
-        Using a As New MuaScreens.Answers("OK")
+        Using a As New Answers("OK")
             screen = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderDelivery)
         End Using
         ' The order is called up by its number and picked.
@@ -478,10 +409,10 @@ Public Class OrderRepairTests
         Dim bill As DataTable = Rows("DDDDD2627", "select RecIssNo,RefNo from Sales where OrderNo=@o and EntryPoint='ORDER DELIVERY' and RecIss='I' and Total=51912 and NetWeight=8.4 and TCusCode=@c", P("@o", "JO" & no), P("@c", cus))
         Assert.Equal(1, bill.Rows.Count)
         Dim billNo As Integer = CInt(bill.Rows(0)("RecIssNo")), refNo As Integer = CInt(bill.Rows(0)("RefNo"))
-        Assert.Equal(49912D, CDec(Exec("DDDDD2627", "select Amount from Collection where Flag='C' and RecIssNo=@n and RefNo=@r", P("@n", billNo), P("@r", refNo))))
-        Assert.Equal(2000D, CDec(Exec("DDDDD2627", "select Amount from Collection where Flag='OR' and RecIssNo=@n and RefNo=@r", P("@n", billNo), P("@r", refNo))))
-        Assert.Equal(0D, CDec(Exec("DDDDD2627", "select sum(case when RecIss='R' then Amount else -Amount end) from OutStanding where BillNo=@o and isnull(de,'')<>'Y'", P("@o", "JO" & no))))
-        Assert.Equal(1, CInt(Exec("DDDDD2627", "select count(*) from JewelOrder where OrderNo=@o and Delivered='Y' and DeliveryNo=@n and DeliveryRefNo=@r", P("@o", "JO" & no), P("@n", billNo), P("@r", refNo))))
+        Assert.Equal(49912D, CDec(Scalar("DDDDD2627", "select Amount from Collection where Flag='C' and RecIssNo=@n and RefNo=@r", P("@n", billNo), P("@r", refNo))))
+        Assert.Equal(2000D, CDec(Scalar("DDDDD2627", "select Amount from Collection where Flag='OR' and RecIssNo=@n and RefNo=@r", P("@n", billNo), P("@r", refNo))))
+        Assert.Equal(0D, CDec(Scalar("DDDDD2627", "select sum(case when RecIss='R' then Amount else -Amount end) from OutStanding where BillNo=@o and isnull(de,'')<>'Y'", P("@o", "JO" & no))))
+        Assert.Equal(1, CInt(Scalar("DDDDD2627", "select count(*) from JewelOrder where OrderNo=@o and Delivered='Y' and DeliveryNo=@n and DeliveryRefNo=@r", P("@o", "JO" & no), P("@n", billNo), P("@r", refNo))))
         screen.Close()
         Assert.Equal("DELIVERED 0", OrderReportRow(f, no, New Date(2026, 6, 16)))
     End Sub
@@ -490,10 +421,10 @@ Public Class OrderRepairTests
     Public Sub OrderDeliveryRefusesABillWithoutItsCustomer()
         Dim f As MainForm = StartTests.MainWindow()
         Dim screen As FrmOrderDelivery
-        Using a As New MuaScreens.Answers("OK")
+        Using a As New Answers("OK")
             screen = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderDelivery)
         End Using
-        Using a As New MuaScreens.Answers("OK")
+        Using a As New Answers("OK")
             screen.cmdSave.PerformClick()
             Assert.Contains("Invalid Customer", a.Shown)
         End Using
@@ -506,10 +437,10 @@ Public Class OrderRepairTests
     Public Sub OrderBookedWithAdvancesShowsInTheOrderReports()
         Dim f As MainForm = StartTests.MainWindow()
         Dim no As Integer = Unique(), cus As Integer = 700000 + Unique() Mod 290000
-        Exec("DDDDDMAIN", "insert into Customer (cuscode,CusName,Oper_ShName,de) values (@c,@n,@s,'N')", P("@c", cus), P("@n", "ORDER CUSTOMER " & no), P("@s", "OB" & no))
-        Exec("DDDDDMAIN", "insert into Product (ProCode,ProName,Metal) values (@n,@p,'G')", P("@n", no), P("@p", "OP" & no))
-        Exec("DDDDDMAIN", "insert into SubProduct (SubCode,ProCode,SubProName) values (@n,@n,@p)", P("@n", no), P("@p", "CHAIN " & no))
-        Exec("DDDDDMAIN", "if not exists (select * from PARAMCONTROL where ParamCode='CASHCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('CASHCODE',1)")
+        Scalar("DDDDDMAIN", "insert into Customer (cuscode,CusName,Oper_ShName,de) values (@c,@n,@s,'N')", P("@c", cus), P("@n", "ORDER CUSTOMER " & no), P("@s", "OB" & no))
+        Scalar("DDDDDMAIN", "insert into Product (ProCode,ProName,Metal) values (@n,@p,'G')", P("@n", no), P("@p", "OP" & no))
+        Scalar("DDDDDMAIN", "insert into SubProduct (SubCode,ProCode,SubProName) values (@n,@n,@p)", P("@n", no), P("@p", "CHAIN " & no))
+        Scalar("DDDDDMAIN", "if not exists (select * from PARAMCONTROL where ParamCode='CASHCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('CASHCODE',1)")
         Dim booking As FrmOrderBooking = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderBooking)
         booking.TxtCusID.Text = "OB" & no
         Run(booking, "TxtCusID_KeyDown", booking.TxtCusID, Enter())
@@ -527,7 +458,7 @@ Public Class OrderRepairTests
         Dim order As DataTable = Rows("DDDDD2627", "select RecIssNo,OrderNo,RDate from JewelOrder where TCusCode=@c and OrderNo like 'JO%' and RecIss='R' and Weight=10.5 and NetWeight=10 and Amount=60000 and Metal='G' and Remarks='24 INCH'", P("@c", cus))
         Assert.Equal(1, order.Rows.Count)
         Dim orderNo As Integer = CInt(order.Rows(0)("RecIssNo")), day As Date = CDate(order.Rows(0)("RDate"))
-        Assert.Equal(0.5D, CDec(Exec("DDDDD2627", "select DiaStnWt from JewelOrderStone where OrderNo=@o", P("@o", order.Rows(0)("OrderNo")))))
+        Assert.Equal(0.5D, CDec(Scalar("DDDDD2627", "select DiaStnWt from JewelOrderStone where OrderNo=@o", P("@o", order.Rows(0)("OrderNo")))))
         ' A second advance against the order number.
         Dim advance As FrmOrderAdvance = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderAdvance)
         advance.TxtOrderNo.Text = CStr(orderNo)
@@ -537,8 +468,8 @@ Public Class OrderRepairTests
         Using a As New Answers("Yes", "OK")
             advance.cmdSave.PerformClick()
         End Using
-        Assert.Equal(1500D, CDec(Exec("DDDDD2627", "select sum(case when RecIss='R' then Amount else -Amount end) from OutStanding where OrderNo=@o and isnull(de,'')<>'Y'", P("@o", order.Rows(0)("OrderNo")))))
-        Assert.Equal(1500D, CDec(Exec("DDDDD2627", "select sum(Amount) from Collection where Flag='C' and TCusCode=@c", P("@c", cus))))
+        Assert.Equal(1500D, CDec(Scalar("DDDDD2627", "select sum(case when RecIss='R' then Amount else -Amount end) from OutStanding where OrderNo=@o and isnull(de,'')<>'Y'", P("@o", order.Rows(0)("OrderNo")))))
+        Assert.Equal(1500D, CDec(Scalar("DDDDD2627", "select sum(Amount) from Collection where Flag='C' and TCusCode=@c", P("@c", cus))))
         advance.Close()
         ' The booking report lists it with the advance held; the order report shows it booked.
         Dim report As FrmOrderBookingReport = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderBookingReport)
@@ -560,14 +491,14 @@ Public Class OrderRepairTests
         Dim f As MainForm = StartTests.MainWindow()
         Dim booking As FrmOrderBooking = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderBooking)
         booking.MsfSA.Item(1, 3) = "5"
-        Using a As New MuaScreens.Answers("OK")
+        Using a As New Answers("OK")
             booking.cmdSave.PerformClick()
             Assert.Contains("Invalid Customer", a.Shown)
         End Using
         booking.Close()
         Dim advance As FrmOrderAdvance = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderAdvance)
         advance.TxtOrderNo.Text = "JO-NONE"
-        Using a As New MuaScreens.Answers("OK")
+        Using a As New Answers("OK")
             Run(advance, "TxtOrderNo_KeyDown", advance.TxtOrderNo, Enter())
             advance.TxtAmount.Text = "100"
             advance.cmdSave.PerformClick()
@@ -577,7 +508,7 @@ Public Class OrderRepairTests
         advance.Close()
         Dim delivered As FrmOrderDeliveredReport = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderDeliveredReport)
         delivered.DtpFrDate.Value = New Date(2026, 7, 2) : delivered.DtpToDate.Value = New Date(2026, 7, 1)
-        Using a As New MuaScreens.Answers("OK")
+        Using a As New Answers("OK")
             delivered.CmdView.PerformClick()
             Assert.Contains("Invalid Date", a.Shown)
         End Using
