@@ -65,7 +65,8 @@ Partial Public Class FrmOrderDelivery
     ''' <summary>
     ''' Saves the delivery bill as its Show list, view, print and delete read it back: the next
     ''' bill number (Category.SaleBillNo) and RefNo; one Sales row per line of LstSales ('I',
-    ''' sales returns 'R') and LstPurchase ('R'), with the columns the estimate staging writes;
+    ''' sales returns 'R') and LstPurchase ('R'), and one SalesStone row per stone of LstStone
+    ''' ('I') and LstPurStone ('R'), with the columns the estimate staging writes;
     ''' the sold tags marked issued (Taged IDate, IRefNo, RecIssNo, IYearControl); the payments
     ''' of LstCollection, LstCreditCard, LstBank and LstChit (with the chits' SavMaster marked
     ''' adjusted) and the order's advance taken (Collection 'OR' and an OutStanding issue of the
@@ -155,6 +156,32 @@ Partial Public Class FrmOrderDelivery
                         Cmd.CommandText = "update " & MAINDB & ".Dbo.Category set SaleBillNo=" & RecIssNo & " where CategoryCode=@Categorycode"
                         Cmd.ExecuteNonQuery()
                     End If
+                Next
+            Next
+
+            ' The stones of the lines (LstStone, and the old gold's LstPurStone as receipts), as the estimate staging maps them.
+            Dim StoneCols() As String = {"Pieces", "GrsWeight", "ProCode", "SubCode", "Counter", "StoneLine", "TagType", "SizeCode", "StTagType", "StSizeCode", "Maker", "PC", "Discount", "AmtBeforeDisc", "TaxBeforeDisc", "TotalBeforeDisc",
+                                         "SalesMan", "Rate", "Amount", "TaxPer", "Tax", "Total", "DiaStnWt", "DiaStnWtCt", "DiaStnWtGm"}
+            Dim StoneItems() As Integer = {5, 6, 3, 4, 27, 13, 30, 28, 31, 29, 34, 37, 41, 42, 43, 44, 11, 7, 8, 16, 17, 18, 21, 22, 23}
+            For Each Lst As ListView In {LstStone, LstPurStone}
+                For Each It As ListViewItem In Lst.Items
+                    SerNo += 1
+                    Dim Values As String = ""
+                    For K As Integer = 0 To StoneItems.Length - 1
+                        Values &= Val(It.SubItems(StoneItems(K)).Text) & ","
+                    Next
+                    Values &= Val(Mid(It.SubItems(9).Text, InStr(Trim(It.SubItems(9).Text), "`") + 1)) & "," & Val(Mid(It.SubItems(10).Text, InStr(Trim(It.SubItems(10).Text), "`") + 1)) & ","
+                    Cmd.Parameters("@TagId").Value = Trim(It.SubItems(1).Text)
+                    Cmd.Parameters("@DealerTagID").Value = Trim(It.SubItems(32).Text)
+                    Cmd.Parameters("@Remarks").Value = Trim(It.SubItems(33).Text)
+                    Cmd.Parameters("@Categorycode").Value = Trim(It.SubItems(15).Text)
+                    Cmd.Parameters("@Metal").Value = Mid(Trim(It.SubItems(14).Text), 1, 1)
+                    Cmd.Parameters("@BillType").Value = Trim(It.SubItems(19).Text)
+                    Cmd.Parameters("@OpenCloseSet").Value = Trim(It.SubItems(24).Text)
+                    Cmd.Parameters("@RecIss").Value = IIf(Lst Is LstPurStone, "R", "I")
+                    Cmd.CommandText = "insert into SalesStone(" & Join(StoneCols, ",") & ",StoneProCode,StoneSubCode,TagID,DealerTagID,Remarks,Categorycode,Metal,DiaStone,BillType,OpenCloseSet,TaxType,RecIss,SerNo" & CommonCols & ") values (" &
+                                      Values & "@TagId,@DealerTagID,@Remarks,@Categorycode,@Metal,@Metal,@BillType,@OpenCloseSet,@TaxType,@RecIss," & SerNo & Common & ")"
+                    Cmd.ExecuteNonQuery()
                 Next
             Next
 

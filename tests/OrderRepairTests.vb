@@ -397,10 +397,14 @@ Public Class OrderRepairTests
             .Item(1, 34) = "6000" : .Item(1, 36) = "50400" : .Item(1, 37) = "3" : .Item(1, 38) = "1512" : .Item(1, 39) = "51912" : .Item(1, 42) = "GOLD"
             .Item(1, 46) = "I" : .Item(1, 76) = "1" : .Item(1, 94) = "51912"
         End With
+        ' Its stones: two, 0.100 g, 500.
+        Dim stone As ListViewItem = screen.LstStone.Items.Add("1")
+        For k As Integer = 1 To 45 : stone.SubItems.Add("") : Next
+        stone.SubItems(5).Text = "2" : stone.SubItems(6).Text = "0.100" : stone.SubItems(8).Text = "500" : stone.SubItems(13).Text = "1" : stone.SubItems(14).Text = "S" : stone.SubItems(18).Text = "500"
         ' Leaving the grid totals the bill: the advance of 2000 comes off, the rest is cash.
         Run(screen, "MsfSalEstimate_KeyDown", screen.MsfSA, New KeyEventArgs(Keys.Escape))
         Assert.Equal("2000.00", screen.TxtAdvance.Text)
-        Assert.Equal("49912.00", screen.TxtCash.Text)
+        Assert.Equal("50412.00", screen.TxtCash.Text)
         Run(screen, "TxtCash_KeyDown", screen.TxtCash, Enter())
         screen.CboBranch.Text = screen.CboBranch.Items(0)
         Using a As New Answers("Yes", "No")
@@ -409,7 +413,8 @@ Public Class OrderRepairTests
         Dim bill As DataTable = Rows("DDDDD2627", "select RecIssNo,RefNo from Sales where OrderNo=@o and EntryPoint='ORDER DELIVERY' and RecIss='I' and Total=51912 and NetWeight=8.4 and TCusCode=@c", P("@o", "JO" & no), P("@c", cus))
         Assert.Equal(1, bill.Rows.Count)
         Dim billNo As Integer = CInt(bill.Rows(0)("RecIssNo")), refNo As Integer = CInt(bill.Rows(0)("RefNo"))
-        Assert.Equal(49912D, CDec(Scalar("DDDDD2627", "select Amount from Collection where Flag='C' and RecIssNo=@n and RefNo=@r", P("@n", billNo), P("@r", refNo))))
+        Assert.Equal(50412D, CDec(Scalar("DDDDD2627", "select Amount from Collection where Flag='C' and RecIssNo=@n and RefNo=@r", P("@n", billNo), P("@r", refNo))))
+        Assert.Equal(1, CInt(Scalar("DDDDD2627", "select count(*) from SalesStone where RecIssNo=@n and RefNo=@r and Pieces=2 and Amount=500 and RecIss='I' and EntryPoint='ORDER DELIVERY'", P("@n", billNo), P("@r", refNo))))
         Assert.Equal(2000D, CDec(Scalar("DDDDD2627", "select Amount from Collection where Flag='OR' and RecIssNo=@n and RefNo=@r", P("@n", billNo), P("@r", refNo))))
         Assert.Equal(0D, CDec(Scalar("DDDDD2627", "select sum(case when RecIss='R' then Amount else -Amount end) from OutStanding where BillNo=@o and isnull(de,'')<>'Y'", P("@o", "JO" & no))))
         Assert.Equal(1, CInt(Scalar("DDDDD2627", "select count(*) from JewelOrder where OrderNo=@o and Delivered='Y' and DeliveryNo=@n and DeliveryRefNo=@r", P("@o", "JO" & no), P("@n", billNo), P("@r", refNo))))
