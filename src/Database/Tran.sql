@@ -5669,3 +5669,9 @@ CREATE TABLE WalkInRegister (
     uptime varchar(20) NULL
 )
 GO
+
+-- Estimates and order estimates (area 11): columns that the estimate's tag lookup reads from the
+-- tag's stones, as it reads them from the tag.
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='TagStone' and COLUMN_NAME='Certificate')
+ALTER TABLE TagStone ADD Certificate varchar(100) NULL, PurRate decimal(20,2) NULL
+GO
