@@ -177,18 +177,13 @@ Partial Public Class FrmOrderEstimate
     ''' NullReferenceException.
     ''' </summary>
     Dim App_Journal_No As String
-    Dim PlusDate As String
     Dim OrderNo As String
     Dim SRRef As String
-    Dim SalesManCodeGrid As String
-    Dim PrintHead As String
-    Dim StrCompanyPrefix As String
     Dim StrDueDate As String
     Dim GSTNO As String
     Dim OrderType As String
     Dim StrMakerCode As String
     Dim DateValid As Boolean
-    Dim IGST As Boolean
     Dim SRStockAutoPlusStock As Boolean
     Dim OTPPass As Boolean
     Dim PartlySalesAutoPlusStock As Boolean
@@ -196,7 +191,6 @@ Partial Public Class FrmOrderEstimate
     Dim IntLineSet As Integer
     Dim StartLine As Integer
     Dim StockBranch As Integer
-    Dim PRollNo As Integer
     Dim PlusRate As Double
     Dim PlusRatePer As Double
     Dim Tag_No As Double
@@ -233,8 +227,6 @@ Partial Public Class FrmOrderEstimate
     ''' </summary>
     Dim Metal_code As Integer
     Dim StockTypeCode As Integer
-    Dim ProCode As Integer
-    Dim StoneLine As Integer
     Dim STax As Double
     Dim SCategoryCode As String
     Dim Purity As Double

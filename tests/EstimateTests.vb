@@ -174,4 +174,73 @@ Public Class EstimateTests
         Assert.Equal("", CStr(screen.MsfSA.Item(2, 1) & ""))
         screen.Close()
     End Sub
+    <Fact>
+    Public Sub AnOrderEstimateIsSavedAndShown()
+        Dim f As MainForm = StartTests.MainWindow()
+        TaggingTests.PhotosForNativeGdi()
+        Dim n As Integer = Unique()
+        Dim tag As String = GoldTag(n)
+        Exec(conset.MAINDB, "insert into Customer (CusCode,CusName,Oper_ShName) values (@n,@c,@s)", P("@n", n), P("@c", "EST CUSTOMER " & n), P("@s", "C" & n))
+        Exec(conset.TRANDB, "insert into JewelOrder (OrderNo,RecIssNo,RefNo,RDate,TCusCode,SubCode,ProCode,Pieces,Weight,NetWeight,StoneLine,Branch,de) values (@o,@n,@n,@d,@n,@n,@n,1,10,10,1,1,'N')", P("@o", "JO" & n), P("@n", n), P("@d", BillDate()))
+        Dim screen As FrmOrderEstimate = Global.OBVITO.My.MyProject.Forms.FrmOrderEstimate
+        Using New Answers("OK")
+            OpenAsMenu(f, screen)
+            Application.DoEvents()
+        End Using
+        screen.CboBranch.Text = screen.CboBranch.Items(0)
+        ' The order is called by its number and picked from the list; its tag goes into the grid.
+        screen.TxtOrderNo.Text = "JO" & n
+        Run(screen, "TxtOrderNo_KeyDown", screen.TxtOrderNo, Enter())
+        screen.MsfOrder.Row = 1
+        Run(screen, "MsfOrder_KeyDown", screen.MsfOrder, Enter())
+        With screen.MsfSA
+            .Col = 78 : .Item(.Row, 78) = tag
+            Run(screen, "MsfSalEstimate_KeyDown", screen.MsfSA, Enter())
+            .Item(1, 97) = "ADMIN"
+            Run(screen, "MsfSalEstimate_KeyDown", screen.MsfSA, Enter())
+        End With
+        screen.TxtStaffName.Text = "ADMIN"
+        screen.TxtCusID.Text = "C" & n
+        Using a As New Answers("Yes", "No")
+            screen.cmdSave.PerformClick()
+            Assert.Equal(2, a.Shown.Count)
+        End Using
+        Dim est As DataTable = Rows(conset.TRANDB, "select RecIssNo,RecIss,Total,TCusCode,BillType from EstSales where TagId=@t", P("@t", tag))
+        Assert.Equal(1, est.Rows.Count)
+        Assert.Equal("I", CStr(est.Rows(0)("RecIss")))
+        Assert.Equal("OD", CStr(est.Rows(0)("BillType")))
+        Assert.Equal(62315.0, CDbl(est.Rows(0)("Total")))
+        Assert.Equal(n, CInt(est.Rows(0)("TCusCode")))
+        Dim estNo As Integer = CInt(est.Rows(0)("RecIssNo"))
+        Assert.Equal(estNo, CInt(Scalar(conset.TRANDB, "select OrderDeliveryEstNo from BControl")))
+        Assert.Equal(500.0, CDbl(Scalar(conset.TRANDB, "select sum(Amount) from EstSalesStone where RecIssNo=@e and TagId=@t", P("@e", estNo), P("@t", tag))))
+        ' Show lists the estimate of the day with its customer and total.
+        screen.DtpView.Value = BillDate() : screen.DtpViewTo.Value = BillDate()
+        screen.RadioShow.PerformClick()
+        Dim shown As Integer = 0
+        For Each r As DataGridViewRow In screen.DataView.Rows
+            If CStr(r.Cells("CusName").Value & "") = "EST CUSTOMER " & n AndAlso Val(r.Cells("BillNo").Value & "") = estNo AndAlso Val(r.Cells("Total").Value & "") = 62315 Then shown += 1
+        Next
+        Assert.Equal(1, shown)
+        screen.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AnOrderEstimateRefusesToSaveWithoutACustomer()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As FrmOrderEstimate = Global.OBVITO.My.MyProject.Forms.FrmOrderEstimate
+        Using New Answers("OK")
+            OpenAsMenu(f, screen)
+            Application.DoEvents()
+        End Using
+        Dim before As Integer = CInt(Scalar(conset.TRANDB, "select count(*) from EstSales"))
+        screen.TxtStaffName.Text = "ADMIN"
+        screen.TxtCusID.Text = ""
+        Using a As New Answers("OK")
+            screen.cmdSave.PerformClick()
+            Assert.Equal({"Invalid Customer"}, a.Shown.ToArray())
+        End Using
+        Assert.Equal(before, CInt(Scalar(conset.TRANDB, "select count(*) from EstSales")))
+        screen.Close()
+    End Sub
 End Class

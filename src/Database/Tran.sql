@@ -5675,3 +5675,12 @@ GO
 if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='TagStone' and COLUMN_NAME='Certificate')
 ALTER TABLE TagStone ADD Certificate varchar(100) NULL, PurRate decimal(20,2) NULL
 GO
+
+-- The order estimate's lines and stones: the columns its save writes, as the order delivery
+-- stages them in EstSalesTmp and EstSalesStoneTmp.
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='EstSales' and COLUMN_NAME='BillDate')
+ALTER TABLE EstSales ADD BillDate datetime NULL, CDiscPer decimal(20,3) NULL, Certificate varchar(100) NULL, Counter int NULL, CusCode decimal(20,0) NULL, DiamondPcs decimal(20,3) NULL, DiamondWt decimal(20,3) NULL, DiaWt decimal(20,3) NULL, DiaWtGm decimal(20,3) NULL, DiscRemarks varchar(500) NULL, DueDate datetime NULL, edi varchar(1) NULL, EntryPoint varchar(100) NULL, Home varchar(100) NULL, Maker int NULL, PC decimal(20,2) NULL, ProjectCode int NULL, PureWeight decimal(20,3) NULL, RateId decimal(20,2) NULL, Release varchar(100) NULL, SalesCode int NULL, SEstNo int NULL, SizeCode int NULL, STaxCode int NULL, StnWtCt decimal(20,3) NULL, StnWtGm decimal(20,3) NULL, StonePcs decimal(20,3) NULL, StoneWt decimal(20,3) NULL, TagDiamondAmt decimal(20,2) NULL, TagDiamondPcs decimal(20,3) NULL, TagDiaWt decimal(20,3) NULL, Tagnetweight decimal(20,3) NULL, TagNo int NULL, TagPieces decimal(20,3) NULL, TagRateid decimal(20,2) NULL, TagStnWt decimal(20,3) NULL, TagStoneAmt decimal(20,2) NULL, TagStonePcs decimal(20,3) NULL, TotalBeforeDisc decimal(20,2) NULL, updated datetime NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='EstSalesStone' and COLUMN_NAME='BillDate')
+ALTER TABLE EstSalesStone ADD BillDate datetime NULL, Categorycode varchar(50) NULL, CDiscPer decimal(20,3) NULL, Certificate varchar(100) NULL, Counter int NULL, CusCode decimal(20,0) NULL, DiamondTax decimal(20,2) NULL, DiamondWt decimal(20,3) NULL, DiaStnWtGm decimal(20,3) NULL, DiscRemarks varchar(500) NULL, DueDate datetime NULL, edi varchar(1) NULL, EntryPoint varchar(100) NULL, Home varchar(100) NULL, Maker int NULL, PC decimal(20,2) NULL, ProjectCode int NULL, PureWeight decimal(20,3) NULL, RateId decimal(20,2) NULL, Release varchar(100) NULL, SalesCode int NULL, SizeCode int NULL, STaxCode int NULL, StoneProCode int NULL, StoneTax decimal(20,2) NULL, StoneWt decimal(20,3) NULL, StSizeCode int NULL, StTagType int NULL, TagNo int NULL, TotalBeforeDisc decimal(20,2) NULL, updated datetime NULL
+GO
