@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Partial Public Class FrmEstimate
     Inherits System.Windows.Forms.Form
 
-    Private Sub TxtCusID_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtCusID_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles TxtCusID.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' Cleared first so a failed lookup does not keep the previous customer's balance.
             TxtCrOpeBalance.Text = ""
@@ -68,7 +68,7 @@ Partial Public Class FrmEstimate
         End If
     End Sub
 
-    Private Sub TxtCusID_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TxtCusID_TextChanged(sender As Object, e As EventArgs) Handles TxtCusID.TextChanged
 
     End Sub
 

@@ -4,7 +4,7 @@ Imports C1.Win.C1FlexGrid
 Partial Public Class FrmEstimate
     Inherits System.Windows.Forms.Form
 
-    Private Sub TxtCell_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtCell_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtCell.KeyDown
         Dim DR As SqlDataReader
         If e.KeyCode = Keys.Enter Then
             ' Doubling quotes keeps a typed apostrophe inside the literal. Rows with de='Y' are
@@ -58,7 +58,7 @@ Partial Public Class FrmEstimate
         End If
     End Sub
 
-    Private Sub RadioNew_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioNew_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioNew.CheckedChanged
 
 
     End Sub
@@ -71,7 +71,7 @@ Partial Public Class FrmEstimate
         End If
     End Sub
 
-    Private Sub MsfPU_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MsfPU_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MsfPU.Click
 
     End Sub
 

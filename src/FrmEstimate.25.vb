@@ -6,7 +6,7 @@ Partial Public Class FrmEstimate
     ''' cases for particular columns must stay above the general Enter branch, or they would never
     ''' run. The first test also wins over all of them while only the fixed row exists.
     ''' </summary>
-    Private Sub MsfPU_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub MsfPU_KeyDown(sender As Object, e As KeyEventArgs) Handles MsfPU.KeyDown
         With MsfPU
             ' With only the header row present, Enter adds the first data row and starts it at
             ' column 1.

@@ -56,7 +56,7 @@ Partial Public Class FrmEstimate
             End With
         End If
     End Sub
-    Private Sub MsfPU_KeyDownEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyEditEventArgs)
+    Private Sub MsfPU_KeyDownEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyEditEventArgs) Handles MsfPU.KeyDownEdit
         With MsfPU
             ' Enter in the salesman column passes control to the grid's own key handler.
             If e.KeyCode = 13 And .Col = 17 Then
@@ -185,9 +185,9 @@ Partial Public Class FrmEstimate
             MsfPU.Item(MsfPU.Row, 13) = Format(Per, "0.00")
         End If
     End Sub
-    Private Sub MsfPU_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub MsfPU_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MsfPU.KeyPress
     End Sub
-    Private Sub MsfPU_KeyPressEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyPressEditEventArgs)
+    Private Sub MsfPU_KeyPressEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles MsfPU.KeyPressEdit
         With MsfPU
             ' Typing is blocked in these computed columns.
             If .Col = 9 Or .Col = 11 Or .Col = 12 Or .Col = 14 Or .Col = 15 Then

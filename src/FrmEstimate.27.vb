@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Partial Public Class FrmEstimate
     Inherits System.Windows.Forms.Form
 
-    Private Sub cmdlogin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdlogin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdlogin.Click
         Dim EstNo As Integer = 0
         Dim ss As SqlDataReader
         ' Gets the highest non-deleted estimate number for the chosen date, used only as the input

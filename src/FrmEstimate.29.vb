@@ -31,7 +31,7 @@ Partial Public Class FrmEstimate
         End With
     End Sub
 
-    Private Sub MsfSA_KeyPressEdit(sender As Object, e As C1.Win.C1FlexGrid.KeyPressEditEventArgs)
+    Private Sub MsfSA_KeyPressEdit(sender As Object, e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles MsfSA.KeyPressEdit
         Dim ds As SqlDataReader
         With MsfSA
             If .Col = 82 Then
@@ -76,7 +76,7 @@ Partial Public Class FrmEstimate
         End With
     End Sub
 
-    Private Sub MsfSA_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub MsfSA_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles MsfSA.MouseDoubleClick
         FillProduct()
     End Sub
 

@@ -99,7 +99,7 @@ Partial Public Class FrmEstimate
         End With
     End Sub
 
-    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         MainForm.Picture1.Visible = True
         Me.WindowState = FormWindowState.Minimized
         MainForm.ViewSet()

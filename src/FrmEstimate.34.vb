@@ -7,7 +7,7 @@ Partial Public Class FrmEstimate
     ''' controls, the current MsfSA row and a Product/Category lookup. Each new line's serial is one
     ''' more than the current count, so the third line shows 3.
     ''' </summary>
-    Private Sub TxtStAmt_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtStAmt_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles TxtStAmt.KeyDown
 
         If e.KeyCode = Keys.Enter Then
             With LstSt

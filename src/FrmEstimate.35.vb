@@ -1,69 +1,69 @@
 Partial Public Class FrmEstimate
     Inherits System.Windows.Forms.Form
 
-    Private Sub CboStSubcode_Leave(sender As Object, e As System.EventArgs)
+    Private Sub CboStSubcode_Leave(sender As Object, e As System.EventArgs) Handles CboStSubcode.Leave, CboStSubcodeP.Leave
         BackColorSk(sender, 0)
     End Sub
 
 
-    Private Sub CboPCW_Leave(sender As Object, e As System.EventArgs)
+    Private Sub CboPCW_Leave(sender As Object, e As System.EventArgs) Handles CboPCW.Leave, CboPCWP.Leave
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub CboSize_Leave(sender As Object, e As System.EventArgs)
+    Private Sub CboSize_Leave(sender As Object, e As System.EventArgs) Handles CboSize.Leave
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub CboStSize_Leave(sender As Object, e As System.EventArgs)
+    Private Sub CboStSize_Leave(sender As Object, e As System.EventArgs) Handles CboStSize.Leave, CboStSizeP.Leave
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub TxtStPcs_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtStPcs_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TxtStPcs.KeyPress, TxtStPcsP.KeyPress
         ' Only digits, backspace (code 8) and "." are let through.
         If Not IsNumeric(e.KeyChar) And Not Asc(e.KeyChar) = 8 And Not e.KeyChar = "." Then
             e.Handled = True
         End If
     End Sub
-    Private Sub TxtStPcs_Leave(sender As Object, e As System.EventArgs)
+    Private Sub TxtStPcs_Leave(sender As Object, e As System.EventArgs) Handles TxtStPcs.Leave, TxtStPcsP.Leave
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub TxtStRate_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtStRate_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TxtStRate.KeyPress, TxtStRateP.KeyPress
         If Not IsNumeric(e.KeyChar) And Not Asc(e.KeyChar) = 8 And Not e.KeyChar = "." Then
             e.Handled = True
         End If
     End Sub
-    Private Sub TxtStRate_Leave(sender As Object, e As System.EventArgs)
+    Private Sub TxtStRate_Leave(sender As Object, e As System.EventArgs) Handles TxtStRate.Leave, TxtStRateP.Leave
         BackColorSk(sender, 0)
     End Sub
-    Private Sub TxtStWt_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtStWt_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TxtStWt.KeyPress, TxtStWtP.KeyPress
         If Not IsNumeric(e.KeyChar) And Not Asc(e.KeyChar) = 8 And Not e.KeyChar = "." Then
             e.Handled = True
         End If
     End Sub
-    Private Sub TxtStWt_Leave(sender As Object, e As System.EventArgs)
+    Private Sub TxtStWt_Leave(sender As Object, e As System.EventArgs) Handles TxtStWt.Leave, TxtStWtP.Leave
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub TxtStTaxs_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TxtStTaxs.KeyPress
+    Private Sub TxtStTaxs_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TxtStTaxs.KeyPress, TxtStTaxsP.KeyPress
         If Not IsNumeric(e.KeyChar) And Not Asc(e.KeyChar) = 8 And Not e.KeyChar = "." Then
             e.Handled = True
         End If
     End Sub
-    Private Sub TxtStTaxs_Leave(sender As Object, e As System.EventArgs) Handles TxtStTaxs.Leave
+    Private Sub TxtStTaxs_Leave(sender As Object, e As System.EventArgs) Handles TxtStTaxs.Leave, TxtStTaxsP.Leave
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub TxtStAmt_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtStAmt_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TxtStAmt.KeyPress, TxtStAmtP.KeyPress
         ' The amount box takes no typed input. Its value is only set from code.
         e.Handled = True
     End Sub
-    Private Sub TxtStAmt_Leave(sender As Object, e As System.EventArgs)
+    Private Sub TxtStAmt_Leave(sender As Object, e As System.EventArgs) Handles TxtStAmt.Leave, TxtStAmtP.Leave
         BackColorSk(sender, 0)
     End Sub
 
 
-    Private Sub MsfPU_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub MsfPU_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles MsfPU.MouseDoubleClick
         If MsfPU.Col = 13 Then
             Dim rt As Double
             ' These branches must give a password before the rate prompt. All other branches go
@@ -94,19 +94,19 @@ Partial Public Class FrmEstimate
         End If
     End Sub
 
-    Private Sub MsfPU_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs)
+    Private Sub MsfPU_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles MsfPU.Validating
 
     End Sub
 
-    Private Sub TxtEstSAmount_TextChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub TxtEstSAmount_TextChanged(sender As System.Object, e As System.EventArgs) Handles TxtEstSAmount.TextChanged
 
     End Sub
 
-    Private Sub CboStProcode_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub CboStProcode_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CboStProcode.SelectedIndexChanged
 
     End Sub
 
-    Private Sub LstSt_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub LstSt_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles LstSt.KeyDown
         Dim i As Integer = 0, j As Integer
         With LstSt
             ' Escape returns focus to the product box without changing the list.
@@ -174,12 +174,12 @@ Partial Public Class FrmEstimate
     ''' <summary>
     ''' Character keys are swallowed. Enter, Delete and Escape still reach KeyDown.
     ''' </summary>
-    Private Sub LstSt_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub LstSt_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles LstSt.KeyPress, LstStP.KeyPress
         e.Handled = True
     End Sub
 
 
-    Private Sub TxtStAmt_TextChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub TxtStAmt_TextChanged(sender As System.Object, e As System.EventArgs) Handles TxtStAmt.TextChanged
 
     End Sub
 
@@ -191,15 +191,15 @@ Partial Public Class FrmEstimate
         SendKeys.Send("{F4}")
     End Sub
 
-    Private Sub TxtWasPer_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TxtWasPer_TextChanged(sender As Object, e As EventArgs) Handles TxtWasPer.TextChanged
 
     End Sub
 
-    Private Sub TxtWasPer_Validated(sender As Object, e As EventArgs)
+    Private Sub TxtWasPer_Validated(sender As Object, e As EventArgs) Handles TxtWasPer.Validated
 
     End Sub
 
-    Private Sub TxtWasPer_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs)
+    Private Sub TxtWasPer_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles TxtWasPer.Validating
 
     End Sub
 

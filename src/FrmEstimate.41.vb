@@ -25,7 +25,7 @@ Partial Public Class FrmEstimate
         End If
     End Sub
 
-    Private Sub Button4_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Button4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button4.Click
         ShowForm(New FrmEstimate)
     End Sub
 
@@ -36,11 +36,11 @@ Partial Public Class FrmEstimate
         End With
     End Sub
 
-    Private Sub CboFind_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboFind_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboFind.Enter
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub CboFind_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CboFind_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboFind.KeyDown
         If e.KeyCode = Keys.Escape Then
             FindResult = ""
             PanelFind.Visible = False
@@ -59,7 +59,7 @@ Partial Public Class FrmEstimate
         End If
     End Sub
 
-    Private Sub CboFind_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboFind_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboFind.Leave
         BackColorSk(sender, 0)
     End Sub
 
@@ -103,7 +103,7 @@ Partial Public Class FrmEstimate
 
     End Sub
 
-    Private Sub TxtStWt_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TxtStWt_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtStWt.TextChanged
 
     End Sub
 
@@ -115,13 +115,13 @@ Partial Public Class FrmEstimate
 
     End Sub
 
-    Private Sub MsfSR_KeyDownEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyEditEventArgs)
+    Private Sub MsfSR_KeyDownEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyEditEventArgs) Handles MsfSR.KeyDownEdit
         With MsfSR
             .Item(.Row, 84) = Format(Val(.Item(.Row, 82) & "") - Val(.Item(.Row, 83) & ""), "0.000")
         End With
     End Sub
 
-    Private Sub MsfSR_KeyPressEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyPressEditEventArgs)
+    Private Sub MsfSR_KeyPressEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles MsfSR.KeyPressEdit
         With MsfSR
             ' Only columns 81 and 82 accept typing; keystrokes in any other column are swallowed.
             If .Col = 81 Or .Col = 82 Then
@@ -132,7 +132,7 @@ Partial Public Class FrmEstimate
         End With
     End Sub
 
-    Private Sub MsfSR_RowColChange(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MsfSR_RowColChange(ByVal sender As Object, ByVal e As System.EventArgs) Handles MsfSR.RowColChange
         With MsfSR
             ' Row is below zero when no row is current, so the item reads below would fail.
             If .Row < 0 Then Exit Sub

@@ -42,7 +42,7 @@ Partial Public Class FrmEstimate
             FillChitScheme()
         End If
     End Sub
-    Private Sub CboStSubcode_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CboStSubcode_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CboStSubcode.SelectedIndexChanged
     End Sub
 
     Private Sub LstChit_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LstChit.KeyDown
@@ -62,13 +62,13 @@ Partial Public Class FrmEstimate
         End With
     End Sub
 
-    Private Sub TxtPanNo1_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtPanNo1_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtPanNo1.Enter
         BackColorSk(sender, 1)
     End Sub
-    Private Sub TxtPanNo1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtPanNo1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtPanNo1.KeyDown
         If e.KeyCode = Keys.Enter Then TxtStaffName.Focus()
     End Sub
-    Private Sub TxtPanNo1_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtPanNo1_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtPanNo1.Leave
         BackColorSk(sender, 0)
     End Sub
 

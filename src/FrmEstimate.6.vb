@@ -8,7 +8,7 @@ Partial Public Class FrmEstimate
     ''' the stone list and purchase values, Return looks the tag up and loads the estimate line, and
     ''' Escape switches to tab 1.
     ''' </summary>
-    Private Sub TxtTagNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtTagNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtTagNo.KeyDown
         Dim I As Boolean
         Dim J As SqlDataReader
         Dim TblName As String = ""

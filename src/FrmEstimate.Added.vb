@@ -1459,4 +1459,162 @@ NextRemoveAt:
         MainForm.Picture1.Visible = True
         MainForm.ViewSet()
     End Sub
+
+    ' Entering a field colours it, as the screen's other fields do; the lists drop open.
+    Private Sub FocusColour(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboBranch.Enter, TxtStAmtP.Enter, TxtStPcsP.Enter, TxtStRateP.Enter, TxtStTaxs.Enter, TxtStTaxsP.Enter, TxtStWtP.Enter, TxtStaffName.Enter
+        BackColorSk(sender, 1)
+    End Sub
+
+    Private Sub ListColour(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboPCWP.Enter, CboStSizeP.Enter
+        BackColorSk(sender, 1) : SendKeys.Send("{F4}")
+    End Sub
+
+    Private Sub TxtStaffName_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtStaffName.Leave
+        BackColorSk(sender, 0)
+    End Sub
+
+    Private Sub CboBranch_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboBranch.GotFocus
+        SendKeys.Send("{f4}")
+    End Sub
+
+    Private Sub CboBranch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboBranch.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            If Trim(CboBranch.Text) <> "" Then CboCashCounter.Focus() Else MsgBox("Please Fill BranchName") : CboBranch.Focus()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The stone entry of the purchase tab, field by field with Enter: sub-product, size, unit,
+    ''' pieces, weight, rate (the amount is the pieces or the weight at the rate), tax (added to the
+    ''' amount); Enter on the amount puts the stone on LstPurStone.
+    ''' </summary>
+    Private Sub CboStSubcodeP_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboStSubcodeP.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            If Trim(CboStSubcodeP.Text) = "" Then MsgBox("Fill Ston Sub ProName") Else CboStSizeP.Focus()
+        End If
+    End Sub
+
+    Private Sub CboStSizeP_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboStSizeP.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            CboPCWP.Focus()
+        ElseIf e.KeyCode = Keys.F1 Then
+            CboStSizeP = FillComboBox1(CboStSizeP, "select SizeName Name,sizeCode Code from SizeMaster with (nolock) where isnull(Active,'')<>'N' order by SizeName", MainCon, "NONE", 1)
+        End If
+    End Sub
+
+    Private Sub CboPCWP_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboPCWP.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            If Trim(CboPCWP.Text) = "" Then Exit Sub
+            TxtStPcsP.Focus()
+        End If
+    End Sub
+
+    Private Sub TxtStPcsP_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtStPcsP.KeyDown
+        If e.KeyCode = Keys.Enter Then TxtStWtP.Focus()
+    End Sub
+
+    Private Sub TxtStWtP_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtStWtP.KeyDown
+        If e.KeyCode = Keys.Enter Then TxtStRateP.Focus()
+    End Sub
+
+    Private Sub TxtStRateP_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtStRateP.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            If UCase(Mid(Trim(CboPCWP.Text), 1, 1)) = "P" Then
+                TxtStAmtWOTaxP.Text = Format(Val(Val(TxtStPcsP.Text) * Val(TxtStRateP.Text)), "0.00")
+            Else
+                TxtStAmtWOTaxP.Text = Format(Val(Val(TxtStWtP.Text) * Val(TxtStRateP.Text)), "0.00")
+            End If
+            TxtStAmtP.Text = Format(Val(TxtStAmtWOTaxP.Text) + Val(TxtStTaxsP.Text), "0.00")
+            TxtStTaxsP.Focus()
+        End If
+    End Sub
+
+    Private Sub TxtStTaxsP_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtStTaxsP.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            TxtStAmtP.Text = Format(Val(TxtStAmtWOTaxP.Text) + Val(TxtStTaxsP.Text), "0.00")
+            TxtStAmtP.Focus()
+        End If
+    End Sub
+
+    ''' <summary>The sale stone's tax: Enter adds it to the amount and moves on to the amount.</summary>
+    Private Sub TxtStTaxs_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtStTaxs.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            TxtStAmt.Text = Format(Val(TxtStAmtWOTax.Text) + Val(TxtStTaxs.Text), "0.00")
+            TxtStAmt.Focus()
+        End If
+    End Sub
+
+    ''' <summary>The purchase stones' list: Escape goes back to the stone's product, Delete removes the chosen stone.</summary>
+    Private Sub LstStP_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LstStP.KeyDown
+        With LstStP
+            If e.KeyCode = Keys.Escape Then
+                CboStProcodeP.Focus()
+            ElseIf e.KeyCode = Keys.Delete And .SelectedItems.Count > 0 Then
+                .SelectedItems(0).Remove()
+                For i As Integer = 1 To .Items.Count
+                    .Items(i - 1).Text = i
+                Next
+                calcS()
+            End If
+        End With
+    End Sub
+
+    Private Sub CboSubProduct_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboSubProduct.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            cmdSR.Focus()
+        ElseIf e.KeyCode = Keys.F1 Then
+            CboSubProduct = FillComboBoxNormal(CboSubProduct, "Select SubProName Name from SubProduct with (nolock) where isnull(Active,'')<>'N' Order by Name", MainCon, "")
+            SendKeys.Send("{F4}")
+        End If
+    End Sub
+
+    ''' <summary>A sub-product picked for the sales-return search goes on to the search button.</summary>
+    Private Sub CboSubProduct_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboSubProduct.SelectedIndexChanged
+        If CboSubProduct.Focused Then cmdSR.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' The list of estimates: a row picked (RowColChange) loads that estimate; Escape closes the
+    ''' list and starts a new estimate; the list takes no typing.
+    ''' </summary>
+    Private Sub MsfView_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MsfView.KeyDown
+        If e.KeyCode = Keys.Escape Then
+            MsfView.Visible = False
+            ViewShowTF = False
+            RadioNew_Click(RadioNew, SKClick)
+        End If
+    End Sub
+
+    Private Sub MsfView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MsfView.Click
+        MsfView.Focus()
+    End Sub
+
+    Private Sub MsfView_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MsfView.KeyPress
+        e.Handled = True
+    End Sub
+
+    Private Sub MsfView_KeyPressEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles MsfView.KeyPressEdit
+        e.Handled = True
+    End Sub
+
+    Private Sub MsfView_KeyDownEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyEditEventArgs) Handles MsfView.KeyDownEdit
+        If e.KeyCode = Keys.Escape Then MsfView_KeyDown(MsfView, New KeyEventArgs(Keys.Escape)) Else e.Handled = True
+    End Sub
+
+    ''' <summary>
+    ''' Enter takes the staff's short name (a wrong one is refused) and saves the estimate, as
+    ''' Escape on the purchase grid does.
+    ''' </summary>
+    Private Sub TxtStaffName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtStaffName.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            If Trim(TxtStaffName.Text) <> "" Then
+                Dim DRStaff As SqlDataReader = SKDATA("Select * from Operator with (nolock) where Oper_ShName='" & Replace(Trim(TxtStaffName.Text), "'", "''") & "' and isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y'", MainCon)
+                Dim Found As Boolean = DRStaff.Read
+                DRStaff.Close()
+                If Not Found Then MsgBox("Invalid Staff Name Kindly Check") : Exit Sub
+            End If
+            cmdSave.Enabled = True
+            cmdSave_Click(cmdSave, SKClick)
+        End If
+    End Sub
 End Class

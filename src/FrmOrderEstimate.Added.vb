@@ -8,8 +8,8 @@ Partial Public Class FrmOrderEstimate
     ''' Saves the order estimate under the next order delivery estimate number (BControl
     ''' OrderDeliveryEstNo): a row in EstSales for each line of LstSales (issued) and LstPurchase
     ''' (received), and a row in EstSalesStone for each stone of LstStone and LstPurStone, in one
-    ''' transaction, as the order delivery stages its estimate rows. Show, the view and the slip
-    ''' read them back.
+    ''' transaction, as the order delivery stages its estimate rows; BillNo is the order delivered,
+    ''' as the slip looks it up. Show, the view and the slip read them back.
     ''' </summary>
     Private Sub save()
         Dim i As Long
@@ -49,7 +49,7 @@ Partial Public Class FrmOrderEstimate
         TranCmd.CommandText = "update BControl set OrderDeliveryEstNo=" & k
         TranCmd.ExecuteNonQuery()
         TxtRecIssNo.Text = k
-        StrBillNo = k
+        StrBillNo = Trim(TxtOrderNo.Text)
 
         Dim I1 As Integer
         For Each Lst As ListView In {LstSales, LstPurchase}
