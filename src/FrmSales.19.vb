@@ -1,4 +1,3 @@
-Imports System.IO.File
 Imports Microsoft.SqlServer.Management.Smo
 Imports Microsoft.SqlServer.Management.Common
 Imports Microsoft.VisualBasic

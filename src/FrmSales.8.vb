@@ -10,17 +10,17 @@ Partial Public Class FrmSales
         MainForm.ViewSet()
         ' Each request is cleared once acted on, so a later close does not reopen it.
         If ReturnSet4 = "CUSTOMER DETAILS" Then
-            MainForm.MnuCustomerDetail_Click(MainForm.MnuCustomerDetail, SKClick)
+            CObj(MainForm).MnuCustomerDetail_Click(MainForm.MnuCustomerDetail, SKClick)
             ReturnSet4 = ""
             Exit Sub
         End If
         If ReturnSet4 = "CUSTOMER TURN OVER DETAILS" Then
-            MainForm.MnuCustomerTurnOverDetail_Click(MainForm.MnuCustomerTurnOverDetail, SKClick)
+            CObj(MainForm).MnuCustomerTurnOverDetail_Click(MainForm.MnuCustomerTurnOverDetail, SKClick)
             ReturnSet4 = ""
             Exit Sub
         End If
         If ReturnSet4 = "SAVCLOSEDREP" Then
-            MainForm.MnuSavingsClosed_Click(MainForm.MnuSavingsClosed, SKClick)
+            CObj(MainForm).MnuSavingsClosed_Click(MainForm.MnuSavingsClosed, SKClick)
             ReturnSet4 = ""
             Exit Sub
         End If

@@ -59,11 +59,11 @@ Partial Public Class MainForm
     Public Sub MnuCashSales_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuCashSales.Click
         Picture1.Visible = False
         VISIBLES()
-        If Not FrmCashSales.Visible Then
-            FrmCashSales.Show()
+        If Not FrmSales.Visible Then
+            FrmSales.Show()
         Else
-            FrmCashSales.WindowState = FormWindowState.Normal
-            FrmCashSales.BringToFront()
+            FrmSales.WindowState = FormWindowState.Normal
+            FrmSales.BringToFront()
         End If
     End Sub
     Public Sub MnuSavingsPendingDueReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSavingsPendingDueReport.Click

@@ -1029,3 +1029,15 @@ GO
 if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='MnuEXIT')
 insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('MnuEXIT',1,'Y','Y','Y')
 GO
+
+-- Sales bill (area S): the transaction types the sales bill offers the first user (FrmSales
+-- lists SALES, PURCHASE and SALES RETURN only for the users with rights SK25, SK26 and SK27).
+if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK25')
+insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK25',1,'Y','Y','Y')
+GO
+if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK26')
+insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK26',1,'Y','Y','Y')
+GO
+if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK27')
+insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK27',1,'Y','Y','Y')
+GO
