@@ -5670,6 +5670,12 @@ CREATE TABLE WalkInRegister (
 )
 GO
 
+-- Area i15 (tagging, purchase and branch transfer): the untagged stock keeps the stock time,
+-- branch and company as the tags do; barcode generation lists and writes them.
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='NonTaged' and COLUMN_NAME='StockTime')
+ALTER TABLE NonTaged ADD StockTime varchar(20) NULL, StockBranch int NULL, StockCompCode varchar(50) NULL
+GO
+
 -- Estimates and order estimates (area 11): columns that the estimate's tag lookup reads from the
 -- tag's stones, as it reads them from the tag.
 if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='TagStone' and COLUMN_NAME='Certificate')
