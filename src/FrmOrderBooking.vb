@@ -114,7 +114,8 @@ Public Class FrmOrderBooking
     ''' Saves the order: the next order number and RefNo; per line with a weight a JewelOrder row
     ''' (RecIss 'R', bill and order number JO..., item, metal, weights, rate, amount, work, due
     ''' date, customer, branch, counter, staff) and, where it has a stone weight, a JewelOrderStone
-    ''' row; the advance as SaveOrderAdvance writes it. All in one transaction.
+    ''' row; the advance as SaveOrderAdvance writes it, on the booking's numbers. All in one
+    ''' transaction.
     ''' </summary>
     Private Sub save()
         Dim Branch As Double = Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))
@@ -170,12 +171,7 @@ Public Class FrmOrderBooking
                     Cmd.ExecuteNonQuery()
                 End If
             Next
-            If Val(TxtAdvance.Text) > 0 Then
-                Cmd.CommandText = "update BControl set AdvanceNo=isnull(AdvanceNo,0)+1"
-                Cmd.ExecuteNonQuery()
-                Cmd.CommandText = "select AdvanceNo from BControl"
-                SaveOrderAdvance(Cmd, OrderNo, Val(TxtCusCode.Text), Val(TxtAdvance.Text), Val(Cmd.ExecuteScalar() & ""), RefNo, Branch, CashCode, "ORDER BOOKING")
-            End If
+            If Val(TxtAdvance.Text) > 0 Then SaveOrderAdvance(Cmd, OrderNo, Val(TxtCusCode.Text), Val(TxtAdvance.Text), Val(TxtRecIssNo.Text), RefNo, Branch, CashCode, "ORDER BOOKING")
             Trans.Commit()
         Catch ex As Exception
             If Trans IsNot Nothing Then Trans.Rollback()

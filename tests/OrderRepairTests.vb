@@ -520,6 +520,60 @@ Public Class OrderRepairTests
         delivered.Close()
     End Sub
 
+    ' ---- FrmRepairBooking (MnuRepairBooking) --------------------------------------------------
+
+    <Fact>
+    Public Sub RepairBookedWithAnAdvanceShowsItsItemsAgain()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim no As Integer = Unique(), cus As Integer = 700000 + Unique() Mod 290000
+        Scalar("DDDDDMAIN", "insert into Customer (cuscode,CusName,Oper_ShName,de) values (@c,@n,@s,'N')", P("@c", cus), P("@n", "REPAIR BOOKER " & no), P("@s", "RB" & no))
+        Scalar("DDDDDMAIN", "if not exists (select * from PARAMCONTROL where ParamCode='CASHCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('CASHCODE',1)")
+        Dim screen As FrmRepairBooking = Open(f, Global.OBVITO.My.MyProject.Forms.FrmRepairBooking)
+        screen.TxtCusID.Text = "RB" & no
+        Run(screen, "TxtCusID_KeyDown", screen.TxtCusID, Enter())
+        Assert.Equal(CStr(cus), screen.TxtCusCode.Text)
+        ' The item the customer leaves, as the pick list and the grid keys fill it.
+        With screen.MsfSA
+            .Rows.Count = 2
+            .Item(1, 1) = "RS" : .Item(1, 2) = "RING" : .Item(1, 3) = "1" : .Item(1, 4) = "4.000" : .Item(1, 5) = "0.000" : .Item(1, 6) = "4.000"
+            .Item(1, 7) = "POLISH" : .Item(1, 8) = "300" : .Item(1, 10) = "1" : .Item(1, 11) = "1" : .Item(1, 12) = "G"
+        End With
+        screen.TxtStaffName.Text = "ADMIN" : screen.TxtAdvance.Text = "100"
+        Using a As New Answers("Yes", "No")
+            screen.cmdSave.PerformClick()
+        End Using
+        Dim booked As DataTable = Rows("DDDDD2627", "select RecIssNo,RefNo,OrderNo from JewelOrder where TCusCode=@c and OrderNo like 'JR%' and RecIss='R' and Weight=4 and Amount=300 and Remarks='POLISH'", P("@c", cus))
+        Assert.Equal(1, booked.Rows.Count)
+        Dim repairNo As Integer = CInt(booked.Rows(0)("RecIssNo"))
+        ' The advance is held on the repair's bill, on the booking's numbers.
+        Assert.Equal(100D, CDec(Scalar("DDDDD2627", "select sum(Amount) from OutStanding where OrderNo=@o and RecIss='R' and RecIssNo=@n and RefNo=@r", P("@o", booked.Rows(0)("OrderNo")), P("@n", repairNo), P("@r", booked.Rows(0)("RefNo")))))
+        ' Show lists it; choosing it brings the item back.
+        screen.RadioShow.Checked = True
+        screen.RadioShow.PerformClick()
+        Dim row As Integer = -1
+        For i As Integer = 1 To screen.MsfView.Rows.Count - 1
+            If CInt(screen.MsfView.Item(i, "BillNo")) = repairNo Then row = i
+        Next
+        Assert.True(row > 0)
+        screen.MsfSA.Rows.Count = 1
+        screen.MsfView.Row = row
+        Assert.Equal("POLISH", screen.MsfSA.Item(1, 7))
+        Assert.Equal("300.00", screen.MsfSA.Item(1, 8))
+        screen.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RepairBookingRefusesAnEmptyGrid()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As FrmRepairBooking = Open(f, Global.OBVITO.My.MyProject.Forms.FrmRepairBooking)
+        screen.TxtStaffName.Text = "ADMIN"
+        Using a As New Answers("OK")
+            screen.cmdSave.PerformClick()
+            Assert.Contains("Invalid Details", a.Shown)
+        End Using
+        screen.Close()
+    End Sub
+
     ' ---- FrmRepairShop (MnuShopRepairIssue) ----------------------------------------------------
 
     <Fact>
