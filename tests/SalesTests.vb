@@ -21,11 +21,15 @@ Public Class SalesTests
         SalesReportTests.Item(n)
         Exec(Main, "insert into Category (Categorycode,CategoryName,Tax,SalesCode,SalTaxCode,PurchaseCode,PurTaxCode,SalReturnCode,SalRetTaxCode,Active) values (@c,@c,3,@n,@n,@n,@n,@n,@n,'Y')", P("@c", "C" & n), P("@n", n))
         Exec(Main, "update Product set Category=@c where Procode=@n", P("@c", "C" & n), P("@n", n))
-        Exec(Main, "insert into MarketRate (IDate,StockTypeCode,SRate,de) values (@d,@n,5000,'N')", P("@d", Today()), P("@n", n))
+        Exec(Main, "update StockType set Purchase='Y' where StockTypeCode=@n", P("@n", n))
+        Exec(Main, "insert into MarketRate (IDate,StockTypeCode,SRate,CRate,de) values (@d,@n,5000,4500,'N')", P("@d", Today()), P("@n", n))
         Exec(Main, "insert into Operator (Oper_Code,Oper_ShName,OperName,CusCode,de,Retd) values (@n,@s,@s,@n,'N','N')", P("@n", n), P("@s", "S" & n))
         For Each code As String In New String() {"CASHCODE", "CREDITCODE"}
             If Exec(Main, "update PARAMCONTROL set paramlong=9 where paramcode=@c", P("@c", code)) = 0 Then Exec(Main, "insert into PARAMCONTROL (paramcode,paramlong) values (@c,9)", P("@c", code))
         Next
+        If Scalar(Main, "select count(*) from Category where Categorycode='GWOUT'") = 0 Then
+            Exec(Main, "insert into Category (Categorycode,CategoryName,Tax,PurchaseCode,PurTaxCode,Active) values ('GWOUT','OLD GOLD',0,9,9,'Y')")
+        End If
         Exec(Tran, "insert into Taged (TagId,SubCode,Procode,Branch,Pieces,GrsWeight,NetWeight,RDate,de) values (@t,@n,@n,1,1,10,10,@d,'N')", P("@t", "T" & n), P("@n", n), P("@d", Today()))
         Return "T" & n
     End Function
@@ -40,24 +44,31 @@ Public Class SalesTests
         Return s
     End Function
 
+    ''' <summary>Enters the tag on a new sales line, as F6 and Enter in the grid do.</summary>
+    Private Shared Sub Line(ByVal s As FrmSales, ByVal tag As String)
+        Using New Answers("OK")
+            Run(s, "MsfSalEstimate_KeyDown", s.MsfSA, New KeyEventArgs(Keys.F6))
+            s.MsfSA(s.MsfSA.Row, 78) = tag
+            Run(s, "MsfSalEstimate_KeyDown", s.MsfSA, Enter())
+        End Using
+    End Sub
+
     ''' <summary>Enters the tag on a sales line and the staff, then saves (no print).</summary>
     Private Shared Function Sell(ByVal s As FrmSales, ByVal tag As String, ByVal staff As String) As Answers
-        Dim a As New Answers("OK")
-        ' F6 opens a new sales line at its tag column; Enter there looks the tag up.
-        Run(s, "MsfSalEstimate_KeyDown", s.MsfSA, New KeyEventArgs(Keys.F6))
-        s.MsfSA(s.MsfSA.Row, 78) = tag
-        Run(s, "MsfSalEstimate_KeyDown", s.MsfSA, Enter())
-        a.Dispose()
+        Line(s, tag)
         s.TxtStaffName.Text = staff
         Dim b As New Answers("Yes", "No")
         Run(s, "cmdSave_Click", s.cmdSave, EventArgs.Empty)
         b.Dispose()
-        b.Shown.InsertRange(0, a.Shown)
         Return b
     End Function
 
+    ''' <summary>
+    ''' The cash-sales menu item opens the bill as the sales menu item does (MnuCashSales and
+    ''' MnuSales both show FrmSales): a tagged item sold for cash, then read back by Show.
+    ''' </summary>
     <Fact>
-    Public Sub TaggedItemSoldForCashIsReadBackByShow()
+    Public Sub CashSaleOfATaggedItemIsReadBackByShow()
         Dim f As MainForm = StartTests.MainWindow()
         Dim n As Integer = Unique()
         Dim tag As String = Stock(n)
@@ -90,5 +101,157 @@ Public Class SalesTests
             End Using
         End Try
     End Sub
-End Class
 
+    <Fact>
+    Public Sub BillWithOldGoldPurchaseAndSalesReturnSaves()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim first As String = Stock(n)
+        Dim s As FrmSales = Bill(f)
+        Try
+            Sell(s, first, "S" & n)
+            Dim firstBill As Object = Scalar(Tran, "select RecIssNo from Sales where TagId=@t and isnull(de,'')<>'Y'", P("@t", first))
+            Exec(Tran, "insert into Taged (TagId,SubCode,Procode,Branch,Pieces,GrsWeight,NetWeight,RDate,de) values (@t,@n,@n,1,1,10,10,@d,'N')", P("@t", "U" & n), P("@n", n), P("@d", Today()))
+            Line(s, "U" & n)
+            ' Old gold taken in exchange: 4 g at the day's buying rate of 4500.
+            Run(s, "MsfPU_KeyDown", s.MsfPU, New KeyEventArgs(Keys.F3))
+            s.MsfPU(s.MsfPU.Row, 1) = "ST" & n : s.MsfPU(s.MsfPU.Row, 2) = "EXCHANGE" : s.MsfPU(s.MsfPU.Row, 3) = "By Rate"
+            s.CboMethod.Text = "By Rate"
+            s.MsfPU.Col = 3 : Run(s, "MsfPU_KeyDown", s.MsfPU, Enter())
+            s.MsfPU(s.MsfPU.Row, 5) = 1 : s.MsfPU(s.MsfPU.Row, 6) = 4 : s.MsfPU(s.MsfPU.Row, 8) = 91.6
+            Using New Answers("No")
+                s.MsfPU.Col = 8 : Run(s, "MsfPU_KeyDown", s.MsfPU, Enter())
+            End Using
+            Run(s, "MsfPU_Leave", s.MsfPU, EventArgs.Empty)
+            ' The first bill's item comes back: listed by its bill number, picked with Space.
+            s.TxtSRBillNo.Text = CStr(firstBill)
+            s.DtpSRFrDate.Value = Today() : s.DtpSRToDate.Value = Today()
+            Run(s, "cmdSR_Click", s.cmdSR, EventArgs.Empty)
+            s.MsfSRDetails.Row = s.MsfSRDetails.Rows.Count - 1
+            Run(s, "MsfSRDetails_KeyDown", s.MsfSRDetails, New KeyEventArgs(Keys.Space))
+            Run(s, "MsfSRDetails_KeyDown", s.MsfSRDetails, Enter())
+            Run(s, "MsfSR_Leave", s.MsfSR, EventArgs.Empty)
+            s.TxtStaffName.Text = "S" & n
+            Using a As New Answers("Yes", "No")
+                Run(s, "cmdSave_Click", s.cmdSave, EventArgs.Empty)
+                Dim refNo As Object = Scalar(Tran, "select RefNo from Sales where TagId=@t and RecIss='I' and isnull(de,'')<>'Y'", P("@t", "U" & n))
+                Assert.True(refNo IsNot Nothing, String.Join(" | ", a.Shown))
+                Dim lines As DataTable = Rows(Tran, "select BillType,RecIss,Total,TagId from Sales where RefNo=@r and RecIss='R' order by BillType", P("@r", refNo))
+                Assert.Equal(2, lines.Rows.Count)
+                Assert.Equal(18000D, CDec(lines.Rows(0)("Total")))
+                Assert.Equal("SR", CStr(lines.Rows(1)("BillType")))
+                Assert.Equal(first, CStr(lines.Rows(1)("TagId")))
+                ' 51500 sold less 18000 of old gold and 51500 returned: 18000 paid out in cash.
+                Assert.Equal(18000D, CDec(Scalar(Tran, "select sum(Amount) from Collection where RefNo=@r and Flag='C' and RecIss='R'", P("@r", refNo))))
+            End Using
+        Finally
+            Using New Answers("Yes")
+                s.Close()
+            End Using
+        End Try
+    End Sub
+
+    ''' <summary>Picks the item of a code list ("name`code") with the given code.</summary>
+    Private Shared Sub Pick(ByVal c As ComboBox, ByVal code As Integer)
+        For i As Integer = 0 To c.Items.Count - 1
+            If Trim(Mid(c.Items(i).ToString(), InStr(c.Items(i).ToString(), "`") + 1)) = CStr(code) Then c.SelectedIndex = i : Exit Sub
+        Next
+        Assert.True(False, "no item " & code & " in " & c.Name)
+    End Sub
+
+    <Fact>
+    Public Sub BillPaidByCardAndChequeWritesTheOutstandingBalance()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim tag As String = Stock(n)
+        Exec(Main, "insert into BankMaster (BankAcCode,BankName,Active,flag,CommissionAcCode) values (@n,@c,'Y','R',9),(@m,@b,'Y','Q',9)", P("@n", n), P("@c", "CARD" & n), P("@m", n + 1), P("@b", "BANK" & n))
+        Exec(Main, "insert into Customer (cuscode,CusName,Cell,de) values (@n,@c,@p,'N')", P("@n", n), P("@c", "CUSTOMER" & n), P("@p", "9" & n))
+        Dim s As FrmSales = Bill(f)
+        Try
+            Line(s, tag)
+            s.TxtCell.Text = "9" & n
+            Run(s, "TxtCell_KeyDown", s.TxtCell, Enter())
+            ' 20000 by card, 20000 by cheque, the rest (11500) on credit.
+            Pick(s.CboCreditCard, n)
+            Run(s, "CboCreditCard_KeyDown", s.CboCreditCard, Enter())
+            s.TxtCreditCardNo.Text = "4111" : s.TxtCreditCardAmt.Text = "20000"
+            Run(s, "TxtCreditCardAmt_KeyDown", s.TxtCreditCardAmt, Enter())
+            Run(s, "CboCreditCard_KeyDown", s.CboCreditCard, New KeyEventArgs(Keys.Escape))
+            Pick(s.CboBank, n + 1)
+            Run(s, "CboBank_KeyDown", s.CboBank, Enter())
+            s.TxtChqNo.Text = "C" & n : s.TxtChqAmt.Text = "20000"
+            Run(s, "TxtChqAmt_KeyDown", s.TxtChqAmt, Enter())
+            Run(s, "CboBank_KeyDown", s.CboBank, New KeyEventArgs(Keys.Escape))
+            s.TxtCreditBalance.Text = "11500"
+            s.TxtStaffName.Text = "S" & n : s.TxtCrStaff.Text = "S" & n
+            Using a As New Answers("Yes", "No")
+                Run(s, "cmdSave_Click", s.cmdSave, EventArgs.Empty)
+                Dim refNo As Object = Scalar(Tran, "select RefNo from Sales where TagId=@t and isnull(de,'')<>'Y'", P("@t", tag))
+                Assert.True(refNo IsNot Nothing, String.Join(" | ", a.Shown))
+                Dim pay As DataTable = Rows(Tran, "select Flag,Amount,ChqNo from Collection where RefNo=@r and RecIss='I' order by Flag", P("@r", refNo))
+                Assert.Equal(3, pay.Rows.Count)
+                Assert.Equal("CR|11500.00|", pay.Rows(0)("Flag") & "|" & pay.Rows(0)("Amount") & "|" & pay.Rows(0)("ChqNo"))
+                Assert.Equal("Q|20000.00|C" & n, pay.Rows(1)("Flag") & "|" & pay.Rows(1)("Amount") & "|" & pay.Rows(1)("ChqNo"))
+                Assert.Equal("R|20000.00|4111", pay.Rows(2)("Flag") & "|" & pay.Rows(2)("Amount") & "|" & pay.Rows(2)("ChqNo"))
+                ' The credit is the customer's outstanding balance.
+                Assert.Equal(11500D, CDec(Scalar(Tran, "select sum(case when RecIss='I' then Amount else -Amount end) from OutStanding where CusCode=@c and isnull(de,'')<>'Y'", P("@c", n))))
+            End Using
+        Finally
+            Using New Answers("Yes")
+                s.Close()
+            End Using
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TagAlreadySoldIsRefusedOnTheNextBill()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim tag As String = Stock(n)
+        Dim s As FrmSales = Bill(f)
+        Try
+            Sell(s, tag, "S" & n)
+            Using a As New Answers("OK")
+                Run(s, "MsfSalEstimate_KeyDown", s.MsfSA, New KeyEventArgs(Keys.F6))
+                s.MsfSA(s.MsfSA.Row, 78) = tag
+                Run(s, "MsfSalEstimate_KeyDown", s.MsfSA, Enter())
+                Assert.Contains("TagNo is Not Valid One", a.Shown)
+            End Using
+            Run(s, "MsfSA_Leave", s.MsfSA, EventArgs.Empty)
+            Assert.Equal(0, s.LstSales.Items.Count)
+            Assert.Equal(1, CInt(Scalar(Tran, "select count(*) from Sales where TagId=@t", P("@t", tag))))
+        Finally
+            Using New Answers("Yes")
+                s.Close()
+            End Using
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub NewCustomerFromTheBillIsSavedAndHandedBack()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim s As FrmSales = Bill(f)
+        Try
+            Run(s, "cmdNewAddress_Click", s.cmdNewAddress, EventArgs.Empty)
+            Dim c As frmCustomerForm = Global.OBVITO.My.MyProject.Forms.frmCustomerForm
+            ' A customer without a name is refused.
+            Using a As New Answers("OK")
+                Run(c, "CmdSave_Click", c.CmdSave, EventArgs.Empty)
+                Assert.Contains("Invalid Customer Name", a.Shown)
+            End Using
+            c.TxtName.Text = "NEW" & n : c.TxtAddress1.Text = "MAIN ROAD" : c.TxtCellNo.Text = "8" & n
+            Using New Answers("OK")
+                Run(c, "CmdSave_Click", c.CmdSave, EventArgs.Empty)
+            End Using
+            Dim code As Object = Scalar(Main, "select cuscode from Customer where Cell=@c and CusName=@n and Add1='MAIN ROAD'", P("@c", "8" & n), P("@n", "NEW" & n))
+            Assert.NotNull(code)
+            Assert.Equal(CStr(code), s.TxtCusCode.Text)
+            Assert.Equal("8" & n, s.TxtCell.Text)
+        Finally
+            Using New Answers("Yes")
+                s.Close()
+            End Using
+        End Try
+    End Sub
+End Class

@@ -5669,3 +5669,36 @@ CREATE TABLE WalkInRegister (
     uptime varchar(20) NULL
 )
 GO
+
+-- Sales bill (area S): the Sales columns that the bill's sales return (FillSR) reads back from
+-- the line it returns, added to a Sales table that lacks them.
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='Certificate')
+ALTER TABLE Sales ADD Certificate varchar(100) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='DiaWt')
+ALTER TABLE Sales ADD DiaWt decimal(20,3) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='DiaWtGm')
+ALTER TABLE Sales ADD DiaWtGm decimal(20,3) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='StnWtCt')
+ALTER TABLE Sales ADD StnWtCt decimal(20,3) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='StnWtGm')
+ALTER TABLE Sales ADD StnWtGm decimal(20,3) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='TagNo')
+ALTER TABLE Sales ADD TagNo int NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='PPrg')
+ALTER TABLE Sales ADD PPrg varchar(1) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='PPurity')
+ALTER TABLE Sales ADD PPurity decimal(20,3) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='PRate')
+ALTER TABLE Sales ADD PRate decimal(20,2) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='WholeSale3')
+ALTER TABLE Sales ADD WholeSale3 decimal(20,2) NULL
+GO
