@@ -5671,7 +5671,8 @@ CREATE TABLE WalkInRegister (
 GO
 
 -- Sales bill (area S): the Sales columns that the bill's sales return (FillSR) reads back from
--- the line it returns, added to a Sales table that lacks them.
+-- the line it returns, and the JewelOrder columns that its Show lists bookings by (and JewelOrderEst, which the
+-- repair estimate fills with JewelOrder's columns), added to tables that lack them.
 if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='Certificate')
 ALTER TABLE Sales ADD Certificate varchar(100) NULL
 GO
@@ -5701,4 +5702,28 @@ ALTER TABLE Sales ADD PRate decimal(20,2) NULL
 GO
 if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='WholeSale3')
 ALTER TABLE Sales ADD WholeSale3 decimal(20,2) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrder' and COLUMN_NAME='EntryPoint')
+ALTER TABLE JewelOrder ADD EntryPoint varchar(100) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrder' and COLUMN_NAME='UpDated')
+ALTER TABLE JewelOrder ADD UpDated datetime NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrder' and COLUMN_NAME='CrSalesMan')
+ALTER TABLE JewelOrder ADD CrSalesMan int NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrder' and COLUMN_NAME='RefSalesMan')
+ALTER TABLE JewelOrder ADD RefSalesMan int NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrderEst' and COLUMN_NAME='EntryPoint')
+ALTER TABLE JewelOrderEst ADD EntryPoint varchar(100) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrderEst' and COLUMN_NAME='UpDated')
+ALTER TABLE JewelOrderEst ADD UpDated datetime NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrderEst' and COLUMN_NAME='CrSalesMan')
+ALTER TABLE JewelOrderEst ADD CrSalesMan int NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrderEst' and COLUMN_NAME='RefSalesMan')
+ALTER TABLE JewelOrderEst ADD RefSalesMan int NULL
 GO
