@@ -5670,9 +5670,16 @@ CREATE TABLE WalkInRegister (
 )
 GO
 
+-- Area i15 (tagging, purchase and branch transfer): the untagged stock keeps the stock time,
+-- branch and company as the tags do; barcode generation lists and writes them.
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='NonTaged' and COLUMN_NAME='StockTime')
+ALTER TABLE NonTaged ADD StockTime varchar(20) NULL, StockBranch int NULL, StockCompCode varchar(50) NULL
+GO
+
 -- Sales bill (area S): the Sales columns that the bill's sales return (FillSR) reads back from
--- the line it returns, and the JewelOrder columns that its Show lists bookings by (and JewelOrderEst, which the
--- repair estimate fills with JewelOrder's columns), added to tables that lack them.
+-- the line it returns, and the JewelOrder columns that its Show lists bookings by (and
+-- JewelOrderEst, which the repair estimate fills with JewelOrder's columns), added to tables
+-- that lack them.
 if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='Certificate')
 ALTER TABLE Sales ADD Certificate varchar(100) NULL
 GO
