@@ -5689,4 +5689,61 @@ ALTER TABLE EstSales ADD BillDate datetime NULL, CDiscPer decimal(20,3) NULL, Ce
 GO
 if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='EstSalesStone' and COLUMN_NAME='BillDate')
 ALTER TABLE EstSalesStone ADD BillDate datetime NULL, Categorycode varchar(50) NULL, CDiscPer decimal(20,3) NULL, Certificate varchar(100) NULL, Counter int NULL, CusCode decimal(20,0) NULL, DiamondTax decimal(20,2) NULL, DiamondWt decimal(20,3) NULL, DiaStnWtGm decimal(20,3) NULL, DiscRemarks varchar(500) NULL, DueDate datetime NULL, edi varchar(1) NULL, EntryPoint varchar(100) NULL, Home varchar(100) NULL, Maker int NULL, PC decimal(20,2) NULL, ProjectCode int NULL, PureWeight decimal(20,3) NULL, RateId decimal(20,2) NULL, Release varchar(100) NULL, SalesCode int NULL, SizeCode int NULL, STaxCode int NULL, StoneProCode int NULL, StoneTax decimal(20,2) NULL, StoneWt decimal(20,3) NULL, StSizeCode int NULL, StTagType int NULL, TagNo int NULL, TotalBeforeDisc decimal(20,2) NULL, updated datetime NULL
+-- Sales bill (area S): the Sales columns that the bill's sales return (FillSR) reads back from
+-- the line it returns, and the JewelOrder columns that its Show lists bookings by (and
+-- JewelOrderEst, which the repair estimate fills with JewelOrder's columns), added to tables
+-- that lack them.
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='Certificate')
+ALTER TABLE Sales ADD Certificate varchar(100) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='DiaWt')
+ALTER TABLE Sales ADD DiaWt decimal(20,3) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='DiaWtGm')
+ALTER TABLE Sales ADD DiaWtGm decimal(20,3) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='StnWtCt')
+ALTER TABLE Sales ADD StnWtCt decimal(20,3) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='StnWtGm')
+ALTER TABLE Sales ADD StnWtGm decimal(20,3) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='TagNo')
+ALTER TABLE Sales ADD TagNo int NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='PPrg')
+ALTER TABLE Sales ADD PPrg varchar(1) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='PPurity')
+ALTER TABLE Sales ADD PPurity decimal(20,3) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='PRate')
+ALTER TABLE Sales ADD PRate decimal(20,2) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='WholeSale3')
+ALTER TABLE Sales ADD WholeSale3 decimal(20,2) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrder' and COLUMN_NAME='EntryPoint')
+ALTER TABLE JewelOrder ADD EntryPoint varchar(100) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrder' and COLUMN_NAME='UpDated')
+ALTER TABLE JewelOrder ADD UpDated datetime NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrder' and COLUMN_NAME='CrSalesMan')
+ALTER TABLE JewelOrder ADD CrSalesMan int NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrder' and COLUMN_NAME='RefSalesMan')
+ALTER TABLE JewelOrder ADD RefSalesMan int NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrderEst' and COLUMN_NAME='EntryPoint')
+ALTER TABLE JewelOrderEst ADD EntryPoint varchar(100) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrderEst' and COLUMN_NAME='UpDated')
+ALTER TABLE JewelOrderEst ADD UpDated datetime NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrderEst' and COLUMN_NAME='CrSalesMan')
+ALTER TABLE JewelOrderEst ADD CrSalesMan int NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrderEst' and COLUMN_NAME='RefSalesMan')
+ALTER TABLE JewelOrderEst ADD RefSalesMan int NULL
 GO
