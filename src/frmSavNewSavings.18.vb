@@ -15,7 +15,7 @@ Partial Public Class frmSavNewSavings
 
 
     Private Sub CboMacSavNo_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboMacSavNo.Enter
-        BackColorSk(sender)
+        BackColorSk(sender, 1)
     End Sub
     Private Sub CboMacSavNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboMacSavNo.KeyDown
         Dim Path As String, Pass As String = ""
@@ -107,31 +107,31 @@ Partial Public Class frmSavNewSavings
         BackColorSk(sender, 0)
     End Sub
     Private Sub TxtHeight_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtHeight.Enter
-        BackColorSk(sender)
+        BackColorSk(sender, 1)
     End Sub
     Private Sub TxtLeft_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtLeft.Enter
-        BackColorSk(sender)
+        BackColorSk(sender, 1)
     End Sub
     Private Sub TxtNodeNo_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtNodeNo.Enter
-        BackColorSk(sender)
+        BackColorSk(sender, 1)
     End Sub
     Private Sub TxtPictPath_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtPictPath.Enter
-        BackColorSk(sender)
+        BackColorSk(sender, 1)
     End Sub
     Private Sub TxtPortNo_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtPortNo.Enter
-        BackColorSk(sender)
+        BackColorSk(sender, 1)
     End Sub
     Private Sub TxtTop_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtTop.Enter
-        BackColorSk(sender)
+        BackColorSk(sender, 1)
     End Sub
     Private Sub TxtWidth_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtWidth.Enter
-        BackColorSk(sender)
+        BackColorSk(sender, 1)
     End Sub
     Private Sub TxtX_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtX.Enter
-        BackColorSk(sender)
+        BackColorSk(sender, 1)
     End Sub
     Private Sub TxtY_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtY.Enter
-        BackColorSk(sender)
+        BackColorSk(sender, 1)
     End Sub
     Private Sub CboCollDay_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboCollDay.Leave
         BackColorSk(sender, 0)
@@ -226,7 +226,7 @@ Partial Public Class frmSavNewSavings
 
     End Sub
     Private Sub TxtCellSearch_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtCellSearch.Enter
-        BackColorSk(sender)
+        BackColorSk(sender, 1)
     End Sub
     Private Sub TxtCellSearch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtCellSearch.KeyDown
         If e.KeyCode = Keys.Enter Then
@@ -329,6 +329,6 @@ Partial Public Class frmSavNewSavings
         PhotoSignature1.Refresh()
     End Sub
     Private Sub TxtAmount_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtAmount.Enter
-        BackColorSk(sender)
+        BackColorSk(sender, 1)
     End Sub
 End Class

@@ -5,9 +5,11 @@ Imports AForge.Video
 Imports AForge.Video.DirectShow
 Partial Public Class frmSavNewSavings
     Inherits System.Windows.Forms.Form
-    Public Con As New OleDb.OleDbConnection
+    ' Not made here: only the hand-held machine's .mdb import uses them, and Mono's OleDb cannot
+    ' make a connection or a command builder (it throws, and so does the finalizer).
+    Public Con As OleDb.OleDbConnection
     Public Ada1 As New OleDb.OleDbDataAdapter
-    Public cmd1 As New OleDb.OleDbCommandBuilder
+    Public cmd1 As OleDb.OleDbCommandBuilder
     Public Dt1 As New DataTable
     Dim cuspurity As Double = 0
     Dim SavLoyaltyCode As Double = 0

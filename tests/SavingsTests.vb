@@ -302,4 +302,82 @@ Public Class SavingsTests
             screen.Close()
         End Try
     End Sub
+
+    ' ---- New savings account (MnuNewSavings) ----
+
+    ''' <summary>A scheme numbered in its own series (year control V + code) and a customer.</summary>
+    Private Shared Function NewScheme(ByVal amount As Decimal, ByRef cusCode As Long) As Integer
+        Code("SAVINGSCODE", 9101) : Code("CASHCODE", 9104) : Code("SAVBANKCODE", 9105)
+        Dim scheme As Integer
+        SyncLock Rnd
+            scheme = Rnd.Next(100000, 900000) : cusCode = Rnd.Next(100000000, 900000000)
+        End SyncLock
+        Exec(conset.MAINDB, "insert into Scheme (schemecode,SchemeName,Active,No_Ins,WeightCash,Ins_Amount,YearControl,SeperateNo,CurrentNo) values (@s,@n,'Y',11,'C',@a,@y,'Y',0)", P("@s", scheme), P("@n", "VSCHEME " & scheme), P("@a", amount), P("@y", "V" & scheme))
+        Exec(conset.MAINDB, "insert into Customer (cuscode,CusName,Cell,City) values (@c,@n,'9000000002','MADURAI')", P("@c", cusCode), P("@n", "V CUSTOMER " & cusCode))
+        Return scheme
+    End Function
+
+    Private Shared Function OpenNewSavings(ByVal f As MainForm, ByVal cusCode As Long) As frmSavNewSavings
+        TaggingTests.PhotosForNativeGdi()
+        conset.ReturnText = cusCode
+        Dim screen As frmSavNewSavings = Global.OBVITO.My.MyProject.Forms.frmSavNewSavings
+        MuaScreens.OpenAsMenu(f, screen)
+        conset.ReturnText = 0
+        Return screen
+    End Function
+
+    ''' <summary>The customer taken from the list, the scheme picked and the amount entered.</summary>
+    Private Shared Sub EnterNewSavings(ByVal screen As frmSavNewSavings, ByVal scheme As Integer, ByVal amount As String)
+        screen.LstAll.Items(0).Selected = True
+        screen.LstAll_KeyDown(screen.LstAll, New KeyEventArgs(Keys.Enter))
+        Pick(screen.CboScheme, "VSCHEME " & scheme & "`" & scheme)
+        screen.TxtAmount.Text = amount
+        TaggingTests.Key(screen, "TxtAmount_KeyDown", screen.TxtAmount, Keys.Enter)
+        screen.TxtNo_Ins.Text = "1"
+    End Sub
+
+    <Fact>
+    Public Sub NewSavingsOpensTheAccountWithItsFirstInstalment()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim cus As Long
+        Dim scheme As Integer = NewScheme(2000D, cus)
+        Dim screen As frmSavNewSavings = OpenNewSavings(f, cus)
+        Try
+            EnterNewSavings(screen, scheme, "2000")
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "TxtNo_Ins_KeyDown", screen.TxtNo_Ins, Keys.Enter))
+            Dim savNo As String = "1/V" & scheme & "-1"
+            Assert.Contains("SavingsNo : " & savNo, seen)
+            Dim m As DataTable = MuaScreens.Rows(conset.TRANDB, "select * from SavMaster where SavNo=@v", P("@v", savNo))
+            Assert.Equal(1, m.Rows.Count)
+            Assert.Equal(CDec(cus), CDec(m.Rows(0)("Cuscode")))
+            Assert.Equal(2000D, CDec(m.Rows(0)("Amount")))
+            Assert.Equal(1, CInt(MuaScreens.Scalar(conset.BACKDB, "select count(*) from SavMaster where SavNo=@v", P("@v", savNo))))
+            ' The first instalment: the receipt on the savings code, its cash side on the cash code.
+            Dim tr As DataTable = MuaScreens.Rows(conset.TRANDB, "select RecIss,CusCode,TCusCode,Amount,No_Ins,RecIssNo from SavTran where SavNo=@v order by RecIss desc", P("@v", savNo))
+            Assert.Equal(2, tr.Rows.Count)
+            Assert.Equal("R", tr.Rows(0)("RecIss")) : Assert.Equal(9101D, CDec(tr.Rows(0)("CusCode"))) : Assert.Equal(CDec(cus), CDec(tr.Rows(0)("TCusCode")))
+            Assert.Equal(2000D, CDec(tr.Rows(0)("Amount"))) : Assert.Equal(1, CInt(tr.Rows(0)("No_Ins")))
+            Assert.Equal(CDec(Code("CASHCODE", 0)), CDec(tr.Rows(1)("CusCode")))
+            Assert.Contains("Receipt No : " & tr.Rows(0)("RecIssNo"), seen)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub NewSavingsRefusesACollectionThatDoesNotTallyWithTheAmount()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim cus As Long
+        Dim scheme As Integer = NewScheme(1000D, cus)
+        Dim screen As frmSavNewSavings = OpenNewSavings(f, cus)
+        Try
+            EnterNewSavings(screen, scheme, "1000")
+            screen.TxtCash.Text = "900"
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "TxtNo_Ins_KeyDown", screen.TxtNo_Ins, Keys.Enter))
+            Assert.Equal({"Amount : 1000 Not Tally Collection Amt : 900"}, seen.ToArray())
+            Assert.Equal(0, CInt(MuaScreens.Scalar(conset.TRANDB, "select count(*) from SavMaster where SchemeCode=@s", P("@s", scheme))))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
 End Class

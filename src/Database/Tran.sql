@@ -5669,3 +5669,12 @@ CREATE TABLE WalkInRegister (
     uptime varchar(20) NULL
 )
 GO
+
+-- Area i13 (savings schemes and gifts): the bonus columns the savings screens' instalment views
+-- read from SavTran and SavTranL (which keep the same columns, for their union).
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='SavTran' and COLUMN_NAME='BonusAmt')
+ALTER TABLE SavTran ADD BonusAmt decimal(20,2) NULL, BonusDetails varchar(500) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='SavTranL' and COLUMN_NAME='BonusAmt')
+ALTER TABLE SavTranL ADD BonusAmt decimal(20,2) NULL, BonusDetails varchar(500) NULL
+GO

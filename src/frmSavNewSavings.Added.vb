@@ -1,0 +1,211 @@
+Imports System.Data.SqlClient
+Partial Public Class frmSavNewSavings
+    Inherits System.Windows.Forms.Form
+
+    ' The overlay message of the capture window (avicap32), beside conset's WM_CAP_ constants.
+    Const WM_CAP_SET_OVERLAY As Integer = WM_USER + 51
+
+    ''' <summary>
+    ''' Enter on the customer list takes the selected customer: the name, address and cell number
+    ''' into cusflx (as the savings-number lookups show them), the name and cell for the receipt,
+    ''' then on to the scheme.
+    ''' </summary>
+    Public Sub LstAll_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LstAll.KeyDown
+        If e.KeyCode <> Keys.Enter Then Exit Sub
+        If LstAll.SelectedItems.Count = 0 Then MsgBox("Select Customer") : Exit Sub
+        tcuscode = Val(Trim(Mid(LstAll.SelectedItems(0).Text, InStr(Trim(LstAll.SelectedItems(0).Text), "`") + 1)))
+        Dim Rs As SqlDataReader = SKDATA("select * from Customer where cuscode=" & Val(tcuscode), MainCon)
+        If Not Rs.Read Then Rs.Close() : MsgBox("Party Name Invalid") : Exit Sub
+        cusflx.Clear()
+        cusflx.Columns.Add(Trim(Rs("CusName") & ""), 500, HorizontalAlignment.Left)
+        CustomerName = Trim(Rs("CusName") & "")
+        Salutation = Trim(Rs("Salutation") & "")
+        If Salutation <> "" Then CustomerName = Salutation & "." & CustomerName Else CustomerName = "Mr/Ms." & CustomerName
+        For Each Field As String In New String() {"sof", "cof", "doorno", "add1", "add2", "add3", "area"}
+            If Trim(Rs(Field) & "") <> "" Then cusflx.Items.Add(Trim(Rs(Field) & ""))
+        Next
+        If Trim(Rs("city") & "   " & Rs("pincode") & "") <> "" Then cusflx.Items.Add(Trim(Rs("city") & "   " & Rs("pincode") & ""))
+        If Trim(Rs("phone") & "") <> "" Then cusflx.Items.Add(Trim(Rs("phone") & ""))
+        MobileNo = Trim(Rs("cell") & "")
+        If MobileNo <> "" Then cusflx.Items.Add(MobileNo)
+        Rs.Close()
+        CboScheme.Focus()
+    End Sub
+
+    ''' <summary>Totals of the self-close lines (C1FlexGrid3) into the total boxes.</summary>
+    Private Sub SelfCalc()
+        Dim Pcs As Double, GrsWt As Double, NetWt As Double, PureWt As Double, Total As Double
+        With C1FlexGrid3
+            For i As Integer = 1 To .Rows.Count - 1
+                Pcs += Val(.Item(i, 2) & "") : GrsWt += Val(.Item(i, 3) & "") : NetWt += Val(.Item(i, 5) & "")
+                PureWt += Val(.Item(i, 7) & "") : Total += Val(.Item(i, 9) & "")
+            Next
+        End With
+        TxtGPcs.Text = Pcs
+        TxtGGrsWt.Text = Format(GrsWt, "0.000")
+        TxtGNetWt.Text = Format(NetWt, "0.000")
+        TxtGPureWt.Text = Format(PureWt, "0.000")
+        TxtGTotal.Text = Format(Total, "0")
+    End Sub
+
+    ''' <summary>Empties the self-close line entry for the next line.</summary>
+    Private Sub emps()
+        TxtBillNo.Text = "" : TxtDetails.Text = "" : TxtPieces.Text = "" : TxtGrosswt.Text = "" : TxtLessWt.Text = ""
+        TxtNetWt.Text = "" : TxtPurity.Text = "" : TxtTouch.Text = "" : TxtCopper.Text = "" : TxtPureWt.Text = ""
+        TxtRate.Text = "" : TxtAmt.Text = ""
+    End Sub
+
+    ''' <summary>
+    ''' Opens the account: the next number of the scheme's series (as the closing screen's
+    ''' SaveMaster numbers a new account), or the number the auto-conversion panel or the hand-held
+    ''' machine gave; one SavMaster row in TRAN and BACK with what the edit (cboDubSavNo) reads
+    ''' back. Sets CboSavNo and SavingsSave.
+    ''' </summary>
+    Private Sub SaveMaster()
+        SavingsSave = False
+        Dim SchemeCode As Integer = Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1))
+        Dim Branch As Integer = Val(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))
+        Dim MCon As New SqlConnection(MainStr), TCon As New SqlConnection(TranStr)
+        Dim MTr As SqlTransaction = Nothing, TTr As SqlTransaction = Nothing
+        Try
+            MCon.Open() : TCon.Open()
+            MTr = MCon.BeginTransaction : TTr = TCon.BeginTransaction
+            Dim Cmd As New SqlCommand("select RefNo,YearControl from BControl", TCon, TTr)
+            Dim MCmd As New SqlCommand("select count(*) from Scheme where isnull(SeperateNo,'')='Y' and schemecode=" & SchemeCode, MCon, MTr)
+            Dim RefNo As Double = 0, YearControl As String = ""
+            Dim Rd As SqlDataReader = Cmd.ExecuteReader()
+            If Rd.Read Then RefNo = Val(Rd("RefNo") & "") + 1 : YearControl = Trim(Rd("YearControl") & "")
+            Rd.Close()
+            Dim Series As String = IIf(Val(MCmd.ExecuteScalar()) > 0, "schemecode=" & SchemeCode, "isnull(SeperateNo,'')<>'Y'")
+            Dim RecIssNo As Long = 0, SavNo As String
+            If SavingsAuto Then
+                SavNo = UCase(Trim(TxtSavNoLive.Text))
+            ElseIf Trim(CboMacSavNo.Text) <> "" Then
+                SavNo = UCase(Trim(Mid(Trim(CboMacSavNo.Text), 1, InStr(Trim(CboMacSavNo.Text) & "`", "`") - 1)))
+            Else
+                MCmd.CommandText = "select isnull(max(CurrentNo),0) from Scheme where " & Series
+                RecIssNo = CLng(Val(MCmd.ExecuteScalar() & "")) + 1
+                Cmd.CommandText = "select count(*) from SavMaster where SavNo=@SavNo"
+                Cmd.Parameters.Add("@SavNo", SqlDbType.VarChar)
+                Do
+                    SavNo = RecIssNo & "/" & SchemeYear & "-" & Branch
+                    Cmd.Parameters("@SavNo").Value = SavNo
+                    If Val(Cmd.ExecuteScalar()) = 0 Then Exit Do
+                    RecIssNo += 1
+                Loop
+                MCmd.CommandText = "update Scheme set CurrentNo=" & RecIssNo & " where " & Series
+                MCmd.ExecuteNonQuery()
+            End If
+            MCmd.CommandText = "update Customer set Savings='Y' where cuscode=" & Val(tcuscode)
+            MCmd.ExecuteNonQuery()
+            Cmd.Parameters.Clear()
+            Cmd.CommandText = "update BControl set RefNo=" & RefNo
+            Cmd.ExecuteNonQuery()
+            Dim Now1 As Date = Now
+            With Cmd.Parameters
+                .AddWithValue("@SavNo", SavNo)
+                .AddWithValue("@JDate", DtpRecDate.Value.Date)
+                .AddWithValue("@MaturityDate", If(MaturityDateValid, CObj(DtpMaturity.Value.Date), DBNull.Value))
+                .AddWithValue("@RestrictInterest", IIf(RestrictInterest, "Y", "N"))
+                .AddWithValue("@Amount", Val(TxtAmount.Text))
+                .AddWithValue("@RestrictAmount", IIf(ChkRestrict.Checked, "Y", "N"))
+                .AddWithValue("@SchemeCode", SchemeCode)
+                .AddWithValue("@Interest", Val(TxtInterestPer.Text))
+                .AddWithValue("@InterestAmount", Val(TxtIntAmount.Text))
+                .AddWithValue("@Months", CInt(Val(Txtmonths.Text)))
+                .AddWithValue("@UpStaff", CInt(Val(lblUserCode.Text)))
+                .AddWithValue("@Today", Now1.Date)
+                .AddWithValue("@Time", Now1.Hour & ":" & Now1.Minute & ":" & Now1.Second)
+                .AddWithValue("@FixedScheme", Trim(FixedScheme))
+                .AddWithValue("@HouseCollection", Mid(Trim(cbohome.Text), 1, 1))
+                .AddWithValue("@Remainder", Mid(Trim(CboRemain.Text), 1, 1))
+                .AddWithValue("@CollectionType", Mid(Trim(cbocollectiontype.Text), 1, 1))
+                .AddWithValue("@RecdTypes", Trim(CboRecdType.Text))
+                .AddWithValue("@YearControl", YearControl)
+                .AddWithValue("@WeightCash", Trim(SchemeWC))
+                .AddWithValue("@Metal", Trim(SchemeMetal))
+                .AddWithValue("@RefNo", RefNo)
+                .AddWithValue("@RecIssNo", RecIssNo)
+                .AddWithValue("@SavNoPre", Trim(TxtCloseSavNo.Text))
+                .AddWithValue("@Node_Id", Trim(Node_ID))
+                .AddWithValue("@Branch", Branch)
+                .AddWithValue("@IntroducerCode", Val(Mid(CboIntroducer.Text, InStr(Trim(CboIntroducer.Text), "`") + 1)))
+                .AddWithValue("@SavNoIntroducer", Trim(CboIntroducerSavNo.Text))
+                .AddWithValue("@AgentCode", Val(Mid(cboAgent.Text, InStr(Trim(cboAgent.Text), "`") + 1)))
+                .AddWithValue("@FromColDate", CInt(Val(TxtFromDay.Text)))
+                .AddWithValue("@ToColDate", CInt(Val(TxtToDay.Text)))
+                .AddWithValue("@Rate", Val(IIf(UCase(Trim(SchemeMetal)) = "G", TxtGRate.Text, TxtSRate.Text)))
+                .AddWithValue("@Nominee", UCase(Trim(TxtNominee.Text)))
+                .AddWithValue("@NomineeType", UCase(Trim(CboNomineeType.Text)))
+                .AddWithValue("@PictPath", Val(tcuscode) & ".jpg")
+                .AddWithValue("@CusCode", Val(tcuscode))
+            End With
+            Dim Columns As String = "SavNo,JDate,MaturityDate,RestrictInterest,Amount,RestrictAmount,SchemeCode,Projectcode,Interest,InterestAmount,Months,upstaff,updated,uptime,edi,de,Closed,FixedScheme,HouseCollection,Remainder,CollectionType,RecdTypes,YearControl,WeightCash,Metal,RefNo,RecIssNo,SavNos,SavNoPre,Node_Id,Branch,IntroducerCode,SavNoIntroducer,AgentCode,FromColDate,ToColDate,Rate,Nominee,NomineeType,pictpath,Cuscode"
+            Dim Values As String = "@SavNo,@JDate,@MaturityDate,@RestrictInterest,@Amount,@RestrictAmount,@SchemeCode,1,@Interest,@InterestAmount,@Months,@UpStaff,@Today,@Time,'N','N','N',@FixedScheme,@HouseCollection,@Remainder,@CollectionType,@RecdTypes,@YearControl,@WeightCash,@Metal,@RefNo,@RecIssNo,@RecIssNo,@SavNoPre,@Node_Id,@Branch,@IntroducerCode,@SavNoIntroducer,@AgentCode,@FromColDate,@ToColDate,@Rate,@Nominee,@NomineeType,@PictPath,@CusCode"
+            Cmd.CommandText = "insert into SavMaster(" & Columns & ") values (" & Values & ")"
+            Cmd.ExecuteNonQuery()
+            Cmd.CommandText = "insert into " & BACKDB & ".Dbo.SavMaster(" & Columns & ") values (" & Values & ")"
+            Cmd.ExecuteNonQuery()
+            TTr.Commit() : MTr.Commit()
+            CboSavNo.Text = SavNo
+            SavingsSave = True
+            MsgBox("SavingsNo : " & SavNo, MsgBoxStyle.Information Or MsgBoxStyle.MsgBoxSetForeground, "J.Doe")
+        Catch ex As Exception
+            If TTr IsNot Nothing Then TTr.Rollback()
+            If MTr IsNot Nothing Then MTr.Rollback()
+            MsgBox(ex.Message & " Kindly ReTry")
+        Finally
+            MCon.Close() : TCon.Close()
+        End Try
+    End Sub
+
+    ''' <summary>The account's first instalment (or the converted ones), from LstAdd.</summary>
+    Private Sub SaveTran()
+        Dim RecIssNo As Long = SaveSavingsReceipts(LstAdd, 24, 20, 21, 22, 25, Val(Mid(cboAgent.Text, InStr(Trim(cboAgent.Text), "`") + 1)), Val(lblUserCode.Text))
+        If RecIssNo > 0 Then MsgBox("Receipt No : " & RecIssNo)
+    End Sub
+
+    ''' <summary>
+    ''' Saves the edit of an open account (cboDubSavNo): the customer, the collection terms, the
+    ''' agent, the nominee and the maturity the edit recalculated, in TRAN and BACK.
+    ''' </summary>
+    Private Sub SavingsEdit()
+        Dim Cmd As New SqlCommand("", New SqlConnection(TranStr))
+        Dim Now1 As Date = Now
+        With Cmd.Parameters
+            .AddWithValue("@SavNo", Trim(cboDubSavNo.Text))
+            .AddWithValue("@CusCode", Val(Trim(Mid(LstAll.SelectedItems(0).Text, InStr(Trim(LstAll.SelectedItems(0).Text), "`") + 1))))
+            .AddWithValue("@MaturityDate", DtpMaturity.Value.Date)
+            .AddWithValue("@HouseCollection", Mid(Trim(cbohome.Text), 1, 1))
+            .AddWithValue("@CollectionType", Mid(Trim(cbocollectiontype.Text), 1, 1))
+            .AddWithValue("@AgentCode", Val(Mid(cboAgent.Text, InStr(Trim(cboAgent.Text), "`") + 1)))
+            .AddWithValue("@FromColDate", CInt(Val(TxtFromDay.Text)))
+            .AddWithValue("@ToColDate", CInt(Val(TxtToDay.Text)))
+            .AddWithValue("@SavNoPre", Trim(TxtCloseSavNo.Text))
+            .AddWithValue("@Nominee", UCase(Trim(TxtNominee.Text)))
+            .AddWithValue("@NomineeType", UCase(Trim(CboNomineeType.Text)))
+            .AddWithValue("@EdiStaff", CInt(Val(lblUserCode.Text)))
+            .AddWithValue("@Today", Now1.Date)
+            .AddWithValue("@Time", Now1.Hour & ":" & Now1.Minute & ":" & Now1.Second)
+        End With
+        Dim Sets As String = " set Transfered='',Cuscode=@CusCode,MaturityDate=@MaturityDate,HouseCollection=@HouseCollection,CollectionType=@CollectionType,AgentCode=@AgentCode,FromColDate=@FromColDate,ToColDate=@ToColDate,SavNoPre=@SavNoPre,Nominee=@Nominee,NomineeType=@NomineeType,edi='Y',upstaff=@EdiStaff,updated=@Today,uptime=@Time where SavNo=@SavNo and isnull(de,'')<>'Y' and isnull(Closed,'')<>'Y'"
+        Try
+            Cmd.Connection.Open()
+            Dim Tr As SqlTransaction = Cmd.Connection.BeginTransaction
+            Cmd.Transaction = Tr
+            Cmd.CommandText = "update SavMaster" & Sets
+            Cmd.ExecuteNonQuery()
+            Cmd.CommandText = "update " & BACKDB & ".Dbo.SavMaster" & Sets
+            Cmd.ExecuteNonQuery()
+            Tr.Commit()
+            MsgBox("Edit Success")
+            Call cls()
+            Call CmdAdd_Click(CmdAdd, SKClick)
+        Catch ex As Exception
+            MsgBox(ex.Message & " Kindly ReTry")
+        Finally
+            Cmd.Connection.Close()
+        End Try
+    End Sub
+
+End Class
