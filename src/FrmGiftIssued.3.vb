@@ -136,7 +136,7 @@ Partial Public Class FrmGiftIssued
                         ' Clearing the source first drops the old columns. The fixed widths below
                         ' assume the column order of the SELECT: No, RDate, Amount, Weight, Rate,
                         ' Flag.
-                        .DataSource = ""
+                        .DataSource = Nothing
                         .DataSource = ds.Tables("SKSavTranl" & conset.Node_ID)
                         .Columns(0).Width = 25
                         .Columns(1).Width = 75

@@ -105,7 +105,7 @@ Partial Public Class FrmSavClosing
                 Dim Das As New DataSet
                 DA.Fill(Das, "SKSavTranl" & Node_ID)
                 With DataProduct
-                    .DataSource = ""
+                    .DataSource = Nothing
                     .DataSource = Das.Tables("SKSavTranl" & Node_ID)
                     .Columns(0).Width = 25
                     .Columns(1).Width = 75

@@ -77,7 +77,7 @@ Partial Public Class FrmSavClosing
                 With DataProduct
                     ' The grid is unbound before the new table is bound so that its columns are
                     ' built again.
-                    .DataSource = ""
+                    .DataSource = Nothing
                     .DataSource = dstemp.Tables("SKSavTranl" & Node_ID)
                     .Columns(0).Width = 25
                     .Columns(1).Width = 75

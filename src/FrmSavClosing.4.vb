@@ -285,7 +285,7 @@ ChEck:
                 Dim ds As New DataSet
                 da.Fill(ds, "SKSavTranl" & conset.Node_ID)
                 With DataProduct
-                    .DataSource = ""
+                    .DataSource = Nothing
                     .DataSource = ds.Tables("SKSavTranl" & conset.Node_ID)
                     .Columns(0).Width = 25
                     .Columns(1).Width = 75
@@ -303,7 +303,7 @@ ChEck:
                 Dim ds1 As New DataSet
                 da.Fill(ds1, "SKSavTranBl" & conset.Node_ID)
                 With DataBranch
-                    .DataSource = ""
+                    .DataSource = Nothing
                     .DataSource = ds1.Tables("SKSavTranBl" & conset.Node_ID)
                     .RowsDefaultCellStyle.BackColor = Color.PowderBlue
                     .Refresh()
@@ -1202,7 +1202,7 @@ PrintAgn:
                 Dim ds As New DataSet
                 da.Fill(ds, "SKSavTranl" & conset.Node_ID)
                 With DataProduct
-                    .DataSource = ""
+                    .DataSource = Nothing
                     .DataSource = ds.Tables("SKSavTranl" & conset.Node_ID)
                     .Columns(0).Width = 25
                     .Columns(1).Width = 75

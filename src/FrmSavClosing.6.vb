@@ -175,7 +175,7 @@ lb1:
             ds9 = New DataSet
             cmd9.Fill(ds9, "SKSavTranl" & Node_ID)
             With DataProduct
-                .DataSource = ""
+                .DataSource = Nothing
                 .DataSource = ds9.Tables("SKSavTranl" & Node_ID)
                 ' The widths follow the select order: No, RDate, Amount, Weight, Rate, Flag.
                 .Columns(0).Width = 25
@@ -195,7 +195,7 @@ lb1:
             ds9 = New DataSet
             cmd9.Fill(ds9, "SKSavTranBl" & Node_ID)
             With DataBranch
-                .DataSource = ""
+                .DataSource = Nothing
                 .DataSource = ds9.Tables("SKSavTranBl" & Node_ID)
                 .RowsDefaultCellStyle.BackColor = Color.PowderBlue
                 .Refresh()

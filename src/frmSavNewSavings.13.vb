@@ -354,7 +354,7 @@ Partial Public Class frmSavNewSavings
                 Dim MyDataSet As DataSet = New DataSet()
                 InstSql.Fill(MyDataSet, "SKSavTranl" & Node_ID)
                 With DataProduct
-                    .DataSource = ""
+                    .DataSource = Nothing
                     .DataSource = MyDataSet.Tables("SKSavTranl" & Node_ID)
                     ' These indexes follow the select list order: 0 No, 1 RDate, 2 Amount, 3
                     ' Weight, 4 Rate, 5 Flag, 6 RecIssNo, 13 to 17 RefNo through schemecode, 20

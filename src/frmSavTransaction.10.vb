@@ -150,7 +150,7 @@ Partial Public Class frmSavTransaction
 
                 End With
                 ' OldPrint runs even when the stamp update fails.
-                Call OldPrint()
+                Call OldPrint1()
                 DataGrid.Focus()
             ElseIf SkCon = 7 Then
                 ' The 80-column path does not stamp PNode_ID or PDated. Cancel does nothing.
@@ -161,12 +161,4 @@ Partial Public Class frmSavTransaction
 
         End If
     End Sub
-
-    ''' <summary>
-    ''' This trims the value and doubles its single quotes for use inside a SQL literal. Numeric key
-    ''' parts go through Val instead.
-    ''' </summary>
-    Private Function SqlText(ByVal value As Object) As String
-        Return Replace(Trim(value), "'", "''")
-    End Function
 End Class

@@ -363,7 +363,7 @@ installcopy:
         End If
         If R = 0 Then
             If UCase(Trim(compcode)) = "SOLRERA" And CellData = True Then
-                SavingsCellDataAuto()
+                SavingsCellData()
             End If
             MsgBox("No Records Found") : Exit Sub
         End If
@@ -571,7 +571,7 @@ Trap:
             Trans1.Commit() : Trans.Commit()
             'Auto Update
             If UCase(Trim(compcode)) = "SOLRERA" And CellData = True Then
-                SavingsCellDataAuto()
+                SavingsCellData()
             End If
             'Auto Update
             MsgBox("Import Over for " & UCase(Trim(tempcuscode)) & " TotNos : " & BillNos & " Total Amount : " & TotAmount)

@@ -971,7 +971,7 @@ Err_SMSSend:
             If Con.State Then Con.Close()
             ' For one company code, a further cell-data step follows.
             If UCase(Trim(compcode)) = "SOLRERA" And CellData = True Then
-                SavingsCellDataAuto()
+                SavingsCellData()
             End If
             If CellData = True Then Exit Do
         Loop

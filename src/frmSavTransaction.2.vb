@@ -3,9 +3,11 @@ Partial Public Class frmSavTransaction
 
     Dim cuspurity As Double = 0.0
 
-    Public Con As New OleDb.OleDbConnection
+    ' Not made here: only the hand-held machine's .mdb import and export use them, and Mono's
+    ' OleDb cannot make a connection or a command builder (it throws, and so does the finalizer).
+    Public Con As OleDb.OleDbConnection
     Public Ada1 As New OleDb.OleDbDataAdapter
-    Public cmd1 As New OleDb.OleDbCommandBuilder
+    Public cmd1 As OleDb.OleDbCommandBuilder
     Public Dt1 As New DataTable
 
     Private Sub frmSavTransaction_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated

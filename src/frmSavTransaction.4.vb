@@ -206,7 +206,7 @@ Partial Public Class frmSavTransaction
                 DtTranl.Fill(DsTranl, "SKSavTranl" & conset.Node_ID)
                 SearchCon.Close()
                 DgvPrp = DataProduct
-                DgvPrp.DataSource = ""
+                DgvPrp.DataSource = Nothing
                 DgvPrp.DataSource = DsTranl.Tables("SKSavTranl" & conset.Node_ID)
                 DgvPrp.Columns(0).Width = 25
                 DgvPrp.Columns(1).Width = 75

@@ -234,7 +234,7 @@ Partial Public Class frmSavTransaction
                             With DataProduct
                                 ' Setting an empty source first drops the previous account's
                                 ' columns before the new table is bound.
-                                .DataSource = ""
+                                .DataSource = Nothing
                                 .DataSource = DataSet.Tables("SKSavTranl" & Node_ID)
                                 ' These column indexes follow the SELECT list above: 0 No, 1
                                 ' RDate, 2 Amount, 3 Weight, 4 Rate, 5 Flag, 6 RecIssNo, 13 to 17

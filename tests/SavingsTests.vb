@@ -25,7 +25,7 @@ Public Class SavingsTests
     ''' <summary>The account code a parameter names (the savings codes the screens post under),
     ''' set to the given value when the installation has none yet.</summary>
     Private Shared Function Code(ByVal param As String, ByVal value As Integer) As Integer
-        Exec(conset.MAINDB, "if not exists (select * from ParamControl where paramcode=@c) insert into ParamControl (paramcode,paramlong) values (@c,@v)", P("@c", param), P("@v", value))
+        Exec(conset.MAINDB, "if not exists (select * from ParamControl where paramcode=@c) insert into ParamControl (paramcode,paramlong,paramdouble) values (@c,@v,@v)", P("@c", param), P("@v", value))
         Return CInt(Exec(conset.MAINDB, "select paramlong from ParamControl where paramcode=@c", P("@c", param)))
     End Function
 
@@ -307,7 +307,7 @@ Public Class SavingsTests
 
     ''' <summary>A scheme numbered in its own series (year control V + code) and a customer.</summary>
     Private Shared Function NewScheme(ByVal amount As Decimal, ByRef cusCode As Long) As Integer
-        Code("SAVINGSCODE", 9101) : Code("CASHCODE", 9104) : Code("SAVBANKCODE", 9105)
+        Code("SAVINGSCODE", 9101) : Code("SAVCASHCODE", 9104) : Code("SAVBANKCODE", 9105)
         Dim scheme As Integer
         SyncLock Rnd
             scheme = Rnd.Next(100000, 900000) : cusCode = Rnd.Next(100000000, 900000000)
@@ -357,7 +357,7 @@ Public Class SavingsTests
             Assert.Equal(2, tr.Rows.Count)
             Assert.Equal("R", tr.Rows(0)("RecIss")) : Assert.Equal(9101D, CDec(tr.Rows(0)("CusCode"))) : Assert.Equal(CDec(cus), CDec(tr.Rows(0)("TCusCode")))
             Assert.Equal(2000D, CDec(tr.Rows(0)("Amount"))) : Assert.Equal(1, CInt(tr.Rows(0)("No_Ins")))
-            Assert.Equal(CDec(Code("CASHCODE", 0)), CDec(tr.Rows(1)("CusCode")))
+            Assert.Equal(CDec(Code("SAVCASHCODE", 0)), CDec(tr.Rows(1)("CusCode")))
             Assert.Contains("Receipt No : " & tr.Rows(0)("RecIssNo"), seen)
         Finally
             screen.Close()
@@ -376,6 +376,66 @@ Public Class SavingsTests
             Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "TxtNo_Ins_KeyDown", screen.TxtNo_Ins, Keys.Enter))
             Assert.Equal({"Amount : 1000 Not Tally Collection Amt : 900"}, seen.ToArray())
             Assert.Equal(0, CInt(MuaScreens.Scalar(conset.TRANDB, "select count(*) from SavMaster where SchemeCode=@s", P("@s", scheme))))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    ' ---- Savings transaction (MnuSavingsTransaction) ----
+
+    ''' <summary>One instalment of the amount given, entered as the cashier enters it.</summary>
+    Private Shared Function PayInstalment(ByVal screen As frmSavTransaction, ByVal savNo As String, ByVal amount As String) As List(Of String)
+        screen.CboSavNo.Text = savNo
+        screen.CboSavNo_KeyDown(screen.CboSavNo, New KeyEventArgs(Keys.Enter))
+        screen.TxtAmount.Text = amount
+        TaggingTests.Key(screen, "TxtAmount_KeyDown", screen.TxtAmount, Keys.Enter)
+        Return TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "TxtNo_Ins_KeyDown", screen.TxtNo_Ins, Keys.Enter))
+    End Function
+
+    <Fact>
+    Public Sub TransactionTakesTwoMoreInstalmentsThatTheLedgerReadsBack()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim cash As Integer = Code("SAVCASHCODE", 9104) : Code("SAVBANKCODE", 9105) : Code("SAVINGSAMTRESTRICTVALUE", 0)
+        Dim acc As New Account(New Date(2026, 3, 1), 1500D, 1)
+        TaggingTests.PhotosForNativeGdi()
+        Dim screen As frmSavTransaction = Global.OBVITO.My.MyProject.Forms.frmSavTransaction
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            Dim seen As List(Of String) = PayInstalment(screen, acc.SavNo, "1500")
+            Assert.Single(seen.Where(Function(m) m.StartsWith("Receipt No : ")))
+            Assert.Equal("", screen.CboSavNo.Text)
+            PayInstalment(screen, acc.SavNo, "1500")
+            Dim rows As DataTable = MuaScreens.Rows(conset.TRANDB, "select No_Ins,RecIssNo from SavTran where SavNo=@v and RecIss='R' and CusCode=@c order by No_Ins", P("@v", acc.SavNo), P("@c", acc.SavCode))
+            Assert.Equal({1, 2, 3}, rows.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("No_Ins"))).ToArray())
+            ' Each receipt's cash side.
+            Assert.Equal(3000D, CDec(MuaScreens.Scalar(conset.TRANDB, "select sum(Amount) from SavTran where SavNo=@v and RecIss='I' and CusCode=@k", P("@v", acc.SavNo), P("@k", cash))))
+        Finally
+            screen.Close()
+        End Try
+        Dim ledger As FrmSavCustomerLedger = OpenLedger(f)
+        Try
+            ledger.CboSavNo.Text = acc.SavNo
+            ledger.CboSavNo_KeyDown(ledger.CboSavNo, New KeyEventArgs(Keys.Enter))
+            Assert.Equal("3", ledger.TxtTotIns.Text)
+            Assert.Equal("4500.00", ledger.TxtTotAmount.Text)
+        Finally
+            ledger.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TransactionRefusesAClosedAccount()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 3, 2), 1000D, 2)
+        Exec(conset.TRANDB, "update SavMaster set closed='Y',closeddate='2026-06-30' where SavNo=@v", P("@v", acc.SavNo))
+        TaggingTests.PhotosForNativeGdi()
+        Dim screen As frmSavTransaction = Global.OBVITO.My.MyProject.Forms.frmSavTransaction
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            screen.CboSavNo.Text = acc.SavNo
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CboSavNo_KeyDown(screen.CboSavNo, New KeyEventArgs(Keys.Enter)))
+            Assert.Equal({"This Savings No " & acc.SavNo & " Closed On 30/Jun/2026"}, seen.ToArray())
+            Assert.Equal(2, CInt(MuaScreens.Scalar(conset.TRANDB, "select count(*) from SavTran where SavNo=@v", P("@v", acc.SavNo))))
         Finally
             screen.Close()
         End Try
