@@ -138,7 +138,7 @@ lb1:
                                 StrInsert = StrInsert & "0,"
                             End If
                             StrColumn = StrColumn & "No_Ins," : StrInsert = StrInsert & Val(InsNo) & ","
-                            StrColumn = StrColumn & "upstaff," : StrInsert = StrInsert & Val(Trim(My.Forms.frmSKSUNMAIN.lblusercode.Text)) & ","
+                            StrColumn = StrColumn & "upstaff," : StrInsert = StrInsert & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ","
                             StrColumn = StrColumn & "updated," : StrInsert = StrInsert & "'" & Now.ToString("dd/MMM/yyyy") & "',"
                             ' The time is written without zero padding. For example, 9:05:07 is
                             ' stored as 9:5:7.

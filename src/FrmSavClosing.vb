@@ -43,7 +43,7 @@ Partial Public Class FrmSavClosing
     Dim Messages As String
     Dim FixedScheme As String
     Dim TemplateID As String
-    Dim BranchTranCon As SqlConnection
+    Dim BranchTranCon As New SqlConnection
     Dim FixedAmount As String
     Dim DrawScheme As String
     Dim StrCusName As String

@@ -490,15 +490,15 @@ GoExit:
     Public Sub MnuEstSavClosing_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuEstSavClosing.Click
         Me.Picture1.Visible = False
         VISIBLES()
-        If FrmEstSavClosing.Visible = False Then
-            FrmEstSavClosing.Show()
+        If FrmSavClosing.Visible = False Then
+            FrmSavClosing.Show()
         Else
-            FrmEstSavClosing.WindowState = FormWindowState.Normal
-            FrmEstSavClosing.BringToFront()
+            FrmSavClosing.WindowState = FormWindowState.Normal
+            FrmSavClosing.BringToFront()
         End If
         ' The caption is set after Show on both paths. On a first Show, anything the form's Load
         ' sets on LblTrans is overwritten. An already open screen gets the caption again as well.
-        FrmEstSavClosing.LblTrans.Text = "SAVINGS CLOSING ESTIMATE"
+        FrmSavClosing.LblTrans.Text = "SAVINGS CLOSING ESTIMATE"
 
     End Sub
 

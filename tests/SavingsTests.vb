@@ -440,4 +440,78 @@ Public Class SavingsTests
             screen.Close()
         End Try
     End Sub
+
+    ' ---- Savings closing (MnuSavingsClosing) and its estimate (MnuEstSavClosing) ----
+
+    Private Shared Function OpenClosing(ByVal f As MainForm, ByVal caption As String) As FrmSavClosing
+        TaggingTests.PhotosForNativeGdi()
+        Dim screen As FrmSavClosing = Global.OBVITO.My.MyProject.Forms.FrmSavClosing
+        MuaScreens.OpenAsMenu(f, screen)
+        screen.LblTrans.Text = caption
+        Return screen
+    End Function
+
+    <Fact>
+    Public Sub ClosingClosesTheAccountWithItsClosingEntry()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 3), 1000D, 3)
+        ' The closing right (SK7) of the signed-in user.
+        Exec(conset.MAINDB, "if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK7') insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK7',1,'Y','Y','Y')")
+        Dim screen As FrmSavClosing = OpenClosing(f, "SAVINGS CLOSING")
+        Try
+            screen.CboSavNo.Text = acc.SavNo
+            TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "CboSavNo_KeyDown", screen.CboSavNo, Keys.Enter))
+            Assert.Equal("3000.00", screen.TxtAmount.Text)
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.Yes, Sub() TaggingTests.Key(screen, "TxtRemarks_KeyDown", screen.TxtRemarks, Keys.Enter))
+            Dim m As DataTable = MuaScreens.Rows(conset.TRANDB, "select closed,CRecIssNo,CAmount from SavMaster where SavNo=@v", P("@v", acc.SavNo))
+            Assert.Equal("Y", m.Rows(0)("closed"))
+            Assert.Equal(3000D, CDec(m.Rows(0)("CAmount")))
+            Assert.Contains("Closed No : " & m.Rows(0)("CRecIssNo"), seen)
+            Dim c As DataTable = MuaScreens.Rows(conset.TRANDB, "select Amount,RecIssNo from SavTran where SavNo=@v and RecIss='I' and CusCode=@k and Remarks='Savings Closed'", P("@v", acc.SavNo), P("@k", acc.SavCode))
+            Assert.Equal(1, c.Rows.Count)
+            Assert.Equal(3000D, CDec(c.Rows(0)("Amount")))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ClosingRefusesASavingsNumberThatIsNotOpen()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As FrmSavClosing = OpenClosing(f, "SAVINGS CLOSING")
+        Try
+            screen.CboSavNo.Text = "VNONE" & TaggingTests.NewCode()
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "CboSavNo_KeyDown", screen.CboSavNo, Keys.Enter))
+            Assert.Equal({"This SavNo Not Exist"}, seen.ToArray())
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ClosingEstimateIsSavedAndTheClosingTakesItBack()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 4), 1200D, 2)
+        Exec(conset.MAINDB, "if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK7') insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK7',1,'Y','Y','Y')")
+        Dim screen As FrmSavClosing = OpenClosing(f, "SAVINGS CLOSING ESTIMATE")
+        Try
+            screen.CboSavNo.Text = acc.SavNo
+            TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "CboSavNo_KeyDown", screen.CboSavNo, Keys.Enter))
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "TxtRemarks_KeyDown", screen.TxtRemarks, Keys.Enter))
+            Dim est As DataTable = MuaScreens.Rows(conset.TRANDB, "select RecIssNo,RecDate,Amount from EstSavTran where savno=@v and cuscode=@k", P("@v", acc.SavNo), P("@k", acc.SavCode))
+            Assert.Equal(1, est.Rows.Count)
+            Assert.Equal(2400D, CDec(est.Rows(0)("Amount")))
+            Assert.Contains("Estimate No : " & est.Rows(0)("RecIssNo"), seen)
+            Assert.Equal("N", MuaScreens.Scalar(conset.TRANDB, "select closed from SavMaster where SavNo=@v", P("@v", acc.SavNo)))
+            ' The closing screen takes the estimate back by its number.
+            screen.LblTrans.Text = "SAVINGS CLOSING"
+            screen.DtpRecDate.Value = CDate(est.Rows(0)("RecDate"))
+            screen.TxtEstNo.Text = est.Rows(0)("RecIssNo").ToString()
+            TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "TxtEstNo_KeyDown", screen.TxtEstNo, Keys.Enter))
+            Assert.Equal(acc.SavNo, screen.CboSavNo.Text)
+            Assert.Equal("2400.00", screen.TxtTotalAmt.Text)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
 End Class

@@ -41,6 +41,7 @@ Module Loader
         vars("BACKDB") = compcode & "BK" & frDate.ToString("yyyy")
         vars("REPTRANDB") = compcode & "REP"
         vars("YEARCODE") = yearCode
+        vars("SERVER") = server
         vars("FRDATE") = frDate.ToString("dd/MMM/yyyy", Globalization.CultureInfo.InvariantCulture)
         ' The cash counter of this workstation: Node_ID is the last four characters of SKID.
         Dim skid As String = Trim(Environment.GetEnvironmentVariable("SKID") & "")
