@@ -6,9 +6,11 @@ Partial Public Class FrmGiftIssued
     Dim StockCategoryRep As Object = "N"
     Dim cuspurity As Double = 0
 
-    Public Con As New OleDbConnection
+    ' Not made here: this screen never uses them, and Mono's OleDb cannot make a connection or
+    ' a command builder (it throws, and so does the finalizer of the half-made object).
+    Public Con As OleDbConnection
     Public Ada1 As New OleDbDataAdapter
-    Public cmd1 As New OleDbCommandBuilder
+    Public cmd1 As OleDbCommandBuilder
     Public Dt1 As New DataTable
 
     Sub New()
@@ -21,7 +23,7 @@ Partial Public Class FrmGiftIssued
 
     End Sub
 
-    Private Sub TxtTagNo_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtTagNo_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtTagNo.KeyDown
         If e.KeyCode = Keys.Enter Then
             If Trim(TxtTagNo.Text) = "" Then MsgBox("Invalid TagNo", MsgBoxStyle.Critical, "R.Anand") : Exit Sub
             Dim TagNo As String = Replace(Trim(TxtTagNo.Text), "'", "''")
@@ -69,7 +71,7 @@ Partial Public Class FrmGiftIssued
         End If
     End Sub
 
-    Private Sub TxtTagNo_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtTagNo_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtTagNo.KeyPress
         e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
     End Sub
 
@@ -77,15 +79,15 @@ Partial Public Class FrmGiftIssued
 
     End Sub
 
-    Private Sub TxtWt_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtWt_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtWt.Enter
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub TxtWt_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtWt_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtWt.KeyDown
         If e.KeyCode = Keys.Enter Then TxtRate_KeyDown(TxtRate, e)
     End Sub
 
-    Private Sub TxtWt_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtWt_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtWt.Leave
         BackColorSk(sender, 0)
     End Sub
 

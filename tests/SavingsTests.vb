@@ -514,4 +514,70 @@ Public Class SavingsTests
             screen.Close()
         End Try
     End Sub
+
+    ' ---- Gift issue against savings (MnuGiftIssues) ----
+
+    <Fact>
+    Public Sub GiftIssuedTakesATaggedGiftOutOfStockForTheSavings()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 5), 1000D, 4)
+        Dim n As Integer = TaggingTests.NewCode() Mod 800000 + 100000
+        SalesReportTests.Item(n)
+        Exec(conset.MAINDB, "update Product set Category='G' where Procode=@n", P("@n", n))
+        Exec(conset.MAINDB, "update SubProduct set Rate=300 where SubCode=@n", P("@n", n))
+        Exec(conset.MAINDB, "insert into GiftFixMaster (schemecode,Fr_Amount,To_Amount,GiftValue,de) values (@s,0,100000,500,'N')", P("@s", acc.Scheme))
+        Dim tag As String = "VG" & n
+        Exec(conset.TRANDB, "insert into Taged (TagId,Procode,SubCode,Pieces,GrsWeight,RateID,Branch,de) values (@t,@n,@n,1,2.5,0,1,'N')", P("@t", tag), P("@n", n))
+        TaggingTests.PhotosForNativeGdi()
+        Dim screen As FrmGiftIssued = Global.OBVITO.My.MyProject.Forms.FrmGiftIssued
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            screen.CboSavNo.Text = acc.SavNo
+            TaggingTests.Key(screen, "CboSavNo_KeyDown", screen.CboSavNo, Keys.Enter)
+            Assert.Equal("500", screen.TxtSavGiftValue.Text)
+            screen.TxtTagNo.Text = tag
+            TaggingTests.Key(screen, "TxtTagNo_KeyDown", screen.TxtTagNo, Keys.Enter)
+            screen.TxtWt.Text = ""
+            TaggingTests.Key(screen, "TxtRate_KeyDown", screen.TxtRate, Keys.Enter)
+            Assert.Equal("300.00", screen.TxtAmount.Text)
+            TaggingTests.Key(screen, "TxtAmount_KeyDown", screen.TxtAmount, Keys.Enter)
+            Assert.Equal(1, screen.LstGift.Items.Count)
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.Yes, Sub() TaggingTests.Key(screen, "TxtTagNo_KeyDown", screen.TxtTagNo, Keys.Escape))
+            Dim g As DataTable = MuaScreens.Rows(conset.TRANDB, "select RecIssNo,TagId,Amount,CusCode from GiftTrans where Savno=@v", P("@v", acc.SavNo))
+            Assert.Equal(1, g.Rows.Count)
+            Assert.Equal(tag, g.Rows(0)("TagId"))
+            Assert.Equal(300D, CDec(g.Rows(0)("Amount")))
+            Assert.Contains("Issue No : " & g.Rows(0)("RecIssNo"), seen)
+            Assert.False(IsDBNull(MuaScreens.Scalar(conset.TRANDB, "select IDate from Taged where TagId=@t", P("@t", tag))))
+            Assert.False(IsDBNull(MuaScreens.Scalar(conset.TRANDB, "select GiftIssueDate from SavMaster where SavNo=@v", P("@v", acc.SavNo))))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub GiftIssuedRefusesAGiftWorthMoreThanTheSavingsGiftValue()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 6), 1000D, 2)
+        Dim n As Integer = TaggingTests.NewCode() Mod 800000 + 100000
+        SalesReportTests.Item(n)
+        Exec(conset.MAINDB, "update SubProduct set Rate=900 where SubCode=@n", P("@n", n))
+        Exec(conset.MAINDB, "insert into GiftFixMaster (schemecode,Fr_Amount,To_Amount,GiftValue,de) values (@s,0,100000,500,'N')", P("@s", acc.Scheme))
+        Exec(conset.TRANDB, "insert into Taged (TagId,Procode,SubCode,Pieces,GrsWeight,RateID,Branch,de) values (@t,@n,@n,1,0,0,1,'N')", P("@t", "VG" & n), P("@n", n))
+        TaggingTests.PhotosForNativeGdi()
+        Dim screen As FrmGiftIssued = Global.OBVITO.My.MyProject.Forms.FrmGiftIssued
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            screen.CboSavNo.Text = acc.SavNo
+            TaggingTests.Key(screen, "CboSavNo_KeyDown", screen.CboSavNo, Keys.Enter)
+            screen.TxtTagNo.Text = "VG" & n
+            TaggingTests.Key(screen, "TxtTagNo_KeyDown", screen.TxtTagNo, Keys.Enter)
+            TaggingTests.Key(screen, "TxtRate_KeyDown", screen.TxtRate, Keys.Enter)
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "TxtAmount_KeyDown", screen.TxtAmount, Keys.Enter))
+            Assert.Equal({"Gift Value of 900 Greater than 500"}, seen.ToArray())
+            Assert.Equal(0, screen.LstGift.Items.Count)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
 End Class
