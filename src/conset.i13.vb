@@ -98,4 +98,30 @@ Partial Module conset
         End Try
     End Function
 
+    ''' <summary>
+    ''' The rows a query returns, its values given as name and value pairs ("@Code", 5, ...); the
+    ''' savings masters and reports show them in their grids.
+    ''' </summary>
+    Public Function SKTable(ByVal Sql As String, ByVal ConStr As String, ByVal ParamArray NameValues() As Object) As DataTable
+        Dim Da As New SqlDataAdapter(Sql, ConStr)
+        For i As Integer = 0 To NameValues.Length - 2 Step 2
+            Da.SelectCommand.Parameters.AddWithValue(CStr(NameValues(i)), NameValues(i + 1))
+        Next
+        Dim Dt As New DataTable
+        Da.Fill(Dt)
+        Return Dt
+    End Function
+
+    ''' <summary>Runs a statement with its values given as name and value pairs.</summary>
+    Public Sub SKExecute(ByVal Sql As String, ByVal ConStr As String, ByVal ParamArray NameValues() As Object)
+        Using Con As New SqlConnection(ConStr)
+            Dim Cmd As New SqlCommand(Sql, Con)
+            For i As Integer = 0 To NameValues.Length - 2 Step 2
+                Cmd.Parameters.AddWithValue(CStr(NameValues(i)), NameValues(i + 1))
+            Next
+            Con.Open()
+            Cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
 End Module

@@ -580,4 +580,44 @@ Public Class SavingsTests
             screen.Close()
         End Try
     End Sub
+
+    ' ---- Scheme master (MnuScheme) ----
+
+    <Fact>
+    Public Sub SchemeMasterSavesANewScheme()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As frmSavScheme = Global.OBVITO.My.MyProject.Forms.frmSavScheme
+        MuaScreens.OpenAsMenu(f, screen)
+        Dim name As String = "VSCHEME MADE " & TaggingTests.NewCode()
+        Try
+            screen.TxtSchemeName.Text = name
+            screen.TxtNoIns.Text = "11" : screen.TxtInsAmount.Text = "2500" : screen.TxtYearControl.Text = "MADE"
+            screen.CboWeightCash.Text = "WEIGHT`W"
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CmdSave.PerformClick())
+            Dim s As DataTable = MuaScreens.Rows(conset.MAINDB, "select schemecode,No_Ins,Ins_Amount,WeightCash,Active from Scheme where SchemeName=@n", P("@n", name))
+            Assert.Equal(1, s.Rows.Count)
+            Assert.Equal({"Scheme Code : " & s.Rows(0)("schemecode")}, seen.ToArray())
+            Assert.Equal(11, CInt(s.Rows(0)("No_Ins"))) : Assert.Equal(2500D, CDec(s.Rows(0)("Ins_Amount")))
+            Assert.Equal("W", s.Rows(0)("WeightCash")) : Assert.Equal("Y", s.Rows(0)("Active"))
+            Assert.True(FindRow(screen.Msf, 2, name) > 0)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SchemeMasterRefusesASchemeWithoutAName()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As frmSavScheme = Global.OBVITO.My.MyProject.Forms.frmSavScheme
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            Dim before As Integer = CInt(MuaScreens.Scalar(conset.MAINDB, "select count(*) from Scheme where isnull(SchemeName,'')=''"))
+            screen.TxtNoIns.Text = "11"
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CmdSave.PerformClick())
+            Assert.Equal({"Please Fill SchemeName"}, seen.ToArray())
+            Assert.Equal(before, CInt(MuaScreens.Scalar(conset.MAINDB, "select count(*) from Scheme where isnull(SchemeName,'')=''")))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
 End Class
