@@ -620,4 +620,52 @@ Public Class SavingsTests
             screen.Close()
         End Try
     End Sub
+
+    ' ---- Gift fix master (MnuGiftFixMaster) and draw denominations (MnuDrawDenomination) ----
+
+    <Fact>
+    Public Sub GiftMasterSavesTheSchemesGiftValueForAnAmountRange()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 7), 1000D, 1)
+        Dim screen As FrmGiftMaster = Global.OBVITO.My.MyProject.Forms.FrmGiftMaster
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            Pick(screen.CboScheme, acc.SchemeName & "`" & acc.Scheme)
+            screen.TxtFrAmount.Text = "500" : screen.TxtToAmount.Text = "1500" : screen.TxtGiftValue.Text = "250"
+            screen.CmdSave.PerformClick()
+            Assert.Equal(250D, CDec(MuaScreens.Scalar(conset.MAINDB, "select GiftValue from GiftFixMaster where schemecode=@s and Fr_Amount=500 and To_Amount=1500 and de='N'", P("@s", acc.Scheme))))
+            Assert.Equal(2, screen.Msf.Rows.Count)
+            ' Refused: a range that ends below its start.
+            screen.TxtFrAmount.Text = "2000" : screen.TxtToAmount.Text = "1000" : screen.TxtGiftValue.Text = "100"
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CmdSave.PerformClick())
+            Assert.Equal({"Invalid Amount Range"}, seen.ToArray())
+            Assert.Equal(1, CInt(MuaScreens.Scalar(conset.MAINDB, "select count(*) from GiftFixMaster where schemecode=@s", P("@s", acc.Scheme))))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DrawDenominationSavesTheDrawOfAScheme()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 8), 1000D, 1)
+        Dim screen As FrmDrawDenomination = Global.OBVITO.My.MyProject.Forms.FrmDrawDenomination
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            Pick(screen.CboScheme, acc.SchemeName & "`" & acc.Scheme)
+            screen.DtpDrawDate.Value = New Date(2026, 12, 1)
+            screen.TxtInsAmount.Text = "1000" : screen.TxtNoIns.Text = "11" : screen.TxtDrawAmount.Text = "12000"
+            screen.CmdSave.PerformClick()
+            Dim d As DataTable = MuaScreens.Rows(conset.MAINDB, "select DrawDate,Ins_Amount,No_Ins,Draw_Amount from DrawFixMaster where schemecode=@s and de='N'", P("@s", acc.Scheme))
+            Assert.Equal(1, d.Rows.Count)
+            Assert.Equal(New Date(2026, 12, 1), CDate(d.Rows(0)("DrawDate")))
+            Assert.Equal(12000D, CDec(d.Rows(0)("Draw_Amount")))
+            ' Refused: a draw with no instalments.
+            screen.TxtInsAmount.Text = "1000" : screen.TxtNoIns.Text = "" : screen.TxtDrawAmount.Text = "12000"
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CmdSave.PerformClick())
+            Assert.Equal({"Invalid Denomination"}, seen.ToArray())
+        Finally
+            screen.Close()
+        End Try
+    End Sub
 End Class
