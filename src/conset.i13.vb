@@ -124,4 +124,15 @@ Partial Module conset
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The start of the savings reports: the schemes (ALL first, code 0) and the business day of
+    ''' the savings (project 1) in both dates.
+    ''' </summary>
+    Public Sub SavingsReportStart(ByVal Scheme As ComboBox, ByVal FrDate As DateTimePicker, ByVal ToDate As DateTimePicker)
+        FillComboBox(Scheme, "select SchemeName Name,SchemeCode Code from Scheme where isnull(de,'')<>'Y' order by isnull(SchemeOrder,0),SchemeName", MainCon, "ALL")
+        Scheme.Text = Scheme.Items(0)
+        Dim Day As DataTable = SKTable("select max(CurDate) from DateSession where ProjectCode=1", TranStr)
+        If Not IsDBNull(Day.Rows(0)(0)) Then FrDate.Value = CDate(Day.Rows(0)(0)) : ToDate.Value = CDate(Day.Rows(0)(0))
+    End Sub
+
 End Module

@@ -48,7 +48,7 @@ Public Class SavingsTests
             Next
         End Sub
         Public Sub AddReceipt(ByVal day As Date, ByVal amount As Decimal, ByVal no As Integer, ByVal account As Integer, ByVal remarks As String)
-            Exec(conset.TRANDB, "insert into SavTran (SavNo,schemecode,RecDate,Amount,Weight,RecIss,CusCode,TCuscode,Branch,RecIssNo,No_Ins,Remarks,Flag,de,UpDated,UpTime) values (@v,@s,@d,@a,0,'R',@k,@c,1,@r,@n,@m,'C','N',@d,'10:00:00')",
+            Exec(conset.TRANDB, "insert into SavTran (SavNo,schemecode,RecDate,Amount,Weight,RecIss,CusCode,TCuscode,Branch,RecIssNo,RefNo,No_Ins,Remarks,Flag,de,UpDated,UpTime) values (@v,@s,@d,@a,0,'R',@k,@c,1,@r,@r,@n,@m,'C','N',@d,'10:00:00')",
                  P("@v", SavNo), P("@s", Scheme), P("@d", day), P("@a", amount), P("@k", account), P("@c", CusCode), P("@r", 800000 + no), P("@n", no), P("@m", remarks))
         End Sub
     End Class
@@ -664,6 +664,151 @@ Public Class SavingsTests
             screen.TxtInsAmount.Text = "1000" : screen.TxtNoIns.Text = "" : screen.TxtDrawAmount.Text = "12000"
             Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CmdSave.PerformClick())
             Assert.Equal({"Invalid Denomination"}, seen.ToArray())
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    ' ---- Savings reports: pending due, pending gift issue, purchase weight, chit collector ----
+
+    ''' <summary>Views a report for the scheme and dates given and answers its message boxes.</summary>
+    Private Shared Function View(ByVal screen As Form, ByVal scheme As String, ByVal frDate As Date, ByVal toDate As Date) As List(Of String)
+        Dim box As ComboBox = CType(screen.Controls("CboScheme"), ComboBox)
+        If scheme <> "" Then Pick(box, scheme)
+        CType(screen.Controls("DtpFrDate"), DateTimePicker).Value = frDate
+        CType(screen.Controls("DtpToDate"), DateTimePicker).Value = toDate
+        Return TaggingTests.Answering(Function(t) DialogResult.OK, Sub() CType(screen.Controls("CmdView"), Button).PerformClick())
+    End Function
+
+    <Fact>
+    Public Sub PendingDueListsTheInstalmentsAnAccountStillOwes()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 5, 9), 1000D, 2)   ' paid May and June
+        Dim screen As FrmSavPendingDueReport = Global.OBVITO.My.MyProject.Forms.FrmSavPendingDueReport
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            Assert.Equal({"No Records Found"}, View(screen, acc.SchemeName & "`" & acc.Scheme, New Date(2026, 5, 10), New Date(2026, 9, 30)).ToArray())
+            Assert.Empty(View(screen, "", New Date(2026, 5, 9), New Date(2026, 9, 30)))
+            Dim row As Integer = FindRow(screen.Msf, 1, acc.SavNo)
+            Assert.True(row > 0)
+            Assert.Equal(2, CInt(screen.Msf.Item(row, "PaidIns")))
+            Assert.Equal(5, CInt(screen.Msf.Item(row, "DueIns")))                 ' May to September
+            Assert.Equal(3000D, CDec(screen.Msf.Item(row, "PendingAmount")))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PendingGiftIssueLeavesOutTheAccountsGivenAGift()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim waiting As New Account(New Date(2026, 5, 11), 1000D, 3)
+        Dim given As New Account(New Date(2026, 5, 11), 1000D, 3)
+        Exec(conset.TRANDB, "insert into GiftTrans (Savno,SchemeCode,TranDate,RecIss,de) values (@v,@s,'2026-08-01','I','N')", P("@v", given.SavNo), P("@s", given.Scheme))
+        Dim screen As FrmSavPendingGiftIssueReport = Global.OBVITO.My.MyProject.Forms.FrmSavPendingGiftIssueReport
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            Assert.Equal({"No Records Found"}, View(screen, given.SchemeName & "`" & given.Scheme, New Date(2026, 5, 11), New Date(2026, 5, 11)).ToArray())
+            Assert.Empty(View(screen, "ALL", New Date(2026, 5, 11), New Date(2026, 5, 11)))
+            Dim row As Integer = FindRow(screen.Msf, 1, waiting.SavNo)
+            Assert.True(row > 0)
+            Assert.Equal(3000D, CDec(screen.Msf.Item(row, "PaidAmount")))
+            Assert.Equal(-1, FindRow(screen.Msf, 1, given.SavNo))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WeightReportTotalsTheWeightBoughtInTheRange()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 5, 12), 1200D, 3)
+        Exec(conset.TRANDB, "update SavTran set Weight=0.2 where SavNo=@v", P("@v", acc.SavNo))
+        Dim screen As FrmSavWeightReport = Global.OBVITO.My.MyProject.Forms.FrmSavWeightReport
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            Assert.Equal({"No Records Found"}, View(screen, acc.SchemeName & "`" & acc.Scheme, New Date(2026, 9, 1), New Date(2026, 9, 30)).ToArray())
+            Assert.Empty(View(screen, acc.SchemeName & "`" & acc.Scheme, New Date(2026, 6, 1), New Date(2026, 7, 31)))   ' June and July only
+            Dim g As C1.Win.C1FlexGrid.C1FlexGrid = screen.Msf
+            Assert.Equal(acc.SavNo, g.Item(1, "SavNo"))
+            Assert.Equal(2, CInt(g.Item(1, "Ins")))
+            Assert.Equal(0.4D, CDec(g.Item(1, "Weight")))
+            Assert.Equal(6000D, CDec(g.Item(1, "AvgRate")))
+            Assert.Equal("TOTAL", g.Item(2, "SavNo"))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ChitCollectorReportListsTheCollectorsReceipts()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 5, 13), 700D, 2)
+        Exec(conset.TRANDB, "update SavTran set ChitCollectorID=77 where SavNo=@v", P("@v", acc.SavNo))
+        Dim screen As FrmChitCollectorReport = Global.OBVITO.My.MyProject.Forms.FrmChitCollectorReport
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            Assert.Equal({"No Records Found"}, View(screen, acc.SchemeName & "`" & acc.Scheme, New Date(2026, 9, 1), New Date(2026, 9, 30)).ToArray())
+            Assert.Empty(View(screen, acc.SchemeName & "`" & acc.Scheme, New Date(2026, 5, 1), New Date(2026, 6, 30)))
+            Dim g As C1.Win.C1FlexGrid.C1FlexGrid = screen.Msf
+            Assert.Equal(77, CInt(g.Item(1, "CollectorID")))
+            Assert.Equal(acc.CusName, g.Item(1, "Name"))
+            Assert.Equal("TOTAL", g.Item(3, "SavNo"))
+            Assert.Equal(1400D, CDec(g.Item(3, "Amount")))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    ' ---- Savings transaction edit (MnuSavTransactionEdit) and online accept (MnuSavingsOnlineAccept) ----
+
+    <Fact>
+    Public Sub TranEditCorrectsAReceiptTheLedgerReadsBack()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 5, 14), 1000D, 2)
+        Dim screen As FrmSavTranEdit = Global.OBVITO.My.MyProject.Forms.FrmSavTranEdit
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            screen.TxtSavNo.Text = acc.SavNo
+            TaggingTests.Key(screen, "TxtSavNo_KeyDown", screen.TxtSavNo, Keys.Enter)
+            screen.Msf.Row = 2
+            TaggingTests.Key(screen, "Msf_KeyDown", screen.Msf, Keys.Enter)
+            Assert.Equal("2", screen.TxtNoIns.Text)
+            screen.TxtAmount.Text = "0"
+            Assert.Equal({"Invalid Amount"}, TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CmdSave.PerformClick()).ToArray())
+            screen.TxtAmount.Text = "1250"
+            Assert.Equal({"Edit Success"}, TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CmdSave.PerformClick()).ToArray())
+            Assert.Equal(1250D, CDec(MuaScreens.Scalar(conset.TRANDB, "select Amount from SavTran where SavNo=@v and No_Ins=2 and edi='Y'", P("@v", acc.SavNo))))
+        Finally
+            screen.Close()
+        End Try
+        Dim ledger As FrmSavCustomerLedger = OpenLedger(f)
+        Try
+            ledger.CboSavNo.Text = acc.SavNo
+            ledger.CboSavNo_KeyDown(ledger.CboSavNo, New KeyEventArgs(Keys.Enter))
+            Assert.Equal("2250.00", ledger.TxtTotAmount.Text)
+        Finally
+            ledger.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub OnlineAcceptLinksAClosedAccountToTheBillThatTookIt()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 5, 15), 1000D, 2)
+        Exec(conset.TRANDB, "update SavMaster set closed='Y',closeddate='2026-07-01' where SavNo=@v", P("@v", acc.SavNo))
+        Exec(conset.TRANDB, "insert into Collection (SavNo,Flag,RDate,RecIssNo,RefNo,Branch,YearControl,Node_Id,Amount,updated,de) values (@v,'CH','2026-07-02',4321,8765,1,'2627','0001',2000,'2026-07-02','N')", P("@v", acc.SavNo))
+        Dim screen As FrmSavingsOnlineAccept = Global.OBVITO.My.MyProject.Forms.FrmSavingsOnlineAccept
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            Assert.Equal({"No Records Found"}, View(screen, "", New Date(2026, 7, 3), New Date(2026, 7, 3)).ToArray())
+            View(screen, "", New Date(2026, 7, 2), New Date(2026, 7, 2))
+            screen.Msf.Row = FindRow(screen.Msf, 1, acc.SavNo)
+            TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CmdAccept.PerformClick())
+            Dim m As DataTable = MuaScreens.Rows(conset.TRANDB, "select OnLineAdjt,OnRefNo,OnRecIssNo from SavMaster where SavNo=@v", P("@v", acc.SavNo))
+            Assert.Equal("Y", m.Rows(0)("OnLineAdjt"))
+            Assert.Equal(8765, CInt(m.Rows(0)("OnRefNo"))) : Assert.Equal(4321, CInt(m.Rows(0)("OnRecIssNo")))
+            Assert.Equal(-1, FindRow(screen.Msf, 1, acc.SavNo))
         Finally
             screen.Close()
         End Try
