@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Partial Public Class FrmGiftIssued
     Inherits System.Windows.Forms.Form
 
-    Private Sub Msf_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub Msf_KeyDown(sender As Object, e As KeyEventArgs) Handles Msf.KeyDown
         ' Escape hides the grid and returns to entry mode 1.
         If e.KeyCode = Keys.Escape Then
             EntMode = 1

@@ -579,4 +579,144 @@ Result:
         CmdAdd_Click(CmdAdd, SKClick)
     End Sub
 
+    ' ---- The handlers the screen's controls had lost (the gift issue screen's where it has them) ----
+
+    Private Sub FrmGiftIssued_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+        Me.Width = 1020
+        Me.Height = 650
+        Me.KeyPreview = True
+        Me.WindowState = FormWindowState.Normal
+        For Each frm As Form In Application.OpenForms
+            If Trim(frm.Tag) <> "mainform" And Trim(frm.Name) <> Me.Name Then frm.WindowState = FormWindowState.Minimized
+        Next
+    End Sub
+
+    Private Sub FrmGiftIssued_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        VFrmGiftIssue = False
+    End Sub
+
+    Private Sub SkTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SkTimer.Tick
+        If MainForm.DtpFrDate.Value > MainForm.DtpToDate.Value Then SkTimer.Enabled = False : MsgBox("License Expired") : End
+    End Sub
+
+    Private Sub CboScheme_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboScheme.KeyDown
+        Dim RsSch As SqlDataReader
+        If e.KeyCode = Keys.Enter Then
+            If Trim(CboScheme.Text) <> "" Then
+                '========================================================================================
+                RsSch = SKDATA("select * from Scheme where schemecode=" & Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)), MainCon)
+                TxtAmount.Text = ""
+                SchemeYear = "" : SchemeWC = "" : SchemeMetal = ""
+                If RsSch.Read Then
+                    If Not RsSch.Item("YearControl") Is DBNull.Value Then SchemeYear = RsSch.Item("YearControl")
+                    If Not RsSch.Item("WeightCash") Is DBNull.Value Then SchemeWC = RsSch.Item("WeightCash")
+                    If Not RsSch.Item("Metal") Is DBNull.Value Then SchemeMetal = RsSch.Item("Metal")
+                End If
+                '========================================================================================
+                '========================================================================================
+                If SchemeSelect Then
+                    ' With SchemeSelect, accounts are filtered by scheme and branch, otherwise by
+                    ' branch only. Closed or deleted accounts are left out; a null flag counts as
+                    ' open.
+                    RsSch = SKDATA("select * from SavMaster where schemecode=" & Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) & " and Branch=" & Val(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)) & _
+                                         " and isnull(closed,'')<>'Y' and isnull(de,'')<>'Y' order by SavNo", TranCon)
+                Else
+                    RsSch = SKDATA("select * from SavMaster where isnull(closed,'')<>'Y' and isnull(de,'')<>'Y'  and Branch=" & Val(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)) & " order by SavNo", TranCon)
+                End If
+                R = 0
+                CboSavNo.Items.Clear()
+                While RsSch.Read
+                    If Not RsSch.Item("SavNo") Is DBNull.Value Then
+                        CboSavNo.Items.Add(RsSch.Item("SavNo")) : R = R + 1
+                    End If
+                End While
+                ' With no accounts, focus returns to the scheme box and nothing else happens.
+                If R = 0 Then MsgBox("No Savings Found") : CboScheme.Focus() : Exit Sub Else CboSavNo.Focus()
+            Else
+                MsgBox("Please Fill CashCounter") : CboCashCounter.Focus()
+            End If
+        End If
+    End Sub
+
+    Private Sub CmdExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdExit.Click
+        ' The form is only minimised, not closed, so its fields and grid keep their state.
+        MainForm.Picture1.Visible = True
+        Me.WindowState = FormWindowState.Minimized
+        MainForm.ViewSet()
+
+    End Sub
+
+    Private Sub LstGift_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LstGift.KeyDown
+        Dim Row As Integer
+        With LstGift
+            If e.KeyCode = Keys.Escape Then
+                CmbProduct.Focus()
+
+            ElseIf e.KeyCode = Keys.Delete And .Items.Count > 0 And .SelectedItems.Count > 0 Then
+                .SelectedItems(0).Remove()
+                ' After a delete the rows are renumbered from 1, so removing row 2 of 3 leaves
+                ' rows 1 and 2. The totals are then worked out again.
+                For Row = 1 To .Items.Count
+                    .Items.Item(Row - 1).Text = Row
+                Next
+                GiftCalc()
+            End If
+        End With
+    End Sub
+
+    Private Sub LstSavings_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LstSavings.KeyDown
+        Dim Row As Integer
+        With LstSavings
+            If e.KeyCode = Keys.Escape Then
+                CboSavNo.Focus()
+
+            ElseIf e.KeyCode = Keys.Delete And .Items.Count > 0 And .SelectedItems.Count > 0 Then
+                .SelectedItems(0).Remove()
+                ' Same renumbering as the gift list, followed by recalculating the savings totals.
+                For Row = 1 To .Items.Count
+                    .Items.Item(Row - 1).Text = Row
+                Next
+                SavCalc()
+            End If
+        End With
+    End Sub
+
+    Private Sub Field_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboBranch.Enter, CboCashCounter.Enter, CboScheme.Enter, TxtAmount.Enter
+        BackColorSk(sender, 1)
+    End Sub
+
+    Private Sub Field_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboBranch.Leave, CboCashCounter.Leave, CboScheme.Leave, CboSavNo.Leave
+        BackColorSk(sender, 0)
+    End Sub
+
+    ''' <summary>A list drops open as soon as it has the focus.</summary>
+    Private Sub Field_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboBranch.GotFocus, CboCashCounter.GotFocus, CboScheme.GotFocus
+        SendKeys.Send("{f4}")
+    End Sub
+
+    ''' <summary>Enter goes from the branch to the counter, the project and the scheme.</summary>
+    Private Sub Field_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboBranch.KeyDown, CboCashCounter.KeyDown, cboProject.KeyDown
+        If e.KeyCode <> Keys.Enter Then Exit Sub
+        If Trim(CType(sender, ComboBox).Text) = "" Then MsgBox("Please Fill " & Mid(CType(sender, ComboBox).Name, 4)) : Exit Sub
+        If sender Is CboBranch Then CboCashCounter.Focus() Else If sender Is CboCashCounter Then cboProject.Focus() Else CboScheme.Focus()
+    End Sub
+
+    ' Nothing to do on these: the screen reads the values when it needs them.
+    Private Sub Field_Changed(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboSavNo.SelectedIndexChanged, CmbSubProduct.SelectedIndexChanged, cboProject.SelectedIndexChanged, TxtAmount.TextChanged, TxtPieces.TextChanged, CmdAdd.LostFocus, CmdAdd.MouseHover, CmdAdd.MouseLeave, CmdDelete.MouseHover, CmdDelete.MouseLeave, CmdExit.MouseHover, CmdExit.MouseLeave, CmdSave.MouseHover, CmdSave.MouseLeave, CmdView.MouseHover, CmdView.MouseLeave
+    End Sub
+
+    ''' <summary>The rate comes from the gift product; pieces are typed as numbers.</summary>
+    Private Sub Field_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtRate.KeyPress, TxtPieces.KeyPress
+        If sender Is TxtRate Then e.Handled = True Else If Not (Char.IsDigit(e.KeyChar) Or Char.IsControl(e.KeyChar)) Then e.Handled = True
+    End Sub
+
+    Private Sub CmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdSave.Click
+        SaveTran()
+    End Sub
+
+    ''' <summary>Issues are deleted from the view's list (Delete on the row).</summary>
+    Private Sub CmdDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdDelete.Click
+        CmdView.PerformClick()
+    End Sub
+
 End Class

@@ -248,4 +248,52 @@ Partial Public Class FrmSavClosing
         ClosingMem = SaveSavingsReceipts(Lst, 24, 20, 21, 22, 25, 0, Val(lblUserCode.Text)) > 0
     End Sub
 
+    ' ---- The handlers the screen's controls had lost ----
+
+    Private Sub Field_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboBranch.Enter, CboCashCounter.Enter, TxtOper_Pass.Enter
+        BackColorSk(sender, 1)
+    End Sub
+
+    Private Sub TxtOper_Pass_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtOper_Pass.Leave
+        BackColorSk(sender, 0)
+    End Sub
+
+    ''' <summary>A list drops open as soon as it has the focus; the password box starts empty.</summary>
+    Private Sub Field_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboBranch.GotFocus, CboCashCounter.GotFocus, TxtOper_Pass.GotFocus
+        If sender Is TxtOper_Pass Then b = "" Else SendKeys.Send("{f4}")
+    End Sub
+
+    ''' <summary>
+    ''' The operator's password, as the savings transaction takes it: Enter signs the operator in
+    ''' (the panel opens, SK2 lets the date be changed) and goes on to the counter; Escape signs out.
+    ''' </summary>
+    Private Sub TxtOper_Pass_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtOper_Pass.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            TxtOper_Pass.Text = b : b = ""
+            Dim Cmd As New SqlCommand("SELECT * FROM operator WHERE operpass=@operpass", New SqlConnection(MainStr))
+            Cmd.Parameters.AddWithValue("@operpass", Trim(TxtOper_Pass.Text))
+            Cmd.Connection.Open()
+            Dim Rs As SqlDataReader = Cmd.ExecuteReader
+            If Rs.Read Then
+                lblUserName.Text = Rs("OperName") & "" : lblUserCode.Text = Rs("Oper_Code") & ""
+                PanelSavMast.Enabled = True
+                DtpRecDate.Enabled = SKAccess("SK2", Val(lblUserCode.Text))
+                CboCashCounter.Focus()
+            Else
+                MsgBox("Invalid Password")
+                cmdPwdClear_Click(cmdPwdClear, e)
+            End If
+            Cmd.Connection.Close()
+        ElseIf e.KeyCode = Keys.Escape Then
+            cmdPwdClear_Click(cmdPwdClear, e)
+        Else
+            b = b & Chr(IIf(e.KeyCode > 47 And e.KeyCode < 58, e.KeyCode + 186, e.KeyCode + 138))
+        End If
+    End Sub
+
+    ''' <summary>Back to the main window, as Exit does.</summary>
+    Private Sub cmdMain_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdMain.Click
+        CmdExit_Click(CmdExit, e)
+    End Sub
+
 End Class

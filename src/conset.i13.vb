@@ -135,4 +135,47 @@ Partial Module conset
         If Not IsDBNull(Day.Rows(0)(0)) Then FrDate.Value = CDate(Day.Rows(0)(0)) : ToDate.Value = CDate(Day.Rows(0)(0))
     End Sub
 
+    ''' <summary>
+    ''' The front page of a savings passbook: the account, its customer and scheme, joining and
+    ''' maturity; with Undertaking, the customer's undertaking to the scheme's terms and a place to sign.
+    ''' </summary>
+    Public Sub SavingsPassbookPage(ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByVal SavNo As String, ByVal Undertaking As Boolean)
+        Dim Dt As DataTable = SKTable("select M.SavNo,M.JDate,M.Amount,M.MaturityDate,C.CusName,C.DoorNo,C.Add1,C.Add2,C.Area,C.City,C.Pincode,C.Cell,S.SchemeName from SavMaster M" &
+            " inner join " & MAINDB & ".dbo.Customer C on C.CusCode=M.Cuscode left outer join " & MAINDB & ".dbo.Scheme S on S.SchemeCode=M.SchemeCode where M.SavNo=@SavNo and isnull(M.de,'')<>'Y'", TranStr, "@SavNo", Trim(SavNo))
+        If Dt.Rows.Count = 0 Then Exit Sub
+        Dim R As DataRow = Dt.Rows(0)
+        Dim Lines As New List(Of String) From {"Savings No  : " & R("SavNo"), "Name        : " & R("CusName")}
+        For Each Field As String In New String() {"DoorNo", "Add1", "Add2", "Area"}
+            If Trim(R(Field) & "") <> "" Then Lines.Add(Space(14) & Trim(R(Field) & ""))
+        Next
+        Lines.Add(Space(14) & Trim(R("City") & " " & R("Pincode") & ""))
+        Lines.AddRange(New String() {"Cell        : " & R("Cell"), "Scheme      : " & R("SchemeName"), "Amount      : " & Format(Val(R("Amount") & ""), "0.00"),
+                                     "Joined On   : " & Format(R("JDate"), "dd/MMM/yyyy"), "Maturity On : " & IIf(IsDBNull(R("MaturityDate")), "", Format(R("MaturityDate"), "dd/MMM/yyyy"))})
+        If Undertaking Then Lines.AddRange(New String() {"", "I agree to pay the instalments and to the terms of the scheme.", "", "Signature of the Customer"})
+        Dim F As New Font("Courier New", 10)
+        Dim Y As Single = e.MarginBounds.Top
+        For Each L As String In Lines
+            e.Graphics.DrawString(L, F, Brushes.Black, e.MarginBounds.Left, Y)
+            Y += F.GetHeight(e.Graphics)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The inside of a savings passbook: the instalments of the grid (No, RDate, Amount, Weight,
+    ''' RecIssNo) from FromRow on, with running totals; returns the row the next page starts at, or 0.
+    ''' </summary>
+    Public Function SavingsPassbookLines(ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByVal Grid As DataGridView, ByVal FromRow As Integer, ByRef TotAmt As Double, ByRef TotWt As Double) As Integer
+        Dim F As New Font("Courier New", 10)
+        Dim Y As Single = e.MarginBounds.Top
+        For i As Integer = FromRow To Grid.Rows.Count - 1
+            If Grid.Rows(i).IsNewRow Then Continue For
+            If Y + F.GetHeight(e.Graphics) > e.MarginBounds.Bottom Then e.HasMorePages = True : Return i
+            TotAmt += Val(Grid.Item("Amount", i).Value & "") : TotWt += Val(Grid.Item("Weight", i).Value & "")
+            e.Graphics.DrawString(LSet(Grid.Item("No", i).Value & "", 4) & LSet(Grid.Item("RDate", i).Value & "", 12) & RSet(Format(Val(Grid.Item("Amount", i).Value & ""), "0.00"), 11) &
+                                  RSet(Format(Val(Grid.Item("Weight", i).Value & ""), "0.000"), 10) & RSet(Format(TotAmt, "0.00"), 12) & RSet(Format(TotWt, "0.000"), 10) & "  " & Grid.Item("RecIssNo", i).Value, F, Brushes.Black, e.MarginBounds.Left, Y)
+            Y += F.GetHeight(e.Graphics)
+        Next
+        Return 0
+    End Function
+
 End Module

@@ -208,4 +208,143 @@ Partial Public Class frmSavNewSavings
         End Try
     End Sub
 
+    ' ---- The handlers the screen's controls had lost ----
+
+    Private Sub Field_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboBranch.Enter, CboCashCounter.Enter, CboRecdType.Enter, CboRemain.Enter, CboScheme.Enter, CboStaff.Enter, ChkNewCustomer.Enter, TxtAmt.Enter, TxtBillNo.Enter, TxtCloseSavNo.Enter, TxtDetails.Enter, TxtGRate.Enter, TxtGrosswt.Enter, TxtIDDetails.Enter, TxtIDProof.Enter, TxtIntAmount.Enter, TxtLessWt.Enter, TxtPieces.Enter, TxtPureWt.Enter, TxtPurity.Enter, TxtRate.Enter, TxtRecNo.Enter, TxtTouch.Enter, Txtmonths.Enter, cusflx.Enter
+        BackColorSk(sender, 1)
+    End Sub
+
+    Private Sub Field_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboRecdType.Leave, CboRemain.Leave, CboScheme.Leave, CboStaff.Leave, ChkNewCustomer.Leave, LstAdd.Leave, LstAll.Leave, RadioCash.Leave, RadioCheque.Leave, RadioCredit.Leave, RadioDD.Leave, RadioMO.Leave, RadioOnline.Leave, TxtAmount.Leave, TxtAmt.Leave, TxtChDDNo.Leave, TxtCloseSavNo.Leave, TxtGRate.Leave, TxtIDDetails.Leave, TxtIDProof.Leave, TxtIntAmount.Leave, TxtInterestPer.Leave, TxtLessWt.Leave, TxtOper_Pass.Leave, TxtPureWt.Leave, TxtRate.Leave, TxtTouch.Leave, Txtmonths.Leave, cusflx.Leave
+        BackColorSk(sender, 0)
+    End Sub
+
+    ' Nothing to do on these: the screen reads the values when it needs them.
+    Private Sub Field_Changed(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboIntroducer.SelectedIndexChanged, CboStaff.SelectedIndexChanged, ChkBalance.CheckedChanged, ChkNewCustomer.CheckedChanged, LstAdd.SelectedIndexChanged, TxtAmount.SelectedIndexChanged, TxtIDProof.SelectedIndexChanged, TxtIDDetails.TextChanged, TxtIDDetails.EnabledChanged, TxtCloseSavNo.TextChanged, TxtAmt.TextChanged, TxtToDay.TextChanged, TxtToDay.Resize, Label4.Click, Label56.Click, Label59.Click, Label61.Click, LstAll.ItemSelectionChanged
+    End Sub
+
+    Private Sub Frame_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles FrameColl.Paint, FrameSelfClose.Paint
+    End Sub
+
+    Private Sub CboStaff_Layout(ByVal sender As Object, ByVal e As System.Windows.Forms.LayoutEventArgs) Handles CboStaff.Layout
+    End Sub
+
+    ''' <summary>Enter takes each field on to the next one of the entry, in the order the screen fills them.</summary>
+    Private Sub Field_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboBranch.KeyDown, CboCashCounter.KeyDown, CboScheme.KeyDown, ChkNewCustomer.KeyDown, TxtCloseSavNo.KeyDown, CboRecdType.KeyDown, CboRemain.KeyDown, TxtGRate.KeyDown, TxtIDProof.KeyDown, TxtIDDetails.KeyDown
+        If e.KeyCode <> Keys.Enter Then Exit Sub
+        If sender Is CboBranch Then
+            If Trim(CboBranch.Text) = "" Then MsgBox("Please Fill BranchName") Else CboCashCounter.Focus()
+        ElseIf sender Is CboCashCounter Then
+            If Trim(CboCashCounter.Text) = "" Then MsgBox("Please Fill CashCounter") Else LstAll.Focus()
+        ElseIf sender Is CboScheme Then
+            If Trim(CboScheme.Text) = "" Then MsgBox("Please Fill Scheme") Else CboIntroducer.Focus()
+        ElseIf sender Is ChkNewCustomer Then
+            LstAll.Focus()
+        ElseIf sender Is TxtCloseSavNo Then
+            CboCollDay.Focus()
+        ElseIf sender Is CboRecdType Then
+            CboIntroducerSavNo.Focus()
+        ElseIf sender Is CboRemain Then
+            FrameColl.Visible = False
+            If EntMode = 2 Then TxtAmount.Text = EAmount
+            TxtAmount.Focus()
+        ElseIf sender Is TxtGRate Then
+            TxtSRate.Focus()
+        ElseIf sender Is TxtIDProof Then
+            TxtIDDetails.Focus()
+        ElseIf sender Is TxtIDDetails Then
+            TxtNominee.Focus()
+        End If
+    End Sub
+
+    ''' <summary>The staff who collects, as the savings transaction takes it (F1 lists them).</summary>
+    Private Sub CboStaff_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboStaff.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            Dim Rs As SqlDataReader = SKDATA("Select * from Operator where isnull(Retd,'')<>'Y' and isnull(de,'')<>'Y' and Oper_ShName='" & Replace(Trim(CboStaff.Text), "'", "''") & "'", MainCon)
+            If Rs.Read Then Rs.Close() : cboAgent.Focus() Else Rs.Close() : MsgBox("Invalid Staff")
+        ElseIf e.KeyCode = Keys.F1 Then
+            CboStaff = FillComboBoxNormal(CboStaff, "Select distinct Oper_SHName Name from Operator where isnull(Retd,'')<>'Y' and isnull(de,'')<>'Y' Order by Oper_ShName", MainCon, "")
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' A line of old gold taken for the self-close: details, pieces, gross, less (net follows), purity
+    ''' and touch (pure weight follows), rate (amount follows); Enter on the amount adds the line to
+    ''' C1FlexGrid3 and totals it, as a bill's lines are taken; Escape on the details ends the lines.
+    ''' </summary>
+    Private Sub SelfClose_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtDetails.KeyDown, TxtPieces.KeyDown, TxtGrosswt.KeyDown, TxtLessWt.KeyDown, TxtPurity.KeyDown, TxtTouch.KeyDown, TxtPureWt.KeyDown, TxtRate.KeyDown, TxtAmt.KeyDown
+        If sender Is TxtDetails And e.KeyCode = Keys.Escape Then TxtBillNo_KeyDown(TxtBillNo, e) : Exit Sub
+        If e.KeyCode <> Keys.Enter Then Exit Sub
+        If sender IsNot TxtAmt Then SelectNextControl(sender, True, True, True, True) : Exit Sub
+        If Val(TxtPureWt.Text) <= 0 Then MsgBox("Invalid Pure Weight") : TxtPureWt.Focus() : Exit Sub
+        With C1FlexGrid3
+            .Rows.Count += 1
+            .Row = .Rows.Count - 1
+            .Item(.Row, 0) = .Row : .Item(.Row, 1) = Trim(TxtDetails.Text) : .Item(.Row, 2) = Val(TxtPieces.Text)
+            .Item(.Row, 3) = Format(Val(TxtGrosswt.Text), "0.000") : .Item(.Row, 4) = Format(Val(TxtLessWt.Text), "0.000") : .Item(.Row, 5) = Format(Val(TxtNetWt.Text), "0.000")
+            .Item(.Row, 6) = Format(Val(TxtPurity.Text), "0.00") : .Item(.Row, 7) = Format(Val(TxtPureWt.Text), "0.000") : .Item(.Row, 8) = Format(Val(TxtRate.Text), "0.00")
+            .Item(.Row, 9) = Format(Val(TxtAmt.Text), "0.000") : .Item(.Row, 16) = "G" : .Item(.Row, 21) = 0
+        End With
+        SelfCalc()
+        emps()
+        TxtDetails.Focus()
+    End Sub
+
+    Private Sub SelfClose_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtLessWt.TextChanged, TxtTouch.TextChanged, TxtPureWt.TextChanged, TxtRate.TextChanged
+        If sender Is TxtLessWt Then TxtNetWt.Text = Format(Val(TxtGrosswt.Text) - Val(TxtLessWt.Text), "0.000")
+        If sender Is TxtTouch Then TxtPureWt.Text = Format(Val(TxtNetWt.Text) * Val(IIf(Val(TxtTouch.Text) > 0, TxtTouch.Text, TxtPurity.Text)) / 100, "0.000")
+        If sender Is TxtPureWt Or sender Is TxtRate Then TxtAmt.Text = Format(Val(TxtPureWt.Text) * Val(TxtRate.Text), "0")
+    End Sub
+
+    Private Sub SelfClose_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtAmt.KeyPress, TxtPureWt.KeyPress, TxtTouch.KeyPress
+        If Not (Char.IsDigit(e.KeyChar) Or e.KeyChar = "." Or Char.IsControl(e.KeyChar)) Then e.Handled = True
+    End Sub
+
+    ''' <summary>Delete takes the line out of the self-close lines.</summary>
+    Private Sub C1FlexGrid3_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles C1FlexGrid3.KeyDown
+        If e.KeyCode = Keys.Delete And C1FlexGrid3.Row > 0 Then C1FlexGrid3.RemoveItem(C1FlexGrid3.Row) : SelfCalc()
+    End Sub
+
+    Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
+        cboDubSavNo_KeyDown(cboDubSavNo, New KeyEventArgs(Keys.F1))
+    End Sub
+
+    Private Sub CmdPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdPrint.Click
+        cboDubSavNo_KeyDown(cboDubSavNo, New KeyEventArgs(Keys.F3))
+    End Sub
+
+    Private Sub CmdDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdDelete.Click
+        If Trim(TxtRecNo.Text) = "" Then MsgBox("Enter the Savings No") : TxtRecNo.Focus() : Exit Sub
+        TxtRecNo_KeyDown(TxtRecNo, New KeyEventArgs(Keys.F12))
+    End Sub
+
+    Private Sub cmdNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNew.Click
+        CmdAdd.PerformClick()
+    End Sub
+
+    Private Sub cmdphotoprint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdphotoprint.Click
+        If Trim(cboDubSavNo.Text) = "" Then MsgBox("Invalid Savings No") : Exit Sub
+        StrSavNo = Trim(cboDubSavNo.Text) : PhotoPrint = True
+        SKPrintDialog.ShowDialog() : SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
+        SKPrint.Print()
+        PhotoPrint = False
+    End Sub
+
+    ''' <summary>
+    ''' The passbook's front page of StrSavNo (the account, its customer and scheme), the undertaking
+    ''' form's declaration when that is asked for, or the customer's photo where SAVINGSPICTPRINT
+    ''' places it.
+    ''' </summary>
+    Private Sub SKPrint_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        If PhotoPrint Then
+            If PhotoPicture.Image IsNot Nothing Then e.Graphics.DrawImage(PhotoPicture.Image, CSng(Val(TxtLeft.Text)), CSng(Val(TxtTop.Text)), CSng(Math.Max(Val(TxtWidth.Text), 1)), CSng(Math.Max(Val(TxtHeight.Text), 1)))
+            Exit Sub
+        End If
+        SavingsPassbookPage(e, StrSavNo, UndertakingForm)
+    End Sub
+
+    ''' <summary>The passbook's inside: the instalments of the account shown (DataProduct) with their running totals.</summary>
+    Private Sub SKPrintTran_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrintTran.PrintPage
+        Currow = SavingsPassbookLines(e, DataProduct, Currow, StrTotAmt, StrTotWt)
+    End Sub
+
 End Class

@@ -119,4 +119,39 @@ Partial Public Class frmSavTransaction
     Private Sub Print()
     End Sub
 
+    ' ---- The handlers the screen's controls had lost ----
+
+    Private Sub Field_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboBranch.Enter, CboCashCounter.Enter, CboScheme.Enter, DataProduct.Enter
+        BackColorSk(sender, 1)
+    End Sub
+
+    Private Sub TxtOper_Pass_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtOper_Pass.Leave
+        BackColorSk(sender, 0)
+    End Sub
+
+    ''' <summary>A list drops open as soon as it has the focus.</summary>
+    Private Sub Field_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboBranch.GotFocus, CboCashCounter.GotFocus, CboScheme.GotFocus
+        SendKeys.Send("{f4}")
+    End Sub
+
+    Private Sub CboBranch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboBranch.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            If Trim(CboBranch.Text) = "" Then MsgBox("Please Fill BranchName") Else CboCashCounter.Focus()
+        End If
+    End Sub
+
+    ''' <summary>Escape on the account's instalments goes back to the savings number.</summary>
+    Private Sub DataProduct_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataProduct.KeyDown
+        If e.KeyCode = Keys.Escape Then CboSavNo.Focus()
+    End Sub
+
+    ''' <summary>The printer's test line (F3 on the bank charges), else the passbook's instalment lines.</summary>
+    Private Sub SKPrint_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+        If TestPrint Then
+            e.Graphics.DrawString("TEST PRINT " & Format(Now, "dd/MMM/yyyy HH:mm"), New Font("Courier New", 10), Brushes.Black, e.MarginBounds.Left, e.MarginBounds.Top)
+        Else
+            Currow = SavingsPassbookLines(e, DataProduct, Currow, StrTotAmt, StrTotWt)
+        End If
+    End Sub
+
 End Class

@@ -813,4 +813,69 @@ Public Class SavingsTests
             screen.Close()
         End Try
     End Sub
+
+    ' ---- The screens' key handling: self-close lines, the closing's sign-in, the name-wise filter ----
+
+    <Fact>
+    Public Sub NewSavingsSelfCloseLineIsWorkedOutAndTotalled()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As frmSavNewSavings = OpenNewSavings(f, 0)
+        Try
+            screen.TxtGrosswt.Text = "10" : screen.TxtLessWt.Text = "1"
+            screen.TxtTouch.Text = "91.6" : screen.TxtRate.Text = "6000"
+            Assert.Equal("8.244", screen.TxtPureWt.Text)
+            Assert.Equal("49464", screen.TxtAmt.Text)
+            TaggingTests.Key(screen, "SelfClose_KeyDown", screen.TxtAmt, Keys.Enter)
+            Assert.Equal(2, screen.C1FlexGrid3.Rows.Count)
+            Assert.Equal("8.244", screen.TxtGPureWt.Text)
+            Assert.Equal("", screen.TxtGrosswt.Text)
+            ' Refused: a line with no pure weight.
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "SelfClose_KeyDown", screen.TxtAmt, Keys.Enter))
+            Assert.Equal({"Invalid Pure Weight"}, seen.ToArray())
+            Assert.Equal(2, screen.C1FlexGrid3.Rows.Count)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ClosingSignsTheOperatorInByPassword()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As FrmSavClosing = OpenClosing(f, "SAVINGS CLOSING")
+        Try
+            TaggingTests.Invoke(screen, "cmdPwdClear_Click", screen.cmdPwdClear, EventArgs.Empty)
+            Assert.False(screen.PanelSavMast.Enabled)
+            TaggingTests.Invoke(screen, "Field_GotFocus", screen.TxtOper_Pass, EventArgs.Empty)
+            For Each k As Keys In {Keys.A, Keys.D, Keys.M, Keys.I, Keys.X}
+                TaggingTests.Key(screen, "TxtOper_Pass_KeyDown", screen.TxtOper_Pass, k)
+            Next
+            Assert.Equal({"Invalid Password"}, TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "TxtOper_Pass_KeyDown", screen.TxtOper_Pass, Keys.Enter)).ToArray())
+            For Each k As Keys In {Keys.A, Keys.D, Keys.M, Keys.I, Keys.N, Keys.Enter}
+                TaggingTests.Key(screen, "TxtOper_Pass_KeyDown", screen.TxtOper_Pass, k)
+            Next
+            Assert.True(screen.PanelSavMast.Enabled)
+            Assert.Equal("1", screen.lblUserCode.Text)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub NameWiseFilterListsTheValuesOfTheChosenColumn()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 5, 16), 1000D, 1)
+        Exec(conset.MAINDB, "update Customer set City=@c where cuscode=@k", P("@c", "VCITY" & acc.Scheme), P("@k", acc.CusCode))
+        Dim screen As FrmSavNameWiseReport = Global.OBVITO.My.MyProject.Forms.FrmSavNameWiseReport
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            Assert.Equal({"Invalid Selection"}, TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "CboFilter_KeyDown", screen.CboFilter, Keys.Enter)).ToArray())
+            TaggingTests.Key(screen, "CboFilter_KeyDown", screen.CboFilter, Keys.F1)
+            screen.CboFilter.SelectedItem = screen.CboFilter.Items.Cast(Of Object).First(Function(i) String.Equals(CStr(i), "City", StringComparison.OrdinalIgnoreCase))
+            TaggingTests.Key(screen, "CboFilter_KeyDown", screen.CboFilter, Keys.Enter)
+            Assert.Equal("ALL", screen.LstCell.Items(0).Text)
+            Assert.Contains(screen.LstCell.Items.Cast(Of ListViewItem), Function(i) i.Text.StartsWith("VCITY" & acc.Scheme))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
 End Class
