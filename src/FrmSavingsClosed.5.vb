@@ -99,7 +99,8 @@ Partial Public Class FrmSavingsClosed
         ReturnSet = "SAVCLOSEDREP"
         ' The ledger must be opened through its menu handler before its SavNo box is filled and
         ' its KeyDown is run, so these three steps must stay in this order.
-        Call MainForm.MnuSavingsCustomerLedger_Click(MainForm.MnuSavingsCustomerLedger, SKClick)
+        ' The menu item's click runs its handler (in MainForm's handler file MAINFORM.MDI).
+        MainForm.MnuSavingsCustomerLedger.PerformClick()
         FrmSavCustomerLedger.CboSavNo.Text = Trim(MSF.Item(MSF.Row, "SavNo") & "")
         Call FrmSavCustomerLedger.CboSavNo_KeyDown(FrmSavCustomerLedger.CboSavNo, E1)
     End Sub

@@ -878,4 +878,35 @@ Public Class SavingsTests
             screen.Close()
         End Try
     End Sub
+
+    ' ---- Savings closed report (MnuSavingsClosed) ----
+
+    <Fact>
+    Public Sub SavingsClosedListsTheAccountsClosedInTheRange()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 9), 1000D, 3)
+        Exec(conset.TRANDB, "update SavMaster set closed='Y',closeddate='2026-08-17',CAmount=3000,CTotAmount=3000,CBranch=1 where SavNo=@v", P("@v", acc.SavNo))
+        Dim screen As FrmSavingsClosed = Global.OBVITO.My.MyProject.Forms.FrmSavingsClosed
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            screen.DtpFrDate.Value = New Date(2026, 8, 17) : screen.DtpToDate.Value = New Date(2026, 8, 17)
+            For Each item As ListViewItem In screen.CboBranch.Items
+                item.Checked = False
+            Next
+            Assert.Equal({"Invalid Branch Selection"}, TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CmdOk.PerformClick()).ToArray())
+            Check(screen.CboScheme, acc.Scheme)
+            Check(screen.CboBranch, 1)
+            TaggingTests.Answering(Function(t) DialogResult.No, Sub() screen.CmdOk.PerformClick())
+            Dim g As C1.Win.C1FlexGrid.C1FlexGrid = screen.MSF
+            Dim row As Integer = -1
+            For r As Integer = 0 To g.Rows.Count - 1
+                For c As Integer = 0 To g.Cols.Count - 1
+                    If Trim(g.Item(r, c) & "") = acc.SavNo Then row = r
+                Next
+            Next
+            Assert.True(row > 0)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
 End Class
