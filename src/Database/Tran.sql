@@ -5670,6 +5670,15 @@ CREATE TABLE WalkInRegister (
 )
 GO
 
+-- Area i13 (savings schemes and gifts): the bonus columns the savings screens' instalment views
+-- read from SavTran and SavTranL (which keep the same columns, for their union).
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='SavTran' and COLUMN_NAME='BonusAmt')
+ALTER TABLE SavTran ADD BonusAmt decimal(20,2) NULL, BonusDetails varchar(500) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='SavTranL' and COLUMN_NAME='BonusAmt')
+ALTER TABLE SavTranL ADD BonusAmt decimal(20,2) NULL, BonusDetails varchar(500) NULL
+GO
+
 -- Area i15 (tagging, purchase and branch transfer): the untagged stock keeps the stock time,
 -- branch and company as the tags do; barcode generation lists and writes them.
 if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='NonTaged' and COLUMN_NAME='StockTime')
