@@ -6,7 +6,7 @@ Imports System.Drawing.Design
 Partial Public Class FrmSmithJournal
     Inherits System.Windows.Forms.Form
 
-    Private Sub CmbParty_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CmbParty_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CmbParty.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' The party code is the number after the first backtick in the combo text. With no
             ' backtick, InStr gives 0 and the whole text is read, so a name not starting with a
@@ -85,7 +85,7 @@ Partial Public Class FrmSmithJournal
             SendKeys.Send("{F4}")
         End If
     End Sub
-    Private Sub CmbParty_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CmbParty_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbParty.Leave
         BackColorSk(sender, 0)
     End Sub
     Private Sub CboMetal_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboMetal.KeyDown
@@ -145,18 +145,18 @@ Partial Public Class FrmSmithJournal
     ''' Opening and balance fields are display-only. Handling every key keeps them from being
     ''' edited.
     ''' </summary>
-    Private Sub TxtOpWeight_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtOpWeight_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtOpWeight.KeyDown
         e.Handled = True
     End Sub
-    Private Sub TxtOpWeight_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtOpWeight_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtOpWeight.KeyPress
         e.Handled = True
     End Sub
-    Private Sub TxtOpWeight_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TxtOpWeight_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtOpWeight.TextChanged
     End Sub
-    Private Sub TxtCurWeight_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtCurWeight_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtCurWeight.Enter
         BackColorSk(sender, 1)
     End Sub
-    Private Sub TxtCurWeight_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtCurWeight_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtCurWeight.KeyDown
         If e.KeyCode = Keys.Enter Then
             calc()
             ' The cash field is visited only when the party has an opening amount. Otherwise focus
@@ -168,28 +168,28 @@ Partial Public Class FrmSmithJournal
             End If
         End If
     End Sub
-    Private Sub TxtCurWeight_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtCurWeight_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtCurWeight.KeyPress
     End Sub
-    Private Sub TxtCurWeight_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtCurWeight_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtCurWeight.Leave
         BackColorSk(sender, 0)
     End Sub
-    Private Sub TxtCurWeight_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TxtCurWeight_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtCurWeight.TextChanged
     End Sub
-    Private Sub TxtBalWeight_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtBalWeight_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtBalWeight.KeyDown
         e.Handled = True
     End Sub
-    Private Sub TxtBalWeight_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtBalWeight_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtBalWeight.KeyPress
         e.Handled = True
     End Sub
-    Private Sub TxtBalWeight_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TxtBalWeight_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtBalWeight.TextChanged
     End Sub
-    Private Sub TxtOpAmt_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtOpAmt_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtOpAmt.KeyDown
         e.Handled = True
     End Sub
-    Private Sub TxtOpAmt_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtOpAmt_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtOpAmt.KeyPress
         e.Handled = True
     End Sub
-    Private Sub TxtOpAmt_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TxtOpAmt_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtOpAmt.TextChanged
     End Sub
     ''' <summary>
     ''' Only "RECEIPT" adds to the opening figures. Every other type, including the convert types,
@@ -230,30 +230,30 @@ Partial Public Class FrmSmithJournal
     End Sub
     Private Sub TxtConvertWt_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtConvertWt.TextChanged
     End Sub
-    Private Sub TxtCurAmount_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtCurAmount_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtCurAmount.Enter
         BackColorSk(sender, 1)
     End Sub
-    Private Sub TxtCurAmount_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtCurAmount_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtCurAmount.KeyDown
         If e.KeyCode = Keys.Enter Then calc() : CmbTransferParty.Focus()
     End Sub
-    Private Sub TxtCurAmount_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtCurAmount_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtCurAmount.KeyPress
     End Sub
-    Private Sub TxtCurAmount_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtCurAmount_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtCurAmount.Leave
         BackColorSk(sender, 0)
     End Sub
-    Private Sub TxtCurAmount_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TxtCurAmount_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtCurAmount.TextChanged
     End Sub
-    Private Sub TxtBalamount_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtBalamount_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtBalamount.KeyDown
         e.Handled = True
     End Sub
-    Private Sub TxtBalamount_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TxtBalamount_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtBalamount.TextChanged
     End Sub
-    Private Sub CmbParty_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CmbParty_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmbParty.SelectedIndexChanged
     End Sub
-    Private Sub TxtCurRate_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtCurRate_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtCurRate.Enter
         BackColorSk(sender, 1)
     End Sub
-    Private Sub TxtCurRate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtCurRate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtCurRate.KeyDown
         If e.KeyCode = Keys.Enter Then
             If UCase(Trim(CboConvertType.Text)) = "CASH TO WEIGHT" Then
                 TxtCalcAmt.Focus()
@@ -262,7 +262,7 @@ Partial Public Class FrmSmithJournal
             End If
         End If
     End Sub
-    Private Sub TxtCurRate_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtCurRate_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtCurRate.Leave
         BackColorSk(sender, 0)
     End Sub
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click

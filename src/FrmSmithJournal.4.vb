@@ -108,12 +108,12 @@ Partial Public Class FrmSmithJournal
 
     End Sub
 
-    Private Sub CmbTransferParty_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CmbTransferParty_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbTransferParty.Enter
         Call BackColorSk(sender, 1)
 
     End Sub
 
-    Private Sub CmbTransferParty_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CmbTransferParty_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CmbTransferParty.KeyDown
         Dim chk As Boolean
         Dim tAcc As Double
         If e.KeyCode = Keys.Enter Then
@@ -148,12 +148,12 @@ Partial Public Class FrmSmithJournal
         End If
     End Sub
 
-    Private Sub CmbTransferParty_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CmbTransferParty_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbTransferParty.Leave
         Call BackColorSk(sender, 0)
 
     End Sub
 
-    Private Sub CmbTransferParty_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CmbTransferParty_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmbTransferParty.SelectedIndexChanged
 
     End Sub
 
@@ -161,12 +161,12 @@ Partial Public Class FrmSmithJournal
 
     End Sub
 
-    Private Sub CboCategory_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboCategory_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboCategory.Enter
         Call BackColorSk(sender, 1)
 
     End Sub
 
-    Private Sub CboCategory_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CboCategory_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboCategory.KeyDown
         If e.KeyCode = Keys.Enter Then
             CboConvertType.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
@@ -176,7 +176,7 @@ Partial Public Class FrmSmithJournal
         End If
     End Sub
 
-    Private Sub CboCategory_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboCategory_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboCategory.Leave
         Call BackColorSk(sender, 0)
 
     End Sub

@@ -118,6 +118,26 @@ Public MustInherit Class GoScreens
         Exec("DDDDDMAIN", "insert into Customer (cuscode,CusName,de) values (@c,@n,'N')", P("@c", code), P("@n", "SMITH " & code))
         Return "SMITH " & code & "`" & code
     End Function
+
+    ''' <summary>A smith of the test's own with the gold account head the smith screens list.</summary>
+    Protected Shared Function NewGoldSmith(ByVal code As Long) As String
+        Exec("DDDDD2627", "insert into AcHeadMaster (cuscode,de,Metals,purity) values (@c,'N','G',100)", P("@c", code))
+        Return NewSmith(code)
+    End Function
+
+    ''' <summary>
+    ''' The transfer account that the conversion and journal post against (ParamControl
+    ''' DTRANSFERACCODE), made once.
+    ''' </summary>
+    Protected Shared Function TransferAccount() As Long
+        Exec("DDDDDMAIN", "if not exists (select * from PARAMCONTROL where ParamCode='DTRANSFERACCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('DTRANSFERACCODE',999000001)")
+        Return CLng(Scalar("DDDDDMAIN", "select ParamLong from PARAMCONTROL where ParamCode='DTRANSFERACCODE'"))
+    End Function
+
+    ''' <summary>The smith's rows of one entry screen, in the order they were written.</summary>
+    Protected Shared Function SmithRows(ByVal entryPoint As String, ByVal code As Long) As DataTable
+        Return Rows("DDDDD2627", "select * from DPurchase where EntryPoint=@e and (CusCode=@c or AgainstCusCode=@c) and isnull(de,'')<>'Y' order by Rno", P("@e", entryPoint), P("@c", code))
+    End Function
 End Class
 
 ' Smith (goldsmith) issue and receipt screens, opened as their menu handlers open them, behind the
@@ -284,6 +304,109 @@ Public Class SmithTests
             Assert.Contains("Invalid A/c at Line 1", d.Texts)
             Assert.Contains("Not Tally", d.Texts)
             Assert.Equal(0, CInt(Scalar("DDDDD2627", "select count(*) from DPurchase where CusCode=@c", P("@c", code))))
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SmithJournalMovesWeightFromOneSmithToAnother()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            TransferAccount()
+            Dim screen As FrmSmithJournal = Global.OBVITO.My.MyProject.Forms.FrmSmithJournal
+            OpenAsMenu(f, screen)
+            Dim code As Long = UniqueCode()
+            Dim other As Long = UniqueCode()
+            NewGoldSmith(other)
+            screen.CboConvertType.Text = "RECEIPT"
+            screen.CboMetal.Text = "GOLD"
+            screen.CmbParty.Text = NewGoldSmith(code)
+            Raise(screen, "CmbParty_KeyDown", screen.CmbParty, New KeyEventArgs(Keys.Enter))
+            screen.TxtCurWeight.Text = "5.250"
+            screen.CmbTransferParty.Text = "SMITH " & other & "`" & other
+            screen.Button1.PerformClick()
+
+            Dim t As DataTable = SmithRows("SMITH JOURNAL", code)
+            Assert.Equal(2, t.Rows.Count)
+            ' The smith receives the weight, the transfer party gives it, under one journal number.
+            Assert.Equal(CDec(code), CDec(t.Rows(0)("CusCode")))
+            Assert.Equal("R", t.Rows(0)("RecIss"))
+            Assert.Equal(5.25D, CDec(t.Rows(0)("PureWeight")))
+            Assert.Equal("WC", t.Rows(0)("ConvertString"))
+            Assert.Equal(CDec(other), CDec(t.Rows(1)("CusCode")))
+            Assert.Equal("I", t.Rows(1)("RecIss"))
+            Assert.Equal(t.Rows(0)("RecIssNo"), t.Rows(1)("RecIssNo"))
+            Assert.Contains("Smith Journal No : " & CInt(t.Rows(0)("RecIssNo")), d.Texts)
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SmithJournalIsRefusedWithoutATransferParty()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            TransferAccount()
+            Dim screen As FrmSmithJournal = Global.OBVITO.My.MyProject.Forms.FrmSmithJournal
+            OpenAsMenu(f, screen)
+            Dim code As Long = UniqueCode()
+            screen.CboMetal.Text = "GOLD"
+            screen.CmbParty.Text = NewGoldSmith(code)
+            screen.TxtCurWeight.Text = "1"
+            screen.Button1.PerformClick()
+            Assert.Contains("Invalid TransferParty", d.Texts)
+            Assert.Equal(0, SmithRows("SMITH JOURNAL", code).Rows.Count)
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SmithConversionTurnsTheSmithsWeightIntoCash()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            Dim transfer As Long = TransferAccount()
+            Dim screen As FrmSmithConversion = Global.OBVITO.My.MyProject.Forms.FrmSmithConversion
+            OpenAsMenu(f, screen)
+            Dim code As Long = UniqueCode()
+            screen.CboConvertType.Text = "Weight To Cash"
+            screen.CboMetal.Text = "GOLD"
+            screen.CmbParty.Text = NewGoldSmith(code)
+            Raise(screen, "CmbParty_KeyDown", screen.CmbParty, New KeyEventArgs(Keys.Enter))
+            screen.TxtCurRate.Text = "6000"
+            screen.TxtConvertWt.Text = "2.5"
+            screen.Button1.PerformClick()
+
+            Dim t As DataTable = Rows("DDDDD2627", "select * from DPurchase where EntryPoint='SMITH CONVERSION' and RecIssNo=(select max(RecIssNo) from DPurchase where EntryPoint='SMITH CONVERSION' and CusCode=@c) order by Rno", P("@c", code))
+            Assert.Equal(3, t.Rows.Count)
+            ' The smith's amount and weight on the issue side, the transfer account's on receipt.
+            Assert.Equal(15000D, CDec(t.Rows(0)("Amount")))
+            Assert.Equal("I", t.Rows(0)("RecIss"))
+            Assert.Equal(2.5D, CDec(t.Rows(1)("PureWeight")))
+            Assert.Equal("I", t.Rows(1)("RecIss"))
+            Assert.Equal(CDec(transfer), CDec(t.Rows(2)("CusCode")))
+            Assert.Equal("R", t.Rows(2)("RecIss"))
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SmithConversionIsRefusedWithoutARate()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            TransferAccount()
+            Dim screen As FrmSmithConversion = Global.OBVITO.My.MyProject.Forms.FrmSmithConversion
+            OpenAsMenu(f, screen)
+            Dim code As Long = UniqueCode()
+            screen.CboConvertType.Text = "Weight To Cash"
+            screen.CboMetal.Text = "GOLD"
+            screen.CmbParty.Text = NewGoldSmith(code)
+            screen.TxtConvertWt.Text = "2.5"
+            screen.Button1.PerformClick()
+            Assert.Contains("Invalid Entry", d.Texts)
+            Assert.Equal(0, SmithRows("SMITH CONVERSION", code).Rows.Count)
             screen.Close()
         End Using
     End Sub
