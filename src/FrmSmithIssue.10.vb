@@ -10,11 +10,11 @@ Partial Public Class FrmSmithIssue
     ''' <summary>
     ''' Flag 1 highlights the field on entry, and the Leave handler resets it with 0.
     ''' </summary>
-    Private Sub TxtTDS_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtTDS_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtTDS.Enter
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub TxtTDS_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtTDS_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtTDS.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' Rows.Count of 1 means only the header row exists, so an editing row is added. In a
             ' single-line If, the Row assignment after the colon also runs only when the row is
@@ -27,14 +27,14 @@ Partial Public Class FrmSmithIssue
         End If
     End Sub
 
-    Private Sub TxtTDS_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtTDS_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtTDS.Leave
         BackColorSk(sender, 0)
 
     End Sub
-    Private Sub CboCategory_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboCategory_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboCategory.Enter
         BackColorSk(sender, 1)
     End Sub
-    Private Sub CboCategory_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CboCategory_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboCategory.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' A blank category drops the category filter. Quotes are doubled so names with
             ' apostrophes still work. If no metal has this name, the subquery returns NULL and the
@@ -46,10 +46,10 @@ Partial Public Class FrmSmithIssue
             CboCategory = FillComboBoxNormal(CboCategory, "Select Distinct Category Name from Customer where isnull(de,'')<>'Y' and CusCode in(Select CusCode from " & TRANDB & ".Dbo.AcHeadMaster where isnull(de,'')<>'Y') Order by Name", MainCon, "")
         End If
     End Sub
-    Private Sub CboCategory_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboCategory_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboCategory.Leave
         BackColorSk(sender, 0)
     End Sub
-    Private Sub CboCategory_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboCategory_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboCategory.SelectedIndexChanged
 
     End Sub
 

@@ -14,14 +14,14 @@ Partial Public Class FrmSmithIssue
 
     End Sub
 
-    Private Sub RadioShow_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioShow_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioShow.CheckedChanged
 
     End Sub
 
-    Private Sub RadioModify_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioModify_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioModify.CheckedChanged
 
     End Sub
-    Private Sub RadioModify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioModify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioModify.Click
         ' Any positive EditCnt allows editing; zero or a negative value stops here, before the
         ' grid is shown or the database is queried.
         If EditCnt <= 0 Then

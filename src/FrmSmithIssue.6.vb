@@ -8,7 +8,7 @@ Partial Public Class FrmSmithIssue
     ''' date-based password, the stock tag check, then confirmation. Only after all four pass are
     ''' the related rows marked deleted, inside one transaction.
     ''' </summary>
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
 
         ' Users with no delete rights are stopped here, before any database access.
         If Not DeleteCnt > 0 Then

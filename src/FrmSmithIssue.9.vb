@@ -1,7 +1,7 @@
 Partial Public Class FrmSmithIssue
     Inherits System.Windows.Forms.Form
 
-    Private Sub TxtRemarks_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TxtRemarks_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtRemarks.TextChanged
 
     End Sub
 

@@ -410,4 +410,91 @@ Public Class SmithTests
             screen.Close()
         End Using
     End Sub
+
+    ''' <summary>FrmSmithIssue as MnuSmithIssueBalanceReceipt_Click opens it, with the user's rights.</summary>
+    Private Shared Function OpenSmithIssue(ByVal f As MainForm) As FrmSmithIssue
+        Dim screen As FrmSmithIssue = Global.OBVITO.My.MyProject.Forms.FrmSmithIssue
+        OpenAsMenu(f, screen)
+        screen.AddCnt = Val(conset.SKAllowCnt("MnuSmithIssueBalanceReceipt", Val(f.lblUserCode.Text), "AddCnt"))
+        screen.EditCnt = Val(conset.SKAllowCnt("MnuSmithIssueBalanceReceipt", Val(f.lblUserCode.Text), "EditCnt"))
+        screen.DeleteCnt = Val(conset.SKAllowCnt("MnuSmithIssueBalanceReceipt", Val(f.lblUserCode.Text), "DeleteCnt"))
+        screen.ViewCnt = Val(conset.SKAllowCnt("MnuSmithIssueBalanceReceipt", Val(f.lblUserCode.Text), "ViewCnt"))
+        Return screen
+    End Function
+
+    ''' <summary>Issues old metal and cash to a smith of the test's own; returns the smith's code.</summary>
+    Protected Shared Function IssueToSmith(ByVal f As MainForm, ByVal subCode As Long) As Long
+        Dim screen As FrmSmithIssue = OpenSmithIssue(f)
+        Dim code As Long = UniqueCode()
+        screen.CboMetal.Text = "GOLD"
+        screen.CmbParty.Text = NewGoldSmith(code)
+        Raise(screen, "CmbParty_KeyDown", screen.CmbParty, New KeyEventArgs(Keys.Enter))
+        screen.TxtRemarks.Text = "I" & code
+        With screen.MsfSeperate
+            .Rows.Count = 2
+            .Item(1, 1) = "OLD" : .Item(1, 2) = "10.000" : .Item(1, 3) = "0.500" : .Item(1, 4) = "9.500"
+            .Item(1, 5) = "91.60" : .Item(1, 6) = "8.702" : .Item(1, 7) = 1 : .Item(1, 8) = 2 : .Item(1, 9) = subCode
+        End With
+        With screen.MsfAmount
+            .Rows.Count = 2
+            .Item(1, 1) = "CASH" : .Item(1, 2) = "1500" : .Item(1, 5) = 999000002
+        End With
+        screen.cmdSave.PerformClick()
+        screen.Close()
+        Return code
+    End Function
+
+    <Fact>
+    Public Sub SmithIssueSavesTheMetalAndCashIssuedToTheSmith()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            Dim transfer As Long = TransferAccount()
+            Dim before As Integer = CInt(Val(Scalar("DDDDD2627", "select isnull(SuspRecNo,0) from BControl") & ""))
+            Dim code As Long = IssueToSmith(f, 777001)
+
+            Dim t As DataTable = SmithRows("SMITH ISSUE", code)
+            Assert.Equal(4, t.Rows.Count)
+            ' The cash paid: the smith's side issued, the cash account's side received.
+            Dim cash As DataRow = t.Select("BillType='CPAY' and Flag='D'")(0)
+            Assert.Equal("I", cash("RecIss"))
+            Assert.Equal(1500D, CDec(cash("Amount")))
+            Assert.Equal(999000002D, CDec(cash("AgainstCusCode")))
+            Assert.Equal("R", t.Select("BillType='CPAY' and Flag='P'")(0)("RecIss"))
+            ' The old metal: issued to the smith against the transfer account, as the assembling
+            ' screen reads it.
+            Dim old As DataRow = t.Select("BillType='OLD' and Flag='D'")(0)
+            Assert.Equal("I", old("RecIss"))
+            Assert.Equal(10D, CDec(old("Weight")))
+            Assert.Equal(8.702D, CDec(old("PureWeight")))
+            Assert.Equal(777001D, CDec(old("SubCode")))
+            Assert.Equal(CDec(transfer), CDec(t.Select("BillType='OLD' and Flag='P'")(0)("CusCode")))
+            Assert.Equal(before + 1, CInt(old("RecIssNo")))
+            Assert.StartsWith("SI", CStr(old("BillNo")))
+            Assert.Equal(before + 1, CInt(Scalar("DDDDD2627", "select SuspRecNo from BControl")))
+            Assert.Contains("Issue No : " & (before + 1), d.Texts)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SmithIssueRefusesACashLineWithoutAnAccount()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            TransferAccount()
+            Dim screen As FrmSmithIssue = OpenSmithIssue(f)
+            Dim code As Long = UniqueCode()
+            screen.CboMetal.Text = "GOLD"
+            screen.CmbParty.Text = NewGoldSmith(code)
+            With screen.MsfAmount
+                .Rows.Count = 2
+                .Item(1, 2) = 5000
+            End With
+            screen.cmdSave.PerformClick()
+            Assert.Contains("Invalid A/c at Line 1", d.Texts)
+            Assert.Contains("Not Tally", d.Texts)
+            Assert.Equal(0, SmithRows("SMITH ISSUE", code).Rows.Count)
+            screen.Close()
+        End Using
+    End Sub
 End Class
