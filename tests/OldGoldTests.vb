@@ -132,4 +132,98 @@ Public Class OldGoldTests
             screen.Close()
         End Using
     End Sub
+
+    ''' <summary>A melted lot of the test's own that has been tested (its assay purity 91.60).</summary>
+    Private Shared Function NewTestedMelt(ByVal no As Long) As String
+        Dim bill As String = NewMelt(no)
+        Exec("DDDDD2627", "insert into Testing (de,billno,Entrypoint,RefNo,RecIssNo,RDate,Weight,NetWeight,Purity,Metal,Branch) values ('N',@b,'TESTING',@n,@n,'2026-04-01',25.5,25.5,91.6,'G',1)", P("@b", bill), P("@n", no))
+        Return bill
+    End Function
+
+    ''' <summary>The melting report's lines for one melted lot: process, side, weight, amount.</summary>
+    Private Shared Function MeltingReportOf(ByVal f As MainForm, ByVal no As Long, ByVal bill As String) As List(Of String)
+        Dim report As FrmMeltingReport = Global.OBVITO.My.MyProject.Forms.FrmMeltingReport
+        OpenAsMenu(f, report)
+        report.ChkNewFormat.Checked = True
+        report.TxtMeltingNo.Text = CStr(no)
+        report.TxtMeltRefNo.Text = bill
+        report.cmdView.PerformClick()
+        Dim lines As New List(Of String)
+        With report.Msf
+            For r As Integer = 1 To .Rows.Count - 1
+                lines.Add(Trim(.Item(r, 2) & "") & "|" & Trim(.Item(r, 3) & "") & "|" & Trim(.Item(r, 4) & "") & "|" & Trim(.Item(r, 10) & ""))
+            Next
+        End With
+        report.Close()
+        Return lines
+    End Function
+
+    <Fact>
+    Public Sub ExchangingSettlesATestedLotAndTheMeltingReportShowsIt()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            Dim no As Long = UniqueCode() Mod 1000000000L
+            Dim bill As String = NewTestedMelt(no)
+            Dim screen As FrmExchanging = Global.OBVITO.My.MyProject.Forms.FrmExchanging
+            OpenAsMenu(f, screen)
+            Dim before As Integer = CInt(Val(Scalar("DDDDD2627", "select isnull(ExchangingNo,0) from BControl") & ""))
+            screen.CmbParty.Text = NewSmith(no)
+            screen.CboMetal.Text = "GOLD"
+            screen.TxtMeltingNo.Text = ""
+            Raise(screen, "TxtMeltingNo_KeyDown", screen.TxtMeltingNo, New KeyEventArgs(Keys.Enter))
+            With screen.MsfMeltNo
+                For r As Integer = 1 To .Rows.Count - 1
+                    If CStr(.Item(r, "BillNo")) = bill Then .Row = r
+                Next
+            End With
+            Raise(screen, "MsfMeltNo_KeyDown", screen.MsfMeltNo, New KeyEventArgs(Keys.Enter))
+            Assert.Equal("25.500", screen.TxtMeltedWt.Text)
+            ' 0.5 g lost, 0.6% commission: 25 g at 91.00 is 22.750 g pure, which comes back as
+            ' 30.333 g of 75.00 old metal, worth 181998 at 6000.
+            screen.TxtDiff.Text = "0.5"
+            Raise(screen, "TxtDiff_KeyDown", screen.TxtDiff, New KeyEventArgs(Keys.Enter))
+            screen.TxtCommPer.Text = "0.6"
+            Raise(screen, "TxtCommPer_KeyDown", screen.TxtCommPer, New KeyEventArgs(Keys.Enter))
+            screen.TxtOldPurity.Text = "75"
+            Raise(screen, "TxtOldPurity_KeyDown", screen.TxtOldPurity, New KeyEventArgs(Keys.Enter))
+            screen.TxtRate.Text = "6000"
+            Raise(screen, "TxtRate_KeyDown", screen.TxtRate, New KeyEventArgs(Keys.Enter))
+            screen.TxtExchangedAmount.Text = "500"
+            screen.cmdSave.PerformClick()
+            Assert.Contains("Exchanging No : " & (before + 1), d.Texts)
+
+            Dim t As DataTable = Rows("DDDDD2627", "select * from Testing where billno=@b and Entrypoint='EXCHANGING'", P("@b", bill))
+            Assert.Equal(1, t.Rows.Count)
+            Assert.Equal(25D, CDec(t.Rows(0)("NetWeight")))
+            Assert.Equal(22.75D, CDec(t.Rows(0)("PureWeight")))
+            Assert.Equal(30.333D, CDec(t.Rows(0)("ConWeight")))
+            Assert.Equal(181998D, CDec(t.Rows(0)("Amount")))
+            Assert.Equal(before + 1, CInt(t.Rows(0)("SettRecIssNo")))
+            ' The lot is settled and no longer offered.
+            Assert.Equal(before + 1, CInt(Scalar("DDDDD2627", "select SettRecIssNo from Melting where BillNo=@b and BType='MT'", P("@b", bill))))
+
+            Dim lines As List(Of String) = MeltingReportOf(f, no, bill)
+            Assert.Contains(lines, Function(l) l.StartsWith("EXCHANGING|R|25.000|"))
+            Assert.Contains(lines, Function(l) l.StartsWith("EXCHANGING-PURE|R|30.333|"))
+            Assert.Contains(lines, Function(l) l.StartsWith("TOTAL RECEIPT|R|30.333|182498"))
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExchangingIsRefusedWithoutAnExchanger()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            Dim screen As FrmExchanging = Global.OBVITO.My.MyProject.Forms.FrmExchanging
+            OpenAsMenu(f, screen)
+            Dim before As Integer = CInt(Val(Scalar("DDDDD2627", "select isnull(ExchangingNo,0) from BControl") & ""))
+            screen.CmbParty.Text = "NO ACCOUNT"
+            screen.cmdSave.PerformClick()
+            Assert.Contains("Invalid Party", d.Texts)
+            Assert.Equal(before, CInt(Val(Scalar("DDDDD2627", "select isnull(ExchangingNo,0) from BControl") & "")))
+            screen.Close()
+        End Using
+    End Sub
 End Class
