@@ -167,7 +167,7 @@ Partial Public Class FrmSeperating
         If e.KeyCode = Keys.Enter Then Calc()
     End Sub
 
-    Private Sub CmbParty_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CmbParty_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CmbParty.KeyDown
         Dim COMMP As String, drr As SqlDataReader, I As Double
         If e.KeyCode = Keys.Enter Then
             COMMP = ""
@@ -243,10 +243,10 @@ Partial Public Class FrmSeperating
         End If
     End Sub
 
-    Private Sub CboCategory_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboCategory_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboCategory.Enter
     End Sub
 
-    Private Sub CboCategory_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CboCategory_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboCategory.KeyDown
         If e.KeyCode = Keys.Enter Then
             Dim CmB As ComboBox
             CmB = CmbParty
@@ -281,7 +281,7 @@ Partial Public Class FrmSeperating
 
     End Sub
 
-    Private Sub CboCategory_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboCategory_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboCategory.Leave
 
     End Sub
 

@@ -226,4 +226,141 @@ Public Class OldGoldTests
             screen.Close()
         End Using
     End Sub
+
+    ''' <summary>
+    ''' Separates old gold of the test's own: 20 g bought in a sales bill, of which one 5 g item
+    ''' (sub code given) is kept and the rest left to melt. Returns the separating bill that the
+    ''' purchase is marked with.
+    ''' </summary>
+    Private Shared Function Separate(ByVal f As MainForm, ByVal no As Long, ByVal subCode As Long) As String
+        Dim screen As FrmSeperating = Global.OBVITO.My.MyProject.Forms.FrmSeperating
+        OpenAsMenu(f, screen)
+        Dim branch As Integer = CInt(Val(Mid(screen.CboBranchS.Text, InStr(screen.CboBranchS.Text, "`") + 1)))
+        Exec("DDDDD2627", "insert into sales (de,RDate,BillNo,RecIssNo,RefNo,YearControl,Branch,Metal,RecIss,BillType,Pieces,Weight,Total) values ('N','2026-04-01',@b,@n,@n,'2627',@br,'G','R','PU',2,20,100000)", P("@b", "OG" & no), P("@n", no), P("@br", branch))
+        screen.CboMetal.Text = "GOLD"
+        Raise(screen, "CboMetal_KeyDown", screen.CboMetal, New KeyEventArgs(Keys.Enter))
+        ' Only the test's own purchase is taken.
+        For Each g As C1.Win.C1FlexGrid.C1FlexGrid In {screen.MsfPu, screen.MsfSR, screen.MsfOI}
+            For r As Integer = 1 To g.Rows.Count - 1
+                g.Item(r, "Sele") = If(CStr(g.Item(r, "BillNo") & "") = "OG" & no, "Y", "")
+            Next
+        Next
+        With screen.MsfSeperate
+            .Item(1, 1) = "OLD RING" : .Item(1, 2) = "5.000" : .Item(1, 3) = "0.000" : .Item(1, 4) = "5.000" : .Item(1, 5) = "91.60"
+            .Item(1, 6) = "4.580" : .Item(1, 7) = 1 : .Item(1, 8) = 1 : .Item(1, 9) = subCode : .Item(1, 10) = 25000
+        End With
+        screen.cmdSave.PerformClick()
+        screen.Close()
+        ' The purchase is marked melted under the separating bill.
+        Return CStr(Scalar("DDDDD2627", "select MelNo from sales where BillNo=@b", P("@b", "OG" & no)) & "")
+    End Function
+
+    <Fact>
+    Public Sub SeparatingKeepsAnItemAndLeavesTheRestToMelt()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            Dim no As Long = UniqueCode() Mod 1000000000L
+            Dim before As Integer = CInt(Val(Scalar("DDDDD2627", "select isnull(SeperateNo,0) from BControl") & ""))
+            Dim bill As String = Separate(f, no, no)
+            Assert.StartsWith("SP", bill)
+            Assert.Contains("Seperate No : " & (before + 1), d.Texts)
+            ' Issued to melting by source, and the kept item back, under the bill.
+            Dim t As DataTable = Rows("DDDDD2627", "select BType,RecIss,Weight from Melting where BillNo=@b and EntryPoint='SEPERATING' and Flag='MELT' order by Intlineset", P("@b", bill))
+            Assert.Equal(2, t.Rows.Count)
+            Assert.Equal("PU", t.Rows(0)("BType")) : Assert.Equal("I", t.Rows(0)("RecIss")) : Assert.Equal(20D, CDec(t.Rows(0)("Weight")))
+            Assert.Equal("SEP", t.Rows(1)("BType")) : Assert.Equal("R", t.Rows(1)("RecIss")) : Assert.Equal(5D, CDec(t.Rows(1)("Weight")))
+            Assert.Equal(4.58D, CDec(Scalar("DDDDD2627", "select PureWeight from MeltingTrans where BillNo=@b and BType='SEP' and SubCode=@s", P("@b", bill), P("@s", no))))
+            ' The melting screen offers the 15 g left to melt.
+            Dim melting As FrmMelting = Global.OBVITO.My.MyProject.Forms.FrmMelting
+            OpenAsMenu(f, melting)
+            melting.CboMetal.Text = "GOLD"
+            Raise(melting, "CboMetal_KeyDown", melting.CboMetal, New KeyEventArgs(Keys.Enter))
+            Dim offered As String = ""
+            With melting.MsfSeperating
+                For r As Integer = 1 To .Rows.Count - 1
+                    If CStr(.Item(r, "BillNo") & "") = bill Then offered = Format(Val(.Item(r, "Weight") & ""), "0.000")
+                Next
+            End With
+            Assert.Equal("15.000", offered)
+            melting.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SeparatingIsRefusedWithoutAMetal()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            Dim screen As FrmSeperating = Global.OBVITO.My.MyProject.Forms.FrmSeperating
+            OpenAsMenu(f, screen)
+            Dim before As Integer = CInt(Val(Scalar("DDDDD2627", "select isnull(SeperateNo,0) from BControl") & ""))
+            screen.CboMetal.Text = ""
+            screen.cmdSave.PerformClick()
+            Assert.Contains("Invalid Metal", d.Texts)
+            Assert.Equal(before, CInt(Val(Scalar("DDDDD2627", "select isnull(SeperateNo,0) from BControl") & "")))
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AssemblingIssuesAKeptItemToTheSmith()
+        Using d As New Dialogs(DialogResult.Yes, DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            Dim no As Long = UniqueCode() Mod 1000000000L
+            Dim bill As String = Separate(f, no, no)
+            Dim screen As FrmAssembling = Global.OBVITO.My.MyProject.Forms.FrmAssembling
+            OpenAsMenu(f, screen)
+            screen.CboMetal.Text = "GOLD"
+            Raise(screen, "CboMetal_KeyDown", screen.CboMetal, New KeyEventArgs(Keys.Enter))
+            screen.CmbParty.Text = NewSmith(no)
+            Dim found As Boolean = False
+            With screen.MsfOldItem
+                For r As Integer = 1 To .Rows.Count - 1
+                    If Val(.Item(r, "SubCode") & "") = no Then
+                        Assert.Equal(5D, CDec(Val(.Item(r, "Weight") & "")))
+                        .Item(r, "IssueWeight") = "5.000" : .Item(r, "IQty") = 1
+                        found = True
+                    End If
+                Next
+            End With
+            Assert.True(found, "the kept item is in the old stock")
+            screen.cmdSave.PerformClick()
+            Assert.Contains(d.Texts, Function(m) m.StartsWith("Assembling No : "))
+            ' Issued against the separating bill: the kept item's stock is used up.
+            Dim t As DataTable = Rows("DDDDD2627", "select * from MeltingTrans where SubCode=@s and Flag='ASSE'", P("@s", no))
+            Assert.Equal(1, t.Rows.Count)
+            Assert.Equal("I", t.Rows(0)("RecIss"))
+            Assert.Equal(bill, t.Rows(0)("BillNo"))
+            Assert.Equal(CDec(no), CDec(t.Rows(0)("CusCode")))
+            Assert.StartsWith("AS", CStr(t.Rows(0)("SettBillNo")))
+            Assert.Equal(0D, CDec(Scalar("DDDDD2627", "select sum(case when RecIss='R' then Weight else -Weight end) from MeltingTrans where SubCode=@s and BType='SEP' and isnull(de,'')<>'Y'", P("@s", no))))
+            ' The assembling is listed for modifying, under the smith.
+            Raise(screen, "RadioModify_Click", screen.RadioModify, EventArgs.Empty)
+            Dim listed As Boolean = False
+            For r As Integer = 1 To screen.MsfShow.Rows.Count - 1
+                If CStr(screen.MsfShow.Item(r, "Smith") & "") = "SMITH " & no Then listed = True
+            Next
+            Assert.True(listed, "the assembling is listed")
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AssemblingIsRefusedForASmithThatIsNotAnAccount()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            Dim screen As FrmAssembling = Global.OBVITO.My.MyProject.Forms.FrmAssembling
+            OpenAsMenu(f, screen)
+            Dim before As Integer = CInt(Val(Scalar("DDDDD2627", "select isnull(AssemblyNo,0) from BControl") & ""))
+            screen.CboMetal.Text = "GOLD"
+            screen.CmbParty.Text = "A SMITH"
+            screen.cmdSave.PerformClick()
+            Assert.Contains("invalid Smith", d.Texts)
+            Assert.Equal(before, CInt(Val(Scalar("DDDDD2627", "select isnull(AssemblyNo,0) from BControl") & "")))
+            screen.Close()
+        End Using
+    End Sub
 End Class

@@ -5669,3 +5669,12 @@ CREATE TABLE WalkInRegister (
     uptime varchar(20) NULL
 )
 GO
+
+-- Area 14 (smith and old gold): the columns that the separating screen's lines, the assembling
+-- screen and the smith issue print read and that the first schema lacks.
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='MeltingTrans' and COLUMN_NAME='NetWeight')
+ALTER TABLE MeltingTrans ADD LessWeight decimal(20,3) NULL, NetWeight decimal(20,3) NULL, PureWeight decimal(20,3) NULL, Amount decimal(20,2) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='DPurchase' and COLUMN_NAME='ConWeight')
+ALTER TABLE DPurchase ADD ConWeight decimal(20,3) NULL
+GO
