@@ -203,11 +203,11 @@ Partial Public Class MainForm
     Public Sub MnuSmithWastage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSmithWastage.Click
         Picture1.Visible = False
         VISIBLES()
-        If FrmSmithWastageMaster.Visible = False Then
-            FrmSmithWastageMaster.Show()
+        If FrmSmithWastage.Visible = False Then
+            FrmSmithWastage.Show()
         Else
-            FrmSmithWastageMaster.WindowState = FormWindowState.Normal
-            FrmSmithWastageMaster.BringToFront()
+            FrmSmithWastage.WindowState = FormWindowState.Normal
+            FrmSmithWastage.BringToFront()
         End If
 
     End Sub

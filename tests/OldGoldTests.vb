@@ -363,4 +363,55 @@ Public Class OldGoldTests
             screen.Close()
         End Using
     End Sub
+
+    <Fact>
+    Public Sub OldItemMasterAddsChangesAndDeletesAnItem()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            Dim no As Long = UniqueCode()
+            ' As MnuOldItem_Click opens it.
+            Dim screen As FrmOldItem = Global.OBVITO.My.MyProject.Forms.FrmOldItem
+            OpenAsMenu(f, screen)
+            screen.TxtShName.Text = "OI" & no
+            screen.TxtName.Text = "OLD CHAIN " & no
+            screen.CboMetal.Text = "GOLD`1"
+            screen.TxtPurity.Text = "91.6"
+            screen.CmdSave.PerformClick()
+            Dim code As Integer = CInt(Scalar("DDDDDMAIN", "select OldCode from OldItem where OldShName=@s", P("@s", "OI" & no)))
+            Assert.Equal(91.6D, CDec(Scalar("DDDDDMAIN", "select Purity from OldItem where OldCode=@c", P("@c", code))))
+            ' Chosen in the list, changed and saved under the same code.
+            Dim pick As Action = Sub()
+                                     For r As Integer = 1 To screen.Msf.Rows.Count - 1
+                                         If Val(screen.Msf.Item(r, "Code") & "") = code Then screen.Msf.Row = r
+                                     Next
+                                     Raise(screen, "Msf_DoubleClick", screen.Msf, EventArgs.Empty)
+                                 End Sub
+            pick()
+            Assert.Equal("OLD CHAIN " & no, screen.TxtName.Text)
+            screen.TxtPurity.Text = "75"
+            screen.CmdSave.PerformClick()
+            Assert.Equal(75D, CDec(Scalar("DDDDDMAIN", "select Purity from OldItem where OldCode=@c", P("@c", code))))
+            Assert.Equal(1, CInt(Scalar("DDDDDMAIN", "select count(*) from OldItem where OldShName=@s", P("@s", "OI" & no))))
+            pick()
+            screen.CmdDelete.PerformClick()
+            Assert.Equal(0, CInt(Scalar("DDDDDMAIN", "select count(*) from OldItem where OldCode=@c", P("@c", code))))
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OldItemMasterIsRefusedWithoutAName()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            Dim screen As FrmOldItem = Global.OBVITO.My.MyProject.Forms.FrmOldItem
+            OpenAsMenu(f, screen)
+            Dim before As Integer = CInt(Scalar("DDDDDMAIN", "select count(*) from OldItem"))
+            screen.CmdNew.PerformClick()
+            screen.TxtPurity.Text = "91.6"
+            screen.CmdSave.PerformClick()
+            Assert.Contains("Invalid Name", d.Texts)
+            Assert.Equal(before, CInt(Scalar("DDDDDMAIN", "select count(*) from OldItem")))
+            screen.Close()
+        End Using
+    End Sub
 End Class

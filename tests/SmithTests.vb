@@ -423,11 +423,15 @@ Public Class SmithTests
     End Function
 
     ''' <summary>Issues old metal and cash to a smith of the test's own; returns the smith's code.</summary>
-    Protected Shared Function IssueToSmith(ByVal f As MainForm, ByVal subCode As Long) As Long
+    Protected Shared Function IssueToSmith(ByVal f As MainForm, ByVal subCode As Long, Optional ByVal code As Long = 0) As Long
         Dim screen As FrmSmithIssue = OpenSmithIssue(f)
-        Dim code As Long = UniqueCode()
         screen.CboMetal.Text = "GOLD"
-        screen.CmbParty.Text = NewGoldSmith(code)
+        If code = 0 Then
+            code = UniqueCode()
+            screen.CmbParty.Text = NewGoldSmith(code)
+        Else
+            screen.CmbParty.Text = "SMITH " & code & "`" & code
+        End If
         Raise(screen, "CmbParty_KeyDown", screen.CmbParty, New KeyEventArgs(Keys.Enter))
         screen.TxtRemarks.Text = "I" & code
         With screen.MsfSeperate
@@ -494,6 +498,155 @@ Public Class SmithTests
             Assert.Contains("Invalid A/c at Line 1", d.Texts)
             Assert.Contains("Not Tally", d.Texts)
             Assert.Equal(0, SmithRows("SMITH ISSUE", code).Rows.Count)
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OpeningBalanceSmithSavesAndReplacesTheSmithsOpening()
+        Using d As New Dialogs(DialogResult.Yes, DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            Dim code As Long = UniqueCode()
+            Dim screen As FrmOpeningBalanceSmith = OpenOpening(f, code, "1000", "RECEIPT", "2.5", "ISSUE")
+            ' Saving again replaces the opening.
+            screen.CmbParty.Text = "SMITH " & code & "`" & code
+            screen.TxtAmount.Text = "1200"
+            screen.TxtWeight.Text = "3"
+            screen.CmdSave.PerformClick()
+            Dim t As DataTable = Rows("DDDDD2627", "select SUM(case when RecIss='R' then Amount else -Amount end) Amount,Sum(case when RecIss='R' then Pureweight else -Pureweight end) Weight,count(*) Lines from OpeningBal where cuscode=@c and projectcode=4 and isnull(de,'')<>'Y'", P("@c", code))
+            Assert.Equal(1200D, CDec(t.Rows(0)("Amount")))
+            Assert.Equal(-3D, CDec(t.Rows(0)("Weight")))
+            Assert.Equal(2, CInt(t.Rows(0)("Lines")))
+            ' The list shows the smith's opening.
+            Dim listed As Boolean = False
+            For r As Integer = 1 To screen.Msf.Rows.Count - 1
+                If Val(screen.Msf.Item(r, "CusCode") & "") = code Then listed = (Val(screen.Msf.Item(r, "Amount") & "") = 1200)
+            Next
+            Assert.True(listed, "the opening is listed")
+            screen.Close()
+        End Using
+    End Sub
+
+    ''' <summary>Saves a smith's opening on the opening balance screen as MnuOpeningStockSmith opens it.</summary>
+    Private Shared Function OpenOpening(ByVal f As MainForm, ByVal code As Long, ByVal amount As String, ByVal amountSide As String, ByVal weight As String, ByVal weightSide As String) As FrmOpeningBalanceSmith
+        Dim screen As FrmOpeningBalanceSmith = Global.OBVITO.My.MyProject.Forms.FrmOpeningBalanceSmith
+        OpenAsMenu(f, screen)
+        screen.CboMetal.Text = "GOLD"
+        screen.CmbParty.Text = NewGoldSmith(code)
+        screen.TxtAmount.Text = amount : screen.CboAmountType.Text = amountSide
+        screen.TxtWeight.Text = weight : screen.CboWeightType.Text = weightSide
+        screen.CmdSave.PerformClick()
+        Return screen
+    End Function
+
+    <Fact>
+    Public Sub OpeningBalanceSmithIsRefusedWithoutASmith()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            Dim screen As FrmOpeningBalanceSmith = Global.OBVITO.My.MyProject.Forms.FrmOpeningBalanceSmith
+            OpenAsMenu(f, screen)
+            Dim before As Integer = CInt(Scalar("DDDDD2627", "select count(*) from OpeningBal"))
+            screen.CmbParty.Text = "NO SMITH"
+            screen.TxtAmount.Text = "500"
+            screen.CmdSave.PerformClick()
+            Assert.Contains("Invalid Party", d.Texts)
+            Assert.Equal(before, CInt(Scalar("DDDDD2627", "select count(*) from OpeningBal")))
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SmithLedgerShowsTheOpeningEachIssueAndTheClosing()
+        Using d As New Dialogs(DialogResult.Yes, DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            TransferAccount()
+            Dim code As Long = UniqueCode()
+            OpenOpening(f, code, "1000", "RECEIPT", "2", "RECEIPT").Close()
+            IssueToSmith(f, 777002, code)
+            Dim screen As FrmSmithLedger = Global.OBVITO.My.MyProject.Forms.FrmSmithLedger
+            OpenAsMenu(f, screen)
+            screen.CmbParty.Text = "SMITH " & code & "`" & code
+            screen.DtpFrDate.Value = New Date(2026, 4, 1)
+            screen.DtpToDate.Value = New Date(2027, 3, 31)
+            screen.CmdView.PerformClick()
+            Dim lines As New List(Of String)
+            With screen.Msf
+                For r As Integer = 1 To .Rows.Count - 1
+                    lines.Add(Trim(.Item(r, 2) & "") & "|" & Trim(.Item(r, 4) & "") & "|" & Trim(.Item(r, 5) & "") & "|" & Trim(.Item(r, 6) & "") & "|" & Trim(.Item(r, 7) & ""))
+                Next
+            End With
+            ' Opening 1000.00 and 2 g; the cash paid takes 1500 off, the old metal 8.702 g.
+            Assert.Equal("OPENING|||1000.00|2.000", lines(0))
+            Assert.Contains("SMITH ISSUE - I" & code & "|-1500.00|0.000|-500.00|2.000", lines)
+            Assert.Contains("SMITH ISSUE - I" & code & "|0.00|-8.702|-500.00|-6.702", lines)
+            Assert.Equal("CLOSING|||-500.00|-6.702", lines(lines.Count - 1))
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SmithLedgerIsRefusedWithoutASmith()
+        Using d As New Dialogs()
+            Dim f As MainForm = StartTests.MainWindow()
+            Dim screen As FrmSmithLedger = Global.OBVITO.My.MyProject.Forms.FrmSmithLedger
+            OpenAsMenu(f, screen)
+            screen.CmbParty.Text = ""
+            screen.CmdView.PerformClick()
+            Assert.Contains("Invalid Party", d.Texts)
+            screen.Close()
+        End Using
+    End Sub
+
+    ''' <summary>A product and a size of the test's own, for the wastage rates.</summary>
+    Private Shared Sub NewProductAndSize(ByVal no As Long)
+        Exec("DDDDDMAIN", "insert into SubProduct (SubCode,SubProName,SubShName,ProCode,Active) values (@n,@p,@p,1,'Y')", P("@n", no Mod 1000000000L), P("@p", "WAS" & no))
+        Exec("DDDDDMAIN", "insert into SizeMaster (SizeCode,SizeName,active) values (@n,@s,'Y')", P("@n", no Mod 1000000000L), P("@s", "SZ" & no))
+    End Sub
+
+    <Fact>
+    Public Sub SmithWastageMasterSavesTheSmithsRates()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            Dim code As Long = UniqueCode()
+            NewProductAndSize(code)
+            ' As MnuSmithWastage_Click opens it.
+            Dim screen As FrmSmithWastage = Global.OBVITO.My.MyProject.Forms.FrmSmithWastage
+            OpenAsMenu(f, screen)
+            screen.CmbParty.Text = NewGoldSmith(code)
+            screen.CboProductGroup.Text = "WAS" & code
+            screen.CboSize.Text = "SZ" & code
+            screen.cmdAdd.PerformClick()
+            With screen.Msf
+                .Item(.Rows.Count - 1, "From") = "0" : .Item(.Rows.Count - 1, "To") = "50" : .Item(.Rows.Count - 1, "WasPer") = "4.5"
+            End With
+            screen.cmdSave.PerformClick()
+            ' Saved at the head office and the branch, which are one database here.
+            Dim t As DataTable = Rows("DDDDDMAIN", "select distinct SubCode,ToWeight,WasPer,RefNo from SmithHMMCWastage where CusCode=@c and isnull(de,'')<>'Y'", P("@c", code))
+            Assert.Equal(1, t.Rows.Count)
+            Assert.Equal(CDec(code Mod 1000000000L), CDec(t.Rows(0)("SubCode")))
+            Assert.Equal(50D, CDec(t.Rows(0)("ToWeight")))
+            Assert.Equal(4.5D, CDec(t.Rows(0)("WasPer")))
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SmithWastageMasterIsRefusedWithoutASmith()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            Dim code As Long = UniqueCode()
+            NewProductAndSize(code)
+            Dim screen As FrmSmithWastage = Global.OBVITO.My.MyProject.Forms.FrmSmithWastage
+            OpenAsMenu(f, screen)
+            screen.CmbParty.Text = ""
+            screen.CboProductGroup.Text = "WAS" & code
+            screen.CboSize.Text = "SZ" & code
+            screen.cmdAdd.PerformClick()
+            screen.Msf.Item(screen.Msf.Rows.Count - 1, "To") = "50"
+            screen.cmdSave.PerformClick()
+            Assert.Contains("Invalid Smith", d.Texts)
+            Assert.Equal(0, CInt(Scalar("DDDDDMAIN", "select count(*) from SmithHMMCWastage where SubCode=@s", P("@s", code Mod 1000000000L))))
             screen.Close()
         End Using
     End Sub
