@@ -100,4 +100,51 @@ ErrSave:
         MsgBox("Assembling No : " & AssNo, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "A.Ramesh")
         RadioNew_Click(RadioNew, SKClick)
     End Sub
+
+    ''' <summary>Enter takes the smith and goes to the old items; F1 lists the smiths of the metal.</summary>
+    Private Sub CmbParty_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CmbParty.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) <= 0 Then MsgBox("invalid Smith") : Exit Sub
+            MsfOldItem.Focus()
+        ElseIf e.KeyCode = Keys.F1 Then
+            CboMetal_KeyDown(CboMetal, New KeyEventArgs(Keys.Enter))
+            SendKeys.Send("{F4}")
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Delete (Button3), in Modify: the assembling chosen in the list is marked deleted, which
+    ''' gives its old items back to the old stock, and its tags' sales are free again.
+    ''' </summary>
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+        If RadioModify.Checked = False Or MsfShow.Row < 1 Then MsgBox("Not Allow Delete") : Exit Sub
+        If MsgBox("Do You Want Delete", MsgBoxStyle.YesNo, "A.Ramesh") = MsgBoxResult.No Then MsgBox("No Record Delete") : Exit Sub
+        Dim RefNo As Double = Val(MsfShow.Item(MsfShow.Row, "SettRefNo") & "")
+        Dim AssNo As Double = Val(MsfShow.Item(MsfShow.Row, "BillNo") & "")
+        Dim Connect As New SqlConnection(TranStr)
+        Connect.Open()
+        Dim Tran As SqlTransaction = Connect.BeginTransaction
+        Try
+            Dim Cmd As New SqlCommand("", Connect, Tran)
+            Cmd.Parameters.AddWithValue("@YearControl", Trim(MsfShow.Item(MsfShow.Row, "SettYearControl") & ""))
+            Cmd.Parameters.AddWithValue("@Dated", Now.ToString("dd/MMM/yyyy"))
+            Cmd.Parameters.AddWithValue("@Time", Now.Hour & ":" & Now.Minute & ":" & Now.Second)
+            Cmd.CommandText = "update MeltingTrans set de='Y',DelReason='DELETE',Transfered='',DeDated=@Dated,DeTime=@Time,DeStaff=" & Val(MainForm.lblUserCode.Text) & " where Entrypoint='ASSEMBLING' and SettRefNo=" & RefNo & " and SettRecIssNo=" & AssNo & " and SettYearControl=@YearControl and isnull(de,'')<>'Y'"
+            Cmd.ExecuteNonQuery()
+            Cmd.CommandText = "update sales set MelNo='',MelRefNo=0 where MelRefNo=" & RefNo & " and MelNo in(select BillNo from LotTrans where RefNo=" & RefNo & " and RecIssNo=" & AssNo & " and YearControl=@YearControl and BType='PTA')"
+            Cmd.ExecuteNonQuery()
+            Cmd.CommandText = "update LotTrans set de='Y' where RefNo=" & RefNo & " and RecIssNo=" & AssNo & " and YearControl=@YearControl and BType in('PTA','PNT') and isnull(de,'')<>'Y'"
+            Cmd.ExecuteNonQuery()
+            Tran.Commit()
+        Catch ex As Exception
+            Tran.Rollback()
+            MsgBox(ex.Message)
+            Exit Sub
+        Finally
+            Connect.Close()
+        End Try
+        MsgBox("Delete Success")
+        RadioNew.Checked = True
+        RadioNew_Click(RadioNew, SKClick)
+    End Sub
 End Class
