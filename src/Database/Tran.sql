@@ -5670,6 +5670,12 @@ CREATE TABLE WalkInRegister (
 )
 GO
 
+-- Area i15 (tagging, purchase and branch transfer): the untagged stock keeps the stock time,
+-- branch and company as the tags do; barcode generation lists and writes them.
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='NonTaged' and COLUMN_NAME='StockTime')
+ALTER TABLE NonTaged ADD StockTime varchar(20) NULL, StockBranch int NULL, StockCompCode varchar(50) NULL
+GO
+
 -- Area 14 (smith and old gold): the columns that the separating screen's lines, the assembling
 -- screen and the smith issue print read and that the first schema lacks.
 if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='MeltingTrans' and COLUMN_NAME='NetWeight')
