@@ -650,4 +650,52 @@ Public Class SmithTests
             screen.Close()
         End Using
     End Sub
+
+    <Fact>
+    Public Sub SmithDetailsListsTheSmithsIssue()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            TransferAccount()
+            Dim code As Long = IssueToSmith(f, 777003)
+            Exec("DDDDDMAIN", "update Customer set Oper_ShName=@i,Category='SMITH' where CusCode=@c", P("@i", "S" & code), P("@c", code))
+            Dim bill As String = CStr(Scalar("DDDDD2627", "select top 1 BillNo from DPurchase where CusCode=@c and EntryPoint='SMITH ISSUE'", P("@c", code)))
+            ' As MnuSmithDetail_Click opens it.
+            Dim screen As FrmSmithDetails = Global.OBVITO.My.MyProject.Forms.FrmSmithDetails
+            OpenAsMenu(f, screen)
+            For Each item As ListViewItem In screen.CboBranch.Items
+                item.Checked = True
+            Next
+            screen.TxtCusID.Text = "S" & code
+            screen.DtpFrDate.Value = New Date(2026, 4, 1)
+            screen.DtpToDate.Value = New Date(2027, 3, 31)
+            screen.CmdView.PerformClick()
+            Dim found As Boolean = False
+            With screen.Msf
+                For r As Integer = 1 To .Rows.Count - 1
+                    For c As Integer = 0 To .Cols.Count - 1
+                        If CStr(.Item(r, c) & "") = bill Then found = True
+                    Next
+                Next
+            End With
+            Assert.True(found, "the issue is listed")
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SmithDetailsIsRefusedForAnUnknownSmith()
+        Using d As New Dialogs()
+            Dim f As MainForm = StartTests.MainWindow()
+            Dim screen As FrmSmithDetails = Global.OBVITO.My.MyProject.Forms.FrmSmithDetails
+            OpenAsMenu(f, screen)
+            For Each item As ListViewItem In screen.CboBranch.Items
+                item.Checked = True
+            Next
+            screen.TxtCusID.Text = "NOBODY" & UniqueCode()
+            screen.CmdView.PerformClick()
+            Assert.Contains("Invalid Customer ID", d.Texts)
+            screen.Close()
+        End Using
+    End Sub
 End Class

@@ -16,18 +16,9 @@ CREATE TABLE AcHeadMaster (
     Metals varchar(100) NULL,
     AcSubGroup varchar(100) NULL,
     DealerSeal varchar(100) NULL,
-    RecIss varchar(1) NULL,
-    Amount decimal(20,2) NULL,
-    Pureweight decimal(20,3) NULL,
     AcSubLedgroup varchar(100) NULL,
-    ConvertString varchar(500) NULL,
     cusname varchar(100) NULL,
-    Rdate datetime NULL,
-    Category varchar(100) NULL,
-    billno varchar(50) NULL,
-    RecIssNo int NULL,
-    Refno int NULL,
-    yearcontrol varchar(50) NULL
+    Category varchar(100) NULL
 )
 GO
 
@@ -5677,10 +5668,19 @@ ALTER TABLE NonTaged ADD StockTime varchar(20) NULL, StockBranch int NULL, Stock
 GO
 
 -- Area 14 (smith and old gold): the columns that the separating screen's lines, the assembling
--- screen and the smith issue print read and that the first schema lacks.
+-- screen, the smith issue print and the smith details read and that the first schema lacks.
 if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='MeltingTrans' and COLUMN_NAME='NetWeight')
 ALTER TABLE MeltingTrans ADD LessWeight decimal(20,3) NULL, NetWeight decimal(20,3) NULL, PureWeight decimal(20,3) NULL, Amount decimal(20,2) NULL
 GO
 if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='DPurchase' and COLUMN_NAME='ConWeight')
-ALTER TABLE DPurchase ADD ConWeight decimal(20,3) NULL
+ALTER TABLE DPurchase ADD ConWeight decimal(20,3) NULL, Settlement varchar(1) NULL, DiscShow decimal(20,2) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='DPurchaseL' and COLUMN_NAME='Settlement')
+ALTER TABLE DPurchaseL ADD Settlement varchar(1) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='OpeningBal' and COLUMN_NAME='Settlement')
+ALTER TABLE OpeningBal ADD Settlement varchar(1) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Collection' and COLUMN_NAME='Settlement')
+ALTER TABLE Collection ADD Settlement varchar(1) NULL
 GO
