@@ -138,7 +138,7 @@ lb1:
                                 StrInsert = StrInsert & "0,"
                             End If
                             StrColumn = StrColumn & "No_Ins," : StrInsert = StrInsert & Val(InsNo) & ","
-                            StrColumn = StrColumn & "upstaff," : StrInsert = StrInsert & Val(Trim(My.Forms.frmSKSUNMAIN.lblusercode.Text)) & ","
+                            StrColumn = StrColumn & "upstaff," : StrInsert = StrInsert & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ","
                             StrColumn = StrColumn & "updated," : StrInsert = StrInsert & "'" & Now.ToString("dd/MMM/yyyy") & "',"
                             ' The time is written without zero padding. For example, 9:05:07 is
                             ' stored as 9:5:7.
@@ -175,7 +175,7 @@ lb1:
             ds9 = New DataSet
             cmd9.Fill(ds9, "SKSavTranl" & Node_ID)
             With DataProduct
-                .DataSource = ""
+                .DataSource = Nothing
                 .DataSource = ds9.Tables("SKSavTranl" & Node_ID)
                 ' The widths follow the select order: No, RDate, Amount, Weight, Rate, Flag.
                 .Columns(0).Width = 25
@@ -195,7 +195,7 @@ lb1:
             ds9 = New DataSet
             cmd9.Fill(ds9, "SKSavTranBl" & Node_ID)
             With DataBranch
-                .DataSource = ""
+                .DataSource = Nothing
                 .DataSource = ds9.Tables("SKSavTranBl" & Node_ID)
                 .RowsDefaultCellStyle.BackColor = Color.PowderBlue
                 .Refresh()
