@@ -606,7 +606,8 @@ Public Class TaggingTests
         Dim tag As String = "BM" & code
         Exec(conset.TRANDB, "insert into Taged (TagId,TagNo,Procode,SubCode,Pieces,GrsWeight,NetWeight,Branch,RDate,CompCode,de) values (@t,1,@c,@c,1,8.5,8,1,@d,@k,'N')",
              P("@t", tag), P("@c", code), P("@d", New Date(2026, 9, 3)), P("@k", conset.compcode))
-        Exec(conset.MAINDB, "insert into Branch (BranchCode,Branch,compcode,active) values (@c,@n,@k,'Y')", P("@c", code), P("@n", "BR" & code), P("@k", conset.compcode))
+        ' The branch of another company (its own databases), as the branches a company sends to are.
+        Exec(conset.MAINDB, "insert into Branch (BranchCode,Branch,compcode,active) values (@c,@n,@k,'Y')", P("@c", code), P("@n", "BR" & code), P("@k", "TR" & code))
         Dim Forms = Global.OBVITO.My.MyProject.Forms
         Try
             ' MnuBranchMark_Click
@@ -648,7 +649,7 @@ Public Class TaggingTests
             Assert.Equal(CDbl(issued("RecIssNo")), CDbl(Scalar(conset.TRANDB, "select BranchIssueNo from BControl")))
             ' What the receiving branch's screen reads: sent, not received, a branch issue between the two companies.
             Dim sent As DataRow = Rows(conset.TRANDB, "select * from TagedBranch where TAGID=@t", P("@t", tag)).Rows(0)
-            Assert.Equal({"BI", "LR" & code, conset.compcode, conset.compcode}, {sent("Itype"), sent("LRNo"), sent("CompCode"), sent("TransCompCode")})
+            Assert.Equal({"BI", "LR" & code, conset.compcode, "TR" & code}, {sent("Itype"), sent("LRNo"), sent("CompCode"), sent("TransCompCode")})
             Assert.Equal(CDbl(issued("SendRefNo")), CDbl(sent("SendRefNo")))
             Assert.True(IsDBNull(sent("BRecdRefNo")))
         Finally
