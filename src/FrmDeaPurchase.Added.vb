@@ -28,19 +28,18 @@ Partial Public Class FrmDeaPurchase
     ''' <summary>Enter takes the party and its weight balance (receipts less issues); F1 lists the parties.</summary>
     Private Sub CmbParty_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CmbParty.KeyDown
         If e.KeyCode = Keys.Enter Then
-            ' As the ornament receipt screen reads its party, through MainForm's command and reader.
+            ' As the ornament receipt screen reads its party: through MainForm's command on MainCon,
+            ' which SAVE closes before it opens it again.
             MainForm.StrSql = New SqlCommand("select count(*) from Customer where isnull(de,'')<>'Y' and CusCode=@CusCode", MainCon)
             MainForm.StrSql.Parameters.AddWithValue("@CusCode", CodePart(CmbParty.Text))
             If MainForm.StrSql.Connection.State <> 0 Then MainForm.StrSql.Connection.Close()
             MainForm.StrSql.Connection.Open()
             If Val(MainForm.StrSql.ExecuteScalar() & "") = 0 Then MsgBox("Party Name Invalid") : CmbParty.Focus() : Exit Sub
-            MainForm.StrSql = New SqlCommand("select isnull(sum(case when RecIss='R' then Weight else -Weight end),0) Weight from DPurchase where isnull(de,'')<>'Y' and CusCode=@CusCode", TranCon)
-            MainForm.StrSql.Parameters.AddWithValue("@CusCode", CodePart(CmbParty.Text))
-            If MainForm.StrSql.Connection.State <> 0 Then MainForm.StrSql.Connection.Close()
-            MainForm.StrSql.Connection.Open()
-            MainForm.RSS = MainForm.StrSql.ExecuteReader
-            If MainForm.RSS.Read Then TxtOpeGWt.Text = Format(Val(MainForm.RSS("Weight") & ""), "0.000")
-            MainForm.RSS.Close()
+            Dim Cmd As New SqlCommand("select isnull(sum(case when RecIss='R' then Weight else -Weight end),0) from DPurchase where isnull(de,'')<>'Y' and CusCode=@CusCode", New SqlConnection(TranStr))
+            Cmd.Parameters.AddWithValue("@CusCode", CodePart(CmbParty.Text))
+            Cmd.Connection.Open()
+            TxtOpeGWt.Text = Format(Val(Cmd.ExecuteScalar() & ""), "0.000")
+            Cmd.Connection.Close()
             Calc()
             TxtBillNo.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
