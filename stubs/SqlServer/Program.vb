@@ -27,10 +27,14 @@ Public Module Program
                 Case "--trace" : Trace = True
             End Select
         Next
+        ' Each TDS session holds one MariaDB connection while it is open, and the program's screens
+        ' leave many connections open: the pool (and MariaDB's max_connections in start.sh) allow
+        ' far more than the default 100, so a new login never waits for a free one.
         Dim b As New MySqlConnectionStringBuilder(maria) With {
             .AllowUserVariables = True, .ConvertZeroDateTime = True, .GuidFormat = MySqlGuidFormat.None,
             .DefaultCommandTimeout = 0, .CharacterSet = "utf8mb4", .TreatTinyAsBoolean = True,
-            .IgnoreCommandTransaction = True, .AllowLoadLocalInfile = False, .UseAffectedRows = False, .NoBackslashEscapes = True}
+            .IgnoreCommandTransaction = True, .AllowLoadLocalInfile = False, .UseAffectedRows = False, .NoBackslashEscapes = True,
+            .MaximumPoolSize = 2000}
         MariaDb = b.ConnectionString
         MariaHost = b.Server : MariaPort = CInt(b.Port) : MariaUser = b.UserID : MariaPassword = b.Password
         HelperFunctions.Install(MariaDb)

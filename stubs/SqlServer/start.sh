@@ -37,6 +37,7 @@ lock_wait_timeout=60
 sql_mode=NO_ENGINE_SUBSTITUTION
 log_bin_trust_function_creators=1
 max_allowed_packet=256M
+max_connections=2100
 innodb_buffer_pool_size=256M
 skip-name-resolve
 CNF
