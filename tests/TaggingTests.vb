@@ -118,7 +118,7 @@ Public Class TaggingTests
     ' ---- frmLot: lot creation ----
 
     <Fact>
-    Public Sub LotCreationSavesTheListedRowsAsOneNewLot()
+    Public Sub LotMadeTaggedAndClosedPutsItsTagsInTheStockReport()
         Dim main As MainForm = StartTests.MainWindow()
         Dim code As Integer = NewCode()
         NewProduct(code, "LOTTEST" & code)
@@ -134,6 +134,9 @@ Public Class TaggingTests
         Dim f As frmLot = Forms.frmLot
         Try
             Invoke(f, "CmdAdd_Click", f.CmdAdd, EventArgs.Empty)
+            ' The lot's smith must be one.
+            f.CboDesiner.Text = "NOBODY`" & code
+            Assert.Equal({"Desiner does not Exist"}, Answering(Function(t) DialogResult.OK, Sub() Key(f, "CboDesiner_KeyDown", f.CboDesiner, Keys.Enter)).ToArray())
             f.CboProName.Text = "LOTTEST" & code & "`" & code
             f.CboSubProName.Text = "LOTTEST" & code & " SUB`" & code
             f.CboBranch.Text = "MAIN BRANCH`1"
@@ -156,6 +159,49 @@ Public Class TaggingTests
             Assert.Equal(12.25D, CDec(Scalar(conset.TRANDB, "select NetWeight from Lot where LotNo=@l", P("@l", lotNo))))
             Assert.Equal(CDbl(code), CDbl(Scalar(conset.TRANDB, "select Maker from Lot where LotNo=@l", P("@l", lotNo))))
             Assert.Equal("GOLD", CStr(Scalar(conset.TRANDB, "select MetalCode from Lot where LotNo=@l", P("@l", lotNo))))
+            f.Close()
+            ' MnuLotClosing_Click: a lot whose pieces are not all tagged stays open.
+            Dim c As FrmLotClosing = Global.OBVITO.My.MyProject.Forms.FrmLotClosing
+            OpenAsMenu(main, c)
+            Dim CloseLot = Function() As List(Of String)
+                               c.CmdView.PerformClick()
+                               For r As Integer = 1 To c.Msf.Rows.Count - 1
+                                   If Val(c.Msf.Item(r, "LotNo") & "") = lotNo Then c.Msf.Row = r
+                               Next
+                               Using a As New Answers("Yes", "OK")
+                                   c.CmdSave.PerformClick()
+                                   Return a.Shown
+                               End Using
+                           End Function
+            Assert.Equal({"Lot Not Tagged Fully, Balance Pieces 3"}, CloseLot().ToArray())
+            ' MnuBarcodeGeneration_Click: the three pieces tagged as one tag.
+            Exec(conset.MAINDB, "update Product set TagPre=@p where ProCode=@c", P("@p", "L" & code & "-"), P("@c", code))
+            Exec(conset.MAINDB, "update SubProduct set Taged='Y' where SubCode=@c", P("@c", code))
+            Exec(conset.MAINDB, "insert into SizeMaster (SizeCode,SizeName,active) values (@c,@n,'Y')", P("@c", code), P("@n", "SZ" & code))
+            Dim tagging As frmTaged = OpenBarcodeGeneration(main)
+            TagFromLot(tagging, lotNo, code, "3", "12.3")
+            tagging.Close()
+            Assert.Equal({"Do You Want Close Lot No : " & lotNo, "Lot Closed : " & lotNo}, CloseLot().ToArray())
+            c.Close()
+            Assert.Equal("Y", CStr(Scalar(conset.TRANDB, "select Completed from Lot where LotNo=@l", P("@l", lotNo))))
+            ' The 0.2 g left untagged goes to LotTrans.
+            Assert.Equal(0.2D, CDec(Scalar(conset.TRANDB, "select GrsWeight from LotTrans where LotNo=@l and BType='LOTCLOSE'", P("@l", lotNo))))
+            ' MnuStockDetail_Click: the tag in the branch's stock.
+            Dim rep As FrmTagedReport = Global.OBVITO.My.MyProject.Forms.FrmTagedReport
+            OpenAsMenu(main, rep)
+            For Each it As ListViewItem In rep.CboBranch.Items
+                it.Checked = it.Text.EndsWith("`1")
+            Next
+            rep.DtpToDate.Value = DateTime.Today.AddYears(2)
+            Using New Answers("OK")
+                rep.CmdView.PerformClick()
+            End Using
+            Dim listed As New List(Of String)
+            For r As Integer = 1 To rep.Msf.Rows.Count - 1
+                listed.Add(CStr(rep.Msf.Item(r, "TagId") & ""))
+            Next
+            rep.Close()
+            Assert.Contains("L" & code & "-100001", listed)
         Finally
             f.Close()
         End Try
@@ -297,9 +343,6 @@ Public Class TaggingTests
         Dim tag As String = "IT" & code
         NewTag(tag, code, 7.5D, 7.25D)
         Exec(conset.TRANDB, "update Taged set LotNo=0 where TagId=@t", P("@t", tag))
-        ' The screens hand E1 on to the key handlers they re-enter as though Enter was pressed
-        ' (TxtTagNo_KeyDown: "F3 and F6 re-enter this handler with E1").
-        conset.E1 = New KeyEventArgs(Keys.Enter)
         ' MnuBarcodeInternalTransfer_Click
         main.Picture1.Visible = False
         Dim Forms = Global.OBVITO.My.MyProject.Forms
@@ -328,7 +371,6 @@ Public Class TaggingTests
             Assert.Equal(7.5D, CDec(Scalar(conset.TRANDB, "select GrsWeight from Taged where TagId=@t and SubCode=@s", P("@t", tag), P("@s", target))))
             Assert.Equal(CDec(target), CDec(Scalar(conset.TRANDB, "select ProCode from Taged where TagId=@t and SubCode=@s", P("@t", tag), P("@s", target))))
         Finally
-            conset.E1 = Nothing
             f.Close()
         End Try
     End Sub
@@ -341,7 +383,6 @@ Public Class TaggingTests
         Dim tag As String = "IN" & code
         NewTag(tag, code, 3D, 3D)
         Exec(conset.TRANDB, "update Taged set LotNo=0 where TagId=@t", P("@t", tag))
-        conset.E1 = New KeyEventArgs(Keys.Enter)
         main.Picture1.Visible = False
         Dim Forms = Global.OBVITO.My.MyProject.Forms
         If Not Forms.FrmTagInternalTransfer.Visible Then Forms.FrmTagInternalTransfer.Show() Else Forms.FrmTagInternalTransfer.WindowState = FormWindowState.Normal
@@ -360,7 +401,6 @@ Public Class TaggingTests
             Assert.Equal({"No Record Found"}, seen.ToArray())
             Assert.Equal(0, CInt(Scalar(conset.TRANDB, "select count(*) from Taged where TagId=@t and IDate is not null", P("@t", tag))))
         Finally
-            conset.E1 = Nothing
             f.Close()
         End Try
     End Sub
@@ -377,7 +417,6 @@ Public Class TaggingTests
             NewTag(t, code, 2D, 2D)
             Exec(conset.TRANDB, "update Taged set LotNo=0 where TagId=@t", P("@t", t))
         Next
-        conset.E1 = New KeyEventArgs(Keys.Enter)
         main.Picture1.Visible = False
         Dim Forms = Global.OBVITO.My.MyProject.Forms
         If Not Forms.FrmTagInternalTransfer.Visible Then Forms.FrmTagInternalTransfer.Show() Else Forms.FrmTagInternalTransfer.WindowState = FormWindowState.Normal
@@ -410,7 +449,6 @@ Public Class TaggingTests
             Assert.Equal(CDbl(target), Val(f.MsfTransfer.Item(2, 12)))
         Finally
             scanner.Dispose()
-            conset.E1 = Nothing
             f.Close()
         End Try
     End Sub
@@ -442,6 +480,180 @@ Public Class TaggingTests
             Assert.Equal({open}, lots.ToArray())
         Finally
             f.Close()
+        End Try
+    End Sub
+
+    ''' <summary>A tagged sub-product with a tag prefix of its own, a size and a lot line of 3 pieces, 12 g.</summary>
+    Friend Shared Function NewLotToTag(ByVal code As Integer, ByVal name As String) As Integer
+        NewProduct(code, name)
+        Exec(conset.MAINDB, "update Product set TagPre=@p where ProCode=@c", P("@p", "T" & code & "-"), P("@c", code))
+        Exec(conset.MAINDB, "update SubProduct set Taged='Y' where SubCode=@c", P("@c", code))
+        Exec(conset.MAINDB, "insert into SizeMaster (SizeCode,SizeName,active) values (@c,@n,'Y')", P("@c", code), P("@n", "SZ" & code))
+        Dim lot As Integer = code Mod 100000000
+        Exec(conset.TRANDB, "insert into Lot (LotNo,intlineset,ProCode,SubCode,Piece,GrsWeight,NetWeight,IDate,Branch,Maker,MetalCode,de) values (@l,1,@c,@c,3,12,11.5,@d,1,@c,'GOLD','N')",
+             P("@l", lot), P("@c", code), P("@d", New Date(2026, 9, 3)))
+        Return lot
+    End Function
+
+    ''' <summary>Barcode generation opened as MnuBarcodeGeneration opens it, with its rights.</summary>
+    Friend Shared Function OpenBarcodeGeneration(ByVal main As MainForm) As frmTaged
+        Dim f As frmTaged = Global.OBVITO.My.MyProject.Forms.frmTaged
+        OpenAsMenu(main, f)
+        Exec(conset.MAINDB, "update SecurityMast set AddCnt=1,EditCnt=1 where Oper_Code=1 and controlcode='MnuBarcodeGeneration'")
+        f.AddCnt = Val(conset.SKAllowCnt("MnuBarcodeGeneration", Val(main.lblUserCode.Text), "AddCnt"))
+        f.EditCnt = Val(conset.SKAllowCnt("MnuBarcodeGeneration", Val(main.lblUserCode.Text), "EditCnt"))
+        Return f
+    End Function
+
+    ''' <summary>Loads the lot line, fills the pieces and weight and saves them as a tag.</summary>
+    Friend Shared Sub TagFromLot(ByVal f As frmTaged, ByVal lot As Integer, ByVal code As Integer, ByVal pcs As String, ByVal grs As String)
+        f.CboLot.Text = CStr(lot)
+        f.lblRno.Text = "1"
+        Key(f, "CboLot_KeyDown", f.CboLot, Keys.Enter)
+        f.CboProName.Text = "P`" & code
+        f.CboSubProName.Text = "S`" & code
+        f.CboBranch.Text = "MAIN BRANCH`1"
+        f.CboSize.Text = "SZ" & code
+        f.TxtPcs.Text = pcs
+        f.TxtGrsWt.Text = grs
+        f.TxtLessWt.Text = "0.25"
+        Using a As New Answers("Yes", "OK")
+            f.CmdSave.PerformClick()
+            Assert.Contains(a.Shown, Function(t) t.StartsWith("Saved TagNo"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BarcodeGenerationSavesTheTagAndAddsItToTheLotLine()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = NewCode()
+        Dim lot As Integer = NewLotToTag(code, "TAGSAVE" & code)
+        Dim f As frmTaged = OpenBarcodeGeneration(main)
+        Try
+            TagFromLot(f, lot, code, "1", "4.5")
+            Dim tag As DataRow = Rows(conset.TRANDB, "select * from Taged where LotNo=@l and isnull(de,'')<>'Y'", P("@l", lot)).Rows(0)
+            Assert.Equal("T" & code & "-100001", tag("TagId"))
+            Assert.Equal(4.25D, CDec(tag("NetWeight")))
+            Assert.Equal(CDec(code), CDec(tag("SizeCode")))
+            Assert.Equal(100001D, CDec(Scalar(conset.MAINDB, "select TagNo from Product where ProCode=@c", P("@c", code))))
+            Dim l As DataRow = Rows(conset.TRANDB, "select CPiece,CGrsWeight,CNetWeight from Lot where LotNo=@l", P("@l", lot)).Rows(0)
+            Assert.Equal({1D, 4.5D, 4.25D}, {CDec(l(0)), CDec(l(1)), CDec(l(2))})
+            ' The lot is loaded again, with the tag in its list and 2 pieces left.
+            Assert.Equal("2", f.TxtBalPcs.Text)
+            Assert.Equal("T" & code & "-100001", CStr(f.MsfTaged.Item(1, "TagID")))
+            ' A tag without pieces is refused.
+            f.CboLot.Text = CStr(lot) : f.lblRno.Text = "1"
+            Using a As New Answers("OK")
+                f.CmdSave.PerformClick()
+                Assert.Equal({"Invalid Pieces"}, a.Shown.ToArray())
+            End Using
+            Assert.Equal(1, CInt(Scalar(conset.TRANDB, "select count(*) from Taged where LotNo=@l", P("@l", lot))))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    ' ---- frmTagSplit: one tag split in two ----
+
+    <Fact>
+    Public Sub TagSplitReplacesTheTagByTheNewTagsOfTheSameLot()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = NewCode()
+        Dim lot As Integer = NewLotToTag(code, "SPLIT" & code)
+        Dim tag As String = "SPL" & code
+        Exec(conset.TRANDB, "insert into Taged (TagId,LotNo,Lotintlineset,Procode,SubCode,SizeCode,Pieces,GrsWeight,LessWeight,NetWeight,Branch,RDate,Flag,de) values (@t,@l,1,@c,@c,@c,2,10,0.5,9.5,1,@d,'RE','N')",
+             P("@t", tag), P("@l", lot), P("@c", code), P("@d", New Date(2026, 9, 3)))
+        Exec(conset.TRANDB, "update Lot set CPiece=2,CGrsWeight=10,CNetWeight=9.5 where LotNo=@l", P("@l", lot))
+        ' MnuBarcodeSplit_Click
+        Dim f As frmTagSplit = Global.OBVITO.My.MyProject.Forms.frmTagSplit
+        OpenAsMenu(main, f)
+        Try
+            f.TxtTagNo.Text = tag
+            Using New Answers("OK")
+                Key(f, "TxtTagNo_KeyDown", f.TxtTagNo, Keys.Enter)
+            End Using
+            Assert.Equal(10.0, Val(f.TxtGrsWt.Text))
+            Dim g = f.MsfSplitWeight
+            g.Item(1, 1) = 1 : g.Item(1, 2) = 6 : g.Item(1, 3) = 0.5
+            ' The parts must weigh what the tag weighs.
+            Using a As New Answers("OK")
+                f.CmdSave.PerformClick()
+                Assert.Equal({"Split Grs Weight 6.000 Grs Weight 10.000 Not Tally"}, a.Shown.ToArray())
+            End Using
+            g.Item(2, 1) = 1 : g.Item(2, 2) = 4
+            Using New Answers("Yes", "OK")
+                f.CmdSave.PerformClick()
+            End Using
+            Assert.Equal("SPLIT", CStr(Scalar(conset.TRANDB, "select DelReason from Taged where TagId=@t and de='Y'", P("@t", tag))))
+            Dim parts As DataTable = Rows(conset.TRANDB, "select TagId,Pieces,GrsWeight,NetWeight from Taged where LotNo=@l and isnull(de,'')<>'Y' order by TagId", P("@l", lot))
+            Assert.Equal({"T" & code & "-100001", "T" & code & "-100002"}, {parts.Rows(0)(0), parts.Rows(1)(0)})
+            Assert.Equal({5.5D, 4D}, {CDec(parts.Rows(0)("NetWeight")), CDec(parts.Rows(1)("NetWeight"))})
+            Dim l As DataRow = Rows(conset.TRANDB, "select CPiece,CGrsWeight,CNetWeight from Lot where LotNo=@l", P("@l", lot)).Rows(0)
+            Assert.Equal({2D, 10D, 9.5D}, {CDec(l(0)), CDec(l(1)), CDec(l(2))})
+            Assert.Equal("T" & code & "-100001,T" & code & "-100002", f.TxtSplitTagID.Text)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    ' ---- FrmJewelleryBranchIssueT and FrmJewelleryBranchSendTaged: tags marked and sent to a branch ----
+
+    <Fact>
+    Public Sub TagsMarkedForABranchAreSentThereForItsReceipt()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = NewCode()
+        NewLotToTag(code, "BRMARK" & code)
+        Dim tag As String = "BM" & code
+        Exec(conset.TRANDB, "insert into Taged (TagId,TagNo,Procode,SubCode,Pieces,GrsWeight,NetWeight,Branch,RDate,CompCode,de) values (@t,1,@c,@c,1,8.5,8,1,@d,@k,'N')",
+             P("@t", tag), P("@c", code), P("@d", New Date(2026, 9, 3)), P("@k", conset.compcode))
+        ' The branch of another company (its own databases), as the branches a company sends to are.
+        Exec(conset.MAINDB, "insert into Branch (BranchCode,Branch,compcode,active) values (@c,@n,@k,'Y')", P("@c", code), P("@n", "BR" & code), P("@k", "TR" & code))
+        Dim Forms = Global.OBVITO.My.MyProject.Forms
+        Try
+            ' MnuBranchMark_Click
+            Dim m As FrmJewelleryBranchIssueT = Forms.FrmJewelleryBranchIssueT
+            OpenAsMenu(main, m)
+            m.TxtTagNo.Text = "NOSUCH" & code
+            Using a As New Answers("OK")
+                Key(m, "TxtTagNo_KeyDown", m.TxtTagNo, Keys.Enter)
+                Assert.Equal({"Invalid TagNo"}, a.Shown.ToArray())
+            End Using
+            m.TxtTagNo.Text = tag
+            Key(m, "TxtTagNo_KeyDown", m.TxtTagNo, Keys.Enter)
+            m.CboToBranch.SelectedIndex = m.CboToBranch.FindString("BR" & code)
+            m.TxtLRNO.Text = "LR" & code
+            Using a As New Answers("OK")
+                m.cmdSave.PerformClick()
+                Assert.Equal({"Marked 1 Tags for BR" & code}, a.Shown.ToArray())
+            End Using
+            m.Close()
+            Assert.Equal(CDbl(code), CDbl(Scalar(conset.TRANDB, "select TransBranch from Taged where TagId=@t", P("@t", tag))))
+            ' MnuBranchIssue_Click
+            Dim s As FrmJewelleryBranchSendTaged = Forms.FrmJewelleryBranchSendTaged
+            OpenAsMenu(main, s)
+            s.CboBranch.Text = "MAIN BRANCH`1"
+            Using a As New Answers("OK")
+                s.CmdView.PerformClick()
+                Assert.Equal({"Invalid Branch"}, a.Shown.ToArray())
+            End Using
+            s.CboToBranch.Text = "BR" & code & "`" & code
+            s.CmdView.PerformClick()
+            Assert.Equal(tag, CStr(s.Msf.Item(1, "TagId")))
+            Using a As New Answers("Yes", "OK")
+                s.CmdSave.PerformClick()
+                Assert.Contains(a.Shown, Function(t) t.StartsWith("Issue No : "))
+            End Using
+            s.Close()
+            Dim issued As DataRow = Rows(conset.TRANDB, "select IType,RecIssNo,SendRefNo from Taged where TagId=@t", P("@t", tag)).Rows(0)
+            Assert.Equal("BI", issued("IType"))
+            Assert.Equal(CDbl(issued("RecIssNo")), CDbl(Scalar(conset.TRANDB, "select BranchIssueNo from BControl")))
+            ' What the receiving branch's screen reads: sent, not received, a branch issue between the two companies.
+            Dim sent As DataRow = Rows(conset.TRANDB, "select * from TagedBranch where TAGID=@t", P("@t", tag)).Rows(0)
+            Assert.Equal({"BI", "LR" & code, conset.compcode, "TR" & code}, {sent("Itype"), sent("LRNo"), sent("CompCode"), sent("TransCompCode")})
+            Assert.Equal(CDbl(issued("SendRefNo")), CDbl(sent("SendRefNo")))
+            Assert.True(IsDBNull(sent("BRecdRefNo")))
+        Finally
+            Exec(conset.MAINDB, "update Branch set active='N' where BranchCode=@c", P("@c", code))
         End Try
     End Sub
 
