@@ -267,15 +267,25 @@ Public Class AccountTests
     End Sub
 
     ''' <summary>
-    ''' A party (code) owing a bill of 1000 at branch 1, a second branch (code) of the same
-    ''' company, and the discount account that the outstanding saves ask for.
+    ''' A party (code) owing a bill of 1000 at branch 1 and a second branch (code) of the same
+    ''' company.
     ''' </summary>
     Private Shared Sub OwingParty(ByVal code As Integer)
         Exec("DDDDDMAIN", "insert into Customer (CusCode,CusName,de) values (@c,@n,'N'); insert into Branch (BranchCode,Branch,compcode,active) values (@c,@b,'DDDDD','Y')",
              P("@c", code), P("@n", "ZZ PARTY " & code), P("@b", "ZZ BRANCH " & code))
-        Exec("DDDDDMAIN", "if not exists (select * from ParamControl where ParamCode='DISCOUNTCODE') insert into ParamControl (ParamCode,ParamLong) values ('DISCOUNTCODE',9)")
         Exec("DDDDD2627", "insert into OutStanding (CusCode,Branch,BillNo,RecIss,Amount,RDate,BillDate,ProjectCode,RecIssNo,refno,yearcontrol,de,AgainstCusCode) values (@c,1,@b,'I',1000,'2026-04-01','2026-04-01',4,1,1,'A','N',0)",
              P("@c", code), P("@b", "OB" & code))
+    End Sub
+
+    ''' <summary>Sets a ParamControl code the test needs when it is missing; True when the test added it.</summary>
+    Private Shared Function NeedParam(ByVal param As String, ByVal value As Object, Optional ByVal column As String = "ParamLong") As Boolean
+        If CInt(Scalar("DDDDDMAIN", "select count(*) from ParamControl where ParamCode=@p", P("@p", param))) > 0 Then Return False
+        Exec("DDDDDMAIN", "insert into ParamControl (ParamCode," & column & ") values (@p,@v)", P("@p", param), P("@v", value))
+        Return True
+    End Function
+
+    Private Shared Sub DropParam(ByVal param As String, ByVal added As Boolean)
+        If added Then Exec("DDDDDMAIN", "delete from ParamControl where ParamCode=@p", P("@p", param))
     End Sub
 
     Private Shared Sub DropOwingParty(ByVal code As Integer)
@@ -288,6 +298,7 @@ Public Class AccountTests
         Dim f As MainForm = StartTests.MainWindow()
         Dim code As Integer = Unique()
         OwingParty(code)
+        Dim discount As Boolean = NeedParam("DISCOUNTCODE", 9)
         Try
             Dim screen As FrmOutStandingsTransfer = Global.OBVITO.My.MyProject.Forms.FrmOutStandingsTransfer
             OpenAsMenu(f, screen)
@@ -330,6 +341,7 @@ Public Class AccountTests
             screen.Close()
         Finally
             DropOwingParty(code)
+            DropParam("DISCOUNTCODE", discount)
         End Try
     End Sub
 
@@ -338,7 +350,7 @@ Public Class AccountTests
         Dim f As MainForm = StartTests.MainWindow()
         Dim code As Integer = Unique()
         OwingParty(code)
-        Exec("DDDDDMAIN", "if not exists (select * from ParamControl where ParamCode='ADVANCECODE') insert into ParamControl (ParamCode,ParamLong) values ('ADVANCECODE',8)")
+        Dim discount As Boolean = NeedParam("DISCOUNTCODE", 9), advanceAdded As Boolean = NeedParam("ADVANCECODE", 8)
         Try
             Dim screen As FrmOutStandingsInternalTransfer = Global.OBVITO.My.MyProject.Forms.FrmOutStandingsInternalTransfer
             OpenAsMenu(f, screen)
@@ -375,6 +387,8 @@ Public Class AccountTests
             screen.Close()
         Finally
             DropOwingParty(code)
+            DropParam("ADVANCECODE", advanceAdded)
+            DropParam("DISCOUNTCODE", discount)
         End Try
     End Sub
 
@@ -385,13 +399,14 @@ Public Class AccountTests
         ' Another branch of the company sent party code+1's bill here (branch 1); code+2 is the
         ' account head that takes it.
         Dim server As Object = Scalar("DDDDDMAIN", "select ServerName from Branch where BranchCode=1")
-        Exec("DDDDDMAIN", "insert into Branch (BranchCode,Branch,compcode,active,ServerName) values (@c,@b,'DDDDD','Y',@s); update Branch set ServerName=@s where BranchCode=1; insert into Customer (CusCode,CusName,de) values (@c+1,@n1,'N'),(@c+2,@n2,'N')" &
-             "; if not exists (select * from ParamControl where ParamCode='ESTIMATECODE') insert into ParamControl (ParamCode,ParamText) values ('ESTIMATECODE','')",
+        Exec("DDDDDMAIN", "insert into Branch (BranchCode,Branch,compcode,active,ServerName) values (@c,@b,'DDDDD','Y',@s); update Branch set ServerName=@s where BranchCode=1; insert into Customer (CusCode,CusName,de) values (@c+1,@n1,'N'),(@c+2,@n2,'N')",
              P("@c", code), P("@b", "ZZ BRANCH " & code), P("@s", conset.server), P("@n1", "ZZ PARTY " & code), P("@n2", "ZZ HEAD " & code))
+        Dim estimate As Boolean = False
         Exec("DDDDD2627", "insert into AcHeadMaster (cuscode,de,cusname) values (@c+2,'N','D'); insert into OutStandingBranch (CusCode,Branch,TransBranch,CompCode,TransCompCode,TransType,BillNo,RecIss,Amount,RDate,BillDate,ProjectCode,RecIssNo,refno,yearcontrol,de) values (@c+1,@c,1,'DDDDD','DDDDD','TROU',@b,'I',1000,'2026-04-01','2026-04-01',4,1,1,'A','N')",
              P("@c", code), P("@b", "OB" & code))
         Try
             Dim screen As FrmOutstandingsTransferReceived = Global.OBVITO.My.MyProject.Forms.FrmOutstandingsTransferReceived
+            estimate = NeedParam("ESTIMATECODE", "", "ParamText")
             OpenAsMenu(f, screen)
             Assert.True(screen.Visible)
             ' No receipt type chosen yet.
@@ -429,6 +444,7 @@ Public Class AccountTests
             screen.Close()
         Finally
             Exec("DDDDDMAIN", "delete from Branch where BranchCode=@c; update Branch set ServerName=@s where BranchCode=1; delete from Customer where CusCode in(@c+1,@c+2)", P("@c", code), P("@s", server))
+            DropParam("ESTIMATECODE", estimate)
             Exec("DDDDD2627", "delete from AcHeadMaster where CusCode=@c+2; delete from OutStandingBranch where CusCode=@c+1; delete from OutStanding where CusCode in(@c+1,@c+2); delete from Collection where CusCode in(@c+1,@c+2)", P("@c", code))
         End Try
     End Sub
@@ -438,7 +454,8 @@ Public Class AccountTests
         Dim f As MainForm = StartTests.MainWindow()
         Dim code As Integer = Unique()
         OwingParty(code)
-        Exec("DDDDDMAIN", "if not exists (select * from ParamControl where ParamCode='CASHCODE') insert into ParamControl (ParamCode,ParamLong) values ('CASHCODE',7)")
+        Dim discount As Boolean = NeedParam("DISCOUNTCODE", 9), cashAdded As Boolean = NeedParam("CASHCODE", 1)
+        Dim cash As Integer = CInt(Scalar("DDDDDMAIN", "select ParamLong from ParamControl where ParamCode='CASHCODE'"))
         Try
             Dim screen As FrmSuperMarketOutStanding = Global.OBVITO.My.MyProject.Forms.FrmSuperMarketOutStanding
             OpenAsMenu(f, screen)
@@ -471,10 +488,12 @@ Public Class AccountTests
             Assert.Equal("OB" & code, CStr(paid.Rows(0)("BillNo")))
             Assert.Equal("OutStandingReceipts", CStr(paid.Rows(0)("EntryPoint")))
             Assert.Equal(0D, CDec(Scalar("DDDDD2627", "select sum(case when RecIss='R' then Amount else -Amount end) from OutStanding where CusCode=@c and isnull(de,'')<>'Y'", P("@c", code))))
-            Assert.Equal(1000D, CDec(Scalar("DDDDD2627", "select Amount from Collection where CusCode=7 and TCusCode=@c and RecIss='I' and isnull(de,'')<>'Y'", P("@c", code))))
+            Assert.Equal(1000D, CDec(Scalar("DDDDD2627", "select Amount from Collection where CusCode=@k and TCusCode=@c and RecIss='I' and isnull(de,'')<>'Y'", P("@k", cash), P("@c", code))))
             screen.Close()
         Finally
             DropOwingParty(code)
+            DropParam("CASHCODE", cashAdded)
+            DropParam("DISCOUNTCODE", discount)
         End Try
     End Sub
 
@@ -700,7 +719,7 @@ Public Class AccountTests
         Dim f As MainForm = StartTests.MainWindow()
         Dim code As Integer = Unique()
         VoucherAccounts(code)
-        Exec("DDDDDMAIN", "if not exists (select * from ParamControl where ParamCode='ADVANCECODE') insert into ParamControl (ParamCode,ParamLong) values ('ADVANCECODE',8)")
+        Dim advanceAdded As Boolean = NeedParam("ADVANCECODE", 8)
         Dim advance As Integer = CInt(Scalar("DDDDDMAIN", "select ParamLong from ParamControl where ParamCode='ADVANCECODE'"))
         Dim added As Integer = Exec("DDDDDMAIN", "if not exists (select * from Customer where CusCode=@a) insert into Customer (CusCode,CusName,de) values (@a,'ADVANCE','N')", P("@a", advance))
         Try
@@ -725,6 +744,7 @@ Public Class AccountTests
         Finally
             Exec("DDDDD2627", "delete from Collection where TCusCode=@c+3 or (CusCode=@c and EntryPoint='ADVANCE')", P("@c", code))
             If added > 0 Then Exec("DDDDDMAIN", "delete from Customer where CusCode=@a", P("@a", advance))
+            DropParam("ADVANCECODE", advanceAdded)
             DropVoucherAccounts(code)
         End Try
     End Sub
