@@ -398,8 +398,7 @@ Public Class AccountTests
         Dim code As Integer = Unique()
         ' Another branch of the company sent party code+1's bill here (branch 1); code+2 is the
         ' account head that takes it.
-        Dim server As Object = Scalar("DDDDDMAIN", "select ServerName from Branch where BranchCode=1")
-        Exec("DDDDDMAIN", "insert into Branch (BranchCode,Branch,compcode,active,ServerName) values (@c,@b,'DDDDD','Y',@s); update Branch set ServerName=@s where BranchCode=1; insert into Customer (CusCode,CusName,de) values (@c+1,@n1,'N'),(@c+2,@n2,'N')",
+        Exec("DDDDDMAIN", "insert into Branch (BranchCode,Branch,compcode,active,ServerName) values (@c,@b,'DDDDD','Y',@s); insert into Customer (CusCode,CusName,de) values (@c+1,@n1,'N'),(@c+2,@n2,'N')",
              P("@c", code), P("@b", "ZZ BRANCH " & code), P("@s", conset.server), P("@n1", "ZZ PARTY " & code), P("@n2", "ZZ HEAD " & code))
         Dim estimate As Boolean = False
         Exec("DDDDD2627", "insert into AcHeadMaster (cuscode,de,cusname) values (@c+2,'N','D'); insert into OutStandingBranch (CusCode,Branch,TransBranch,CompCode,TransCompCode,TransType,BillNo,RecIss,Amount,RDate,BillDate,ProjectCode,RecIssNo,refno,yearcontrol,de) values (@c+1,@c,1,'DDDDD','DDDDD','TROU',@b,'I',1000,'2026-04-01','2026-04-01',4,1,1,'A','N')",
@@ -443,7 +442,7 @@ Public Class AccountTests
             Assert.True(CInt(Scalar("DDDDD2627", "select isnull(BRecdRefNo,0) from OutStandingBranch where CusCode=@c+1", P("@c", code))) > 0)
             screen.Close()
         Finally
-            Exec("DDDDDMAIN", "delete from Branch where BranchCode=@c; update Branch set ServerName=@s where BranchCode=1; delete from Customer where CusCode in(@c+1,@c+2)", P("@c", code), P("@s", server))
+            Exec("DDDDDMAIN", "delete from Branch where BranchCode=@c; delete from Customer where CusCode in(@c+1,@c+2)", P("@c", code))
             DropParam("ESTIMATECODE", estimate)
             Exec("DDDDD2627", "delete from AcHeadMaster where CusCode=@c+2; delete from OutStandingBranch where CusCode=@c+1; delete from OutStanding where CusCode in(@c+1,@c+2); delete from Collection where CusCode in(@c+1,@c+2)", P("@c", code))
         End Try
@@ -666,16 +665,11 @@ Public Class AccountTests
             Assert.Equal("TOTAL", CStr(book.Msf.Item(book.Msf.Rows.Count - 1, "Account")))
             book.Close()
 
-            ' The trial balance, which reads each branch's database on the branch's server: the
-            ' income credited, the till debited.
+            ' The trial balance, which reads each branch's database on the server its Branch row
+            ' names: the income credited, the till debited.
             Dim trial As FrmSavTrialBalance = Global.OBVITO.My.MyProject.Forms.FrmSavTrialBalance
             OpenAsMenu(f, trial)
-            Exec("DDDDDMAIN", "update Branch set ServerName=@s where compcode='DDDDD' and ServerName is null", P("@s", conset.server))
-            Try
-                Run(trial, "CmdOk_Click", trial.CmdOk, EventArgs.Empty)
-            Finally
-                Exec("DDDDDMAIN", "update Branch set ServerName=null where compcode='DDDDD' and ServerName=@s", P("@s", conset.server))
-            End Try
+            Run(trial, "CmdOk_Click", trial.CmdOk, EventArgs.Empty)
             With trial.MsfReport
                 Assert.Equal(750.0, Val(.Item(ReportRow(trial.MsfReport, .Cols("cuscode").Index, code + 2), "CreditAmt") & ""))
                 Assert.Equal(750.0, Val(.Item(ReportRow(trial.MsfReport, .Cols("cuscode").Index, code), "DebitAmt") & ""))
