@@ -1,30 +1,11 @@
 Imports System.Data.SqlClient
+Imports System.Linq
 Imports OBVITO
 
 ' Customer, staff & CRM (area C): each screen opened as its menu handler opens it, behind the
 ' licence check (StartTests.MainWindow), against the shared databases. Each test writes rows with
-' its own numbers (a branch and staff of its own) and reads back only those.
+' its own numbers (a branch, staff or customer of its own) and reads back only those.
 Public Class CustomerTests
-
-    Private Const Master As String = "Data Source=127.0.0.1,14330;User ID=sa;Password=obvito;Initial Catalog="
-
-    Private Shared Function Exec(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter) As Object
-        Using con As New SqlConnection(Master & db)
-            con.Open()
-            Dim cmd As New SqlCommand(sql, con)
-            cmd.Parameters.AddRange(params)
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
-
-    Private Shared Function P(ByVal name As String, ByVal value As Object) As SqlParameter
-        Return New SqlParameter(name, value)
-    End Function
-
-    ''' <summary>A number no other test run uses, for codes, branches and bill numbers.</summary>
-    Private Shared Function Unique() As Integer
-        Return CInt((DateTime.UtcNow.Ticks \ 10000) Mod 90000000) + 100000
-    End Function
 
     ''' <summary>A sale (RecIss I) or sales return (R, bill type SR) of gold by a staff member in branch n.</summary>
     Private Shared Sub Sale(ByVal n As Integer, ByVal staff As Integer, ByVal bill As Integer, ByVal day As Date, ByVal pcs As Double, ByVal wt As Double, ByVal total As Double,
@@ -43,6 +24,209 @@ Public Class CustomerTests
         Next
         Return rows
     End Function
+
+    Private Const Tran As String = "DDDDD2627"
+
+    ''' <summary>Customer n: code n, ID C{n}, name CUS{n}, mobile 9{n}, of category CUSTOMER.</summary>
+    Private Shared Sub Customer(ByVal n As Integer)
+        Exec("DDDDDMAIN", "insert into Customer (cuscode,CusName,Category,Cell,Oper_ShName,Add1,de) values (@n,@c,'CUSTOMER',@m,@i,'MAIN ROAD','N')",
+             P("@n", n), P("@c", "CUS" & n), P("@m", "9" & n), P("@i", "C" & n))
+    End Sub
+
+    ''' <summary>
+    ''' A line of customer n's account (Outstanding) on bill B{bill} of branch 1, as the sales bill
+    ''' writes it: an issue (I, a credit sale) or a receipt (R).
+    ''' </summary>
+    Private Shared Sub Due(ByVal n As Integer, ByVal bill As Integer, ByVal day As Date, ByVal recIss As String, ByVal amount As Double, Optional ByVal dueDate As Object = Nothing)
+        Exec(Tran, "insert into OutStanding (BillNo,CusCode,RDate,RecIss,Amount,RecIssNo,refno,yearcontrol,Branch,Flag,EntryPoint,DueDate,de) " &
+             "values (@b,@n,@d,@r,@a,@no,@no,'2627',1,'CR',@e,@dd,'N')",
+             P("@b", "B" & bill), P("@n", n), P("@d", day), P("@r", recIss), P("@a", amount), P("@no", bill),
+             P("@e", If(recIss = "I", "SALES", "RECEIPT")), P("@dd", If(dueDate, day)))
+    End Sub
+
+    ' ---- FrmCustomerDetail ---------------------------------------------------------------------
+
+    <Fact>
+    Public Sub CustomerDetailListsTheCustomersBillAndOpensItInTheSalesBill()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim day As New Date(2026, 6, 9)
+        Customer(n)
+        Exec(Tran, "insert into Sales (RecIss,RDate,Branch,Pieces,Weight,NetWeight,Total,RecIssNo,RefNo,BillNo,TagId,TCusCode,BillType,EntryPoint,YearControl,de) " &
+             "values ('I',@d,1,1,10,10,5000,@n,@n,@b,@t,@n,'SA','SALES','2627','N')", P("@d", day), P("@n", n), P("@b", "B" & n), P("@t", "T" & n))
+        Due(n, n - 1, day.AddDays(-3), "I", 1000)
+        Due(n, n, day, "I", 5000)
+        Due(n, n, day.AddDays(1), "R", 2000)
+        Dim screen As FrmCustomerDetail = Global.OBVITO.My.MyProject.Forms.FrmCustomerDetail
+        OpenAsMenu(f, screen)
+        Try
+            ' An empty customer ID is refused.
+            Using a As New Answers("OK")
+                screen.TxtCusID.Text = ""
+                screen.CmdView.PerformClick()
+                Assert.Contains("Invalid Customer ID", a.Shown)
+            End Using
+            screen.DtpFrDate.Value = day : screen.DtpToDate.Value = day.AddDays(5)
+            screen.TxtCusID.Text = "C" & n
+            screen.CmdView.PerformClick()
+            Assert.Contains("CUS" & n, screen.LstAddress.Items.Cast(Of String))
+            ' The earlier bill is the opening balance; the bill of the period and its receipt follow.
+            Assert.Equal("1000.00", CStr(screen.Msf(RowsWith(screen.Msf, 6, "Opening Balance")(0), 7)))
+            Dim sale As Integer = RowsWith(screen.Msf, 6, "SALES")(0)
+            Assert.Equal("5000.00", CStr(screen.Msf(sale, 7)))
+            Assert.Equal("6000.00 Dr", CStr(screen.Msf(sale, 9)))
+            Assert.Equal("4000.00 Dr", CStr(screen.Msf(RowsWith(screen.Msf, 1, "TOTAL")(0), 9)))
+            ' A double-click on the bill opens it in the sales bill (which the menu has opened).
+            TaggingTests.PhotosForNativeGdi()
+            Dim s As FrmSales = Global.OBVITO.My.MyProject.Forms.FrmSales
+            Using New Answers("OK")
+                OpenAsMenu(f, s)
+            End Using
+            Try
+                screen.Msf.Row = sale
+                Run(screen, "Msf_MouseDoubleClick", screen.Msf, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))
+                Assert.True(s.RadioShow.Checked)
+                Assert.Equal(1, s.MsfView.Rows.Count - 1)
+                Assert.Equal(CDbl(n), Val(s.MsfView(1, "RefNo") & ""))
+                Assert.Equal("B" & n, CStr(s.MsfView(1, "BillNos")))
+                ' Closed, the sales bill brings the detail back through MainForm's handler, whose
+                ' file is not in the build yet.
+                Assert.Equal("CUSTOMER DETAILS", conset.ReturnSet4)
+            Finally
+                conset.ReturnSet4 = ""
+                Using New Answers("Yes")
+                    s.Close()
+                End Using
+            End Try
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    ''' <summary>Answers the next date dialog (FrmMsgBox) with the given day, as Enter in its date does.</summary>
+    Private Shared Function DateAnswer(ByVal day As Date) As Timer
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               Dim box As FrmMsgBox = Global.OBVITO.My.MyProject.Forms.FrmMsgBox
+                               If box.Visible Then
+                                   t.Stop()
+                                   box.DtpFrDate.Value = day
+                                   Run(box, "DtpFrDate_KeyDown", box.DtpFrDate, Enter())
+                               End If
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
+    ''' <summary>FrmCustomerDetail as a report's drill left it (the menu item that shows it is in MainForm's handler files).</summary>
+    Private Shared Function DrilledDetail(ByVal n As Integer) As FrmCustomerDetail
+        Dim detail As FrmCustomerDetail = Global.OBVITO.My.MyProject.Forms.FrmCustomerDetail
+        Assert.Equal("C" & n, detail.TxtCusID.Text)
+        Assert.Contains("CUS" & n, detail.LstAddress.Items.Cast(Of String))
+        Return detail
+    End Function
+
+    ' ---- FrmCustomerFollowUpManual, FrmCustomerFollowUpReport ---------------------------------
+
+    <Fact>
+    Public Sub FollowUpDueDateEnteredIsReportedOnThatDayAndDrillsIntoTheDetail()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim day As New Date(2026, 6, 9)
+        Customer(n)
+        Due(n, n, day, "I", 5000)
+        Dim manual As FrmCustomerFollowUpManual = Global.OBVITO.My.MyProject.Forms.FrmCustomerFollowUpManual
+        OpenAsMenu(f, manual)
+        Try
+            ' An unknown customer ID is refused.
+            Using a As New Answers("OK")
+                manual.TxtCusID.Text = "X" & n
+                manual.TxtCusID_KeyDown(manual.TxtCusID, Enter())
+                Assert.Contains("Invalid CustomerID", a.Shown)
+            End Using
+            manual.DtpToDate.Value = day.AddDays(10)
+            manual.TxtCusID.Text = "C" & n
+            manual.CmdView.PerformClick()
+            Dim row As Integer = RowsWith(manual.Msf, 1, "C" & n)(0)
+            Assert.Equal("5000.00", CStr(manual.Msf(row, 6)))
+            ' F3 sets the bill's next due date.
+            manual.Msf.Row = row
+            Using DateAnswer(day.AddDays(5))
+                Run(manual, "Msf_KeyDown", manual.Msf, New KeyEventArgs(Keys.F3))
+            End Using
+            Assert.Equal(day.AddDays(5), CDate(Scalar(Tran, "select max(DueDate) from OutStanding where CusCode=@n", P("@n", n))))
+        Finally
+            manual.Close()
+        End Try
+        Dim report As FrmCustomerFollowUpReport = Global.OBVITO.My.MyProject.Forms.FrmCustomerFollowUpReport
+        OpenAsMenu(f, report)
+        Try
+            report.DtpToDate.Value = day.AddDays(4)
+            report.CmdView.PerformClick()
+            Assert.Empty(RowsWith(report.Msf, 0, "C" & n))
+            report.DtpToDate.Value = day.AddDays(5)
+            report.CmdView.PerformClick()
+            Dim row As Integer = RowsWith(report.Msf, 0, "C" & n)(0)
+            Assert.Equal("14/Jun/2026", CStr(report.Msf(row, 4)))
+            Assert.Equal("5000.00", CStr(report.Msf(row, 5)))
+            ' A double-click shows the customer's account from the bill date.
+            report.Msf.Row = row
+            Run(report, "Msf_MouseDoubleClick", report.Msf, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))
+            Dim detail As FrmCustomerDetail = DrilledDetail(n)
+            Assert.Equal("5000.00 Dr", CStr(detail.Msf(RowsWith(detail.Msf, 1, "TOTAL")(0), 9)))
+        Finally
+            report.Close()
+        End Try
+    End Sub
+
+    ' ---- FrmCustomerSummary, FrmCustomerTransaction --------------------------------------------
+
+    <Fact>
+    Public Sub SummaryAndTransactionsForAPeriodShowOpeningIssuesReceiptsAndClosing()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim day As New Date(2026, 6, 9)
+        Customer(n)
+        Due(n, n, day.AddDays(-10), "I", 1000)
+        Due(n, n, day, "R", 400)
+        Due(n, n + 1, day.AddDays(1), "I", 200)
+        Dim summary As FrmCustomerSummary = Global.OBVITO.My.MyProject.Forms.FrmCustomerSummary
+        OpenAsMenu(f, summary)
+        conset.ReturnSet4 = ""
+        Try
+            summary.DtpFrDate.Value = day : summary.DtpToDate.Value = day.AddDays(5)
+            summary.CmdView.PerformClick()
+            ' One line for the customer (Summary is ticked as the screen opens).
+            Dim line As Integer = RowsWith(summary.Msf, 0, "C" & n).Single()
+            Assert.Equal({"1000.00", "", "200.00", "400.00", "800.00"}, Enumerable.Range(6, 5).Select(Function(c) CStr(summary.Msf(line, c) & "")))
+            ' Enter on the total line opens nothing; on the customer's line, the detail.
+            summary.Msf.Row = RowsWith(summary.Msf, 1, "TOTAL")(0)
+            Run(summary, "Msf_KeyDown", summary.Msf, Enter())
+            Assert.Equal("", conset.ReturnSet4)
+            summary.Msf.Row = line
+            Run(summary, "Msf_KeyDown", summary.Msf, Enter())
+            Assert.Equal("CUSTOMER SUMMARY", conset.ReturnSet4)
+            Assert.Equal("800.00 Dr", CStr(DrilledDetail(n).Msf(RowsWith(DrilledDetail(n).Msf, 1, "TOTAL")(0), 9)))
+        Finally
+            conset.ReturnSet4 = ""
+            summary.Close()
+        End Try
+        Dim trans As FrmCustomerTransaction = Global.OBVITO.My.MyProject.Forms.FrmCustomerTransaction
+        OpenAsMenu(f, trans)
+        Try
+            trans.DtpFrDate.Value = day : trans.DtpToDate.Value = day.AddDays(5)
+            trans.CmdView.PerformClick()
+            Dim line As Integer = RowsWith(trans.Msf, 0, "C" & n).Single()
+            Assert.Equal({"1000.00", "", "200.00", "400.00", "800.00"}, Enumerable.Range(5, 5).Select(Function(c) CStr(trans.Msf(line, c) & "")))
+            trans.Msf.Row = line
+            Run(trans, "Msf_MouseDoubleClick", trans.Msf, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))
+            Assert.Equal("CUSTOMER TRANSACTION", conset.ReturnSet4)
+            Assert.Equal("800.00 Dr", CStr(DrilledDetail(n).Msf(RowsWith(DrilledDetail(n).Msf, 1, "TOTAL")(0), 9)))
+        Finally
+            conset.ReturnSet4 = ""
+            trans.Close()
+        End Try
+    End Sub
 
     ' ---- FrmStaffTurnOverSummary ---------------------------------------------------------------
 

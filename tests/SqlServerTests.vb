@@ -168,7 +168,7 @@ Public Class SqlServerTests
 
     <Fact>
     Public Sub ConvertAndCast()
-        Dim r = Table("select CONVERT(varchar, JDate, 103) A, CONVERT(VARCHAR(10), JDate, 103) B, REPLACE(CONVERT(VARCHAR(11), JDate, 106), ' ', '/') C, CONVERT(VARCHAR(3), DATENAME(MM, JDate), 100) + '-' + cast(Year(JDate) as CHAR(4)) D, cast(Amount as decimal(15,2)) E, cast(Amount as int) F, cast(CusCode as varchar(10)) G, CONVERT(VARCHAR(11), JDate, 113) H from Customer where CusCode=1").Rows(0)
+        Dim r = Table("select CONVERT(varchar, JDate, 103) A, CONVERT(VARCHAR(10), JDate, 103) B, REPLACE(CONVERT(VARCHAR(11), JDate, 106), ' ', '/') C, CONVERT(VARCHAR(3), DATENAME(MM, JDate), 100) + '-' + cast(Year(JDate) as CHAR(4)) D, cast(Amount as decimal(15,2)) E, cast(Amount as int) F, cast(CusCode as varchar(10)) G, CONVERT(VARCHAR(11), JDate, 113) H, cast(9999999999 as decimal(20,5)) I from Customer where CusCode=1").Rows(0)
         Assert.Equal("09/06/2025", r("A"))
         Assert.Equal("09/06/2025", r("B"))
         Assert.Equal("09/Jun/2025", r("C"))
@@ -177,6 +177,8 @@ Public Class SqlServerTests
         Assert.Equal(100L, Convert.ToInt64(r("F")))
         Assert.Equal("1", r("G"))
         Assert.Equal("09 Jun 2025", r("H"))
+        ' A decimal whose low 32 bits have the top bit set (as the customer screens' sort key).
+        Assert.Equal(9999999999D, CDec(r("I")))
     End Sub
 
     <Fact>

@@ -294,7 +294,7 @@ Public Class TdsWriter
                 End Try
                 d = Math.Round(d, Math.Min(c.Scale, 28), MidpointRounding.AwayFromZero)
                 Dim bits = Decimal.GetBits(d)
-                Dim mag = New BigInteger(CUInt(bits(0))) + (New BigInteger(CUInt(bits(1))) << 32) + (New BigInteger(CUInt(bits(2))) << 64)
+                Dim mag = New BigInteger(CUInt(bits(0) And &HFFFFFFFFL)) + (New BigInteger(CUInt(bits(1) And &HFFFFFFFFL)) << 32) + (New BigInteger(CUInt(bits(2) And &HFFFFFFFFL)) << 64)
                 Dim sc = (bits(3) >> 16) And &HFF
                 If c.Scale > sc Then mag *= BigInteger.Pow(10, c.Scale - sc)
                 [Byte](17)
