@@ -228,6 +228,61 @@ Public Class CustomerTests
         End Try
     End Sub
 
+    ' ---- FrmCustomerTurnOverDetail ------------------------------------------------------------
+
+    <Fact>
+    Public Sub TurnOverDetailListsTheCustomersBillsOfThePeriodAndOpensOneInTheSalesBill()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim day As New Date(2026, 6, 9)
+        Customer(n)
+        For Each b As Object() In {New Object() {n, day, 10.5, 60000}, New Object() {n + 1, day.AddDays(2), 4.25, 25000}, New Object() {n + 2, day.AddDays(20), 1, 5000}}
+            Exec(Tran, "insert into Sales (RecIss,RDate,Branch,Pieces,Weight,NetWeight,Total,RecIssNo,RefNo,BillNo,TCusCode,Metal,BillType,EntryPoint,YearControl,de) " &
+                 "values ('I',@d,1,1,@w,@w,@t,@b,@b,@bn,@n,'G','SA','SALES','2627','N')", P("@d", b(1)), P("@w", b(2)), P("@t", b(3)), P("@b", b(0)), P("@bn", "B" & b(0)), P("@n", n))
+        Next
+        ' As MnuCustomerTurnOverDetail_Click (MainForm.14) opens it.
+        Dim screen As FrmCustomerTurnOverDetail = Global.OBVITO.My.MyProject.Forms.FrmCustomerTurnOverDetail
+        OpenAsMenu(f, screen)
+        conset.ReturnSet4 = ""
+        Try
+            ' No customer picked is refused.
+            Using a As New Answers("OK")
+                screen.CmdView.PerformClick()
+                Assert.Contains("Invalid Customer", a.Shown)
+            End Using
+            Assert.Equal("GOLD", screen.CboMetal.Text)
+            screen.DtpFrDate.Value = day : screen.DtpToDate.Value = day.AddDays(5)
+            screen.TxtCusID.Text = "C" & n
+            Run(screen, "TxtCusID_KeyDown", screen.TxtCusID, Enter())
+            screen.CmdView.PerformClick()
+            Assert.Equal(2, RowsWith(screen.Msf, 2, "SALES").Count)
+            Dim first As Integer = RowsWith(screen.Msf, 1, CStr(n)).Single()
+            Assert.Equal({"SALES", "10.500", "60000.00"}, {CStr(screen.Msf(first, 2)), CStr(screen.Msf(first, 3)), CStr(screen.Msf(first, 4))})
+            Dim total As Integer = RowsWith(screen.Msf, 2, "TOTAL ( 2 )")(0)
+            Assert.Equal({"14.750", "85000.00"}, {CStr(screen.Msf(total, 3)), CStr(screen.Msf(total, 4))})
+            ' A double-click on the second bill opens it in the sales bill.
+            TaggingTests.PhotosForNativeGdi()
+            Dim s As FrmSales = Global.OBVITO.My.MyProject.Forms.FrmSales
+            Using New Answers("OK")
+                OpenAsMenu(f, s)
+            End Using
+            Try
+                screen.Msf.Row = RowsWith(screen.Msf, 1, CStr(n + 1)).Single()
+                Run(screen, "Msf_MouseDoubleClick", screen.Msf, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))
+                Assert.Equal(1, s.MsfView.Rows.Count - 1)
+                Assert.Equal("B" & (n + 1), CStr(s.MsfView(1, "BillNos")))
+                Assert.Equal("CUSTOMER TURN OVER DETAILS", conset.ReturnSet4)
+            Finally
+                conset.ReturnSet4 = ""
+                Using New Answers("Yes")
+                    s.Close()
+                End Using
+            End Try
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
     ' ---- FrmStaffTurnOverSummary ---------------------------------------------------------------
 
     <Fact>
