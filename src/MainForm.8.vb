@@ -599,6 +599,144 @@ Partial Public Class MainForm
         reportform.Show()
     End Sub
 
+    ' The other customer lists of the menu open reportform as the occupation-wise one does, each
+    ' with its own rep.
+    Public Sub MnuNameWise_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuNameWise.Click
+        FormCode += 1
+        ViewCode += 1
+        rep = 6
+        Picture1.Visible = False
+        VISIBLES()
+        reportform.Close()
+        reportform.Show()
+    End Sub
+    Public Sub MnuSofWise_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSofWise.Click
+        FormCode += 1
+        ViewCode += 1
+        rep = 7
+        Picture1.Visible = False
+        VISIBLES()
+        reportform.Close()
+        reportform.Show()
+    End Sub
+    Public Sub MnuCofWise_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuCofWise.Click
+        FormCode += 1
+        ViewCode += 1
+        rep = 8
+        Picture1.Visible = False
+        VISIBLES()
+        reportform.Close()
+        reportform.Show()
+    End Sub
+    Public Sub MnuDoorNoWise_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDoorNoWise.Click
+        FormCode += 1
+        ViewCode += 1
+        rep = 9
+        Picture1.Visible = False
+        VISIBLES()
+        reportform.Close()
+        reportform.Show()
+    End Sub
+    Public Sub MnuAddress1Wise_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuAddress1Wise.Click
+        FormCode += 1
+        ViewCode += 1
+        rep = 10
+        Picture1.Visible = False
+        VISIBLES()
+        reportform.Close()
+        reportform.Show()
+    End Sub
+    Public Sub MnuAddress2Wise_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuAddress2Wise.Click
+        FormCode += 1
+        ViewCode += 1
+        rep = 11
+        Picture1.Visible = False
+        VISIBLES()
+        reportform.Close()
+        reportform.Show()
+    End Sub
+    Public Sub MnuAddress3Wise_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuAddress3Wise.Click
+        FormCode += 1
+        ViewCode += 1
+        rep = 12
+        Picture1.Visible = False
+        VISIBLES()
+        reportform.Close()
+        reportform.Show()
+    End Sub
+    Public Sub MnuAreaWise_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuAreaWise.Click
+        FormCode += 1
+        ViewCode += 1
+        rep = 13
+        Picture1.Visible = False
+        VISIBLES()
+        reportform.Close()
+        reportform.Show()
+    End Sub
+    Public Sub MnuCityWise_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuCityWise.Click
+        FormCode += 1
+        ViewCode += 1
+        rep = 14
+        Picture1.Visible = False
+        VISIBLES()
+        reportform.Close()
+        reportform.Show()
+    End Sub
+    Public Sub MnuPhoneNoWise_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuPhoneNoWise.Click
+        FormCode += 1
+        ViewCode += 1
+        rep = 15
+        Picture1.Visible = False
+        VISIBLES()
+        reportform.Close()
+        reportform.Show()
+    End Sub
+    Public Sub MnuCellNoWise_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuCellNoWise.Click
+        FormCode += 1
+        ViewCode += 1
+        rep = 16
+        Picture1.Visible = False
+        VISIBLES()
+        reportform.Close()
+        reportform.Show()
+    End Sub
+    Public Sub MnuBirthDateWise_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuBirthDateWise.Click
+        FormCode += 1
+        ViewCode += 1
+        rep = 17
+        Picture1.Visible = False
+        VISIBLES()
+        reportform.Close()
+        reportform.Show()
+    End Sub
+    Public Sub MnuWeddingDateWise_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuWeddingDateWise.Click
+        FormCode += 1
+        ViewCode += 1
+        rep = 18
+        Picture1.Visible = False
+        VISIBLES()
+        reportform.Close()
+        reportform.Show()
+    End Sub
+    Public Sub MnuCategoryWise_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuCategoryWise.Click
+        FormCode += 1
+        ViewCode += 1
+        rep = 19
+        Picture1.Visible = False
+        VISIBLES()
+        reportform.Close()
+        reportform.Show()
+    End Sub
+    Public Sub MnuWedBirthReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuWedBirthReport.Click
+        FormCode += 1
+        ViewCode += 1
+        rep = 23
+        Picture1.Visible = False
+        VISIBLES()
+        reportform.Close()
+        reportform.Show()
+    End Sub
+
     Public Sub MnuDashBoard_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuDashBoard.Click
         Picture1.Visible = False
         VISIBLES()

@@ -283,6 +283,45 @@ Public Class CustomerTests
         End Try
     End Sub
 
+    ' ---- reportform (the customer lists) ------------------------------------------------------
+
+    ''' <summary>The customer list as MainForm's list handlers open it: rep set, the list closed and shown again.</summary>
+    Private Shared Function CustomerList(ByVal f As MainForm, ByVal rep As Short) As reportform
+        f.rep = rep
+        Global.OBVITO.My.MyProject.Forms.reportform.Close()
+        Dim list As reportform = Global.OBVITO.My.MyProject.Forms.reportform
+        OpenAsMenu(f, list)
+        Return list
+    End Function
+
+    <Fact>
+    Public Sub CustomerListsByNameAndByOccupationKeepEqualValuesTogether()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        For Each c As Object() In {New Object() {n, "ZZLIST" & n & "B"}, New Object() {n + 1, "ZZLIST" & n & "A"}}
+            Exec("DDDDDMAIN", "insert into Customer (cuscode,CusName,Category,Oper_ShName,City,de) values (@n,@c,'CUSTOMER',@i,'MADURAI','N')", P("@n", c(0)), P("@c", c(1)), P("@i", "C" & c(0)))
+        Next
+        For Each d As Object() In {New Object() {n, "PERSON", "ZZLIST" & n & "B", "OCC" & n}, New Object() {n + 1, "WIFE", "MEMBER" & n, "OCC" & n}, New Object() {n, "SON", "SON" & n, "ZOCC" & n}}
+            Exec("DDDDDMAIN", "insert into CustomerDetails (CusCode,Person,PersonName,Occupation,de) values (@n,@p,@m,@o,'N')", P("@n", d(0)), P("@p", d(1)), P("@m", d(2)), P("@o", d(3)))
+        Next
+        Dim list As reportform = CustomerList(f, 6)
+        Try
+            Assert.Equal("CUSTOMER LIST - NAME WISE", list.Text)
+            Dim a As Integer = RowsWith(list.Msf, 3, "ZZLIST" & n & "A").Single(), b As Integer = RowsWith(list.Msf, 3, "ZZLIST" & n & "B").Single()
+            Assert.Equal(a + 1, b)
+            Assert.Equal({"ZZLIST" & n & "A", "C" & (n + 1), "MADURAI"}, {CStr(list.Msf(a, 1)), CStr(list.Msf(a, 2)), CStr(list.Msf(a, 8))})
+            list = CustomerList(f, 20)
+            Assert.Equal("CUSTOMER LIST - OCCUPATION WISE", list.Text)
+            ' The two persons of that occupation stand together, the son under his own.
+            Dim same As List(Of Integer) = RowsWith(list.Msf, 1, "OCC" & n)
+            Assert.Equal(1, same(1) - same(0))
+            Assert.Equal({"PERSON", "WIFE"}, same.Select(Function(r) CStr(list.Msf(r, 4))).OrderBy(Function(p) p))
+            Assert.Equal("SON" & n, CStr(list.Msf(RowsWith(list.Msf, 1, "ZOCC" & n).Single(), 5)))
+        Finally
+            list.Close()
+        End Try
+    End Sub
+
     ' ---- FrmStaffTurnOverSummary ---------------------------------------------------------------
 
     <Fact>
