@@ -322,6 +322,91 @@ Public Class CustomerTests
         End Try
     End Sub
 
+    ' ---- FrmCustomerDetailsMaster -------------------------------------------------------------
+
+    <Fact>
+    Public Sub CustomerDetailsMasterAddsEditsAndDeletesAPersonOfTheCustomer()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Customer(n)
+        Dim screen As FrmCustomerDetailsMaster = Global.OBVITO.My.MyProject.Forms.FrmCustomerDetailsMaster
+        OpenAsMenu(f, screen)
+        Dim live As String = "select count(*) from CustomerDetails where CusCode=@n and isnull(de,'')<>'Y'"
+        Try
+            screen.TxtCusID.Text = "C" & n
+            Run(screen, "TxtCusID_KeyDown", screen.TxtCusID, Enter())
+            Assert.StartsWith("CUS" & n, screen.LblCustomer.Text)
+            ' A person with no name is refused.
+            Using a As New Answers("OK")
+                screen.CboPerson.Text = "WIFE"
+                screen.CmdSave.PerformClick()
+                Assert.Contains("Invalid Name", a.Shown)
+            End Using
+            screen.TxtPersonName.Text = "Meena" & n
+            screen.DtpDob.Checked = True : screen.DtpDob.Value = New Date(1990, 3, 4)
+            screen.CboBloodGroup.Text = "O+" : screen.CboOccupation.Text = "TEACHER"
+            Using New Answers("OK")
+                screen.CmdSave.PerformClick()
+            End Using
+            Dim row As DataRow = Rows("DDDDDMAIN", "select Person,PersonName,DateOfBirth,WeddingDate,BloodGroup,Occupation from CustomerDetails where CusCode=@n", P("@n", n)).Rows.Cast(Of DataRow).Single()
+            Assert.Equal({"WIFE", "MEENA" & n, "O+", "TEACHER"}, {row("Person"), row("PersonName"), row("BloodGroup"), row("Occupation")})
+            Assert.Equal(New Date(1990, 3, 4), row("DateOfBirth"))
+            Assert.Equal(DBNull.Value, row("WeddingDate"))
+            ' Brought up from the list, the person is edited in place.
+            screen.Msf.Row = 1
+            Run(screen, "Msf_DoubleClick", screen.Msf, EventArgs.Empty)
+            Assert.Equal("MEENA" & n, screen.TxtPersonName.Text)
+            screen.CboOccupation.Text = "DOCTOR"
+            Using New Answers("OK")
+                screen.CmdSave.PerformClick()
+            End Using
+            Assert.Equal(1, CInt(Scalar("DDDDDMAIN", live, P("@n", n))))
+            Assert.Equal("DOCTOR", Scalar("DDDDDMAIN", "select Occupation from CustomerDetails where CusCode=@n", P("@n", n)))
+            Assert.Equal("DOCTOR", CStr(screen.Msf(1, "Occupation")))
+            ' And deleted.
+            screen.Msf.Row = 1
+            Run(screen, "Msf_DoubleClick", screen.Msf, EventArgs.Empty)
+            Using New Answers("Yes")
+                screen.CmdDelete.PerformClick()
+            End Using
+            Assert.Equal(0, CInt(Scalar("DDDDDMAIN", live, P("@n", n))))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    ' ---- FrmCustomerPointsTran -----------------------------------------------------------------
+
+    <Fact>
+    Public Sub PointsOfACustomerAreReadBackWithTheirRunningBalance()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Customer(n)
+        For Each pt As Object() In {New Object() {"R", 500, New Date(2026, 6, 9)}, New Object() {"I", 200, New Date(2026, 6, 12)}, New Object() {"R", 50, New Date(2026, 6, 15)}}
+            Exec(Tran, "insert into CustomerPoints (RecIss,Amount,CusCode,RDate,Branch,RecIssNo,refno,YearControl,BillNo,de) values (@r,@a,@n,@d,1,@n,@n,'2627',@b,'N')",
+                 P("@r", pt(0)), P("@a", pt(1)), P("@n", n), P("@d", pt(2)), P("@b", "B" & n))
+        Next
+        Exec(Tran, "insert into CustomerPoints (RecIss,Amount,CusCode,RDate,Branch,BillNo,de) values ('R',1000,@n,@d,1,'X','Y')", P("@n", n), P("@d", New Date(2026, 6, 10)))
+        Dim screen As FrmCustomerPointsTran = Global.OBVITO.My.MyProject.Forms.FrmCustomerPointsTran
+        OpenAsMenu(f, screen)
+        Try
+            Using a As New Answers("OK")
+                screen.TxtCusID.Text = "X" & n
+                Run(screen, "TxtCusID_KeyDown", screen.TxtCusID, Enter())
+                Assert.Contains("Invalid Customer ID", a.Shown)
+            End Using
+            ' By mobile; the deleted line stays out.
+            screen.TxtCusID.Text = "9" & n
+            Run(screen, "TxtCusID_KeyDown", screen.TxtCusID, Enter())
+            Assert.Equal(5, screen.Msf.Rows.Count)
+            Assert.Equal({"500.00", "300.00", "350.00"}, Enumerable.Range(1, 3).Select(Function(r) CStr(screen.Msf(r, 4))))
+            Assert.Equal({"TOTAL", "550.00", "200.00", "350.00"}, Enumerable.Range(1, 4).Select(Function(c) CStr(screen.Msf(4, c))))
+            Assert.Equal("Balance Points 350.00", screen.LblBalance.Text)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
     ' ---- FrmStaffTurnOverSummary ---------------------------------------------------------------
 
     <Fact>
