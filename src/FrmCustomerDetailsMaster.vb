@@ -65,7 +65,7 @@ Public Class FrmCustomerDetailsMaster
     Private Sub CmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdSave.Click
         If CusCode = 0 Then MsgBox("Invalid Customer") : TxtCusID.Focus() : Exit Sub
         If Trim(TxtPersonName.Text) = "" Then MsgBox("Invalid Name") : TxtPersonName.Focus() : Exit Sub
-        Dim Cmd As New SqlCommand("", MainCon)
+        Dim Cmd As New SqlCommand("", New SqlConnection(MainStr))
         If EditName = "" Then
             Cmd.CommandText = "insert into CustomerDetails (CusCode,Person,PersonName,BloodGroup,WeddingDate,DateOfBirth,Occupation,updated,upstaff,uptime,edi,de) values (@CusCode,@Person,@PersonName,@BloodGroup,@WeddingDate,@DateOfBirth,@Occupation,@Today,@Staff,@Time,'N','N')"
         Else
@@ -78,7 +78,9 @@ Public Class FrmCustomerDetailsMaster
         Cmd.Parameters.AddWithValue("@DateOfBirth", IIf(DtpDob.Checked, DtpDob.Value.Date, DBNull.Value))
         Cmd.Parameters.AddWithValue("@Occupation", UCase(Trim(CboOccupation.Text)))
         KeyParameters(Cmd)
+        Cmd.Connection.Open()
         Cmd.ExecuteNonQuery()
+        Cmd.Connection.Close()
         MsgBox("Saved", MsgBoxStyle.Information, "R.Admin")
         FillDetails()
         CmdClear_Click(CmdClear, e)
@@ -87,9 +89,11 @@ Public Class FrmCustomerDetailsMaster
     Private Sub CmdDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdDelete.Click
         If EditName = "" Then MsgBox("Select the Person to Delete") : Exit Sub
         If MsgBox("Are You Sure Delete " & EditName, MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "R.Admin") <> MsgBoxResult.Yes Then Exit Sub
-        Dim Cmd As New SqlCommand("update CustomerDetails set de='Y',Transfered='',BckUp='',DeDated=@Today,DeTime=@Time,DeStaff=@Staff where " & DetailKey(), MainCon)
+        Dim Cmd As New SqlCommand("update CustomerDetails set de='Y',Transfered='',BckUp='',DeDated=@Today,DeTime=@Time,DeStaff=@Staff where " & DetailKey(), New SqlConnection(MainStr))
         KeyParameters(Cmd)
+        Cmd.Connection.Open()
         Cmd.ExecuteNonQuery()
+        Cmd.Connection.Close()
         FillDetails()
         CmdClear_Click(CmdClear, e)
     End Sub

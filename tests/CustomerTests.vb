@@ -407,6 +407,78 @@ Public Class CustomerTests
         End Try
     End Sub
 
+    ' ---- FrmGeneralSms, FrmCustomerVisitReport ------------------------------------------------
+
+    <Fact>
+    Public Sub GeneralSmsQueuesTheMessageForTheTickedCustomersMobile()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Exec("DDDDDMAIN", "insert into Customer (cuscode,CusName,Category,Cell,Oper_ShName,de) values (@n,@c,'CUSTOMER',@m,@i,'N')", P("@n", n), P("@c", "SMS" & n), P("@m", "9000" & n), P("@i", "C" & n))
+        Dim screen As FrmGeneralSms = Global.OBVITO.My.MyProject.Forms.FrmGeneralSms
+        OpenAsMenu(f, screen)
+        Try
+            ' Enter in the categories (ALL ticked) loads the customers with a mobile; all are unticked, then this one ticked.
+            Run(screen, "LstCategory_KeyDown", screen.LstCategory, Enter())
+            Run(screen, "LstAll_KeyDown", screen.LstAll, New KeyEventArgs(Keys.Control Or Keys.R))
+            Dim mine As ListViewItem = screen.LstAll.Items.Cast(Of ListViewItem).Single(Function(it) it.SubItems(9).Text = "9000" & n)
+            Assert.Equal("SMS" & n, mine.SubItems(1).Text)
+            mine.Checked = True
+            ' No message is refused.
+            Using a As New Answers("OK")
+                screen.cmdSMS.PerformClick()
+                Assert.Contains("Invalid Message", a.Shown)
+            End Using
+            screen.TxtSMSmsg.Text = "Festival offer " & n
+            Using a As New Answers("Yes", "OK")
+                screen.cmdSMS.PerformClick()
+                Assert.Contains("1 SMS Send Kindly Check SMS Start in File Menu", a.Shown)
+            End Using
+            Dim sms As DataRow = Rows("DDDDDMAIN", "select Message,Send,CUSCODE from SMSTable where Mobile=@m", P("@m", "9000" & n)).Rows.Cast(Of DataRow).Single()
+            Assert.Equal({"Festival offer " & n, "N"}, {sms("Message"), sms("Send")})
+            Assert.Equal(CDec(n), CDec(sms("CUSCODE")))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub VisitReportPrintsAnAddressStickerForEachCustomerVisited()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim day As New Date(2026, 6, 9)
+        Exec("DDDDDMAIN", "insert into Customer (cuscode,CusName,Category,Cell,DoorNo,Add1,City,de) values (@n,@c,'CUSTOMER',@m,'12','MAIN ROAD','MADURAI','N')", P("@n", n), P("@c", "VISIT" & n), P("@m", "9000" & n))
+        For Each bill As Integer In {n, n + 1}
+            Exec(Tran, "insert into Sales (RecIss,RDate,Branch,Pieces,Weight,Amount,Total,RecIssNo,RefNo,BillNo,SerNo,TCusCode,Metal,BillType,YearControl,de) values ('I',@d,1,1,5,30000,30900,@b,@b,@bn,@b,@n,'G','SA','2627','N')",
+                 P("@d", day), P("@b", bill), P("@bn", "B" & bill), P("@n", n))
+        Next
+        ' As MnuCustomerVisitReport_Click (MainForm.14) opens it.
+        Dim screen As FrmCustomerVisitReport = Global.OBVITO.My.MyProject.Forms.FrmCustomerVisitReport
+        OpenAsMenu(f, screen)
+        Try
+            screen.DtpFrDate.Value = day : screen.DtpToDate.Value = day
+            screen.CmdView.PerformClick()
+            Run(screen, "Msf_KeyDown", screen.Msf, New KeyEventArgs(Keys.Control Or Keys.S))
+            Assert.True(screen.PanelStickerPrint.Visible)
+            ' This machine has no printer: the print reports it once the stickers are listed.
+            Assert.Throws(Of Printing.InvalidPrinterException)(Sub() screen.CmdStickerPrint.PerformClick())
+            ' Two bills, one sticker: name, door and street, city, mobile.
+            Dim sticker As ListViewItem = screen.LstSticker.Items.Cast(Of ListViewItem).Single(Function(it) it.Text = "VISIT" & n)
+            Assert.Equal({"VISIT" & n, "12 MAIN ROAD", "", "MADURAI", "9000" & n}, sticker.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))
+            ' The page drawn on a picture of an A4 sheet holds them all.
+            Using page As New Bitmap(827, 1169), g As Graphics = Graphics.FromImage(page)
+                g.Clear(Color.White)
+                Dim e As New Printing.PrintPageEventArgs(g, New Rectangle(0, 0, 827, 1169), New Rectangle(0, 0, 827, 1169), Nothing)
+                Run(screen, "SKPrint1_PrintPage", screen.SKPrint1, e)
+                Assert.False(e.HasMorePages)
+                Assert.NotEqual(Color.White.ToArgb(), Enumerable.Range(0, 300).Select(Function(x) page.GetPixel(x, 8).ToArgb()).Min())
+            End Using
+            screen.cmdClose.PerformClick()
+            Assert.False(screen.PanelStickerPrint.Visible)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
     ' ---- FrmStaffTurnOverSummary ---------------------------------------------------------------
 
     <Fact>
