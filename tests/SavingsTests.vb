@@ -25,7 +25,7 @@ Public Class SavingsTests
     ''' <summary>The account code a parameter names (the savings codes the screens post under),
     ''' set to the given value when the installation has none yet.</summary>
     Private Shared Function Code(ByVal param As String, ByVal value As Integer) As Integer
-        Exec(conset.MAINDB, "if not exists (select * from ParamControl where paramcode=@c) insert into ParamControl (paramcode,paramlong) values (@c,@v)", P("@c", param), P("@v", value))
+        Exec(conset.MAINDB, "if not exists (select * from ParamControl where paramcode=@c) insert into ParamControl (paramcode,paramlong,paramdouble) values (@c,@v,@v)", P("@c", param), P("@v", value))
         Return CInt(Exec(conset.MAINDB, "select paramlong from ParamControl where paramcode=@c", P("@c", param)))
     End Function
 
@@ -48,7 +48,7 @@ Public Class SavingsTests
             Next
         End Sub
         Public Sub AddReceipt(ByVal day As Date, ByVal amount As Decimal, ByVal no As Integer, ByVal account As Integer, ByVal remarks As String)
-            Exec(conset.TRANDB, "insert into SavTran (SavNo,schemecode,RecDate,Amount,Weight,RecIss,CusCode,TCuscode,Branch,RecIssNo,No_Ins,Remarks,Flag,de,UpDated,UpTime) values (@v,@s,@d,@a,0,'R',@k,@c,1,@r,@n,@m,'C','N',@d,'10:00:00')",
+            Exec(conset.TRANDB, "insert into SavTran (SavNo,schemecode,RecDate,Amount,Weight,RecIss,CusCode,TCuscode,Branch,RecIssNo,RefNo,No_Ins,Remarks,Flag,de,UpDated,UpTime) values (@v,@s,@d,@a,0,'R',@k,@c,1,@r,@r,@n,@m,'C','N',@d,'10:00:00')",
                  P("@v", SavNo), P("@s", Scheme), P("@d", day), P("@a", amount), P("@k", account), P("@c", CusCode), P("@r", 800000 + no), P("@n", no), P("@m", remarks))
         End Sub
     End Class
@@ -298,6 +298,613 @@ Public Class SavingsTests
             Assert.Equal(acc.SchemeName, g.Item(row, "SchemeName"))
             Assert.Equal(-1, FindRow(g, 1, acc.SavNo & "D"))        ' a deleted issue is left out
             Assert.Equal("TOTAL", g.Item(g.Rows.Count - 1, "SubProName"))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    ' ---- New savings account (MnuNewSavings) ----
+
+    ''' <summary>A scheme numbered in its own series (year control V + code) and a customer.</summary>
+    Private Shared Function NewScheme(ByVal amount As Decimal, ByRef cusCode As Long) As Integer
+        Code("SAVINGSCODE", 9101) : Code("SAVCASHCODE", 9104) : Code("SAVBANKCODE", 9105)
+        Dim scheme As Integer
+        SyncLock Rnd
+            scheme = Rnd.Next(100000, 900000) : cusCode = Rnd.Next(100000000, 900000000)
+        End SyncLock
+        Exec(conset.MAINDB, "insert into Scheme (schemecode,SchemeName,Active,No_Ins,WeightCash,Ins_Amount,YearControl,SeperateNo,CurrentNo) values (@s,@n,'Y',11,'C',@a,@y,'Y',0)", P("@s", scheme), P("@n", "VSCHEME " & scheme), P("@a", amount), P("@y", "V" & scheme))
+        Exec(conset.MAINDB, "insert into Customer (cuscode,CusName,Cell,City) values (@c,@n,'9000000002','MADURAI')", P("@c", cusCode), P("@n", "V CUSTOMER " & cusCode))
+        Return scheme
+    End Function
+
+    Private Shared Function OpenNewSavings(ByVal f As MainForm, ByVal cusCode As Long) As frmSavNewSavings
+        TaggingTests.PhotosForNativeGdi()
+        conset.ReturnText = cusCode
+        Dim screen As frmSavNewSavings = Global.OBVITO.My.MyProject.Forms.frmSavNewSavings
+        MuaScreens.OpenAsMenu(f, screen)
+        conset.ReturnText = 0
+        Return screen
+    End Function
+
+    ''' <summary>The customer taken from the list, the scheme picked and the amount entered.</summary>
+    Private Shared Sub EnterNewSavings(ByVal screen As frmSavNewSavings, ByVal scheme As Integer, ByVal amount As String)
+        screen.LstAll.Items(0).Selected = True
+        screen.LstAll_KeyDown(screen.LstAll, New KeyEventArgs(Keys.Enter))
+        Pick(screen.CboScheme, "VSCHEME " & scheme & "`" & scheme)
+        screen.TxtAmount.Text = amount
+        TaggingTests.Key(screen, "TxtAmount_KeyDown", screen.TxtAmount, Keys.Enter)
+        screen.TxtNo_Ins.Text = "1"
+    End Sub
+
+    <Fact>
+    Public Sub NewSavingsOpensTheAccountWithItsFirstInstalment()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim cus As Long
+        Dim scheme As Integer = NewScheme(2000D, cus)
+        Dim screen As frmSavNewSavings = OpenNewSavings(f, cus)
+        Try
+            EnterNewSavings(screen, scheme, "2000")
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "TxtNo_Ins_KeyDown", screen.TxtNo_Ins, Keys.Enter))
+            Dim savNo As String = "1/V" & scheme & "-1"
+            Assert.Contains("SavingsNo : " & savNo, seen)
+            Dim m As DataTable = MuaScreens.Rows(conset.TRANDB, "select * from SavMaster where SavNo=@v", P("@v", savNo))
+            Assert.Equal(1, m.Rows.Count)
+            Assert.Equal(CDec(cus), CDec(m.Rows(0)("Cuscode")))
+            Assert.Equal(2000D, CDec(m.Rows(0)("Amount")))
+            Assert.Equal(1, CInt(MuaScreens.Scalar(conset.BACKDB, "select count(*) from SavMaster where SavNo=@v", P("@v", savNo))))
+            ' The first instalment: the receipt on the savings code, its cash side on the cash code.
+            Dim tr As DataTable = MuaScreens.Rows(conset.TRANDB, "select RecIss,CusCode,TCusCode,Amount,No_Ins,RecIssNo from SavTran where SavNo=@v order by RecIss desc", P("@v", savNo))
+            Assert.Equal(2, tr.Rows.Count)
+            Assert.Equal("R", tr.Rows(0)("RecIss")) : Assert.Equal(9101D, CDec(tr.Rows(0)("CusCode"))) : Assert.Equal(CDec(cus), CDec(tr.Rows(0)("TCusCode")))
+            Assert.Equal(2000D, CDec(tr.Rows(0)("Amount"))) : Assert.Equal(1, CInt(tr.Rows(0)("No_Ins")))
+            Assert.Equal(CDec(Code("SAVCASHCODE", 0)), CDec(tr.Rows(1)("CusCode")))
+            Assert.Contains("Receipt No : " & tr.Rows(0)("RecIssNo"), seen)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub NewSavingsRefusesACollectionThatDoesNotTallyWithTheAmount()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim cus As Long
+        Dim scheme As Integer = NewScheme(1000D, cus)
+        Dim screen As frmSavNewSavings = OpenNewSavings(f, cus)
+        Try
+            EnterNewSavings(screen, scheme, "1000")
+            screen.TxtCash.Text = "900"
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "TxtNo_Ins_KeyDown", screen.TxtNo_Ins, Keys.Enter))
+            Assert.Equal({"Amount : 1000 Not Tally Collection Amt : 900"}, seen.ToArray())
+            Assert.Equal(0, CInt(MuaScreens.Scalar(conset.TRANDB, "select count(*) from SavMaster where SchemeCode=@s", P("@s", scheme))))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    ' ---- Savings transaction (MnuSavingsTransaction) ----
+
+    ''' <summary>One instalment of the amount given, entered as the cashier enters it.</summary>
+    Private Shared Function PayInstalment(ByVal screen As frmSavTransaction, ByVal savNo As String, ByVal amount As String) As List(Of String)
+        screen.CboSavNo.Text = savNo
+        screen.CboSavNo_KeyDown(screen.CboSavNo, New KeyEventArgs(Keys.Enter))
+        screen.TxtAmount.Text = amount
+        TaggingTests.Key(screen, "TxtAmount_KeyDown", screen.TxtAmount, Keys.Enter)
+        Return TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "TxtNo_Ins_KeyDown", screen.TxtNo_Ins, Keys.Enter))
+    End Function
+
+    <Fact>
+    Public Sub TransactionTakesTwoMoreInstalmentsThatTheLedgerReadsBack()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim cash As Integer = Code("SAVCASHCODE", 9104) : Code("SAVBANKCODE", 9105) : Code("SAVINGSAMTRESTRICTVALUE", 0)
+        Dim acc As New Account(New Date(2026, 3, 1), 1500D, 1)
+        TaggingTests.PhotosForNativeGdi()
+        Dim screen As frmSavTransaction = Global.OBVITO.My.MyProject.Forms.frmSavTransaction
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            Dim seen As List(Of String) = PayInstalment(screen, acc.SavNo, "1500")
+            Assert.Single(seen.Where(Function(m) m.StartsWith("Receipt No : ")))
+            Assert.Equal("", screen.CboSavNo.Text)
+            PayInstalment(screen, acc.SavNo, "1500")
+            Dim rows As DataTable = MuaScreens.Rows(conset.TRANDB, "select No_Ins,RecIssNo from SavTran where SavNo=@v and RecIss='R' and CusCode=@c order by No_Ins", P("@v", acc.SavNo), P("@c", acc.SavCode))
+            Assert.Equal({1, 2, 3}, rows.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("No_Ins"))).ToArray())
+            ' Each receipt's cash side.
+            Assert.Equal(3000D, CDec(MuaScreens.Scalar(conset.TRANDB, "select sum(Amount) from SavTran where SavNo=@v and RecIss='I' and CusCode=@k", P("@v", acc.SavNo), P("@k", cash))))
+        Finally
+            screen.Close()
+        End Try
+        Dim ledger As FrmSavCustomerLedger = OpenLedger(f)
+        Try
+            ledger.CboSavNo.Text = acc.SavNo
+            ledger.CboSavNo_KeyDown(ledger.CboSavNo, New KeyEventArgs(Keys.Enter))
+            Assert.Equal("3", ledger.TxtTotIns.Text)
+            Assert.Equal("4500.00", ledger.TxtTotAmount.Text)
+        Finally
+            ledger.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TransactionRefusesAClosedAccount()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 3, 2), 1000D, 2)
+        Exec(conset.TRANDB, "update SavMaster set closed='Y',closeddate='2026-06-30' where SavNo=@v", P("@v", acc.SavNo))
+        TaggingTests.PhotosForNativeGdi()
+        Dim screen As frmSavTransaction = Global.OBVITO.My.MyProject.Forms.frmSavTransaction
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            screen.CboSavNo.Text = acc.SavNo
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CboSavNo_KeyDown(screen.CboSavNo, New KeyEventArgs(Keys.Enter)))
+            Assert.Equal({"This Savings No " & acc.SavNo & " Closed On 30/Jun/2026"}, seen.ToArray())
+            Assert.Equal(2, CInt(MuaScreens.Scalar(conset.TRANDB, "select count(*) from SavTran where SavNo=@v", P("@v", acc.SavNo))))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    ' ---- Savings closing (MnuSavingsClosing) and its estimate (MnuEstSavClosing) ----
+
+    Private Shared Function OpenClosing(ByVal f As MainForm, ByVal caption As String) As FrmSavClosing
+        TaggingTests.PhotosForNativeGdi()
+        Dim screen As FrmSavClosing = Global.OBVITO.My.MyProject.Forms.FrmSavClosing
+        MuaScreens.OpenAsMenu(f, screen)
+        screen.LblTrans.Text = caption
+        Return screen
+    End Function
+
+    <Fact>
+    Public Sub ClosingClosesTheAccountWithItsClosingEntry()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 3), 1000D, 3)
+        ' The closing right (SK7) of the signed-in user.
+        Exec(conset.MAINDB, "if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK7') insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK7',1,'Y','Y','Y')")
+        Dim screen As FrmSavClosing = OpenClosing(f, "SAVINGS CLOSING")
+        Try
+            screen.CboSavNo.Text = acc.SavNo
+            TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "CboSavNo_KeyDown", screen.CboSavNo, Keys.Enter))
+            Assert.Equal("3000.00", screen.TxtAmount.Text)
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.Yes, Sub() TaggingTests.Key(screen, "TxtRemarks_KeyDown", screen.TxtRemarks, Keys.Enter))
+            Dim m As DataTable = MuaScreens.Rows(conset.TRANDB, "select closed,CRecIssNo,CAmount from SavMaster where SavNo=@v", P("@v", acc.SavNo))
+            Assert.Equal("Y", m.Rows(0)("closed"))
+            Assert.Equal(3000D, CDec(m.Rows(0)("CAmount")))
+            Assert.Contains("Closed No : " & m.Rows(0)("CRecIssNo"), seen)
+            Dim c As DataTable = MuaScreens.Rows(conset.TRANDB, "select Amount,RecIssNo from SavTran where SavNo=@v and RecIss='I' and CusCode=@k and Remarks='Savings Closed'", P("@v", acc.SavNo), P("@k", acc.SavCode))
+            Assert.Equal(1, c.Rows.Count)
+            Assert.Equal(3000D, CDec(c.Rows(0)("Amount")))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ClosingRefusesASavingsNumberThatIsNotOpen()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As FrmSavClosing = OpenClosing(f, "SAVINGS CLOSING")
+        Try
+            screen.CboSavNo.Text = "VNONE" & TaggingTests.NewCode()
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "CboSavNo_KeyDown", screen.CboSavNo, Keys.Enter))
+            Assert.Equal({"This SavNo Not Exist"}, seen.ToArray())
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ClosingEstimateIsSavedAndTheClosingTakesItBack()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 4), 1200D, 2)
+        Exec(conset.MAINDB, "if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK7') insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK7',1,'Y','Y','Y')")
+        Dim screen As FrmSavClosing = OpenClosing(f, "SAVINGS CLOSING ESTIMATE")
+        Try
+            screen.CboSavNo.Text = acc.SavNo
+            TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "CboSavNo_KeyDown", screen.CboSavNo, Keys.Enter))
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "TxtRemarks_KeyDown", screen.TxtRemarks, Keys.Enter))
+            Dim est As DataTable = MuaScreens.Rows(conset.TRANDB, "select RecIssNo,RecDate,Amount from EstSavTran where savno=@v and cuscode=@k", P("@v", acc.SavNo), P("@k", acc.SavCode))
+            Assert.Equal(1, est.Rows.Count)
+            Assert.Equal(2400D, CDec(est.Rows(0)("Amount")))
+            Assert.Contains("Estimate No : " & est.Rows(0)("RecIssNo"), seen)
+            Assert.Equal("N", MuaScreens.Scalar(conset.TRANDB, "select closed from SavMaster where SavNo=@v", P("@v", acc.SavNo)))
+            ' The closing screen takes the estimate back by its number.
+            screen.LblTrans.Text = "SAVINGS CLOSING"
+            screen.DtpRecDate.Value = CDate(est.Rows(0)("RecDate"))
+            screen.TxtEstNo.Text = est.Rows(0)("RecIssNo").ToString()
+            TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "TxtEstNo_KeyDown", screen.TxtEstNo, Keys.Enter))
+            Assert.Equal(acc.SavNo, screen.CboSavNo.Text)
+            Assert.Equal("2400.00", screen.TxtTotalAmt.Text)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    ' ---- Gift issue against savings (MnuGiftIssues) ----
+
+    <Fact>
+    Public Sub GiftIssuedTakesATaggedGiftOutOfStockForTheSavings()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 5), 1000D, 4)
+        Dim n As Integer = TaggingTests.NewCode() Mod 800000 + 100000
+        SalesReportTests.Item(n)
+        Exec(conset.MAINDB, "update Product set Category='G' where Procode=@n", P("@n", n))
+        Exec(conset.MAINDB, "update SubProduct set Rate=300 where SubCode=@n", P("@n", n))
+        Exec(conset.MAINDB, "insert into GiftFixMaster (schemecode,Fr_Amount,To_Amount,GiftValue,de) values (@s,0,100000,500,'N')", P("@s", acc.Scheme))
+        Dim tag As String = "VG" & n
+        Exec(conset.TRANDB, "insert into Taged (TagId,Procode,SubCode,Pieces,GrsWeight,RateID,Branch,de) values (@t,@n,@n,1,2.5,0,1,'N')", P("@t", tag), P("@n", n))
+        TaggingTests.PhotosForNativeGdi()
+        Dim screen As FrmGiftIssued = Global.OBVITO.My.MyProject.Forms.FrmGiftIssued
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            screen.CboSavNo.Text = acc.SavNo
+            TaggingTests.Key(screen, "CboSavNo_KeyDown", screen.CboSavNo, Keys.Enter)
+            Assert.Equal("500", screen.TxtSavGiftValue.Text)
+            screen.TxtTagNo.Text = tag
+            TaggingTests.Key(screen, "TxtTagNo_KeyDown", screen.TxtTagNo, Keys.Enter)
+            screen.TxtWt.Text = ""
+            TaggingTests.Key(screen, "TxtRate_KeyDown", screen.TxtRate, Keys.Enter)
+            Assert.Equal("300.00", screen.TxtAmount.Text)
+            TaggingTests.Key(screen, "TxtAmount_KeyDown", screen.TxtAmount, Keys.Enter)
+            Assert.Equal(1, screen.LstGift.Items.Count)
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.Yes, Sub() TaggingTests.Key(screen, "TxtTagNo_KeyDown", screen.TxtTagNo, Keys.Escape))
+            Dim g As DataTable = MuaScreens.Rows(conset.TRANDB, "select RecIssNo,TagId,Amount,CusCode from GiftTrans where Savno=@v", P("@v", acc.SavNo))
+            Assert.Equal(1, g.Rows.Count)
+            Assert.Equal(tag, g.Rows(0)("TagId"))
+            Assert.Equal(300D, CDec(g.Rows(0)("Amount")))
+            Assert.Contains("Issue No : " & g.Rows(0)("RecIssNo"), seen)
+            Assert.False(IsDBNull(MuaScreens.Scalar(conset.TRANDB, "select IDate from Taged where TagId=@t", P("@t", tag))))
+            Assert.False(IsDBNull(MuaScreens.Scalar(conset.TRANDB, "select GiftIssueDate from SavMaster where SavNo=@v", P("@v", acc.SavNo))))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub GiftIssuedRefusesAGiftWorthMoreThanTheSavingsGiftValue()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 6), 1000D, 2)
+        Dim n As Integer = TaggingTests.NewCode() Mod 800000 + 100000
+        SalesReportTests.Item(n)
+        Exec(conset.MAINDB, "update SubProduct set Rate=900 where SubCode=@n", P("@n", n))
+        Exec(conset.MAINDB, "insert into GiftFixMaster (schemecode,Fr_Amount,To_Amount,GiftValue,de) values (@s,0,100000,500,'N')", P("@s", acc.Scheme))
+        Exec(conset.TRANDB, "insert into Taged (TagId,Procode,SubCode,Pieces,GrsWeight,RateID,Branch,de) values (@t,@n,@n,1,0,0,1,'N')", P("@t", "VG" & n), P("@n", n))
+        TaggingTests.PhotosForNativeGdi()
+        Dim screen As FrmGiftIssued = Global.OBVITO.My.MyProject.Forms.FrmGiftIssued
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            screen.CboSavNo.Text = acc.SavNo
+            TaggingTests.Key(screen, "CboSavNo_KeyDown", screen.CboSavNo, Keys.Enter)
+            screen.TxtTagNo.Text = "VG" & n
+            TaggingTests.Key(screen, "TxtTagNo_KeyDown", screen.TxtTagNo, Keys.Enter)
+            TaggingTests.Key(screen, "TxtRate_KeyDown", screen.TxtRate, Keys.Enter)
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "TxtAmount_KeyDown", screen.TxtAmount, Keys.Enter))
+            Assert.Equal({"Gift Value of 900 Greater than 500"}, seen.ToArray())
+            Assert.Equal(0, screen.LstGift.Items.Count)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    ' ---- Scheme master (MnuScheme) ----
+
+    <Fact>
+    Public Sub SchemeMasterSavesANewScheme()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As frmSavScheme = Global.OBVITO.My.MyProject.Forms.frmSavScheme
+        MuaScreens.OpenAsMenu(f, screen)
+        Dim name As String = "VSCHEME MADE " & TaggingTests.NewCode()
+        Try
+            screen.TxtSchemeName.Text = name
+            screen.TxtNoIns.Text = "11" : screen.TxtInsAmount.Text = "2500" : screen.TxtYearControl.Text = "MADE"
+            screen.CboWeightCash.Text = "WEIGHT`W"
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CmdSave.PerformClick())
+            Dim s As DataTable = MuaScreens.Rows(conset.MAINDB, "select schemecode,No_Ins,Ins_Amount,WeightCash,Active from Scheme where SchemeName=@n", P("@n", name))
+            Assert.Equal(1, s.Rows.Count)
+            Assert.Equal({"Scheme Code : " & s.Rows(0)("schemecode")}, seen.ToArray())
+            Assert.Equal(11, CInt(s.Rows(0)("No_Ins"))) : Assert.Equal(2500D, CDec(s.Rows(0)("Ins_Amount")))
+            Assert.Equal("W", s.Rows(0)("WeightCash")) : Assert.Equal("Y", s.Rows(0)("Active"))
+            Assert.True(FindRow(screen.Msf, 2, name) > 0)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SchemeMasterRefusesASchemeWithoutAName()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As frmSavScheme = Global.OBVITO.My.MyProject.Forms.frmSavScheme
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            Dim before As Integer = CInt(MuaScreens.Scalar(conset.MAINDB, "select count(*) from Scheme where isnull(SchemeName,'')=''"))
+            screen.TxtNoIns.Text = "11"
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CmdSave.PerformClick())
+            Assert.Equal({"Please Fill SchemeName"}, seen.ToArray())
+            Assert.Equal(before, CInt(MuaScreens.Scalar(conset.MAINDB, "select count(*) from Scheme where isnull(SchemeName,'')=''")))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    ' ---- Gift fix master (MnuGiftFixMaster) and draw denominations (MnuDrawDenomination) ----
+
+    <Fact>
+    Public Sub GiftMasterSavesTheSchemesGiftValueForAnAmountRange()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 7), 1000D, 1)
+        Dim screen As FrmGiftMaster = Global.OBVITO.My.MyProject.Forms.FrmGiftMaster
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            Pick(screen.CboScheme, acc.SchemeName & "`" & acc.Scheme)
+            screen.TxtFrAmount.Text = "500" : screen.TxtToAmount.Text = "1500" : screen.TxtGiftValue.Text = "250"
+            screen.CmdSave.PerformClick()
+            Assert.Equal(250D, CDec(MuaScreens.Scalar(conset.MAINDB, "select GiftValue from GiftFixMaster where schemecode=@s and Fr_Amount=500 and To_Amount=1500 and de='N'", P("@s", acc.Scheme))))
+            Assert.Equal(2, screen.Msf.Rows.Count)
+            ' Refused: a range that ends below its start.
+            screen.TxtFrAmount.Text = "2000" : screen.TxtToAmount.Text = "1000" : screen.TxtGiftValue.Text = "100"
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CmdSave.PerformClick())
+            Assert.Equal({"Invalid Amount Range"}, seen.ToArray())
+            Assert.Equal(1, CInt(MuaScreens.Scalar(conset.MAINDB, "select count(*) from GiftFixMaster where schemecode=@s", P("@s", acc.Scheme))))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DrawDenominationSavesTheDrawOfAScheme()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 8), 1000D, 1)
+        Dim screen As FrmDrawDenomination = Global.OBVITO.My.MyProject.Forms.FrmDrawDenomination
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            Pick(screen.CboScheme, acc.SchemeName & "`" & acc.Scheme)
+            screen.DtpDrawDate.Value = New Date(2026, 12, 1)
+            screen.TxtInsAmount.Text = "1000" : screen.TxtNoIns.Text = "11" : screen.TxtDrawAmount.Text = "12000"
+            screen.CmdSave.PerformClick()
+            Dim d As DataTable = MuaScreens.Rows(conset.MAINDB, "select DrawDate,Ins_Amount,No_Ins,Draw_Amount from DrawFixMaster where schemecode=@s and de='N'", P("@s", acc.Scheme))
+            Assert.Equal(1, d.Rows.Count)
+            Assert.Equal(New Date(2026, 12, 1), CDate(d.Rows(0)("DrawDate")))
+            Assert.Equal(12000D, CDec(d.Rows(0)("Draw_Amount")))
+            ' Refused: a draw with no instalments.
+            screen.TxtInsAmount.Text = "1000" : screen.TxtNoIns.Text = "" : screen.TxtDrawAmount.Text = "12000"
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CmdSave.PerformClick())
+            Assert.Equal({"Invalid Denomination"}, seen.ToArray())
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    ' ---- Savings reports: pending due, pending gift issue, purchase weight, chit collector ----
+
+    ''' <summary>Views a report for the scheme and dates given and answers its message boxes.</summary>
+    Private Shared Function View(ByVal screen As Form, ByVal scheme As String, ByVal frDate As Date, ByVal toDate As Date) As List(Of String)
+        Dim box As ComboBox = CType(screen.Controls("CboScheme"), ComboBox)
+        If scheme <> "" Then Pick(box, scheme)
+        CType(screen.Controls("DtpFrDate"), DateTimePicker).Value = frDate
+        CType(screen.Controls("DtpToDate"), DateTimePicker).Value = toDate
+        Return TaggingTests.Answering(Function(t) DialogResult.OK, Sub() CType(screen.Controls("CmdView"), Button).PerformClick())
+    End Function
+
+    <Fact>
+    Public Sub PendingDueListsTheInstalmentsAnAccountStillOwes()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 5, 9), 1000D, 2)   ' paid May and June
+        Dim screen As FrmSavPendingDueReport = Global.OBVITO.My.MyProject.Forms.FrmSavPendingDueReport
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            Assert.Equal({"No Records Found"}, View(screen, acc.SchemeName & "`" & acc.Scheme, New Date(2026, 5, 10), New Date(2026, 9, 30)).ToArray())
+            Assert.Empty(View(screen, "", New Date(2026, 5, 9), New Date(2026, 9, 30)))
+            Dim row As Integer = FindRow(screen.Msf, 1, acc.SavNo)
+            Assert.True(row > 0)
+            Assert.Equal(2, CInt(screen.Msf.Item(row, "PaidIns")))
+            Assert.Equal(5, CInt(screen.Msf.Item(row, "DueIns")))                 ' May to September
+            Assert.Equal(3000D, CDec(screen.Msf.Item(row, "PendingAmount")))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PendingGiftIssueLeavesOutTheAccountsGivenAGift()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim waiting As New Account(New Date(2026, 5, 11), 1000D, 3)
+        Dim given As New Account(New Date(2026, 5, 11), 1000D, 3)
+        Exec(conset.TRANDB, "insert into GiftTrans (Savno,SchemeCode,TranDate,RecIss,de) values (@v,@s,'2026-08-01','I','N')", P("@v", given.SavNo), P("@s", given.Scheme))
+        Dim screen As FrmSavPendingGiftIssueReport = Global.OBVITO.My.MyProject.Forms.FrmSavPendingGiftIssueReport
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            Assert.Equal({"No Records Found"}, View(screen, given.SchemeName & "`" & given.Scheme, New Date(2026, 5, 11), New Date(2026, 5, 11)).ToArray())
+            Assert.Empty(View(screen, "ALL", New Date(2026, 5, 11), New Date(2026, 5, 11)))
+            Dim row As Integer = FindRow(screen.Msf, 1, waiting.SavNo)
+            Assert.True(row > 0)
+            Assert.Equal(3000D, CDec(screen.Msf.Item(row, "PaidAmount")))
+            Assert.Equal(-1, FindRow(screen.Msf, 1, given.SavNo))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WeightReportTotalsTheWeightBoughtInTheRange()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 5, 12), 1200D, 3)
+        Exec(conset.TRANDB, "update SavTran set Weight=0.2 where SavNo=@v", P("@v", acc.SavNo))
+        Dim screen As FrmSavWeightReport = Global.OBVITO.My.MyProject.Forms.FrmSavWeightReport
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            Assert.Equal({"No Records Found"}, View(screen, acc.SchemeName & "`" & acc.Scheme, New Date(2026, 9, 1), New Date(2026, 9, 30)).ToArray())
+            Assert.Empty(View(screen, acc.SchemeName & "`" & acc.Scheme, New Date(2026, 6, 1), New Date(2026, 7, 31)))   ' June and July only
+            Dim g As C1.Win.C1FlexGrid.C1FlexGrid = screen.Msf
+            Assert.Equal(acc.SavNo, g.Item(1, "SavNo"))
+            Assert.Equal(2, CInt(g.Item(1, "Ins")))
+            Assert.Equal(0.4D, CDec(g.Item(1, "Weight")))
+            Assert.Equal(6000D, CDec(g.Item(1, "AvgRate")))
+            Assert.Equal("TOTAL", g.Item(2, "SavNo"))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ChitCollectorReportListsTheCollectorsReceipts()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 5, 13), 700D, 2)
+        Exec(conset.TRANDB, "update SavTran set ChitCollectorID=77 where SavNo=@v", P("@v", acc.SavNo))
+        Dim screen As FrmChitCollectorReport = Global.OBVITO.My.MyProject.Forms.FrmChitCollectorReport
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            Assert.Equal({"No Records Found"}, View(screen, acc.SchemeName & "`" & acc.Scheme, New Date(2026, 9, 1), New Date(2026, 9, 30)).ToArray())
+            Assert.Empty(View(screen, acc.SchemeName & "`" & acc.Scheme, New Date(2026, 5, 1), New Date(2026, 6, 30)))
+            Dim g As C1.Win.C1FlexGrid.C1FlexGrid = screen.Msf
+            Assert.Equal(77, CInt(g.Item(1, "CollectorID")))
+            Assert.Equal(acc.CusName, g.Item(1, "Name"))
+            Assert.Equal("TOTAL", g.Item(3, "SavNo"))
+            Assert.Equal(1400D, CDec(g.Item(3, "Amount")))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    ' ---- Savings transaction edit (MnuSavTransactionEdit) and online accept (MnuSavingsOnlineAccept) ----
+
+    <Fact>
+    Public Sub TranEditCorrectsAReceiptTheLedgerReadsBack()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 5, 14), 1000D, 2)
+        Dim screen As FrmSavTranEdit = Global.OBVITO.My.MyProject.Forms.FrmSavTranEdit
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            screen.TxtSavNo.Text = acc.SavNo
+            TaggingTests.Key(screen, "TxtSavNo_KeyDown", screen.TxtSavNo, Keys.Enter)
+            screen.Msf.Row = 2
+            TaggingTests.Key(screen, "Msf_KeyDown", screen.Msf, Keys.Enter)
+            Assert.Equal("2", screen.TxtNoIns.Text)
+            screen.TxtAmount.Text = "0"
+            Assert.Equal({"Invalid Amount"}, TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CmdSave.PerformClick()).ToArray())
+            screen.TxtAmount.Text = "1250"
+            Assert.Equal({"Edit Success"}, TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CmdSave.PerformClick()).ToArray())
+            Assert.Equal(1250D, CDec(MuaScreens.Scalar(conset.TRANDB, "select Amount from SavTran where SavNo=@v and No_Ins=2 and edi='Y'", P("@v", acc.SavNo))))
+        Finally
+            screen.Close()
+        End Try
+        Dim ledger As FrmSavCustomerLedger = OpenLedger(f)
+        Try
+            ledger.CboSavNo.Text = acc.SavNo
+            ledger.CboSavNo_KeyDown(ledger.CboSavNo, New KeyEventArgs(Keys.Enter))
+            Assert.Equal("2250.00", ledger.TxtTotAmount.Text)
+        Finally
+            ledger.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub OnlineAcceptLinksAClosedAccountToTheBillThatTookIt()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 5, 15), 1000D, 2)
+        Exec(conset.TRANDB, "update SavMaster set closed='Y',closeddate='2026-07-01' where SavNo=@v", P("@v", acc.SavNo))
+        Exec(conset.TRANDB, "insert into Collection (SavNo,Flag,RDate,RecIssNo,RefNo,Branch,YearControl,Node_Id,Amount,updated,de) values (@v,'CH','2026-07-02',4321,8765,1,'2627','0001',2000,'2026-07-02','N')", P("@v", acc.SavNo))
+        Dim screen As FrmSavingsOnlineAccept = Global.OBVITO.My.MyProject.Forms.FrmSavingsOnlineAccept
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            Assert.Equal({"No Records Found"}, View(screen, "", New Date(2026, 7, 3), New Date(2026, 7, 3)).ToArray())
+            View(screen, "", New Date(2026, 7, 2), New Date(2026, 7, 2))
+            screen.Msf.Row = FindRow(screen.Msf, 1, acc.SavNo)
+            TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CmdAccept.PerformClick())
+            Dim m As DataTable = MuaScreens.Rows(conset.TRANDB, "select OnLineAdjt,OnRefNo,OnRecIssNo from SavMaster where SavNo=@v", P("@v", acc.SavNo))
+            Assert.Equal("Y", m.Rows(0)("OnLineAdjt"))
+            Assert.Equal(8765, CInt(m.Rows(0)("OnRefNo"))) : Assert.Equal(4321, CInt(m.Rows(0)("OnRecIssNo")))
+            Assert.Equal(-1, FindRow(screen.Msf, 1, acc.SavNo))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    ' ---- The screens' key handling: self-close lines, the closing's sign-in, the name-wise filter ----
+
+    <Fact>
+    Public Sub NewSavingsSelfCloseLineIsWorkedOutAndTotalled()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As frmSavNewSavings = OpenNewSavings(f, 0)
+        Try
+            screen.TxtGrosswt.Text = "10" : screen.TxtLessWt.Text = "1"
+            screen.TxtTouch.Text = "91.6" : screen.TxtRate.Text = "6000"
+            Assert.Equal("8.244", screen.TxtPureWt.Text)
+            Assert.Equal("49464", screen.TxtAmt.Text)
+            TaggingTests.Key(screen, "SelfClose_KeyDown", screen.TxtAmt, Keys.Enter)
+            Assert.Equal(2, screen.C1FlexGrid3.Rows.Count)
+            Assert.Equal("8.244", screen.TxtGPureWt.Text)
+            Assert.Equal("", screen.TxtGrosswt.Text)
+            ' Refused: a line with no pure weight.
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "SelfClose_KeyDown", screen.TxtAmt, Keys.Enter))
+            Assert.Equal({"Invalid Pure Weight"}, seen.ToArray())
+            Assert.Equal(2, screen.C1FlexGrid3.Rows.Count)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ClosingSignsTheOperatorInByPassword()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As FrmSavClosing = OpenClosing(f, "SAVINGS CLOSING")
+        Try
+            TaggingTests.Invoke(screen, "cmdPwdClear_Click", screen.cmdPwdClear, EventArgs.Empty)
+            Assert.False(screen.PanelSavMast.Enabled)
+            TaggingTests.Invoke(screen, "Field_GotFocus", screen.TxtOper_Pass, EventArgs.Empty)
+            For Each k As Keys In {Keys.A, Keys.D, Keys.M, Keys.I, Keys.X}
+                TaggingTests.Key(screen, "TxtOper_Pass_KeyDown", screen.TxtOper_Pass, k)
+            Next
+            Assert.Equal({"Invalid Password"}, TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "TxtOper_Pass_KeyDown", screen.TxtOper_Pass, Keys.Enter)).ToArray())
+            For Each k As Keys In {Keys.A, Keys.D, Keys.M, Keys.I, Keys.N, Keys.Enter}
+                TaggingTests.Key(screen, "TxtOper_Pass_KeyDown", screen.TxtOper_Pass, k)
+            Next
+            Assert.True(screen.PanelSavMast.Enabled)
+            Assert.Equal("1", screen.lblUserCode.Text)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub NameWiseFilterListsTheValuesOfTheChosenColumn()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 5, 16), 1000D, 1)
+        Exec(conset.MAINDB, "update Customer set City=@c where cuscode=@k", P("@c", "VCITY" & acc.Scheme), P("@k", acc.CusCode))
+        Dim screen As FrmSavNameWiseReport = Global.OBVITO.My.MyProject.Forms.FrmSavNameWiseReport
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            Assert.Equal({"Invalid Selection"}, TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "CboFilter_KeyDown", screen.CboFilter, Keys.Enter)).ToArray())
+            TaggingTests.Key(screen, "CboFilter_KeyDown", screen.CboFilter, Keys.F1)
+            screen.CboFilter.SelectedItem = screen.CboFilter.Items.Cast(Of Object).First(Function(i) String.Equals(CStr(i), "City", StringComparison.OrdinalIgnoreCase))
+            TaggingTests.Key(screen, "CboFilter_KeyDown", screen.CboFilter, Keys.Enter)
+            Assert.Equal("ALL", screen.LstCell.Items(0).Text)
+            Assert.Contains(screen.LstCell.Items.Cast(Of ListViewItem), Function(i) i.Text.StartsWith("VCITY" & acc.Scheme))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    ' ---- Savings closed report (MnuSavingsClosed) ----
+
+    <Fact>
+    Public Sub SavingsClosedListsTheAccountsClosedInTheRange()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 9), 1000D, 3)
+        Exec(conset.TRANDB, "update SavMaster set closed='Y',closeddate='2026-08-17',CAmount=3000,CTotAmount=3000,CBranch=1 where SavNo=@v", P("@v", acc.SavNo))
+        Dim screen As FrmSavingsClosed = Global.OBVITO.My.MyProject.Forms.FrmSavingsClosed
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            screen.DtpFrDate.Value = New Date(2026, 8, 17) : screen.DtpToDate.Value = New Date(2026, 8, 17)
+            For Each item As ListViewItem In screen.CboBranch.Items
+                item.Checked = False
+            Next
+            Assert.Equal({"Invalid Branch Selection"}, TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CmdOk.PerformClick()).ToArray())
+            Check(screen.CboScheme, acc.Scheme)
+            Check(screen.CboBranch, 1)
+            TaggingTests.Answering(Function(t) DialogResult.No, Sub() screen.CmdOk.PerformClick())
+            Dim g As C1.Win.C1FlexGrid.C1FlexGrid = screen.MSF
+            Dim row As Integer = -1
+            For r As Integer = 0 To g.Rows.Count - 1
+                For c As Integer = 0 To g.Cols.Count - 1
+                    If Trim(g.Item(r, c) & "") = acc.SavNo Then row = r
+                Next
+            Next
+            Assert.True(row > 0)
         Finally
             screen.Close()
         End Try
