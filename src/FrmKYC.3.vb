@@ -12,7 +12,7 @@ Partial Public Class FrmKYC
                 If (Trim(.SelectedItems(0).SubItems(1).Text) <> "" And Val(.SelectedItems(0).SubItems(6).Text) > 0) Then
                     ' An open reader on the shared connection must be closed before the connection
                     ' is reset and reused.
-                    If MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()
+                    If MainForm.RSS IsNot Nothing AndAlso MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()
                     MainForm.StrSql = New SqlCommand("select (Select Top 1 AreaName from AreaMaster where AreaCode=b.AreaCode) AreaName,(Select Top 1 CusName from Customer where CusCode=b.AgentCode) AgentName,* from customer B where cuscode=" & Val(.SelectedItems(0).SubItems(6).Text), MainCon)
                     ' Any state other than Closed (0) is closed first, so Open always starts from
                     ' a closed connection.

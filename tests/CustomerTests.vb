@@ -479,6 +479,81 @@ Public Class CustomerTests
         End Try
     End Sub
 
+    ' ---- FrmKYC -------------------------------------------------------------------------------
+
+    <Fact>
+    Public Sub KycEntersACustomerWithTheFamilyWhomTheDetailFindsAndTheViewBringsBackToEdit()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        TaggingTests.PhotosForNativeGdi()
+        ' Adding needs the customers' picture folder (PICTUREPATH), which the screen reads as it loads.
+        Exec("DDDDDMAIN", "insert into PARAMCONTROL (paramcode,paramtext) values ('PICTUREPATH',@p)", P("@p", AppDomain.CurrentDomain.BaseDirectory & "photos"))
+        Dim screen As FrmKYC = Global.OBVITO.My.MyProject.Forms.FrmKYC
+        Try
+            OpenAsMenu(f, screen)
+        Finally
+            Exec("DDDDDMAIN", "delete from PARAMCONTROL where paramcode='PICTUREPATH'")
+        End Try
+        Try
+            screen.CmdAdd.PerformClick()
+            screen.CboSalutation.Text = "Mr" : screen.TxtName.Text = "KYC" & n : screen.TxtSo.Text = "RAMAN"
+            screen.TxtDoorNo.Text = "7" : screen.TxtAddress1.Text = "NORTH STREET" : screen.TxtCellNo.Text = "9000" & n
+            screen.CboCategory.Text = "CUSTOMER"
+            ' A person of the family with no name is refused; with one, listed.
+            Run(screen, "ChkCredit_KeyDown", screen.ChkCredit, Enter())
+            screen.cbomember.Text = "WIFE"
+            Using a As New Answers("OK")
+                Run(screen, "CboOccupation_KeyDown", screen.CboOccupation, Enter())
+                Assert.Contains("Please fill Member Name", a.Shown)
+            End Using
+            screen.TxtChildName.Text = "Latha" & n : screen.DtpChildDob.Text = "04-03-1990" : screen.CboBloodGroup.Text = "O+" : screen.CboOccupation.Text = "TEACHER"
+            Run(screen, "CboOccupation_KeyDown", screen.CboOccupation, Enter())
+            Assert.Equal(1, screen.ChildBirth.Items.Count)
+            Using New Answers("Yes", "No")
+                Run(screen, "CmdSave_Click", screen.CmdSave, EventArgs.Empty)
+            End Using
+            Dim cus As DataRow = Rows("DDDDDMAIN", "select cuscode,Cell,add1,KYCNo from Customer where CusName=@c", P("@c", "KYC" & n)).Rows.Cast(Of DataRow).Single()
+            Dim code As Decimal = CDec(cus("cuscode"))
+            Assert.Equal({"9000" & n, "NORTH STREET"}, {cus("Cell"), cus("add1")})
+            Assert.Equal(screen.TxtKYCNo.Text, CStr(cus("KYCNo")))
+            Dim member As DataRow = Rows("DDDDDMAIN", "select Person,PersonName,DateOfBirth,Occupation from CustomerDetails where CusCode=@c and PersonName=@m", P("@c", code), P("@m", "LATHA" & n)).Rows.Cast(Of DataRow).Single()
+            Assert.Equal({"WIFE", "LATHA" & n, "TEACHER"}, {member("Person"), member("PersonName"), member("Occupation")})
+            Assert.Equal(New Date(1990, 3, 4), member("DateOfBirth"))
+
+            ' In view the name lists the customer; picked, they come back to be edited, family and all.
+            screen.CmdView.PerformClick()
+            screen.TxtName.Text = "KYC" & n
+            Run(screen, "TxtName_KeyDown", screen.TxtName, Enter())
+            Assert.Equal(CStr(code), screen.cusflx.Items(0).SubItems(6).Text)
+            Run(screen, "cusflx_KeyDown", screen.cusflx, Enter())
+            Assert.Equal("9000" & n, screen.TxtCellNo.Text)
+            screen.TxtCellNo.Text = "9100" & n
+            ' Editing a customer is the right SK6.
+            Exec("DDDDDMAIN", "if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK6') insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK6',1,'Y','Y','Y')")
+            Using New Answers("Yes", "No")
+                Run(screen, "CmdSave_Click", screen.CmdSave, EventArgs.Empty)
+            End Using
+            Assert.Equal("9100" & n, Scalar("DDDDDMAIN", "select Cell from Customer where cuscode=@c", P("@c", code)))
+            Assert.Equal(1, CInt(Scalar("DDDDDMAIN", "select count(*) from CustomerDetails where CusCode=@c and PersonName=@m and isnull(de,'')<>'Y'", P("@c", code), P("@m", "LATHA" & n))))
+        Finally
+            screen.Close()
+        End Try
+        ' The customer detail finds the new customer by code, with a bill of theirs.
+        Dim code2 As Integer = CInt(Scalar("DDDDDMAIN", "select cuscode from Customer where CusName=@c", P("@c", "KYC" & n)))
+        Due(code2, n, New Date(2026, 6, 9), "I", 5000)
+        Dim detail As FrmCustomerDetail = Global.OBVITO.My.MyProject.Forms.FrmCustomerDetail
+        OpenAsMenu(f, detail)
+        Try
+            detail.DtpFrDate.Value = New Date(2026, 6, 1) : detail.DtpToDate.Value = New Date(2026, 6, 30)
+            detail.TxtCusID.Text = CStr(code2)
+            detail.CmdView.PerformClick()
+            Assert.Contains("KYC" & n, detail.LstAddress.Items.Cast(Of String))
+            Assert.Equal("5000.00", CStr(detail.Msf(RowsWith(detail.Msf, 6, "SALES").Single(), 7)))
+        Finally
+            detail.Close()
+        End Try
+    End Sub
+
     ' ---- FrmStaffTurnOverSummary ---------------------------------------------------------------
 
     <Fact>
