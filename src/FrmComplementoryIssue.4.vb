@@ -1,7 +1,7 @@
 Partial Public Class FrmComplementoryIssue
     Inherits System.Windows.Forms.Form
 
-    Private Sub Msf_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub Msf_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Msf.KeyDown
         ' Escape hides the grid and returns focus to CmdAdd.
         If e.KeyCode = Keys.Escape Then
             EntMode = 1

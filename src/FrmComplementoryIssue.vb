@@ -103,9 +103,11 @@ Partial Public Class FrmComplementoryIssue
     ''' Each form instance creates its own connection, adapter, command builder and table; none are
     ''' shared between instances.
     ''' </summary>
-    Public Con As New OleDb.OleDbConnection
+    ' Not made here: this screen never uses them, and Mono's OleDb cannot make a connection or
+    ' a command builder (it throws, and so does the finalizer of the half-made object).
+    Public Con As OleDb.OleDbConnection
     Public Ada1 As New OleDb.OleDbDataAdapter
-    Public cmd1 As New OleDb.OleDbCommandBuilder
+    Public cmd1 As OleDb.OleDbCommandBuilder
     Public Dt1 As New DataTable
     Public Row As DataRow
 

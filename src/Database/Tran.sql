@@ -5669,3 +5669,17 @@ CREATE TABLE WalkInRegister (
     uptime varchar(20) NULL
 )
 GO
+
+-- Area 10 (other sales documents): the complimentary issue's and receipt's rows, as
+-- FrmComplementoryIssue and FrmComplementoryReceipt write them (the GiftTrans columns, with the
+-- tag's kind, and the issue a receipt is against).
+if not exists (select name from syscolumns where id=object_id('ComplementTrans') and name='Pieces')
+ALTER TABLE ComplementTrans ADD Branch int NULL, refno int NULL, YearControl varchar(50) NULL, Amount decimal(20,2) NULL,
+    GrsWeight decimal(20,3) NULL, Pieces decimal(20,3) NULL, Weight decimal(20,3) NULL, dedated datetime NULL,
+    DelReason varchar(500) NULL, DeStaff int NULL, DeTime varchar(20) NULL, RecIss varchar(1) NULL, Procode int NULL,
+    SubCode int NULL, CusCode decimal(20,0) NULL, Node_Id varchar(50) NULL, Rate decimal(20,2) NULL, Remarks varchar(500) NULL,
+    CashCounterCode varchar(50) NULL, CategoryCode varchar(50) NULL, edi varchar(1) NULL, EntryPoint varchar(100) NULL,
+    Metal varchar(100) NULL, NetWeight decimal(20,3) NULL, Projectcode int NULL, PureWeight decimal(20,3) NULL,
+    Purity decimal(20,3) NULL, StockCategoryRep varchar(100) NULL, TagId varchar(50) NULL, NonTag varchar(1) NULL,
+    AgainstNo int NULL, updated datetime NULL, upstaff int NULL, uptime varchar(20) NULL
+GO

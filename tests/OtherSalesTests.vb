@@ -1,0 +1,124 @@
+Imports System.Data.SqlClient
+Imports OBVITO
+Imports Xunit
+
+' Other sales documents (issue 10): each screen opened as its menu handler opens it, behind the
+' licence check (StartTests.MainWindow), on the test's own rows.
+Public Class OtherSalesTests
+
+    ''' <summary>
+    ''' A gift of metal GOLD: stock type (purity 91.6), stock group, product group, product
+    ''' (category G) and sub-product "GIFT n" with rate 100, all under code n.
+    ''' </summary>
+    Private Shared Sub NewGift(ByVal n As Integer)
+        Exec("DDDDDMAIN", "insert into StockType (StockTypeCode,Metal_Code,StockType,Purity,Active) values (@n,1,@s,91.6,'Y')", P("@n", n), P("@s", "ST" & n))
+        Exec("DDDDDMAIN", "insert into StockGroup (StockGroupCode,StockTypeCode,StockGroup,Active) values (@n,@n,@s,'Y')", P("@n", n), P("@s", "SG" & n))
+        Exec("DDDDDMAIN", "insert into ProductGroup (Productgroupcode,StockGroupCode,ProductGroup,Active) values (@n,@n,@s,'Y')", P("@n", n), P("@s", "PG" & n))
+        Exec("DDDDDMAIN", "insert into Product (Procode,ProductGroupCode,ProName,Metal,Category,Active) values (@n,@n,@s,'Y','G','Y')", P("@n", n), P("@s", "PR" & n))
+        Exec("DDDDDMAIN", "insert into SubProduct (SubCode,Procode,SubProName,SubShName,Rate,Active) values (@n,@n,@s,@s,100,'Y')", P("@n", n), P("@s", "GIFT " & n))
+    End Sub
+
+    <Fact>
+    Public Sub ComplimentaryIssueIsSavedReportedAndReceivedBack()
+        Dim f As MainForm = StartTests.MainWindow()
+        TaggingTests.PhotosForNativeGdi()
+        Dim n As Integer = Unique()
+        NewGift(n)
+        Exec(conset.TRANDB, "insert into Taged (TagId,Procode,SubCode,Pieces,GrsWeight,RateID,RDate,Branch,de) values (@t,@n,@n,1,2.5,100,'2026-04-01',1,'N')", P("@t", "CT" & n), P("@n", n))
+        Exec(conset.MAINDB, "insert into Customer (CusCode,CusName,Cell) values (@n,@c,'9000000000')", P("@n", n), P("@c", "CUST" & n))
+        Exec(conset.TRANDB, "insert into Sales (BillNo,TCusCode,RDate,de) values (@b,@n,'2026-04-01','N')", P("@b", "CB" & n), P("@n", n))
+        Dim screen As FrmComplementoryIssue = Global.OBVITO.My.MyProject.Forms.FrmComplementoryIssue
+        OpenAsMenu(f, screen)
+        Dim IssueNo As Integer
+        Try
+            screen.TxtBillNo.Text = "1`CB" & n   ' as the F1 list gives it: sales number`bill number
+            Run(screen, "TxtBillNo_KeyDown", screen.TxtBillNo, Enter())
+            Assert.Equal("CUST" & n, screen.TxtNames.Text)
+            screen.TxtTagNo.Text = "CT" & n
+            Run(screen, "TxtTagNo_KeyDown", screen.TxtTagNo, Enter())
+            ' Pieces, then weight: Enter on the pieces goes on to the weight and the rate (2.5 x 100).
+            screen.TxtWt.Text = "2.5"
+            screen.TxtPieces.Text = "1"
+            Run(screen, "TxtPieces_KeyDown", screen.TxtPieces, Enter())
+            Run(screen, "TxtAmount_KeyDown", screen.TxtAmount, Enter())
+            Assert.Equal("250", screen.TxtTotGiftValue.Text)
+            Using a As New Answers("Yes")
+                screen.CmdSave.PerformClick()
+                Assert.Contains(a.Shown, Function(s) s.StartsWith("Issue No : "))
+            End Using
+            Dim Issue As DataTable = Rows(conset.TRANDB, "select RecIssNo,Pieces,GrsWeight,Amount,CusCode,TagId,Metal from ComplementTrans where SavNo=@b and RecIss='I'", P("@b", "CB" & n))
+            Assert.Equal(1, Issue.Rows.Count)
+            Assert.Equal(250D, CDec(Issue.Rows(0)("Amount")))
+            Assert.Equal(CDec(n), CDec(Issue.Rows(0)("CusCode")))
+            Assert.Equal("CT" & n, Issue.Rows(0)("TagId"))
+            IssueNo = CInt(Issue.Rows(0)("RecIssNo"))
+            Assert.Equal(0, screen.LstGift.Items.Count)
+            ' A second issue against the same bill is refused.
+            screen.TxtBillNo.Text = "1`CB" & n   ' as the F1 list gives it: sales number`bill number
+            Using a As New Answers("OK")
+                Run(screen, "TxtBillNo_KeyDown", screen.TxtBillNo, Enter())
+                Assert.StartsWith("Complement Already Issue in this BillNo", a.Shown(0))
+            End Using
+        Finally
+            screen.Close()
+        End Try
+
+        Dim IssueDate As Date = CDate(Scalar(conset.TRANDB, "select TranDate from ComplementTrans where SavNo=@b", P("@b", "CB" & n)))
+        Dim rep As FrmComplementoryReport = Global.OBVITO.My.MyProject.Forms.FrmComplementoryReport
+        OpenAsMenu(f, rep)
+        Try
+            rep.DtpFrDate.Value = IssueDate : rep.DtpToDate.Value = IssueDate
+            rep.CboBranch.Text = "" : rep.cboMetal.Text = ""
+            rep.CmdView.PerformClick()
+            Dim row As Integer = -1
+            For r As Integer = 1 To rep.Msf.Rows.Count - 1
+                If CStr(rep.Msf(r, "Name") & "") = "GIFT " & n Then row = r
+            Next
+            Assert.True(row > 0)
+            Assert.Equal(1.0, CDbl(rep.Msf(row, "IPcs")))
+            Assert.Equal(250.0, CDbl(rep.Msf(row, "IAmt")))
+            Assert.Equal(-1.0, CDbl(rep.Msf(row, "BalPcs")))
+        Finally
+            rep.Close()
+        End Try
+
+        Dim rec As FrmComplementoryReceipt = Global.OBVITO.My.MyProject.Forms.FrmComplementoryReceipt
+        OpenAsMenu(f, rec)
+        Try
+            rec.TxtIssueNo.Text = CStr(IssueNo)
+            Run(rec, "TxtIssueNo_KeyDown", rec.TxtIssueNo, Enter())
+            Assert.Equal(1, rec.LstGift.Items.Count)
+            Using a As New Answers("Yes")
+                rec.CmdSave.PerformClick()
+            End Using
+            Assert.Equal(250D, CDec(Scalar(conset.TRANDB, "select Amount from ComplementTrans where RecIss='R' and AgainstNo=@i", P("@i", IssueNo))))
+            ' The same issue cannot be received twice.
+            rec.TxtIssueNo.Text = CStr(IssueNo)
+            Using a As New Answers("OK")
+                Run(rec, "TxtIssueNo_KeyDown", rec.TxtIssueNo, Enter())
+                Assert.StartsWith("Already Received", a.Shown(0))
+            End Using
+            Assert.Equal(0, rec.LstGift.Items.Count)
+        Finally
+            rec.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ComplimentaryIssueRefusesToSaveWithoutAGift()
+        Dim f As MainForm = StartTests.MainWindow()
+        TaggingTests.PhotosForNativeGdi()
+        Dim screen As FrmComplementoryIssue = Global.OBVITO.My.MyProject.Forms.FrmComplementoryIssue
+        OpenAsMenu(f, screen)
+        Try
+            Dim before As Integer = CInt(Scalar(conset.TRANDB, "select count(*) from ComplementTrans"))
+            Using a As New Answers("Yes", "OK")
+                screen.CmdSave.PerformClick()
+                Assert.Equal("Invalid Gift", a.Shown(a.Shown.Count - 1))
+            End Using
+            Assert.Equal(before, CInt(Scalar(conset.TRANDB, "select count(*) from ComplementTrans")))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+End Class
