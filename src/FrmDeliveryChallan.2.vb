@@ -10,7 +10,7 @@ Partial Public Class FrmDeliveryChallan
     ''' Runs each time the form becomes the active window, so it may run many times while the form
     ''' is open.
     ''' </summary>
-    Private Sub FrmDeliveryChallan_Activated(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub FrmDeliveryChallan_Activated(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Activated
         ' KeyPreview sends key events to the form before the focused control, so form-level key
         ' handlers see each keystroke first. Setting it again on later activations changes
         ' nothing.

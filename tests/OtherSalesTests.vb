@@ -121,4 +121,71 @@ Public Class OtherSalesTests
             screen.Close()
         End Try
     End Sub
+    ''' <summary>
+    ''' A dealer n (Customer of category DEALER with its account head) and a product n whose category
+    ''' has a purchase ledger code, with sub-product "SP n".
+    ''' </summary>
+    Private Shared Sub NewDealerAndProduct(ByVal n As Integer)
+        Exec(conset.MAINDB, "insert into Customer (CusCode,CusName,Category) values (@n,@c,'DEALER')", P("@n", n), P("@c", "PARTY " & n))
+        Exec(conset.TRANDB, "insert into AcHeadMaster (CusCode,Purity,de) values (@n,100,'N')", P("@n", n))
+        Exec(conset.MAINDB, "insert into Category (CategoryCode,CategoryName,PurchaseCode,PurTaxCode,PTax,Active) values (@c,@c,1,2,3,'Y')", P("@c", "C" & n))
+        Exec(conset.MAINDB, "insert into Product (Procode,ProName,Metal,Category,SubPro,Active) values (@n,@p,'G',@c,'Y','Y')", P("@n", n), P("@p", "PR" & n), P("@c", "C" & n))
+        Exec(conset.MAINDB, "insert into SubProduct (SubCode,Procode,SubProName,SubShName,Active) values (@n,@n,@s,@s,'Y')", P("@n", n), P("@s", "SP " & n))
+    End Sub
+
+    <Fact>
+    Public Sub DeliveryChallanIsSavedAndShownInThePartyLedger()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        NewDealerAndProduct(n)
+        Dim screen As FrmDeliveryChallan = Global.OBVITO.My.MyProject.Forms.FrmDeliveryChallan
+        OpenAsMenu(f, screen)
+        Try
+            screen.CmbParty.Text = "PARTY " & n & "`" & n
+            Run(screen, "CmbParty_KeyDown", screen.CmbParty, Enter())
+            screen.CboRecIss.Text = "ISSUE"
+            screen.TxtBillNo.Text = "INV" & n
+            screen.CmbProduct.Text = "PR" & n & "`" & n
+            screen.CmbSubProduct.Text = "SP " & n & "`" & n
+            screen.TxtPieces.Text = "1" : screen.TxtWeight.Text = "10" : screen.TxtLessWt.Text = "0.5"
+            Run(screen, "TxtLessWt_KeyDown", screen.TxtLessWt, Enter())
+            Assert.Equal("9.500", screen.TxtNetWt.Text)
+            screen.TxtPurity.Text = "92" : screen.TxtPureWeight.Text = "8.740" : screen.TxtRate.Text = "5000" : screen.TxtAmount.Text = "43700"
+            Run(screen, "TxtRemarks_KeyDown", screen.TxtRemarks, Enter())
+            Assert.Equal(1, screen.LstAdd.Items.Count)
+            Using a As New Answers("Yes")
+                Run(screen, "CmbProduct_KeyDown", screen.CmbProduct, New KeyEventArgs(Keys.Escape))
+                Assert.Contains(a.Shown, Function(s) s.StartsWith("Challan No : "))
+            End Using
+            Dim Row As DataTable = Rows(conset.TRANDB, "select RecIss,InvoiceNo,NetWeight,PureWeight,Amount,flag,rdate from DeliveryChallan where cuscode=@n", P("@n", n))
+            Assert.Equal(1, Row.Rows.Count)
+            Assert.Equal("I", Row.Rows(0)("RecIss"))
+            Assert.Equal("INV" & n, Row.Rows(0)("InvoiceNo"))
+            Assert.Equal(9.5D, CDec(Row.Rows(0)("NetWeight")))
+            Assert.Equal(43700D, CDec(Row.Rows(0)("Amount")))
+            Assert.Equal(0, screen.LstAdd.Items.Count)
+
+            ' The party ledger of the day lists the challan under the party.
+            screen.CmbParty.Text = "PARTY " & n & "`" & n
+            screen.DtpFrDate.Value = CDate(Row.Rows(0)("rdate")) : screen.DtpToDate.Value = CDate(Row.Rows(0)("rdate"))
+            Using a As New Answers("Yes", "No")
+                screen.cmdReport.PerformClick()
+                Assert.Equal({"Filter Party"}, a.Shown)   ' and no error of its statements
+            End Using
+            Dim Found As Boolean = False
+            For r As Integer = 1 To screen.Msf.Rows.Count - 1
+                If CStr(screen.Msf(r, 0) & "") = "SP " & n Then Found = True : Assert.Equal("8.740", screen.Msf(r, 7))
+            Next
+            Assert.True(Found)
+
+            ' Ending an entry with nothing in it saves nothing.
+            Using a As New Answers("OK")
+                Run(screen, "CmbProduct_KeyDown", screen.CmbProduct, New KeyEventArgs(Keys.Escape))
+                Assert.Equal("No Items To Save", a.Shown(a.Shown.Count - 1))
+            End Using
+            Assert.Equal(1, CInt(Scalar(conset.TRANDB, "select count(*) from DeliveryChallan where cuscode=@n", P("@n", n))))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
 End Class

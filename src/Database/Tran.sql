@@ -16,11 +16,7 @@ CREATE TABLE AcHeadMaster (
     Metals varchar(100) NULL,
     AcSubGroup varchar(100) NULL,
     DealerSeal varchar(100) NULL,
-    RecIss varchar(1) NULL,
-    Amount decimal(20,2) NULL,
-    Pureweight decimal(20,3) NULL,
     AcSubLedgroup varchar(100) NULL,
-    ConvertString varchar(500) NULL,
     cusname varchar(100) NULL,
     Rdate datetime NULL,
     Category varchar(100) NULL,
@@ -5682,4 +5678,9 @@ ALTER TABLE ComplementTrans ADD Branch int NULL, refno int NULL, YearControl var
     Metal varchar(100) NULL, NetWeight decimal(20,3) NULL, Projectcode int NULL, PureWeight decimal(20,3) NULL,
     Purity decimal(20,3) NULL, StockCategoryRep varchar(100) NULL, TagId varchar(50) NULL, NonTag varchar(1) NULL,
     AgainstNo int NULL, updated datetime NULL, upstaff int NULL, uptime varchar(20) NULL
+GO
+-- ...and the delivery challan's columns that its party ledger (cmdReport_Click) reads.
+if not exists (select name from syscolumns where id=object_id('DeliveryChallan') and name='RecIssType')
+ALTER TABLE DeliveryChallan ADD ChqNo varchar(50) NULL, Chqdate datetime NULL, IssBranch int NULL, Node_ID varchar(50) NULL,
+    RecIssType varchar(100) NULL
 GO
