@@ -4,7 +4,7 @@ Partial Public Class FrmDeaSales
     Inherits System.Windows.Forms.Form
 
     '*------------ CLICK PROCEDURE ------------*
-    Private Sub cmdAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAdd.Click
         CboBranch.SelectionLength = 0
         CboTrantype.SelectionLength = 0
         EntMode = 1
@@ -187,7 +187,7 @@ Partial Public Class FrmDeaSales
     ''' <summary>
     ''' Highlights the party box while it has focus.
     ''' </summary>
-    Private Sub CmbParty_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CmbParty_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbParty.Enter
         BackColorSk(sender, 1)
     End Sub
 

@@ -2,29 +2,29 @@ Imports System.Data.SqlClient
 Partial Public Class FrmDeaSales
     Inherits System.Windows.Forms.Form
 
-    Private Sub CboSize_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboSize_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboSize.Leave
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub TxtPieces_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtPieces_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtPieces.Enter
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub TxtPieces_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub TxtPieces_KeyDown(sender As Object, e As KeyEventArgs) Handles TxtPieces.KeyDown
         If e.KeyCode = Keys.Enter Then
             TxtWeight.Focus()
         End If
     End Sub
 
-    Private Sub TxtPieces_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtPieces_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtPieces.Leave
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub TxtWeight_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtWeight_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtWeight.Enter
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub TxtWeight_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub TxtWeight_KeyDown(sender As Object, e As KeyEventArgs) Handles TxtWeight.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' Zero weight needs explicit confirmation. No is the default button, so pressing Enter
             ' again declines.
@@ -37,7 +37,7 @@ Partial Public Class FrmDeaSales
         End If
     End Sub
 
-    Private Sub TxtWeight_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtWeight_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtWeight.Leave
         BackColorSk(sender, 0)
     End Sub
 

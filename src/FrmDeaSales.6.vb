@@ -4,13 +4,13 @@ Partial Public Class FrmDeaSales
 
     Public WithEvents cmdExit As System.Windows.Forms.Button
 
-    Private Sub cmdExitV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdExitV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExitV.Click
         Frame1.Visible = True : FrameView.Visible = False
     End Sub
-    Private Sub CmbPartyv_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CmbPartyv_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbPartyv.Enter
         BackColorSk(sender, 1)
     End Sub
-    Private Sub CmbPartyv_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CmbPartyv_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CmbPartyv.KeyDown
         Dim CmbSupVack As ComboBox
         If e.KeyCode = Keys.Enter Then
             DtpFrDate.Focus()
@@ -35,26 +35,26 @@ Partial Public Class FrmDeaSales
         End If
     End Sub
 
-    Private Sub CmbPartyv_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CmbPartyv_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbPartyv.Leave
         BackColorSk(sender, 0)
     End Sub
-    Private Sub CmbPartyv_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CmbPartyv_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmbPartyv.SelectedIndexChanged
 
     End Sub
-    Private Sub DtpFrDate_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub DtpFrDate_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpFrDate.KeyDown
         If e.KeyCode = Keys.Enter Then DtpToDate.Focus()
     End Sub
-    Private Sub DtpFrDate_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DtpFrDate_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DtpFrDate.ValueChanged
 
     End Sub
-    Private Sub DtpToDate_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub DtpToDate_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpToDate.KeyDown
         If e.KeyCode = Keys.Enter Then cmdViewV.Focus()
     End Sub
-    Private Sub DtpToDate_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DtpToDate_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DtpToDate.ValueChanged
 
     End Sub
 
-    Private Sub cmdViewV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdViewV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdViewV.Click
         Dim Dtadapt As SqlDataAdapter, DtSet As DataSet, i As Integer
         Dim Str1 As String, DtTrans As SqlConnection, AcCode As Double
         AcCode = Val(SKPARAMCONTROL("DTRANSFERACCODE", "ParamLong"))
@@ -124,12 +124,12 @@ Partial Public Class FrmDeaSales
         End With
 
     End Sub
-    Private Sub TxtSearch_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtSearch_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtSearch.Enter
 
         BackColorSk(sender, 1)
 
     End Sub
-    Private Sub TxtSearch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TxtSearch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtSearch.KeyDown
         Dim SelectCmd As String, SearchStr As String, DSearchCon As SqlConnection, DaSt As SqlDataAdapter
         Dim DsSt As DataSet, StrFind As String, BackD As Drawing.Color
         If e.KeyCode = Keys.Down Then
@@ -284,19 +284,19 @@ Partial Public Class FrmDeaSales
             VFrmItemMaster = True
         End If
     End Sub
-    Private Sub TxtSearch_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TxtSearch_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtSearch.KeyPress
         ' Typed characters are upper-cased before they reach the box, so the search text is always
         ' in capitals.
         e.KeyChar = UCase(Chr(Asc(e.KeyChar)))
     End Sub
 
-    Private Sub TxtSearch_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtSearch_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtSearch.Leave
         Dim BackD As Drawing.Color
         TxtSearch.BackColor = Color.White
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub TxtSearch_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TxtSearch_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtSearch.TextChanged
         Dim i As Integer = 0
         Dim SearchStr As String
         Dim j As Integer
@@ -377,7 +377,7 @@ Partial Public Class FrmDeaSales
             End With
         End If
     End Sub
-    Private Sub DataProducts_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub DataProducts_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataProducts.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' The chosen product is handed on in the same "Name`Code" form used by the party
             ' combo.

@@ -3,7 +3,7 @@ Partial Public Class FrmDeaSales
     Inherits System.Windows.Forms.Form
 
 
-    Private Sub CmbSubProduct_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CmbSubProduct_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CmbSubProduct.KeyDown
         If e.KeyCode = Keys.Enter Then
             DataProducts.Visible = False
             TxtSearch.Visible = False
@@ -47,26 +47,26 @@ Partial Public Class FrmDeaSales
     End Sub
 
 
-    Private Sub CmbProduct_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CmbProduct_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmbProduct.Enter
         BackColorSk(sender, 1)
     End Sub
 
 
-    Private Sub CmbSubProduct_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CmbSubProduct_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmbSubProduct.Enter
         BackColorSk(sender, 1)
         TxtSearch.Visible = True : TxtSearch.Focus()
     End Sub
 
-    Private Sub CmbProduct_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CmbProduct_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmbProduct.Leave
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub CmbSubProduct_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CmbSubProduct_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmbSubProduct.Leave
         BackColorSk(sender, 0)
     End Sub
 
 
-    Private Sub CmbProduct_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CmbProduct_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CmbProduct.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' With no backtick, InStr returns 0 and Mid starts at 1, so the whole text is read as
             ' the code.

@@ -128,7 +128,7 @@ Public Class OtherSalesTests
     Private Shared Sub NewDealerAndProduct(ByVal n As Integer)
         Exec(conset.MAINDB, "insert into Customer (CusCode,CusName,Category) values (@n,@c,'DEALER')", P("@n", n), P("@c", "PARTY " & n))
         Exec(conset.TRANDB, "insert into AcHeadMaster (CusCode,Purity,de) values (@n,100,'N')", P("@n", n))
-        Exec(conset.MAINDB, "insert into Category (CategoryCode,CategoryName,PurchaseCode,PurTaxCode,PTax,Active) values (@c,@c,1,2,3,'Y')", P("@c", "C" & n))
+        Exec(conset.MAINDB, "insert into Category (CategoryCode,CategoryName,PurchaseCode,PurTaxCode,SalesCode,SalTaxCode,PTax,Active) values (@c,@c,1,2,3,4,3,'Y')", P("@c", "C" & n))
         Exec(conset.MAINDB, "insert into Product (Procode,ProName,Metal,Category,SubPro,Active) values (@n,@p,'G',@c,'Y','Y')", P("@n", n), P("@p", "PR" & n), P("@c", "C" & n))
         Exec(conset.MAINDB, "insert into SubProduct (SubCode,Procode,SubProName,SubShName,Active) values (@n,@n,@s,@s,'Y')", P("@n", n), P("@s", "SP " & n))
     End Sub
@@ -184,6 +184,46 @@ Public Class OtherSalesTests
                 Assert.Equal("No Items To Save", a.Shown(a.Shown.Count - 1))
             End Using
             Assert.Equal(1, CInt(Scalar(conset.TRANDB, "select count(*) from DeliveryChallan where cuscode=@n", P("@n", n))))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+    <Fact>
+    Public Sub DealerSaleVoucherIsSavedWithItsStockIssue()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        NewDealerAndProduct(n)
+        Exec(conset.MAINDB, "insert into StyleMaster (StyleCode,StyleName,Active) values (@n,@s,'Y'); insert into SizeMaster (SizeCode,SizeName,Active) values (@n,@s,'Y')", P("@n", n), P("@s", "D" & n))
+        Exec(conset.MAINDB, "if not exists (select * from PARAMCONTROL where ParamCode='CASHCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('CASHCODE',1)")
+        Dim screen As FrmDeaSales = Global.OBVITO.My.MyProject.Forms.FrmDeaSales
+        OpenAsMenu(f, screen)
+        Try
+            screen.CmbParty.Text = "PARTY " & n & "`" & n
+            Run(screen, "CmbParty_KeyDown", screen.CmbParty, Enter())
+            Assert.Equal("PARTY " & n, screen.LstAddress.Columns(0).Text)
+            screen.CmbProduct.Text = "PR" & n & "`" & n
+            screen.CmbSubProduct.Text = "SP " & n & "`" & n
+            screen.CboStyle.Text = "D" & n : screen.CboSize.Text = "D" & n
+            screen.TxtPieces.Text = "2" : screen.TxtWeight.Text = "12.5"
+            Run(screen, "TxtWeight_KeyDown", screen.TxtWeight, Enter())
+            Assert.Equal(2, screen.Msf.Rows.Count)
+            Assert.Equal("12.500", screen.TxtCloWt.Text)
+            Using a As New Answers("Yes")
+                screen.cmdSave.PerformClick()
+                Assert.Contains(a.Shown, Function(s) s.StartsWith("Issue No : "))
+            End Using
+            Dim Row As DataTable = Rows(conset.TRANDB, "select RecIss,Weight,Pieces,flag,EntryPoint from DPurchase where CusCode=@n and isnull(de,'')<>'Y'", P("@n", n))
+            Assert.True(Row.Rows.Count >= 1)
+            Assert.Equal("I", Row.Rows(0)("RecIss"))
+            Assert.Equal(12.5D, CDec(Row.Rows(0)("Weight")))
+            Assert.Equal(-2D, CDec(Scalar(conset.TRANDB, "select sum(case when RecIss='R' then Pieces else -Pieces end) from NonTaged where SubCode=@n and isnull(de,'')<>'Y'", P("@n", n))))
+            ' A size that is not in the size master is refused.
+            screen.CboSize.Text = "NO SUCH SIZE " & n
+            Using a As New Answers("OK")
+                Run(screen, "TxtWeight_KeyDown", screen.TxtWeight, Enter())
+                Assert.Equal("Invalid Size", a.Shown(a.Shown.Count - 1))
+            End Using
+            Assert.Equal(1, screen.Msf.Rows.Count)
         Finally
             screen.Close()
         End Try
