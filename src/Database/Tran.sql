@@ -5666,6 +5666,84 @@ CREATE TABLE WalkInRegister (
 )
 GO
 
+-- Area i15 (tagging, purchase and branch transfer): the untagged stock keeps the stock time,
+-- branch and company as the tags do; barcode generation lists and writes them.
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='NonTaged' and COLUMN_NAME='StockTime')
+ALTER TABLE NonTaged ADD StockTime varchar(20) NULL, StockBranch int NULL, StockCompCode varchar(50) NULL
+GO
+
+-- Estimates and order estimates (area 11): columns that the estimate's tag lookup reads from the
+-- tag's stones, as it reads them from the tag.
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='TagStone' and COLUMN_NAME='Certificate')
+ALTER TABLE TagStone ADD Certificate varchar(100) NULL, PurRate decimal(20,2) NULL
+GO
+
+-- The order estimate's lines and stones: the columns its save writes, as the order delivery
+-- stages them in EstSalesTmp and EstSalesStoneTmp.
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='EstSales' and COLUMN_NAME='BillDate')
+ALTER TABLE EstSales ADD BillDate datetime NULL, CDiscPer decimal(20,3) NULL, Certificate varchar(100) NULL, Counter int NULL, CusCode decimal(20,0) NULL, DiamondPcs decimal(20,3) NULL, DiamondWt decimal(20,3) NULL, DiaWt decimal(20,3) NULL, DiaWtGm decimal(20,3) NULL, DiscRemarks varchar(500) NULL, DueDate datetime NULL, edi varchar(1) NULL, EntryPoint varchar(100) NULL, Home varchar(100) NULL, Maker int NULL, PC decimal(20,2) NULL, ProjectCode int NULL, PureWeight decimal(20,3) NULL, RateId decimal(20,2) NULL, Release varchar(100) NULL, SalesCode int NULL, SEstNo int NULL, SizeCode int NULL, STaxCode int NULL, StnWtCt decimal(20,3) NULL, StnWtGm decimal(20,3) NULL, StonePcs decimal(20,3) NULL, StoneWt decimal(20,3) NULL, TagDiamondAmt decimal(20,2) NULL, TagDiamondPcs decimal(20,3) NULL, TagDiaWt decimal(20,3) NULL, Tagnetweight decimal(20,3) NULL, TagNo int NULL, TagPieces decimal(20,3) NULL, TagRateid decimal(20,2) NULL, TagStnWt decimal(20,3) NULL, TagStoneAmt decimal(20,2) NULL, TagStonePcs decimal(20,3) NULL, TotalBeforeDisc decimal(20,2) NULL, updated datetime NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='EstSalesStone' and COLUMN_NAME='BillDate')
+ALTER TABLE EstSalesStone ADD BillDate datetime NULL, Categorycode varchar(50) NULL, CDiscPer decimal(20,3) NULL, Certificate varchar(100) NULL, Counter int NULL, CusCode decimal(20,0) NULL, DiamondTax decimal(20,2) NULL, DiamondWt decimal(20,3) NULL, DiaStnWtGm decimal(20,3) NULL, DiscRemarks varchar(500) NULL, DueDate datetime NULL, edi varchar(1) NULL, EntryPoint varchar(100) NULL, Home varchar(100) NULL, Maker int NULL, PC decimal(20,2) NULL, ProjectCode int NULL, PureWeight decimal(20,3) NULL, RateId decimal(20,2) NULL, Release varchar(100) NULL, SalesCode int NULL, SizeCode int NULL, STaxCode int NULL, StoneProCode int NULL, StoneTax decimal(20,2) NULL, StoneWt decimal(20,3) NULL, StSizeCode int NULL, StTagType int NULL, TagNo int NULL, TotalBeforeDisc decimal(20,2) NULL, updated datetime NULL
+-- Sales bill (area S): the Sales columns that the bill's sales return (FillSR) reads back from
+-- the line it returns, and the JewelOrder columns that its Show lists bookings by (and
+-- JewelOrderEst, which the repair estimate fills with JewelOrder's columns), added to tables
+-- that lack them.
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='Certificate')
+ALTER TABLE Sales ADD Certificate varchar(100) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='DiaWt')
+ALTER TABLE Sales ADD DiaWt decimal(20,3) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='DiaWtGm')
+ALTER TABLE Sales ADD DiaWtGm decimal(20,3) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='StnWtCt')
+ALTER TABLE Sales ADD StnWtCt decimal(20,3) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='StnWtGm')
+ALTER TABLE Sales ADD StnWtGm decimal(20,3) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='TagNo')
+ALTER TABLE Sales ADD TagNo int NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='PPrg')
+ALTER TABLE Sales ADD PPrg varchar(1) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='PPurity')
+ALTER TABLE Sales ADD PPurity decimal(20,3) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='PRate')
+ALTER TABLE Sales ADD PRate decimal(20,2) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='WholeSale3')
+ALTER TABLE Sales ADD WholeSale3 decimal(20,2) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrder' and COLUMN_NAME='EntryPoint')
+ALTER TABLE JewelOrder ADD EntryPoint varchar(100) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrder' and COLUMN_NAME='UpDated')
+ALTER TABLE JewelOrder ADD UpDated datetime NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrder' and COLUMN_NAME='CrSalesMan')
+ALTER TABLE JewelOrder ADD CrSalesMan int NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrder' and COLUMN_NAME='RefSalesMan')
+ALTER TABLE JewelOrder ADD RefSalesMan int NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrderEst' and COLUMN_NAME='EntryPoint')
+ALTER TABLE JewelOrderEst ADD EntryPoint varchar(100) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrderEst' and COLUMN_NAME='UpDated')
+ALTER TABLE JewelOrderEst ADD UpDated datetime NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrderEst' and COLUMN_NAME='CrSalesMan')
+ALTER TABLE JewelOrderEst ADD CrSalesMan int NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrderEst' and COLUMN_NAME='RefSalesMan')
+ALTER TABLE JewelOrderEst ADD RefSalesMan int NULL
+GO
+
 -- Area 10 (other sales documents): the complimentary issue's and receipt's rows, as
 -- FrmComplementoryIssue and FrmComplementoryReceipt write them (the GiftTrans columns, with the
 -- tag's kind, and the issue a receipt is against).
