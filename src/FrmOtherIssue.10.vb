@@ -1,5 +1,4 @@
 Imports System.Data.SqlClient
-Imports Interop
 
 Partial Public Class FrmOtherIssue
     Inherits System.Windows.Forms.Form

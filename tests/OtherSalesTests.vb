@@ -228,4 +228,65 @@ Public Class OtherSalesTests
             screen.Close()
         End Try
     End Sub
+    ''' <summary>
+    ''' A gold item n (SalesReportTests.Item) whose category has its ledger codes, the rate of the
+    ''' day 5000 a gram, a staff S{n}, and its tag T{n} of 10 g in stock at branch 1.
+    ''' </summary>
+    Private Shared Function TaggedItem(ByVal n As Integer, ByVal day As Date) As String
+        SalesReportTests.Item(n)
+        Exec(conset.MAINDB, "insert into Category (Categorycode,CategoryName,Tax,SalesCode,SalTaxCode,PurchaseCode,PurTaxCode,Active) values (@c,@c,3,@n,@n,@n,@n,'Y')", P("@c", "C" & n), P("@n", n))
+        Exec(conset.MAINDB, "update Product set Category=@c where Procode=@n", P("@c", "C" & n), P("@n", n))
+        Exec(conset.MAINDB, "insert into MarketRate (IDate,StockTypeCode,SRate,CRate,de) values (@d,@n,5000,4500,'N')", P("@d", day), P("@n", n))
+        Exec(conset.MAINDB, "insert into Operator (Oper_Code,Oper_ShName,OperName,CusCode,de,Retd) values (@n,@s,@s,@n,'N','N')", P("@n", n), P("@s", "S" & n))
+        Exec(conset.TRANDB, "insert into Taged (TagId,SubCode,Procode,Branch,Pieces,GrsWeight,NetWeight,RDate,de) values (@t,@n,@n,1,1,10,10,@d,'N')", P("@t", "T" & n), P("@n", n), P("@d", day))
+        Return "T" & n
+    End Function
+
+    <Fact>
+    Public Sub OtherIssueIsSavedAndShownAgain()
+        Dim f As MainForm = StartTests.MainWindow()
+        TaggingTests.PhotosForNativeGdi()
+        Dim n As Integer = Unique()
+        Dim tag As String = TaggedItem(n, CDate(Scalar(conset.TRANDB, "select max(CurDate) from DateSession where ProjectCode=4")))
+        Dim s As FrmOtherIssue = Global.OBVITO.My.MyProject.Forms.FrmOtherIssue
+        Using New Answers("OK")
+            OpenAsMenu(f, s)
+        End Using
+        Try
+            ' Saving with no line is refused.
+            s.TxtStaffName.Text = "S" & n
+            Using a As New Answers("OK")
+                Run(s, "cmdSave_Click", s.cmdSave, EventArgs.Empty)
+                Assert.Equal("Invalid Details", a.Shown(a.Shown.Count - 1))
+            End Using
+            Using New Answers("OK")
+                Run(s, "MsfSalEstimate_KeyDown", s.MsfSA, New KeyEventArgs(Keys.F6))
+                s.MsfSA(s.MsfSA.Row, 78) = tag
+                Run(s, "MsfSalEstimate_KeyDown", s.MsfSA, Enter())
+            End Using
+            Using a As New Answers("Yes", "No")
+                Run(s, "cmdSave_Click", s.cmdSave, EventArgs.Empty)
+                Assert.Contains(a.Shown, Function(t) t.StartsWith("Saved Issue No "))
+            End Using
+            Dim Issue As DataTable = Rows(conset.TRANDB, "select RefNo,RecIss,BillType,Weight,SalesMan from OthIssue where TagId=@t and isnull(de,'')<>'Y'", P("@t", tag))
+            Assert.Equal(1, Issue.Rows.Count)
+            Assert.Equal("I", Issue.Rows(0)("RecIss"))
+            Assert.Equal("OI", Issue.Rows(0)("BillType"))
+            Assert.Equal(10D, CDec(Issue.Rows(0)("Weight")))
+            ' The tag has left the stock under the issue's reference.
+            Assert.Equal(CDbl(Issue.Rows(0)("RefNo")), CDbl(Scalar(conset.TRANDB, "select IRefNo from Taged where TagId=@t", P("@t", tag))))
+            ' Show lists the issue again.
+            s.RadioShow.Checked = True
+            Run(s, "RadioShow_Click", s.RadioShow, EventArgs.Empty)
+            Dim Found As Boolean = False
+            For r As Integer = 1 To s.MsfView.Rows.Count - 1
+                If Val(s.MsfView(r, "RefNo") & "") = CDbl(Issue.Rows(0)("RefNo")) Then Found = True
+            Next
+            Assert.True(Found)
+        Finally
+            Using New Answers("Yes")
+                s.Close()
+            End Using
+        End Try
+    End Sub
 End Class
