@@ -12,7 +12,7 @@ Partial Public Class FrmOtherIssue
     ''' section prints while SalesP is True. When it finishes it clears SalesP, and if PURCHASE is
     ''' set it asks for another page so the purchase section prints on its own page.
     ''' </summary>
-    Private Sub SKPrint_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage
+    Private Sub SKPrint_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint.PrintPage, SKPrint2.PrintPage
         Dim I As Integer
         Dim SqlSkCommand As System.Data.SqlClient.SqlDataReader
         Dim sName As String = ""

@@ -1117,4 +1117,82 @@ Partial Public Class FrmOtherIssue
         NT("GrsWeight") = V("Weight") : NT("RecIss") = "I" : NT("Branch") = StockBranch
         SKInsertRow(Cmd, StrEstimate & "NonTaged", NT, Cols)
     End Sub
+    ''' <summary>Enter shows the chosen issue of the Show list; Escape leaves the list for a new issue.</summary>
+    Private Sub MsfView_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MsfView.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            MsfView_RowColChange(MsfView, EventArgs.Empty)
+        ElseIf e.KeyCode = Keys.Escape Then
+            RadioNew_Click(RadioNew, SKClick)
+        End If
+    End Sub
+
+    Private Sub Payment_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboCashCounter.Enter, CboOnlineType.Enter, TxtBalance.Enter, TxtCash.Enter, TxtCreditBalance.Enter, TxtCreditCard.Enter
+        BackColorSk(sender, 1)
+    End Sub
+
+    Private Sub Payment_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboOnlineType.Leave, TxtCreditBalance.Leave, TxtCreditCard.Leave
+        BackColorSk(sender, 0)
+    End Sub
+
+    Private Sub CboCashCounter_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboCashCounter.GotFocus
+        SendKeys.Send("{f4}")
+    End Sub
+
+    Private Sub CboOnlineType_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboOnlineType.KeyDown
+        If e.KeyCode = Keys.Enter Then CboCashCounter_KeyDown(CboCashCounter, e)
+    End Sub
+
+    Private Sub CboOnlineType_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboOnlineType.SelectedIndexChanged
+    End Sub
+
+    ''' <summary>
+    ''' The payment fields: Enter goes on to the next field (the discount works the totals out
+    ''' again first, the balance goes on to the save); F1 on the card, chit and slip fields is not
+    ''' typed into.
+    ''' </summary>
+    Private Sub Payment_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboCreditCard.KeyDown, TxtBalance.KeyDown, TxtCash.KeyDown, TxtChitCard.KeyDown, TxtCreditBalance.KeyDown, TxtCreditCardAmt.KeyDown, TxtDiscount.KeyDown, TxtSavNo.KeyDown, TxtSlipNo.KeyDown
+        If e.KeyCode <> Keys.Enter Then Exit Sub
+        If sender Is TxtDiscount Then calcS()
+        If sender Is TxtBalance Then cmdSave.Focus() Else Me.SelectNextControl(sender, True, True, True, True)
+    End Sub
+
+    Private Sub TxtCreditCard_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtCreditCard.KeyPress
+        e.Handled = True
+    End Sub
+
+    Private Sub TxtCreditCard_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtCreditCard.DoubleClick
+        CboCreditCard.Focus()
+    End Sub
+
+    ''' <summary>Delete takes the chosen card or chit line out.</summary>
+    Private Sub PaymentList_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LstChit.KeyDown, LstCreditCard.KeyDown
+        Dim Lst As ListView = sender
+        If e.KeyCode = Keys.Delete And Lst.SelectedItems.Count > 0 Then Lst.SelectedItems(0).Remove()
+    End Sub
+
+    ''' <summary>Enter takes the customer of the chosen row of the list; Escape closes the list.</summary>
+    Private Sub cusflx_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cusflx.KeyDown
+        If e.KeyCode = Keys.Enter And cusflx.Row > 0 Then
+            TxtCusCode.Text = Val(cusflx(cusflx.Row, "CusCode") & "")
+            cusflx.Visible = False
+            TxtCusCode_KeyDown(TxtCusCode, E1)
+        ElseIf e.KeyCode = Keys.Escape Then
+            cusflx.Visible = False
+            TxtName.Focus()
+        End If
+    End Sub
+
+    ''' <summary>Deletes the issue chosen in the Show list: its rows are marked deleted and its tags go back to stock.</summary>
+    Private Sub CmdDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdDelete.Click
+        If Not MsfView.Visible Or MsfView.Row < 1 Then MsgBox("Select the Issue in Show") : Exit Sub
+        Dim RefNo As Double = Val(MsfView(MsfView.Row, "RefNo") & "")
+        If RefNo = 0 Or MsgBox("Do You Want Delete", MsgBoxStyle.YesNo + MsgBoxStyle.Critical) <> MsgBoxResult.Yes Then Exit Sub
+        Dim Con As New SqlConnection(TranStr)
+        Con.Open()
+        Dim Cmd As New SqlCommand("update OthIssue set de='Y' where RefNo=@RefNo; update OthIssueStone set de='Y' where RefNo=@RefNo; update " & StrEstimate & "Taged set IDate=Null,IRefNo=Null,RecIssNo=Null,IYearControl=Null where IRefNo=@RefNo and IType='OI'", Con)
+        Cmd.Parameters.AddWithValue("@RefNo", RefNo)
+        Cmd.ExecuteNonQuery()
+        Con.Close()
+        FillView()
+    End Sub
 End Class
