@@ -186,24 +186,26 @@ Partial Public Class MainForm
 
         Picture1.Visible = False
         VISIBLES()
-        If Not FrmApprovalIssue.Visible Then
-            FrmApprovalIssue.Show()
+        If Not FrmSales.Visible Then
+            FrmSales.Show()
         Else
-            FrmApprovalIssue.WindowState = FormWindowState.Normal
-            FrmApprovalIssue.BringToFront()
+            FrmSales.WindowState = FormWindowState.Normal
+            FrmSales.BringToFront()
         End If
+        SKSalesMode(FrmSales, "APPROVAL ISSUE")
     End Sub
 
     Public Sub MnuApprovalReceipt_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuApprovalReceipt.Click
 
         Picture1.Visible = False
         VISIBLES()
-        If Not FrmApprovalReceipt.Visible Then
-            FrmApprovalReceipt.Show()
+        If Not FrmSales.Visible Then
+            FrmSales.Show()
         Else
-            FrmApprovalReceipt.WindowState = FormWindowState.Normal
-            FrmApprovalReceipt.BringToFront()
+            FrmSales.WindowState = FormWindowState.Normal
+            FrmSales.BringToFront()
         End If
+        SKSalesMode(FrmSales, "APPROVAL RECEIPT")
     End Sub
 
     ''' <summary>

@@ -32,4 +32,15 @@ Partial Module conset
         Cmd.ExecuteNonQuery()
         Cmd.Parameters.Clear()
     End Sub
+
+    ''' <summary>
+    ''' Sets the sales bill to one of its kinds of bill (CboOnlineType): SALES, or the approval issue
+    ''' and receipt that its save handles, as the approval menu items open it.
+    ''' </summary>
+    Public Sub SKSalesMode(ByVal Screen As FrmSales, ByVal OnlineType As String)
+        For Each T As String In {"SALES", "APPROVAL ISSUE", "APPROVAL RECEIPT"}
+            If Not Screen.CboOnlineType.Items.Contains(T) Then Screen.CboOnlineType.Items.Add(T)
+        Next
+        Screen.CboOnlineType.Text = OnlineType
+    End Sub
 End Module

@@ -289,4 +289,45 @@ Public Class OtherSalesTests
             End Using
         End Try
     End Sub
+    ''' <summary>Enters the tag on a new line of the sales bill and the staff, then saves (no print).</summary>
+    Private Shared Function BillTag(ByVal s As FrmSales, ByVal tag As String, ByVal staff As String) As List(Of String)
+        Using New Answers("OK")
+            Run(s, "MsfSalEstimate_KeyDown", s.MsfSA, New KeyEventArgs(Keys.F6))
+            s.MsfSA(s.MsfSA.Row, 78) = tag
+            Run(s, "MsfSalEstimate_KeyDown", s.MsfSA, Enter())
+        End Using
+        s.TxtStaffName.Text = staff
+        Using a As New Answers("Yes", "No")
+            Run(s, "cmdSave_Click", s.cmdSave, EventArgs.Empty)
+            Return a.Shown
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' The approval issue menu item opens the sales bill as an approval issue (SKSalesMode): the
+    ''' tag goes out of stock on an issue line (RecIss I).
+    ''' </summary>
+    <Fact>
+    Public Sub ApprovalIssueTakesTheTagOutOfStock()
+        Dim f As MainForm = StartTests.MainWindow()
+        TaggingTests.PhotosForNativeGdi()
+        Dim n As Integer = Unique()
+        Dim tag As String = TaggedItem(n, CDate(Scalar(conset.TRANDB, "select max(CurDate) from DateSession where ProjectCode=4")))
+        Exec(conset.MAINDB, "if not exists (select * from PARAMCONTROL where ParamCode='CASHCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('CASHCODE',9)")
+        Dim s As FrmSales = Global.OBVITO.My.MyProject.Forms.FrmSales
+        Using New Answers("OK")
+            OpenAsMenu(f, s)
+        End Using
+        Try
+            conset.SKSalesMode(s, "APPROVAL ISSUE")
+            Dim Shown As List(Of String) = BillTag(s, tag, "S" & n)
+            Assert.Equal("I", CStr(Scalar(conset.TRANDB, "select RecIss from Sales where TagId=@t and isnull(de,'')<>'Y'", P("@t", tag))))
+            Assert.False(IsDBNull(Scalar(conset.TRANDB, "select IDate from Taged where TagId=@t", P("@t", tag))), String.Join(" | ", Shown))
+        Finally
+            conset.SKSalesMode(s, "SALES")
+            Using New Answers("Yes")
+                s.Close()
+            End Using
+        End Try
+    End Sub
 End Class
