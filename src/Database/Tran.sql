@@ -18,12 +18,7 @@ CREATE TABLE AcHeadMaster (
     DealerSeal varchar(100) NULL,
     AcSubLedgroup varchar(100) NULL,
     cusname varchar(100) NULL,
-    Rdate datetime NULL,
-    Category varchar(100) NULL,
-    billno varchar(50) NULL,
-    RecIssNo int NULL,
-    Refno int NULL,
-    yearcontrol varchar(50) NULL
+    Category varchar(100) NULL
 )
 GO
 
@@ -5666,6 +5661,15 @@ CREATE TABLE WalkInRegister (
 )
 GO
 
+-- Area i13 (savings schemes and gifts): the bonus columns the savings screens' instalment views
+-- read from SavTran and SavTranL (which keep the same columns, for their union).
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='SavTran' and COLUMN_NAME='BonusAmt')
+ALTER TABLE SavTran ADD BonusAmt decimal(20,2) NULL, BonusDetails varchar(500) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='SavTranL' and COLUMN_NAME='BonusAmt')
+ALTER TABLE SavTranL ADD BonusAmt decimal(20,2) NULL, BonusDetails varchar(500) NULL
+GO
+
 -- Area i15 (tagging, purchase and branch transfer): the untagged stock keeps the stock time,
 -- branch and company as the tags do; barcode generation lists and writes them.
 if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='NonTaged' and COLUMN_NAME='StockTime')
@@ -5742,6 +5746,24 @@ ALTER TABLE JewelOrderEst ADD CrSalesMan int NULL
 GO
 if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrderEst' and COLUMN_NAME='RefSalesMan')
 ALTER TABLE JewelOrderEst ADD RefSalesMan int NULL
+GO
+
+-- Area 14 (smith and old gold): the columns that the separating screen's lines, the assembling
+-- screen, the smith issue print and the smith details read and that the first schema lacks.
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='MeltingTrans' and COLUMN_NAME='NetWeight')
+ALTER TABLE MeltingTrans ADD LessWeight decimal(20,3) NULL, NetWeight decimal(20,3) NULL, PureWeight decimal(20,3) NULL, Amount decimal(20,2) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='DPurchase' and COLUMN_NAME='ConWeight')
+ALTER TABLE DPurchase ADD ConWeight decimal(20,3) NULL, Settlement varchar(1) NULL, DiscShow decimal(20,2) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='DPurchaseL' and COLUMN_NAME='Settlement')
+ALTER TABLE DPurchaseL ADD Settlement varchar(1) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='OpeningBal' and COLUMN_NAME='Settlement')
+ALTER TABLE OpeningBal ADD Settlement varchar(1) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Collection' and COLUMN_NAME='Settlement')
+ALTER TABLE Collection ADD Settlement varchar(1) NULL
 GO
 
 -- Area 10 (other sales documents): the complimentary issue's and receipt's rows, as
