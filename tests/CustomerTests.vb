@@ -537,6 +537,9 @@ Public Class CustomerTests
             Assert.Equal(1, CInt(Scalar("DDDDDMAIN", "select count(*) from CustomerDetails where CusCode=@c and PersonName=@m and isnull(de,'')<>'Y'", P("@c", code), P("@m", "LATHA" & n))))
         Finally
             screen.Close()
+            ' The pick leaves MainForm's reader open on MainCon for the next screen that uses it to
+            ' close; the screens of the later tests do not all do so.
+            If f.RSS IsNot Nothing Then f.RSS.Close()
         End Try
         ' The customer detail finds the new customer by code, with a bill of theirs.
         Dim code2 As Integer = CInt(Scalar("DDDDDMAIN", "select cuscode from Customer where CusName=@c", P("@c", "KYC" & n)))
