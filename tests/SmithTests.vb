@@ -328,7 +328,7 @@ Public Class SmithTests
             screen.Button1.PerformClick()
 
             Dim t As DataTable = SmithRows("SMITH JOURNAL", code)
-            Assert.Equal(2, t.Rows.Count)
+            Assert.True(t.Rows.Count = 2, t.Rows.Count & " rows; the boxes shown: " & String.Join(" | ", d.Texts))
             ' The smith receives the weight, the transfer party gives it, under one journal number.
             Assert.Equal(CDec(code), CDec(t.Rows(0)("CusCode")))
             Assert.Equal("R", t.Rows(0)("RecIss"))
