@@ -2,7 +2,8 @@ Imports System.Data.SqlClient
 Imports OBVITO
 
 ' The masters: discount, staff incentive and diamond/stone wastage rates, each opened from its
-' menu item behind the licence check and saved through its own keys.
+' menu item behind the licence check and saved through its own keys; the plain masters, which
+' share conset's MasterSave (tested once, through FrmMetal), each with what is its own.
 Public Class MasterTests
 
     Private Shared Function CheckOnly(ByVal lst As ListView, ByVal code As Integer) As Boolean
@@ -166,6 +167,130 @@ Public Class MasterTests
             screen.Close()
         Finally
             Exec("DDDDDMAIN", "delete from HMMCWastage where SubCode=@c; delete from SubProduct where SubCode=@c; delete from Customer where CusCode=@c; delete from TagType where TagTypeCode=@c", P("@c", code))
+        End Try
+    End Sub
+
+    Private Shared Function FindRow(ByVal Msf As C1.Win.C1FlexGrid.C1FlexGrid, ByVal col As String, ByVal value As Object) As Integer
+        For i As Integer = 1 To Msf.Rows.Count - 1
+            If Msf.Item(i, col) & "" = value & "" Then Return i
+        Next
+        Return -1
+    End Function
+
+    Private Shared Sub Click(ByVal screen As Object, ByVal button As String)
+        Run(screen, button & "_Click", Nothing, EventArgs.Empty)
+    End Sub
+
+    <Fact>
+    Public Sub MetalMasterAddsEditsAndDeletesAMetalAndRefusesOneWithoutAName()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim name As String = "METAL " & Unique()
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmMetal)
+            Dim screen As FrmMetal = Global.OBVITO.My.MyProject.Forms.FrmMetal
+            Click(screen, "cmdAdd")
+            Dim box As New Answers("OK")
+            Using box
+                Click(screen, "cmdSave")
+            End Using
+            Assert.Equal({"Enter The MetalName in Line " & screen.Msf.Rows.Count - 1}, box.Shown.ToArray())
+            screen.Msf.Item(screen.Msf.Rows.Count - 1, "MetalName") = name.ToLower()
+            screen.Msf.Item(screen.Msf.Rows.Count - 1, "MetalCode") = "q"
+            Click(screen, "cmdSave")
+            Dim t As DataTable = Rows("DDDDDMAIN", "select * from Metal where MetalName like @n", P("@n", name & "%"))
+            Assert.Equal(1, t.Rows.Count)
+            Assert.Equal("Q", CStr(t.Rows(0)("MetalCode")))
+            Assert.Equal("Y", CStr(t.Rows(0)("Active")))
+            Dim code As Integer = CInt(t.Rows(0)("Metal_Code"))
+
+            screen.Msf.Item(FindRow(screen.Msf, "Code", code), "MetalName") = name & " X"
+            Click(screen, "cmdSave")
+            Assert.Equal(name & " X", CStr(Scalar("DDDDDMAIN", "select MetalName from Metal where Metal_Code=@c", P("@c", code))))
+
+            screen.Msf.Row = FindRow(screen.Msf, "Code", code)
+            Click(screen, "cmdDelete")
+            Click(screen, "cmdSave")
+            Assert.Equal("N", CStr(Scalar("DDDDDMAIN", "select Active from Metal where Metal_Code=@c", P("@c", code))))
+            Assert.Equal(-1, FindRow(screen.Msf, "Code", code))
+            screen.Close()
+        Finally
+            Exec("DDDDDMAIN", "delete from Metal where MetalName like @n", P("@n", name & "%"))
+        End Try
+    End Sub
+
+    Private Shared Sub Choose(ByVal inv As FrmListOfInventory, ByVal level As String, ByVal code As Integer)
+        Click(inv, "cmdRefresh")
+        Dim found As TreeNode = Nothing
+        Dim look As Action(Of TreeNodeCollection) = Nothing
+        look = Sub(nodes)
+                   For Each n As TreeNode In nodes
+                       If n.Name = level AndAlso Val(n.Tag & "") = code Then found = n
+                       look(n.Nodes)
+                   Next
+               End Sub
+        look(inv.ProductList.Nodes)
+        Assert.NotNull(found)
+        inv.ProductList.SelectedNode = found
+    End Sub
+
+    ''' <summary>Add on the chosen node of the list, as its menu item opens the next level's master.</summary>
+    Private Shared Function AddUnder(ByVal f As MainForm, ByVal inv As FrmListOfInventory, ByVal level As String, ByVal code As Integer,
+                                     ByVal screen As Form, ByVal msf As C1.Win.C1FlexGrid.C1FlexGrid, ByVal table As String, ByVal codeCol As String, ByVal name As String) As Integer
+        Choose(inv, level, code)
+        OpenAsMenu(f, screen)
+        Click(inv, "cmdAdd")
+        msf.Item(msf.Rows.Count - 1, table) = name
+        Click(screen, "cmdSave")
+        screen.Close()
+        Return CInt(Scalar("DDDDDMAIN", "select " & codeCol & " from " & table & " where " & table & "=@n", P("@n", name)))
+    End Function
+
+    <Fact>
+    Public Sub ListOfInventoryAddsEachLevelUnderTheChosenOneAndModifiesAProduct()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        Dim name As String = "INV " & code
+        Exec("DDDDDMAIN", "insert into Metal (MetalCode,MetalName,Metal_Code,Active) values ('Q',@n,@c,'Y')", P("@n", name), P("@c", code))
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmListOfInventory)
+            Dim inv As FrmListOfInventory = Global.OBVITO.My.MyProject.Forms.FrmListOfInventory
+            With Global.OBVITO.My.MyProject.Forms
+                Dim st As Integer = AddUnder(f, inv, "METAL", code, .FrmStockType, .FrmStockType.Msf, "StockType", "StockTypeCode", name)
+                Assert.Equal(code, CInt(Scalar("DDDDDMAIN", "select Metal_Code from StockType where StockTypeCode=@c", P("@c", st))))
+                Dim sg As Integer = AddUnder(f, inv, "STOCKTYPE", st, .FrmStockGroup, .FrmStockGroup.Msf, "StockGroup", "StockGroupCode", name)
+                Assert.Equal(st, CInt(Scalar("DDDDDMAIN", "select StockTypeCode from StockGroup where StockGroupCode=@c", P("@c", sg))))
+                Dim pg As Integer = AddUnder(f, inv, "STOCKGROUP", sg, .FrmProductGroup, .FrmProductGroup.Msf, "ProductGroup", "ProductGroupCode", name)
+                Assert.Equal(sg, CInt(Scalar("DDDDDMAIN", "select StockGroupCode from ProductGroup where ProductGroupCode=@c", P("@c", pg))))
+
+                ' A product under the product group: its stock group and metal follow the group.
+                Choose(inv, "PRODUCTGROUP", pg)
+                OpenAsMenu(f, .FrmProductSubGroup)
+                Dim pro As FrmProductSubGroup = .FrmProductSubGroup
+                Click(inv, "cmdAdd")
+                Assert.Equal(name, pro.CboProductGroup.Text)
+                pro.TxtProduct.Text = name : pro.CboCategory.Text = "G" : pro.TxtTagPre.Text = "iv"
+                Click(pro, "cmdSave")
+                Dim t As DataTable = Rows("DDDDDMAIN", "select * from Product where ProName=@n", P("@n", name))
+                Assert.Equal(1, t.Rows.Count)
+                Assert.Equal({pg, sg, code}, {CInt(t.Rows(0)("ProductGroupCode")), CInt(t.Rows(0)("StockGroupCode")), CInt(t.Rows(0)("metal_Code"))})
+                Assert.Equal({"Q", "G", "IV", "Y"}, {CStr(t.Rows(0)("Metal")), CStr(t.Rows(0)("Category")), CStr(t.Rows(0)("tagpre")), CStr(t.Rows(0)("Active"))})
+                Dim procode As Integer = CInt(t.Rows(0)("Procode"))
+
+                ' Modify brings the product into the entry through the screen's list.
+                Choose(inv, "PRODUCTSUBGROUP", procode)
+                Click(inv, "cmdModify")
+                Assert.Equal(name, pro.TxtProduct.Text)
+                pro.TxtShName.Text = "IVS"
+                Click(pro, "cmdSave")
+                Assert.Equal("IVS", CStr(Scalar("DDDDDMAIN", "select ShName from Product where Procode=@c", P("@c", procode))))
+                Click(inv, "cmdModify")
+                Click(pro, "cmdDelete")
+                Assert.Equal("N", CStr(Scalar("DDDDDMAIN", "select Active from Product where Procode=@c", P("@c", procode))))
+                pro.Close()
+            End With
+            inv.Close()
+        Finally
+            Exec("DDDDDMAIN", "delete from Product where ProName=@n; delete from ProductGroup where ProductGroup=@n; delete from StockGroup where StockGroup=@n; delete from StockType where StockType=@n; delete from Metal where MetalName=@n", P("@n", name))
         End Try
     End Sub
 End Class
