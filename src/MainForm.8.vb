@@ -122,16 +122,16 @@ Partial Public Class MainForm
     End Sub
 
     ''' <summary>
-    ''' This menu item opens FrmHmchargesMinMax, not a form named after wastage.
+    ''' This menu item opens the wastage master of weight slabs (from and to weight), frmHmcharges.
     ''' </summary>
     Public Sub MnuWastageMasterMinMax_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuWastageMasterMinMax.Click
         Picture1.Visible = False
         VISIBLES()
-        If Not FrmHmchargesMinMax.Visible Then
-            FrmHmchargesMinMax.Show()
+        If Not frmHmcharges.Visible Then
+            frmHmcharges.Show()
         Else
-            FrmHmchargesMinMax.WindowState = FormWindowState.Normal
-            FrmHmchargesMinMax.BringToFront()
+            frmHmcharges.WindowState = FormWindowState.Normal
+            frmHmcharges.BringToFront()
         End If
     End Sub
 

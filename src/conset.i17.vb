@@ -85,7 +85,13 @@ Partial Module conset
                 Line("Deleted") = Not .Rows(LopI).Visible
                 For LopJ As Integer = 1 To .Cols.Count - 1
                     If String.Compare(.Cols(LopJ).Name, "Code", True) <> 0 And .Cols(LopJ).Name <> "" Then
-                        If IsNumericType(.Cols(LopJ).DataType) Then Line(.Cols(LopJ).Name) = Val(.Item(LopI, LopJ) & "") Else Line(.Cols(LopJ).Name) = UCase(Trim(.Item(LopI, LopJ) & ""))
+                        If IsNumericType(.Cols(LopJ).DataType) Then
+                            Line(.Cols(LopJ).Name) = Val(.Item(LopI, LopJ) & "")
+                        ElseIf .Cols(LopJ).DataType Is GetType(Date) Then
+                            Line(.Cols(LopJ).Name) = IIf(IsDate(.Item(LopI, LopJ)), .Item(LopI, LopJ), Nothing)
+                        Else
+                            Line(.Cols(LopJ).Name) = UCase(Trim(.Item(LopI, LopJ) & ""))
+                        End If
                     End If
                 Next
                 If Line.ContainsKey("Active") AndAlso Line("Active") = "" Then Line("Active") = "Y"

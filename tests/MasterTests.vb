@@ -293,4 +293,47 @@ Public Class MasterTests
             Exec("DDDDDMAIN", "delete from Product where ProName=@n; delete from ProductGroup where ProductGroup=@n; delete from StockGroup where StockGroup=@n; delete from StockType where StockType=@n; delete from Metal where MetalName=@n", P("@n", name))
         End Try
     End Sub
+
+    <Fact>
+    Public Sub AreaMasterRemovesADeletedAreaOutright()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim name As String = "AREA " & Unique()
+        Exec("DDDDDMAIN", "insert into AreaMaster (AreaCode,AreaName) values (@n,@n)", P("@n", name))
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmAreaLineMaster)
+            Dim screen As FrmAreaLineMaster = Global.OBVITO.My.MyProject.Forms.FrmAreaLineMaster
+            screen.Msf.Row = FindRow(screen.Msf, "Code", name)
+            Click(screen, "cmdDelete")
+            Click(screen, "cmdSave")
+            Assert.Equal(0, CInt(Scalar("DDDDDMAIN", "select count(*) from AreaMaster where AreaName=@n", P("@n", name))))
+            screen.Close()
+        Finally
+            Exec("DDDDDMAIN", "delete from AreaMaster where AreaName=@n", P("@n", name))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub GiftVoucherMasterIssuesAVoucherByItsIdUntilItsLastDay()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim id As String = "GV" & Unique()
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmGiftVoucherMaster)
+            Dim screen As FrmGiftVoucherMaster = Global.OBVITO.My.MyProject.Forms.FrmGiftVoucherMaster
+            Click(screen, "cmdAdd")
+            Dim r As Integer = screen.Msf.Rows.Count - 1
+            screen.Msf.Item(r, "VoucherID") = id : screen.Msf.Item(r, "CusCode") = "12" : screen.Msf.Item(r, "TODATE") = "31/Dec/2026"
+            Click(screen, "cmdSave")
+            Dim t As DataTable = Rows("DDDDDMAIN", "select * from GiftVoucher where VoucherID=@n", P("@n", id))
+            Assert.Equal(1, t.Rows.Count)
+            Assert.Equal(12D, CDec(t.Rows(0)("CusCode")))
+            Assert.Equal(New Date(2026, 12, 31), CDate(t.Rows(0)("TODATE")))
+            screen.Msf.Row = FindRow(screen.Msf, "Code", id)
+            Click(screen, "cmdDelete")
+            Click(screen, "cmdSave")
+            Assert.Equal("Y", CStr(Scalar("DDDDDMAIN", "select de from GiftVoucher where VoucherID=@n", P("@n", id))))
+            screen.Close()
+        Finally
+            Exec("DDDDDMAIN", "delete from GiftVoucher where VoucherID=@n", P("@n", id))
+        End Try
+    End Sub
 End Class

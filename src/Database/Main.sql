@@ -1048,3 +1048,21 @@ CREATE TABLE WalkInRegister (
     uptime varchar(20) NULL
 )
 GO
+
+-- Area i17 (masters): the designation and gift coupon masters' tables, which the database
+-- transfer copies and no other SQL names.
+if not exists (select name from sysobjects where name='Designation' and type='U')
+CREATE TABLE Designation (
+    DesignationCode int NULL,
+    Designation varchar(100) NULL,
+    Active varchar(1) NULL
+)
+GO
+if not exists (select name from sysobjects where name='GiftCouponMaster' and type='U')
+CREATE TABLE GiftCouponMaster (
+    CouponCode int NULL,
+    CouponName varchar(100) NULL,
+    Amount decimal(20,2) NULL,
+    Active varchar(1) NULL
+)
+GO

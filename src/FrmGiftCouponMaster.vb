@@ -1,0 +1,37 @@
+''' <summary>
+''' Gift coupon master (GiftCouponMaster): the coupons and their amounts.
+''' </summary>
+Public Class FrmGiftCouponMaster
+    Public Sub New()
+        InitializeComponent()
+        Me.MdiParent = MainForm : MainForm.Show()
+    End Sub
+
+    Private Sub FrmGiftCouponMaster_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        Call cmdView_Click(cmdView, e)
+    End Sub
+
+    Private Sub cmdView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdView.Click
+        MasterView(Msf, "Select 0 SNo,CouponName,CouponCode Code,Amount,Active from GiftCouponMaster where isnull(Active,'')<>'N' order by CouponName")
+    End Sub
+
+    Public Sub cmdAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdAdd.Click
+        MasterAdd(Msf)
+    End Sub
+
+    Private Sub cmdDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdDelete.Click
+        MasterDelete(Msf)
+    End Sub
+
+    Private Sub cmdSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSave.Click
+        If MasterSave(Msf, "GiftCouponMaster", "CouponCode", "CouponName", "Active") Then Call cmdView_Click(cmdView, e)
+    End Sub
+
+    Private Sub Msf_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Msf.KeyDown
+        MasterKeyDown(Msf, e)
+    End Sub
+
+    Private Sub cmdClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdClose.Click
+        Me.Close()
+    End Sub
+End Class

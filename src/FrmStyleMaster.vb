@@ -1,0 +1,37 @@
+''' <summary>
+''' Style master (StyleMaster): the styles the order and tag screens list.
+''' </summary>
+Public Class FrmStyleMaster
+    Public Sub New()
+        InitializeComponent()
+        Me.MdiParent = MainForm : MainForm.Show()
+    End Sub
+
+    Private Sub FrmStyleMaster_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        Call cmdView_Click(cmdView, e)
+    End Sub
+
+    Private Sub cmdView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdView.Click
+        MasterView(Msf, "Select 0 SNo,StyleName,StyleCode Code,active from StyleMaster where isnull(active,'')<>'N' order by StyleName")
+    End Sub
+
+    Public Sub cmdAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdAdd.Click
+        MasterAdd(Msf)
+    End Sub
+
+    Private Sub cmdDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdDelete.Click
+        MasterDelete(Msf)
+    End Sub
+
+    Private Sub cmdSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSave.Click
+        If MasterSave(Msf, "StyleMaster", "StyleCode", "StyleName", "active") Then Call cmdView_Click(cmdView, e)
+    End Sub
+
+    Private Sub Msf_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Msf.KeyDown
+        MasterKeyDown(Msf, e)
+    End Sub
+
+    Private Sub cmdClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdClose.Click
+        Me.Close()
+    End Sub
+End Class

@@ -1,0 +1,38 @@
+''' <summary>
+''' Cash counter master (CashCounter): the screens take the counter of their workstation by
+''' node_id, in its branch.
+''' </summary>
+Public Class frmCashCounter
+    Public Sub New()
+        InitializeComponent()
+        Me.MdiParent = MainForm : MainForm.Show()
+    End Sub
+
+    Private Sub frmCashCounter_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        Call cmdView_Click(cmdView, e)
+    End Sub
+
+    Private Sub cmdView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdView.Click
+        MasterView(Msf, "Select 0 SNo,CashcounterName,CashCounterCode Code,CashCounterCode,Cashcounter,node_id,BranchCode,Active from CashCounter where isnull(Active,'')<>'N' order by CashcounterName")
+    End Sub
+
+    Public Sub cmdAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdAdd.Click
+        MasterAdd(Msf)
+    End Sub
+
+    Private Sub cmdDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdDelete.Click
+        MasterDelete(Msf)
+    End Sub
+
+    Private Sub cmdSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSave.Click
+        If MasterSave(Msf, "CashCounter", "CashCounterCode", "CashcounterName", "Active") Then Call cmdView_Click(cmdView, e)
+    End Sub
+
+    Private Sub Msf_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Msf.KeyDown
+        MasterKeyDown(Msf, e)
+    End Sub
+
+    Private Sub cmdClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdClose.Click
+        Me.Close()
+    End Sub
+End Class

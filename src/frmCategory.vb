@@ -1,0 +1,38 @@
+''' <summary>
+''' Tax category master (Category): a product's Category is the code here; the sale (Tax) and
+''' purchase (PTax) rates and the sales and purchase ledgers of each category.
+''' </summary>
+Public Class frmCategory
+    Public Sub New()
+        InitializeComponent()
+        Me.MdiParent = MainForm : MainForm.Show()
+    End Sub
+
+    Private Sub frmCategory_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        Call cmdView_Click(cmdView, e)
+    End Sub
+
+    Private Sub cmdView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdView.Click
+        MasterView(Msf, "Select 0 SNo,CategoryName,Categorycode Code,Categorycode,Category,Tax,PTax,SalesCode,SalTaxCode,PurchaseCode,PurTaxCode,Active from Category where isnull(Active,'')<>'N' order by CategoryName")
+    End Sub
+
+    Public Sub cmdAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdAdd.Click
+        MasterAdd(Msf)
+    End Sub
+
+    Private Sub cmdDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdDelete.Click
+        MasterDelete(Msf)
+    End Sub
+
+    Private Sub cmdSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSave.Click
+        If MasterSave(Msf, "Category", "Categorycode", "CategoryName", "Active") Then Call cmdView_Click(cmdView, e)
+    End Sub
+
+    Private Sub Msf_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Msf.KeyDown
+        MasterKeyDown(Msf, e)
+    End Sub
+
+    Private Sub cmdClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdClose.Click
+        Me.Close()
+    End Sub
+End Class
