@@ -8,10 +8,16 @@ Imports System.Data.SqlClient
 ''' </summary>
 Partial Module conset
 
-    ''' <summary>Fills a master's grid from StrSql and numbers its rows; Code stays hidden.</summary>
-    Public Sub MasterView(ByVal Msf As C1.Win.C1FlexGrid.C1FlexGrid, ByVal StrSql As String)
+    ''' <summary>
+    ''' Fills a master's grid from StrSql (with its parameters as name/value pairs) and numbers
+    ''' its rows; Code stays hidden.
+    ''' </summary>
+    Public Sub MasterView(ByVal Msf As C1.Win.C1FlexGrid.C1FlexGrid, ByVal StrSql As String, ByVal ParamArray Params() As Object)
         Dim Ds As New DataSet
         Dim DaRead As New SqlDataAdapter(StrSql, MainStr)
+        For LopI As Integer = 0 To UBound(Params) - 1 Step 2
+            DaRead.SelectCommand.Parameters.AddWithValue(Params(LopI), Params(LopI + 1))
+        Next
         DaRead.Fill(Ds, "SKMaster" & Node_ID)
         With Msf
             .DataSource = Nothing
@@ -140,14 +146,14 @@ Partial Module conset
 
     ''' <summary>
     ''' Writes the lines into Table at head office (and into this branch's database where that is
-    ''' another one), all or none. Each line gives the columns to write, its old code as "Code"
+    ''' another one; only into Str where one is given), all or none. Each line gives the columns to write, its old code as "Code"
     ''' ("" for a new line) and "Deleted". A line without a name, or with a name that another row
-    ''' has, stops the save. A new line takes the code it gives under CodeColumn, else the lowest
-    ''' free number, and gets it back there. Deleting sets Retire ('N' for Active, 'Y' for de), or
+    ''' has, stops the save. A new line takes the code it gives under CodeColumn, else the first
+    ''' free number after the highest, and gets it back there. Deleting sets Retire ('N' for Active, 'Y' for de), or
     ''' removes the row where the table has no such flag.
     ''' </summary>
     Public Function MasterWrite(ByVal Table As String, ByVal CodeColumn As String, ByVal NameColumn As String, ByVal Retire As String,
-                                ByVal Lines As List(Of Dictionary(Of String, Object))) As Boolean
+                                ByVal Lines As List(Of Dictionary(Of String, Object)), Optional ByVal Str As String = "") As Boolean
         Dim RetireValue As String = IIf(UCase(Retire) = "DE", "Y", "N")
         Dim Live As String = IIf(Retire = "", "", " and isnull(" & Retire & ",'')<>'" & RetireValue & "'")
         Dim Cons As New List(Of SqlConnection), Trans As New List(Of SqlTransaction)
@@ -159,7 +165,7 @@ Partial Module conset
             If Trim(Line(NameColumn) & "") = "" Then
                 MsgBox("Enter The " & NameColumn & " in Line " & LopI, MsgBoxStyle.Information, "LANVALIO") : Return False
             End If
-            Cmd = New SqlCommand("select count(*) from " & Table & " where " & NameColumn & "=@Name" & Live & IIf(Line("Code") = "", "", " and " & CodeColumn & "<>@Code"), New SqlConnection(HeadMainStr))
+            Cmd = New SqlCommand("select count(*) from " & Table & " where " & NameColumn & "=@Name" & Live & IIf(Line("Code") = "", "", " and " & CodeColumn & "<>@Code"), New SqlConnection(IIf(Str = "", HeadMainStr, Str)))
             Cmd.Parameters.AddWithValue("@Name", Line(NameColumn))
             Cmd.Parameters.AddWithValue("@Code", Line("Code"))
             Cmd.Connection.Open()
@@ -170,15 +176,16 @@ Partial Module conset
             End If
         Next
         Try
-            Cons.Add(New SqlConnection(HeadMainStr))
-            If HeadOffice = False And MainStr <> HeadMainStr Then Cons.Add(New SqlConnection(MainStr))
+            Cons.Add(New SqlConnection(IIf(Str = "", HeadMainStr, Str)))
+            If Str = "" And HeadOffice = False And MainStr <> HeadMainStr Then Cons.Add(New SqlConnection(MainStr))
             For Each Con In Cons
                 Con.Open() : Trans.Add(Con.BeginTransaction)
             Next
             For Each Line In Lines
                 If Line("Code") = "" And Line("Deleted") Then Continue For
                 If Line("Code") = "" And (Not Line.ContainsKey(CodeColumn) OrElse Trim(Line(CodeColumn) & "") = "") Then
-                    Dim Free As Integer = 0
+                    Cmd = New SqlCommand("select max(" & CodeColumn & ") from " & Table, Cons(0), Trans(0))
+                    Dim Free As Double = Val(Cmd.ExecuteScalar() & "")
                     Do
                         Free = Free + 1
                         Cmd = New SqlCommand("select count(*) from " & Table & " where " & CodeColumn & "=@Code", Cons(0), Trans(0))

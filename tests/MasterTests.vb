@@ -336,4 +336,67 @@ Public Class MasterTests
             Exec("DDDDDMAIN", "delete from GiftVoucher where VoucherID=@n", P("@n", id))
         End Try
     End Sub
+
+    <Fact>
+    Public Sub CustomerMenuAddsALedgerWithItsPartyAndTheLedgerIsEditedAndDeleted()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim name As String = "LEDGER " & Unique()
+        Try
+            ' As MnuCustomerMaster_Click opens the ledger master.
+            conset.StrProduct = "CUSTOMERMASTER"
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmAcHeadMaster)
+            Dim screen As FrmAcHeadMaster = Global.OBVITO.My.MyProject.Forms.FrmAcHeadMaster
+            screen.CmdAdd_Click(screen.CmdAdd, EventArgs.Empty)
+            screen.CboGroup.Text = "ASSETS"
+            screen.CboGroup_KeyDown(screen.CboGroup, conset.E1)
+            screen.CboSubGroup.Text = "SUNDRY DEBTORS"
+            screen.CboSubGroup_KeyDown(screen.CboSubGroup, conset.E1)
+            screen.ChkGroupFilter.Checked = True
+
+            screen.TxtName.Text = name : screen.TxtCity.Text = "madurai"
+            Click(screen, "CmdSave")
+            Dim code As Decimal = CDec(Scalar("DDDDDMAIN", "select cuscode from Customer where CusName=@n", P("@n", name)))
+            Assert.Equal({"CUSTOMERS", "MADURAI"}, {CStr(Scalar("DDDDDMAIN", "select Category from Customer where cuscode=@c", P("@c", code))), CStr(Scalar("DDDDDMAIN", "select City from Customer where cuscode=@c", P("@c", code)))})
+            Assert.Equal(name, CStr(Scalar("DDDDD2627", "select cusname from AcHeadMaster where cuscode=@c and AcSubGroup='SUNDRY DEBTORS'", P("@c", code))))
+            Assert.True(code <= CDec(Scalar("DDDDDMAIN", "select cuscode from Code")))
+
+            screen.MsfView.Row = FindRow(screen.MsfView, "Code", code)
+            Run(screen, "MsfView_KeyDown", screen.MsfView, Enter())
+            screen.TxtCity.Text = "TRICHY"
+            Click(screen, "CmdSave")
+            Assert.Equal("TRICHY", CStr(Scalar("DDDDDMAIN", "select City from Customer where cuscode=@c", P("@c", code))))
+
+            screen.MsfView.Row = FindRow(screen.MsfView, "Code", code)
+            Run(screen, "MsfView_KeyDown", screen.MsfView, Enter())
+            Click(screen, "CmdDelete")
+            Assert.Equal("Y", CStr(Scalar("DDDDD2627", "select de from AcHeadMaster where cuscode=@c", P("@c", code))))
+            Assert.Equal("Y", CStr(Scalar("DDDDDMAIN", "select de from Customer where cuscode=@c", P("@c", code))))
+            screen.Close()
+        Finally
+            Exec("DDDDD2627", "delete from AcHeadMaster where cusname=@n", P("@n", name))
+            Exec("DDDDDMAIN", "delete from Customer where CusName=@n", P("@n", name))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub LabMasterKeepsToItsLabs()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim name As String = "LAB " & Unique()
+        Exec("DDDDDMAIN", "insert into Customer (cuscode,CusName,Category) values (@c,@n,'VENDOR')", P("@c", Unique() * 10), P("@n", name & " V"))
+        Exec("DDDDD2627", "insert into AcHeadMaster (cuscode,cusname) select cuscode,CusName from DDDDDMAIN.dbo.Customer where CusName=@n", P("@n", name & " V"))
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmLabMaster)
+            Dim screen As FrmLabMaster = Global.OBVITO.My.MyProject.Forms.FrmLabMaster
+            screen.CmdAdd.PerformClick()
+            screen.TxtName.Text = name : screen.TxtShName.Text = "LB"
+            screen.CmdSave.PerformClick()
+            Assert.Equal("LAB", CStr(Scalar("DDDDDMAIN", "select Category from Customer where CusName=@n and Oper_ShName='LB'", P("@n", name))))
+            Assert.NotEqual(-1, FindRow(screen.MsfView, "Name", name))
+            Assert.Equal(-1, FindRow(screen.MsfView, "Name", name & " V"))
+            screen.Close()
+        Finally
+            Exec("DDDDD2627", "delete from AcHeadMaster where cusname like @n", P("@n", name & "%"))
+            Exec("DDDDDMAIN", "delete from Customer where CusName like @n", P("@n", name & "%"))
+        End Try
+    End Sub
 End Class
