@@ -399,4 +399,71 @@ Public Class MasterTests
             Exec("DDDDDMAIN", "delete from Customer where CusName like @n", P("@n", name & "%"))
         End Try
     End Sub
+
+    <Fact>
+    Public Sub AUserMadeWithOperatorGivenRightsWithSecuritySignsInAndSeesOnlyThoseItems()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim name As String = "USER " & Unique()
+        Dim password As String = "pw" & Unique()
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.frmOperator)
+            Dim op As frmOperator = Global.OBVITO.My.MyProject.Forms.frmOperator
+            op.TxtOperName.Text = name : op.TxtPassword.Text = password : op.CboBranch.Text = "MAIN BRANCH"
+            Click(op, "CmdSave")
+            Dim code As Integer = CInt(Scalar("DDDDDMAIN", "select Oper_Code from Operator where OperName=@n", P("@n", name)))
+            Assert.Equal(1, CInt(Scalar("DDDDDMAIN", "select Branch from OperDepartMent where Oper_Code=@c", P("@c", code))))
+            ' The same password again is refused: the login finds a user by it.
+            op.TxtOperName.Text = name & " 2" : op.TxtPassword.Text = password
+            Dim box As New Answers("OK")
+            Using box
+                Click(op, "CmdSave")
+            End Using
+            Assert.Equal({"This Password Already Exist"}, box.Shown.ToArray())
+            op.Close()
+
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmSecurity)
+            Dim sec As FrmSecurity = Global.OBVITO.My.MyProject.Forms.FrmSecurity
+            sec.CboOperator.Text = name
+            Run(sec, "CboOperator_KeyDown", sec.CboOperator, Enter())
+            For Each item As String In {"MnuTransaction", "MnuSales"}
+                sec.Msf.Item(FindRow(sec.Msf, "Code", item), "Visible") = "y"
+                sec.Msf.Item(FindRow(sec.Msf, "Code", item), "Access") = "Y"
+            Next
+            sec.Msf.Item(FindRow(sec.Msf, "Code", "MnuSales"), "AddCnt") = "3"
+            Click(sec, "CmdSave")
+            sec.Close()
+
+            Assert.True(conset.SKLogin(password))
+            Assert.Equal(CDbl(code), conset.UserCode)
+            conset.MenuVisible(conset.UserCode)
+            Assert.True(f.MnuTransaction.Visible And f.MnuSales.Visible)
+            Assert.False(f.MnuEstimate.Visible Or f.MnuTools.Visible)
+            Assert.Equal(3.0, conset.SKAllowCnt("MnuSales", code, "AddCnt"))
+        Finally
+            Exec("DDDDDMAIN", "delete from SecurityMast where Oper_Code in (select Oper_Code from Operator where OperName=@n); delete from OperDepartMent where Oper_Code in (select Oper_Code from Operator where OperName=@n); delete from Operator where OperName like @l", P("@n", name), P("@l", name & "%"))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ASettingChangedWithParamControlIsWhatTheProgramReads()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As String = "I17TEST" & Unique()
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmParamControl)
+            Dim screen As FrmParamControl = Global.OBVITO.My.MyProject.Forms.FrmParamControl
+            screen.CboParamCode.Text = code : screen.TxtParamText.Text = "Path\Mixed Case" : screen.TxtParamLong.Text = "7"
+            Click(screen, "CmdSave")
+            Assert.Equal("Path\Mixed Case", conset.SKPARAMCONTROL(code, "ParamText"))
+            screen.CboParamCode.Text = code
+            Run(screen, "CboParamCode_KeyDown", screen.CboParamCode, Enter())
+            Assert.Equal("7", screen.TxtParamLong.Text)
+            screen.TxtParamLong.Text = "9"
+            Click(screen, "CmdSave")
+            Assert.Equal("9", conset.SKPARAMCONTROL(code, "ParamLong"))
+            Assert.Equal(1, CInt(Scalar("DDDDDMAIN", "select count(*) from ParamControl where paramcode=@c", P("@c", code))))
+            screen.Close()
+        Finally
+            Exec("DDDDDMAIN", "delete from ParamControl where paramcode=@c", P("@c", code))
+        End Try
+    End Sub
 End Class
