@@ -282,7 +282,7 @@ Partial Public Class frmHmcharges
         BackColorSk(sender, 1)
 
     End Sub
-    Private Sub ListSize_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListSize.Leave
+    Private Sub ListSize_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListSize.Leave, LstSize.Leave
         BackColorSk(sender, 1)
     End Sub
     Private Sub ListSubProduct_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListSubProduct.Leave
@@ -301,7 +301,7 @@ Partial Public Class frmHmcharges
     Private Sub ChkStockUpDate_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChkStockUpDate.Leave
         BackColorSk(sender, 2)
     End Sub
-    Private Sub TxtRate_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtRate.Enter
+    Private Sub TxtRate_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtRate.Enter, TxtFrWt.Enter, TxtWasPer.Enter, TxtWasgm.Enter, TxtWasPcs.Enter, TxtWasFix.Enter
         BackColorSk(sender, 1)
     End Sub
     Private Sub TxtRate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtRate.KeyDown

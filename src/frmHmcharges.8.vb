@@ -18,7 +18,7 @@ Partial Public Class frmHmcharges
         BackColorSk(sender, 2)
     End Sub
 
-    Private Sub LstTagType_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LstTagType.SelectedIndexChanged
+    Private Sub LstTagType_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LstTagType.SelectedIndexChanged, LstSize.SelectedIndexChanged
 
     End Sub
 
@@ -215,7 +215,7 @@ Partial Public Class frmHmcharges
     End Sub
 
 
-    Private Sub LstMetal_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles LstMetal.Enter
+    Private Sub LstMetal_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles LstMetal.Enter, LstProduct.Enter, LstSize.Enter
         BackColorSk(sender, 1)
     End Sub
     Private Sub LstMetal_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LstMetal.KeyDown

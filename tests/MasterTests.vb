@@ -1,4 +1,5 @@
 Imports System.Data.SqlClient
+Imports System.Linq
 Imports OBVITO
 
 ' The masters: discount, staff incentive and diamond/stone wastage rates, each opened from its
@@ -464,6 +465,38 @@ Public Class MasterTests
             screen.Close()
         Finally
             Exec("DDDDDMAIN", "delete from ParamControl where paramcode=@c", P("@c", code))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WastageMasterSavesASlabFromItsSaveButton()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        Exec("DDDDDMAIN", "insert into SubProduct (SubCode,Procode,SubProName,Active) values (@c,1,@n,'Y'); insert into Customer (CusCode,CusName) values (@c,'FIXWASTAGE'); insert into TagType (TagTypeCode,Type,Active) values (@c,@n,'Y')",
+             P("@c", code), P("@n", "HMC TEST " & code))
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.frmHmcharges)
+            Dim screen As frmHmcharges = Global.OBVITO.My.MyProject.Forms.frmHmcharges
+            Assert.Equal({"%", "GM", "FIX", "PCS", "NO"}, screen.CboWas.Items.Cast(Of String).ToArray())
+            Assert.True(CheckOnly(screen.LstParty, code))
+            screen.LstMetal.Items(0).Checked = True
+            screen.LstProduct = conset.FillCheckedListBox(screen.LstProduct, "select ProName Name,ProCode Code from Product where ProCode=1", conset.MainCon, "ALL")
+            screen.LstProduct.SetItemChecked(0, True)
+            screen.LstSubProduct = conset.FillListViewMulty(screen.LstSubProduct, 415, "select SubProName Name,SubCode Code,ProCode Code1 from SubProduct where SubCode=" & code, conset.MainCon, "ALL", "0", 0)
+            screen.LstSize = conset.FillCheckedListBox(screen.LstSize, "select 'NONE' Name,0 Code", conset.MainCon, "ALL")
+            screen.LstBranch = conset.FillListViewMulty(screen.LstBranch, 415, "select Branch Name,BranchCode Code,'' Code1 from Branch where BranchCode=1", conset.MainCon, "ALL", "0", 0)
+            screen.LstTagType = conset.FillCheckedListBox(screen.LstTagType, "select Type Name,TagTypeCode Code from TagType where TagTypeCode=" & code, conset.MainCon, "")
+            Assert.True(CheckOnly(screen.LstSubProduct, code) And CheckOnly(screen.LstSize, 0) And CheckOnly(screen.LstBranch, 1) And CheckOnly(screen.LstTagType, code))
+            screen.TxtFrWt.Text = "2" : screen.TxtToWt.Text = "4" : screen.TxtWasPer.Text = "11"
+            Using New Answers("Yes", "OK")
+                Click(screen, "CmdSave")
+            End Using
+            Dim t As DataTable = Rows("DDDDDMAIN", "select * from HMMCWastage where SubCode=@c and isnull(de,'')<>'Y'", P("@c", code))
+            Assert.Equal(1, t.Rows.Count)
+            Assert.Equal({11D, 4D}, {CDec(t.Rows(0)("WasPer")), CDec(t.Rows(0)("ToWeight"))})
+            screen.Close()
+        Finally
+            Exec("DDDDDMAIN", "delete from HMMCWastage where SubCode=@c; delete from SubProduct where SubCode=@c; delete from Customer where CusCode=@c; delete from TagType where TagTypeCode=@c", P("@c", code))
         End Try
     End Sub
 End Class
