@@ -68,7 +68,7 @@ Partial Public Class frmDiamondStoneRateMaster
         End If
     End Sub
 
-    Private Sub TxtMCgm_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMCgm.Enter
+    Private Sub TxtMCgm_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMCgm.Enter, TxtWasPer.Enter, TxtWasgm.Enter, TxtWasPcs.Enter, TxtWasFix.Enter
         BackColorSk(sender, 1)
     End Sub
 

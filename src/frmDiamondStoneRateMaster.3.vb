@@ -359,7 +359,7 @@ Partial Public Class frmDiamondStoneRateMaster
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub TxtMCgm_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMCgm.Leave
+    Private Sub TxtMCgm_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMCgm.Leave, LstBranch.Leave, LstParty.Leave, LstSize.Leave, LstSubProduct.Leave
         BackColorSk(sender, 0)
     End Sub
 

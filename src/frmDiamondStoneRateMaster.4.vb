@@ -225,7 +225,7 @@ Partial Public Class frmDiamondStoneRateMaster
 
     End Sub
 
-    Private Sub LstSubProduct_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LstSubProduct.SelectedIndexChanged
+    Private Sub LstSubProduct_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LstSubProduct.SelectedIndexChanged, LstParty.SelectedIndexChanged, LstSize.SelectedIndexChanged
 
     End Sub
 

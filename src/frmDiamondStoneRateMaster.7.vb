@@ -27,6 +27,31 @@ Partial Public Class frmDiamondStoneRateMaster
         End If
     End Sub
 
+    ''' <summary>Enter shows the chosen branches in ListBranch and moves on to the tag types.</summary>
+    Private Sub LstBranch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LstBranch.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            ShowChosen(LstBranch, ListBranch, "Branch")
+            LstTagType.Focus()
+        End If
+    End Sub
+
+    ''' <summary>Enter moves from the wastage to the making charge, as from the making charge to the hallmark.</summary>
+    Private Sub TxtWas_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtWasPer.KeyDown, TxtWasgm.KeyDown, TxtWasPcs.KeyDown, TxtWasFix.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            SkCheck(sender, 6)
+            If SkChk = True Then SkChk = False : CboMC.Focus()
+        End If
+    End Sub
+
+    Private Sub CmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdSave.Click
+        SAVE()
+    End Sub
+
+    ''' <summary>Every saved rate in the grid.</summary>
+    Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
+        FillDatas(ProductfilterD & "")
+    End Sub
+
     ''' <summary>Lists the names (text before the backtick) of the checked items, or ALL.</summary>
     Private Sub ShowChosen(ByVal Lst As CheckedListBox, ByVal Shown As ListView, ByVal Head As String)
         With Shown

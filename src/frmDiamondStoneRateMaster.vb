@@ -188,7 +188,7 @@ Partial Public Class frmDiamondStoneRateMaster
         Me.WindowState = FormWindowState.Minimized
         MainForm.ViewSet()
     End Sub
-    Private Sub LstSubProduct_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles LstSubProduct.Enter
+    Private Sub LstSubProduct_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles LstSubProduct.Enter, LstBranch.Enter, LstParty.Enter, LstProduct.Enter, LstSize.Enter
         BackColorSk(sender, 1)
     End Sub
     Private Sub LstSubProduct_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LstSubProduct.KeyDown
