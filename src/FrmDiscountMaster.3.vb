@@ -246,7 +246,7 @@ Partial Public Class FrmDiscountMaster
         End If
     End Sub
 
-    Private Sub TxtMinWt_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMinWt.Enter
+    Private Sub TxtMinWt_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMinWt.Enter, LstAdd.Enter, LstBranch.Enter, LstProductGroup.Enter, LstSubProduct.Enter, LstTagType.Enter, TxtMaxAmt.Enter, TxtMaxDPcs.Enter, TxtMaxDWt.Enter, TxtMinAmt.Enter, TxtMinDWt.Enter, TxtMinDpcs.Enter, TxtRange.Enter, TxtSmith.Enter
         BackColorSk(sender, 1)
     End Sub
 
@@ -348,7 +348,7 @@ Partial Public Class FrmDiscountMaster
         End If
     End Sub
 
-    Private Sub TxtMaxWt_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMaxWt.Leave
+    Private Sub TxtMaxWt_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMaxWt.Leave, LstAdd.Leave, LstBranch.Leave, LstProductGroup.Leave, LstSubProduct.Leave, LstTagType.Leave, TxtFrWt.Leave, TxtMaxAmt.Leave, TxtMaxDPcs.Leave, TxtMaxDWt.Leave, TxtMaxPcs.Leave, TxtMinAmt.Leave, TxtMinDWt.Leave, TxtMinDpcs.Leave, TxtMinPcs.Leave, TxtMinWt.Leave, TxtRange.Leave, TxtSmith.Leave
         BackColorSk(sender, 0)
 
     End Sub

@@ -121,7 +121,7 @@ Partial Public Class FrmDiscountMaster
     Private Sub LstProductGroup_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LstProductGroup.SelectedIndexChanged
 
     End Sub
-    Private Sub LstBranch_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LstBranch.SelectedIndexChanged
+    Private Sub LstBranch_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LstBranch.SelectedIndexChanged, LstTagType.SelectedIndexChanged
 
     End Sub
     Private Sub LstSize_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LstSize.SelectedIndexChanged

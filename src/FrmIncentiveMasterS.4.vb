@@ -13,7 +13,7 @@ Partial Public Class FrmIncentiveMasterS
         End If
     End Sub
 
-    Private Sub TxtMinAmt_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMinAmt.Enter
+    Private Sub TxtMinAmt_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMinAmt.Enter, LstBranch.Enter, TxtFrWt.Enter, TxtToWt.Enter, TxtMaxDPcs.Enter, TxtMaxDWt.Enter, TxtMaxPcs.Enter, TxtMaxWt.Enter, TxtMinDWt.Enter, TxtMinDpcs.Enter, TxtMinWt.Enter, TxtRange.Enter, TxtSmith.Enter
         BackColorSk(sender, 1)
     End Sub
 
@@ -116,7 +116,7 @@ Partial Public Class FrmIncentiveMasterS
         BackColorSk(sender, 0)
     End Sub
 
-    Private Sub TxtMinAmt_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMinAmt.Leave
+    Private Sub TxtMinAmt_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMinAmt.Leave, LstBranch.Leave, LstSubProduct.Leave, TxtMaxDWt.Leave, TxtMaxWt.Leave, TxtRange.Leave, TxtToWt.Leave
         BackColorSk(sender, 0)
     End Sub
 

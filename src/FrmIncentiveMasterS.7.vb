@@ -138,7 +138,7 @@ Partial Public Class FrmIncentiveMasterS
 
     End Sub
 
-    Private Sub TxtMaxPcs_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtMaxPcs.TextChanged
+    Private Sub TxtMaxPcs_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtMaxPcs.TextChanged, TxtMaxWt.TextChanged, TxtToWt.TextChanged
 
     End Sub
 

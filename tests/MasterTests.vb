@@ -54,6 +54,11 @@ Public Class MasterTests
             Assert.Equal(4D, CDec(t.Rows(0)("Discount")))
             Assert.Equal("%", CStr(t.Rows(0)("DiscFlag")))
             Assert.Equal(5D, CDec(t.Rows(0)("ToWeight")))
+            screen.Msf.DataSource = Nothing
+            screen.LstProductGroup = conset.FillListView(screen.LstProductGroup, 550, "select ProName Name,ProCode Code from Product where ProCode=1", conset.MainCon, "ALL")
+            screen.LstProductGroup.Items(0).Checked = True
+            Click(screen, "CmdView")
+            Assert.NotEqual(-1, FindRow(screen.Msf, "SubCode", code))
 
             ' The same range again replaces the slab: the first is marked deleted.
             screen.TxtFrWt.Text = "1" : screen.TxtToWt.Text = "6"
