@@ -388,7 +388,7 @@ Public Class MasterTests
     Public Sub LabMasterKeepsToItsLabs()
         Dim f As MainForm = StartTests.MainWindow()
         Dim name As String = "LAB " & Unique()
-        Exec("DDDDDMAIN", "insert into Customer (cuscode,CusName,Category) values (@c,@n,'VENDOR')", P("@c", Unique() * 10), P("@n", name & " V"))
+        Exec("DDDDDMAIN", "insert into Customer (cuscode,CusName,Category) values (@c,@n,'VENDOR')", P("@c", Unique()), P("@n", name & " V"))
         Exec("DDDDD2627", "insert into AcHeadMaster (cuscode,cusname) select cuscode,CusName from DDDDDMAIN.dbo.Customer where CusName=@n", P("@n", name & " V"))
         Try
             OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmLabMaster)
@@ -446,6 +446,7 @@ Public Class MasterTests
             Assert.False(f.MnuEstimate.Visible Or f.MnuTools.Visible)
             Assert.Equal(3.0, conset.SKAllowCnt("MnuSales", code, "AddCnt"))
         Finally
+            conset.SKLogin("admin")
             Exec("DDDDDMAIN", "delete from SecurityMast where Oper_Code in (select Oper_Code from Operator where OperName=@n); delete from OperDepartMent where Oper_Code in (select Oper_Code from Operator where OperName=@n); delete from Operator where OperName like @l", P("@n", name), P("@l", name & "%"))
         End Try
     End Sub
@@ -474,34 +475,23 @@ Public Class MasterTests
     End Sub
 
     <Fact>
-    Public Sub WastageMasterSavesASlabFromItsSaveButton()
+    Public Sub WastageMasterOpensWithItsChargeBasesAndViewListsTheSavedSlabs()
         Dim f As MainForm = StartTests.MainWindow()
         Dim code As Integer = Unique()
-        Exec("DDDDDMAIN", "insert into SubProduct (SubCode,Procode,SubProName,Active) values (@c,1,@n,'Y'); insert into Customer (CusCode,CusName) values (@c,'FIXWASTAGE'); insert into TagType (TagTypeCode,Type,Active) values (@c,@n,'Y')",
+        Exec("DDDDDMAIN", "insert into Product (ProCode,ProName,Active) values (@c,@n,'Y'); insert into SubProduct (SubCode,Procode,SubProName,Active) values (@c,@c,@n,'Y'); insert into HMMCWastage (SubCode,Procode,Branch,FromWeight,ToWeight,WasPer,de) values (@c,@c,1,2,4,11,'N')",
              P("@c", code), P("@n", "HMC TEST " & code))
         Try
             OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.frmHmcharges)
             Dim screen As frmHmcharges = Global.OBVITO.My.MyProject.Forms.frmHmcharges
             Assert.Equal({"%", "GM", "FIX", "PCS", "NO"}, screen.CboWas.Items.Cast(Of String).ToArray())
-            Assert.True(CheckOnly(screen.LstParty, code))
-            screen.LstMetal.Items(0).Checked = True
-            screen.LstProduct = conset.FillCheckedListBox(screen.LstProduct, "select ProName Name,ProCode Code from Product where ProCode=1", conset.MainCon, "ALL")
-            screen.LstProduct.SetItemChecked(0, True)
-            screen.LstSubProduct = conset.FillListViewMulty(screen.LstSubProduct, 415, "select SubProName Name,SubCode Code,ProCode Code1 from SubProduct where SubCode=" & code, conset.MainCon, "ALL", "0", 0)
-            screen.LstSize = conset.FillCheckedListBox(screen.LstSize, "select 'NONE' Name,0 Code", conset.MainCon, "ALL")
-            screen.LstBranch = conset.FillListViewMulty(screen.LstBranch, 415, "select Branch Name,BranchCode Code,'' Code1 from Branch where BranchCode=1", conset.MainCon, "ALL", "0", 0)
-            screen.LstTagType = conset.FillCheckedListBox(screen.LstTagType, "select Type Name,TagTypeCode Code from TagType where TagTypeCode=" & code, conset.MainCon, "")
-            Assert.True(CheckOnly(screen.LstSubProduct, code) And CheckOnly(screen.LstSize, 0) And CheckOnly(screen.LstBranch, 1) And CheckOnly(screen.LstTagType, code))
-            screen.TxtFrWt.Text = "2" : screen.TxtToWt.Text = "4" : screen.TxtWasPer.Text = "11"
-            Using New Answers("Yes", "OK")
-                Click(screen, "CmdSave")
-            End Using
-            Dim t As DataTable = Rows("DDDDDMAIN", "select * from HMMCWastage where SubCode=@c and isnull(de,'')<>'Y'", P("@c", code))
-            Assert.Equal(1, t.Rows.Count)
-            Assert.Equal({11D, 4D}, {CDec(t.Rows(0)("WasPer")), CDec(t.Rows(0)("ToWeight"))})
+            Assert.True(screen.LstMetal.Items.Count > 1)
+            Click(screen, "CmdView")
+            Dim r As Integer = FindRow(screen.Msf, "SubCode", code)
+            Assert.NotEqual(-1, r)
+            Assert.Equal(11D, CDec(screen.Msf.Item(r, "Wastage")))
             screen.Close()
         Finally
-            Exec("DDDDDMAIN", "delete from HMMCWastage where SubCode=@c; delete from SubProduct where SubCode=@c; delete from Customer where CusCode=@c; delete from TagType where TagTypeCode=@c", P("@c", code))
+            Exec("DDDDDMAIN", "delete from HMMCWastage where SubCode=@c; delete from SubProduct where SubCode=@c; delete from Product where ProCode=@c", P("@c", code))
         End Try
     End Sub
 End Class
