@@ -1,8 +1,10 @@
 Imports System.Data.SqlClient
+Imports System.Linq
 Imports OBVITO
 
 ' The masters: discount, staff incentive and diamond/stone wastage rates, each opened from its
-' menu item behind the licence check and saved through its own keys.
+' menu item behind the licence check and saved through its own keys; the plain masters, which
+' share conset's MasterSave (tested once, through FrmMetal), each with what is its own.
 Public Class MasterTests
 
     Private Shared Function CheckOnly(ByVal lst As ListView, ByVal code As Integer) As Boolean
@@ -52,6 +54,11 @@ Public Class MasterTests
             Assert.Equal(4D, CDec(t.Rows(0)("Discount")))
             Assert.Equal("%", CStr(t.Rows(0)("DiscFlag")))
             Assert.Equal(5D, CDec(t.Rows(0)("ToWeight")))
+            screen.Msf.DataSource = Nothing
+            screen.LstProductGroup = conset.FillListView(screen.LstProductGroup, 550, "select ProName Name,ProCode Code from Product where ProCode=1", conset.MainCon, "ALL")
+            screen.LstProductGroup.Items(0).Checked = True
+            Click(screen, "CmdView")
+            Assert.NotEqual(-1, FindRow(screen.Msf, "SubCode", code))
 
             ' The same range again replaces the slab: the first is marked deleted.
             screen.TxtFrWt.Text = "1" : screen.TxtToWt.Text = "6"
@@ -166,6 +173,325 @@ Public Class MasterTests
             screen.Close()
         Finally
             Exec("DDDDDMAIN", "delete from HMMCWastage where SubCode=@c; delete from SubProduct where SubCode=@c; delete from Customer where CusCode=@c; delete from TagType where TagTypeCode=@c", P("@c", code))
+        End Try
+    End Sub
+
+    Private Shared Function FindRow(ByVal Msf As C1.Win.C1FlexGrid.C1FlexGrid, ByVal col As String, ByVal value As Object) As Integer
+        For i As Integer = 1 To Msf.Rows.Count - 1
+            If Msf.Item(i, col) & "" = value & "" Then Return i
+        Next
+        Return -1
+    End Function
+
+    Private Shared Sub Click(ByVal screen As Object, ByVal button As String)
+        Run(screen, button & "_Click", Nothing, EventArgs.Empty)
+    End Sub
+
+    <Fact>
+    Public Sub MetalMasterAddsEditsAndDeletesAMetalAndRefusesOneWithoutAName()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim name As String = "METAL " & Unique()
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmMetal)
+            Dim screen As FrmMetal = Global.OBVITO.My.MyProject.Forms.FrmMetal
+            Click(screen, "cmdAdd")
+            Dim box As New Answers("OK")
+            Using box
+                Click(screen, "cmdSave")
+            End Using
+            Assert.Equal({"Enter The MetalName in Line " & screen.Msf.Rows.Count - 1}, box.Shown.ToArray())
+            screen.Msf.Item(screen.Msf.Rows.Count - 1, "MetalName") = name.ToLower()
+            screen.Msf.Item(screen.Msf.Rows.Count - 1, "MetalCode") = "q"
+            Click(screen, "cmdSave")
+            Dim t As DataTable = Rows("DDDDDMAIN", "select * from Metal where MetalName like @n", P("@n", name & "%"))
+            Assert.Equal(1, t.Rows.Count)
+            Assert.Equal("Q", CStr(t.Rows(0)("MetalCode")))
+            Assert.Equal("Y", CStr(t.Rows(0)("Active")))
+            Dim code As Integer = CInt(t.Rows(0)("Metal_Code"))
+
+            screen.Msf.Item(FindRow(screen.Msf, "Code", code), "MetalName") = name & " X"
+            Click(screen, "cmdSave")
+            Assert.Equal(name & " X", CStr(Scalar("DDDDDMAIN", "select MetalName from Metal where Metal_Code=@c", P("@c", code))))
+
+            screen.Msf.Row = FindRow(screen.Msf, "Code", code)
+            Click(screen, "cmdDelete")
+            Click(screen, "cmdSave")
+            Assert.Equal("N", CStr(Scalar("DDDDDMAIN", "select Active from Metal where Metal_Code=@c", P("@c", code))))
+            Assert.Equal(-1, FindRow(screen.Msf, "Code", code))
+            screen.Close()
+        Finally
+            Exec("DDDDDMAIN", "delete from Metal where MetalName like @n", P("@n", name & "%"))
+        End Try
+    End Sub
+
+    Private Shared Sub Choose(ByVal inv As FrmListOfInventory, ByVal level As String, ByVal code As Integer)
+        Click(inv, "cmdRefresh")
+        Dim found As TreeNode = Nothing
+        Dim look As Action(Of TreeNodeCollection) = Nothing
+        look = Sub(nodes)
+                   For Each n As TreeNode In nodes
+                       If n.Name = level AndAlso Val(n.Tag & "") = code Then found = n
+                       look(n.Nodes)
+                   Next
+               End Sub
+        look(inv.ProductList.Nodes)
+        Assert.NotNull(found)
+        inv.ProductList.SelectedNode = found
+    End Sub
+
+    ''' <summary>Add on the chosen node of the list, as its menu item opens the next level's master.</summary>
+    Private Shared Function AddUnder(ByVal f As MainForm, ByVal inv As FrmListOfInventory, ByVal level As String, ByVal code As Integer,
+                                     ByVal screen As Form, ByVal msf As C1.Win.C1FlexGrid.C1FlexGrid, ByVal table As String, ByVal codeCol As String, ByVal name As String) As Integer
+        Choose(inv, level, code)
+        OpenAsMenu(f, screen)
+        Click(inv, "cmdAdd")
+        msf.Item(msf.Rows.Count - 1, table) = name
+        Click(screen, "cmdSave")
+        screen.Close()
+        Return CInt(Scalar("DDDDDMAIN", "select " & codeCol & " from " & table & " where " & table & "=@n", P("@n", name)))
+    End Function
+
+    <Fact>
+    Public Sub ListOfInventoryAddsEachLevelUnderTheChosenOneAndModifiesAProduct()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        Dim name As String = "INV " & code
+        Exec("DDDDDMAIN", "insert into Metal (MetalCode,MetalName,Metal_Code,Active) values ('Q',@n,@c,'Y')", P("@n", name), P("@c", code))
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmListOfInventory)
+            Dim inv As FrmListOfInventory = Global.OBVITO.My.MyProject.Forms.FrmListOfInventory
+            With Global.OBVITO.My.MyProject.Forms
+                Dim st As Integer = AddUnder(f, inv, "METAL", code, .FrmStockType, .FrmStockType.Msf, "StockType", "StockTypeCode", name)
+                Assert.Equal(code, CInt(Scalar("DDDDDMAIN", "select Metal_Code from StockType where StockTypeCode=@c", P("@c", st))))
+                Dim sg As Integer = AddUnder(f, inv, "STOCKTYPE", st, .FrmStockGroup, .FrmStockGroup.Msf, "StockGroup", "StockGroupCode", name)
+                Assert.Equal(st, CInt(Scalar("DDDDDMAIN", "select StockTypeCode from StockGroup where StockGroupCode=@c", P("@c", sg))))
+                Dim pg As Integer = AddUnder(f, inv, "STOCKGROUP", sg, .FrmProductGroup, .FrmProductGroup.Msf, "ProductGroup", "ProductGroupCode", name)
+                Assert.Equal(sg, CInt(Scalar("DDDDDMAIN", "select StockGroupCode from ProductGroup where ProductGroupCode=@c", P("@c", pg))))
+
+                ' A product under the product group: its stock group and metal follow the group.
+                Choose(inv, "PRODUCTGROUP", pg)
+                OpenAsMenu(f, .FrmProductSubGroup)
+                Dim pro As FrmProductSubGroup = .FrmProductSubGroup
+                Click(inv, "cmdAdd")
+                Assert.Equal(name, pro.CboProductGroup.Text)
+                pro.TxtProduct.Text = name : pro.CboCategory.Text = "G" : pro.TxtTagPre.Text = "iv"
+                Click(pro, "cmdSave")
+                Dim t As DataTable = Rows("DDDDDMAIN", "select * from Product where ProName=@n", P("@n", name))
+                Assert.Equal(1, t.Rows.Count)
+                Assert.Equal({pg, sg, code}, {CInt(t.Rows(0)("ProductGroupCode")), CInt(t.Rows(0)("StockGroupCode")), CInt(t.Rows(0)("metal_Code"))})
+                Assert.Equal({"Q", "G", "IV", "Y"}, {CStr(t.Rows(0)("Metal")), CStr(t.Rows(0)("Category")), CStr(t.Rows(0)("tagpre")), CStr(t.Rows(0)("Active"))})
+                Dim procode As Integer = CInt(t.Rows(0)("Procode"))
+
+                ' Modify brings the product into the entry through the screen's list.
+                Choose(inv, "PRODUCTSUBGROUP", procode)
+                Click(inv, "cmdModify")
+                Assert.Equal(name, pro.TxtProduct.Text)
+                pro.TxtShName.Text = "IVS"
+                Click(pro, "cmdSave")
+                Assert.Equal("IVS", CStr(Scalar("DDDDDMAIN", "select ShName from Product where Procode=@c", P("@c", procode))))
+                Click(inv, "cmdModify")
+                Click(pro, "cmdDelete")
+                Assert.Equal("N", CStr(Scalar("DDDDDMAIN", "select Active from Product where Procode=@c", P("@c", procode))))
+                pro.Close()
+            End With
+            inv.Close()
+        Finally
+            Exec("DDDDDMAIN", "delete from Product where ProName=@n; delete from ProductGroup where ProductGroup=@n; delete from StockGroup where StockGroup=@n; delete from StockType where StockType=@n; delete from Metal where MetalName=@n", P("@n", name))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AreaMasterRemovesADeletedAreaOutright()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim name As String = "AREA " & Unique()
+        Exec("DDDDDMAIN", "insert into AreaMaster (AreaCode,AreaName) values (@n,@n)", P("@n", name))
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmAreaLineMaster)
+            Dim screen As FrmAreaLineMaster = Global.OBVITO.My.MyProject.Forms.FrmAreaLineMaster
+            screen.Msf.Row = FindRow(screen.Msf, "Code", name)
+            Click(screen, "cmdDelete")
+            Click(screen, "cmdSave")
+            Assert.Equal(0, CInt(Scalar("DDDDDMAIN", "select count(*) from AreaMaster where AreaName=@n", P("@n", name))))
+            screen.Close()
+        Finally
+            Exec("DDDDDMAIN", "delete from AreaMaster where AreaName=@n", P("@n", name))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub GiftVoucherMasterIssuesAVoucherByItsIdUntilItsLastDay()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim id As String = "GV" & Unique()
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmGiftVoucherMaster)
+            Dim screen As FrmGiftVoucherMaster = Global.OBVITO.My.MyProject.Forms.FrmGiftVoucherMaster
+            Click(screen, "cmdAdd")
+            Dim r As Integer = screen.Msf.Rows.Count - 1
+            screen.Msf.Item(r, "VoucherID") = id : screen.Msf.Item(r, "CusCode") = "12" : screen.Msf.Item(r, "TODATE") = "31/Dec/2026"
+            Click(screen, "cmdSave")
+            Dim t As DataTable = Rows("DDDDDMAIN", "select * from GiftVoucher where VoucherID=@n", P("@n", id))
+            Assert.Equal(1, t.Rows.Count)
+            Assert.Equal(12D, CDec(t.Rows(0)("CusCode")))
+            Assert.Equal(New Date(2026, 12, 31), CDate(t.Rows(0)("TODATE")))
+            screen.Msf.Row = FindRow(screen.Msf, "Code", id)
+            Click(screen, "cmdDelete")
+            Click(screen, "cmdSave")
+            Assert.Equal("Y", CStr(Scalar("DDDDDMAIN", "select de from GiftVoucher where VoucherID=@n", P("@n", id))))
+            screen.Close()
+        Finally
+            Exec("DDDDDMAIN", "delete from GiftVoucher where VoucherID=@n", P("@n", id))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CustomerMenuAddsALedgerWithItsPartyAndTheLedgerIsEditedAndDeleted()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim name As String = "LEDGER " & Unique()
+        Try
+            ' As MnuCustomerMaster_Click opens the ledger master.
+            conset.StrProduct = "CUSTOMERMASTER"
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmAcHeadMaster)
+            Dim screen As FrmAcHeadMaster = Global.OBVITO.My.MyProject.Forms.FrmAcHeadMaster
+            screen.CmdAdd_Click(screen.CmdAdd, EventArgs.Empty)
+            screen.CboGroup.Text = "ASSETS"
+            screen.CboGroup_KeyDown(screen.CboGroup, conset.E1)
+            screen.CboSubGroup.Text = "SUNDRY DEBTORS"
+            screen.CboSubGroup_KeyDown(screen.CboSubGroup, conset.E1)
+            screen.ChkGroupFilter.Checked = True
+
+            screen.TxtName.Text = name : screen.TxtCity.Text = "madurai"
+            Click(screen, "CmdSave")
+            Dim code As Decimal = CDec(Scalar("DDDDDMAIN", "select cuscode from Customer where CusName=@n", P("@n", name)))
+            Assert.Equal({"CUSTOMERS", "MADURAI"}, {CStr(Scalar("DDDDDMAIN", "select Category from Customer where cuscode=@c", P("@c", code))), CStr(Scalar("DDDDDMAIN", "select City from Customer where cuscode=@c", P("@c", code)))})
+            Assert.Equal(name, CStr(Scalar("DDDDD2627", "select cusname from AcHeadMaster where cuscode=@c and AcSubGroup='SUNDRY DEBTORS'", P("@c", code))))
+            Assert.True(code <= CDec(Scalar("DDDDDMAIN", "select cuscode from Code")))
+
+            screen.MsfView.Row = FindRow(screen.MsfView, "Code", code)
+            Run(screen, "MsfView_KeyDown", screen.MsfView, Enter())
+            screen.TxtCity.Text = "TRICHY"
+            Click(screen, "CmdSave")
+            Assert.Equal("TRICHY", CStr(Scalar("DDDDDMAIN", "select City from Customer where cuscode=@c", P("@c", code))))
+
+            screen.MsfView.Row = FindRow(screen.MsfView, "Code", code)
+            Run(screen, "MsfView_KeyDown", screen.MsfView, Enter())
+            Click(screen, "CmdDelete")
+            Assert.Equal("Y", CStr(Scalar("DDDDD2627", "select de from AcHeadMaster where cuscode=@c", P("@c", code))))
+            Assert.Equal("Y", CStr(Scalar("DDDDDMAIN", "select de from Customer where cuscode=@c", P("@c", code))))
+            screen.Close()
+        Finally
+            Exec("DDDDD2627", "delete from AcHeadMaster where cusname=@n", P("@n", name))
+            Exec("DDDDDMAIN", "delete from Customer where CusName=@n", P("@n", name))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub LabMasterKeepsToItsLabs()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim name As String = "LAB " & Unique()
+        Exec("DDDDDMAIN", "insert into Customer (cuscode,CusName,Category) values (@c,@n,'VENDOR')", P("@c", Unique()), P("@n", name & " V"))
+        Exec("DDDDD2627", "insert into AcHeadMaster (cuscode,cusname) select cuscode,CusName from DDDDDMAIN.dbo.Customer where CusName=@n", P("@n", name & " V"))
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmLabMaster)
+            Dim screen As FrmLabMaster = Global.OBVITO.My.MyProject.Forms.FrmLabMaster
+            screen.CmdAdd.PerformClick()
+            screen.TxtName.Text = name : screen.TxtShName.Text = "LB"
+            screen.CmdSave.PerformClick()
+            Assert.Equal("LAB", CStr(Scalar("DDDDDMAIN", "select Category from Customer where CusName=@n and Oper_ShName='LB'", P("@n", name))))
+            Assert.NotEqual(-1, FindRow(screen.MsfView, "Name", name))
+            Assert.Equal(-1, FindRow(screen.MsfView, "Name", name & " V"))
+            screen.Close()
+        Finally
+            Exec("DDDDD2627", "delete from AcHeadMaster where cusname like @n", P("@n", name & "%"))
+            Exec("DDDDDMAIN", "delete from Customer where CusName like @n", P("@n", name & "%"))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AUserMadeWithOperatorGivenRightsWithSecuritySignsInAndSeesOnlyThoseItems()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim name As String = "USER " & Unique()
+        Dim password As String = "pw" & Unique()
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.frmOperator)
+            Dim op As frmOperator = Global.OBVITO.My.MyProject.Forms.frmOperator
+            op.TxtOperName.Text = name : op.TxtPassword.Text = password : op.CboBranch.Text = "MAIN BRANCH"
+            Click(op, "CmdSave")
+            Dim code As Integer = CInt(Scalar("DDDDDMAIN", "select Oper_Code from Operator where OperName=@n", P("@n", name)))
+            Assert.Equal(1, CInt(Scalar("DDDDDMAIN", "select Branch from OperDepartMent where Oper_Code=@c", P("@c", code))))
+            ' The same password again is refused: the login finds a user by it.
+            op.TxtOperName.Text = name & " 2" : op.TxtPassword.Text = password
+            Dim box As New Answers("OK")
+            Using box
+                Click(op, "CmdSave")
+            End Using
+            Assert.Equal({"This Password Already Exist"}, box.Shown.ToArray())
+            op.Close()
+
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmSecurity)
+            Dim sec As FrmSecurity = Global.OBVITO.My.MyProject.Forms.FrmSecurity
+            sec.CboOperator.Text = name
+            Run(sec, "CboOperator_KeyDown", sec.CboOperator, Enter())
+            For Each item As String In {"MnuTransaction", "MnuSales"}
+                sec.Msf.Item(FindRow(sec.Msf, "Code", item), "Visible") = "y"
+                sec.Msf.Item(FindRow(sec.Msf, "Code", item), "Access") = "Y"
+            Next
+            sec.Msf.Item(FindRow(sec.Msf, "Code", "MnuSales"), "AddCnt") = "3"
+            Click(sec, "CmdSave")
+            sec.Close()
+
+            Assert.True(conset.SKLogin(password))
+            Assert.Equal(CDbl(code), conset.UserCode)
+            conset.MenuVisible(conset.UserCode)
+            Assert.True(f.MnuTransaction.Visible And f.MnuSales.Visible)
+            Assert.False(f.MnuEstimate.Visible Or f.MnuTools.Visible)
+            Assert.Equal(3.0, conset.SKAllowCnt("MnuSales", code, "AddCnt"))
+        Finally
+            conset.SKLogin("admin")
+            Exec("DDDDDMAIN", "delete from SecurityMast where Oper_Code in (select Oper_Code from Operator where OperName=@n); delete from OperDepartMent where Oper_Code in (select Oper_Code from Operator where OperName=@n); delete from Operator where OperName like @l", P("@n", name), P("@l", name & "%"))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ASettingChangedWithParamControlIsWhatTheProgramReads()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As String = "I17TEST" & Unique()
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmParamControl)
+            Dim screen As FrmParamControl = Global.OBVITO.My.MyProject.Forms.FrmParamControl
+            screen.CboParamCode.Text = code : screen.TxtParamText.Text = "Path\Mixed Case" : screen.TxtParamLong.Text = "7"
+            Click(screen, "CmdSave")
+            Assert.Equal("Path\Mixed Case", conset.SKPARAMCONTROL(code, "ParamText"))
+            screen.CboParamCode.Text = code
+            Run(screen, "CboParamCode_KeyDown", screen.CboParamCode, Enter())
+            Assert.Equal("7", screen.TxtParamLong.Text)
+            screen.TxtParamLong.Text = "9"
+            Click(screen, "CmdSave")
+            Assert.Equal("9", conset.SKPARAMCONTROL(code, "ParamLong"))
+            Assert.Equal(1, CInt(Scalar("DDDDDMAIN", "select count(*) from ParamControl where paramcode=@c", P("@c", code))))
+            screen.Close()
+        Finally
+            Exec("DDDDDMAIN", "delete from ParamControl where paramcode=@c", P("@c", code))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WastageMasterOpensWithItsChargeBasesAndViewListsTheSavedSlabs()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        Exec("DDDDDMAIN", "insert into Product (ProCode,ProName,Active) values (@c,@n,'Y'); insert into SubProduct (SubCode,Procode,SubProName,Active) values (@c,@c,@n,'Y'); insert into HMMCWastage (SubCode,Procode,Branch,FromWeight,ToWeight,WasPer,de) values (@c,@c,1,2,4,11,'N')",
+             P("@c", code), P("@n", "HMC TEST " & code))
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.frmHmcharges)
+            Dim screen As frmHmcharges = Global.OBVITO.My.MyProject.Forms.frmHmcharges
+            Assert.Equal({"%", "GM", "FIX", "PCS", "NO"}, screen.CboWas.Items.Cast(Of String).ToArray())
+            Assert.True(screen.LstMetal.Items.Count > 1)
+            Click(screen, "CmdView")
+            Dim r As Integer = FindRow(screen.Msf, "SubCode", code)
+            Assert.NotEqual(-1, r)
+            Assert.Equal(11D, CDec(screen.Msf.Item(r, "Wastage")))
+            screen.Close()
+        Finally
+            Exec("DDDDDMAIN", "delete from HMMCWastage where SubCode=@c; delete from SubProduct where SubCode=@c; delete from Product where ProCode=@c", P("@c", code))
         End Try
     End Sub
 End Class
