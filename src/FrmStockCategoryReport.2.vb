@@ -19,17 +19,17 @@ Partial Public Class FrmStockCategoryReport
 
     End Sub
 
-    Private Sub cboMetal_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub cboMetal_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cboMetal.KeyDown
         If e.KeyCode = Keys.Enter Then
             CboCategory.Focus()
         End If
     End Sub
 
-    Private Sub cboMetal_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboMetal_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboMetal.SelectedIndexChanged
 
     End Sub
 
-    Private Sub CboBranch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CboBranch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboBranch.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' A blank branch shows an error and keeps focus here, so the dates cannot be reached.
             If Trim(CboBranch.Text) = "" Then
@@ -41,12 +41,12 @@ Partial Public Class FrmStockCategoryReport
 
     End Sub
 
-    Private Sub DtpFrDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub DtpFrDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpFrDate.KeyDown
         If e.KeyCode = Keys.Enter Then
             DtpToDate.Focus()
         End If
     End Sub
-    Private Sub DtpToDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub DtpToDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpToDate.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' The button is enabled before its click handler runs, so Enter on the To date shows
             ' the report.

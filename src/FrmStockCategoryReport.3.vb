@@ -62,7 +62,7 @@ Partial Public Class FrmStockCategoryReport
         MsfDetail.PrintGrid("STOCKBOOKREPORT", C1.Win.C1FlexGrid.PrintGridFlags.ExtendLastCol Or C1.Win.C1FlexGrid.PrintGridFlags.ShowPreviewDialog Or C1.Win.C1FlexGrid.PrintGridFlags.ShowPageSetupDialog Or C1.Win.C1FlexGrid.PrintGridFlags.ShowPrintDialog, Headerstr, vbTab & vbTab & "Page {0} of {1}")
     End Sub
 
-    Private Sub Msf_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub Msf_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Msf.KeyDown
         Select Case e.KeyCode
             Case Keys.P
                 If e.Modifiers = Keys.Control Then
@@ -213,12 +213,12 @@ L0:
         End Select
     End Sub
 
-    Private Sub Msf_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Msf_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Msf.KeyPress
         ' Every typed character is swallowed, so the grid cannot be edited from the keyboard.
         e.Handled = True
     End Sub
 
-    Private Sub CboCategory_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CboCategory_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboCategory.KeyDown
         If e.KeyCode = Keys.Enter Then
             CboBranch.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
@@ -227,52 +227,52 @@ L0:
         End If
     End Sub
 
-    Private Sub Msf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Msf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Msf.Click
     End Sub
 
-    Private Sub PictPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictPrint.Click
         Prints()
     End Sub
 
-    Private Sub CboWeight_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CboWeight_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboWeight.Enter
     End Sub
 
-    Private Sub CboWeight_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CboWeight_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboWeight.KeyDown
         If e.KeyCode = Keys.Enter Then
             CboBranch.Focus()
         End If
     End Sub
 
-    Private Sub CboWeight_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CboWeight_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CboWeight.SelectedIndexChanged
     End Sub
 
-    Private Sub ChkAllWeight_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ChkAllWeight_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChkAllWeight.CheckedChanged
     End Sub
 
-    Private Sub ChkAllWeight_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub ChkAllWeight_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ChkAllWeight.KeyDown
         If e.KeyCode = Keys.Enter Then
             CboWeight.Focus()
         End If
     End Sub
 
-    Private Sub CboBranch_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CboBranch_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CboBranch.SelectedIndexChanged
     End Sub
 
-    Private Sub RadioAll_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-
-    End Sub
-
-    Private Sub RadioAll_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RadioAll_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioAll.CheckedChanged
 
     End Sub
 
-    Private Sub RadioAll_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub RadioAll_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioAll.Enter
+
+    End Sub
+
+    Private Sub RadioAll_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles RadioAll.KeyDown
         If e.KeyCode = Keys.Enter Then
             CboBranch.Focus()
         End If
     End Sub
 
-    Private Sub RadioWornOut_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioWornOut_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioWornOut.CheckedChanged
         ' For these company codes, choosing worn-out switches the weight basis to gross weight,
         ' and any other choice switches it to net weight.
         If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Or UCase(Trim(compcode)) = "SRR83" Or UCase(Trim(compcode)) = "SRRL0" Then
@@ -284,13 +284,13 @@ L0:
         End If
     End Sub
 
-    Private Sub RadioWornOut_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub RadioWornOut_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles RadioWornOut.KeyDown
         If e.KeyCode = Keys.Enter Then
             CboBranch.Focus()
         End If
     End Sub
 
-    Private Sub RadioWOWornOut_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioWOWornOut_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioWOWornOut.CheckedChanged
         If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Or UCase(Trim(compcode)) = "SRR83" Or UCase(Trim(compcode)) = "SRRL0" Then
             ' This tests RadioWornOut, not this radio, so changing either radio gives the same
             ' weight choice.
@@ -302,7 +302,7 @@ L0:
         End If
     End Sub
 
-    Private Sub RadioWOWornOut_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub RadioWOWornOut_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles RadioWOWornOut.KeyDown
         If e.KeyCode = Keys.Enter Then
             CboBranch.Focus()
         End If

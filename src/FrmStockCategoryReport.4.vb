@@ -8,7 +8,7 @@ Partial Public Class FrmStockCategoryReport
     ''' assembled as one UNION ALL, saved into a per-node work table, then read back sorted so each
     ''' header, detail, subtotal and total row lands in place.
     ''' </summary>
-    Private Sub Msf_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Msf_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Msf.MouseDoubleClick
         If Msf.Row < 0 Then Exit Sub
         ' Only the name column and the Opening (7), Receipt (11), Issue (15) and Closing (19)
         ' columns respond. These indexes assume a grid whose column 0 is Rno, the same layout

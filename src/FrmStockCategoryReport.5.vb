@@ -1,10 +1,10 @@
 Partial Public Class FrmStockCategoryReport
     Inherits System.Windows.Forms.Form
 
-    Private Sub MsfDetail_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MsfDetail_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MsfDetail.Click
     End Sub
 
-    Private Sub MsfDetail_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub MsfDetail_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MsfDetail.KeyDown
         If e.KeyCode = Keys.Escape Then
             MsfDetail.Visible = False
         ElseIf e.KeyCode = Keys.P AndAlso e.Modifiers = Keys.Control Then
@@ -36,7 +36,7 @@ Partial Public Class FrmStockCategoryReport
         End If
     End Sub
 
-    Private Sub ChkEntryType_CheckedChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub ChkEntryType_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles ChkEntryType.CheckedChanged
 
     End Sub
 End Class

@@ -443,4 +443,47 @@ Public Class StockReportTests
             s.Close()
         End Try
     End Sub
+    <Fact>
+    Public Sub StockCategoryReportShowsEachProductsStockOfTheBranchAndItsMovesOnDrill()
+        Dim Code As Integer = StockOfMay(Base + 140)
+        Exec("DDDDDMAIN", "update Product set Metal='G',Category='G' where Procode=@c", New SqlParameter("@c", Code))
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim s As FrmStockCategoryReport = Global.OBVITO.My.MyProject.Forms.FrmStockCategoryReport
+        OpenAsMenu(f, s)
+        Try
+            s.CboBranch.Text = "" : s.CboBranch.SelectedIndex = -1
+            Assert.Contains(Answering(Sub() s.CmdView.PerformClick()), Function(m) m.Contains("Invalid Branch Selection"))
+            s.CboBranch.Text = "BR" & Code & "`" & Code
+            s.RadioProduct.Checked = True
+            s.DtpFrDate.Value = #5/1/2026# : s.DtpToDate.Value = #5/31/2026#
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
+            ' The metal's heading, the product and the metal's total.
+            Assert.Equal(4, s.Msf.Rows.Count)
+            Assert.Equal("GOLD (GM)", s.Msf.Item(1, 1))
+            Assert.Equal("PR" & Code, s.Msf.Item(2, 1))
+            Assert.Equal("TOTAL", s.Msf.Item(3, 1))
+            For Each r As Integer In {2, 3}
+                Assert.Equal(10.0, CDbl(s.Msf.Item(r, "Opening")), 3)
+                Assert.Equal(5.5, CDbl(s.Msf.Item(r, "Receipt")), 3)
+                Assert.Equal(10.0, CDbl(s.Msf.Item(r, "Issue")), 3)
+                Assert.Equal(5.5, CDbl(s.Msf.Item(r, "Closing")), 3)
+                Assert.Equal(2.0, CDbl(s.Msf.Item(r, "ClosingPcs")), 3)
+            Next
+            ' The product's closing drilled into: the opening, the receipt and the sale, in date
+            ' order, each carrying the balance on.
+            s.Msf.Row = 2 : s.Msf.Col = 19
+            Answering(Sub() Run(s, "Msf_MouseDoubleClick", s.Msf, Nothing))
+            Dim Closing As New List(Of Double)
+            For r As Integer = 1 To s.MsfDetail.Rows.Count - 1
+                If Val(s.MsfDetail.Item(r, "Sno") & "") = 1 Then Closing.Add(Val(s.MsfDetail.Item(r, "Closing") & ""))
+            Next
+            Assert.Equal({10.0, 15.5, 5.5}, Closing.ToArray())
+            ' A period with no stock shows nothing.
+            s.DtpFrDate.Value = #1/1/2020# : s.DtpToDate.Value = #1/31/2020#
+            Answering(Sub() s.CmdView.PerformClick())
+            Assert.Equal(1, s.Msf.Rows.Count)
+        Finally
+            s.Close()
+        End Try
+    End Sub
 End Class
