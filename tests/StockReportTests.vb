@@ -486,4 +486,42 @@ Public Class StockReportTests
             s.Close()
         End Try
     End Sub
+    <Fact>
+    Public Sub ReOrderLevelSavedOnTheScreenReportsThePiecesToOrderFromTheStock()
+        Dim Code As Integer = Masters(Base + 150)
+        Tag(Code, Code, #5/5/2026#, Nothing, 2, 5.5, 5)
+        Tag(Code, Code, #5/6/2026#, Nothing, 1, 30, 30)
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim s As FrmReOrderLevelJewellers = Global.OBVITO.My.MyProject.Forms.FrmReOrderLevelJewellers
+        s.Show()
+        Try
+            For Each it As ListViewItem In s.LstBranch.Items
+                it.Checked = it.Text.EndsWith("`" & Code)
+            Next
+            s.TxtFrWt.Text = "0" : s.TxtToWt.Text = "20" : s.TxtMinPcs.Text = "3" : s.TxtMaxPcs.Text = "5"
+            Assert.Contains(Answering(Sub() s.CmdSave.PerformClick()), Function(m) m.Contains("Please Select Any SubProduct"))
+            s.LstSubProduct.Items.Add("SP" & Code & "`" & Code).Checked = True
+            Assert.Empty(Answering(Sub() s.CmdSave.PerformClick()))
+            Assert.Equal(5.0, CDbl(Scalar("DDDDDMAIN", "select MaxPcs from ReOrder where SubCode=@c and Branch=@c and ToWeight=20", P("@c", Code))))
+            Assert.Equal(2, s.Msf.Rows.Count)
+
+            ' Two pieces held within 0-20 g (the 30 g tag is outside): three to order up to five.
+            s.DtpToDate.Value = #5/31/2026#
+            Run(s, "LstBrand_KeyDown", s.LstBrand, New KeyEventArgs(Keys.F1))
+            Assert.Empty(Answering(Sub() s.CmdReport.PerformClick()))
+            Assert.Equal(2, s.MsfReport.Rows.Count)
+            Assert.Equal(Code, CInt(s.MsfReport.Item(1, 1)))
+            Assert.Equal(Code, CInt(Val(s.MsfReport.Item(0, 7) & "")))
+            Assert.Equal(2.0, CDbl(s.MsfReport.Item(1, 9)))
+            Assert.Equal(5.5, CDbl(s.MsfReport.Item(1, 10)), 3)
+            Assert.Equal(3.0, CDbl(s.MsfReport.Item(1, 12)))
+            ' The order column drilled into: the branch's tags of the sub-product and their total.
+            s.MsfReport.Row = 1 : s.MsfReport.Col = 12
+            Run(s, "MsfReport_MouseDoubleClick", s.MsfReport, Nothing)
+            Assert.Equal(4, s.MsfDetails.Rows.Count)
+            Assert.Equal(3.0, CDbl(s.MsfDetails.Item(3, "Pieces")))
+        Finally
+            s.Close()
+        End Try
+    End Sub
 End Class
