@@ -190,22 +190,16 @@ Partial Public Class FrmReOrderLevelJewellers
     Private Sub LstTagType_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LstTagType.SelectedIndexChanged
     End Sub
 
-    Private Sub Entry_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles LstAdd.Enter, LstBranch.Enter, LstProductGroup.Enter, LstSubProduct.Enter, LstTagType.Enter,
-            TxtFrWt.Enter, TxtToWt.Enter, TxtRange.Enter, TxtMinPcs.Enter, TxtMaxPcs.Enter, TxtMinWt.Enter, TxtMaxWt.Enter, TxtMinAmt.Enter, TxtMaxAmt.Enter,
-            TxtMinDpcs.Enter, TxtMaxDPcs.Enter, TxtMinDWt.Enter, TxtMaxDWt.Enter, TxtSmith.Enter
+    Private Sub Entry_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles LstAdd.Enter, LstBranch.Enter, LstProductGroup.Enter, LstSubProduct.Enter, LstTagType.Enter, TxtFrWt.Enter, TxtToWt.Enter, TxtRange.Enter, TxtMinPcs.Enter, TxtMaxPcs.Enter, TxtMinWt.Enter, TxtMaxWt.Enter, TxtMinAmt.Enter, TxtMaxAmt.Enter, TxtMinDpcs.Enter, TxtMaxDPcs.Enter, TxtMinDWt.Enter, TxtMaxDWt.Enter, TxtSmith.Enter
         BackColorSk(sender, 1)
     End Sub
 
-    Private Sub Entry_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LstAdd.Leave, LstBranch.Leave, LstProductGroup.Leave, LstSubProduct.Leave, LstTagType.Leave,
-            TxtFrWt.Leave, TxtToWt.Leave, TxtRange.Leave, TxtMinPcs.Leave, TxtMaxPcs.Leave, TxtMinWt.Leave, TxtMaxWt.Leave, TxtMinAmt.Leave, TxtMaxAmt.Leave,
-            TxtMinDpcs.Leave, TxtMaxDPcs.Leave, TxtMinDWt.Leave, TxtMaxDWt.Leave, TxtSmith.Leave
+    Private Sub Entry_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LstAdd.Leave, LstBranch.Leave, LstProductGroup.Leave, LstSubProduct.Leave, LstTagType.Leave, TxtFrWt.Leave, TxtToWt.Leave, TxtRange.Leave, TxtMinPcs.Leave, TxtMaxPcs.Leave, TxtMinWt.Leave, TxtMaxWt.Leave, TxtMinAmt.Leave, TxtMaxAmt.Leave, TxtMinDpcs.Leave, TxtMaxDPcs.Leave, TxtMinDWt.Leave, TxtMaxDWt.Leave, TxtSmith.Leave
         BackColorSk(sender, 0)
     End Sub
 
     ''' <summary>Enter moves on: the weights, range and levels in turn, then the smith, due date and Save.</summary>
-    Private Sub Entry_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtFrWt.KeyDown, TxtToWt.KeyDown, TxtRange.KeyDown,
-            TxtMinPcs.KeyDown, TxtMaxPcs.KeyDown, TxtMinWt.KeyDown, TxtMaxWt.KeyDown, TxtMinAmt.KeyDown, TxtMaxAmt.KeyDown, TxtMinDpcs.KeyDown, TxtMaxDPcs.KeyDown,
-            TxtMinDWt.KeyDown, TxtMaxDWt.KeyDown, TxtSmith.KeyDown, DtpDueDate.KeyDown
+    Private Sub Entry_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtFrWt.KeyDown, TxtToWt.KeyDown, TxtRange.KeyDown, TxtMinPcs.KeyDown, TxtMaxPcs.KeyDown, TxtMinWt.KeyDown, TxtMaxWt.KeyDown, TxtMinAmt.KeyDown, TxtMaxAmt.KeyDown, TxtMinDpcs.KeyDown, TxtMaxDPcs.KeyDown, TxtMinDWt.KeyDown, TxtMaxDWt.KeyDown, TxtSmith.KeyDown, DtpDueDate.KeyDown
         If e.KeyCode <> Keys.Enter Then Exit Sub
         Dim Order As Control() = {TxtFrWt, TxtToWt, TxtRange, TxtMinPcs, TxtMaxPcs, TxtMinWt, TxtMaxWt, TxtMinAmt, TxtMaxAmt, TxtMinDpcs, TxtMaxDPcs, TxtMinDWt, TxtMaxDWt, TxtSmith, DtpDueDate, CmdSave}
         Order(Array.IndexOf(Order, sender) + 1).Focus()
