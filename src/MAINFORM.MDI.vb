@@ -215,8 +215,8 @@ Partial Public Class MainForm
         Me.Picture1.Visible = False
         VISIBLES()
         ' The company code is trimmed and upper-cased before the comparison, so letter case and
-        ' surrounding spaces do not matter. Any other value, including a blank one, opens
-        ' FrmMasterImport.
+        ' surrounding spaces do not matter. Any other value, including a blank one, opens the same
+        ' screen, FrmImportMasters.
         If UCase(Trim(compcode)) = "ANNA1" Then
             If FrmImportMasters.Visible = False Then
                 FrmImportMasters.Show()
@@ -226,11 +226,11 @@ Partial Public Class MainForm
             End If
 
         Else
-            If FrmMasterImport.Visible = False Then
-                FrmMasterImport.Show()
+            If FrmImportMasters.Visible = False Then
+                FrmImportMasters.Show()
             Else
-                FrmMasterImport.WindowState = FormWindowState.Normal
-                FrmMasterImport.BringToFront()
+                FrmImportMasters.WindowState = FormWindowState.Normal
+                FrmImportMasters.BringToFront()
             End If
         End If
     End Sub
@@ -326,11 +326,11 @@ Partial Public Class MainForm
     Public Sub MnuTagReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuTagReport.Click
         Me.Picture1.Visible = False
         VISIBLES()
-        If FrmTagReport.Visible = False Then
-            FrmTagReport.Show()
+        If FrmTagedReport.Visible = False Then
+            FrmTagedReport.Show()
         Else
-            FrmTagReport.WindowState = FormWindowState.Normal
-            FrmTagReport.BringToFront()
+            FrmTagedReport.WindowState = FormWindowState.Normal
+            FrmTagedReport.BringToFront()
         End If
     End Sub
 

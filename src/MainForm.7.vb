@@ -217,7 +217,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Picture1 is hidden and VISIBLES is called before the company code is examined, so every code
     ''' ends on one of three delete screens. The listed codes get FrmDeleteTransaction, SRRI0 and
-    ''' SRRC8 get FrmDeleteTransaction1, and any other code gets FrmDeleteTransactions.
+    ''' SRRC8 get FrmDeleteTransaction, and any other code gets FrmDeleteTransactions.
     ''' </summary>
     Sub MnuDeleteTransactions_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuDeleteTransactions.Click
         Picture1.Visible = False : Call VISIBLES()
@@ -228,9 +228,9 @@ Partial Public Class MainForm
         ElseIf UCase(Trim(compcode)) = "IIIII" Or UCase(Trim(compcode)) = "RRRRR" Or UCase(Trim(compcode)) = "JJJJJ" Then
             If FrmDeleteTransaction.Visible = False Then : FrmDeleteTransaction.Show() : Else : FrmDeleteTransaction.WindowState = FormWindowState.Normal : FrmDeleteTransaction.BringToFront() : End If
         ElseIf UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Then
-            ' FrmDeleteTransaction1 keeps the same single-instance handling as the other screens:
+            ' FrmDeleteTransaction keeps the same single-instance handling as the other screens:
             ' it is shown if hidden, otherwise restored and raised.
-            If FrmDeleteTransaction1.Visible = False Then : FrmDeleteTransaction1.Show() : Else : FrmDeleteTransaction1.WindowState = FormWindowState.Normal : FrmDeleteTransaction1.BringToFront() : End If
+            If FrmDeleteTransaction.Visible = False Then : FrmDeleteTransaction.Show() : Else : FrmDeleteTransaction.WindowState = FormWindowState.Normal : FrmDeleteTransaction.BringToFront() : End If
         Else
             ' This is the fallback for every code not matched above, so adding a code to neither
             ' list sends it to FrmDeleteTransactions.

@@ -3,23 +3,24 @@ Partial Public Class MainForm
 
 
     ''' <summary>
-    ''' Salesman-wise sales report. The user picks between two report forms each time the item is
-    ''' clicked.
+    ''' Salesman-wise sales report. The user is asked for the new format each time the item is
+    ''' clicked; the new format stands under no class of its own, so both answers open
+    ''' FrmSalesReportSalesManWise.
     ''' </summary>
     Public Sub MnuSalesReportSalesManDivision_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSalesReportSalesManDivision.Click
 
         Picture1.Visible = False
         VISIBLES()
 
-        ' Any answer other than Yes opens the older FrmSalesReportSalesManWise. Both branches use
+        ' Both branches use
         ' the same reopen rule as the other handlers, with the Visible test written the other way
         ' round.
         If MsgBox("New Format", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "M.Arun") = MsgBoxResult.Yes Then
-            If FrmSalesReportSalesManWiseT.Visible Then
-                FrmSalesReportSalesManWiseT.WindowState = FormWindowState.Normal
-                FrmSalesReportSalesManWiseT.BringToFront()
+            If FrmSalesReportSalesManWise.Visible Then
+                FrmSalesReportSalesManWise.WindowState = FormWindowState.Normal
+                FrmSalesReportSalesManWise.BringToFront()
             Else
-                FrmSalesReportSalesManWiseT.Show()
+                FrmSalesReportSalesManWise.Show()
 
             End If
         Else

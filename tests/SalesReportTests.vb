@@ -445,4 +445,107 @@ Public Class SalesReportTests
         Assert.Equal(85000.0, Val(g(line, amount)))
         screen.Close()
     End Sub
+
+    ' ---- The plain reports: FrmSalesRep, FrmSalesReportSK, FrmSpecialReport, FrmHomeSalesReport,
+    ' FrmCancelReport, FrmDashBoard, and the stock ones of StockReportTests --------------------
+
+    ''' <summary>
+    ''' Opens a report as its menu handler does; it refuses to run without a branch, shows no row
+    ''' for a period with nothing (a year before), then is viewed for the branch and the period
+    ''' (fr Nothing: a report of one date) and its grid returned.
+    ''' </summary>
+    Friend Shared Function Viewed(ByVal screen As Form, ByVal branch As Integer, ByVal fr As Date, ByVal [to] As Date) As C1.Win.C1FlexGrid.C1FlexGrid
+        Dim Ctl As Func(Of String, Object) = Function(name) screen.GetType().GetProperty(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(screen)
+        OpenAsMenu(StartTests.MainWindow(), screen)
+        Dim Dates As Action(Of Integer) = Sub(y)
+                                              If fr <> Nothing Then CType(Ctl("DtpFrDate"), DateTimePicker).Value = fr.AddYears(y)
+                                              CType(Ctl("DtpToDate"), DateTimePicker).Value = [to].AddYears(y)
+                                          End Sub
+        Dim View As Button = Ctl("CmdView"), Grid As C1.Win.C1FlexGrid.C1FlexGrid = Ctl("Msf")
+        Dim Branches As ComboBox = Ctl("CboBranch")
+        Branches.SelectedIndex = -1 : Branches.Text = ""
+        Using b As New Boxes
+            Run(screen, "CmdView_Click", View, EventArgs.Empty)
+            Assert.Contains("Invalid Branch Selection", b.Texts)
+        End Using
+        Branches.SelectedIndex = Branches.Items.Add("BR" & branch & "`" & branch)
+        Dates(-1)
+        Run(screen, "CmdView_Click", View, EventArgs.Empty)
+        Assert.Equal(1, Grid.Rows.Count)
+        Dates(0)
+        Run(screen, "CmdView_Click", View, EventArgs.Empty)
+        Return Grid
+    End Function
+
+    ''' <summary>
+    ''' Two bills of the branch in May (one of two lines) and one in June, with the main window up
+    ''' (behind the licence check) for the screens to open in.
+    ''' </summary>
+    Private Shared Function SalesOfMayAndJune() As Integer
+        StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Item(n)
+        Sale(n, n, #5/3/2026#, 1, 10, 60000)
+        Sale(n, n, #5/3/2026#, 2, 4, 24000)
+        Sale(n, n + 1, #5/20/2026#, 1, 2, 12000)
+        Sale(n, n + 2, #6/2/2026#, 1, 5, 30000)
+        Return n
+    End Function
+
+    <Fact>
+    Public Sub SalesReportsListTheBillsMonthsAndDaysOfTheBranch()
+        Dim n As Integer = SalesOfMayAndJune()
+        Dim g As C1.Win.C1FlexGrid.C1FlexGrid = Viewed(Global.OBVITO.My.MyProject.Forms.FrmSalesRep, n, #5/1/2026#, #5/31/2026#)
+        ' The two May bills and the total.
+        Assert.Equal(4, g.Rows.Count)
+        Assert.Equal("B" & n, g.Item(1, "BillNo"))
+        Assert.Equal(3.0, CDbl(g.Item(1, "Pieces")))
+        Assert.Equal(84000.0, CDbl(g.Item(1, "Amount")))
+        Assert.Equal("TOTAL", g.Item(3, "BillNo"))
+        Assert.Equal(96000.0, CDbl(g.Item(3, "Amount")))
+        ' Month by month: May and June.
+        g = Viewed(Global.OBVITO.My.MyProject.Forms.FrmSalesReportSK, n, #5/1/2026#, #6/30/2026#)
+        Assert.Equal(4, g.Rows.Count)
+        Assert.Equal("2026-05", g.Item(1, "Months"))
+        Assert.Equal(2, CInt(g.Item(1, "Bills")))
+        Assert.Equal(16.0, CDbl(g.Item(1, "Weight")))
+        Assert.Equal("2026-06", g.Item(2, "Months"))
+        ' Day by day: the 3rd and the 20th of May.
+        g = Viewed(Global.OBVITO.My.MyProject.Forms.FrmSpecialReport, n, #5/1/2026#, #5/31/2026#)
+        Assert.Equal(4, g.Rows.Count)
+        Assert.Equal("03/05/2026", g.Item(1, "Dates"))
+        Assert.Equal(84000.0, CDbl(g.Item(1, "Total")))
+        Assert.Equal("20/05/2026", g.Item(2, "Dates"))
+    End Sub
+
+    <Fact>
+    Public Sub HomeMinusReportSumsTheUntaggedItemsSoldAndDashBoardTheDaysMetals()
+        Dim n As Integer = SalesOfMayAndJune()
+        ' A tagged sale does not count among the home items.
+        Exec("DDDDD2627", "update Sales set TagId=@t where BillNo=@b", P("@t", "TG" & n), P("@b", "B" & (n + 1)))
+        Dim g As C1.Win.C1FlexGrid.C1FlexGrid = Viewed(Global.OBVITO.My.MyProject.Forms.FrmHomeSalesReport, n, #5/1/2026#, #5/31/2026#)
+        Assert.Equal(3, g.Rows.Count)
+        Assert.Equal("T" & n, g.Item(1, "SubProduct"))
+        Assert.Equal(3.0, CDbl(g.Item(1, "Pieces")))
+        Assert.Equal(14.0, CDbl(g.Item(1, "Weight")))
+        Dim d As FrmDashBoard = Global.OBVITO.My.MyProject.Forms.FrmDashBoard
+        g = Viewed(d, n, Nothing, #5/3/2026#)
+        Assert.Equal(3, g.Rows.Count)
+        Assert.Equal("GOLD", g.Item(1, "Metal"))
+        Assert.Equal(1, CInt(g.Item(1, "Bills")))
+        Assert.Equal(84000.0, CDbl(g.Item(1, "Amount")))
+        Assert.Equal(84000.0, d.Chart1.Series("SALES").Points(0).YValues(0))
+    End Sub
+
+    <Fact>
+    Public Sub DeletedReportListsOnlyTheDeletedBillsWithWhoAndWhy()
+        Dim n As Integer = SalesOfMayAndJune()
+        Exec("DDDDD2627", "update Sales set de='Y',dedated='2026-05-21',DeStaff='7',DelReason='WRONG RATE' where BillNo=@b", P("@b", "B" & (n + 1)))
+        Dim g As C1.Win.C1FlexGrid.C1FlexGrid = Viewed(Global.OBVITO.My.MyProject.Forms.FrmCancelReport, n, #5/1/2026#, #5/31/2026#)
+        Assert.Equal(3, g.Rows.Count)
+        Assert.Equal("B" & (n + 1), g.Item(1, "BillNo"))
+        Assert.Equal("21/05/2026", g.Item(1, "DeletedOn"))
+        Assert.Equal("WRONG RATE", g.Item(1, "Reason"))
+        Assert.Equal(12000.0, CDbl(g.Item(2, "Amount")))
+    End Sub
 End Class

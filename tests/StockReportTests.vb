@@ -524,4 +524,35 @@ Public Class StockReportTests
             s.Close()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub CheckListAndPurchasePlusMinusShowTheBranchsTagsOfThePeriod()
+        StartTests.MainWindow()
+        Dim Code As Integer = StockOfMay(Base + 160)
+        ' The one tag held at the end of May, and the total.
+        Dim g As C1.Win.C1FlexGrid.C1FlexGrid = SalesReportTests.Viewed(Global.OBVITO.My.MyProject.Forms.CheckList, Code, Nothing, #5/31/2026#)
+        Assert.Equal(3, g.Rows.Count)
+        Assert.Equal("K" & Code & "-0505-2", g.Item(1, "TagId"))
+        Assert.Equal("PR" & Code, g.Item(1, "Product"))
+        Assert.Equal(5.5, CDbl(g.Item(2, "GrsWeight")), 3)
+        ' The supplier's tags received (plus) and sold (minus) in May, and held at its end.
+        g = SalesReportTests.Viewed(Global.OBVITO.My.MyProject.Forms.FrmStocks, Code, #5/1/2026#, #5/31/2026#)
+        Assert.Equal(3, g.Rows.Count)
+        Dim Expected As Double() = {2, 5.5, 1, 10, 2, 5.5}
+        For c As Integer = 0 To 5
+            Assert.Equal(Expected(c), CDbl(g.Item(1, c + 2)), 3)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub SectionWiseStockQtySummaryCountsThePiecesOfEachStockGroup()
+        StartTests.MainWindow()
+        Dim Code As Integer = StockOfMay(Base + 170)
+        Dim g As C1.Win.C1FlexGrid.C1FlexGrid = SalesReportTests.Viewed(Global.OBVITO.My.MyProject.Forms.FrmSectionWiseStockQtySummary, Code, #5/1/2026#, #5/31/2026#)
+        ' The stock group's row, its section's total and the grand total; pieces only.
+        Assert.Equal(4, g.Rows.Count)
+        Assert.Equal("SG" & Code, g.Item(1, "Name"))
+        Assert.Equal({1.0, 2.0, 1.0, 2.0}, {CDbl(g.Item(1, "OpPcs")), CDbl(g.Item(1, "RPcs")), CDbl(g.Item(1, "IPcs")), CDbl(g.Item(1, "BalPcs"))})
+        Assert.False(g.Cols("BalWt").Visible)
+    End Sub
 End Class
