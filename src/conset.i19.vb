@@ -17,9 +17,10 @@ Partial Module conset
     ''' <summary>
     ''' Runs Sql on the transaction database, with @Branch (the branch code of the picker, 0 for
     ''' ALL), @FrDate and @ToDate, into Grid, numbered in its fixed column, and adds a TOTAL row of
-    ''' its decimal columns when any row came. Returns the number of rows that came.
+    ''' its decimal columns when any row came (unless Totals is False). Returns the number of rows
+    ''' that came.
     ''' </summary>
-    Public Function SKReportGrid(ByVal Grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal Sql As String, ByVal Branch As String, ByVal FrDate As Date, ByVal ToDate As Date) As Integer
+    Public Function SKReportGrid(ByVal Grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal Sql As String, ByVal Branch As String, ByVal FrDate As Date, ByVal ToDate As Date, Optional ByVal Totals As Boolean = True) As Integer
         Dim Cmd As New SqlCommand(Sql, TranCon)
         Cmd.Parameters.AddWithValue("@Branch", Val(SKPickCode(Branch)))
         Cmd.Parameters.AddWithValue("@FrDate", FrDate.Date)
@@ -27,7 +28,7 @@ Partial Module conset
         Dim Dt As New DataTable("SKREP" & Trim(Node_ID))
         Call New SqlDataAdapter(Cmd).Fill(Dt)
         Dim Found As Integer = Dt.Rows.Count
-        If Found > 0 Then
+        If Found > 0 And Totals Then
             Dim Tot As DataRow = Dt.NewRow
             Dim Caption As Boolean = False
             For Each C As DataColumn In Dt.Columns
@@ -45,7 +46,7 @@ Partial Module conset
             .Cols.Count = 1 : .Cols.Fixed = 1
             .DataSource = Dt
             For R As Integer = 1 To .Rows.Count - 1
-                .Item(R, 0) = IIf(R = .Rows.Count - 1 And Found > 0, "", R)
+                .Item(R, 0) = IIf(R = .Rows.Count - 1 And Found > 0 And Totals, "", R)
             Next
             .Cols(0).Width = 40
         End With

@@ -451,10 +451,12 @@ Public Class SalesReportTests
 
     ''' <summary>
     ''' Opens a report as its menu handler does; it refuses to run without a branch, shows no row
-    ''' for a period with nothing (a year before), then is viewed for the branch and the period
+    ''' for a period with nothing (a year before), then is viewed for the branch (or what the
+    ''' picker picks) and the period
     ''' (fr Nothing: a report of one date) and its grid returned.
     ''' </summary>
-    Friend Shared Function Viewed(ByVal screen As Form, ByVal branch As Integer, ByVal fr As Date, ByVal [to] As Date) As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend Shared Function Viewed(ByVal screen As Form, ByVal branch As Integer, ByVal fr As Date, ByVal [to] As Date,
+                                  Optional ByVal picker As String = "CboBranch", Optional ByVal refusal As String = "Invalid Branch Selection") As C1.Win.C1FlexGrid.C1FlexGrid
         Dim Ctl As Func(Of String, Object) = Function(name) screen.GetType().GetProperty(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(screen)
         OpenAsMenu(StartTests.MainWindow(), screen)
         Dim Dates As Action(Of Integer) = Sub(y)
@@ -462,11 +464,11 @@ Public Class SalesReportTests
                                               CType(Ctl("DtpToDate"), DateTimePicker).Value = [to].AddYears(y)
                                           End Sub
         Dim View As Button = Ctl("CmdView"), Grid As C1.Win.C1FlexGrid.C1FlexGrid = Ctl("Msf")
-        Dim Branches As ComboBox = Ctl("CboBranch")
+        Dim Branches As ComboBox = Ctl(picker)
         Branches.SelectedIndex = -1 : Branches.Text = ""
         Using b As New Boxes
             Run(screen, "CmdView_Click", View, EventArgs.Empty)
-            Assert.Contains("Invalid Branch Selection", b.Texts)
+            Assert.Contains(refusal, b.Texts)
         End Using
         Branches.SelectedIndex = Branches.Items.Add("BR" & branch & "`" & branch)
         Dates(-1)

@@ -1,7 +1,9 @@
+Imports System.Linq
 Imports OBVITO
 
-' The utilities: the year-end purge screen's posting of the non-tagged stock, through the screen
-' as its menu handler opens it, behind the licence check.
+' The utilities: the year-end purge screen's posting of the non-tagged stock, the back-up, the
+' working date, approvals, the sign-in log and the side buttons, through the screens as their
+' menu handlers open them, behind the licence check.
 Public Class UtilityTests
 
     <Fact>
@@ -44,6 +46,129 @@ Public Class UtilityTests
             screen.Close()
         Finally
             Exec("DDDDD2627", "delete from NonTaged where Branch=@b", P("@b", code))
+        End Try
+    End Sub
+    <Fact>
+    Public Sub BackUpWritesTheChosenDatabaseIntoThePath()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As FrmBackUp = Global.OBVITO.My.MyProject.Forms.FrmBackUp
+        OpenAsMenu(f, screen)
+        Dim Dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "obvitobk" & Unique())
+        Try
+            For Each It As ListViewItem In screen.LstDatabase.Items
+                It.Checked = String.Equals(It.Text, conset.MAINDB, StringComparison.OrdinalIgnoreCase)
+            Next
+            screen.TxtFile.Text = ""
+            Using a As New Answers("OK")
+                screen.CmdBackUp.PerformClick()
+                Assert.Equal({"Please Fill Path"}, a.Shown)
+            End Using
+            screen.TxtFile.Text = Dir & "\"
+            Using a As New Answers("OK")
+                screen.CmdBackUp.PerformClick()
+                Assert.Equal({"BackUp Over"}, a.Shown)
+            End Using
+            Dim Files As String() = IO.Directory.GetFiles(Dir)
+            Assert.Single(Files)
+            Assert.Matches("(?i)Sk(Sun|Mon|Tue|Wed|Thu|Fri|Sat)" & conset.MAINDB & "\.bak$", Files(0))
+            Assert.Contains("CREATE TABLE `butviews`", IO.File.ReadAllText(Files(0)))
+        Finally
+            screen.Close()
+            If IO.Directory.Exists(Dir) Then IO.Directory.Delete(Dir, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DateChangeSetsTheWorkingDateWithinTheFinancialYear()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim Was As Date = conset.ServerDate
+        Dim screen As FrmDateChange = Global.OBVITO.My.MyProject.Forms.FrmDateChange
+        OpenAsMenu(f, screen)
+        Try
+            screen.DtpDate.Value = conset.ToDate.AddDays(1)
+            Using a As New Answers("OK")
+                screen.CmdOk.PerformClick()
+                Assert.StartsWith("Date Not in Financial Year", a.Shown.Single())
+            End Using
+            Assert.Equal(Was, conset.ServerDate)
+            screen.DtpDate.Value = conset.FrDate.AddDays(10)
+            screen.CmdOk.PerformClick()
+            Assert.Equal(conset.FrDate.AddDays(10), conset.ServerDate)
+            Assert.Equal(conset.FrDate.AddDays(10), f.DtpServerDate.Value.Date)
+            Assert.False(screen.Visible)
+        Finally
+            conset.ServerDate = Was
+            f.DtpServerDate.Value = Was
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AuthenticationApprovesTheChosenRequest()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim Details As String = "DISCOUNT " & Unique()
+        Exec(conset.BACKDB, "insert into Authentication (InsertDate,InsertTime,Node_ID,AgentName,Oper_Code,Details,RequestTo,ModuleName,RequestType,RequestValue,BillNo,YearControl,Branch) " &
+             "values ('2026-05-02','10:15:00','N1','CASHIER',2,@d,'1','SALES','DISCOUNT AUTHENTICATION',500,'B1','2627',1)", P("@d", Details))
+        Dim screen As FrmAuthentication = Global.OBVITO.My.MyProject.Forms.FrmAuthentication
+        OpenAsMenu(f, screen)
+        Try
+            screen.CmdView.PerformClick()
+            screen.Msf.Row = Enumerable.Range(1, screen.Msf.Rows.Count - 1).Single(Function(r) CStr(screen.Msf.Item(r, "Details")) = Details)
+            ' Rejecting wants a reason.
+            Using a As New Answers("OK")
+                screen.CmdReject.PerformClick()
+                Assert.Equal({"Enter the Reason"}, a.Shown)
+            End Using
+            screen.TxtReason.Text = "FESTIVAL OFFER"
+            screen.CmdAccept.PerformClick()
+            Dim t As DataTable = Rows(conset.BACKDB, "select AcceptYN,RejectReason from Authentication where Details=@d", P("@d", Details))
+            Assert.Equal("Y", t.Rows(0)("AcceptYN"))
+            Assert.Equal("FESTIVAL OFFER", t.Rows(0)("RejectReason"))
+            ' The request answered leaves the list.
+            Assert.DoesNotContain(Details, Enumerable.Range(1, screen.Msf.Rows.Count - 1).Select(Function(r) CStr(screen.Msf.Item(r, "Details"))))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub InOutListsTheUsersSigningInAndOutInThePeriod()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim Code As Integer = Unique()
+        Exec(conset.MAINDB, "insert into OperatorLog (OperName,Oper_Code,ServerDate,UpTime,Node_ID,INOUT,Remarks) values " &
+             "('CASHIER',@c,'2026-05-02','09:00:00','N1','I',''),('CASHIER',@c,'2026-05-02','18:00:00','N1','O','LOGOUT'),('CASHIER',@c,'2026-06-02','09:00:00','N1','I','')", P("@c", Code))
+        Dim g As C1.Win.C1FlexGrid.C1FlexGrid = SalesReportTests.Viewed(Global.OBVITO.My.MyProject.Forms.FrmInOut, Code, #5/1/2026#, #5/31/2026#, "CboOperator", "Invalid User Selection")
+        Assert.Equal(3, g.Rows.Count)
+        Assert.Equal({"IN", "OUT"}, {g.Item(1, "InOut"), g.Item(2, "InOut")})
+        Assert.Equal("18:00:00", g.Item(2, "UpTime"))
+    End Sub
+
+    <Fact>
+    Public Sub ButtonSetForTheUserShowsOnTheMainWindowAndOpensItsScreen()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As FrmButViews = Global.OBVITO.My.MyProject.Forms.FrmButViews
+        OpenAsMenu(f, screen)
+        Try
+            screen.CboOperator.SelectedIndex = screen.CboOperator.Items.Add("ME`" & conset.UserCode)
+            screen.CboButton.Text = "TblLcmd15"
+            screen.CboMenu.Text = ""
+            Using a As New Answers("OK")
+                screen.CmdSave.PerformClick()
+                Assert.Equal({"Select Any Menu"}, a.Shown)
+            End Using
+            screen.CboMenu.SelectedIndex = Enumerable.Range(0, screen.CboMenu.Items.Count).Single(Function(i) CStr(screen.CboMenu.Items(i)).EndsWith("`MnuOtherIssueReport"))
+            screen.TxtMnuText.Text = "ISSUES"
+            screen.CmdSave.PerformClick()
+            Assert.Equal(1, CInt(Scalar(conset.MAINDB, "select count(*) from ButViews where ButID='TblLcmd15' and oper_code=@o and isnull(de,'')<>'Y' and MnuName='MnuOtherIssueReport'", P("@o", conset.UserCode))))
+            Assert.Equal("ISSUES", f.TblLcmd15.Text)
+            ' The button's menu item opens its screen, as the button's click does.
+            conset.StrMenuName = CStr(f.TblLcmd15.Tag)
+            Run(f, "MenuVisibleShow", CDbl(conset.UserCode))
+            Assert.True(Global.OBVITO.My.MyProject.Forms.FrmOtherIssueReport.Visible)
+            Global.OBVITO.My.MyProject.Forms.FrmOtherIssueReport.Close()
+        Finally
+            Exec(conset.MAINDB, "update ButViews set de='Y' where ButID='TblLcmd15' and oper_code=@o", P("@o", conset.UserCode))
+            conset.TblMnuView(f.TblLcmd15, conset.UserCode)
+            screen.Close()
         End Try
     End Sub
 End Class
