@@ -6,7 +6,7 @@ Partial Public Class FrmDeleteTransaction
     ''' <summary>
     ''' Handles binds this to Msf clicks; clicking the grid does nothing.
     ''' </summary>
-    Private Sub Msf_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Msf.Click
+    Private Sub Msf_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Msf.Click, MsfMainDB.Click
 
     End Sub
 End Class

@@ -79,10 +79,10 @@ Partial Public Class FrmSalesGP
         End If
 
     End Sub
-    Private Sub CmbParty1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CmbParty1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmbParty1.SelectedIndexChanged
 
     End Sub
-    Private Sub CmbParty_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CmbParty_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbParty.Enter
         BackColorSk(sender, 1)
         LblHelp.Text = "[F1] REFRESH  [F4]  SHRINK/EXPAND"
         ' Sends F4 on entry so the list expands, matching the help text.

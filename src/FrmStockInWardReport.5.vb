@@ -5,7 +5,7 @@ Partial Public Class FrmStockInWardReport
 
     Dim IGST As Boolean
     Dim DeliveryChallon As Boolean
-    Dim TaxArray() As String
+    Dim TaxArray(5) As String
     Dim PrnHead As String
     Private Sub RecPrint1()
 

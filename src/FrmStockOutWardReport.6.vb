@@ -1,7 +1,7 @@
 Partial Public Class FrmStockOutWardReport
     Inherits System.Windows.Forms.Form
 
-    Dim TaxArray() As String
+    Dim TaxArray(5) As String
     Private PrnHead As String
     Private TotAmountB As Double
     Private TotPiecesB As Double
