@@ -111,4 +111,95 @@ Public Class PurchaseTests
         End Try
     End Sub
 
+    ' ---- FrmDeaPurchase: dealer purchase ----
+
+    <Fact>
+    Public Sub DealerPurchaseSavesThePartysRowAndItsPurchaseAccountRow()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = TaggingTests.NewCode()
+        NewSupplier(code)
+        TaggingTests.Exec(conset.MAINDB, "if not exists (select * from PARAMCONTROL where ParamCode='CASHCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('CASHCODE',1)")
+        ' MnuPurchase_Click
+        Dim f As FrmDeaPurchase = Global.OBVITO.My.MyProject.Forms.FrmDeaPurchase
+        OpenAsMenu(main, f)
+        Try
+            f.CmbParty.Text = "SUPPLIER" & code & "`" & code
+            TaggingTests.Key(f, "CmbParty_KeyDown", f.CmbParty, Keys.Enter)
+            Assert.Equal("0.000", f.TxtOpeGWt.Text)
+            f.TxtBillNo.Text = "DP" & code
+            ' A line needs pieces or a weight.
+            f.CmbSubProduct.Text = "ORN" & code & " SUB`" & code
+            TaggingTests.Key(f, "CmbSubProduct_KeyDown", f.CmbSubProduct, Keys.Enter)
+            Using a As New Answers("OK")
+                TaggingTests.Key(f, "TxtWeight_KeyDown", f.TxtWeight, Keys.Enter)
+                Assert.Equal({"Invalid Weight"}, a.Shown.ToArray())
+            End Using
+            f.TxtPieces.Text = "3" : f.TxtWeight.Text = "15.5"
+            TaggingTests.Key(f, "TxtWeight_KeyDown", f.TxtWeight, Keys.Enter)
+            Assert.Equal("15.500", f.TxtCloWt.Text)
+            Using a As New Answers("Yes", "OK")
+                f.cmdSave.PerformClick()
+                Assert.Contains(a.Shown, Function(t) t.StartsWith("Receipt No : "))
+            End Using
+            Dim lines As DataTable = Rows(conset.TRANDB, "select CusCode,AgainstCusCode,SubCode,Pieces,Weight,RecIss,EntryPoint from DPurchase where InvoiceNo=@b and isnull(de,'')<>'Y' order by AgainstCusCode", P("@b", "DP" & code))
+            Assert.Equal(2, lines.Rows.Count)
+            ' The party's receipt, and the same line on the category's purchase account against the party.
+            Assert.Equal({CDbl(code), 15.5, 3.0}, {CDbl(lines.Rows(0)("CusCode")), CDbl(lines.Rows(0)("Weight")), CDbl(lines.Rows(0)("Pieces"))})
+            Assert.Equal({1.0, CDbl(code)}, {CDbl(lines.Rows(1)("CusCode")), CDbl(lines.Rows(1)("AgainstCusCode"))})
+            Assert.Equal("DEAPURCHASE", lines.Rows(0)("EntryPoint"))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    ' ---- FrmJewelleryPurchaseOrder: purchase order and its print ----
+
+    <Fact>
+    Public Sub PurchaseOrderSavesTheBranchQuantitiesAndPrintsThroughTheReportViewer()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = TaggingTests.NewCode()
+        NewSupplier(code)
+        ' The order has a quantity column for each active branch (BQty<code>); other tests' branches sit out.
+        Dim others As DataTable = Rows(conset.MAINDB, "select BranchCode from Branch where BranchCode<>1 and isnull(active,'')<>'N'")
+        TaggingTests.Exec(conset.MAINDB, "update Branch set active='N' where BranchCode<>1 and isnull(active,'')<>'N'")
+        Dim f As FrmJewelleryPurchaseOrder = Global.OBVITO.My.MyProject.Forms.FrmJewelleryPurchaseOrder
+        Try
+            ' MnuPurchaseOrder_Click
+            Using New Answers("OK")
+                OpenAsMenu(main, f)
+            End Using
+            f.CboMetal.Text = "GOLD"
+            Dim g = f.Msf
+            g.Item(2, 1) = "ORN" & code & " SUB" : g.Item(2, 2) = code : g.Item(2, 3) = code : g.Item(2, 4) = "C" & code : g.Item(2, 6) = 2.5
+            g.Item(2, 9) = 4
+            Run(f, "CalM")
+            Assert.Equal("4", f.TxtTotQty.Text)
+            f.CmbParty.Text = "SUPPLIER" & code & "`" & code
+            f.CboDelivery.Text = "SUPPLIER" & code & "`" & code
+            f.CboStaff.Text = "ADMIN`1"
+            ' No order without its manager.
+            Using a As New Answers("OK")
+                TaggingTests.Key(f, "CboManager_KeyDown", f.CboManager, Keys.Enter)
+                Assert.Equal({"Invalid Manager"}, a.Shown.ToArray())
+            End Using
+            f.CboManager.Text = "ADMIN`1"
+            Using New Answers("Yes", "Yes", "OK")
+                TaggingTests.Key(f, "CboManager_KeyDown", f.CboManager, Keys.Enter)
+            End Using
+            Dim po As DataRow = Rows(conset.TRANDB, "select * from PurchaseOrder where CusCode=@c", P("@c", code)).Rows(0)
+            Assert.Equal({4D, 2.5D, 10D, 4D}, {CDec(po("Pieces")), CDec(po("Weight")), CDec(po("TotWeight")), CDec(po("BQty1"))})
+            Assert.Equal(CDbl(po("RecIssNo")), CDbl(Scalar(conset.TRANDB, "select PONO from BControl")))
+            ' The print: the order's lines in the report viewer.
+            Dim rep As RepBranchIssueReport = Global.OBVITO.My.MyProject.Forms.RepBranchIssueReport
+            Assert.Equal("PURCHASEORDERS", rep.LblReportName.Text)
+            Assert.Equal("ORN" & code & " SUB", CStr(rep.Msf.Item(1, "SubProName")))
+            rep.Close()
+        Finally
+            f.Close()
+            For Each b As DataRow In others.Rows
+                TaggingTests.Exec(conset.MAINDB, "update Branch set active='Y' where BranchCode=@b", P("@b", b(0)))
+            Next
+        End Try
+    End Sub
+
 End Class

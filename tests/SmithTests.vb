@@ -118,6 +118,26 @@ Public MustInherit Class GoScreens
         Exec("DDDDDMAIN", "insert into Customer (cuscode,CusName,de) values (@c,@n,'N')", P("@c", code), P("@n", "SMITH " & code))
         Return "SMITH " & code & "`" & code
     End Function
+
+    ''' <summary>A smith of the test's own with the gold account head the smith screens list.</summary>
+    Protected Shared Function NewGoldSmith(ByVal code As Long) As String
+        Exec("DDDDD2627", "insert into AcHeadMaster (cuscode,de,Metals,purity) values (@c,'N','G',100)", P("@c", code))
+        Return NewSmith(code)
+    End Function
+
+    ''' <summary>
+    ''' The transfer account that the conversion and journal post against (ParamControl
+    ''' DTRANSFERACCODE), made once.
+    ''' </summary>
+    Protected Shared Function TransferAccount() As Long
+        Exec("DDDDDMAIN", "if not exists (select * from PARAMCONTROL where ParamCode='DTRANSFERACCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('DTRANSFERACCODE',999000001)")
+        Return CLng(Scalar("DDDDDMAIN", "select ParamLong from PARAMCONTROL where ParamCode='DTRANSFERACCODE'"))
+    End Function
+
+    ''' <summary>The smith's rows of one entry screen, in the order they were written.</summary>
+    Protected Shared Function SmithRows(ByVal entryPoint As String, ByVal code As Long) As DataTable
+        Return Rows("DDDDD2627", "select * from DPurchase where EntryPoint=@e and (CusCode=@c or AgainstCusCode=@c) and isnull(de,'')<>'Y' order by Rno", P("@e", entryPoint), P("@c", code))
+    End Function
 End Class
 
 ' Smith (goldsmith) issue and receipt screens, opened as their menu handlers open them, behind the
@@ -284,6 +304,404 @@ Public Class SmithTests
             Assert.Contains("Invalid A/c at Line 1", d.Texts)
             Assert.Contains("Not Tally", d.Texts)
             Assert.Equal(0, CInt(Scalar("DDDDD2627", "select count(*) from DPurchase where CusCode=@c", P("@c", code))))
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SmithJournalMovesWeightFromOneSmithToAnother()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            TransferAccount()
+            Dim screen As FrmSmithJournal = Global.OBVITO.My.MyProject.Forms.FrmSmithJournal
+            OpenAsMenu(f, screen)
+            Dim code As Long = UniqueCode()
+            Dim other As Long = UniqueCode()
+            NewGoldSmith(other)
+            screen.CboConvertType.Text = "RECEIPT"
+            screen.CboMetal.Text = "GOLD"
+            screen.CmbParty.Text = NewGoldSmith(code)
+            Raise(screen, "CmbParty_KeyDown", screen.CmbParty, New KeyEventArgs(Keys.Enter))
+            screen.TxtCurWeight.Text = "5.250"
+            screen.CmbTransferParty.Text = "SMITH " & other & "`" & other
+            screen.Button1.PerformClick()
+
+            Dim t As DataTable = SmithRows("SMITH JOURNAL", code)
+            Assert.True(t.Rows.Count = 2, t.Rows.Count & " rows; the boxes shown: " & String.Join(" | ", d.Texts))
+            ' The smith receives the weight, the transfer party gives it, under one journal number.
+            Assert.Equal(CDec(code), CDec(t.Rows(0)("CusCode")))
+            Assert.Equal("R", t.Rows(0)("RecIss"))
+            Assert.Equal(5.25D, CDec(t.Rows(0)("PureWeight")))
+            Assert.Equal("WC", t.Rows(0)("ConvertString"))
+            Assert.Equal(CDec(other), CDec(t.Rows(1)("CusCode")))
+            Assert.Equal("I", t.Rows(1)("RecIss"))
+            Assert.Equal(t.Rows(0)("RecIssNo"), t.Rows(1)("RecIssNo"))
+            Assert.Contains("Smith Journal No : " & CInt(t.Rows(0)("RecIssNo")), d.Texts)
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SmithJournalIsRefusedWithoutATransferParty()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            TransferAccount()
+            Dim screen As FrmSmithJournal = Global.OBVITO.My.MyProject.Forms.FrmSmithJournal
+            OpenAsMenu(f, screen)
+            Dim code As Long = UniqueCode()
+            screen.CboMetal.Text = "GOLD"
+            screen.CmbParty.Text = NewGoldSmith(code)
+            screen.TxtCurWeight.Text = "1"
+            screen.Button1.PerformClick()
+            Assert.Contains("Invalid TransferParty", d.Texts)
+            Assert.Equal(0, SmithRows("SMITH JOURNAL", code).Rows.Count)
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SmithConversionTurnsTheSmithsWeightIntoCash()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            Dim transfer As Long = TransferAccount()
+            Dim screen As FrmSmithConversion = Global.OBVITO.My.MyProject.Forms.FrmSmithConversion
+            OpenAsMenu(f, screen)
+            Dim code As Long = UniqueCode()
+            screen.CboConvertType.Text = "Weight To Cash"
+            screen.CboMetal.Text = "GOLD"
+            screen.CmbParty.Text = NewGoldSmith(code)
+            Raise(screen, "CmbParty_KeyDown", screen.CmbParty, New KeyEventArgs(Keys.Enter))
+            screen.TxtCurRate.Text = "6000"
+            screen.TxtConvertWt.Text = "2.5"
+            screen.Button1.PerformClick()
+
+            Dim t As DataTable = Rows("DDDDD2627", "select * from DPurchase where EntryPoint='SMITH CONVERSION' and RecIssNo=(select max(RecIssNo) from DPurchase where EntryPoint='SMITH CONVERSION' and CusCode=@c) order by Rno", P("@c", code))
+            Assert.Equal(3, t.Rows.Count)
+            ' The smith's amount and weight on the issue side, the transfer account's on receipt.
+            Assert.Equal(15000D, CDec(t.Rows(0)("Amount")))
+            Assert.Equal("I", t.Rows(0)("RecIss"))
+            Assert.Equal(2.5D, CDec(t.Rows(1)("PureWeight")))
+            Assert.Equal("I", t.Rows(1)("RecIss"))
+            Assert.Equal(CDec(transfer), CDec(t.Rows(2)("CusCode")))
+            Assert.Equal("R", t.Rows(2)("RecIss"))
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SmithConversionIsRefusedWithoutARate()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            TransferAccount()
+            Dim screen As FrmSmithConversion = Global.OBVITO.My.MyProject.Forms.FrmSmithConversion
+            OpenAsMenu(f, screen)
+            Dim code As Long = UniqueCode()
+            screen.CboConvertType.Text = "Weight To Cash"
+            screen.CboMetal.Text = "GOLD"
+            screen.CmbParty.Text = NewGoldSmith(code)
+            screen.TxtConvertWt.Text = "2.5"
+            screen.Button1.PerformClick()
+            Assert.Contains("Invalid Entry", d.Texts)
+            Assert.Equal(0, SmithRows("SMITH CONVERSION", code).Rows.Count)
+            screen.Close()
+        End Using
+    End Sub
+
+    ''' <summary>FrmSmithIssue as MnuSmithIssueBalanceReceipt_Click opens it, with the user's rights.</summary>
+    Private Shared Function OpenSmithIssue(ByVal f As MainForm) As FrmSmithIssue
+        Dim screen As FrmSmithIssue = Global.OBVITO.My.MyProject.Forms.FrmSmithIssue
+        OpenAsMenu(f, screen)
+        screen.AddCnt = Val(conset.SKAllowCnt("MnuSmithIssueBalanceReceipt", Val(f.lblUserCode.Text), "AddCnt"))
+        screen.EditCnt = Val(conset.SKAllowCnt("MnuSmithIssueBalanceReceipt", Val(f.lblUserCode.Text), "EditCnt"))
+        screen.DeleteCnt = Val(conset.SKAllowCnt("MnuSmithIssueBalanceReceipt", Val(f.lblUserCode.Text), "DeleteCnt"))
+        screen.ViewCnt = Val(conset.SKAllowCnt("MnuSmithIssueBalanceReceipt", Val(f.lblUserCode.Text), "ViewCnt"))
+        Return screen
+    End Function
+
+    ''' <summary>Issues old metal and cash to a smith of the test's own; returns the smith's code.</summary>
+    Protected Shared Function IssueToSmith(ByVal f As MainForm, ByVal subCode As Long, Optional ByVal code As Long = 0) As Long
+        Dim screen As FrmSmithIssue = OpenSmithIssue(f)
+        screen.CboMetal.Text = "GOLD"
+        If code = 0 Then
+            code = UniqueCode()
+            screen.CmbParty.Text = NewGoldSmith(code)
+        Else
+            screen.CmbParty.Text = "SMITH " & code & "`" & code
+        End If
+        Raise(screen, "CmbParty_KeyDown", screen.CmbParty, New KeyEventArgs(Keys.Enter))
+        screen.TxtRemarks.Text = "I" & code
+        With screen.MsfSeperate
+            .Rows.Count = 2
+            .Item(1, 1) = "OLD" : .Item(1, 2) = "10.000" : .Item(1, 3) = "0.500" : .Item(1, 4) = "9.500"
+            .Item(1, 5) = "91.60" : .Item(1, 6) = "8.702" : .Item(1, 7) = 1 : .Item(1, 8) = 2 : .Item(1, 9) = subCode
+        End With
+        With screen.MsfAmount
+            .Rows.Count = 2
+            .Item(1, 1) = "CASH" : .Item(1, 2) = "1500" : .Item(1, 5) = 999000002
+        End With
+        screen.cmdSave.PerformClick()
+        screen.Close()
+        Return code
+    End Function
+
+    <Fact>
+    Public Sub SmithIssueSavesTheMetalAndCashIssuedToTheSmith()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            Dim transfer As Long = TransferAccount()
+            Dim before As Integer = CInt(Val(Scalar("DDDDD2627", "select isnull(SuspRecNo,0) from BControl") & ""))
+            Dim code As Long = IssueToSmith(f, 777001)
+
+            Dim t As DataTable = SmithRows("SMITH ISSUE", code)
+            Assert.Equal(4, t.Rows.Count)
+            ' The cash paid: the smith's side issued, the cash account's side received.
+            Dim cash As DataRow = t.Select("BillType='CPAY' and Flag='D'")(0)
+            Assert.Equal("I", cash("RecIss"))
+            Assert.Equal(1500D, CDec(cash("Amount")))
+            Assert.Equal(999000002D, CDec(cash("AgainstCusCode")))
+            Assert.Equal("R", t.Select("BillType='CPAY' and Flag='P'")(0)("RecIss"))
+            ' The old metal: issued to the smith against the transfer account, as the assembling
+            ' screen reads it.
+            Dim old As DataRow = t.Select("BillType='OLD' and Flag='D'")(0)
+            Assert.Equal("I", old("RecIss"))
+            Assert.Equal(10D, CDec(old("Weight")))
+            Assert.Equal(8.702D, CDec(old("PureWeight")))
+            Assert.Equal(777001D, CDec(old("SubCode")))
+            Assert.Equal(CDec(transfer), CDec(t.Select("BillType='OLD' and Flag='P'")(0)("CusCode")))
+            Assert.Equal(before + 1, CInt(old("RecIssNo")))
+            Assert.StartsWith("SI", CStr(old("BillNo")))
+            Assert.Equal(before + 1, CInt(Scalar("DDDDD2627", "select SuspRecNo from BControl")))
+            Assert.Contains("Issue No : " & (before + 1), d.Texts)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SmithIssueRefusesACashLineWithoutAnAccount()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            TransferAccount()
+            Dim screen As FrmSmithIssue = OpenSmithIssue(f)
+            Dim code As Long = UniqueCode()
+            screen.CboMetal.Text = "GOLD"
+            screen.CmbParty.Text = NewGoldSmith(code)
+            With screen.MsfAmount
+                .Rows.Count = 2
+                .Item(1, 2) = 5000
+            End With
+            screen.cmdSave.PerformClick()
+            Assert.Contains("Invalid A/c at Line 1", d.Texts)
+            Assert.Contains("Not Tally", d.Texts)
+            Assert.Equal(0, SmithRows("SMITH ISSUE", code).Rows.Count)
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OpeningBalanceSmithSavesAndReplacesTheSmithsOpening()
+        Using d As New Dialogs(DialogResult.Yes, DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            Dim code As Long = UniqueCode()
+            Dim screen As FrmOpeningBalanceSmith = OpenOpening(f, code, "1000", "RECEIPT", "2.5", "ISSUE")
+            ' Saving again replaces the opening.
+            screen.CmbParty.Text = "SMITH " & code & "`" & code
+            screen.TxtAmount.Text = "1200"
+            screen.TxtWeight.Text = "3"
+            screen.CmdSave.PerformClick()
+            Dim t As DataTable = Rows("DDDDD2627", "select SUM(case when RecIss='R' then Amount else -Amount end) Amount,Sum(case when RecIss='R' then Pureweight else -Pureweight end) Weight,count(*) Lines from OpeningBal where cuscode=@c and projectcode=4 and isnull(de,'')<>'Y'", P("@c", code))
+            Assert.Equal(1200D, CDec(t.Rows(0)("Amount")))
+            Assert.Equal(-3D, CDec(t.Rows(0)("Weight")))
+            Assert.Equal(2, CInt(t.Rows(0)("Lines")))
+            ' The list shows the smith's opening.
+            Dim listed As Boolean = False
+            For r As Integer = 1 To screen.Msf.Rows.Count - 1
+                If Val(screen.Msf.Item(r, "CusCode") & "") = code Then listed = (Val(screen.Msf.Item(r, "Amount") & "") = 1200)
+            Next
+            Assert.True(listed, "the opening is listed")
+            screen.Close()
+        End Using
+    End Sub
+
+    ''' <summary>Saves a smith's opening on the opening balance screen as MnuOpeningStockSmith opens it.</summary>
+    Private Shared Function OpenOpening(ByVal f As MainForm, ByVal code As Long, ByVal amount As String, ByVal amountSide As String, ByVal weight As String, ByVal weightSide As String) As FrmOpeningBalanceSmith
+        Dim screen As FrmOpeningBalanceSmith = Global.OBVITO.My.MyProject.Forms.FrmOpeningBalanceSmith
+        OpenAsMenu(f, screen)
+        screen.CboMetal.Text = "GOLD"
+        screen.CmbParty.Text = NewGoldSmith(code)
+        screen.TxtAmount.Text = amount : screen.CboAmountType.Text = amountSide
+        screen.TxtWeight.Text = weight : screen.CboWeightType.Text = weightSide
+        screen.CmdSave.PerformClick()
+        Return screen
+    End Function
+
+    <Fact>
+    Public Sub OpeningBalanceSmithIsRefusedWithoutASmith()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            Dim screen As FrmOpeningBalanceSmith = Global.OBVITO.My.MyProject.Forms.FrmOpeningBalanceSmith
+            OpenAsMenu(f, screen)
+            Dim before As Integer = CInt(Scalar("DDDDD2627", "select count(*) from OpeningBal"))
+            screen.CmbParty.Text = "NO SMITH"
+            screen.TxtAmount.Text = "500"
+            screen.CmdSave.PerformClick()
+            Assert.Contains("Invalid Party", d.Texts)
+            Assert.Equal(before, CInt(Scalar("DDDDD2627", "select count(*) from OpeningBal")))
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SmithLedgerShowsTheOpeningEachIssueAndTheClosing()
+        Using d As New Dialogs(DialogResult.Yes, DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            TransferAccount()
+            Dim code As Long = UniqueCode()
+            OpenOpening(f, code, "1000", "RECEIPT", "2", "RECEIPT").Close()
+            IssueToSmith(f, 777002, code)
+            Dim screen As FrmSmithLedger = Global.OBVITO.My.MyProject.Forms.FrmSmithLedger
+            OpenAsMenu(f, screen)
+            screen.CmbParty.Text = "SMITH " & code & "`" & code
+            screen.DtpFrDate.Value = New Date(2026, 4, 1)
+            screen.DtpToDate.Value = New Date(2027, 3, 31)
+            screen.CmdView.PerformClick()
+            Dim lines As New List(Of String)
+            With screen.Msf
+                For r As Integer = 1 To .Rows.Count - 1
+                    lines.Add(Trim(.Item(r, 2) & "") & "|" & Trim(.Item(r, 4) & "") & "|" & Trim(.Item(r, 5) & "") & "|" & Trim(.Item(r, 6) & "") & "|" & Trim(.Item(r, 7) & ""))
+                Next
+            End With
+            ' Opening 1000.00 and 2 g; the cash paid takes 1500 off, the old metal 8.702 g.
+            Assert.Equal("OPENING|||1000.00|2.000", lines(0))
+            Assert.Contains("SMITH ISSUE - I" & code & "|-1500.00|0.000|-500.00|2.000", lines)
+            Assert.Contains("SMITH ISSUE - I" & code & "|0.00|-8.702|-500.00|-6.702", lines)
+            Assert.Equal("CLOSING|||-500.00|-6.702", lines(lines.Count - 1))
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SmithLedgerIsRefusedWithoutASmith()
+        Using d As New Dialogs()
+            Dim f As MainForm = StartTests.MainWindow()
+            Dim screen As FrmSmithLedger = Global.OBVITO.My.MyProject.Forms.FrmSmithLedger
+            OpenAsMenu(f, screen)
+            screen.CmbParty.Text = ""
+            screen.CmdView.PerformClick()
+            Assert.Contains("Invalid Party", d.Texts)
+            screen.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A product and a size of the test's own, for the wastage rates. The wastage master clears a
+    ''' flag column BR(code) for every branch; the branches other tests make have none, so theirs
+    ''' are added as the branch's own would be.
+    ''' </summary>
+    Private Shared Sub NewProductAndSize(ByVal no As Long)
+        For Each b As DataRow In Rows("DDDDDMAIN", "select BranchCode from Branch where BranchCode<>0 and 'BR'+cast(BranchCode as varchar(20)) not in (select COLUMN_NAME from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='SmithHMMCWastage')").Rows
+            Exec("DDDDDMAIN", "ALTER TABLE SmithHMMCWastage ADD BR" & CLng(b("BranchCode")) & " varchar(1) NULL")
+        Next
+        Exec("DDDDDMAIN", "insert into SubProduct (SubCode,SubProName,SubShName,ProCode,Active) values (@n,@p,@p,1,'Y')", P("@n", no Mod 1000000000L), P("@p", "WAS" & no))
+        Exec("DDDDDMAIN", "insert into SizeMaster (SizeCode,SizeName,active) values (@n,@s,'Y')", P("@n", no Mod 1000000000L), P("@s", "SZ" & no))
+    End Sub
+
+    <Fact>
+    Public Sub SmithWastageMasterSavesTheSmithsRates()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            Dim code As Long = UniqueCode()
+            NewProductAndSize(code)
+            ' As MnuSmithWastage_Click opens it.
+            Dim screen As FrmSmithWastage = Global.OBVITO.My.MyProject.Forms.FrmSmithWastage
+            OpenAsMenu(f, screen)
+            screen.CmbParty.Text = NewGoldSmith(code)
+            screen.CboProductGroup.Text = "WAS" & code
+            screen.CboSize.Text = "SZ" & code
+            screen.cmdAdd.PerformClick()
+            With screen.Msf
+                .Item(.Rows.Count - 1, "From") = "0" : .Item(.Rows.Count - 1, "To") = "50" : .Item(.Rows.Count - 1, "WasPer") = "4.5"
+            End With
+            screen.cmdSave.PerformClick()
+            ' Saved at the head office and the branch, which are one database here.
+            Dim t As DataTable = Rows("DDDDDMAIN", "select distinct SubCode,ToWeight,WasPer,RefNo from SmithHMMCWastage where CusCode=@c and isnull(de,'')<>'Y'", P("@c", code))
+            Assert.Equal(1, t.Rows.Count)
+            Assert.Equal(CDec(code Mod 1000000000L), CDec(t.Rows(0)("SubCode")))
+            Assert.Equal(50D, CDec(t.Rows(0)("ToWeight")))
+            Assert.Equal(4.5D, CDec(t.Rows(0)("WasPer")))
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SmithWastageMasterIsRefusedWithoutASmith()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            Dim code As Long = UniqueCode()
+            NewProductAndSize(code)
+            Dim screen As FrmSmithWastage = Global.OBVITO.My.MyProject.Forms.FrmSmithWastage
+            OpenAsMenu(f, screen)
+            screen.CmbParty.Text = ""
+            screen.CboProductGroup.Text = "WAS" & code
+            screen.CboSize.Text = "SZ" & code
+            screen.cmdAdd.PerformClick()
+            screen.Msf.Item(screen.Msf.Rows.Count - 1, "To") = "50"
+            screen.cmdSave.PerformClick()
+            Assert.Contains("Invalid Smith", d.Texts)
+            Assert.Equal(0, CInt(Scalar("DDDDDMAIN", "select count(*) from SmithHMMCWastage where SubCode=@s", P("@s", code Mod 1000000000L))))
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SmithDetailsListsTheSmithsIssue()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            TransferAccount()
+            Dim code As Long = IssueToSmith(f, 777003)
+            Exec("DDDDDMAIN", "update Customer set Oper_ShName=@i,Category='SMITH' where CusCode=@c", P("@i", "S" & code), P("@c", code))
+            Dim bill As String = CStr(Scalar("DDDDD2627", "select top 1 BillNo from DPurchase where CusCode=@c and EntryPoint='SMITH ISSUE'", P("@c", code)))
+            ' As MnuSmithDetail_Click opens it.
+            Dim screen As FrmSmithDetails = Global.OBVITO.My.MyProject.Forms.FrmSmithDetails
+            OpenAsMenu(f, screen)
+            For Each item As ListViewItem In screen.CboBranch.Items
+                item.Checked = True
+            Next
+            screen.TxtCusID.Text = "S" & code
+            screen.DtpFrDate.Value = New Date(2026, 4, 1)
+            screen.DtpToDate.Value = New Date(2027, 3, 31)
+            screen.CmdView.PerformClick()
+            Dim found As Boolean = False
+            With screen.Msf
+                For r As Integer = 1 To .Rows.Count - 1
+                    For c As Integer = 0 To .Cols.Count - 1
+                        If CStr(.Item(r, c) & "") = bill Then found = True
+                    Next
+                Next
+            End With
+            Assert.True(found, "the issue is listed")
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SmithDetailsIsRefusedForAnUnknownSmith()
+        Using d As New Dialogs()
+            Dim f As MainForm = StartTests.MainWindow()
+            Dim screen As FrmSmithDetails = Global.OBVITO.My.MyProject.Forms.FrmSmithDetails
+            OpenAsMenu(f, screen)
+            For Each item As ListViewItem In screen.CboBranch.Items
+                item.Checked = True
+            Next
+            screen.TxtCusID.Text = "NOBODY" & UniqueCode()
+            screen.CmdView.PerformClick()
+            Assert.Contains("Invalid Customer ID", d.Texts)
             screen.Close()
         End Using
     End Sub

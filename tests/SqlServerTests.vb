@@ -168,7 +168,7 @@ Public Class SqlServerTests
 
     <Fact>
     Public Sub ConvertAndCast()
-        Dim r = Table("select CONVERT(varchar, JDate, 103) A, CONVERT(VARCHAR(10), JDate, 103) B, REPLACE(CONVERT(VARCHAR(11), JDate, 106), ' ', '/') C, CONVERT(VARCHAR(3), DATENAME(MM, JDate), 100) + '-' + cast(Year(JDate) as CHAR(4)) D, cast(Amount as decimal(15,2)) E, cast(Amount as int) F, cast(CusCode as varchar(10)) G, CONVERT(VARCHAR(11), JDate, 113) H from Customer where CusCode=1").Rows(0)
+        Dim r = Table("select CONVERT(varchar, JDate, 103) A, CONVERT(VARCHAR(10), JDate, 103) B, REPLACE(CONVERT(VARCHAR(11), JDate, 106), ' ', '/') C, CONVERT(VARCHAR(3), DATENAME(MM, JDate), 100) + '-' + cast(Year(JDate) as CHAR(4)) D, cast(Amount as decimal(15,2)) E, cast(Amount as int) F, cast(CusCode as varchar(10)) G, CONVERT(VARCHAR(11), JDate, 113) H, cast(9999999999 as decimal(20,5)) I from Customer where CusCode=1").Rows(0)
         Assert.Equal("09/06/2025", r("A"))
         Assert.Equal("09/06/2025", r("B"))
         Assert.Equal("09/Jun/2025", r("C"))
@@ -177,6 +177,8 @@ Public Class SqlServerTests
         Assert.Equal(100L, Convert.ToInt64(r("F")))
         Assert.Equal("1", r("G"))
         Assert.Equal("09 Jun 2025", r("H"))
+        ' A decimal whose low 32 bits have the top bit set (as the customer screens' sort key).
+        Assert.Equal(9999999999D, CDec(r("I")))
     End Sub
 
     <Fact>
@@ -277,6 +279,19 @@ Public Class SqlServerTests
         Assert.Equal("Anand", dt.Rows(2)("CusName"))
         Assert.Equal(3.25D, CDec(dt.Rows(2)("Amount")))
         Assert.Equal(0D, CDec(dt.Rows(0)("Amount")))
+    End Sub
+
+    <Fact>
+    Public Sub UpdateFromANoLockTableIsNotBlockedByAnotherTransaction()
+        Exec("Create Table SKNoLockT (CusCode int, Flag varchar(1)); insert into SKNoLockT values (3,''),(4,''); Create Table SKNoLockS (CusCode int)", SqlServerFixture.Tran)
+        ' Another connection's open transaction has just written the row the update joins to.
+        Using writer = Open(SqlServerFixture.Tran), tr = writer.BeginTransaction(), cmd As New SqlCommand("insert into SKNoLockS values (3)", writer, tr)
+            cmd.ExecuteNonQuery()
+            Assert.Equal(1, Exec("Update SKNoLockT set Flag='Y' from SKNoLockT T, SKNoLockS S with (nolock) where S.CusCode=T.CusCode", SqlServerFixture.Tran))
+            tr.Rollback()
+        End Using
+        Assert.Equal("Y", Scalar("select Flag from SKNoLockT where CusCode=3", SqlServerFixture.Tran))
+        Assert.Equal("", Scalar("select Flag from SKNoLockT where CusCode=4", SqlServerFixture.Tran))
     End Sub
 
     <Fact>

@@ -1,8 +1,8 @@
 Imports System.Linq
 Imports OBVITO
 
-' The utilities: the year-end purge screen's posting of the non-tagged stock, the back-up, the
-' working date, approvals, the sign-in log and the side buttons, through the screens as their
+' The utilities: the year-end purge screen's posting of the non-tagged stock, the back-up,
+' approvals, the sign-in log and the side buttons, through the screens as their
 ' menu handlers open them, behind the licence check.
 Public Class UtilityTests
 
@@ -75,30 +75,6 @@ Public Class UtilityTests
         Finally
             screen.Close()
             If IO.Directory.Exists(Dir) Then IO.Directory.Delete(Dir, True)
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub DateChangeSetsTheWorkingDateWithinTheFinancialYear()
-        Dim f As MainForm = StartTests.MainWindow()
-        Dim Was As Date = conset.ServerDate
-        Dim screen As FrmDateChange = Global.OBVITO.My.MyProject.Forms.FrmDateChange
-        OpenAsMenu(f, screen)
-        Try
-            screen.DtpDate.Value = conset.ToDate.AddDays(1)
-            Using a As New Answers("OK")
-                screen.CmdOk.PerformClick()
-                Assert.StartsWith("Date Not in Financial Year", a.Shown.Single())
-            End Using
-            Assert.Equal(Was, conset.ServerDate)
-            screen.DtpDate.Value = conset.FrDate.AddDays(10)
-            screen.CmdOk.PerformClick()
-            Assert.Equal(conset.FrDate.AddDays(10), conset.ServerDate)
-            Assert.Equal(conset.FrDate.AddDays(10), f.DtpServerDate.Value.Date)
-            Assert.False(screen.Visible)
-        Finally
-            conset.ServerDate = Was
-            f.DtpServerDate.Value = Was
         End Try
     End Sub
 

@@ -16,18 +16,9 @@ CREATE TABLE AcHeadMaster (
     Metals varchar(100) NULL,
     AcSubGroup varchar(100) NULL,
     DealerSeal varchar(100) NULL,
-    RecIss varchar(1) NULL,
-    Amount decimal(20,2) NULL,
-    Pureweight decimal(20,3) NULL,
     AcSubLedgroup varchar(100) NULL,
-    ConvertString varchar(500) NULL,
     cusname varchar(100) NULL,
-    Rdate datetime NULL,
-    Category varchar(100) NULL,
-    billno varchar(50) NULL,
-    RecIssNo int NULL,
-    Refno int NULL,
-    yearcontrol varchar(50) NULL
+    Category varchar(100) NULL
 )
 GO
 
@@ -5670,6 +5661,15 @@ CREATE TABLE WalkInRegister (
 )
 GO
 
+-- Area i13 (savings schemes and gifts): the bonus columns the savings screens' instalment views
+-- read from SavTran and SavTranL (which keep the same columns, for their union).
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='SavTran' and COLUMN_NAME='BonusAmt')
+ALTER TABLE SavTran ADD BonusAmt decimal(20,2) NULL, BonusDetails varchar(500) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='SavTranL' and COLUMN_NAME='BonusAmt')
+ALTER TABLE SavTranL ADD BonusAmt decimal(20,2) NULL, BonusDetails varchar(500) NULL
+GO
+
 -- Area i15 (tagging, purchase and branch transfer): the untagged stock keeps the stock time,
 -- branch and company as the tags do; barcode generation lists and writes them.
 if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='NonTaged' and COLUMN_NAME='StockTime')
@@ -5689,4 +5689,98 @@ ALTER TABLE EstSales ADD BillDate datetime NULL, CDiscPer decimal(20,3) NULL, Ce
 GO
 if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='EstSalesStone' and COLUMN_NAME='BillDate')
 ALTER TABLE EstSalesStone ADD BillDate datetime NULL, Categorycode varchar(50) NULL, CDiscPer decimal(20,3) NULL, Certificate varchar(100) NULL, Counter int NULL, CusCode decimal(20,0) NULL, DiamondTax decimal(20,2) NULL, DiamondWt decimal(20,3) NULL, DiaStnWtGm decimal(20,3) NULL, DiscRemarks varchar(500) NULL, DueDate datetime NULL, edi varchar(1) NULL, EntryPoint varchar(100) NULL, Home varchar(100) NULL, Maker int NULL, PC decimal(20,2) NULL, ProjectCode int NULL, PureWeight decimal(20,3) NULL, RateId decimal(20,2) NULL, Release varchar(100) NULL, SalesCode int NULL, SizeCode int NULL, STaxCode int NULL, StoneProCode int NULL, StoneTax decimal(20,2) NULL, StoneWt decimal(20,3) NULL, StSizeCode int NULL, StTagType int NULL, TagNo int NULL, TotalBeforeDisc decimal(20,2) NULL, updated datetime NULL
+-- Sales bill (area S): the Sales columns that the bill's sales return (FillSR) reads back from
+-- the line it returns, and the JewelOrder columns that its Show lists bookings by (and
+-- JewelOrderEst, which the repair estimate fills with JewelOrder's columns), added to tables
+-- that lack them.
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='Certificate')
+ALTER TABLE Sales ADD Certificate varchar(100) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='DiaWt')
+ALTER TABLE Sales ADD DiaWt decimal(20,3) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='DiaWtGm')
+ALTER TABLE Sales ADD DiaWtGm decimal(20,3) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='StnWtCt')
+ALTER TABLE Sales ADD StnWtCt decimal(20,3) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='StnWtGm')
+ALTER TABLE Sales ADD StnWtGm decimal(20,3) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='TagNo')
+ALTER TABLE Sales ADD TagNo int NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='PPrg')
+ALTER TABLE Sales ADD PPrg varchar(1) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='PPurity')
+ALTER TABLE Sales ADD PPurity decimal(20,3) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='PRate')
+ALTER TABLE Sales ADD PRate decimal(20,2) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Sales' and COLUMN_NAME='WholeSale3')
+ALTER TABLE Sales ADD WholeSale3 decimal(20,2) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrder' and COLUMN_NAME='EntryPoint')
+ALTER TABLE JewelOrder ADD EntryPoint varchar(100) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrder' and COLUMN_NAME='UpDated')
+ALTER TABLE JewelOrder ADD UpDated datetime NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrder' and COLUMN_NAME='CrSalesMan')
+ALTER TABLE JewelOrder ADD CrSalesMan int NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrder' and COLUMN_NAME='RefSalesMan')
+ALTER TABLE JewelOrder ADD RefSalesMan int NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrderEst' and COLUMN_NAME='EntryPoint')
+ALTER TABLE JewelOrderEst ADD EntryPoint varchar(100) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrderEst' and COLUMN_NAME='UpDated')
+ALTER TABLE JewelOrderEst ADD UpDated datetime NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrderEst' and COLUMN_NAME='CrSalesMan')
+ALTER TABLE JewelOrderEst ADD CrSalesMan int NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelOrderEst' and COLUMN_NAME='RefSalesMan')
+ALTER TABLE JewelOrderEst ADD RefSalesMan int NULL
+GO
+
+-- Area 14 (smith and old gold): the columns that the separating screen's lines, the assembling
+-- screen, the smith issue print and the smith details read and that the first schema lacks.
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='MeltingTrans' and COLUMN_NAME='NetWeight')
+ALTER TABLE MeltingTrans ADD LessWeight decimal(20,3) NULL, NetWeight decimal(20,3) NULL, PureWeight decimal(20,3) NULL, Amount decimal(20,2) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='DPurchase' and COLUMN_NAME='ConWeight')
+ALTER TABLE DPurchase ADD ConWeight decimal(20,3) NULL, Settlement varchar(1) NULL, DiscShow decimal(20,2) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='DPurchaseL' and COLUMN_NAME='Settlement')
+ALTER TABLE DPurchaseL ADD Settlement varchar(1) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='OpeningBal' and COLUMN_NAME='Settlement')
+ALTER TABLE OpeningBal ADD Settlement varchar(1) NULL
+GO
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Collection' and COLUMN_NAME='Settlement')
+ALTER TABLE Collection ADD Settlement varchar(1) NULL
+GO
+
+-- Area 10 (other sales documents): the complimentary issue's and receipt's rows, as
+-- FrmComplementoryIssue and FrmComplementoryReceipt write them (the GiftTrans columns, with the
+-- tag's kind, and the issue a receipt is against).
+if not exists (select name from syscolumns where id=object_id('ComplementTrans') and name='Pieces')
+ALTER TABLE ComplementTrans ADD Branch int NULL, refno int NULL, YearControl varchar(50) NULL, Amount decimal(20,2) NULL,
+    GrsWeight decimal(20,3) NULL, Pieces decimal(20,3) NULL, Weight decimal(20,3) NULL, dedated datetime NULL,
+    DelReason varchar(500) NULL, DeStaff int NULL, DeTime varchar(20) NULL, RecIss varchar(1) NULL, Procode int NULL,
+    SubCode int NULL, CusCode decimal(20,0) NULL, Node_Id varchar(50) NULL, Rate decimal(20,2) NULL, Remarks varchar(500) NULL,
+    CashCounterCode varchar(50) NULL, CategoryCode varchar(50) NULL, edi varchar(1) NULL, EntryPoint varchar(100) NULL,
+    Metal varchar(100) NULL, NetWeight decimal(20,3) NULL, Projectcode int NULL, PureWeight decimal(20,3) NULL,
+    Purity decimal(20,3) NULL, StockCategoryRep varchar(100) NULL, TagId varchar(50) NULL, NonTag varchar(1) NULL,
+    AgainstNo int NULL, updated datetime NULL, upstaff int NULL, uptime varchar(20) NULL
+GO
+-- ...and the delivery challan's columns that its party ledger (cmdReport_Click) reads.
+if not exists (select name from syscolumns where id=object_id('DeliveryChallan') and name='RecIssType')
+ALTER TABLE DeliveryChallan ADD ChqNo varchar(50) NULL, Chqdate datetime NULL, IssBranch int NULL, Node_ID varchar(50) NULL,
+    RecIssType varchar(100) NULL
 GO
