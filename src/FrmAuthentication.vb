@@ -33,8 +33,8 @@ Public Class FrmAuthentication
 
     Private Sub CmdView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdView.Click
         Dim Dt As New DataTable("SKAUTH" & Trim(Node_ID))
-        Call New SqlDataAdapter("select InsertDate,InsertTime,Node_ID,AgentName,ModuleName,RequestType,Details,RequestValue,BillNo,YearControl,Branch from Authentication with (nolock) " &
-                                "where isnull(AcceptYN,'')='' and isnull(Adjt,'')<>'Y' order by InsertDate,InsertTime", BackCon).Fill(Dt)
+        Call New SqlDataAdapter(SKCommand("select InsertDate,InsertTime,Node_ID,AgentName,ModuleName,RequestType,Details,RequestValue,BillNo,YearControl,Branch from Authentication with (nolock) " &
+                                "where isnull(AcceptYN,'')='' and isnull(Adjt,'')<>'Y' order by InsertDate,InsertTime", BackCon)).Fill(Dt)
         With Msf
             .DataSource = Nothing
             .Rows.Count = 1 : .Rows.Fixed = 1
@@ -54,7 +54,7 @@ Public Class FrmAuthentication
     ''' <summary>Marks the grid's request approved (Y) or rejected (R) by the signed-in user.</summary>
     Private Sub Answer(ByVal YN As String)
         If Msf.Row < 1 Or Msf.Rows.Count <= 1 Then MsgBox("Select a Request", MsgBoxStyle.Critical) : Exit Sub
-        Dim Cmd As New SqlCommand("update Authentication set AcceptYN=@YN,AcceptOper_Code=@Oper,RejectReason=@Reason where InsertDate=@Date and InsertTime=@Time and Node_ID=@Node and AgentName=@Agent and Details=@Details and isnull(AcceptYN,'')=''", BackCon)
+        Dim Cmd As SqlCommand = SKCommand("update Authentication set AcceptYN=@YN,AcceptOper_Code=@Oper,RejectReason=@Reason where InsertDate=@Date and InsertTime=@Time and Node_ID=@Node and AgentName=@Agent and Details=@Details and isnull(AcceptYN,'')=''", BackCon)
         Cmd.Parameters.AddWithValue("@YN", YN)
         Cmd.Parameters.AddWithValue("@Oper", Val(frmSKSUNMAIN.lblusercode.Text))
         Cmd.Parameters.AddWithValue("@Reason", Trim(TxtReason.Text))

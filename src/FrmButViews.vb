@@ -53,7 +53,7 @@ Public Class FrmButViews
 
     ''' <summary>The live buttons of the chosen user.</summary>
     Private Sub FillButtons()
-        Dim Cmd As New SqlCommand("select ButID,MnuText,MnuName from ButViews with (nolock) where oper_code=@Oper and isnull(de,'')<>'Y' order by ButID", MainCon)
+        Dim Cmd As SqlCommand = SKCommand("select ButID,MnuText,MnuName from ButViews with (nolock) where oper_code=@Oper and isnull(de,'')<>'Y' order by ButID", MainCon)
         Cmd.Parameters.AddWithValue("@Oper", Val(SKPickCode(CboOperator.Text)))
         Dim Dt As New DataTable("SKBUTVIEWS" & Trim(Node_ID))
         Call New SqlDataAdapter(Cmd).Fill(Dt)
@@ -75,7 +75,7 @@ Public Class FrmButViews
         If SKPickCode(CboMenu.Text) = "" Then MsgBox("Select Any Menu", MsgBoxStyle.Critical) : CboMenu.Focus() : Exit Sub
         If Trim(TxtMnuText.Text) = "" Then TxtMnuText.Text = Trim(Mid(CboMenu.Text, 1, InStr(CboMenu.Text, "`") - 1))
         RemoveButton(Oper, Trim(CboButton.Text))
-        Dim Cmd As New SqlCommand("insert into ButViews (ButID,MnuName,MnuText,oper_code,de) values (@But,@Mnu,@Text,@Oper,'')", MainCon)
+        Dim Cmd As SqlCommand = SKCommand("insert into ButViews (ButID,MnuName,MnuText,oper_code,de) values (@But,@Mnu,@Text,@Oper,'')", MainCon)
         Cmd.Parameters.AddWithValue("@But", Trim(CboButton.Text))
         Cmd.Parameters.AddWithValue("@Mnu", SKPickCode(CboMenu.Text))
         Cmd.Parameters.AddWithValue("@Text", Trim(TxtMnuText.Text))
@@ -95,7 +95,7 @@ Public Class FrmButViews
     End Sub
 
     Private Sub RemoveButton(ByVal Oper As Integer, ByVal ButID As String)
-        Dim Cmd As New SqlCommand("update ButViews set de='Y' where ButID=@But and oper_code=@Oper and isnull(de,'')<>'Y'", MainCon)
+        Dim Cmd As SqlCommand = SKCommand("update ButViews set de='Y' where ButID=@But and oper_code=@Oper and isnull(de,'')<>'Y'", MainCon)
         Cmd.Parameters.AddWithValue("@But", ButID)
         Cmd.Parameters.AddWithValue("@Oper", Oper)
         Cmd.ExecuteNonQuery()

@@ -56,7 +56,7 @@ Partial Public Class FrmReOrderLevelJewellers
         If EntMode <> 2 And (LstBranch.CheckedItems.Count = 0 Or Branches = "") Then MsgBox("Please Select Any Branch", MsgBoxStyle.Critical, "J.Smith") : LstBranch.Focus() : Exit Sub
         Dim Figs As String() = {"Ranges", "FromWeight", "ToWeight", "MinPcs", "MaxPcs", "MinWt", "MaxWt", "MinAmt", "MaxAmt", "MinDPcs", "MaxDPcs", "MinDwt", "MaxDwt", "Smith"}
         Dim Boxes As TextBox() = {TxtRange, TxtFrWt, TxtToWt, TxtMinPcs, TxtMaxPcs, TxtMinWt, TxtMaxWt, TxtMinAmt, TxtMaxAmt, TxtMinDpcs, TxtMaxDPcs, TxtMinDWt, TxtMaxDWt, TxtSmith}
-        Dim Cmd As New SqlCommand("", MainCon)
+        Dim Cmd As SqlCommand = SKCommand("", MainCon)
         For I As Integer = 0 To Figs.Length - 1
             Cmd.Parameters.AddWithValue("@" & Figs(I), Val(Boxes(I).Text))
         Next

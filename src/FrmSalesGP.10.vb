@@ -28,7 +28,7 @@ Partial Public Class FrmSalesGP
     Private Sub CmbParty1_ItemSelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.ListViewItemSelectionChangedEventArgs) Handles CmbParty1.ItemSelectionChanged
         LstAddress.Items.Clear()
         If Not e.IsSelected Then Exit Sub
-        Dim Cmd As New SqlCommand("select CusName,Add1,Add2,Add3,City,Phone from Customer with (nolock) where CusCode=@Code", MainCon)
+        Dim Cmd As SqlCommand = SKCommand("select CusName,Add1,Add2,Add3,City,Phone from Customer with (nolock) where CusCode=@Code", MainCon)
         Cmd.Parameters.AddWithValue("@Code", Val(SKPickCode(e.Item.Text)))
         Dim Rd As SqlDataReader = Cmd.ExecuteReader
         If Rd.Read Then

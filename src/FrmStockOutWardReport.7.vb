@@ -647,7 +647,7 @@ Partial Public Class FrmStockOutWardReport
         Dim Part As Func(Of Integer, String) = Function(N) Trim(Mid(Voucher(N), InStr(Voucher(N), ":") + 1))
         Line(PrnHead & "   OUTWARD NO : " & Part(1) & "   DATE : " & Format(CDate(Part(4)), "dd/MMM/yyyy"))
         Line(LSet("ITEM", 30) & " " & RSet("PCS", 8) & " " & RSet("WEIGHT", 10) & " " & RSet("AMOUNT", 13))
-        Dim Cmd As New SqlCommand("select (select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) Item,D.Pieces,D.weight,D.Amount,D.Tax from OutWardTrans D " &
+        Dim Cmd As SqlCommand = SKCommand("select (select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) Item,D.Pieces,D.weight,D.Amount,D.Tax from OutWardTrans D " &
                                   "where isnull(D.de,'')<>'Y' and isnull(D.adjflag,'')<>'A' and D.refno=@RefNo and D.RecIssNo=@No and D.RecIss=@RecIss and D.yearcontrol=@Year and D.rdate=@Date", TranCon)
         Cmd.Parameters.AddWithValue("@RefNo", Val(Part(0))) : Cmd.Parameters.AddWithValue("@No", Val(Part(1)))
         Cmd.Parameters.AddWithValue("@RecIss", Part(2)) : Cmd.Parameters.AddWithValue("@Year", Part(3)) : Cmd.Parameters.AddWithValue("@Date", CDate(Part(4)))

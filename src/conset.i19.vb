@@ -5,6 +5,16 @@ Imports System.Data.SqlClient
 ' (Ctrl+P) and Excel (F4) keys that the siblings give their grids.
 Partial Module conset
 
+    ''' <summary>
+    ''' A command on the shared connection Con opened afresh, as SKDATA opens it, so that no reader
+    ''' left open on it stands in the way.
+    ''' </summary>
+    Public Function SKCommand(ByVal Sql As String, ByVal Con As SqlConnection) As SqlCommand
+        If Con.State Then Con.Close()
+        Con.Open()
+        Return New SqlCommand(Sql, Con)
+    End Function
+
     ''' <summary>The active branches with ALL first, and the dates on the server's date.</summary>
     Public Sub SKReportStart(ByVal Branch As ComboBox, ByVal ParamArray Dates() As DateTimePicker)
         FillComboBox(Branch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(active,'')<>'N' order by Branch", MainCon, "ALL")
@@ -21,7 +31,7 @@ Partial Module conset
     ''' that came.
     ''' </summary>
     Public Function SKReportGrid(ByVal Grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal Sql As String, ByVal Branch As String, ByVal FrDate As Date, ByVal ToDate As Date, Optional ByVal Totals As Boolean = True) As Integer
-        Dim Cmd As New SqlCommand(Sql, TranCon)
+        Dim Cmd As SqlCommand = SKCommand(Sql, TranCon)
         Cmd.Parameters.AddWithValue("@Branch", Val(SKPickCode(Branch)))
         Cmd.Parameters.AddWithValue("@FrDate", FrDate.Date)
         Cmd.Parameters.AddWithValue("@ToDate", ToDate.Date)
