@@ -443,4 +443,116 @@ Public Class StockReportTests
             s.Close()
         End Try
     End Sub
+    <Fact>
+    Public Sub StockCategoryReportShowsEachProductsStockOfTheBranchAndItsMovesOnDrill()
+        Dim Code As Integer = StockOfMay(Base + 140)
+        Exec("DDDDDMAIN", "update Product set Metal='G',Category='G' where Procode=@c", New SqlParameter("@c", Code))
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim s As FrmStockCategoryReport = Global.OBVITO.My.MyProject.Forms.FrmStockCategoryReport
+        OpenAsMenu(f, s)
+        Try
+            s.CboBranch.Text = "" : s.CboBranch.SelectedIndex = -1
+            Assert.Contains(Answering(Sub() s.CmdView.PerformClick()), Function(m) m.Contains("Invalid Branch Selection"))
+            s.CboBranch.Text = "BR" & Code & "`" & Code
+            s.RadioProduct.Checked = True
+            s.DtpFrDate.Value = #5/1/2026# : s.DtpToDate.Value = #5/31/2026#
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
+            ' The metal's heading, the product and the metal's total.
+            Assert.Equal(4, s.Msf.Rows.Count)
+            Assert.Equal("GOLD (GM)", s.Msf.Item(1, 1))
+            Assert.Equal("PR" & Code, s.Msf.Item(2, 1))
+            Assert.Equal("TOTAL", s.Msf.Item(3, 1))
+            For Each r As Integer In {2, 3}
+                Assert.Equal(10.0, CDbl(s.Msf.Item(r, "Opening")), 3)
+                Assert.Equal(5.5, CDbl(s.Msf.Item(r, "Receipt")), 3)
+                Assert.Equal(10.0, CDbl(s.Msf.Item(r, "Issue")), 3)
+                Assert.Equal(5.5, CDbl(s.Msf.Item(r, "Closing")), 3)
+                Assert.Equal(2.0, CDbl(s.Msf.Item(r, "ClosingPcs")), 3)
+            Next
+            ' The product's closing drilled into: the opening, the receipt and the sale, in date
+            ' order, each carrying the balance on.
+            s.Msf.Row = 2 : s.Msf.Col = 19
+            Answering(Sub() Run(s, "Msf_MouseDoubleClick", s.Msf, Nothing))
+            Dim Closing As New List(Of Double)
+            For r As Integer = 1 To s.MsfDetail.Rows.Count - 1
+                If Val(s.MsfDetail.Item(r, "Sno") & "") = 1 Then Closing.Add(Val(s.MsfDetail.Item(r, "Closing") & ""))
+            Next
+            Assert.Equal({10.0, 15.5, 5.5}, Closing.ToArray())
+            ' A period with no stock shows nothing.
+            s.DtpFrDate.Value = #1/1/2020# : s.DtpToDate.Value = #1/31/2020#
+            Answering(Sub() s.CmdView.PerformClick())
+            Assert.Equal(1, s.Msf.Rows.Count)
+        Finally
+            s.Close()
+        End Try
+    End Sub
+    <Fact>
+    Public Sub ReOrderLevelSavedOnTheScreenReportsThePiecesToOrderFromTheStock()
+        Dim Code As Integer = Masters(Base + 150)
+        Tag(Code, Code, #5/5/2026#, Nothing, 2, 5.5, 5)
+        Tag(Code, Code, #5/6/2026#, Nothing, 1, 30, 30)
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim s As FrmReOrderLevelJewellers = Global.OBVITO.My.MyProject.Forms.FrmReOrderLevelJewellers
+        s.Show()
+        Try
+            For Each it As ListViewItem In s.LstBranch.Items
+                it.Checked = it.Text.EndsWith("`" & Code)
+            Next
+            s.TxtFrWt.Text = "0" : s.TxtToWt.Text = "20" : s.TxtMinPcs.Text = "3" : s.TxtMaxPcs.Text = "5"
+            Assert.Contains(Answering(Sub() s.CmdSave.PerformClick()), Function(m) m.Contains("Please Select Any SubProduct"))
+            s.LstSubProduct.Items.Add("SP" & Code & "`" & Code).Checked = True
+            Assert.Empty(Answering(Sub() s.CmdSave.PerformClick()))
+            Assert.Equal(5.0, CDbl(Scalar("DDDDDMAIN", "select MaxPcs from ReOrder where SubCode=@c and Branch=@c and ToWeight=20", P("@c", Code))))
+            Assert.Equal(2, s.Msf.Rows.Count)
+
+            ' Two pieces held within 0-20 g (the 30 g tag is outside): three to order up to five.
+            s.DtpToDate.Value = #5/31/2026#
+            Run(s, "LstBrand_KeyDown", s.LstBrand, New KeyEventArgs(Keys.F1))
+            Assert.Empty(Answering(Sub() s.CmdReport.PerformClick()))
+            Assert.Equal(2, s.MsfReport.Rows.Count)
+            Assert.Equal(Code, CInt(s.MsfReport.Item(1, 1)))
+            Assert.Equal(Code, CInt(Val(s.MsfReport.Item(0, 7) & "")))
+            Assert.Equal(2.0, CDbl(s.MsfReport.Item(1, 9)))
+            Assert.Equal(5.5, CDbl(s.MsfReport.Item(1, 10)), 3)
+            Assert.Equal(3.0, CDbl(s.MsfReport.Item(1, 12)))
+            ' The order column drilled into: the branch's tags of the sub-product and their total.
+            s.MsfReport.Row = 1 : s.MsfReport.Col = 12
+            Run(s, "MsfReport_MouseDoubleClick", s.MsfReport, Nothing)
+            Assert.Equal(4, s.MsfDetails.Rows.Count)
+            Assert.Equal(3.0, CDbl(s.MsfDetails.Item(3, "Pieces")))
+        Finally
+            s.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CheckListAndPurchasePlusMinusShowTheBranchsTagsOfThePeriod()
+        StartTests.MainWindow()
+        Dim Code As Integer = StockOfMay(Base + 160)
+        ' The one tag held at the end of May, and the total.
+        Dim g As C1.Win.C1FlexGrid.C1FlexGrid = SalesReportTests.Viewed(Global.OBVITO.My.MyProject.Forms.CheckList, Code, Nothing, #5/31/2026#)
+        Assert.Equal(3, g.Rows.Count)
+        Assert.Equal("K" & Code & "-0505-2", g.Item(1, "TagId"))
+        Assert.Equal("PR" & Code, g.Item(1, "Product"))
+        Assert.Equal(5.5, CDbl(g.Item(2, "GrsWeight")), 3)
+        ' The supplier's tags received (plus) and sold (minus) in May, and held at its end.
+        g = SalesReportTests.Viewed(Global.OBVITO.My.MyProject.Forms.FrmStocks, Code, #5/1/2026#, #5/31/2026#)
+        Assert.Equal(3, g.Rows.Count)
+        Dim Expected As Double() = {2, 5.5, 1, 10, 2, 5.5}
+        For c As Integer = 0 To 5
+            Assert.Equal(Expected(c), CDbl(g.Item(1, c + 2)), 3)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub SectionWiseStockQtySummaryCountsThePiecesOfEachStockGroup()
+        StartTests.MainWindow()
+        Dim Code As Integer = StockOfMay(Base + 170)
+        Dim g As C1.Win.C1FlexGrid.C1FlexGrid = SalesReportTests.Viewed(Global.OBVITO.My.MyProject.Forms.FrmSectionWiseStockQtySummary, Code, #5/1/2026#, #5/31/2026#)
+        ' The stock group's row, its section's total and the grand total; pieces only.
+        Assert.Equal(4, g.Rows.Count)
+        Assert.Equal("SG" & Code, g.Item(1, "Name"))
+        Assert.Equal({1.0, 2.0, 1.0, 2.0}, {CDbl(g.Item(1, "OpPcs")), CDbl(g.Item(1, "RPcs")), CDbl(g.Item(1, "IPcs")), CDbl(g.Item(1, "BalPcs"))})
+        Assert.False(g.Cols("BalWt").Visible)
+    End Sub
 End Class
