@@ -1068,6 +1068,9 @@ Partial Public Class FrmOtherIssue
                 {"YearControl", YearControl}, {"Node_Id", Trim(Node_ID)}, {"CashCounterCode", Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1))},
                 {"Branch", Branch}, {"TCusCode", cuscode}, {"EntryPoint", "OTHER ISSUE"}, {"BillRemarks", Trim(TxtRemarks.Text)},
                 {"ProjectCode", 4}, {"UpStaff", Val(lblUserCode.Text)}, {"UpDated", Now.Date}, {"UpTime", Now.Hour & ":" & Now.Minute & ":" & Now.Second}, {"Edi", "N"}, {"De", "N"}}
+            ' A shop repair (the kind the shop repair menu item opens the issue in) marks its rows
+            ' RS, as the shop repair receipt reads them back.
+            If Trim(CboOnlineType.Text) = "REPAIR SHOP" Then Bill("BillType") = "RS"
             For Each Lst As ListView In New ListView() {LstSales, LstStone}
                 For Each It As ListViewItem In Lst.Items
                     Dim V As Dictionary(Of String, Object) = LineValues(It, IIf(Lst Is LstSales, LineColumns, StoneColumns))

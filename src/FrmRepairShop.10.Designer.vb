@@ -4,7 +4,8 @@ Partial Class FrmRepairShop
 
     ' The shop repair screen's layout (InitializeComponent in FrmRepairShop*.designer.vb) had no
     ' declarations of its own: these are the declarations of the controls it creates, as
-    ' FrmOtherIssue, whose controls it shares, declares them.
+    ' FrmOtherIssue, whose controls it shares, declares them. The shop repair menu item opens
+    ' FrmOtherIssue as a REPAIR SHOP issue, whose code does the shop repair; nothing opens this layout.
 
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _

@@ -218,6 +218,8 @@ SkipRepeatCheck:
         Else
             StrItem = "Select P.ProName,S.SubProName,T.* from " & StrEstimate & "Taged T inner join " & conset.MAINDB & ".DBO.Product P on P.Procode=T.Procode left Outer Join " & conset.MAINDB & ".DBO.SubProduct S on S.Procode=T.Procode and S.Subcode=T.Subcode where T.tagid='" & TagIdSql & "' and isnull(Idate,'')=''  and isnull(OIdate,'')='' and isnull(T.De,'')<>'Y'  and T.Branch=" & StockBranch & ""
         End If
+        ' An approval receipt takes back a tag that is out, as its save puts the tag back in stock.
+        If Trim(CboOnlineType.Text) = "APPROVAL RECEIPT" Then StrItem = Replace(StrItem, "isnull(Idate,'')=''", "isnull(Idate,'')<>''")
         DaItem = New SqlDataAdapter()
         Dim cont As Integer = 0
 StartFill:
@@ -791,6 +793,8 @@ SkipAloc:
         ElseIf cont = 1 Or cont = 2 Then
             StrItem = "Select C.Categorycode,C.Tax,P.ProName,S.SubProName,T.* from " & StrEstimate & "NonTagStone T inner join " & conset.MAINDB & ".DBO.Product P on P.Procode=T.StoneProcode  inner join " & conset.MAINDB & ".DBO.Category C on C.CategoryCode=P.Category COLLATE Latin1_General_CI_AI left Outer Join " & conset.MAINDB & ".DBO.SubProduct S on S.Procode=T.StoneProcode and S.Subcode=T.StoneSubcode where T.tagID='" & TagIdSql & "'  and isnull(Idate,'')='' and isnull(T.De,'')<>'Y'  and T.Branch=" & StockBranch & ""
         End If
+        ' So do the tag's stones.
+        If Trim(CboOnlineType.Text) = "APPROVAL RECEIPT" And cont = 0 Then StrItem = Replace(StrItem, "isnull(Idate,'')=''", "isnull(Idate,'')<>''")
         rs = conset.SKDATA(StrItem, conset.TranCon)
         r = 0
         STax = 0

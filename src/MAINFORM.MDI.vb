@@ -304,12 +304,14 @@ Partial Public Class MainForm
     Public Sub MnuShopRepairIssue_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuShopRepairIssue.Click
         Me.Picture1.Visible = False
         VISIBLES()
-        If FrmRepairShop.Visible = False Then
-            FrmRepairShop.Show()
+        If FrmOtherIssue.Visible = False Then
+            FrmOtherIssue.Show()
         Else
-            FrmRepairShop.WindowState = FormWindowState.Normal
-            FrmRepairShop.BringToFront()
+            FrmOtherIssue.WindowState = FormWindowState.Normal
+            FrmOtherIssue.BringToFront()
         End If
+        If Not FrmOtherIssue.CboOnlineType.Items.Contains("REPAIR SHOP") Then FrmOtherIssue.CboOnlineType.Items.Add("REPAIR SHOP")
+        FrmOtherIssue.CboOnlineType.Text = "REPAIR SHOP"
     End Sub
 
     Public Sub MnuShopRepairReceipt_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuShopRepairReceipt.Click

@@ -507,6 +507,7 @@ Partial Public Class MainForm
                 FrmSales.WindowState = FormWindowState.Normal
                 FrmSales.BringToFront()
             End If
+            FrmSales.CboOnlineType.Text = "SALES"
         End If
     End Sub
 

@@ -211,6 +211,7 @@ Partial Public Class MainForm
     Sub MnuOtherIssue_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuOtherIssue.Click
         Picture1.Visible = False : Call VISIBLES()
         If FrmOtherIssue.Visible = False Then : FrmOtherIssue.Show() : Else : FrmOtherIssue.WindowState = FormWindowState.Normal : FrmOtherIssue.BringToFront() : End If
+        FrmOtherIssue.CboOnlineType.Text = "OTHER ISSUE"
 
     End Sub
 

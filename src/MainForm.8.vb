@@ -65,6 +65,7 @@ Partial Public Class MainForm
             FrmSales.WindowState = FormWindowState.Normal
             FrmSales.BringToFront()
         End If
+        FrmSales.CboOnlineType.Text = "SALES"
     End Sub
     Public Sub MnuSavingsPendingDueReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuSavingsPendingDueReport.Click
         Picture1.Visible = False

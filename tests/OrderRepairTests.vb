@@ -574,15 +574,67 @@ Public Class OrderRepairTests
         screen.Close()
     End Sub
 
-    ' ---- FrmRepairShop (MnuShopRepairIssue) ----------------------------------------------------
+    ' ---- Shop repair: FrmOtherIssue as a REPAIR SHOP issue (MnuShopRepairIssue), FrmRepairShopReceipt ----
 
+    ''' <summary>
+    ''' A tag issued for a shop repair through the other issue, opened as the shop repair menu item
+    ''' opens it, comes back on the shop repair receipt: its row is written again as received and the
+    ''' tag is in stock again; the same issue cannot be received twice.
+    ''' </summary>
     <Fact>
-    Public Sub ShopRepairScreenOpensWithItsLayout()
+    Public Sub ShopRepairIsIssuedAndReceivedBack()
         Dim f As MainForm = StartTests.MainWindow()
-        Dim screen As FrmRepairShop = Open(f, Global.OBVITO.My.MyProject.Forms.FrmRepairShop)
-        Assert.True(screen.Visible)
-        Assert.Equal("REPAIR SHOP", screen.Text)
-        Assert.Same(screen.FrameCustomer, screen.TxtCusCode.Parent)
-        screen.Close()
+        TaggingTests.PhotosForNativeGdi()
+        Dim n As Integer = MuaScreens.Unique()
+        Dim tag As String = OtherSalesTests.TaggedItem(n, CDate(Scalar(conset.TRANDB, "select max(CurDate) from DateSession where ProjectCode=4")))
+        Dim s As FrmOtherIssue = Global.OBVITO.My.MyProject.Forms.FrmOtherIssue
+        Using New Answers("OK")
+            OpenAsMenu(f, s)
+        End Using
+        Try
+            If Not s.CboOnlineType.Items.Contains("REPAIR SHOP") Then s.CboOnlineType.Items.Add("REPAIR SHOP")
+            s.CboOnlineType.Text = "REPAIR SHOP"
+            s.TxtStaffName.Text = "S" & n
+            Using New Answers("OK")
+                Run(s, "MsfSalEstimate_KeyDown", s.MsfSA, New KeyEventArgs(Keys.F6))
+                s.MsfSA(s.MsfSA.Row, 78) = tag
+                Run(s, "MsfSalEstimate_KeyDown", s.MsfSA, Enter())
+            End Using
+            Using New Answers("Yes", "No")
+                Run(s, "cmdSave_Click", s.cmdSave, EventArgs.Empty)
+            End Using
+        Finally
+            Using New Answers("Yes")
+                s.Close()
+            End Using
+        End Try
+        Dim Issue As DataTable = Rows(conset.TRANDB, "select RecIssNo,RefNo,BillType,Weight from OthIssue where TagId=@t and isnull(de,'')<>'Y'", P("@t", tag))
+        Assert.Equal(1, Issue.Rows.Count)
+        Assert.Equal("RS", Issue.Rows(0)("BillType"))
+        Assert.False(IsDBNull(Scalar(conset.TRANDB, "select IDate from Taged where TagId=@t", P("@t", tag))))
+        Dim r As FrmRepairShopReceipt = Open(f, Global.OBVITO.My.MyProject.Forms.FrmRepairShopReceipt)
+        Try
+            r.TxtIssueNo.Text = CStr(Issue.Rows(0)("RecIssNo"))
+            Run(r, "TxtIssueNo_KeyDown", r.TxtIssueNo, Enter())
+            Assert.Equal(tag, r.LstItem.Items(0).Text)
+            Using New Answers("Yes", "OK")
+                r.CmdSave.PerformClick()
+            End Using
+            Dim Back As DataTable = Rows(conset.TRANDB, "select RefNo,BillType,Weight from OthIssue where TagId=@t and RecIss='R' and RecIssNo=@n and isnull(de,'')<>'Y'", P("@t", tag), P("@n", Issue.Rows(0)("RecIssNo")))
+            Assert.Equal(1, Back.Rows.Count)
+            Assert.Equal("RS", Back.Rows(0)("BillType"))
+            Assert.Equal(CDec(Issue.Rows(0)("Weight")), CDec(Back.Rows(0)("Weight")))
+            Assert.NotEqual(CDbl(Issue.Rows(0)("RefNo")), CDbl(Back.Rows(0)("RefNo")))
+            Assert.True(IsDBNull(Scalar(conset.TRANDB, "select IDate from Taged where TagId=@t", P("@t", tag))))
+            ' The issue received is refused a second time.
+            r.TxtIssueNo.Text = CStr(Issue.Rows(0)("RecIssNo"))
+            Using a As New Answers("OK")
+                Run(r, "TxtIssueNo_KeyDown", r.TxtIssueNo, Enter())
+                Assert.Contains(a.Shown, Function(t) t.StartsWith("Already Received"))
+            End Using
+            Assert.Equal(0, r.LstItem.Items.Count)
+        Finally
+            r.Close()
+        End Try
     End Sub
 End Class

@@ -232,7 +232,7 @@ Public Class OtherSalesTests
     ''' A gold item n (SalesReportTests.Item) whose category has its ledger codes, the rate of the
     ''' day 5000 a gram, a staff S{n}, and its tag T{n} of 10 g in stock at branch 1.
     ''' </summary>
-    Private Shared Function TaggedItem(ByVal n As Integer, ByVal day As Date) As String
+    Friend Shared Function TaggedItem(ByVal n As Integer, ByVal day As Date) As String
         SalesReportTests.Item(n)
         Exec(conset.MAINDB, "insert into Category (Categorycode,CategoryName,Tax,SalesCode,SalTaxCode,PurchaseCode,PurTaxCode,Active) values (@c,@c,3,@n,@n,@n,@n,'Y')", P("@c", "C" & n), P("@n", n))
         Exec(conset.MAINDB, "update Product set Category=@c where Procode=@n", P("@c", "C" & n), P("@n", n))
@@ -305,10 +305,11 @@ Public Class OtherSalesTests
 
     ''' <summary>
     ''' The approval issue menu item opens the sales bill as an approval issue (SKSalesMode): the
-    ''' tag goes out of stock on an issue line (RecIss I).
+    ''' tag goes out of stock on an issue line (RecIss I). The approval receipt takes the same tag
+    ''' back: its line (RecIss R) reads back what the issue wrote, and the tag is in stock again.
     ''' </summary>
     <Fact>
-    Public Sub ApprovalIssueTakesTheTagOutOfStock()
+    Public Sub ApprovalIssueTakesTheTagOutOfStockAndItsReceiptBringsItBack()
         Dim f As MainForm = StartTests.MainWindow()
         TaggingTests.PhotosForNativeGdi()
         Dim n As Integer = Unique()
@@ -323,6 +324,16 @@ Public Class OtherSalesTests
             Dim Shown As List(Of String) = BillTag(s, tag, "S" & n)
             Assert.Equal("I", CStr(Scalar(conset.TRANDB, "select RecIss from Sales where TagId=@t and isnull(de,'')<>'Y'", P("@t", tag))))
             Assert.False(IsDBNull(Scalar(conset.TRANDB, "select IDate from Taged where TagId=@t", P("@t", tag))), String.Join(" | ", Shown))
+            conset.SKSalesMode(s, "APPROVAL RECEIPT")
+            Shown = BillTag(s, tag, "S" & n)
+            Dim Lines As DataTable = Rows(conset.TRANDB, "select RecIss,Weight,NetWeight,Rate from Sales where TagId=@t and isnull(de,'')<>'Y' order by RecIss", P("@t", tag))
+            Assert.Equal(2, Lines.Rows.Count)
+            Assert.Equal("I", CStr(Lines.Rows(0)("RecIss")))
+            Assert.Equal("R", CStr(Lines.Rows(1)("RecIss")))
+            For Each C As String In {"Weight", "NetWeight", "Rate"}
+                Assert.Equal(CDec(Lines.Rows(0)(C)), CDec(Lines.Rows(1)(C)))
+            Next
+            Assert.True(IsDBNull(Scalar(conset.TRANDB, "select IDate from Taged where TagId=@t", P("@t", tag))), String.Join(" | ", Shown))
         Finally
             conset.SKSalesMode(s, "SALES")
             Using New Answers("Yes")
