@@ -48,9 +48,8 @@ Partial Public Class FrmBarcodeBulk
                 Exit Sub
             End If
         Next
-        Dim Cmd As New SqlCommand("select TagID,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=T.SubCode) SubProName,Pieces,GrsWeight,NetWeight from Taged T with (nolock) where TagID=@TagID and isnull(De,'')<>'Y' and isnull(IDate,'')=''", TranCon)
+        Dim Cmd As SqlCommand = SKCommand("select TagID,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=T.SubCode) SubProName,Pieces,GrsWeight,NetWeight from Taged T with (nolock) where TagID=@TagID and isnull(De,'')<>'Y' and isnull(IDate,'')=''", TranCon)
         Cmd.Parameters.AddWithValue("@TagID", TagNo)
-        If TranCon.State <> ConnectionState.Open Then TranCon.Open()
         Dim Found As Boolean = False
         Using Rd As SqlDataReader = Cmd.ExecuteReader()
             If Rd.Read Then
