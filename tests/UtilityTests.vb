@@ -1,7 +1,8 @@
 Imports System.Linq
 Imports OBVITO
 
-' The utilities: the year-end purge screen's posting of the non-tagged stock, the back-up,
+' The utilities: the year-end purge screen's posting of the non-tagged stock, the working date,
+' the master import's password, the back-up,
 ' approvals, the sign-in log and the side buttons, through the screens as their
 ' menu handlers open them, behind the licence check.
 Public Class UtilityTests
@@ -19,6 +20,12 @@ Public Class UtilityTests
             Dim screen As FrmDeleteTransaction = Global.OBVITO.My.MyProject.Forms.FrmDeleteTransaction
             Using New Answers("OK")
                 OpenAsMenu(f, screen)
+            End Using
+            ' The Estimate posting wants a branch.
+            screen.CboBranch.SelectedIndex = -1 : screen.CboBranch.Text = ""
+            Using a As New Answers("OK")
+                screen.CmdEstimateDel.PerformClick()
+                Assert.Equal({"Invalid Branch"}, a.Shown)
             End Using
             screen.CboBranch.Items.Add("TEST BRANCH`" & code)
             screen.CboBranch.SelectedIndex = screen.CboBranch.Items.Count - 1
@@ -48,6 +55,49 @@ Public Class UtilityTests
             Exec("DDDDD2627", "delete from NonTaged where Branch=@b", P("@b", code))
         End Try
     End Sub
+    <Fact>
+    Public Sub DateChangeMovesTheProjectsWorkingDate()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim Old As Date = CDate(Scalar(conset.TRANDB, "select max(CurDate) from DateSession where ProjectCode=4"))
+        Dim screen As FrmDateChange = Global.OBVITO.My.MyProject.Forms.FrmDateChange
+        OpenAsMenu(f, screen)
+        Try
+            screen.CboProject.Text = ""
+            Using a As New Answers("OK")
+                screen.CmdSave.PerformClick()
+                Assert.Equal({"Invalid Project"}, a.Shown)
+            End Using
+            screen.CboProject.Text = CStr(screen.CboProject.Items.Cast(Of Object).Single(Function(i) CStr(i).EndsWith("`4")))
+            Assert.Equal(Old, screen.DtpCurDate.Value.Date)
+            screen.DtpCurDate.Value = Old.AddDays(3)
+            Using a As New Answers("OK")
+                screen.CmdSave.PerformClick()
+                Assert.Equal({"Date Changed : " & Format(Old.AddDays(3), "dd/MMM/yyyy")}, a.Shown)
+            End Using
+            Assert.Equal(Old.AddDays(3), CDate(Scalar(conset.TRANDB, "select max(CurDate) from DateSession where ProjectCode=4")))
+        Finally
+            Exec(conset.TRANDB, "update DateSession set CurDate=@d where ProjectCode=4", P("@d", Old))
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ImportMastersRefusesAWrongPassword()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As FrmImportMasters = Global.OBVITO.My.MyProject.Forms.FrmImportMasters
+        OpenAsMenu(f, screen)
+        Try
+            Using a As New Answers("OK")
+                Run(screen, "TxtOper_Pass_KeyDown", screen.TxtOper_Pass, New KeyEventArgs(Keys.Q))
+                Run(screen, "TxtOper_Pass_KeyDown", screen.TxtOper_Pass, Enter())
+                Assert.Equal({"Sorry Invalid Password/User "}, a.Shown)
+            End Using
+            Assert.False(screen.cmdStart.Enabled)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub BackUpWritesTheChosenDatabaseIntoThePath()
         Dim f As MainForm = StartTests.MainWindow()
