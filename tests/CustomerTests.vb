@@ -479,6 +479,48 @@ Public Class CustomerTests
         End Try
     End Sub
 
+    ' ---- The reports' refusals ------------------------------------------------------------------
+
+    ''' <summary>Cancels the file dialogs that open (Mono's common dialog form), as their Cancel button does.</summary>
+    Private Shared Function DialogCancelled() As Timer
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                   If d.Visible AndAlso d.GetType().Name = "DialogForm" Then d.Close()
+                               Next
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
+    <Fact>
+    Public Sub CustomerReportsRefuseACancelledExportFileAndAnEmptyMetal()
+        Dim f As MainForm = StartTests.MainWindow()
+        ' F4 (to Excel) with the file dialog cancelled, on the follow-up, the summary and the transactions.
+        For Each screen As Form In New Form() {Global.OBVITO.My.MyProject.Forms.FrmCustomerFollowUpReport, Global.OBVITO.My.MyProject.Forms.FrmCustomerSummary, Global.OBVITO.My.MyProject.Forms.FrmCustomerTransaction}
+            OpenAsMenu(f, screen)
+            Try
+                Using t As Timer = DialogCancelled(), a As New Answers("OK")
+                    Run(screen, "Msf_KeyDown", Nothing, New KeyEventArgs(Keys.F4))
+                    Assert.Equal({"InValid File"}, a.Shown)
+                End Using
+            Finally
+                screen.Close()
+            End Try
+        Next
+        Dim visit As FrmCustomerVisitReport = Global.OBVITO.My.MyProject.Forms.FrmCustomerVisitReport
+        OpenAsMenu(f, visit)
+        Try
+            visit.CboMetal.SelectedIndex = -1 : visit.CboMetal.Text = ""
+            Using a As New Answers("OK")
+                Run(visit, "CboMetal_KeyDown", visit.CboMetal, Enter())
+                Assert.Equal({"Invalid Metal"}, a.Shown)
+            End Using
+        Finally
+            visit.Close()
+        End Try
+    End Sub
+
     ' ---- FrmKYC -------------------------------------------------------------------------------
 
     <Fact>

@@ -520,6 +520,56 @@ Public Class OrderRepairTests
         delivered.Close()
     End Sub
 
+    <Fact>
+    Public Sub DeliverySmithAndReportScreensRefuseAMissingCustomerStaffItemOrAReversedPeriod()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim delivery As FrmRepairDelivery = Open(f, Global.OBVITO.My.MyProject.Forms.FrmRepairDelivery)
+        delivery.RadioNew.Checked = True
+        delivery.RadioNew.PerformClick()
+        delivery.TxtCusID.Text = "" : delivery.TxtCusCode.Text = ""
+        Using a As New Answers("OK")
+            delivery.cmdSave.PerformClick()
+            Assert.Equal({"Invalid CustomerID"}, a.Shown)
+        End Using
+        delivery.Close()
+        ' A blank staff name on the order receipt, an unknown one on the repair receipt, and no
+        ' item on the repair re-issue.
+        Dim orderReceipt As FrmOrderSmithReceipt = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderSmithReceipt)
+        orderReceipt.RadioNew.Checked = True
+        orderReceipt.RadioNew.PerformClick()
+        orderReceipt.TxtStaffName.Text = ""
+        Using a As New Answers("OK")
+            orderReceipt.cmdSave.PerformClick()
+            Assert.Equal({"Invalid Staff Name"}, a.Shown)
+        End Using
+        orderReceipt.Close()
+        Dim repairReceipt As FrmRepairSmithReceipt = Open(f, Global.OBVITO.My.MyProject.Forms.FrmRepairSmithReceipt)
+        repairReceipt.RadioNew.Checked = True
+        repairReceipt.RadioNew.PerformClick()
+        repairReceipt.TxtStaffName.Text = "NOBODY" & Unique()
+        Using a As New Answers("OK")
+            repairReceipt.cmdSave.PerformClick()
+            Assert.Equal({"Invalid Staff Name Kindly Check"}, a.Shown)
+        End Using
+        repairReceipt.Close()
+        Dim reIssue As FrmRepairSmithIssueMulty = Open(f, Global.OBVITO.My.MyProject.Forms.FrmRepairSmithIssueMulty)
+        reIssue.RadioNew.Checked = True
+        reIssue.RadioNew.PerformClick()
+        reIssue.TxtStaffName.Text = "ADMIN"
+        Using a As New Answers("OK")
+            reIssue.cmdSave.PerformClick()
+            Assert.Equal({"Invalid Details"}, a.Shown)
+        End Using
+        reIssue.Close()
+        Dim report As FrmOrderBookingReport = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderBookingReport)
+        report.DtpFrDate.Value = New Date(2026, 7, 2) : report.DtpToDate.Value = New Date(2026, 7, 1)
+        Using a As New Answers("OK")
+            report.CmdView.PerformClick()
+            Assert.Equal({"Invalid Date"}, a.Shown)
+        End Using
+        report.Close()
+    End Sub
+
     ' ---- FrmRepairBooking (MnuRepairBooking) --------------------------------------------------
 
     <Fact>
