@@ -170,4 +170,112 @@ Partial Public Class frmDiamondStoneRateMaster
         Look.Parameters.AddWithValue("@S", SubCode)
         Return CInt(Val(Look.ExecuteScalar() & ""))
     End Function
+
+    ''' <summary>
+    ''' Raises the wastage, making and hallmark charges by the amounts in the three Plus boxes, in
+    ''' the unit each one's box names, as frmHmcharges' CmdPlus does, behind its password: in the
+    ''' rates (ChkMaster) and/or the unsold stock in the weight range (ChkStock) of every chosen
+    ''' party, sub-product, size, branch and tag type, in one transaction. Only a charge above 0
+    ''' is raised, and none below 0. A wastage rate is matched by its from weight within the range,
+    ''' a making or hallmark rate by the range itself.
+    ''' </summary>
+    Private Sub CmdPlus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdPlus.Click
+        conset.MsgMessage = "Enter Password"
+        conset.MsgTitle = gUsername
+        FrmMsgBox.TxtInput.PasswordChar = "*"
+        FrmMsgBox.TxtInput.Text = ""
+        conset.MsgShow = "3"
+        FrmMsgBox.ShowDialog()
+        FrmMsgBox.TxtInput.PasswordChar = ""
+        If UCase(Trim(conset.compcode)) = "SRRH0" Or UCase(Trim(conset.compcode)) = "SRRA4" Or UCase(Trim(conset.compcode)) = "SRRE8" Or UCase(Trim(conset.compcode)) = "SRRI0" Or UCase(Trim(conset.compcode)) = "SRRC8" Then
+            If UCase(Trim(conset.MsgReturn)) <> "VRUS2021" Then MsgBox("Invalid Password") : Exit Sub
+        ElseIf UCase(Trim(conset.MsgReturn)) <> "WASPLU" Then
+            MsgBox("Invalid Password") : Exit Sub
+        End If
+        If ChkMaster.Checked = False And ChkStock.Checked = False Then MsgBox("Invalid Selection Master and Stock") : Exit Sub
+        If LstParty.CheckedItems.Count = 0 Then MsgBox("Invalid Party") : LstParty.Focus() : Exit Sub
+        If LstSubProduct.CheckedItems.Count = 0 Then MsgBox("Invalid SubProduct") : LstSubProduct.Focus() : Exit Sub
+        If LstSize.CheckedItems.Count = 0 Then MsgBox("Invalid Size") : LstSize.Focus() : Exit Sub
+        If LstBranch.CheckedItems.Count = 0 Then MsgBox("Invalid Branch") : LstBranch.Focus() : Exit Sub
+        If LstTagType.CheckedItems.Count = 0 Then MsgBox("Invalid TagType") : LstTagType.Focus() : Exit Sub
+        If MsgBox("Do You Want Save", MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, gUsername) = MsgBoxResult.No Then Exit Sub
+
+        Dim Heads() As String = {"Was", "MC", "HM"}
+        Dim Units() As ComboBox = {CboWasPlus, CboMCPlus, CboHMPlus}
+        Dim Amounts() As TextBox = {TxtWasPlus, TxtMCPlus, TxtHMPlus}
+        Dim Con As New SqlConnection(conset.TranStr)
+        Dim Tr As SqlTransaction = Nothing
+        Try
+            Con.Open()
+            Tr = Con.BeginTransaction()
+            Dim Cmd As New SqlCommand("", Con, Tr)
+            Dim Stamp As String = Now.Hour & ":" & Now.Minute & ":" & Now.Second
+            For m As Integer = 1 To LstParty.Items.Count - 1
+                If Not (LstParty.GetItemChecked(m) Or LstParty.GetItemChecked(0)) Then Continue For
+                For n As Integer = 1 To LstSubProduct.Items.Count - 1
+                    If Not (LstSubProduct.GetItemChecked(n) Or LstSubProduct.GetItemChecked(0)) Then Continue For
+                    For sz As Integer = 1 To LstSize.Items.Count - 1
+                        If Not (LstSize.GetItemChecked(sz) Or LstSize.GetItemChecked(0)) Then Continue For
+                        For K As Integer = 1 To LstBranch.Items.Count - 1
+                            If Not (LstBranch.GetItemChecked(K) Or LstBranch.GetItemChecked(0)) Then Continue For
+                            For X As Integer = 0 To LstTagType.Items.Count - 1
+                                If Not LstTagType.GetItemChecked(X) Then Continue For
+                                For ch As Integer = 0 To 2
+                                    Dim Col As String = ""
+                                    Select Case UCase(Trim(Units(ch).Text))
+                                        Case "%" : Col = Heads(ch) & "Per"
+                                        Case "GM" : Col = Heads(ch) & "GM"
+                                        Case "PCS" : Col = Heads(ch) & "Pcs"
+                                        Case "FIX" : Col = Heads(ch) & "Fix"
+                                    End Select
+                                    If Val(Amounts(ch).Text) = 0 Or Col = "" Then Continue For
+                                    Cmd.Parameters.Clear()
+                                    Cmd.Parameters.AddWithValue("@CusCode", ItemCode(LstParty, m))
+                                    Cmd.Parameters.AddWithValue("@SubCode", ItemCode(LstSubProduct, n))
+                                    Cmd.Parameters.AddWithValue("@SizeCode", ItemCode(LstSize, sz))
+                                    Cmd.Parameters.AddWithValue("@Branch", ItemCode(LstBranch, K))
+                                    Cmd.Parameters.AddWithValue("@TagType", ItemCode(LstTagType, X))
+                                    Cmd.Parameters.AddWithValue("@FrWt", Math.Round(Val(TxtFrWt.Text), 3))
+                                    Cmd.Parameters.AddWithValue("@ToWt", Math.Round(Val(TxtToWt.Text), 3))
+                                    Cmd.Parameters.AddWithValue("@Plus", Val(Amounts(ch).Text))
+                                    Cmd.Parameters.AddWithValue("@Staff", Trim(frmSKSUNMAIN.lblusercode.Text))
+                                    Cmd.Parameters.AddWithValue("@Today", Now.Date)
+                                    Cmd.Parameters.AddWithValue("@Time", Stamp)
+                                    Dim Raise As String = Col & "=isnull(" & Col & ",0)+@Plus,Edistaff=@Staff,Edidated=@Today,Editime=@Time"
+                                    Dim Guard As String = " and isnull(" & Col & ",0)>0 and isnull(" & Col & ",0)+@Plus>=0"
+                                    Dim Item As String = " where Branch=@Branch and isnull(SizeCode,0)=@SizeCode and SubCode=@SubCode and isnull(TagType,0)=@TagType"
+                                    If ChkMaster.Checked Then
+                                        Cmd.CommandText = "update " & conset.MAINDB & ".dbo.HMMCWastage set Transfered='',BCKUP=''," & Raise & Item & " and isnull(CusCode,0)=@CusCode" &
+                                            IIf(ch = 0, " and FromWeight between @FrWt and @ToWt", " and FromWeight=@FrWt and ToWeight=@ToWt") & Guard
+                                        Cmd.ExecuteNonQuery()
+                                    End If
+                                    If ChkStock.Checked Then
+                                        Cmd.CommandText = "update Taged set Edi='Y'," & Raise & Item & " and NetWeight between @FrWt and @ToWt and isnull(IDate,'')=''" & Guard
+                                        Cmd.ExecuteNonQuery()
+                                        Cmd.CommandText = "update NonTaged set " & Raise & Item & " and NetWeight between @FrWt and @ToWt and isnull(RecIss,'')='R'" & Guard
+                                        Cmd.ExecuteNonQuery()
+                                    End If
+                                Next
+                            Next
+                        Next
+                    Next
+                Next
+            Next
+            Tr.Commit()
+        Catch ex As Exception
+            If Tr IsNot Nothing Then Tr.Rollback()
+            MsgBox(ex.Message & " Kindly ReTry")
+            Exit Sub
+        Finally
+            Con.Close()
+        End Try
+        MsgBox("Saved", MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, gUsername)
+        FillDatas(ProductfilterD)
+        TxtFrWt.Focus()
+    End Sub
+
+    ''' <summary>Escape hides the product grid, as the sibling screens' product grids do.</summary>
+    Private Sub DataProduct_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataProduct.KeyDown
+        If e.KeyCode = Keys.Escape Then DataProduct.Visible = False
+    End Sub
 End Class

@@ -176,6 +176,102 @@ Public Class MasterTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub IncentiveMasterReportListsEachIncentiveWithTheStockOfItsBranch()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        ' A product based incentive, as the screen opens: the stock of the product's sub-products.
+        Exec("DDDDDMAIN", "insert into Product (ProCode,ProName,Active) values (@c,@n,'Y'); insert into IncentiveMaster (ProCode,SubCode,Branch,Amount,IncType,RefNo,de) values (@c,0,1,7,'PCS',@c,'N')",
+             P("@c", code), P("@n", "INC REP " & code))
+        ' Two tags held at the end of May; one sold in May and one of another branch do not count.
+        For Each t As Object() In {New Object() {1, Nothing, 4.5}, New Object() {1, Nothing, 6}, New Object() {1, #5/10/2026#, 9}, New Object() {2, Nothing, 20}}
+            Exec("DDDDD2627", "insert into Taged (TagId,Branch,SubCode,Procode,RDate,IDate,Pieces,GrsWeight,NetWeight,de) values (@t,@b,@c,@c,@r,@i,1,@g,@g,'')",
+                 P("@t", "INC" & code & "-" & t(2)), P("@b", t(0)), P("@c", code), P("@r", #5/5/2026#), P("@i", If(t(1), DBNull.Value)), P("@g", t(2)))
+        Next
+        Try
+            Using New Answers("OK")
+                OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmIncentiveMasterS)
+            End Using
+            Dim screen As FrmIncentiveMasterS = Global.OBVITO.My.MyProject.Forms.FrmIncentiveMasterS
+            Run(screen, "LstProductGroup_KeyDown", screen.LstProductGroup, Enter())
+            screen.LstProduct.Items(0).Checked = True
+            Run(screen, "LstSize_KeyDown", screen.LstSize, New KeyEventArgs(Keys.F1))
+            screen.DtpToDate.Value = #5/31/2026#
+            Click(screen, "CmdReport")
+            Assert.True(screen.MsfReport.Visible)
+            Dim r As Integer = FindRow(screen.MsfReport, "SubProductName", "INC REP " & code)
+            Assert.NotEqual(-1, r)
+            Assert.Equal("PCS", CStr(screen.MsfReport.Item(r, "IncType")))
+            Assert.Equal(2.0, CDbl(screen.MsfReport.Item(r, "Pieces")))
+            Assert.Equal(10.5, CDbl(screen.MsfReport.Item(r, "GrsWeight")), 3)
+            screen.Close()
+        Finally
+            Exec("DDDDDMAIN", "delete from IncentiveMaster where ProCode=@c; delete from Product where ProCode=@c", P("@c", code))
+            Exec("DDDDD2627", "delete from Taged where SubCode=@c", P("@c", code))
+        End Try
+    End Sub
+
+    ''' <summary>Answers the next password dialog (FrmMsgBox) with the text, as Enter in it does.</summary>
+    Private Shared Function Password(ByVal text As String) As Timer
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               Dim box As FrmMsgBox = Global.OBVITO.My.MyProject.Forms.FrmMsgBox
+                               If box.Visible Then
+                                   t.Stop()
+                                   box.TxtInput.Text = text
+                                   Run(box, "TxtInput_KeyDown", box.TxtInput, Enter())
+                               End If
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
+    <Fact>
+    Public Sub DiamondStoneRateMasterPlusRaisesTheChargesOfTheRateAndTheStockBehindItsPassword()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        Exec("DDDDDMAIN", "insert into SubProduct (SubCode,Procode,SubProName,Active) values (@c,1,@n,'Y'); insert into Customer (CusCode,CusName) values (@c,@n); insert into TagType (TagTypeCode,Type,Active) values (@c,@n,'Y');" &
+             " insert into HMMCWastage (CusCode,SubCode,Procode,Branch,SizeCode,TagType,FromWeight,ToWeight,WasPer,Mcgm,HMPer,de) values (@c,@c,1,1,0,@c,1,3,8,100,0,'N')", P("@c", code), P("@n", "DSP TEST " & code))
+        Exec("DDDDD2627", "insert into Taged (TagId,Branch,SubCode,Procode,TagType,RDate,Pieces,GrsWeight,NetWeight,WasPer,MCGm) values (@t,1,@c,1,@c,@r,1,2,2,8,0)", P("@t", "DSP" & code), P("@c", code), P("@r", Now.Date))
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.frmDiamondStoneRateMaster)
+            Dim screen As frmDiamondStoneRateMaster = Global.OBVITO.My.MyProject.Forms.frmDiamondStoneRateMaster
+            screen.LstParty = conset.FillCheckedListBox(screen.LstParty, "select CusName Name,CusCode Code from Customer where CusCode=" & code, conset.MainCon, "ALL PARTY")
+            screen.LstSubProduct = conset.FillCheckedListBox(screen.LstSubProduct, "select SubProName Name,SubCode Code from SubProduct where SubCode=" & code, conset.MainCon, "ALL")
+            screen.LstSize = conset.FillCheckedListBox(screen.LstSize, "select 'NONE' Name,0 Code", conset.MainCon, "ALL")
+            screen.LstTagType = conset.FillCheckedListBox(screen.LstTagType, "select Type Name,TagTypeCode Code from TagType where TagTypeCode=" & code, conset.MainCon, "")
+            For Each l As CheckedListBox In {screen.LstParty, screen.LstSubProduct, screen.LstTagType}
+                Assert.True(CheckOnly(l, code))
+            Next
+            Assert.True(CheckOnly(screen.LstSize, 0))
+            Assert.True(CheckOnly(screen.LstBranch, 1))
+            screen.TxtFrWt.Text = "1" : screen.TxtToWt.Text = "3"
+            screen.CboWasPlus.Text = "%" : screen.TxtWasPlus.Text = "1.5"
+            screen.CboMCPlus.Text = "GM" : screen.TxtMCPlus.Text = "20"
+            screen.CboHMPlus.Text = "%" : screen.TxtHMPlus.Text = "5"
+            screen.ChkMaster.Checked = True : screen.ChkStock.Checked = True
+            Dim box As New Answers("OK")
+            Using pass As Timer = Password("NOT IT")
+                Click(screen, "CmdPlus")
+            End Using
+            box.Dispose()
+            Assert.Equal({"Invalid Password"}, box.Shown.ToArray())
+            Using yes As New Answers("Yes", "OK"), pass As Timer = Password("wasplu")
+                Click(screen, "CmdPlus")
+            End Using
+            ' The hallmark charge, 0 in the rate, stays 0; so does the tag's making charge.
+            Dim t As DataTable = Rows("DDDDDMAIN", "select * from HMMCWastage where SubCode=@c", P("@c", code))
+            Assert.Equal({9.5D, 120D, 0D}, {CDec(t.Rows(0)("WasPer")), CDec(t.Rows(0)("Mcgm")), CDec(t.Rows(0)("HMPer"))})
+            t = Rows("DDDDD2627", "select * from Taged where SubCode=@c", P("@c", code))
+            Assert.Equal({9.5D, 0D}, {CDec(t.Rows(0)("WasPer")), CDec(t.Rows(0)("MCGm"))})
+            Assert.Equal("Y", CStr(t.Rows(0)("Edi")))
+            screen.Close()
+        Finally
+            Exec("DDDDDMAIN", "delete from HMMCWastage where SubCode=@c; delete from SubProduct where SubCode=@c; delete from Customer where CusCode=@c; delete from TagType where TagTypeCode=@c", P("@c", code))
+            Exec("DDDDD2627", "delete from Taged where SubCode=@c", P("@c", code))
+        End Try
+    End Sub
+
     Private Shared Function FindRow(ByVal Msf As C1.Win.C1FlexGrid.C1FlexGrid, ByVal col As String, ByVal value As Object) As Integer
         For i As Integer = 1 To Msf.Rows.Count - 1
             If Msf.Item(i, col) & "" = value & "" Then Return i
