@@ -347,4 +347,17 @@ Partial Public Class frmSavNewSavings
         Currow = SavingsPassbookLines(e, DataProduct, Currow, StrTotAmt, StrTotWt)
     End Sub
 
+    ''' <summary>
+    ''' New opens the customer entry (FrmKYC) in add mode; its save hands the new customer back to
+    ''' this account (ReturnSet NEWSAVINGS), as the bill's New opens its customer entry.
+    ''' </summary>
+    Private Sub cmdNewAddress_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNewAddress.Click
+        ReturnSet = "NEWSAVINGS"
+        MainForm.VISIBLES()
+        If VFrmKYC = False Then FrmKYC.Show()
+        VFrmKYC = True
+        FrmKYC.WindowState = FormWindowState.Normal
+        Call FrmKYC.CmdAdd_Click(FrmKYC.CmdAdd, SKClick)
+    End Sub
+
 End Class

@@ -165,7 +165,7 @@ Public Class SalesTests
         Dim n As Integer = Unique()
         Dim tag As String = Stock(n)
         Exec(Main, "insert into BankMaster (BankAcCode,BankName,Active,flag,CommissionAcCode) values (@n,@c,'Y','R',9),(@m,@b,'Y','Q',9)", P("@n", n), P("@c", "CARD" & n), P("@m", n + 1), P("@b", "BANK" & n))
-        Exec(Main, "insert into Customer (cuscode,CusName,Cell,de) values (@n,@c,@p,'N')", P("@n", n), P("@c", "CUSTOMER" & n), P("@p", "9" & n))
+        Exec(Main, "insert into Customer (cuscode,CusName,Cell,PrivilegeId,de) values (@n,@c,@p,@v,'N')", P("@n", n), P("@c", "CUSTOMER" & n), P("@p", "9" & n), P("@v", "P" & n))
         Dim s As FrmSales = Bill(f)
         Try
             Line(s, tag)
@@ -196,6 +196,12 @@ Public Class SalesTests
                 ' The credit is the customer's outstanding balance.
                 Assert.Equal(11500D, CDec(Scalar(Tran, "select sum(case when RecIss='I' then Amount else -Amount end) from OutStanding where CusCode=@c and isnull(de,'')<>'Y'", P("@c", n))))
             End Using
+            ' The sale earns the customer its total in points, as the privilege lookup reads them.
+            s.TxtPrivilegeID.Text = "P" & n
+            Using New Answers("No")
+                Run(s, "TxtPrivilegeID_KeyDown", s.TxtPrivilegeID, Enter())
+            End Using
+            Assert.Equal("51500.00", s.LblPrivilege.Text)
         Finally
             Using New Answers("Yes")
                 s.Close()

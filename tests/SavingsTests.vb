@@ -381,6 +381,33 @@ Public Class SavingsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub NewSavingsNewButtonEntersACustomerWhomTheAccountTakes()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = MuaScreens.Unique()
+        Dim screen As frmSavNewSavings = OpenNewSavings(f, 0)
+        Dim kyc As FrmKYC = Global.OBVITO.My.MyProject.Forms.FrmKYC
+        ' The customer entry adds only with the customers' picture folder (PICTUREPATH) set.
+        Exec(conset.MAINDB, "insert into PARAMCONTROL (paramcode,paramtext) values ('PICTUREPATH',@p)", P("@p", AppDomain.CurrentDomain.BaseDirectory & "photos"))
+        Try
+            MuaScreens.Run(screen, "cmdNewAddress_Click", screen.cmdNewAddress, EventArgs.Empty)
+            Exec(conset.MAINDB, "delete from PARAMCONTROL where paramcode='PICTUREPATH'")
+            Assert.True(kyc.Visible)
+            kyc.CboSalutation.Text = "Mr" : kyc.TxtName.Text = "SAVER" & n : kyc.TxtAddress1.Text = "EAST STREET"
+            kyc.TxtCellNo.Text = "9200" & n : kyc.CboCategory.Text = "CUSTOMER"
+            Using New Answers("Yes", "No")
+                MuaScreens.Run(kyc, "CmdSave_Click", kyc.CmdSave, EventArgs.Empty)
+            End Using
+            ' The new customer comes back to the account, as one picked from its list.
+            Assert.Equal("SAVER" & n, screen.cusflx.Columns(0).Text)
+            Assert.Contains("9200" & n, screen.cusflx.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+        Finally
+            Exec(conset.MAINDB, "delete from PARAMCONTROL where paramcode='PICTUREPATH'")
+            kyc.Close()
+            screen.Close()
+        End Try
+    End Sub
+
     ' ---- Savings transaction (MnuSavingsTransaction) ----
 
     ''' <summary>One instalment of the amount given, entered as the cashier enters it.</summary>
