@@ -76,4 +76,47 @@ Partial Public Class MainForm
             FrmSmithBalance.BringToFront()
         End If
     End Sub
+    ''' <summary>
+    ''' The address lookup lists of the General Master menu open FrmAddressMaster on their
+    ''' column of Params; a list already open is reloaded on the new one.
+    ''' </summary>
+    Private Sub MnuAddressLookup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuArea.Click, MnuCity.Click, MnuCategory.Click, MnuOccupation.Click, MnuReligion.Click, MnuBloodGroup.Click
+        Picture1.Visible = False
+        VISIBLES()
+        FrmAddressMaster.Close()
+        FrmAddressMaster.LookupName = Mid(CType(sender, MenuItem).Tag, 4)
+        FrmAddressMaster.Show()
+    End Sub
+    ''' <summary>The family members and the personal details are those of FrmCustomerDetailsMaster.</summary>
+    Public Sub MnuPersonalDetails_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuPersonalDetails.Click, MnuMember.Click
+        Picture1.Visible = False
+        VISIBLES()
+        If FrmCustomerDetailsMaster.Visible = False Then
+            FrmCustomerDetailsMaster.Show()
+        Else
+            FrmCustomerDetailsMaster.WindowState = FormWindowState.Normal
+            FrmCustomerDetailsMaster.BringToFront()
+        End If
+    End Sub
+    ' The tray icon of the shop's own messages shows the pending messages as LANVALIOMessages does.
+    Private Sub SRRMessages_BalloonTipClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles SRRMessages.BalloonTipClicked
+        SKNotificationShows()
+    End Sub
+    Private Sub SRRMessages_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SRRMessages.Click
+        SKNotificationShows()
+    End Sub
+    ' Menu items that no screen of the program serves, empty as the first commit leaves
+    ' MnuOperatorLogRelease and the menu MnuRepairReport.
+    Public Sub MnuCustomer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuCustomer.Click
+    End Sub
+    Public Sub MnuFinancialYear_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuFinancialYear.Click
+    End Sub
+    Public Sub MnuOldItemDetail_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuOldItemDetail.Click
+    End Sub
+    Public Sub MnuOpeningStock_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuOpeningStock.Click
+    End Sub
+    Public Sub MnuToBeReceipts_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuToBeReceipts.Click
+    End Sub
+    Public Sub MnuToBeReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuToBeReport.Click
+    End Sub
 End Class

@@ -4,8 +4,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Menu items whose screens are in the program but had no handler. Each opens its screen the
     ''' way the other menu handlers do: hide Picture1, VISIBLES, then show or bring forward the
-    ''' default instance. The screens of this file's items are not in
-    ''' the build yet.
+    ''' default instance.
     ''' </summary>
     Public Sub MnuCustomerTurnOverDetail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCustomerTurnOverDetail.Click
         Picture1.Visible = False

@@ -1,0 +1,74 @@
+Imports System.Data.SqlClient
+Imports System.Reflection
+Imports System.Text.RegularExpressions
+Imports OBVITO
+
+' The main window as the program joins it, behind the licence check (StartTests.MainWindow): its
+' menu, the address lookup lists, its side buttons, the logout and the rights counts that the
+' menu hands its screens.
+Public Class MainWindowTests
+
+    ''' <summary>
+    ''' Every menu item that a handler of MainForm's files handles and that shows a screen
+    ''' (X.Show()) opens, from the main window, a screen of one of the types that its handler
+    ''' shows. The handlers are read from src; message boxes on the way are answered No.
+    ''' </summary>
+    <Fact>
+    Public Sub EveryMenuItemOpensTheScreenOfItsHandler()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim src As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "src"))
+        Dim failed As New List(Of String)
+        Dim opened As Integer = 0
+        Using New Answers("No")
+            For Each file As String In IO.Directory.GetFiles(src, "MainForm*.vb").Where(Function(n) Not n.ToLower().Contains("designer"))
+                For Each h As Match In Regex.Matches(IO.File.ReadAllText(file), "Sub (\w+)\([^)]*\)\s+Handles ([^\r\n]+)(.*?)\bEnd Sub", RegexOptions.Singleline Or RegexOptions.IgnoreCase)
+                    Dim screens As List(Of String) = Regex.Matches(h.Groups(3).Value, "(\w+)\.Show\(\)").Cast(Of Match).Select(Function(m) m.Groups(1).Value).ToList()
+                    ' Handlers that show no screen, and those of files still out of the build.
+                    If screens.Count = 0 OrElse GetType(MainForm).GetMethod(h.Groups(1).Value, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic) Is Nothing Then Continue For
+                    For Each item As Match In Regex.Matches(h.Groups(2).Value, "(Mnu\w+)\.Click")
+                        Dim menu As MenuItem = CType(GetType(MainForm).GetProperty(item.Groups(1).Value, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.IgnoreCase).GetValue(f), MenuItem)
+                        Try
+                            menu.PerformClick()
+                            Application.DoEvents()
+                        Catch ex As Exception
+                            failed.Add(item.Groups(1).Value & ": " & ex.Message)
+                            Continue For
+                        End Try
+                        Dim screen As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(o) o.Visible AndAlso screens.Contains(o.GetType().Name, StringComparer.OrdinalIgnoreCase))
+                        If screen Is Nothing Then
+                            failed.Add(item.Groups(1).Value & " opened no " & String.Join("/", screens))
+                        Else
+                            opened += 1
+                            screen.Close()
+                        End If
+                    Next
+                Next
+            Next
+        End Using
+        Assert.True(failed.Count = 0, String.Join(vbLf, failed))
+        Assert.True(opened > 20, opened & " screens opened")
+    End Sub
+
+    ''' <summary>
+    ''' MnuCity opens the city list that the customer screens' CityBox fills; a city added there is
+    ''' in CityBox's list, and once deleted it is gone from it.
+    ''' </summary>
+    <Fact>
+    Public Sub AnAddressLookupListAddsAndDeletesItsNames()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim city As String = "CITY" & Unique()
+        f.MnuCity.PerformClick()
+        Dim screen As FrmAddressMaster = Global.OBVITO.My.MyProject.Forms.FrmAddressMaster
+        Assert.True(screen.Visible)
+        Assert.Equal("CITY MASTER", screen.Text)
+        Using New Answers("Yes")
+            screen.CboName.Text = city
+            screen.CmdAdd.PerformClick()
+            Assert.Contains(city, conset.CityBox(New ComboBox).Items.Cast(Of String))
+            screen.CboName.Text = city
+            screen.CmdDelete.PerformClick()
+        End Using
+        Assert.DoesNotContain(city, conset.CityBox(New ComboBox).Items.Cast(Of String))
+        screen.Close()
+    End Sub
+End Class
