@@ -17,10 +17,10 @@ Partial Public Class FrmAssembling
     End Sub
 
     Private Sub FrmAssembling_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        ' When this screen was opened from lot closing, closing it returns the user there by
-        ' raising that menu item's click.
+        ' When this screen was opened from lot closing, closing it returns the user there through
+        ' that menu item's handler.
         If RetformID = "LOTCLOSING" Then
-            MainForm.MnuLotClosing.PerformClick()
+            MainForm.MnuLotClosing_Click(MainForm.MnuLotClosing, SKClick)
         End If
     End Sub
 

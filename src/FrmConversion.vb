@@ -51,9 +51,11 @@ Public Class FrmConversion
     Private Shared R1 As Integer
 
 #Region "Exl Task-1"
-    Public Con As New OleDbConnection
+    ' Not made here: Mono's OleDb cannot make a connection or a command builder (it throws, and
+    ' so does the finalizer), and nothing in this screen uses them.
+    Public Con As OleDbConnection
     Public Ada1 As New OleDbDataAdapter
-    Public cmd1 As New OleDbCommandBuilder
+    Public cmd1 As OleDbCommandBuilder
     Public Dt1 As New DataTable
     Public Row As DataRow
 #End Region

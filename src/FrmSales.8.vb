@@ -10,17 +10,17 @@ Partial Public Class FrmSales
         MainForm.ViewSet()
         ' Each request is cleared once acted on, so a later close does not reopen it.
         If ReturnSet4 = "CUSTOMER DETAILS" Then
-            CObj(MainForm).MnuCustomerDetail_Click(MainForm.MnuCustomerDetail, SKClick)
+            MainForm.MnuCustomerDetail_Click(MainForm.MnuCustomerDetail, SKClick)
             ReturnSet4 = ""
             Exit Sub
         End If
         If ReturnSet4 = "CUSTOMER TURN OVER DETAILS" Then
-            CObj(MainForm).MnuCustomerTurnOverDetail_Click(MainForm.MnuCustomerTurnOverDetail, SKClick)
+            MainForm.MnuCustomerTurnOverDetail_Click(MainForm.MnuCustomerTurnOverDetail, SKClick)
             ReturnSet4 = ""
             Exit Sub
         End If
         If ReturnSet4 = "SAVCLOSEDREP" Then
-            CObj(MainForm).MnuSavingsClosed_Click(MainForm.MnuSavingsClosed, SKClick)
+            MainForm.MnuSavingsClosed_Click(MainForm.MnuSavingsClosed, SKClick)
             ReturnSet4 = ""
             Exit Sub
         End If

@@ -103,9 +103,9 @@ Public Class FrmSavCustomerLedger
         ' recorded in ReturnSet.
         VFrmSavCustomerLedger = False
         If ReturnSet = "SAVABSTRUCT" Then
-            MainForm.MnuAbstructReport.PerformClick()
+            MainForm.MnuAbstructReport_Click(MainForm.MnuAbstructReport, SKClick)
         ElseIf ReturnSet = "SAVCLOSEDREP" Then
-            MainForm.MnuSavingsClosed.PerformClick()
+            MainForm.MnuSavingsClosed_Click(MainForm.MnuSavingsClosed, SKClick)
         End If
     End Sub
 

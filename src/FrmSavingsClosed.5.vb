@@ -99,8 +99,7 @@ Partial Public Class FrmSavingsClosed
         ReturnSet = "SAVCLOSEDREP"
         ' The ledger must be opened through its menu handler before its SavNo box is filled and
         ' its KeyDown is run, so these three steps must stay in this order.
-        ' The menu item's click runs its handler (in MainForm's handler file MAINFORM.MDI).
-        MainForm.MnuSavingsCustomerLedger.PerformClick()
+        Call MainForm.MnuSavingsCustomerLedger_Click(MainForm.MnuSavingsCustomerLedger, SKClick)
         FrmSavCustomerLedger.CboSavNo.Text = Trim(MSF.Item(MSF.Row, "SavNo") & "")
         Call FrmSavCustomerLedger.CboSavNo_KeyDown(FrmSavCustomerLedger.CboSavNo, E1)
     End Sub

@@ -23,7 +23,7 @@ Partial Public Class FrmSmithDetails
                         MainForm.VISIBLES()
                         ' The menu handler runs first so that TransactionRecFrm is open before its
                         ' filter box is written and its view is run.
-                        CObj(MainForm).MnuOrnamentMetalEntry_Click(MainForm.MnuOrnamentMetalEntry, SKClick)
+                        MainForm.MnuOrnamentMetalEntry_Click(MainForm.MnuOrnamentMetalEntry, SKClick)
 
                         ' The filter starts with " and " so it can be appended to the entry form's
                         ' own WHERE clause. Numbers go through Val, so non-numeric text becomes 0,

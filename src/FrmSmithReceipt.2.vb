@@ -29,7 +29,7 @@ Partial Public Class FrmSmithReceipt
         ' When RetformID is "LOTCLOSING", closing this form reopens the lot closing screen through
         ' its menu handler.
         If RetformID = "LOTCLOSING" Then
-            MainForm.MnuLotClosing.PerformClick()
+            MainForm.MnuLotClosing_Click(MainForm.MnuLotClosing, SKClick)
         End If
 
     End Sub

@@ -89,8 +89,7 @@ Public Class CustomerTests
                 Assert.Equal(1, s.MsfView.Rows.Count - 1)
                 Assert.Equal(CDbl(n), Val(s.MsfView(1, "RefNo") & ""))
                 Assert.Equal("B" & n, CStr(s.MsfView(1, "BillNos")))
-                ' Closed, the sales bill brings the detail back through MainForm's handler, whose
-                ' file is not in the build yet.
+                ' Closed, the sales bill brings the detail back through MainForm's handler.
                 Assert.Equal("CUSTOMER DETAILS", conset.ReturnSet4)
             Finally
                 conset.ReturnSet4 = ""

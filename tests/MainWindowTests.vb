@@ -16,6 +16,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub EveryMenuItemOpensTheScreenOfItsHandler()
         Dim f As MainForm = StartTests.MainWindow()
+        TaggingTests.PhotosForNativeGdi()
         Dim src As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "src"))
         Dim failed As New List(Of String)
         Dim opened As Integer = 0
@@ -23,8 +24,7 @@ Public Class MainWindowTests
             For Each file As String In IO.Directory.GetFiles(src, "MainForm*.vb").Where(Function(n) Not n.ToLower().Contains("designer"))
                 For Each h As Match In Regex.Matches(IO.File.ReadAllText(file), "Sub (\w+)\([^)]*\)\s+Handles ([^\r\n]+)(.*?)\bEnd Sub", RegexOptions.Singleline Or RegexOptions.IgnoreCase)
                     Dim screens As List(Of String) = Regex.Matches(h.Groups(3).Value, "(\w+)\.Show\(\)").Cast(Of Match).Select(Function(m) m.Groups(1).Value).ToList()
-                    ' Handlers that show no screen, and those of files still out of the build.
-                    If screens.Count = 0 OrElse GetType(MainForm).GetMethod(h.Groups(1).Value, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic) Is Nothing Then Continue For
+                    If screens.Count = 0 Then Continue For
                     For Each item As Match In Regex.Matches(h.Groups(2).Value, "(Mnu\w+)\.Click")
                         Dim menu As MenuItem = CType(GetType(MainForm).GetProperty(item.Groups(1).Value, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.IgnoreCase).GetValue(f), MenuItem)
                         Try
@@ -70,5 +70,62 @@ Public Class MainWindowTests
         End Using
         Assert.DoesNotContain(city, conset.CityBox(New ComboBox).Items.Cast(Of String))
         screen.Close()
+    End Sub
+
+    ''' <summary>
+    ''' A side button takes its text and menu item from the user's ButViews row (MenuVisible), and
+    ''' its click opens that item's screen.
+    ''' </summary>
+    <Fact>
+    Public Sub ASideButtonSetInButViewsOpensItsScreen()
+        Dim f As MainForm = StartTests.MainWindow()
+        Exec("DDDDDMAIN", "delete from ButViews where ButID='TblRcmd3' and oper_code=1")
+        Exec("DDDDDMAIN", "insert into ButViews (ButID,MnuName,MnuText,oper_code) values ('TblRcmd3','MnuStockSummary','STOCK SUMMARY',1)")
+        Try
+            conset.MenuVisible(conset.UserCode)
+            Assert.Equal("STOCK SUMMARY", f.TblRcmd3.Text)
+            f.TblRcmd3.PerformClick()
+            Dim screen As FrmStockSummary = Global.OBVITO.My.MyProject.Forms.FrmStockSummary
+            Assert.True(screen.Visible)
+            Assert.Same(f, screen.MdiParent)
+            screen.Close()
+        Finally
+            Exec("DDDDDMAIN", "delete from ButViews where ButID='TblRcmd3' and oper_code=1")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The smith receipt opened from the menu gets the first user's Add, Edit, Delete and View
+    ''' counts, so it may save.
+    ''' </summary>
+    <Fact>
+    Public Sub AScreenOpenedFromTheMenuGetsTheUsersRightsCounts()
+        Dim f As MainForm = StartTests.MainWindow()
+        f.MnuSmithReceipt.PerformClick()
+        Dim screen As FrmSmithReceipt = Global.OBVITO.My.MyProject.Forms.FrmSmithReceipt
+        Assert.True(screen.Visible)
+        Assert.Equal({1.0, 1.0, 1.0, 1.0}, {screen.AddCnt, screen.EditCnt, screen.DeleteCnt, screen.ViewCnt})
+        screen.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Exit ends the process, so it runs in a process of its own: this test run again by the test
+    ''' runner with OBVITO_EXIT set signs the first user in and clicks MnuEXIT. The logout's 'O' row
+    ''' is written and the operator unlocked.
+    ''' </summary>
+    <Fact>
+    Public Sub ExitWritesTheLogoutRowAndUnlocksTheOperator()
+        If Environ("OBVITO_EXIT") <> "" Then
+            StartTests.MainWindow().MnuEXIT.PerformClick()
+            Exit Sub
+        End If
+        Dim logouts As Integer = CInt(Scalar("DDDDDMAIN", "select count(*) from OperatorLog where Oper_Code=1 and INOUT='O'"))
+        Dim run As New ProcessStartInfo("mono", "xunit.console.exe OBVITO.Tests.dll -noshadow -noappdomain -method " & GetType(MainWindowTests).FullName & ".ExitWritesTheLogoutRowAndUnlocksTheOperator") With {.UseShellExecute = False, .WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory}
+        run.EnvironmentVariables("OBVITO_EXIT") = "1"
+        Using child As Process = Process.Start(run)
+            If Not child.WaitForExit(120000) Then child.Kill()
+        End Using
+        Assert.Equal(logouts + 1, CInt(Scalar("DDDDDMAIN", "select count(*) from OperatorLog where Oper_Code=1 and INOUT='O'")))
+        Assert.Equal("", Trim(Scalar("DDDDDMAIN", "select isnull(Lok,'') from Operator where Oper_Code=1") & ""))
     End Sub
 End Class

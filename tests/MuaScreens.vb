@@ -59,8 +59,8 @@ Friend Module MuaScreens
     End Function
 
     ''' <summary>
-    ''' Opens a screen as its MainForm menu handler does (the handler files are not in the build
-    ''' yet): the picture hidden, VISIBLES, then Show, or restore and bring to front.
+    ''' Opens a screen as its MainForm menu handler does: the picture hidden, VISIBLES, then Show,
+    ''' or restore and bring to front.
     ''' </summary>
     Public Sub OpenAsMenu(ByVal f As MainForm, ByVal screen As Form)
         f.Picture1.Visible = False
