@@ -115,7 +115,7 @@ Public MustInherit Class GoScreens
 
     ''' <summary>A smith (account) of the test's own, as the party box lists it: "Name`Code".</summary>
     Protected Shared Function NewSmith(ByVal code As Long) As String
-        Exec("DDDDDMAIN", "insert into Customer (cuscode,CusName,de) values (@c,@n,'N')", P("@c", code), P("@n", "SMITH " & code))
+        Exec("DDDDDMAIN", "insert into Customer (cuscode,CusName,de,Category) values (@c,@n,'N','SMITH')", P("@c", code), P("@n", "SMITH " & code))
         Return "SMITH " & code & "`" & code
     End Function
 
@@ -158,6 +158,35 @@ Public Class SmithTests
         Return screen
     End Function
 
+    ''' <summary>
+    ''' The smith's closing for the year as the smith ledger (MnuSmithLedger) and the smith balance
+    ''' (MnuSmithSummary) show it: the ledger's CLOSING line, and the balance's line of the smith.
+    ''' </summary>
+    Private Shared Sub AssertSmithClosing(ByVal f As MainForm, ByVal code As Long, ByVal amount As Double, ByVal weight As Double)
+        Dim ledger As FrmSmithLedger = Global.OBVITO.My.MyProject.Forms.FrmSmithLedger
+        OpenAsMenu(f, ledger)
+        ledger.CmbParty.Text = "SMITH " & code & "`" & code
+        ledger.DtpFrDate.Value = New Date(2026, 4, 1) : ledger.DtpToDate.Value = New Date(2027, 3, 31)
+        ledger.CmdView.PerformClick()
+        With ledger.Msf
+            Assert.Equal("CLOSING|" & Format(amount, "0.00") & "|" & Format(weight, "0.000"), .Item(.Rows.Count - 1, 2) & "|" & .Item(.Rows.Count - 1, 6) & "|" & .Item(.Rows.Count - 1, 7))
+        End With
+        ledger.Close()
+        Dim balance As FrmSmithBalance = Global.OBVITO.My.MyProject.Forms.FrmSmithBalance
+        OpenAsMenu(f, balance)
+        balance.CmbLedger.Text = "SMITH " & code & "`" & code
+        balance.DtpFrDate.Value = New Date(2026, 4, 1) : balance.DtpToDate.Value = New Date(2027, 3, 31)
+        balance.CmdSpecial.PerformClick()
+        Dim shown As String = "not listed"
+        With balance.Msf
+            For r As Integer = 1 To .Rows.Count - 1
+                If Val(.Item(r, "CusCode") & "") = code Then shown = Format(Val(.Item(r, "Clo_Amt") & ""), "0.00") & "|" & Format(Val(.Item(r, "Clo_PureWt") & ""), "0.000")
+            Next
+        End With
+        Assert.Equal(Format(amount, "0.00") & "|" & Format(weight, "0.000"), shown)
+        balance.Close()
+    End Sub
+
     <Fact>
     Public Sub SmithReceiptSavesTheItemsReceivedFromTheSmith()
         Using d As New Dialogs(DialogResult.Yes)
@@ -168,7 +197,7 @@ Public Class SmithTests
             Dim code As Long = UniqueCode()
             Dim subCode As Long = code Mod 100000000L
             Dim before As Integer = CInt(Scalar("DDDDD2627", "select isnull(SuspIssNo,0) from BControl"))
-            screen.CmbParty.Text = NewSmith(code)
+            screen.CmbParty.Text = NewGoldSmith(code)
             screen.TxtRemarks.Text = "T" & code
             With screen.Msf
                 .Rows.Count = 2
@@ -196,6 +225,8 @@ Public Class SmithTests
             Assert.Equal(before + 1, CInt(smith("RecIssNo")))
             Assert.Equal(before + 1, CInt(Scalar("DDDDD2627", "select SuspIssNo from BControl")))
             screen.Close()
+            ' Received at no rate, the pure weight stands to the smith's credit.
+            AssertSmithClosing(f, code, 0, 9.16)
         End Using
     End Sub
     <Fact>
@@ -339,6 +370,8 @@ Public Class SmithTests
             Assert.Equal(t.Rows(0)("RecIssNo"), t.Rows(1)("RecIssNo"))
             Assert.Contains("Smith Journal No : " & CInt(t.Rows(0)("RecIssNo")), d.Texts)
             screen.Close()
+            AssertSmithClosing(f, code, 0, 5.25)
+            AssertSmithClosing(f, other, 0, -5.25)
         End Using
     End Sub
 
@@ -388,6 +421,7 @@ Public Class SmithTests
             Assert.Equal(CDec(transfer), CDec(t.Rows(2)("CusCode")))
             Assert.Equal("R", t.Rows(2)("RecIss"))
             screen.Close()
+            AssertSmithClosing(f, code, 15000, -2.5)
         End Using
     End Sub
 
@@ -580,8 +614,8 @@ Public Class SmithTests
             Assert.Equal("OPENING|||1000.00|2.000", lines(0))
             Assert.Contains("SMITH ISSUE - I" & code & "|-1500.00|0.000|-500.00|2.000", lines)
             Assert.Contains("SMITH ISSUE - I" & code & "|0.00|-8.702|-500.00|-6.702", lines)
-            Assert.Equal("CLOSING|||-500.00|-6.702", lines(lines.Count - 1))
             screen.Close()
+            AssertSmithClosing(f, code, -500, -6.702)
         End Using
     End Sub
 

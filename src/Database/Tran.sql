@@ -5784,3 +5784,9 @@ if not exists (select name from syscolumns where id=object_id('DeliveryChallan')
 ALTER TABLE DeliveryChallan ADD ChqNo varchar(50) NULL, Chqdate datetime NULL, IssBranch int NULL, Node_ID varchar(50) NULL,
     RecIssType varchar(100) NULL
 GO
+
+-- Area 14 (smith and old gold), continued: the opening's category, which the smith balance
+-- (FrmSmithBalance) groups the opening rows by.
+if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='OpeningBal' and COLUMN_NAME='CategoryCode')
+ALTER TABLE OpeningBal ADD CategoryCode varchar(50) NULL
+GO
