@@ -257,7 +257,7 @@ Public Class OldGoldTests
 
     <Fact>
     Public Sub SeparatingKeepsAnItemAndLeavesTheRestToMelt()
-        Using d As New Dialogs(DialogResult.Yes)
+        Using d As New Dialogs(DialogResult.Yes, DialogResult.Yes)
             Dim f As MainForm = StartTests.MainWindow()
             CashCounterNamed()
             Dim no As Long = UniqueCode() Mod 1000000000L
@@ -280,10 +280,17 @@ Public Class OldGoldTests
             With melting.MsfSeperating
                 For r As Integer = 1 To .Rows.Count - 1
                     If CStr(.Item(r, "BillNo") & "") = bill Then offered = Format(Val(.Item(r, "Weight") & ""), "0.000")
+                    .Item(r, "Sele") = If(CStr(.Item(r, "BillNo") & "") = bill, "Y", "")
                 Next
             End With
             Assert.Equal("15.000", offered)
+            ' Melted, the separating is read back by the melting report under the melt.
+            melting.cmdSave.PerformClick()
             melting.Close()
+            Dim melt As DataRow = Rows("DDDDD2627", "select SettBillNo,SettRecIssNo from Melting where BillNo=@b and EntryPoint='MELTING' and BType='SEP' and isnull(de,'')<>'Y'", P("@b", bill)).Rows(0)
+            Dim lines As List(Of String) = MeltingReportOf(f, CLng(melt("SettRecIssNo")), CStr(melt("SettBillNo")))
+            Assert.Contains(lines, Function(l) l.EndsWith("(PU)|I|20.000|100000"))
+            Assert.Contains("SEPERATING|R|5.000|25000", lines)
         End Using
     End Sub
 
