@@ -623,6 +623,20 @@ Public Class AccountTests
         Return text
     End Function
 
+    ''' <summary>A voucher's debit and credit as the day book (MnuDayBook) lists them, and its last line.</summary>
+    Private Shared Function DayBookOf(ByVal f As MainForm, ByVal bill As String) As String
+        Dim book As frmCashBook = Global.OBVITO.My.MyProject.Forms.frmCashBook
+        OpenAsMenu(f, book)
+        Run(book, "CmdView_Click", book.CmdView, EventArgs.Empty)
+        Dim debit As Double = 0, credit As Double = 0
+        For r As Integer = 1 To book.Msf.Rows.Count - 1
+            If CStr(book.Msf.Item(r, "BillNo") & "") = bill Then debit += Val(book.Msf.Item(r, "Debit") & "") : credit += Val(book.Msf.Item(r, "Credit") & "")
+        Next
+        Dim last As String = CStr(book.Msf.Item(book.Msf.Rows.Count - 1, "Account"))
+        book.Close()
+        Return debit & "|" & credit & "|" & last
+    End Function
+
     <Fact>
     Public Sub CashReceiptIsReadBackByTheLedgerAndTheDayBook()
         Dim f As MainForm = StartTests.MainWindow()
@@ -652,18 +666,7 @@ Public Class AccountTests
             Assert.Equal("Closing Balance : 750.00 Dr", LedgerBalance(f, code))
 
             ' The day book lists both sides of the voucher.
-            Dim book As frmCashBook = Global.OBVITO.My.MyProject.Forms.frmCashBook
-            OpenAsMenu(f, book)
-            Run(book, "CmdView_Click", book.CmdView, EventArgs.Empty)
-            Dim bill As String = CStr(lines.Rows(0)("BillNo"))
-            Dim debit As Double = 0, credit As Double = 0
-            For r As Integer = 1 To book.Msf.Rows.Count - 1
-                If CStr(book.Msf.Item(r, "BillNo") & "") = bill Then debit += Val(book.Msf.Item(r, "Debit") & "") : credit += Val(book.Msf.Item(r, "Credit") & "")
-            Next
-            Assert.Equal(750.0, debit)
-            Assert.Equal(750.0, credit)
-            Assert.Equal("TOTAL", CStr(book.Msf.Item(book.Msf.Rows.Count - 1, "Account")))
-            book.Close()
+            Assert.Equal("750|750|TOTAL", DayBookOf(f, CStr(lines.Rows(0)("BillNo"))))
 
             ' The trial balance, which reads each branch's database on the server its Branch row
             ' names: the income credited, the till debited.
@@ -703,6 +706,7 @@ Public Class AccountTests
             Assert.Equal("R", CStr(Scalar("DDDDD2627", "select RecIss from Collection where CusCode=@c+1 and IntLine=9999", P("@c", code))))
             screen.Close()
             Assert.Equal("Closing Balance : 300.00 Cr", LedgerBalance(f, code + 1))
+            Assert.Equal("300|300|TOTAL", DayBookOf(f, CStr(line("BillNo"))))
         Finally
             DropVoucherAccounts(code)
         End Try
@@ -735,6 +739,8 @@ Public Class AccountTests
             Assert.Equal(CDec(advance), CDec(owed("AgainstCusCode")))
             Assert.Equal(CStr(owed("BillNo")), CStr(Scalar("DDDDD2627", "select BillNo from Collection where CusCode=@a and TCusCode=@c+3", P("@a", advance), P("@c", code))))
             screen.Close()
+            Assert.Equal("Closing Balance : 500.00 Dr", LedgerBalance(f, code))
+            Assert.Equal("500|500|TOTAL", DayBookOf(f, CStr(owed("BillNo"))))
         Finally
             Exec("DDDDD2627", "delete from Collection where TCusCode=@c+3 or (CusCode=@c and EntryPoint='ADVANCE')", P("@c", code))
             If added > 0 Then Exec("DDDDDMAIN", "delete from Customer where CusCode=@a", P("@a", advance))
@@ -773,9 +779,57 @@ Public Class AccountTests
             Assert.Equal("DN", CStr(owed.Rows(1)("Flag"))) : Assert.Equal("I", CStr(owed.Rows(1)("RecIss"))) : Assert.Equal(40D, CDec(owed.Rows(1)("Amount")))
             ' The ledger: debited 100 by the credit note, credited 40 by the debit note.
             Assert.Equal("Closing Balance : 60.00 Dr", LedgerBalance(f, code + 2))
+            ' The day book: each note's two sides.
+            Dim notes As DataTable = Rows("DDDDD2627", "select BillNo,Amount from Collection where CusCode=@c+2", P("@c", code))
+            Assert.Equal(2, notes.Rows.Count)
+            For Each note As DataRow In notes.Rows
+                Assert.Equal(CDbl(note("Amount")) & "|" & CDbl(note("Amount")) & "|TOTAL", DayBookOf(f, CStr(note("BillNo"))))
+            Next
         Finally
             DropVoucherAccounts(code)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub AccountsScreensRefuseHarmlessMistakes()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim user As String = conset.frmSKSUNMAIN.lblusercode.Text
+        Dim box As New Answers("OK")
+        Try
+            Using box
+                ' The journal: a line, but no debit account.
+                Dim journal As FrmJournal = Global.OBVITO.My.MyProject.Forms.FrmJournal
+                OpenAsMenu(f, journal)
+                journal.CboBank.Text = "" : Line(journal.Msf, 1, 1, 300, 1)
+                Run(journal, "cmdSave_Click", journal.cmdSave, EventArgs.Empty)
+                journal.Close()
+                ' The ledger: none chosen.
+                Dim ledger As Ledgerfrm = Global.OBVITO.My.MyProject.Forms.Ledgerfrm
+                OpenAsMenu(f, ledger)
+                ledger.CmbLedger.SelectedIndex = -1 : ledger.CmbLedger.Text = ""
+                ledger.CmdOk_Click(ledger.CmdOk, conset.E1)
+                ledger.Close()
+                ' The day book and GSTR3 (whose summary lines always stand): the from date after the
+                ' to date; GSTR1, GSTR2 and the HSN summary: a day without bills.
+                Dim day As New Date(2001, 1, 1)
+                For Each report As FrmPeriodReport In {Global.OBVITO.My.MyProject.Forms.frmCashBook, Global.OBVITO.My.MyProject.Forms.FrmGSTR3, Global.OBVITO.My.MyProject.Forms.FrmGSTR1, Global.OBVITO.My.MyProject.Forms.FrmGSTR2, Global.OBVITO.My.MyProject.Forms.FrmHSNSummary}
+                    OpenAsMenu(f, report)
+                    report.DtpToDate.Value = day
+                    report.DtpFrDate.Value = If(TypeOf report Is frmCashBook OrElse TypeOf report Is FrmGSTR3, day.AddDays(1), day)
+                    Run(report, "CmdView_Click", report.CmdView, EventArgs.Empty)
+                    report.Close()
+                Next
+                ' The day abstract: no one logged in.
+                Dim abstract As FrmDayAbstruct = Global.OBVITO.My.MyProject.Forms.FrmDayAbstruct
+                OpenAsMenu(f, abstract)
+                conset.frmSKSUNMAIN.lblusercode.Text = ""
+                Run(abstract, "CmdView_Click", abstract.CmdView, EventArgs.Empty)
+                abstract.Close()
+            End Using
+        Finally
+            conset.frmSKSUNMAIN.lblusercode.Text = user
+        End Try
+        Assert.Equal({"Invalid Debit Account", "Invalid Ledger", "Invalid Date", "Invalid Date", "No Records", "No Records", "No Records", "Invalid Login Kindly Re_Login"}, box.Shown.ToArray())
     End Sub
 
     ''' <summary>The report's row whose column col holds text.</summary>
