@@ -794,6 +794,9 @@ L1:
 
                 Next
             End With
+            ' The party's outstanding row, which the edit above and the delete mark deleted.
+            SaveDealerOutstanding(MainForm.StrSqlT, "DEASALES", Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), IIf(Trim(CboRecIss.Text) = "RECEIPT", "R", "I"), Msf, RefNo, RecNo, BillNo, EdtBillNo, TxtBillNo.Text,
+                                  DtpTranDate.Value, DtpBillDate.Value, Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), IIf(EntMode = 2, "Y", "N"))
             '=================================================================
             MainForm.StrSqlT.CommandText = "UpDate " & MAINDB & ".Dbo.Customer set Transfered='',LastEntryDate='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & " " & Now.ToString("hh:mm tt") & "' where CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
             MainForm.StrSqlT.ExecuteNonQuery()

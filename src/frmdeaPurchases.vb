@@ -875,6 +875,9 @@ ReTry:
                     MainForm.StrSqlT.ExecuteNonQuery()
                 Next i
             End With
+            ' The party's outstanding row, which the edit above and the delete mark deleted.
+            SaveDealerOutstanding(MainForm.StrSqlT, "DEAPURCHASE", Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), IIf(Trim(CboRecIss.Text) = "RECEIPT", "R", "I"), Msf, IRefNo, RecIssNo, YearCon, StrBillno, TxtBillNo.Text,
+                                  DtpTranDate.Value, DtpBillDate.Value, Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), IIf(EntMode = 2, "Y", "N"))
 
 
             If Trim(CboRecIss.Text) = "RECEIPT" Then

@@ -217,6 +217,10 @@ Public Class OtherSalesTests
             Assert.Equal("I", Row.Rows(0)("RecIss"))
             Assert.Equal(12.5D, CDec(Row.Rows(0)("Weight")))
             Assert.Equal(-2D, CDec(Scalar(conset.TRANDB, "select sum(case when RecIss='R' then Pieces else -Pieces end) from NonTaged where SubCode=@n and isnull(de,'')<>'Y'", P("@n", n))))
+            ' The party's outstanding row, under the voucher's numbers.
+            Dim Out As DataRow = Rows(conset.TRANDB, "select O.RecIss,O.Weight,O.EntryPoint from OutStanding O join DPurchase D on D.RefNo=O.RefNo and D.RecIssNo=O.RecIssNo and D.BillNo=O.BillNo and D.CusCode=O.CusCode where O.CusCode=@n and isnull(O.de,'')<>'Y'", P("@n", n)).Rows(0)
+            Assert.Equal({"I", "DEASALES"}, {Out("RecIss"), Out("EntryPoint")})
+            Assert.Equal(12.5D, CDec(Out("Weight")))
             ' A size that is not in the size master is refused.
             screen.CboSize.Text = "NO SUCH SIZE " & n
             Using a As New Answers("OK")

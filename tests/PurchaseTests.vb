@@ -147,6 +147,10 @@ Public Class PurchaseTests
             Assert.Equal({CDbl(code), 15.5, 3.0}, {CDbl(lines.Rows(0)("CusCode")), CDbl(lines.Rows(0)("Weight")), CDbl(lines.Rows(0)("Pieces"))})
             Assert.Equal({1.0, CDbl(code)}, {CDbl(lines.Rows(1)("CusCode")), CDbl(lines.Rows(1)("AgainstCusCode"))})
             Assert.Equal("DEAPURCHASE", lines.Rows(0)("EntryPoint"))
+            ' The party's outstanding row, under the voucher's numbers.
+            Dim Out As DataRow = Rows(conset.TRANDB, "select O.RecIss,O.Weight,O.EntryPoint from OutStanding O join DPurchase D on D.RefNo=O.RefNo and D.RecIssNo=O.RecIssNo and D.BillNo=O.BillNo and D.CusCode=O.CusCode where D.InvoiceNo=@b and isnull(O.de,'')<>'Y'", P("@b", "DP" & code)).Rows(0)
+            Assert.Equal({"R", "DEAPURCHASE"}, {Out("RecIss"), Out("EntryPoint")})
+            Assert.Equal(15.5D, CDec(Out("Weight")))
         Finally
             f.Close()
         End Try
