@@ -89,8 +89,7 @@ Public Class CustomerTests
                 Assert.Equal(1, s.MsfView.Rows.Count - 1)
                 Assert.Equal(CDbl(n), Val(s.MsfView(1, "RefNo") & ""))
                 Assert.Equal("B" & n, CStr(s.MsfView(1, "BillNos")))
-                ' Closed, the sales bill brings the detail back through MainForm's handler, whose
-                ' file is not in the build yet.
+                ' Closed, the sales bill brings the detail back through MainForm's handler.
                 Assert.Equal("CUSTOMER DETAILS", conset.ReturnSet4)
             Finally
                 conset.ReturnSet4 = ""
@@ -476,6 +475,48 @@ Public Class CustomerTests
             Assert.False(screen.PanelStickerPrint.Visible)
         Finally
             screen.Close()
+        End Try
+    End Sub
+
+    ' ---- The reports' refusals ------------------------------------------------------------------
+
+    ''' <summary>Cancels the file dialogs that open (Mono's common dialog form), as their Cancel button does.</summary>
+    Private Shared Function DialogCancelled() As Timer
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                   If d.Visible AndAlso d.GetType().Name = "DialogForm" Then d.Close()
+                               Next
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
+    <Fact>
+    Public Sub CustomerReportsRefuseACancelledExportFileAndAnEmptyMetal()
+        Dim f As MainForm = StartTests.MainWindow()
+        ' F4 (to Excel) with the file dialog cancelled, on the follow-up, the summary and the transactions.
+        For Each screen As Form In New Form() {Global.OBVITO.My.MyProject.Forms.FrmCustomerFollowUpReport, Global.OBVITO.My.MyProject.Forms.FrmCustomerSummary, Global.OBVITO.My.MyProject.Forms.FrmCustomerTransaction}
+            OpenAsMenu(f, screen)
+            Try
+                Using t As Timer = DialogCancelled(), a As New Answers("OK")
+                    Run(screen, "Msf_KeyDown", Nothing, New KeyEventArgs(Keys.F4))
+                    Assert.Equal({"InValid File"}, a.Shown)
+                End Using
+            Finally
+                screen.Close()
+            End Try
+        Next
+        Dim visit As FrmCustomerVisitReport = Global.OBVITO.My.MyProject.Forms.FrmCustomerVisitReport
+        OpenAsMenu(f, visit)
+        Try
+            visit.CboMetal.SelectedIndex = -1 : visit.CboMetal.Text = ""
+            Using a As New Answers("OK")
+                Run(visit, "CboMetal_KeyDown", visit.CboMetal, Enter())
+                Assert.Equal({"Invalid Metal"}, a.Shown)
+            End Using
+        Finally
+            visit.Close()
         End Try
     End Sub
 
