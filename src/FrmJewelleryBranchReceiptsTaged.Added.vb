@@ -30,13 +30,12 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
     End Sub
 
     ''' <summary>
-    ''' The party is filled by the view from the branches' account head and cannot be edited; the
-    ''' summary's Escape comes back here (with no key) to start a new selection at the branch.
+    ''' The party is filled by the view from the branches' account head. Enter on it, or Escape on
+    ''' the summary, audits the viewed receipt, as the party's Enter saves the outstanding
+    ''' transfer's receipt.
     ''' </summary>
     Private Sub CmbPartyP_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CmbPartyP.KeyDown
-        If e Is Nothing OrElse e.KeyCode = Keys.Enter Then
-            CboBranch.Focus()
-        End If
+        If e.KeyCode = Keys.Enter Then AuditSave()
     End Sub
 
     ''' <summary>Exit only minimizes the screen, as the inward and outward reports do.</summary>

@@ -8,8 +8,8 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
     Dim TransferTranStr As String
     Dim TransferMainStr As String
     Dim TransferConChk As Boolean
-    Dim TransferMainCon As SqlConnection
-    Dim TransferTranCon As SqlConnection
+    Dim TransferMainCon As New SqlConnection
+    Dim TransferTranCon As New SqlConnection
 
     Private Sub CboLot_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboLot.KeyDown
         If e.KeyCode = Keys.Enter Then

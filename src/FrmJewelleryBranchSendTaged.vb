@@ -4,8 +4,8 @@ Imports System.Data.SqlClient
 ' it. The tags leave the stock of the sending branch (Taged: IDate, IType BI, the issue number
 ' from BControl BranchIssueNo and SendRefNo) and go on, with their transport details, to
 ' TagedBranch, where the receiving branch's screen (FrmJewelleryBranchReceiptsTaged) finds them:
-' sent (SendRefNo) and not yet received (BRecdRefNo), of type BI, between the companies of the two
-' branches (CompCode, TransCompCode).
+' sent (SendRefNo) and not yet received (BRecdRefNo), of type BI, issued by the sending branch
+' (IBranch), between the companies of the two branches (CompCode, TransCompCode).
 Public Class FrmJewelleryBranchSendTaged
 
     Public Sub New()
@@ -68,9 +68,9 @@ Public Class FrmJewelleryBranchSendTaged
             Cmd.CommandText = "update BControl set RefNo=@RefNo,BranchIssueNo=@IssNo"
             Cmd.ExecuteNonQuery()
             Cmd.CommandText = "insert into TagedBranch (Itype,tagno,IDate,Procode,De,SubCode,TAGID,GrsWeight,LessWeight,lotno,OrderRepairNo,pieces,SizeCode,TagType,CompCode,MAKER,McFix,McGm,McPcs,McPer,RateId,PurRate,TransCompCode,WasGm,WasPer,WasFix,WasPcs,HMFix,HMGm,HMPcs,HMPer,Counter,DiamondAmt,DiamondWt,StoneAmt,StoneWt,IBranch,MarketRate,Node_Id,SendRefNo,RecIssNo,Branch,NetWeight,OpenCloseSet,PictPath,Remarks,BillNo,TransBranch,FormType,FormNo,LRDate,LRNo,No_Bags,TransPort)" &
-                " select 'BI',TagNo,@Date,Procode,'N',SubCode,TagId,GrsWeight,LessWeight,LotNo,OrderRepairNo,Pieces,SizeCode,TagType,isnull(CompCode,@CompCode),Maker,McFix,McGm,McPcs,McPer,RateId,PurRate,TransCompCode,WasGm,WasPer,WasFix,WasPcs,HMFix,HMGm,HMPcs,HMPer,Counter,DiamondAmt,DiamondWt,StoneAmt,StoneWt,@To,MarketRate,@Node,@RefNo,@IssNo,Branch,NetWeight,OpenCloseSet,PictPath,Remarks,@BillNo,TransBranch,FormType,FormNo,LRDate,LRNo,No_Bags,TransPort" & Filter
+                " select 'BI',TagNo,@Date,Procode,'N',SubCode,TagId,GrsWeight,LessWeight,LotNo,OrderRepairNo,Pieces,SizeCode,TagType,isnull(CompCode,@CompCode),Maker,McFix,McGm,McPcs,McPer,RateId,PurRate,TransCompCode,WasGm,WasPer,WasFix,WasPcs,HMFix,HMGm,HMPcs,HMPer,Counter,DiamondAmt,DiamondWt,StoneAmt,StoneWt,@From,MarketRate,@Node,@RefNo,@IssNo,Branch,NetWeight,OpenCloseSet,PictPath,Remarks,@BillNo,TransBranch,FormType,FormNo,LRDate,LRNo,No_Bags,TransPort" & Filter
             Cmd.ExecuteNonQuery()
-            Cmd.CommandText = "update Taged set Transfered='',IDate=@Date,IType='BI',IBranch=@To,RecIssNo=@IssNo,IRefNo=@RefNo,IYearControl=@YearControl,SendRefNo=@RefNo,BillNo=@BillNo,INode_Id=@Node,IStaff=@Staff,IUpDated=@Date,IUpTime=@Time" & Replace(Filter, " from Taged T ", " ").Replace("T.", "")
+            Cmd.CommandText = "update Taged set Transfered='',IDate=@Date,IType='BI',IBranch=@From,RecIssNo=@IssNo,IRefNo=@RefNo,IYearControl=@YearControl,SendRefNo=@RefNo,BillNo=@BillNo,INode_Id=@Node,IStaff=@Staff,IUpDated=@Date,IUpTime=@Time" & Replace(Filter, " from Taged T ", " ").Replace("T.", "")
             Cmd.ExecuteNonQuery()
             Tr.Commit()
         Catch ex As Exception

@@ -609,6 +609,7 @@ Public Class TaggingTests
         ' The branch of another company (its own databases), as the branches a company sends to are.
         Exec(conset.MAINDB, "insert into Branch (BranchCode,Branch,compcode,active) values (@c,@n,@k,'Y')", P("@c", code), P("@n", "BR" & code), P("@k", "TR" & code))
         Dim Forms = Global.OBVITO.My.MyProject.Forms
+        Dim senderTran As String = conset.TRANDB, senderStr As String = conset.TranStr, senderCon As SqlConnection = conset.TranCon, estimate As Boolean
         Try
             ' MnuBranchMark_Click
             Dim m As FrmJewelleryBranchIssueT = Forms.FrmJewelleryBranchIssueT
@@ -652,8 +653,42 @@ Public Class TaggingTests
             Assert.Equal({"BI", "LR" & code, conset.compcode, "TR" & code}, {sent("Itype"), sent("LRNo"), sent("CompCode"), sent("TransCompCode")})
             Assert.Equal(CDbl(issued("SendRefNo")), CDbl(sent("SendRefNo")))
             Assert.True(IsDBNull(sent("BRecdRefNo")))
+            ' MnuBranchReceipt_Click at the receiving branch, with a transaction database of its own
+            ' of the same year (the tables its receipt uses); the sending branch 1 is on this server.
+            Dim receiver As String = "DDDDR" & Mid(senderTran, 6)
+            If Scalar("master", "select count(*) from sysdatabases where name=@n", P("@n", receiver)) = 0 Then
+                Exec("master", "create database " & receiver)
+                For Each t In {"AcHeadMaster", "DateSession", "BControl"}
+                    Exec(receiver, "select * into " & t & " from " & senderTran & ".dbo." & t & " where 1=2")
+                Next
+            End If
+            Exec(conset.MAINDB, "update Branch set ServerName=@s where BranchCode=1; insert into Customer (CusCode,CusName,de) values (@c,@n,'N')", P("@s", conset.server), P("@c", code), P("@n", "BR PARTY " & code))
+            estimate = Scalar(conset.MAINDB, "select count(*) from ParamControl where ParamCode='ESTIMATECODE'") = 0
+            If estimate Then Exec(conset.MAINDB, "insert into ParamControl (ParamCode,ParamText) values ('ESTIMATECODE','')")
+            Exec(receiver, "insert into AcHeadMaster (CusCode,DealerSeal,de) values (@c,@s,'N'); if not exists (select * from DateSession where ProjectCode=4) insert into DateSession (ProjectCode,CurDate) values (4,@d)", P("@c", code), P("@s", "BI" & code & "-1"), P("@d", sent("IDate")))
+            conset.TRANDB = receiver : conset.TranStr = Replace(senderStr, senderTran, receiver) : conset.TranCon = New SqlConnection(conset.TranStr) : conset.TranCon.Open()
+            Dim r As FrmJewelleryBranchReceiptsTaged = Forms.FrmJewelleryBranchReceiptsTaged
+            OpenAsMenu(main, r)
+            r.cboOnlineType.Text = "INWARD"
+            r.CboToBranch.Text = "BR" & code & "`" & code
+            r.CboBranch.Text = "MAIN BRANCH`1"
+            r.DtpFrDate.Value = CDate(sent("IDate")) : r.DtpToDate.Value = CDate(sent("IDate"))
+            r.CmdView.PerformClick()
+            Assert.Equal(tag, CStr(r.Msf.Item(1, "TagId")))
+            ' Enter on the party audits the received tags.
+            Using a As New Answers("Yes", "OK")
+                Key(r, "CmbPartyP_KeyDown", r.CmbPartyP, Keys.Enter)
+                Assert.Equal("Audit Over", a.Shown.Last())
+            End Using
+            r.Close()
+            Dim audited As DataRow = Rows(senderTran, "select AuditDate,AuditStaff from TagedBranch where TAGID=@t", P("@t", tag)).Rows(0)
+            Assert.Equal(CDate(Scalar(receiver, "select max(CurDate) from DateSession where ProjectCode=4")), CDate(audited("AuditDate")))
+            Assert.Equal(CDbl(main.lblusercode.Text), CDbl(audited("AuditStaff")))
         Finally
-            Exec(conset.MAINDB, "update Branch set active='N' where BranchCode=@c", P("@c", code))
+            If estimate Then Exec(conset.MAINDB, "delete from ParamControl where ParamCode='ESTIMATECODE'")
+            If conset.TranCon IsNot senderCon Then conset.TranCon.Close()
+            conset.TRANDB = senderTran : conset.TranStr = senderStr : conset.TranCon = senderCon
+            Exec(conset.MAINDB, "update Branch set active='N' where BranchCode=@c; update Branch set ServerName=null where BranchCode=1", P("@c", code))
         End Try
     End Sub
 
