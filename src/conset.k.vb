@@ -68,7 +68,7 @@ Partial Module conset
         If Trim(Metal) <> "" Then Str = Str & " and " & SKStockLevelName("METALCODE") & "=(select top 1 Metal_Code from " & MAINDB & ".Dbo.Metal where MetalCode=@Metal)"
         If Trim(Section) <> "" Then Str = Str & " and " & SKStockLevelName("SECTION") & "=@Section"
         Str = Str & ") D group by GroupName,Name order by GroupName,Name"
-        Dim Cmd As New SqlCommand(Str, TranCon)
+        Dim Cmd As SqlCommand = SKCommand(Str, TranCon)
         Cmd.Parameters.AddWithValue("@FrDate", FrDate.Date)
         Cmd.Parameters.AddWithValue("@ToDate", ToDate.Date)
         Cmd.Parameters.AddWithValue("@Metal", Trim(Metal))

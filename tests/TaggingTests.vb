@@ -609,7 +609,7 @@ Public Class TaggingTests
         ' The branch of another company (its own databases), as the branches a company sends to are.
         Exec(conset.MAINDB, "insert into Branch (BranchCode,Branch,compcode,active) values (@c,@n,@k,'Y')", P("@c", code), P("@n", "BR" & code), P("@k", "TR" & code))
         Dim Forms = Global.OBVITO.My.MyProject.Forms
-        Dim senderTran As String = conset.TRANDB, senderStr As String = conset.TranStr, senderCon As SqlConnection = conset.TranCon, estimate As Boolean
+        Dim senderTran As String = conset.TRANDB, senderStr As String = conset.TranStr, senderCon As SqlConnection = conset.TranCon, estimate As Boolean, server As Object = DBNull.Value
         Try
             ' MnuBranchMark_Click
             Dim m As FrmJewelleryBranchIssueT = Forms.FrmJewelleryBranchIssueT
@@ -662,6 +662,7 @@ Public Class TaggingTests
                     Exec(receiver, "select * into " & t & " from " & senderTran & ".dbo." & t & " where 1=2")
                 Next
             End If
+            server = Scalar(conset.MAINDB, "select ServerName from Branch where BranchCode=1")
             Exec(conset.MAINDB, "update Branch set ServerName=@s where BranchCode=1; insert into Customer (CusCode,CusName,de) values (@c,@n,'N')", P("@s", conset.server), P("@c", code), P("@n", "BR PARTY " & code))
             estimate = Scalar(conset.MAINDB, "select count(*) from ParamControl where ParamCode='ESTIMATECODE'") = 0
             If estimate Then Exec(conset.MAINDB, "insert into ParamControl (ParamCode,ParamText) values ('ESTIMATECODE','')")
@@ -688,7 +689,7 @@ Public Class TaggingTests
             If estimate Then Exec(conset.MAINDB, "delete from ParamControl where ParamCode='ESTIMATECODE'")
             If conset.TranCon IsNot senderCon Then conset.TranCon.Close()
             conset.TRANDB = senderTran : conset.TranStr = senderStr : conset.TranCon = senderCon
-            Exec(conset.MAINDB, "update Branch set active='N' where BranchCode=@c; update Branch set ServerName=null where BranchCode=1", P("@c", code))
+            Exec(conset.MAINDB, "update Branch set active='N' where BranchCode=@c; update Branch set ServerName=@s where BranchCode=1", P("@c", code), P("@s", server))
         End Try
     End Sub
 
