@@ -14,26 +14,11 @@ Partial Module conset
         For i As Integer = 1 To Lines.Rows.Count - 1
             Weight += Val(Lines.Item(i, 10) & "")
         Next
-        Dim Out As New SqlCommand("insert into OutStanding(EntryPoint,CusCode,RecIss,Amount,Weight,RefNo,RecIssNo,YearControl,BillNo,InvoiceNo,RDate,BillDate,Branch,CashCounterCode,Node_Id,ProjectCode,upstaff,updated,uptime,edi,de)" &
-            " values (@EntryPoint,@Party,@RecIss,0,@Weight,@RefNo,@RecIssNo,@YearControl,@BillNo,@InvoiceNo,@RDate,@BillDate,@Branch,@CashCounter,@Node_Id,4,@UpStaff,@UpDated,@UpTime,@Edi,'N')", Cmd.Connection, Cmd.Transaction)
-        Out.Parameters.AddWithValue("@EntryPoint", EntryPoint)
-        Out.Parameters.AddWithValue("@Party", Party)
-        Out.Parameters.AddWithValue("@RecIss", RecIss)
-        Out.Parameters.AddWithValue("@Weight", Math.Round(Weight, 3))
-        Out.Parameters.AddWithValue("@RefNo", RefNo)
-        Out.Parameters.AddWithValue("@RecIssNo", RecIssNo)
-        Out.Parameters.AddWithValue("@YearControl", Trim(YearControl))
-        Out.Parameters.AddWithValue("@BillNo", Trim(BillNo))
-        Out.Parameters.AddWithValue("@InvoiceNo", UCase(Trim(InvoiceNo)))
-        Out.Parameters.AddWithValue("@RDate", RDate.Date)
-        Out.Parameters.AddWithValue("@BillDate", BillDate.Date)
-        Out.Parameters.AddWithValue("@Branch", Branch)
-        Out.Parameters.AddWithValue("@CashCounter", Trim(CashCounter))
-        Out.Parameters.AddWithValue("@Node_Id", Trim(Node_ID))
-        Out.Parameters.AddWithValue("@UpStaff", CInt(Val(frmSKSUNMAIN.lblusercode.Text)))
-        Out.Parameters.AddWithValue("@UpDated", Now.Date)
-        Out.Parameters.AddWithValue("@UpTime", Now.Hour & ":" & Now.Minute & ":" & Now.Second)
-        Out.Parameters.AddWithValue("@Edi", Edi)
-        Out.ExecuteNonQuery()
+        SKInsertRow(New SqlCommand("", Cmd.Connection, Cmd.Transaction), "OutStanding", New Dictionary(Of String, Object) From {
+            {"EntryPoint", EntryPoint}, {"CusCode", Party}, {"RecIss", RecIss}, {"Amount", 0}, {"Weight", Math.Round(Weight, 3)}, {"RefNo", RefNo},
+            {"RecIssNo", RecIssNo}, {"YearControl", Trim(YearControl)}, {"BillNo", Trim(BillNo)}, {"InvoiceNo", UCase(Trim(InvoiceNo))},
+            {"RDate", RDate.Date}, {"BillDate", BillDate.Date}, {"Branch", Branch}, {"CashCounterCode", Trim(CashCounter)}, {"Node_Id", Trim(Node_ID)},
+            {"ProjectCode", 4}, {"upstaff", CInt(Val(frmSKSUNMAIN.lblusercode.Text))}, {"updated", Now.Date},
+            {"uptime", Now.Hour & ":" & Now.Minute & ":" & Now.Second}, {"edi", Edi}, {"de", "N"}})
     End Sub
 End Module

@@ -9,22 +9,11 @@ Partial Module conset
     ''' </summary>
     Public Sub SaveVoucherOutstanding(ByVal EntryPoint As String, ByVal RecIssNo As Long, ByVal BillNo As String, ByVal Party As Double, ByVal Against As Double,
                                       ByVal Amount As Double, ByVal RecIss As String, ByVal Flag As String, ByVal Remarks As String)
-        Using Con As New SqlConnection(TranStr)
-            Con.Open()
-            Dim Cmd As New SqlCommand("insert into OutStanding(EntryPoint,BillNo,InvoiceNo,RefNo,RecIssNo,YearControl,Branch,RDate,BillDate,DueDate,CashCounterCode,Node_Id,Flag,BType,ProjectCode,CusCode,AgainstCusCode,Amount,RecIss,Remarks,updated,uptime,upstaff,edi,de)" &
-                " select top 1 EntryPoint,case when @BillNo='' then BillNo else @BillNo end,BillNo,RefNo,RecIssNo,YearControl,Branch,RDate,RDate,RDate,CashCounterCode,Node_Id,@Flag,@EntryPoint,ProjectCode,@Party,@Against,@Amount,@RecIss,@Remarks,updated,uptime,upstaff,'N','N'" &
-                " from Collection where EntryPoint=@EntryPoint and RecIssNo=@RecIssNo and IntLine=9999 and isnull(de,'')<>'Y' order by RefNo desc", Con)
-            Cmd.Parameters.AddWithValue("@EntryPoint", EntryPoint)
-            Cmd.Parameters.AddWithValue("@RecIssNo", RecIssNo)
-            Cmd.Parameters.AddWithValue("@BillNo", Trim(BillNo))
-            Cmd.Parameters.AddWithValue("@Party", Party)
-            Cmd.Parameters.AddWithValue("@Against", Against)
-            Cmd.Parameters.AddWithValue("@Amount", Math.Round(Amount, 2))
-            Cmd.Parameters.AddWithValue("@RecIss", RecIss)
-            Cmd.Parameters.AddWithValue("@Flag", Flag)
-            Cmd.Parameters.AddWithValue("@Remarks", Trim(Remarks))
-            Cmd.ExecuteNonQuery()
-        End Using
+        SKExecute("insert into OutStanding(EntryPoint,BillNo,InvoiceNo,RefNo,RecIssNo,YearControl,Branch,RDate,BillDate,DueDate,CashCounterCode,Node_Id,Flag,BType,ProjectCode,CusCode,AgainstCusCode,Amount,RecIss,Remarks,updated,uptime,upstaff,edi,de)" &
+            " select top 1 EntryPoint,case when @BillNo='' then BillNo else @BillNo end,BillNo,RefNo,RecIssNo,YearControl,Branch,RDate,RDate,RDate,CashCounterCode,Node_Id,@Flag,@EntryPoint,ProjectCode,@Party,@Against,@Amount,@RecIss,@Remarks,updated,uptime,upstaff,'N','N'" &
+            " from Collection where EntryPoint=@EntryPoint and RecIssNo=@RecIssNo and IntLine=9999 and isnull(de,'')<>'Y' order by RefNo desc", TranStr,
+            "@EntryPoint", EntryPoint, "@RecIssNo", RecIssNo, "@BillNo", Trim(BillNo), "@Party", Party, "@Against", Against,
+            "@Amount", Math.Round(Amount, 2), "@RecIss", RecIss, "@Flag", Flag, "@Remarks", Trim(Remarks))
     End Sub
 
     ''' <summary>
