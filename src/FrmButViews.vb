@@ -1,8 +1,9 @@
 Imports System.Data.SqlClient
 ''' <summary>
-''' The user's side buttons on the main window: each button (TblLcmd1 to TblLcmd15) of a user is
-''' given a menu item (its Tag, which the button's click opens) and a caption, in ButViews, which
-''' the main window reads when the user signs in (TblMnuView).
+''' The user's side buttons on the main window: each button (TblLcmd1 to TblLcmd15 on the left,
+''' TblRcmd1 to TblRcmd15 on the right) of a user is given a menu item (its Tag, which the
+''' button's click opens) and a caption, in ButViews, which the main window reads when the user
+''' signs in (TblMnuView).
 ''' </summary>
 Public Class FrmButViews
 
@@ -14,12 +15,14 @@ Public Class FrmButViews
         MainForm.Show()
     End Sub
 
-    ''' <summary>The users, the fifteen buttons and every menu item that has a Tag.</summary>
+    ''' <summary>The users, the fifteen buttons of each side and every menu item that has a Tag.</summary>
     Private Sub FrmButViews_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         FillComboBox(CboOperator, "select OperName Name,Oper_Code Code from Operator with (nolock) order by OperName", MainCon)
         CboButton.Items.Clear()
-        For I As Integer = 1 To 15
-            CboButton.Items.Add("TblLcmd" & I)
+        For Each Side As String In New String() {"TblLcmd", "TblRcmd"}
+            For I As Integer = 1 To 15
+                CboButton.Items.Add(Side & I)
+            Next
         Next
         CboMenu.Items.Clear()
         For Each Mnu As MenuItem In MainForm.SKMainMenu.MenuItems

@@ -73,15 +73,24 @@ Public Class MainWindowTests
     End Sub
 
     ''' <summary>
-    ''' A side button takes its text and menu item from the user's ButViews row (MenuVisible), and
-    ''' its click opens that item's screen.
+    ''' A side button of the right-hand side, set with the side-button screen (FrmButViews), takes
+    ''' its text and menu item from the user's ButViews row (MenuVisible), and its click opens that
+    ''' item's screen.
     ''' </summary>
     <Fact>
     Public Sub ASideButtonSetInButViewsOpensItsScreen()
         Dim f As MainForm = StartTests.MainWindow()
         Exec("DDDDDMAIN", "delete from ButViews where ButID='TblRcmd3' and oper_code=1")
-        Exec("DDDDDMAIN", "insert into ButViews (ButID,MnuName,MnuText,oper_code) values ('TblRcmd3','MnuStockSummary','STOCK SUMMARY',1)")
         Try
+            Dim setup As FrmButViews = Global.OBVITO.My.MyProject.Forms.FrmButViews
+            OpenAsMenu(f, setup)
+            setup.CboOperator.SelectedIndex = setup.CboOperator.Items.Add("ME`" & conset.UserCode)
+            Assert.Contains("TblRcmd3", setup.CboButton.Items.Cast(Of String))
+            setup.CboButton.Text = "TblRcmd3"
+            setup.CboMenu.SelectedIndex = Enumerable.Range(0, setup.CboMenu.Items.Count).Single(Function(i) CStr(setup.CboMenu.Items(i)).EndsWith("`MnuStockSummary"))
+            setup.TxtMnuText.Text = "STOCK SUMMARY"
+            setup.CmdSave.PerformClick()
+            setup.Close()
             conset.MenuVisible(conset.UserCode)
             Assert.Equal("STOCK SUMMARY", f.TblRcmd3.Text)
             f.TblRcmd3.PerformClick()
