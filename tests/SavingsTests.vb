@@ -162,6 +162,7 @@ Public Class SavingsTests
             Assert.Equal("10/Sep/2026", g.Item(head + 1, 2))
             Assert.Equal("2500.00", g.Item(head + 1, 3))
             Assert.Equal(acc.CusName, g.Item(head + 1, 6))
+            Assert.Equal("10/09/2026 10:00 AM", g.Item(head + 1, 10))
             Assert.Equal("10/Oct/2026", g.Item(head + 2, 2))
             Assert.Equal("TOTAL", g.Item(head + 3, 0))
             Assert.Equal("5000.00", g.Item(head + 3, 3))

@@ -2,7 +2,8 @@
 -- load.sh runs it on TRANDB and on BACKDB (<compcode>BK<yyyy>), which holds the same tables;
 -- it also serves the previous-year and head-office TRAN databases where a setting names them.
 -- Columns and types follow how the program's SQL reads and writes them: dates are datetime,
--- times are text (the code writes H:m:s), flags are varchar(1), weights decimal(20,3),
+-- times are text (the code writes H:m:s) or, where the code formats them as times, datetime
+-- (which reads H:m:s as that time on 1900-01-01), flags are varchar(1), weights decimal(20,3),
 -- amounts decimal(20,2). Rno columns are identity columns (FetchCol skips them).
 -- Tables whose rows the code copies by column list (JewelOrder -> JewelOrderEst,
 -- OutStanding -> OutStandingBranch, Sales -> SalesTmp, ...) begin with the source's columns
@@ -4613,7 +4614,7 @@ CREATE TABLE SavMaster (
     CollectionType varchar(100) NULL,
     DublicateReason varchar(500) NULL,
     DupCardIssDate datetime NULL,
-    DupCardIssTime varchar(20) NULL,
+    DupCardIssTime datetime NULL,
     edi varchar(1) NULL,
     FixedScheme varchar(1) NULL,
     FromColDate int NULL,
@@ -4673,7 +4674,7 @@ CREATE TABLE SavTran (
     YearControl varchar(50) NULL,
     RefNo int NULL,
     AgentCode decimal(20,0) NULL,
-    UpTime varchar(20) NULL,
+    UpTime datetime NULL,
     UpDated datetime NULL,
     MachineDetails varchar(500) NULL,
     Transfered varchar(1) NULL,
@@ -4729,7 +4730,7 @@ CREATE TABLE SavTranL (
     YearControl varchar(50) NULL,
     RefNo int NULL,
     AgentCode decimal(20,0) NULL,
-    UpTime varchar(20) NULL,
+    UpTime datetime NULL,
     UpDated datetime NULL,
     MachineDetails varchar(500) NULL,
     Transfered varchar(1) NULL,

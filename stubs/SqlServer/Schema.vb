@@ -29,6 +29,13 @@ BEGIN
     RETURN d;
   END IF;
   IF t REGEXP '^[0-9]{4}-[0-9]{1,2}-[0-9]{1,2}' THEN RETURN CAST(t AS DATETIME(3)); END IF;
+  IF t REGEXP '^[0-9]{1,2}:[0-9]{1,2}' THEN
+    SET t = CONCAT('1900-01-01 ', t);
+    SET d = STR_TO_DATE(t, '%Y-%m-%d %h:%i:%s %p');
+    IF d IS NULL THEN SET d = STR_TO_DATE(t, '%Y-%m-%d %h:%i %p'); END IF;
+    IF d IS NULL THEN SET d = STR_TO_DATE(t, '%Y-%m-%d %H:%i:%s'); END IF;
+    RETURN d;
+  END IF;
   IF t REGEXP '^[0-9]{8}$' THEN RETURN STR_TO_DATE(t, '%Y%m%d'); END IF;
   IF t REGEXP '^[0-9]{1,2}/[0-9]{1,2}/[0-9]{4}' THEN
     SET d = STR_TO_DATE(t, '%m/%d/%Y %H:%i:%s');

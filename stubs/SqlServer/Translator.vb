@@ -613,11 +613,15 @@ Public Class Translator
         "yyyy-M-d", "yyyy-M-d H:m:s", "yyyy-M-d H:m:s.fff", "yyyy-M-d H:m:s.ff", "yyyy-M-d H:m:s.f", "yyyy-MM-ddTHH:mm:ss", "yyyy-MM-ddTHH:mm:ss.fff", "yyyyMMdd", "yyyy/M/d",
         "M/d/yyyy", "M/d/yyyy H:m:s", "M/d/yyyy h:m:s tt", "M/d/yyyy H:m", "MMM d yyyy", "MMM d yyyy h:mmtt", "MMM d yyyy h:mm tt", "MMM d yyyy H:m:s", "MMM d, yyyy", "MMMM d yyyy", "MMMM d, yyyy"}
 
+    Private Shared ReadOnly TimeFormats As String() = {"H:m:s", "H:m", "H:m:s.fff", "h:m:s tt", "h:m tt"}
+
     Public Shared Function ParseDate(s As String) As DateTime?
         Dim t = Text.RegularExpressions.Regex.Replace(s.Trim(), "\s+", " ")
         If t = "" Then Return New DateTime(1900, 1, 1)
         Dim d As DateTime
         If DateTime.TryParseExact(t, DateFormats, CultureInfo.InvariantCulture, DateTimeStyles.AllowWhiteSpaces, d) Then Return d
+        ' A time alone is that time on 1900-01-01, as SQL Server reads it.
+        If DateTime.TryParseExact(t, TimeFormats, CultureInfo.InvariantCulture, DateTimeStyles.AllowWhiteSpaces Or DateTimeStyles.NoCurrentDateDefault, d) Then Return New DateTime(1900, 1, 1).Add(d.TimeOfDay)
         Return Nothing
     End Function
 
