@@ -527,7 +527,8 @@ Public Class MasterTests
             Dim sec As FrmSecurity = Global.OBVITO.My.MyProject.Forms.FrmSecurity
             sec.CboOperator.Text = name
             Run(sec, "CboOperator_KeyDown", sec.CboOperator, Enter())
-            For Each item As String In {"MnuTransaction", "MnuSales"}
+            ' The menu items, and a right that the code checks by its code (SK7, savings closing).
+            For Each item As String In {"MnuTransaction", "MnuSales", "SK7"}
                 sec.Msf.Item(FindRow(sec.Msf, "Code", item), "Visible") = "y"
                 sec.Msf.Item(FindRow(sec.Msf, "Code", item), "Access") = "Y"
             Next
@@ -541,6 +542,8 @@ Public Class MasterTests
             Assert.True(f.MnuTransaction.Visible And f.MnuSales.Visible)
             Assert.False(f.MnuEstimate.Visible Or f.MnuTools.Visible)
             Assert.Equal(3.0, conset.SKAllowCnt("MnuSales", code, "AddCnt"))
+            Assert.True(conset.SKAccess("SK7", code))
+            Assert.False(conset.SKAccess("SK8", code))
         Finally
             conset.SKLogin("admin")
             Exec("DDDDDMAIN", "delete from SecurityMast where Oper_Code in (select Oper_Code from Operator where OperName=@n); delete from OperDepartMent where Oper_Code in (select Oper_Code from Operator where OperName=@n); delete from Operator where OperName like @l", P("@n", name), P("@l", name & "%"))

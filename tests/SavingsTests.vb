@@ -483,8 +483,7 @@ Public Class SavingsTests
     Public Sub ClosingClosesTheAccountWithItsClosingEntry()
         Dim f As MainForm = StartTests.MainWindow()
         Dim acc As New Account(New Date(2026, 4, 3), 1000D, 3)
-        ' The closing right (SK7) of the signed-in user.
-        Exec(conset.MAINDB, "if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK7') insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK7',1,'Y','Y','Y')")
+        ' Closed by the first user, with the closing right (SK7) that the installation gives him.
         Dim screen As FrmSavClosing = OpenClosing(f, "SAVINGS CLOSING")
         Try
             screen.CboSavNo.Text = acc.SavNo
@@ -499,6 +498,26 @@ Public Class SavingsTests
             Assert.Equal(1, c.Rows.Count)
             Assert.Equal(3000D, CDec(c.Rows(0)("Amount")))
         Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ClosingRefusesAUserWithoutTheClosingRight()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 6), 1000D, 2)
+        Dim screen As FrmSavClosing = OpenClosing(f, "SAVINGS CLOSING")
+        Dim user As String = f.lblUserCode.Text
+        Try
+            screen.CboSavNo.Text = acc.SavNo
+            TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "CboSavNo_KeyDown", screen.CboSavNo, Keys.Enter))
+            ' A signed-in user who has no rights (SecurityMast rows) at all.
+            f.lblUserCode.Text = CStr(TaggingTests.NewCode())
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.Yes, Sub() TaggingTests.Key(screen, "TxtRemarks_KeyDown", screen.TxtRemarks, Keys.Enter))
+            Assert.Equal({"Access Not Allow"}, seen.ToArray())
+            Assert.Equal("N", MuaScreens.Scalar(conset.TRANDB, "select closed from SavMaster where SavNo=@v", P("@v", acc.SavNo)))
+        Finally
+            f.lblUserCode.Text = user
             screen.Close()
         End Try
     End Sub
@@ -520,7 +539,6 @@ Public Class SavingsTests
     Public Sub ClosingEstimateIsSavedAndTheClosingTakesItBack()
         Dim f As MainForm = StartTests.MainWindow()
         Dim acc As New Account(New Date(2026, 4, 4), 1200D, 2)
-        Exec(conset.MAINDB, "if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK7') insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK7',1,'Y','Y','Y')")
         Dim screen As FrmSavClosing = OpenClosing(f, "SAVINGS CLOSING ESTIMATE")
         Try
             screen.CboSavNo.Text = acc.SavNo

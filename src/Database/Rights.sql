@@ -1030,8 +1030,9 @@ if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='Mnu
 insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('MnuEXIT',1,'Y','Y','Y')
 GO
 
--- Sales bill (area S): the transaction types the sales bill offers the first user (FrmSales
--- lists SALES, PURCHASE and SALES RETURN only for the users with rights SK25, SK26 and SK27).
+-- The rights the code checks through SKAccess beside the menu items, all given to the first
+-- user: among them the transaction types the sales bill offers (SK25 to SK36: SALES, PURCHASE,
+-- SALES RETURN, ...), savings closing (SK7) and its cash payment (SAVCASHPAID).
 if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK25')
 insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK25',1,'Y','Y','Y')
 GO
@@ -1040,6 +1041,72 @@ insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('
 GO
 if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK27')
 insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK27',1,'Y','Y','Y')
+GO
+if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK2')
+insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK2',1,'Y','Y','Y')
+GO
+if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK6')
+insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK6',1,'Y','Y','Y')
+GO
+if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK7')
+insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK7',1,'Y','Y','Y')
+GO
+if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK8')
+insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK8',1,'Y','Y','Y')
+GO
+if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK13')
+insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK13',1,'Y','Y','Y')
+GO
+if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK16')
+insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK16',1,'Y','Y','Y')
+GO
+if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK17')
+insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK17',1,'Y','Y','Y')
+GO
+if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK20')
+insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK20',1,'Y','Y','Y')
+GO
+if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK24')
+insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK24',1,'Y','Y','Y')
+GO
+if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK28')
+insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK28',1,'Y','Y','Y')
+GO
+if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK29')
+insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK29',1,'Y','Y','Y')
+GO
+if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK30')
+insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK30',1,'Y','Y','Y')
+GO
+if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK31')
+insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK31',1,'Y','Y','Y')
+GO
+if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK32')
+insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK32',1,'Y','Y','Y')
+GO
+if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK33')
+insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK33',1,'Y','Y','Y')
+GO
+if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK34')
+insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK34',1,'Y','Y','Y')
+GO
+if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK35')
+insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK35',1,'Y','Y','Y')
+GO
+if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK36')
+insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK36',1,'Y','Y','Y')
+GO
+if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='REPHUIDSHOW')
+insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('REPHUIDSHOW',1,'Y','Y','Y')
+GO
+if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SALESREPTOTAL')
+insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SALESREPTOTAL',1,'Y','Y','Y')
+GO
+if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SAVCASHPAID')
+insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SAVCASHPAID',1,'Y','Y','Y')
+GO
+if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SAVTRANCOLLTYPE')
+insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SAVTRANCOLLTYPE',1,'Y','Y','Y')
 GO
 
 -- The main window (area i20): the Add, Edit, Delete and View counts (SKAllowCnt) that the menu
