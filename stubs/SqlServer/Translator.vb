@@ -889,6 +889,8 @@ Public Class Translator
                 ' SQL Server reads the string beside a date as a time on 1900-01-01 and adds it.
                 If ka = Kind.Dt AndAlso kb = Kind.Str Then Return "ADDTIME(" & a & ", CAST(" & c & " AS TIME))"
                 If ka = Kind.Str AndAlso kb = Kind.Dt Then Return "ADDTIME(" & c & ", CAST(" & a & " AS TIME))"
+                ' Two dates: the second adds its distance from 1900-01-01 (a time of day on its own).
+                If ka = Kind.Dt AndAlso kb = Kind.Dt Then Return "TIMESTAMPADD(MICROSECOND, TIMESTAMPDIFF(MICROSECOND, '1900-01-01', " & c & "), " & a & ")"
                 Return a & " + " & c
             Case BinaryExpressionType.Subtract
                 If ka = Kind.Dt AndAlso (kb = Kind.Int OrElse kb = Kind.Num) Then Return "DATE_SUB(" & a & ", INTERVAL " & c & " DAY)"
