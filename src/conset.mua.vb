@@ -2,15 +2,35 @@ Imports System.Data.SqlClient
 Partial Module conset
 
     ''' <summary>
-    ''' Codes after the backtick of a list's checked items from index 1 (all of them when item 0,
-    ''' "ALL", is checked), as the discount and incentive masters save them.
+    ''' The codes after the backtick of a list's checked items (an item without one, as the size
+    ''' lists' "NO", gives its own text). When the item ALL is checked: with Every, all the list's
+    ''' codes, as the discount and incentive masters save them; without, none, as the reports then
+    ''' take no filter.
     ''' </summary>
-    Public Function CheckedCodes(ByVal Lst As ListView) As List(Of Integer)
-        Dim Codes As New List(Of Integer)
-        For i As Integer = 1 To Lst.Items.Count - 1
-            If Lst.Items(i).Checked Or Lst.Items(0).Checked Then Codes.Add(CInt(Val(Trim(Mid(Lst.Items(i).Text, InStr(Trim(Lst.Items(i).Text), "`") + 1)))))
+    Public Function CheckedTexts(ByVal Lst As ListView, ByVal Every As Boolean) As List(Of String)
+        Dim Codes As New List(Of String), All As Boolean = False
+        For Each It As ListViewItem In Lst.Items
+            If UCase(Trim(It.Text)) = "ALL" Then
+                All = It.Checked
+                If All And Not Every Then Return New List(Of String)
+            ElseIf It.Checked Or All Then
+                Codes.Add(Trim(Mid(It.Text, InStr(Trim(It.Text), "`") + 1)))
+            End If
         Next
         Return Codes
+    End Function
+
+    ''' <summary>The checked codes of a list (all of them when ALL is checked) as numbers.</summary>
+    Public Function CheckedCodes(ByVal Lst As ListView) As List(Of Integer)
+        Return CheckedTexts(Lst, True).ConvertAll(Function(C) CInt(Val(C)))
+    End Function
+
+    ''' <summary>
+    ''' An in(...) list of the checked codes of a list (numbers, or text with Text), each a
+    ''' parameter @Name0, @Name1... added to Values; "" when none or ALL is checked.
+    ''' </summary>
+    Public Function CheckedIn(ByVal Values As List(Of Object), ByVal Name As String, ByVal Lst As ListView, Optional ByVal Text As Boolean = False) As String
+        Return SKInList(Values, Name, CheckedTexts(Lst, False).ConvertAll(Function(C) IIf(Text, C, Val(C))))
     End Function
 
     ''' <summary>
