@@ -10,19 +10,23 @@ Partial Module conset
     ''' @CashCounterCode.
     ''' </summary>
     Public Sub SaveOrderAdvance(ByVal Cmd As SqlCommand, ByVal OrderNo As String, ByVal CusCode As Double, ByVal Amount As Double, ByVal RecIssNo As Double, ByVal RefNo As Double, ByVal Branch As Double, ByVal CashCode As Double, ByVal EntryPoint As String)
-        Cmd.Parameters.AddWithValue("@AdvOrderNo", OrderNo)
-        Cmd.Parameters.AddWithValue("@AdvEntryPoint", EntryPoint)
+        Dim Adv As Object() = {"@AdvOrderNo", OrderNo, "@AdvEntryPoint", EntryPoint, "@AdvCusCode", CusCode, "@AdvCode", CusCode, "@AdvAmount", CDec(Format(Amount, "0.00")), "@AdvRefNo", RefNo, "@AdvRecIssNo", RecIssNo, "@AdvBranch", Branch,
+                               "@AdvStaff", Val(frmSKSUNMAIN.lblusercode.Text), "@AdvDated", Now.Date, "@AdvTime", Now.Hour & ":" & Now.Minute & ":" & Now.Second}
+        SKParams(Cmd, Adv)
         Dim Cols As String = ",CusCode,Amount,BillNo,OrderNo,RDate,YearControl,Node_Id,CashCounterCode,RefNo,RecIssNo,Branch,upStaff,updated,uptime,edi,de,EntryPoint"
-        Dim Vals As String = "," & CusCode & "," & Format(Amount, "0.00") & ",(select top 1 BillNo from JewelOrder where OrderNo=@AdvOrderNo),@AdvOrderNo,@RDate,@YearControl,@Node_Id,@CashCounterCode," & RefNo & "," & RecIssNo & "," & Branch & "," &
-                             Val(frmSKSUNMAIN.lblusercode.Text) & ",'" & Now.ToString("dd/MMM/yyyy") & "','" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "','N','N',@AdvEntryPoint"
+        Dim Vals As String = ",@AdvCode,@AdvAmount,(select top 1 BillNo from JewelOrder where OrderNo=@AdvOrderNo),@AdvOrderNo,@RDate,@YearControl,@Node_Id,@CashCounterCode,@AdvRefNo,@AdvRecIssNo,@AdvBranch," &
+                             "@AdvStaff,@AdvDated,@AdvTime,'N','N',@AdvEntryPoint"
         Cmd.CommandText = "insert into OutStanding(RecIss,Weight" & Cols & ") select 'R',0" & Vals
         Cmd.ExecuteNonQuery()
-        Cmd.CommandText = "insert into Collection(RecIss,Flag,TCusCode" & Cols & ") select 'R','CR'," & CusCode & Vals
+        Cmd.CommandText = "insert into Collection(RecIss,Flag,TCusCode" & Cols & ") select 'R','CR',@AdvCusCode" & Vals
         Cmd.ExecuteNonQuery()
-        Cmd.CommandText = "insert into Collection(RecIss,Flag,TCusCode" & Cols & ") select 'I','C'," & CusCode & Replace(Vals, "," & CusCode & ",", "," & CashCode & ",", 1, 1)
+        ' The cash taken goes on the cash account.
+        Cmd.Parameters("@AdvCode").Value = CashCode
+        Cmd.CommandText = "insert into Collection(RecIss,Flag,TCusCode" & Cols & ") select 'I','C',@AdvCusCode" & Vals
         Cmd.ExecuteNonQuery()
-        Cmd.Parameters.RemoveAt("@AdvOrderNo")
-        Cmd.Parameters.RemoveAt("@AdvEntryPoint")
+        For i As Integer = 0 To Adv.Length - 2 Step 2
+            Cmd.Parameters.RemoveAt(CStr(Adv(i)))
+        Next
     End Sub
 
     ''' <summary>
@@ -101,10 +105,11 @@ Partial Module conset
         For Each P As String In {"@PayFlag", "@PayRecIss", "@PayChqNo", "@PayBank", "@PaySavNo"}
             Cmd.Parameters.AddWithValue(P, "")
         Next
+        SKParams(Cmd, "@PayBranch", Branch, "@PayRecIssNo", RecIssNo, "@PayRefNo", RefNo, "@PayBillType", BillType, "@PayCusCode", 0.0, "@PayAmount", 0D)
         For Each It As ListViewItem In LstChit.Items
             Pays.Add({It.SubItems(8).Text, It.SubItems(2).Text, "CH", It.SubItems(3).Text, "", It.SubItems(6).Text, It.SubItems(1).Text})
             Cmd.Parameters("@PaySavNo").Value = Trim(It.SubItems(1).Text)
-            Cmd.CommandText = "update SavMaster set Transfered='',OnLineAdjt='Y',OnBranch=" & Branch & ",OnRecIssNo=" & RecIssNo & ",OnRefNo=" & RefNo & ",OnUpDated=@Updated,OnYearControl=@YearControl,OnNode_Id=@Node_Id where isnull(de,'')<>'Y' and isnull(OnRefNo,0)=0 and SavNo=@PaySavNo"
+            Cmd.CommandText = "update SavMaster set Transfered='',OnLineAdjt='Y',OnBranch=@PayBranch,OnRecIssNo=@PayRecIssNo,OnRefNo=@PayRefNo,OnUpDated=@Updated,OnYearControl=@YearControl,OnNode_Id=@Node_Id where isnull(de,'')<>'Y' and isnull(OnRefNo,0)=0 and SavNo=@PaySavNo"
             Cmd.ExecuteNonQuery()
         Next
         For Each Pay As Object() In Extra
@@ -117,10 +122,12 @@ Partial Module conset
             Cmd.Parameters("@PayChqNo").Value = Trim(Pay(4))
             Cmd.Parameters("@PayBank").Value = Trim(Pay(5))
             Cmd.Parameters("@PaySavNo").Value = Trim(Pay(6))
-            Cmd.CommandText = "insert into Collection(CusCode,Amount,Flag,RecIss,ChqNo,Remarks1,SavNo,BillType" & Cols & ") values (" & Val(Pay(0)) & "," & Format(Val(Pay(1)), "0.00") & ",@PayFlag,@PayRecIss,@PayChqNo,@PayBank,@PaySavNo,'" & BillType & "'" & Vals & ")"
+            Cmd.Parameters("@PayCusCode").Value = Val(Pay(0))
+            Cmd.Parameters("@PayAmount").Value = CDec(Format(Val(Pay(1)), "0.00"))
+            Cmd.CommandText = "insert into Collection(CusCode,Amount,Flag,RecIss,ChqNo,Remarks1,SavNo,BillType" & Cols & ") values (@PayCusCode,@PayAmount,@PayFlag,@PayRecIss,@PayChqNo,@PayBank,@PaySavNo,@PayBillType" & Vals & ")"
             Cmd.ExecuteNonQuery()
         Next
-        For Each P As String In {"@PayFlag", "@PayRecIss", "@PayChqNo", "@PayBank", "@PaySavNo"}
+        For Each P As String In {"@PayFlag", "@PayRecIss", "@PayChqNo", "@PayBank", "@PaySavNo", "@PayBranch", "@PayRecIssNo", "@PayRefNo", "@PayBillType", "@PayCusCode", "@PayAmount"}
             Cmd.Parameters.RemoveAt(P)
         Next
     End Sub

@@ -64,11 +64,12 @@ Partial Module conset
         Str = Str & " from (select isnull(T.Pieces,0) Pieces,isnull(T." & Wt & ",0) Wt,isnull(T.RateID,0)*isnull(T.Pieces,0) Amt,T.RDate,T.IDate,"
         Str = Str & "isnull(" & SKStockLevelName(GroupLevel) & ",'') GroupName,isnull(" & SKStockLevelName(NameLevel) & ",'') Name"
         Str = Str & " from Taged T with (nolock) where isnull(T.de,'')<>'Y' and T.RDate<=@ToDate"
-        If Trim(Branches) <> "" Then Str = Str & " and isnull(T.Branch,0) in(" & Branches & ")"
+        Dim Values As New List(Of Object)
+        If Trim(Branches) <> "" Then Str = Str & " and isnull(T.Branch,0) in(" & SKInList(Values, "Branch", Array.ConvertAll(Split(Branches, ","), Function(B) Val(B))) & ")"
         If Trim(Metal) <> "" Then Str = Str & " and " & SKStockLevelName("METALCODE") & "=(select top 1 Metal_Code from " & MAINDB & ".Dbo.Metal where MetalCode=@Metal)"
         If Trim(Section) <> "" Then Str = Str & " and " & SKStockLevelName("SECTION") & "=@Section"
         Str = Str & ") D group by GroupName,Name order by GroupName,Name"
-        Dim Cmd As SqlCommand = SKCommand(Str, TranCon)
+        Dim Cmd As SqlCommand = SKParams(SKCommand(Str, TranCon), Values.ToArray())
         Cmd.Parameters.AddWithValue("@FrDate", FrDate.Date)
         Cmd.Parameters.AddWithValue("@ToDate", ToDate.Date)
         Cmd.Parameters.AddWithValue("@Metal", Trim(Metal))
