@@ -50,8 +50,8 @@ Partial Public Class FrmReOrderLevelJewellers
     Private Sub CmdSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdSave.Click
         If Val(TxtToWt.Text) < Val(TxtFrWt.Text) Then MsgBox("Invalid Weight Range", MsgBoxStyle.Critical, "J.Smith") : TxtToWt.Focus() : Exit Sub
         If Val(TxtMaxPcs.Text) < Val(TxtMinPcs.Text) Then MsgBox("Max Pieces Less than Min Pieces", MsgBoxStyle.Critical, "J.Smith") : TxtMaxPcs.Focus() : Exit Sub
-        Dim Subs As String = Mid(CheckedCodes(LstSubProduct, ",", ""), 2), Sizes As String = Mid(CheckedCodes(LstSize, ",", ""), 2)
-        Dim Branches As String = Mid(CheckedCodes(LstBranch, ",", ""), 2)
+        Dim Subs As String = String.Join(",", CheckedTexts(LstSubProduct, False)), Sizes As String = String.Join(",", CheckedTexts(LstSize, False))
+        Dim Branches As String = String.Join(",", CheckedTexts(LstBranch, False))
         If EntMode <> 2 And (LstSubProduct.CheckedItems.Count = 0 Or Subs = "") Then MsgBox("Please Select Any SubProduct", MsgBoxStyle.Critical, "J.Smith") : LstSubProduct.Focus() : Exit Sub
         If EntMode <> 2 And (LstBranch.CheckedItems.Count = 0 Or Branches = "") Then MsgBox("Please Select Any Branch", MsgBoxStyle.Critical, "J.Smith") : LstBranch.Focus() : Exit Sub
         Dim Figs As String() = {"Ranges", "FromWeight", "ToWeight", "MinPcs", "MaxPcs", "MinWt", "MaxWt", "MinAmt", "MaxAmt", "MinDPcs", "MaxDPcs", "MinDwt", "MaxDwt", "Smith"}
@@ -96,7 +96,9 @@ Partial Public Class FrmReOrderLevelJewellers
     ''' pieces to order, up to the maximum when the stock is under the minimum.
     ''' </summary>
     Private Sub CmdReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdReport.Click
-        Stocks(CheckedCodes(LstSubProduct, " and T.SubCode in(", ") ") & CheckedCodes(LstBranch, " and isnull(T.Branch,0) in(", ") "))
+        ' Stocks takes its filter as SQL text alone: the codes go in as numbers.
+        Dim Codes As Func(Of ListView, String, String) = Function(Lst, Head) IIf(CheckedTexts(Lst, False).Count = 0, "", Head & String.Join(",", CheckedTexts(Lst, False).ConvertAll(Function(C) Val(C))) & ") ")
+        Stocks(Codes(LstSubProduct, " and T.SubCode in(") & Codes(LstBranch, " and isnull(T.Branch,0) in("))
         Dim M As String = MAINDB & ".Dbo."
         Dim StockOf As String = "(select sum(T.{0}) from SKTAGCHPLUSS1" & Trim(Node_ID) & " T where T.SubCode=L.SubCode and isnull(T.Branch,0)=L.Branch" & IIf(ChkSize.Checked, " and isnull(T.SizeCode,0)=isnull(L.SizeCode,0)", "") &
             " and (isnull(L.ToWeight,0)=0 or T.GrsWeight between L.FromWeight and L.ToWeight)) {1},"
@@ -105,11 +107,12 @@ Partial Public Class FrmReOrderLevelJewellers
         Str &= "(select top 1 ProductGroup from " & M & "ProductGroup where ProductGroupCode=(select top 1 ProductGroupCode from " & M & "Product where Procode=(select top 1 Procode from " & M & "SubProduct where SubCode=L.SubCode))) ProductGroup," &
             "(select top 1 SubProName from " & M & "SubProduct where SubCode=L.SubCode) SubProductName,(select top 1 SizeName from " & M & "SizeMaster where SizeCode=L.SizeCode) SizeName," &
             "(select top 1 Branch from " & M & "Branch where BranchCode=L.Branch) BranchName from " & M & "ReOrder L where isnull(L.de,'')<>'Y'"
-        Str &= CheckedCodes(LstSubProduct, " and L.SubCode in(", ") ") & CheckedCodes(LstSize, " and isnull(L.SizeCode,0) in(", ") ") & CheckedCodes(LstBranch, " and isnull(L.Branch,0) in(", ") ")
+        Dim Values As New List(Of Object)
+        Str &= CheckedIn(Values, "Sub", LstSubProduct, " and L.SubCode in(", ") ") & CheckedIn(Values, "Size", LstSize, " and isnull(L.SizeCode,0) in(", ") ") & CheckedIn(Values, "Branch", LstBranch, " and isnull(L.Branch,0) in(", ") ")
         Str &= " group by L.SubCode,isnull(L.SizeCode,0),isnull(L.FromWeight,0),isnull(L.ToWeight,0),L.Branch,L.SizeCode,L.FromWeight,L.ToWeight order by L.Branch,ProductGroup,SubProductName,FromWeight"
         Dim Levels As New DataTable
         Using RepCon As New SqlConnection(RepTranStr)
-            Call New SqlDataAdapter(Str, RepCon).Fill(Levels)
+            Call New SqlDataAdapter(SKParams(New SqlCommand(Str, RepCon), Values.ToArray())).Fill(Levels)
         End Using
         Dim Dt As New DataTable("SKROLREP" & Node_ID)
         For Each C As String In {"Sno", "SubCode", "ProductGroup", "SubProductName", "Weight", "SizeName", "SizeCode"}

@@ -14,14 +14,16 @@ Partial Public Class FrmReOrderLevelJewellers
         Str = Str & "Ranges,MinPcs,MaxPcs,FromWeight,ToWeight,MinWt,MaxWt,MinAmt,MaxAmt,"
         Str = Str & "(select top 1 Branch from .dbo.Branch with (nolock) where BranchCode=D.Branch) BranchName,Branch,Rno,RefNo,SubCode "
         Str = Str & " from ReOrder D where ISNULL(de,'')<>'Y' "
+        Dim Values As New List(Of Object)
         If Filters = True Then
-            Str = Str & CheckedCodes(LstSubProduct, " and SubCode in(", ") ")
-            Str = Str & CheckedCodes(LstSize, " and isnull(SizeCode,0) in(", ") ")
-            Str = Str & CheckedCodes(LstBranch, " and isnull(D.Branch,0) in(", ") ")
+            Str = Str & CheckedIn(Values, "Sub", LstSubProduct, " and SubCode in(", ") ")
+            Str = Str & CheckedIn(Values, "Size", LstSize, " and isnull(SizeCode,0) in(", ") ")
+            Str = Str & CheckedIn(Values, "Branch", LstBranch, " and isnull(D.Branch,0) in(", ") ")
         End If
         Str = Str & " order by BranchName,ProductGroup,SubProductName,FromWeight "
         Dim ds As New DataSet
         Dim ada As New SqlDataAdapter(Str, conset.MainCon)
+        SKParams(ada.SelectCommand, Values.ToArray())
         ada.Fill(ds, "SKROLV" & conset.Node_ID)
         With Msf
             .DataSource = Nothing
@@ -35,21 +37,6 @@ Partial Public Class FrmReOrderLevelJewellers
             Next
         End With
     End Sub
-
-    ''' <summary>The codes checked in a picker ("Name`Code" items, item 0 = all) as an IN list.</summary>
-    Private Function CheckedCodes(ByVal Lst As ListView, ByVal Head As String, ByVal Tail As String) As String
-        Dim Codes As String = ""
-        If Lst.Items.Count <= 0 OrElse Lst.CheckedItems.Count <= 0 Then Return ""
-        For i As Integer = 0 To Lst.Items.Count - 1
-            If Lst.Items(i).Checked = True Then
-                If UCase(Trim(Lst.Items(i).Text)) = "ALL" Then Return ""
-                If Trim(Codes) <> "" Then Codes = Codes & ","
-                Codes = Codes & Val(Trim(Mid(Lst.Items(i).Text, InStr(Trim(Lst.Items(i).Text), "`") + 1)))
-            End If
-        Next
-        If Trim(Codes) = "" Then Return ""
-        Return Head & Codes & Tail
-    End Function
 
     Private Sub cls()
         TxtMaxPcs.Text = ""

@@ -31,7 +31,6 @@ Partial Public Class FrmSalesReportWithStockT
         Dim ll As Integer
         Dim ii As Integer
         Dim Branch As String
-        Dim SBranch As String
 
 
         ' Outside head office at least one branch must be checked. At head office an empty
@@ -41,34 +40,16 @@ Partial Public Class FrmSalesReportWithStockT
             CboBranch.Focus()
             Exit Sub
         End If
-        Branch = "" : SBranch = ""
         ' Each branch item's text is "name`code", and the number after the backtick is the branch
-        ' code. Codes that Val reads as zero or less are left out. Example: checked branches with
-        ' codes 3 and 7 give " and T.branch in(3,7) " and " and branch in(3,7) ".
-        For d = 0 To CboBranch.Items.Count - 1
-            If CboBranch.Items(d).Checked Then
-                If Val(Trim(Mid(Trim(CboBranch.Items(d).Text), InStr(Trim(CboBranch.Items(d).Text), "`") + 1))) > 0 Then
-                    If Trim(Branch) = "" Then
-                        Branch = " and T.branch in(" & Val(Trim(Mid(Trim(CboBranch.Items(d).Text), InStr(Trim(CboBranch.Items(d).Text), "`") + 1))) & ""
-                        SBranch = " and branch in(" & Val(Trim(Mid(Trim(CboBranch.Items(d).Text), InStr(Trim(CboBranch.Items(d).Text), "`") + 1))) & ""
-
-                    Else
-                        Branch = Branch & "," & Val(Trim(Mid(Trim(CboBranch.Items(d).Text), InStr(Trim(CboBranch.Items(d).Text), "`") + 1))) & ""
-                        SBranch = SBranch & "," & Val(Trim(Mid(Trim(CboBranch.Items(d).Text), InStr(Trim(CboBranch.Items(d).Text), "`") + 1))) & ""
-
-                    End If
-                End If
-            End If
-        Next
-        ' With no usable code, a single literal comparison replaces the in-list, so the appended
-        ' clause is always complete SQL. Otherwise the open "in(" is closed here.
-        If Trim(Branch) = "" Then
-            Branch = " and T.Branch=99999999999999 "
-            SBranch = " and Branch=99999999999999 "
-        Else
-            Branch = Branch & ") "
-            SBranch = SBranch & ") "
-        End If
+        ' code; the checked codes go in as parameters. With none, a single literal comparison
+        ' replaces the in-list, so the appended clause is always complete SQL.
+        Dim Values As New List(Of Object)
+        Branch = CheckedIn(Values, "Branch", CboBranch, " and T.branch in(", ") ")
+        If Trim(Branch) = "" Then Branch = " and T.Branch=99999999999999 "
+        Dim Metals As String = CheckedIn(Values, "Metal", LstMetal, "", "", True), Pros As String = CheckedIn(Values, "Pro", LstProName, "", ""), Subs As String = CheckedIn(Values, "Sub", LstSubProName, "", "")
+        Dim Code As Func(Of ComboBox, Double) = Function(C) Val(Trim(Mid(C.Text, InStr(Trim(C.Text), "`") + 1)))
+        Values.AddRange({"@FrDate", DtpFrDate.Value.Date, "@ToDate", DtpToDate.Value.Date, "@Size", Code(CboSize), "@TagType", Code(CboTagType), "@Division", Code(CboDivision),
+                         "@Department", Code(CboDepartment), "@SalesMan", Code(CboSalesMan), "@Counter", Code(CboPCounter)})
 
         ' SELECT INTO takes its column types from this first part of the union. StockQty and
         ' StockValue are cast here because the later parts supply Null for them, and a bare Null
@@ -79,35 +60,35 @@ Partial Public Class FrmSalesReportWithStockT
         ' are left out, and a null De counts as not 'Y'.
         SqlStr = "select (Select top 1 OperName from " & conset.MAINDB & ".Dbo.Operator where Oper_Code=T.SalesMan) SalMan,(select top 1 Division from " & conset.MAINDB & ".Dbo.Division where DivisionCode=(Select top 1 DivisionCode from " & conset.MAINDB & ".Dbo.SubProduct where SubCode=T.SubCode)) Division,T.SalesMan,T.SubCode,0 Sno,T.TCusCode,(SELECT TOP 1 CUSNAME FROM " & conset.MAINDB & ".DBO.CUSTOMER WHERE CUSCODE=T.TCUSCODE) PARTYNAME,RDate,TaxPer,(case when RecIss='I' then Discount else -Discount end) Discount,Branch,RecIssno,YearControl,RefNo,EntryPoint,Metal,(select Top 1 SubProName from " & conset.MAINDB & ".Dbo.SubProduct where SubCode=T.SubCode) ItemName,TagId,(case when reciss='I' then Pieces else -Pieces end)  Pieces,(case when reciss='I' then Weight else -Weight end) Weight," & _
                 "(case when reciss='I' then NetWeight else -NetWeight end) NetWeight,Rate,' ' StoneCalc,(case when RecIss='I' then isnull(Amount,0)-isnull(DiamondAmt,0)-isnull(StoneAmt,0) else (isnull(Amount,0)-isnull(DiamondAmt,0)-isnull(StoneAmt,0))*-1 end) Amount,(case when RecIss='I' then isnull(Tax,0)-isnull(DiamondTax,0)-isnull(StoneTax,0) else (isnull(Tax,0)-isnull(DiamondTax,0)-isnull(StoneTax,0)) *-1 end) Tax,(case when reciss='I' then (isnull(Amount,0)-isnull(DiamondAmt,0)-isnull(StoneAmt,0))+(isnull(Tax,0)-isnull(DiamondTax,0)-isnull(StoneTax,0)) else ((isnull(Amount,0)-isnull(DiamondAmt,0)-isnull(StoneAmt,0))+(isnull(Tax,0)-isnull(DiamondTax,0)-isnull(StoneTax,0)))*-1 end)  Total,BillType,RecIss,Purity,(case when RecIss='I' then Wastage else -Wastage end) Wastage," & _
-                "(case when RecIss='I' then MakCharge else -MakCharge end) MakCharge,(case when RecIss='I' then HM else -HM end) HM,(case when RecIss='I' then Others else -Others end) Others,(case when RecIss='I' then WasFix else -WasFix end) WasFix,(case when RecIss='I' then WasGm else -WasGm end) WasGm,(case when RecIss='I' then WasPcs else -WasPcs end) WasPcs,(case when RecIss='I' then WasPer else -WasPer end) WasPer,(case when RecIss='I' then McFix else -McFix end) McFix,(case when RecIss='I' then McGm else -McGm end) McGm,(case when RecIss='I' then McPcs else -McPcs end) McPcs,(case when RecIss='I' then McPer else -McPer end) McPer,(case when RecIss='I' then HmFix else -HMFix end) HMFix,(case when RecIss='I' then HMGm else -HMGm end) HMGm,(case when RecIss='I' then HMPcs else -HMPcs end) HMPcs,(case when RecIss='I' then HMPer else -HMPer end) HMPer,GRate,SRate,OpenCloseSet,cast(0 as decimal(15,3)) StockQty,cast(0 as decimal(15,2)) StockValue into  SKSALESREP" & Trim(conset.Node_ID) & " from SALES T where Rdate Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y' "
+                "(case when RecIss='I' then MakCharge else -MakCharge end) MakCharge,(case when RecIss='I' then HM else -HM end) HM,(case when RecIss='I' then Others else -Others end) Others,(case when RecIss='I' then WasFix else -WasFix end) WasFix,(case when RecIss='I' then WasGm else -WasGm end) WasGm,(case when RecIss='I' then WasPcs else -WasPcs end) WasPcs,(case when RecIss='I' then WasPer else -WasPer end) WasPer,(case when RecIss='I' then McFix else -McFix end) McFix,(case when RecIss='I' then McGm else -McGm end) McGm,(case when RecIss='I' then McPcs else -McPcs end) McPcs,(case when RecIss='I' then McPer else -McPer end) McPer,(case when RecIss='I' then HmFix else -HMFix end) HMFix,(case when RecIss='I' then HMGm else -HMGm end) HMGm,(case when RecIss='I' then HMPcs else -HMPcs end) HMPcs,(case when RecIss='I' then HMPer else -HMPer end) HMPer,GRate,SRate,OpenCloseSet,cast(0 as decimal(15,3)) StockQty,cast(0 as decimal(15,2)) StockValue into  SKSALESREP" & Trim(conset.Node_ID) & " from SALES T where Rdate Between @FrDate and @ToDate and isnull(T.De,'')<>'Y' "
         ' Only these four bill types are reported, and each union part repeats the same list.
         SqlStr = SqlStr & " and BillType in('SA','SR','OD','CR') "
         ' Every filter combo works the same way: blank or "ALL" means no filter, and the value
         ' after the backtick is the key. Numeric keys must read above zero through Val, so a
         ' missing or non-numeric code drops the filter instead of matching code 0. Metal is
         ' compared as text, with single quotes doubled inside the literal.
-        If Checked(LstMetal, True) <> "" Then SqlStr = SqlStr & " and t.metal in(" & Checked(LstMetal, True) & ") "
-        If Checked(LstProName, False) <> "" Then SqlStr = SqlStr & " and t.Procode in(" & Checked(LstProName, False) & ")"
-        If Checked(LstSubProName, False) <> "" Then SqlStr = SqlStr & " and t.SubCode in(" & Checked(LstSubProName, False) & ")"
+        If Metals <> "" Then SqlStr = SqlStr & " and t.metal in(" & Metals & ") "
+        If Pros <> "" Then SqlStr = SqlStr & " and t.Procode in(" & Pros & ")"
+        If Subs <> "" Then SqlStr = SqlStr & " and t.SubCode in(" & Subs & ")"
         If Trim(CboSize.Text) <> "" And Trim(CboSize.Text) <> "ALL" Then
-            If Val(Trim(Mid(CboSize.Text, InStr(Trim(CboSize.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SizeCode,0)=" & Val(Trim(Mid(CboSize.Text, InStr(Trim(CboSize.Text), "`") + 1)))
+            If Val(Trim(Mid(CboSize.Text, InStr(Trim(CboSize.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SizeCode,0)=@Size"
         End If
         If Trim(CboTagType.Text) <> "" And Trim(CboTagType.Text) <> "ALL" Then
-            If Val(Trim(Mid(CboTagType.Text, InStr(Trim(CboTagType.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.TagType,0)=" & Val(Trim(Mid(CboTagType.Text, InStr(Trim(CboTagType.Text), "`") + 1)))
+            If Val(Trim(Mid(CboTagType.Text, InStr(Trim(CboTagType.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.TagType,0)=@TagType"
         End If
         If Trim(CboDivision.Text) <> "" And Trim(CboDivision.Text) <> "ALL" Then
             ' Division and department are not columns of the sales rows. They are reached through
             ' the SubProduct rows of the same SubCode.
-            If Val(Trim(Mid(CboDivision.Text, InStr(Trim(CboDivision.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SubCode,0) in(Select SubCode from " & conset.MAINDB & ".dbo.SubProduct where DivisionCode=" & Val(Trim(Mid(CboDivision.Text, InStr(Trim(CboDivision.Text), "`") + 1))) & ") "
+            If Val(Trim(Mid(CboDivision.Text, InStr(Trim(CboDivision.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SubCode,0) in(Select SubCode from " & conset.MAINDB & ".dbo.SubProduct where DivisionCode=@Division) "
         End If
         If Trim(CboDepartment.Text) <> "" And Trim(CboDepartment.Text) <> "ALL" Then
-            If Val(Trim(Mid(CboDepartment.Text, InStr(Trim(CboDepartment.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SubCode,0) in(Select SubCode from " & conset.MAINDB & ".dbo.SubProduct where PDepartmentCode=" & Val(Trim(Mid(CboDepartment.Text, InStr(Trim(CboDepartment.Text), "`") + 1))) & ") "
+            If Val(Trim(Mid(CboDepartment.Text, InStr(Trim(CboDepartment.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SubCode,0) in(Select SubCode from " & conset.MAINDB & ".dbo.SubProduct where PDepartmentCode=@Department) "
         End If
         If Trim(CboSalesMan.Text) <> "" And Trim(CboSalesMan.Text) <> "ALL" Then
-            If Val(Trim(Mid(CboSalesMan.Text, InStr(Trim(CboSalesMan.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SalesMan,0)=" & Val(Trim(Mid(CboSalesMan.Text, InStr(Trim(CboSalesMan.Text), "`") + 1)))
+            If Val(Trim(Mid(CboSalesMan.Text, InStr(Trim(CboSalesMan.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SalesMan,0)=@SalesMan"
         End If
         If Trim(CboPCounter.Text) <> "" And Trim(CboPCounter.Text) <> "ALL" Then
-            If Val(Trim(Mid(CboPCounter.Text, InStr(Trim(CboPCounter.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.Counter,0)=" & Val(Trim(Mid(CboPCounter.Text, InStr(Trim(CboPCounter.Text), "`") + 1)))
+            If Val(Trim(Mid(CboPCounter.Text, InStr(Trim(CboPCounter.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.Counter,0)=@Counter"
         End If
         ' The same branch list is appended to every union part.
         SqlStr = SqlStr & Branch
@@ -120,28 +101,28 @@ Partial Public Class FrmSalesReportWithStockT
 
             ' The column list and order must stay identical to the first part, since UNION ALL
             ' matches columns by position.
-            SqlStr = SqlStr & " union all select (Select top 1 OperName from " & conset.MAINDB & ".Dbo.Operator where Oper_Code=T.SalesMan) SalMan,(select top 1 Division from " & conset.MAINDB & ".Dbo.Division where DivisionCode=(Select top 1 DivisionCode from " & conset.MAINDB & ".Dbo.SubProduct where SubCode=T.SubCode)) Division,T.SalesMan,T.SubCode,0 Sno,T.TCusCode,(SELECT TOP 1 CUSNAME FROM " & conset.MAINDB & ".DBO.CUSTOMER WHERE CUSCODE=T.TCUSCODE) PARTYNAME,RDate,TaxPer,(case when RecIss='I' then Discount else -Discount end) Discount,Branch,RecIssno,YearControl,RefNo,EntryPoint,Metal,(select Top 1 SubProName from " & conset.MAINDB & ".Dbo.SubProduct where SubCode=T.SubCode) ItemName,TagId,(case when reciss='I' then Pieces else -Pieces end)  Pieces,(case when reciss='I' then Weight else -Weight end) Weight,(case when reciss='I' then NetWeight else -NetWeight end) NetWeight,Rate,' ' StoneCalc,(case when RecIss='I' then isnull(Amount,0)-isnull(DiamondAmt,0)-isnull(StoneAmt,0) else (isnull(Amount,0)-isnull(DiamondAmt,0)-isnull(StoneAmt,0))*-1 end) Amount,(case when RecIss='I' then isnull(Tax,0)-isnull(DiamondTax,0)-isnull(StoneTax,0) else (isnull(Tax,0)-isnull(DiamondTax,0)-isnull(StoneTax,0)) *-1 end) Tax,(case when reciss='I' then (isnull(Amount,0)-isnull(DiamondAmt,0)-isnull(StoneAmt,0))+(isnull(Tax,0)-isnull(DiamondTax,0)-isnull(StoneTax,0)) else ((isnull(Amount,0)-isnull(DiamondAmt,0)-isnull(StoneAmt,0))+(isnull(Tax,0)-isnull(DiamondTax,0)-isnull(StoneTax,0)))*-1 end)  Total,BillType,RecIss,Purity,(case when RecIss='I' then Wastage else -Wastage end) Wastage,(case when RecIss='I' then MakCharge else -MakCharge end) MakCharge,(case when RecIss='I' then HM else -HM end) HM,(case when RecIss='I' then Others else -Others end) Others,(case when RecIss='I' then WasFix else -WasFix end) WasFix,(case when RecIss='I' then WasGm else -WasGm end) WasGm,(case when RecIss='I' then WasPcs else -WasPcs end) WasPcs,(case when RecIss='I' then WasPer else -WasPer end) WasPer,(case when RecIss='I' then McFix else -McFix end) McFix,(case when RecIss='I' then McGm else -McGm end) McGm,(case when RecIss='I' then McPcs else -McPcs end) McPcs,(case when RecIss='I' then McPer else -McPer end) McPer,(case when RecIss='I' then HmFix else -HMFix end) HMFix,(case when RecIss='I' then HMGm else -HMGm end) HMGm,(case when RecIss='I' then HMPcs else -HMPcs end) HMPcs,(case when RecIss='I' then HMPer else -HMPer end) HMPer,GRate,SRate,OpenCloseSet,Null StockQty,Null StockValue from " & conset.PYTranDB & ".Dbo.SALES T where Rdate Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y' "
+            SqlStr = SqlStr & " union all select (Select top 1 OperName from " & conset.MAINDB & ".Dbo.Operator where Oper_Code=T.SalesMan) SalMan,(select top 1 Division from " & conset.MAINDB & ".Dbo.Division where DivisionCode=(Select top 1 DivisionCode from " & conset.MAINDB & ".Dbo.SubProduct where SubCode=T.SubCode)) Division,T.SalesMan,T.SubCode,0 Sno,T.TCusCode,(SELECT TOP 1 CUSNAME FROM " & conset.MAINDB & ".DBO.CUSTOMER WHERE CUSCODE=T.TCUSCODE) PARTYNAME,RDate,TaxPer,(case when RecIss='I' then Discount else -Discount end) Discount,Branch,RecIssno,YearControl,RefNo,EntryPoint,Metal,(select Top 1 SubProName from " & conset.MAINDB & ".Dbo.SubProduct where SubCode=T.SubCode) ItemName,TagId,(case when reciss='I' then Pieces else -Pieces end)  Pieces,(case when reciss='I' then Weight else -Weight end) Weight,(case when reciss='I' then NetWeight else -NetWeight end) NetWeight,Rate,' ' StoneCalc,(case when RecIss='I' then isnull(Amount,0)-isnull(DiamondAmt,0)-isnull(StoneAmt,0) else (isnull(Amount,0)-isnull(DiamondAmt,0)-isnull(StoneAmt,0))*-1 end) Amount,(case when RecIss='I' then isnull(Tax,0)-isnull(DiamondTax,0)-isnull(StoneTax,0) else (isnull(Tax,0)-isnull(DiamondTax,0)-isnull(StoneTax,0)) *-1 end) Tax,(case when reciss='I' then (isnull(Amount,0)-isnull(DiamondAmt,0)-isnull(StoneAmt,0))+(isnull(Tax,0)-isnull(DiamondTax,0)-isnull(StoneTax,0)) else ((isnull(Amount,0)-isnull(DiamondAmt,0)-isnull(StoneAmt,0))+(isnull(Tax,0)-isnull(DiamondTax,0)-isnull(StoneTax,0)))*-1 end)  Total,BillType,RecIss,Purity,(case when RecIss='I' then Wastage else -Wastage end) Wastage,(case when RecIss='I' then MakCharge else -MakCharge end) MakCharge,(case when RecIss='I' then HM else -HM end) HM,(case when RecIss='I' then Others else -Others end) Others,(case when RecIss='I' then WasFix else -WasFix end) WasFix,(case when RecIss='I' then WasGm else -WasGm end) WasGm,(case when RecIss='I' then WasPcs else -WasPcs end) WasPcs,(case when RecIss='I' then WasPer else -WasPer end) WasPer,(case when RecIss='I' then McFix else -McFix end) McFix,(case when RecIss='I' then McGm else -McGm end) McGm,(case when RecIss='I' then McPcs else -McPcs end) McPcs,(case when RecIss='I' then McPer else -McPer end) McPer,(case when RecIss='I' then HmFix else -HMFix end) HMFix,(case when RecIss='I' then HMGm else -HMGm end) HMGm,(case when RecIss='I' then HMPcs else -HMPcs end) HMPcs,(case when RecIss='I' then HMPer else -HMPer end) HMPer,GRate,SRate,OpenCloseSet,Null StockQty,Null StockValue from " & conset.PYTranDB & ".Dbo.SALES T where Rdate Between @FrDate and @ToDate and isnull(T.De,'')<>'Y' "
             SqlStr = SqlStr & " and BillType in('SA','SR','OD','CR') "
-            If Checked(LstMetal, True) <> "" Then SqlStr = SqlStr & " and t.metal in(" & Checked(LstMetal, True) & ") "
-            If Checked(LstProName, False) <> "" Then SqlStr = SqlStr & " and t.Procode in(" & Checked(LstProName, False) & ")"
-            If Checked(LstSubProName, False) <> "" Then SqlStr = SqlStr & " and t.SubCode in(" & Checked(LstSubProName, False) & ")"
+            If Metals <> "" Then SqlStr = SqlStr & " and t.metal in(" & Metals & ") "
+            If Pros <> "" Then SqlStr = SqlStr & " and t.Procode in(" & Pros & ")"
+            If Subs <> "" Then SqlStr = SqlStr & " and t.SubCode in(" & Subs & ")"
             If Trim(CboSize.Text) <> "" And Trim(CboSize.Text) <> "ALL" Then
-                If Val(Trim(Mid(CboSize.Text, InStr(Trim(CboSize.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SizeCode,0)=" & Val(Trim(Mid(CboSize.Text, InStr(Trim(CboSize.Text), "`") + 1)))
+                If Val(Trim(Mid(CboSize.Text, InStr(Trim(CboSize.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SizeCode,0)=@Size"
             End If
             If Trim(CboTagType.Text) <> "" And Trim(CboTagType.Text) <> "ALL" Then
-                If Val(Trim(Mid(CboTagType.Text, InStr(Trim(CboTagType.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.TagType,0)=" & Val(Trim(Mid(CboTagType.Text, InStr(Trim(CboTagType.Text), "`") + 1)))
+                If Val(Trim(Mid(CboTagType.Text, InStr(Trim(CboTagType.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.TagType,0)=@TagType"
             End If
             If Trim(CboDivision.Text) <> "" And Trim(CboDivision.Text) <> "ALL" Then
-                If Val(Trim(Mid(CboDivision.Text, InStr(Trim(CboDivision.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SubCode,0) in(Select SubCode from " & conset.MAINDB & ".dbo.SubProduct where DivisionCode=" & Val(Trim(Mid(CboDivision.Text, InStr(Trim(CboDivision.Text), "`") + 1))) & ") "
+                If Val(Trim(Mid(CboDivision.Text, InStr(Trim(CboDivision.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SubCode,0) in(Select SubCode from " & conset.MAINDB & ".dbo.SubProduct where DivisionCode=@Division) "
             End If
             If Trim(CboDepartment.Text) <> "" And Trim(CboDepartment.Text) <> "ALL" Then
-                If Val(Trim(Mid(CboDepartment.Text, InStr(Trim(CboDepartment.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SubCode,0) in(Select SubCode from " & conset.MAINDB & ".dbo.SubProduct where PDepartmentCode=" & Val(Trim(Mid(CboDepartment.Text, InStr(Trim(CboDepartment.Text), "`") + 1))) & ") "
+                If Val(Trim(Mid(CboDepartment.Text, InStr(Trim(CboDepartment.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SubCode,0) in(Select SubCode from " & conset.MAINDB & ".dbo.SubProduct where PDepartmentCode=@Department) "
             End If
             If Trim(CboSalesMan.Text) <> "" And Trim(CboSalesMan.Text) <> "ALL" Then
-                If Val(Trim(Mid(CboSalesMan.Text, InStr(Trim(CboSalesMan.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SalesMan,0)=" & Val(Trim(Mid(CboSalesMan.Text, InStr(Trim(CboSalesMan.Text), "`") + 1)))
+                If Val(Trim(Mid(CboSalesMan.Text, InStr(Trim(CboSalesMan.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SalesMan,0)=@SalesMan"
             End If
             If Trim(CboPCounter.Text) <> "" And Trim(CboPCounter.Text) <> "ALL" Then
-                If Val(Trim(Mid(CboPCounter.Text, InStr(Trim(CboPCounter.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.Counter,0)=" & Val(Trim(Mid(CboPCounter.Text, InStr(Trim(CboPCounter.Text), "`") + 1)))
+                If Val(Trim(Mid(CboPCounter.Text, InStr(Trim(CboPCounter.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.Counter,0)=@Counter"
             End If
             SqlStr = SqlStr & Branch
 
@@ -151,29 +132,29 @@ Partial Public Class FrmSalesReportWithStockT
         '------------------------Union Stone Transaction--------------------------------
 
         SqlStr = SqlStr & " union all Select (Select top 1 OperName from " & conset.MAINDB & ".Dbo.Operator where Oper_Code=T.SalesMan) SalMan,(select top 1 Division from " & conset.MAINDB & ".Dbo.Division where DivisionCode=(Select top 1 DivisionCode from " & conset.MAINDB & ".Dbo.SubProduct where SubCode=T.SubCode)) Division,T.SalesMan,T.SubCode,0 Sno,T.TCusCode,(SELECT TOP 1 CUSNAME FROM " & conset.MAINDB & ".DBO.CUSTOMER WHERE CUSCODE=T.TCUSCODE) PARTYNAME,RDate,TaxPer,(case when RecIss='I' then Discount else -Discount end) Discount,Branch,RecIssno,YearControl,RefNo,EntryPoint,Metal,(select Top 1 SubProName from " & conset.MAINDB & ".Dbo.SubProduct where SubCode=T.stoneSubCode) ItemName,TagId,(case when RecIss='I' then Pieces else -Pieces end) Pieces," & _
-                    "(case when RecIss='I' then GrsWeight else -GrsWeight end)  Weight,(case when RecIss='I' then GrsWeight else -GrsWeight end)  NetWeight,Rate,StoneCalc,(case when RecIss='I' then Amount else -Amount end) Amount,(case when RecIss='I' then Tax else -Tax end) Tax,(case when RecIss='I' then Total else -Total end) Total,BillType,RecIss,Purity,(case when RecIss='I' then Wastage else -Wastage end) Wastage,(case when RecIss='I' then MakCharge else -MakCharge end) MakCharge,(case when RecIss='I' then HM else -HM end) HM,(case when RecIss='I' then Others else -Others end) Others,(case when RecIss='I' then WasFix else -WasFix end) WasFix,(case when RecIss='I' then WasGm else -WasGm end) WasGm,(case when RecIss='I' then WasPcs else -WasPcs end) WasPcs,(case when RecIss='I' then WasPer else -WasPer end) WasPer,(case when RecIss='I' then McFix else -McFix end) McFix,(case when RecIss='I' then McGm else -McGm end) McGm,(case when RecIss='I' then McPcs else -McPcs end) McPcs,(case when RecIss='I' then McPer else -McPer end) McPer,(case when RecIss='I' then HmFix else -HMFix end) HMFix,(case when RecIss='I' then HMGm else -HMGm end) HMGm,(case when RecIss='I' then HMPcs else -HMPcs end) HMPcs,(case when RecIss='I' then HMPer else -HMPer end) HMPer,GRate,SRate,OpenCloseSet,Null StockQty,Null StockValue from SALESSTONE T where Rdate Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y'  "
+                    "(case when RecIss='I' then GrsWeight else -GrsWeight end)  Weight,(case when RecIss='I' then GrsWeight else -GrsWeight end)  NetWeight,Rate,StoneCalc,(case when RecIss='I' then Amount else -Amount end) Amount,(case when RecIss='I' then Tax else -Tax end) Tax,(case when RecIss='I' then Total else -Total end) Total,BillType,RecIss,Purity,(case when RecIss='I' then Wastage else -Wastage end) Wastage,(case when RecIss='I' then MakCharge else -MakCharge end) MakCharge,(case when RecIss='I' then HM else -HM end) HM,(case when RecIss='I' then Others else -Others end) Others,(case when RecIss='I' then WasFix else -WasFix end) WasFix,(case when RecIss='I' then WasGm else -WasGm end) WasGm,(case when RecIss='I' then WasPcs else -WasPcs end) WasPcs,(case when RecIss='I' then WasPer else -WasPer end) WasPer,(case when RecIss='I' then McFix else -McFix end) McFix,(case when RecIss='I' then McGm else -McGm end) McGm,(case when RecIss='I' then McPcs else -McPcs end) McPcs,(case when RecIss='I' then McPer else -McPer end) McPer,(case when RecIss='I' then HmFix else -HMFix end) HMFix,(case when RecIss='I' then HMGm else -HMGm end) HMGm,(case when RecIss='I' then HMPcs else -HMPcs end) HMPcs,(case when RecIss='I' then HMPer else -HMPer end) HMPer,GRate,SRate,OpenCloseSet,Null StockQty,Null StockValue from SALESSTONE T where Rdate Between @FrDate and @ToDate and isnull(T.De,'')<>'Y'  "
         ' Stone lines from SALESSTONE: ItemName and the product, subproduct, size and tag-type
         ' filters use the stone columns (stoneSubCode, stoneProcode, stSizeCode, stTagType).
         ' Division and department still go through SubCode. Weight and NetWeight both take
         ' GrsWeight, and Amount, Tax and Total are used whole, only sign-adjusted.
         SqlStr = SqlStr & " and BillType in('SA','SR','OD','CR') "
-        If Checked(LstMetal, True) <> "" Then SqlStr = SqlStr & " and t.metal in(" & Checked(LstMetal, True) & ") "
-        If Checked(LstProName, False) <> "" Then SqlStr = SqlStr & " and t.stoneProcode in(" & Checked(LstProName, False) & ")"
-        If Checked(LstSubProName, False) <> "" Then SqlStr = SqlStr & " and t.stoneSubCode in(" & Checked(LstSubProName, False) & ")"
+        If Metals <> "" Then SqlStr = SqlStr & " and t.metal in(" & Metals & ") "
+        If Pros <> "" Then SqlStr = SqlStr & " and t.stoneProcode in(" & Pros & ")"
+        If Subs <> "" Then SqlStr = SqlStr & " and t.stoneSubCode in(" & Subs & ")"
         If Trim(CboSize.Text) <> "" And Trim(CboSize.Text) <> "ALL" Then
-            If Val(Trim(Mid(CboSize.Text, InStr(Trim(CboSize.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.stSizeCode,0)=" & Val(Trim(Mid(CboSize.Text, InStr(Trim(CboSize.Text), "`") + 1)))
+            If Val(Trim(Mid(CboSize.Text, InStr(Trim(CboSize.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.stSizeCode,0)=@Size"
         End If
         If Trim(CboTagType.Text) <> "" And Trim(CboTagType.Text) <> "ALL" Then
-            If Val(Trim(Mid(CboTagType.Text, InStr(Trim(CboTagType.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.stTagType,0)=" & Val(Trim(Mid(CboTagType.Text, InStr(Trim(CboTagType.Text), "`") + 1)))
+            If Val(Trim(Mid(CboTagType.Text, InStr(Trim(CboTagType.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.stTagType,0)=@TagType"
         End If
         If Trim(CboDivision.Text) <> "" And Trim(CboDivision.Text) <> "ALL" Then
-            If Val(Trim(Mid(CboDivision.Text, InStr(Trim(CboDivision.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SubCode,0) in(Select SubCode from " & conset.MAINDB & ".dbo.SubProduct where DivisionCode=" & Val(Trim(Mid(CboDivision.Text, InStr(Trim(CboDivision.Text), "`") + 1))) & ") "
+            If Val(Trim(Mid(CboDivision.Text, InStr(Trim(CboDivision.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SubCode,0) in(Select SubCode from " & conset.MAINDB & ".dbo.SubProduct where DivisionCode=@Division) "
         End If
         If Trim(CboDepartment.Text) <> "" And Trim(CboDepartment.Text) <> "ALL" Then
-            If Val(Trim(Mid(CboDepartment.Text, InStr(Trim(CboDepartment.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SubCode,0) in(Select SubCode from " & conset.MAINDB & ".dbo.SubProduct where PDepartmentCode=" & Val(Trim(Mid(CboDepartment.Text, InStr(Trim(CboDepartment.Text), "`") + 1))) & ") "
+            If Val(Trim(Mid(CboDepartment.Text, InStr(Trim(CboDepartment.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SubCode,0) in(Select SubCode from " & conset.MAINDB & ".dbo.SubProduct where PDepartmentCode=@Department) "
         End If
         If Trim(CboSalesMan.Text) <> "" And Trim(CboSalesMan.Text) <> "ALL" Then
-            If Val(Trim(Mid(CboSalesMan.Text, InStr(Trim(CboSalesMan.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SalesMan,0)=" & Val(Trim(Mid(CboSalesMan.Text, InStr(Trim(CboSalesMan.Text), "`") + 1)))
+            If Val(Trim(Mid(CboSalesMan.Text, InStr(Trim(CboSalesMan.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SalesMan,0)=@SalesMan"
         End If
 
         SqlStr = SqlStr & Branch
@@ -183,25 +164,25 @@ Partial Public Class FrmSalesReportWithStockT
             ' As with the sales parts, the column order must match the first part position for
             ' position.
             SqlStr = SqlStr & " union all Select (Select top 1 OperName from " & conset.MAINDB & ".Dbo.Operator where Oper_Code=T.SalesMan) SalMan,(select top 1 Division from " & conset.MAINDB & ".Dbo.Division where DivisionCode=(Select top 1 DivisionCode from " & conset.MAINDB & ".Dbo.SubProduct where SubCode=T.SubCode)) Division,T.SalesMan,T.SubCode,0 Sno,T.TCusCode,(SELECT TOP 1 CUSNAME FROM " & conset.MAINDB & ".DBO.CUSTOMER WHERE CUSCODE=T.TCUSCODE) PARTYNAME,RDate,TaxPer,(case when RecIss='I' then Discount else -Discount end) Discount,Branch,RecIssno,YearControl,RefNo,EntryPoint,Metal,(select Top 1 SubProName from " & conset.MAINDB & ".Dbo.SubProduct where SubCode=T.stoneSubCode) ItemName,TagId,(case when RecIss='I' then Pieces else -Pieces end) Pieces," & _
-                    "(case when RecIss='I' then GrsWeight else -GrsWeight end)  Weight,(case when RecIss='I' then GrsWeight else -GrsWeight end)  NetWeight,Rate,StoneCalc,(case when RecIss='I' then Amount else -Amount end) Amount,(case when RecIss='I' then Tax else -Tax end) Tax,(case when RecIss='I' then Total else -Total end) Total,BillType,RecIss,Purity,(case when RecIss='I' then Wastage else -Wastage end) Wastage,(case when RecIss='I' then MakCharge else -MakCharge end) MakCharge,(case when RecIss='I' then HM else -HM end) HM,(case when RecIss='I' then Others else -Others end) Others,(case when RecIss='I' then WasFix else -WasFix end) WasFix,(case when RecIss='I' then WasGm else -WasGm end) WasGm,(case when RecIss='I' then WasPcs else -WasPcs end) WasPcs,(case when RecIss='I' then WasPer else -WasPer end) WasPer,(case when RecIss='I' then McFix else -McFix end) McFix,(case when RecIss='I' then McGm else -McGm end) McGm,(case when RecIss='I' then McPcs else -McPcs end) McPcs,(case when RecIss='I' then McPer else -McPer end) McPer,(case when RecIss='I' then HmFix else -HMFix end) HMFix,(case when RecIss='I' then HMGm else -HMGm end) HMGm,(case when RecIss='I' then HMPcs else -HMPcs end) HMPcs,(case when RecIss='I' then HMPer else -HMPer end) HMPer,GRate,SRate,OpenCloseSet,Null StockQty,Null StockValue from " & conset.PYTranDB & ".Dbo.SALESSTONE T where Rdate Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y'  "
+                    "(case when RecIss='I' then GrsWeight else -GrsWeight end)  Weight,(case when RecIss='I' then GrsWeight else -GrsWeight end)  NetWeight,Rate,StoneCalc,(case when RecIss='I' then Amount else -Amount end) Amount,(case when RecIss='I' then Tax else -Tax end) Tax,(case when RecIss='I' then Total else -Total end) Total,BillType,RecIss,Purity,(case when RecIss='I' then Wastage else -Wastage end) Wastage,(case when RecIss='I' then MakCharge else -MakCharge end) MakCharge,(case when RecIss='I' then HM else -HM end) HM,(case when RecIss='I' then Others else -Others end) Others,(case when RecIss='I' then WasFix else -WasFix end) WasFix,(case when RecIss='I' then WasGm else -WasGm end) WasGm,(case when RecIss='I' then WasPcs else -WasPcs end) WasPcs,(case when RecIss='I' then WasPer else -WasPer end) WasPer,(case when RecIss='I' then McFix else -McFix end) McFix,(case when RecIss='I' then McGm else -McGm end) McGm,(case when RecIss='I' then McPcs else -McPcs end) McPcs,(case when RecIss='I' then McPer else -McPer end) McPer,(case when RecIss='I' then HmFix else -HMFix end) HMFix,(case when RecIss='I' then HMGm else -HMGm end) HMGm,(case when RecIss='I' then HMPcs else -HMPcs end) HMPcs,(case when RecIss='I' then HMPer else -HMPer end) HMPer,GRate,SRate,OpenCloseSet,Null StockQty,Null StockValue from " & conset.PYTranDB & ".Dbo.SALESSTONE T where Rdate Between @FrDate and @ToDate and isnull(T.De,'')<>'Y'  "
             SqlStr = SqlStr & " and BillType in('SA','SR','OD','CR') "
-            If Checked(LstMetal, True) <> "" Then SqlStr = SqlStr & " and t.metal in(" & Checked(LstMetal, True) & ") "
-            If Checked(LstProName, False) <> "" Then SqlStr = SqlStr & " and t.stoneProcode in(" & Checked(LstProName, False) & ")"
-            If Checked(LstSubProName, False) <> "" Then SqlStr = SqlStr & " and t.stoneSubCode in(" & Checked(LstSubProName, False) & ")"
+            If Metals <> "" Then SqlStr = SqlStr & " and t.metal in(" & Metals & ") "
+            If Pros <> "" Then SqlStr = SqlStr & " and t.stoneProcode in(" & Pros & ")"
+            If Subs <> "" Then SqlStr = SqlStr & " and t.stoneSubCode in(" & Subs & ")"
             If Trim(CboSize.Text) <> "" And Trim(CboSize.Text) <> "ALL" Then
-                If Val(Trim(Mid(CboSize.Text, InStr(Trim(CboSize.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.stSizeCode,0)=" & Val(Trim(Mid(CboSize.Text, InStr(Trim(CboSize.Text), "`") + 1)))
+                If Val(Trim(Mid(CboSize.Text, InStr(Trim(CboSize.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.stSizeCode,0)=@Size"
             End If
             If Trim(CboTagType.Text) <> "" And Trim(CboTagType.Text) <> "ALL" Then
-                If Val(Trim(Mid(CboTagType.Text, InStr(Trim(CboTagType.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.stTagType,0)=" & Val(Trim(Mid(CboTagType.Text, InStr(Trim(CboTagType.Text), "`") + 1)))
+                If Val(Trim(Mid(CboTagType.Text, InStr(Trim(CboTagType.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.stTagType,0)=@TagType"
             End If
             If Trim(CboDivision.Text) <> "" And Trim(CboDivision.Text) <> "ALL" Then
-                If Val(Trim(Mid(CboDivision.Text, InStr(Trim(CboDivision.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SubCode,0) in(Select SubCode from " & conset.MAINDB & ".dbo.SubProduct where DivisionCode=" & Val(Trim(Mid(CboDivision.Text, InStr(Trim(CboDivision.Text), "`") + 1))) & ") "
+                If Val(Trim(Mid(CboDivision.Text, InStr(Trim(CboDivision.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SubCode,0) in(Select SubCode from " & conset.MAINDB & ".dbo.SubProduct where DivisionCode=@Division) "
             End If
             If Trim(CboDepartment.Text) <> "" And Trim(CboDepartment.Text) <> "ALL" Then
-                If Val(Trim(Mid(CboDepartment.Text, InStr(Trim(CboDepartment.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SubCode,0) in(Select SubCode from " & conset.MAINDB & ".dbo.SubProduct where PDepartmentCode=" & Val(Trim(Mid(CboDepartment.Text, InStr(Trim(CboDepartment.Text), "`") + 1))) & ") "
+                If Val(Trim(Mid(CboDepartment.Text, InStr(Trim(CboDepartment.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SubCode,0) in(Select SubCode from " & conset.MAINDB & ".dbo.SubProduct where PDepartmentCode=@Department) "
             End If
             If Trim(CboSalesMan.Text) <> "" And Trim(CboSalesMan.Text) <> "ALL" Then
-                If Val(Trim(Mid(CboSalesMan.Text, InStr(Trim(CboSalesMan.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SalesMan,0)=" & Val(Trim(Mid(CboSalesMan.Text, InStr(Trim(CboSalesMan.Text), "`") + 1)))
+                If Val(Trim(Mid(CboSalesMan.Text, InStr(Trim(CboSalesMan.Text), "`") + 1))) > 0 Then SqlStr = SqlStr & " and isnull(t.SalesMan,0)=@SalesMan"
             End If
             SqlStr = SqlStr & Branch
         End If
@@ -210,7 +191,7 @@ Partial Public Class FrmSalesReportWithStockT
         ' SELECT INTO fails when the target table already exists, so the previous run's work table
         ' is cleared first. The Node_ID suffix gives each node its own table.
         Call conset.SKCLEAR("SKSALESREP" & Trim(conset.Node_ID), conset.TranCon)
-        Call conset.SKCREATE(SqlStr, conset.TranCon)
+        Call conset.SKRun(SqlStr, conset.TranCon, Values.ToArray())
         ' Every sales row gets Sno 999999 here. Stock rows added below carry Sno 99999, and the
         ' summaries sum sales columns only where Sno is not 99999. That keeps the two kinds of row
         ' apart in one table.
@@ -816,21 +797,4 @@ Partial Public Class FrmSalesReportWithStockT
 
         MyObjectGrid = Nothing
     End Sub
-
-
-    ''' <summary>
-    ''' The codes of the items ticked in one of the screen's lists (each "name`code"), joined for
-    ''' IN(), quoted when text; blank when the first item (ALL) is ticked or none is.
-    ''' </summary>
-    Private Function Checked(ByVal Lst As ListView, ByVal Quoted As Boolean) As String
-        Dim Codes As String = ""
-        If Lst.Items.Count = 0 OrElse Lst.Items(0).Checked Then Return ""
-        For I As Integer = 1 To Lst.Items.Count - 1
-            If Lst.Items(I).Checked Then
-                Dim Code As String = Trim(Mid(Lst.Items(I).Text, InStr(Trim(Lst.Items(I).Text), "`") + 1))
-                Codes &= IIf(Codes = "", "", ",") & IIf(Quoted, "'" & Replace(Code, "'", "''") & "'", CStr(Val(Code)))
-            End If
-        Next
-        Return Codes
-    End Function
 End Class

@@ -5,25 +5,6 @@ Partial Public Class FrmTagedReport
     Dim EntMode As Integer
 
     ''' <summary>
-    ''' The codes checked in a picker ("Name`Code" items, item 0 = ALL), comma separated and
-    ''' quoted when Quote is set; "" when ALL or nothing is checked.
-    ''' </summary>
-    Private Function CheckedCodes(ByVal Lst As ListView, ByVal Quote As Boolean) As String
-        Dim Codes As String = ""
-        For I As Integer = 0 To Lst.Items.Count - 1
-            If Lst.Items(I).Checked = True Then
-                If Trim(Mid(Trim(Lst.Items(I).Text), 1, 10)) = "ALL" Then Return ""
-                If InStr(Lst.Items(I).Text, "`") > 0 Then
-                    Dim Code As String = Trim(Mid(Lst.Items(I).Text, InStr(Lst.Items(I).Text, "`") + 1))
-                    If Trim(Codes) <> "" Then Codes = Codes & ","
-                    Codes = Codes & IIf(Quote, "'" & Replace(Code, "'", "''") & "'", Val(Code))
-                End If
-            End If
-        Next
-        Return Codes
-    End Function
-
-    ''' <summary>
     ''' The tag stock as on the To date: every tag received by then (and from the From date on)
     ''' and not yet issued, of the checked branches, products (the most specific level not on
     ''' ALL decides, as the stock minus screen does it), styles and counters, and the lot, size,
@@ -31,33 +12,28 @@ Partial Public Class FrmTagedReport
     ''' The range-wise view or the tag listing (ViewsSRRA4) is then shown from it.
     ''' </summary>
     Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
-        Dim ToDate As String = Format(DtpToDate.Value, "dd/MMM/yyyy")
-        Dim Filt As String = ""
-        Dim Codes As String = CheckedCodes(CboBranch, False)
-        If Codes <> "" Then Filt = Filt & " and isnull(T.Branch,0) in(" & Codes & ") "
+        Dim Values As New List(Of Object)
+        Dim Filt As String = CheckedIn(Values, "Branch", CboBranch, " and isnull(T.Branch,0) in(", ") ")
         Dim M As String = MAINDB & ".Dbo."
-        If CheckedCodes(LstSubProName, False) <> "" Then
-            Filt = Filt & " and isnull(T.SubCode,0) in(" & CheckedCodes(LstSubProName, False) & ") "
-        ElseIf CheckedCodes(LstProName, False) <> "" Then
-            Filt = Filt & " and isnull(T.SubCode,0) in(select SubCode from " & M & "SubProduct where Procode in(" & CheckedCodes(LstProName, False) & ")) "
-        ElseIf CheckedCodes(LstProductGroup, False) <> "" Then
-            Filt = Filt & " and isnull(T.SubCode,0) in(select SubCode from " & M & "SubProduct where Procode in(select Procode from " & M & "Product where ProductGroupCode in(" & CheckedCodes(LstProductGroup, False) & "))) "
-        ElseIf CheckedCodes(LstStockGroup, False) <> "" Then
-            Filt = Filt & " and isnull(T.SubCode,0) in(select SubCode from " & M & "SubProduct where Procode in(select Procode from " & M & "Product where ProductGroupCode in(select Productgroupcode from " & M & "ProductGroup where StockGroupCode in(" & CheckedCodes(LstStockGroup, False) & ")))) "
-        ElseIf CheckedCodes(LstMetal, True) <> "" Then
-            Filt = Filt & " and isnull(T.SubCode,0) in(select SubCode from " & M & "SubProduct where Procode in(select Procode from " & M & "Product where ProductGroupCode in(select Productgroupcode from " & M & "ProductGroup where StockGroupCode in(select StockGroupCode from " & M & "StockGroup where StockTypeCode in(select StockTypeCode from " & M & "StockType where Metal_Code in(select Metal_Code from " & M & "Metal where MetalCode in(" & CheckedCodes(LstMetal, True) & "))))))) "
-        End If
-        Filt = Filt & Productfilter
-        If CheckedCodes(LstStyle, False) <> "" Then Filt = Filt & " and isnull(T.StyleNo,0) in(" & CheckedCodes(LstStyle, False) & ") "
-        If CheckedCodes(LstPCounter, False) <> "" Then Filt = Filt & " and isnull(T.Counter,0) in(" & CheckedCodes(LstPCounter, False) & ") "
-        If Val(CboLot.Text) <> 0 Then Filt = Filt & " and isnull(T.LotNo,0)=" & Val(CboLot.Text)
-        If Val(SKPickCode(CboSize.Text)) > 0 Then Filt = Filt & " and isnull(T.SizeCode,0)=" & Val(SKPickCode(CboSize.Text))
-        If Val(SKPickCode(CboTagType.Text)) > 0 Then Filt = Filt & " and isnull(T.TagType,0)=" & Val(SKPickCode(CboTagType.Text))
-        If Val(SKPickCode(CmbParty.Text)) > 0 Then Filt = Filt & " and isnull(T.Maker,0)=" & Val(SKPickCode(CmbParty.Text))
+        Dim Level As String = CheckedIn(Values, "Sub", LstSubProName, " and isnull(T.SubCode,0) in(", ") ")
+        If Level = "" Then Level = CheckedIn(Values, "Pro", LstProName, " and isnull(T.SubCode,0) in(select SubCode from " & M & "SubProduct where Procode in(", ")) ")
+        If Level = "" Then Level = CheckedIn(Values, "PGroup", LstProductGroup, " and isnull(T.SubCode,0) in(select SubCode from " & M & "SubProduct where Procode in(select Procode from " & M & "Product where ProductGroupCode in(", "))) ")
+        If Level = "" Then Level = CheckedIn(Values, "SGroup", LstStockGroup, " and isnull(T.SubCode,0) in(select SubCode from " & M & "SubProduct where Procode in(select Procode from " & M & "Product where ProductGroupCode in(select Productgroupcode from " & M & "ProductGroup where StockGroupCode in(", ")))) ")
+        If Level = "" Then Level = CheckedIn(Values, "Metal", LstMetal, " and isnull(T.SubCode,0) in(select SubCode from " & M & "SubProduct where Procode in(select Procode from " & M & "Product where ProductGroupCode in(select Productgroupcode from " & M & "ProductGroup where StockGroupCode in(select StockGroupCode from " & M & "StockGroup where StockTypeCode in(select StockTypeCode from " & M & "StockType where Metal_Code in(select Metal_Code from " & M & "Metal where MetalCode in(", "))))))) ", True)
+        Filt = Filt & Level & Productfilter
+        Filt = Filt & CheckedIn(Values, "Style", LstStyle, " and isnull(T.StyleNo,0) in(", ") ")
+        Filt = Filt & CheckedIn(Values, "Counter", LstPCounter, " and isnull(T.Counter,0) in(", ") ")
+        Values.AddRange({"@Lot", Val(CboLot.Text), "@Size", Val(SKPickCode(CboSize.Text)), "@TagType", Val(SKPickCode(CboTagType.Text)), "@Maker", Val(SKPickCode(CmbParty.Text)),
+                         "@OrderNo", Trim(CboOrderNo.Text), "@Node", Trim(TxtNode_Id.Text), "@FrTag", Val(TxtFrTagNo.Text), "@ToTag", Val(TxtToTagNo.Text),
+                         "@FrDate", DtpFrDate.Value.Date, "@ToDate", DtpToDate.Value.Date, "@AgeDate", DtpAgeAnalize.Value.Date})
+        If Val(CboLot.Text) <> 0 Then Filt = Filt & " and isnull(T.LotNo,0)=@Lot"
+        If Val(SKPickCode(CboSize.Text)) > 0 Then Filt = Filt & " and isnull(T.SizeCode,0)=@Size"
+        If Val(SKPickCode(CboTagType.Text)) > 0 Then Filt = Filt & " and isnull(T.TagType,0)=@TagType"
+        If Val(SKPickCode(CmbParty.Text)) > 0 Then Filt = Filt & " and isnull(T.Maker,0)=@Maker"
         If Trim(CboOrderNo.Text) = "." Then
             Filt = Filt & " and isnull(T.OrderRepairNo,'')<>'' "
         ElseIf Trim(CboOrderNo.Text) <> "" Then
-            Filt = Filt & " and isnull(T.OrderRepairNo,'')='" & Replace(Trim(CboOrderNo.Text), "'", "''") & "' "
+            Filt = Filt & " and isnull(T.OrderRepairNo,'')=@OrderNo "
         End If
         If RadioHUID.Checked = True Then
             Filt = Filt & " and isnull(T.DealerTagID,'')<>'' and isnull(T.DealerTagID,'')<>isnull(T.TagID,'')"
@@ -69,21 +45,21 @@ Partial Public Class FrmTagedReport
         ElseIf RadioNonTaged.Checked = True Then
             Filt = Filt & " and T.SubCode in(select SubCode from " & M & "SubProduct with (nolock) where isnull(Taged,'')<>'Y') "
         End If
-        If Trim(TxtNode_Id.Text) <> "" Then Filt = Filt & " and isnull(T.Node_Id,'')='" & Replace(Trim(TxtNode_Id.Text), "'", "''") & "' "
+        If Trim(TxtNode_Id.Text) <> "" Then Filt = Filt & " and isnull(T.Node_Id,'')=@Node "
         If Val(TxtFrTagNo.Text) > 0 And Val(TxtToTagNo.Text) > 0 Then
-            Filt = Filt & " and isnull(T.TagNo,0) between " & Val(TxtFrTagNo.Text) & " and " & Val(TxtToTagNo.Text)
+            Filt = Filt & " and isnull(T.TagNo,0) between @FrTag and @ToTag"
         ElseIf Val(TxtFrTagNo.Text) > 0 Then
-            Filt = Filt & " and isnull(T.TagNo,0)=" & Val(TxtFrTagNo.Text)
+            Filt = Filt & " and isnull(T.TagNo,0)=@FrTag"
         End If
 
-        Dim Str As String = "select OrderRepairNo,StockDate,RDate PlusDate,DATEDIFF(d,StockDate,'" & ToDate & "') StkAge,DATEDIFF(d,RDate,'" & ToDate & "') PluAge,RDate,TagId,isnull(DealerTagId,'') DealerTagId,"
-        Str = Str & "PWastage,PWasPer PWas,PMaking,PMcgm PMC,PHMfix PHallmark,PHM,CostCode PC,PPurity,PRate,PRG Prg,PurRate,DATEDIFF(d,RDate,'" & Format(DtpAgeAnalize.Value, "dd/MMM/yyyy") & "') AgeDays,"
+        Dim Str As String = "select OrderRepairNo,StockDate,RDate PlusDate,DATEDIFF(d,StockDate,@ToDate) StkAge,DATEDIFF(d,RDate,@ToDate) PluAge,RDate,TagId,isnull(DealerTagId,'') DealerTagId,"
+        Str = Str & "PWastage,PWasPer PWas,PMaking,PMcgm PMC,PHMfix PHallmark,PHM,CostCode PC,PPurity,PRate,PRG Prg,PurRate,DATEDIFF(d,RDate,@AgeDate) AgeDays,"
         Str = Str & "SizeCode,StyleNo StyleCode,Branch,SubCode,Maker,PictPath,Pieces,GrsWeight,NetWeight,DiamondPcs,DiaWtCt,StnWt,StoneAmt,WasPer,WasGm,MCGm McGm,MCFix McFix,RateID,de"
         Str = Str & " into " & RepTranDB & ".Dbo.SKTAGPLUSS" & Trim(Node_ID) & " from Taged T with (nolock) where isnull(T.de,'')<>'Y'"
-        Str = Str & " and T.RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & ToDate & "' and (T.IDate is null or T.IDate>'" & ToDate & "') "
+        Str = Str & " and T.RDate between @FrDate and @ToDate and (T.IDate is null or T.IDate>@ToDate) "
         Str = Str & Filt
         SKCLEAR("SKTAGPLUSS" & Trim(Node_ID), RepTranCon)
-        If SKCREATE(Str, TranCon) = False Then
+        If SKRun(Str, TranCon, Values.ToArray()) = False Then
             MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "J.Doe")
             Exit Sub
         End If

@@ -46,18 +46,6 @@ Partial Public Class Ledgerfrm
         End If
     End Sub
 
-    ''' <summary>Codes after the backtick of the checked items ("" when none is checked).</summary>
-    Private Shared Function CheckedCodes(ByVal Lst As ListView) As String
-        Dim Codes As String = ""
-        For Each it As ListViewItem In Lst.Items
-            If it.Checked AndAlso InStr(it.Text, "`") > 0 Then
-                Dim c As Double = Val(Trim(Mid(it.Text, InStr(Trim(it.Text), "`") + 1)))
-                If c > 0 Then Codes &= IIf(Codes = "", "", ",") & c
-            End If
-        Next
-        Return Codes
-    End Function
-
     ''' <summary>
     ''' Lists the ledger: the opening balance before the from date (with ChkOpening), then every
     ''' row of the period by date, receipts (R) as credit and the rest as debit, each with the
@@ -69,9 +57,8 @@ Partial Public Class Ledgerfrm
         Dim Code As Double = Val(Trim(Mid(Ledger, InStr(Trim(Ledger), "`") + 1)))
         If Code = 0 Then MsgBox("Invalid Ledger") : CmbLedger.Focus() : Exit Sub
         Dim Filter As String = " where isnull(de,'')<>'Y' and CusCode=@Code"
-        Dim Branches As String = CheckedCodes(CboBranch), Projects As String = CheckedCodes(CboProject)
-        If Branches <> "" Then Filter &= " and Branch in(" & Branches & ")"
-        If Projects <> "" Then Filter &= " and isnull(ProjectCode,0) in(" & Projects & ")"
+        Dim Values As New List(Of Object)
+        Filter &= CheckedIn(Values, "Branch", CboBranch, " and Branch in(", ")") & CheckedIn(Values, "Project", CboProject, " and isnull(ProjectCode,0) in(", ")")
         Dim Rows As String = "select RDate,isnull(BillNo,'') BillNo,ltrim(isnull(EntryPoint,'') + ' ' + isnull(Remarks,'')) Particulars,case when RecIss='R' then Amount else 0 end Credit,case when RecIss='R' then 0 else Amount end Debit from "
         Dim Sql As String = "select 0 Sno,RDate,BillNo,Particulars,Credit,Debit from (" & Rows & "Collection" & Filter & " and RDate between @Fr and @To union all " & Rows & "DPurchase" & Filter & " and RDate between @Fr and @To) T"
         If ChkOpening.Checked Then
@@ -89,7 +76,7 @@ Partial Public Class Ledgerfrm
             .Cols(4).Width = 120 : .Cols(5).Width = 120 : .Cols(6).Width = 140
             Try
                 Con.Open()
-                Dim Cmd As New SqlCommand(Sql, Con)
+                Dim Cmd As SqlCommand = SKParams(New SqlCommand(Sql, Con), Values.ToArray())
                 Cmd.Parameters.AddWithValue("@Code", Code)
                 Cmd.Parameters.AddWithValue("@Fr", DtpFrDate.Value.Date)
                 Cmd.Parameters.AddWithValue("@To", DtpToDate.Value.Date)
