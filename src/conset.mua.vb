@@ -26,11 +26,13 @@ Partial Module conset
     End Function
 
     ''' <summary>
-    ''' An in(...) list of the checked codes of a list (numbers, or text with Text), each a
-    ''' parameter @Name0, @Name1... added to Values; "" when none or ALL is checked.
+    ''' The checked codes of a list (numbers, or text with Text) as an in-list of parameters
+    ''' @Name0, @Name1... added to Values, between Head and Tail (" and Branch in(", ")"); ""
+    ''' when none or ALL is checked.
     ''' </summary>
-    Public Function CheckedIn(ByVal Values As List(Of Object), ByVal Name As String, ByVal Lst As ListView, Optional ByVal Text As Boolean = False) As String
-        Return SKInList(Values, Name, CheckedTexts(Lst, False).ConvertAll(Function(C) IIf(Text, C, Val(C))))
+    Public Function CheckedIn(ByVal Values As List(Of Object), ByVal Name As String, ByVal Lst As ListView, ByVal Head As String, ByVal Tail As String, Optional ByVal Text As Boolean = False) As String
+        Dim Names As String = SKInList(Values, Name, CheckedTexts(Lst, False).ConvertAll(Function(C) IIf(Text, C, Val(C))))
+        Return IIf(Names = "", "", Head & Names & Tail)
     End Function
 
     ''' <summary>
