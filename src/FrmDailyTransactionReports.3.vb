@@ -10,25 +10,25 @@ Partial Public Class FrmDailyTransactionReports
     ''' or else one line per kind, and per day with Date Wise; with a total row.
     ''' </summary>
     Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
-        Dim Branches As String = ""
-        For Each It As ListViewItem In CboBranch.Items
-            If It.Checked And InStr(It.Text, "`") > 0 Then Branches = Branches & IIf(Branches = "", "", ",") & Val(Trim(Mid(It.Text, InStr(It.Text, "`") + 1)))
-        Next
+        Dim Values As New List(Of Object)
+        Dim Branches As String = CheckedIn(Values, "Branch", CboBranch, "", "")
         If Branches = "" Then MsgBox("Invalid Branch") : CboBranch.Focus() : Exit Sub
         If DtpFrDate.Value.Date > DtpToDate.Value.Date Then MsgBox("Invalid Date") : DtpFrDate.Focus() : Exit Sub
-        Dim Kinds As String = "'C','R','Q','CH','CR'"
+        Dim Kinds As String() = {"C", "R", "Q", "CH", "CR"}
         Select Case Trim(CboCollType.Text)
-            Case "CASH" : Kinds = "'C'"
-            Case "CARD" : Kinds = "'R'"
-            Case "CHEQUE" : Kinds = "'Q'"
-            Case "CHIT" : Kinds = "'CH'"
-            Case "CREDIT" : Kinds = "'CR'"
+            Case "CASH" : Kinds = {"C"}
+            Case "CARD" : Kinds = {"R"}
+            Case "CHEQUE" : Kinds = {"Q"}
+            Case "CHIT" : Kinds = {"CH"}
+            Case "CREDIT" : Kinds = {"CR"}
         End Select
-        If Not ChkChitCollection.Checked Then Kinds = Replace(Replace(Kinds, ",'CH'", ""), "'CH'", "''")
+        ' Without chit collections CH goes; CHIT alone then looks for a blank kind.
+        If Not ChkChitCollection.Checked Then Kinds = Array.FindAll(Kinds, Function(K) K <> "CH")
+        If Kinds.Length = 0 Then Kinds = {""}
         Dim Rows As String = "", Where As String = " and D.RDate between @FrDate and @ToDate and D.Branch in(" & Branches & ")"
         If ChkSalesBill.Checked Then Rows = Rows & IIf(Rows = "", "", " union all ") & "select 'SALES' Type,D.RDate,D.BillNo,D.TCusCode CusCode,isnull(D.Pieces,0) Pieces," & IIf(ChkSalesNetWeight.Checked, "isnull(D.NetWeight,0)", "isnull(D.Weight,0)") & " Weight,isnull(D.Amount,0)+isnull(D.Tax,0) Amount from Sales D where isnull(D.de,'')<>'Y' and D.RecIss='I'" & Where
         If ChkPurchaseBill.Checked Then Rows = Rows & IIf(Rows = "", "", " union all ") & "select 'PURCHASE' Type,D.RDate,D.BillNo,D.CusCode,isnull(D.Pieces,0) Pieces," & IIf(ChkPurchaseNetWeight.Checked, "isnull(D.NetWeight,0)", "isnull(D.Weight,0)") & " Weight,isnull(D.Amount,0)+isnull(D.Tax,0) Amount from DPurchase D where isnull(D.de,'')<>'Y' and D.RecIss='R'" & Where
-        Rows = Rows & IIf(Rows = "", "", " union all ") & "select 'COLLECTION '+isnull(D.Flag,'') Type,D.RDate,D.BillNo,case when isnull(D.TCusCode,0)=0 then D.CusCode else D.TCusCode end CusCode,0 Pieces,0 Weight,case when D.RecIss='R' then D.Amount else -D.Amount end Amount from Collection D where isnull(D.de,'')<>'Y' and isnull(D.Flag,'') in(" & Kinds & ")" & Where
+        Rows = Rows & IIf(Rows = "", "", " union all ") & "select 'COLLECTION '+isnull(D.Flag,'') Type,D.RDate,D.BillNo,case when isnull(D.TCusCode,0)=0 then D.CusCode else D.TCusCode end CusCode,0 Pieces,0 Weight,case when D.RecIss='R' then D.Amount else -D.Amount end Amount from Collection D where isnull(D.de,'')<>'Y' and isnull(D.Flag,'') in(" & SKInList(Values, "Kind", Kinds) & ")" & Where
         Dim Sql As String
         If ChkDetails.Checked Then
             Sql = "select X.Type,convert(varchar,X.RDate,103) Dates,X.BillNo,(select top 1 CusName from " & MAINDB & ".Dbo.Customer where CusCode=X.CusCode) Party,sum(X.Pieces) Pieces,sum(X.Weight) Weight,sum(X.Amount) Amount from (" & Rows & ") X group by X.Type,X.RDate,X.BillNo,X.CusCode order by X.Type,X.RDate,X.BillNo"
@@ -38,6 +38,7 @@ Partial Public Class FrmDailyTransactionReports
         Dim Table As New DataTable
         Using Con As New SqlConnection(TranStr)
             Dim Da As New SqlDataAdapter(Sql, Con)
+            SKParams(Da.SelectCommand, Values.ToArray())
             Da.SelectCommand.Parameters.AddWithValue("@FrDate", DtpFrDate.Value.Date)
             Da.SelectCommand.Parameters.AddWithValue("@ToDate", DtpToDate.Value.Date)
             Da.Fill(Table)

@@ -56,14 +56,8 @@ Partial Public Class FrmDayAbstruct
     ''' </summary>
     Private Sub NewView()
         If Val(frmSKSUNMAIN.lblusercode.Text) = 0 Then MsgBox("Invalid Login Kindly Re_Login") : Exit Sub
-        Dim Branches As String = ""
-        For X As Integer = 0 To CboBranch.Items.Count - 1
-            If CboBranch.Items(X).Checked Then
-                If Branches <> "" Then Branches &= ","
-                Branches &= Val(Trim(Mid(CboBranch.Items(X).Text, InStr(Trim(CboBranch.Items(X).Text), "`") + 1)))
-            End If
-        Next
-        Dim Where As String = " where isnull(D.de,'')<>'Y' and D.RDate between @Fr and @To" & IIf(Branches = "", "", " and D.Branch in(" & Branches & ")")
+        Dim Values As New List(Of Object)
+        Dim Where As String = " where isnull(D.de,'')<>'Y' and D.RDate between @Fr and @To" & CheckedIn(Values, "Branch", CboBranch, " and D.Branch in(", ")")
         Dim BranchCol As String = IIf(ChkCollectionBranch.Checked, "(select top 1 Branch from " & MAINDB & ".Dbo.Branch with (nolock) where BranchCode=D.Branch)", "''")
         Dim Sql As New System.Text.StringBuilder
         If Not ChkCollectionOnly.Checked Then
@@ -85,7 +79,7 @@ Partial Public Class FrmDayAbstruct
             .Item(0, 0) = "Branch" : .Item(0, 1) = "Particulars" : .Item(0, 2) = "Receipt" : .Item(0, 3) = "Payment" : .Item(0, 4) = "Balance"
             Try
                 Con.Open()
-                Dim Cmd As New SqlCommand(Sql.ToString, Con)
+                Dim Cmd As SqlCommand = SKParams(New SqlCommand(Sql.ToString, Con), Values.ToArray())
                 Cmd.Parameters.AddWithValue("@Fr", DtpFrDate.Value.Date)
                 Cmd.Parameters.AddWithValue("@To", DtpToDate.Value.Date)
                 Dim Rd As SqlDataReader = Cmd.ExecuteReader()

@@ -15,27 +15,22 @@ Partial Public Class FrmFinalAc
     ''' checked, or else the manual opening and closing stock.
     ''' </summary>
     Private Sub CmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdOk.Click, Button2.Click
-        Dim Branches As String = "", Projects As String = ""
-        For Each It As ListViewItem In CboBranch.Items
-            If It.Checked And InStr(It.Text, "`") > 0 Then Branches = Branches & IIf(Branches = "", "", ",") & Val(Trim(Mid(It.Text, InStr(It.Text, "`") + 1)))
-        Next
-        For Each It As ListViewItem In CboProject.Items
-            If (It.Checked Or CboProject.Items(0).Checked) And InStr(It.Text, "`") > 0 Then Projects = Projects & IIf(Projects = "", "", ",") & Val(Trim(Mid(It.Text, InStr(It.Text, "`") + 1)))
-        Next
-        If Branches = "" Then MsgBox("Invalid Branch") : Exit Sub
-        If Projects = "" Then MsgBox("Invalid Project") : Exit Sub
+        Dim Branches As List(Of Double) = CheckedTexts(CboBranch, False).ConvertAll(Function(C) Val(C)), Projects As List(Of Integer) = CheckedCodes(CboProject)
+        If Branches.Count = 0 Then MsgBox("Invalid Branch") : Exit Sub
+        If Projects.Count = 0 Then MsgBox("Invalid Project") : Exit Sub
         If DtpFrDate.Value.Date > DtpToDate.Value.Date Then MsgBox("Invalid Date") : Exit Sub
         LblProcess.Text = "Processing" : LblProcess.Refresh()
 
         Dim Trading As New List(Of Object()), PL As New List(Of Object()), Sheet As New List(Of Object())
-        Dim Filter As String = " and D.Branch in(" & Branches & ") and isnull(D.ProjectCode,0) in(" & Projects & ")"
+        Dim Values As New List(Of Object)
+        Dim Filter As String = " and D.Branch in(" & SKInList(Values, "Branch", Branches) & ") and isnull(D.ProjectCode,0) in(" & SKInList(Values, "Project", Projects) & ")"
         Dim Sql As String = "select A.CusCode,(select top 1 CusName from " & MAINDB & ".Dbo.Customer where CusCode=A.CusCode) CusName,isnull(A.AcSubGroup,'') AcSubGroup,sum(D.Amt) Bal from (" &
             "select CusCode,case when RecIss='I' then Amount else -Amount end Amt,Branch,ProjectCode from Collection D where isnull(D.de,'')<>'Y' and D.RDate<=@ToDate" & IIf(chkbetweendateonly.Checked, " and D.RDate>=@FrDate", "") & Filter
         If Not chkbetweendateonly.Checked Then Sql = Sql & " union all select CusCode,case when RecIss='I' then Amount else -Amount end Amt,Branch,ProjectCode from OpeningBal D where isnull(D.de,'')<>'Y'" & Filter
         Sql = Sql & ") D inner join AcHeadMaster A on A.CusCode=D.CusCode and isnull(A.de,'')<>'Y' group by A.CusCode,A.AcSubGroup having sum(D.Amt)<>0 order by AcSubGroup,CusName"
         Using Con As New SqlConnection(TranStr)
             Con.Open()
-            Dim Cmd As New SqlCommand(Sql, Con)
+            Dim Cmd As SqlCommand = SKParams(New SqlCommand(Sql, Con), Values.ToArray())
             Cmd.Parameters.AddWithValue("@FrDate", DtpFrDate.Value.Date)
             Cmd.Parameters.AddWithValue("@ToDate", DtpToDate.Value.Date)
             Dim Rd As SqlDataReader = Cmd.ExecuteReader()
@@ -59,7 +54,8 @@ Partial Public Class FrmFinalAc
         ' Stock: {particulars, amount} for the opening (left) and closing (right) sides.
         Dim Opening As New List(Of Object()), Closing As New List(Of Object())
         If ChkStock.Checked Then
-            Stocks(" and T.Branch in(" & Branches & ")")
+            ' Stocks takes its filter as SQL text alone: the branch codes go in as numbers.
+            Stocks(" and T.Branch in(" & String.Join(",", Branches) & ")")
             StockValue("Ope", Opening)
             StockValue("Clo", Closing)
         Else
