@@ -12,7 +12,7 @@ Partial Public Class FrmDateChange
 
     ''' <summary>The project's business day now.</summary>
     Private Sub CboProject_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboProject.SelectedIndexChanged, CboProject.TextChanged
-        Dim Rs As SqlDataReader = SKDATA("Select Max(CurDate) Dates from DateSession where projectcode=" & Val(Mid(CboProject.Text, InStr(CboProject.Text, "`") + 1)), TranCon)
+        Dim Rs As SqlDataReader = SKReader("Select Max(CurDate) Dates from DateSession where projectcode=@Project", TranCon, "@Project", Val(Mid(CboProject.Text, InStr(CboProject.Text, "`") + 1)))
         If Rs.Read AndAlso Trim(Rs("Dates") & "") <> "" Then DtpCurDate.Value = Rs("Dates")
         Rs.Close()
     End Sub

@@ -81,7 +81,7 @@ Partial Public Class FrmDeleteTransactions
     ''' </summary>
     Private Sub DATADELETE()
         Dim CompCode As String = "", ServerName As String = ""
-        Dim rs As SqlDataReader = conset.SKDATA("Select * from .dbo.Branch with (nolock) where BranchCode=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), conset.MainCon)
+        Dim rs As SqlDataReader = conset.SKReader("Select * from .dbo.Branch with (nolock) where BranchCode=@Branch", conset.MainCon, "@Branch", Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))))
         If rs.Read Then CompCode = Trim(rs("CompCode") & "") : ServerName = Trim(rs("ServerName") & "")
         rs.Close()
         If Trim(CompCode) = "" Then MsgBox("Transaction DataBase Not Found", MsgBoxStyle.OkOnly) : Exit Sub

@@ -19,7 +19,7 @@ Public Class FrmProductGroup
 
     Private Sub cmdView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdView.Click
         Dim Parent As Double = MasterParent("StockGroup", "StockGroupCode", "StockGroup", CboStockGroupV.Text)
-        MasterView(Msf, "Select 0 SNo,ProductGroup,ProductGroupCode Code,ProductGroupName,Active from ProductGroup where isnull(Active,'')<>'N'" & IIf(Parent = 0, "", " and StockGroupCode=" & Parent) & " order by ProductGroup")
+        MasterView(Msf, "Select 0 SNo,ProductGroup,ProductGroupCode Code,ProductGroupName,Active from ProductGroup where isnull(Active,'')<>'N'" & IIf(Parent = 0, "", " and StockGroupCode=@Parent") & " order by ProductGroup", "@Parent", Parent)
     End Sub
 
     Public Sub cmdAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdAdd.Click

@@ -28,7 +28,7 @@ Public Class FrmProductSubGroup
 
     Public Sub RadioModify_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioModify.Click
         Dim Group As Double = MasterParent("ProductGroup", "ProductGroupCode", "ProductGroup", TxtProductSubGroupV.Text)
-        MasterView(MsfView, "Select 0 SNo,ProName,ProCode Code,ProCode,ShName,(select top 1 ProductGroup from ProductGroup G where G.ProductGroupCode=P.ProductGroupCode) ProductGroup,Category,(select top 1 Counter from PCounter C where C.CounterCode=P.PCounter) Counter,Purity,TagPre from Product P where isnull(Active,'')<>'N'" & IIf(Group = 0, "", " and ProductGroupCode=" & Group) & " order by ProName")
+        MasterView(MsfView, "Select 0 SNo,ProName,ProCode Code,ProCode,ShName,(select top 1 ProductGroup from ProductGroup G where G.ProductGroupCode=P.ProductGroupCode) ProductGroup,Category,(select top 1 Counter from PCounter C where C.CounterCode=P.PCounter) Counter,Purity,TagPre from Product P where isnull(Active,'')<>'N'" & IIf(Group = 0, "", " and ProductGroupCode=@Group") & " order by ProName", "@Group", Group)
         MsfView.Focus()
     End Sub
 

@@ -58,17 +58,17 @@ Partial Public Class FrmSalesReportSalesManWise
         ' These company codes see only the branches listed in the MULTYBRANCHCODE parameter. If
         ' that parameter is blank, they see only the default branch.
         If UCase(Trim(conset.compcode)) = "SRR95" Or UCase(Trim(conset.compcode)) = "SRR96" Or UCase(Trim(conset.compcode)) = "SRR97" Or UCase(Trim(conset.compcode)) = "SRRAJ" Or UCase(Trim(conset.compcode)) = "SRRAS" Or UCase(Trim(conset.compcode)) = "SRR99" Or UCase(Trim(conset.compcode)) = "SRRAA" Or UCase(Trim(conset.compcode)) = "SRR09" Or UCase(Trim(conset.compcode)) = "SRR13" Or UCase(Trim(conset.compcode)) = "SRR14" Or UCase(Trim(conset.compcode)) = "SRR15" Or UCase(Trim(conset.compcode)) = "SRR16" Or UCase(Trim(conset.compcode)) = "SRR17" Or UCase(Trim(conset.compcode)) = "SRR18" Or UCase(Trim(conset.compcode)) = "SRR19" Or UCase(Trim(conset.compcode)) = "SRR20" Or UCase(Trim(conset.compcode)) = "SRR21" Or UCase(Trim(conset.compcode)) = "SRR22" Or UCase(Trim(conset.compcode)) = "SRR23" Or UCase(Trim(conset.compcode)) = "SRR72" Or UCase(Trim(conset.compcode)) = "SRRAT" Then
-            CboBranch = conset.FillListView(CboBranch, 550, "Select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(active,'')<>'N' and BranchCode in(" & IIf(Trim(conset.SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText")) = "", Val(conset.DefaultBranch), Trim(conset.SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText"))) & ") ", conset.MainCon, "")
+            Dim Multy As String = Trim(conset.SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText")), Codes As New List(Of Object)
+            Dim InList As String = conset.SKInList(Codes, "Branch", IIf(Multy = "", {Val(conset.DefaultBranch)}, Array.ConvertAll(Split(Multy, ","), Function(B) Val(B))))
+            CboBranch = conset.SKFillList(CboBranch, 550, "Select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(active,'')<>'N' and BranchCode in(" & InList & ") ", conset.MainCon, "", Codes.ToArray())
         ElseIf UCase(Trim(conset.compcode)) = "SRR18" Then
-            CboBranch = conset.FillListView(CboBranch, 550, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select BranchCode from .dbo.Branch with (nolock) where compcode='" & Replace(Trim(conset.compcode), "'", "''") & "')", conset.MainCon, "")
+            CboBranch = conset.SKFillList(CboBranch, 550, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select BranchCode from .dbo.Branch with (nolock) where compcode=@CompCode)", conset.MainCon, "", "@CompCode", Trim(conset.compcode))
         Else
             ' Outside head office, the list holds just the active branch tied to the current
             ' company code. Head office sees every active branch.
             If conset.HeadOffice = False Then
 
-                ' Doubling single quotes keeps a company code that contains an apostrophe inside
-                ' the SQL string literal.
-                CboBranch = conset.FillListView(CboBranch, 550, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select BranchCode from .dbo.Branch with (nolock) where compcode='" & Replace(Trim(conset.compcode), "'", "''") & "')", conset.MainCon, "")
+                CboBranch = conset.SKFillList(CboBranch, 550, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select BranchCode from .dbo.Branch with (nolock) where compcode=@CompCode)", conset.MainCon, "", "@CompCode", Trim(conset.compcode))
             Else
                 CboBranch = conset.FillListView(CboBranch, 550, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' ", conset.MainCon, "")
             End If

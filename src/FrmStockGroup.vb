@@ -19,7 +19,7 @@ Public Class FrmStockGroup
 
     Private Sub cmdView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdView.Click
         Dim Parent As Double = MasterParent("StockType", "StockTypeCode", "StockType", CboStockTypeV.Text)
-        MasterView(Msf, "Select 0 SNo,StockGroup,StockGroupCode Code,Active from StockGroup where isnull(Active,'')<>'N'" & IIf(Parent = 0, "", " and StockTypeCode=" & Parent) & " order by StockGroup")
+        MasterView(Msf, "Select 0 SNo,StockGroup,StockGroupCode Code,Active from StockGroup where isnull(Active,'')<>'N'" & IIf(Parent = 0, "", " and StockTypeCode=@Parent") & " order by StockGroup", "@Parent", Parent)
     End Sub
 
     Public Sub cmdAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdAdd.Click

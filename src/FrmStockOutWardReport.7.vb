@@ -50,9 +50,10 @@ Partial Public Class FrmStockOutWardReport
             CmdView.Enabled = True
             ' Lists only lots that have at least one tag received between the two picked dates,
             ' both ends included. A null de counts as not 'Y', and both the tag rows and the lot
-            ' row must pass that test. The dates are sent as dd/MMM/yyyy text, and CboLot is
-            ' replaced by whatever FillComboBox returns.
-            CboLot = conset.FillComboBox(CboLot, "Select LotNo Name,Null Code From Lot where lotno in(Select Distinct LotNo from Taged where RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and  '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(de,'') <>'Y')  and isnull(de,'') <>'Y' order by LotNo", conset.TranCon, "ALL")
+            ' row must pass that test. The dates go in as the pickers' dates, and CboLot is
+            ' replaced by whatever SKFillCombo returns.
+            CboLot = conset.SKFillCombo(CboLot, "Select LotNo Name,Null Code From Lot where lotno in(Select Distinct LotNo from Taged where RDate between @FrDate and @ToDate and isnull(de,'') <>'Y')  and isnull(de,'') <>'Y' order by LotNo", conset.TranCon, "ALL",
+                                        "@FrDate", DtpFrDate.Value.Date, "@ToDate", DtpToDate.Value.Date)
             CboLot.Focus()
         End If
     End Sub

@@ -19,7 +19,7 @@ Public Class FrmStockType
 
     Private Sub cmdView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdView.Click
         Dim Parent As Double = MasterParent("Metal", "Metal_Code", "MetalName", CboMetalV.Text)
-        MasterView(Msf, "Select 0 SNo,StockType,StockTypeCode Code,Purity,StockTypeOrder,Purchase,Active from StockType where isnull(Active,'')<>'N'" & IIf(Parent = 0, "", " and Metal_Code=" & Parent) & " order by StockTypeOrder,StockType")
+        MasterView(Msf, "Select 0 SNo,StockType,StockTypeCode Code,Purity,StockTypeOrder,Purchase,Active from StockType where isnull(Active,'')<>'N'" & IIf(Parent = 0, "", " and Metal_Code=@Parent") & " order by StockTypeOrder,StockType", "@Parent", Parent)
     End Sub
 
     Public Sub cmdAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdAdd.Click

@@ -38,11 +38,12 @@ Partial Public Class FrmTagedPlusReport
             FrameHUID.Enabled = False
             RadioHUIDAll.Checked = True
         End If
-        Dim BranchSql As String = IIf(Val(Trim(conset.SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) = 0, "select Branch Name,BranchCode Code from Branch with (nolock) where isnull(active,'')<>'N' order by Branch", "select Branch Name,BranchCode Code,1 Rno from Branch with (nolock) where isnull(active,'')<>'N' and branchcode in(" & Val(Trim(conset.SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") union select Branch Name,BranchCode Code,2 Rno from Branch with (nolock) where isnull(active,'')<>'N' and branchcode not in(" & Val(Trim(conset.SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") order by rno")
+        Dim DefBranch As Double = Val(Trim(conset.SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG")))
+        Dim BranchSql As String = IIf(DefBranch = 0, "select Branch Name,BranchCode Code from Branch with (nolock) where isnull(active,'')<>'N' order by Branch", "select Branch Name,BranchCode Code,1 Rno from Branch with (nolock) where isnull(active,'')<>'N' and branchcode in(@DefBranch) union select Branch Name,BranchCode Code,2 Rno from Branch with (nolock) where isnull(active,'')<>'N' and branchcode not in(@DefBranch) order by rno")
         LstMetal = conset.FillListView(LstMetal, 125, "select MetalName Name,MetalCode Code from Metal with (nolock) where isnull(active,'')<>'N' order by Name", conset.MainCon, "ALL")
-        CboBranch = conset.FillListView(CboBranch, 550, BranchSql, conset.MainCon, "")
-        CboBranchFrom = conset.FillListView(CboBranchFrom, 550, BranchSql, conset.MainCon, "")
-        CboStockBranchTo = conset.FillListView(CboStockBranchTo, 550, BranchSql, conset.MainCon, "")
+        CboBranch = conset.SKFillList(CboBranch, 550, BranchSql, conset.MainCon, "", "@DefBranch", DefBranch)
+        CboBranchFrom = conset.SKFillList(CboBranchFrom, 550, BranchSql, conset.MainCon, "", "@DefBranch", DefBranch)
+        CboStockBranchTo = conset.SKFillList(CboStockBranchTo, 550, BranchSql, conset.MainCon, "", "@DefBranch", DefBranch)
         CboPCounter = conset.FillComboBox(CboPCounter, "select StockGroup Name,StockGroupCode Code from StockGroup with (nolock) where isnull(active,'')<>'N' order by StockGroup", conset.MainCon, "")
         CboTagType = conset.FillComboBox(CboTagType, "select Type Name,TagTypeCode Code from TagType with (nolock) where isnull(active,'')<>'N' order by Type", conset.MainCon, "")
         CboSize = conset.FillComboBox(CboSize, "select SizeName Name,sizeCode Code from SizeMaster with (nolock) where isnull(active,'')<>'N' order by SizeName", conset.MainCon, "")

@@ -17,6 +17,8 @@ Partial Public Class FrmTreeViewReports
             End If
         End If
         Dim tem As String = ""
+        Dim Values As Object() = {"@FrDate", DtpFrDate.Value.Date, "@ToDate", DtpToDate.Value.Date, "@FrWt", Val(TxtFrWt.Text), "@ToWt", Val(TxtToWt.Text), "@Branch", Trim(CboBranch.Text),
+                                  "@Smith", Val(Trim(Mid(CboSmith.Text, InStr(Trim(CboSmith.Text), "`") + 1))), "@Size", Trim(CboSize.Text), "@Node", Val(NodeCodes)}
         For I As Integer = 0 To IIf(Trim(estcode) <> "", 1, 0)
             If Trim(tem) <> "" Then tem = tem & " union all "
             tem = tem & " select Branch,(select top 1 StockGroupCode from " & conset.MAINDB & ".Dbo.ProductGroup where ProductGroupCode="
@@ -25,39 +27,39 @@ Partial Public Class FrmTreeViewReports
             tem = tem & "(select top 1 SubShName from " & conset.MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) SubProductName,"
             tem = tem & "SubCode,sum(Pieces) Qty,sum(GrsWeight) GrossWt,sum(NetWeight) NetWt "
             tem = tem & IIf(I = 0, " into  " & conset.RepTranDB & ".Dbo.SKSalSecSum" & Trim(conset.Node_ID) & " ", "") & " from " & IIf(I = 1, estcode, "") & "Taged D "
-            tem = tem & " where isnull(de,'')<>'Y' and RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
+            tem = tem & " where isnull(de,'')<>'Y' and RDate between @FrDate and @ToDate "
             If Val(TxtToWt.Text) <> 0 Then
-                tem = tem & " and isnull(" & IIf(RadioNetWt.Checked = True, "NetWeight", "GrsWeight") & ",0) between " & Val(TxtFrWt.Text) & " and " & Val(TxtToWt.Text)
+                tem = tem & " and isnull(" & IIf(RadioNetWt.Checked = True, "NetWeight", "GrsWeight") & ",0) between @FrWt and @ToWt"
             End If
             If (Trim(CboBranch.Text) <> "") And (Trim(CboBranch.Text) <> "ALL") Then
-                tem = tem & " and isnull(D.Branch,0)=(Select Top 1 BranchCode from " & conset.MAINDB & ".Dbo.Branch where Branch='" & Replace(Trim(CboBranch.Text), "'", "''") & "') "
+                tem = tem & " and isnull(D.Branch,0)=(Select Top 1 BranchCode from " & conset.MAINDB & ".Dbo.Branch where Branch=@Branch) "
             End If
             If (Trim(CboSmith.Text) <> "") And (Trim(CboSmith.Text) <> "ALL") Then
                 If Val(Trim(Mid(CboSmith.Text, InStr(Trim(CboSmith.Text), "`") + 1))) > 0 Then
-                    tem = tem & " and isnull(D.Maker,0)=" & Val(Trim(Mid(CboSmith.Text, InStr(Trim(CboSmith.Text), "`") + 1)))
+                    tem = tem & " and isnull(D.Maker,0)=@Smith"
                 End If
             End If
             If (Trim(CboSize.Text) <> "") And (Trim(CboSize.Text) <> "ALL") Then
-                tem = tem & " and isnull(D.SizeCode,0)=(select top 1 SizeCode from " & conset.MAINDB & ".Dbo.SizeMaster where SizeName='" & Replace(Trim(CboSize.Text), "'", "''") & "') "
+                tem = tem & " and isnull(D.SizeCode,0)=(select top 1 SizeCode from " & conset.MAINDB & ".Dbo.SizeMaster where SizeName=@Size) "
             End If
             Dim SubOf As String = " and isnull(D.SubCode,0) in(Select SubCode from " & conset.MAINDB & ".Dbo.SubProduct where Procode in(select procode from " & conset.MAINDB & ".Dbo.Product where ProductgroupCode in(select ProductgroupCode from " & conset.MAINDB & ".Dbo.ProductGroup where "
             If UCase(Trim(NodeTable)) = "METAL" Then
-                tem = tem & SubOf & "StockGroupCode in(select StockGroupCode from " & conset.MAINDB & ".Dbo.StockGroup where StockTypeCode in(select StockTypeCode from " & conset.MAINDB & ".Dbo.StockType where Metal_Code=" & Val(NodeCodes) & "))))) "
+                tem = tem & SubOf & "StockGroupCode in(select StockGroupCode from " & conset.MAINDB & ".Dbo.StockGroup where StockTypeCode in(select StockTypeCode from " & conset.MAINDB & ".Dbo.StockType where Metal_Code=@Node))))) "
             ElseIf UCase(Trim(NodeTable)) = "STOCKTYPE" Then
-                tem = tem & SubOf & "StockGroupCode in(select StockGroupCode from " & conset.MAINDB & ".Dbo.StockGroup where StockTypeCode =" & Val(NodeCodes) & ")))) "
+                tem = tem & SubOf & "StockGroupCode in(select StockGroupCode from " & conset.MAINDB & ".Dbo.StockGroup where StockTypeCode =@Node)))) "
             ElseIf UCase(Trim(NodeTable)) = "STOCKGROUP" Then
-                tem = tem & SubOf & "StockGroupCode=" & Val(NodeCodes) & "))) "
+                tem = tem & SubOf & "StockGroupCode=@Node))) "
             ElseIf UCase(Trim(NodeTable)) = "PRODUCTGROUP" Then
-                tem = tem & " and isnull(D.SubCode,0) in(Select SubCode from " & conset.MAINDB & ".Dbo.SubProduct where Procode in(select procode from " & conset.MAINDB & ".Dbo.Product where ProductgroupCode=" & Val(NodeCodes) & ")) "
+                tem = tem & " and isnull(D.SubCode,0) in(Select SubCode from " & conset.MAINDB & ".Dbo.SubProduct where Procode in(select procode from " & conset.MAINDB & ".Dbo.Product where ProductgroupCode=@Node)) "
             ElseIf UCase(Trim(NodeTable)) = "PRODUCTSUBGROUP" Then
-                tem = tem & " and isnull(D.SubCode,0) in(Select SubCode from " & conset.MAINDB & ".Dbo.SubProduct where Procode=" & Val(NodeCodes) & ") "
+                tem = tem & " and isnull(D.SubCode,0) in(Select SubCode from " & conset.MAINDB & ".Dbo.SubProduct where Procode=@Node) "
             ElseIf UCase(Trim(NodeTable)) = "PRODUCT" Then
-                tem = tem & " and isnull(D.SubCode,0)=" & Val(NodeCodes) & " "
+                tem = tem & " and isnull(D.SubCode,0)=@Node "
             End If
             tem = tem & " group by SubCode,Branch "
         Next I
         conset.SKCLEAR("SKSalSecSum" & Trim(conset.Node_ID), conset.RepTranCon)
-        conset.SKCREATE(tem, conset.TranCon)
+        conset.SKRun(tem, conset.TranCon, Values)
 
         tem = "select (select top 1 Branch from " & conset.MAINDB & ".Dbo.Branch where BranchCode=D.Branch) BranchName,"
         tem = tem & "(select top 1 MetalName from " & conset.MAINDB & ".Dbo.Metal where Metal_code=(select top 1 Metal_code from " & conset.MAINDB & ".Dbo.StockType where StockTypeCode=(select top 1 StockTypeCode from " & conset.MAINDB & ".Dbo.StockGroup where StockGroupCode=D.StockGroupCode))) Metal,"

@@ -29,7 +29,7 @@ Partial Public Class RepBranchIssueReport
         CboPart.Items.Clear()
         For Each Table As String In Parts()
             ' A part the run did not build is left out.
-            Dim Rd As SqlDataReader = SKDATA("select count(*) Cnt from INFORMATION_SCHEMA.TABLES where TABLE_NAME='" & Replace(Table, "'", "''") & "'", RepTranCon)
+            Dim Rd As SqlDataReader = SKReader("select count(*) Cnt from INFORMATION_SCHEMA.TABLES where TABLE_NAME=@Table", RepTranCon, "@Table", Table)
             If Rd.Read AndAlso Val(Rd.Item("Cnt") & "") > 0 Then CboPart.Items.Add(Table)
             Rd.Close()
         Next
