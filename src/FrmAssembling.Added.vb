@@ -31,25 +31,25 @@ Partial Public Class FrmAssembling
         Connect.Open()
         TRANS = Connect.BeginTransaction
         I = 1
-        Dim Cmd As New SqlCommand("Update Bcontrol set AssemblyNo=" & AssNo & ",RefNo=" & RefNo, Connect, TRANS)
+        Dim Cmd As New SqlCommand("Update Bcontrol set AssemblyNo=@AssNo,RefNo=@RefNo", Connect, TRANS)
+        Cmd.Parameters.AddWithValue("@AssNo", AssNo)
+        Cmd.Parameters.AddWithValue("@RefNo", RefNo)
         Cmd.ExecuteNonQuery()
-        With Cmd.Parameters
-            .AddWithValue("@SettBillNo", "AS" & Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)) & AssNo & "-" & YrCont & Branch)
-            .AddWithValue("@YearControl", YrCont)
-            .AddWithValue("@RDate", Format(DtpBillDate.Value, "dd/MMM/yyyy"))
-            .AddWithValue("@Metal", MetalCode)
-        End With
-        Dim Sett As String = "de,Entrypoint,RDate,Branch,IssBranch,CusCode,SettBillNo,SettRecIssNo,SettRefNo,SettYearControl,SettBranch"
-        Dim SettValues As String = "'N','ASSEMBLING',@RDate," & Branch & "," & IssBranch & "," & Smith & ",@SettBillNo," & AssNo & "," & RefNo & ",@YearControl," & Branch
+        Dim SettBillNo As String = "AS" & Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)) & AssNo & "-" & YrCont & Branch
+        Dim RDate As String = Format(DtpBillDate.Value, "dd/MMM/yyyy")
+        Dim Sett As New Dictionary(Of String, Object) From {{"de", "N"}, {"Entrypoint", "ASSEMBLING"}, {"RDate", RDate}, {"Branch", Branch}, {"IssBranch", IssBranch}, {"CusCode", Smith},
+            {"SettBillNo", SettBillNo}, {"SettRecIssNo", AssNo}, {"SettRefNo", RefNo}, {"SettYearControl", YrCont}, {"SettBranch", Branch}}
+        Dim V As Dictionary(Of String, Object)
         ' The old items issued, each against the separating bill it was kept under.
         With MsfOldItem
             For R As Integer = 1 To .Rows.Count - 1
                 If Val(.Item(R, 5) & "") > 0 Then
-                    Cmd.CommandText = "insert into MeltingTrans(" & Sett & ",Flag,BType,RecIss,BillNo,RecIssNo,RefNo,YearControl,BillDate,Metal,Procode,Purity,SubCode,CategoryCode,MetalType,Weight,Pieces,CurWeight,CurPieces,IntLineSet) values (" & SettValues & ",'ASSE','SEP','I','" & _
-                        Replace(Trim(.Item(R, 7) & ""), "'", "''") & "'," & Val(.Item(R, 6) & "") & "," & Val(.Item(R, 10) & "") & ",'" & Replace(Trim(.Item(R, 9) & ""), "'", "''") & "'," & IIf(IsDate(.Item(R, 8)), "'" & Format(.Item(R, 8), "dd/MMM/yyyy") & "'", "Null") & ",'" & _
-                        Replace(Trim(.Item(R, 1) & ""), "'", "''") & "'," & Val(.Item(R, 3) & "") & "," & Format(Val(.Item(R, 11) & ""), "0.00") & "," & Val(.Item(R, 14) & "") & ",'" & Replace(Trim(.Item(R, 15) & ""), "'", "''") & "','" & Replace(Trim(.Item(R, 16) & ""), "'", "''") & "'," & _
-                        Format(Val(.Item(R, 5) & ""), "0.000") & "," & Val(.Item(R, 13) & "") & "," & Format(Val(.Item(R, 4) & ""), "0.000") & "," & Val(.Item(R, 12) & "") & "," & R & ")"
-                    Cmd.ExecuteNonQuery()
+                    V = New Dictionary(Of String, Object)(Sett) From {{"Flag", "ASSE"}, {"BType", "SEP"}, {"RecIss", "I"}, {"BillNo", Trim(.Item(R, 7) & "")}, {"RecIssNo", Val(.Item(R, 6) & "")},
+                        {"RefNo", Val(.Item(R, 10) & "")}, {"YearControl", Trim(.Item(R, 9) & "")}, {"BillDate", IIf(IsDate(.Item(R, 8)), Format(.Item(R, 8), "dd/MMM/yyyy"), DBNull.Value)},
+                        {"Metal", Trim(.Item(R, 1) & "")}, {"Procode", Val(.Item(R, 3) & "")}, {"Purity", Val(Format(Val(.Item(R, 11) & ""), "0.00"))}, {"SubCode", Val(.Item(R, 14) & "")},
+                        {"CategoryCode", Trim(.Item(R, 15) & "")}, {"MetalType", Trim(.Item(R, 16) & "")}, {"Weight", Val(Format(Val(.Item(R, 5) & ""), "0.000"))}, {"Pieces", Val(.Item(R, 13) & "")},
+                        {"CurWeight", Val(Format(Val(.Item(R, 4) & ""), "0.000"))}, {"CurPieces", Val(.Item(R, 12) & "")}, {"IntLineSet", R}}
+                    SKInsertRow(Cmd, "MeltingTrans", V)
                 End If
             Next
         End With
@@ -57,24 +57,30 @@ Partial Public Class FrmAssembling
         With MsfTransfer
             For R As Integer = 1 To .Rows.Count - 1
                 If Val(.Item(R, 2) & "") > 0 Then
-                    Cmd.CommandText = "insert into MeltingTrans(" & Sett & ",Flag,BType,RecIss,BillNo,RecIssNo,RefNo,YearControl,BillDate,Metal,Procode,Purity,SubCode,CategoryCode,MetalType,Weight,Pieces,IntLineSet) values (" & SettValues & ",'AOLD','SEP','R',@SettBillNo," & AssNo & "," & RefNo & ",@YearControl,@RDate,@Metal," & _
-                        Val(.Item(R, 4) & "") & "," & Format(Val(.Item(R, 5) & ""), "0.00") & "," & Val(.Item(R, 6) & "") & ",'" & Replace(Trim(.Item(R, 7) & ""), "'", "''") & "','" & Replace(Trim(.Item(R, 8) & ""), "'", "''") & "'," & Format(Val(.Item(R, 2) & ""), "0.000") & "," & Val(.Item(R, 3) & "") & "," & R & ")"
-                    Cmd.ExecuteNonQuery()
+                    V = New Dictionary(Of String, Object)(Sett) From {{"Flag", "AOLD"}, {"BType", "SEP"}, {"RecIss", "R"}, {"BillNo", SettBillNo}, {"RecIssNo", AssNo}, {"RefNo", RefNo},
+                        {"YearControl", YrCont}, {"BillDate", RDate}, {"Metal", MetalCode}, {"Procode", Val(.Item(R, 4) & "")}, {"Purity", Val(Format(Val(.Item(R, 5) & ""), "0.00"))},
+                        {"SubCode", Val(.Item(R, 6) & "")}, {"CategoryCode", Trim(.Item(R, 7) & "")}, {"MetalType", Trim(.Item(R, 8) & "")}, {"Weight", Val(Format(Val(.Item(R, 2) & ""), "0.000"))},
+                        {"Pieces", Val(.Item(R, 3) & "")}, {"IntLineSet", R}}
+                    SKInsertRow(Cmd, "MeltingTrans", V)
                 End If
             Next
         End With
-        Dim Lot As String = "de,IDate,BillNo,RecIssNo,RefNo,YearControl,Branch,IssBranch,Metalcode,Maker"
-        Dim LotValues As String = "'N',@RDate,@SettBillNo," & AssNo & "," & RefNo & ",@YearControl," & Branch & "," & IssBranch & ",@Metal," & Smith
+        Dim Lot As New Dictionary(Of String, Object) From {{"de", "N"}, {"IDate", RDate}, {"BillNo", SettBillNo}, {"RecIssNo", AssNo}, {"RefNo", RefNo}, {"YearControl", YrCont},
+            {"Branch", Branch}, {"IssBranch", IssBranch}, {"Metalcode", MetalCode}, {"Maker", Smith}}
         ' The part-sold tags chosen, and their sales marked taken.
         With MsfTaged
             For R As Integer = 1 To .Rows.Count - 1
                 If UCase(Trim(.Item(R, 1) & "")) = "Y" Then
-                    Cmd.CommandText = "insert into LotTrans(" & Lot & ",BType,TagId,SubCode,Piece,GrsWeight,StoneWeight,NetWeight,PRefNo,PYearControl,PBillNo,PBranch,PRecIssNo,PRdate,IntLineSet) values (" & LotValues & ",'PTA','" & _
-                        Replace(Trim(.Item(R, "TagId") & ""), "'", "''") & "'," & Val(.Item(R, "SubCode") & "") & "," & Val(.Item(R, "Qty") & "") & "," & Format(Val(.Item(R, "GrossWt") & ""), "0.000") & "," & Format(Val(.Item(R, "StoneWt") & ""), "0.000") & "," & Format(Val(.Item(R, "NetWt") & ""), "0.000") & "," & _
-                        Val(.Item(R, "RefNo") & "") & ",'" & Replace(Trim(.Item(R, "YearControl") & ""), "'", "''") & "','" & Replace(Trim(.Item(R, "BillNo") & ""), "'", "''") & "'," & Val(.Item(R, "Branch") & "") & "," & Val(.Item(R, "BillNos") & "") & ",'" & Format(.Item(R, "RDate"), "dd/MMM/yyyy") & "'," & R & ")"
+                    V = New Dictionary(Of String, Object)(Lot) From {{"BType", "PTA"}, {"TagId", Trim(.Item(R, "TagId") & "")}, {"SubCode", Val(.Item(R, "SubCode") & "")}, {"Piece", Val(.Item(R, "Qty") & "")},
+                        {"GrsWeight", Val(Format(Val(.Item(R, "GrossWt") & ""), "0.000"))}, {"StoneWeight", Val(Format(Val(.Item(R, "StoneWt") & ""), "0.000"))}, {"NetWeight", Val(Format(Val(.Item(R, "NetWt") & ""), "0.000"))},
+                        {"PRefNo", Val(.Item(R, "RefNo") & "")}, {"PYearControl", Trim(.Item(R, "YearControl") & "")}, {"PBillNo", Trim(.Item(R, "BillNo") & "")}, {"PBranch", Val(.Item(R, "Branch") & "")},
+                        {"PRecIssNo", Val(.Item(R, "BillNos") & "")}, {"PRdate", Format(.Item(R, "RDate"), "dd/MMM/yyyy")}, {"IntLineSet", R}}
+                    SKInsertRow(Cmd, "LotTrans", V)
+                    Cmd.CommandText = "UpDate sales Set MelNo=@SettBillNo,MelRefNo=@RefNo where TagId=@TagId and BillNo=@BillNo and RefNo=@PRefNo and isnull(de,'')<>'Y' and isnull(MelRefNo,0)=0"
+                    Cmd.Parameters.AddWithValue("@SettBillNo", SettBillNo) : Cmd.Parameters.AddWithValue("@RefNo", RefNo) : Cmd.Parameters.AddWithValue("@TagId", V("TagId"))
+                    Cmd.Parameters.AddWithValue("@BillNo", V("PBillNo")) : Cmd.Parameters.AddWithValue("@PRefNo", V("PRefNo"))
                     Cmd.ExecuteNonQuery()
-                    Cmd.CommandText = "UpDate sales Set MelNo=@SettBillNo,MelRefNo=" & RefNo & " where TagId='" & Replace(Trim(.Item(R, "TagId") & ""), "'", "''") & "' and BillNo='" & Replace(Trim(.Item(R, "BillNo") & ""), "'", "''") & "' and RefNo=" & Val(.Item(R, "RefNo") & "") & " and isnull(de,'')<>'Y' and isnull(MelRefNo,0)=0"
-                    Cmd.ExecuteNonQuery()
+                    Cmd.Parameters.Clear()
                 End If
             Next
         End With
@@ -82,9 +88,9 @@ Partial Public Class FrmAssembling
         With MsfNonTaged
             For R As Integer = 1 To .Rows.Count - 1
                 If Val(.Item(R, 4) & "") > 0 Then
-                    Cmd.CommandText = "insert into LotTrans(" & Lot & ",BType,TagId,SubCode,Piece,GrsWeight,StoneWeight,NetWeight,IntLineSet) values (" & LotValues & ",'PNT','" & Replace(Trim(.Item(R, 1) & ""), "'", "''") & "'," & _
-                        Val(.Item(R, 7) & "") & "," & Val(.Item(R, 3) & "") & "," & Format(Val(.Item(R, 4) & ""), "0.000") & "," & Format(Val(.Item(R, 5) & ""), "0.000") & "," & Format(Val(.Item(R, 6) & ""), "0.000") & "," & R & ")"
-                    Cmd.ExecuteNonQuery()
+                    V = New Dictionary(Of String, Object)(Lot) From {{"BType", "PNT"}, {"TagId", Trim(.Item(R, 1) & "")}, {"SubCode", Val(.Item(R, 7) & "")}, {"Piece", Val(.Item(R, 3) & "")},
+                        {"GrsWeight", Val(Format(Val(.Item(R, 4) & ""), "0.000"))}, {"StoneWeight", Val(Format(Val(.Item(R, 5) & ""), "0.000"))}, {"NetWeight", Val(Format(Val(.Item(R, 6) & ""), "0.000"))}, {"IntLineSet", R}}
+                    SKInsertRow(Cmd, "LotTrans", V)
                 End If
             Next
         End With
@@ -129,11 +135,14 @@ ErrSave:
             Cmd.Parameters.AddWithValue("@YearControl", Trim(MsfShow.Item(MsfShow.Row, "SettYearControl") & ""))
             Cmd.Parameters.AddWithValue("@Dated", Now.ToString("dd/MMM/yyyy"))
             Cmd.Parameters.AddWithValue("@Time", Now.Hour & ":" & Now.Minute & ":" & Now.Second)
-            Cmd.CommandText = "update MeltingTrans set de='Y',DelReason='DELETE',Transfered='',DeDated=@Dated,DeTime=@Time,DeStaff=" & Val(MainForm.lblUserCode.Text) & " where Entrypoint='ASSEMBLING' and SettRefNo=" & RefNo & " and SettRecIssNo=" & AssNo & " and SettYearControl=@YearControl and isnull(de,'')<>'Y'"
+            Cmd.Parameters.AddWithValue("@Staff", Val(MainForm.lblUserCode.Text))
+            Cmd.Parameters.AddWithValue("@RefNo", RefNo)
+            Cmd.Parameters.AddWithValue("@AssNo", AssNo)
+            Cmd.CommandText = "update MeltingTrans set de='Y',DelReason='DELETE',Transfered='',DeDated=@Dated,DeTime=@Time,DeStaff=@Staff where Entrypoint='ASSEMBLING' and SettRefNo=@RefNo and SettRecIssNo=@AssNo and SettYearControl=@YearControl and isnull(de,'')<>'Y'"
             Cmd.ExecuteNonQuery()
-            Cmd.CommandText = "update sales set MelNo='',MelRefNo=0 where MelRefNo=" & RefNo & " and MelNo in(select BillNo from LotTrans where RefNo=" & RefNo & " and RecIssNo=" & AssNo & " and YearControl=@YearControl and BType='PTA')"
+            Cmd.CommandText = "update sales set MelNo='',MelRefNo=0 where MelRefNo=@RefNo and MelNo in(select BillNo from LotTrans where RefNo=@RefNo and RecIssNo=@AssNo and YearControl=@YearControl and BType='PTA')"
             Cmd.ExecuteNonQuery()
-            Cmd.CommandText = "update LotTrans set de='Y' where RefNo=" & RefNo & " and RecIssNo=" & AssNo & " and YearControl=@YearControl and BType in('PTA','PNT') and isnull(de,'')<>'Y'"
+            Cmd.CommandText = "update LotTrans set de='Y' where RefNo=@RefNo and RecIssNo=@AssNo and YearControl=@YearControl and BType in('PTA','PNT') and isnull(de,'')<>'Y'"
             Cmd.ExecuteNonQuery()
             Tran.Commit()
         Catch ex As Exception

@@ -31,7 +31,7 @@ Public Class FrmOpeningBalanceSmith
 
     ''' <summary>The smiths of the metal chosen.</summary>
     Private Sub CboMetal_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboMetal.SelectedIndexChanged
-        CmbParty = FillComboBox1(CmbParty, "select B.CUSNAME Name,A.CusCode Code from AcHeadMaster  A INNER JOIN " & MAINDB & ".dbo.customer B ON B.cuscode =a.cuscode  where isnull(A.de,'')<>'Y' AND ISNULL(B.DE,'')<>'Y' and isnull(A.Metals,'')='" & Replace(Mid(Trim(CboMetal.Text), 1, 1), "'", "''") & "' Order By B.CusName", TranCon, "", 1)
+        CmbParty = SKFillCombo1(CmbParty, "select B.CUSNAME Name,A.CusCode Code from AcHeadMaster  A INNER JOIN " & MAINDB & ".dbo.customer B ON B.cuscode =a.cuscode  where isnull(A.de,'')<>'Y' AND ISNULL(B.DE,'')<>'Y' and isnull(A.Metals,'')=@Metal Order By B.CusName", TranCon, "", 1, "@Metal", Mid(Trim(CboMetal.Text), 1, 1))
     End Sub
 
     Private Sub CboMetal_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboMetal.KeyDown
@@ -48,7 +48,7 @@ Public Class FrmOpeningBalanceSmith
     End Sub
 
     Private Sub ShowOpening(ByVal Smith As Double)
-        Dim Rd As SqlDataReader = SKDATA("select SUM(case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) Amount,Sum(case when RecIss='R' then isnull(Pureweight,0) else -isnull(Pureweight,0) end) Weight from OpeningBal where cuscode=" & Smith & " and projectcode=4 and isnull(de,'')<>'Y'", TranCon)
+        Dim Rd As SqlDataReader = SKReader("select SUM(case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) Amount,Sum(case when RecIss='R' then isnull(Pureweight,0) else -isnull(Pureweight,0) end) Weight from OpeningBal where cuscode=@CusCode and projectcode=4 and isnull(de,'')<>'Y'", TranCon, "@CusCode", Smith)
         TxtAmount.Text = "" : TxtWeight.Text = ""
         If Rd.Read Then
             TxtAmount.Text = Format(Math.Abs(Val(Rd("Amount") & "")), "0.00")

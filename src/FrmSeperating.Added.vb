@@ -16,10 +16,10 @@ Partial Public Class FrmSeperating
         Me.Width = 1250
         Me.Height = 650
         CboMetal = FillComboBoxNormal(CboMetal, "Select MetalName Name from Metal Order by Name", MainCon, "")
-        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Replace(Trim(Node_ID), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
-        CboBranchS = FillComboBox(CboBranchS, "select Branch Name,BranchCode Code,0 Sno from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Replace(Trim(Node_ID), "'", "''") & "' and isnull(active,'')<>'N') union " & _
-         "select Branch Name,BranchCode Code,1 Sno from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode not in(select branchcode from cashcounter where node_id='" & Replace(Trim(Node_ID), "'", "''") & "' and isnull(active,'')<>'N') Order by Sno", MainCon, "")
-        CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id='" & Replace(Trim(Node_ID), "'", "''") & "'", MainCon, "")
+        CboBranch = SKFillCombo(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id=@Node and isnull(active,'')<>'N')", MainCon, "", "@Node", Trim(Node_ID))
+        CboBranchS = SKFillCombo(CboBranchS, "select Branch Name,BranchCode Code,0 Sno from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id=@Node and isnull(active,'')<>'N') union " & _
+         "select Branch Name,BranchCode Code,1 Sno from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode not in(select branchcode from cashcounter where node_id=@Node and isnull(active,'')<>'N') Order by Sno", MainCon, "", "@Node", Trim(Node_ID))
+        CboCashCounter = SKFillCombo(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id=@Node", MainCon, "", "@Node", Trim(Node_ID))
         If CboBranch.Items.Count > 0 Then CboBranch.Text = CboBranch.Items(0)
         If CboCashCounter.Items.Count > 0 Then CboCashCounter.Text = CboCashCounter.Items(0)
         If CboBranchS.Items.Count > 0 Then CboBranchS.Text = CboBranchS.Items(0)
@@ -139,19 +139,16 @@ Partial Public Class FrmSeperating
         Connect.Open()
         TRANS = Connect.BeginTransaction
         I = 1
-        Dim Cmd As New SqlCommand("Update Bcontrol set SeperateNo=" & SepNo & ",RefNo=" & RefNo, Connect, TRANS)
+        Dim Cmd As New SqlCommand("Update Bcontrol set SeperateNo=@SepNo,RefNo=@RefNo", Connect, TRANS)
+        Cmd.Parameters.AddWithValue("@SepNo", SepNo)
+        Cmd.Parameters.AddWithValue("@RefNo", RefNo)
         Cmd.ExecuteNonQuery()
-        With Cmd.Parameters
-            .AddWithValue("@BillNo", "SP" & Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)) & SepNo & "-" & YrCont & Branch)
-            .AddWithValue("@YearControl", YrCont)
-            .AddWithValue("@RDate", Format(DtpBillDate.Value, "dd/MMM/yyyy"))
-            .AddWithValue("@Metal", MetalCode)
-            .AddWithValue("@Remarks", Trim(TxtRemarks.Text))
-            .AddWithValue("@Updated", Now.ToString("dd/MMM/yyyy"))
-            .AddWithValue("@UpTime", Now.Hour & ":" & Now.Minute & ":" & Now.Second)
-        End With
-        Dim Bill As String = "de,EntryPoint,Flag,BillNo,RecIssNo,RefNo,YearControl,Branch,IssBranch,Metal,RDate,BillDate,updated,uptime"
-        Dim BillValues As String = "'N','SEPERATING','MELT',@BillNo," & SepNo & "," & RefNo & ",@YearControl," & Branch & "," & IssBranch & ",@Metal,@RDate,@RDate,@Updated,@UpTime"
+        Dim BillNo As String = "SP" & Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)) & SepNo & "-" & YrCont & Branch
+        Dim RDate As String = Format(DtpBillDate.Value, "dd/MMM/yyyy")
+        Dim Bill As New Dictionary(Of String, Object) From {{"de", "N"}, {"EntryPoint", "SEPERATING"}, {"Flag", "MELT"}, {"BillNo", BillNo}, {"RecIssNo", SepNo}, {"RefNo", RefNo},
+            {"YearControl", YrCont}, {"Branch", Branch}, {"IssBranch", IssBranch}, {"Metal", MetalCode}, {"RDate", RDate}, {"BillDate", RDate},
+            {"updated", Now.ToString("dd/MMM/yyyy")}, {"uptime", Now.Hour & ":" & Now.Minute & ":" & Now.Second}}
+        Dim V As Dictionary(Of String, Object)
         ' The old metal by source, issued to melting, and what comes back from it.
         Dim Parts(,) As String = {{"PU", "I", TxtTotalP.Text, TxtTotalPAmount.Text}, {"SR", "I", TxtTotalSR.Text, TxtTotalSRAmount.Text}, {"OI", "I", TxtTotalOI.Text, TxtTotalOIAmount.Text}, _
             {"TAG", "I", TxtTagWt.Text, TxtTagAmount.Text}, {"OTH", "I", TxtOthers.Text, TxtOthersAmount.Text}, {"SEP", "R", TxtTotalSepGrsWt.Text, TxtSeperatedAmount.Text}, _
@@ -160,8 +157,9 @@ Partial Public Class FrmSeperating
         For P As Integer = 0 To Parts.GetUpperBound(0)
             If Val(Parts(P, 2)) <> 0 Or Val(Parts(P, 3)) <> 0 Then
                 Line += 1
-                Cmd.CommandText = "insert into Melting(" & Bill & ",BType,RecIss,Weight,NetWeight,Amount,Intlineset,Remarks) values (" & BillValues & ",'" & Parts(P, 0) & "','" & Parts(P, 1) & "'," & Format(Val(Parts(P, 2)), "0.000") & "," & Format(Val(Parts(P, 2)), "0.000") & "," & Format(Val(Parts(P, 3)), "0.00") & "," & Line & ",@Remarks)"
-                Cmd.ExecuteNonQuery()
+                V = New Dictionary(Of String, Object)(Bill) From {{"BType", Parts(P, 0)}, {"RecIss", Parts(P, 1)}, {"Weight", Val(Format(Val(Parts(P, 2)), "0.000"))}, {"NetWeight", Val(Format(Val(Parts(P, 2)), "0.000"))},
+                    {"Amount", Val(Format(Val(Parts(P, 3)), "0.00"))}, {"Intlineset", Line}, {"Remarks", Trim(TxtRemarks.Text)}}
+                SKInsertRow(Cmd, "Melting", V)
             End If
         Next
         ' The items kept (SEP) and transferred (TRA), line by line.
@@ -169,10 +167,12 @@ Partial Public Class FrmSeperating
             Dim Grid As C1.Win.C1FlexGrid.C1FlexGrid = Lines(0)
             For R As Integer = 1 To Grid.Rows.Count - 1
                 If Val(Grid.Item(R, 2) & "") > 0 Or Val(Grid.Item(R, 8) & "") > 0 Then
-                    Cmd.CommandText = "insert into MeltingTrans(" & Replace(Bill, ",updated,uptime", "") & ",BType,RecIss,Weight,LessWeight,NetWeight,Purity,PureWeight,Procode,Pieces,SubCode,Amount,CategoryCode,MetalType,IntLineSet) values (" & Replace(BillValues, ",@Updated,@UpTime", "") & ",'" & Lines(1) & "','R'," & _
-                        Format(Val(Grid.Item(R, 2) & ""), "0.000") & "," & Format(Val(Grid.Item(R, 3) & ""), "0.000") & "," & Format(Val(Grid.Item(R, 4) & ""), "0.000") & "," & Format(Val(Grid.Item(R, 5) & ""), "0.00") & "," & Format(Val(Grid.Item(R, 6) & ""), "0.000") & "," & _
-                        Val(Grid.Item(R, 7) & "") & "," & Val(Grid.Item(R, 8) & "") & "," & Val(Grid.Item(R, 9) & "") & "," & Format(Val(Grid.Item(R, 10) & ""), "0.00") & ",'" & Replace(Trim(Grid.Item(R, 11) & ""), "'", "''") & "','" & Replace(Trim(Grid.Item(R, 12) & ""), "'", "''") & "'," & R & ")"
-                    Cmd.ExecuteNonQuery()
+                    V = New Dictionary(Of String, Object)(Bill) From {{"BType", Lines(1)}, {"RecIss", "R"}, {"Weight", Val(Format(Val(Grid.Item(R, 2) & ""), "0.000"))}, {"LessWeight", Val(Format(Val(Grid.Item(R, 3) & ""), "0.000"))},
+                        {"NetWeight", Val(Format(Val(Grid.Item(R, 4) & ""), "0.000"))}, {"Purity", Val(Format(Val(Grid.Item(R, 5) & ""), "0.00"))}, {"PureWeight", Val(Format(Val(Grid.Item(R, 6) & ""), "0.000"))},
+                        {"Procode", Val(Grid.Item(R, 7) & "")}, {"Pieces", Val(Grid.Item(R, 8) & "")}, {"SubCode", Val(Grid.Item(R, 9) & "")}, {"Amount", Val(Format(Val(Grid.Item(R, 10) & ""), "0.00"))},
+                        {"CategoryCode", Trim(Grid.Item(R, 11) & "")}, {"MetalType", Trim(Grid.Item(R, 12) & "")}, {"IntLineSet", R}}
+                    V.Remove("updated") : V.Remove("uptime")
+                    SKInsertRow(Cmd, "MeltingTrans", V)
                 End If
             Next
         Next
@@ -181,7 +181,12 @@ Partial Public Class FrmSeperating
             Dim Grid As C1.Win.C1FlexGrid.C1FlexGrid = Src(0)
             For R As Integer = 1 To Grid.Rows.Count - 1
                 If UCase(Trim(Grid.Item(R, "Sele") & "")) = "Y" Then
-                    Cmd.CommandText = "UpDate " & Src(1) & " Set MelNo=@BillNo,MelRefNo=" & RefNo & " where BillNo='" & Replace(Trim(Grid.Item(R, "BillNo") & ""), "'", "''") & "' and RefNo=" & Val(Grid.Item(R, "RefNo") & "") & " and RecIssNo=" & Val(Grid.Item(R, "BillNos") & "") & " and YearControl='" & Replace(Trim(Grid.Item(R, "YearControl") & ""), "'", "''") & "' and Branch=" & Val(Grid.Item(R, "Branch") & "") & " and Metal=@Metal and isnull(de,'')<>'Y' and isnull(MelRefNo,0)=0" & Src(2)
+                    Cmd.CommandText = "UpDate " & Src(1) & " Set MelNo=@BillNo,MelRefNo=@RefNo where BillNo=@PBillNo and RefNo=@PRefNo and RecIssNo=@PRecIssNo and YearControl=@PYearControl and Branch=@PBranch and Metal=@Metal and isnull(de,'')<>'Y' and isnull(MelRefNo,0)=0" & Src(2)
+                    Cmd.Parameters.Clear()
+                    Cmd.Parameters.AddWithValue("@BillNo", BillNo) : Cmd.Parameters.AddWithValue("@RefNo", RefNo) : Cmd.Parameters.AddWithValue("@Metal", MetalCode)
+                    Cmd.Parameters.AddWithValue("@PBillNo", Trim(Grid.Item(R, "BillNo") & "")) : Cmd.Parameters.AddWithValue("@PRefNo", Val(Grid.Item(R, "RefNo") & ""))
+                    Cmd.Parameters.AddWithValue("@PRecIssNo", Val(Grid.Item(R, "BillNos") & "")) : Cmd.Parameters.AddWithValue("@PYearControl", Trim(Grid.Item(R, "YearControl") & ""))
+                    Cmd.Parameters.AddWithValue("@PBranch", Val(Grid.Item(R, "Branch") & ""))
                     Cmd.ExecuteNonQuery()
                 End If
             Next
@@ -191,12 +196,18 @@ Partial Public Class FrmSeperating
             If .Cols.Count > 5 AndAlso Trim(.Item(0, 1) & "") = "Sele" Then
                 For R As Integer = 1 To .Rows.Count - 1
                     If UCase(Trim(.Item(R, "Sele") & "")) = "Y" Then
-                        Cmd.CommandText = "insert into LotTrans(de,BType,IDate,BillNo,RecIssNo,RefNo,YearControl,Branch,IssBranch,Metalcode,TagId,SubCode,Maker,Piece,GrsWeight,StoneWeight,NetWeight,PRefNo,PYearControl,PBillNo,PBranch,PRecIssNo,PRdate,IntLineSet) values ('N','PTS',@RDate,@BillNo," & SepNo & "," & RefNo & ",@YearControl," & Branch & "," & IssBranch & ",@Metal,'" & _
-                            Replace(Trim(.Item(R, "TagId") & ""), "'", "''") & "'," & Val(.Item(R, "SubCode") & "") & "," & Val(.Item(R, "Maker") & "") & "," & Val(.Item(R, "Qty") & "") & "," & Format(Val(.Item(R, "GrossWt") & ""), "0.000") & "," & Format(Val(.Item(R, "StoneWt") & ""), "0.000") & "," & Format(Val(.Item(R, "NetWt") & ""), "0.000") & "," & _
-                            Val(.Item(R, "RefNo") & "") & ",'" & Replace(Trim(.Item(R, "YearControl") & ""), "'", "''") & "','" & Replace(Trim(.Item(R, "BillNo") & ""), "'", "''") & "'," & Val(.Item(R, "Branch") & "") & "," & Val(.Item(R, "BillNos") & "") & ",'" & Format(.Item(R, "RDate"), "dd/MMM/yyyy") & "'," & R & ")"
+                        V = New Dictionary(Of String, Object) From {{"de", "N"}, {"BType", "PTS"}, {"IDate", RDate}, {"BillNo", BillNo}, {"RecIssNo", SepNo}, {"RefNo", RefNo}, {"YearControl", YrCont},
+                            {"Branch", Branch}, {"IssBranch", IssBranch}, {"Metalcode", MetalCode}, {"TagId", Trim(.Item(R, "TagId") & "")}, {"SubCode", Val(.Item(R, "SubCode") & "")},
+                            {"Maker", Val(.Item(R, "Maker") & "")}, {"Piece", Val(.Item(R, "Qty") & "")}, {"GrsWeight", Val(Format(Val(.Item(R, "GrossWt") & ""), "0.000"))},
+                            {"StoneWeight", Val(Format(Val(.Item(R, "StoneWt") & ""), "0.000"))}, {"NetWeight", Val(Format(Val(.Item(R, "NetWt") & ""), "0.000"))}, {"PRefNo", Val(.Item(R, "RefNo") & "")},
+                            {"PYearControl", Trim(.Item(R, "YearControl") & "")}, {"PBillNo", Trim(.Item(R, "BillNo") & "")}, {"PBranch", Val(.Item(R, "Branch") & "")},
+                            {"PRecIssNo", Val(.Item(R, "BillNos") & "")}, {"PRdate", Format(.Item(R, "RDate"), "dd/MMM/yyyy")}, {"IntLineSet", R}}
+                        SKInsertRow(Cmd, "LotTrans", V)
+                        Cmd.CommandText = "UpDate sales Set MelNo=@BillNo,MelRefNo=@RefNo where TagId=@TagId and BillNo=@PBillNo and RefNo=@PRefNo and isnull(de,'')<>'Y' and isnull(MelRefNo,0)=0"
+                        Cmd.Parameters.AddWithValue("@BillNo", BillNo) : Cmd.Parameters.AddWithValue("@RefNo", RefNo) : Cmd.Parameters.AddWithValue("@TagId", V("TagId"))
+                        Cmd.Parameters.AddWithValue("@PBillNo", V("PBillNo")) : Cmd.Parameters.AddWithValue("@PRefNo", V("PRefNo"))
                         Cmd.ExecuteNonQuery()
-                        Cmd.CommandText = "UpDate sales Set MelNo=@BillNo,MelRefNo=" & RefNo & " where TagId='" & Replace(Trim(.Item(R, "TagId") & ""), "'", "''") & "' and BillNo='" & Replace(Trim(.Item(R, "BillNo") & ""), "'", "''") & "' and RefNo=" & Val(.Item(R, "RefNo") & "") & " and isnull(de,'')<>'Y' and isnull(MelRefNo,0)=0"
-                        Cmd.ExecuteNonQuery()
+                        Cmd.Parameters.Clear()
                     End If
                 Next
             End If

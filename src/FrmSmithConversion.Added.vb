@@ -52,7 +52,9 @@ Partial Public Class FrmSmithConversion
         TranCon.Open()
         TRANS = TranCon.BeginTransaction
         Trantype2 = 1
-        MainForm.StrSqlT = New SqlCommand("Update Bcontrol set DPurIssNo=" & DPurIssNo & ",RefNo=" & RefNo, TranCon, TRANS)
+        MainForm.StrSqlT = New SqlCommand("Update Bcontrol set DPurIssNo=@RecIssNo,RefNo=@RefNo", TranCon, TRANS)
+        MainForm.StrSqlT.Parameters.AddWithValue("@RecIssNo", DPurIssNo)
+        MainForm.StrSqlT.Parameters.AddWithValue("@RefNo", RefNo)
         MainForm.StrSqlT.ExecuteNonQuery()
         ' Row 1 the smith's amount, row 2 the smith's weight, row 3 the transfer account.
         For Line As Integer = 1 To 3

@@ -16,7 +16,10 @@ Partial Public Class FrmTesting
         If RadioModify.Checked = False Or MsfShow.Row < 1 Then MsgBox("Not Allow Delete") : Exit Sub
         If Val(MainForm.lblUserCode.Text) = 0 Then MsgBox("Invalid User Please Login In Estimate Menu") : Exit Sub
         If MsgBox("Do You Want Delete", MsgBoxStyle.YesNo, "R.Smith") = MsgBoxResult.No Then MsgBox("No Record Delete") : Exit Sub
-        Dim Cmd As New SqlCommand("update Testing set de='Y',DelReason='DELETE',Transfered='',DeDated=@Dated,DeTime=@Time,DeStaff=" & Val(MainForm.lblUserCode.Text) & " where SettBillNo=@SettBillNo and SettRefNo=" & Val(MsfShow.Item(MsfShow.Row, "RefNo") & "") & " and SettRecIssNo=" & Val(MsfShow.Item(MsfShow.Row, "BillNo") & "") & " and isnull(de,'')<>'Y' and EntryPoint='TESTING'", New SqlConnection(TranStr))
+        Dim Cmd As New SqlCommand("update Testing set de='Y',DelReason='DELETE',Transfered='',DeDated=@Dated,DeTime=@Time,DeStaff=@Staff where SettBillNo=@SettBillNo and SettRefNo=@RefNo and SettRecIssNo=@RecIssNo and isnull(de,'')<>'Y' and EntryPoint='TESTING'", New SqlConnection(TranStr))
+        Cmd.Parameters.AddWithValue("@Staff", Val(MainForm.lblUserCode.Text))
+        Cmd.Parameters.AddWithValue("@RefNo", Val(MsfShow.Item(MsfShow.Row, "RefNo") & ""))
+        Cmd.Parameters.AddWithValue("@RecIssNo", Val(MsfShow.Item(MsfShow.Row, "BillNo") & ""))
         Cmd.Parameters.AddWithValue("@SettBillNo", Trim(MsfShow.Item(MsfShow.Row, "BillNos") & ""))
         Cmd.Parameters.AddWithValue("@Dated", Now.ToString("dd/MMM/yyyy"))
         Cmd.Parameters.AddWithValue("@Time", Now.Hour & ":" & Now.Minute & ":" & Now.Second)

@@ -41,11 +41,15 @@ Partial Public Class FrmTesting
             If RadioNew.Checked Then
                 Do
                     TxtRecIssNo.Text = Val(TxtRecIssNo.Text) + 1
-                    Sqlcmd.CommandText = "Select count(*) from Testing where SettRecIssNo=" & Val(TxtRecIssNo.Text) & " and EntryPoint='TESTING'"
+                    Sqlcmd.CommandText = "Select count(*) from Testing where SettRecIssNo=@RecIssNo and EntryPoint='TESTING'"
+                    Sqlcmd.Parameters.Clear()
+                    Sqlcmd.Parameters.AddWithValue("@RecIssNo", Val(TxtRecIssNo.Text))
                 Loop While CInt(Sqlcmd.ExecuteScalar()) > 0
                 RefNo = RefNo + 1
-                Sqlcmd.CommandText = "update Bcontrol set TestingNo=" & Val(TxtRecIssNo.Text) & ",RefNo=" & RefNo
+                Sqlcmd.CommandText = "update Bcontrol set TestingNo=@RecIssNo,RefNo=@RefNo"
+                Sqlcmd.Parameters.AddWithValue("@RefNo", RefNo)
                 Sqlcmd.ExecuteNonQuery()
+                Sqlcmd.Parameters.Clear()
                 SettBillNo = "TS" & Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)) & Val(TxtRecIssNo.Text) & "-" & YearControl & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))
             Else
                 Sqlcmd.CommandText = "update Bcontrol set TestingNo=TestingNo,RefNo=RefNo"
@@ -54,28 +58,26 @@ Partial Public Class FrmTesting
                 RefNo = Val(MsfShow.Item(MsfShow.Row, "RefNo") & "")
                 TxtRecIssNo.Text = Val(MsfShow.Item(MsfShow.Row, "BillNo") & "")
                 YearControl = Trim(MsfShow.Item(MsfShow.Row, "YearControl") & "")
-                Sqlcmd.CommandText = "update Testing set de='Y',DelReason='EDIT',Transfered='',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DeStaff=" & Val(MainForm.lblUserCode.Text) & " where SettBillNo=@SettBillNo and SettRefNo=" & RefNo & " and SettRecIssNo=" & Val(TxtRecIssNo.Text) & " and isnull(de,'')<>'Y' and EntryPoint='TESTING'"
+                Sqlcmd.CommandText = "update Testing set de='Y',DelReason='EDIT',Transfered='',DeDated=@Dated,DeTime=@Time,DeStaff=@Staff where SettBillNo=@SettBillNo and SettRefNo=@RefNo and SettRecIssNo=@RecIssNo and isnull(de,'')<>'Y' and EntryPoint='TESTING'"
                 Sqlcmd.Parameters.AddWithValue("@SettBillNo", SettBillNo)
+                Sqlcmd.Parameters.AddWithValue("@Dated", Now.ToString("dd/MMM/yyyy"))
+                Sqlcmd.Parameters.AddWithValue("@Time", Now.Hour & ":" & Now.Minute & ":" & Now.Second)
+                Sqlcmd.Parameters.AddWithValue("@Staff", Val(MainForm.lblUserCode.Text))
+                Sqlcmd.Parameters.AddWithValue("@RefNo", RefNo)
+                Sqlcmd.Parameters.AddWithValue("@RecIssNo", Val(TxtRecIssNo.Text))
                 Sqlcmd.ExecuteNonQuery()
                 Sqlcmd.Parameters.Clear()
             End If
             With Msf
                 For K = 1 To .Rows.Count - 1
                     If Val(.Item(K, 2) & "") > 0 Then
-                        StrColumn = "BillNo,RecIssNo,RefNo,EntryPoint,SettBillNo,SettRecIssNo,SettRefNo,SettYearControl,SettBranch,Branch,RDate,Metal,"
-                        StrColumn &= "CusCode,Weight,NetWeight,RtPureWt,Purity,CertificateNo,Amount,Procode,SubCode,Transfered,de"
-                        StrInsert = "@BillNo," & Val(TxtMeltingNo.Text) & "," & Val(MsfMeltNo.Item(MsfMeltNo.Row, "RefNo") & "") & ",'TESTING',@SettBillNo," & Val(TxtRecIssNo.Text) & "," & RefNo & ",@SettYearControl,"
-                        StrInsert &= Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & "," & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & ",'" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "',@Metal,"
-                        StrInsert &= Val(.Item(K, 14) & "") & "," & Format(Val(.Item(K, 2) & ""), "0.000") & "," & Format(Val(.Item(K, 4) & ""), "0.000") & "," & Format(Val(.Item(K, 7) & ""), "0.000") & ","
-                        StrInsert &= Format(Val(.Item(K, 9) & ""), "0.000") & ",@CertificateNo," & Format(Val(.Item(K, 11) & ""), "0.00") & "," & Val(.Item(K, 12) & "") & "," & Val(.Item(K, 13) & "") & ",'','N'"
-                        Sqlcmd.CommandText = "insert into Testing(" & StrColumn & ") values (" & StrInsert & ")"
-                        Sqlcmd.Parameters.AddWithValue("@BillNo", Trim(MsfMeltNo.Item(MsfMeltNo.Row, "BillNo") & ""))
-                        Sqlcmd.Parameters.AddWithValue("@SettBillNo", SettBillNo)
-                        Sqlcmd.Parameters.AddWithValue("@SettYearControl", YearControl)
-                        Sqlcmd.Parameters.AddWithValue("@Metal", MetalCode & "")
-                        Sqlcmd.Parameters.AddWithValue("@CertificateNo", Trim(.Item(K, 10) & ""))
-                        Sqlcmd.ExecuteNonQuery()
-                        Sqlcmd.Parameters.Clear()
+                        Dim Branch As Integer = Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))
+                        SKInsertRow(Sqlcmd, "Testing", New Dictionary(Of String, Object) From {{"BillNo", Trim(MsfMeltNo.Item(MsfMeltNo.Row, "BillNo") & "")}, {"RecIssNo", Val(TxtMeltingNo.Text)},
+                            {"RefNo", Val(MsfMeltNo.Item(MsfMeltNo.Row, "RefNo") & "")}, {"EntryPoint", "TESTING"}, {"SettBillNo", SettBillNo}, {"SettRecIssNo", Val(TxtRecIssNo.Text)}, {"SettRefNo", RefNo},
+                            {"SettYearControl", YearControl}, {"SettBranch", Branch}, {"Branch", Branch}, {"RDate", Format(DtpBillDate.Value, "dd/MMM/yyyy")}, {"Metal", MetalCode & ""},
+                            {"CusCode", Val(.Item(K, 14) & "")}, {"Weight", Val(Format(Val(.Item(K, 2) & ""), "0.000"))}, {"NetWeight", Val(Format(Val(.Item(K, 4) & ""), "0.000"))},
+                            {"RtPureWt", Val(Format(Val(.Item(K, 7) & ""), "0.000"))}, {"Purity", Val(Format(Val(.Item(K, 9) & ""), "0.000"))}, {"CertificateNo", Trim(.Item(K, 10) & "")},
+                            {"Amount", Val(Format(Val(.Item(K, 11) & ""), "0.00"))}, {"Procode", Val(.Item(K, 12) & "")}, {"SubCode", Val(.Item(K, 13) & "")}, {"Transfered", ""}, {"de", "N"}})
                     End If
                 Next
             End With
@@ -103,13 +105,14 @@ Partial Public Class FrmTesting
         Dim SSQL As String
         MsfMeltNo.Visible = True
         SSQL = "select RecIssNo MeltingNo,convert(varchar,RDate,103) Dates,RDate,Sum(Weight) Weight,RefNo,BillNo,YearControl,Branch from Melting "
-        SSQL = SSQL & " where entrypoint in('MELTING') and flag='MT' and BType='MT' and ISNULL(de,'')<>'Y' and RDate <='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' and isnull(SettRefNo,0)=0 "
+        SSQL = SSQL & " where entrypoint in('MELTING') and flag='MT' and BType='MT' and ISNULL(de,'')<>'Y' and RDate <=@RDate and isnull(SettRefNo,0)=0 "
         SSQL = SSQL & " and Metal=(select top 1 MetalCode from " & MAINDB & ".dbo.Metal where MetalName=@MetalName) and BillNo not in(select billno from Testing where isnull(de,'')<>'Y') "
         SSQL = SSQL & " group by RefNo,BillNo,YearControl,metal,RDate,RecIssNo,Branch order by RDate,MeltingNo"
         Dim Con As New SqlConnection(TranStr)
         Con.Open()
         Dim DA As New SqlDataAdapter(SSQL, Con)
         DA.SelectCommand.Parameters.AddWithValue("@MetalName", Trim(CboMetal.Text))
+        DA.SelectCommand.Parameters.AddWithValue("@RDate", Format(DtpBillDate.Value, "dd/MMM/yyyy"))
         Dim DS As New DataSet
         DA.Fill(DS, "SKSeper" & Node_ID)
         With MsfMeltNo
