@@ -35,6 +35,16 @@ Partial Public Class TransactionRecFrm
         Dim YearCont As String = ""
         Dim ChkDate As Date = Nothing
         Dim TotAmt As Double
+        ' The voucher's values go into each query as parameters.
+        Dim VoucherCmd = Function(Sql As String) As SqlCommand
+                             Dim C As New SqlCommand(Sql, TranCon)
+                             C.Parameters.AddWithValue("@CusCode", Val(CustomerCode))
+                             C.Parameters.AddWithValue("@RefNo", Val(Refno))
+                             C.Parameters.AddWithValue("@RecIssNo", Val(RecIssNo))
+                             C.Parameters.AddWithValue("@ChkDate", ChkDate.ToString("dd/MMM/yyyy"))
+                             C.Parameters.AddWithValue("@PureW", CDec(Val(PureW)))
+                             Return C
+                         End Function
         ' The prompt defaults to No. Only an explicit Yes sets AdjustFlag, which switches to the
         ' multi-voucher selection below. Any other answer leaves the Boolean at its default of
         ' False.
@@ -94,8 +104,8 @@ Partial Public Class TransactionRecFrm
         If AdjustFlag = True Then
             Qry = "select isnull((select CusName from " & MAINDB & ".dbo.customer where cuscode=d.cuscode),'') PName," & _
             "(select SubShName from " & Trim(MAINDB) & ".dbo.subproduct where subcode=d.subcode) Proname,"
-            Qry = Qry & "* from DPurchase D where isnull(De,'')<>'Y' and isnull(adjflag,'')<>'A' and refno=" & Val(Refno) & " and RecIssNo=" & Val(RecIssNo) & " and RecIss=@RecIss and yearcontrol=@YearCont and isnull(de,'')<>'Y' and rdate='" & ChkDate.ToString("dd/MMM/yyyy") & "' Order By Rno"
-            Cmd = New SqlCommand(Qry, TranCon)
+            Qry = Qry & "* from DPurchase D where isnull(De,'')<>'Y' and isnull(adjflag,'')<>'A' and refno=@RefNo and RecIssNo=@RecIssNo and RecIss=@RecIss and yearcontrol=@YearCont and isnull(de,'')<>'Y' and rdate=@ChkDate Order By Rno"
+            Cmd = VoucherCmd(Qry)
             Cmd.Parameters.AddWithValue("@RecIss", Trim(Riss))
             Cmd.Parameters.AddWithValue("@YearCont", Trim(YearCont))
             ' ConnectionState.Closed is 0, so any other state closes the connection first. Closing
@@ -114,16 +124,16 @@ Partial Public Class TransactionRecFrm
 
             Qry = "select isnull((select CusName from " & MAINDB & ".dbo.customer where cuscode=d.cuscode),'') PName," & _
            "(select SubShName from " & Trim(MAINDB) & ".dbo.subproduct where subcode=d.subcode) Proname,"
-            Qry = Qry & "* from DPurchase D where isnull(De,'')<>'Y' and isnull(adjflag,'')<>'A' and isnull(de,'')<>'Y' and rdate='" & ChkDate.ToString("dd/MMM/yyyy") & "' and Flag='D' and cuscode=" & Val(CustomerCode) & " and RecIss=@RecIss Order By Rno"
+            Qry = Qry & "* from DPurchase D where isnull(De,'')<>'Y' and isnull(adjflag,'')<>'A' and isnull(de,'')<>'Y' and rdate=@ChkDate and Flag='D' and cuscode=@CusCode and RecIss=@RecIss Order By Rno"
 
         Else
             Qry = "select isnull((select CusName from " & MAINDB & ".dbo.customer where cuscode=d.cuscode),'') PName," & _
             "(select SubShName from " & Trim(MAINDB) & ".dbo.subproduct where subcode=d.subcode) Proname,"
-            Qry = Qry & "* from DPurchase D where isnull(De,'')<>'Y' and isnull(adjflag,'')<>'A' and refno=" & Val(Refno) & " and RecIssNo=" & Val(RecIssNo) & " and RecIss=@RecIss and yearcontrol=@YearCont and isnull(de,'')<>'Y' and rdate='" & ChkDate.ToString("dd/MMM/yyyy") & "' Order By Rno"
+            Qry = Qry & "* from DPurchase D where isnull(De,'')<>'Y' and isnull(adjflag,'')<>'A' and refno=@RefNo and RecIssNo=@RecIssNo and RecIss=@RecIss and yearcontrol=@YearCont and isnull(de,'')<>'Y' and rdate=@ChkDate Order By Rno"
 
         End If
         ' @YearCont is added in both modes, but only the single-voucher query text refers to it.
-        Cmd = New SqlCommand(Qry, TranCon)
+        Cmd = VoucherCmd(Qry)
         Cmd.Parameters.AddWithValue("@RecIss", Trim(Riss))
         Cmd.Parameters.AddWithValue("@YearCont", Trim(YearCont))
         If Cmd.Connection.State Then Cmd.Connection.Close()
@@ -497,8 +507,8 @@ Partial Public Class TransactionRecFrm
         ' (P) marks the pure-weight total, CA1W.
         Pwt = RSet("(P) " & Format(Val(CA1W), "0.000"), 22)
         PrintLine(1, TDate & Space(1) & Str & Pwt)
-        Qry = "select * from DPurchase D where isnull(De,'')<>'Y' and  isnull(adjflag,'')='A' and refno=" & Val(Refno) & " and RecIssNo=" & Val(RecIssNo) & " and RecIss=@RecIss and yearcontrol=@YearCont and isnull(de,'')<>'Y' and rdate='" & ChkDate.ToString("dd/MMM/yyyy") & "' "
-        Cmd = New SqlCommand(Qry, TranCon)
+        Qry = "select * from DPurchase D where isnull(De,'')<>'Y' and  isnull(adjflag,'')='A' and refno=@RefNo and RecIssNo=@RecIssNo and RecIss=@RecIss and yearcontrol=@YearCont and isnull(de,'')<>'Y' and rdate=@ChkDate "
+        Cmd = VoucherCmd(Qry)
         Cmd.Parameters.AddWithValue("@RecIss", Trim(Riss))
         Cmd.Parameters.AddWithValue("@YearCont", Trim(YearCont))
         If Cmd.Connection.State Then Cmd.Connection.Close()
@@ -526,8 +536,11 @@ Partial Public Class TransactionRecFrm
             ' Amount sign depends on ConvertString. Blank and WC count receipts as positive and
             ' issues as negative; WR reverses this. Weight is counted only for WC, WR and CW rows.
             ' Rows with any other ConvertString add 0 to both sums.
-            Qry = "select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount,Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -isnull(Pureweight,0) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -isnull(PureWeight,0) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -isnull(PureWeight,0) END) else 0 End) Weight  from DPurchase where isnull(De,'')<>'Y' and  cuscode=" & Val(Rs1.Item("cuscode")) & " and rdate<='" & CDate(Rs1.Item("rdate")).ToString("dd/MMM/yyyy") & "' and refno<" & Val(Rs1.Item("refno"))
+            Qry = "select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount,Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -isnull(Pureweight,0) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -isnull(PureWeight,0) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -isnull(PureWeight,0) END) else 0 End) Weight  from DPurchase where isnull(De,'')<>'Y' and  cuscode=@CusCode and rdate<=@RDate and refno<@RefNo"
             Cmd1 = New SqlCommand(Qry, TranCon)
+            Cmd1.Parameters.AddWithValue("@CusCode", Val(Rs1.Item("cuscode")))
+            Cmd1.Parameters.AddWithValue("@RDate", CDate(Rs1.Item("rdate")).ToString("dd/MMM/yyyy"))
+            Cmd1.Parameters.AddWithValue("@RefNo", Val(Rs1.Item("refno")))
             If Cmd1.Connection.State Then Cmd1.Connection.Close()
             Cmd1.Connection.Open()
             Cmd1.ExecuteNonQuery()
@@ -571,8 +584,8 @@ Partial Public Class TransactionRecFrm
         ' fraction. With purity 92, PureW is 0.92, and an issued pure weight of 9.200 counts as
         ' round(9.200 / 0.92, 3) = 10.000. A null purity reads as 100, and no AcHeadMaster row
         ' leaves PureW at 1; either way the weight is unchanged.
-        Qry = "select isnull(Purity,100) Purity from AcHeadMaster where cuscode=" & Val(CustomerCode)
-        Cmd1 = New SqlCommand(Qry, TranCon)
+        Qry = "select isnull(Purity,100) Purity from AcHeadMaster where cuscode=@CusCode"
+        Cmd1 = VoucherCmd(Qry)
         If Cmd1.Connection.State Then Cmd1.Connection.Close()
         Cmd1.Connection.Open()
         Cmd1.ExecuteNonQuery()
@@ -594,8 +607,8 @@ Partial Public Class TransactionRecFrm
         Openingstr = ""
         ' Opening balances come from OpeningBal for project code 4 only, with receipts positive
         ' and issues negative. The DPurchase history is added to them next.
-        Qry = "select SUM(case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) Amount,Sum(case when RecIss='R' then isnull(Pureweight,0) else -isnull(Pureweight,0) end) Weight  from OpeningBal where  isnull(De,'')<>'Y' and cuscode=" & Val(CustomerCode) & " and projectcode=4 and isnull(de,'')<>'Y' and metal='S' "
-        Cmd1 = New SqlCommand(Qry, TranCon)
+        Qry = "select SUM(case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) Amount,Sum(case when RecIss='R' then isnull(Pureweight,0) else -isnull(Pureweight,0) end) Weight  from OpeningBal where  isnull(De,'')<>'Y' and cuscode=@CusCode and projectcode=4 and isnull(de,'')<>'Y' and metal='S' "
+        Cmd1 = VoucherCmd(Qry)
         If Cmd1.Connection.State Then Cmd1.Connection.Close()
         Cmd1.Connection.Open()
         Cmd1.ExecuteNonQuery()
@@ -613,8 +626,8 @@ Partial Public Class TransactionRecFrm
         ' Silver's ledger opening takes every earlier date (rdate strictly before the voucher
         ' date). The platinum, diamond, stone and other sections instead take lower reference
         ' numbers up to and including the voucher date.
-        Qry = "select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount,Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -round(isnull(Pureweight,0)/" & Val(PureW) & ",3) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(PureW) & ",3) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(PureW) & ",3) END) else 0 End) Weight  from DPurchase where  isnull(De,'')<>'Y' and cuscode=" & Val(CustomerCode) & " and rdate<'" & ChkDate.ToString("dd/MMM/yyyy") & "' and metal='S' "
-        Cmd1 = New SqlCommand(Qry, TranCon)
+        Qry = "select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount,Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -round(isnull(Pureweight,0)/@PureW,3) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/@PureW,3) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/@PureW,3) END) else 0 End) Weight  from DPurchase where  isnull(De,'')<>'Y' and cuscode=@CusCode and rdate<@ChkDate and metal='S' "
+        Cmd1 = VoucherCmd(Qry)
         If Cmd1.Connection.State Then Cmd1.Connection.Close()
         Cmd1.Connection.Open()
         Cmd1.ExecuteNonQuery()
@@ -637,8 +650,8 @@ Partial Public Class TransactionRecFrm
         Str = ""
         ' Silver's current figures cover all of the customer's silver receipts on the voucher
         ' date, not just this voucher. Issues for the same day come from the next query.
-        Qry = "select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount,Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -round(isnull(Pureweight,0)/" & Val(PureW) & ",3) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(PureW) & ",3) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(PureW) & ",3) END) else 0 End) Weight  from DPurchase where isnull(de,'')<>'Y' and cuscode=" & Val(CustomerCode) & " and rdate='" & ChkDate.ToString("dd/MMM/yyyy") & "' and RecIss='R' and metal='S' "
-        Cmd1 = New SqlCommand(Qry, TranCon)
+        Qry = "select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount,Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -round(isnull(Pureweight,0)/@PureW,3) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/@PureW,3) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/@PureW,3) END) else 0 End) Weight  from DPurchase where isnull(de,'')<>'Y' and cuscode=@CusCode and rdate=@ChkDate and RecIss='R' and metal='S' "
+        Cmd1 = VoucherCmd(Qry)
         If Cmd1.Connection.State Then Cmd1.Connection.Close()
         Cmd1.Connection.Open()
         Cmd1.ExecuteNonQuery()
@@ -677,8 +690,8 @@ Partial Public Class TransactionRecFrm
         C1Amt = 0
         TDate = ""
         Str = ""
-        Qry = "select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount,Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -round(isnull(Pureweight,0)/" & Val(PureW) & ",3) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(PureW) & ",3) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(PureW) & ",3) END) else 0 End) Weight  from DPurchase where isnull(de,'')<>'Y' and cuscode=" & Val(CustomerCode) & " and rdate='" & ChkDate.ToString("dd/MMM/yyyy") & "' and RecIss='I' and metal='S' "
-        Cmd1 = New SqlCommand(Qry, TranCon)
+        Qry = "select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount,Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -round(isnull(Pureweight,0)/@PureW,3) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/@PureW,3) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/@PureW,3) END) else 0 End) Weight  from DPurchase where isnull(de,'')<>'Y' and cuscode=@CusCode and rdate=@ChkDate and RecIss='I' and metal='S' "
+        Cmd1 = VoucherCmd(Qry)
         If Cmd1.Connection.State Then Cmd1.Connection.Close()
         Cmd1.Connection.Open()
         Cmd1.ExecuteNonQuery()
@@ -712,8 +725,8 @@ Partial Public Class TransactionRecFrm
         C1wa = 0
         C1Amt = 0
         Openingstr = ""
-        Qry = "select SUM(case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) Amount,Sum(case when RecIss='R' then isnull(Pureweight,0) else -isnull(Pureweight,0) end) Weight  from OpeningBal where  isnull(De,'')<>'Y' and cuscode=" & Val(CustomerCode) & " and projectcode=4 and isnull(de,'')<>'Y'  and metal='P' "
-        Cmd1 = New SqlCommand(Qry, TranCon)
+        Qry = "select SUM(case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) Amount,Sum(case when RecIss='R' then isnull(Pureweight,0) else -isnull(Pureweight,0) end) Weight  from OpeningBal where  isnull(De,'')<>'Y' and cuscode=@CusCode and projectcode=4 and isnull(de,'')<>'Y'  and metal='P' "
+        Cmd1 = VoucherCmd(Qry)
         If Cmd1.Connection.State Then Cmd1.Connection.Close()
         Cmd1.Connection.Open()
         Cmd1.ExecuteNonQuery()
@@ -726,8 +739,8 @@ Partial Public Class TransactionRecFrm
         rs5.Close()
         ' Platinum opening takes earlier refnos on or before the voucher date. The current figures
         ' that follow cover exactly this voucher: its refno, year, RecIss and RecIssNo.
-        Qry = "select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount,Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -round(isnull(Pureweight,0)/" & Val(PureW) & ",3) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(PureW) & ",3) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(PureW) & ",3) END) else 0 End) Weight  from DPurchase where  isnull(De,'')<>'Y' and cuscode=" & Val(CustomerCode) & " and rdate<='" & ChkDate.ToString("dd/MMM/yyyy") & "' and refno<" & Val(Refno) & "  and metal='P' "
-        Cmd1 = New SqlCommand(Qry, TranCon)
+        Qry = "select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount,Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -round(isnull(Pureweight,0)/@PureW,3) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/@PureW,3) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/@PureW,3) END) else 0 End) Weight  from DPurchase where  isnull(De,'')<>'Y' and cuscode=@CusCode and rdate<=@ChkDate and refno<@RefNo  and metal='P' "
+        Cmd1 = VoucherCmd(Qry)
         If Cmd1.Connection.State Then Cmd1.Connection.Close()
         Cmd1.Connection.Open()
         Cmd1.ExecuteNonQuery()
@@ -743,8 +756,8 @@ Partial Public Class TransactionRecFrm
             OpAmt = Val(Str)
             Openingstr = LSet("Opening", 10)
         End If
-        Qry = "select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount,Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -round(isnull(Pureweight,0)/" & Val(PureW) & ",3) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(PureW) & ",3) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(PureW) & ",3) END) else 0 End) Weight  from DPurchase where isnull(de,'')<>'Y' and cuscode=" & Val(CustomerCode) & " and rdate='" & ChkDate.ToString("dd/MMM/yyyy") & "' and refno=" & Val(Refno) & " and yearcontrol=@YearCont and RecIss=@RecIss and RecIssNo=" & Val(RecIssNo) & "  and metal='P' "
-        Cmd1 = New SqlCommand(Qry, TranCon)
+        Qry = "select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount,Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -round(isnull(Pureweight,0)/@PureW,3) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/@PureW,3) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/@PureW,3) END) else 0 End) Weight  from DPurchase where isnull(de,'')<>'Y' and cuscode=@CusCode and rdate=@ChkDate and refno=@RefNo and yearcontrol=@YearCont and RecIss=@RecIss and RecIssNo=@RecIssNo  and metal='P' "
+        Cmd1 = VoucherCmd(Qry)
         Cmd1.Parameters.AddWithValue("@RecIss", Trim(Riss))
         Cmd1.Parameters.AddWithValue("@YearCont", Trim(YearCont))
         If Cmd1.Connection.State Then Cmd1.Connection.Close()
@@ -794,8 +807,8 @@ Partial Public Class TransactionRecFrm
         C1wa = 0
         C1Amt = 0
         Openingstr = ""
-        Qry = "select SUM(case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) Amount,Sum(case when RecIss='R' then isnull(Pureweight,0) else -isnull(Pureweight,0) end) Weight  from OpeningBal where  isnull(De,'')<>'Y' and cuscode=" & Val(CustomerCode) & " and projectcode=4 and isnull(de,'')<>'Y'  and metal='D' "
-        Cmd1 = New SqlCommand(Qry, TranCon)
+        Qry = "select SUM(case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) Amount,Sum(case when RecIss='R' then isnull(Pureweight,0) else -isnull(Pureweight,0) end) Weight  from OpeningBal where  isnull(De,'')<>'Y' and cuscode=@CusCode and projectcode=4 and isnull(de,'')<>'Y'  and metal='D' "
+        Cmd1 = VoucherCmd(Qry)
         If Cmd1.Connection.State Then Cmd1.Connection.Close()
         Cmd1.Connection.Open()
         Cmd1.ExecuteNonQuery()
@@ -806,8 +819,8 @@ Partial Public Class TransactionRecFrm
             If Not rs5.Item("Amount") Is DBNull.Value Then Str = Format(rs5.Item("Amount"), "0.00")
         End If
         rs5.Close()
-        Qry = "select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount,Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -round(isnull(Pureweight,0)/" & Val(PureW) & ",3) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(PureW) & ",3) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(PureW) & ",3) END) else 0 End) Weight  from DPurchase where  isnull(De,'')<>'Y' and cuscode=" & Val(CustomerCode) & " and rdate<='" & ChkDate.ToString("dd/MMM/yyyy") & "' and refno<" & Val(Refno) & "  and metal='D' "
-        Cmd1 = New SqlCommand(Qry, TranCon)
+        Qry = "select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount,Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -round(isnull(Pureweight,0)/@PureW,3) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/@PureW,3) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/@PureW,3) END) else 0 End) Weight  from DPurchase where  isnull(De,'')<>'Y' and cuscode=@CusCode and rdate<=@ChkDate and refno<@RefNo  and metal='D' "
+        Cmd1 = VoucherCmd(Qry)
         If Cmd1.Connection.State Then Cmd1.Connection.Close()
         Cmd1.Connection.Open()
         Cmd1.ExecuteNonQuery()
@@ -823,8 +836,8 @@ Partial Public Class TransactionRecFrm
             OpAmt = Val(Str)
             Openingstr = LSet("Opening", 10)
         End If
-        Qry = "select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount,Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -round(isnull(Pureweight,0)/" & Val(PureW) & ",3) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(PureW) & ",3) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(PureW) & ",3) END) else 0 End) Weight  from DPurchase where isnull(de,'')<>'Y' and cuscode=" & Val(CustomerCode) & " and rdate='" & ChkDate.ToString("dd/MMM/yyyy") & "' and refno=" & Val(Refno) & " and yearcontrol=@YearCont and RecIss=@RecIss and RecIssNo=" & Val(RecIssNo) & "  and metal='D' "
-        Cmd1 = New SqlCommand(Qry, TranCon)
+        Qry = "select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount,Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -round(isnull(Pureweight,0)/@PureW,3) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/@PureW,3) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/@PureW,3) END) else 0 End) Weight  from DPurchase where isnull(de,'')<>'Y' and cuscode=@CusCode and rdate=@ChkDate and refno=@RefNo and yearcontrol=@YearCont and RecIss=@RecIss and RecIssNo=@RecIssNo  and metal='D' "
+        Cmd1 = VoucherCmd(Qry)
         Cmd1.Parameters.AddWithValue("@RecIss", Trim(Riss))
         Cmd1.Parameters.AddWithValue("@YearCont", Trim(YearCont))
         If Cmd1.Connection.State Then Cmd1.Connection.Close()
@@ -870,8 +883,8 @@ Partial Public Class TransactionRecFrm
         C1wa = 0
         C1Amt = 0
         Openingstr = ""
-        Qry = "select SUM(case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) Amount,Sum(case when RecIss='R' then isnull(Pureweight,0) else -isnull(Pureweight,0) end) Weight  from OpeningBal where  isnull(De,'')<>'Y' and cuscode=" & Val(CustomerCode) & " and projectcode=4 and isnull(de,'')<>'Y'  and metal='T' "
-        Cmd1 = New SqlCommand(Qry, TranCon)
+        Qry = "select SUM(case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) Amount,Sum(case when RecIss='R' then isnull(Pureweight,0) else -isnull(Pureweight,0) end) Weight  from OpeningBal where  isnull(De,'')<>'Y' and cuscode=@CusCode and projectcode=4 and isnull(de,'')<>'Y'  and metal='T' "
+        Cmd1 = VoucherCmd(Qry)
         If Cmd1.Connection.State Then Cmd1.Connection.Close()
         Cmd1.Connection.Open()
         Cmd1.ExecuteNonQuery()
@@ -882,8 +895,8 @@ Partial Public Class TransactionRecFrm
             If Not rs5.Item("Amount") Is DBNull.Value Then Str = Format(rs5.Item("Amount"), "0.00")
         End If
         rs5.Close()
-        Qry = "select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount,Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -round(isnull(Pureweight,0)/" & Val(PureW) & ",3) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(PureW) & ",3) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(PureW) & ",3) END) else 0 End) Weight  from DPurchase where  isnull(De,'')<>'Y' and cuscode=" & Val(CustomerCode) & " and rdate<='" & ChkDate.ToString("dd/MMM/yyyy") & "' and refno<" & Val(Refno) & "  and metal='T' "
-        Cmd1 = New SqlCommand(Qry, TranCon)
+        Qry = "select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount,Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -round(isnull(Pureweight,0)/@PureW,3) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/@PureW,3) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/@PureW,3) END) else 0 End) Weight  from DPurchase where  isnull(De,'')<>'Y' and cuscode=@CusCode and rdate<=@ChkDate and refno<@RefNo  and metal='T' "
+        Cmd1 = VoucherCmd(Qry)
         If Cmd1.Connection.State Then Cmd1.Connection.Close()
         Cmd1.Connection.Open()
         Cmd1.ExecuteNonQuery()
@@ -899,8 +912,8 @@ Partial Public Class TransactionRecFrm
             OpAmt = Val(Str)
             Openingstr = LSet("Opening", 10)
         End If
-        Qry = "select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount,Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -round(isnull(Pureweight,0)/" & Val(PureW) & ",3) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(PureW) & ",3) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(PureW) & ",3) END) else 0 End) Weight  from DPurchase where isnull(de,'')<>'Y' and cuscode=" & Val(CustomerCode) & " and rdate='" & ChkDate.ToString("dd/MMM/yyyy") & "' and refno=" & Val(Refno) & " and yearcontrol=@YearCont and RecIss=@RecIss and RecIssNo=" & Val(RecIssNo) & "  and metal='T' "
-        Cmd1 = New SqlCommand(Qry, TranCon)
+        Qry = "select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount,Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -round(isnull(Pureweight,0)/@PureW,3) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/@PureW,3) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/@PureW,3) END) else 0 End) Weight  from DPurchase where isnull(de,'')<>'Y' and cuscode=@CusCode and rdate=@ChkDate and refno=@RefNo and yearcontrol=@YearCont and RecIss=@RecIss and RecIssNo=@RecIssNo  and metal='T' "
+        Cmd1 = VoucherCmd(Qry)
         Cmd1.Parameters.AddWithValue("@RecIss", Trim(Riss))
         Cmd1.Parameters.AddWithValue("@YearCont", Trim(YearCont))
         If Cmd1.Connection.State Then Cmd1.Connection.Close()
@@ -948,8 +961,8 @@ Partial Public Class TransactionRecFrm
         Openingstr = ""
         ' Null metal is read as blank, so it lands in Others. Metal G is left out of every balance
         ' section here.
-        Qry = "select SUM(case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) Amount,Sum(case when RecIss='R' then isnull(Pureweight,0) else -isnull(Pureweight,0) end) Weight  from OpeningBal where  isnull(De,'')<>'Y' and cuscode=" & Val(CustomerCode) & " and projectcode=4 and isnull(de,'')<>'Y'  and isnull(metal,'') not in('G','S','P','D','T') "
-        Cmd1 = New SqlCommand(Qry, TranCon)
+        Qry = "select SUM(case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) Amount,Sum(case when RecIss='R' then isnull(Pureweight,0) else -isnull(Pureweight,0) end) Weight  from OpeningBal where  isnull(De,'')<>'Y' and cuscode=@CusCode and projectcode=4 and isnull(de,'')<>'Y'  and isnull(metal,'') not in('G','S','P','D','T') "
+        Cmd1 = VoucherCmd(Qry)
         If Cmd1.Connection.State Then Cmd1.Connection.Close()
         Cmd1.Connection.Open()
         Cmd1.ExecuteNonQuery()
@@ -960,8 +973,8 @@ Partial Public Class TransactionRecFrm
             If Not rs5.Item("Amount") Is DBNull.Value Then Str = Format(rs5.Item("Amount"), "0.00")
         End If
         rs5.Close()
-        Qry = "select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount,Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -round(isnull(Pureweight,0)/" & Val(PureW) & ",3) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(PureW) & ",3) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(PureW) & ",3) END) else 0 End) Weight  from DPurchase where  isnull(De,'')<>'Y' and cuscode=" & Val(CustomerCode) & " and rdate<='" & ChkDate.ToString("dd/MMM/yyyy") & "' and refno<" & Val(Refno) & "   and isnull(metal,'') not in('G','S','P','D','T') "
-        Cmd1 = New SqlCommand(Qry, TranCon)
+        Qry = "select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount,Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -round(isnull(Pureweight,0)/@PureW,3) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/@PureW,3) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/@PureW,3) END) else 0 End) Weight  from DPurchase where  isnull(De,'')<>'Y' and cuscode=@CusCode and rdate<=@ChkDate and refno<@RefNo   and isnull(metal,'') not in('G','S','P','D','T') "
+        Cmd1 = VoucherCmd(Qry)
         If Cmd1.Connection.State Then Cmd1.Connection.Close()
         Cmd1.Connection.Open()
         Cmd1.ExecuteNonQuery()
@@ -977,8 +990,8 @@ Partial Public Class TransactionRecFrm
             OpAmt = Val(Str)
             Openingstr = LSet("Opening", 10)
         End If
-        Qry = "select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount,Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -round(isnull(Pureweight,0)/" & Val(PureW) & ",3) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(PureW) & ",3) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(PureW) & ",3) END) else 0 End) Weight  from DPurchase where isnull(de,'')<>'Y' and cuscode=" & Val(CustomerCode) & " and rdate='" & ChkDate.ToString("dd/MMM/yyyy") & "' and refno=" & Val(Refno) & " and yearcontrol=@YearCont and RecIss=@RecIss and RecIssNo=" & Val(RecIssNo) & "   and isnull(metal,'') not in('G','S','P','D','T') "
-        Cmd1 = New SqlCommand(Qry, TranCon)
+        Qry = "select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount,Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -round(isnull(Pureweight,0)/@PureW,3) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/@PureW,3) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/@PureW,3) END) else 0 End) Weight  from DPurchase where isnull(de,'')<>'Y' and cuscode=@CusCode and rdate=@ChkDate and refno=@RefNo and yearcontrol=@YearCont and RecIss=@RecIss and RecIssNo=@RecIssNo   and isnull(metal,'') not in('G','S','P','D','T') "
+        Cmd1 = VoucherCmd(Qry)
         Cmd1.Parameters.AddWithValue("@RecIss", Trim(Riss))
         Cmd1.Parameters.AddWithValue("@YearCont", Trim(YearCont))
         If Cmd1.Connection.State Then Cmd1.Connection.Close()
