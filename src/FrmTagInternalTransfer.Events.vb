@@ -52,7 +52,7 @@ Partial Class FrmTagInternalTransfer
                 ' If DEFAULTBRANCHCODE is 0, every active branch is listed by name. Otherwise the
                 ' default branch comes first (Rno 1) and the rest follow (Rno 2). For example, a
                 ' value of 3 puts branch 3 at the top.
-                CboBranch = FillComboBox(CboBranch, CStr(IIf(Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) = 0, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(active,'')<>'N' order by Branch", "select Branch Name,BranchCode Code,1 Rno from .dbo.Branch with (nolock) where isnull(active,'')<>'N' and branchcode in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") union select Branch Name,BranchCode Code,2 Rno from .dbo.Branch with (nolock) where isnull(active,'')<>'N' and branchcode not in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") order by rno")), MainCon, "")
+                CboBranch = SKFillCombo(CboBranch, CStr(IIf(Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) = 0, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(active,'')<>'N' order by Branch", "select Branch Name,BranchCode Code,1 Rno from .dbo.Branch with (nolock) where isnull(active,'')<>'N' and branchcode in(@Branch) union select Branch Name,BranchCode Code,2 Rno from .dbo.Branch with (nolock) where isnull(active,'')<>'N' and branchcode not in(@Branch) order by rno")), MainCon, "", "@Branch", Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))))
             End If
         End If
     End Sub
@@ -76,7 +76,7 @@ Partial Class FrmTagInternalTransfer
             ' code after the backtick, so "RING `42" gives 42. The counter check runs only when a
             ' counter with a code above 0 is chosen.
             If Val(Trim(Mid(CboPCounter.Text, InStr(Trim(CboPCounter.Text), "`") + 1))) > 0 Then
-                Reader = SKDATA("select * from Product where isnull(active,'')<>'N' and isnull(PCounter,0)=" & Val(Trim(Mid(CboPCounter.Text, InStr(Trim(CboPCounter.Text), "`") + 1))) & " and Procode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) & "", MainCon)
+                Reader = SKReader("select * from Product where isnull(active,'')<>'N' and isnull(PCounter,0)=@PCounter and Procode=@Procode", MainCon, "@PCounter", Val(Trim(Mid(CboPCounter.Text, InStr(Trim(CboPCounter.Text), "`") + 1))), "@Procode", Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))))
                 ' No active product matches both this counter and this product code. The No button
                 ' is the default, so pressing Enter on the prompt keeps focus on the product.
                 If Reader.Read = False Then
@@ -86,13 +86,13 @@ Partial Class FrmTagInternalTransfer
                     End If
                 End If
             End If
-            CboSubProName = FillComboBox(CboSubProName, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and procode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) & " order by SubProName", MainCon, "")
+            CboSubProName = SKFillCombo(CboSubProName, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and procode=@Procode order by SubProName", MainCon, "", "@Procode", Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))))
             CboSubProName.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
             ' With a counter chosen, F1 lists only the active products on that counter. Without
             ' one, it lists all active products.
             If Val(Trim(Mid(CboPCounter.Text, InStr(Trim(CboPCounter.Text), "`") + 1))) > 0 Then
-                CboProName = FillComboBox1(CboProName, "select Proname Name,Procode Code from Product where isnull(active,'')<>'N' and isnull(PCounter,0)=" & Val(Trim(Mid(CboPCounter.Text, InStr(Trim(CboPCounter.Text), "`") + 1))) & "", MainCon, "", 1)
+                CboProName = SKFillCombo1(CboProName, "select Proname Name,Procode Code from Product where isnull(active,'')<>'N' and isnull(PCounter,0)=@PCounter", MainCon, "", 1, "@PCounter", Val(Trim(Mid(CboPCounter.Text, InStr(Trim(CboPCounter.Text), "`") + 1))))
             Else
                 CboProName = FillComboBox1(CboProName, "select Proname Name,Procode Code from Product where isnull(active,'')<>'N' ", MainCon, "", 1)
             End If
@@ -120,7 +120,7 @@ Partial Class FrmTagInternalTransfer
         ElseIf e.KeyCode = Keys.F1 Then
             ' Sizes linked to the current product are listed together with any active size named
             ' NONE, so the list is not empty whenever a NONE size exists.
-            CboSize = FillComboBoxNormal(CboSize, "select SizeName Name from SizeMaster where isnull(active,'')<>'N' and isnull(SizeCode,0) in(Select SizeCode from LinkSize where isnull(Active,'')<>'N' and Isnull(SizeCode,0)>0 and ProCode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) & " union Select SizeCode from SizeMaster where isnull(Active,'')<>'N' and Isnull(SizeName,'')='NONE') order by SizeName", MainCon, "")
+            CboSize = SKFillComboNormal(CboSize, "select SizeName Name from SizeMaster where isnull(active,'')<>'N' and isnull(SizeCode,0) in(Select SizeCode from LinkSize where isnull(Active,'')<>'N' and Isnull(SizeCode,0)>0 and ProCode=@ProCode union Select SizeCode from SizeMaster where isnull(Active,'')<>'N' and Isnull(SizeName,'')='NONE') order by SizeName", MainCon, "", "@ProCode", Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))))
             ' The first size is preselected so that Enter can move on without choosing one.
             If CboSize.Items.Count >= 1 Then
                 CboSize.Text = CboSize.Items(0)

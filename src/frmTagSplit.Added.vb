@@ -104,19 +104,18 @@ Partial Public Class frmTagSplit
             tab = 0
             ' Only live, unissued rows match: de is not 'Y' and IDate is empty. TotGrsWt and
             ' TotPcs net receipts against issues for the tag, so 10.5 g received and 2.0 g issued
-            ' gives 8.5. Quotes in the tag number are doubled before it is placed in the SQL
-            ' literal.
+            ' gives 8.5.
             st = "Select (select Top 1 SizeName from " & MAINDB & ".dbo.SizeMaster where sizecode=t.sizecode and isnull(SizeName,'')<>'NONE') SizeName," & _
                     "(select Top 1 ColourName from " & MAINDB & ".dbo.ColourMaster where Colourcode=t.Colourcode and isnull(ColourName,'')<>'NONE') ColourName," & _
                     " (select Top 1 Type from " & MAINDB & ".dbo.tagtype where tagtypecode=t.tagtype and isnull(Type,'')<>'NONE') TagTypeName," & _
                     "(select Top 1 SubProName from " & MAINDB & ".dbo.SubProduct where subcode=t.subcode) SubProName," & _
                     "isnull((select sum(case when reciss='R' then GrsWeight else - GrsWeight end) from Taged where tagid=t.tagid and isnull(de,'')<>'Y'),0) TotGrsWt," & _
                     "isnull((select sum(case when reciss='R' then Pieces else - Pieces end) from Taged where tagid=t.tagid and isnull(de,'')<>'Y'),0) TotPcs,* " & _
-                    "from Taged T where isnull(de,'')<>'Y' and isnull(IDate,'')='' and TagId='" & Replace(Trim(TxtBarTagNo.Text), "'", "''") & "'"
+                    "from Taged T where isnull(de,'')<>'Y' and isnull(IDate,'')='' and TagId=@TagId"
 ' Each pass runs the query now in st. The first table that returns a row is the one printed, and
 ' later tables are not searched.
 TagWorn:
-            Rs = SKDATA(st, TranCon)
+            Rs = SKReader(st, TranCon, "@TagId", Trim(TxtBarTagNo.Text))
             If Rs.Read Then GoTo PRINT_TAG
 
             If tab = 0 Then
@@ -126,7 +125,7 @@ TagWorn:
                     "(select Top 1 SubProName from " & MAINDB & ".dbo.SubProduct where subcode=t.subcode) SubProName," & _
                     "isnull((select sum(case when reciss='R' then GrsWeight else - GrsWeight end) from NonTaged where tagid=t.tagid and isnull(de,'')<>'Y'),0) TotGrsWt," & _
                     "isnull((select sum(case when reciss='R' then Pieces else - Pieces end) from NonTaged where tagid=t.tagid and isnull(de,'')<>'Y'),0) TotPcs,* " & _
-                    "from NonTaged T where isnull(de,'')<>'Y' and isnull(IDate,'')='' and TagId='" & Replace(Trim(TxtBarTagNo.Text), "'", "''") & "'"
+                    "from NonTaged T where isnull(de,'')<>'Y' and isnull(IDate,'')='' and TagId=@TagId"
                 tab = tab + 1
                 GoTo TagWorn
             ElseIf tab = 1 Then
@@ -137,8 +136,8 @@ TagWorn:
                     "(select Top 1 SubProName from " & MAINDB & ".dbo.SubProduct where subcode=t.subcode) SubProName," & _
                     "isnull((select sum(case when reciss='R' then GrsWeight else - GrsWeight end) from TagStone where tagid=t.tagid and isnull(de,'')<>'Y'),0) TotGrsWt," & _
                     "isnull((select sum(case when reciss='R' then Pieces else - Pieces end) from TagStone where tagid=t.tagid and isnull(de,'')<>'Y'),0) TotPcs,* " & _
-                    "from TagStone T where isnull(de,'')<>'Y' and isnull(IDate,'')='' and TagId='" & Replace(Trim(TxtBarTagNo.Text), "'", "''") & "'"
-                Rs = SKDATA(st, TranCon)
+                    "from TagStone T where isnull(de,'')<>'Y' and isnull(IDate,'')='' and TagId=@TagId"
+                Rs = SKReader(st, TranCon, "@TagId", Trim(TxtBarTagNo.Text))
                 tab = tab + 1
                 GoTo TagWorn
             ElseIf tab = 2 Then
@@ -148,8 +147,8 @@ TagWorn:
                     "(select Top 1 SubProName from " & MAINDB & ".dbo.SubProduct where subcode=t.subcode) SubProName," & _
                     "isnull((select sum(case when reciss='R' then GrsWeight else - GrsWeight end) from NonTagStone where tagid=t.tagid and isnull(de,'')<>'Y'),0) TotGrsWt," & _
                     "isnull((select sum(case when reciss='R' then Pieces else - Pieces end) from NonTagStone where tagid=t.tagid and isnull(de,'')<>'Y'),0) TotPcs,* " & _
-                    "from NonTagStone T where isnull(de,'')<>'Y' and isnull(IDate,'')='' and TagId='" & Replace(Trim(TxtBarTagNo.Text), "'", "''") & "'"
-                Rs = SKDATA(st, TranCon)
+                    "from NonTagStone T where isnull(de,'')<>'Y' and isnull(IDate,'')='' and TagId=@TagId"
+                Rs = SKReader(st, TranCon, "@TagId", Trim(TxtBarTagNo.Text))
                 tab = tab + 1
                 GoTo TagWorn
             Else
@@ -334,7 +333,7 @@ ERR1:
             Dim Adors As SqlDataReader
             ' A tag counts as in stock only when it is not sold (IDate), not issued on approval
             ' (OIdate) and not deleted.
-            Adors = SKDATA("Select * from Taged where Tagid='" & Replace(Trim(TxtTagNo.Text), "'", "''") & "' and isnull(idate,'')='' and isnull(OIdate,'')='' and isnull(de,'')<>'Y' ", TranCon)
+            Adors = SKReader("Select * from Taged where Tagid=@Tagid and isnull(idate,'')='' and isnull(OIdate,'')='' and isnull(de,'')<>'Y' ", TranCon, "@Tagid", Trim(TxtTagNo.Text))
             If Adors.Read Then
                 Flag = Trim(Adors("Flag") & "")
 
@@ -345,15 +344,15 @@ ERR1:
             End If
             ' The same query runs again so this reader starts at its first row after CmdAdd_Click
             ' and CboLot_KeyDown have run. Every Taged field below comes from this row.
-            Adors = SKDATA("Select * from Taged where Tagid='" & Replace(Trim(TxtTagNo.Text), "'", "''") & "' and isnull(idate,'')='' and isnull(OIdate,'')='' and isnull(de,'')<>'Y' ", TranCon)
+            Adors = SKReader("Select * from Taged where Tagid=@Tagid and isnull(idate,'')='' and isnull(OIdate,'')='' and isnull(de,'')<>'Y' ", TranCon, "@Tagid", Trim(TxtTagNo.Text))
             If Adors.Read Then
                 DtpDate.Value = Format(Adors("RDate"), "dd/MMM/yyyy")
-                If Val(Adors("Branch") & "") > 0 Then CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch with (nolock) where Branchcode=" & Val(Adors("Branch") & ""), MainCon, "") : CboBranch.Text = CboBranch.Items(0)
-                If Val(Adors("Counter") & "") > 0 Then CboPCounter = FillComboBox(CboPCounter, "select counter Name,CounterCode Code from PCounter with (nolock) where counterCode=" & Val(Adors("Counter") & ""), MainCon, "") : CboPCounter.Text = CboPCounter.Items(0)
+                If Val(Adors("Branch") & "") > 0 Then CboBranch = SKFillCombo(CboBranch, "select Branch Name,BranchCode Code from Branch with (nolock) where Branchcode=@Branchcode", MainCon, "", "@Branchcode", Val(Adors("Branch") & "")) : CboBranch.Text = CboBranch.Items(0)
+                If Val(Adors("Counter") & "") > 0 Then CboPCounter = SKFillCombo(CboPCounter, "select counter Name,CounterCode Code from PCounter with (nolock) where counterCode=@CounterCode", MainCon, "", "@CounterCode", Val(Adors("Counter") & "")) : CboPCounter.Text = CboPCounter.Items(0)
 
-                If Val(Adors("ProCode") & "") > 0 Then CboProName = FillComboBox1(CboProName, "select Proname Name,Procode Code from Product with (nolock) where isnull(active,'')<>'N' and ProCode=" & Val(Adors("ProCode") & ""), MainCon, "", 1) : CboProName.Text = CboProName.Items(0)
-                If Val(Adors("Subcode") & "") > 0 Then CboSubProName = FillComboBox1(CboSubProName, "select SubProName Name,Subcode Code from SubProduct with (nolock) where isnull(active,'')<>'N' and Subcode=" & Val(Adors("Subcode") & ""), MainCon, "", 1) : CboSubProName.Text = CboSubProName.Items(0)
-                If Val(Adors("TagType") & "") > 0 Then CboTagType = FillComboBox1(CboTagType, "select Type Name,TagTypecode Code from Tagtype with (nolock) where TagTypeCode=" & Val(Adors("TagType") & ""), MainCon, "", 1) : CboTagType.Text = CboTagType.Items(0)
+                If Val(Adors("ProCode") & "") > 0 Then CboProName = SKFillCombo1(CboProName, "select Proname Name,Procode Code from Product with (nolock) where isnull(active,'')<>'N' and ProCode=@ProCode", MainCon, "", 1, "@ProCode", Val(Adors("ProCode") & "")) : CboProName.Text = CboProName.Items(0)
+                If Val(Adors("Subcode") & "") > 0 Then CboSubProName = SKFillCombo1(CboSubProName, "select SubProName Name,Subcode Code from SubProduct with (nolock) where isnull(active,'')<>'N' and Subcode=@Subcode", MainCon, "", 1, "@Subcode", Val(Adors("Subcode") & "")) : CboSubProName.Text = CboSubProName.Items(0)
+                If Val(Adors("TagType") & "") > 0 Then CboTagType = SKFillCombo1(CboTagType, "select Type Name,TagTypecode Code from Tagtype with (nolock) where TagTypeCode=@TagTypeCode", MainCon, "", 1, "@TagTypeCode", Val(Adors("TagType") & "")) : CboTagType.Text = CboTagType.Items(0)
 
                 ' O maps to OPEN and C maps to CLOSE. Anything else, including null, shows NONE.
                 If UCase(Trim(Adors("OpenCloseSet") & "")) = "O" Then
@@ -369,9 +368,9 @@ ERR1:
                     CboCertificate.Text = "NO"
                 End If
                 ' The text is set only when the lookup returned at least one row.
-                If Val(Adors("SizeCode") & "") > 0 Then CboSize = FillComboBoxNormal(CboSize, "select SizeName Name from SizeMaster with (nolock) where sizecode=" & Val(Adors("sizecode") & ""), MainCon, "") : If CboSize.Items.Count >= 1 Then CboSize.Text = CboSize.Items(0)
+                If Val(Adors("SizeCode") & "") > 0 Then CboSize = SKFillComboNormal(CboSize, "select SizeName Name from SizeMaster with (nolock) where sizecode=@Sizecode", MainCon, "", "@Sizecode", Val(Adors("sizecode") & "")) : If CboSize.Items.Count >= 1 Then CboSize.Text = CboSize.Items(0)
                 If Val(Adors("Maker") & "") > 0 Then
-                    CboDesiner = FillComboBox1(CboDesiner, "Select CusName Name,CusCode Code from customer with (nolock) where cuscode =" & Val(Adors("Maker") & ""), MainCon, "", 1)
+                    CboDesiner = SKFillCombo1(CboDesiner, "Select CusName Name,CusCode Code from customer with (nolock) where cuscode =@Cuscode", MainCon, "", 1, "@Cuscode", Val(Adors("Maker") & ""))
                     If CboDesiner.Items.Count > 0 Then
                         CboDesiner.Text = CboDesiner.Items(0)
                     End If
@@ -494,7 +493,7 @@ ERR1:
 
                 ' Adors is replaced by the stone query here, so all Taged fields must be read
                 ' before this line.
-                Adors = SKDATA("Select (select top 1 ProName from " & MAINDB & ".Dbo.Product with (nolock) where procode=T.StoneProcode) StProName,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct with (nolock) where procode=T.StoneProcode and subcode=T.StoneSubCode) StSubProName,* from TagStone T where Tagid='" & Replace(Trim(TxtTagNo.Text), "'", "''") & "' and isnull(idate,'')='' and isnull(OIdate,'')=''  and isnull(de,'')<>'Y' ", TranCon)
+                Adors = SKReader("Select (select top 1 ProName from " & MAINDB & ".Dbo.Product with (nolock) where procode=T.StoneProcode) StProName,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct with (nolock) where procode=T.StoneProcode and subcode=T.StoneSubCode) StSubProName,* from TagStone T where Tagid=@Tagid and isnull(idate,'')='' and isnull(OIdate,'')=''  and isnull(de,'')<>'Y' ", TranCon, "@Tagid", Trim(TxtTagNo.Text))
                 Do While Adors.Read
                     With LstAdd.Items
                         ' Rows are numbered from 1. The name columns use the "Name`code" form,
@@ -524,13 +523,13 @@ ERR1:
             Else
                 EntMode = 1
                 ' Ordering by IDate descending shows the latest sale when several exist.
-                Adors = SKDATA("Select * from Taged where Tagid='" & Replace(Trim(TxtTagNo.Text), "'", "''") & "' and isnull(idate,'')<>'' and isnull(de,'')<>'Y' Order by IDate Desc", TranCon)
+                Adors = SKReader("Select * from Taged where Tagid=@Tagid and isnull(idate,'')<>'' and isnull(de,'')<>'Y' Order by IDate Desc", TranCon, "@Tagid", Trim(TxtTagNo.Text))
                 If Adors.Read Then
                     MsgBox("This TagNo Already Sold At " & Format(Adors("IDate"), "dd/MMM/yyyy") & " BillNo : " & Val(Adors("RecIssNo") & ""))
                 Else
                     ' This is checked only when no sale is found, so a sold tag is always reported
                     ' as sold.
-                    Adors = SKDATA("Select * from Taged where Tagid='" & Replace(Trim(TxtTagNo.Text), "'", "''") & "' and isnull(OIdate,'')<>'' and isnull(de,'')<>'Y' Order by IDate Desc", TranCon)
+                    Adors = SKReader("Select * from Taged where Tagid=@Tagid and isnull(OIdate,'')<>'' and isnull(de,'')<>'Y' Order by IDate Desc", TranCon, "@Tagid", Trim(TxtTagNo.Text))
                     If Adors.Read Then
                         MsgBox("This TagNo Already Approval Issue At " & Format(Adors("OIDate"), "dd/MMM/yyyy") & " BillNo : " & Val(Adors("RecIssNo") & ""))
                     Else

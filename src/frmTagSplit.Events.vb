@@ -24,7 +24,7 @@ Partial Class frmTagSplit
             Dim Rs_Pro As SqlDataReader
             ' The sub-product code is read from the text after the backtick, as for the
             ' product.
-            Rs_Pro = SKDATA("select * from subproduct where subcode=" & Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))) & "", MainCon)
+            Rs_Pro = SKReader("select * from subproduct where subcode=@Subcode", MainCon, "@Subcode", Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))))
             If Rs_Pro.Read = True Then
                 ' The sub-product's pieces become the default count. A null pieces value
                 ' becomes "" and so 0. With no matching row, TxtPcs keeps its text.
@@ -52,7 +52,7 @@ Partial Class frmTagSplit
         If e.KeyCode = Keys.Enter Then
             ' On Enter the designer must be a customer record whose category contains SMITH,
             ' DEALER or VENDOR and whose de flag is not 'Y'. If not, focus stays on the combo.
-            If Not GetRecord("select * from customer where (isnull(Category,'') like '%SMITH%' or isnull(Category,'') like '%DEALER%' or isnull(Category,'') like '%VENDOR%') and isnull(de,'')<>'Y'  and cuscode=" & Val(Trim(Mid(CboDesiner.Text, InStr(Trim(CboDesiner.Text), "`") + 1))) & "", MainCon) Then
+            If Not SKReader("select * from customer where (isnull(Category,'') like '%SMITH%' or isnull(Category,'') like '%DEALER%' or isnull(Category,'') like '%VENDOR%') and isnull(de,'')<>'Y'  and cuscode=@Cuscode", MainCon, "@Cuscode", Val(Trim(Mid(CboDesiner.Text, InStr(Trim(CboDesiner.Text), "`") + 1)))).Read Then
                 MsgBox("Desiner does not Exist")
                 CboDesiner.Focus()
                 Exit Sub
@@ -62,15 +62,15 @@ Partial Class frmTagSplit
             Dim Metals As String = ""
             ' F1 lists designers for the metal of the product that owns the chosen
             ' sub-product. Top 1 keeps the subquery to a single row.
-            Rs_Pro = SKDATA("Select Metal from Product where ProCode=(Select Top 1 Procode from SubProduct where SubCode=" & Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))) & ")", MainCon)
+            Rs_Pro = SKReader("Select Metal from Product where ProCode=(Select Top 1 Procode from SubProduct where SubCode=@SubCode)", MainCon, "@SubCode", Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))))
             If Rs_Pro.Read = True Then
                 Metals = UCase(Trim(Rs_Pro!Metal & ""))
                 ' The list is read on TranCon but joins the customer table in MAINDB. Both
-                ' databases must be reachable from the same connection. Quotes in the metal
-                ' are doubled for the SQL literal. Customer categories are left out.
-                CboDesiner = FillComboBox1(CboDesiner, "select B.CUSNAME Name,A.CusCode Code from AcHeadMaster " & _
+                ' databases must be reachable from the same connection. Customer categories
+                ' are left out.
+                CboDesiner = SKFillCombo1(CboDesiner, "select B.CUSNAME Name,A.CusCode Code from AcHeadMaster " & _
                 " A INNER JOIN " & MAINDB & ".dbo.customer B ON B.cuscode =a.cuscode " & _
-                " where isnull(A.de,'')<>'Y' AND ISNULL(B.DE,'')<>'Y' and isnull(A.Metals,'')='" & Replace(Trim(Metals), "'", "''") & "' and isnull(B.Category,'') not like '%Customer%' Order By B.CusName", TranCon, "", 1)
+                " where isnull(A.de,'')<>'Y' AND ISNULL(B.DE,'')<>'Y' and isnull(A.Metals,'')=@Metals and isnull(B.Category,'') not like '%Customer%' Order By B.CusName", TranCon, "", 1, "@Metals", Trim(Metals))
             Else
                 ' With no product row for the sub-product, the list is left unchanged.
                 MsgBox("Invalid Metal Kindly Check")
@@ -134,7 +134,7 @@ Partial Class frmTagSplit
             ' Product combo text is "name`code". The code is the part after the backtick, e.g.
             ' "RING`12" gives InStr 5, Mid from 6 = "12", Val 12. The list holds the sizes
             ' linked to that product plus the 'NONE' size.
-            CboSize = FillComboBoxNormal(CboSize, "select SizeName Name from SizeMaster where isnull(active,'')<>'N' and isnull(SizeCode,0) in(Select SizeCode from LinkSize where isnull(Active,'')<>'N' and Isnull(SizeCode,0)>0 and ProCode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) & " union Select SizeCode from SizeMaster where isnull(Active,'')<>'N' and Isnull(SizeName,'')='NONE') order by SizeName", MainCon, "")
+            CboSize = SKFillComboNormal(CboSize, "select SizeName Name from SizeMaster where isnull(active,'')<>'N' and isnull(SizeCode,0) in(Select SizeCode from LinkSize where isnull(Active,'')<>'N' and Isnull(SizeCode,0)>0 and ProCode=@ProCode union Select SizeCode from SizeMaster where isnull(Active,'')<>'N' and Isnull(SizeName,'')='NONE') order by SizeName", MainCon, "", "@ProCode", Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))))
             ' The first size is preselected so Enter can go on without a choice. An empty list
             ' leaves the text as it was.
             If CboSize.Items.Count >= 1 Then CboSize.Text = CboSize.Items(0)
@@ -172,7 +172,7 @@ Partial Class frmTagSplit
         ElseIf e.KeyCode = Keys.F1 Then
             ' Sizes linked to the current product are listed together with any active size named
             ' NONE, so the list is not empty whenever a NONE size exists.
-            CboSize = FillComboBoxNormal(CboSize, "select SizeName Name from SizeMaster where isnull(active,'')<>'N' and isnull(SizeCode,0) in(Select SizeCode from LinkSize where isnull(Active,'')<>'N' and Isnull(SizeCode,0)>0 and ProCode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) & " union Select SizeCode from SizeMaster where isnull(Active,'')<>'N' and Isnull(SizeName,'')='NONE') order by SizeName", MainCon, "")
+            CboSize = SKFillComboNormal(CboSize, "select SizeName Name from SizeMaster where isnull(active,'')<>'N' and isnull(SizeCode,0) in(Select SizeCode from LinkSize where isnull(Active,'')<>'N' and Isnull(SizeCode,0)>0 and ProCode=@ProCode union Select SizeCode from SizeMaster where isnull(Active,'')<>'N' and Isnull(SizeName,'')='NONE') order by SizeName", MainCon, "", "@ProCode", Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))))
             ' The first size is preselected so that Enter can move on without choosing one.
             If CboSize.Items.Count >= 1 Then
                 CboSize.Text = CboSize.Items(0)
@@ -213,7 +213,7 @@ Partial Class frmTagSplit
 
     Private Sub CboStSubcode_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboStSubcode.KeyDown
         If e.KeyCode = Keys.F1 Then
-            CboStSubcode = FillComboBox1(CboStSubcode, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('D','T') and procode=" & Val(Trim(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))) & " order by SubProName", MainCon, "", 1)
+            CboStSubcode = SKFillCombo1(CboStSubcode, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('D','T') and procode=@Procode order by SubProName", MainCon, "", 1, "@Procode", Val(Trim(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))))
         ElseIf e.KeyCode = Keys.Enter Then
             If Trim(CboStSubcode.Text) = "" Then
                 MsgBox("Fill Ston Sub ProName")
@@ -596,8 +596,8 @@ Partial Class frmTagSplit
                         ' Combo entries carry their code after a backtick, and Val of the text
                         ' after it gives that code. A null sizecode matches size 0, and rows with
                         ' de set to 'Y' are excluded.
-                        arr = "select * from HMMCWASTAGE where cuscode=" & Val(pCode) & " and " & CDes & " between fromweight and ToWeight and subcode=" & Val(Trim(Mid(CboStSubcode.Text, InStr(Trim(CboStSubcode.Text), "`") + 1))) & " and isnull(sizecode,0)=" & Val(Trim(Mid(CboStSize.Text, InStr(Trim(CboStSize.Text), "`") + 1))) & " and isnull(de,'')<>'Y' and Branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " "
-                        rs_RS = SKDATA(arr, MainCon)
+                        arr = "select * from HMMCWASTAGE where cuscode=@Cuscode and @CDes between fromweight and ToWeight and subcode=@Subcode and isnull(sizecode,0)=@Sizecode and isnull(de,'')<>'Y' and Branch=@Branch "
+                        rs_RS = SKReader(arr, MainCon, "@Cuscode", Val(pCode), "@CDes", CDes, "@Subcode", Val(Trim(Mid(CboStSubcode.Text, InStr(Trim(CboStSubcode.Text), "`") + 1))), "@Sizecode", Val(Trim(Mid(CboStSize.Text, InStr(Trim(CboStSize.Text), "`") + 1))), "@Branch", Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))))
                         If rs_RS.Read Then
                             ' When no band matches, TxtStRate keeps whatever rate it already held.
                             If rs_RS("Rate") IsNot DBNull.Value Then TxtStRate.Text = Format(Val(rs_RS("Rate")), "0.00")
@@ -625,8 +625,8 @@ Partial Class frmTagSplit
                         If CboStSize.Text = "" Then
                             CboStSize.Text = CboStSize.Items(0)
                         End If
-                        arr = "select * from HMMCWASTAGE where cuscode=" & Val(pCode) & " and " & CDes & " between fromweight and ToWeight and subcode=" & Val(Trim(Mid(CboStSubcode.Text, InStr(Trim(CboStSubcode.Text), "`") + 1))) & " and isnull(sizecode,0)=" & Val(Trim(Mid(CboStSize.Text, InStr(Trim(CboStSize.Text), "`") + 1))) & " and isnull(de,'')<>'Y' and Branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " "
-                        rs_RS = SKDATA(arr, MainCon)
+                        arr = "select * from HMMCWASTAGE where cuscode=@Cuscode and @CDes between fromweight and ToWeight and subcode=@Subcode and isnull(sizecode,0)=@Sizecode and isnull(de,'')<>'Y' and Branch=@Branch "
+                        rs_RS = SKReader(arr, MainCon, "@Cuscode", Val(pCode), "@CDes", CDes, "@Subcode", Val(Trim(Mid(CboStSubcode.Text, InStr(Trim(CboStSubcode.Text), "`") + 1))), "@Sizecode", Val(Trim(Mid(CboStSize.Text, InStr(Trim(CboStSize.Text), "`") + 1))), "@Branch", Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))))
                         If rs_RS.Read Then
                             If rs_RS("Rate") IsNot DBNull.Value Then TxtStRate.Text = Format(Val(rs_RS("Rate")), "0.00")
                         End If

@@ -98,7 +98,7 @@ Partial Class frmTaged
                 ' If DEFAULTBRANCHCODE is 0, every active branch is listed by name. Otherwise the
                 ' default branch comes first (Rno 1) and the rest follow (Rno 2). For example, a
                 ' value of 3 puts branch 3 at the top.
-                CboBranch = FillComboBox(CboBranch, CStr(IIf(Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) = 0, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(active,'')<>'N' order by Branch", "select Branch Name,BranchCode Code,1 Rno from .dbo.Branch with (nolock) where isnull(active,'')<>'N' and branchcode in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") union select Branch Name,BranchCode Code,2 Rno from .dbo.Branch with (nolock) where isnull(active,'')<>'N' and branchcode not in(" & Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) & ") order by rno")), MainCon, "")
+                CboBranch = SKFillCombo(CboBranch, CStr(IIf(Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))) = 0, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(active,'')<>'N' order by Branch", "select Branch Name,BranchCode Code,1 Rno from .dbo.Branch with (nolock) where isnull(active,'')<>'N' and branchcode in(@Branch) union select Branch Name,BranchCode Code,2 Rno from .dbo.Branch with (nolock) where isnull(active,'')<>'N' and branchcode not in(@Branch) order by rno")), MainCon, "", "@Branch", Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))))
             End If
         End If
     End Sub
@@ -121,7 +121,7 @@ Partial Class frmTaged
             Dim Rs_Pro As SqlDataReader
             ' The sub-product code is read from the text after the backtick, as for the
             ' product.
-            Rs_Pro = SKDATA("select * from subproduct where subcode=" & Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))) & "", MainCon)
+            Rs_Pro = SKReader("select * from subproduct where subcode=@Subcode", MainCon, "@Subcode", Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))))
             If Rs_Pro.Read = True Then
                 ' The sub-product's pieces become the default count. A null pieces value
                 ' becomes "" and so 0. With no matching row, TxtPcs keeps its text.
@@ -154,7 +154,7 @@ Partial Class frmTaged
         If e.KeyCode = Keys.Enter Then
             ' On Enter the designer must be a customer record whose category contains SMITH,
             ' DEALER or VENDOR and whose de flag is not 'Y'. If not, focus stays on the combo.
-            If Not GetRecord("select * from customer where (isnull(Category,'') like '%SMITH%' or isnull(Category,'') like '%DEALER%' or isnull(Category,'') like '%VENDOR%') and isnull(de,'')<>'Y'  and cuscode=" & Val(Trim(Mid(CboDesiner.Text, InStr(Trim(CboDesiner.Text), "`") + 1))) & "", MainCon) Then
+            If Not SKReader("select * from customer where (isnull(Category,'') like '%SMITH%' or isnull(Category,'') like '%DEALER%' or isnull(Category,'') like '%VENDOR%') and isnull(de,'')<>'Y'  and cuscode=@Cuscode", MainCon, "@Cuscode", Val(Trim(Mid(CboDesiner.Text, InStr(Trim(CboDesiner.Text), "`") + 1)))).Read Then
                 MsgBox("Desiner does not Exist")
                 CboDesiner.Focus()
                 Exit Sub
@@ -164,15 +164,15 @@ Partial Class frmTaged
             Dim Metals As String = ""
             ' F1 lists designers for the metal of the product that owns the chosen
             ' sub-product. Top 1 keeps the subquery to a single row.
-            Rs_Pro = SKDATA("Select Metal from Product where ProCode=(Select Top 1 Procode from SubProduct where SubCode=" & Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))) & ")", MainCon)
+            Rs_Pro = SKReader("Select Metal from Product where ProCode=(Select Top 1 Procode from SubProduct where SubCode=@SubCode)", MainCon, "@SubCode", Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))))
             If Rs_Pro.Read = True Then
                 Metals = UCase(Trim(Rs_Pro!Metal & ""))
                 ' The list is read on TranCon but joins the customer table in MAINDB. Both
-                ' databases must be reachable from the same connection. Quotes in the metal
-                ' are doubled for the SQL literal. Customer categories are left out.
-                CboDesiner = FillComboBox1(CboDesiner, "select B.CUSNAME Name,A.CusCode Code from AcHeadMaster " & _
+                ' databases must be reachable from the same connection. Customer categories
+                ' are left out.
+                CboDesiner = SKFillCombo1(CboDesiner, "select B.CUSNAME Name,A.CusCode Code from AcHeadMaster " & _
                 " A INNER JOIN " & MAINDB & ".dbo.customer B ON B.cuscode =a.cuscode " & _
-                " where isnull(A.de,'')<>'Y' AND ISNULL(B.DE,'')<>'Y' and isnull(A.Metals,'')='" & Replace(Trim(Metals), "'", "''") & "' and isnull(B.Category,'') not like '%Customer%' Order By B.CusName", TranCon, "", 1)
+                " where isnull(A.de,'')<>'Y' AND ISNULL(B.DE,'')<>'Y' and isnull(A.Metals,'')=@Metals and isnull(B.Category,'') not like '%Customer%' Order By B.CusName", TranCon, "", 1, "@Metals", Trim(Metals))
             Else
                 ' With no product row for the sub-product, the list is left unchanged.
                 MsgBox("Invalid Metal Kindly Check")
@@ -262,7 +262,7 @@ Partial Class frmTaged
             ' code after the backtick, so "RING `42" gives 42. The counter check runs only when a
             ' counter with a code above 0 is chosen.
             If Val(Trim(Mid(CboPCounter.Text, InStr(Trim(CboPCounter.Text), "`") + 1))) > 0 Then
-                Reader = SKDATA("select * from Product where isnull(active,'')<>'N' and isnull(PCounter,0)=" & Val(Trim(Mid(CboPCounter.Text, InStr(Trim(CboPCounter.Text), "`") + 1))) & " and Procode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) & "", MainCon)
+                Reader = SKReader("select * from Product where isnull(active,'')<>'N' and isnull(PCounter,0)=@PCounter and Procode=@Procode", MainCon, "@PCounter", Val(Trim(Mid(CboPCounter.Text, InStr(Trim(CboPCounter.Text), "`") + 1))), "@Procode", Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))))
                 ' No active product matches both this counter and this product code. The No button
                 ' is the default, so pressing Enter on the prompt keeps focus on the product.
                 If Reader.Read = False Then
@@ -272,13 +272,13 @@ Partial Class frmTaged
                     End If
                 End If
             End If
-            CboSubProName = FillComboBox(CboSubProName, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and procode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) & " order by SubProName", MainCon, "")
+            CboSubProName = SKFillCombo(CboSubProName, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and procode=@Procode order by SubProName", MainCon, "", "@Procode", Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))))
             CboSubProName.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
             ' With a counter chosen, F1 lists only the active products on that counter. Without
             ' one, it lists all active products.
             If Val(Trim(Mid(CboPCounter.Text, InStr(Trim(CboPCounter.Text), "`") + 1))) > 0 Then
-                CboProName = FillComboBox1(CboProName, "select Proname Name,Procode Code from Product where isnull(active,'')<>'N' and isnull(PCounter,0)=" & Val(Trim(Mid(CboPCounter.Text, InStr(Trim(CboPCounter.Text), "`") + 1))) & "", MainCon, "", 1)
+                CboProName = SKFillCombo1(CboProName, "select Proname Name,Procode Code from Product where isnull(active,'')<>'N' and isnull(PCounter,0)=@PCounter", MainCon, "", 1, "@PCounter", Val(Trim(Mid(CboPCounter.Text, InStr(Trim(CboPCounter.Text), "`") + 1))))
             Else
                 CboProName = FillComboBox1(CboProName, "select Proname Name,Procode Code from Product where isnull(active,'')<>'N' ", MainCon, "", 1)
             End If
@@ -303,7 +303,7 @@ Partial Class frmTaged
             ' Product combo text is "name`code". The code is the part after the backtick, e.g.
             ' "RING`12" gives InStr 5, Mid from 6 = "12", Val 12. The list holds the sizes
             ' linked to that product plus the 'NONE' size.
-            CboSize = FillComboBoxNormal(CboSize, "select SizeName Name from SizeMaster where isnull(active,'')<>'N' and isnull(SizeCode,0) in(Select SizeCode from LinkSize where isnull(Active,'')<>'N' and Isnull(SizeCode,0)>0 and ProCode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) & " union Select SizeCode from SizeMaster where isnull(Active,'')<>'N' and Isnull(SizeName,'')='NONE') order by SizeName", MainCon, "")
+            CboSize = SKFillComboNormal(CboSize, "select SizeName Name from SizeMaster where isnull(active,'')<>'N' and isnull(SizeCode,0) in(Select SizeCode from LinkSize where isnull(Active,'')<>'N' and Isnull(SizeCode,0)>0 and ProCode=@ProCode union Select SizeCode from SizeMaster where isnull(Active,'')<>'N' and Isnull(SizeName,'')='NONE') order by SizeName", MainCon, "", "@ProCode", Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))))
             ' The first size is preselected so Enter can go on without a choice. An empty list
             ' leaves the text as it was.
             If CboSize.Items.Count >= 1 Then CboSize.Text = CboSize.Items(0)
@@ -341,7 +341,7 @@ Partial Class frmTaged
         ElseIf e.KeyCode = Keys.F1 Then
             ' Sizes linked to the current product are listed together with any active size named
             ' NONE, so the list is not empty whenever a NONE size exists.
-            CboSize = FillComboBoxNormal(CboSize, "select SizeName Name from SizeMaster where isnull(active,'')<>'N' and isnull(SizeCode,0) in(Select SizeCode from LinkSize where isnull(Active,'')<>'N' and Isnull(SizeCode,0)>0 and ProCode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) & " union Select SizeCode from SizeMaster where isnull(Active,'')<>'N' and Isnull(SizeName,'')='NONE') order by SizeName", MainCon, "")
+            CboSize = SKFillComboNormal(CboSize, "select SizeName Name from SizeMaster where isnull(active,'')<>'N' and isnull(SizeCode,0) in(Select SizeCode from LinkSize where isnull(Active,'')<>'N' and Isnull(SizeCode,0)>0 and ProCode=@ProCode union Select SizeCode from SizeMaster where isnull(Active,'')<>'N' and Isnull(SizeName,'')='NONE') order by SizeName", MainCon, "", "@ProCode", Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))))
             ' The first size is preselected so that Enter can move on without choosing one.
             If CboSize.Items.Count >= 1 Then
                 CboSize.Text = CboSize.Items(0)
@@ -387,7 +387,7 @@ Partial Class frmTaged
 
     Private Sub CboStSubcode_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboStSubcode.KeyDown
         If e.KeyCode = Keys.F1 Then
-            CboStSubcode = FillComboBox1(CboStSubcode, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('D','T') and procode=" & Val(Trim(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))) & " order by SubProName", MainCon, "", 1)
+            CboStSubcode = SKFillCombo1(CboStSubcode, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('D','T') and procode=@Procode order by SubProName", MainCon, "", 1, "@Procode", Val(Trim(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))))
         ElseIf e.KeyCode = Keys.Enter Then
             If Trim(CboStSubcode.Text) = "" Then
                 MsgBox("Fill Ston Sub ProName")
@@ -434,16 +434,16 @@ Partial Class frmTaged
             End If
             ' The subproduct decides the product. The product combo is refilled with just that
             ' product and its first entry is selected.
-            Reader = SKDATA("select * from subproduct where subcode=" & Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))) & "", MainCon)
+            Reader = SKReader("select * from subproduct where subcode=@Subcode", MainCon, "@Subcode", Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))))
             If Reader.Read = True Then
                 If EntMode = 1 Then
                     TxtPcs.Text = Val(Reader.Item("pieces") & "")
                 End If
-                CboProName = FillComboBox1(CboProName, "select Proname Name,Procode Code from Product where isnull(active,'')<>'N' and ProCode=" & Val(Reader.Item("ProCode") & "") & "", MainCon, "", 1)
+                CboProName = SKFillCombo1(CboProName, "select Proname Name,Procode Code from Product where isnull(active,'')<>'N' and ProCode=@ProCode", MainCon, "", 1, "@ProCode", Val(Reader.Item("ProCode") & ""))
                 CboProName.Text = CboProName.Items(0)
             End If
             If CboSize.Items.Count < 0 Then
-                CboSize = FillComboBoxNormal(CboSize, "select SizeName Name from SizeMaster where isnull(active,'')<>'N' and isnull(SizeCode,0) in(Select SizeCode from LinkSize where isnull(Active,'')<>'N' and Isnull(SizeCode,0)>0 and ProCode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) & " union Select SizeCode from SizeMaster where isnull(Active,'')<>'N' and Isnull(SizeName,'')='NONE') order by SizeName", MainCon, "")
+                CboSize = SKFillComboNormal(CboSize, "select SizeName Name from SizeMaster where isnull(active,'')<>'N' and isnull(SizeCode,0) in(Select SizeCode from LinkSize where isnull(Active,'')<>'N' and Isnull(SizeCode,0)>0 and ProCode=@ProCode union Select SizeCode from SizeMaster where isnull(Active,'')<>'N' and Isnull(SizeName,'')='NONE') order by SizeName", MainCon, "", "@ProCode", Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))))
                 If CboSize.Items.Count = 1 Then
                     CboSize.Text = CboSize.Items(0)
                 End If
@@ -479,9 +479,9 @@ Partial Class frmTaged
                     ' In EntMode 1 a current grid row must exist, because CurrentRow.Index is read
                     ' directly. Single quotes are doubled so the metal code stays inside the SQL
                     ' string literal.
-                    CboSubProName = FillComboBox(CboSubProName, "select SubProName Name,SubCode code from SubProduct where isnull(Active,'')<>'N'  and Procode in(select Procode from " & MAINDB & ".Dbo.Product where Metal='" & Replace(Trim(DataProduct.Item("Metalcode", DataProduct.CurrentRow.Index).Value & ""), "'", "''") & "') Order by SubProName", MainCon, "")
+                    CboSubProName = SKFillCombo(CboSubProName, "select SubProName Name,SubCode code from SubProduct where isnull(Active,'')<>'N'  and Procode in(select Procode from " & MAINDB & ".Dbo.Product where Metal=@Metal) Order by SubProName", MainCon, "", "@Metal", Trim(DataProduct.Item("Metalcode", DataProduct.CurrentRow.Index).Value & ""))
                 Else
-                    CboSubProName = FillComboBox(CboSubProName, "select SubProName Name,SubCode code from SubProduct where isnull(Active,'')<>'N'  and Procode in(select Procode from " & MAINDB & ".Dbo.Product where Metal=(select top 1 Metal From Product where procode=(select top 1 procode from subproduct where subcode=" & Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))) & ") and isnull(Active,'')<>'N')) Order by SubProName", MainCon, "")
+                    CboSubProName = SKFillCombo(CboSubProName, "select SubProName Name,SubCode code from SubProduct where isnull(Active,'')<>'N'  and Procode in(select Procode from " & MAINDB & ".Dbo.Product where Metal=(select top 1 Metal From Product where procode=(select top 1 procode from subproduct where subcode=@Subcode) and isnull(Active,'')<>'N')) Order by SubProName", MainCon, "", "@Subcode", Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))))
                 End If
             Else
                 ' Answering No lists every active subproduct.
@@ -489,9 +489,9 @@ Partial Class frmTaged
             End If
         ElseIf e.KeyCode = Keys.F2 Then
             If EntMode = 1 Then
-                CboSubProName = FillComboBox(CboSubProName, "select SubProName Name,SubCode code from SubProduct where isnull(Active,'')<>'N'  and Procode in(select Procode from " & MAINDB & ".Dbo.Product where Metal='" & Replace(Trim(DataProduct.Item("Metalcode", DataProduct.CurrentRow.Index).Value & ""), "'", "''") & "') Order by SubProName", MainCon, "")
+                CboSubProName = SKFillCombo(CboSubProName, "select SubProName Name,SubCode code from SubProduct where isnull(Active,'')<>'N'  and Procode in(select Procode from " & MAINDB & ".Dbo.Product where Metal=@Metal) Order by SubProName", MainCon, "", "@Metal", Trim(DataProduct.Item("Metalcode", DataProduct.CurrentRow.Index).Value & ""))
             Else
-                CboSubProName = FillComboBox(CboSubProName, "select SubProName Name,SubCode code from SubProduct where isnull(Active,'')<>'N'  and Procode in(select Procode from " & MAINDB & ".Dbo.Product where Metal=(select top 1 Metal From Product where procode=(select top 1 procode from subproduct where subcode=" & Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))) & ") and isnull(Active,'')<>'N')) Order by SubProName", MainCon, "")
+                CboSubProName = SKFillCombo(CboSubProName, "select SubProName Name,SubCode code from SubProduct where isnull(Active,'')<>'N'  and Procode in(select Procode from " & MAINDB & ".Dbo.Product where Metal=(select top 1 Metal From Product where procode=(select top 1 procode from subproduct where subcode=@Subcode) and isnull(Active,'')<>'N')) Order by SubProName", MainCon, "", "@Subcode", Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))))
             End If
         ElseIf e.KeyCode = Keys.F1 Then
             If EntMode = 1 Then
@@ -499,13 +499,13 @@ Partial Class frmTaged
                 ' used. Otherwise the list covers every subproduct in the stock group of the row's
                 ' subproduct.
                 If Val(DataProduct.Item("Procode", DataProduct.CurrentRow.Index).Value & "") = 0 And Val(DataProduct.Item("Subcode", DataProduct.CurrentRow.Index).Value & "") = 0 Then
-                    CboSubProName = FillComboBox(CboSubProName, "select SubProName Name,SubCode code from SubProduct where isnull(Active,'')<>'N' and Procode in(select Procode from " & MAINDB & ".Dbo.Product where Metal='" & Replace(Trim(DataProduct.Item("Metalcode", DataProduct.CurrentRow.Index).Value & ""), "'", "''") & "') Order by SubProName", MainCon, "")
+                    CboSubProName = SKFillCombo(CboSubProName, "select SubProName Name,SubCode code from SubProduct where isnull(Active,'')<>'N' and Procode in(select Procode from " & MAINDB & ".Dbo.Product where Metal=@Metal) Order by SubProName", MainCon, "", "@Metal", Trim(DataProduct.Item("Metalcode", DataProduct.CurrentRow.Index).Value & ""))
                 Else
-                    CboSubProName = FillComboBox(CboSubProName, "select SubProName Name,SubCode code from SubProduct where isnull(Active,'')<>'N' and ProCode in(select ProCode from Product where productgroupcode in(select productgroupcode from productgroup where stockgroupcode in (select StockGroupCode from Stockgroup where stockgroupcode =(select top 1 StockGroupCode from ProductGroup where productgroupcode in((select ProductGroupCode from product where procode=(select top 1 procode from subproduct where subcode=" & Val(DataProduct.Item("Subcode", DataProduct.CurrentRow.Index).Value & "") & "))))))) Order by SubProName", MainCon, "")
+                    CboSubProName = SKFillCombo(CboSubProName, "select SubProName Name,SubCode code from SubProduct where isnull(Active,'')<>'N' and ProCode in(select ProCode from Product where productgroupcode in(select productgroupcode from productgroup where stockgroupcode in (select StockGroupCode from Stockgroup where stockgroupcode =(select top 1 StockGroupCode from ProductGroup where productgroupcode in((select ProductGroupCode from product where procode=(select top 1 procode from subproduct where subcode=@Subcode))))))) Order by SubProName", MainCon, "", "@Subcode", Val(DataProduct.Item("Subcode", DataProduct.CurrentRow.Index).Value & ""))
                 End If
             Else
                 ' Outside EntMode 1, the stock group comes from the subproduct typed in the combo.
-                CboSubProName = FillComboBox(CboSubProName, "select SubProName Name,SubCode code from SubProduct where isnull(Active,'')<>'N' and ProCode in(select ProCode from Product where productgroupcode in(select productgroupcode from productgroup where stockgroupcode in (select StockGroupCode from Stockgroup where stockgroupcode =(select top 1 StockGroupCode from ProductGroup where productgroupcode in((select ProductGroupCode from product where procode=(select top 1 procode from subproduct where subcode=" & Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))) & "))))))) Order by SubProName", MainCon, "")
+                CboSubProName = SKFillCombo(CboSubProName, "select SubProName Name,SubCode code from SubProduct where isnull(Active,'')<>'N' and ProCode in(select ProCode from Product where productgroupcode in(select productgroupcode from productgroup where stockgroupcode in (select StockGroupCode from Stockgroup where stockgroupcode =(select top 1 StockGroupCode from ProductGroup where productgroupcode in((select ProductGroupCode from product where procode=(select top 1 procode from subproduct where subcode=@Subcode))))))) Order by SubProName", MainCon, "", "@Subcode", Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))))
             End If
         End If
     End Sub
@@ -630,40 +630,40 @@ Partial Class frmTaged
                     ' Both branch boxes are filled from the same issue branch. A zero branch
                     ' leaves both untouched and BooBranch false.
                     If Val(.Item("IssBranch", Ros).Value & "") <> 0 Then
-                        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where Branchcode=" & Val(.Item("IssBranch", Ros).Value), MainCon, "")
+                        CboBranch = SKFillCombo(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where Branchcode=@Branchcode", MainCon, "", "@Branchcode", Val(.Item("IssBranch", Ros).Value))
                         ' Items.Item(0) requires the lookup to have found the code; an empty
                         ' result raises an exception here.
                         CboBranch.Text = CStr(CboBranch.Items.Item(0))
                         BooBranch = True
                     End If
                     If Val(.Item("IssBranch", Ros).Value & "") <> 0 Then
-                        CboBranchTo = FillComboBox(CboBranchTo, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where Branchcode=" & Val(.Item("IssBranch", Ros).Value), MainCon, "")
+                        CboBranchTo = SKFillCombo(CboBranchTo, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where Branchcode=@Branchcode", MainCon, "", "@Branchcode", Val(.Item("IssBranch", Ros).Value))
                         CboBranchTo.Text = CStr(CboBranchTo.Items.Item(0))
                         BooBranch = True
                     End If
                     If Val(.Item("Counter", Ros).Value) <> 0 Then
-                        CboPCounter = FillComboBox(CboPCounter, "select counter Name,CounterCode Code from PCounter where counterCode=" & Val(.Item("Counter", Ros).Value), MainCon, "")
+                        CboPCounter = SKFillCombo(CboPCounter, "select counter Name,CounterCode Code from PCounter where counterCode=@CounterCode", MainCon, "", "@CounterCode", Val(.Item("Counter", Ros).Value))
                         CboPCounter.Text = CStr(CboPCounter.Items.Item(0))
                         BooPCounter = True
                     End If
                     If Val(.Item("ProCode", Ros).Value) <> 0 Then
-                        CboProName = FillComboBox1(CboProName, "select Proname Name,Procode Code from Product where isnull(active,'')<>'N' and ProCode=" & Val(.Item("ProCode", Ros).Value), MainCon, "", 1)
+                        CboProName = SKFillCombo1(CboProName, "select Proname Name,Procode Code from Product where isnull(active,'')<>'N' and ProCode=@ProCode", MainCon, "", 1, "@ProCode", Val(.Item("ProCode", Ros).Value))
                         CboProName.Text = CStr(CboProName.Items.Item(0))
                         BooProName = True
                     End If
                     If Val(.Item("Subcode", Ros).Value) <> 0 Then
-                        CboSubProName = FillComboBox1(CboSubProName, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and Subcode=" & Val(.Item("Subcode", Ros).Value), MainCon, "", 1)
+                        CboSubProName = SKFillCombo1(CboSubProName, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and Subcode=@Subcode", MainCon, "", 1, "@Subcode", Val(.Item("Subcode", Ros).Value))
                         CboSubProName.Text = CStr(CboSubProName.Items.Item(0))
                         BooSubProName = True
                     Else
                         ' With no sub-product on the row, every active sub-product of the product
                         ' is listed and none is picked.
-                        CboSubProName = FillComboBox1(CboSubProName, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and Procode=" & Val(.Item("Procode", Ros).Value), MainCon, "", 1)
+                        CboSubProName = SKFillCombo1(CboSubProName, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and Procode=@Procode", MainCon, "", 1, "@Procode", Val(.Item("Procode", Ros).Value))
                     End If
                     ' A null tag type is skipped before Val, and a zero one is also skipped.
                     If .Item("TagType", Ros).Value IsNot DBNull.Value Then
                         If Val(.Item("TagType", Ros).Value) <> 0 Then
-                            CboTagType = FillComboBox1(CboTagType, "select Type Name,TagTypecode Code from TagType where TagTypeCode=" & Val(.Item("TagType", Ros).Value), MainCon, "", 1)
+                            CboTagType = SKFillCombo1(CboTagType, "select Type Name,TagTypecode Code from TagType where TagTypeCode=@TagTypeCode", MainCon, "", 1, "@TagTypeCode", Val(.Item("TagType", Ros).Value))
                             CboTagType.Text = CStr(CboTagType.Items.Item(0))
                             BooTagtype = True
                         End If
@@ -672,12 +672,12 @@ Partial Class frmTaged
                     ' Combo text carries its code after a backtick, read as the number after it:
                     ' "RING `12" gives 12. With no backtick the whole text goes to Val, which
                     ' gives 0 for a plain name.
-                    DataSr = SKDATA("select * from subproduct where subcode=" & Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))), MainCon)
+                    DataSr = SKReader("select * from subproduct where subcode=@Subcode", MainCon, "@Subcode", Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))))
                     If DataSr.Read Then TxtPcs.Text = CStr(Val(DataSr.Item("pieces") & ""))
                     ' With neither product nor sub-product, sub-products are listed across all
                     ' products of the row's metal from the MAINDB product table.
                     If (Val(.Item("Procode", Ros).Value & "") = 0) And (Val(.Item("Subcode", Ros).Value & "") = 0) Then
-                        CboSubProName = FillComboBox(CboSubProName, "select SubProName Name,SubCode code from SubProduct where isnull(Active,'')<>'N' and Procode in(select Procode from " & MAINDB & ".Dbo.Product where Metal='" & Replace(Trim((.Item("Metalcode", Ros).Value & "")), "'", "''") & "') Order by Name", MainCon, "")
+                        CboSubProName = SKFillCombo(CboSubProName, "select SubProName Name,SubCode code from SubProduct where isnull(Active,'')<>'N' and Procode in(select Procode from " & MAINDB & ".Dbo.Product where Metal=@Metal) Order by Name", MainCon, "", "@Metal", Trim((.Item("Metalcode", Ros).Value & "")))
                     End If
                     .Visible = False
                     EntMode = 1
@@ -798,7 +798,7 @@ Partial Class frmTaged
                     ' not flagged deleted (de = 'Y'). The branch code is read from the text after
                     ' the backtick in CboBranch. Doubling single quotes keeps a quote in the tag
                     ' number from ending the literal.
-                    ModReadCE = conset.SKDATA("Select * from TagedPC T where isnull(IDate,'')='' and isnull(OIDate,'')='' and  isnull(de,'')<>'Y' and TagId='" & Replace(Trim(TxtTagNo.Text), "'", "''") & "' and branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & "", conset.TranCon)
+                    ModReadCE = conset.SKReader("Select * from TagedPC T where isnull(IDate,'')='' and isnull(OIDate,'')='' and  isnull(de,'')<>'Y' and TagId=@TagId and branch=@Branch", conset.TranCon, "@TagId", Trim(TxtTagNo.Text), "@Branch", Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))))
                     If ModReadCE.Read Then
                         conset.MsgMessage = "Enter the Password for HUID Edit"
                         conset.MsgTitle = "K.Ramesh"
@@ -827,9 +827,9 @@ Partial Class frmTaged
                         ' TagStonePC is updated first, and TagedPC only when that returns True. A
                         ' failure on TagedPC leaves the TagStonePC change in place. Both updates
                         ' clear Transfered and use the same stock filter as the lookup above.
-                        If conset.SKCREATE("UpDate TagStonePC Set Transfered='',DealerTagID='" & Replace(Trim(TxtDealerTagID.Text), "'", "''") & "' where isnull(IDate,'')='' and isnull(OIDate,'')='' and isnull(de,'')<>'Y' and TagId='" & Replace(Trim(TxtTagNo.Text), "'", "''") & "' and branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & "", conset.TranCon) = True Then
+                        If conset.SKRun("UpDate TagStonePC Set Transfered='',DealerTagID=@DealerTagID where isnull(IDate,'')='' and isnull(OIDate,'')='' and isnull(de,'')<>'Y' and TagId=@TagId and branch=@Branch", conset.TranCon, "@DealerTagID", Trim(TxtDealerTagID.Text), "@TagId", Trim(TxtTagNo.Text), "@Branch", Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))) = True Then
 
-                            If conset.SKCREATE("UpDate TagedPC Set Transfered='',DealerTagID='" & Replace(Trim(TxtDealerTagID.Text), "'", "''") & "' where isnull(IDate,'')='' and isnull(OIDate,'')='' and isnull(de,'')<>'Y' and TagId='" & Replace(Trim(TxtTagNo.Text), "'", "''") & "' and branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & "", conset.TranCon) = True Then
+                            If conset.SKRun("UpDate TagedPC Set Transfered='',DealerTagID=@DealerTagID where isnull(IDate,'')='' and isnull(OIDate,'')='' and isnull(de,'')<>'Y' and TagId=@TagId and branch=@Branch", conset.TranCon, "@DealerTagID", Trim(TxtDealerTagID.Text), "@TagId", Trim(TxtTagNo.Text), "@Branch", Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))) = True Then
                                 MsgBox("Success")
                             Else
                                 MsgBox("UpDate Failed. Kindly ReTry")
@@ -891,7 +891,7 @@ REMOVE_ADDITIONAL:
                 End With
                 ' Refills the combo with only the charge subcode, and only if it is active and its
                 ' metal is D or T. Exactly one row must come back.
-                CboStSubcode = FillComboBox1(CboStSubcode, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('D','T') and SubCode=" & Val(IGIChargesSubCode) & " order by SubProName", MainCon, "", 1)
+                CboStSubcode = SKFillCombo1(CboStSubcode, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('D','T') and SubCode=@SubCode order by SubProName", MainCon, "", 1, "@SubCode", Val(IGIChargesSubCode))
                 If CboStSubcode.Items.Count = 1 Then
                     CboStSubcode.Text = CboStSubcode.Items.Item(0)
                     ' Replays the stone-entry KeyDown handlers in the order a user fills the
@@ -1033,7 +1033,7 @@ REMOVE_ADDITIONAL:
                     ' The tag must be unissued (both IDate and OIDate empty) and not flagged 'Y'
                     ' in de, in the selected branch. The update repeats the same filter, so a tag
                     ' issued after this check is left unchanged.
-                    DataSr = SKDATA("Select * from TagedPC T where isnull(IDate,'')='' and isnull(OIDate,'')='' and  isnull(de,'')<>'Y' and TagId='" & Replace(Trim(TxtTagNo.Text), "'", "''") & "' and branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), TranCon)
+                    DataSr = SKReader("Select * from TagedPC T where isnull(IDate,'')='' and isnull(OIDate,'')='' and  isnull(de,'')<>'Y' and TagId=@TagId and branch=@Branch", TranCon, "@TagId", Trim(TxtTagNo.Text), "@Branch", Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))))
                     If DataSr.Read Then
                         MsgMessage = "Enter the Password for Piece Edit"
                         MsgTitle = "S.Solsatro"
@@ -1056,7 +1056,7 @@ REMOVE_ADDITIONAL:
                             Exit Sub
                         End If
 
-                        If SKCREATE("UpDate TagedPC Set Transfered='',Pieces=" & Val(TxtPcs.Text) & " where isnull(IDate,'')='' and isnull(OIDate,'')='' and isnull(de,'')<>'Y' and TagId='" & Replace(Trim(TxtTagNo.Text), "'", "''") & "' and branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), TranCon) Then
+                        If SKRun("UpDate TagedPC Set Transfered='',Pieces=@Pieces where isnull(IDate,'')='' and isnull(OIDate,'')='' and isnull(de,'')<>'Y' and TagId=@TagId and branch=@Branch", TranCon, "@Pieces", Val(TxtPcs.Text), "@TagId", Trim(TxtTagNo.Text), "@Branch", Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))) Then
                             MsgBox("Success")
                         Else
                             MsgBox("UpDate Failed. Kindly ReTry")
@@ -1171,7 +1171,7 @@ REMOVE_ADDITIONAL:
             .Items(.Items.Count - 1).SubItems.Add(6).Text = Format(Val(TxtStAmt.Text), "0.00")
             .Items(.Items.Count - 1).SubItems.Add(7).Text = Val(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))
             .Items(.Items.Count - 1).SubItems.Add(8).Text = Val(Mid(CboStSubcode.Text, InStr(Trim(CboStSubcode.Text), "`") + 1))
-            rs_Rs = SKDATA("select * from Product Where procode=" & Val(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1)), MainCon)
+            rs_Rs = SKReader("select * from Product Where procode=@Procode", MainCon, "@Procode", Val(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1)))
             If rs_Rs.Read Then
                 If Not rs_Rs("Metal") Is DBNull.Value Then
                     .Items(.Items.Count - 1).SubItems.Add(9).Text = UCase(Trim(rs_Rs("Metal")))
@@ -1289,8 +1289,8 @@ REMOVE_ADDITIONAL:
                         ' Combo entries carry their code after a backtick, and Val of the text
                         ' after it gives that code. A null sizecode matches size 0, and rows with
                         ' de set to 'Y' are excluded.
-                        arr = "select * from HMMCWASTAGE where cuscode=" & Val(pCode) & " and " & CDes & " between fromweight and ToWeight and subcode=" & Val(Trim(Mid(CboStSubcode.Text, InStr(Trim(CboStSubcode.Text), "`") + 1))) & " and isnull(sizecode,0)=" & Val(Trim(Mid(CboStSize.Text, InStr(Trim(CboStSize.Text), "`") + 1))) & " and isnull(de,'')<>'Y' and Branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " "
-                        rs_RS = SKDATA(arr, MainCon)
+                        arr = "select * from HMMCWASTAGE where cuscode=@Cuscode and @CDes between fromweight and ToWeight and subcode=@Subcode and isnull(sizecode,0)=@Sizecode and isnull(de,'')<>'Y' and Branch=@Branch "
+                        rs_RS = SKReader(arr, MainCon, "@Cuscode", Val(pCode), "@CDes", CDes, "@Subcode", Val(Trim(Mid(CboStSubcode.Text, InStr(Trim(CboStSubcode.Text), "`") + 1))), "@Sizecode", Val(Trim(Mid(CboStSize.Text, InStr(Trim(CboStSize.Text), "`") + 1))), "@Branch", Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))))
                         If rs_RS.Read Then
                             ' When no band matches, TxtStRate keeps whatever rate it already held.
                             If rs_RS("Rate") IsNot DBNull.Value Then TxtStRate.Text = Format(Val(rs_RS("Rate")), "0.00")
@@ -1318,8 +1318,8 @@ REMOVE_ADDITIONAL:
                         If CboStSize.Text = "" Then
                             CboStSize.Text = CboStSize.Items(0)
                         End If
-                        arr = "select * from HMMCWASTAGE where cuscode=" & Val(pCode) & " and " & CDes & " between fromweight and ToWeight and subcode=" & Val(Trim(Mid(CboStSubcode.Text, InStr(Trim(CboStSubcode.Text), "`") + 1))) & " and isnull(sizecode,0)=" & Val(Trim(Mid(CboStSize.Text, InStr(Trim(CboStSize.Text), "`") + 1))) & " and isnull(de,'')<>'Y' and Branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " "
-                        rs_RS = SKDATA(arr, MainCon)
+                        arr = "select * from HMMCWASTAGE where cuscode=@Cuscode and @CDes between fromweight and ToWeight and subcode=@Subcode and isnull(sizecode,0)=@Sizecode and isnull(de,'')<>'Y' and Branch=@Branch "
+                        rs_RS = SKReader(arr, MainCon, "@Cuscode", Val(pCode), "@CDes", CDes, "@Subcode", Val(Trim(Mid(CboStSubcode.Text, InStr(Trim(CboStSubcode.Text), "`") + 1))), "@Sizecode", Val(Trim(Mid(CboStSize.Text, InStr(Trim(CboStSize.Text), "`") + 1))), "@Branch", Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))))
                         If rs_RS.Read Then
                             If rs_RS("Rate") IsNot DBNull.Value Then TxtStRate.Text = Format(Val(rs_RS("Rate")), "0.00")
                         End If
@@ -1591,9 +1591,10 @@ REMOVE_ADDITIONAL:
 
             ' Orders are limited to the sub-product chosen on the form, read from the number after
             ' the backtick.
-            strquery = strquery & " and SubCode=" & Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
+            strquery = strquery & " and SubCode=@SubCode"
             strquery = strquery & " order by RDate,RecIssNo"
             Da = New SqlDataAdapter(strquery, OrCon)
+            Da.SelectCommand.Parameters.AddWithValue("@SubCode", Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))))
             Ds = New DataSet
             ' The table name carries Node_ID, so each node fills a table of its own name.
             Da.Fill(Ds, "SKOrdProduct" & Node_ID)

@@ -47,13 +47,13 @@ Partial Public Class frmTagedPCUpDate
     End Sub
 
     Private Sub TagStonePCUpDate(ByVal SubCode As Integer)
-        If SKCREATE("UpDate TagStonePC Set Pieces=Pieces/2 where Pieces>1 and Subcode=" & SubCode & "", BackCon) = False Then
+        If SKRun("UpDate TagStonePC Set Pieces=Pieces/2 where Pieces>1 and Subcode=@SubCode", BackCon, "@SubCode", SubCode) = False Then
             MsgBox("Error TagStonePC Update, Kindly ReTry")
         End If
     End Sub
 
     Private Sub NonTagStonePCUpDate(ByVal SubCode As Integer)
-        If SKCREATE("UpDate NonTagStonePC Set Pieces=Pieces/2 where Pieces>1 and Subcode=" & SubCode & "", BackCon) = False Then
+        If SKRun("UpDate NonTagStonePC Set Pieces=Pieces/2 where Pieces>1 and Subcode=@SubCode", BackCon, "@SubCode", SubCode) = False Then
             MsgBox("Error NonTagStonePC Update, Kindly ReTry")
         End If
     End Sub
@@ -61,49 +61,49 @@ Partial Public Class frmTagedPCUpDate
     Private Sub TagUpDate(ByVal SubCode As Integer)
         ' Each call halves the pieces of every Taged row for this subcode again, so repeated calls
         ' compound: 8 becomes 4, then 2. Rows at 1 or fewer pieces are left as they are.
-        If SKCREATE("UpDate Taged Set Pieces=Pieces/2 where Pieces>1 and Subcode=" & SubCode & "", BackCon) = False Then
+        If SKRun("UpDate Taged Set Pieces=Pieces/2 where Pieces>1 and Subcode=@SubCode", BackCon, "@SubCode", SubCode) = False Then
             MsgBox("Error Tag Update, Kindly ReTry")
         End If
     End Sub
 
     Private Sub NonTagUpDate(ByVal SubCode As Integer)
-        If SKCREATE("UpDate NonTaged Set Pieces=Pieces/2 where Pieces>1 and Subcode=" & SubCode & "", BackCon) = False Then
+        If SKRun("UpDate NonTaged Set Pieces=Pieces/2 where Pieces>1 and Subcode=@SubCode", BackCon, "@SubCode", SubCode) = False Then
             MsgBox("Error NnoTag Update, Kindly ReTry")
         End If
     End Sub
 
     Private Sub SalUpDate(ByVal SubCode As Integer)
-        If SKCREATE("UpDate Sales Set Pieces=Pieces/2 where Pieces>1 and Subcode=" & SubCode & "", BackCon) = False Then
+        If SKRun("UpDate Sales Set Pieces=Pieces/2 where Pieces>1 and Subcode=@SubCode", BackCon, "@SubCode", SubCode) = False Then
             MsgBox("Error Sales Update, Kindly ReTry")
         End If
     End Sub
 
     Private Sub SalStoneUpDate(ByVal SubCode As Integer)
-        If SKCREATE("UpDate SalesStone Set Pieces=Pieces/2 where Pieces>1 and Subcode=" & SubCode & "", BackCon) = False Then
+        If SKRun("UpDate SalesStone Set Pieces=Pieces/2 where Pieces>1 and Subcode=@SubCode", BackCon, "@SubCode", SubCode) = False Then
             MsgBox("Error SalesStone Update, Kindly ReTry")
         End If
     End Sub
 
     Private Sub OthUpDate(ByVal SubCode As Integer)
-        If SKCREATE("UpDate OthIssue Set Pieces=Pieces/2 where Pieces>1 and Subcode=" & SubCode & "", BackCon) = False Then
+        If SKRun("UpDate OthIssue Set Pieces=Pieces/2 where Pieces>1 and Subcode=@SubCode", BackCon, "@SubCode", SubCode) = False Then
             MsgBox("Error OthIssue Update, Kindly ReTry")
         End If
     End Sub
 
     Private Sub OthStoneUpDate(ByVal SubCode As Integer)
-        If SKCREATE("UpDate OthIssueStone Set Pieces=Pieces/2 where Pieces>1 and Subcode=" & SubCode & "", BackCon) = False Then
+        If SKRun("UpDate OthIssueStone Set Pieces=Pieces/2 where Pieces>1 and Subcode=@SubCode", BackCon, "@SubCode", SubCode) = False Then
             MsgBox("Error OtherissueStone Update, Kindly ReTry")
         End If
     End Sub
 
     Private Sub InspUpDate(ByVal SubCode As Integer)
-        If SKCREATE("UpDate InspTrans Set Pieces=Pieces/2 where Pieces>1 and Subcode=" & SubCode & "", BackCon) = False Then
+        If SKRun("UpDate InspTrans Set Pieces=Pieces/2 where Pieces>1 and Subcode=@SubCode", BackCon, "@SubCode", SubCode) = False Then
             MsgBox("Error InspTrans Update, Kindly ReTry")
         End If
     End Sub
 
     Private Sub InspStoneUpDate(ByVal SubCode As Integer)
-        If SKCREATE("UpDate InspTransStone Set Pieces=Pieces/2 where Pieces>1 and Subcode=" & SubCode & "", BackCon) = False Then
+        If SKRun("UpDate InspTransStone Set Pieces=Pieces/2 where Pieces>1 and Subcode=@SubCode", BackCon, "@SubCode", SubCode) = False Then
             MsgBox("Error InspTransStone Update, Kindly ReTry")
         End If
     End Sub
@@ -118,19 +118,18 @@ Partial Public Class frmTagedPCUpDate
             tab = 0
             ' Only live, unissued rows match: de is not 'Y' and IDate is empty. TotGrsWt and
             ' TotPcs net receipts against issues for the tag, so 10.5 g received and 2.0 g issued
-            ' gives 8.5. Quotes in the tag number are doubled before it is placed in the SQL
-            ' literal.
+            ' gives 8.5.
             st = "Select (select Top 1 SizeName from " & MAINDB & ".dbo.SizeMaster where sizecode=t.sizecode and isnull(SizeName,'')<>'NONE') SizeName," & _
                     "(select Top 1 ColourName from " & MAINDB & ".dbo.ColourMaster where Colourcode=t.Colourcode and isnull(ColourName,'')<>'NONE') ColourName," & _
                     " (select Top 1 Type from " & MAINDB & ".dbo.tagtype where tagtypecode=t.tagtype and isnull(Type,'')<>'NONE') TagTypeName," & _
                     "(select Top 1 SubProName from " & MAINDB & ".dbo.SubProduct where subcode=t.subcode) SubProName," & _
                     "isnull((select sum(case when reciss='R' then GrsWeight else - GrsWeight end) from Taged where tagid=t.tagid and isnull(de,'')<>'Y'),0) TotGrsWt," & _
                     "isnull((select sum(case when reciss='R' then Pieces else - Pieces end) from Taged where tagid=t.tagid and isnull(de,'')<>'Y'),0) TotPcs,* " & _
-                    "from Taged T where isnull(de,'')<>'Y' and isnull(IDate,'')='' and TagId='" & Replace(Trim(TxtBarTagNo.Text), "'", "''") & "'"
+                    "from Taged T where isnull(de,'')<>'Y' and isnull(IDate,'')='' and TagId=@TagId"
 ' Each pass runs the query now in st. The first table that returns a row is the one printed, and
 ' later tables are not searched.
 TagWorn:
-            Rs = SKDATA(st, TranCon)
+            Rs = SKReader(st, TranCon, "@TagId", Trim(TxtBarTagNo.Text))
             If Rs.Read Then GoTo PRINT_TAG
 
             If tab = 0 Then
@@ -140,7 +139,7 @@ TagWorn:
                     "(select Top 1 SubProName from " & MAINDB & ".dbo.SubProduct where subcode=t.subcode) SubProName," & _
                     "isnull((select sum(case when reciss='R' then GrsWeight else - GrsWeight end) from NonTaged where tagid=t.tagid and isnull(de,'')<>'Y'),0) TotGrsWt," & _
                     "isnull((select sum(case when reciss='R' then Pieces else - Pieces end) from NonTaged where tagid=t.tagid and isnull(de,'')<>'Y'),0) TotPcs,* " & _
-                    "from NonTaged T where isnull(de,'')<>'Y' and isnull(IDate,'')='' and TagId='" & Replace(Trim(TxtBarTagNo.Text), "'", "''") & "'"
+                    "from NonTaged T where isnull(de,'')<>'Y' and isnull(IDate,'')='' and TagId=@TagId"
                 tab = tab + 1
                 GoTo TagWorn
             ElseIf tab = 1 Then
@@ -151,8 +150,8 @@ TagWorn:
                     "(select Top 1 SubProName from " & MAINDB & ".dbo.SubProduct where subcode=t.subcode) SubProName," & _
                     "isnull((select sum(case when reciss='R' then GrsWeight else - GrsWeight end) from TagStone where tagid=t.tagid and isnull(de,'')<>'Y'),0) TotGrsWt," & _
                     "isnull((select sum(case when reciss='R' then Pieces else - Pieces end) from TagStone where tagid=t.tagid and isnull(de,'')<>'Y'),0) TotPcs,* " & _
-                    "from TagStone T where isnull(de,'')<>'Y' and isnull(IDate,'')='' and TagId='" & Replace(Trim(TxtBarTagNo.Text), "'", "''") & "'"
-                Rs = SKDATA(st, TranCon)
+                    "from TagStone T where isnull(de,'')<>'Y' and isnull(IDate,'')='' and TagId=@TagId"
+                Rs = SKReader(st, TranCon, "@TagId", Trim(TxtBarTagNo.Text))
                 tab = tab + 1
                 GoTo TagWorn
             ElseIf tab = 2 Then
@@ -162,8 +161,8 @@ TagWorn:
                     "(select Top 1 SubProName from " & MAINDB & ".dbo.SubProduct where subcode=t.subcode) SubProName," & _
                     "isnull((select sum(case when reciss='R' then GrsWeight else - GrsWeight end) from NonTagStone where tagid=t.tagid and isnull(de,'')<>'Y'),0) TotGrsWt," & _
                     "isnull((select sum(case when reciss='R' then Pieces else - Pieces end) from NonTagStone where tagid=t.tagid and isnull(de,'')<>'Y'),0) TotPcs,* " & _
-                    "from NonTagStone T where isnull(de,'')<>'Y' and isnull(IDate,'')='' and TagId='" & Replace(Trim(TxtBarTagNo.Text), "'", "''") & "'"
-                Rs = SKDATA(st, TranCon)
+                    "from NonTagStone T where isnull(de,'')<>'Y' and isnull(IDate,'')='' and TagId=@TagId"
+                Rs = SKReader(st, TranCon, "@TagId", Trim(TxtBarTagNo.Text))
                 tab = tab + 1
                 GoTo TagWorn
             Else

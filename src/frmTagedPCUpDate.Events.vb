@@ -23,7 +23,7 @@ Partial Class frmTagedPCUpDate
     Private Sub CboStProcode_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboStProcode.KeyDown
         If e.KeyCode = Keys.Enter Then
             If Trim(CboStProcode.Text) = "" Then MsgBox("Invalid Stone Name") : Exit Sub
-            CboStSubcode = FillComboBox1(CboStSubcode, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('D','T') and procode=" & Val(Trim(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))) & " order by SubProName", MainCon, "", 1)
+            CboStSubcode = SKFillCombo1(CboStSubcode, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('D','T') and procode=@Procode order by SubProName", MainCon, "", 1, "@Procode", Val(Trim(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))))
             CboStSubcode.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
             CboStProcode = FillComboBox1(CboStProcode, "select ProName Name,ProCode Code from Product where isnull(active,'')<>'N' and isnull(metal,'') in('T','D') order by ProName", MainCon, "", 1)
@@ -35,7 +35,7 @@ Partial Class frmTagedPCUpDate
 
     Private Sub CboStSubcode_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboStSubcode.KeyDown
         If e.KeyCode = Keys.F1 Then
-            CboStSubcode = FillComboBox1(CboStSubcode, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('D','T') and procode=" & Val(Trim(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))) & " order by SubProName", MainCon, "", 1)
+            CboStSubcode = SKFillCombo1(CboStSubcode, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('D','T') and procode=@Procode order by SubProName", MainCon, "", 1, "@Procode", Val(Trim(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))))
         ElseIf e.KeyCode = Keys.Enter Then
             If Trim(CboStSubcode.Text) = "" Then
                 MsgBox("Fill Ston Sub ProName")
@@ -93,7 +93,7 @@ REMOVE_ADDITIONAL:
                 End With
                 ' Refills the combo with only the charge subcode, and only if it is active and its
                 ' metal is D or T. Exactly one row must come back.
-                CboStSubcode = FillComboBox1(CboStSubcode, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('D','T') and SubCode=" & Val(IGIChargesSubCode) & " order by SubProName", MainCon, "", 1)
+                CboStSubcode = SKFillCombo1(CboStSubcode, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('D','T') and SubCode=@SubCode order by SubProName", MainCon, "", 1, "@SubCode", Val(IGIChargesSubCode))
                 If CboStSubcode.Items.Count = 1 Then
                     CboStSubcode.Text = CboStSubcode.Items.Item(0)
                     ' Replays the stone-entry KeyDown handlers in the order a user fills the
@@ -172,16 +172,16 @@ REMOVE_ADDITIONAL:
                     If Val(tmpCustId) = 0 Then MsgBox("Create First this Head FIXWASTAGE in AcHeadMaster ") : Exit Sub
 
                     If Trim(TxtOrdRepNo.Text) <> "" Then
-                        compRs = SKDATA("select 0 RatePlus,* from JewelOrder where isnull(de,'')<>'Y' and OrderNo='" & Replace(Trim(TxtOrdRepNo.Text), "'", "''") & "' and StoneLine=" & Val(TxtOrdLine.Text) & " and Subcode=" & Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))) & " and isnull(Delivered,'')<>'Y' ", TranCon)
+                        compRs = SKReader("select 0 RatePlus,* from JewelOrder where isnull(de,'')<>'Y' and OrderNo=@OrderNo and StoneLine=@StoneLine and Subcode=@Subcode and isnull(Delivered,'')<>'Y' ", TranCon, "@OrderNo", Trim(TxtOrdRepNo.Text), "@StoneLine", Val(TxtOrdLine.Text), "@Subcode", Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))))
                     Else
                         If SubProductWiseWastage Then
                             ' Codes come from the text after the backtick in each combo. With no
                             ' backtick, InStr gives 0 and the whole text goes to Val, which
                             ' returns its leading number or 0. The branch is BranchTo when that
                             ' code is nonzero, else Branch.
-                            compRs = SKDATA("select * from HmMcWastage with (nolock) where isnull(de,'')<>'Y' and cuscode=" & Val(tmpCustId) & " and Subcode=" & Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))) & " and isnull(TagType,0)=" & Val(Trim(Mid(CboTagType.Text, InStr(Trim(CboTagType.Text), "`") + 1))) & " and isnull(Branch,0)=" & IIf(Val(Trim(Mid(CboBranchTo.Text, InStr(Trim(CboBranchTo.Text), "`") + 1))) = 0, Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), Val(Trim(Mid(CboBranchTo.Text, InStr(Trim(CboBranchTo.Text), "`") + 1)))) & " Order by UpDated Desc, UpTime Desc", MainCon)
+                            compRs = SKReader("select * from HmMcWastage with (nolock) where isnull(de,'')<>'Y' and cuscode=@Cuscode and Subcode=@Subcode and isnull(TagType,0)=@TagType and isnull(Branch,0)=@Branch Order by UpDated Desc, UpTime Desc", MainCon, "@Cuscode", Val(tmpCustId), "@Subcode", Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))), "@TagType", Val(Trim(Mid(CboTagType.Text, InStr(Trim(CboTagType.Text), "`") + 1))), "@Branch", IIf(Val(Trim(Mid(CboBranchTo.Text, InStr(Trim(CboBranchTo.Text), "`") + 1))) = 0, Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), Val(Trim(Mid(CboBranchTo.Text, InStr(Trim(CboBranchTo.Text), "`") + 1)))))
                         Else
-                            compRs = SKDATA("select * from HmMcWastage with (nolock) where isnull(de,'')<>'Y' and cuscode=" & Val(tmpCustId) & " and Procode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) & " and isnull(Branch,0)=" & IIf(Val(Trim(Mid(CboBranchTo.Text, InStr(Trim(CboBranchTo.Text), "`") + 1))) = 0, Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), Val(Trim(Mid(CboBranchTo.Text, InStr(Trim(CboBranchTo.Text), "`") + 1)))) & " Order by UpDated Desc, UpTime Desc ", MainCon)
+                            compRs = SKReader("select * from HmMcWastage with (nolock) where isnull(de,'')<>'Y' and cuscode=@Cuscode and Procode=@Procode and isnull(Branch,0)=@Branch Order by UpDated Desc, UpTime Desc ", MainCon, "@Cuscode", Val(tmpCustId), "@Procode", Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))), "@Branch", IIf(Val(Trim(Mid(CboBranchTo.Text, InStr(Trim(CboBranchTo.Text), "`") + 1))) = 0, Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), Val(Trim(Mid(CboBranchTo.Text, InStr(Trim(CboBranchTo.Text), "`") + 1)))))
                         End If
                     End If
                     ' Only the first row is read. The sort puts the most recently updated entry
@@ -207,14 +207,14 @@ REMOVE_ADDITIONAL:
                 If Trim(TxtOrdRepNo.Text) <> "" Then
                     ' Order rows have no weight band. The constant 0 RatePlus column makes them
                     ' readable by the same code below as HmMcWastage rows.
-                    compRs = SKDATA("select 0 RatePlus,* from JewelOrder where isnull(de,'')<>'Y' and OrderNo='" & Replace(Trim(TxtOrdRepNo.Text), "'", "''") & "' and StoneLine=" & Val(TxtOrdLine.Text) & " and Subcode=" & Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))) & " and isnull(Delivered,'')<>'Y' ", TranCon)
+                    compRs = SKReader("select 0 RatePlus,* from JewelOrder where isnull(de,'')<>'Y' and OrderNo=@OrderNo and StoneLine=@StoneLine and Subcode=@Subcode and isnull(Delivered,'')<>'Y' ", TranCon, "@OrderNo", Trim(TxtOrdRepNo.Text), "@StoneLine", Val(TxtOrdLine.Text), "@Subcode", Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))))
                 Else
                     If SubProductWiseWastage Then
                         ' BETWEEN includes both ends, so a weight equal to a band's FromWeight or
                         ' ToWeight matches that band.
-                        compRs = SKDATA("select * from HmMcWastage with (nolock) where isnull(de,'')<>'Y' and cuscode=" & Val(tmpCustId) & " and " & Format(Val(TxtNetWt.Text), "0.000") & " between fromweight and ToWeight and Subcode=" & Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))) & " and isnull(TagType,0)=" & Val(Trim(Mid(CboTagType.Text, InStr(Trim(CboTagType.Text), "`") + 1))) & " and isnull(Branch,0)=" & IIf(Val(Trim(Mid(CboBranchTo.Text, InStr(Trim(CboBranchTo.Text), "`") + 1))) = 0, Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), Val(Trim(Mid(CboBranchTo.Text, InStr(Trim(CboBranchTo.Text), "`") + 1)))) & " Order by UpDated Desc, UpTime Desc", MainCon)
+                        compRs = SKReader("select * from HmMcWastage with (nolock) where isnull(de,'')<>'Y' and cuscode=@Cuscode and @NetWt between fromweight and ToWeight and Subcode=@Subcode and isnull(TagType,0)=@TagType and isnull(Branch,0)=@Branch Order by UpDated Desc, UpTime Desc", MainCon, "@Cuscode", Val(tmpCustId), "@NetWt", Val(Format(Val(TxtNetWt.Text), "0.000")), "@Subcode", Val(Trim(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))), "@TagType", Val(Trim(Mid(CboTagType.Text, InStr(Trim(CboTagType.Text), "`") + 1))), "@Branch", IIf(Val(Trim(Mid(CboBranchTo.Text, InStr(Trim(CboBranchTo.Text), "`") + 1))) = 0, Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), Val(Trim(Mid(CboBranchTo.Text, InStr(Trim(CboBranchTo.Text), "`") + 1)))))
                     Else
-                        compRs = SKDATA("select * from HmMcWastage with (nolock) where isnull(de,'')<>'Y' and cuscode=" & Val(tmpCustId) & " and " & Format(Val(TxtNetWt.Text), "0.000") & " between fromweight and ToWeight and Procode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) & " and isnull(Branch,0)=" & IIf(Val(Trim(Mid(CboBranchTo.Text, InStr(Trim(CboBranchTo.Text), "`") + 1))) = 0, Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), Val(Trim(Mid(CboBranchTo.Text, InStr(Trim(CboBranchTo.Text), "`") + 1)))) & " Order by UpDated Desc, UpTime Desc ", MainCon)
+                        compRs = SKReader("select * from HmMcWastage with (nolock) where isnull(de,'')<>'Y' and cuscode=@Cuscode and @NetWt between fromweight and ToWeight and Procode=@Procode and isnull(Branch,0)=@Branch Order by UpDated Desc, UpTime Desc ", MainCon, "@Cuscode", Val(tmpCustId), "@NetWt", Val(Format(Val(TxtNetWt.Text), "0.000")), "@Procode", Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))), "@Branch", IIf(Val(Trim(Mid(CboBranchTo.Text, InStr(Trim(CboBranchTo.Text), "`") + 1))) = 0, Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), Val(Trim(Mid(CboBranchTo.Text, InStr(Trim(CboBranchTo.Text), "`") + 1)))))
                     End If
                 End If
 
