@@ -15,10 +15,11 @@ Public Class FrmMsgBox
     End Sub
 
     ''' <summary>
-    ''' Runs on every activation, not just once, so the layout for the current MsgShow is applied
-    ''' again each time the dialog regains focus. Modes "4" and "5" are set up only here.
+    ''' Runs when the dialog is shown (Mono raises no Activated for a dialog) and on every
+    ''' activation, so the layout for the current MsgShow is applied again each time the dialog
+    ''' regains focus. Modes "4" and "5" are set up only here.
     ''' </summary>
-    Private Sub FrmMsgBox_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub FrmMsgBox_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated, Me.Shown
 
         Me.Text = MsgTitle
         Label1.Text = MsgMessage

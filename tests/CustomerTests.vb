@@ -77,7 +77,6 @@ Public Class CustomerTests
             Assert.Equal("6000.00 Dr", CStr(screen.Msf(sale, 9)))
             Assert.Equal("4000.00 Dr", CStr(screen.Msf(RowsWith(screen.Msf, 1, "TOTAL")(0), 9)))
             ' A double-click on the bill opens it in the sales bill (which the menu has opened).
-            TaggingTests.PhotosForNativeGdi()
             Dim s As FrmSales = Global.OBVITO.My.MyProject.Forms.FrmSales
             Using New Answers("OK")
                 OpenAsMenu(f, s)
@@ -260,7 +259,6 @@ Public Class CustomerTests
             Dim total As Integer = RowsWith(screen.Msf, 2, "TOTAL ( 2 )")(0)
             Assert.Equal({"14.750", "85000.00"}, {CStr(screen.Msf(total, 3)), CStr(screen.Msf(total, 4))})
             ' A double-click on the second bill opens it in the sales bill.
-            TaggingTests.PhotosForNativeGdi()
             Dim s As FrmSales = Global.OBVITO.My.MyProject.Forms.FrmSales
             Using New Answers("OK")
                 OpenAsMenu(f, s)
@@ -526,7 +524,6 @@ Public Class CustomerTests
     Public Sub KycEntersACustomerWithTheFamilyWhomTheDetailFindsAndTheViewBringsBackToEdit()
         Dim f As MainForm = StartTests.MainWindow()
         Dim n As Integer = Unique()
-        TaggingTests.PhotosForNativeGdi()
         ' Adding needs the customers' picture folder (PICTUREPATH), which the screen reads as it loads.
         Exec("DDDDDMAIN", "insert into PARAMCONTROL (paramcode,paramtext) values ('PICTUREPATH',@p)", P("@p", AppDomain.CurrentDomain.BaseDirectory & "photos"))
         Dim screen As FrmKYC = Global.OBVITO.My.MyProject.Forms.FrmKYC

@@ -37,7 +37,6 @@ Public Class EstimateTests
 
     ''' <summary>The estimate screen as its menu opens it, with the workstation's branch picked.</summary>
     Private Shared Function OpenEstimate(ByVal f As MainForm) As FrmEstimate
-        TaggingTests.PhotosForNativeGdi()
         Dim screen As FrmEstimate = Global.OBVITO.My.MyProject.Forms.FrmEstimate
         Using New Answers("OK")
             OpenAsMenu(f, screen)
@@ -177,7 +176,6 @@ Public Class EstimateTests
     <Fact>
     Public Sub AnOrderEstimateIsSavedAndShown()
         Dim f As MainForm = StartTests.MainWindow()
-        TaggingTests.PhotosForNativeGdi()
         Dim n As Integer = Unique()
         Dim tag As String = GoldTag(n)
         Exec(conset.MAINDB, "insert into Customer (CusCode,CusName,Oper_ShName) values (@n,@c,@s)", P("@n", n), P("@c", "EST CUSTOMER " & n), P("@s", "C" & n))

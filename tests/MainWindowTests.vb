@@ -16,7 +16,6 @@ Public Class MainWindowTests
     <Fact>
     Public Sub EveryMenuItemOpensTheScreenOfItsHandler()
         Dim f As MainForm = StartTests.MainWindow()
-        TaggingTests.PhotosForNativeGdi()
         Dim src As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "src"))
         Dim failed As New List(Of String)
         Dim opened As Integer = 0
@@ -128,4 +127,40 @@ Public Class MainWindowTests
         Assert.Equal(logouts + 1, CInt(Scalar("DDDDDMAIN", "select count(*) from OperatorLog where Oper_Code=1 and INOUT='O'")))
         Assert.Equal("", Trim(Scalar("DDDDDMAIN", "select isnull(Lok,'') from Operator where Oper_Code=1") & ""))
     End Sub
+
+    ''' <summary>
+    ''' Login ends the process and starts the program again from its folder as OBVITO.EXE, so it
+    ''' runs in a process of its own, as Exit does. The program it starts is found and ended (it
+    ''' waits at its login).
+    ''' </summary>
+    <Fact>
+    Public Sub LoginStartsTheProgramAgain()
+        If Environ("OBVITO_LOGIN") <> "" Then
+            StartTests.MainWindow().MnuLogin.PerformClick()
+            Exit Sub
+        End If
+        Dim folder As String = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c)
+        Dim run As New ProcessStartInfo("mono", "xunit.console.exe OBVITO.Tests.dll -noshadow -noappdomain -method " & GetType(MainWindowTests).FullName & ".LoginStartsTheProgramAgain") With {.UseShellExecute = False, .WorkingDirectory = folder}
+        run.EnvironmentVariables("OBVITO_LOGIN") = "1"
+        Using child As Process = Process.Start(run)
+            If Not child.WaitForExit(120000) Then child.Kill()
+        End Using
+        ' The program started again runs from the tests' folder; it is given time to load its
+        ' libraries and reach its login, where it waits.
+        Dim started = IO.Directory.GetDirectories("/proc").Where(Function(p) IsNumeric(IO.Path.GetFileName(p)) AndAlso ReadCommandLine(p).Contains(folder & "/OBVITO.EXE")).ToList()
+        Threading.Thread.Sleep(5000)
+        started = started.Where(Function(p) ReadCommandLine(p) <> "").ToList()
+        For Each p As String In started
+            Process.GetProcessById(CInt(IO.Path.GetFileName(p))).Kill()
+        Next
+        Assert.Equal(1, started.Count)
+    End Sub
+
+    Private Shared Function ReadCommandLine(ByVal proc As String) As String
+        Try
+            Return IO.File.ReadAllText(proc & "/cmdline")
+        Catch ex As IO.IOException
+            Return ""
+        End Try
+    End Function
 End Class

@@ -634,7 +634,6 @@ Public Class OrderRepairTests
     <Fact>
     Public Sub ShopRepairIsIssuedAndReceivedBack()
         Dim f As MainForm = StartTests.MainWindow()
-        TaggingTests.PhotosForNativeGdi()
         Dim n As Integer = MuaScreens.Unique()
         Dim tag As String = OtherSalesTests.TaggedItem(n, CDate(Scalar(conset.TRANDB, "select max(CurDate) from DateSession where ProjectCode=4")))
         Dim s As FrmOtherIssue = Global.OBVITO.My.MyProject.Forms.FrmOtherIssue

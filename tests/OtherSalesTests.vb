@@ -21,7 +21,6 @@ Public Class OtherSalesTests
     <Fact>
     Public Sub ComplimentaryIssueIsSavedReportedAndReceivedBack()
         Dim f As MainForm = StartTests.MainWindow()
-        TaggingTests.PhotosForNativeGdi()
         Dim n As Integer = Unique()
         NewGift(n)
         Exec(conset.TRANDB, "insert into Taged (TagId,Procode,SubCode,Pieces,GrsWeight,RateID,RDate,Branch,de) values (@t,@n,@n,1,2.5,100,'2026-04-01',1,'N')", P("@t", "CT" & n), P("@n", n))
@@ -107,7 +106,6 @@ Public Class OtherSalesTests
     <Fact>
     Public Sub ComplimentaryIssueRefusesToSaveWithoutAGift()
         Dim f As MainForm = StartTests.MainWindow()
-        TaggingTests.PhotosForNativeGdi()
         Dim screen As FrmComplementoryIssue = Global.OBVITO.My.MyProject.Forms.FrmComplementoryIssue
         OpenAsMenu(f, screen)
         Try
@@ -249,7 +247,6 @@ Public Class OtherSalesTests
     <Fact>
     Public Sub OtherIssueIsSavedAndShownAgain()
         Dim f As MainForm = StartTests.MainWindow()
-        TaggingTests.PhotosForNativeGdi()
         Dim n As Integer = Unique()
         Dim tag As String = TaggedItem(n, CDate(Scalar(conset.TRANDB, "select max(CurDate) from DateSession where ProjectCode=4")))
         Dim s As FrmOtherIssue = Global.OBVITO.My.MyProject.Forms.FrmOtherIssue
@@ -315,7 +312,6 @@ Public Class OtherSalesTests
     <Fact>
     Public Sub ApprovalIssueTakesTheTagOutOfStockAndItsReceiptBringsItBack()
         Dim f As MainForm = StartTests.MainWindow()
-        TaggingTests.PhotosForNativeGdi()
         Dim n As Integer = Unique()
         Dim tag As String = TaggedItem(n, CDate(Scalar(conset.TRANDB, "select max(CurDate) from DateSession where ProjectCode=4")))
         Exec(conset.MAINDB, "if not exists (select * from PARAMCONTROL where ParamCode='CASHCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('CASHCODE',9)")

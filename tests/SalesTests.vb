@@ -36,7 +36,6 @@ Public Class SalesTests
 
     ''' <summary>The sales bill as the menu opens it (answering its date message).</summary>
     Private Shared Function Bill(ByVal f As MainForm) As FrmSales
-        TaggingTests.PhotosForNativeGdi()
         Dim s As FrmSales = Global.OBVITO.My.MyProject.Forms.FrmSales
         Using New Answers("OK")
             OpenAsMenu(f, s)
@@ -95,6 +94,40 @@ Public Class SalesTests
             s.MsfView.Row = row
             Assert.Equal(tag, CStr(s.DataSalView.Item("TagId", 0).Value))
             Assert.Equal(51500D, CDec(s.DataColl.Item("Amounts", 0).Value))
+        Finally
+            Using New Answers("Yes")
+                s.Close()
+            End Using
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A bill saved with Print = Yes: the bill's text is written to SKBill.txt and handed to the
+    ''' printer (SKBill.Bat, whose run the printer's stand-in lets return), and the screen is
+    ''' cleared for the next bill.
+    ''' </summary>
+    <Fact>
+    Public Sub ABillPrintedOnSavingLeavesItsTextAndANewBill()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim tag As String = Stock(n)
+        Dim s As FrmSales = Bill(f)
+        Try
+            IO.File.Delete(conset.SKCurDir & "/SKBill.txt")
+            Line(s, tag)
+            s.TxtStaffName.Text = "S" & n
+            Using a As New Answers("Yes", "Yes", "No")
+                Run(s, "cmdSave_Click", s.cmdSave, EventArgs.Empty)
+                Assert.Equal(2, a.Shown.Count)
+                Assert.StartsWith("Saved Bill No", a.Shown(1))
+            End Using
+            ' The bill's line (item T{n}, 10 g at 5000) and its total with 3% tax.
+            Dim text As String() = IO.File.ReadAllLines(conset.SKCurDir & "/SKBill.txt")
+            Assert.Contains(text, Function(l) l.Contains(tag) And l.Contains("10.000") And l.EndsWith(" 50000.00"))
+            Assert.Contains(text, Function(l) l.EndsWith(Space(20) & "51500.00"))
+            ' A new bill: no lines, no staff.
+            Assert.Equal(1, s.MsfSA.Rows.Count)
+            Assert.Equal("", s.TxtStaffName.Text)
         Finally
             Using New Answers("Yes")
                 s.Close()

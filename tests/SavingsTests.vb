@@ -76,7 +76,6 @@ Public Class SavingsTests
     ' ---- Savings customer ledger (MnuSavingsCustomerLedger) ----
 
     Private Shared Function OpenLedger(ByVal f As MainForm) As FrmSavCustomerLedger
-        TaggingTests.PhotosForNativeGdi()
         f.Picture1.Visible = False
         f.VISIBLES()
         Dim screen As FrmSavCustomerLedger = Global.OBVITO.My.MyProject.Forms.FrmSavCustomerLedger
@@ -234,7 +233,6 @@ Public Class SavingsTests
     ' ---- Savings gift issue (MnuGiftIssueNew) ----
 
     Private Shared Function OpenGiftIssue(ByVal f As MainForm) As FrmGiftIssueT
-        TaggingTests.PhotosForNativeGdi()
         f.Picture1.Visible = False
         f.VISIBLES()
         Dim screen As FrmGiftIssueT = Global.OBVITO.My.MyProject.Forms.FrmGiftIssueT
@@ -318,7 +316,6 @@ Public Class SavingsTests
     End Function
 
     Private Shared Function OpenNewSavings(ByVal f As MainForm, ByVal cusCode As Long) As frmSavNewSavings
-        TaggingTests.PhotosForNativeGdi()
         conset.ReturnText = cusCode
         Dim screen As frmSavNewSavings = Global.OBVITO.My.MyProject.Forms.frmSavNewSavings
         MuaScreens.OpenAsMenu(f, screen)
@@ -424,7 +421,6 @@ Public Class SavingsTests
         Dim f As MainForm = StartTests.MainWindow()
         Dim cash As Integer = Code("SAVCASHCODE", 9104) : Code("SAVBANKCODE", 9105) : Code("SAVINGSAMTRESTRICTVALUE", 0)
         Dim acc As New Account(New Date(2026, 3, 1), 1500D, 1)
-        TaggingTests.PhotosForNativeGdi()
         Dim screen As frmSavTransaction = Global.OBVITO.My.MyProject.Forms.frmSavTransaction
         MuaScreens.OpenAsMenu(f, screen)
         Try
@@ -455,7 +451,6 @@ Public Class SavingsTests
         Dim f As MainForm = StartTests.MainWindow()
         Dim acc As New Account(New Date(2026, 3, 2), 1000D, 2)
         Exec(conset.TRANDB, "update SavMaster set closed='Y',closeddate='2026-06-30' where SavNo=@v", P("@v", acc.SavNo))
-        TaggingTests.PhotosForNativeGdi()
         Dim screen As frmSavTransaction = Global.OBVITO.My.MyProject.Forms.frmSavTransaction
         MuaScreens.OpenAsMenu(f, screen)
         Try
@@ -471,7 +466,6 @@ Public Class SavingsTests
     ' ---- Savings closing (MnuSavingsClosing) and its estimate (MnuEstSavClosing) ----
 
     Private Shared Function OpenClosing(ByVal f As MainForm, ByVal caption As String) As FrmSavClosing
-        TaggingTests.PhotosForNativeGdi()
         Dim screen As FrmSavClosing = Global.OBVITO.My.MyProject.Forms.FrmSavClosing
         MuaScreens.OpenAsMenu(f, screen)
         screen.LblTrans.Text = caption
@@ -555,7 +549,6 @@ Public Class SavingsTests
         Exec(conset.MAINDB, "insert into GiftFixMaster (schemecode,Fr_Amount,To_Amount,GiftValue,de) values (@s,0,100000,500,'N')", P("@s", acc.Scheme))
         Dim tag As String = "VG" & n
         Exec(conset.TRANDB, "insert into Taged (TagId,Procode,SubCode,Pieces,GrsWeight,RateID,Branch,de) values (@t,@n,@n,1,2.5,0,1,'N')", P("@t", tag), P("@n", n))
-        TaggingTests.PhotosForNativeGdi()
         Dim screen As FrmGiftIssued = Global.OBVITO.My.MyProject.Forms.FrmGiftIssued
         MuaScreens.OpenAsMenu(f, screen)
         Try
@@ -591,7 +584,6 @@ Public Class SavingsTests
         Exec(conset.MAINDB, "update SubProduct set Rate=900 where SubCode=@n", P("@n", n))
         Exec(conset.MAINDB, "insert into GiftFixMaster (schemecode,Fr_Amount,To_Amount,GiftValue,de) values (@s,0,100000,500,'N')", P("@s", acc.Scheme))
         Exec(conset.TRANDB, "insert into Taged (TagId,Procode,SubCode,Pieces,GrsWeight,RateID,Branch,de) values (@t,@n,@n,1,0,0,1,'N')", P("@t", "VG" & n), P("@n", n))
-        TaggingTests.PhotosForNativeGdi()
         Dim screen As FrmGiftIssued = Global.OBVITO.My.MyProject.Forms.FrmGiftIssued
         MuaScreens.OpenAsMenu(f, screen)
         Try

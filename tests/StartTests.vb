@@ -198,6 +198,40 @@ Public Class StartTests
         Assert.Equal("ADMIN", f.lblUserName.Text)
     End Sub
 
+    ''' <summary>
+    ''' The message dialog lays itself out for what it is asked when it is shown (Mono raises no
+    ''' Activated for a dialog): the login asks for the password in its text box, and a question
+    ''' shows its Yes and No.
+    ''' </summary>
+    <Fact>
+    Public Sub TheMessageDialogShowsTheLoginAndAQuestion()
+        NewMainForm()
+        Assert.True(Start(""))
+        Dim box As FrmMsgBox = Global.OBVITO.My.MyProject.Forms.FrmMsgBox
+        Dim seen As New List(Of String)
+        Dim answer As New Timer With {.Interval = 300}
+        AddHandler answer.Tick, Sub()
+                                    If Not box.Visible Then Exit Sub
+                                    seen.Add(box.Text & "/" & box.Label1.Text & "/" & box.TxtInput.Visible & "/" & box.DtpFrDate.Visible & "/" & box.PanelYesNo.Visible)
+                                    If box.PanelYesNo.Visible Then
+                                        box.CmdYes.PerformClick()
+                                    Else
+                                        box.TxtInput.Text = "admin"
+                                        Run(box, "TxtInput_KeyDown", box.TxtInput, Enter())
+                                    End If
+                                End Sub
+        answer.Start()
+        Try
+            Assert.True(conset.SKLoginShow())
+            conset.SKMsgBox("Do You Want Save?", "0", "1", "2", "No", "S.Solsatro")
+            box.ShowDialog()
+        Finally
+            answer.Dispose()
+        End Try
+        Assert.Equal({"Login  DDDDD/Enter the Password/True/False/False", "S.Solsatro/Do You Want Save?/False/False/True"}, seen.ToArray())
+        Assert.Equal("Yes", conset.MsgReturn)
+    End Sub
+
     <Fact>
     Public Sub AJoinedMenuItemOpensItsScreen()
         Dim f As MainForm = MainWindow()

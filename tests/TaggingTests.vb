@@ -77,23 +77,6 @@ Public Class TaggingTests
         Return f.Text
     End Function
 
-    ''' <summary>
-    ''' The screens load their default photo as SKCurDir &amp; "\sksun.jpg". Mono maps backslashes for
-    ''' managed file access (MONO_IOMAP), but the picture itself is opened by native GDI+, which
-    ''' takes the name as it is; on Linux that names a file "net48\sksun.jpg" in the folder above.
-    ''' The blank placeholders are copied under those names too.
-    ''' </summary>
-    Friend Shared Sub PhotosForNativeGdi()
-        Dim dir As String = conset.SKCurDir.TrimEnd("/"c)
-        For Each name As String In {"sksun.jpg", "lantalor.jpg"}
-            Dim target As String = IO.Path.GetDirectoryName(dir) & "/" & IO.Path.GetFileName(dir) & "\" & name
-            ' cp, as managed file access would map the backslash back to a folder separator.
-            Using cp As Process = Process.Start(New ProcessStartInfo("cp", "-n '" & dir & "/" & name & "' '" & target & "'") With {.UseShellExecute = False})
-                cp.WaitForExit()
-            End Using
-        Next
-    End Sub
-
     ''' <summary>Calls a screen's own (private) handler or routine.</summary>
     Friend Shared Sub Invoke(ByVal target As Object, ByVal name As String, ParamArray args() As Object)
         Dim m As Reflection.MethodInfo = target.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.IgnoreCase)
@@ -223,7 +206,6 @@ Public Class TaggingTests
         Dim tag As String = "SC" & code
         NewTag(tag, code, 6.5D, 6.1D)
         Dim tray As Integer = code Mod 1000000 + 1
-        PhotosForNativeGdi()
         Dim Forms = Global.OBVITO.My.MyProject.Forms
         Forms.FrmTagedScan.Show()
         Dim f As FrmTagedScan = Forms.FrmTagedScan
@@ -349,7 +331,6 @@ Public Class TaggingTests
         If Not Forms.FrmTagInternalTransfer.Visible Then Forms.FrmTagInternalTransfer.Show() Else Forms.FrmTagInternalTransfer.WindowState = FormWindowState.Normal
         Dim f As FrmTagInternalTransfer = Forms.FrmTagInternalTransfer
         f.AddCnt = Val(conset.SKAllowCnt("MnuBarcodeInternalTransfer", Val(main.lblUserCode.Text), "AddCnt"))
-        PhotosForNativeGdi()
         Try
             f.CmdAdd.PerformClick()
             f.TxtTagNo.Text = tag
@@ -387,7 +368,6 @@ Public Class TaggingTests
         Dim Forms = Global.OBVITO.My.MyProject.Forms
         If Not Forms.FrmTagInternalTransfer.Visible Then Forms.FrmTagInternalTransfer.Show() Else Forms.FrmTagInternalTransfer.WindowState = FormWindowState.Normal
         Dim f As FrmTagInternalTransfer = Forms.FrmTagInternalTransfer
-        PhotosForNativeGdi()
         Try
             f.CmdAdd.PerformClick()
             f.TxtTagNo.Text = tag
@@ -421,7 +401,6 @@ Public Class TaggingTests
         Dim Forms = Global.OBVITO.My.MyProject.Forms
         If Not Forms.FrmTagInternalTransfer.Visible Then Forms.FrmTagInternalTransfer.Show() Else Forms.FrmTagInternalTransfer.WindowState = FormWindowState.Normal
         Dim f As FrmTagInternalTransfer = Forms.FrmTagInternalTransfer
-        PhotosForNativeGdi()
         ' The operator scans both tags and a tag that is not in stock into the bulk list, then Ok.
         Dim scanner As New Timer With {.Interval = 200}
         AddHandler scanner.Tick, Sub()
