@@ -21,7 +21,7 @@ Partial Public Class FrmEstimate
         DiscFlag = ""
         DiscVal = 0
         Dim dr As SqlDataReader
-        dr = SKDATA("select * from DiscMaster where isnull(de,'')<>'Y' and isnull(Branch,0)=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " and " & Format(Val(TxtNetWt.Text), "0.000") & " between fromweight and ToWeight and Subcode=" & Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)) & " ", MainCon)
+        dr = SKDATAP("select * from DiscMaster where isnull(de,'')<>'Y' and isnull(Branch,0)=@Branch and @NetWt between fromweight and ToWeight and Subcode=@SubCode ", MainCon, "@Branch", Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), "@NetWt", CDec(Format(Val(TxtNetWt.Text), "0.000")), "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
         If dr.Read Then
             DiscFlag = UCase(Trim(dr("DiscFlag") & ""))
             DiscVal = Format(Val(dr("Discount")), "0.000")
@@ -43,7 +43,7 @@ Partial Public Class FrmEstimate
         PlusRate = 0
         ' Fixed rules are stored under the account head named FIXWASTAGE, and its CusCode keys the
         ' HmMcWastage rows.
-        rsWast = SKDATA("select * from customer with (nolock) where cusname='" & "FIXWASTAGE" & "'", MainCon)
+        rsWast = SKDATA("select * from customer with (nolock) where cusname='FIXWASTAGE'", MainCon)
         If rsWast.Read = True Then
             If rsWast.Item("CusCode") IsNot DBNull.Value Then FixCusCode = Val(rsWast.Item("cuscode"))
             ' This exits before any field is cleared, so the previous item's charges stay on
@@ -51,7 +51,7 @@ Partial Public Class FrmEstimate
             If Val(FixCusCode) = 0 Then MsgBox("Create First this Head " & "FIXWASTAGE" & " in AcHeadMaster ") : Exit Sub
             ' The sub code is the number after the backtick in the combo text, so "RING`12" gives
             ' 12. Without a backtick, InStr gives 0 and Val reads the whole text.
-            rsWast = SKDATA("Select * from SubProduct with (nolock) where SubCode=" & Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)) & " and isnull(Taged,'')<>'N'", MainCon)
+            rsWast = SKDATAP("Select * from SubProduct with (nolock) where SubCode=@SubCode and isnull(Taged,'')<>'N'", MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
             If rsWast.Read = True Then
                 ' For these company codes, an item with a tag number keeps its existing charges
                 ' and skips the fixed-rule lookup.
@@ -63,11 +63,11 @@ Partial Public Class FrmEstimate
             If SubProductWiseWastage = True Then
                 ' The net weight goes in with three decimals, so 5.2 becomes 5.200. BETWEEN
                 ' includes both the from and to weights.
-                SqlStr = "select * from HmMcWastage where isnull(de,'')<>'Y' and cuscode=" & Val(FixCusCode) & " and " & Format(Val(TxtNetWt.Text), "0.000") & " between fromweight and ToWeight and subcode=" & Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)) & " "
-                rsWast = SKDATA(SqlStr, MainCon)
+                SqlStr = "select * from HmMcWastage where isnull(de,'')<>'Y' and cuscode=@CusCode and @NetWt between fromweight and ToWeight and subcode=@SubCode "
+                rsWast = SKDATAP(SqlStr, MainCon, "@CusCode", Val(FixCusCode), "@NetWt", CDec(Format(Val(TxtNetWt.Text), "0.000")), "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
             Else
-                SqlStr = "select * from HmMcWastage where isnull(de,'')<>'Y' and cuscode=" & Val(FixCusCode) & " and " & Format(Val(TxtNetWt.Text), "0.000") & " between fromweight and ToWeight and Procode=" & Val(ProCode) & " "
-                rsWast = SKDATA(SqlStr, MainCon)
+                SqlStr = "select * from HmMcWastage where isnull(de,'')<>'Y' and cuscode=@CusCode and @NetWt between fromweight and ToWeight and Procode=@ProCode "
+                rsWast = SKDATAP(SqlStr, MainCon, "@CusCode", Val(FixCusCode), "@NetWt", CDec(Format(Val(TxtNetWt.Text), "0.000")), "@ProCode", Val(ProCode))
             End If
 
             ' Everything is cleared and hidden first so values from the last item never show
@@ -199,8 +199,8 @@ Partial Public Class FrmEstimate
 
         ' The operator short name comes from MAINDB. A null SalesMan is matched as code 0. Sales
         ' rows are read through TranCon, while the product masters are read through MainCon.
-        str = "Select (Select top 1 Oper_ShName from " & MAINDB & ".dbo.Operator with (nolock) where Oper_Code=isnull(D.SalesMan,0)) OperShName,* from Sales D where Rno=" & Val(MsfSRDetails.Item(MsfSRDetails.Row, "Rno") & "")
-        MRd = SKDATA(str, TranCon)
+        str = "Select (Select top 1 Oper_ShName from " & MAINDB & ".dbo.Operator with (nolock) where Oper_Code=isnull(D.SalesMan,0)) OperShName,* from Sales D where Rno=@Rno"
+        MRd = SKDATAP(str, TranCon, "@Rno", Val(MsfSRDetails.Item(MsfSRDetails.Row, "Rno") & ""))
         ' When no Sales row exists, the grid is left alone and strBillNo stays empty, so the
         ' SalesStone lookup further down supplies the bill keys.
         If MRd.Read Then
@@ -213,7 +213,7 @@ Partial Public Class FrmEstimate
 
             ' The product is found through the sale's SubCode, because the Sales row is read here
             ' only for SubCode and not for a product code.
-            CboProName = FillComboBox1(CboProName, "Select ProName Name,ProCode Code from Product with (nolock) where ProCode=(select top 1 ProCode from SubProduct with (nolock) where SubCode=" & Val(MRd("SubCode") & "") & ")", MainCon, "", 1)
+            CboProName = FillComboBox1P(CboProName, "Select ProName Name,ProCode Code from Product with (nolock) where ProCode=(select top 1 ProCode from SubProduct with (nolock) where SubCode=@SubCode)", MainCon, "", 1, "@SubCode", Val(MRd("SubCode") & ""))
             If CboProName.Items.Count > 0 Then
                 CboProName.Text = CboProName.Items(0)
             Else
@@ -223,7 +223,7 @@ Partial Public Class FrmEstimate
                 Exit Sub
             End If
 
-            CboSubProName = FillComboBox1(CboSubProName, "Select SubProName Name,SubCode Code from SubProduct with (nolock) where SubCode=" & Val(MRd("SubCode") & "") & "", MainCon, "", 1)
+            CboSubProName = FillComboBox1P(CboSubProName, "Select SubProName Name,SubCode Code from SubProduct with (nolock) where SubCode=@SubCode", MainCon, "", 1, "@SubCode", Val(MRd("SubCode") & ""))
             If CboSubProName.Items.Count > 0 Then
                 CboSubProName.Text = CboSubProName.Items(0)
             Else
@@ -240,8 +240,8 @@ Partial Public Class FrmEstimate
             ' The product code is the text after the first backtick of the combo text. For
             ' example, "RING`12" has its backtick at position 5, so Mid from 6 gives "12" and Val
             ' gives 12.
-            str = "Select * from Category with (nolock) where Categorycode=(Select Category from Product with (nolock) where Procode=" & Val(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)) & ")"
-            ros = SKDATA(str, MainCon)
+            str = "Select * from Category with (nolock) where Categorycode=(Select Category from Product with (nolock) where Procode=@ProCode)"
+            ros = SKDATAP(str, MainCon, "@ProCode", Val(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
             If ros.Read Then
                 ' The type is set just before the branch, so the SalReturnCode and SalRetTaxCode
                 ' pair is the one read on this path.
@@ -389,8 +389,8 @@ Partial Public Class FrmEstimate
                 .Item(.Row, 40) = Format(Val(MRd("GRate") & ""), "0.00")
                 .Item(.Row, 41) = Format(Val(MRd("SRate") & ""), "0.00")
 
-                str = "Select * from Product with (nolock) where Procode=" & Val(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)) & ""
-                ros = SKDATA(str, MainCon)
+                str = "Select * from Product with (nolock) where Procode=@ProCode"
+                ros = SKDATAP(str, MainCon, "@ProCode", Val(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
                 If ros.Read Then
                     ' When Metal is null the column gets "T". If no Product row is found, column
                     ' 42 is not written at all.
@@ -451,10 +451,10 @@ Partial Public Class FrmEstimate
                 .Item(.Row, 120) = Val(MRd("PHMPcs") & "")
             End With
 
-            str = "select * from SubProduct with (nolock) where SubCode=" & Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)) & ""
+            str = "select * from SubProduct with (nolock) where SubCode=@SubCode"
             ' MRd now points at the SubProduct reader, so no Sales fields can be read after this
             ' line.
-            MRd = SKDATA(str, MainCon)
+            MRd = SKDATAP(str, MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
             If MRd.Read Then
                 MsfSR.Item(MsfSR.Row, 80) = Trim(MRd("SubShName") & "")
             End If
@@ -466,8 +466,8 @@ Partial Public Class FrmEstimate
         ' This is the fallback when no Sales row was found: the bill keys are taken from a
         ' SalesStone row with the same Rno.
         If Trim(strBillNo) = "" Then
-            str = "Select * from SalesStone where Rno=" & Val(MsfSRDetails.Item(MsfSRDetails.Row, "Rno") & "")
-            MRd = SKDATA(str, TranCon)
+            str = "Select * from SalesStone where Rno=@Rno"
+            MRd = SKDATAP(str, TranCon, "@Rno", Val(MsfSRDetails.Item(MsfSRDetails.Row, "Rno") & ""))
             If MRd.Read Then
                 strBillNo = MRd("BillNo") & ""
                 strBillDate = Format(MRd("RDate"), "dd/MMM/yyyy")
@@ -479,13 +479,12 @@ Partial Public Class FrmEstimate
         If Trim(strBillNo) <> "" Then
             ' Stones must match the bill number, RefNo, date and StoneLine, must be issued ('I'),
             ' and must not have de set to 'Y'. Null RefNo and StoneLine are compared as 0. The
-            ' date is sent as a dd/MMM/yyyy string, and single quotes in the bill number are
-            ' doubled.
+            ' date goes in as its dd/MMM/yyyy string.
             str = "select P.ProName,P.Metal,(Select SubProName from " & MAINDB & ".dbo.SubProduct with (nolock) where Procode=E.StoneProcode and SubCode=E.StoneSubCode)SubProName,(Select ProName from " & MAINDB & ".dbo.Product with (nolock) where Procode=E.StoneProcode) ProName," & _
                     "E.* from SalesStone E inner join " & MAINDB & ".dbo.Product P on P.Procode=E.StoneProCode " & _
-                    "where BillNo='" & Replace(strBillNo, "'", "''") & "'  and isnull(RefNo,0)=" & Val(dblSRefNo) & " and " & _
-                    "RDate='" & strBillDate & "'  and RecIss='I' and isnull(StoneLine,0)=" & Val(iStoneLine) & "  and isnull(de,'')<>'Y' "
-            ros = SKDATA(str, TranCon)
+                    "where BillNo=@BillNo  and isnull(RefNo,0)=@RefNo and " & _
+                    "RDate=@RDate  and RecIss='I' and isnull(StoneLine,0)=@StoneLine  and isnull(de,'')<>'Y' "
+            ros = SKDATAP(str, TranCon, "@BillNo", strBillNo, "@RefNo", Val(dblSRefNo), "@RDate", strBillDate, "@StoneLine", Val(iStoneLine))
             ' r counts the stone rows added to the list.
             r = 0
             While ros.Read
@@ -687,7 +686,7 @@ Partial Public Class FrmEstimate
 
             ' The size list is filled with the code in column 17, and the first entry is selected
             ' when there is one.
-            CboSize = conset.FillComboBox1(CboSize, "Select SizeName Name,SizeCode Code from SizeMaster with (nolock) where SizeCode=" & Val(.Item(.Row, 17) & ""), conset.MainCon, "", 1)
+            CboSize = conset.FillComboBox1P(CboSize, "Select SizeName Name,SizeCode Code from SizeMaster with (nolock) where SizeCode=@SizeCode", conset.MainCon, "", 1, "@SizeCode", Val(.Item(.Row, 17) & ""))
             If CboSize.Items.Count > 0 Then CboSize.Text = CboSize.Items.Item(0)
 
             ' Copy wastage grid column 2 into the bill row before reading the row back into the
@@ -816,8 +815,8 @@ Partial Public Class FrmEstimate
             SqlStr = SqlStr & "(Select top 1 ProductGroupCode from Product with (nolock) where Procode=D.ProCode))))Purity,(Select top 1 Category from Product with (nolock) where ProCode=D.ProCode) Category,(Select top 1 Tax from Category with (nolock) where CategoryCode=(Select top 1 Category from Product with (nolock) where ProCode=D.ProCode)) Tax,ProCode "
             ' Takes the number after the first backtick in the sub product text. With no backtick,
             ' InStr returns 0 and the whole text is used.
-            SqlStr = SqlStr & " from SubProduct D with (nolock) where subcode =" & Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))
-            RsCategory = conset.SKDATA(SqlStr, conset.MainCon)
+            SqlStr = SqlStr & " from SubProduct D with (nolock) where subcode =@SubCode"
+            RsCategory = conset.SKDATAP(SqlStr, conset.MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
             ' Reset before the read so a sub product with no row leaves zero or empty codes rather
             ' than those of the line loaded before. Tax is not reset, so it keeps the column 37
             ' value when no row is found or Tax is null.
@@ -1104,14 +1103,14 @@ Partial Public Class FrmEstimate
                     ' The sub-product code is the number after the first backtick in column 11.
                     ' With no backtick, InStr returns 0 and the whole text is read. Text that is
                     ' not numeric gives Val 0.
-                    CboSubProName = conset.FillComboBox1(CboSubProName, "Select SubProName Name ,SubCode Code from Subproduct where SubCode=" & Val(Val(Mid(Trim(.Item(.Row, 11) & ""), InStr(Trim(.Item(.Row, 11) & ""), "`") + 1))), conset.MainCon, "", 1)
+                    CboSubProName = conset.FillComboBox1P(CboSubProName, "Select SubProName Name ,SubCode Code from Subproduct where SubCode=@SubCode", conset.MainCon, "", 1, "@SubCode", Val(Val(Mid(Trim(.Item(.Row, 11) & ""), InStr(Trim(.Item(.Row, 11) & ""), "`") + 1))))
                     If CboSubProName.Items.Count > 0 Then
                         CboSubProName.Text = CboSubProName.Items(0)
                         .Item(.Row, 11) = CboSubProName.Text
                     Else
                         MsgBox("Invalid Product") : Exit Sub
                     End If
-                    CboProName = conset.FillComboBox1(CboProName, "Select ProName Name ,ProCode Code from Product where Procode=(select top 1 ProCode from Subproduct where SubCode=" & Val(Val(Mid(Trim(.Item(.Row, 11) & ""), InStr(Trim(.Item(.Row, 11) & ""), "`") + 1))) & ")", conset.MainCon, "", 1)
+                    CboProName = conset.FillComboBox1P(CboProName, "Select ProName Name ,ProCode Code from Product where Procode=(select top 1 ProCode from Subproduct where SubCode=@SubCode)", conset.MainCon, "", 1, "@SubCode", Val(Val(Mid(Trim(.Item(.Row, 11) & ""), InStr(Trim(.Item(.Row, 11) & ""), "`") + 1))))
                     If CboProName.Items.Count > 0 Then
                         CboProName.Text = CboProName.Items(0)
                         .Item(.Row, 10) = CboProName.Text
@@ -1266,13 +1265,15 @@ NextRemoveAt:
             End If
         End While
         FileClose(1)
-        Dim Dates As String = EstDate.ToString("dd/MMM/yyyy")
 
-        Str = "select sum(Amount) Amounts,RecIss,flag Flags,(Select flagdetail from " & MAINDB & ".Dbo.Flag where flag=c.flag COLLATE Latin1_General_CI_AI) Details from CollectionEst C where RecIssNo=" & Val(EstNo) & " and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate='" & Dates & "' group By RecIss,Flag Order by Details "
+
+        Str = "select sum(Amount) Amounts,RecIss,flag Flags,(Select flagdetail from " & MAINDB & ".Dbo.Flag where flag=c.flag COLLATE Latin1_General_CI_AI) Details from CollectionEst C where RecIssNo=@EstNo and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@EstDate group By RecIss,Flag Order by Details "
         Dim cn As New SqlConnection(TranStr)
         cn.Open()
         Dim adapter As New SqlDataAdapter(Str, cn)
         adapter.SelectCommand.Parameters.AddWithValue("@YearControl", YearControl)
+        adapter.SelectCommand.Parameters.AddWithValue("@EstNo", Val(EstNo))
+        adapter.SelectCommand.Parameters.AddWithValue("@EstDate", EstDate.Date)
         Dim ds As New DataSet
         adapter.Fill(ds, "SKEstColView" & Node_ID)
         With DataColl
@@ -1291,14 +1292,16 @@ NextRemoveAt:
             "(case when RecIss='R' and isnull(BillType,'') not in ('SR') then (Select top 1 StockType from " & MAINDB & ".dbo.StockType where StockTypeCode=C.ProCode) else " & String.Format(StockType, "SubCode") & " end) StockType," & String.Format(Karat, "SubCode") & " KaratName," & _
             "GrsWeight,LessWeight,NetWeight,Purity,Wastage,Wasper,Making,HM,MCfix,MCgm,MCpcs,MCper,HMfix,HMgm,HMpcs,HMper,0 Others,DiaWtCt,StnWt,DiamondAmt,StoneAmt,DiscFlag,DiscVal," & _
             "(case when isnull(TagGrsWeight,0)>isnull(GrsWeight,0) then isnull(TagGrsWeight,0)-isnull(GrsWeight,0) else 0 end) PSWt,isnull(datediff(day,StockDate,EstDate),0) StockDays,Null StoneCalc,Null DiaStone,0 Sno" & _
-            " from Estimate C where EstNo=" & Val(EstNo) & " and yearcontrol=@YearControl and isnull(de,'')<>'Y' and EstDate='" & Dates & "'"
+            " from Estimate C where EstNo=@EstNo and yearcontrol=@YearControl and isnull(de,'')<>'Y' and EstDate=@EstDate"
         Str = Str & " union all select " & Common & "(select Top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=C.StoneSubCode) ItemName," & String.Format(StockType, "StoneSubCode") & " StockType," & String.Format(Karat, "StoneSubCode") & " KaratName," & _
             "GrsWeight,0 LessWeight,GrsWeight NetWeight,0 Purity,0 Wastage,0 Wasper,0 Making,0 HM,0 MCfix,0 MCgm,0 MCpcs,0 MCper,0 HMfix,0 HMgm,0 HMpcs,0 HMper,0 Others,DiaStnWtCt DiaWtCt,GrsWeight StnWt,0 DiamondAmt,Amount StoneAmt,Null DiscFlag,0 DiscVal," & _
             "0 PSWt,0 StockDays,StoneCalc,DiaStone,1 Sno" & _
-            " from EstimateStone C where EstNo=" & Val(EstNo) & " and yearcontrol=@YearControl and isnull(de,'')<>'Y' and EstDate='" & Dates & "'"
+            " from EstimateStone C where EstNo=@EstNo and yearcontrol=@YearControl and isnull(de,'')<>'Y' and EstDate=@EstDate"
         Str = Str & " Order by RecIss,StoneLine,Sno "
         Dim adapter1 As New SqlDataAdapter(Str, cn)
         adapter1.SelectCommand.Parameters.AddWithValue("@YearControl", YearControl)
+        adapter1.SelectCommand.Parameters.AddWithValue("@EstNo", Val(EstNo))
+        adapter1.SelectCommand.Parameters.AddWithValue("@EstDate", EstDate.Date)
         Dim ds1 As New DataSet
         adapter1.Fill(ds1, "SKEstSalView" & Node_ID)
         cn.Close()
@@ -1327,7 +1330,7 @@ NextRemoveAt:
             .Rows.Count = 1
             For I = 0 To LstChit.Items.Count - 1
                 Dim SavWt As Double = 0, WasPer As Double = 0
-                Dim Rs As SqlDataReader = SKDATA("Select * from SavMaster where SavNo='" & Replace(Trim(LstChit.Items(I).SubItems(1).Text), "'", "''") & "' and isnull(de,'')<>'Y'", TranCon)
+                Dim Rs As SqlDataReader = SKDATAP("Select * from SavMaster where SavNo=@SavNo and isnull(de,'')<>'Y'", TranCon, "@SavNo", Trim(LstChit.Items(I).SubItems(1).Text))
                 If Rs.Read Then
                     SavWt = Val(Rs("CWeight") & "")
                     WasPer = Val(Rs("CWasPer") & "")
@@ -1437,8 +1440,8 @@ NextRemoveAt:
             .Items.Add("CASH")
             .Items.Add("EXCHANGE")
         End With
-        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter with (nolock) where node_id='" & Replace(Trim(Node_ID), "'", "''") & "' and isnull(Active,'')<>'N')", MainCon, "")
-        CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter with (nolock) where isnull(Active,'')<>'N' and node_id='" & Replace(Trim(Node_ID), "'", "''") & "'", MainCon, "")
+        CboBranch = FillComboBoxP(CboBranch, "select Branch Name,BranchCode Code from Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter with (nolock) where node_id=@Node_ID and isnull(Active,'')<>'N')", MainCon, "", "@Node_ID", Trim(Node_ID))
+        CboCashCounter = FillComboBoxP(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter with (nolock) where isnull(Active,'')<>'N' and node_id=@Node_ID", MainCon, "", "@Node_ID", Trim(Node_ID))
         With CboSettings
             .Items.Clear()
             .Items.Add("NONE")
@@ -1608,7 +1611,7 @@ NextRemoveAt:
     Private Sub TxtStaffName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtStaffName.KeyDown
         If e.KeyCode = Keys.Enter Then
             If Trim(TxtStaffName.Text) <> "" Then
-                Dim DRStaff As SqlDataReader = SKDATA("Select * from Operator with (nolock) where Oper_ShName='" & Replace(Trim(TxtStaffName.Text), "'", "''") & "' and isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y'", MainCon)
+                Dim DRStaff As SqlDataReader = SKDATAP("Select * from Operator with (nolock) where Oper_ShName=@ShName and isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y'", MainCon, "@ShName", Trim(TxtStaffName.Text))
                 Dim Found As Boolean = DRStaff.Read
                 DRStaff.Close()
                 If Not Found Then MsgBox("Invalid Staff Name Kindly Check") : Exit Sub

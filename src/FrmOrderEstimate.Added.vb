@@ -21,8 +21,6 @@ Partial Public Class FrmOrderEstimate
         Dim YearNo As String = ""
         Dim TranCon As New SqlConnection(ConSet.TranStr)
         Dim TTran As SqlTransaction = Nothing
-        Dim Fields As String = ""
-        Dim Values As String = ""
         Dim M As Integer = 0
 
         lblUserCode.Text = Val(MainForm.lblUserCode.Text)
@@ -44,9 +42,12 @@ Partial Public Class FrmOrderEstimate
         k = Val(TranCmd.ExecuteScalar() & "")
         Do
             k = k + 1
-            TranCmd.CommandText = "select count(*) from EstSales where RecIssNo=" & k & " and rdate='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "'"
+            TranCmd.Parameters.Clear()
+            TranCmd.Parameters.AddWithValue("@No", k)
+            TranCmd.Parameters.AddWithValue("@RDate", DtpBillDate.Value.Date)
+            TranCmd.CommandText = "select count(*) from EstSales where RecIssNo=@No and rdate=@RDate"
         Loop While Val(TranCmd.ExecuteScalar() & "") > 0
-        TranCmd.CommandText = "update BControl set OrderDeliveryEstNo=" & k
+        TranCmd.CommandText = "update BControl set OrderDeliveryEstNo=@No"
         TranCmd.ExecuteNonQuery()
         TxtRecIssNo.Text = k
         StrBillNo = Trim(TxtOrderNo.Text)
@@ -55,399 +56,263 @@ Partial Public Class FrmOrderEstimate
         For Each Lst As ListView In {LstSales, LstPurchase}
         With Lst
             For I1 = 0 To .Items.Count - 1
-                ' The same parameter names are added again for every row. Without this Clear, the
-                ' second row would declare @BillNo twice and the insert would fail.
-                TranCmd.Parameters.Clear()
+                ' The row's values by column, inserted as parameters (SKInsertRow).
+                Dim V As New Dictionary(Of String, Object)
+                V("CusCode") = 0
 
-                ' Fields and Values are rebuilt from scratch for each row. The Nth column name in
-                ' Fields pairs with the Nth entry in Values, so a column and its value must always
-                ' be added or removed together.
-                Fields = "CusCode,"
-                Values = "0,"
+                V("RDate") = DtpBillDate.Value.Date
 
-                Fields = Fields & "RDate,"
-                ' The date uses the month abbreviation rather than a month number, so the server
-                ' cannot swap day and month.
-                Values = Values & "'" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "',"
+                V("BillDate") = DtpBillDate.Value.Date
 
-                Fields = Fields & "BillDate,"
-                Values = Values & "'" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "',"
+                V("EstDate") = DtpBillDate.Value.Date
 
-                Fields = Fields & "EstDate,"
-                Values = Values & "'" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "',"
+                V("BillNo") = Trim(StrBillNo)
 
-                Fields = Fields & "BillNo,"
-                Values = Values & "@BillNo,"
-                TranCmd.Parameters.AddWithValue("@BillNo", Trim(StrBillNo))
-
-                Fields = Fields & "TagNo,"
                 ' Val reads the leading number from the text and gives 0 for text that does not
                 ' start with a number. For example, Val("12.5g") is 12.5 and Val("abc") is 0, so a
                 ' blank cell stores 0.
-                Values = Values & Val(.Items(I1).SubItems(1).Text) & ","
+                V("TagNo") = Val(.Items(I1).SubItems(1).Text)
 
-                Fields = Fields & "Home,"
                 ' Home is stored as a quoted string of its numeric value, so a cell reading "07"
                 ' is stored as '7'.
-                Values = Values & "'" & Val(.Items(I1).SubItems(2).Text) & "',"
+                V("Home") = Val(.Items(I1).SubItems(2).Text) & ""
 
-                Fields = Fields & "Weight,"
                 ' Format rounds to the decimals of its pattern. For example, 2.3456 becomes
                 ' "2.346" under "0.000" and "2.35" under "0.00".
-                Values = Values & Format(Val(.Items(I1).SubItems(3).Text), "0.00") & ","
+                V("Weight") = CDec(Format(Val(.Items(I1).SubItems(3).Text), "0.00"))
 
-                Fields = Fields & "LessWeight,"
-                Values = Values & Format(Val(.Items(I1).SubItems(4).Text), "0.00") & ","
+                V("LessWeight") = CDec(Format(Val(.Items(I1).SubItems(4).Text), "0.00"))
 
-                Fields = Fields & "NetWeight,"
-                Values = Values & Format(Val(.Items(I1).SubItems(5).Text), "0.00") & ","
+                V("NetWeight") = CDec(Format(Val(.Items(I1).SubItems(5).Text), "0.00"))
 
-                Fields = Fields & "Pieces,"
-                Values = Values & Format(Val(.Items(I1).SubItems(6).Text), "0.0") & ","
+                V("Pieces") = CDec(Format(Val(.Items(I1).SubItems(6).Text), "0.0"))
 
-                Fields = Fields & "Wastage,"
-                Values = Values & Format(Val(.Items(I1).SubItems(7).Text), "0.000") & ","
+                V("Wastage") = CDec(Format(Val(.Items(I1).SubItems(7).Text), "0.000"))
 
-                Fields = Fields & "Makcharge,"
-                Values = Values & Format(Val(.Items(I1).SubItems(8).Text), "0.00") & ","
+                V("Makcharge") = CDec(Format(Val(.Items(I1).SubItems(8).Text), "0.00"))
 
-                Fields = Fields & "HM,"
-                Values = Values & Format(Val(.Items(I1).SubItems(9).Text), "0.00") & ","
+                V("HM") = CDec(Format(Val(.Items(I1).SubItems(9).Text), "0.00"))
 
-                Fields = Fields & "ProCode,"
                 ' The SubItems indices follow the column layout of LstSales and are not in
                 ' sequence. Every sales row must have at least 90 subitems, because index 89 is
                 ' read below.
-                Values = Values & Val(.Items(I1).SubItems(45).Text) & ","
+                V("ProCode") = Val(.Items(I1).SubItems(45).Text)
 
-                Fields = Fields & "SubCode,"
-                Values = Values & Val(.Items(I1).SubItems(46).Text) & ","
+                V("SubCode") = Val(.Items(I1).SubItems(46).Text)
 
-                Fields = Fields & "StoneTax,"
-                Values = Values & Format(Val(.Items(I1).SubItems(47).Text), "0.00") & ","
+                V("StoneTax") = CDec(Format(Val(.Items(I1).SubItems(47).Text), "0.00"))
 
-                Fields = Fields & "DiamondTax,"
-                Values = Values & Format(Val(.Items(I1).SubItems(48).Text), "0.00") & ","
+                V("DiamondTax") = CDec(Format(Val(.Items(I1).SubItems(48).Text), "0.00"))
 
-                Fields = Fields & "Counter,"
-                Values = Values & Val(.Items(I1).SubItems(12).Text) & ","
+                V("Counter") = Val(.Items(I1).SubItems(12).Text)
 
-                Fields = Fields & "StoneLine,"
-                Values = Values & Val(.Items(I1).SubItems(13).Text) & ","
+                V("StoneLine") = Val(.Items(I1).SubItems(13).Text)
                 'stoneline
-                Fields = Fields & "RateId,"
-                Values = Values & Format(Val(.Items(I1).SubItems(14).Text), "0.00") & ","
+                V("RateId") = CDec(Format(Val(.Items(I1).SubItems(14).Text), "0.00"))
 
-                Fields = Fields & "TagType,"
-                Values = Values & Val(.Items(I1).SubItems(15).Text) & ","
+                V("TagType") = Val(.Items(I1).SubItems(15).Text)
 
-                Fields = Fields & "SalesMan,"
-                Values = Values & Val(.Items(I1).SubItems(16).Text) & ","
+                V("SalesMan") = Val(.Items(I1).SubItems(16).Text)
 
-                Fields = Fields & "SizeCode,"
-                Values = Values & Val(.Items(I1).SubItems(17).Text) & ","
+                V("SizeCode") = Val(.Items(I1).SubItems(17).Text)
 
-                Fields = Fields & "MCfix,"
-                Values = Values & Format(Val(.Items(I1).SubItems(18).Text), "0.00") & ","
+                V("MCfix") = CDec(Format(Val(.Items(I1).SubItems(18).Text), "0.00"))
 
-                Fields = Fields & "MCgm,"
-                Values = Values & Format(Val(.Items(I1).SubItems(19).Text), "0.00") & ","
+                V("MCgm") = CDec(Format(Val(.Items(I1).SubItems(19).Text), "0.00"))
 
-                Fields = Fields & "MCpcs,"
-                Values = Values & Format(Val(.Items(I1).SubItems(20).Text), "0.00") & ","
+                V("MCpcs") = CDec(Format(Val(.Items(I1).SubItems(20).Text), "0.00"))
 
-                Fields = Fields & "MCper,"
-                Values = Values & Format(Val(.Items(I1).SubItems(21).Text), "0.00") & ","
+                V("MCper") = CDec(Format(Val(.Items(I1).SubItems(21).Text), "0.00"))
 
-                Fields = Fields & "HMfix,"
-                Values = Values & Format(Val(.Items(I1).SubItems(22).Text), "0.00") & ","
+                V("HMfix") = CDec(Format(Val(.Items(I1).SubItems(22).Text), "0.00"))
 
-                Fields = Fields & "HMgm,"
-                Values = Values & Format(Val(.Items(I1).SubItems(23).Text), "0.00") & ","
+                V("HMgm") = CDec(Format(Val(.Items(I1).SubItems(23).Text), "0.00"))
 
-                Fields = Fields & "HMpcs,"
-                Values = Values & Format(Val(.Items(I1).SubItems(24).Text), "0.00") & ","
+                V("HMpcs") = CDec(Format(Val(.Items(I1).SubItems(24).Text), "0.00"))
 
-                Fields = Fields & "HMper,"
-                Values = Values & Format(Val(.Items(I1).SubItems(25).Text), "0.00") & ","
+                V("HMper") = CDec(Format(Val(.Items(I1).SubItems(25).Text), "0.00"))
 
-                Fields = Fields & "Wasfix,"
-                Values = Values & Format(Val(.Items(I1).SubItems(26).Text), "0.00") & ","
+                V("Wasfix") = CDec(Format(Val(.Items(I1).SubItems(26).Text), "0.00"))
 
-                Fields = Fields & "Wasgm,"
-                Values = Values & Format(Val(.Items(I1).SubItems(27).Text), "0.00") & ","
+                V("Wasgm") = CDec(Format(Val(.Items(I1).SubItems(27).Text), "0.00"))
 
-                Fields = Fields & "Waspcs,"
-                Values = Values & Format(Val(.Items(I1).SubItems(28).Text), "0.00") & ","
+                V("Waspcs") = CDec(Format(Val(.Items(I1).SubItems(28).Text), "0.00"))
 
-                Fields = Fields & "Wasper,"
-                Values = Values & Format(Val(.Items(I1).SubItems(29).Text), "0.00") & ","
+                V("Wasper") = CDec(Format(Val(.Items(I1).SubItems(29).Text), "0.00"))
 
-                Fields = Fields & "StoneWt,"
-                Values = Values & Format(Val(.Items(I1).SubItems(30).Text), "0.000") & ","
+                V("StoneWt") = CDec(Format(Val(.Items(I1).SubItems(30).Text), "0.000"))
 
-                Fields = Fields & "DiamondWt,"
-                Values = Values & Format(Val(.Items(I1).SubItems(31).Text), "0.00") & ","
+                V("DiamondWt") = CDec(Format(Val(.Items(I1).SubItems(31).Text), "0.00"))
 
-                Fields = Fields & "StoneAmt,"
-                Values = Values & Format(Val(.Items(I1).SubItems(32).Text), "0.00") & ","
+                V("StoneAmt") = CDec(Format(Val(.Items(I1).SubItems(32).Text), "0.00"))
 
-                Fields = Fields & "DiamondAmt,"
-                Values = Values & Format(Val(.Items(I1).SubItems(33).Text), "0.00") & ","
+                V("DiamondAmt") = CDec(Format(Val(.Items(I1).SubItems(33).Text), "0.00"))
 
-                Fields = Fields & "TagId,"
-                Values = Values & "@TagId,"
-                TranCmd.Parameters.AddWithValue("@TagId", Trim(.Items(I1).SubItems(49).Text))
+                V("TagId") = Trim(.Items(I1).SubItems(49).Text)
 
-                Fields = Fields & "BillType,"
-                Values = Values & "@BillType,"
-                TranCmd.Parameters.AddWithValue("@BillType", Trim(.Items(I1).SubItems(50).Text))
+                V("BillType") = Trim(.Items(I1).SubItems(50).Text)
 
-                Fields = Fields & "OpenCloseSet,"
-                Values = Values & "@OpenCloseSet,"
-                TranCmd.Parameters.AddWithValue("@OpenCloseSet", Trim(.Items(I1).SubItems(51).Text))
+                V("OpenCloseSet") = Trim(.Items(I1).SubItems(51).Text)
 
-                Fields = Fields & "DiaWt,"
-                Values = Values & Format(Val(.Items(I1).SubItems(52).Text), "0.000") & ","
+                V("DiaWt") = CDec(Format(Val(.Items(I1).SubItems(52).Text), "0.000"))
 
-                Fields = Fields & "StnWt,"
-                Values = Values & Format(Val(.Items(I1).SubItems(53).Text), "0.000") & ","
+                V("StnWt") = CDec(Format(Val(.Items(I1).SubItems(53).Text), "0.000"))
 
-                Fields = Fields & "DiaWtCt,"
-                Values = Values & Format(Val(.Items(I1).SubItems(54).Text), "0.000") & ","
+                V("DiaWtCt") = CDec(Format(Val(.Items(I1).SubItems(54).Text), "0.000"))
 
-                Fields = Fields & "StnWtCt,"
-                Values = Values & Format(Val(.Items(I1).SubItems(55).Text), "0.000") & ","
+                V("StnWtCt") = CDec(Format(Val(.Items(I1).SubItems(55).Text), "0.000"))
 
-                Fields = Fields & "DiaWtGm,"
-                Values = Values & Format(Val(.Items(I1).SubItems(56).Text), "0.000") & ","
+                V("DiaWtGm") = CDec(Format(Val(.Items(I1).SubItems(56).Text), "0.000"))
 
-                Fields = Fields & "StnWtGm,"
-                Values = Values & Format(Val(.Items(I1).SubItems(57).Text), "0.000") & ","
+                V("StnWtGm") = CDec(Format(Val(.Items(I1).SubItems(57).Text), "0.000"))
 
-                Fields = Fields & "Purity,"
-                Values = Values & Format(Val(.Items(I1).SubItems(58).Text), "0.00") & ","
+                V("Purity") = CDec(Format(Val(.Items(I1).SubItems(58).Text), "0.00"))
 
-                Fields = Fields & "PureWeight,"
-                Values = Values & Format(Val(.Items(I1).SubItems(59).Text), "0.000") & ","
+                V("PureWeight") = CDec(Format(Val(.Items(I1).SubItems(59).Text), "0.000"))
 
 
-                Fields = Fields & "SalesCode,"
-                Values = Values & Val(.Items(I1).SubItems(60).Text) & ","
+                V("SalesCode") = Val(.Items(I1).SubItems(60).Text)
 
-                Fields = Fields & "STaxCode,"
-                Values = Values & Val(.Items(I1).SubItems(61).Text) & ","
+                V("STaxCode") = Val(.Items(I1).SubItems(61).Text)
 
-                Fields = Fields & "DealerTagID,"
-                Values = Values & "@DealerTagID,"
-                TranCmd.Parameters.AddWithValue("@DealerTagID", Trim(.Items(I1).SubItems(62).Text))
+                V("DealerTagID") = Trim(.Items(I1).SubItems(62).Text)
 
-                Fields = Fields & "Remarks,"
-                Values = Values & "@Remarks,"
-                TranCmd.Parameters.AddWithValue("@Remarks", Trim(.Items(I1).SubItems(63).Text))
+                V("Remarks") = Trim(.Items(I1).SubItems(63).Text)
 
-                Fields = Fields & "TagPieces,"
                 ' The "0" pattern rounds pieces to a whole number.
-                Values = Values & Format(Val(Trim(.Items(I1).SubItems(64).Text)), "0") & ","
+                V("TagPieces") = CDec(Format(Val(Trim(.Items(I1).SubItems(64).Text)), "0"))
 
-                Fields = Fields & "TagGrsweight,"
-                Values = Values & Format(Val(Trim(.Items(I1).SubItems(65).Text)), "0.00") & ","
+                V("TagGrsweight") = CDec(Format(Val(Trim(.Items(I1).SubItems(65).Text)), "0.00"))
 
-                Fields = Fields & "Tagnetweight,"
-                Values = Values & Format(Val(Trim(.Items(I1).SubItems(66).Text)), "0.00") & ","
+                V("Tagnetweight") = CDec(Format(Val(Trim(.Items(I1).SubItems(66).Text)), "0.00"))
 
-                Fields = Fields & "TagRateid,"
-                Values = Values & Format(Val(Trim(.Items(I1).SubItems(67).Text)), "0.00") & ","
+                V("TagRateid") = CDec(Format(Val(Trim(.Items(I1).SubItems(67).Text)), "0.00"))
 
-                Fields = Fields & "TagDiaWt,"
-                Values = Values & Format(Val(Trim(.Items(I1).SubItems(68).Text)), "0.00") & ","
+                V("TagDiaWt") = CDec(Format(Val(Trim(.Items(I1).SubItems(68).Text)), "0.00"))
 
-                Fields = Fields & "TagDiamondAmt,"
-                Values = Values & Format(Val(Trim(.Items(I1).SubItems(69).Text)), "0.00") & ","
+                V("TagDiamondAmt") = CDec(Format(Val(Trim(.Items(I1).SubItems(69).Text)), "0.00"))
 
-                Fields = Fields & "TagStnWt,"
-                Values = Values & Format(Val(Trim(.Items(I1).SubItems(70).Text)), "0.00") & ","
+                V("TagStnWt") = CDec(Format(Val(Trim(.Items(I1).SubItems(70).Text)), "0.00"))
 
-                Fields = Fields & "TagStoneAmt,"
-                Values = Values & Format(Val(Trim(.Items(I1).SubItems(71).Text)), "0.00") & ","
+                V("TagStoneAmt") = CDec(Format(Val(Trim(.Items(I1).SubItems(71).Text)), "0.00"))
 
-                Fields = Fields & "TagDiamondPcs,"
-                Values = Values & Format(Val(Trim(.Items(I1).SubItems(72).Text)), "0") & ","
+                V("TagDiamondPcs") = CDec(Format(Val(Trim(.Items(I1).SubItems(72).Text)), "0"))
 
-                Fields = Fields & "TagStonePcs,"
-                Values = Values & Format(Val(Trim(.Items(I1).SubItems(73).Text)), "0") & ","
+                V("TagStonePcs") = CDec(Format(Val(Trim(.Items(I1).SubItems(73).Text)), "0"))
 
-                Fields = Fields & "DiamondPcs,"
-                Values = Values & Format(Val(Trim(.Items(I1).SubItems(74).Text)), "0") & ","
+                V("DiamondPcs") = CDec(Format(Val(Trim(.Items(I1).SubItems(74).Text)), "0"))
 
-                Fields = Fields & "StonePcs,"
-                Values = Values & Format(Val(Trim(.Items(I1).SubItems(75).Text)), "0") & ","
+                V("StonePcs") = CDec(Format(Val(Trim(.Items(I1).SubItems(75).Text)), "0"))
 
-                Fields = Fields & "Maker,"
-                Values = Values & Val(Trim(.Items(I1).SubItems(76).Text)) & ","
+                V("Maker") = Val(Trim(.Items(I1).SubItems(76).Text))
 
-                Fields = Fields & "Certificate,"
-                Values = Values & "@Certificate,"
                 ' The certificate text is stored in upper case.
-                TranCmd.Parameters.AddWithValue("@Certificate", UCase(Trim(.Items(I1).SubItems(78).Text)))
+                V("Certificate") = UCase(Trim(.Items(I1).SubItems(78).Text))
 
-                Fields = Fields & "PC,"
-                Values = Values & Format(Val(.Items(I1).SubItems(79).Text), "0.00") & ","
+                V("PC") = CDec(Format(Val(.Items(I1).SubItems(79).Text), "0.00"))
 
-                Fields = Fields & "Discount,"
-                Values = Values & Val(.Items(I1).SubItems(86).Text) & ","
+                V("Discount") = Val(.Items(I1).SubItems(86).Text)
 
-                Fields = Fields & "CDiscPer,"
                 ' The same bill-level discount percentage is written on every row.
-                Values = Values & Val(DiscPer) & ","
+                V("CDiscPer") = Val(DiscPer)
 
-                Fields = Fields & "AmtBeforeDisc,"
-                Values = Values & Val(.Items(I1).SubItems(87).Text) & ","
+                V("AmtBeforeDisc") = Val(.Items(I1).SubItems(87).Text)
 
-                Fields = Fields & "TaxBeforeDisc,"
-                Values = Values & Val(.Items(I1).SubItems(88).Text) & ","
+                V("TaxBeforeDisc") = Val(.Items(I1).SubItems(88).Text)
 
-                Fields = Fields & "TotalBeforeDisc,"
-                Values = Values & Val(.Items(I1).SubItems(89).Text) & ","
+                V("TotalBeforeDisc") = Val(.Items(I1).SubItems(89).Text)
 
 
-                Fields = Fields & "Rate,"
-                Values = Values & Format(Val(.Items(I1).SubItems(34).Text), "0.00") & ","
+                V("Rate") = CDec(Format(Val(.Items(I1).SubItems(34).Text), "0.00"))
 
-                Fields = Fields & "Categorycode,"
-                Values = Values & "@Categorycode,"
-                TranCmd.Parameters.AddWithValue("@Categorycode", Trim(.Items(I1).SubItems(35).Text))
+                V("Categorycode") = Trim(.Items(I1).SubItems(35).Text)
 
-                Fields = Fields & "Others,"
-                Values = Values & "0" & ","
+                V("Others") = 0
 
-                Fields = Fields & "Amount,"
-                Values = Values & Format(Val(.Items(I1).SubItems(36).Text), "0.00") & ","
+                V("Amount") = CDec(Format(Val(.Items(I1).SubItems(36).Text), "0.00"))
 
-                Fields = Fields & "TaxPer,"
-                Values = Values & Format(Val(.Items(I1).SubItems(37).Text), "0.00") & ","
+                V("TaxPer") = CDec(Format(Val(.Items(I1).SubItems(37).Text), "0.00"))
 
-                Fields = Fields & "Tax,"
-                Values = Values & Format(Val(.Items(I1).SubItems(38).Text), "0.00") & ","
+                V("Tax") = CDec(Format(Val(.Items(I1).SubItems(38).Text), "0.00"))
 
-                Fields = Fields & "Total,"
-                Values = Values & Format(Val(.Items(I1).SubItems(39).Text), "0.00") & ","
+                V("Total") = CDec(Format(Val(.Items(I1).SubItems(39).Text), "0.00"))
 
-                Fields = Fields & "Grate,"
-                Values = Values & Format(Val(.Items(I1).SubItems(40).Text), "0.00") & ","
+                V("Grate") = CDec(Format(Val(.Items(I1).SubItems(40).Text), "0.00"))
 
-                Fields = Fields & "Srate,"
-                Values = Values & Format(Val(.Items(I1).SubItems(41).Text), "0.00") & ","
+                V("Srate") = CDec(Format(Val(.Items(I1).SubItems(41).Text), "0.00"))
 
-                Fields = Fields & "Metal,"
-                Values = Values & "@Metal,"
                 ' Only the first character of the trimmed metal text is stored.
-                TranCmd.Parameters.AddWithValue("@Metal", Mid(Trim(.Items(I1).SubItems(42).Text), 1, 1))
+                V("Metal") = Mid(Trim(.Items(I1).SubItems(42).Text), 1, 1)
 
-                Fields = Fields & "SEstNo,"
-                Values = Values & Val(.Items(I1).SubItems(43).Text) & ","
+                V("SEstNo") = Val(.Items(I1).SubItems(43).Text)
 
-                Fields = Fields & "RefNo,"
                 ' i, j and k are never assigned in this method, so RefNo, RecIssNo and SerNo are
                 ' written as 0 on every row.
-                Values = Values & j & ","
+                V("RefNo") = j
 
-                Fields = Fields & "TCusCode,"
                 ' The CusCode column is always 0 on these rows. The form's CusCode goes into
                 ' TCusCode instead.
-                Values = Values & CusCode & ","
+                V("TCusCode") = CusCode
 
-                Fields = Fields & "RecIssNo,"
-                Values = Values & k & ","
+                V("RecIssNo") = k
                 'RectNo
 
-                Fields = Fields & "SerNo,"
-                Values = Values & i & ","
+                V("SerNo") = i
 
-                Fields = Fields & "YearControl,"
-                Values = Values & "@YearControl,"
                 ' Appending "" turns Nothing into an empty string, so the parameter always has a
                 ' value.
-                TranCmd.Parameters.AddWithValue("@YearControl", YearNo & "")
+                V("YearControl") = YearNo & ""
 
-                Fields = Fields & "Node_Id,"
-                Values = Values & "@Node_Id,"
-                TranCmd.Parameters.AddWithValue("@Node_Id", ConSet.Node_ID & "")
+                V("Node_Id") = ConSet.Node_ID & ""
 
-                Fields = Fields & "CashCounterCode,"
-                Values = Values & "@CashCounterCode,"
                 ' The code is the text after the first backtick. For example, with "MAIN`3", InStr
                 ' gives 5 and Mid from 6 gives "3". With no backtick, InStr gives 0 and the whole
                 ' text is taken.
-                TranCmd.Parameters.AddWithValue("@CashCounterCode", Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)))
+                V("CashCounterCode") = Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1))
 
-                Fields = Fields & "Branch,"
                 ' The branch uses the same after-backtick split, then Val. Text with no number
                 ' after the backtick stores 0.
-                Values = Values & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & ","
+                V("Branch") = Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))
 
-                Fields = Fields & "ProjectCode,"
-                Values = Values & "4" & ","
+                V("ProjectCode") = 4
 
-                Fields = Fields & "upStaff,"
-                Values = Values & Val(lblUserCode.Text) & ","
+                V("upStaff") = Val(lblUserCode.Text)
 
-                Fields = Fields & "updated,"
                 ' updated and uptime come from the client clock, not from the server date read
                 ' above.
-                Values = Values & "'" & Now.ToString("dd/MMM/yyyy") & "',"
+                V("updated") = Now.Date
 
-                Fields = Fields & "uptime,"
                 ' The parts are not zero-padded. For example, 09:05:07 is stored as '9:5:7'. Now
                 ' is also read separately for each part.
-                Values = Values & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
+                V("uptime") = Now.Hour & ":" & Now.Minute & ":" & Now.Second
 
-                Fields = Fields & "TaxType,"
-                Values = Values & "@TaxType,"
-                TranCmd.Parameters.AddWithValue("@TaxType", Trim(CboTaxType.Text))
+                V("TaxType") = Trim(CboTaxType.Text)
 
-                Fields = Fields & "edi,"
-                Values = Values & "'N',"
+                V("edi") = "N"
 
-                Fields = Fields & "de,"
-                Values = Values & "'N',"
+                V("de") = "N"
 
 
-                Fields = Fields & "Release,"
-                Values = Values & "@Release,"
-                TranCmd.Parameters.AddWithValue("@Release", Trim(ConSet.TimeCaption))
+                V("Release") = Trim(ConSet.TimeCaption)
 
                 If Trim(StrDueDate) <> "" And Trim(CboOnlineType.Text) = "ORDER BOOKING" And Trim(CboOnlineType.Text) = "REPAIR BOOKING" Then
-                    Fields = Fields & "DueDate,"
-                    Values = Values & "@DueDate,"
-                    TranCmd.Parameters.AddWithValue("@DueDate", Trim(StrDueDate))
+                    V("DueDate") = Trim(StrDueDate)
                 End If
 
-                Fields = Fields & "EntryPoint,"
-                Values = Values & "'ORDER DELIVERY',"
+                V("EntryPoint") = "ORDER DELIVERY"
 
-                Fields = Fields & "BillRemarks,"
-                Values = Values & "@BillRemarks,"
-                TranCmd.Parameters.AddWithValue("@BillRemarks", "")
+                V("BillRemarks") = ""
 
-                Fields = Fields & "DiscRemarks,"
-                Values = Values & "@DiscRemarks,"
-                TranCmd.Parameters.AddWithValue("@DiscRemarks", Trim(DiscReason))
+                V("DiscRemarks") = Trim(DiscReason)
 
-                ' RecIss must stay the last column, because its name and value carry no trailing
-                ' comma. Each branch appends exactly one value.
-                Fields = Fields & "RecIss"
                 ' The comparisons use the untrimmed combo text. APPROVAL RECEIPT, ORDER BOOKING
                 ' and REPAIR BOOKING give 'R'. Every other text, including APPROVAL ISSUE, gives
                 ' 'I'.
-                Values = Values & IIf(Lst Is LstPurchase, "'R'", "'I'")
+                V("RecIss") = IIf(Lst Is LstPurchase, "R", "I")
 
-                ' Numeric columns are joined into the SQL text as literals. Only the @ names are
-                ' bound as parameters.
-                TranCmd.CommandText = "insert into EstSales(" & Fields & ") values (" & Values & ")"
                 ' The insert runs inside TTran, so the row is not visible as committed until
                 ' TTran.Commit.
-                TranCmd.ExecuteNonQuery()
+                SKInsertRow(TranCmd, "EstSales", V)
 
             Next
         End With
@@ -458,345 +323,224 @@ Partial Public Class FrmOrderEstimate
         For Each Lst As ListView In {LstStone, LstPurStone}
         With Lst
             For I2 = 0 To .Items.Count - 1
-                ' A stone row reuses the parameter names of the sales rows, so they are cleared
-                ' here as well.
-                TranCmd.Parameters.Clear()
+                Dim V As New Dictionary(Of String, Object)
+                V("CusCode") = 0
 
-                Fields = "CusCode,"
-                Values = "0,"
+                V("RDate") = DtpBillDate.Value.Date
 
-                Fields = Fields & "RDate,"
-                Values = Values & "'" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "',"
+                V("BillDate") = DtpBillDate.Value.Date
 
-                Fields = Fields & "BillDate,"
-                Values = Values & "'" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "',"
+                V("EstDate") = DtpBillDate.Value.Date
 
-                Fields = Fields & "EstDate,"
-                Values = Values & "'" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "',"
+                V("BillNo") = Trim(StrBillNo)
 
-                Fields = Fields & "BillNo,"
-                Values = Values & "@BillNo,"
-                TranCmd.Parameters.AddWithValue("@BillNo", Trim(StrBillNo))
-
-                Fields = Fields & "TagID,"
-                Values = Values & "@TagID,"
                 ' For stones, TagID comes from the second column of LstStone, while TagNo is read
                 ' from column 35 further down.
-                TranCmd.Parameters.AddWithValue("@TagID", Trim(.Items(I2).SubItems(1).Text))
+                V("TagID") = Trim(.Items(I2).SubItems(1).Text)
 
-                Fields = Fields & "Home,"
-                Values = Values & "'" & Val(.Items(I2).SubItems(2).Text) & "',"
+                V("Home") = Val(.Items(I2).SubItems(2).Text) & ""
 
-                Fields = Fields & "Weight,"
                 ' Metal weights, making, hallmark and wastage columns are stored as zero for stone
                 ' rows. The stone's own figures go into Pieces, GrsWeight, Rate, Amount, Tax and
                 ' Total.
-                Values = Values & "0,"
+                V("Weight") = 0
 
-                Fields = Fields & "LessWeight,"
-                Values = Values & "0,"
+                V("LessWeight") = 0
 
-                Fields = Fields & "NetWeight,"
-                Values = Values & "0,"
+                V("NetWeight") = 0
 
-                Fields = Fields & "Pieces,"
                 ' The SubItems indices follow the column layout of LstStone, which differs from
                 ' LstSales. Every stone row must have at least 45 subitems, because index 44 is
                 ' read below.
-                Values = Values & Format(Val(.Items(I2).SubItems(5).Text), "0.0") & ","
+                V("Pieces") = CDec(Format(Val(.Items(I2).SubItems(5).Text), "0.0"))
 
                 'Grs Weightfield n r writing stonetransql only
-                Fields = Fields & "GrsWeight,"
-                Values = Values & Format(Val(.Items(I2).SubItems(6).Text), "0.000") & ","
+                V("GrsWeight") = CDec(Format(Val(.Items(I2).SubItems(6).Text), "0.000"))
 
-                Fields = Fields & "Wastage,"
-                Values = Values & "0" & ","
+                V("Wastage") = 0
 
-                Fields = Fields & "Makcharge,"
-                Values = Values & "0" & ","
+                V("Makcharge") = 0
 
-                Fields = Fields & "HM,"
-                Values = Values & "0" & ","
+                V("HM") = 0
 
-                Fields = Fields & "ProCode,"
-                Values = Values & Val(.Items(I2).SubItems(3).Text) & ","
+                V("ProCode") = Val(.Items(I2).SubItems(3).Text)
 
-                Fields = Fields & "SubCode,"
-                Values = Values & Val(.Items(I2).SubItems(4).Text) & ","
+                V("SubCode") = Val(.Items(I2).SubItems(4).Text)
 
-                Fields = Fields & "StoneProCode,"
                 ' The stone product and sub codes are the numbers after the first backtick in
                 ' their cells. A cell with no backtick is read whole by Val.
-                Values = Values & Val(Trim(Mid(.Items(I2).SubItems(9).Text, InStr(Trim(.Items(I2).SubItems(9).Text), "`") + 1))) & ","
+                V("StoneProCode") = Val(Trim(Mid(.Items(I2).SubItems(9).Text, InStr(Trim(.Items(I2).SubItems(9).Text), "`") + 1)))
 
-                Fields = Fields & "StoneSubCode,"
-                Values = Values & Val(Trim(Mid(.Items(I2).SubItems(10).Text, InStr(Trim(.Items(I2).SubItems(10).Text), "`") + 1))) & ","
+                V("StoneSubCode") = Val(Trim(Mid(.Items(I2).SubItems(10).Text, InStr(Trim(.Items(I2).SubItems(10).Text), "`") + 1)))
 
-                Fields = Fields & "StoneTax,"
-                Values = Values & "0" & ","
+                V("StoneTax") = 0
 
-                Fields = Fields & "DiamondTax,"
-                Values = Values & "0" & ","
+                V("DiamondTax") = 0
 
-                Fields = Fields & "Counter,"
-                Values = Values & Val(.Items(I2).SubItems(27).Text) & ","
+                V("Counter") = Val(.Items(I2).SubItems(27).Text)
 
-                Fields = Fields & "StoneLine,"
-                Values = Values & Val(.Items(I2).SubItems(13).Text) & ","
+                V("StoneLine") = Val(.Items(I2).SubItems(13).Text)
                 'stoneline
-                Fields = Fields & "RateId,"
-                Values = Values & "0" & ","
+                V("RateId") = 0
 
-                Fields = Fields & "TagType,"
-                Values = Values & Val(.Items(I2).SubItems(30).Text) & ","
+                V("TagType") = Val(.Items(I2).SubItems(30).Text)
 
-                Fields = Fields & "SizeCode,"
-                Values = Values & Val(.Items(I2).SubItems(28).Text) & ","
+                V("SizeCode") = Val(.Items(I2).SubItems(28).Text)
 
-                Fields = Fields & "StTagType,"
-                Values = Values & Val(.Items(I2).SubItems(31).Text) & ","
+                V("StTagType") = Val(.Items(I2).SubItems(31).Text)
 
-                Fields = Fields & "StSizeCode,"
-                Values = Values & Val(.Items(I2).SubItems(29).Text) & ","  'stonesizecode
+                V("StSizeCode") = Val(.Items(I2).SubItems(29).Text)  'stonesizecode
 
-                Fields = Fields & "DealerTagID,"
-                Values = Values & "@DealerTagID,"
-                TranCmd.Parameters.AddWithValue("@DealerTagID", Trim(.Items(I2).SubItems(32).Text))
+                V("DealerTagID") = Trim(.Items(I2).SubItems(32).Text)
 
-                Fields = Fields & "Remarks,"
-                Values = Values & "@Remarks,"
-                TranCmd.Parameters.AddWithValue("@Remarks", Trim(.Items(I2).SubItems(33).Text))
+                V("Remarks") = Trim(.Items(I2).SubItems(33).Text)
 
-                Fields = Fields & "Maker,"
-                Values = Values & Val(Trim(.Items(I2).SubItems(34).Text)) & ","
+                V("Maker") = Val(Trim(.Items(I2).SubItems(34).Text))
 
-                Fields = Fields & "TagNo,"
-                Values = Values & Val(Trim(.Items(I2).SubItems(35).Text)) & ","
+                V("TagNo") = Val(Trim(.Items(I2).SubItems(35).Text))
 
-                Fields = Fields & "Certificate,"
-                Values = Values & "@Certificate,"
-                TranCmd.Parameters.AddWithValue("@Certificate", UCase(Trim(.Items(I2).SubItems(36).Text)))
+                V("Certificate") = UCase(Trim(.Items(I2).SubItems(36).Text))
 
-                Fields = Fields & "PC,"
-                Values = Values & Format(Val(.Items(I2).SubItems(37).Text), "0.00") & ","
+                V("PC") = CDec(Format(Val(.Items(I2).SubItems(37).Text), "0.00"))
 
-                Fields = Fields & "Discount,"
-                Values = Values & Val(.Items(I2).SubItems(41).Text) & ","
+                V("Discount") = Val(.Items(I2).SubItems(41).Text)
 
-                Fields = Fields & "CDiscPer,"
-                Values = Values & Val(DiscPer) & ","
+                V("CDiscPer") = Val(DiscPer)
 
-                Fields = Fields & "AmtBeforeDisc,"
-                Values = Values & Val(.Items(I2).SubItems(42).Text) & ","
+                V("AmtBeforeDisc") = Val(.Items(I2).SubItems(42).Text)
 
-                Fields = Fields & "TaxBeforeDisc,"
-                Values = Values & Val(.Items(I2).SubItems(43).Text) & ","
+                V("TaxBeforeDisc") = Val(.Items(I2).SubItems(43).Text)
 
-                Fields = Fields & "TotalBeforeDisc,"
-                Values = Values & Val(.Items(I2).SubItems(44).Text) & ","
+                V("TotalBeforeDisc") = Val(.Items(I2).SubItems(44).Text)
 
-                Fields = Fields & "SalesMan,"
-                Values = Values & Val(.Items(I2).SubItems(11).Text) & ","
+                V("SalesMan") = Val(.Items(I2).SubItems(11).Text)
 
-                Fields = Fields & "MCfix,"
-                Values = Values & "0" & ","
+                V("MCfix") = 0
 
-                Fields = Fields & "MCgm,"
-                Values = Values & "0" & ","
+                V("MCgm") = 0
 
-                Fields = Fields & "MCpcs,"
-                Values = Values & "0" & ","
+                V("MCpcs") = 0
 
-                Fields = Fields & "MCper,"
-                Values = Values & "0" & ","
+                V("MCper") = 0
 
-                Fields = Fields & "HMfix,"
-                Values = Values & "0" & ","
+                V("HMfix") = 0
 
-                Fields = Fields & "HMgm,"
-                Values = Values & "0" & ","
+                V("HMgm") = 0
 
-                Fields = Fields & "HMpcs,"
-                Values = Values & "0" & ","
+                V("HMpcs") = 0
 
-                Fields = Fields & "HMper,"
-                Values = Values & "0" & ","
+                V("HMper") = 0
 
-                Fields = Fields & "Wasfix,"
-                Values = Values & "0" & ","
+                V("Wasfix") = 0
 
-                Fields = Fields & "Wasgm,"
-                Values = Values & "0" & ","
+                V("Wasgm") = 0
 
-                Fields = Fields & "Waspcs,"
-                Values = Values & "0" & ","
+                V("Waspcs") = 0
 
-                Fields = Fields & "Wasper,"
-                Values = Values & "0" & ","
+                V("Wasper") = 0
 
-                Fields = Fields & "StoneWt,"
-                Values = Values & "0" & ","
+                V("StoneWt") = 0
 
-                Fields = Fields & "DiamondWt,"
-                Values = Values & "0" & ","
+                V("DiamondWt") = 0
 
-                Fields = Fields & "StoneAmt,"
-                Values = Values & "0" & ","
+                V("StoneAmt") = 0
 
-                Fields = Fields & "DiamondAmt,"
-                Values = Values & "0" & ","
+                V("DiamondAmt") = 0
 
-                Fields = Fields & "Purity,"
-                Values = Values & "0" & ","
+                V("Purity") = 0
 
-                Fields = Fields & "PureWeight,"
-                Values = Values & "0" & ","
+                V("PureWeight") = 0
 
-                Fields = Fields & "Rate,"
-                Values = Values & Format(Val(.Items(I2).SubItems(7).Text), "0.00") & ","
+                V("Rate") = CDec(Format(Val(.Items(I2).SubItems(7).Text), "0.00"))
 
-                Fields = Fields & "Categorycode,"
-                Values = Values & "@Categorycode,"
-                TranCmd.Parameters.AddWithValue("@Categorycode", Trim(.Items(I2).SubItems(15).Text))
+                V("Categorycode") = Trim(.Items(I2).SubItems(15).Text)
 
-                Fields = Fields & "Others,"
-                Values = Values & "0" & ","
+                V("Others") = 0
 
-                Fields = Fields & "Amount,"
-                Values = Values & Format(Val(.Items(I2).SubItems(8).Text), "0.00") & ","
+                V("Amount") = CDec(Format(Val(.Items(I2).SubItems(8).Text), "0.00"))
 
-                Fields = Fields & "TaxPer,"
-                Values = Values & Format(Val(.Items(I2).SubItems(16).Text), "0.00") & ","
+                V("TaxPer") = CDec(Format(Val(.Items(I2).SubItems(16).Text), "0.00"))
 
-                Fields = Fields & "Tax,"
-                Values = Values & Format(Val(.Items(I2).SubItems(17).Text), "0.00") & ","
+                V("Tax") = CDec(Format(Val(.Items(I2).SubItems(17).Text), "0.00"))
 
-                Fields = Fields & "Total,"
-                Values = Values & Format(Val(.Items(I2).SubItems(18).Text), "0.00") & ","
+                V("Total") = CDec(Format(Val(.Items(I2).SubItems(18).Text), "0.00"))
 
-                Fields = Fields & "Grate,"
-                Values = Values & "0" & ","
+                V("Grate") = 0
 
-                Fields = Fields & "Srate,"
-                Values = Values & "0" & ","
+                V("Srate") = 0
 
-                Fields = Fields & "Metal,"
-                Values = Values & "@Metal,"
                 ' Metal and DiaStone both receive the first character of the same cell.
-                TranCmd.Parameters.AddWithValue("@Metal", Mid(Trim(.Items(I2).SubItems(14).Text), 1, 1))
+                V("Metal") = Mid(Trim(.Items(I2).SubItems(14).Text), 1, 1)
 
-                Fields = Fields & "DiaStone,"
-                Values = Values & "@DiaStone,"
-                TranCmd.Parameters.AddWithValue("@DiaStone", Mid(Trim(.Items(I2).SubItems(14).Text), 1, 1))
+                V("DiaStone") = Mid(Trim(.Items(I2).SubItems(14).Text), 1, 1)
 
-                Fields = Fields & "StoneCalc,"
-                Values = Values & "@StoneCalc,"
-                TranCmd.Parameters.AddWithValue("@StoneCalc", Trim(.Items(I2).SubItems(12).Text))
+                V("StoneCalc") = Trim(.Items(I2).SubItems(12).Text)
                 'stonecalc
 
-                Fields = Fields & "BillType,"
-                Values = Values & "@BillType,"
-                TranCmd.Parameters.AddWithValue("@BillType", Trim(.Items(I2).SubItems(19).Text))
+                V("BillType") = Trim(.Items(I2).SubItems(19).Text)
 
-                Fields = Fields & "OpenCloseSet,"
-                Values = Values & "@OpenCloseSet,"
-                TranCmd.Parameters.AddWithValue("@OpenCloseSet", Trim(.Items(I2).SubItems(24).Text))
+                V("OpenCloseSet") = Trim(.Items(I2).SubItems(24).Text)
 
-                Fields = Fields & "DiaStnWt,"
-                Values = Values & Format(Val(.Items(I2).SubItems(21).Text), "0.000") & ","
+                V("DiaStnWt") = CDec(Format(Val(.Items(I2).SubItems(21).Text), "0.000"))
 
-                Fields = Fields & "DiaStnWtCt,"
-                Values = Values & Format(Val(.Items(I2).SubItems(22).Text), "0.000") & ","
+                V("DiaStnWtCt") = CDec(Format(Val(.Items(I2).SubItems(22).Text), "0.000"))
 
-                Fields = Fields & "DiaStnWtGm,"
-                Values = Values & Format(Val(.Items(I2).SubItems(23).Text), "0.000") & ","
+                V("DiaStnWtGm") = CDec(Format(Val(.Items(I2).SubItems(23).Text), "0.000"))
 
-                Fields = Fields & "SalesCode,"
-                Values = Values & Val(.Items(I2).SubItems(25).Text) & ","
+                V("SalesCode") = Val(.Items(I2).SubItems(25).Text)
 
-                Fields = Fields & "STaxCode,"
-                Values = Values & Val(.Items(I2).SubItems(26).Text) & ","
+                V("STaxCode") = Val(.Items(I2).SubItems(26).Text)
 
-                Fields = Fields & "RefNo,"
-                Values = Values & j & ","
+                V("RefNo") = j
 
-                Fields = Fields & "TCusCode,"
-                Values = Values & CusCode & ","
+                V("TCusCode") = CusCode
 
-                Fields = Fields & "RecIssNo,"
-                Values = Values & k & ","
+                V("RecIssNo") = k
                 'RectNo
 
-                Fields = Fields & "SerNo,"
-                Values = Values & i & ","
+                V("SerNo") = i
 
 
-                Fields = Fields & "YearControl,"
-                Values = Values & "@YearControl,"
-                TranCmd.Parameters.AddWithValue("@YearControl", YearNo & "")
+                V("YearControl") = YearNo & ""
 
-                Fields = Fields & "Node_Id,"
-                Values = Values & "@Node_Id,"
-                TranCmd.Parameters.AddWithValue("@Node_Id", ConSet.Node_ID & "")
+                V("Node_Id") = ConSet.Node_ID & ""
 
-                Fields = Fields & "CashCounterCode,"
-                Values = Values & "@CashCounterCode,"
-                TranCmd.Parameters.AddWithValue("@CashCounterCode", Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)))
+                V("CashCounterCode") = Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1))
 
-                Fields = Fields & "Branch,"
-                Values = Values & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & ","
+                V("Branch") = Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))
 
-                Fields = Fields & "ProjectCode,"
-                Values = Values & "4" & ","
+                V("ProjectCode") = 4
 
-                Fields = Fields & "upStaff,"
-                Values = Values & Val(lblUserCode.Text) & ","
+                V("upStaff") = Val(lblUserCode.Text)
 
-                Fields = Fields & "updated,"
-                Values = Values & "'" & Now.ToString("dd/MMM/yyyy") & "',"
+                V("updated") = Now.Date
 
-                Fields = Fields & "uptime,"
-                Values = Values & "'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',"
+                V("uptime") = Now.Hour & ":" & Now.Minute & ":" & Now.Second
 
-                Fields = Fields & "TaxType,"
-                Values = Values & "@TaxType,"
-                TranCmd.Parameters.AddWithValue("@TaxType", Trim(CboTaxType.Text))
+                V("TaxType") = Trim(CboTaxType.Text)
 
-                Fields = Fields & "edi,"
-                Values = Values & "'N',"
+                V("edi") = "N"
 
-                Fields = Fields & "de,"
-                Values = Values & "'N',"
+                V("de") = "N"
 
                 'Expected Release Date Update
                 If Trim(StrDueDate) <> "" And Trim(CboOnlineType.Text) = "ORDER BOOKING" And Trim(CboOnlineType.Text) = "REPAIR BOOKING" Then
-                    Fields = Fields & "DueDate,"
-                    Values = Values & "@DueDate,"
-                    TranCmd.Parameters.AddWithValue("@DueDate", Trim(StrDueDate))
+                    V("DueDate") = Trim(StrDueDate)
                 End If
-                Fields = Fields & "Release,"
-                Values = Values & "@Release,"
-                TranCmd.Parameters.AddWithValue("@Release", Trim(ConSet.TimeCaption))
+                V("Release") = Trim(ConSet.TimeCaption)
 
 
-                Fields = Fields & "EntryPoint,"
-                Values = Values & "'ORDER DELIVERY',"
+                V("EntryPoint") = "ORDER DELIVERY"
 
-                Fields = Fields & "BillRemarks,"
-                Values = Values & "@BillRemarks,"
-                TranCmd.Parameters.AddWithValue("@BillRemarks", "")
+                V("BillRemarks") = ""
 
-                Fields = Fields & "DiscRemarks,"
-                Values = Values & "@DiscRemarks,"
-                TranCmd.Parameters.AddWithValue("@DiscRemarks", Trim(DiscReason))
+                V("DiscRemarks") = Trim(DiscReason)
 
-                Fields = Fields & "RecIss"
-                Values = Values & IIf(Lst Is LstPurStone, "'R'", "'I'")
+                V("RecIss") = IIf(Lst Is LstPurStone, "R", "I")
 
                 ' Stone rows go into EstSalesStoneTmp under the same bill number and transaction
                 ' as the sales rows.
-                TranCmd.CommandText = "insert into EstSalesStone(" & Fields & ") values (" & Values & ")"
-                TranCmd.ExecuteNonQuery()
+                SKInsertRow(TranCmd, "EstSalesStone", V)
 
             Next
         End With
@@ -844,8 +588,8 @@ ErrHand:
 
         ' The operator short name comes from MAINDB. A null SalesMan is matched as code 0. Sales
         ' rows are read through TranCon, while the product masters are read through MainCon.
-        str = "Select (Select top 1 Oper_ShName from " & MAINDB & ".dbo.Operator with (nolock) where Oper_Code=isnull(D.SalesMan,0)) OperShName,* from EstSales D where Rno=" & Val(MsfSRDetails.Item(MsfSRDetails.Row, "Rno") & "")
-        MRd = SKDATA(str, TranCon)
+        str = "Select (Select top 1 Oper_ShName from " & MAINDB & ".dbo.Operator with (nolock) where Oper_Code=isnull(D.SalesMan,0)) OperShName,* from EstSales D where Rno=@Rno"
+        MRd = SKDATAP(str, TranCon, "@Rno", Val(MsfSRDetails.Item(MsfSRDetails.Row, "Rno") & ""))
         ' When no Sales row exists, the grid is left alone and strBillNo stays empty, so the
         ' SalesStone lookup further down supplies the bill keys.
         If MRd.Read Then
@@ -858,7 +602,7 @@ ErrHand:
 
             ' The product is found through the sale's SubCode, because the Sales row is read here
             ' only for SubCode and not for a product code.
-            CboProName = FillComboBox1(CboProName, "Select ProName Name,ProCode Code from Product with (nolock) where ProCode=(select top 1 ProCode from SubProduct with (nolock) where SubCode=" & Val(MRd("SubCode") & "") & ")", MainCon, "", 1)
+            CboProName = FillComboBox1P(CboProName, "Select ProName Name,ProCode Code from Product with (nolock) where ProCode=(select top 1 ProCode from SubProduct with (nolock) where SubCode=@SubCode)", MainCon, "", 1, "@SubCode", Val(MRd("SubCode") & ""))
             If CboProName.Items.Count > 0 Then
                 CboProName.Text = CboProName.Items(0)
             Else
@@ -868,7 +612,7 @@ ErrHand:
                 Exit Sub
             End If
 
-            CboSubProName = FillComboBox1(CboSubProName, "Select SubProName Name,SubCode Code from SubProduct with (nolock) where SubCode=" & Val(MRd("SubCode") & "") & "", MainCon, "", 1)
+            CboSubProName = FillComboBox1P(CboSubProName, "Select SubProName Name,SubCode Code from SubProduct with (nolock) where SubCode=@SubCode", MainCon, "", 1, "@SubCode", Val(MRd("SubCode") & ""))
             If CboSubProName.Items.Count > 0 Then
                 CboSubProName.Text = CboSubProName.Items(0)
             Else
@@ -885,8 +629,8 @@ ErrHand:
             ' The product code is the text after the first backtick of the combo text. For
             ' example, "RING`12" has its backtick at position 5, so Mid from 6 gives "12" and Val
             ' gives 12.
-            str = "Select * from Category with (nolock) where Categorycode=(Select Category from Product with (nolock) where Procode=" & Val(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)) & ")"
-            ros = SKDATA(str, MainCon)
+            str = "Select * from Category with (nolock) where Categorycode=(Select Category from Product with (nolock) where Procode=@ProCode)"
+            ros = SKDATAP(str, MainCon, "@ProCode", Val(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
             If ros.Read Then
                 ' The type is set just before the branch, so the SalReturnCode and SalRetTaxCode
                 ' pair is the one read on this path.
@@ -1034,8 +778,8 @@ ErrHand:
                 .Item(.Row, 40) = Format(Val(MRd("GRate") & ""), "0.00")
                 .Item(.Row, 41) = Format(Val(MRd("SRate") & ""), "0.00")
 
-                str = "Select * from Product with (nolock) where Procode=" & Val(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)) & ""
-                ros = SKDATA(str, MainCon)
+                str = "Select * from Product with (nolock) where Procode=@ProCode"
+                ros = SKDATAP(str, MainCon, "@ProCode", Val(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
                 If ros.Read Then
                     ' When Metal is null the column gets "T". If no Product row is found, column
                     ' 42 is not written at all.
@@ -1096,10 +840,10 @@ ErrHand:
                 .Item(.Row, 120) = Val(MRd("PHMPcs") & "")
             End With
 
-            str = "select * from SubProduct with (nolock) where SubCode=" & Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)) & ""
+            str = "select * from SubProduct with (nolock) where SubCode=@SubCode"
             ' MRd now points at the SubProduct reader, so no Sales fields can be read after this
             ' line.
-            MRd = SKDATA(str, MainCon)
+            MRd = SKDATAP(str, MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
             If MRd.Read Then
                 MsfSR.Item(MsfSR.Row, 80) = Trim(MRd("SubShName") & "")
             End If
@@ -1111,8 +855,8 @@ ErrHand:
         ' This is the fallback when no Sales row was found: the bill keys are taken from a
         ' SalesStone row with the same Rno.
         If Trim(strBillNo) = "" Then
-            str = "Select * from EstSalesStone where Rno=" & Val(MsfSRDetails.Item(MsfSRDetails.Row, "Rno") & "")
-            MRd = SKDATA(str, TranCon)
+            str = "Select * from EstSalesStone where Rno=@Rno"
+            MRd = SKDATAP(str, TranCon, "@Rno", Val(MsfSRDetails.Item(MsfSRDetails.Row, "Rno") & ""))
             If MRd.Read Then
                 strBillNo = MRd("BillNo") & ""
                 strBillDate = Format(MRd("RDate"), "dd/MMM/yyyy")
@@ -1124,13 +868,12 @@ ErrHand:
         If Trim(strBillNo) <> "" Then
             ' Stones must match the bill number, RefNo, date and StoneLine, must be issued ('I'),
             ' and must not have de set to 'Y'. Null RefNo and StoneLine are compared as 0. The
-            ' date is sent as a dd/MMM/yyyy string, and single quotes in the bill number are
-            ' doubled.
+            ' date goes in as its dd/MMM/yyyy string.
             str = "select P.ProName,P.Metal,(Select SubProName from " & MAINDB & ".dbo.SubProduct with (nolock) where Procode=E.StoneProcode and SubCode=E.StoneSubCode)SubProName,(Select ProName from " & MAINDB & ".dbo.Product with (nolock) where Procode=E.StoneProcode) ProName," & _
                     "E.* from EstSalesStone E inner join " & MAINDB & ".dbo.Product P on P.Procode=E.StoneProCode " & _
-                    "where BillNo='" & Replace(strBillNo, "'", "''") & "'  and isnull(RefNo,0)=" & Val(dblSRefNo) & " and " & _
-                    "RDate='" & strBillDate & "'  and RecIss='I' and isnull(StoneLine,0)=" & Val(iStoneLine) & "  and isnull(de,'')<>'Y' "
-            ros = SKDATA(str, TranCon)
+                    "where BillNo=@BillNo  and isnull(RefNo,0)=@RefNo and " & _
+                    "RDate=@RDate  and RecIss='I' and isnull(StoneLine,0)=@StoneLine  and isnull(de,'')<>'Y' "
+            ros = SKDATAP(str, TranCon, "@BillNo", strBillNo, "@RefNo", Val(dblSRefNo), "@RDate", strBillDate, "@StoneLine", Val(iStoneLine))
             ' r counts the stone rows added to the list.
             r = 0
             While ros.Read
@@ -1315,7 +1058,7 @@ ErrHand:
         PlusRate = 0
         ' Fixed rules are stored under the account head named FIXWASTAGE, and its CusCode keys the
         ' HmMcWastage rows.
-        rsWast = SKDATA("select * from customer with (nolock) where cusname='" & "FIXWASTAGE" & "'", MainCon)
+        rsWast = SKDATA("select * from customer with (nolock) where cusname='FIXWASTAGE'", MainCon)
         If rsWast.Read = True Then
             If rsWast.Item("CusCode") IsNot DBNull.Value Then FixCusCode = Val(rsWast.Item("cuscode"))
             ' This exits before any field is cleared, so the previous item's charges stay on
@@ -1323,7 +1066,7 @@ ErrHand:
             If Val(FixCusCode) = 0 Then MsgBox("Create First this Head " & "FIXWASTAGE" & " in AcHeadMaster ") : Exit Sub
             ' The sub code is the number after the backtick in the combo text, so "RING`12" gives
             ' 12. Without a backtick, InStr gives 0 and Val reads the whole text.
-            rsWast = SKDATA("Select * from SubProduct with (nolock) where SubCode=" & Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)) & " and isnull(Taged,'')<>'N'", MainCon)
+            rsWast = SKDATAP("Select * from SubProduct with (nolock) where SubCode=@SubCode and isnull(Taged,'')<>'N'", MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
             If rsWast.Read = True Then
                 ' For these company codes, an item with a tag number keeps its existing charges
                 ' and skips the fixed-rule lookup.
@@ -1335,11 +1078,11 @@ ErrHand:
             If SubProductWiseWastage = True Then
                 ' The net weight goes in with three decimals, so 5.2 becomes 5.200. BETWEEN
                 ' includes both the from and to weights.
-                SqlStr = "select * from HmMcWastage where isnull(de,'')<>'Y' and cuscode=" & Val(FixCusCode) & " and " & Format(Val(TxtNetWt.Text), "0.000") & " between fromweight and ToWeight and subcode=" & Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)) & " "
-                rsWast = SKDATA(SqlStr, MainCon)
+                SqlStr = "select * from HmMcWastage where isnull(de,'')<>'Y' and cuscode=@CusCode and @NetWt between fromweight and ToWeight and subcode=@SubCode "
+                rsWast = SKDATAP(SqlStr, MainCon, "@CusCode", Val(FixCusCode), "@NetWt", CDec(Format(Val(TxtNetWt.Text), "0.000")), "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
             Else
-                SqlStr = "select * from HmMcWastage where isnull(de,'')<>'Y' and cuscode=" & Val(FixCusCode) & " and " & Format(Val(TxtNetWt.Text), "0.000") & " between fromweight and ToWeight and Procode=" & Val(ProCode) & " "
-                rsWast = SKDATA(SqlStr, MainCon)
+                SqlStr = "select * from HmMcWastage where isnull(de,'')<>'Y' and cuscode=@CusCode and @NetWt between fromweight and ToWeight and Procode=@ProCode "
+                rsWast = SKDATAP(SqlStr, MainCon, "@CusCode", Val(FixCusCode), "@NetWt", CDec(Format(Val(TxtNetWt.Text), "0.000")), "@ProCode", Val(ProCode))
             End If
 
             ' Everything is cleared and hidden first so values from the last item never show
@@ -1527,7 +1270,7 @@ first_point:
             TxtSalManCodeS.Text = Trim(.Item(.Row, 16) & "")
             ' Reloads the size list with only the row's size code and selects its first entry, if
             ' any.
-            CboSize = conset.FillComboBox1(CboSize, "Select SizeName Name,SizeCode Code from SizeMaster with (nolock) where SizeCode=" & Val(.Item(.Row, 17) & "") & "", conset.MainCon, "", 1)
+            CboSize = conset.FillComboBox1P(CboSize, "Select SizeName Name,SizeCode Code from SizeMaster with (nolock) where SizeCode=@SizeCode", conset.MainCon, "", 1, "@SizeCode", Val(.Item(.Row, 17) & ""))
             If CboSize.Items.Count > 0 Then CboSize.Text = CboSize.Items(0)
             TxtMCfix.Text = Val(.Item(.Row, 18) & "")
             TxtMCgm.Text = Val(.Item(.Row, 19) & "")
@@ -1628,7 +1371,7 @@ first_point:
 
             ' The sub-product code is the number after the backtick, e.g. "Ring`12" gives 12. With
             ' no backtick, InStr returns 0 and the whole text goes to Val.
-            RsCategory = conset.SKDATA("select top 1 Procode from SubProduct D with (nolock) where subcode =" & Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)) & "", conset.MainCon)
+            RsCategory = conset.SKDATAP("select top 1 Procode from SubProduct D with (nolock) where subcode =@SubCode", conset.MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
             If RsCategory.Read Then ProCode = Val(RsCategory.Item("Procode") & "")
             RsCategory.Close()
 
@@ -1654,8 +1397,8 @@ first_point:
                         "(Select top 1 StockTypeCode from StockGroup with (nolock) where StockGroupCode=" & _
                         "(Select top 1 StockGroupCode from ProductGroup with (nolock) where ProductGroupCode=" & _
                         "(Select top 1 ProductGroupCode from Product with (nolock) where Procode=D.ProCode))))Purity,(Select top 1 Category from Product with (nolock) where ProCode=D.ProCode) Category,(Select top 1 Tax from Category with (nolock) where CategoryCode=(Select top 1 Category from Product with (nolock) where ProCode=D.ProCode)) Tax,ProCode "
-            strSQL = strSQL & " from SubProduct D with (nolock) where subcode =" & Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)) & ""
-            RsCategory = conset.SKDATA(strSQL, conset.MainCon)
+            strSQL = strSQL & " from SubProduct D with (nolock) where subcode =@SubCode"
+            RsCategory = conset.SKDATAP(strSQL, conset.MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
             If RsCategory.Read Then
                 If RsCategory.Item("metalcode") IsNot DBNull.Value Then MetalCode = RsCategory.Item("metalcode")
                 If RsCategory.Item("metal_code") IsNot DBNull.Value Then Metal_code = Val(RsCategory.Item("metal_code") & "")
@@ -1922,7 +1665,7 @@ first_point:
             Else
                 ' Quotes are doubled so the typed name stays inside the SQL literal. ISNULL treats
                 ' a null DE or RETD flag as not 'Y', so such operators still match.
-                rs = SKDATA("SELECT * FROM Operator with (nolock) where OPER_SHNAME='" & Replace(Trim(TxtSalManCodeP.Text), "'", "''") & "' AND ISNULL(DE,'')<>'Y' AND ISNULL(RETD,'')<>'Y' ", MainCon)
+                rs = SKDATAP("SELECT * FROM Operator with (nolock) where OPER_SHNAME=@ShName AND ISNULL(DE,'')<>'Y' AND ISNULL(RETD,'')<>'Y' ", MainCon, "@ShName", Trim(TxtSalManCodeP.Text))
                 If rs.Read = False Then
                     MsgBox("INVALID SALESMAN")
                     With MsfPU
