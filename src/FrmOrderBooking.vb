@@ -8,8 +8,8 @@ Public Class FrmOrderBooking
     Dim EntMode As Integer, DateValid As Boolean
 
     Private Sub FrmOrderBooking_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter with (nolock) where node_id='" & Replace(Trim(Node_ID), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
-        CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from cashcounter with (nolock) where isnull(Active,'')<>'N' and node_id='" & Replace(Trim(Node_ID), "'", "''") & "'", MainCon, "")
+        CboBranch = FillComboBoxP(CboBranch, "select Branch Name,BranchCode Code from Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter with (nolock) where node_id=@Node_ID and isnull(active,'')<>'N')", MainCon, "", "@Node_ID", Trim(Node_ID))
+        CboCashCounter = FillComboBoxP(CboCashCounter, "select CashCounter Name,CashcounterCode Code from cashcounter with (nolock) where isnull(Active,'')<>'N' and node_id=@Node_ID", MainCon, "", "@Node_ID", Trim(Node_ID))
         CboSASubName = FillComboBox(CboSASubName, "select SubProName Name,SubCode Code from SubProduct with (nolock) where isnull(Active,'')<>'N' order by SubProName", MainCon, "")
         If CboBranch.Items.Count = 1 Then CboBranch.Text = CboBranch.Items(0)
         If CboCashCounter.Items.Count = 1 Then CboCashCounter.Text = CboCashCounter.Items(0)
@@ -125,7 +125,7 @@ Public Class FrmOrderBooking
         If Val(TxtAdvance.Text) > 0 And CashCode = 0 Then MsgBox("Please Set CASHCODE in ParamControl") : Exit Sub
         Dim SalManCod As Double = 0
         If Trim(TxtStaffName.Text) <> "" Then
-            Dim Rs As SqlDataReader = SKDATA("Select * from Operator where Oper_ShName='" & Replace(Trim(TxtStaffName.Text), "'", "''") & "' and isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y'", MainCon)
+            Dim Rs As SqlDataReader = SKDATAP("Select * from Operator where Oper_ShName=@ShName and isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y'", MainCon, "@ShName", Trim(TxtStaffName.Text))
             If Rs.Read Then SalManCod = Val(Rs("Oper_Code") & "") Else Rs.Close() : MsgBox("Invalid Staff Name Kindly Check") : Exit Sub
             Rs.Close()
         End If
@@ -142,13 +142,17 @@ Public Class FrmOrderBooking
             Rd.Close()
             Trans = Con.BeginTransaction
             Cmd.Transaction = Trans
-            Cmd.CommandText = "update BControl set RefNo=" & RefNo
+            Cmd.Parameters.AddWithValue("@RefNo", RefNo)
+            Cmd.CommandText = "update BControl set RefNo=@RefNo"
             Cmd.ExecuteNonQuery()
             Cmd.CommandText = "Select isnull(Max(RecIssNo),0)+1 from JewelOrder where isnull(OrderNo,'') like 'JO%'"
             TxtRecIssNo.Text = Val(Cmd.ExecuteScalar() & "")
             Dim OrderNo As String = "JO" & Counter & Val(TxtRecIssNo.Text) & "-" & YearCode & Branch
             For Each P As Object() In {New Object() {"@OrderNo", OrderNo}, New Object() {"@RDate", DtpBillDate.Value.Date}, New Object() {"@DueDate", DtpDueDate.Value.Date}, New Object() {"@YearControl", YearCode},
-                                       New Object() {"@Node_Id", Trim(Node_ID)}, New Object() {"@CashCounterCode", Counter}, New Object() {"@UpTime", Now.Hour & ":" & Now.Minute & ":" & Now.Second}, New Object() {"@Remarks", ""}}
+                                       New Object() {"@Node_Id", Trim(Node_ID)}, New Object() {"@CashCounterCode", Counter}, New Object() {"@UpTime", Now.Hour & ":" & Now.Minute & ":" & Now.Second}, New Object() {"@Remarks", ""},
+                                       New Object() {"@RecIssNo", Val(TxtRecIssNo.Text)}, New Object() {"@TCusCode", Val(TxtCusCode.Text)}, New Object() {"@Branch", Branch}, New Object() {"@SalesMan", SalManCod},
+                                       New Object() {"@Oper_Code", Val(frmSKSUNMAIN.lblusercode.Text)}, New Object() {"@Line", 0}, New Object() {"@SubCode", 0.0}, New Object() {"@Pieces", 0D},
+                                       New Object() {"@Weight", 0D}, New Object() {"@StnWt", 0D}, New Object() {"@NetWeight", 0D}, New Object() {"@Rate", 0D}, New Object() {"@Amount", 0D}}
                 Cmd.Parameters.AddWithValue(CStr(P(0)), P(1))
             Next
             Dim Line As Integer = 0
@@ -156,18 +160,25 @@ Public Class FrmOrderBooking
                 If Val(MsfSA.Item(I, 3) & "") = 0 Then Continue For
                 Line += 1
                 Dim SubCode As Double = Val(Mid(Trim(MsfSA.Item(I, 1) & ""), InStr(Trim(MsfSA.Item(I, 1) & ""), "`") + 1))
-                Dim Item As String = "(select top 1 ProCode from " & MAINDB & ".Dbo.SubProduct where SubCode=" & SubCode & ")"
+                Dim Item As String = "(select top 1 ProCode from " & MAINDB & ".Dbo.SubProduct where SubCode=@SubCode)"
                 Dim Metal As String = "(select top 1 Metal from " & MAINDB & ".Dbo.Product where ProCode=" & Item & ")"
-                Dim Common As String = "@OrderNo,@OrderNo," & Val(TxtRecIssNo.Text) & "," & Line & ",@RDate,@RDate,@DueDate," & SubCode & "," & Item & "," & Metal & "," & Format(Val(MsfSA.Item(I, 2) & ""), "0.000") & "," &
-                                       Val(TxtCusCode.Text) & "," & Branch & ",@CashCounterCode,@Node_Id," & RefNo & ",@YearControl,'OB'," & SalManCod & ",@Remarks"
+                Dim Common As String = "@OrderNo,@OrderNo,@RecIssNo,@Line,@RDate,@RDate,@DueDate,@SubCode," & Item & "," & Metal & ",@Pieces," &
+                                       "@TCusCode,@Branch,@CashCounterCode,@Node_Id,@RefNo,@YearControl,'OB',@SalesMan,@Remarks"
                 Dim Cols As String = "OrderNo,BillNo,RecIssNo,StoneLine,RDate,BillDate,DueDate,SubCode,ProCode,Metal,Pieces,TCusCode,Branch,CashCounterCode,Node_ID,refno,YearControl,BillType,SalesMan,Remarks"
                 Cmd.Parameters("@Remarks").Value = Trim(MsfSA.Item(I, 8) & "")
+                Cmd.Parameters("@Line").Value = Line
+                Cmd.Parameters("@SubCode").Value = SubCode
+                Cmd.Parameters("@Pieces").Value = CDec(Format(Val(MsfSA.Item(I, 2) & ""), "0.000"))
+                Cmd.Parameters("@Weight").Value = CDec(Format(Val(MsfSA.Item(I, 3) & ""), "0.000"))
+                Cmd.Parameters("@StnWt").Value = CDec(Format(Val(MsfSA.Item(I, 4) & ""), "0.000"))
+                Cmd.Parameters("@NetWeight").Value = CDec(Format(Val(MsfSA.Item(I, 5) & ""), "0.000"))
+                Cmd.Parameters("@Rate").Value = CDec(Format(Val(MsfSA.Item(I, 6) & ""), "0.00"))
+                Cmd.Parameters("@Amount").Value = CDec(Format(Val(MsfSA.Item(I, 7) & ""), "0.00"))
                 Cmd.CommandText = "insert into JewelOrder(" & Cols & ",RecIss,Weight,StnWt,LessWeight,NetWeight,Rate,Amount,Total,Oper_Code,UpTime) values (" & Common & ",'R'," &
-                                  Format(Val(MsfSA.Item(I, 3) & ""), "0.000") & "," & Format(Val(MsfSA.Item(I, 4) & ""), "0.000") & "," & Format(Val(MsfSA.Item(I, 4) & ""), "0.000") & "," & Format(Val(MsfSA.Item(I, 5) & ""), "0.000") & "," &
-                                  Format(Val(MsfSA.Item(I, 6) & ""), "0.00") & "," & Format(Val(MsfSA.Item(I, 7) & ""), "0.00") & "," & Format(Val(MsfSA.Item(I, 7) & ""), "0.00") & "," & Val(frmSKSUNMAIN.lblusercode.Text) & ",@UpTime)"
+                                  "@Weight,@StnWt,@StnWt,@NetWeight,@Rate,@Amount,@Amount,@Oper_Code,@UpTime)"
                 Cmd.ExecuteNonQuery()
                 If Val(MsfSA.Item(I, 4) & "") <> 0 Then
-                    Cmd.CommandText = "insert into JewelOrderStone(" & Cols & ",DiaStnWt) values (" & Common & "," & Format(Val(MsfSA.Item(I, 4) & ""), "0.000") & ")"
+                    Cmd.CommandText = "insert into JewelOrderStone(" & Cols & ",DiaStnWt) values (" & Common & ",@StnWt)"
                     Cmd.ExecuteNonQuery()
                 End If
             Next

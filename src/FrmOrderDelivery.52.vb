@@ -72,7 +72,7 @@ Partial Public Class FrmOrderDelivery
         ' amount.
         TxtRateId.Text = Val(MsfSA(MsfSA.Row, 14))
 61:      TxtSalManCodeS.Text = Trim(MsfSA.Item(MsfSA.Row, 16) & "")
-62:      CboSize = conset.FillComboBox1(CboSize, "Select SizeName Name,SizeCode Code from SizeMaster with (nolock) where SizeCode=" & Val(MsfSA.Item(MsfSA.Row, 17) & ""), MainCon, "", 1)
+62:      CboSize = conset.FillComboBox1P(CboSize, "Select SizeName Name,SizeCode Code from SizeMaster with (nolock) where SizeCode=@SizeCode", MainCon, "", 1, "@SizeCode", Val(MsfSA.Item(MsfSA.Row, 17) & ""))
 63:      If CboSize.Items.Count > 0 Then CboSize.Text = CboSize.Items(0)
 64:      TxtMCfix.Text = Val(MsfSA.Item(MsfSA.Row, 18) & "")
 65:      TxtMCgm.Text = Val(MsfSA.Item(MsfSA.Row, 19) & "")
@@ -186,7 +186,7 @@ Partial Public Class FrmOrderDelivery
         ' The sub-product code is the number after the backtick in the combo text. For example,
         ' "RING`12" gives 12. Without a backtick the whole text goes to Val, which gives 0 unless
         ' the text starts with digits.
-        RsCategory = SKDATA("select top 1 Procode from SubProduct D with (nolock) where subcode =" & Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)) & "", MainCon)
+        RsCategory = SKDATAP("select top 1 Procode from SubProduct D with (nolock) where subcode =@SubCode", MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
 
         If RsCategory.Read = True Then
             ProCode = Val(RsCategory("Procode") & "")
@@ -213,8 +213,8 @@ Partial Public Class FrmOrderDelivery
         StrSql = StrSql & "(Select top 1 StockGroupCode from ProductGroup with (nolock) where ProductGroupCode="
         StrSql = StrSql & "(Select top 1 ProductGroupCode from Product with (nolock) where Procode=D.ProCode))))Purity,"
         StrSql = StrSql & "(Select top 1 Category from Product with (nolock) where ProCode=D.ProCode) Category,(Select top 1 Tax from Category with (nolock) where CategoryCode=(Select top 1 Category from Product with (nolock) where ProCode=D.ProCode)) Tax,ProCode "
-        StrSql = StrSql & " from SubProduct D with (nolock) where subcode =" & Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)) & ""
-        RsCategory = SKDATA(StrSql, MainCon)
+        StrSql = StrSql & " from SubProduct D with (nolock) where subcode =@SubCode"
+        RsCategory = SKDATAP(StrSql, MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
 
         If RsCategory.Read = True Then
             If RsCategory("metalcode") IsNot DBNull.Value Then MetalCode = RsCategory("metalcode")
@@ -473,7 +473,7 @@ Partial Public Class FrmOrderDelivery
             If Trim(TxtSalManCodeP.Text) = "" Or Trim(TxtSalManCodeP.Text) = "0" Then
             Else
                 ' Only operators not flagged 'Y' in DE or RETD match.
-                Rs = SKDATA("SELECT * FROM Operator with (nolock) where OPER_SHNAME='" & Replace(Trim(TxtSalManCodeP.Text), "'", "''") & "' AND ISNULL(DE,'')<>'Y' AND ISNULL(RETD,'')<>'Y' ", MainCon)
+                Rs = SKDATAP("SELECT * FROM Operator with (nolock) where OPER_SHNAME=@ShName AND ISNULL(DE,'')<>'Y' AND ISNULL(RETD,'')<>'Y' ", MainCon, "@ShName", Trim(TxtSalManCodeP.Text))
                 If Rs.Read = False Then
                     MsgBox("INVALID SALESMAN")
                     ' On an unknown code the caret stays on this row and nothing is recalculated.
@@ -538,21 +538,21 @@ Partial Public Class FrmOrderDelivery
         ' Style 100 ends with the time, such as "Mar  5 2024  9:05AM". Taking the right 7
         ' characters gives " 9:05AM", and LTrim turns it into "9:05AM".
         strsql = "select (Select Top 1 Cusname from " & MAINDB & ".Dbo.Customer with (nolock) where cuscode=S.TCuscode) CusName,RecIssNo BillNo,CONVERT(VARCHAR(10), RDATE, 103) RDATE1,LTrim(Right(CONVERT(VARCHAR(20), min(UpTime), 100),7)) UpTime,Node_ID,count(*) Item,isnull(sum(Pieces),0) Pieces,isnull(sum(Weight),0) GrsWt,isnull(sum(NetWeight),0) NetWt,isnull(sum(DiaWtCt),0) DiaWt,isnull(sum(StnWt),0) StnWt,isnull(sum(DiamondAmt),0) DiaAmt,isnull(sum(StoneAmt),0) StnAmt,isnull(sum(Amount),0) Amount,isnull(sum(Tax),0) Tax,isnull(sum(Total),0) Total,"
-        strsql = strsql & "BillType,RefNo,YearControl,S.TCusCode,branch,CashCounterCode,Rdate,(Select Top 1 Cell from " & MAINDB & ".Dbo.Customer with (nolock) where cuscode=S.TCuscode) CellNo,(Select Top 1 OperName from " & MAINDB & ".Dbo.Operator with (nolock) where Oper_code=S.upstaff) OperatorName from " & StrTable & " S where isnull(de,'')<>'Y' and Rdate between '" & Format(DtpView.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpViewTo.Value, "dd/MMM/yyyy") & "' "
+        strsql = strsql & "BillType,RefNo,YearControl,S.TCusCode,branch,CashCounterCode,Rdate,(Select Top 1 Cell from " & MAINDB & ".Dbo.Customer with (nolock) where cuscode=S.TCuscode) CellNo,(Select Top 1 OperName from " & MAINDB & ".Dbo.Operator with (nolock) where Oper_code=S.upstaff) OperatorName from " & StrTable & " S where isnull(de,'')<>'Y' and Rdate between @FrDate and @ToDate "
 
         ' The range is applied only when the From number is above 0. An empty To box gives 0, so
         ' "between 5 and 0" matches no bill.
         If Val(TxtSearchBillNo.Text) > 0 Then
-            strsql = strsql & " and RecIssNo between " & Val(TxtSearchBillNo.Text) & " and " & Val(TxtSearchBillNoTo.Text) & " "
+            strsql = strsql & " and RecIssNo between @FrNo and @ToNo "
         End If
 
         If Not Trim(cbosubProductv.Text) = "" Then
             ' The code is read after the backtick, so "RING`12" gives 12. With no backtick, InStr
             ' returns 0, the whole text is read, and "RING" gives 0.
-            strsql = strsql & " and SubCode =" & Val(Mid(Trim(cbosubProductv.Text), InStr(Trim(cbosubProductv.Text), "`") + 1)) & " "
+            strsql = strsql & " and SubCode =@SubCode "
         End If
         If Not Trim(CmbParty1.Text) = "" Then
-            strsql = strsql & " and TcusCode =" & Val(Mid(Trim(CmbParty1.Text), InStr(Trim(CmbParty1.Text), "`") + 1)) & " "
+            strsql = strsql & " and TcusCode =@CusCode "
         End If
         If Not Trim(CboNode.Text) = "ALL" And Not Trim(CboNode.Text) = "" Then
             ' The same @NodeId value, bound once, serves both halves of the union. When no node is
@@ -560,7 +560,7 @@ Partial Public Class FrmOrderDelivery
             strsql = strsql & " and node_id=@NodeId "
         End If
         If InStr(Trim(cbouser.Text), "`") > 0 Then
-            strsql = strsql & " and upstaff=" & Val(Mid(Trim(cbouser.Text), InStr(Trim(cbouser.Text), "`") + 1)) & " "
+            strsql = strsql & " and upstaff=@UpStaff "
         End If
         ' Any view type not listed here, such as the booking types, adds no bill type filter.
         If Trim(CboViewType.Text) = "SALES" Then
@@ -587,28 +587,28 @@ Partial Public Class FrmOrderDelivery
         ' Metal 'D' count as diamond and all others as stone. These sums have no isnull, so they
         ' come back NULL when no row matches.
         strsql = strsql & " union all select (Select Top 1 Cusname from " & MAINDB & ".Dbo.Customer with (nolock) where cuscode=S.TCuscode) CusName,RecIssNo BillNo,CONVERT(VARCHAR(10), RDATE, 103) RDATE1,LTrim(Right(CONVERT(VARCHAR(20), min(UpTime), 100),7)) UpTime,Node_ID,count(*) Item,isnull(sum(Pieces),0) Pieces,isnull(sum(Weight),0) GrsWt,isnull(sum(NetWeight),0) NetWt,sum(case when isnull(Metal,'')='D' then DiaStnWtCt end) DiaWt,sum(case when isnull(Metal,'')<>'D' then DiaStnWt end) StnWt,sum(case when isnull(Metal,'')='D' then Amount end) DiaAmt,sum(case when isnull(Metal,'')<>'D' then Amount end) StnAmt,isnull(sum(Amount),0) Amount,isnull(sum(Tax),0) Tax,isnull(sum(Total),0) Total,"
-        strsql = strsql & "BillType,RefNo,YearControl,S.TCusCode,branch,CashCounterCode,Rdate,(Select Top 1 Cell from " & MAINDB & ".Dbo.Customer with (nolock) where cuscode=S.TCuscode) CellNo,(Select Top 1 OperName from " & MAINDB & ".Dbo.Operator with (nolock) where Oper_code=S.upstaff) OperatorName from SalesStone S where isnull(de,'')<>'Y' and Rdate between '" & Format(DtpView.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpViewTo.Value, "dd/MMM/yyyy") & "' "
+        strsql = strsql & "BillType,RefNo,YearControl,S.TCusCode,branch,CashCounterCode,Rdate,(Select Top 1 Cell from " & MAINDB & ".Dbo.Customer with (nolock) where cuscode=S.TCuscode) CellNo,(Select Top 1 OperName from " & MAINDB & ".Dbo.Operator with (nolock) where Oper_code=S.upstaff) OperatorName from SalesStone S where isnull(de,'')<>'Y' and Rdate between @FrDate and @ToDate "
 
         If Val(TxtSearchBillNo.Text) > 0 Then
-            strsql = strsql & " and RecIssNo between " & Val(TxtSearchBillNo.Text) & " and " & Val(TxtSearchBillNoTo.Text) & " "
+            strsql = strsql & " and RecIssNo between @FrNo and @ToNo "
         End If
 
         If Not Trim(cbosubProductv.Text) = "" Then
-            strsql = strsql & " and SubCode =" & Val(Mid(Trim(cbosubProductv.Text), InStr(Trim(cbosubProductv.Text), "`") + 1)) & " "
+            strsql = strsql & " and SubCode =@SubCode "
         End If
         If Not Trim(CmbParty1.Text) = "" Then
-            strsql = strsql & " and TcusCode =" & Val(Mid(Trim(CmbParty1.Text), InStr(Trim(CmbParty1.Text), "`") + 1)) & " "
+            strsql = strsql & " and TcusCode =@CusCode "
         End If
         If Not Trim(CboNode.Text) = "ALL" And Not Trim(CboNode.Text) = "" Then
             strsql = strsql & " and node_id=@NodeId "
         End If
         If InStr(Trim(cbouser.Text), "`") > 0 Then
-            strsql = strsql & " and upstaff=" & Val(Mid(Trim(cbouser.Text), InStr(Trim(cbouser.Text), "`") + 1)) & " "
+            strsql = strsql & " and upstaff=@UpStaff "
         End If
 
         ' Stone rows are left out when their refno already has EstSales rows in the same date
         ' range.
-        strsql += " and refno not in(select distinct refno from Sales where  isnull(de,'')<>'Y' and Rdate between '" & Format(DtpView.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpViewTo.Value, "dd/MMM/yyyy") & "') "
+        strsql += " and refno not in(select distinct refno from Sales where  isnull(de,'')<>'Y' and Rdate between @FrDate and @ToDate) "
 
 
         If Trim(CboViewType.Text) = "SALES" Then
@@ -629,11 +629,23 @@ Partial Public Class FrmOrderDelivery
             strsql += " and isnull(S.Billtype,'')='OI' "
         End If
         strsql += " group by upstaff,billtype,CashCounterCode,branch,RecIssNo,Rdate,Node_ID,TCusCode,RefNo,YearControl"
-        If Not Val(TxtFrAmt.Text) = 0 Then strsql = strsql & " having isnull(sum(Total),0) between " & Val(TxtFrAmt.Text) & " and " & Val(TxtToAmt.Text) & " "
+        If Not Val(TxtFrAmt.Text) = 0 Then strsql = strsql & " having isnull(sum(Total),0) between @FrAmt and @ToAmt "
         ' This ORDER BY applies to the combined union result.
         strsql += " order by RecIssNo "
         Dim da As SqlDataAdapter = New SqlDataAdapter(strsql, cn)
         da.SelectCommand.Parameters.AddWithValue("@NodeId", Trim(CboNode.Text))
+        ' The filters' values, each added whether its filter is on or not.
+        With da.SelectCommand.Parameters
+            .AddWithValue("@FrDate", DtpView.Value.Date)
+            .AddWithValue("@ToDate", DtpViewTo.Value.Date)
+            .AddWithValue("@FrNo", Val(TxtSearchBillNo.Text))
+            .AddWithValue("@ToNo", Val(TxtSearchBillNoTo.Text))
+            .AddWithValue("@SubCode", Val(Mid(Trim(cbosubProductv.Text), InStr(Trim(cbosubProductv.Text), "`") + 1)))
+            .AddWithValue("@CusCode", Val(Mid(Trim(CmbParty1.Text), InStr(Trim(CmbParty1.Text), "`") + 1)))
+            .AddWithValue("@UpStaff", Val(Mid(Trim(cbouser.Text), InStr(Trim(cbouser.Text), "`") + 1)))
+            .AddWithValue("@FrAmt", CDec(Val(TxtFrAmt.Text)))
+            .AddWithValue("@ToAmt", CDec(Val(TxtToAmt.Text)))
+        End With
         Dim ds As New DataSet
         ' The table name carries Node_ID, and the same name is used to bind the grid below.
         da.Fill(ds, "SKSalesView" & Node_ID)

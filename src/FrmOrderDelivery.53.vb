@@ -110,10 +110,20 @@ Partial Public Class FrmOrderDelivery
             Cmd.CommandText = "select isnull(max(SaleBillNo),0)+1 from " & MAINDB & ".Dbo.Category"
             RecIssNo = Val(Cmd.ExecuteScalar() & "")
             TxtRecIssNo.Text = RecIssNo
-            Cmd.CommandText = "update Bcontrol set RefNo=" & RefNo
+            Cmd.Parameters.AddWithValue("@RefNo", RefNo)
+            Cmd.Parameters.AddWithValue("@RecIssNo", RecIssNo)
+            Cmd.Parameters.AddWithValue("@Branch", Branch)
+            Cmd.Parameters.AddWithValue("@TCusCode", Val(TxtCusCode.Text))
+            Cmd.Parameters.AddWithValue("@UpStaff", Val(lblUserCode.Text))
+            Cmd.Parameters.AddWithValue("@SerNo", 0)
+            ' A line's numbers, @L0 on, as many as the sales lines have.
+            For K As Integer = 0 To SalesItems.Length - 1
+                Cmd.Parameters.AddWithValue("@L" & K, 0.0)
+            Next
+            Cmd.CommandText = "update Bcontrol set RefNo=@RefNo"
             Cmd.ExecuteNonQuery()
 
-            Dim Common As String = ",@BillNo,@YearControl,@Node_Id,@CashCounterCode,@RDate,@RDate," & RefNo & "," & RecIssNo & "," & Branch & "," & Val(TxtCusCode.Text) & "," & Val(lblUserCode.Text) & ",@Updated,@UpTime,'N','N','ORDER DELIVERY',@OrderNo"
+            Dim Common As String = ",@BillNo,@YearControl,@Node_Id,@CashCounterCode,@RDate,@RDate,@RefNo,@RecIssNo,@Branch,@TCusCode,@UpStaff,@Updated,@UpTime,'N','N','ORDER DELIVERY',@OrderNo"
             Dim CommonCols As String = ",BillNo,YearControl,Node_Id,CashCounterCode,RDate,BillDate,RefNo,RecIssNo,Branch,TCusCode,upStaff,updated,uptime,edi,de,EntryPoint,OrderNo"
             Cmd.Parameters.AddWithValue("@BillNo", "OD" & Counter & RecIssNo & "-" & YearCode & Branch)
             Cmd.Parameters.AddWithValue("@YearControl", YearCode)
@@ -135,8 +145,10 @@ Partial Public Class FrmOrderDelivery
                     SerNo += 1
                     Dim Values As String = ""
                     For K As Integer = 0 To SalesItems.Length - 1
-                        Values &= Val(It.SubItems(SalesItems(K)).Text) & ","
+                        Values &= "@L" & K & ","
+                        Cmd.Parameters("@L" & K).Value = Val(It.SubItems(SalesItems(K)).Text)
                     Next
+                    Cmd.Parameters("@SerNo").Value = SerNo
                     Cmd.Parameters("@TagId").Value = Trim(It.SubItems(49).Text)
                     Cmd.Parameters("@BillType").Value = Trim(It.SubItems(50).Text)
                     Cmd.Parameters("@OpenCloseSet").Value = Trim(It.SubItems(51).Text)
@@ -146,14 +158,14 @@ Partial Public Class FrmOrderDelivery
                     Cmd.Parameters("@Metal").Value = Mid(Trim(It.SubItems(42).Text), 1, 1)
                     Cmd.Parameters("@RecIss").Value = IIf(Lst Is LstPurchase Or UCase(Trim(It.SubItems(50).Text)) = "SR", "R", "I")
                     Cmd.CommandText = "insert into Sales(" & Join(SalesCols, ",") & ",TagId,BillType,OpenCloseSet,DealerTagID,Remarks,Categorycode,Metal,TaxType,BillRemarks,RecIss,SerNo" & CommonCols & ") values (" &
-                                      Values & "@TagId,@BillType,@OpenCloseSet,@DealerTagID,@Remarks,@Categorycode,@Metal,@TaxType,@BillRemarks,@RecIss," & SerNo & Common & ")"
+                                      Values & "@TagId,@BillType,@OpenCloseSet,@DealerTagID,@Remarks,@Categorycode,@Metal,@TaxType,@BillRemarks,@RecIss,@SerNo" & Common & ")"
                     Cmd.ExecuteNonQuery()
                     If Lst Is LstSales And Trim(It.SubItems(49).Text) <> "" Then
-                        Cmd.CommandText = "update " & StrEstimate & "Taged set Transfered='',IDate=@RDate,IRefNo=" & RefNo & ",RecIssNo=" & RecIssNo & ",IYearControl=@YearControl where TagId=@TagId and isnull(IDate,'')=''"
+                        Cmd.CommandText = "update " & StrEstimate & "Taged set Transfered='',IDate=@RDate,IRefNo=@RefNo,RecIssNo=@RecIssNo,IYearControl=@YearControl where TagId=@TagId and isnull(IDate,'')=''"
                         Cmd.ExecuteNonQuery()
                     End If
                     If Lst Is LstSales And Trim(It.SubItems(35).Text) <> "" Then
-                        Cmd.CommandText = "update " & MAINDB & ".Dbo.Category set SaleBillNo=" & RecIssNo & " where CategoryCode=@Categorycode"
+                        Cmd.CommandText = "update " & MAINDB & ".Dbo.Category set SaleBillNo=@RecIssNo where CategoryCode=@Categorycode"
                         Cmd.ExecuteNonQuery()
                     End If
                 Next
@@ -168,9 +180,13 @@ Partial Public Class FrmOrderDelivery
                     SerNo += 1
                     Dim Values As String = ""
                     For K As Integer = 0 To StoneItems.Length - 1
-                        Values &= Val(It.SubItems(StoneItems(K)).Text) & ","
+                        Values &= "@L" & K & ","
+                        Cmd.Parameters("@L" & K).Value = Val(It.SubItems(StoneItems(K)).Text)
                     Next
-                    Values &= Val(Mid(It.SubItems(9).Text, InStr(Trim(It.SubItems(9).Text), "`") + 1)) & "," & Val(Mid(It.SubItems(10).Text, InStr(Trim(It.SubItems(10).Text), "`") + 1)) & ","
+                    Values &= "@L" & StoneItems.Length & ",@L" & StoneItems.Length + 1 & ","
+                    Cmd.Parameters("@L" & StoneItems.Length).Value = Val(Mid(It.SubItems(9).Text, InStr(Trim(It.SubItems(9).Text), "`") + 1))
+                    Cmd.Parameters("@L" & StoneItems.Length + 1).Value = Val(Mid(It.SubItems(10).Text, InStr(Trim(It.SubItems(10).Text), "`") + 1))
+                    Cmd.Parameters("@SerNo").Value = SerNo
                     Cmd.Parameters("@TagId").Value = Trim(It.SubItems(1).Text)
                     Cmd.Parameters("@DealerTagID").Value = Trim(It.SubItems(32).Text)
                     Cmd.Parameters("@Remarks").Value = Trim(It.SubItems(33).Text)
@@ -180,7 +196,7 @@ Partial Public Class FrmOrderDelivery
                     Cmd.Parameters("@OpenCloseSet").Value = Trim(It.SubItems(24).Text)
                     Cmd.Parameters("@RecIss").Value = IIf(Lst Is LstPurStone, "R", "I")
                     Cmd.CommandText = "insert into SalesStone(" & Join(StoneCols, ",") & ",StoneProCode,StoneSubCode,TagID,DealerTagID,Remarks,Categorycode,Metal,DiaStone,BillType,OpenCloseSet,TaxType,RecIss,SerNo" & CommonCols & ") values (" &
-                                      Values & "@TagId,@DealerTagID,@Remarks,@Categorycode,@Metal,@Metal,@BillType,@OpenCloseSet,@TaxType,@RecIss," & SerNo & Common & ")"
+                                      Values & "@TagId,@DealerTagID,@Remarks,@Categorycode,@Metal,@Metal,@BillType,@OpenCloseSet,@TaxType,@RecIss,@SerNo" & Common & ")"
                     Cmd.ExecuteNonQuery()
                 Next
             Next
@@ -189,14 +205,15 @@ Partial Public Class FrmOrderDelivery
             Dim Extra As New List(Of Object())
             If Advance > 0 Then
                 Extra.Add({Val(SKPARAMCONTROL("CASHCODE", "ParamLong")), Advance, "OR", "I"})
-                Cmd.CommandText = "insert into OutStanding(Amount,Weight,CusCode,RecIss,BillNo,YearControl,Node_Id,CashCounterCode,RDate,RefNo,RecIssNo,Branch,upStaff,updated,uptime,edi,de,EntryPoint,OrderNo) select " & Format(Advance, "0.00") & ",0," & Val(TxtCusCode.Text) & ",'I'," &
-                                  "(select top 1 BillNo from JewelOrder where OrderNo=@OrderNo),@YearControl,@Node_Id,@CashCounterCode,@RDate," & RefNo & "," & RecIssNo & "," & Branch & "," & Val(lblUserCode.Text) & ",@Updated,@UpTime,'N','N','ORDER DELIVERY',@OrderNo"
+                Cmd.Parameters.AddWithValue("@Advance", CDec(Format(Advance, "0.00")))
+                Cmd.CommandText = "insert into OutStanding(Amount,Weight,CusCode,RecIss,BillNo,YearControl,Node_Id,CashCounterCode,RDate,RefNo,RecIssNo,Branch,upStaff,updated,uptime,edi,de,EntryPoint,OrderNo) select @Advance,0,@TCusCode,'I'," &
+                                  "(select top 1 BillNo from JewelOrder where OrderNo=@OrderNo),@YearControl,@Node_Id,@CashCounterCode,@RDate,@RefNo,@RecIssNo,@Branch,@UpStaff,@Updated,@UpTime,'N','N','ORDER DELIVERY',@OrderNo"
                 Cmd.ExecuteNonQuery()
             End If
             SaveBillPayments(Cmd, LstCollection, LstCreditCard, LstBank, LstChit, Extra, "OD", ",ProjectCode" & CommonCols, ",4" & Common, Branch, RecIssNo, RefNo)
 
-            Cmd.CommandText = "Update JewelOrder set Transfered='',Delivered='Y',DeliveryDate=@RDate,DeliveryNo=" & RecIssNo & ",DeliveryBillNo=@BillNo,DeliveryRefNo=" & RefNo & ",DeliveryYearControl=@YearControl," &
-                              "DeliveryBranch=" & Branch & ",DeliveryCashCounterCode=@CashCounterCode,DeliveryNode_ID=@Node_Id,DeliveryUpStaff=" & Val(lblUserCode.Text) & " where OrderNo=@OrderNo and isnull(de,'')<>'Y' and isnull(DeliveryDate,'')=''"
+            Cmd.CommandText = "Update JewelOrder set Transfered='',Delivered='Y',DeliveryDate=@RDate,DeliveryNo=@RecIssNo,DeliveryBillNo=@BillNo,DeliveryRefNo=@RefNo,DeliveryYearControl=@YearControl," &
+                              "DeliveryBranch=@Branch,DeliveryCashCounterCode=@CashCounterCode,DeliveryNode_ID=@Node_Id,DeliveryUpStaff=@UpStaff where OrderNo=@OrderNo and isnull(de,'')<>'Y' and isnull(DeliveryDate,'')=''"
             Cmd.ExecuteNonQuery()
             Trans.Commit()
         Catch ex As Exception

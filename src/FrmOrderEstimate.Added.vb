@@ -1663,8 +1663,7 @@ first_point:
                     Exit Sub
                 End If
             Else
-                ' Quotes are doubled so the typed name stays inside the SQL literal. ISNULL treats
-                ' a null DE or RETD flag as not 'Y', so such operators still match.
+                ' ISNULL treats a null DE or RETD flag as not 'Y', so such operators still match.
                 rs = SKDATAP("SELECT * FROM Operator with (nolock) where OPER_SHNAME=@ShName AND ISNULL(DE,'')<>'Y' AND ISNULL(RETD,'')<>'Y' ", MainCon, "@ShName", Trim(TxtSalManCodeP.Text))
                 If rs.Read = False Then
                     MsgBox("INVALID SALESMAN")

@@ -8,8 +8,8 @@ Partial Public Class FrmRepairBooking
     ''' the licence clock, then a new booking.
     ''' </summary>
     Private Sub FrmRepairBooking_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter with (nolock) where node_id='" & Replace(Trim(Node_ID), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
-        CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from cashcounter with (nolock) where isnull(Active,'')<>'N' and node_id='" & Replace(Trim(Node_ID), "'", "''") & "'", MainCon, "")
+        CboBranch = FillComboBoxP(CboBranch, "select Branch Name,BranchCode Code from Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter with (nolock) where node_id=@Node_ID and isnull(active,'')<>'N')", MainCon, "", "@Node_ID", Trim(Node_ID))
+        CboCashCounter = FillComboBoxP(CboCashCounter, "select CashCounter Name,CashcounterCode Code from cashcounter with (nolock) where isnull(Active,'')<>'N' and node_id=@Node_ID", MainCon, "", "@Node_ID", Trim(Node_ID))
         CboMetal = FillComboBoxNormal(CboMetal, "Select MetalName Name from Metal Order by Name", MainCon, "")
         If CboBranch.Items.Count = 1 Then CboBranch.Text = CboBranch.Items(0)
         SkTimer.Enabled = True
@@ -133,13 +133,17 @@ Partial Public Class FrmRepairBooking
             Rd.Close()
             Trans = Con.BeginTransaction
             Cmd.Transaction = Trans
-            Cmd.CommandText = "update BControl set RefNo=" & RefNo
+            Cmd.Parameters.AddWithValue("@RefNo", RefNo)
+            Cmd.CommandText = "update BControl set RefNo=@RefNo"
             Cmd.ExecuteNonQuery()
             Cmd.CommandText = "Select isnull(Max(RecIssNo),0)+1 from JewelOrder where isnull(OrderNo,'') like 'JR%'"
             TxtRecIssNo.Text = Val(Cmd.ExecuteScalar() & "")
             Dim OrderNo As String = "JR" & Counter & Val(TxtRecIssNo.Text) & "-" & YearCode & Branch
             For Each P As Object() In {New Object() {"@OrderNo", OrderNo}, New Object() {"@RDate", DtpBillDate.Value.Date}, New Object() {"@YearControl", YearCode}, New Object() {"@Node_Id", Trim(Node_ID)},
-                                       New Object() {"@CashCounterCode", Counter}, New Object() {"@UpTime", Now.Hour & ":" & Now.Minute & ":" & Now.Second}, New Object() {"@Remarks", ""}, New Object() {"@Metal", ""}, New Object() {"@Categorycode", ""}, New Object() {"@DueDate", DtpBillDate.Value.Date}}
+                                       New Object() {"@CashCounterCode", Counter}, New Object() {"@UpTime", Now.Hour & ":" & Now.Minute & ":" & Now.Second}, New Object() {"@Remarks", ""}, New Object() {"@Metal", ""}, New Object() {"@Categorycode", ""}, New Object() {"@DueDate", DtpBillDate.Value.Date},
+                                       New Object() {"@RecIssNo", Val(TxtRecIssNo.Text)}, New Object() {"@TCusCode", Val(TxtCusCode.Text)}, New Object() {"@Branch", Branch}, New Object() {"@SalesMan", Val(SalManCod)},
+                                       New Object() {"@Oper_Code", Val(MainForm.lblUserCode.Text)}, New Object() {"@Line", 0}, New Object() {"@SubCode", 0.0}, New Object() {"@ProCode", 0.0}, New Object() {"@Pieces", 0D},
+                                       New Object() {"@Weight", 0D}, New Object() {"@LessWeight", 0D}, New Object() {"@NetWeight", 0D}, New Object() {"@Amount", 0D}}
                 Cmd.Parameters.AddWithValue(CStr(P(0)), P(1))
             Next
             Dim Line As Integer = 0
@@ -151,10 +155,18 @@ Partial Public Class FrmRepairBooking
                     Cmd.Parameters("@Metal").Value = Trim(.Item(I, 12) & "")
                     Cmd.Parameters("@Categorycode").Value = Trim(.Item(I, 13) & "")
                     Cmd.Parameters("@DueDate").Value = IIf(IsDate(.Item(I, 9)), .Item(I, 9), DtpBillDate.Value.Date)
+                    Cmd.Parameters("@Line").Value = Line
+                    Cmd.Parameters("@SubCode").Value = Val(.Item(I, 11) & "")
+                    Cmd.Parameters("@ProCode").Value = Val(.Item(I, 10) & "")
+                    Cmd.Parameters("@Pieces").Value = CDec(Format(Val(.Item(I, 3) & ""), "0.000"))
+                    Cmd.Parameters("@Weight").Value = CDec(Format(Val(.Item(I, 4) & ""), "0.000"))
+                    Cmd.Parameters("@LessWeight").Value = CDec(Format(Val(.Item(I, 5) & ""), "0.000"))
+                    Cmd.Parameters("@NetWeight").Value = CDec(Format(Val(.Item(I, 6) & ""), "0.000"))
+                    Cmd.Parameters("@Amount").Value = CDec(Format(Val(.Item(I, 8) & ""), "0.00"))
                     Cmd.CommandText = "insert into JewelOrder(OrderNo,BillNo,RecIssNo,StoneLine,RDate,BillDate,DueDate,SubCode,ProCode,Metal,categorycode,Pieces,Weight,LessWeight,NetWeight,Amount,Total,Remarks,TCusCode,Branch,CashCounterCode,Node_ID,refno,YearControl,RecIss,BillType,SalesMan,Oper_Code,UpTime) values (" &
-                                      "@OrderNo,@OrderNo," & Val(TxtRecIssNo.Text) & "," & Line & ",@RDate,@RDate,@DueDate," & Val(.Item(I, 11) & "") & "," & Val(.Item(I, 10) & "") & ",@Metal,@Categorycode," & Format(Val(.Item(I, 3) & ""), "0.000") & "," &
-                                      Format(Val(.Item(I, 4) & ""), "0.000") & "," & Format(Val(.Item(I, 5) & ""), "0.000") & "," & Format(Val(.Item(I, 6) & ""), "0.000") & "," & Format(Val(.Item(I, 8) & ""), "0.00") & "," & Format(Val(.Item(I, 8) & ""), "0.00") & ",@Remarks," &
-                                      Val(TxtCusCode.Text) & "," & Branch & ",@CashCounterCode,@Node_Id," & RefNo & ",@YearControl,'R','RB'," & Val(SalManCod) & "," & Val(MainForm.lblUserCode.Text) & ",@UpTime)"
+                                      "@OrderNo,@OrderNo,@RecIssNo,@Line,@RDate,@RDate,@DueDate,@SubCode,@ProCode,@Metal,@Categorycode,@Pieces," &
+                                      "@Weight,@LessWeight,@NetWeight,@Amount,@Amount,@Remarks," &
+                                      "@TCusCode,@Branch,@CashCounterCode,@Node_Id,@RefNo,@YearControl,'R','RB',@SalesMan,@Oper_Code,@UpTime)"
                     Cmd.ExecuteNonQuery()
                 Next
             End With
@@ -289,7 +301,7 @@ Partial Public Class FrmRepairBooking
         Dim contxt As SqlDataReader
         If e.KeyCode = Keys.Enter Then
             If Val(TxtCusCode.Text) > 0 Then
-                contxt = SKDATA("select * from Customer where cuscode=" & Val(TxtCusCode.Text), MainCon)
+                contxt = SKDATAP("select * from Customer where cuscode=@CusCode", MainCon, "@CusCode", Val(TxtCusCode.Text))
                 If contxt.Read Then
                     TxtCo.Text = contxt("cof") & ""
                     TxtDoorNo.Text = contxt("doorno") & ""

@@ -8,8 +8,8 @@ Partial Public Class FrmRepairDelivery
     ''' </summary>
     Private Sub FrmRepairDelivery_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Me.Width = 1250 : Me.Height = 600
-        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter with (nolock) where node_id='" & Replace(Trim(Node_ID), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
-        CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from cashcounter with (nolock) where isnull(Active,'')<>'N' and node_id='" & Replace(Trim(Node_ID), "'", "''") & "'", MainCon, "")
+        CboBranch = FillComboBoxP(CboBranch, "select Branch Name,BranchCode Code from Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter with (nolock) where node_id=@Node_ID and isnull(active,'')<>'N')", MainCon, "", "@Node_ID", Trim(Node_ID))
+        CboCashCounter = FillComboBoxP(CboCashCounter, "select CashCounter Name,CashcounterCode Code from cashcounter with (nolock) where isnull(Active,'')<>'N' and node_id=@Node_ID", MainCon, "", "@Node_ID", Trim(Node_ID))
         If CboBranch.Items.Count = 1 Then CboBranch.Text = CboBranch.Items.Item(0)
         SkTimer.Enabled = True
         RadioNew.PerformClick()
@@ -62,7 +62,7 @@ Partial Public Class FrmRepairDelivery
         Dim contxt As SqlDataReader
         If e.KeyCode = Keys.Enter Then
             If Val(TxtCusCode.Text) > 0 Then
-                contxt = SKDATA("select * from Customer where cuscode=" & Val(TxtCusCode.Text), MainCon)
+                contxt = SKDATAP("select * from Customer where cuscode=@CusCode", MainCon, "@CusCode", Val(TxtCusCode.Text))
                 If contxt.Read Then
                     TxtCo.Text = contxt("cof") & ""
                     TxtDoorNo.Text = contxt("doorno") & ""
@@ -135,10 +135,20 @@ Partial Public Class FrmRepairDelivery
             Cmd.CommandText = "select isnull(Max(DeliveryNo),0)+1 from JewelOrder where isnull(BillNo,'') like 'JR%' and isnull(DeliveryYearControl,'')=@YearControl"
             Cmd.Parameters.AddWithValue("@YearControl", YearCode)
             TxtRecIssNo.Text = Val(Cmd.ExecuteScalar() & "")
-            Cmd.CommandText = "update Bcontrol set RefNo=" & RefNo
+            Cmd.Parameters.AddWithValue("@RefNo", RefNo)
+            Cmd.CommandText = "update Bcontrol set RefNo=@RefNo"
             Cmd.ExecuteNonQuery()
 
-            Dim Common As String = ",@BillNo,@YearControl,@Node_Id,@CashCounterCode,@RDate," & RefNo & "," & Val(TxtRecIssNo.Text) & "," & Branch & ",4," & Val(MainForm.lblUserCode.Text) & ",@Updated,@UpTime,'N','N','REPAIR DELIVERY'"
+            Dim Common As String = ",@BillNo,@YearControl,@Node_Id,@CashCounterCode,@RDate,@RefNo,@RecIssNo,@Branch,4,@UpStaff,@Updated,@UpTime,'N','N','REPAIR DELIVERY'"
+            Cmd.Parameters.AddWithValue("@RecIssNo", Val(TxtRecIssNo.Text))
+            Cmd.Parameters.AddWithValue("@Branch", Branch)
+            Cmd.Parameters.AddWithValue("@UpStaff", Val(MainForm.lblUserCode.Text))
+            Cmd.Parameters.AddWithValue("@TCusCode", Val(TxtCusCode.Text))
+            Cmd.Parameters.AddWithValue("@SalesMan", Val(SalManCod))
+            ' A line's numbers, set for each line.
+            For Each P As String In {"@StoneLine", "@Line", "@ProCode", "@SubCode", "@Pieces", "@Weight", "@LessWeight", "@NetWeight", "@Wastage", "@TagGrsWeight", "@PC", "@MakCharge", "@Rate", "@Amount", "@Discount"}
+                Cmd.Parameters.AddWithValue(P, 0.0)
+            Next
             Dim CommonCols As String = ",BillNo,YearControl,Node_Id,CashCounterCode,RDate,RefNo,RecIssNo,Branch,ProjectCode,upStaff,updated,uptime,edi,de,EntryPoint"
             Cmd.Parameters.AddWithValue("@BillNo", "RD" & Counter & Val(TxtRecIssNo.Text) & "-" & YearCode & Branch)
             Cmd.Parameters.AddWithValue("@Node_Id", Trim(Node_ID))
@@ -158,17 +168,30 @@ Partial Public Class FrmRepairDelivery
                     Cmd.Parameters("@Metal").Value = Trim(.Item(J, 12) & "")
                     Dim Amount As Double = Val(.Item(J, 27) & ""), Discount As Double = Val(.Item(J, 28) & "")
                     Total += Amount - Discount
+                    Cmd.Parameters("@StoneLine").Value = Val(.Item(J, 15) & "")
+                    Cmd.Parameters("@Line").Value = J
+                    Cmd.Parameters("@ProCode").Value = Val(.Item(J, 10) & "")
+                    Cmd.Parameters("@SubCode").Value = Val(.Item(J, 11) & "")
+                    Cmd.Parameters("@Pieces").Value = CDec(Format(Val(.Item(J, 3) & ""), "0.000"))
+                    Cmd.Parameters("@Weight").Value = CDec(Format(Val(.Item(J, 4) & ""), "0.000"))
+                    Cmd.Parameters("@LessWeight").Value = CDec(Format(Val(.Item(J, 5) & ""), "0.000"))
+                    Cmd.Parameters("@NetWeight").Value = CDec(Format(Val(.Item(J, 6) & ""), "0.000"))
+                    Cmd.Parameters("@Wastage").Value = CDec(Format(Val(.Item(J, 21) & ""), "0.000"))
+                    Cmd.Parameters("@TagGrsWeight").Value = CDec(Format(Val(.Item(J, 22) & ""), "0.000"))
+                    Cmd.Parameters("@PC").Value = CDec(Format(Val(.Item(J, 24) & ""), "0.00"))
+                    Cmd.Parameters("@MakCharge").Value = CDec(Format(Val(.Item(J, 25) & ""), "0.00"))
+                    Cmd.Parameters("@Rate").Value = CDec(Format(Val(.Item(J, 26) & ""), "0.00"))
+                    Cmd.Parameters("@Amount").Value = CDec(Format(Amount - Discount, "0.00"))
+                    Cmd.Parameters("@Discount").Value = CDec(Format(Discount, "0.00"))
                     Cmd.CommandText = "insert into JewelRepairSmith(OrderNo,StoneLine,IntlineSet,ProCode,SubCode,Metal,Remarks,Pieces,Weight,LessWeight,NetWeight,Wastage,TagGrsWeight,PC,MakCharge,Rate,Amount,Discount,Total,CusCode,TCusCode,SalesMan,BillType,BillDate,RecIss" & CommonCols & ") values (" &
-                                      "@OrderNo," & Val(.Item(J, 15) & "") & "," & J & "," & Val(.Item(J, 10) & "") & "," & Val(.Item(J, 11) & "") & ",@Metal,@Remarks," &
-                                      Format(Val(.Item(J, 3) & ""), "0.000") & "," & Format(Val(.Item(J, 4) & ""), "0.000") & "," & Format(Val(.Item(J, 5) & ""), "0.000") & "," & Format(Val(.Item(J, 6) & ""), "0.000") & "," &
-                                      Format(Val(.Item(J, 21) & ""), "0.000") & "," & Format(Val(.Item(J, 22) & ""), "0.000") & "," & Format(Val(.Item(J, 24) & ""), "0.00") & "," & Format(Val(.Item(J, 25) & ""), "0.00") & "," &
-                                      Format(Val(.Item(J, 26) & ""), "0.00") & "," & Format(Amount - Discount, "0.00") & "," & Format(Discount, "0.00") & "," & Format(Amount - Discount, "0.00") & "," &
-                                      Val(TxtCusCode.Text) & "," & Val(TxtCusCode.Text) & "," & Val(SalManCod) & ",'RE',@RDate,'I'" & Common & ")"
+                                      "@OrderNo,@StoneLine,@Line,@ProCode,@SubCode,@Metal,@Remarks,@Pieces,@Weight,@LessWeight,@NetWeight," &
+                                      "@Wastage,@TagGrsWeight,@PC,@MakCharge,@Rate,@Amount,@Discount,@Amount," &
+                                      "@TCusCode,@TCusCode,@SalesMan,'RE',@RDate,'I'" & Common & ")"
                     Cmd.ExecuteNonQuery()
-                    Cmd.CommandText = "Update JewelOrder set Transfered='',Delivered='Y',DeliveryDate=@RDate,DeliveryNo=" & Val(TxtRecIssNo.Text) & ",DeliveryBillNo=@BillNo,DeliveryRefNo=" & RefNo & "," &
-                                      "DeliveryYearControl=@YearControl,DeliveryBranch=" & Branch & ",DeliveryCashCounterCode=@CashCounterCode,DeliveryNode_ID=@Node_Id,DeliveryUpStaff=" & Val(MainForm.lblUserCode.Text) & "," &
-                                      "Discount=" & Format(Discount, "0.00") & ",Total=" & Format(Amount - Discount, "0.00") &
-                                      " where OrderNo=@OrderNo and isnull(de,'')<>'Y' and Stoneline=" & Val(.Item(J, 15) & "") & " and isnull(DeliveryDate,'')=''"
+                    Cmd.CommandText = "Update JewelOrder set Transfered='',Delivered='Y',DeliveryDate=@RDate,DeliveryNo=@RecIssNo,DeliveryBillNo=@BillNo,DeliveryRefNo=@RefNo," &
+                                      "DeliveryYearControl=@YearControl,DeliveryBranch=@Branch,DeliveryCashCounterCode=@CashCounterCode,DeliveryNode_ID=@Node_Id,DeliveryUpStaff=@UpStaff," &
+                                      "Discount=@Discount,Total=@Amount" &
+                                      " where OrderNo=@OrderNo and isnull(de,'')<>'Y' and Stoneline=@StoneLine and isnull(DeliveryDate,'')=''"
                     Cmd.ExecuteNonQuery()
                 Next
             End With
@@ -177,7 +200,8 @@ Partial Public Class FrmRepairDelivery
             If Advance > Total Then Advance = Total
             Cmd.Parameters("@OrderNo").Value = IIf(Trim(TmpOrderNo) = "", Trim(MsfSA.Item(1, 14) & ""), Trim(TmpOrderNo & ""))
             If Advance > 0 Then
-                Cmd.CommandText = "insert into OutStanding(OrderNo,Amount,Weight,CusCode,RecIss" & CommonCols & ") select @OrderNo," & Format(Advance, "0.00") & ",0," & Val(TxtCusCode.Text) & ",'I'" &
+                Cmd.Parameters.AddWithValue("@Advance", CDec(Format(Advance, "0.00")))
+                Cmd.CommandText = "insert into OutStanding(OrderNo,Amount,Weight,CusCode,RecIss" & CommonCols & ") select @OrderNo,@Advance,0,@TCusCode,'I'" &
                                   Replace(Common, ",@BillNo,", ",(select top 1 BillNo from JewelOrder where OrderNo=@OrderNo),")
                 Cmd.ExecuteNonQuery()
             End If
@@ -185,7 +209,7 @@ Partial Public Class FrmRepairDelivery
             Dim Extra As New List(Of Object())
             If Advance > 0 Then Extra.Add({CashCode, Advance, "OR", "I"})
             If LstCollection.Items.Count + LstCreditCard.Items.Count + LstBank.Items.Count + LstChit.Items.Count = 0 Then Extra.Add({CashCode, Total - Advance, "C", "I"})
-            SaveBillPayments(Cmd, LstCollection, LstCreditCard, LstBank, LstChit, Extra, "RE", CommonCols & ",TCusCode,OrderNo", Common & "," & Val(TxtCusCode.Text) & ",@OrderNo", Branch, Val(TxtRecIssNo.Text), RefNo)
+            SaveBillPayments(Cmd, LstCollection, LstCreditCard, LstBank, LstChit, Extra, "RE", CommonCols & ",TCusCode,OrderNo", Common & ",@TCusCode,@OrderNo", Branch, Val(TxtRecIssNo.Text), RefNo)
             Trans.Commit()
         Catch ex As Exception
             If Begun Then Trans.Rollback()

@@ -20,7 +20,7 @@ Partial Public Class FrmRepairDelivery
             ' TxtChqAmt_KeyDown treats it as a percentage. If no row has either value, the charge
             ' stays blank.
             TxtBankCharge.Text = ""
-            Dim RS As SqlDataReader = SKDATA("Select * from BankMaster with (nolock) where BankName='" & Replace(Trim(Mid(Trim(CboBank.Text), 1, InStr(Trim(CboBank.Text), "`") - 1)), "'", "''") & "' and BankAcCode=" & Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1))) & "", MainCon)
+            Dim RS As SqlDataReader = SKDATAP("Select * from BankMaster with (nolock) where BankName=@BankName and BankAcCode=@AcCode", MainCon, "@BankName", Trim(Mid(Trim(CboBank.Text), 1, InStr(Trim(CboBank.Text), "`") - 1)), "@AcCode", Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1))))
             While RS.Read
                 If Not Val(RS.Item("Commper") & "") = 0 Then
                     TxtBankCharge.Text = Val(RS.Item("CommPer") & "") & "%"
@@ -93,9 +93,9 @@ Partial Public Class FrmRepairDelivery
             End If
             TxtCreditCardCharge.Text = ""
             ' The text is split at the first backtick. "Name`1203" queries BankName='Name' and
-            ' BankAcCode=1203, with single quotes in the name doubled. Val gives 0 for a
+            ' BankAcCode=1203, both as parameters. Val gives 0 for a
             ' non-numeric code, so nothing matches.
-            RSTEMP = conset.SKDATA("Select * from BankMaster with (nolock) where BankName='" & Replace(Trim(Mid(Trim(CboCreditCard.Text), 1, InStr(Trim(CboCreditCard.Text), "`") - 1)), "'", "''") & "' and BankAcCode=" & Val(Trim(Mid(Trim(CboCreditCard.Text), InStr(Trim(CboCreditCard.Text), "`") + 1))), conset.MainCon)
+            RSTEMP = conset.SKDATAP("Select * from BankMaster with (nolock) where BankName=@BankName and BankAcCode=@AcCode", conset.MainCon, "@BankName", Trim(Mid(Trim(CboCreditCard.Text), 1, InStr(Trim(CboCreditCard.Text), "`") - 1)), "@AcCode", Val(Trim(Mid(Trim(CboCreditCard.Text), InStr(Trim(CboCreditCard.Text), "`") + 1))))
             Do While RSTEMP.Read
                 ' A percentage takes precedence over a flat commission. If both are zero the
                 ' charge stays blank and no commission is added. With several matching rows, the
@@ -111,9 +111,10 @@ Partial Public Class FrmRepairDelivery
             TxtCreditCardNo.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
             ' F1 lists active banks with a non-zero account code and flag R or CH. When
-            ' CREDITCARDCODES is set, its text goes straight into the IN list, so it must be a
-            ' comma-separated list of codes.
-            CboCreditCard = conset.FillComboBox1(CboCreditCard, "Select BankName Name,BankAcCode code from BankMaster with (nolock) where isnull(Active,'')<>'N' and isnull(BankAcCode,0)<>0 and isnull(flag,'') in('R','CH') " & IIf(Trim(conset.SKPARAMCONTROL("CREDITCARDCODES", "ParamText")) = "", "", " and isnull(Code,0) in(" & Trim(conset.SKPARAMCONTROL("CREDITCARDCODES", "ParamText")) & ")") & " order by BankName", conset.MainCon, "", 1)
+            ' CREDITCARDCODES is set, its comma-separated codes make the IN list.
+            Dim Codes As New List(Of Object)
+            Dim InList As String = SKInList(Trim(conset.SKPARAMCONTROL("CREDITCARDCODES", "ParamText")), "C", Codes)
+            CboCreditCard = conset.FillComboBox1P(CboCreditCard, "Select BankName Name,BankAcCode code from BankMaster with (nolock) where isnull(Active,'')<>'N' and isnull(BankAcCode,0)<>0 and isnull(flag,'') in('R','CH') " & IIf(Trim(conset.SKPARAMCONTROL("CREDITCARDCODES", "ParamText")) = "", "", " and isnull(Code,0) in(" & InList & ")") & " order by BankName", conset.MainCon, "", 1, Codes.ToArray)
         End If
     End Sub
 
@@ -611,10 +612,9 @@ JUMP:
                     ' taken from ParamControl below.
                     sq = "" : camtacc = "Q"
                     If InStr(Trim(CboBank.Text), "`") > 0 Then
-                        ' The name has its quotes doubled and the code goes through Val, so only
-                        ' those two pieces reach the query text. If several rows match, the last
-                        ' one read wins.
-                        sq = "" : rs = SKDATA("Select * from BankMaster with (nolock) where BankName='" & Replace(Trim(Mid(Trim(CboBank.Text), 1, InStr(Trim(CboBank.Text), "`") - 1)), "'", "''") & "' and BankAcCode=" & Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1))) & "", MainCon)
+                        ' The name and the code (through Val) go in as parameters. If several
+                        ' rows match, the last one read wins.
+                        sq = "" : rs = SKDATAP("Select * from BankMaster with (nolock) where BankName=@BankName and BankAcCode=@AcCode", MainCon, "@BankName", Trim(Mid(Trim(CboBank.Text), 1, InStr(Trim(CboBank.Text), "`") - 1)), "@AcCode", Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1))))
                         While rs.Read
                             sq = rs.Item("CommissionAcCode") & "" : camtacc = rs.Item("Flag") & "" : ctypeacc = Val(rs.Item("Code") & "")
                         End While
@@ -829,7 +829,7 @@ JUMP:
                     STR = ""
                     If InStr(Trim(CboCreditCard.Text), "`") > 0 Then
                         STR = ""
-                        RSTEMP = conset.SKDATA("Select * from BankMaster with (nolock) where BankName='" & Replace(Trim(Mid(Trim(CboCreditCard.Text), 1, InStr(Trim(CboCreditCard.Text), "`") - 1)), "'", "''") & "' and BankAcCode=" & Val(Trim(Mid(Trim(CboCreditCard.Text), InStr(Trim(CboCreditCard.Text), "`") + 1))), conset.MainCon)
+                        RSTEMP = conset.SKDATAP("Select * from BankMaster with (nolock) where BankName=@BankName and BankAcCode=@AcCode", conset.MainCon, "@BankName", Trim(Mid(Trim(CboCreditCard.Text), 1, InStr(Trim(CboCreditCard.Text), "`") - 1)), "@AcCode", Val(Trim(Mid(Trim(CboCreditCard.Text), InStr(Trim(CboCreditCard.Text), "`") + 1))))
                         Do While RSTEMP.Read
                             STR = RSTEMP("CommissionAcCode") & ""
                             OPT = RSTEMP("Flag") & ""
@@ -1034,11 +1034,10 @@ JUMP:
                 Else
                     TranDate = Format(DtpBillDate.Value, "dd/MMM/yyyy")
                 End If
-                TranDate = " and isnull(ClosedDate,'')='" & Trim(TranDate) & "' "
                 ' This repeats the slip lookup and also matches SavNo, but it does not filter on
-                ' CashPaid. The quote doubling keeps the typed SavNo inside its string literal.
-                strsql = "Select (select top 1 schemename from " & MAINDB & ".Dbo.Scheme where schemecode=D.Schemecode) SchemeName,* from " & TRANDB & ".Dbo.SavMaster D where isnull(de,'')<>'Y' and isnull(Closed,'')='Y' and isnull(OnRefNo,0)=0 and SavNo='" & Replace(Trim(TxtSavNo.Text), "'", "''") & "' and CBranch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " and CRecIssNo=" & Val(TxtSlipNo.Text) & TranDate
-                RsOrd = SKDATA(strsql, MainCon)
+                ' CashPaid.
+                strsql = "Select (select top 1 schemename from " & MAINDB & ".Dbo.Scheme where schemecode=D.Schemecode) SchemeName,* from " & TRANDB & ".Dbo.SavMaster D where isnull(de,'')<>'Y' and isnull(Closed,'')='Y' and isnull(OnRefNo,0)=0 and SavNo=@SavNo and CBranch=@Branch and CRecIssNo=@SlipNo and isnull(ClosedDate,'')=@ClosedDate "
+                RsOrd = SKDATAP(strsql, MainCon, "@SavNo", Trim(TxtSavNo.Text), "@Branch", Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), "@SlipNo", Val(TxtSlipNo.Text), "@ClosedDate", Trim(TranDate))
                 If RsOrd.Read Then
                     .Items.Add(CStr(.Items.Count + 1))
                     ' The number passed to Add is overwritten at once. The real column is one
@@ -1112,12 +1111,11 @@ JUMP:
             End If
             ' The slip must have been closed on this date. For a new bill that is the latest
             ' session date; otherwise it is the bill date.
-            TranDate = " and isnull(ClosedDate,'')='" & Trim(TranDate) & "' "
             ' CBranch is the number after the backtick in the branch text, so "Main`12" gives 12.
             ' With no backtick, InStr returns 0 and the whole text goes through Val. Only closed
             ' slips pass this filter: de and CashPaid not 'Y', and OnRefNo 0.
-            SSQL = "Select (select top 1 schemename from " & MAINDB & ".Dbo.Scheme where schemecode=D.Schemecode) SchemeName,* from " & TRANDB & ".Dbo.SavMaster D where isnull(de,'')<>'Y' and isnull(CashPaid,'')<>'Y'  and isnull(Closed,'')='Y' and isnull(OnRefNo,0)=0  and CBranch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " and CRecIssNo=" & Val(TxtSlipNo.Text) & TranDate
-            RsOrd = SKDATA(SSQL, MainCon)
+            SSQL = "Select (select top 1 schemename from " & MAINDB & ".Dbo.Scheme where schemecode=D.Schemecode) SchemeName,* from " & TRANDB & ".Dbo.SavMaster D where isnull(de,'')<>'Y' and isnull(CashPaid,'')<>'Y'  and isnull(Closed,'')='Y' and isnull(OnRefNo,0)=0  and CBranch=@Branch and CRecIssNo=@SlipNo and isnull(ClosedDate,'')=@ClosedDate "
+            RsOrd = SKDATAP(SSQL, MainCon, "@Branch", Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), "@SlipNo", Val(TxtSlipNo.Text), "@ClosedDate", Trim(TranDate))
             If RsOrd.Read Then
                 TxtSavNo.Text = Trim(RsOrd!SavNo & "")
             Else
@@ -1263,8 +1261,7 @@ JUMP:
                 ' Column 1 must hold a name and column 2 a positive code, or nothing is loaded and
                 ' the list stays open, though EntMode is already 7.
                 If Trim(.Item(.Row, 1)) <> "" And Val(.Item(.Row, 2)) > 0 Then
-                    ' Val makes the code numeric, so only a number goes into the query text.
-                    MainForm.RSS = SKDATA("select * from Customer where cuscode=" & Val(.Item(.Row, 2)), MainCon)
+                    MainForm.RSS = SKDATAP("select * from Customer where cuscode=@CusCode", MainCon, "@CusCode", Val(.Item(.Row, 2)))
                     ' With no matching customer, the fields and the open list are left as they
                     ' were.
                     If MainForm.RSS.Read = True Then

@@ -8,8 +8,8 @@ Partial Public Class FrmRepairEstimate
     ''' </summary>
     Private Sub FrmRepairEstimate_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Me.Width = 1250 : Me.Height = 600
-        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter with (nolock) where node_id='" & Replace(Trim(Node_ID), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
-        CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from cashcounter with (nolock) where isnull(Active,'')<>'N' and node_id='" & Replace(Trim(Node_ID), "'", "''") & "'", MainCon, "")
+        CboBranch = FillComboBoxP(CboBranch, "select Branch Name,BranchCode Code from Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter with (nolock) where node_id=@Node_ID and isnull(active,'')<>'N')", MainCon, "", "@Node_ID", Trim(Node_ID))
+        CboCashCounter = FillComboBoxP(CboCashCounter, "select CashCounter Name,CashcounterCode Code from cashcounter with (nolock) where isnull(Active,'')<>'N' and node_id=@Node_ID", MainCon, "", "@Node_ID", Trim(Node_ID))
         If CboBranch.Items.Count = 1 Then CboBranch.Text = CboBranch.Items.Item(0)
         SkTimer.Enabled = True
         RadioNew.PerformClick()
@@ -111,15 +111,17 @@ Partial Public Class FrmRepairEstimate
                   "(Select Sum(LessWeight) from JewelRepairSmith where isnull(de,'')<>'Y' And RecIss='R' and OrderNo=D.OrderNo and SubCode=D.SubCode and StoneLine=D.StoneLine) Lwt" &
                   " From JewelOrder D where isnull(de,'')<>'Y' and isnull(OrderNo,'') Like 'JR%' and isnull(DeliveryDate,'')='' "
             If Trim(RepairNo) = "" Then
-                Str = Str & " and TCusCode=" & Val(TxtCusCode.Text) & " "
+                Str = Str & " and TCusCode=@CusCode "
             Else
-                Str = Str & " and RecIssNo=" & Val(RepairNo) & " "
+                Str = Str & " and RecIssNo=@RepairNo "
             End If
             Str = Str & " order by RDate,RecIssNo"
             Dim Con As New SqlConnection(TranStr)
             Con.Open()
             Dim Ds As New DataSet
             Dim Da As New SqlDataAdapter(Str, Con)
+            Da.SelectCommand.Parameters.AddWithValue("@CusCode", Val(TxtCusCode.Text))
+            Da.SelectCommand.Parameters.AddWithValue("@RepairNo", Val(RepairNo))
             Da.Fill(Ds, "SKSalProduct" & Node_ID)
             Con.Close()
             .DataSource = Nothing

@@ -21,8 +21,8 @@ Partial Public Class FrmRepairSmithIssueMulty
         Else
             MsgBox("Date Session Failed") : Me.Close()
         End If
-        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Replace(Trim(Node_ID), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
-        CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id='" & Replace(Trim(Node_ID), "'", "''") & "'", MainCon, "")
+        CboBranch = FillComboBoxP(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id=@Node_ID and isnull(active,'')<>'N')", MainCon, "", "@Node_ID", Trim(Node_ID))
+        CboCashCounter = FillComboBoxP(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id=@Node_ID", MainCon, "", "@Node_ID", Trim(Node_ID))
         CboCategory = FillComboBoxNormal(CboCategory, "Select Distinct Category Name from Customer where isnull(de,'')<>'Y' and CusCode in(Select CusCode from " & TRANDB & ".Dbo.AcHeadMaster where isnull(de,'')<>'Y') Order by Name", MainCon, "")
         RadioNew.PerformClick()
     End Sub
@@ -135,12 +135,14 @@ Partial Public Class FrmRepairSmithIssueMulty
             ' The next number no repair issue of this year uses yet.
             Do
                 TxtRecIssNo.Text = Val(TxtRecIssNo.Text) + 1
-                DbRead = SKDATA("Select * from JewelRepairSmith with (nolock) where RecIssNo=" & Val(TxtRecIssNo.Text) & " and EntryPoint='REPAIR SMITH ISSUE MULTY' and YearControl='" & Replace(YearCode, "'", "''") & "'", TranCon)
+                DbRead = SKDATAP("Select * from JewelRepairSmith with (nolock) where RecIssNo=@No and EntryPoint='REPAIR SMITH ISSUE MULTY' and YearControl=@YearControl", TranCon, "@No", Val(TxtRecIssNo.Text), "@YearControl", YearCode)
                 Dim used As Boolean = DbRead.Read
                 DbRead.Close()
                 If Not used Then Exit Do
             Loop
-            SqlCmd.CommandText = "update Bcontrol set SRepIssNO=" & Val(TxtRecIssNo.Text) & ",RefNo=" & REFNO
+            SqlCmd.Parameters.AddWithValue("@RecIssNo", Val(TxtRecIssNo.Text))
+            SqlCmd.Parameters.AddWithValue("@RefNo", REFNO)
+            SqlCmd.CommandText = "update Bcontrol set SRepIssNO=@RecIssNo,RefNo=@RefNo"
             SqlCmd.ExecuteNonQuery()
 
             Dim Smith As Double = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
@@ -160,14 +162,32 @@ Partial Public Class FrmRepairSmithIssueMulty
                     SqlCmd.Parameters.AddWithValue("@CashCounterCode", Counter)
                     SqlCmd.Parameters.AddWithValue("@RDate", DtpBillDate.Value.Date)
                     SqlCmd.Parameters.AddWithValue("@Updated", Now.Date)
+                    SqlCmd.Parameters.AddWithValue("@UpTime", Now.Hour & ":" & Now.Minute & ":" & Now.Second)
+                    SqlCmd.Parameters.AddWithValue("@Smith", Smith)
+                    SqlCmd.Parameters.AddWithValue("@Weight", CDec(Format(Val(FlxGrid.Item(J, 4) & ""), "0.000")))
+                    SqlCmd.Parameters.AddWithValue("@LessWeight", CDec(Format(Val(FlxGrid.Item(J, 5) & ""), "0.000")))
+                    SqlCmd.Parameters.AddWithValue("@NetWeight", CDec(Format(Val(FlxGrid.Item(J, 6) & ""), "0.000")))
+                    SqlCmd.Parameters.AddWithValue("@Pieces", CDec(Format(Val(FlxGrid.Item(J, 3) & ""), "0.000")))
+                    SqlCmd.Parameters.AddWithValue("@ProCode", Val(FlxGrid.Item(J, 10) & ""))
+                    SqlCmd.Parameters.AddWithValue("@SubCode", Val(FlxGrid.Item(J, 11) & ""))
+                    SqlCmd.Parameters.AddWithValue("@Line", J)
+                    SqlCmd.Parameters.AddWithValue("@StoneLine", Val(FlxGrid.Item(J, 15) & ""))
+                    SqlCmd.Parameters.AddWithValue("@SalesMan", Val(SalManCod))
+                    SqlCmd.Parameters.AddWithValue("@GRate", CDec(Format(Val(ServerGRate), "0.00")))
+                    SqlCmd.Parameters.AddWithValue("@SRate", CDec(Format(Val(ServerSRate), "0.00")))
+                    SqlCmd.Parameters.AddWithValue("@RefNo", REFNO)
+                    SqlCmd.Parameters.AddWithValue("@TCusCode", cuscode)
+                    SqlCmd.Parameters.AddWithValue("@RecIssNo", Val(TxtRecIssNo.Text))
+                    SqlCmd.Parameters.AddWithValue("@Branch", Branch)
+                    SqlCmd.Parameters.AddWithValue("@UpStaff", Val(MainForm.lblUserCode.Text))
 
                     StrColumn = "CusCode,RDate,BillDate,EstDate,BillNo,OrderNo,TagNo,Home,Weight,LessWeight,NetWeight,Pieces,Wastage,Makcharge,HM,ProCode,SubCode,IntlineSet,StoneLine,SalesMan,BillType,Remarks,Rate,Categorycode,Amount,Tax,Total,Grate,Srate,Metal,RefNo,TCusCode,RecIssNo,YearControl,Node_Id,CashCounterCode,Branch,ProjectCode,upStaff,updated,uptime,edi,de,EntryPoint,DueDate,RecIss"
-                    StrInsert = Smith & ",@RDate,@RDate,@RDate,@BillNo,@OrderNo,0,''," & Format(Val(FlxGrid.Item(J, 4) & ""), "0.000") & "," & Format(Val(FlxGrid.Item(J, 5) & ""), "0.000") & "," & Format(Val(FlxGrid.Item(J, 6) & ""), "0.000") & "," & Format(Val(FlxGrid.Item(J, 3) & ""), "0.000") & ",0,0,0," & Val(FlxGrid.Item(J, 10) & "") & "," & Val(FlxGrid.Item(J, 11) & "") & "," & J & "," & Val(FlxGrid.Item(J, 15) & "") & "," & Val(SalManCod) & ",'RE',@Remarks,0,@Categorycode,0,0,0," & Format(Val(ServerGRate), "0.00") & "," & Format(Val(ServerSRate), "0.00") & ",@Metal," & REFNO & "," & cuscode & "," & Val(TxtRecIssNo.Text) & ",@YearControl,@Node_Id,@CashCounterCode," & Branch & ",4," & Val(MainForm.lblUserCode.Text) & ",@Updated,'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "','N','N','REPAIR SMITH ISSUE MULTY',@DueDate,'I'"
+                    StrInsert = "@Smith,@RDate,@RDate,@RDate,@BillNo,@OrderNo,0,'',@Weight,@LessWeight,@NetWeight,@Pieces,0,0,0,@ProCode,@SubCode,@Line,@StoneLine,@SalesMan,'RE',@Remarks,0,@Categorycode,0,0,0,@GRate,@SRate,@Metal,@RefNo,@TCusCode,@RecIssNo,@YearControl,@Node_Id,@CashCounterCode,@Branch,4,@UpStaff,@Updated,@UpTime,'N','N','REPAIR SMITH ISSUE MULTY',@DueDate,'I'"
                     SqlCmd.CommandText = "insert into JewelRepairSmith(" & StrColumn & ") values (" & StrInsert & ")"
                     SqlCmd.ExecuteNonQuery()
-                    SqlCmd.CommandText = "Update JewelOrder set Transfered='',SDueDate=@DueDate,SIDate=@RDate,SRDate=Null,SmithCode=" & Smith & _
-                                         ",SIRecIssNo=" & Val(TxtRecIssNo.Text) & ",SIRefNo=" & REFNO & ",SIYearControl=@YearControl,SICashcounter=@CashCounterCode,SINode_Id=@Node_Id,SIStaff=" & Val(MainForm.lblUserCode.Text) & _
-                                         " where OrderNo=@OrderNo and isnull(de,'')<>'Y' and Stoneline=" & Val(FlxGrid.Item(J, 15) & "") & " and isnull(SRDate,'')<>'' "
+                    SqlCmd.CommandText = "Update JewelOrder set Transfered='',SDueDate=@DueDate,SIDate=@RDate,SRDate=Null,SmithCode=@Smith" & _
+                                         ",SIRecIssNo=@RecIssNo,SIRefNo=@RefNo,SIYearControl=@YearControl,SICashcounter=@CashCounterCode,SINode_Id=@Node_Id,SIStaff=@UpStaff" & _
+                                         " where OrderNo=@OrderNo and isnull(de,'')<>'Y' and Stoneline=@StoneLine and isnull(SRDate,'')<>'' "
                     SqlCmd.ExecuteNonQuery()
                 End If
             Next

@@ -9,8 +9,8 @@ Partial Public Class FrmRepairSmithReceipt
     Private Sub FrmRepairSmithReceipt_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Me.Width = 1250 : Me.Height = 600
         SkTimer.Enabled = True
-        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Replace(Trim(Node_ID), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
-        CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id='" & Replace(Trim(Node_ID), "'", "''") & "'", MainCon, "")
+        CboBranch = FillComboBoxP(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id=@Node_ID and isnull(active,'')<>'N')", MainCon, "", "@Node_ID", Trim(Node_ID))
+        CboCashCounter = FillComboBoxP(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id=@Node_ID", MainCon, "", "@Node_ID", Trim(Node_ID))
         CboCategory = FillComboBoxNormal(CboCategory, "Select Distinct Category Name from Customer where isnull(de,'')<>'Y' and CusCode in(Select CusCode from " & TRANDB & ".Dbo.AcHeadMaster where isnull(de,'')<>'Y') Order by Name", MainCon, "")
         RadioNew.PerformClick()
     End Sub
@@ -129,19 +129,30 @@ Partial Public Class FrmRepairSmithReceipt
             SqlCmd.Transaction = trans
             Do
                 TxtRecIssNo.Text = Val(TxtRecIssNo.Text) + 1
-                DbRead = SKDATA("Select * from JewelRepairSmith with (nolock) where RecIssNo=" & Val(TxtRecIssNo.Text) & " and EntryPoint='REPAIR SMITH RECEIPT' and YearControl='" & Replace(YearCode, "'", "''") & "'", TranCon)
+                DbRead = SKDATAP("Select * from JewelRepairSmith with (nolock) where RecIssNo=@No and EntryPoint='REPAIR SMITH RECEIPT' and YearControl=@YearControl", TranCon, "@No", Val(TxtRecIssNo.Text), "@YearControl", YearCode)
                 Dim used As Boolean = DbRead.Read
                 DbRead.Close()
                 If Not used Then Exit Do
             Loop
-            SqlCmd.CommandText = "update Bcontrol set SRepRecNO=" & Val(TxtRecIssNo.Text) & ",RefNo=" & REFNO
+            SqlCmd.Parameters.AddWithValue("@RecIssNo", Val(TxtRecIssNo.Text))
+            SqlCmd.Parameters.AddWithValue("@RefNo", REFNO)
+            SqlCmd.CommandText = "update Bcontrol set SRepRecNO=@RecIssNo,RefNo=@RefNo"
             SqlCmd.ExecuteNonQuery()
 
             Dim Smith As Double = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
             Dim Branch As Double = Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))
             Dim Counter As String = Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1))
             Dim TotAmount, TotPure, TotWeight As Double
-            Dim Common As String = ",@BillNo,@YearControl,@Node_Id,@CashCounterCode,@RDate," & REFNO & "," & Val(TxtRecIssNo.Text) & "," & Branch & "," & Smith & ",4," & Val(MainForm.lblUserCode.Text) & ",@Updated,'" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "','N','N','REPAIR SMITH RECEIPT','R'"
+            Dim Common As String = ",@BillNo,@YearControl,@Node_Id,@CashCounterCode,@RDate,@RefNo,@RecIssNo,@Branch,@Smith,4,@UpStaff,@Updated,@UpTime,'N','N','REPAIR SMITH RECEIPT','R'"
+            SqlCmd.Parameters.AddWithValue("@Branch", Branch)
+            SqlCmd.Parameters.AddWithValue("@Smith", Smith)
+            SqlCmd.Parameters.AddWithValue("@UpStaff", Val(MainForm.lblUserCode.Text))
+            SqlCmd.Parameters.AddWithValue("@UpTime", Now.Hour & ":" & Now.Minute & ":" & Now.Second)
+            SqlCmd.Parameters.AddWithValue("@SalesMan", Val(SalManCod))
+            ' A line's numbers, set for each line.
+            For Each P As String In {"@StoneLine", "@Line", "@ProCode", "@SubCode", "@Pieces", "@Weight", "@LessWeight", "@NetWeight", "@Wastage", "@AddWt", "@Making", "@Charge", "@Rate", "@Amount", "@Purity"}
+                SqlCmd.Parameters.AddWithValue(P, 0.0)
+            Next
             Dim CommonCols As String = ",BillNo,YearControl,Node_Id,CashCounterCode,RDate,RefNo,RecIssNo,Branch,CusCode,ProjectCode,upStaff,updated,uptime,edi,de,EntryPoint,RecIss"
             SqlCmd.Parameters.AddWithValue("@BillNo", "RR" & Counter & Val(TxtRecIssNo.Text) & "-" & YearCode & Branch)
             SqlCmd.Parameters.AddWithValue("@YearControl", YearCode & "")
@@ -166,19 +177,35 @@ Partial Public Class FrmRepairSmithReceipt
                     TotAmount += Amount : TotPure += PureWt : TotWeight += Val(FlxGrid.Item(J, 6) & "")
 
                     StrColumn = "OrderNo,StoneLine,IntlineSet,ProCode,SubCode,Metal,Categorycode,Remarks,Pieces,Weight,LessWeight,NetWeight,Wastage,TagGrsWeight,MakCharge,Others,Rate,Amount,Total,Purity,SalesMan,BillType,DueDate,BillDate" & CommonCols
-                    StrInsert = "@OrderNo," & Val(FlxGrid.Item(J, 15) & "") & "," & J & "," & Val(FlxGrid.Item(J, 10) & "") & "," & Val(FlxGrid.Item(J, 11) & "") & ",@Metal,@Categorycode,@Remarks," & _
-                                Format(Val(FlxGrid.Item(J, 3) & ""), "0.000") & "," & Format(Val(FlxGrid.Item(J, 4) & ""), "0.000") & "," & Format(Val(FlxGrid.Item(J, 5) & ""), "0.000") & "," & Format(Val(FlxGrid.Item(J, 6) & ""), "0.000") & "," & _
-                                Format(Wastage, "0.000") & "," & Format(AddWt, "0.000") & "," & Format(Making, "0.00") & "," & Format(Charge, "0.00") & "," & Format(Rate, "0.00") & "," & Format(Amount, "0.00") & "," & Format(Amount, "0.00") & "," & Format(Purity, "0.000") & "," & _
-                                Val(SalManCod) & ",'RE',@RDate,@RDate" & Common
+                    SqlCmd.Parameters("@StoneLine").Value = Val(FlxGrid.Item(J, 15) & "")
+                    SqlCmd.Parameters("@Line").Value = J
+                    SqlCmd.Parameters("@ProCode").Value = Val(FlxGrid.Item(J, 10) & "")
+                    SqlCmd.Parameters("@SubCode").Value = Val(FlxGrid.Item(J, 11) & "")
+                    SqlCmd.Parameters("@Pieces").Value = CDec(Format(Val(FlxGrid.Item(J, 3) & ""), "0.000"))
+                    SqlCmd.Parameters("@Weight").Value = CDec(Format(Val(FlxGrid.Item(J, 4) & ""), "0.000"))
+                    SqlCmd.Parameters("@LessWeight").Value = CDec(Format(Val(FlxGrid.Item(J, 5) & ""), "0.000"))
+                    SqlCmd.Parameters("@NetWeight").Value = CDec(Format(Val(FlxGrid.Item(J, 6) & ""), "0.000"))
+                    SqlCmd.Parameters("@Wastage").Value = CDec(Format(Wastage, "0.000"))
+                    SqlCmd.Parameters("@AddWt").Value = CDec(Format(AddWt, "0.000"))
+                    SqlCmd.Parameters("@Making").Value = CDec(Format(Making, "0.00"))
+                    SqlCmd.Parameters("@Charge").Value = CDec(Format(Charge, "0.00"))
+                    SqlCmd.Parameters("@Rate").Value = CDec(Format(Rate, "0.00"))
+                    SqlCmd.Parameters("@Amount").Value = CDec(Format(Amount, "0.00"))
+                    SqlCmd.Parameters("@Purity").Value = CDec(Format(Purity, "0.000"))
+                    StrInsert = "@OrderNo,@StoneLine,@Line,@ProCode,@SubCode,@Metal,@Categorycode,@Remarks,@Pieces,@Weight,@LessWeight,@NetWeight," & _
+                                "@Wastage,@AddWt,@Making,@Charge,@Rate,@Amount,@Amount,@Purity,@SalesMan,'RE',@RDate,@RDate" & Common
                     SqlCmd.CommandText = "insert into JewelRepairSmith(" & StrColumn & ") values (" & StrInsert & ")"
                     SqlCmd.ExecuteNonQuery()
-                    SqlCmd.CommandText = "Update JewelOrder set Transfered='',SRDate=@RDate,SRRecIssNo=" & Val(TxtRecIssNo.Text) & ",SRRefNo=" & REFNO & ",SRYearControl=@YearControl," & _
-                                         "TagGrsWeight=" & Format(Val(FlxGrid.Item(J, 6) & ""), "0.000") & ",TagNetWeight=" & Format(AddWt, "0.000") & ",Wastage=" & Format(Wastage, "0.000") & ",PC=" & Format(Making, "0.00") & ",Amount=" & Format(Charge, "0.00") & _
-                                         " where OrderNo=@OrderNo and isnull(de,'')<>'Y' and Stoneline=" & Val(FlxGrid.Item(J, 15) & "") & " and isnull(SRDate,'')='' "
+                    SqlCmd.CommandText = "Update JewelOrder set Transfered='',SRDate=@RDate,SRRecIssNo=@RecIssNo,SRRefNo=@RefNo,SRYearControl=@YearControl," & _
+                                         "TagGrsWeight=@NetWeight,TagNetWeight=@AddWt,Wastage=@Wastage,PC=@Making,Amount=@Charge" & _
+                                         " where OrderNo=@OrderNo and isnull(de,'')<>'Y' and Stoneline=@StoneLine and isnull(SRDate,'')='' "
                     SqlCmd.ExecuteNonQuery()
                 End If
             Next
-            SqlCmd.CommandText = "insert into DPurchase(Amount,PureWeight,Weight,ConvertString,flag,BillType" & CommonCols & ") values (" & Format(TotAmount, "0.00") & "," & Format(TotPure, "0.000") & "," & Format(TotWeight, "0.000") & ",'WC','RS','RE'" & Common & ")"
+            SqlCmd.Parameters.AddWithValue("@TotAmount", CDec(Format(TotAmount, "0.00")))
+            SqlCmd.Parameters.AddWithValue("@TotPure", CDec(Format(TotPure, "0.000")))
+            SqlCmd.Parameters.AddWithValue("@TotWeight", CDec(Format(TotWeight, "0.000")))
+            SqlCmd.CommandText = "insert into DPurchase(Amount,PureWeight,Weight,ConvertString,flag,BillType" & CommonCols & ") values (@TotAmount,@TotPure,@TotWeight,'WC','RS','RE'" & Common & ")"
             SqlCmd.ExecuteNonQuery()
             trans.Commit()
         Catch ex As Exception

@@ -29,6 +29,19 @@ ER1:
         Return FillRows(combo, SKDATAP(Sql, Con, NameValues), DEFAULTNAME, False, StringValue)
     End Function
 
+    ''' <summary>
+    ''' A comma-separated list of codes (a setting's text) for an IN list: each code (through Val)
+    ''' goes into NameValues as @Prefix0, @Prefix1, ..., and their names come back, comma-separated.
+    ''' </summary>
+    Public Function SKInList(ByVal Codes As String, ByVal Prefix As String, ByVal NameValues As List(Of Object)) As String
+        Dim Names As New List(Of String)
+        For Each C As String In Split(Codes, ",")
+            Names.Add("@" & Prefix & Names.Count)
+            NameValues.AddRange({Names(Names.Count - 1), Val(C)})
+        Next
+        Return Join(Names.ToArray, ",")
+    End Function
+
     ' The rows' Name and Code into the combo, as FillComboBox (Padded) and FillComboBox1 put them.
     Private Function FillRows(ByVal combo As ComboBox, ByVal Rd As SqlDataReader, ByVal DEFAULTNAME As String, ByVal Padded As Boolean, ByVal StringValue As Integer) As ComboBox
         With combo
