@@ -21,7 +21,7 @@ Partial Public Class FrmEstimate
         DiscFlag = ""
         DiscVal = 0
         Dim dr As SqlDataReader
-        dr = SKDATAP("select * from DiscMaster where isnull(de,'')<>'Y' and isnull(Branch,0)=@Branch and @NetWt between fromweight and ToWeight and Subcode=@SubCode ", MainCon, "@Branch", Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), "@NetWt", CDec(Format(Val(TxtNetWt.Text), "0.000")), "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
+        dr = SKReader("select * from DiscMaster where isnull(de,'')<>'Y' and isnull(Branch,0)=@Branch and @NetWt between fromweight and ToWeight and Subcode=@SubCode ", MainCon, "@Branch", Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), "@NetWt", CDec(Format(Val(TxtNetWt.Text), "0.000")), "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
         If dr.Read Then
             DiscFlag = UCase(Trim(dr("DiscFlag") & ""))
             DiscVal = Format(Val(dr("Discount")), "0.000")
@@ -51,7 +51,7 @@ Partial Public Class FrmEstimate
             If Val(FixCusCode) = 0 Then MsgBox("Create First this Head " & "FIXWASTAGE" & " in AcHeadMaster ") : Exit Sub
             ' The sub code is the number after the backtick in the combo text, so "RING`12" gives
             ' 12. Without a backtick, InStr gives 0 and Val reads the whole text.
-            rsWast = SKDATAP("Select * from SubProduct with (nolock) where SubCode=@SubCode and isnull(Taged,'')<>'N'", MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
+            rsWast = SKReader("Select * from SubProduct with (nolock) where SubCode=@SubCode and isnull(Taged,'')<>'N'", MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
             If rsWast.Read = True Then
                 ' For these company codes, an item with a tag number keeps its existing charges
                 ' and skips the fixed-rule lookup.
@@ -64,10 +64,10 @@ Partial Public Class FrmEstimate
                 ' The net weight goes in with three decimals, so 5.2 becomes 5.200. BETWEEN
                 ' includes both the from and to weights.
                 SqlStr = "select * from HmMcWastage where isnull(de,'')<>'Y' and cuscode=@CusCode and @NetWt between fromweight and ToWeight and subcode=@SubCode "
-                rsWast = SKDATAP(SqlStr, MainCon, "@CusCode", Val(FixCusCode), "@NetWt", CDec(Format(Val(TxtNetWt.Text), "0.000")), "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
+                rsWast = SKReader(SqlStr, MainCon, "@CusCode", Val(FixCusCode), "@NetWt", CDec(Format(Val(TxtNetWt.Text), "0.000")), "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
             Else
                 SqlStr = "select * from HmMcWastage where isnull(de,'')<>'Y' and cuscode=@CusCode and @NetWt between fromweight and ToWeight and Procode=@ProCode "
-                rsWast = SKDATAP(SqlStr, MainCon, "@CusCode", Val(FixCusCode), "@NetWt", CDec(Format(Val(TxtNetWt.Text), "0.000")), "@ProCode", Val(ProCode))
+                rsWast = SKReader(SqlStr, MainCon, "@CusCode", Val(FixCusCode), "@NetWt", CDec(Format(Val(TxtNetWt.Text), "0.000")), "@ProCode", Val(ProCode))
             End If
 
             ' Everything is cleared and hidden first so values from the last item never show
@@ -200,7 +200,7 @@ Partial Public Class FrmEstimate
         ' The operator short name comes from MAINDB. A null SalesMan is matched as code 0. Sales
         ' rows are read through TranCon, while the product masters are read through MainCon.
         str = "Select (Select top 1 Oper_ShName from " & MAINDB & ".dbo.Operator with (nolock) where Oper_Code=isnull(D.SalesMan,0)) OperShName,* from Sales D where Rno=@Rno"
-        MRd = SKDATAP(str, TranCon, "@Rno", Val(MsfSRDetails.Item(MsfSRDetails.Row, "Rno") & ""))
+        MRd = SKReader(str, TranCon, "@Rno", Val(MsfSRDetails.Item(MsfSRDetails.Row, "Rno") & ""))
         ' When no Sales row exists, the grid is left alone and strBillNo stays empty, so the
         ' SalesStone lookup further down supplies the bill keys.
         If MRd.Read Then
@@ -213,7 +213,7 @@ Partial Public Class FrmEstimate
 
             ' The product is found through the sale's SubCode, because the Sales row is read here
             ' only for SubCode and not for a product code.
-            CboProName = FillComboBox1P(CboProName, "Select ProName Name,ProCode Code from Product with (nolock) where ProCode=(select top 1 ProCode from SubProduct with (nolock) where SubCode=@SubCode)", MainCon, "", 1, "@SubCode", Val(MRd("SubCode") & ""))
+            CboProName = SKFillCombo1(CboProName, "Select ProName Name,ProCode Code from Product with (nolock) where ProCode=(select top 1 ProCode from SubProduct with (nolock) where SubCode=@SubCode)", MainCon, "", 1, "@SubCode", Val(MRd("SubCode") & ""))
             If CboProName.Items.Count > 0 Then
                 CboProName.Text = CboProName.Items(0)
             Else
@@ -223,7 +223,7 @@ Partial Public Class FrmEstimate
                 Exit Sub
             End If
 
-            CboSubProName = FillComboBox1P(CboSubProName, "Select SubProName Name,SubCode Code from SubProduct with (nolock) where SubCode=@SubCode", MainCon, "", 1, "@SubCode", Val(MRd("SubCode") & ""))
+            CboSubProName = SKFillCombo1(CboSubProName, "Select SubProName Name,SubCode Code from SubProduct with (nolock) where SubCode=@SubCode", MainCon, "", 1, "@SubCode", Val(MRd("SubCode") & ""))
             If CboSubProName.Items.Count > 0 Then
                 CboSubProName.Text = CboSubProName.Items(0)
             Else
@@ -241,7 +241,7 @@ Partial Public Class FrmEstimate
             ' example, "RING`12" has its backtick at position 5, so Mid from 6 gives "12" and Val
             ' gives 12.
             str = "Select * from Category with (nolock) where Categorycode=(Select Category from Product with (nolock) where Procode=@ProCode)"
-            ros = SKDATAP(str, MainCon, "@ProCode", Val(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
+            ros = SKReader(str, MainCon, "@ProCode", Val(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
             If ros.Read Then
                 ' The type is set just before the branch, so the SalReturnCode and SalRetTaxCode
                 ' pair is the one read on this path.
@@ -390,7 +390,7 @@ Partial Public Class FrmEstimate
                 .Item(.Row, 41) = Format(Val(MRd("SRate") & ""), "0.00")
 
                 str = "Select * from Product with (nolock) where Procode=@ProCode"
-                ros = SKDATAP(str, MainCon, "@ProCode", Val(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
+                ros = SKReader(str, MainCon, "@ProCode", Val(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
                 If ros.Read Then
                     ' When Metal is null the column gets "T". If no Product row is found, column
                     ' 42 is not written at all.
@@ -454,7 +454,7 @@ Partial Public Class FrmEstimate
             str = "select * from SubProduct with (nolock) where SubCode=@SubCode"
             ' MRd now points at the SubProduct reader, so no Sales fields can be read after this
             ' line.
-            MRd = SKDATAP(str, MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
+            MRd = SKReader(str, MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
             If MRd.Read Then
                 MsfSR.Item(MsfSR.Row, 80) = Trim(MRd("SubShName") & "")
             End If
@@ -467,7 +467,7 @@ Partial Public Class FrmEstimate
         ' SalesStone row with the same Rno.
         If Trim(strBillNo) = "" Then
             str = "Select * from SalesStone where Rno=@Rno"
-            MRd = SKDATAP(str, TranCon, "@Rno", Val(MsfSRDetails.Item(MsfSRDetails.Row, "Rno") & ""))
+            MRd = SKReader(str, TranCon, "@Rno", Val(MsfSRDetails.Item(MsfSRDetails.Row, "Rno") & ""))
             If MRd.Read Then
                 strBillNo = MRd("BillNo") & ""
                 strBillDate = Format(MRd("RDate"), "dd/MMM/yyyy")
@@ -484,7 +484,7 @@ Partial Public Class FrmEstimate
                     "E.* from SalesStone E inner join " & MAINDB & ".dbo.Product P on P.Procode=E.StoneProCode " & _
                     "where BillNo=@BillNo  and isnull(RefNo,0)=@RefNo and " & _
                     "RDate=@RDate  and RecIss='I' and isnull(StoneLine,0)=@StoneLine  and isnull(de,'')<>'Y' "
-            ros = SKDATAP(str, TranCon, "@BillNo", strBillNo, "@RefNo", Val(dblSRefNo), "@RDate", strBillDate, "@StoneLine", Val(iStoneLine))
+            ros = SKReader(str, TranCon, "@BillNo", strBillNo, "@RefNo", Val(dblSRefNo), "@RDate", strBillDate, "@StoneLine", Val(iStoneLine))
             ' r counts the stone rows added to the list.
             r = 0
             While ros.Read
@@ -686,7 +686,7 @@ Partial Public Class FrmEstimate
 
             ' The size list is filled with the code in column 17, and the first entry is selected
             ' when there is one.
-            CboSize = conset.FillComboBox1P(CboSize, "Select SizeName Name,SizeCode Code from SizeMaster with (nolock) where SizeCode=@SizeCode", conset.MainCon, "", 1, "@SizeCode", Val(.Item(.Row, 17) & ""))
+            CboSize = conset.SKFillCombo1(CboSize, "Select SizeName Name,SizeCode Code from SizeMaster with (nolock) where SizeCode=@SizeCode", conset.MainCon, "", 1, "@SizeCode", Val(.Item(.Row, 17) & ""))
             If CboSize.Items.Count > 0 Then CboSize.Text = CboSize.Items.Item(0)
 
             ' Copy wastage grid column 2 into the bill row before reading the row back into the
@@ -816,7 +816,7 @@ Partial Public Class FrmEstimate
             ' Takes the number after the first backtick in the sub product text. With no backtick,
             ' InStr returns 0 and the whole text is used.
             SqlStr = SqlStr & " from SubProduct D with (nolock) where subcode =@SubCode"
-            RsCategory = conset.SKDATAP(SqlStr, conset.MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
+            RsCategory = conset.SKReader(SqlStr, conset.MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
             ' Reset before the read so a sub product with no row leaves zero or empty codes rather
             ' than those of the line loaded before. Tax is not reset, so it keeps the column 37
             ' value when no row is found or Tax is null.
@@ -1103,14 +1103,14 @@ Partial Public Class FrmEstimate
                     ' The sub-product code is the number after the first backtick in column 11.
                     ' With no backtick, InStr returns 0 and the whole text is read. Text that is
                     ' not numeric gives Val 0.
-                    CboSubProName = conset.FillComboBox1P(CboSubProName, "Select SubProName Name ,SubCode Code from Subproduct where SubCode=@SubCode", conset.MainCon, "", 1, "@SubCode", Val(Val(Mid(Trim(.Item(.Row, 11) & ""), InStr(Trim(.Item(.Row, 11) & ""), "`") + 1))))
+                    CboSubProName = conset.SKFillCombo1(CboSubProName, "Select SubProName Name ,SubCode Code from Subproduct where SubCode=@SubCode", conset.MainCon, "", 1, "@SubCode", Val(Val(Mid(Trim(.Item(.Row, 11) & ""), InStr(Trim(.Item(.Row, 11) & ""), "`") + 1))))
                     If CboSubProName.Items.Count > 0 Then
                         CboSubProName.Text = CboSubProName.Items(0)
                         .Item(.Row, 11) = CboSubProName.Text
                     Else
                         MsgBox("Invalid Product") : Exit Sub
                     End If
-                    CboProName = conset.FillComboBox1P(CboProName, "Select ProName Name ,ProCode Code from Product where Procode=(select top 1 ProCode from Subproduct where SubCode=@SubCode)", conset.MainCon, "", 1, "@SubCode", Val(Val(Mid(Trim(.Item(.Row, 11) & ""), InStr(Trim(.Item(.Row, 11) & ""), "`") + 1))))
+                    CboProName = conset.SKFillCombo1(CboProName, "Select ProName Name ,ProCode Code from Product where Procode=(select top 1 ProCode from Subproduct where SubCode=@SubCode)", conset.MainCon, "", 1, "@SubCode", Val(Val(Mid(Trim(.Item(.Row, 11) & ""), InStr(Trim(.Item(.Row, 11) & ""), "`") + 1))))
                     If CboProName.Items.Count > 0 Then
                         CboProName.Text = CboProName.Items(0)
                         .Item(.Row, 10) = CboProName.Text
@@ -1330,7 +1330,7 @@ NextRemoveAt:
             .Rows.Count = 1
             For I = 0 To LstChit.Items.Count - 1
                 Dim SavWt As Double = 0, WasPer As Double = 0
-                Dim Rs As SqlDataReader = SKDATAP("Select * from SavMaster where SavNo=@SavNo and isnull(de,'')<>'Y'", TranCon, "@SavNo", Trim(LstChit.Items(I).SubItems(1).Text))
+                Dim Rs As SqlDataReader = SKReader("Select * from SavMaster where SavNo=@SavNo and isnull(de,'')<>'Y'", TranCon, "@SavNo", Trim(LstChit.Items(I).SubItems(1).Text))
                 If Rs.Read Then
                     SavWt = Val(Rs("CWeight") & "")
                     WasPer = Val(Rs("CWasPer") & "")
@@ -1440,8 +1440,8 @@ NextRemoveAt:
             .Items.Add("CASH")
             .Items.Add("EXCHANGE")
         End With
-        CboBranch = FillComboBoxP(CboBranch, "select Branch Name,BranchCode Code from Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter with (nolock) where node_id=@Node_ID and isnull(Active,'')<>'N')", MainCon, "", "@Node_ID", Trim(Node_ID))
-        CboCashCounter = FillComboBoxP(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter with (nolock) where isnull(Active,'')<>'N' and node_id=@Node_ID", MainCon, "", "@Node_ID", Trim(Node_ID))
+        CboBranch = SKFillCombo(CboBranch, "select Branch Name,BranchCode Code from Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter with (nolock) where node_id=@Node_ID and isnull(Active,'')<>'N')", MainCon, "", "@Node_ID", Trim(Node_ID))
+        CboCashCounter = SKFillCombo(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter with (nolock) where isnull(Active,'')<>'N' and node_id=@Node_ID", MainCon, "", "@Node_ID", Trim(Node_ID))
         With CboSettings
             .Items.Clear()
             .Items.Add("NONE")
@@ -1611,7 +1611,7 @@ NextRemoveAt:
     Private Sub TxtStaffName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtStaffName.KeyDown
         If e.KeyCode = Keys.Enter Then
             If Trim(TxtStaffName.Text) <> "" Then
-                Dim DRStaff As SqlDataReader = SKDATAP("Select * from Operator with (nolock) where Oper_ShName=@ShName and isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y'", MainCon, "@ShName", Trim(TxtStaffName.Text))
+                Dim DRStaff As SqlDataReader = SKReader("Select * from Operator with (nolock) where Oper_ShName=@ShName and isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y'", MainCon, "@ShName", Trim(TxtStaffName.Text))
                 Dim Found As Boolean = DRStaff.Read
                 DRStaff.Close()
                 If Not Found Then MsgBox("Invalid Staff Name Kindly Check") : Exit Sub

@@ -7,8 +7,8 @@ Public Class FrmOrderAdvance
     Dim OrderNo As String = "", CusCode As Double = 0
 
     Private Sub FrmOrderAdvance_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        CboBranch = FillComboBoxP(CboBranch, "select Branch Name,BranchCode Code from Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter with (nolock) where node_id=@Node_ID and isnull(active,'')<>'N')", MainCon, "", "@Node_ID", Trim(Node_ID))
-        CboCashCounter = FillComboBoxP(CboCashCounter, "select CashCounter Name,CashcounterCode Code from cashcounter with (nolock) where isnull(Active,'')<>'N' and node_id=@Node_ID", MainCon, "", "@Node_ID", Trim(Node_ID))
+        CboBranch = SKFillCombo(CboBranch, "select Branch Name,BranchCode Code from Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter with (nolock) where node_id=@Node_ID and isnull(active,'')<>'N')", MainCon, "", "@Node_ID", Trim(Node_ID))
+        CboCashCounter = SKFillCombo(CboCashCounter, "select CashCounter Name,CashcounterCode Code from cashcounter with (nolock) where isnull(Active,'')<>'N' and node_id=@Node_ID", MainCon, "", "@Node_ID", Trim(Node_ID))
         If CboBranch.Items.Count = 1 Then CboBranch.Text = CboBranch.Items(0)
         If CboCashCounter.Items.Count = 1 Then CboCashCounter.Text = CboCashCounter.Items(0)
         Dim Rs As SqlDataReader = SKDATA("Select Max(CurDate) Dates from DateSession where ProjectCode=4", TranCon)

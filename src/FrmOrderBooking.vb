@@ -8,8 +8,8 @@ Public Class FrmOrderBooking
     Dim EntMode As Integer, DateValid As Boolean
 
     Private Sub FrmOrderBooking_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        CboBranch = FillComboBoxP(CboBranch, "select Branch Name,BranchCode Code from Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter with (nolock) where node_id=@Node_ID and isnull(active,'')<>'N')", MainCon, "", "@Node_ID", Trim(Node_ID))
-        CboCashCounter = FillComboBoxP(CboCashCounter, "select CashCounter Name,CashcounterCode Code from cashcounter with (nolock) where isnull(Active,'')<>'N' and node_id=@Node_ID", MainCon, "", "@Node_ID", Trim(Node_ID))
+        CboBranch = SKFillCombo(CboBranch, "select Branch Name,BranchCode Code from Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter with (nolock) where node_id=@Node_ID and isnull(active,'')<>'N')", MainCon, "", "@Node_ID", Trim(Node_ID))
+        CboCashCounter = SKFillCombo(CboCashCounter, "select CashCounter Name,CashcounterCode Code from cashcounter with (nolock) where isnull(Active,'')<>'N' and node_id=@Node_ID", MainCon, "", "@Node_ID", Trim(Node_ID))
         CboSASubName = FillComboBox(CboSASubName, "select SubProName Name,SubCode Code from SubProduct with (nolock) where isnull(Active,'')<>'N' order by SubProName", MainCon, "")
         If CboBranch.Items.Count = 1 Then CboBranch.Text = CboBranch.Items(0)
         If CboCashCounter.Items.Count = 1 Then CboCashCounter.Text = CboCashCounter.Items(0)
@@ -125,7 +125,7 @@ Public Class FrmOrderBooking
         If Val(TxtAdvance.Text) > 0 And CashCode = 0 Then MsgBox("Please Set CASHCODE in ParamControl") : Exit Sub
         Dim SalManCod As Double = 0
         If Trim(TxtStaffName.Text) <> "" Then
-            Dim Rs As SqlDataReader = SKDATAP("Select * from Operator where Oper_ShName=@ShName and isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y'", MainCon, "@ShName", Trim(TxtStaffName.Text))
+            Dim Rs As SqlDataReader = SKReader("Select * from Operator where Oper_ShName=@ShName and isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y'", MainCon, "@ShName", Trim(TxtStaffName.Text))
             If Rs.Read Then SalManCod = Val(Rs("Oper_Code") & "") Else Rs.Close() : MsgBox("Invalid Staff Name Kindly Check") : Exit Sub
             Rs.Close()
         End If

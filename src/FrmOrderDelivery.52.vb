@@ -72,7 +72,7 @@ Partial Public Class FrmOrderDelivery
         ' amount.
         TxtRateId.Text = Val(MsfSA(MsfSA.Row, 14))
 61:      TxtSalManCodeS.Text = Trim(MsfSA.Item(MsfSA.Row, 16) & "")
-62:      CboSize = conset.FillComboBox1P(CboSize, "Select SizeName Name,SizeCode Code from SizeMaster with (nolock) where SizeCode=@SizeCode", MainCon, "", 1, "@SizeCode", Val(MsfSA.Item(MsfSA.Row, 17) & ""))
+62:      CboSize = conset.SKFillCombo1(CboSize, "Select SizeName Name,SizeCode Code from SizeMaster with (nolock) where SizeCode=@SizeCode", MainCon, "", 1, "@SizeCode", Val(MsfSA.Item(MsfSA.Row, 17) & ""))
 63:      If CboSize.Items.Count > 0 Then CboSize.Text = CboSize.Items(0)
 64:      TxtMCfix.Text = Val(MsfSA.Item(MsfSA.Row, 18) & "")
 65:      TxtMCgm.Text = Val(MsfSA.Item(MsfSA.Row, 19) & "")
@@ -186,7 +186,7 @@ Partial Public Class FrmOrderDelivery
         ' The sub-product code is the number after the backtick in the combo text. For example,
         ' "RING`12" gives 12. Without a backtick the whole text goes to Val, which gives 0 unless
         ' the text starts with digits.
-        RsCategory = SKDATAP("select top 1 Procode from SubProduct D with (nolock) where subcode =@SubCode", MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
+        RsCategory = SKReader("select top 1 Procode from SubProduct D with (nolock) where subcode =@SubCode", MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
 
         If RsCategory.Read = True Then
             ProCode = Val(RsCategory("Procode") & "")
@@ -214,7 +214,7 @@ Partial Public Class FrmOrderDelivery
         StrSql = StrSql & "(Select top 1 ProductGroupCode from Product with (nolock) where Procode=D.ProCode))))Purity,"
         StrSql = StrSql & "(Select top 1 Category from Product with (nolock) where ProCode=D.ProCode) Category,(Select top 1 Tax from Category with (nolock) where CategoryCode=(Select top 1 Category from Product with (nolock) where ProCode=D.ProCode)) Tax,ProCode "
         StrSql = StrSql & " from SubProduct D with (nolock) where subcode =@SubCode"
-        RsCategory = SKDATAP(StrSql, MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
+        RsCategory = SKReader(StrSql, MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
 
         If RsCategory.Read = True Then
             If RsCategory("metalcode") IsNot DBNull.Value Then MetalCode = RsCategory("metalcode")
@@ -473,7 +473,7 @@ Partial Public Class FrmOrderDelivery
             If Trim(TxtSalManCodeP.Text) = "" Or Trim(TxtSalManCodeP.Text) = "0" Then
             Else
                 ' Only operators not flagged 'Y' in DE or RETD match.
-                Rs = SKDATAP("SELECT * FROM Operator with (nolock) where OPER_SHNAME=@ShName AND ISNULL(DE,'')<>'Y' AND ISNULL(RETD,'')<>'Y' ", MainCon, "@ShName", Trim(TxtSalManCodeP.Text))
+                Rs = SKReader("SELECT * FROM Operator with (nolock) where OPER_SHNAME=@ShName AND ISNULL(DE,'')<>'Y' AND ISNULL(RETD,'')<>'Y' ", MainCon, "@ShName", Trim(TxtSalManCodeP.Text))
                 If Rs.Read = False Then
                     MsgBox("INVALID SALESMAN")
                     ' On an unknown code the caret stays on this row and nothing is recalculated.

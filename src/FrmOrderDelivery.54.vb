@@ -20,7 +20,7 @@ Partial Public Class FrmOrderDelivery
         If Trim(CboMethod.Text) <> "" And Visible Then
             StockCode = 0
             CboStockType.Text = Trim(MsfPU.Item(MsfPU.Row, 1) & "")
-            Rs = SKDATAP("select * from StockType with (nolock) where stocktype=@StockType", MainCon, "@StockType", Trim(CboStockType.Text))
+            Rs = SKReader("select * from StockType with (nolock) where stocktype=@StockType", MainCon, "@StockType", Trim(CboStockType.Text))
             If Rs.Read Then
                 StockCode = Val(Rs!StockTypeCode & "")
             End If

@@ -589,7 +589,7 @@ ErrHand:
         ' The operator short name comes from MAINDB. A null SalesMan is matched as code 0. Sales
         ' rows are read through TranCon, while the product masters are read through MainCon.
         str = "Select (Select top 1 Oper_ShName from " & MAINDB & ".dbo.Operator with (nolock) where Oper_Code=isnull(D.SalesMan,0)) OperShName,* from EstSales D where Rno=@Rno"
-        MRd = SKDATAP(str, TranCon, "@Rno", Val(MsfSRDetails.Item(MsfSRDetails.Row, "Rno") & ""))
+        MRd = SKReader(str, TranCon, "@Rno", Val(MsfSRDetails.Item(MsfSRDetails.Row, "Rno") & ""))
         ' When no Sales row exists, the grid is left alone and strBillNo stays empty, so the
         ' SalesStone lookup further down supplies the bill keys.
         If MRd.Read Then
@@ -602,7 +602,7 @@ ErrHand:
 
             ' The product is found through the sale's SubCode, because the Sales row is read here
             ' only for SubCode and not for a product code.
-            CboProName = FillComboBox1P(CboProName, "Select ProName Name,ProCode Code from Product with (nolock) where ProCode=(select top 1 ProCode from SubProduct with (nolock) where SubCode=@SubCode)", MainCon, "", 1, "@SubCode", Val(MRd("SubCode") & ""))
+            CboProName = SKFillCombo1(CboProName, "Select ProName Name,ProCode Code from Product with (nolock) where ProCode=(select top 1 ProCode from SubProduct with (nolock) where SubCode=@SubCode)", MainCon, "", 1, "@SubCode", Val(MRd("SubCode") & ""))
             If CboProName.Items.Count > 0 Then
                 CboProName.Text = CboProName.Items(0)
             Else
@@ -612,7 +612,7 @@ ErrHand:
                 Exit Sub
             End If
 
-            CboSubProName = FillComboBox1P(CboSubProName, "Select SubProName Name,SubCode Code from SubProduct with (nolock) where SubCode=@SubCode", MainCon, "", 1, "@SubCode", Val(MRd("SubCode") & ""))
+            CboSubProName = SKFillCombo1(CboSubProName, "Select SubProName Name,SubCode Code from SubProduct with (nolock) where SubCode=@SubCode", MainCon, "", 1, "@SubCode", Val(MRd("SubCode") & ""))
             If CboSubProName.Items.Count > 0 Then
                 CboSubProName.Text = CboSubProName.Items(0)
             Else
@@ -630,7 +630,7 @@ ErrHand:
             ' example, "RING`12" has its backtick at position 5, so Mid from 6 gives "12" and Val
             ' gives 12.
             str = "Select * from Category with (nolock) where Categorycode=(Select Category from Product with (nolock) where Procode=@ProCode)"
-            ros = SKDATAP(str, MainCon, "@ProCode", Val(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
+            ros = SKReader(str, MainCon, "@ProCode", Val(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
             If ros.Read Then
                 ' The type is set just before the branch, so the SalReturnCode and SalRetTaxCode
                 ' pair is the one read on this path.
@@ -779,7 +779,7 @@ ErrHand:
                 .Item(.Row, 41) = Format(Val(MRd("SRate") & ""), "0.00")
 
                 str = "Select * from Product with (nolock) where Procode=@ProCode"
-                ros = SKDATAP(str, MainCon, "@ProCode", Val(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
+                ros = SKReader(str, MainCon, "@ProCode", Val(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
                 If ros.Read Then
                     ' When Metal is null the column gets "T". If no Product row is found, column
                     ' 42 is not written at all.
@@ -843,7 +843,7 @@ ErrHand:
             str = "select * from SubProduct with (nolock) where SubCode=@SubCode"
             ' MRd now points at the SubProduct reader, so no Sales fields can be read after this
             ' line.
-            MRd = SKDATAP(str, MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
+            MRd = SKReader(str, MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
             If MRd.Read Then
                 MsfSR.Item(MsfSR.Row, 80) = Trim(MRd("SubShName") & "")
             End If
@@ -856,7 +856,7 @@ ErrHand:
         ' SalesStone row with the same Rno.
         If Trim(strBillNo) = "" Then
             str = "Select * from EstSalesStone where Rno=@Rno"
-            MRd = SKDATAP(str, TranCon, "@Rno", Val(MsfSRDetails.Item(MsfSRDetails.Row, "Rno") & ""))
+            MRd = SKReader(str, TranCon, "@Rno", Val(MsfSRDetails.Item(MsfSRDetails.Row, "Rno") & ""))
             If MRd.Read Then
                 strBillNo = MRd("BillNo") & ""
                 strBillDate = Format(MRd("RDate"), "dd/MMM/yyyy")
@@ -873,7 +873,7 @@ ErrHand:
                     "E.* from EstSalesStone E inner join " & MAINDB & ".dbo.Product P on P.Procode=E.StoneProCode " & _
                     "where BillNo=@BillNo  and isnull(RefNo,0)=@RefNo and " & _
                     "RDate=@RDate  and RecIss='I' and isnull(StoneLine,0)=@StoneLine  and isnull(de,'')<>'Y' "
-            ros = SKDATAP(str, TranCon, "@BillNo", strBillNo, "@RefNo", Val(dblSRefNo), "@RDate", strBillDate, "@StoneLine", Val(iStoneLine))
+            ros = SKReader(str, TranCon, "@BillNo", strBillNo, "@RefNo", Val(dblSRefNo), "@RDate", strBillDate, "@StoneLine", Val(iStoneLine))
             ' r counts the stone rows added to the list.
             r = 0
             While ros.Read
@@ -1066,7 +1066,7 @@ ErrHand:
             If Val(FixCusCode) = 0 Then MsgBox("Create First this Head " & "FIXWASTAGE" & " in AcHeadMaster ") : Exit Sub
             ' The sub code is the number after the backtick in the combo text, so "RING`12" gives
             ' 12. Without a backtick, InStr gives 0 and Val reads the whole text.
-            rsWast = SKDATAP("Select * from SubProduct with (nolock) where SubCode=@SubCode and isnull(Taged,'')<>'N'", MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
+            rsWast = SKReader("Select * from SubProduct with (nolock) where SubCode=@SubCode and isnull(Taged,'')<>'N'", MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
             If rsWast.Read = True Then
                 ' For these company codes, an item with a tag number keeps its existing charges
                 ' and skips the fixed-rule lookup.
@@ -1079,10 +1079,10 @@ ErrHand:
                 ' The net weight goes in with three decimals, so 5.2 becomes 5.200. BETWEEN
                 ' includes both the from and to weights.
                 SqlStr = "select * from HmMcWastage where isnull(de,'')<>'Y' and cuscode=@CusCode and @NetWt between fromweight and ToWeight and subcode=@SubCode "
-                rsWast = SKDATAP(SqlStr, MainCon, "@CusCode", Val(FixCusCode), "@NetWt", CDec(Format(Val(TxtNetWt.Text), "0.000")), "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
+                rsWast = SKReader(SqlStr, MainCon, "@CusCode", Val(FixCusCode), "@NetWt", CDec(Format(Val(TxtNetWt.Text), "0.000")), "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
             Else
                 SqlStr = "select * from HmMcWastage where isnull(de,'')<>'Y' and cuscode=@CusCode and @NetWt between fromweight and ToWeight and Procode=@ProCode "
-                rsWast = SKDATAP(SqlStr, MainCon, "@CusCode", Val(FixCusCode), "@NetWt", CDec(Format(Val(TxtNetWt.Text), "0.000")), "@ProCode", Val(ProCode))
+                rsWast = SKReader(SqlStr, MainCon, "@CusCode", Val(FixCusCode), "@NetWt", CDec(Format(Val(TxtNetWt.Text), "0.000")), "@ProCode", Val(ProCode))
             End If
 
             ' Everything is cleared and hidden first so values from the last item never show
@@ -1270,7 +1270,7 @@ first_point:
             TxtSalManCodeS.Text = Trim(.Item(.Row, 16) & "")
             ' Reloads the size list with only the row's size code and selects its first entry, if
             ' any.
-            CboSize = conset.FillComboBox1P(CboSize, "Select SizeName Name,SizeCode Code from SizeMaster with (nolock) where SizeCode=@SizeCode", conset.MainCon, "", 1, "@SizeCode", Val(.Item(.Row, 17) & ""))
+            CboSize = conset.SKFillCombo1(CboSize, "Select SizeName Name,SizeCode Code from SizeMaster with (nolock) where SizeCode=@SizeCode", conset.MainCon, "", 1, "@SizeCode", Val(.Item(.Row, 17) & ""))
             If CboSize.Items.Count > 0 Then CboSize.Text = CboSize.Items(0)
             TxtMCfix.Text = Val(.Item(.Row, 18) & "")
             TxtMCgm.Text = Val(.Item(.Row, 19) & "")
@@ -1371,7 +1371,7 @@ first_point:
 
             ' The sub-product code is the number after the backtick, e.g. "Ring`12" gives 12. With
             ' no backtick, InStr returns 0 and the whole text goes to Val.
-            RsCategory = conset.SKDATAP("select top 1 Procode from SubProduct D with (nolock) where subcode =@SubCode", conset.MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
+            RsCategory = conset.SKReader("select top 1 Procode from SubProduct D with (nolock) where subcode =@SubCode", conset.MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
             If RsCategory.Read Then ProCode = Val(RsCategory.Item("Procode") & "")
             RsCategory.Close()
 
@@ -1398,7 +1398,7 @@ first_point:
                         "(Select top 1 StockGroupCode from ProductGroup with (nolock) where ProductGroupCode=" & _
                         "(Select top 1 ProductGroupCode from Product with (nolock) where Procode=D.ProCode))))Purity,(Select top 1 Category from Product with (nolock) where ProCode=D.ProCode) Category,(Select top 1 Tax from Category with (nolock) where CategoryCode=(Select top 1 Category from Product with (nolock) where ProCode=D.ProCode)) Tax,ProCode "
             strSQL = strSQL & " from SubProduct D with (nolock) where subcode =@SubCode"
-            RsCategory = conset.SKDATAP(strSQL, conset.MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
+            RsCategory = conset.SKReader(strSQL, conset.MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
             If RsCategory.Read Then
                 If RsCategory.Item("metalcode") IsNot DBNull.Value Then MetalCode = RsCategory.Item("metalcode")
                 If RsCategory.Item("metal_code") IsNot DBNull.Value Then Metal_code = Val(RsCategory.Item("metal_code") & "")
@@ -1664,7 +1664,7 @@ first_point:
                 End If
             Else
                 ' ISNULL treats a null DE or RETD flag as not 'Y', so such operators still match.
-                rs = SKDATAP("SELECT * FROM Operator with (nolock) where OPER_SHNAME=@ShName AND ISNULL(DE,'')<>'Y' AND ISNULL(RETD,'')<>'Y' ", MainCon, "@ShName", Trim(TxtSalManCodeP.Text))
+                rs = SKReader("SELECT * FROM Operator with (nolock) where OPER_SHNAME=@ShName AND ISNULL(DE,'')<>'Y' AND ISNULL(RETD,'')<>'Y' ", MainCon, "@ShName", Trim(TxtSalManCodeP.Text))
                 If rs.Read = False Then
                     MsgBox("INVALID SALESMAN")
                     With MsfPU

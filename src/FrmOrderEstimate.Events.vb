@@ -567,7 +567,7 @@ BK:
             Dim Per As Double, rs As SqlDataReader
             Dim StockTypeCode As Integer = 0
             CboStockType.Text = Trim(MsfPU.Item(MsfPU.Row, 1) & "")
-            rs = SKDATAP("select * from StockType with (nolock) where stocktype=@StockType", MainCon, "@StockType", Trim(CboStockType.Text))
+            rs = SKReader("select * from StockType with (nolock) where stocktype=@StockType", MainCon, "@StockType", Trim(CboStockType.Text))
             If rs.Read Then StockTypeCode = Val(rs!StockTypeCode & "")
             If Trim(CboCashExchange.Text) = "" Then MsgBox("Invalid Selection CASH / EXCHANGE") : Exit Sub
             If Trim(CboCashExchange.Text) = "EXCHANGE" Then
@@ -662,13 +662,13 @@ BK:
                     ' Sub-item 9 holds text with the code after a backtick, so Mid takes the part
                     ' after it and Val reads its leading digits: "Ruby`12" gives 12. With no
                     ' backtick, InStr is 0 and Val gets the whole text.
-                    CboStProcode = FillComboBoxP(CboStProcode, "select ProName Name,ProCode Code from Product with (nolock) where isnull(Active,'')<>'N' and isnull(metal,'') in('T','D') and Procode in(@ProCode) order by ProName", MainCon, "", "@ProCode", Val(Mid(.Items(j).SubItems(9).Text, InStr(Trim(.Items(j).SubItems(9).Text), "`") + 1)))
+                    CboStProcode = SKFillCombo(CboStProcode, "select ProName Name,ProCode Code from Product with (nolock) where isnull(Active,'')<>'N' and isnull(metal,'') in('T','D') and Procode in(@ProCode) order by ProName", MainCon, "", "@ProCode", Val(Mid(.Items(j).SubItems(9).Text, InStr(Trim(.Items(j).SubItems(9).Text), "`") + 1)))
                     ' The query filters to a single product code, so the first item is the match.
                     ' If none is found, the box is left unselected.
                     If CboStProcode.Items.Count > 0 Then CboStProcode.Text = CboStProcode.Items(0)
-                    CboStSubcode = FillComboBoxP(CboStSubcode, "select SubProName Name,Subcode Code from SubProduct with (nolock) where isnull(Active,'')<>'N' and Subcode=@SubCode order by SubProName", MainCon, "", "@SubCode", Val(Mid(.Items(j).SubItems(10).Text, InStr(Trim(.Items(j).SubItems(10).Text), "`") + 1)))
+                    CboStSubcode = SKFillCombo(CboStSubcode, "select SubProName Name,Subcode Code from SubProduct with (nolock) where isnull(Active,'')<>'N' and Subcode=@SubCode order by SubProName", MainCon, "", "@SubCode", Val(Mid(.Items(j).SubItems(10).Text, InStr(Trim(.Items(j).SubItems(10).Text), "`") + 1)))
                     If CboStSubcode.Items.Count > 0 Then CboStSubcode.Text = CboStSubcode.Items(0)
-                    CboStSize = FillComboBox1P(CboStSize, "select SizeName Name,sizeCode Code from SizeMaster with (nolock) where isnull(Active,'')<>'N'  and SizeCode=@SizeCode order by SizeName", MainCon, "NONE", 1, "@SizeCode", Val(Mid(.Items(j).SubItems(27).Text, InStr(Trim(.Items(j).SubItems(27).Text), "`") + 1)))
+                    CboStSize = SKFillCombo1(CboStSize, "select SizeName Name,sizeCode Code from SizeMaster with (nolock) where isnull(Active,'')<>'N'  and SizeCode=@SizeCode order by SizeName", MainCon, "NONE", 1, "@SizeCode", Val(Mid(.Items(j).SubItems(27).Text, InStr(Trim(.Items(j).SubItems(27).Text), "`") + 1)))
                     If CboStSize.Items.Count > 0 Then CboStSize.Text = CboStSize.Items(0)
                     ' The line is moved, not copied, into the entry boxes, so it leaves the list
                     ' once its values are loaded.
@@ -747,7 +747,7 @@ BK:
     Private Sub CboStProcode_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboStProcode.KeyDown
         If e.KeyCode = Keys.Enter Then
             If Val(Trim(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))) = 0 Then Exit Sub
-            CboStSubcode = FillComboBoxP(CboStSubcode, "select SubProName Name,Subcode Code from SubProduct with (nolock) where isnull(Active,'')<>'N' and isnull(metal,'') in ('T','D') and procode=@ProCode order by SubProName", MainCon, "", "@ProCode", Val(Trim(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))))
+            CboStSubcode = SKFillCombo(CboStSubcode, "select SubProName Name,Subcode Code from SubProduct with (nolock) where isnull(Active,'')<>'N' and isnull(metal,'') in ('T','D') and procode=@ProCode order by SubProName", MainCon, "", "@ProCode", Val(Trim(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))))
             CboStSubcode.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
             CboStProcode = FillComboBox(CboStProcode, "select ProName Name,ProCode Code from Product with (nolock) where isnull(Active,'')<>'N' and isnull(metal,'') in('T','D') order by ProName", MainCon, "")
@@ -820,10 +820,10 @@ BK:
     Private Sub cmdlogin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdlogin.Click
         Dim EstNo As Integer = 0
         Dim ss As SqlDataReader
-        ss = SKDATAP("Select max(RecIssNo) EstNo From EstSales where rdate=@RDate and isnull(de,'')<>'Y' ", TranCon, "@RDate", DtpBillDate.Value.Date)
+        ss = SKReader("Select max(RecIssNo) EstNo From EstSales where rdate=@RDate and isnull(de,'')<>'Y' ", TranCon, "@RDate", DtpBillDate.Value.Date)
         If ss.Read = True Then EstNo = Val(ss("EstNo") & "")
         ss.Close()
-        ss = SKDATAP("Select * From EstSales where rdate=@RDate and isnull(de,'')<>'Y' and RecIssNo=@No", TranCon, "@RDate", DtpBillDate.Value.Date, "@No", Val(InputBox("Enter The Estimate No", "R.Mohan", Val(EstNo))))
+        ss = SKReader("Select * From EstSales where rdate=@RDate and isnull(de,'')<>'Y' and RecIssNo=@No", TranCon, "@RDate", DtpBillDate.Value.Date, "@No", Val(InputBox("Enter The Estimate No", "R.Mohan", Val(EstNo))))
         If ss.Read = True Then
             FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
             PrintLine(1, "RefNo" & Space(7) & ":" & Val(ss("RefNo") & ""))

@@ -9,8 +9,8 @@ Partial Public Class FrmOrderSmithReceipt
     Private Sub FrmOrderSmithReceipt_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Me.Width = 1250 : Me.Height = 600
         SkTimer.Enabled = True
-        CboBranch = FillComboBoxP(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id=@Node_ID and isnull(active,'')<>'N')", MainCon, "", "@Node_ID", Trim(Node_ID))
-        CboCashCounter = FillComboBoxP(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id=@Node_ID", MainCon, "", "@Node_ID", Trim(Node_ID))
+        CboBranch = SKFillCombo(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id=@Node_ID and isnull(active,'')<>'N')", MainCon, "", "@Node_ID", Trim(Node_ID))
+        CboCashCounter = SKFillCombo(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id=@Node_ID", MainCon, "", "@Node_ID", Trim(Node_ID))
         RadioNew.PerformClick()
     End Sub
 
@@ -128,7 +128,7 @@ Partial Public Class FrmOrderSmithReceipt
             SqlCmd.Transaction = trans
             Do
                 TxtRecIssNo.Text = Val(TxtRecIssNo.Text) + 1
-                DbRead = SKDATAP("Select * from JewelRepairSmith with (nolock) where RecIssNo=@No and EntryPoint='ORDER SMITH RECEIPT' and YearControl=@YearControl", TranCon, "@No", Val(TxtRecIssNo.Text), "@YearControl", YearCode)
+                DbRead = SKReader("Select * from JewelRepairSmith with (nolock) where RecIssNo=@No and EntryPoint='ORDER SMITH RECEIPT' and YearControl=@YearControl", TranCon, "@No", Val(TxtRecIssNo.Text), "@YearControl", YearCode)
                 Dim used As Boolean = DbRead.Read
                 DbRead.Close()
                 If Not used Then Exit Do

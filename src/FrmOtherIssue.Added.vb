@@ -79,7 +79,7 @@ Partial Public Class FrmOtherIssue
         ' amount.
         TxtRateId.Text = Val(MsfSA(MsfSA.Row, 14))
 61:      TxtSalManCodeS.Text = Trim(MsfSA.Item(MsfSA.Row, 16) & "")
-62:      CboSize = conset.FillComboBox1P(CboSize, "Select SizeName Name,SizeCode Code from SizeMaster with (nolock) where SizeCode=@SizeCode", MainCon, "", 1, "@SizeCode", Val(MsfSA.Item(MsfSA.Row, 17) & ""))
+62:      CboSize = conset.SKFillCombo1(CboSize, "Select SizeName Name,SizeCode Code from SizeMaster with (nolock) where SizeCode=@SizeCode", MainCon, "", 1, "@SizeCode", Val(MsfSA.Item(MsfSA.Row, 17) & ""))
 63:      If CboSize.Items.Count > 0 Then CboSize.Text = CboSize.Items(0)
 64:      TxtMCfix.Text = Val(MsfSA.Item(MsfSA.Row, 18) & "")
 65:      TxtMCgm.Text = Val(MsfSA.Item(MsfSA.Row, 19) & "")
@@ -193,7 +193,7 @@ Partial Public Class FrmOtherIssue
         ' The sub-product code is the number after the backtick in the combo text. For example,
         ' "RING`12" gives 12. Without a backtick the whole text goes to Val, which gives 0 unless
         ' the text starts with digits.
-        RsCategory = SKDATAP("select top 1 Procode from SubProduct D with (nolock) where subcode =@SubCode", MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
+        RsCategory = SKReader("select top 1 Procode from SubProduct D with (nolock) where subcode =@SubCode", MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
 
         If RsCategory.Read = True Then
             ProCode = Val(RsCategory("Procode") & "")
@@ -221,7 +221,7 @@ Partial Public Class FrmOtherIssue
         StrSql = StrSql & "(Select top 1 ProductGroupCode from Product with (nolock) where Procode=D.ProCode))))Purity,"
         StrSql = StrSql & "(Select top 1 Category from Product with (nolock) where ProCode=D.ProCode) Category,(Select top 1 Tax from Category with (nolock) where CategoryCode=(Select top 1 Category from Product with (nolock) where ProCode=D.ProCode)) Tax,ProCode "
         StrSql = StrSql & " from SubProduct D with (nolock) where subcode =@SubCode"
-        RsCategory = SKDATAP(StrSql, MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
+        RsCategory = SKReader(StrSql, MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
 
         If RsCategory.Read = True Then
             If RsCategory("metalcode") IsNot DBNull.Value Then MetalCode = RsCategory("metalcode")
@@ -484,7 +484,7 @@ Partial Public Class FrmOtherIssue
         ' The operator short name comes from MAINDB. A null SalesMan is matched as code 0. Sales
         ' rows are read through TranCon, while the product masters are read through MainCon.
         str = "Select (Select top 1 Oper_ShName from " & MAINDB & ".dbo.Operator with (nolock) where Oper_Code=isnull(D.SalesMan,0)) OperShName,* from Sales D where Rno=@Rno"
-        MRd = SKDATAP(str, TranCon, "@Rno", Val(MsfSRDetails.Item(MsfSRDetails.Row, "Rno") & ""))
+        MRd = SKReader(str, TranCon, "@Rno", Val(MsfSRDetails.Item(MsfSRDetails.Row, "Rno") & ""))
         ' When no Sales row exists, the grid is left alone and strBillNo stays empty, so the
         ' SalesStone lookup further down supplies the bill keys.
         If MRd.Read Then
@@ -497,7 +497,7 @@ Partial Public Class FrmOtherIssue
 
             ' The product is found through the sale's SubCode, because the Sales row is read here
             ' only for SubCode and not for a product code.
-            CboProName = FillComboBox1P(CboProName, "Select ProName Name,ProCode Code from Product with (nolock) where ProCode=(select top 1 ProCode from SubProduct with (nolock) where SubCode=@SubCode)", MainCon, "", 1, "@SubCode", Val(MRd("SubCode") & ""))
+            CboProName = SKFillCombo1(CboProName, "Select ProName Name,ProCode Code from Product with (nolock) where ProCode=(select top 1 ProCode from SubProduct with (nolock) where SubCode=@SubCode)", MainCon, "", 1, "@SubCode", Val(MRd("SubCode") & ""))
             If CboProName.Items.Count > 0 Then
                 CboProName.Text = CboProName.Items(0)
             Else
@@ -507,7 +507,7 @@ Partial Public Class FrmOtherIssue
                 Exit Sub
             End If
 
-            CboSubProName = FillComboBox1P(CboSubProName, "Select SubProName Name,SubCode Code from SubProduct with (nolock) where SubCode=@SubCode", MainCon, "", 1, "@SubCode", Val(MRd("SubCode") & ""))
+            CboSubProName = SKFillCombo1(CboSubProName, "Select SubProName Name,SubCode Code from SubProduct with (nolock) where SubCode=@SubCode", MainCon, "", 1, "@SubCode", Val(MRd("SubCode") & ""))
             If CboSubProName.Items.Count > 0 Then
                 CboSubProName.Text = CboSubProName.Items(0)
             Else
@@ -525,7 +525,7 @@ Partial Public Class FrmOtherIssue
             ' example, "RING`12" has its backtick at position 5, so Mid from 6 gives "12" and Val
             ' gives 12.
             str = "Select * from Category with (nolock) where Categorycode=(Select Category from Product with (nolock) where Procode=@ProCode)"
-            ros = SKDATAP(str, MainCon, "@ProCode", Val(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
+            ros = SKReader(str, MainCon, "@ProCode", Val(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
             If ros.Read Then
                 ' The type is set just before the branch, so the SalReturnCode and SalRetTaxCode
                 ' pair is the one read on this path.
@@ -674,7 +674,7 @@ Partial Public Class FrmOtherIssue
                 .Item(.Row, 41) = Format(Val(MRd("SRate") & ""), "0.00")
 
                 str = "Select * from Product with (nolock) where Procode=@ProCode"
-                ros = SKDATAP(str, MainCon, "@ProCode", Val(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
+                ros = SKReader(str, MainCon, "@ProCode", Val(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
                 If ros.Read Then
                     ' When Metal is null the column gets "T". If no Product row is found, column
                     ' 42 is not written at all.
@@ -738,7 +738,7 @@ Partial Public Class FrmOtherIssue
             str = "select * from SubProduct with (nolock) where SubCode=@SubCode"
             ' MRd now points at the SubProduct reader, so no Sales fields can be read after this
             ' line.
-            MRd = SKDATAP(str, MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
+            MRd = SKReader(str, MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
             If MRd.Read Then
                 MsfSR.Item(MsfSR.Row, 80) = Trim(MRd("SubShName") & "")
             End If
@@ -751,7 +751,7 @@ Partial Public Class FrmOtherIssue
         ' SalesStone row with the same Rno.
         If Trim(strBillNo) = "" Then
             str = "Select * from SalesStone where Rno=@Rno"
-            MRd = SKDATAP(str, TranCon, "@Rno", Val(MsfSRDetails.Item(MsfSRDetails.Row, "Rno") & ""))
+            MRd = SKReader(str, TranCon, "@Rno", Val(MsfSRDetails.Item(MsfSRDetails.Row, "Rno") & ""))
             If MRd.Read Then
                 strBillNo = MRd("BillNo") & ""
                 strBillDate = Format(MRd("RDate"), "dd/MMM/yyyy")
@@ -768,7 +768,7 @@ Partial Public Class FrmOtherIssue
                     "E.* from SalesStone E inner join " & MAINDB & ".dbo.Product P on P.Procode=E.StoneProCode " & _
                     "where BillNo=@BillNo  and isnull(RefNo,0)=@RefNo and " & _
                     "RDate=@RDate  and RecIss='I' and isnull(StoneLine,0)=@StoneLine  and isnull(de,'')<>'Y' "
-            ros = SKDATAP(str, TranCon, "@BillNo", strBillNo, "@RefNo", Val(dblSRefNo), "@RDate", strBillDate, "@StoneLine", Val(iStoneLine))
+            ros = SKReader(str, TranCon, "@BillNo", strBillNo, "@RefNo", Val(dblSRefNo), "@RDate", strBillDate, "@StoneLine", Val(iStoneLine))
             ' r counts the stone rows added to the list.
             r = 0
             While ros.Read
@@ -954,7 +954,7 @@ Partial Public Class FrmOtherIssue
             Else
                 Dim RsTmp As SqlDataReader
                 ' Only operators not flagged in de or Retd match.
-                RsTmp = SKDATAP("Select * from Operator with (nolock) where Oper_ShName=@ShName and isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y' ", MainCon, "@ShName", Trim(TxtStaffName.Text))
+                RsTmp = SKReader("Select * from Operator with (nolock) where Oper_ShName=@ShName and isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y' ", MainCon, "@ShName", Trim(TxtStaffName.Text))
                 If RsTmp.Read Then
                     ' Appending "" turns a null code into an empty string, so Val gives 0 instead
                     ' of failing.

@@ -8,8 +8,8 @@ Partial Public Class FrmRepairBooking
     ''' the licence clock, then a new booking.
     ''' </summary>
     Private Sub FrmRepairBooking_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        CboBranch = FillComboBoxP(CboBranch, "select Branch Name,BranchCode Code from Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter with (nolock) where node_id=@Node_ID and isnull(active,'')<>'N')", MainCon, "", "@Node_ID", Trim(Node_ID))
-        CboCashCounter = FillComboBoxP(CboCashCounter, "select CashCounter Name,CashcounterCode Code from cashcounter with (nolock) where isnull(Active,'')<>'N' and node_id=@Node_ID", MainCon, "", "@Node_ID", Trim(Node_ID))
+        CboBranch = SKFillCombo(CboBranch, "select Branch Name,BranchCode Code from Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter with (nolock) where node_id=@Node_ID and isnull(active,'')<>'N')", MainCon, "", "@Node_ID", Trim(Node_ID))
+        CboCashCounter = SKFillCombo(CboCashCounter, "select CashCounter Name,CashcounterCode Code from cashcounter with (nolock) where isnull(Active,'')<>'N' and node_id=@Node_ID", MainCon, "", "@Node_ID", Trim(Node_ID))
         CboMetal = FillComboBoxNormal(CboMetal, "Select MetalName Name from Metal Order by Name", MainCon, "")
         If CboBranch.Items.Count = 1 Then CboBranch.Text = CboBranch.Items(0)
         SkTimer.Enabled = True
@@ -301,7 +301,7 @@ Partial Public Class FrmRepairBooking
         Dim contxt As SqlDataReader
         If e.KeyCode = Keys.Enter Then
             If Val(TxtCusCode.Text) > 0 Then
-                contxt = SKDATAP("select * from Customer where cuscode=@CusCode", MainCon, "@CusCode", Val(TxtCusCode.Text))
+                contxt = SKReader("select * from Customer where cuscode=@CusCode", MainCon, "@CusCode", Val(TxtCusCode.Text))
                 If contxt.Read Then
                     TxtCo.Text = contxt("cof") & ""
                     TxtDoorNo.Text = contxt("doorno") & ""

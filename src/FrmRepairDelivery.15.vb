@@ -8,8 +8,8 @@ Partial Public Class FrmRepairDelivery
     ''' </summary>
     Private Sub FrmRepairDelivery_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Me.Width = 1250 : Me.Height = 600
-        CboBranch = FillComboBoxP(CboBranch, "select Branch Name,BranchCode Code from Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter with (nolock) where node_id=@Node_ID and isnull(active,'')<>'N')", MainCon, "", "@Node_ID", Trim(Node_ID))
-        CboCashCounter = FillComboBoxP(CboCashCounter, "select CashCounter Name,CashcounterCode Code from cashcounter with (nolock) where isnull(Active,'')<>'N' and node_id=@Node_ID", MainCon, "", "@Node_ID", Trim(Node_ID))
+        CboBranch = SKFillCombo(CboBranch, "select Branch Name,BranchCode Code from Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter with (nolock) where node_id=@Node_ID and isnull(active,'')<>'N')", MainCon, "", "@Node_ID", Trim(Node_ID))
+        CboCashCounter = SKFillCombo(CboCashCounter, "select CashCounter Name,CashcounterCode Code from cashcounter with (nolock) where isnull(Active,'')<>'N' and node_id=@Node_ID", MainCon, "", "@Node_ID", Trim(Node_ID))
         If CboBranch.Items.Count = 1 Then CboBranch.Text = CboBranch.Items.Item(0)
         SkTimer.Enabled = True
         RadioNew.PerformClick()
@@ -62,7 +62,7 @@ Partial Public Class FrmRepairDelivery
         Dim contxt As SqlDataReader
         If e.KeyCode = Keys.Enter Then
             If Val(TxtCusCode.Text) > 0 Then
-                contxt = SKDATAP("select * from Customer where cuscode=@CusCode", MainCon, "@CusCode", Val(TxtCusCode.Text))
+                contxt = SKReader("select * from Customer where cuscode=@CusCode", MainCon, "@CusCode", Val(TxtCusCode.Text))
                 If contxt.Read Then
                     TxtCo.Text = contxt("cof") & ""
                     TxtDoorNo.Text = contxt("doorno") & ""

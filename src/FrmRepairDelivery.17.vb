@@ -20,7 +20,7 @@ Partial Public Class FrmRepairDelivery
             ' TxtChqAmt_KeyDown treats it as a percentage. If no row has either value, the charge
             ' stays blank.
             TxtBankCharge.Text = ""
-            Dim RS As SqlDataReader = SKDATAP("Select * from BankMaster with (nolock) where BankName=@BankName and BankAcCode=@AcCode", MainCon, "@BankName", Trim(Mid(Trim(CboBank.Text), 1, InStr(Trim(CboBank.Text), "`") - 1)), "@AcCode", Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1))))
+            Dim RS As SqlDataReader = SKReader("Select * from BankMaster with (nolock) where BankName=@BankName and BankAcCode=@AcCode", MainCon, "@BankName", Trim(Mid(Trim(CboBank.Text), 1, InStr(Trim(CboBank.Text), "`") - 1)), "@AcCode", Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1))))
             While RS.Read
                 If Not Val(RS.Item("Commper") & "") = 0 Then
                     TxtBankCharge.Text = Val(RS.Item("CommPer") & "") & "%"
@@ -95,7 +95,7 @@ Partial Public Class FrmRepairDelivery
             ' The text is split at the first backtick. "Name`1203" queries BankName='Name' and
             ' BankAcCode=1203, both as parameters. Val gives 0 for a
             ' non-numeric code, so nothing matches.
-            RSTEMP = conset.SKDATAP("Select * from BankMaster with (nolock) where BankName=@BankName and BankAcCode=@AcCode", conset.MainCon, "@BankName", Trim(Mid(Trim(CboCreditCard.Text), 1, InStr(Trim(CboCreditCard.Text), "`") - 1)), "@AcCode", Val(Trim(Mid(Trim(CboCreditCard.Text), InStr(Trim(CboCreditCard.Text), "`") + 1))))
+            RSTEMP = conset.SKReader("Select * from BankMaster with (nolock) where BankName=@BankName and BankAcCode=@AcCode", conset.MainCon, "@BankName", Trim(Mid(Trim(CboCreditCard.Text), 1, InStr(Trim(CboCreditCard.Text), "`") - 1)), "@AcCode", Val(Trim(Mid(Trim(CboCreditCard.Text), InStr(Trim(CboCreditCard.Text), "`") + 1))))
             Do While RSTEMP.Read
                 ' A percentage takes precedence over a flat commission. If both are zero the
                 ' charge stays blank and no commission is added. With several matching rows, the
@@ -113,8 +113,8 @@ Partial Public Class FrmRepairDelivery
             ' F1 lists active banks with a non-zero account code and flag R or CH. When
             ' CREDITCARDCODES is set, its comma-separated codes make the IN list.
             Dim Codes As New List(Of Object)
-            Dim InList As String = SKInList(Trim(conset.SKPARAMCONTROL("CREDITCARDCODES", "ParamText")), "C", Codes)
-            CboCreditCard = conset.FillComboBox1P(CboCreditCard, "Select BankName Name,BankAcCode code from BankMaster with (nolock) where isnull(Active,'')<>'N' and isnull(BankAcCode,0)<>0 and isnull(flag,'') in('R','CH') " & IIf(Trim(conset.SKPARAMCONTROL("CREDITCARDCODES", "ParamText")) = "", "", " and isnull(Code,0) in(" & InList & ")") & " order by BankName", conset.MainCon, "", 1, Codes.ToArray)
+            Dim InList As String = SKInList(Codes, "C", Array.ConvertAll(Split(Trim(conset.SKPARAMCONTROL("CREDITCARDCODES", "ParamText")), ","), Function(C) Val(C)))
+            CboCreditCard = conset.SKFillCombo1(CboCreditCard, "Select BankName Name,BankAcCode code from BankMaster with (nolock) where isnull(Active,'')<>'N' and isnull(BankAcCode,0)<>0 and isnull(flag,'') in('R','CH') " & IIf(Trim(conset.SKPARAMCONTROL("CREDITCARDCODES", "ParamText")) = "", "", " and isnull(Code,0) in(" & InList & ")") & " order by BankName", conset.MainCon, "", 1, Codes.ToArray)
         End If
     End Sub
 
@@ -614,7 +614,7 @@ JUMP:
                     If InStr(Trim(CboBank.Text), "`") > 0 Then
                         ' The name and the code (through Val) go in as parameters. If several
                         ' rows match, the last one read wins.
-                        sq = "" : rs = SKDATAP("Select * from BankMaster with (nolock) where BankName=@BankName and BankAcCode=@AcCode", MainCon, "@BankName", Trim(Mid(Trim(CboBank.Text), 1, InStr(Trim(CboBank.Text), "`") - 1)), "@AcCode", Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1))))
+                        sq = "" : rs = SKReader("Select * from BankMaster with (nolock) where BankName=@BankName and BankAcCode=@AcCode", MainCon, "@BankName", Trim(Mid(Trim(CboBank.Text), 1, InStr(Trim(CboBank.Text), "`") - 1)), "@AcCode", Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1))))
                         While rs.Read
                             sq = rs.Item("CommissionAcCode") & "" : camtacc = rs.Item("Flag") & "" : ctypeacc = Val(rs.Item("Code") & "")
                         End While
@@ -829,7 +829,7 @@ JUMP:
                     STR = ""
                     If InStr(Trim(CboCreditCard.Text), "`") > 0 Then
                         STR = ""
-                        RSTEMP = conset.SKDATAP("Select * from BankMaster with (nolock) where BankName=@BankName and BankAcCode=@AcCode", conset.MainCon, "@BankName", Trim(Mid(Trim(CboCreditCard.Text), 1, InStr(Trim(CboCreditCard.Text), "`") - 1)), "@AcCode", Val(Trim(Mid(Trim(CboCreditCard.Text), InStr(Trim(CboCreditCard.Text), "`") + 1))))
+                        RSTEMP = conset.SKReader("Select * from BankMaster with (nolock) where BankName=@BankName and BankAcCode=@AcCode", conset.MainCon, "@BankName", Trim(Mid(Trim(CboCreditCard.Text), 1, InStr(Trim(CboCreditCard.Text), "`") - 1)), "@AcCode", Val(Trim(Mid(Trim(CboCreditCard.Text), InStr(Trim(CboCreditCard.Text), "`") + 1))))
                         Do While RSTEMP.Read
                             STR = RSTEMP("CommissionAcCode") & ""
                             OPT = RSTEMP("Flag") & ""
@@ -1037,7 +1037,7 @@ JUMP:
                 ' This repeats the slip lookup and also matches SavNo, but it does not filter on
                 ' CashPaid.
                 strsql = "Select (select top 1 schemename from " & MAINDB & ".Dbo.Scheme where schemecode=D.Schemecode) SchemeName,* from " & TRANDB & ".Dbo.SavMaster D where isnull(de,'')<>'Y' and isnull(Closed,'')='Y' and isnull(OnRefNo,0)=0 and SavNo=@SavNo and CBranch=@Branch and CRecIssNo=@SlipNo and isnull(ClosedDate,'')=@ClosedDate "
-                RsOrd = SKDATAP(strsql, MainCon, "@SavNo", Trim(TxtSavNo.Text), "@Branch", Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), "@SlipNo", Val(TxtSlipNo.Text), "@ClosedDate", Trim(TranDate))
+                RsOrd = SKReader(strsql, MainCon, "@SavNo", Trim(TxtSavNo.Text), "@Branch", Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), "@SlipNo", Val(TxtSlipNo.Text), "@ClosedDate", Trim(TranDate))
                 If RsOrd.Read Then
                     .Items.Add(CStr(.Items.Count + 1))
                     ' The number passed to Add is overwritten at once. The real column is one
@@ -1115,7 +1115,7 @@ JUMP:
             ' With no backtick, InStr returns 0 and the whole text goes through Val. Only closed
             ' slips pass this filter: de and CashPaid not 'Y', and OnRefNo 0.
             SSQL = "Select (select top 1 schemename from " & MAINDB & ".Dbo.Scheme where schemecode=D.Schemecode) SchemeName,* from " & TRANDB & ".Dbo.SavMaster D where isnull(de,'')<>'Y' and isnull(CashPaid,'')<>'Y'  and isnull(Closed,'')='Y' and isnull(OnRefNo,0)=0  and CBranch=@Branch and CRecIssNo=@SlipNo and isnull(ClosedDate,'')=@ClosedDate "
-            RsOrd = SKDATAP(SSQL, MainCon, "@Branch", Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), "@SlipNo", Val(TxtSlipNo.Text), "@ClosedDate", Trim(TranDate))
+            RsOrd = SKReader(SSQL, MainCon, "@Branch", Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), "@SlipNo", Val(TxtSlipNo.Text), "@ClosedDate", Trim(TranDate))
             If RsOrd.Read Then
                 TxtSavNo.Text = Trim(RsOrd!SavNo & "")
             Else
@@ -1261,7 +1261,7 @@ JUMP:
                 ' Column 1 must hold a name and column 2 a positive code, or nothing is loaded and
                 ' the list stays open, though EntMode is already 7.
                 If Trim(.Item(.Row, 1)) <> "" And Val(.Item(.Row, 2)) > 0 Then
-                    MainForm.RSS = SKDATAP("select * from Customer where cuscode=@CusCode", MainCon, "@CusCode", Val(.Item(.Row, 2)))
+                    MainForm.RSS = SKReader("select * from Customer where cuscode=@CusCode", MainCon, "@CusCode", Val(.Item(.Row, 2)))
                     ' With no matching customer, the fields and the open list are left as they
                     ' were.
                     If MainForm.RSS.Read = True Then

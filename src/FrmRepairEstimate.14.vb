@@ -279,7 +279,7 @@ Partial Public Class FrmRepairEstimate
                 Else
                     ' Single quotes are doubled so a name like O'Neil does not break the query.
                     ' Only operators not marked deleted or retired match.
-                    Myrs = conset.SKDATAP("Select * from Operator where Oper_ShName=@ShName and isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y' ", conset.MainCon, "@ShName", Trim(TxtStaffName.Text))
+                    Myrs = conset.SKReader("Select * from Operator where Oper_ShName=@ShName and isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y' ", conset.MainCon, "@ShName", Trim(TxtStaffName.Text))
                     If Myrs.Read = True Then
                         ' Val turns a missing or non-numeric Oper_Code into 0. That 0 then falls
                         ' through to the company-code check below.

@@ -21,8 +21,8 @@ Partial Public Class FrmRepairSmithIssueMulty
         Else
             MsgBox("Date Session Failed") : Me.Close()
         End If
-        CboBranch = FillComboBoxP(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id=@Node_ID and isnull(active,'')<>'N')", MainCon, "", "@Node_ID", Trim(Node_ID))
-        CboCashCounter = FillComboBoxP(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id=@Node_ID", MainCon, "", "@Node_ID", Trim(Node_ID))
+        CboBranch = SKFillCombo(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id=@Node_ID and isnull(active,'')<>'N')", MainCon, "", "@Node_ID", Trim(Node_ID))
+        CboCashCounter = SKFillCombo(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id=@Node_ID", MainCon, "", "@Node_ID", Trim(Node_ID))
         CboCategory = FillComboBoxNormal(CboCategory, "Select Distinct Category Name from Customer where isnull(de,'')<>'Y' and CusCode in(Select CusCode from " & TRANDB & ".Dbo.AcHeadMaster where isnull(de,'')<>'Y') Order by Name", MainCon, "")
         RadioNew.PerformClick()
     End Sub
@@ -135,7 +135,7 @@ Partial Public Class FrmRepairSmithIssueMulty
             ' The next number no repair issue of this year uses yet.
             Do
                 TxtRecIssNo.Text = Val(TxtRecIssNo.Text) + 1
-                DbRead = SKDATAP("Select * from JewelRepairSmith with (nolock) where RecIssNo=@No and EntryPoint='REPAIR SMITH ISSUE MULTY' and YearControl=@YearControl", TranCon, "@No", Val(TxtRecIssNo.Text), "@YearControl", YearCode)
+                DbRead = SKReader("Select * from JewelRepairSmith with (nolock) where RecIssNo=@No and EntryPoint='REPAIR SMITH ISSUE MULTY' and YearControl=@YearControl", TranCon, "@No", Val(TxtRecIssNo.Text), "@YearControl", YearCode)
                 Dim used As Boolean = DbRead.Read
                 DbRead.Close()
                 If Not used Then Exit Do
