@@ -6,8 +6,8 @@ Partial Public Class FrmDeaSales
     Inherits System.Windows.Forms.Form
 
     Private Sub FrmDeaSales_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode in(select BranchCode from .dbo.Branch with (nolock) where compcode='" & Replace(Trim(compcode), "'", "''") & "') order by BranchCode", MainCon, "")
-        CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id='" & Replace(Trim(Node_ID), "'", "''") & "'", MainCon, "")
+        CboBranch = SKFillCombo(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode in(select BranchCode from .dbo.Branch with (nolock) where compcode=@CompCode) order by BranchCode", MainCon, "", "@CompCode", Trim(compcode))
+        CboCashCounter = SKFillCombo(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id=@Node_ID", MainCon, "", "@Node_ID", Trim(Node_ID))
         CboStyle = FillComboBoxNormal(CboStyle, "Select StyleName Name from StyleMaster where isnull(Active,'')<>'N' order by StyleName", MainCon, "")
         CboSize = FillComboBoxNormal(CboSize, "Select SizeName Name from SizeMaster where isnull(Active,'')<>'N' order by SizeName", MainCon, "")
         For Each Cbo As ComboBox In {CboBranch, CboCashCounter, CboStyle, CboSize}
@@ -33,7 +33,7 @@ Partial Public Class FrmDeaSales
         If e.KeyCode = Keys.Enter Then
             ' As the delivery challan reads its party: the account head first, through the main
             ' window's shared command that the save goes on to use.
-            MainForm.StrSql = New SqlCommand("select * from AcHeadMaster where isnull(de,'')<>'Y' and CusCode=" & PartyCode, TranCon)
+            MainForm.StrSql = SKParams(New SqlCommand("select * from AcHeadMaster where isnull(de,'')<>'Y' and CusCode=@Party", TranCon), "@Party", PartyCode)
             If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then MainForm.StrSql.Connection.Close()
             MainForm.StrSql.Connection.Open()
             MainForm.RSS = MainForm.StrSql.ExecuteReader

@@ -36,9 +36,19 @@ Partial Public Class FrmExchanging
         Connect.Open()
         Tran = Connect.BeginTransaction
         I = 1
-        Dim Cmd As New SqlCommand("Update Bcontrol set ExchangingNo=" & ExNo & ",RefNo=" & RefNo, Connect, Tran)
+        Dim Cmd As SqlCommand = SKParams(New SqlCommand("Update Bcontrol set ExchangingNo=@ExNo,RefNo=@RefNo", Connect, Tran), "@ExNo", ExNo, "@RefNo", RefNo)
         Cmd.ExecuteNonQuery()
         With Cmd.Parameters
+            .AddWithValue("@Branch", Branch)
+            .AddWithValue("@Exchanger", Exchanger)
+            .AddWithValue("@SubCode", SubCode)
+            For Each T As TextBox In {TxtPurity, TxtOldPurity, TxtCommAmt, TxtAmount, TxtRate, TxtAppAmount, TxtExchangedAmount, TxtMDAmount}
+                .AddWithValue("@" & T.Name, CDec(Format(Val(T.Text), "0.00")))
+            Next
+            For Each T As TextBox In {TxtMeltedWt, TxtDiff, TxtIssueWt, TxtPureWt, TxtCommPer, TxtExChangedWt, TxtMDWt}
+                .AddWithValue("@" & T.Name, CDec(Format(Val(T.Text), "0.000")))
+            Next
+            .AddWithValue("@MeltAmount", CDec(Format(Val(TxtAppAmount.Text) + Val(TxtExchangedAmount.Text), "0.00")))
             .AddWithValue("@SettBillNo", "EX" & Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)) & ExNo & "-" & YrCont & Branch)
             .AddWithValue("@SettYearControl", YrCont)
             .AddWithValue("@RDate", Format(DtpBillDate.Value, "dd/MMM/yyyy"))
@@ -52,22 +62,22 @@ Partial Public Class FrmExchanging
             .AddWithValue("@UpTime", Now.Hour & ":" & Now.Minute & ":" & Now.Second)
         End With
         Dim Sett As String = "SettBillNo,SettRefNo,SettRecIssNo,SettYearControl,SettBranch,"
-        Dim SettValues As String = "@SettBillNo," & RefNo & "," & ExNo & ",@SettYearControl," & Branch & ","
+        Dim SettValues As String = "@SettBillNo,@RefNo,@ExNo,@SettYearControl,@Branch,"
         ' The exchange as the melting report and the show read it.
         Cmd.CommandText = "insert into Testing(" & Sett & "de,BillNo,RefNo,RecIssNo,Entrypoint,RDate,Branch,Metal,CusCode,SubCode,Purity,Weight,LessWeight,NetWeight,PureWeight,Wastage,Others,MakCharge,ConPurity,ConWeight,Rate,Amount,ExchangedAmount,StnWt,StoneAmt) values (" & SettValues & _
-            "'N',@BillNo,@MeltRefNo,@MeltRecIssNo,'EXCHANGING',@RDate,@MeltBranch,@Metal," & Exchanger & "," & SubCode & "," & Format(Val(TxtPurity.Text), "0.00") & "," & Format(Val(TxtMeltedWt.Text), "0.000") & "," & Format(Val(TxtDiff.Text), "0.000") & "," & _
-            Format(Val(TxtIssueWt.Text), "0.000") & "," & Format(Val(TxtPureWt.Text), "0.000") & "," & Format(Val(TxtCommPer.Text), "0.000") & "," & Format(Val(TxtCommAmt.Text), "0.00") & "," & Format(Val(TxtAmount.Text), "0.00") & "," & _
-            Format(Val(TxtOldPurity.Text), "0.00") & "," & Format(Val(TxtExChangedWt.Text), "0.000") & "," & Format(Val(TxtRate.Text), "0.00") & "," & Format(Val(TxtAppAmount.Text), "0.00") & "," & Format(Val(TxtExchangedAmount.Text), "0.00") & "," & _
-            Format(Val(TxtMDWt.Text), "0.000") & "," & Format(Val(TxtMDAmount.Text), "0.00") & ")"
+            "'N',@BillNo,@MeltRefNo,@MeltRecIssNo,'EXCHANGING',@RDate,@MeltBranch,@Metal,@Exchanger,@SubCode,@TxtPurity,@TxtMeltedWt,@TxtDiff," & _
+            "@TxtIssueWt,@TxtPureWt,@TxtCommPer,@TxtCommAmt,@TxtAmount," & _
+            "@TxtOldPurity,@TxtExChangedWt,@TxtRate,@TxtAppAmount,@TxtExchangedAmount," & _
+            "@TxtMDWt,@TxtMDAmount)"
         Cmd.ExecuteNonQuery()
         ' The old metal and the amount received for the lot.
         Cmd.CommandText = "insert into Melting(" & Sett & "SettDate,de,BillNo,RefNo,RecIssNo,YearControl,Branch,EntryPoint,BType,Flag,RecIss,RDate,BillDate,Metal,CusCode,SubCode,Weight,NetWeight,PureWeight,Purity,ConPurity,ConWeight,Rate,Amount,updated,uptime,Projectcode) values (" & SettValues & _
-            "@RDate,'N',@BillNo,@MeltRefNo,@MeltRecIssNo,@MeltYearControl,@MeltBranch,'EXCHANGING','EXCH','EXCH','R',@RDate,@RDate,@Metal," & Exchanger & "," & SubCode & "," & Format(Val(TxtExChangedWt.Text), "0.000") & "," & Format(Val(TxtIssueWt.Text), "0.000") & "," & _
-            Format(Val(TxtPureWt.Text), "0.000") & "," & Format(Val(TxtOldPurity.Text), "0.00") & "," & Format(Val(TxtOldPurity.Text), "0.00") & "," & Format(Val(TxtExChangedWt.Text), "0.000") & "," & Format(Val(TxtRate.Text), "0.00") & "," & _
-            Format(Val(TxtAppAmount.Text) + Val(TxtExchangedAmount.Text), "0.00") & ",@Updated,@UpTime,4)"
+            "@RDate,'N',@BillNo,@MeltRefNo,@MeltRecIssNo,@MeltYearControl,@MeltBranch,'EXCHANGING','EXCH','EXCH','R',@RDate,@RDate,@Metal,@Exchanger,@SubCode,@TxtExChangedWt,@TxtIssueWt," & _
+            "@TxtPureWt,@TxtOldPurity,@TxtOldPurity,@TxtExChangedWt,@TxtRate," & _
+            "@MeltAmount,@Updated,@UpTime,4)"
         Cmd.ExecuteNonQuery()
         ' The melted lot is settled: it is no longer offered for exchange.
-        Cmd.CommandText = "update Melting set SettRefNo=" & RefNo & ",SettRecIssNo=" & ExNo & ",SettDate=@RDate,SettBillNo=@SettBillNo,SettYearControl=@SettYearControl,SettBranch=" & Branch & ",Transfered='' where BillNo=@BillNo and RefNo=@MeltRefNo and RecIssNo=@MeltRecIssNo and YearControl=@MeltYearControl and entrypoint='MELTING' and flag='MT' and BType='MT' and isnull(de,'')<>'Y'"
+        Cmd.CommandText = "update Melting set SettRefNo=@RefNo,SettRecIssNo=@ExNo,SettDate=@RDate,SettBillNo=@SettBillNo,SettYearControl=@SettYearControl,SettBranch=@Branch,Transfered='' where BillNo=@BillNo and RefNo=@MeltRefNo and RecIssNo=@MeltRecIssNo and YearControl=@MeltYearControl and entrypoint='MELTING' and flag='MT' and BType='MT' and isnull(de,'')<>'Y'"
         Cmd.ExecuteNonQuery()
 ErrSave:
         If Trim(Err.Description) <> "" Then

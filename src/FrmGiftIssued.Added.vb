@@ -55,8 +55,8 @@ Partial Public Class FrmGiftIssued
             Rs.Close()
             MsgBox("Date Session Failed") : Me.Close() : Exit Sub
         End If
-        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode in(select BranchCode from .dbo.Branch with (nolock) where compcode='" & Replace(Trim(compcode), "'", "''") & "') order by BranchCode", MainCon, "")
-        CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id='" & Replace(Trim(Node_ID), "'", "''") & "'", MainCon, "")
+        CboBranch = SKFillCombo(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode in(select BranchCode from .dbo.Branch with (nolock) where compcode=@CompCode) order by BranchCode", MainCon, "", "@CompCode", Trim(compcode))
+        CboCashCounter = SKFillCombo(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id=@Node_ID", MainCon, "", "@Node_ID", Trim(Node_ID))
         cboProject = FillComboBox(cboProject, "select ProjectName Name,ProjectCode Code from Project with (nolock) where isnull(Active,'')<>'N' Order By ProjectCode", MainCon, "")
         CboScheme = FillComboBox(CboScheme, "select SchemeName Name,SchemeCode Code from Scheme where isnull(Active,'')<>'N' order by isnull(SchemeOrder,0),SchemeName", MainCon, "")
         If CboBranch.Items.Count >= 1 Then CboBranch.Text = CboBranch.Items(0)
@@ -140,22 +140,22 @@ Partial Public Class FrmGiftIssued
         Con.ConnectionString = TranStr
         Con.Open()
         If ChkSummary.Checked = False Then
-            ' The dates go in as dd/MMM/yyyy text with no time part. BETWEEN includes both ends.
+            ' The dates go in with no time part. BETWEEN includes both ends.
             SSQL = "select TranDate,SavNo,Procode,(select SubProName from " & MAINDB & ".dbo.SubProduct where subcode=G.SubCode and Procode=G.Procode) SubProName" & _
                    ",TagId,SubCode,No_Ins,Remarks,(select SchemeName from " & MAINDB & ".dbo.Scheme where schemecode=G.Schemecode) SchemeName" & _
                    ",Pieces,GrsWeight,Rate,Amount,(select Branch from " & MAINDB & ".dbo.Branch where Branchcode=G.Branch) BranchName,RefNo" & _
-                   ",RecIssNo,YearControl,RecIss,CusCode,Node_Id,0 Sno,Branch from gifttrans g where isnull(de,'')<>'Y' and Trandate between '" & VB.Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & VB.Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
+                   ",RecIssNo,YearControl,RecIss,CusCode,Node_Id,0 Sno,Branch from gifttrans g where isnull(de,'')<>'Y' and Trandate between @FrDate and @ToDate "
             ' The branch code is the text after the backtick in the combo, so "Main`3" gives 3.
             ' With no backtick, InStr is 0 and Val reads leading digits of the whole text, giving
             ' 0 if there are none.
-            SSQL = SSQL & " and Branch=" & Val(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))
+            SSQL = SSQL & " and Branch=@Branch"
             ' The total row repeats the detail filters so its sums cover exactly the listed rows.
             ' Sno 999 against 0 on detail rows keeps it after them.
             SSQL = SSQL & " union all select Null TranDate,Null SavNo,Null Procode,'TOTAL' SubProName,Null TagId,Null SubCode,Null No_Ins" & _
                    ",Null Remarks,Null SchemeName" & _
                    ",sum(Pieces) Pieces,sum(GrsWeight) GrsWeight,Null Rate,sum(Amount) Amount,Null BranchName,Null RefNo" & _
-                   ",Null RecIssNo,Null YearControl,Null RecIss,Null CusCode,Null Node_Id,999 Sno,Null Branch from gifttrans g where isnull(de,'')<>'Y' and Trandate between '" & VB.Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & VB.Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
-            SSQL = SSQL & " and Branch=" & Val(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))
+                   ",Null RecIssNo,Null YearControl,Null RecIss,Null CusCode,Null Node_Id,999 Sno,Null Branch from gifttrans g where isnull(de,'')<>'Y' and Trandate between @FrDate and @ToDate "
+            SSQL = SSQL & " and Branch=@Branch"
             ' Sno sorts first, which keeps TOTAL last whatever its null TranDate and RecIssNo
             ' would sort as.
             SSQL = SSQL & " Order By Sno,TranDate,RecIssNo "
@@ -166,19 +166,22 @@ Partial Public Class FrmGiftIssued
                    ",Null Remarks,(select SchemeName from " & MAINDB & ".dbo.Scheme where schemecode=G.Schemecode) SchemeName" & _
                    ",sum(Pieces) Pieces,sum(GrsWeight) GrsWeight,Null Rate,sum(Amount) Amount,(select Branch from " & MAINDB & ".dbo.Branch where Branchcode=G.Branch) BranchName" & _
                    ",Null RefNo" & _
-                   ",Null RecIssNo,Null YearControl,RecIss,Null CusCode,Null Node_Id,0 Sno,Branch from gifttrans g where isnull(de,'')<>'Y' and Trandate between '" & VB.Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & VB.Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
-            SSQL = SSQL & " and Branch=" & Val(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))
+                   ",Null RecIssNo,Null YearControl,RecIss,Null CusCode,Null Node_Id,0 Sno,Branch from gifttrans g where isnull(de,'')<>'Y' and Trandate between @FrDate and @ToDate "
+            SSQL = SSQL & " and Branch=@Branch"
             ' Every non-summed column above comes from schemecode, TranDate, RecIss or Branch. The
             ' result is one row per scheme, date, RecIss value and branch.
             SSQL = SSQL & " group by schemecode,TranDate,RecIss,Branch"
             SSQL = SSQL & " union all select Null TranDate,Null SavNo,Null Procode,'TOTAL' SubProName,Null TagId,Null SubCode,Null No_Ins" & _
                    ",Null Remarks,Null SchemeName" & _
                    ",sum(Pieces) Pieces,sum(GrsWeight) GrsWeight,Null Rate,sum(Amount) Amount,Null BranchName,Null RefNo" & _
-                   ",Null RecIssNo,Null YearControl,Null RecIss,Null CusCode,Null Node_Id,999 Sno,Null Branch from gifttrans g where isnull(de,'')<>'Y' and Trandate between '" & VB.Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & VB.Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
-            SSQL = SSQL & " and Branch=" & Val(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))
+                   ",Null RecIssNo,Null YearControl,Null RecIss,Null CusCode,Null Node_Id,999 Sno,Null Branch from gifttrans g where isnull(de,'')<>'Y' and Trandate between @FrDate and @ToDate "
+            SSQL = SSQL & " and Branch=@Branch"
             SSQL = SSQL & " Order By Sno,TranDate,RecIssNo "
         End If
         ConAdapter = New SqlDataAdapter(SSQL, Con)
+        ConAdapter.SelectCommand.Parameters.AddWithValue("@FrDate", DtpFrDate.Value.Date)
+        ConAdapter.SelectCommand.Parameters.AddWithValue("@ToDate", DtpToDate.Value.Date)
+        ConAdapter.SelectCommand.Parameters.AddWithValue("@Branch", Val(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))
         RsTemp = New DataSet
         ' The table name carries Node_ID. The DataSource line below must build the same name or it
         ' binds nothing.
@@ -224,7 +227,7 @@ Partial Public Class FrmGiftIssued
 
         If e.KeyCode = Keys.Enter Then
             If Val(Mid(CmbSubProduct.Text, InStr(Trim(CmbSubProduct.Text), "`") + 1)) = 0 Then MsgBox("Invalid SubProduct") : Exit Sub
-            Dim cmd As SqlDataReader = SKDATA("select * from subproduct where subcode=" & Val(Mid(CmbSubProduct.Text, InStr(Trim(CmbSubProduct.Text), "`") + 1)), MainCon)
+            Dim cmd As SqlDataReader = SKReader("select * from subproduct where subcode=@SubCode", MainCon, "@SubCode", Val(Mid(CmbSubProduct.Text, InStr(Trim(CmbSubProduct.Text), "`") + 1)))
             If cmd.Read Then
                 TxtRate.Text = Val(cmd("Rate") & "")
                 If Val(TxtRate.Text) = 0 Then
@@ -281,8 +284,8 @@ Partial Public Class FrmGiftIssued
         "(Select top 1 StockTypeCode from stockgroup where StockGroupCode=" & _
         "(Select top 1 StockGroupCode from ProductGroup where ProductGroupCode=" & _
         "(Select top 1 ProductGroupCode from Product where Procode=D.ProCode))))Purity,(Select top 1 Category from Product where ProCode=D.ProCode) Category,(Select top 1 Tax from Category where CategoryCode=(Select top 1 Category from Product where ProCode=D.ProCode)) Tax,ProCode "
-        SqlStr = SqlStr & " from SubProduct D where subcode =" & Val(Mid(CmbSubProduct.Text, InStr(Trim(CmbSubProduct.Text), "`") + 1))
-        cmd = SKDATA(SqlStr, MainCon)
+        SqlStr = SqlStr & " from SubProduct D where subcode =@SubCode"
+        cmd = SKReader(SqlStr, MainCon, "@SubCode", Val(Mid(CmbSubProduct.Text, InStr(Trim(CmbSubProduct.Text), "`") + 1)))
         Dim StonBulrate As Double = 0
         If cmd.Read Then
             If Not cmd("metalcode") Is DBNull.Value Then Metal = cmd("metalcode")
@@ -402,8 +405,8 @@ Result:
             "(Select top 1 StockTypeCode from stockgroup where StockGroupCode=" & _
             "(Select top 1 StockGroupCode from ProductGroup where ProductGroupCode=" & _
             "(Select top 1 ProductGroupCode from Product where Procode=D.ProCode))))Purity,(Select top 1 Category from Product where ProCode=D.ProCode) Category,(Select top 1 Tax from Category where CategoryCode=(Select top 1 Category from Product where ProCode=D.ProCode)) Tax,ProCode "
-            SqlStr = SqlStr & " from SubProduct D where subcode =" & Val(Mid(CmbSubProduct.Text, InStr(CmbSubProduct.Text, "`") + 1))
-            Dim cmd As SqlDataReader = SKDATA(SqlStr, MainCon)
+            SqlStr = SqlStr & " from SubProduct D where subcode =@SubCode"
+            Dim cmd As SqlDataReader = SKReader(SqlStr, MainCon, "@SubCode", Val(Mid(CmbSubProduct.Text, InStr(CmbSubProduct.Text, "`") + 1)))
             Metal_Code = 0
             Metal = ""
             StockType = 0
@@ -604,7 +607,7 @@ Result:
         If e.KeyCode = Keys.Enter Then
             If Trim(CboScheme.Text) <> "" Then
                 '========================================================================================
-                RsSch = SKDATA("select * from Scheme where schemecode=" & Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)), MainCon)
+                RsSch = SKReader("select * from Scheme where schemecode=@SchemeCode", MainCon, "@SchemeCode", Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)))
                 TxtAmount.Text = ""
                 SchemeYear = "" : SchemeWC = "" : SchemeMetal = ""
                 If RsSch.Read Then
@@ -618,10 +621,10 @@ Result:
                     ' With SchemeSelect, accounts are filtered by scheme and branch, otherwise by
                     ' branch only. Closed or deleted accounts are left out; a null flag counts as
                     ' open.
-                    RsSch = SKDATA("select * from SavMaster where schemecode=" & Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) & " and Branch=" & Val(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)) & _
-                                         " and isnull(closed,'')<>'Y' and isnull(de,'')<>'Y' order by SavNo", TranCon)
+                    RsSch = SKReader("select * from SavMaster where schemecode=@SchemeCode and Branch=@Branch" & _
+                                         " and isnull(closed,'')<>'Y' and isnull(de,'')<>'Y' order by SavNo", TranCon, "@SchemeCode", Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)), "@Branch", Val(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))
                 Else
-                    RsSch = SKDATA("select * from SavMaster where isnull(closed,'')<>'Y' and isnull(de,'')<>'Y'  and Branch=" & Val(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)) & " order by SavNo", TranCon)
+                    RsSch = SKReader("select * from SavMaster where isnull(closed,'')<>'Y' and isnull(de,'')<>'Y'  and Branch=@Branch order by SavNo", TranCon, "@Branch", Val(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))
                 End If
                 R = 0
                 CboSavNo.Items.Clear()

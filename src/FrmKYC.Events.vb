@@ -113,7 +113,7 @@ Partial Public Class FrmKYC
     Private Sub CboArea_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboArea.KeyDown
         If e.KeyCode = Keys.Enter Then
             If Trim(CboArea.Text) <> "" Then
-                Dim Read As SqlDataReader = SKDATA("select * from Params where isnull(area,'')='" & Replace(Trim(CboArea.Text), "'", "''") & "' and isnull(Active,'')<>'N' ", MainCon)
+                Dim Read As SqlDataReader = SKReader("select * from Params where isnull(area,'')=@Area and isnull(Active,'')<>'N' ", MainCon, "@Area", Trim(CboArea.Text))
                 If Read.Read = False Then MsgBox("Please Create Area in Area Master") : Exit Sub
                 TxtPincode.Text = Trim(Read("PinCode") & "")
             End If
@@ -128,7 +128,7 @@ Partial Public Class FrmKYC
     Private Sub CboCity_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboCity.KeyDown
         If e.KeyCode = Keys.Enter Then
             If Trim(CboCity.Text) <> "" Then
-                Dim Read As SqlDataReader = SKDATA("select * from Params where isnull(city,'')='" & Replace(Trim(CboCity.Text), "'", "''") & "' and isnull(Active,'')<>'N' ", MainCon)
+                Dim Read As SqlDataReader = SKReader("select * from Params where isnull(city,'')=@City and isnull(Active,'')<>'N' ", MainCon, "@City", Trim(CboCity.Text))
                 If Read.Read = False Then MsgBox("Please Create City in City Master") : Exit Sub
                 CboDistrict.Text = Trim(Read("District") & "")
             End If

@@ -48,9 +48,9 @@ Partial Public Class FrmOutStandingsInternalTransfer
             CboBranch.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
             Dim str As String = ""
-            str = "select CashCounter Name,CashcounterCode Code,0 Sno from CashCounter where isnull(Active,'')<>'N' and node_id='" & Replace(Trim(Node_ID), "'", "''") & "'"
-            str = str & " union select CashCounter Name,CashcounterCode Code,1 Sno from CashCounter where isnull(Active,'')<>'N' and isnull(node_id,'') <>'" & Replace(Trim(Node_ID), "'", "''") & "'  Order By Sno"
-            CboCashCounter = FillComboBox(CboCashCounter, str, MainCon, "")
+            str = "select CashCounter Name,CashcounterCode Code,0 Sno from CashCounter where isnull(Active,'')<>'N' and node_id=@Node_ID"
+            str = str & " union select CashCounter Name,CashcounterCode Code,1 Sno from CashCounter where isnull(Active,'')<>'N' and isnull(node_id,'') <>@Node_ID  Order By Sno"
+            CboCashCounter = SKFillCombo(CboCashCounter, str, MainCon, "", "@Node_ID", Trim(Node_ID))
             If CboCashCounter.Items.Count = 0 Then MsgBox("CASH COUNTER INVALID") : Exit Sub
             CboCashCounter.Text = CboCashCounter.Items(0)
         End If
@@ -121,7 +121,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
         PrintLine(1, BK(0) & Space(1) & BK(1))
         ' The customer comes from the first Outstanding row of this receipt. If none matches, the
         ' customer block is skipped, CusName stays Nothing and CB stays 0.
-        Rs = SKDATA("Select * from customer where CusCode=(Select top 1 cusCode from " & TRANDB & ".Dbo.Outstanding S where refno=" & Val(Refno) & " and RecIssNo=" & Val(BI) & " and yearcontrol='" & Replace(Trim(YearCtrl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & AccDate.ToString("dd/MMM/yyyy") & "') ", MainCon)
+        Rs = SKReader("Select * from customer where CusCode=(Select top 1 cusCode from " & TRANDB & ".Dbo.Outstanding S where refno=@RefNo and RecIssNo=@No and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate) ", MainCon, "@RefNo", Val(Refno), "@No", Val(BI), "@YearControl", Trim(YearCtrl), "@RDate", AccDate.Date)
 
         If Rs.Read Then
             C2 = "----------------------------------------------"
@@ -177,12 +177,12 @@ Partial Public Class FrmOutStandingsInternalTransfer
         PrintLine(1, C2)
         ' The pay mode is CARD if a Collection row is flagged 'R', else CHEQUE if one is flagged
         ' 'Q', else CASH. Card is tested first, so a receipt with both kinds prints CARD.
-        Rs = SKDATA("Select * from Collection S where refno=" & Val(Refno) & " and RecIssNo=" & Val(BI) & " and yearcontrol='" & Replace(Trim(YearCtrl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & AccDate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='R'", TranCon)
+        Rs = SKReader("Select * from Collection S where refno=@RefNo and RecIssNo=@No and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate and isnull(Flag,'')='R'", TranCon, "@RefNo", Val(Refno), "@No", Val(BI), "@YearControl", Trim(YearCtrl), "@RDate", AccDate.Date)
         If Rs.Read Then
             PayMode = "CARD"
         Else
             Rs.Close()
-            Rs = SKDATA("Select * from Collection S where refno=" & Val(Refno) & " and RecIssNo=" & Val(BI) & " and yearcontrol='" & Replace(Trim(YearCtrl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & AccDate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='Q'", TranCon)
+            Rs = SKReader("Select * from Collection S where refno=@RefNo and RecIssNo=@No and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate and isnull(Flag,'')='Q'", TranCon, "@RefNo", Val(Refno), "@No", Val(BI), "@YearControl", Trim(YearCtrl), "@RDate", AccDate.Date)
             If Rs.Read Then
                 PayMode = "CHEQUE"
             Else
@@ -200,8 +200,8 @@ Partial Public Class FrmOutStandingsInternalTransfer
         ' Amount nets the Outstanding rows of this receipt, with receipts ('R') positive and other
         ' rows negative. Discount nets the Collection rows flagged 'LS'. The printed figure is
         ' their sum, for example 9500 + 500 = 10000.
-        Rs = SKDATA("Select sum(case when reciss='R' then amount else -amount end) Amount,(Select sum(case when reciss='R' then amount else -amount end) from Collection where flag='LS' and refno=" & Val(Refno) & " and RecIssNo=" & Val(BI) & " and yearcontrol='" & Replace(Trim(YearCtrl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & AccDate.ToString("dd/MMM/yyyy") & "' ) Discount " & _
-        " from Outstanding S where refno=" & Val(Refno) & " and RecIssNo=" & Val(BI) & " and yearcontrol='" & Replace(Trim(YearCtrl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & AccDate.ToString("dd/MMM/yyyy") & "' ", TranCon)
+        Rs = SKReader("Select sum(case when reciss='R' then amount else -amount end) Amount,(Select sum(case when reciss='R' then amount else -amount end) from Collection where flag='LS' and refno=@RefNo and RecIssNo=@No and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate ) Discount " & _
+        " from Outstanding S where refno=@RefNo and RecIssNo=@No and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate ", TranCon, "@RefNo", Val(Refno), "@No", Val(BI), "@YearControl", Trim(YearCtrl), "@RDate", AccDate.Date)
         If Rs.Read Then
             ' SUM over no matching rows still returns one row holding NULL; appending "" and
             ' applying Val turns those NULLs into 0.
@@ -246,7 +246,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
         ' RecIssNo1 is the RecIssNo of the earliest non-deleted Outstanding row for the same bill,
         ' ordered by Rdate, updated and uptime. It is printed in the BillNo column, not the row's
         ' own RecIssNo.
-        Rs = SKDATA("Select (Select top 1 RecIssNo from outstanding where isnull(de,'')<>'Y' and billno=S.BillNo order by Rdate,updated,uptime ) RecIssNo1,* from Outstanding S where refno=" & Val(Refno) & " and RecIssNo=" & Val(BI) & " and yearcontrol='" & Replace(Trim(YearCtrl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & AccDate.ToString("dd/MMM/yyyy") & "' ", TranCon)
+        Rs = SKReader("Select (Select top 1 RecIssNo from outstanding where isnull(de,'')<>'Y' and billno=S.BillNo order by Rdate,updated,uptime ) RecIssNo1,* from Outstanding S where refno=@RefNo and RecIssNo=@No and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate ", TranCon, "@RefNo", Val(Refno), "@No", Val(BI), "@YearControl", Trim(YearCtrl), "@RDate", AccDate.Date)
         r = 0
         While Rs.Read
             r = r + 1
@@ -300,7 +300,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
         PrintLine(1, C2)
         ' The balance nets every non-deleted Outstanding row of customer CB up to and including
         ' the receipt date. It relies on CB having been set from the customer lookup.
-        Rs = SKDATA("Select sum(case when RecIss='R' then Amount else -Amount end) Amount from OutStanding S where CusCode=" & Val(CB) & " and isnull(de,'')<>'Y' and rdate<='" & AccDate.ToString("dd/MMM/yyyy") & "' ", TranCon)
+        Rs = SKReader("Select sum(case when RecIss='R' then Amount else -Amount end) Amount from OutStanding S where CusCode=@CusCode and isnull(de,'')<>'Y' and rdate<=@RDate ", TranCon, "@CusCode", Val(CB), "@RDate", AccDate.Date)
         If Rs.Read Then
             B = Val(Rs("Amount") & "")
             ' A zero balance prints no Balance line.

@@ -51,7 +51,9 @@ Partial Public Class FrmOutstandingsTransferReceived
             If CboBranch.Items.Count > 0 Then CboBranch.Text = CboBranch.Items(0)
             CboBranch.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
-            CboToBranch = FillComboBox1(CboToBranch, "Select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where BranchCode in(" & IIf(Trim(SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText")) = "", Val(DefaultBranch), Trim(SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText"))) & ") ", MainCon, "", 1)
+            Dim Codes As New List(Of Object)
+            Dim InList As String = SKInList(Codes, "B", Array.ConvertAll(Split(IIf(Trim(SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText")) = "", Val(DefaultBranch), Trim(SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText"))), ","), Function(B) Val(B)))
+            CboToBranch = SKFillCombo1(CboToBranch, "Select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where BranchCode in(" & InList & ") ", MainCon, "", 1, Codes.ToArray)
         End If
     End Sub
 
@@ -61,8 +63,10 @@ Partial Public Class FrmOutstandingsTransferReceived
             If Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) = 0 Then MsgBox("Invalid Branch Selection") : Exit Sub
             CmbParty.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
-            CboBranch = FillComboBox1(CboBranch, "SELECT BRANCH NAME,BRANCHCODE CODE from .dbo.Branch with (nolock) where isnull(Active,'') <>'N' and  " _
-                            & "BRANCHCODE NOT IN(" & Val(Trim(Mid(CboToBranch.Text, InStr(Trim(CboToBranch.Text), "`") + 1))) & ") and BranchCode not in(" & IIf(Trim(SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText")) = "", Val(DefaultBranch), Trim(SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText"))) & ") ORDER BY NAME", MainCon, "", 1)
+            Dim Codes As New List(Of Object) From {"@ToBranch", Val(Trim(Mid(CboToBranch.Text, InStr(Trim(CboToBranch.Text), "`") + 1)))}
+            Dim InList As String = SKInList(Codes, "B", Array.ConvertAll(Split(IIf(Trim(SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText")) = "", Val(DefaultBranch), Trim(SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText"))), ","), Function(B) Val(B)))
+            CboBranch = SKFillCombo1(CboBranch, "SELECT BRANCH NAME,BRANCHCODE CODE from .dbo.Branch with (nolock) where isnull(Active,'') <>'N' and  " _
+                            & "BRANCHCODE NOT IN(@ToBranch) and BranchCode not in(" & InList & ") ORDER BY NAME", MainCon, "", 1, Codes.ToArray)
         End If
     End Sub
 End Class

@@ -142,7 +142,7 @@ Partial Public Class FrmSales
                 MsgBox("Invalid Stone Name")
                 Exit Sub
             End If
-            CboStSubcode = FillComboBox1(CboStSubcode, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('D','T') and procode=" & Val(Trim(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))) & " order by SubProName", MainCon, "", 1)
+            CboStSubcode = SKFillCombo1(CboStSubcode, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('D','T') and procode=@ProCode order by SubProName", MainCon, "", 1, "@ProCode", Val(Trim(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))))
             CboStSubcode.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
             CboStProcode = FillComboBox1(CboStProcode, "select ProName Name,ProCode Code from Product where isnull(active,'')<>'N' and isnull(metal,'') in('T','D') order by ProName", MainCon, "", 1)
@@ -154,12 +154,12 @@ Partial Public Class FrmSales
 
     Private Sub CboStSubcode_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboStSubcode.KeyDown
         If e.KeyCode = Keys.F1 Then
-            CboStSubcode = FillComboBox1(CboStSubcode, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('D','T') and procode=" & Val(Trim(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))) & " order by SubProName", MainCon, "", 1)
+            CboStSubcode = SKFillCombo1(CboStSubcode, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('D','T') and procode=@ProCode order by SubProName", MainCon, "", 1, "@ProCode", Val(Trim(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))))
         ElseIf e.KeyCode = Keys.Enter Then
             If Trim(CboStSubcode.Text) = "" Then
                 MsgBox("Fill Ston Sub ProName")
             Else
-                CboStSize = FillComboBox1(CboStSize, "select SizeName Name,sizeCode Code from SizeMaster where isnull(active,'')<>'N'  and procode=" & Val(Trim(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))) & " order by SizeName", MainCon, "NONE", 1)
+                CboStSize = SKFillCombo1(CboStSize, "select SizeName Name,sizeCode Code from SizeMaster where isnull(active,'')<>'N'  and procode=@ProCode order by SizeName", MainCon, "NONE", 1, "@ProCode", Val(Trim(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))))
                 CboStSize.Focus()
             End If
         End If

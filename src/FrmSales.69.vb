@@ -321,7 +321,7 @@ Partial Public Class FrmSales
         ' The customer code comes from the first row of DataSalView. Val turns a blank or
         ' non-numeric code into 0, so the query then looks for cuscode 0. The nolock hint reads
         ' the customer row without waiting on locks.
-        mySqlDataReader = SKDATA("Select * from customer with (nolock) where cuscode=" & Val(Trim(DataSalView.Item("TCusCode", 0).Value & "")), MainCon)
+        mySqlDataReader = SKReader("Select * from customer with (nolock) where cuscode=@CusCode", MainCon, "@CusCode", Val(Trim(DataSalView.Item("TCusCode", 0).Value & "")))
         If mySqlDataReader.Read Then
             LineCount = LineCount + 4
 

@@ -103,7 +103,7 @@ Partial Public Class FrmSuperMarketOutStanding
         PrintLine(1, BK(0) & Space(1) & BK(1))
         ' The customer comes from the first Outstanding row of this receipt. If none matches, the
         ' customer block is skipped, CusName stays Nothing and CB stays 0.
-        Rs = SKDATA("Select * from customer where CusCode=(Select top 1 cusCode from " & TRANDB & ".Dbo.Outstanding S where refno=" & Val(Refno) & " and RecIssNo=" & Val(BI) & " and yearcontrol='" & Replace(Trim(YearCtrl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & AccDate.ToString("dd/MMM/yyyy") & "') ", MainCon)
+        Rs = SKReader("Select * from customer where CusCode=(Select top 1 cusCode from " & TRANDB & ".Dbo.Outstanding S where refno=@RefNo and RecIssNo=@No and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate) ", MainCon, "@RefNo", Val(Refno), "@No", Val(BI), "@YearControl", Trim(YearCtrl), "@RDate", AccDate.Date)
 
         If Rs.Read Then
             C2 = "----------------------------------------------"
@@ -159,12 +159,12 @@ Partial Public Class FrmSuperMarketOutStanding
         PrintLine(1, C2)
         ' The pay mode is CARD if a Collection row is flagged 'R', else CHEQUE if one is flagged
         ' 'Q', else CASH. Card is tested first, so a receipt with both kinds prints CARD.
-        Rs = SKDATA("Select * from Collection S where refno=" & Val(Refno) & " and RecIssNo=" & Val(BI) & " and yearcontrol='" & Replace(Trim(YearCtrl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & AccDate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='R'", TranCon)
+        Rs = SKReader("Select * from Collection S where refno=@RefNo and RecIssNo=@No and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate and isnull(Flag,'')='R'", TranCon, "@RefNo", Val(Refno), "@No", Val(BI), "@YearControl", Trim(YearCtrl), "@RDate", AccDate.Date)
         If Rs.Read Then
             PayMode = "CARD"
         Else
             Rs.Close()
-            Rs = SKDATA("Select * from Collection S where refno=" & Val(Refno) & " and RecIssNo=" & Val(BI) & " and yearcontrol='" & Replace(Trim(YearCtrl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & AccDate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='Q'", TranCon)
+            Rs = SKReader("Select * from Collection S where refno=@RefNo and RecIssNo=@No and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate and isnull(Flag,'')='Q'", TranCon, "@RefNo", Val(Refno), "@No", Val(BI), "@YearControl", Trim(YearCtrl), "@RDate", AccDate.Date)
             If Rs.Read Then
                 PayMode = "CHEQUE"
             Else
@@ -182,8 +182,8 @@ Partial Public Class FrmSuperMarketOutStanding
         ' Amount nets the Outstanding rows of this receipt, with receipts ('R') positive and other
         ' rows negative. Discount nets the Collection rows flagged 'LS'. The printed figure is
         ' their sum, for example 9500 + 500 = 10000.
-        Rs = SKDATA("Select sum(case when reciss='R' then amount else -amount end) Amount,(Select sum(case when reciss='R' then amount else -amount end) from Collection where flag='LS' and refno=" & Val(Refno) & " and RecIssNo=" & Val(BI) & " and yearcontrol='" & Replace(Trim(YearCtrl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & AccDate.ToString("dd/MMM/yyyy") & "' ) Discount " & _
-        " from Outstanding S where refno=" & Val(Refno) & " and RecIssNo=" & Val(BI) & " and yearcontrol='" & Replace(Trim(YearCtrl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & AccDate.ToString("dd/MMM/yyyy") & "' ", TranCon)
+        Rs = SKReader("Select sum(case when reciss='R' then amount else -amount end) Amount,(Select sum(case when reciss='R' then amount else -amount end) from Collection where flag='LS' and refno=@RefNo and RecIssNo=@No and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate ) Discount " & _
+        " from Outstanding S where refno=@RefNo and RecIssNo=@No and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate ", TranCon, "@RefNo", Val(Refno), "@No", Val(BI), "@YearControl", Trim(YearCtrl), "@RDate", AccDate.Date)
         If Rs.Read Then
             ' SUM over no matching rows still returns one row holding NULL; appending "" and
             ' applying Val turns those NULLs into 0.
@@ -228,7 +228,7 @@ Partial Public Class FrmSuperMarketOutStanding
         ' RecIssNo1 is the RecIssNo of the earliest non-deleted Outstanding row for the same bill,
         ' ordered by Rdate, updated and uptime. It is printed in the BillNo column, not the row's
         ' own RecIssNo.
-        Rs = SKDATA("Select (Select top 1 RecIssNo from outstanding where isnull(de,'')<>'Y' and billno=S.BillNo order by Rdate,updated,uptime ) RecIssNo1,* from Outstanding S where refno=" & Val(Refno) & " and RecIssNo=" & Val(BI) & " and yearcontrol='" & Replace(Trim(YearCtrl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & AccDate.ToString("dd/MMM/yyyy") & "' ", TranCon)
+        Rs = SKReader("Select (Select top 1 RecIssNo from outstanding where isnull(de,'')<>'Y' and billno=S.BillNo order by Rdate,updated,uptime ) RecIssNo1,* from Outstanding S where refno=@RefNo and RecIssNo=@No and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate ", TranCon, "@RefNo", Val(Refno), "@No", Val(BI), "@YearControl", Trim(YearCtrl), "@RDate", AccDate.Date)
         r = 0
         While Rs.Read
             r = r + 1
@@ -282,7 +282,7 @@ Partial Public Class FrmSuperMarketOutStanding
         PrintLine(1, C2)
         ' The balance nets every non-deleted Outstanding row of customer CB up to and including
         ' the receipt date. It relies on CB having been set from the customer lookup.
-        Rs = SKDATA("Select sum(case when RecIss='R' then Amount else -Amount end) Amount from OutStanding S where CusCode=" & Val(CB) & " and isnull(de,'')<>'Y' and rdate<='" & AccDate.ToString("dd/MMM/yyyy") & "' ", TranCon)
+        Rs = SKReader("Select sum(case when RecIss='R' then Amount else -Amount end) Amount from OutStanding S where CusCode=@CusCode and isnull(de,'')<>'Y' and rdate<=@RDate ", TranCon, "@CusCode", Val(CB), "@RDate", AccDate.Date)
         If Rs.Read Then
             B = Val(Rs("Amount") & "")
             ' A zero balance prints no Balance line.
@@ -350,8 +350,7 @@ Partial Public Class FrmSuperMarketOutStanding
             End If
         Loop
         FileClose(1)
-        ' Single quotes are doubled because the prefix is placed inside quoted SQL text.
-        Dim YearCtl As String = Replace(Trim(BillPrefix), "'", "''")
+        Dim YearCtl As String = Trim(BillPrefix)
 
         ' Output mode replaces the previous receipt, so only the current one is ever sent.
         FileOpen(1, SKCurDir & "\SupSales.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
@@ -384,8 +383,8 @@ Partial Public Class FrmSuperMarketOutStanding
         Dim CLs(10) As String
         ' The customer is found through the outstanding rows in TRANDB but read over MainCon. If
         ' nothing matches, the block is skipped and CompName stays empty.
-        CLs(0) = "Select * from customer where CusCode=(Select top 1 cusCode from " & TRANDB & ".Dbo.Outstanding S where refno=" & Val(BalW) & " and RecIssNo=" & Val(Ho) & " and yearcontrol='" & YearCtl & "' and isnull(de,'')<>'Y' and rdate='" & RecDate.ToString("dd/MMM/yyyy") & "') "
-        rep = SKDATA(CLs(0), MainCon)
+        CLs(0) = "Select * from customer where CusCode=(Select top 1 cusCode from " & TRANDB & ".Dbo.Outstanding S where refno=@RefNo and RecIssNo=@No and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate) "
+        rep = SKReader(CLs(0), MainCon, "@RefNo", Val(BalW), "@No", Val(Ho), "@YearControl", YearCtl, "@RDate", RecDate.Date)
         If rep.Read Then
             BookV = "----------------------------------------------"
             PrintLine(1, BookV)
@@ -437,14 +436,14 @@ Partial Public Class FrmSuperMarketOutStanding
         PrintLine(1, BookV)
         ' The printed mode comes from the Collection flags, with R checked before Q and CASH when
         ' neither is found. This replaces the mode read from the file.
-        CLs(0) = "Select * from Collection S where refno=" & Val(BalW) & " and RecIssNo=" & Val(Ho) & " and yearcontrol='" & YearCtl & "' and isnull(de,'')<>'Y' and rdate='" & RecDate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='R'"
-        rep = SKDATA(CLs(0), TranCon)
+        CLs(0) = "Select * from Collection S where refno=@RefNo and RecIssNo=@No and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate and isnull(Flag,'')='R'"
+        rep = SKReader(CLs(0), TranCon, "@RefNo", Val(BalW), "@No", Val(Ho), "@YearControl", YearCtl, "@RDate", RecDate.Date)
         If rep.Read = True Then
             SettleBy = "CARD"
         Else
             rep.Close()
-            CLs(0) = "Select * from Collection S where refno=" & Val(BalW) & " and RecIssNo=" & Val(Ho) & " and yearcontrol='" & YearCtl & "' and isnull(de,'')<>'Y' and rdate='" & RecDate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='Q'"
-            rep = SKDATA(CLs(0), TranCon)
+            CLs(0) = "Select * from Collection S where refno=@RefNo and RecIssNo=@No and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate and isnull(Flag,'')='Q'"
+            rep = SKReader(CLs(0), TranCon, "@RefNo", Val(BalW), "@No", Val(Ho), "@YearControl", YearCtl, "@RDate", RecDate.Date)
             If rep.Read = True Then
                 SettleBy = "CHEQUE"
             Else
@@ -464,8 +463,8 @@ Partial Public Class FrmSuperMarketOutStanding
         ' Receipt rows count as positive and issue rows as negative. Discount comes from 'LS'
         ' collections and is 0 when there are none. With an amount of 950 and a discount of 50,
         ' the receipt prints "Received Rs 1000.00".
-        CLs(0) = "Select sum(case when reciss='R' then amount else -amount end) Amount,(Select sum(case when reciss='R' then amount else -amount end) from Collection where flag='LS' and refno=" & Val(BalW) & " and RecIssNo=" & Val(Ho) & " and yearcontrol='" & YearCtl & "' and isnull(de,'')<>'Y' and rdate='" & RecDate.ToString("dd/MMM/yyyy") & "' ) Discount from Outstanding S where refno=" & Val(BalW) & " and RecIssNo=" & Val(Ho) & " and yearcontrol='" & YearCtl & "' and isnull(de,'')<>'Y' and rdate='" & RecDate.ToString("dd/MMM/yyyy") & "' "
-        rep = SKDATA(CLs(0), TranCon)
+        CLs(0) = "Select sum(case when reciss='R' then amount else -amount end) Amount,(Select sum(case when reciss='R' then amount else -amount end) from Collection where flag='LS' and refno=@RefNo and RecIssNo=@No and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate ) Discount from Outstanding S where refno=@RefNo and RecIssNo=@No and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate "
+        rep = SKReader(CLs(0), TranCon, "@RefNo", Val(BalW), "@No", Val(Ho), "@YearControl", YearCtl, "@RDate", RecDate.Date)
         If rep.Read = True Then
             BookV = Val(rep!Amount & "") + Val(rep!Discount & "")
             Dis = Val(rep!discount & "")
@@ -509,8 +508,8 @@ Partial Public Class FrmSuperMarketOutStanding
         rep.Close()
         ' RecIssNo1 is the receipt/issue number of the earliest non-deleted row for the same bill.
         ' Bill "AB123" with RecIssNo1 45 prints as "AB-45".
-        CLs(0) = "Select (Select top 1 RecIssNo from outstanding where isnull(de,'')<>'Y' and billno=S.BillNo order by Rdate) RecIssNo1,* from Outstanding S where refno=" & Val(BalW) & " and RecIssNo=" & Val(Ho) & " and yearcontrol='" & YearCtl & "' and isnull(de,'')<>'Y' and rdate='" & RecDate.ToString("dd/MMM/yyyy") & "' "
-        rep = SKDATA(CLs(0), TranCon)
+        CLs(0) = "Select (Select top 1 RecIssNo from outstanding where isnull(de,'')<>'Y' and billno=S.BillNo order by Rdate) RecIssNo1,* from Outstanding S where refno=@RefNo and RecIssNo=@No and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate "
+        rep = SKReader(CLs(0), TranCon, "@RefNo", Val(BalW), "@No", Val(Ho), "@YearControl", YearCtl, "@RDate", RecDate.Date)
         r = 0
         Do Until rep.Read = False
             r = r + 1
@@ -633,7 +632,7 @@ NewPrint:
             ' The customer code is the number after the backtick in the party combo text. If no
             ' customer row is found, the address block is skipped and the rest of the statement
             ' still prints.
-            CusRs = SKDATA("Select * from customer where CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+            CusRs = SKReader("Select * from customer where CusCode=@CusCode", MainCon, "@CusCode", Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))))
             If CusRs.Read Then
                 Prnstr = "------------------------------------------------------------------"
                 PrintLine(1, Prnstr)
@@ -798,7 +797,7 @@ NewPrint:
             FormattedText(0) = LSet("PHONE: " & phone, 26)
             FormattedText(1) = LSet("Time  : " & Trim(Now.Hour & ":" & Now.Minute & ":" & Now.Second), 20)
             PrintLine(1, FormattedText(0) & FormattedText(1))
-            CusRs = SKDATA("Select * from customer where CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+            CusRs = SKReader("Select * from customer where CusCode=@CusCode", MainCon, "@CusCode", Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))))
             If CusRs.Read Then
                 Prnstr = "----------------------------------------------"
                 PrintLine(1, Prnstr)

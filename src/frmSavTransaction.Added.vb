@@ -11,8 +11,8 @@ Partial Public Class frmSavTransaction
         EntMode = 1
         Msf.Visible = False
         DataGrid.Visible = False
-        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select BranchCode from .dbo.Branch with (nolock) where compcode='" & Replace(Trim(compcode), "'", "''") & "')", MainCon, "")
-        CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id='" & Replace(Trim(Node_ID), "'", "''") & "'", MainCon, "")
+        CboBranch = SKFillCombo(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select BranchCode from .dbo.Branch with (nolock) where compcode=@CompCode)", MainCon, "", "@CompCode", Trim(compcode))
+        CboCashCounter = SKFillCombo(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id=@Node_ID", MainCon, "", "@Node_ID", Trim(Node_ID))
         CboScheme = FillComboBox(CboScheme, "select SchemeName Name,SchemeCode Code from Scheme where isnull(Active,'')<>'N' order by isnull(SchemeOrder,0),SchemeName", MainCon, "")
         If CboBranch.Items.Count > 0 Then CboBranch.Text = CboBranch.Items(0)
         If CboCashCounter.Items.Count > 0 Then CboCashCounter.Text = CboCashCounter.Items(0)
@@ -62,7 +62,7 @@ Partial Public Class frmSavTransaction
     Private Sub CboScheme_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboScheme.KeyDown
         If e.KeyCode <> Keys.Enter Then Exit Sub
         If Trim(CboScheme.Text) = "" Then MsgBox("Please Fill Scheme") : Exit Sub
-        Dim Rs As SqlDataReader = SKDATA("select SavNo from SavMaster where schemecode=" & Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) & " and Branch=" & Val(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)) & " and isnull(closed,'')<>'Y' and isnull(de,'')<>'Y' order by SavNo", TranCon)
+        Dim Rs As SqlDataReader = SKReader("select SavNo from SavMaster where schemecode=@SchemeCode and Branch=@Branch and isnull(closed,'')<>'Y' and isnull(de,'')<>'Y' order by SavNo", TranCon, "@SchemeCode", Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)), "@Branch", Val(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))
         CboSavNo.Items.Clear()
         While Rs.Read
             CboSavNo.Items.Add(Trim(Rs("SavNo") & ""))
