@@ -49,6 +49,8 @@ Partial Public Class FrmVoucher
         LblParty.Visible = PartyLines : CboParty.Visible = PartyLines : CboBill.Visible = BillLines
         LblTaxPer.Visible = TaxAccount <> 0 : TxtTaxPer.Visible = TaxAccount <> 0
         DtpDate.Value = ServerDate
+        Dim Day As DataTable = SKTable("select max(CurDate) from DateSession where ProjectCode=4", TranStr)
+        If Not IsDBNull(Day.Rows(0)(0)) Then DtpDate.Value = CDate(Day.Rows(0)(0))
         Clear()
     End Sub
 
@@ -148,8 +150,8 @@ Partial Public Class FrmVoucher
                 If Val(Msf.Item(I, 12) & "") > 0 Then SaveVoucherOutstanding(Entries(T), No, Msf.Item(I, 15) & "", Val(Msf.Item(I, 12) & ""), Val(Msf.Item(I, 11) & ""), Val(Msf.Item(I, 7) & ""), OutRecIss(T), OutFlag, Msf.Item(I, 6) & "")
             Next
         ElseIf OutRecIss(T) <> "" Then
-            ' A note's party is the voucher's account: one row of the whole amount.
-            SaveVoucherOutstanding(Entries(T), No, "", CodeOf(CboAccount), Val(Msf.Item(1, 11) & ""), Val(TxtTotal.Text), OutRecIss(T), OutFlag, Msf.Item(1, 6) & "")
+            ' A note's party is the voucher's account, whose own ledger carries the note: one row of the whole amount.
+            SaveVoucherOutstanding(Entries(T), No, "", CodeOf(CboAccount), CodeOf(CboAccount), Val(TxtTotal.Text), OutRecIss(T), OutFlag, Msf.Item(1, 6) & "")
         End If
         MsgBox("Voucher No : " & No)
         Clear()

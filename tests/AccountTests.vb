@@ -623,10 +623,12 @@ Public Class AccountTests
         Return text
     End Function
 
-    ''' <summary>A voucher's debit and credit as the day book (MnuDayBook) lists them, and its last line.</summary>
+    ''' <summary>A voucher's debit and credit as the day book (MnuDayBook) lists them on its day, and its last line.</summary>
     Private Shared Function DayBookOf(ByVal f As MainForm, ByVal bill As String) As String
         Dim book As frmCashBook = Global.OBVITO.My.MyProject.Forms.frmCashBook
         OpenAsMenu(f, book)
+        book.DtpFrDate.Value = CDate(Scalar("DDDDD2627", "select max(RDate) from Collection where BillNo=@b", P("@b", bill)))
+        book.DtpToDate.Value = book.DtpFrDate.Value
         Run(book, "CmdView_Click", book.CmdView, EventArgs.Empty)
         Dim debit As Double = 0, credit As Double = 0
         For r As Integer = 1 To book.Msf.Rows.Count - 1
@@ -787,6 +789,82 @@ Public Class AccountTests
             Next
         Finally
             DropVoucherAccounts(code)
+        End Try
+    End Sub
+
+    ''' <summary>The trial balance's Difference (debit less credit) and the row of an account (-1 for none).</summary>
+    Private Shared Function TrialOf(ByVal f As MainForm, ByVal account As Integer, ByRef row As Integer) As Double
+        Dim trial As FrmSavTrialBalance = Global.OBVITO.My.MyProject.Forms.FrmSavTrialBalance
+        OpenAsMenu(f, trial)
+        Run(trial, "CmdOk_Click", trial.CmdOk, EventArgs.Empty)
+        Dim difference As Double = 0
+        With trial.MsfReport
+            row = ReportRow(trial.MsfReport, .Cols("cuscode").Index, account)
+            For r As Integer = 1 To .Rows.Count - 1
+                If Val(.Item(r, "Sno") & "") = 999 Then difference = Val(.Item(r, "DebitAmt") & "") - Val(.Item(r, "CreditAmt") & "")
+            Next
+        End With
+        trial.Close()
+        Return difference
+    End Function
+
+    <Fact>
+    Public Sub DebitNoteSettledInCashClearsThePartysOwnLedger()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        VoucherAccounts(code)
+        Exec("DDDDD2627", "insert into AcHeadMaster (cuscode,de,AcSubGroup) values (@c+3,'N','SUNDRY DEBTORS')", P("@c", code))
+        Dim discount As Boolean = NeedParam("DISCOUNTCODE", 9), cashAdded As Boolean = NeedParam("CASHCODE", 1)
+        Dim row As Integer
+        Dim before As Double = TrialOf(f, code + 3, row)
+        Try
+            ' Rent 180 and power 45.75 charged to the party.
+            Dim note As FrmDebitNote = Global.OBVITO.My.MyProject.Forms.FrmDebitNote
+            OpenAsMenu(f, note)
+            Pick(note.CboAccount, "`" & (code + 3))
+            For Each charge As Double() In {New Double() {code + 2, 180}, New Double() {code + 1, 45.75}}
+                Pick(note.CboLedger, "`" & charge(0))
+                note.TxtAmount.Text = CStr(charge(1))
+                Run(note, "CmdAdd_Click", note.CmdAdd, EventArgs.Empty)
+            Next
+            Using New Answers("Yes", "OK")
+                Run(note, "CmdSave_Click", note.CmdSave, EventArgs.Empty)
+            End Using
+            note.Close()
+            Assert.Equal(CDec(code + 3), CDec(Scalar("DDDDD2627", "select AgainstCusCode from OutStanding where CusCode=@c+3", P("@c", code))))
+            Assert.Equal("Closing Balance : 225.75 Dr", LedgerBalance(f, code + 3))
+
+            ' Settled in cash through the outstanding receipts.
+            Dim screen As FrmSuperMarketOutStanding = Global.OBVITO.My.MyProject.Forms.FrmSuperMarketOutStanding
+            OpenAsMenu(f, screen)
+            Run(screen, "CmdAdd_Click", screen.CmdAdd, EventArgs.Empty)
+            screen.CboColl.Text = "CASH"
+            screen.CmbParty.Text = "ZZ PARTY " & (code + 3) & "`" & (code + 3)
+            Run(screen, "CmbParty_KeyDown", screen.CmbParty, Enter())
+            screen.Msf.Row = 1
+            Run(screen, "Msf_KeyDown", screen.Msf, Enter())
+            Assert.Equal(225.75, Val(screen.TxtAmount.Text))
+            Run(screen, "TxtDiscount_KeyDown", screen.TxtDiscount, New KeyEventArgs(Keys.F1))
+            Dim box As New Answers("Yes", "Yes", "OK", "No")
+            Using box
+                Run(screen, "CmdSave_Click", screen.CmdSave, EventArgs.Empty)
+            End Using
+            Assert.StartsWith("ReceiptNo", box.Shown(2))
+            screen.Close()
+            ' Both are dated the working day (DateSession), not the server's clock.
+            Assert.Equal(1, CInt(Scalar("DDDDD2627", "select count(distinct RDate) from OutStanding where CusCode=@c+3", P("@c", code))))
+
+            ' The party owes nothing, in its outstanding and in its own ledger; the charges keep
+            ' their credits, and the trial balance has the party square and no new difference.
+            Assert.Equal(0D, CDec(Scalar("DDDDD2627", "select sum(case when RecIss='R' then Amount else -Amount end) from OutStanding where CusCode=@c+3 and isnull(de,'')<>'Y'", P("@c", code))))
+            Assert.Equal("Closing Balance : 0.00 Cr", LedgerBalance(f, code + 3))
+            Assert.Equal("Closing Balance : 180.00 Cr", LedgerBalance(f, code + 2))
+            Assert.Equal(before, TrialOf(f, code + 3, row))
+            Assert.Equal(-1, row)
+        Finally
+            DropVoucherAccounts(code)
+            DropParam("CASHCODE", cashAdded)
+            DropParam("DISCOUNTCODE", discount)
         End Try
     End Sub
 
