@@ -183,6 +183,7 @@ Partial Module conset
             Next
             For Each Line In Lines
                 If Line("Code") = "" And Line("Deleted") Then Continue For
+                Dim OldCode As String = Line("Code")
                 If Line("Code") = "" And (Not Line.ContainsKey(CodeColumn) OrElse Trim(Line(CodeColumn) & "") = "") Then
                     Cmd = New SqlCommand("select max(" & CodeColumn & ") from " & Table, Cons(0), Trans(0))
                     Dim Free As Double = Val(Cmd.ExecuteScalar() & "")
@@ -195,8 +196,8 @@ Partial Module conset
                 End If
                 Dim StrColumn As String = "", StrInsert As String = ""
                 For Each Col As String In Line.Keys
-                    If Col <> "Code" And Col <> "Deleted" And Not (Line("Code") <> "" And String.Compare(Col, CodeColumn, True) = 0) Then
-                        StrColumn = StrColumn & IIf(StrColumn = "", "", ",") & Col & IIf(Line("Code") = "", "", "=@" & Col)
+                    If (Col <> "Code" Or String.Compare(Col, CodeColumn, True) = 0) And Col <> "Deleted" And Not (OldCode <> "" And String.Compare(Col, CodeColumn, True) = 0) Then
+                        StrColumn = StrColumn & IIf(StrColumn = "", "", ",") & Col & IIf(OldCode = "", "", "=@" & Col)
                         StrInsert = StrInsert & IIf(StrInsert = "", "", ",") & "@" & Col
                     End If
                 Next
@@ -205,7 +206,7 @@ Partial Module conset
                         Cmd = New SqlCommand("delete from " & Table & " where " & CodeColumn & "=@Code", Cons(K), Trans(K))
                     ElseIf Line("Deleted") Then
                         Cmd = New SqlCommand("update " & Table & " set " & Retire & "='" & RetireValue & "' where " & CodeColumn & "=@Code", Cons(K), Trans(K))
-                    ElseIf Line("Code") = "" Then
+                    ElseIf OldCode = "" Then
                         Cmd = New SqlCommand("insert into " & Table & " (" & StrColumn & ") values (" & StrInsert & ")", Cons(K), Trans(K))
                     Else
                         Cmd = New SqlCommand("update " & Table & " set " & StrColumn & " where " & CodeColumn & "=@Code", Cons(K), Trans(K))

@@ -320,6 +320,43 @@ Public Class MasterTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub BankMasterAddsRenamesAndDeletesABank()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim name As String = "CITY UNION " & Unique()
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmBankMaster)
+            Dim screen As FrmBankMaster = Global.OBVITO.My.MyProject.Forms.FrmBankMaster
+            Click(screen, "cmdAdd")
+            screen.Msf.Item(screen.Msf.Rows.Count - 1, "BankName") = name.ToLower()
+            screen.Msf.Item(screen.Msf.Rows.Count - 1, "flag") = "ch"
+            Dim box As New Answers("OK")
+            Using box
+                Click(screen, "cmdSave")
+            End Using
+            Assert.Empty(box.Shown)
+            ' The bank's code goes in its own column, Code.
+            Dim t As DataTable = Rows("DDDDDMAIN", "select * from BankMaster where BankName like @n", P("@n", name & "%"))
+            Assert.Equal(1, t.Rows.Count)
+            Assert.Equal({"CH", "Y"}, {CStr(t.Rows(0)("flag")), CStr(t.Rows(0)("Active"))})
+            Dim code As Integer = CInt(t.Rows(0)("Code"))
+            Assert.True(code > 0)
+
+            screen.Msf.Item(FindRow(screen.Msf, "Code", code), "BankName") = name & " X"
+            Click(screen, "cmdSave")
+            Assert.Equal(name & " X", CStr(Scalar("DDDDDMAIN", "select BankName from BankMaster where Code=@c", P("@c", code))))
+
+            screen.Msf.Row = FindRow(screen.Msf, "Code", code)
+            Click(screen, "cmdDelete")
+            Click(screen, "cmdSave")
+            Assert.Equal("N", CStr(Scalar("DDDDDMAIN", "select Active from BankMaster where Code=@c", P("@c", code))))
+            Assert.Equal(-1, FindRow(screen.Msf, "Code", code))
+            screen.Close()
+        Finally
+            Exec("DDDDDMAIN", "delete from BankMaster where BankName like @n", P("@n", name & "%"))
+        End Try
+    End Sub
+
     Private Shared Sub Choose(ByVal inv As FrmListOfInventory, ByVal level As String, ByVal code As Integer)
         Click(inv, "cmdRefresh")
         Dim found As TreeNode = Nothing
