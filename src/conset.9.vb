@@ -83,6 +83,8 @@ Partial Module conset
         HeadMainStr = HeadMainCon.ConnectionString
         HeadTranStr = HeadTranCon.ConnectionString
         HeadBackStr = HeadBackCon.ConnectionString
+        ' The head office is this installation where its databases are this installation's own.
+        HeadOffice = (HeadMainStr = MainStr And HeadTranStr = TranStr)
         MastStr = Replace(MainStr, "Initial Catalog=" & MAINDB, "Initial Catalog=master")
         ' Templates whose "=!=" & server is swapped for a branch server and whose database name is
         ' swapped for the branch's one.

@@ -357,6 +357,42 @@ Public Class MasterTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub SubProductMasterSavesASubProductAndListsItAgain()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim name As String = "ZZ SUB " & n
+        Exec("DDDDDMAIN", "insert into Product (Procode,Active,Metal,ProName,Category) values (@n,'Y','G',@p,'G')", P("@n", n), P("@p", "ZZ PRO " & n))
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmProduct)
+            Dim screen As FrmProduct = Global.OBVITO.My.MyProject.Forms.FrmProduct
+            Click(screen, "cmdAdd")
+            With screen.Msf
+                Dim r As Integer = .Rows.Count - 1
+                .Item(r, "SubProduct") = "ZS" & n : .Item(r, "Description") = name : .Item(r, "Product") = "ZZ PRO " & n
+                .Item(r, "Taged") = "Y" : .Item(r, "Types") = "ORNAMENT"
+            End With
+            ' At the head office (its databases are this installation's own) the save writes once.
+            Assert.True(conset.HeadOffice)
+            Dim box As New Answers("OK")
+            Using box
+                Click(screen, "cmdSave")
+            End Using
+            Assert.Equal({"UpDate Sucess"}, box.Shown.ToArray())
+            Dim t As DataTable = Rows("DDDDDMAIN", "select * from SubProduct where SubProName=@s", P("@s", name))
+            Assert.Equal(1, t.Rows.Count)
+            Assert.Equal({CStr(n), "G", "Y"}, {CStr(t.Rows(0)("Procode")), CStr(t.Rows(0)("Category")), CStr(t.Rows(0)("Active"))})
+            Dim row As Integer = FindRow(screen.Msf, "Description", name)
+            Assert.True(row > 0)
+            Assert.Equal(CStr(t.Rows(0)("SubCode")), CStr(screen.Msf.Item(row, "Code")))
+            Using New Answers("No")
+                screen.Close()
+            End Using
+        Finally
+            Exec("DDDDDMAIN", "delete from SubProduct where SubProName=@s; delete from Product where Procode=@n", P("@s", name), P("@n", n))
+        End Try
+    End Sub
+
     Private Shared Sub Choose(ByVal inv As FrmListOfInventory, ByVal level As String, ByVal code As Integer)
         Click(inv, "cmdRefresh")
         Dim found As TreeNode = Nothing
