@@ -920,7 +920,10 @@ Public Class SavingsTests
             For Each item As ListViewItem In screen.CboBranch.Items
                 item.Checked = False
             Next
+            ' A branch (not the head office) must pick one.
+            conset.HeadOffice = False
             Assert.Equal({"Invalid Branch Selection"}, TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CmdOk.PerformClick()).ToArray())
+            conset.HeadOffice = True
             Check(screen.CboScheme, acc.Scheme)
             Check(screen.CboBranch, 1)
             TaggingTests.Answering(Function(t) DialogResult.No, Sub() screen.CmdOk.PerformClick())
