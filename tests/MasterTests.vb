@@ -363,9 +363,20 @@ Public Class MasterTests
         Dim n As Integer = Unique()
         Dim name As String = "ZZ SUB " & n
         Exec("DDDDDMAIN", "insert into Product (Procode,Active,Metal,ProName,Category) values (@n,'Y','G',@p,'G')", P("@n", n), P("@p", "ZZ PRO " & n))
+        ' The save clears a flag column BR(code) of every branch in SubProduct and Product; the
+        ' branches other tests make have none, so theirs are added as the branch's own would be.
+        For Each table As String In {"SubProduct", "Product"}
+            For Each b As DataRow In Rows("DDDDDMAIN", "select BranchCode from Branch where BranchCode<>0 and 'BR'+cast(BranchCode as varchar(20)) not in (select COLUMN_NAME from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME=@t)", P("@t", table)).Rows
+                Exec("DDDDDMAIN", "ALTER TABLE " & table & " ADD BR" & CLng(b("BranchCode")) & " varchar(1) NULL")
+            Next
+        Next
         Try
             OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmProduct)
             Dim screen As FrmProduct = Global.OBVITO.My.MyProject.Forms.FrmProduct
+            ' The product chosen first lists its sub-products alone (none yet).
+            screen.CboProductv.Text = "ZZ PRO " & n
+            screen.CboProductv_KeyDown(screen.CboProductv, Enter())
+            Assert.Equal(1, screen.Msf.Rows.Count)
             Click(screen, "cmdAdd")
             With screen.Msf
                 Dim r As Integer = .Rows.Count - 1

@@ -164,7 +164,7 @@ Public Class SalesTests
         Dim f As MainForm = StartTests.MainWindow()
         Dim n As Integer = Unique()
         Dim tag As String = Stock(n)
-        Exec(Main, "insert into BankMaster (BankAcCode,BankName,Active,flag,CommissionAcCode) values (@n,@c,'Y','R',9),(@m,@b,'Y','Q',9)", P("@n", n), P("@c", "CARD" & n), P("@m", n + 1), P("@b", "BANK" & n))
+        Exec(Main, "insert into BankMaster (Code,BankAcCode,BankName,Active,flag,CommissionAcCode) values (@n,@n,@c,'Y','R',9),(@m,@m,@b,'Y','Q',9)", P("@n", n), P("@c", "CARD" & n), P("@m", n + 1), P("@b", "BANK" & n))
         Exec(Main, "insert into Customer (cuscode,CusName,Cell,PrivilegeId,de) values (@n,@c,@p,@v,'N')", P("@n", n), P("@c", "CUSTOMER" & n), P("@p", "9" & n), P("@v", "P" & n))
         Dim s As FrmSales = Bill(f)
         Try
