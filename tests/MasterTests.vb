@@ -320,6 +320,90 @@ Public Class MasterTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub BankMasterAddsRenamesAndDeletesABank()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim name As String = "CITY UNION " & Unique()
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmBankMaster)
+            Dim screen As FrmBankMaster = Global.OBVITO.My.MyProject.Forms.FrmBankMaster
+            Click(screen, "cmdAdd")
+            screen.Msf.Item(screen.Msf.Rows.Count - 1, "BankName") = name.ToLower()
+            screen.Msf.Item(screen.Msf.Rows.Count - 1, "flag") = "ch"
+            Dim box As New Answers("OK")
+            Using box
+                Click(screen, "cmdSave")
+            End Using
+            Assert.Empty(box.Shown)
+            ' The bank's code goes in its own column, Code.
+            Dim t As DataTable = Rows("DDDDDMAIN", "select * from BankMaster where BankName like @n", P("@n", name & "%"))
+            Assert.Equal(1, t.Rows.Count)
+            Assert.Equal({"CH", "Y"}, {CStr(t.Rows(0)("flag")), CStr(t.Rows(0)("Active"))})
+            Dim code As Integer = CInt(t.Rows(0)("Code"))
+            Assert.True(code > 0)
+
+            screen.Msf.Item(FindRow(screen.Msf, "Code", code), "BankName") = name & " X"
+            Click(screen, "cmdSave")
+            Assert.Equal(name & " X", CStr(Scalar("DDDDDMAIN", "select BankName from BankMaster where Code=@c", P("@c", code))))
+
+            screen.Msf.Row = FindRow(screen.Msf, "Code", code)
+            Click(screen, "cmdDelete")
+            Click(screen, "cmdSave")
+            Assert.Equal("N", CStr(Scalar("DDDDDMAIN", "select Active from BankMaster where Code=@c", P("@c", code))))
+            Assert.Equal(-1, FindRow(screen.Msf, "Code", code))
+            screen.Close()
+        Finally
+            Exec("DDDDDMAIN", "delete from BankMaster where BankName like @n", P("@n", name & "%"))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SubProductMasterSavesASubProductAndListsItAgain()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim name As String = "ZZ SUB " & n
+        Exec("DDDDDMAIN", "insert into Product (Procode,Active,Metal,ProName,Category) values (@n,'Y','G',@p,'G')", P("@n", n), P("@p", "ZZ PRO " & n))
+        ' The save clears a flag column BR(code) of every branch in SubProduct and Product; the
+        ' branches other tests make have none, so theirs are added as the branch's own would be.
+        For Each table As String In {"SubProduct", "Product"}
+            For Each b As DataRow In Rows("DDDDDMAIN", "select BranchCode from Branch where BranchCode<>0 and 'BR'+cast(BranchCode as varchar(20)) not in (select COLUMN_NAME from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME=@t)", P("@t", table)).Rows
+                Exec("DDDDDMAIN", "ALTER TABLE " & table & " ADD BR" & CLng(b("BranchCode")) & " varchar(1) NULL")
+            Next
+        Next
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmProduct)
+            Dim screen As FrmProduct = Global.OBVITO.My.MyProject.Forms.FrmProduct
+            ' The product chosen first lists its sub-products alone (none yet).
+            screen.CboProductv.Text = "ZZ PRO " & n
+            screen.CboProductv_KeyDown(screen.CboProductv, Enter())
+            Assert.Equal(1, screen.Msf.Rows.Count)
+            Click(screen, "cmdAdd")
+            With screen.Msf
+                Dim r As Integer = .Rows.Count - 1
+                .Item(r, "SubProduct") = "ZS" & n : .Item(r, "Description") = name : .Item(r, "Product") = "ZZ PRO " & n
+                .Item(r, "Taged") = "Y" : .Item(r, "Types") = "ORNAMENT"
+            End With
+            ' At the head office (its databases are this installation's own) the save writes once.
+            Assert.True(conset.HeadOffice)
+            Dim box As New Answers("OK")
+            Using box
+                Click(screen, "cmdSave")
+            End Using
+            Assert.Equal({"UpDate Sucess"}, box.Shown.ToArray())
+            Dim t As DataTable = Rows("DDDDDMAIN", "select * from SubProduct where SubProName=@s", P("@s", name))
+            Assert.Equal(1, t.Rows.Count)
+            Assert.Equal({CStr(n), "G", "Y"}, {CStr(t.Rows(0)("Procode")), CStr(t.Rows(0)("Category")), CStr(t.Rows(0)("Active"))})
+            Dim row As Integer = FindRow(screen.Msf, "Description", name)
+            Assert.True(row > 0)
+            Assert.Equal(CStr(t.Rows(0)("SubCode")), CStr(screen.Msf.Item(row, "Code")))
+            Using New Answers("No")
+                screen.Close()
+            End Using
+        Finally
+            Exec("DDDDDMAIN", "delete from SubProduct where SubProName=@s; delete from Product where Procode=@n", P("@s", name), P("@n", n))
+        End Try
+    End Sub
+
     Private Shared Sub Choose(ByVal inv As FrmListOfInventory, ByVal level As String, ByVal code As Integer)
         Click(inv, "cmdRefresh")
         Dim found As TreeNode = Nothing
