@@ -39,9 +39,11 @@ Partial Public Class FrmVoucher
         CboType.Items.AddRange(Types)
         CboType.Text = Types(0)
         CboType.Enabled = Types.Length > 1
-        CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id='" & Replace(Trim(Node_ID), "'", "''") & "'", MainCon, "")
+        CboCashCounter = SKFillCombo(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id=@Node", MainCon, "", "@Node", Trim(Node_ID))
         If CboCashCounter.Items.Count > 0 Then CboCashCounter.Text = CboCashCounter.Items(0)
-        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and BranchCode in(" & IIf(Trim(SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText")) = "", Val(DefaultBranch), Trim(SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText"))) & ")", MainCon, "")
+        Dim Codes As New List(Of Object)
+        Dim InList As String = SKInList(Codes, "B", Array.ConvertAll(Split(IIf(Trim(SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText")) = "", Val(DefaultBranch), Trim(SKPARAMCONTROL("MULTYBRANCHCODE", "ParamText"))), ","), Function(B) Val(B)))
+        CboBranch = SKFillCombo(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and BranchCode in(" & InList & ")", MainCon, "", Codes.ToArray)
         If CboBranch.Items.Count > 0 Then CboBranch.Text = CboBranch.Items(0)
         CboAccount = FillComboBox1(CboAccount, AccountSql, MainCon, "", 1)
         If CboAccount.Items.Count = 1 Then CboAccount.Text = CboAccount.Items(0)

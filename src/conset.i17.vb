@@ -155,7 +155,7 @@ Partial Module conset
     Public Function MasterWrite(ByVal Table As String, ByVal CodeColumn As String, ByVal NameColumn As String, ByVal Retire As String,
                                 ByVal Lines As List(Of Dictionary(Of String, Object)), Optional ByVal Str As String = "") As Boolean
         Dim RetireValue As String = IIf(UCase(Retire) = "DE", "Y", "N")
-        Dim Live As String = IIf(Retire = "", "", " and isnull(" & Retire & ",'')<>'" & RetireValue & "'")
+        Dim Live As String = IIf(Retire = "", "", " and isnull(" & Retire & ",'')<>@Retire")
         Dim Cons As New List(Of SqlConnection), Trans As New List(Of SqlTransaction)
         Dim Cmd As SqlCommand
         Dim LopI As Integer = 0
@@ -168,6 +168,7 @@ Partial Module conset
             Cmd = New SqlCommand("select count(*) from " & Table & " where " & NameColumn & "=@Name" & Live & IIf(Line("Code") = "", "", " and " & CodeColumn & "<>@Code"), New SqlConnection(IIf(Str = "", HeadMainStr, Str)))
             Cmd.Parameters.AddWithValue("@Name", Line(NameColumn))
             Cmd.Parameters.AddWithValue("@Code", Line("Code"))
+            Cmd.Parameters.AddWithValue("@Retire", RetireValue)
             Cmd.Connection.Open()
             Dim Found As Integer = Cmd.ExecuteScalar()
             Cmd.Connection.Close()
@@ -205,7 +206,8 @@ Partial Module conset
                     If Line("Deleted") And Retire = "" Then
                         Cmd = New SqlCommand("delete from " & Table & " where " & CodeColumn & "=@Code", Cons(K), Trans(K))
                     ElseIf Line("Deleted") Then
-                        Cmd = New SqlCommand("update " & Table & " set " & Retire & "='" & RetireValue & "' where " & CodeColumn & "=@Code", Cons(K), Trans(K))
+                        Cmd = New SqlCommand("update " & Table & " set " & Retire & "=@Retire where " & CodeColumn & "=@Code", Cons(K), Trans(K))
+                        Cmd.Parameters.AddWithValue("@Retire", RetireValue)
                     ElseIf OldCode = "" Then
                         Cmd = New SqlCommand("insert into " & Table & " (" & StrColumn & ") values (" & StrInsert & ")", Cons(K), Trans(K))
                     Else
