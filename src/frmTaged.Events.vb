@@ -646,8 +646,8 @@ Partial Class frmTaged
                         CboPCounter.Text = CStr(CboPCounter.Items.Item(0))
                         BooPCounter = True
                     End If
-                    If Val(.Item("ProCode", Ros).Value) <> 0 Then
-                        CboProName = FillComboBox1(CboProName, "select Proname Name,Procode Code from Product where isnull(active,'')<>'N' and ProCode=" & Val(.Item("ProCode", Ros).Value), MainCon, "", 1)
+                    If Val(.Item("Procode", Ros).Value) <> 0 Then
+                        CboProName = FillComboBox1(CboProName, "select Proname Name,Procode Code from Product where isnull(active,'')<>'N' and ProCode=" & Val(.Item("Procode", Ros).Value), MainCon, "", 1)
                         CboProName.Text = CStr(CboProName.Items.Item(0))
                         BooProName = True
                     End If

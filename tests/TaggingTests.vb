@@ -505,13 +505,14 @@ Public Class TaggingTests
         Return f
     End Function
 
-    ''' <summary>Loads the lot line, fills the pieces and weight and saves them as a tag.</summary>
+    ''' <summary>Picks the lot line in the lot list, fills the pieces and weight and saves them as a tag.</summary>
     Friend Shared Sub TagFromLot(ByVal f As frmTaged, ByVal lot As Integer, ByVal code As Integer, ByVal pcs As String, ByVal grs As String)
-        f.CboLot.Text = CStr(lot)
-        f.lblRno.Text = "1"
-        Key(f, "CboLot_KeyDown", f.CboLot, Keys.Enter)
-        f.CboProName.Text = "P`" & code
-        f.CboSubProName.Text = "S`" & code
+        f.cmdLot.PerformClick()
+        For Each r As DataGridViewRow In f.DataProduct.Rows
+            If Not r.IsNewRow AndAlso Val(r.Cells("LotNo").Value & "") = lot Then f.DataProduct.CurrentCell = r.Cells(0)
+        Next
+        Key(f, "DataProduct_KeyDown", f.DataProduct, Keys.Enter)
+        Assert.Equal({CStr(lot), "1"}, {f.CboLot.Text, f.lblRno.Text})
         f.CboBranch.Text = "MAIN BRANCH`1"
         f.CboSize.Text = "SZ" & code
         f.TxtPcs.Text = pcs
