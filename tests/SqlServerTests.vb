@@ -129,6 +129,22 @@ Public Class SqlServerTests
     End Sub
 
     <Fact>
+    Public Sub UnionColumnTakesTheTypeOfHighestPrecedence()
+        ' As FrmSmithDetails unions its openings: a date literal and '' beside datetime and int columns
+        ' read as a date and a number, in a select and in a table made by SELECT INTO.
+        Dim target = SqlServerFixture.Rep & ".Dbo.SKUnion1234"
+        Exec("if exists (select * from " & SqlServerFixture.Rep & ".dbo.sysobjects where name='SKUnion1234') drop table " & target, SqlServerFixture.Tran)
+        Dim sql = "select '01/Apr/2026' RDate, Null SRDate, '' No, 0 Sno{0} from Outstanding where CusCode=3 union all select RDate, SRDate, CusCode, 1 from Outstanding where RecIss='R' and CusCode=1"
+        Exec(String.Format(sql, " into " & target), SqlServerFixture.Tran)
+        For Each dt In {Table(String.Format(sql, "") & " order by Sno", SqlServerFixture.Tran), Table("select * from SKUnion1234 order by Sno", SqlServerFixture.Rep)}
+            Assert.Equal({New DateTime(2026, 4, 1), New DateTime(2025, 6, 1)}, {dt.Rows(0)("RDate"), dt.Rows(1)("RDate")})
+            Assert.Equal({DBNull.Value, CObj(New DateTime(2025, 6, 5))}, {dt.Rows(0)("SRDate"), dt.Rows(1)("SRDate")})
+            Assert.Equal({0, 1}, {Convert.ToInt32(dt.Rows(0)("No")), Convert.ToInt32(dt.Rows(1)("No"))})
+            Assert.NotEqual(GetType(String), dt.Columns("No").DataType)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub NamesAcrossDatabasesResolve()
         Dim db = SqlServerFixture.Main
         Assert.Equal(3, Convert.ToInt32(Scalar("select count(*) from " & db & ".dbo.Customer")))

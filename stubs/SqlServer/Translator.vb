@@ -656,6 +656,7 @@ Public Class Translator
 
     Private Function Coerce(k As Kind, e As ScalarExpression) As String
         If k = Kind.Dt Then Return AsDate(e)
+        If (k = Kind.Num OrElse k = Kind.Int) AndAlso TypeOf e Is StringLiteral Then Return AsNumber(e)
         Return Emit(e)
     End Function
 
@@ -1008,6 +1009,25 @@ Public Class Translator
     End Function
 
     Private Function UnionExpr(b As BinaryQueryExpression) As String
+        Dim specs = Operands(b)
+        ' As SQL Server types a UNION column: by the operand of highest precedence (date, then numbers,
+        ' then strings), the others converted to it. An INSERT's target and an outer UNION type theirs.
+        If Not _coerce.ContainsKey(specs(0)) AndAlso specs.All(Function(o) o.SelectElements.All(Function(x) TypeOf x Is SelectScalarExpression)) Then
+            Dim cols = specs.Select(Function(o)
+                                        PushScope(o.FromClause?.TableReferences)
+                                        Try
+                                            Return o.SelectElements.Select(Function(x) ExprKind(CType(x, SelectScalarExpression).Expression)).ToList()
+                                        Finally
+                                            PopScope()
+                                        End Try
+                                    End Function).ToList()
+            Dim kinds = cols(0).Select(Function(x, i) {Kind.Dt, Kind.Num, Kind.Int}.FirstOrDefault(Function(k) cols.Any(Function(c) i < c.Count AndAlso c(i) = k))).ToList()
+            If kinds.Any(Function(k) k <> Kind.Unknown) Then
+                For Each o In specs
+                    _coerce(o) = kinds
+                Next
+            End If
+        End If
         Dim sb As New StringBuilder()
         sb.Append(Emit(b.FirstQueryExpression))
         Select Case b.BinaryQueryExpressionType
@@ -1029,9 +1049,9 @@ Public Class Translator
         Dim e As String
         Dim spec = TryCast(Parent(), QuerySpecification)
         Dim kinds As List(Of Kind) = Nothing
-        If spec IsNot Nothing AndAlso _coerce.TryGetValue(spec, kinds) Then
-            Dim idx = spec.SelectElements.IndexOf(s)
-            e = If(idx >= 0 AndAlso idx < kinds.Count, Coerce(kinds(idx), s.Expression), Emit(s.Expression))
+        Dim idx = If(spec Is Nothing, -1, spec.SelectElements.IndexOf(s))
+        If idx >= 0 AndAlso _coerce.TryGetValue(spec, kinds) AndAlso idx < kinds.Count AndAlso kinds(idx) <> Kind.Unknown Then
+            e = Coerce(kinds(idx), s.Expression)
         ElseIf _selectInto AndAlso TypeOf s.Expression Is NullLiteral Then
             e = "CAST(NULL AS INT)"
         ElseIf _selectInto AndAlso TypeOf s.Expression Is StringLiteral AndAlso CType(s.Expression, StringLiteral).Value = "" Then
