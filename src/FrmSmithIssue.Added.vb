@@ -86,6 +86,14 @@ Partial Public Class FrmSmithIssue
         TxtRemarks.Text = ""
         CmbParty.Text = ""
         LstAddress.Items.Clear()
+        ' The working date, as the receipt takes it: the latest session date for ProjectCode 4.
+        Dim RdAcc As SqlDataReader = SKDATA("Select Max(CurDate) Dates from DateSession where ProjectCode=4", TranCon)
+        If RdAcc.Read = True AndAlso Trim(RdAcc("Dates") & "") <> "" Then
+            DtpBillDate.Value = Format(RdAcc("Dates"), "dd/MMM/yyyy")
+        Else
+            MsgBox("Date Session Failed")
+        End If
+        RdAcc.Close()
         CboMetal = FillComboBoxNormal(CboMetal, "Select MetalName Name from Metal Order by Name", MainCon, "")
         TxtRecIssNo.Text = 0
         Dim rs As SqlDataReader = SKDATA("Select max(SuspRecNo) EstNo from BControl", TranCon)

@@ -84,9 +84,16 @@ Partial Public Class TransactionRecFrm
         End If
     End Sub
 
-    ''' <summary>Works out the charges, amount, tax and total, as Esc on the stones does.</summary>
+    ''' <summary>
+    ''' Works out the charges as Esc on the stones does, and the amount at the rate with them and the
+    ''' stones, which Enter on the amount then taxes and totals (its Calc keeps the amount it is given).
+    ''' </summary>
     Private Sub TxtRate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtRate.KeyDown
-        If e.KeyCode = Keys.Enter Then CboStProcode_KeyDown(CboStProcode, New KeyEventArgs(Keys.Escape))
+        If e.KeyCode = Keys.Enter Then
+            CboStProcode_KeyDown(CboStProcode, New KeyEventArgs(Keys.Escape))
+            TxtAmount.Text = Format(IIf(Val(TxtWeight.Text) = 0 And Val(TxtPieces.Text) <> 0, Val(TxtPieces.Text), Val(TxtPureWeight.Text)) * Val(TxtRate.Text) + Val(TxtHallMark.Text) + Val(TxtMc.Text) + Val(TxtOthers.Text) + Val(TxtTotDiaAmt.Text) - Val(TxtDiaTax.Text) + Val(TxtTotStAmt.Text) - Val(TxtStnTax.Text), "0.00")
+            TxtAmount_KeyDown(TxtAmount, e)
+        End If
     End Sub
 
     Private Sub TxtTaxPer_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtTaxPer.KeyDown
@@ -164,7 +171,7 @@ Partial Public Class TransactionRecFrm
                 Dim Line As New Dictionary(Of String, Object)(Entry)
                 For Each C As KeyValuePair(Of String, Object) In New Dictionary(Of String, Object) From {
                         {"ProCode", Val(S(1).Text)}, {"SubCode", Val(S(2).Text)}, {"Pieces", Val(S(3).Text)}, {"Weight", Val(S(4).Text)},
-                        {"Purity", Val(S(5).Text)}, {"PureWeight", Val(S(6).Text)}, {"Rate", Val(S(7).Text)}, {"Amount", Val(S(8).Text)},
+                        {"Purity", Val(S(5).Text)}, {"PureWeight", Val(S(6).Text)}, {"Rate", Val(S(7).Text)}, {"Amount", Val(S(15).Text)},
                         {"MakCharge", Val(S(19).Text)}, {"Others", Val(S(10).Text)}, {"CategoryCode", Trim(S(11).Text)},
                         {"PurchaseCode", Val(S(12).Text)}, {"PTaxCode", Val(S(13).Text)}, {"Tax", Val(S(14).Text)}, {"TotalAmt", Val(S(15).Text)},
                         {"Wastage", Val(S(16).Text)}, {"LessWeight", Val(S(17).Text)}, {"NetWeight", Val(S(18).Text)}, {"HM", Val(S(20).Text)},

@@ -492,10 +492,19 @@ Public Class SmithTests
             CashCounterNamed()
             Dim transfer As Long = TransferAccount()
             Dim before As Integer = CInt(Val(Scalar("DDDDD2627", "select isnull(SuspRecNo,0) from BControl") & ""))
-            Dim code As Long = IssueToSmith(f, 777001)
+            ' The working date moved on a day in the date session: the issue is dated on it.
+            Dim working As Date = CDate(Scalar("DDDDD2627", "select max(CurDate) from DateSession where ProjectCode=4")).AddDays(1)
+            Exec("DDDDD2627", "insert into DateSession (ProjectCode,CurDate) values (4,@d)", P("@d", working))
+            Dim code As Long
+            Try
+                code = IssueToSmith(f, 777001)
+            Finally
+                Exec("DDDDD2627", "delete from DateSession where ProjectCode=4 and CurDate=@d", P("@d", working))
+            End Try
 
             Dim t As DataTable = SmithRows("SMITH ISSUE", code)
             Assert.Equal(4, t.Rows.Count)
+            Assert.Equal({working}, t.Rows.Cast(Of DataRow).Select(Function(r) CDate(r("RDate"))).Distinct().ToArray())
             ' The cash paid: the smith's side issued, the cash account's side received.
             Dim cash As DataRow = t.Select("BillType='CPAY' and Flag='D'")(0)
             Assert.Equal("I", cash("RecIss"))
@@ -724,6 +733,62 @@ Public Class SmithTests
             End With
             Assert.True(found, "the issue is listed")
             screen.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Saves a receipt of two chains from a supplier of the test's own (TransactionRecFrm as
+    ''' MnuOrnamentMetalEntry opens it, 3% purchase tax), each line's amount worked out by Enter on
+    ''' the rate; returns the open screen and the supplier's code.
+    ''' </summary>
+    Private Shared Function OrnamentReceipt(ByVal f As MainForm, ByRef code As Integer) As TransactionRecFrm
+        code = CInt(UniqueCode())
+        PurchaseTests.NewSupplier(code)
+        Exec("DDDDDMAIN", "update Category set PTax=3 where CategoryCode=@c", P("@c", "C" & code))
+        f.MnuOrnamentMetalEntry_Click(f.MnuOrnamentMetalEntry, EventArgs.Empty)
+        Dim screen As TransactionRecFrm = Global.OBVITO.My.MyProject.Forms.TransactionRecFrm
+        screen.CmbParty.Text = "SUPPLIER" & code & "`" & code
+        screen.CboTrantype.Text = "PURCHASE`PU"
+        screen.TxtBillNo.Text = "INV" & code
+        For Each rate As String In {"14293.48", "6498.22"}
+            screen.CmbProduct.Text = "ORN" & code & "`" & code
+            screen.CmbSubProduct.Text = "ORN" & code & " SUB`" & code
+            screen.TxtPieces.Text = "1" : screen.TxtWeight.Text = "10" : screen.TxtNetWt.Text = "10"
+            screen.TxtPurity.Text = "100" : screen.TxtPureWeight.Text = "10" : screen.TxtRate.Text = rate
+            Raise(screen, "TxtRate_KeyDown", screen.TxtRate, New KeyEventArgs(Keys.Enter))
+            Raise(screen, "TxtRemarks_KeyDown", screen.TxtRemarks, New KeyEventArgs(Keys.Enter))
+        Next
+        Raise(screen, "CmbProduct_KeyDown", screen.CmbProduct, New KeyEventArgs(Keys.Escape))
+        Return screen
+    End Function
+
+    <Fact>
+    Public Sub OrnamentReceiptAmountsAreTheLinesTotalsInTheViewAndTheLedger()
+        Using d As New Dialogs(DialogResult.Yes, DialogResult.No)
+            Dim f As MainForm = StartTests.MainWindow()
+            Dim code As Integer
+            Dim screen As TransactionRecFrm = OrnamentReceipt(f, code)
+            Assert.Contains(d.Texts, Function(t) t.StartsWith("Receipt No : "))
+            ' The view (as FrmSmithDetails narrows it): the amount before tax, the tax and the total.
+            screen.TxtFilters.Text = " and isnull(D.CusCode,0)=" & code & " "
+            screen.CmdView_Click(screen.CmdView, EventArgs.Empty)
+            Assert.Equal({207917.0, 6237.51, 214154.51}, {Val(screen.Msf.Item(1, "Amount")), Val(screen.Msf.Item(1, "Tax")), Val(screen.Msf.Item(1, "Total"))})
+            screen.Close()
+            ' The ledger: each chain at its total, and the supplier's balance at the bill's total.
+            Dim ledger As FrmSmithLedger = Global.OBVITO.My.MyProject.Forms.FrmSmithLedger
+            OpenAsMenu(f, ledger)
+            ledger.CmbParty.Text = "SUPPLIER" & code & "`" & code
+            ledger.DtpFrDate.Value = New Date(2026, 4, 1) : ledger.DtpToDate.Value = New Date(2027, 3, 31)
+            ledger.CmdView.PerformClick()
+            Dim amounts As New List(Of String)
+            With ledger.Msf
+                For r As Integer = 1 To .Rows.Count - 1
+                    If CStr(.Item(r, 2) & "").StartsWith("ORNAMENTS") Then amounts.Add(CStr(.Item(r, 4)))
+                Next
+                Assert.Equal({"147222.84", "66931.67"}, amounts.ToArray())
+                Assert.Equal("CLOSING|214154.51", .Item(.Rows.Count - 1, 2) & "|" & .Item(.Rows.Count - 1, 6))
+            End With
+            ledger.Close()
         End Using
     End Sub
 
