@@ -793,6 +793,39 @@ Public Class SmithTests
     End Sub
 
     <Fact>
+    Public Sub SmithDetailsListsAReceiptOnItsDateAndEnterOpensIt()
+        Using d As New Dialogs(DialogResult.Yes, DialogResult.No)
+            Dim f As MainForm = StartTests.MainWindow()
+            Dim code As Integer
+            OrnamentReceipt(f, code).Close()
+            Exec("DDDDDMAIN", "update Customer set Oper_ShName=@i where CusCode=@c", P("@i", "S" & code), P("@c", code))
+            Dim day As Date = CDate(Scalar("DDDDD2627", "select max(RDate) from DPurchase where CusCode=@c", P("@c", code)))
+            ' As MnuSmithDetail_Click opens it.
+            Dim screen As FrmSmithDetails = Global.OBVITO.My.MyProject.Forms.FrmSmithDetails
+            OpenAsMenu(f, screen)
+            For Each item As ListViewItem In screen.CboBranch.Items
+                item.Checked = True
+            Next
+            screen.TxtCusID.Text = "S" & code
+            screen.DtpFrDate.Value = New Date(2026, 4, 1)
+            screen.DtpToDate.Value = New Date(2027, 3, 31)
+            screen.CmdView.PerformClick()
+            With screen.Msf
+                For r As Integer = 1 To .Rows.Count - 1
+                    If CStr(.Item(r, 17) & "") = "ORNAMENTS RECEIPTS / ISSUE" Then .Row = r
+                Next
+                Assert.Equal(Format(day, "dd/MMM/yyyy"), CStr(.Item(.Row, 2)))
+            End With
+            ' Enter opens the receipt in its own screen's view.
+            Raise(screen, "Msf_KeyDown", screen.Msf, New KeyEventArgs(Keys.Enter))
+            Dim view As TransactionRecFrm = Global.OBVITO.My.MyProject.Forms.TransactionRecFrm
+            Assert.Equal("SUPPLIER" & code, CStr(view.Msf.Item(1, "CusName")))
+            view.Close()
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SmithDetailsIsRefusedForAnUnknownSmith()
         Using d As New Dialogs()
             Dim f As MainForm = StartTests.MainWindow()
