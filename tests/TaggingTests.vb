@@ -484,14 +484,19 @@ Public Class TaggingTests
         Return f
     End Function
 
-    ''' <summary>Picks the lot line in the lot list, fills the pieces and weight and saves them as a tag.</summary>
-    Friend Shared Sub TagFromLot(ByVal f As frmTaged, ByVal lot As Integer, ByVal code As Integer, ByVal pcs As String, ByVal grs As String)
-        f.cmdLot.PerformClick()
+    ''' <summary>Picks the lot's first line in the open lot list, as Enter on it does.</summary>
+    Friend Shared Sub PickLot(ByVal f As frmTaged, ByVal lot As Integer)
         For Each r As DataGridViewRow In f.DataProduct.Rows
             If Not r.IsNewRow AndAlso Val(r.Cells("LotNo").Value & "") = lot Then f.DataProduct.CurrentCell = r.Cells(0)
         Next
         Key(f, "DataProduct_KeyDown", f.DataProduct, Keys.Enter)
         Assert.Equal({CStr(lot), "1"}, {f.CboLot.Text, f.lblRno.Text})
+    End Sub
+
+    ''' <summary>Picks the lot line in the lot list, fills the pieces and weight and saves them as a tag.</summary>
+    Friend Shared Sub TagFromLot(ByVal f As frmTaged, ByVal lot As Integer, ByVal code As Integer, ByVal pcs As String, ByVal grs As String)
+        f.cmdLot.PerformClick()
+        PickLot(f, lot)
         f.CboBranch.Text = "MAIN BRANCH`1"
         f.CboSize.Text = "SZ" & code
         f.TxtPcs.Text = pcs
@@ -528,6 +533,25 @@ Public Class TaggingTests
                 Assert.Equal({"Invalid Pieces"}, a.Shown.ToArray())
             End Using
             Assert.Equal(1, CInt(Scalar(conset.TRANDB, "select count(*) from Taged where LotNo=@l", P("@l", lot))))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub LotBoxListAndPartLotListPickTheLotLine()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = NewCode()
+        Dim lot As Integer = NewLotToTag(code, "TAGPICK" & code)
+        Exec(conset.TRANDB, "insert into Lot (LotNo,intlineset,ProCode,SubCode,Piece,GrsWeight,NetWeight,IDate,Branch,Maker,MetalCode,BType,de) values (@l,1,@c,@c,1,5,5,@d,1,@c,'GOLD','Part','N')",
+             P("@l", lot + 1), P("@c", code), P("@d", New Date(2026, 9, 3)))
+        Dim f As frmTaged = OpenBarcodeGeneration(main)
+        Try
+            ' F1 on the lot box lists every open lot; Button2 the melted and part lots.
+            Key(f, "CboLot_KeyDown", f.CboLot, Keys.F1)
+            PickLot(f, lot)
+            f.Button2.PerformClick()
+            PickLot(f, lot + 1)
         Finally
             f.Close()
         End Try
