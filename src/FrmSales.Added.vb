@@ -38,7 +38,7 @@ Partial Public Class FrmSales
             End If
             TxtCreditCardCharge.Text = ""
             Dim rsbank As SqlDataReader
-            rsbank = SKDATA("Select * from BankMaster with (nolock) where BankName='" & Replace(Trim(Mid(Trim(CboCreditCard.Text), 1, InStr(Trim(CboCreditCard.Text), "`") - 1)), "'", "''") & "' and BankAcCode=" & Val(Trim(Mid(Trim(CboCreditCard.Text), InStr(Trim(CboCreditCard.Text), "`") + 1))) & "", MainCon)
+            rsbank = SKReader("Select * from BankMaster with (nolock) where BankName=@BankName and BankAcCode=@AcCode", MainCon, "@BankName", Trim(Mid(Trim(CboCreditCard.Text), 1, InStr(Trim(CboCreditCard.Text), "`") - 1)), "@AcCode", Val(Trim(Mid(Trim(CboCreditCard.Text), InStr(Trim(CboCreditCard.Text), "`") + 1))))
             ' A percentage charge takes precedence over a flat commission, for example "2.5%"
             ' rather than 50. If several rows match, the last one wins. If both are zero the
             ' charge stays blank.
@@ -56,7 +56,9 @@ Partial Public Class FrmSales
             ' F1 reloads the card banks. Only active banks with a nonzero account and flag R or CH
             ' are listed. A nonempty CREDITCARDCODES parameter further limits the list to those
             ' codes.
-            CboCreditCard = FillComboBox1(CboCreditCard, "Select BankName Name,BankAcCode code from BankMaster with (nolock) where isnull(Active,'')<>'N' and isnull(BankAcCode,0)<>0 and isnull(flag,'') in('R','CH') " & IIf(Trim(SKPARAMCONTROL("CREDITCARDCODES", "ParamText")) = "", "", " and isnull(Code,0) in(" & Trim(SKPARAMCONTROL("CREDITCARDCODES", "ParamText")) & ")") & " order by BankName", MainCon, "", 1)
+            Dim Codes As New List(Of Object)
+            Dim InList As String = SKInList(Codes, "C", Array.ConvertAll(Split(Trim(SKPARAMCONTROL("CREDITCARDCODES", "ParamText")), ","), Function(C) Val(C)))
+            CboCreditCard = SKFillCombo1(CboCreditCard, "Select BankName Name,BankAcCode code from BankMaster with (nolock) where isnull(Active,'')<>'N' and isnull(BankAcCode,0)<>0 and isnull(flag,'') in('R','CH') " & IIf(Trim(SKPARAMCONTROL("CREDITCARDCODES", "ParamText")) = "", "", " and isnull(Code,0) in(" & InList & ")") & " order by BankName", MainCon, "", 1, Codes.ToArray)
         End If
     End Sub
 
@@ -240,14 +242,14 @@ Partial Public Class FrmSales
                     ' The sub-product code is the number after the first backtick in column 11.
                     ' With no backtick, InStr returns 0 and the whole text is read. Text that is
                     ' not numeric gives Val 0.
-                    CboSubProName = conset.FillComboBox1(CboSubProName, "Select SubProName Name ,SubCode Code from Subproduct where SubCode=" & Val(Val(Mid(Trim(.Item(.Row, 11) & ""), InStr(Trim(.Item(.Row, 11) & ""), "`") + 1))), conset.MainCon, "", 1)
+                    CboSubProName = conset.SKFillCombo1(CboSubProName, "Select SubProName Name ,SubCode Code from Subproduct where SubCode=@SubCode", conset.MainCon, "", 1, "@SubCode", Val(Val(Mid(Trim(.Item(.Row, 11) & ""), InStr(Trim(.Item(.Row, 11) & ""), "`") + 1))))
                     If CboSubProName.Items.Count > 0 Then
                         CboSubProName.Text = CboSubProName.Items(0)
                         .Item(.Row, 11) = CboSubProName.Text
                     Else
                         MsgBox("Invalid Product") : Exit Sub
                     End If
-                    CboProName = conset.FillComboBox1(CboProName, "Select ProName Name ,ProCode Code from Product where Procode=(select top 1 ProCode from Subproduct where SubCode=" & Val(Val(Mid(Trim(.Item(.Row, 11) & ""), InStr(Trim(.Item(.Row, 11) & ""), "`") + 1))) & ")", conset.MainCon, "", 1)
+                    CboProName = conset.SKFillCombo1(CboProName, "Select ProName Name ,ProCode Code from Product where Procode=(select top 1 ProCode from Subproduct where SubCode=@SubCode)", conset.MainCon, "", 1, "@SubCode", Val(Val(Mid(Trim(.Item(.Row, 11) & ""), InStr(Trim(.Item(.Row, 11) & ""), "`") + 1))))
                     If CboProName.Items.Count > 0 Then
                         CboProName.Text = CboProName.Items(0)
                         .Item(.Row, 10) = CboProName.Text
@@ -395,9 +397,8 @@ NextRemoveAt:
     Private Sub TxtCell_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtCell.KeyDown
         If e.KeyCode = Keys.Enter Then
             Dim drv As SqlDataReader
-            ' Only customers whose de flag is not 'Y' match. Doubling quotes keeps an apostrophe
-            ' in the number from ending the SQL literal early.
-            drv = conset.SKDATA("Select * from customer where Cell='" & Replace(Trim(TxtCell.Text), "'", "''") & "' and isnull(de,'')<>'Y'", MainCon)
+            ' Only customers whose de flag is not 'Y' match.
+            drv = conset.SKReader("Select * from customer where Cell=@Cell and isnull(de,'')<>'Y'", MainCon, "@Cell", Trim(TxtCell.Text))
             ' If several customers share this number, only the first row returned is shown.
             If drv.Read() = True Then
                 TxtCusID.Text = Trim(drv("oper_ShName") & "")
@@ -534,10 +535,9 @@ NextRemoveAt:
                         If InStr(Trim(CboCreditCard.Text), "`") > 0 Then
                             PACCODE = ""
                             Dim CREDITCARDDR As SqlDataReader
-                            ' Single quotes in the bank name are doubled so the SQL literal stays
-                            ' intact. If several rows match, the last one read sets both the
-                            ' commission code and the flag.
-                            CREDITCARDDR = SKDATA("Select * from BankMaster with (nolock) where BankName='" & Replace(Trim(Mid(Trim(CboCreditCard.Text), 1, InStr(Trim(CboCreditCard.Text), "`") - 1)), "'", "''") & "' and BankAcCode=" & Val(Trim(Mid(Trim(CboCreditCard.Text), InStr(Trim(CboCreditCard.Text), "`") + 1))) & "", MainCon)
+                            ' If several rows match, the last one read sets both the commission
+                            ' code and the flag.
+                            CREDITCARDDR = SKReader("Select * from BankMaster with (nolock) where BankName=@BankName and BankAcCode=@AcCode", MainCon, "@BankName", Trim(Mid(Trim(CboCreditCard.Text), 1, InStr(Trim(CboCreditCard.Text), "`") - 1)), "@AcCode", Val(Trim(Mid(Trim(CboCreditCard.Text), InStr(Trim(CboCreditCard.Text), "`") + 1))))
                             While CREDITCARDDR.Read
                                 PACCODE = CREDITCARDDR!CommissionAcCode & ""
                                 Flag = CREDITCARDDR!Flag & ""
@@ -703,10 +703,8 @@ NextRemoveAt:
                     Exit Sub
                 End If
             Else
-                ' Single quotes are doubled so a name with an apostrophe stays inside the SQL
-                ' string literal. Rows with de or Retd set to 'Y' are skipped, and a null flag
-                ' counts as not set.
-                DRStaff = SKDATA("Select * from Operator where Oper_ShName='" & Replace(Trim(TxtStaffName.Text), "'", "''") & "' and isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y' ", MainCon)
+                ' Rows with de or Retd set to 'Y' are skipped, and a null flag counts as not set.
+                DRStaff = SKReader("Select * from Operator where Oper_ShName=@ShName and isnull(de,'')<>'Y' and isnull(Retd,'')<>'Y' ", MainCon, "@ShName", Trim(TxtStaffName.Text))
                 If DRStaff.Read = True Then
                     ' A null Oper_Code becomes "" and Val gives 0, which the check below treats as
                     ' no match.
@@ -759,7 +757,7 @@ NextRemoveAt:
             If Val(cuscode) = 0 Then MsgBox("Create First this Head FIXWASTAGE in AcHeadMaster ") : Exit Sub
             ' The sub-product code is the number after the backtick, e.g. "Ring`12" gives 12. With
             ' no backtick, Val reads the whole text, so a name that starts with a letter gives 0.
-            RS_JewelMas = SKDATA("Select * from SubProduct with (nolock) where SubCode=" & Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)) & " and isnull(Taged,'')<>'N'", MainCon)
+            RS_JewelMas = SKReader("Select * from SubProduct with (nolock) where SubCode=@SubCode and isnull(Taged,'')<>'N'", MainCon, "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
             If RS_JewelMas.Read = True Then
                 ' For these company codes, a tagged sub-product that already has a tag number
                 ' exits here, before the fields are cleared, so the values already on screen are
@@ -772,9 +770,9 @@ NextRemoveAt:
             If SubProductWiseWastage = True Then
                 ' The net weight is matched at three decimals, e.g. 12.3456 is sent as 12.346.
                 ' Only the first matching row is read below.
-                RS_JewelMas = SKDATA("select * from HmMcWastage where isnull(de,'')<>'Y' and cuscode=" & Val(cuscode) & " and " & Format(Val(TxtNetWt.Text), "0.000") & " between fromweight and ToWeight and subcode=" & Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)) & " ", MainCon)
+                RS_JewelMas = SKReader("select * from HmMcWastage where isnull(de,'')<>'Y' and cuscode=@CusCode and @NetWt between fromweight and ToWeight and subcode=@SubCode ", MainCon, "@CusCode", Val(cuscode), "@NetWt", CDec(Format(Val(TxtNetWt.Text), "0.000")), "@SubCode", Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1)))
             Else
-                RS_JewelMas = SKDATA("select * from HmMcWastage where isnull(de,'')<>'Y' and cuscode=" & Val(cuscode) & " and " & Format(Val(TxtNetWt.Text), "0.000") & " between fromweight and ToWeight and Procode=" & Val(ProCode) & " ", MainCon)
+                RS_JewelMas = SKReader("select * from HmMcWastage where isnull(de,'')<>'Y' and cuscode=@CusCode and @NetWt between fromweight and ToWeight and Procode=@ProCode ", MainCon, "@CusCode", Val(cuscode), "@NetWt", CDec(Format(Val(TxtNetWt.Text), "0.000")), "@ProCode", Val(ProCode))
             End If
             ' All fields are cleared and hidden before the read so values from the previous item
             ' never remain when no rule row matches.
@@ -949,8 +947,8 @@ NextRemoveAt:
             ElseIf FileLine = 4 Then
                 TxtPrnYearControl = Mid(ap, InStr(1, ap, ":") + 1)
                 PrnYearControl = TxtPrnYearControl
-                ' Quotes are doubled only in the copy used inside SQL literals; PrnYearControl
-                ' keeps the raw text.
+                ' Quotes are doubled only in the copy used inside the SQL literal of
+                ' CashDenominationStr; PrnYearControl keeps the raw text, which the queries take.
                 TxtPrnYearControl = Replace(TxtPrnYearControl, "'", "''")
             ElseIf FileLine = 5 Then
                 ' Every query compares rdate against this text: two-digit day, three-letter month,
@@ -960,12 +958,14 @@ NextRemoveAt:
             End If
         Loop
         FileClose(1)
+        ' The bill's key, and the company prefix once it is read, go into each query as parameters.
+        Dim Bill = Function() New Object() {"@RefNo", Val(TxtPrnRefNo), "@RecIssNo", Val(TxtPrnBillNo), "@YearControl", Trim(PrnYearControl), "@RDate", StrDate.ToString("dd/MMM/yyyy"), "@Prefix", StrCompanyPrefix}
         PrnBillUpTime = ""
         If UCase(Trim(compcode)) = "AEJ12" Or UCase(Trim(compcode)) = "SRRG0" Then
             ' Gift coupon printing is offered only to these two codes, and only when at least one
             ' undeleted coupon row matches the bill.
-            Str = "select * from GiftCoupon C with (nolock) where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "' "
-            MyDataReader = SKDATA(Str, TranCon)
+            Str = "select * from GiftCoupon C with (nolock) where refno=@RefNo and RecIssNo=@RecIssNo and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate "
+            MyDataReader = SKReader(Str, TranCon, Bill())
             If MyDataReader.Read Then
                 If MsgBox("Do You Want Gift Coupon Print", MsgBoxStyle.Question + vbYesNo, "J.Doe") = MsgBoxResult.Yes Then
                     SKPrintDialog.ShowDialog()
@@ -983,9 +983,9 @@ NextRemoveAt:
         End If
         ' Grouping by YearControl and Branch gives one row per branch, which is how BrCount
         ' detects a bill spread across branches.
-        Str = "select distinct max(UpTime) UpTime,YearControl,Branch,(Select Top 1 CompanyPreFix from " & MAINDB & ".Dbo.Branch with (nolock) where Branchcode=C.Branch) CompPreFix from " & Capty & " C with (nolock) where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "' group by YearControl,Branch"
+        Str = "select distinct max(UpTime) UpTime,YearControl,Branch,(Select Top 1 CompanyPreFix from " & MAINDB & ".Dbo.Branch with (nolock) where Branchcode=C.Branch) CompPreFix from " & Capty & " C with (nolock) where refno=@RefNo and RecIssNo=@RecIssNo and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate group by YearControl,Branch"
         Dim StartYearPrefix As String = ""
-        MyDataReader = SKDATA(Str, TranCon)
+        MyDataReader = SKReader(Str, TranCon, Bill())
         Dim BrCount As Integer = 0
         While MyDataReader.Read
             BrCount += 1
@@ -1008,9 +1008,9 @@ NextRemoveAt:
             StrCompanyPrefix = StrCompanyPrefix & "/" & StartYearPrefix & "/"
         End If
         If Trim(CboViewType.Text) = "ORDER BOOKING" Or Trim(CboOnlineType.Text) = "REPAIR BOOKING" Then
-            Str = "select sum(Amount) Amounts,RecIss,flag Flags,(Select flagdetail from " & MAINDB & ".Dbo.Flag with (nolock) where flag=c.flag COLLATE Latin1_General_CI_AI) Details from collection C with (nolock) where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "' and flag not in('RO','LS','S','T') group By RecIss,Flag Order by Details "
+            Str = "select sum(Amount) Amounts,RecIss,flag Flags,(Select flagdetail from " & MAINDB & ".Dbo.Flag with (nolock) where flag=c.flag COLLATE Latin1_General_CI_AI) Details from collection C with (nolock) where refno=@RefNo and RecIssNo=@RecIssNo and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate and flag not in('RO','LS','S','T') group By RecIss,Flag Order by Details "
         Else
-            Str = "select sum(Amount) Amounts,RecIss,flag Flags,(Select flagdetail from " & MAINDB & ".Dbo.Flag with (nolock) where flag=c.flag COLLATE Latin1_General_CI_AI) Details from collection C with (nolock) where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "'  and flag not in('RO','S','T','LS','P','SA','SR')  group By RecIss,Flag Order by Details "
+            Str = "select sum(Amount) Amounts,RecIss,flag Flags,(Select flagdetail from " & MAINDB & ".Dbo.Flag with (nolock) where flag=c.flag COLLATE Latin1_General_CI_AI) Details from collection C with (nolock) where refno=@RefNo and RecIssNo=@RecIssNo and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate  and flag not in('RO','S','T','LS','P','SA','SR')  group By RecIss,Flag Order by Details "
         End If
         PrintCashDenomination = 0
         PrnCashDenomination = False
@@ -1027,26 +1027,26 @@ NextRemoveAt:
             ' C 999, and CR 1000 on the sales path. Cash therefore comes after the others, and
             ' Details breaks ties. RO, LS, S and T are left out here; LS and RO are read
             ' separately below as discount and round-off.
-            Str = "select (case when ISNULL(Flag,'')='C' then 999 when ISNULL(Flag,'')='CH' then 0 when ISNULL(Flag,'')='R' then 1 when ISNULL(Flag,'')='Q' then 2 when ISNULL(Flag,'')='O' then 3 else 998 end) Sno,sum(Amount) Amounts,RecIss,flag Flags,(Select flagdetail from " & MAINDB & ".Dbo.Flag with (nolock) where flag=c.flag COLLATE Latin1_General_CI_AI) Details  into " & RepTranDB & ".Dbo.SKOrdCPrint" & Trim(Node_ID) & " from collection C with (nolock) where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "' and flag not in('RO','LS','S','T') group By RecIss,Flag Order by sno,Details "
+            Str = "select (case when ISNULL(Flag,'')='C' then 999 when ISNULL(Flag,'')='CH' then 0 when ISNULL(Flag,'')='R' then 1 when ISNULL(Flag,'')='Q' then 2 when ISNULL(Flag,'')='O' then 3 else 998 end) Sno,sum(Amount) Amounts,RecIss,flag Flags,(Select flagdetail from " & MAINDB & ".Dbo.Flag with (nolock) where flag=c.flag COLLATE Latin1_General_CI_AI) Details  into " & RepTranDB & ".Dbo.SKOrdCPrint" & Trim(Node_ID) & " from collection C with (nolock) where refno=@RefNo and RecIssNo=@RecIssNo and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate and flag not in('RO','LS','S','T') group By RecIss,Flag Order by sno,Details "
         Else
             ' Sales path: five selects joined by UNION ALL into one table. The first takes every
             ' flag the later four do not. Each later select adds its own detail text: savings
             ' number for CH, advance number and date for OR, cheque text for Q, and card text for
             ' R and O. All five must keep the same column count and order. The single ORDER BY at
             ' the end sorts the whole union.
-            Str = "select '" & StrCompanyPrefix & "' StrCompanyPrefix,(case when ISNULL(Flag,'')='CR' then 1000 when ISNULL(Flag,'')='C' then 999 when ISNULL(Flag,'')='CH' then 0 when ISNULL(Flag,'')='R' then 1 when ISNULL(Flag,'')='Q' then 2 when ISNULL(Flag,'')='O' then 3 else 998 end) Sno,sum(Amount) Amounts,RecIss,flag Flags,(Select flagdetail from " & MAINDB & ".Dbo.Flag with (nolock) where flag=c.flag COLLATE Latin1_General_CI_AI) Details  into " & RepTranDB & ".Dbo.SKOrdCPrint" & Trim(Node_ID) & " from collection C with (nolock) where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "'  and flag not in('RO','S','T','LS','P','SA','SR','CH','R','O','Q','OR')  group By RecIss,Flag  "
+            Str = "select @Prefix StrCompanyPrefix,(case when ISNULL(Flag,'')='CR' then 1000 when ISNULL(Flag,'')='C' then 999 when ISNULL(Flag,'')='CH' then 0 when ISNULL(Flag,'')='R' then 1 when ISNULL(Flag,'')='Q' then 2 when ISNULL(Flag,'')='O' then 3 else 998 end) Sno,sum(Amount) Amounts,RecIss,flag Flags,(Select flagdetail from " & MAINDB & ".Dbo.Flag with (nolock) where flag=c.flag COLLATE Latin1_General_CI_AI) Details  into " & RepTranDB & ".Dbo.SKOrdCPrint" & Trim(Node_ID) & " from collection C with (nolock) where refno=@RefNo and RecIssNo=@RecIssNo and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate  and flag not in('RO','S','T','LS','P','SA','SR','CH','R','O','Q','OR')  group By RecIss,Flag  "
             Str = Str + " Union All "
-            Str = Str & " select '" & StrCompanyPrefix & "' StrCompanyPrefix,(case when ISNULL(Flag,'')='CR' then 1000 when ISNULL(Flag,'')='C' then 999 when ISNULL(Flag,'')='CH' then 0 when ISNULL(Flag,'')='R' then 1 when ISNULL(Flag,'')='Q' then 2 when ISNULL(Flag,'')='O' then 3 else 998 end) Sno,sum(Amount) Amounts,RecIss,flag Flags,(Select flagdetail from " & MAINDB & ".Dbo.Flag with (nolock) where flag=c.flag COLLATE Latin1_General_CI_AI) + '-' + isnull(SavNo,'')  COLLATE Latin1_General_CI_AI Details from collection C with (nolock) where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "'  and flag in('CH')  group By RecIss,Flag,isnull(SavNo,'') "
+            Str = Str & " select @Prefix StrCompanyPrefix,(case when ISNULL(Flag,'')='CR' then 1000 when ISNULL(Flag,'')='C' then 999 when ISNULL(Flag,'')='CH' then 0 when ISNULL(Flag,'')='R' then 1 when ISNULL(Flag,'')='Q' then 2 when ISNULL(Flag,'')='O' then 3 else 998 end) Sno,sum(Amount) Amounts,RecIss,flag Flags,(Select flagdetail from " & MAINDB & ".Dbo.Flag with (nolock) where flag=c.flag COLLATE Latin1_General_CI_AI) + '-' + isnull(SavNo,'')  COLLATE Latin1_General_CI_AI Details from collection C with (nolock) where refno=@RefNo and RecIssNo=@RecIssNo and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate  and flag in('CH')  group By RecIss,Flag,isnull(SavNo,'') "
             Str = Str + " Union All "
-            Str = Str & " select '" & StrCompanyPrefix & "' StrCompanyPrefix,(case when ISNULL(Flag,'')='C' then 999 when ISNULL(Flag,'')='CH' then 0 when ISNULL(Flag,'')='R' then 1 when ISNULL(Flag,'')='Q' then 2 when ISNULL(Flag,'')='O' then 3 else 998 end) Sno,sum(Amount) Amounts,RecIss,flag Flags,(Select flagdetail from " & MAINDB & ".Dbo.Flag with (nolock) where flag=c.flag COLLATE Latin1_General_CI_AI) + ' ADVANCE NO : ' +  isnull((select Top 1 cast(isnull(RecIssNo,0) as varchar(50)) + ' DT : ' + convert(varchar,RDate,103) from JewelOrder where OrderNo=isnull(C.OrderNo,'') and isnull(de,'')<>'Y'),'') Details from collection C with (nolock) where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "'  and flag in('OR')  group By RecIss,Flag,isnull(OrderNo,'') "
+            Str = Str & " select @Prefix StrCompanyPrefix,(case when ISNULL(Flag,'')='C' then 999 when ISNULL(Flag,'')='CH' then 0 when ISNULL(Flag,'')='R' then 1 when ISNULL(Flag,'')='Q' then 2 when ISNULL(Flag,'')='O' then 3 else 998 end) Sno,sum(Amount) Amounts,RecIss,flag Flags,(Select flagdetail from " & MAINDB & ".Dbo.Flag with (nolock) where flag=c.flag COLLATE Latin1_General_CI_AI) + ' ADVANCE NO : ' +  isnull((select Top 1 cast(isnull(RecIssNo,0) as varchar(50)) + ' DT : ' + convert(varchar,RDate,103) from JewelOrder where OrderNo=isnull(C.OrderNo,'') and isnull(de,'')<>'Y'),'') Details from collection C with (nolock) where refno=@RefNo and RecIssNo=@RecIssNo and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate  and flag in('OR')  group By RecIss,Flag,isnull(OrderNo,'') "
             Str = Str + " Union All "
-            Str = Str & " select '" & StrCompanyPrefix & "' StrCompanyPrefix,(case when ISNULL(Flag,'')='CR' then 1000 when ISNULL(Flag,'')='C' then 999 when ISNULL(Flag,'')='CH' then 0 when ISNULL(Flag,'')='R' then 1 when ISNULL(Flag,'')='Q' then 2 when ISNULL(Flag,'')='O' then 3 else 998 end) Sno,sum(Amount) Amounts,RecIss,flag Flags,(case when isnull(Flag,'')='O' then '' else 'CHEQUE' end) + ' ' + ISNULL(Remarks,'')+ '-' + isnull(ChqNo,'') Details from collection C with (nolock) where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "'  and flag in('Q')  group By RecIss,Flag,isnull(ChqNo,''),ISNULL(Remarks,'') "
+            Str = Str & " select @Prefix StrCompanyPrefix,(case when ISNULL(Flag,'')='CR' then 1000 when ISNULL(Flag,'')='C' then 999 when ISNULL(Flag,'')='CH' then 0 when ISNULL(Flag,'')='R' then 1 when ISNULL(Flag,'')='Q' then 2 when ISNULL(Flag,'')='O' then 3 else 998 end) Sno,sum(Amount) Amounts,RecIss,flag Flags,(case when isnull(Flag,'')='O' then '' else 'CHEQUE' end) + ' ' + ISNULL(Remarks,'')+ '-' + isnull(ChqNo,'') Details from collection C with (nolock) where refno=@RefNo and RecIssNo=@RecIssNo and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate  and flag in('Q')  group By RecIss,Flag,isnull(ChqNo,''),ISNULL(Remarks,'') "
             Str = Str + " Union All "
-            Str = Str & " select '" & StrCompanyPrefix & "' StrCompanyPrefix,(case when ISNULL(Flag,'')='CR' then 1000 when ISNULL(Flag,'')='C' then 999 when ISNULL(Flag,'')='CH' then 0 when ISNULL(Flag,'')='R' then 1 when ISNULL(Flag,'')='Q' then 2 when ISNULL(Flag,'')='O' then 3 else 998 end) Sno,sum(Amount) Amounts,RecIss,flag Flags,(case when isnull(Flag,'')='O' then '' else 'CARD' end) + ' ' + ISNULL(Remarks,'')+ '-' + isnull(ChqNo,'') Details from collection C with (nolock) where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "'  and flag in('R','O')  group By RecIss,Flag,isnull(ChqNo,''),ISNULL(Remarks,'') "
+            Str = Str & " select @Prefix StrCompanyPrefix,(case when ISNULL(Flag,'')='CR' then 1000 when ISNULL(Flag,'')='C' then 999 when ISNULL(Flag,'')='CH' then 0 when ISNULL(Flag,'')='R' then 1 when ISNULL(Flag,'')='Q' then 2 when ISNULL(Flag,'')='O' then 3 else 998 end) Sno,sum(Amount) Amounts,RecIss,flag Flags,(case when isnull(Flag,'')='O' then '' else 'CARD' end) + ' ' + ISNULL(Remarks,'')+ '-' + isnull(ChqNo,'') Details from collection C with (nolock) where refno=@RefNo and RecIssNo=@RecIssNo and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate  and flag in('R','O')  group By RecIss,Flag,isnull(ChqNo,''),ISNULL(Remarks,'') "
             Str = Str + " Order by sno,Details "
         End If
         ' If creation fails, nothing is shown or printed for this call.
-        If Not SKCREATE(Str, TranCon) Then
+        If Not SKRun(Str, TranCon, Bill()) Then
             MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "J.Doe")
         Else
             Str = "Select * from SKOrdCPrint" & Trim(Node_ID) & "  Order by sno,Details"
@@ -1104,20 +1104,20 @@ NextRemoveAt:
             End With
 
             If Trim(CboViewType.Text) = "ORDER BOOKING" Or Trim(CboOnlineType.Text) = "REPAIR BOOKING" Then
-                Str = "select (case when reciss='I' then (select Top 1 CategoryName from " & MAINDB & ".Dbo.Category with (nolock) where categorycode=C.categorycode COLLATE Latin1_General_CI_AI) else (select Top 1 SubProName from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=C.SubCode) end) ItemName,TagId,Pieces,Weight,NetWeight,Rate,Amount,Tax,Total,DiaWtCt,StnWt,DiamondAmt,StoneAmt,BillType,(case when RecIss='R' then 'I' else 'R' end) RecIss,Purity,Wastage,LessWeight,MakCharge,HM,Others,WasFix,WasGm,WasPcs,WasPer,McFix,McGm,McPcs,McPer,HMFix,HMGm,HMPcs,HMPer,GRate,SRate,OpenCloseSet,TCusCode,Remarks,Discount,Metal,(select top 1 Oper_SHName from " & MAINDB & ".Dbo.Operator with (nolock) where Oper_Code=C.SalesMan) SalesMans from " & Capty & " C with (nolock) where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "' Order by RecIss,StoneLine "
+                Str = "select (case when reciss='I' then (select Top 1 CategoryName from " & MAINDB & ".Dbo.Category with (nolock) where categorycode=C.categorycode COLLATE Latin1_General_CI_AI) else (select Top 1 SubProName from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=C.SubCode) end) ItemName,TagId,Pieces,Weight,NetWeight,Rate,Amount,Tax,Total,DiaWtCt,StnWt,DiamondAmt,StoneAmt,BillType,(case when RecIss='R' then 'I' else 'R' end) RecIss,Purity,Wastage,LessWeight,MakCharge,HM,Others,WasFix,WasGm,WasPcs,WasPer,McFix,McGm,McPcs,McPer,HMFix,HMGm,HMPcs,HMPer,GRate,SRate,OpenCloseSet,TCusCode,Remarks,Discount,Metal,(select top 1 Oper_SHName from " & MAINDB & ".Dbo.Operator with (nolock) where Oper_Code=C.SalesMan) SalesMans from " & Capty & " C with (nolock) where refno=@RefNo and RecIssNo=@RecIssNo and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate Order by RecIss,StoneLine "
             Else
-                Str = "select isnull(DealerTagId,'') DealerTagId,(case when reciss='R' then (select Top 1 CategoryName from " & MAINDB & ".Dbo.Category with (nolock) where categorycode=C.categorycode COLLATE Latin1_General_CI_AI) else (select Top 1 SubProName from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=C.SubCode) end) ItemName,TagId,Pieces,Weight,NetWeight,Rate,Amount,Tax,Total,DiaWtCt,StnWt,DiamondAmt,StoneAmt,BillType,RecIss,Purity,Wastage,LessWeight,MakCharge,HM,Others,WasFix,WasGm,WasPcs,WasPer,McFix,McGm,McPcs,McPer,HMFix,HMGm,HMPcs,HMPer,GRate,SRate,OpenCloseSet,TCusCode,Remarks,Discount,Metal,(select top 1 Oper_SHName from " & MAINDB & ".Dbo.Operator with (nolock) where Oper_Code=C.SalesMan) SalesMans from " & Capty & " C with (nolock) where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "'  Order by RecIss,StoneLine "
+                Str = "select isnull(DealerTagId,'') DealerTagId,(case when reciss='R' then (select Top 1 CategoryName from " & MAINDB & ".Dbo.Category with (nolock) where categorycode=C.categorycode COLLATE Latin1_General_CI_AI) else (select Top 1 SubProName from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=C.SubCode) end) ItemName,TagId,Pieces,Weight,NetWeight,Rate,Amount,Tax,Total,DiaWtCt,StnWt,DiamondAmt,StoneAmt,BillType,RecIss,Purity,Wastage,LessWeight,MakCharge,HM,Others,WasFix,WasGm,WasPcs,WasPer,McFix,McGm,McPcs,McPer,HMFix,HMGm,HMPcs,HMPer,GRate,SRate,OpenCloseSet,TCusCode,Remarks,Discount,Metal,(select top 1 Oper_SHName from " & MAINDB & ".Dbo.Operator with (nolock) where Oper_Code=C.SalesMan) SalesMans from " & Capty & " C with (nolock) where refno=@RefNo and RecIssNo=@RecIssNo and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate  Order by RecIss,StoneLine "
             End If
             If Trim(CboViewType.Text) = "ORDER BOOKING" Or Trim(CboOnlineType.Text) = "REPAIR BOOKING" Then
                 ' The booking path swaps RecIss in its output, so receipts show as 'I' and issues
                 ' as 'R'.
-                Str = "select Stoneline,C.RecIss,0 Sno,Null StoneCalc,Null DiaStone,serno,(case when reciss='I' then (select Top 1 CategoryName from " & MAINDB & ".Dbo.Category with (nolock) where categorycode=C.categorycode COLLATE Latin1_General_CI_AI) else (select Top 1 SubProName from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=C.SubCode) end) ItemName,TagId,Pieces,Weight,NetWeight,Rate,Amount,Tax,Total,DiaWtCt,StnWt,DiamondAmt,StoneAmt,BillType,(case when RecIss='R' then 'I' else 'R' end) RecIss,Purity,Wastage,LessWeight,MakCharge,HM,Others,WasFix,WasGm,WasPcs,WasPer,McFix,McGm,McPcs,McPer,HMFix,HMGm,HMPcs,HMPer,GRate,SRate,OpenCloseSet,TCusCode,Remarks,Discount,Metal,(select top 1 Oper_SHName from " & MAINDB & ".Dbo.Operator with (nolock) where Oper_Code=C.SalesMan) SalesMans,C.SubCode,C.UpTime from " & Capty & " C with (nolock) where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "' Order by RecIss,StoneLine "
+                Str = "select Stoneline,C.RecIss,0 Sno,Null StoneCalc,Null DiaStone,serno,(case when reciss='I' then (select Top 1 CategoryName from " & MAINDB & ".Dbo.Category with (nolock) where categorycode=C.categorycode COLLATE Latin1_General_CI_AI) else (select Top 1 SubProName from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=C.SubCode) end) ItemName,TagId,Pieces,Weight,NetWeight,Rate,Amount,Tax,Total,DiaWtCt,StnWt,DiamondAmt,StoneAmt,BillType,(case when RecIss='R' then 'I' else 'R' end) RecIss,Purity,Wastage,LessWeight,MakCharge,HM,Others,WasFix,WasGm,WasPcs,WasPer,McFix,McGm,McPcs,McPer,HMFix,HMGm,HMPcs,HMPer,GRate,SRate,OpenCloseSet,TCusCode,Remarks,Discount,Metal,(select top 1 Oper_SHName from " & MAINDB & ".Dbo.Operator with (nolock) where Oper_Code=C.SalesMan) SalesMans,C.SubCode,C.UpTime from " & Capty & " C with (nolock) where refno=@RefNo and RecIssNo=@RecIssNo and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate Order by RecIss,StoneLine "
             Else
                 ' Item rows get Sno 0 and stone rows get Sno 1, so ordering by RecIss, StoneLine,
                 ' Sno puts each item directly above its stones. PrnHead, SR, Ex, Sal, Pur,
                 ' PrnDiscount, RndOff, TcsPer and Tcs are constant placeholders; the casts fix
                 ' their column types in the table that SELECT INTO creates.
-                Str = "select isnull(DealerTagId,'') DealerTagId,'" & StrCompanyPrefix & "' StrCompanyPrefix,(select top 1 RecISsNo from JewelOrder where OrderNo=C.BillNo and isnull(de,'')<>'Y' and DeliveryRefNo=C.RefNo ) OrderNos,cast('' as varchar(100)) PrnHead,0 SR,0 Ex,0 Sal,0 Pur,0.00 PrnDiscount,cast(0.00 as decimal(15,2)) RndOff,(select Top 1 MetalName from " & MAINDB & ".Dbo.Metal where MetalCode=C.Metal) MetalName,BillRemarks,RecIssNo,Amtbeforedisc,taxbeforedisc,RDate,(case when C.RecIss='R' then (Select top 1 StockType from " & MAINDB & ".dbo.StockType with (nolock) where StockTypeCode=C.ProCode) else (select top 1 StockType from " & MAINDB & ".dbo.StockType with (nolock) where StockTypeCode=(select top 1 StockTypeCode from " & MAINDB & ".Dbo.StockGroup with (nolock) where stockgroupcode=(select top 1 StockGroupCode from " & MAINDB & ".dbo.ProductGroup with (nolock) where productgroupcode=(select top 1 ProductGroupCode from " & MAINDB & ".Dbo.Product with (nolock) where Procode=(Select top 1 Procode from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=C.Subcode))))) end) StockType,(Select Top 1 KaratName from " & MAINDB & ".Dbo.Karat with (nolock) where Karat_Code=(select top 1 Karat_Code from " & MAINDB & ".dbo.StockType with (nolock) where StockTypeCode=(select top 1 StockTypeCode from " & MAINDB & ".Dbo.StockGroup with (nolock) where stockgroupcode=(select top 1 StockGroupCode from " & MAINDB & ".dbo.ProductGroup with (nolock) where productgroupcode=(select top 1 ProductGroupCode from " & MAINDB & ".Dbo.Product with (nolock) where Procode=(Select top 1 Procode from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=C.Subcode)))))) KaratName,(select Top 1 Type from " & MAINDB & ".Dbo.TagType with (nolock) where TagTypeCode=C.TagType) TagTypeName,isnull(TagGrsWeight,0)-isnull(weight,0) PSWt,(Select Top 1 Oper_SHName from " & MAINDB & ".Dbo.Operator with (nolock) where Oper_code=C.SalesMan and RecIss='I') SalesSHName,TaxType,Stoneline,C.RecIss,0 Sno,Null StoneCalc,Null DiaStone,serno,(case when reciss='R' and ISNULL(BillType,'') not in ('SR') then (Select top 1 StockType from " & MAINDB & ".dbo.StockType with (nolock) where StockTypeCode=C.ProCode) else (select Top 1 SubProName from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=C.SubCode) COLLATE Latin1_General_CI_AI end) ItemName,(case when reciss='R' and ISNULL(BillType,'') not in ('SR') then '' else (select Top 1 isnull(ShName,'') from " & MAINDB & ".Dbo.Product with (nolock) where ProCode=(Select Top 1 ProCode from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=C.SubCode)) COLLATE Latin1_General_CI_AI end) HSNCode,TagId,Pieces,Weight,NetWeight,Rate,Amount,Tax,Total,DiaWtCt,StnWt,DiamondAmt,StoneAmt,DiamondTax,StoneTax,BillType,Purity,Wastage,LessWeight,MakCharge,HM,Others,WasFix,WasGm,WasPcs,WasPer,McFix,McGm,McPcs,McPer,HMFix,HMGm,HMPcs,HMPer,GRate,SRate,OpenCloseSet,TCusCode,Remarks,Discount,Metal,(select top 1 Oper_SHName from " & MAINDB & ".Dbo.Operator with (nolock) where Oper_Code=C.SalesMan) SalesMans,C.SubCode,C.UpTime"
+                Str = "select isnull(DealerTagId,'') DealerTagId,@Prefix StrCompanyPrefix,(select top 1 RecISsNo from JewelOrder where OrderNo=C.BillNo and isnull(de,'')<>'Y' and DeliveryRefNo=C.RefNo ) OrderNos,cast('' as varchar(100)) PrnHead,0 SR,0 Ex,0 Sal,0 Pur,0.00 PrnDiscount,cast(0.00 as decimal(15,2)) RndOff,(select Top 1 MetalName from " & MAINDB & ".Dbo.Metal where MetalCode=C.Metal) MetalName,BillRemarks,RecIssNo,Amtbeforedisc,taxbeforedisc,RDate,(case when C.RecIss='R' then (Select top 1 StockType from " & MAINDB & ".dbo.StockType with (nolock) where StockTypeCode=C.ProCode) else (select top 1 StockType from " & MAINDB & ".dbo.StockType with (nolock) where StockTypeCode=(select top 1 StockTypeCode from " & MAINDB & ".Dbo.StockGroup with (nolock) where stockgroupcode=(select top 1 StockGroupCode from " & MAINDB & ".dbo.ProductGroup with (nolock) where productgroupcode=(select top 1 ProductGroupCode from " & MAINDB & ".Dbo.Product with (nolock) where Procode=(Select top 1 Procode from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=C.Subcode))))) end) StockType,(Select Top 1 KaratName from " & MAINDB & ".Dbo.Karat with (nolock) where Karat_Code=(select top 1 Karat_Code from " & MAINDB & ".dbo.StockType with (nolock) where StockTypeCode=(select top 1 StockTypeCode from " & MAINDB & ".Dbo.StockGroup with (nolock) where stockgroupcode=(select top 1 StockGroupCode from " & MAINDB & ".dbo.ProductGroup with (nolock) where productgroupcode=(select top 1 ProductGroupCode from " & MAINDB & ".Dbo.Product with (nolock) where Procode=(Select top 1 Procode from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=C.Subcode)))))) KaratName,(select Top 1 Type from " & MAINDB & ".Dbo.TagType with (nolock) where TagTypeCode=C.TagType) TagTypeName,isnull(TagGrsWeight,0)-isnull(weight,0) PSWt,(Select Top 1 Oper_SHName from " & MAINDB & ".Dbo.Operator with (nolock) where Oper_code=C.SalesMan and RecIss='I') SalesSHName,TaxType,Stoneline,C.RecIss,0 Sno,Null StoneCalc,Null DiaStone,serno,(case when reciss='R' and ISNULL(BillType,'') not in ('SR') then (Select top 1 StockType from " & MAINDB & ".dbo.StockType with (nolock) where StockTypeCode=C.ProCode) else (select Top 1 SubProName from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=C.SubCode) COLLATE Latin1_General_CI_AI end) ItemName,(case when reciss='R' and ISNULL(BillType,'') not in ('SR') then '' else (select Top 1 isnull(ShName,'') from " & MAINDB & ".Dbo.Product with (nolock) where ProCode=(Select Top 1 ProCode from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=C.SubCode)) COLLATE Latin1_General_CI_AI end) HSNCode,TagId,Pieces,Weight,NetWeight,Rate,Amount,Tax,Total,DiaWtCt,StnWt,DiamondAmt,StoneAmt,DiamondTax,StoneTax,BillType,Purity,Wastage,LessWeight,MakCharge,HM,Others,WasFix,WasGm,WasPcs,WasPer,McFix,McGm,McPcs,McPer,HMFix,HMGm,HMPcs,HMPer,GRate,SRate,OpenCloseSet,TCusCode,Remarks,Discount,Metal,(select top 1 Oper_SHName from " & MAINDB & ".Dbo.Operator with (nolock) where Oper_Code=C.SalesMan) SalesMans,C.SubCode,C.UpTime"
                 ' Value-add for each issue line. It is computed only when Rate and NetWeight are
                 ' both nonzero, so neither division can hit zero; every other line gets 0. Gold
                 ' ('G') gives a percentage over rate, and any other metal gives an amount per unit
@@ -1148,14 +1148,14 @@ NextRemoveAt:
                 ' other line, including a blank TaxType, halves it: Tax 300 gives CGST 150 and
                 ' SGST 150, with IGST null.
                 Str = Str + "0.000 TcsPer,0.00 Tcs,TaxPer,(case when isnull(TaxType,'')='OTHERSTATE' then Tax end) IGST,(case when isnull(TaxType,'') not in('OTHERSTATE') then isnull(Tax,0)/2 end) CGST,(case when isnull(TaxType,'') not in('OTHERSTATE') then isnull(Tax,0)/2 end) SGST"
-                Str = Str + " into " & RepTranDB & ".Dbo.SKOrdSPrint" & Trim(Node_ID) & " from " & Capty & " C with (nolock) where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "'"
+                Str = Str + " into " & RepTranDB & ".Dbo.SKOrdSPrint" & Trim(Node_ID) & " from " & Capty & " C with (nolock) where refno=@RefNo and RecIssNo=@RecIssNo and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate"
                 Str = Str + " union all "
                 ' Stone rows come from the matching Stone table. UNION ALL pairs columns by
                 ' position, so this list must keep exactly the order and count of the first
                 ' select. Stone weight and carat come from GrsWeight and DiaStnWtCt under the item
                 ' column names, stone taxes and ValueAdd are fixed at 0, and the item name and HSN
                 ' come from StoneSubCode.
-                Str = Str + " select isnull(DealerTagId,'') DealerTagId,'" & StrCompanyPrefix & "' StrCompanyPrefix,(select top 1 RecISsNo from JewelOrder where OrderNo=C.BillNo and isnull(de,'')<>'Y' and DeliveryRefNo=C.RefNo ) OrderNos,cast('' as varchar(100)) PrnHead,0 SR,0 Ex,0 Sal,0 Pur,0.00 PrnDiscount,cast(0.00 as decimal(15,2)) RndOff,(select Top 1 MetalName from " & MAINDB & ".Dbo.Metal where MetalCode=C.Metal) MetalName,BillRemarks,RecIssNo,Amtbeforedisc,taxbeforedisc,RDate,(case when C.RecIss='R' then (Select top 1 StockType from " & MAINDB & ".dbo.StockType with (nolock) where StockTypeCode=C.ProCode) else (select top 1 StockType from " & MAINDB & ".dbo.StockType with (nolock) where StockTypeCode=(select top 1 StockTypeCode from " & MAINDB & ".Dbo.StockGroup with (nolock) where stockgroupcode=(select top 1 StockGroupCode from " & MAINDB & ".dbo.ProductGroup with (nolock) where productgroupcode=(select top 1 ProductGroupCode from " & MAINDB & ".Dbo.Product with (nolock) where Procode=(Select top 1 Procode from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=C.Subcode))))) end) StockType,(Select Top 1 KaratName from " & MAINDB & ".Dbo.Karat with (nolock) where Karat_Code=(select top 1 Karat_Code from " & MAINDB & ".dbo.StockType with (nolock) where StockTypeCode=(select top 1 StockTypeCode from " & MAINDB & ".Dbo.StockGroup with (nolock) where stockgroupcode=(select top 1 StockGroupCode from " & MAINDB & ".dbo.ProductGroup with (nolock) where productgroupcode=(select top 1 ProductGroupCode from " & MAINDB & ".Dbo.Product with (nolock) where Procode=(Select top 1 Procode from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=C.Subcode)))))) KaratName,(select Top 1 Type from " & MAINDB & ".Dbo.TagType with (nolock) where TagTypeCode=C.TagType) TagTypeName,isnull(TagGrsWeight,0)-isnull(weight,0) PSWt,(Select Top 1 Oper_SHName from " & MAINDB & ".Dbo.Operator with (nolock) where Oper_code=C.SalesMan and RecIss='I') SalesSHName,TaxType,Stoneline,C.RecIss,1 Sno,StoneCalc,DiaStone,serno,(case when reciss='R'  and ISNULL(BillType,'') not in ('SR') then (Select top 1 StockType from " & MAINDB & ".dbo.StockType with (nolock) where StockTypeCode=C.ProCode) else (select Top 1 SubProName from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=C.StoneSubCode) COLLATE Latin1_General_CI_AI end) ItemName,(case when reciss='R' and ISNULL(BillType,'') not in ('SR') then '' else (select Top 1 isnull(ShName,'') from " & MAINDB & ".Dbo.Product with (nolock) where ProCode=(Select Top 1 ProCode from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=C.StoneSubCode)) COLLATE Latin1_General_CI_AI end) HSNCode,TagId,Pieces,Weight,NetWeight,Rate,Amount,Tax,Total,DiaStnWtCt DiaWtCt,GrsWeight StnWt,DiamondAmt,StoneAmt,0 DiamondTax,0 StoneTax,BillType,Purity,Wastage,LessWeight,MakCharge,HM,Others,WasFix,WasGm,WasPcs,WasPer,McFix,McGm,McPcs,McPer,HMFix,HMGm,HMPcs,HMPer,GRate,SRate,OpenCloseSet,TCusCode,Remarks,Discount,Metal,(select top 1 Oper_SHName from " & MAINDB & ".Dbo.Operator with (nolock) where Oper_Code=C.SalesMan) SalesMans,C.SubCode,C.UpTime,0 ValueAdd "
+                Str = Str + " select isnull(DealerTagId,'') DealerTagId,@Prefix StrCompanyPrefix,(select top 1 RecISsNo from JewelOrder where OrderNo=C.BillNo and isnull(de,'')<>'Y' and DeliveryRefNo=C.RefNo ) OrderNos,cast('' as varchar(100)) PrnHead,0 SR,0 Ex,0 Sal,0 Pur,0.00 PrnDiscount,cast(0.00 as decimal(15,2)) RndOff,(select Top 1 MetalName from " & MAINDB & ".Dbo.Metal where MetalCode=C.Metal) MetalName,BillRemarks,RecIssNo,Amtbeforedisc,taxbeforedisc,RDate,(case when C.RecIss='R' then (Select top 1 StockType from " & MAINDB & ".dbo.StockType with (nolock) where StockTypeCode=C.ProCode) else (select top 1 StockType from " & MAINDB & ".dbo.StockType with (nolock) where StockTypeCode=(select top 1 StockTypeCode from " & MAINDB & ".Dbo.StockGroup with (nolock) where stockgroupcode=(select top 1 StockGroupCode from " & MAINDB & ".dbo.ProductGroup with (nolock) where productgroupcode=(select top 1 ProductGroupCode from " & MAINDB & ".Dbo.Product with (nolock) where Procode=(Select top 1 Procode from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=C.Subcode))))) end) StockType,(Select Top 1 KaratName from " & MAINDB & ".Dbo.Karat with (nolock) where Karat_Code=(select top 1 Karat_Code from " & MAINDB & ".dbo.StockType with (nolock) where StockTypeCode=(select top 1 StockTypeCode from " & MAINDB & ".Dbo.StockGroup with (nolock) where stockgroupcode=(select top 1 StockGroupCode from " & MAINDB & ".dbo.ProductGroup with (nolock) where productgroupcode=(select top 1 ProductGroupCode from " & MAINDB & ".Dbo.Product with (nolock) where Procode=(Select top 1 Procode from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=C.Subcode)))))) KaratName,(select Top 1 Type from " & MAINDB & ".Dbo.TagType with (nolock) where TagTypeCode=C.TagType) TagTypeName,isnull(TagGrsWeight,0)-isnull(weight,0) PSWt,(Select Top 1 Oper_SHName from " & MAINDB & ".Dbo.Operator with (nolock) where Oper_code=C.SalesMan and RecIss='I') SalesSHName,TaxType,Stoneline,C.RecIss,1 Sno,StoneCalc,DiaStone,serno,(case when reciss='R'  and ISNULL(BillType,'') not in ('SR') then (Select top 1 StockType from " & MAINDB & ".dbo.StockType with (nolock) where StockTypeCode=C.ProCode) else (select Top 1 SubProName from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=C.StoneSubCode) COLLATE Latin1_General_CI_AI end) ItemName,(case when reciss='R' and ISNULL(BillType,'') not in ('SR') then '' else (select Top 1 isnull(ShName,'') from " & MAINDB & ".Dbo.Product with (nolock) where ProCode=(Select Top 1 ProCode from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=C.StoneSubCode)) COLLATE Latin1_General_CI_AI end) HSNCode,TagId,Pieces,Weight,NetWeight,Rate,Amount,Tax,Total,DiaStnWtCt DiaWtCt,GrsWeight StnWt,DiamondAmt,StoneAmt,0 DiamondTax,0 StoneTax,BillType,Purity,Wastage,LessWeight,MakCharge,HM,Others,WasFix,WasGm,WasPcs,WasPer,McFix,McGm,McPcs,McPer,HMFix,HMGm,HMPcs,HMPer,GRate,SRate,OpenCloseSet,TCusCode,Remarks,Discount,Metal,(select top 1 Oper_SHName from " & MAINDB & ".Dbo.Operator with (nolock) where Oper_Code=C.SalesMan) SalesMans,C.SubCode,C.UpTime,0 ValueAdd "
                 Str = Str + ",(Select Top 1 Salutation from " & MAINDB & ".Dbo.customer with (nolock) where CusCode=C.TCusCode) Salutation,"
                 Str = Str + "(Select Top 1 (Case when isnull(Salutation,'')<>'' then isnull(Salutation,'') + '.' else 'Mr/Ms.' end) + isnull(CusName,'') from " & MAINDB & ".Dbo.customer with (nolock) where CusCode=C.TCusCode) PartyName,"
                 Str = Str + "(Select Top 1 DoorNo from " & MAINDB & ".Dbo.customer with (nolock) where CusCode=C.TCusCode) DoorNo,"
@@ -1170,10 +1170,10 @@ NextRemoveAt:
                 Str = Str + "(Select Top 1 Phone from " & MAINDB & ".Dbo.customer with (nolock) where CusCode=C.TCusCode) Phone,"
                 Str = Str + "(Select Top 1 (Case when isnull(Phone,'')<>'' then 'Ph : ' + isnull(Phone,'') + '  ' else '' end) + (Case when isnull(Cell,'')<>'' then 'Cell : ' + isnull(Cell,'') else '' end)  Cell from " & MAINDB & ".Dbo.customer with (nolock) where CusCode=C.TCusCode) Cell, "
                 Str = Str + "0.000 TcsPer,0.00 Tcs,TaxPer,(case when isnull(TaxType,'')='OTHERSTATE' then Tax end) IGST,(case when isnull(TaxType,'') not in('OTHERSTATE') then isnull(Tax,0)/2 end) CGST,(case when isnull(TaxType,'') not in('OTHERSTATE') then isnull(Tax,0)/2 end) SGST"
-                Str = Str + " from " & Capty & "Stone C with (nolock) where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "' "
+                Str = Str + " from " & Capty & "Stone C with (nolock) where refno=@RefNo and RecIssNo=@RecIssNo and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate "
                 Str = Str + " Order by C.RecIss,StoneLine,Sno "
             End If
-            If Not SKCREATE(Str, TranCon) Then
+            If Not SKRun(Str, TranCon, Bill()) Then
                 MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "J.Doe")
             Else
                 ' For the codes listed, receipt ('R') lines are collapsed into one summary row per
@@ -1184,7 +1184,7 @@ NextRemoveAt:
                 If UCase(Trim(compcode)) = "SRRD0" Or UCase(Trim(compcode)) = "SRRB4" Or UCase(Trim(compcode)) = "SRRB5" Or UCase(Trim(compcode)) = "SRRR0" Then
                     Str = "Select * from SKOrdSPrint" & Trim(Node_ID) & " C  where isnull(reciss,'')<>'R' "
                     Str = Str + " union all"
-                    Str = Str & " Select Null DealerTagId,'" & StrCompanyPrefix & "' StrCompanyPrefix,OrderNos,PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff,MetalName,BillRemarks,RecIssNo,sum(Amtbeforedisc) Amtbeforedisc,sum(taxbeforedisc) taxbeforedisc,RDate,Null StockType,KaratName,TagTypeName,"
+                    Str = Str & " Select Null DealerTagId,@Prefix StrCompanyPrefix,OrderNos,PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff,MetalName,BillRemarks,RecIssNo,sum(Amtbeforedisc) Amtbeforedisc,sum(taxbeforedisc) taxbeforedisc,RDate,Null StockType,KaratName,TagTypeName,"
                     Str = Str & "sum(PSWt) PSWt,Null SalesSHName,TaxType,999999999 Stoneline,RecIss,0 Sno,Null StoneCalc,DiaStone,serno,Null ItemName,"
                     Str = Str & "Null HSNCode,Null TagId,sum(Pieces) Pieces,sum(Weight) Weight,sum(NetWeight) NetWeight,0 Rate,"
                     Str = Str & "sum(Amount) Amount,sum(Tax) Tax,sum(Total) Total,sum(DiaWtCt) DiaWtCt,sum(StnWt) StnWt,sum(DiamondAmt) DiamondAmt,sum(StoneAmt) StoneAmt,"
@@ -1204,6 +1204,7 @@ NextRemoveAt:
                 Dsql1.ConnectionString = RepTranStr
                 Dsql1.Open()
                 DaSalViewS = New SqlDataAdapter(Str, Dsql1)
+                DaSalViewS.SelectCommand.Parameters.AddWithValue("@Prefix", StrCompanyPrefix)
                 DsSalViewS = New DataSet
                 DaSalViewS.Fill(DsSalViewS, "SKOnlSalView" & Node_ID)
                 HCell = DataSalView.ColumnHeadersDefaultCellStyle
@@ -1269,16 +1270,16 @@ NextRemoveAt:
 
                 ' Net advance weight for the bill: issue weight counts positive and receipt weight
                 ' negative. No rows give a null sum, which Val turns into 0.
-                Str = "select sum(case when RecIss='I' then Weight else -Weight end) Weight from Outstanding C where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "' "
-                MyDataReader = SKDATA(Str, TranCon)
+                Str = "select sum(case when RecIss='I' then Weight else -Weight end) Weight from Outstanding C where refno=@RefNo and RecIssNo=@RecIssNo and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate "
+                MyDataReader = SKReader(Str, TranCon, Bill())
                 If MyDataReader.Read Then
                     AdvWt = Val(MyDataReader("Weight") & "")
                 End If
 
                 ' Discount (LS) and round-off (RO) are signed by direction: receipts positive,
                 ' issues negative. Each flag keeps only the value of the last row read for it.
-                Str = "select sum(Amount) Amounts,RecIss,flag Flags,(Select flagdetail from " & MAINDB & ".Dbo.Flag with (nolock) where flag=c.flag COLLATE Latin1_General_CI_AI) Details from collection C with (nolock) where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "' and flag in('LS','RO') group By RecIss,Flag Order by Details "
-                MyDataReader = SKDATA(Str, TranCon)
+                Str = "select sum(Amount) Amounts,RecIss,flag Flags,(Select flagdetail from " & MAINDB & ".Dbo.Flag with (nolock) where flag=c.flag COLLATE Latin1_General_CI_AI) Details from collection C with (nolock) where refno=@RefNo and RecIssNo=@RecIssNo and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate and flag in('LS','RO') group By RecIss,Flag Order by Details "
+                MyDataReader = SKReader(Str, TranCon, Bill())
                 While MyDataReader.Read
                     If UCase(Trim(MyDataReader("flags") & "")) = "LS" Then
                         If UCase(Trim(MyDataReader("RecIss") & "")) = "R" Then
@@ -1300,13 +1301,13 @@ NextRemoveAt:
                 ' look for issue lines, and ORDER BOOKING looks for receipt lines; it tests
                 ' CboViewType alone, not CboOnlineType. Both halves of the UNION ALL are
                 ' identical, so a match returns at least two rows; only the first Read matters.
-                Str = "select refno from " & Capty & " C with (nolock) where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "' "
+                Str = "select refno from " & Capty & " C with (nolock) where refno=@RefNo and RecIssNo=@RecIssNo and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate "
                 If Not Trim(CboViewType.Text) = "ORDER BOOKING" Then
                     Str = Str & " and reciss='I' "
                 Else
                     Str = Str & " and reciss='R' "
                 End If
-                Str = Str & " UNION ALL select refno from " & Capty & " C with (nolock) where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "' "
+                Str = Str & " UNION ALL select refno from " & Capty & " C with (nolock) where refno=@RefNo and RecIssNo=@RecIssNo and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate "
                 If Not Trim(CboViewType.Text) = "ORDER BOOKING" Then
                     Str = Str & " and reciss='I' "
                 Else
@@ -1428,8 +1429,8 @@ NextRemoveAt:
                             ' Separate breakup for the codes listed. Issue lines are grouped by
                             ' rate with zero-rate lines left out. Receipt lines are grouped below,
                             ' zero rate included. TaxSCnt and TaxPCnt count the rows stored.
-                            Str = "select Sum(case when RecIss='I' then Tax else -Tax end) Tax,Sum(case when RecIss='I' then Amount else -Amount end) Amount,isnull(TaxPer,0) TaxPer from " & Capty & " S  with (nolock) where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "' and RecIss='I' and isnull(TaxPer,0)<>0 group by isnull(TaxPer,0)  "
-                            MyDataReader = SKDATA(Str, TranCon)
+                            Str = "select Sum(case when RecIss='I' then Tax else -Tax end) Tax,Sum(case when RecIss='I' then Amount else -Amount end) Amount,isnull(TaxPer,0) TaxPer from " & Capty & " S  with (nolock) where refno=@RefNo and RecIssNo=@RecIssNo and yearcontrol=@YearControl and rdate=@RDate and RecIss='I' and isnull(TaxPer,0)<>0 group by isnull(TaxPer,0)  "
+                            MyDataReader = SKReader(Str, TranCon, Bill())
                             r = 0
                             While MyDataReader.Read
                                 TaxSCnt = TaxSCnt + 1
@@ -1438,8 +1439,8 @@ NextRemoveAt:
                                 TaxArraySTax(r) = Format(Val(MyDataReader("Tax") & ""), "0.00")
                                 r = r + 1
                             End While
-                            Str = "select Sum(case when RecIss='R' then Tax else -Tax end) Tax,Sum(case when RecIss='R' then Amount else -Amount end) Amount,isnull(TaxPer,0) TaxPer from " & Capty & " S  with (nolock) where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "' and RecIss='R' group by isnull(TaxPer,0)  "
-                            MyDataReader = SKDATA(Str, TranCon)
+                            Str = "select Sum(case when RecIss='R' then Tax else -Tax end) Tax,Sum(case when RecIss='R' then Amount else -Amount end) Amount,isnull(TaxPer,0) TaxPer from " & Capty & " S  with (nolock) where refno=@RefNo and RecIssNo=@RecIssNo and yearcontrol=@YearControl and rdate=@RDate and RecIss='R' group by isnull(TaxPer,0)  "
+                            MyDataReader = SKReader(Str, TranCon, Bill())
                             r = 0
                             While MyDataReader.Read
                                 TaxPCnt = TaxPCnt + 1
@@ -1449,8 +1450,8 @@ NextRemoveAt:
                                 r = r + 1
                             End While
                         Else
-                            Str = "select Sum(Tax) Tax,Sum(Amount) Amount,isnull(TaxPer,0) TaxPer from " & Capty & " S  with (nolock) where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "' group by isnull(TaxPer,0)  "
-                            MyDataReader = SKDATA(Str, TranCon)
+                            Str = "select Sum(Tax) Tax,Sum(Amount) Amount,isnull(TaxPer,0) TaxPer from " & Capty & " S  with (nolock) where refno=@RefNo and RecIssNo=@RecIssNo and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate group by isnull(TaxPer,0)  "
+                            MyDataReader = SKReader(Str, TranCon, Bill())
                             s = 0
                             If Not IGST Then
                                 TaxArray(s) = LSet("TAX  %", 6) + " " + RSet("AMOUNT", 13) + " " + RSet("TAX", 11) + " " + RSet("CGST %", 6) + " " + RSet("CGST AMT", 11) + " " + RSet("SGST %", 6) + " " + RSet("SGST AMT", 11)
@@ -1528,7 +1529,7 @@ NextRemoveAt:
                 Else
                     ' LazerPrint is False throughout this branch, so only the text-bill path runs
                     ' here.
-                    MyDataReader = SKDATA(Str, TranCon)
+                    MyDataReader = SKReader(Str, TranCon, Bill())
                     If MyDataReader.Read Then
                         SALES = True
                         StartLine = 0
@@ -1552,8 +1553,8 @@ NextRemoveAt:
                     ' Receipt lines are always looked up in the sales table, whatever Capty holds.
                     ' The purchase bill is written to the same SKBill.txt and replaces the sales
                     ' bill written above.
-                    Str = "select refno from sales C where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "'  and reciss='R' "
-                    MyDataReader = SKDATA(Str, TranCon)
+                    Str = "select refno from sales C where refno=@RefNo and RecIssNo=@RecIssNo and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate  and reciss='R' "
+                    MyDataReader = SKReader(Str, TranCon, Bill())
                     If MyDataReader.Read Then
                         PrnAmount = 0
                         PrnTax = 0

@@ -14,7 +14,7 @@ Partial Public Class frmSavNewSavings
         If e.KeyCode <> Keys.Enter Then Exit Sub
         If LstAll.SelectedItems.Count = 0 Then MsgBox("Select Customer") : Exit Sub
         tcuscode = Val(Trim(Mid(LstAll.SelectedItems(0).Text, InStr(Trim(LstAll.SelectedItems(0).Text), "`") + 1)))
-        Dim Rs As SqlDataReader = SKDATA("select * from Customer where cuscode=" & Val(tcuscode), MainCon)
+        Dim Rs As SqlDataReader = SKReader("select * from Customer where cuscode=@CusCode", MainCon, "@CusCode", Val(tcuscode))
         If Not Rs.Read Then Rs.Close() : MsgBox("Party Name Invalid") : Exit Sub
         cusflx.Clear()
         cusflx.Columns.Add(Trim(Rs("CusName") & ""), 500, HorizontalAlignment.Left)
@@ -71,12 +71,13 @@ Partial Public Class frmSavNewSavings
             MCon.Open() : TCon.Open()
             MTr = MCon.BeginTransaction : TTr = TCon.BeginTransaction
             Dim Cmd As New SqlCommand("select RefNo,YearControl from BControl", TCon, TTr)
-            Dim MCmd As New SqlCommand("select count(*) from Scheme where isnull(SeperateNo,'')='Y' and schemecode=" & SchemeCode, MCon, MTr)
+            Dim MCmd As New SqlCommand("select count(*) from Scheme where isnull(SeperateNo,'')='Y' and schemecode=@SchemeCode", MCon, MTr)
+            MCmd.Parameters.AddWithValue("@SchemeCode", SchemeCode)
             Dim RefNo As Double = 0, YearControl As String = ""
             Dim Rd As SqlDataReader = Cmd.ExecuteReader()
             If Rd.Read Then RefNo = Val(Rd("RefNo") & "") + 1 : YearControl = Trim(Rd("YearControl") & "")
             Rd.Close()
-            Dim Series As String = IIf(Val(MCmd.ExecuteScalar()) > 0, "schemecode=" & SchemeCode, "isnull(SeperateNo,'')<>'Y'")
+            Dim Series As String = IIf(Val(MCmd.ExecuteScalar()) > 0, "schemecode=@SchemeCode", "isnull(SeperateNo,'')<>'Y'")
             Dim RecIssNo As Long = 0, SavNo As String
             If SavingsAuto Then
                 SavNo = UCase(Trim(TxtSavNoLive.Text))
@@ -93,13 +94,16 @@ Partial Public Class frmSavNewSavings
                     If Val(Cmd.ExecuteScalar()) = 0 Then Exit Do
                     RecIssNo += 1
                 Loop
-                MCmd.CommandText = "update Scheme set CurrentNo=" & RecIssNo & " where " & Series
+                MCmd.CommandText = "update Scheme set CurrentNo=@RecIssNo where " & Series
+                MCmd.Parameters.AddWithValue("@RecIssNo", RecIssNo)
                 MCmd.ExecuteNonQuery()
             End If
-            MCmd.CommandText = "update Customer set Savings='Y' where cuscode=" & Val(tcuscode)
+            MCmd.CommandText = "update Customer set Savings='Y' where cuscode=@CusCode"
+            MCmd.Parameters.AddWithValue("@CusCode", Val(tcuscode))
             MCmd.ExecuteNonQuery()
             Cmd.Parameters.Clear()
-            Cmd.CommandText = "update BControl set RefNo=" & RefNo
+            Cmd.Parameters.AddWithValue("@RefNo", RefNo)
+            Cmd.CommandText = "update BControl set RefNo=@RefNo"
             Cmd.ExecuteNonQuery()
             Dim Now1 As Date = Now
             With Cmd.Parameters
@@ -124,7 +128,6 @@ Partial Public Class frmSavNewSavings
                 .AddWithValue("@YearControl", YearControl)
                 .AddWithValue("@WeightCash", Trim(SchemeWC))
                 .AddWithValue("@Metal", Trim(SchemeMetal))
-                .AddWithValue("@RefNo", RefNo)
                 .AddWithValue("@RecIssNo", RecIssNo)
                 .AddWithValue("@SavNoPre", Trim(TxtCloseSavNo.Text))
                 .AddWithValue("@Node_Id", Trim(Node_ID))
@@ -259,7 +262,7 @@ Partial Public Class frmSavNewSavings
     ''' <summary>The staff who collects, as the savings transaction takes it (F1 lists them).</summary>
     Private Sub CboStaff_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboStaff.KeyDown
         If e.KeyCode = Keys.Enter Then
-            Dim Rs As SqlDataReader = SKDATA("Select * from Operator where isnull(Retd,'')<>'Y' and isnull(de,'')<>'Y' and Oper_ShName='" & Replace(Trim(CboStaff.Text), "'", "''") & "'", MainCon)
+            Dim Rs As SqlDataReader = SKReader("Select * from Operator where isnull(Retd,'')<>'Y' and isnull(de,'')<>'Y' and Oper_ShName=@ShName", MainCon, "@ShName", Trim(CboStaff.Text))
             If Rs.Read Then Rs.Close() : cboAgent.Focus() Else Rs.Close() : MsgBox("Invalid Staff")
         ElseIf e.KeyCode = Keys.F1 Then
             CboStaff = FillComboBoxNormal(CboStaff, "Select distinct Oper_SHName Name from Operator where isnull(Retd,'')<>'Y' and isnull(de,'')<>'Y' Order by Oper_ShName", MainCon, "")
