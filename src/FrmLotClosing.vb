@@ -45,7 +45,7 @@ Public Class FrmLotClosing
         Cmd.CommandText = "update BControl set RefNo=@RefNo"
         Cmd.Parameters.AddWithValue("@RefNo", RefNo)
         Cmd.ExecuteNonQuery()
-        InsertRow(Cmd, "LotTrans", New Dictionary(Of String, Object) From {
+        SKInsertRow(Cmd, "LotTrans", New Dictionary(Of String, Object) From {
             {"IDate", DtpDate.Value.Date}, {"RecIssNo", LotNo}, {"BillNo", "LC" & LotNo}, {"Branch", Val(Msf.Item(Msf.Row, "Branch") & "")},
             {"IssBranch", Val(Msf.Item(Msf.Row, "Branch") & "")}, {"BType", "LOTCLOSE"}, {"de", "N"}, {"Maker", Val(Msf.Item(Msf.Row, "Maker") & "")},
             {"RefNo", RefNo}, {"YearControl", YearControl}, {"GrsWeight", Val(Msf.Item(Msf.Row, "BalWt") & "")},

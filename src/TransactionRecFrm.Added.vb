@@ -189,7 +189,7 @@ Partial Public Class TransactionRecFrm
                         {"CreditDays", Val(TxtCreditDays.Text)}, {"ConvertString", IIf(Val(S(7).Text) = 0, "WC", "")}}
                     Line.Add(C.Key, C.Value)
                 Next
-                InsertRow(Cmd, "DPurchase", Line)
+                SKInsertRow(Cmd, "DPurchase", Line)
                 Total = Total + Val(S(15).Text)
             Next
             Dim Bill As New Dictionary(Of String, Object)(Entry)
@@ -198,7 +198,7 @@ Partial Public Class TransactionRecFrm
             Bill.Add("AgainstCusCode", 0)
             If Total <> 0 Then
                 Bill.Add("Amount", Total)
-                InsertRow(Cmd, "OutStanding", Bill)
+                SKInsertRow(Cmd, "OutStanding", Bill)
             End If
             For r As Integer = 1 To MsfOutStanding.Rows.Count - 1
                 If Val(MsfOutStanding.Item(r, 6) & "") <> 0 Then
@@ -207,7 +207,7 @@ Partial Public Class TransactionRecFrm
                     Bill("ProjectCode") = Val(MsfOutStanding.Item(r, 9) & "")
                     Bill("RecIss") = IIf(Val(MsfOutStanding.Item(r, 6) & "") < 0, "R", "I")
                     Bill("Amount") = Math.Abs(Val(MsfOutStanding.Item(r, 6) & ""))
-                    InsertRow(Cmd, "OutStanding", Bill)
+                    SKInsertRow(Cmd, "OutStanding", Bill)
                 End If
             Next
             Tr.Commit()

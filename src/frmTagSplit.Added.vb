@@ -616,7 +616,7 @@ ERR1:
             Pro.Parameters.AddWithValue("@ProCode", ProCode)
             Pro.ExecuteNonQuery()
             Dim Stones As Integer = IIf(StoneAdd, 1, 0)
-            InsertRow(Cmd, "Taged", New Dictionary(Of String, Object) From {
+            SKInsertRow(Cmd, "Taged", New Dictionary(Of String, Object) From {
                 {"RDate", DtpDate.Value.Date}, {"Maker", CodePart(CboDesiner.Text)}, {"GrsWeight", Grs}, {"NetWeight", Net},
                 {"LessWeight", Less}, {"Pieces", Pcs}, {"Rate", Val(TxtSalRate.Text)}, {"MCFix", Val(TxtMCfix.Text)}, {"MCGm", Val(TxtMCgm.Text)},
                 {"MCPcs", Val(TxtMCpcs.Text)}, {"MCPer", Val(TxtMCper.Text)}, {"HMFix", Val(TxtHMfix.Text)}, {"HMGm", Val(TxtHMgm.Text)},
@@ -635,7 +635,7 @@ ERR1:
                 {"PictPath", TagId & "_" & Branch & Format(DtpDate.Value, "ddMMyyyy") & ".Jpg"}})
             If StoneAdd Then
                 For Each It As ListViewItem In LstAdd.Items
-                    InsertRow(Cmd, "TagStone", New Dictionary(Of String, Object) From {
+                    SKInsertRow(Cmd, "TagStone", New Dictionary(Of String, Object) From {
                         {"RDate", DtpDate.Value.Date}, {"Maker", CodePart(CboDesiner.Text)}, {"Pieces", Val(It.SubItems(3).Text)},
                         {"GrsWeight", Val(It.SubItems(4).Text)}, {"Rate", Val(It.SubItems(5).Text)}, {"PCG", Trim(It.SubItems(6).Text)},
                         {"Amount", Val(It.SubItems(7).Text)}, {"StoneProcode", Val(It.SubItems(8).Text)}, {"StoneSubCode", Val(It.SubItems(9).Text)},

@@ -905,9 +905,9 @@ ERR1:
                     {"CompCode", CompanyCode}, {"StockCompCode", CompanyCode}, {"TagId", TagId}, {"TagNo", TagNo}, {"DealerTagID", Trim(TxtDealerTagID.Text)},
                     {"PictPath", TagId & "_" & Branch & Format(DtpDate.Value, "ddMMyyyy") & ".Jpg"}}
                 If Taged Then Row.Add("CertificateNo", Trim(TxtCertificateNo.Text)) : Row.Add("StyleNo", Trim(TxtStyle.Text))
-                InsertRow(Cmd, IIf(Taged, "Taged", "NonTaged"), Row)
+                SKInsertRow(Cmd, IIf(Taged, "Taged", "NonTaged"), Row)
                 For Each It As ListViewItem In LstAdd.Items
-                    InsertRow(Cmd, IIf(Taged, "TagStone", "NonTagStone"), New Dictionary(Of String, Object) From {
+                    SKInsertRow(Cmd, IIf(Taged, "TagStone", "NonTagStone"), New Dictionary(Of String, Object) From {
                         {"RDate", DtpDate.Value.Date}, {"Maker", CodePart(CboDesiner.Text)},
                         {"Pieces", Val(It.SubItems(3).Text)}, {"GrsWeight", Val(It.SubItems(4).Text)},
                         {"Rate", Val(It.SubItems(5).Text)}, {"PCG", Trim(It.SubItems(6).Text)}, {"Amount", Val(It.SubItems(7).Text)},
