@@ -142,6 +142,8 @@ Public Class SqlServerTests
             Assert.Equal({0, 1}, {Convert.ToInt32(dt.Rows(0)("No")), Convert.ToInt32(dt.Rows(1)("No"))})
             Assert.NotEqual(GetType(String), dt.Columns("No").DataType)
         Next
+        ' A converted column keeps its own name, as FrmSavingsClosed's report reads it.
+        Assert.Equal("Transfered", Table("select Transfered from Outstanding where CusCode=3 union all select RDate from Outstanding where CusCode=1", SqlServerFixture.Tran).Columns(0).ColumnName)
     End Sub
 
     <Fact>

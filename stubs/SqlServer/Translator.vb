@@ -1066,6 +1066,9 @@ Public Class Translator
             e = Emit(s.Expression)
         End If
         If s.ColumnName IsNot Nothing Then Return e & " AS " & Q(s.ColumnName.Value)
+        ' A converted column keeps the name it has unconverted, as SQL Server gives it.
+        Dim col = TryCast(s.Expression, ColumnReferenceExpression)
+        If kinds IsNot Nothing AndAlso col?.MultiPartIdentifier IsNot Nothing Then Return e & " AS " & Q(col.MultiPartIdentifier.Identifiers.Last().Value)
         Return e
     End Function
 
