@@ -6,11 +6,6 @@ Imports OBVITO
 ' numbers and reads back only those.
 Public Class OrderRepairTests
 
-    ''' <summary>A number no other run of these tests uses for ten days, for order, bill and product numbers.</summary>
-    Private Shared Function Unique() As Integer
-        Return CInt((DateTime.UtcNow.Ticks \ 10000) Mod 900000000) + 1000
-    End Function
-
     ''' <summary>The rows of a grid bound by a report (after its header row) with a cell equal to text.</summary>
     Private Shared Function GridRowsWith(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid, ByVal col As String, ByVal text As String) As Integer
         Dim n As Integer = 0

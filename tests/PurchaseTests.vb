@@ -12,12 +12,12 @@ Public Class PurchaseTests
         Dim main As MainForm = StartTests.MainWindow()
         Dim code As Integer = TaggingTests.NewCode()
         TaggingTests.NewProduct(code, "PSCTEST" & code)
-        TaggingTests.Exec(conset.MAINDB, "insert into Customer (CusCode,CusName,Category) values (@c,@n,'VENDOR')", TaggingTests.P("@c", code), TaggingTests.P("@n", "VENDOR" & code))
+        Exec(conset.MAINDB, "insert into Customer (CusCode,CusName,Category) values (@c,@n,'VENDOR')", P("@c", code), P("@n", "VENDOR" & code))
         Dim day As New Date(2026, 6, 15)
         ' Received 5 pieces, 20 g; returned (PR) 1 piece, 2 g; sold 2 pieces, 7.5 g.
-        TaggingTests.Exec(conset.TRANDB, "insert into DPurchase (CusCode,SubCode,RecIss,Trantype,flag,Pieces,Weight,RDate,Branch) values (@c,@c,'R','PU','D',5,20,@d,1)", TaggingTests.P("@c", code), TaggingTests.P("@d", day))
-        TaggingTests.Exec(conset.TRANDB, "insert into DPurchase (CusCode,SubCode,RecIss,Trantype,flag,Pieces,Weight,RDate,Branch) values (@c,@c,'I','PR','D',1,2,@d,1)", TaggingTests.P("@c", code), TaggingTests.P("@d", day))
-        TaggingTests.Exec(conset.TRANDB, "insert into Sales (maker,SubCode,RecIss,BillType,Pieces,Weight,RDate,Branch) values (@c,@c,'I','SA',2,7.5,@d,1)", TaggingTests.P("@c", code), TaggingTests.P("@d", day))
+        Exec(conset.TRANDB, "insert into DPurchase (CusCode,SubCode,RecIss,Trantype,flag,Pieces,Weight,RDate,Branch) values (@c,@c,'R','PU','D',5,20,@d,1)", P("@c", code), P("@d", day))
+        Exec(conset.TRANDB, "insert into DPurchase (CusCode,SubCode,RecIss,Trantype,flag,Pieces,Weight,RDate,Branch) values (@c,@c,'I','PR','D',1,2,@d,1)", P("@c", code), P("@d", day))
+        Exec(conset.TRANDB, "insert into Sales (maker,SubCode,RecIss,BillType,Pieces,Weight,RDate,Branch) values (@c,@c,'I','SA',2,7.5,@d,1)", P("@c", code), P("@d", day))
         ' MnuPurSalCompareReport_Click
         main.Picture1.Visible = False
         Dim Forms = Global.OBVITO.My.MyProject.Forms
@@ -61,11 +61,11 @@ Public Class PurchaseTests
 
     ''' <summary>A supplier (customer and account head) and a product of a purchase category, both "Name`Code".</summary>
     Friend Shared Sub NewSupplier(ByVal code As Integer)
-        TaggingTests.Exec(conset.MAINDB, "insert into Customer (CusCode,CusName,Category) values (@c,@n,'SMITH')", TaggingTests.P("@c", code), TaggingTests.P("@n", "SUPPLIER" & code))
-        TaggingTests.Exec(conset.TRANDB, "insert into AcHeadMaster (CusCode,Metals,de) values (@c,'GOLD','N')", TaggingTests.P("@c", code))
+        Exec(conset.MAINDB, "insert into Customer (CusCode,CusName,Category) values (@c,@n,'SMITH')", P("@c", code), P("@n", "SUPPLIER" & code))
+        Exec(conset.TRANDB, "insert into AcHeadMaster (CusCode,Metals,de) values (@c,'GOLD','N')", P("@c", code))
         TaggingTests.NewProduct(code, "ORN" & code)
-        TaggingTests.Exec(conset.MAINDB, "insert into Category (Categorycode,CategoryName,PurchaseCode,PurTaxCode) values (@c,@c,1,2)", TaggingTests.P("@c", "C" & code))
-        TaggingTests.Exec(conset.MAINDB, "update Product set Category=@c where ProCode=@p", TaggingTests.P("@c", "C" & code), TaggingTests.P("@p", code))
+        Exec(conset.MAINDB, "insert into Category (Categorycode,CategoryName,PurchaseCode,PurTaxCode) values (@c,@c,1,2)", P("@c", "C" & code))
+        Exec(conset.MAINDB, "update Product set Category=@c where ProCode=@p", P("@c", "C" & code), P("@p", code))
     End Sub
 
     <Fact>
@@ -118,7 +118,7 @@ Public Class PurchaseTests
         Dim main As MainForm = StartTests.MainWindow()
         Dim code As Integer = TaggingTests.NewCode()
         NewSupplier(code)
-        TaggingTests.Exec(conset.MAINDB, "if not exists (select * from PARAMCONTROL where ParamCode='CASHCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('CASHCODE',1)")
+        Exec(conset.MAINDB, "if not exists (select * from PARAMCONTROL where ParamCode='CASHCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('CASHCODE',1)")
         ' MnuPurchase_Click
         Dim f As FrmDeaPurchase = Global.OBVITO.My.MyProject.Forms.FrmDeaPurchase
         OpenAsMenu(main, f)
@@ -165,7 +165,7 @@ Public Class PurchaseTests
         NewSupplier(code)
         ' The order has a quantity column for each active branch (BQty<code>); other tests' branches sit out.
         Dim others As DataTable = Rows(conset.MAINDB, "select BranchCode from Branch where BranchCode<>1 and isnull(active,'')<>'N'")
-        TaggingTests.Exec(conset.MAINDB, "update Branch set active='N' where BranchCode<>1 and isnull(active,'')<>'N'")
+        Exec(conset.MAINDB, "update Branch set active='N' where BranchCode<>1 and isnull(active,'')<>'N'")
         Dim f As FrmJewelleryPurchaseOrder = Global.OBVITO.My.MyProject.Forms.FrmJewelleryPurchaseOrder
         Try
             ' MnuPurchaseOrder_Click
@@ -201,7 +201,7 @@ Public Class PurchaseTests
         Finally
             f.Close()
             For Each b As DataRow In others.Rows
-                TaggingTests.Exec(conset.MAINDB, "update Branch set active='Y' where BranchCode=@b", P("@b", b(0)))
+                Exec(conset.MAINDB, "update Branch set active='Y' where BranchCode=@b", P("@b", b(0)))
             Next
         End Try
     End Sub

@@ -7,25 +7,6 @@ Imports OBVITO
 ' those.
 Public Class SalesReportTests
 
-    Private Const Master As String = "Data Source=127.0.0.1,14330;User ID=sa;Password=obvito;Initial Catalog="
-
-    Private Shared Function Exec(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter) As Object
-        Using con As New SqlConnection(Master & db)
-            con.Open()
-            Dim cmd As New SqlCommand(sql, con)
-            cmd.Parameters.AddRange(params)
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
-
-    Private Shared Function P(ByVal name As String, ByVal value As Object) As SqlParameter
-        Return New SqlParameter(name, value)
-    End Function
-
-    ''' <summary>A number no other test run uses, for codes, branches and bill numbers.</summary>
-    Private Shared Function Unique() As Integer
-        Return CInt((DateTime.UtcNow.Ticks \ 10000) Mod 90000000) + 100000
-    End Function
 
     ''' <summary>
     ''' A gold sub-product with its chain of masters (stock type, stock group in a section,
@@ -33,7 +14,7 @@ Public Class SalesReportTests
     ''' </summary>
     Friend Shared Function Item(ByVal n As Integer) As String
         Dim name As String = "T" & n
-        Dim metal As Integer = CInt(Exec("DDDDDMAIN", "select top 1 Metal_Code from Metal where MetalCode='G'"))
+        Dim metal As Integer = CInt(Scalar("DDDDDMAIN", "select top 1 Metal_Code from Metal where MetalCode='G'"))
         Exec("DDDDDMAIN", "insert into StockType (StockTypeCode,Metal_Code,Active,StockType) values (@n,@m,'Y',@s)", P("@n", n), P("@m", metal), P("@s", "ST" & n))
         Exec("DDDDDMAIN", "insert into StockGroup (StockTypeCode,StockGroupCode,Active,StockGroup) values (@n,@n,'Y',@s)", P("@n", n), P("@s", "SG" & n))
         Exec("DDDDDMAIN", "insert into ProductGroup (StockGroupCode,Productgroupcode,Active,ProductGroup) values (@n,@n,'Y',@s)", P("@n", n), P("@s", "PG" & n))
@@ -203,7 +184,7 @@ Public Class SalesReportTests
         Dim day As New Date(2026, 5, 14)
         Sale(n, n, day, 2, 10.5, 60000, salesMan:=n)
         Sale(n, n + 1, day, 1, 4.25, 25000, salesMan:=n)
-        Dim added As Boolean = CInt(Exec("DDDDDMAIN", "select count(*) from ParamControl where ParamCode='SAVINGSCODE'")) = 0
+        Dim added As Boolean = CInt(Scalar("DDDDDMAIN", "select count(*) from ParamControl where ParamCode='SAVINGSCODE'")) = 0
         If added Then Exec("DDDDDMAIN", "insert into ParamControl (ParamCode,ParamLong) values ('SAVINGSCODE',1)")
         ' At the head office the branch list holds every branch (a branch sees only its own).
         conset.HeadOffice = True
@@ -236,7 +217,7 @@ Public Class SalesReportTests
     <Fact>
     Public Sub SalesManWiseAsksForTheSavingsCodeFirst()
         Dim f As MainForm = StartTests.MainWindow()
-        If CInt(Exec("DDDDDMAIN", "select count(*) from ParamControl where ParamCode='SAVINGSCODE'")) > 0 Then Return
+        If CInt(Scalar("DDDDDMAIN", "select count(*) from ParamControl where ParamCode='SAVINGSCODE'")) > 0 Then Return
         conset.HeadOffice = True
         Dim screen As FrmSalesReportSalesManWise = OpenSalesManWise(f)
         conset.HeadOffice = False
@@ -352,7 +333,7 @@ Public Class SalesReportTests
         ' The savings accounts the report reads, where the database has none yet.
         Dim added As New List(Of String)
         For Each code As String In {"SAVINGSCODE", "SAVINGSBONUSCODE", "SAVINGSDIFFCODE"}
-            If CInt(Exec("DDDDDMAIN", "select count(*) from ParamControl where ParamCode=@c", P("@c", code))) = 0 Then
+            If CInt(Scalar("DDDDDMAIN", "select count(*) from ParamControl where ParamCode=@c", P("@c", code))) = 0 Then
                 Exec("DDDDDMAIN", "insert into ParamControl (ParamCode,ParamLong) values (@c,@v)", P("@c", code), P("@v", 9101 + added.Count))
                 added.Add(code)
             End If

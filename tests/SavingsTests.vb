@@ -6,27 +6,13 @@ Imports OBVITO
 ' own scheme, customer and savings account with unique codes and reads back only its own rows.
 Public Class SavingsTests
 
-    Private Const Master As String = "Data Source=127.0.0.1,14330;User ID=sa;Password=obvito;Initial Catalog="
     Private Shared ReadOnly Rnd As New Random()
-
-    Private Shared Function Exec(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter) As Object
-        Using con As New SqlConnection(Master & db)
-            con.Open()
-            Dim cmd As New SqlCommand(sql, con)
-            cmd.Parameters.AddRange(params)
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
-
-    Private Shared Function P(ByVal name As String, ByVal value As Object) As SqlParameter
-        Return New SqlParameter(name, value)
-    End Function
 
     ''' <summary>The account code a parameter names (the savings codes the screens post under),
     ''' set to the given value when the installation has none yet.</summary>
     Private Shared Function Code(ByVal param As String, ByVal value As Integer) As Integer
         Exec(conset.MAINDB, "if not exists (select * from ParamControl where paramcode=@c) insert into ParamControl (paramcode,paramlong,paramdouble) values (@c,@v,@v)", P("@c", param), P("@v", value))
-        Return CInt(Exec(conset.MAINDB, "select paramlong from ParamControl where paramcode=@c", P("@c", param)))
+        Return CInt(Scalar(conset.MAINDB, "select paramlong from ParamControl where paramcode=@c", P("@c", param)))
     End Function
 
     ''' <summary>A scheme, a customer and an open savings account of it joined on the day given,
@@ -245,16 +231,16 @@ Public Class SavingsTests
     Public Sub GiftIssueSavesAGiftRowForTheSavingsNumber()
         Dim f As MainForm = StartTests.MainWindow()
         Dim acc As New Account(New Date(2026, 4, 20), 1000D, 4)
-        Dim before As Integer = CInt(Exec(conset.TRANDB, "select GiftIssueNo from BControl"))
+        Dim before As Integer = CInt(Scalar(conset.TRANDB, "select GiftIssueNo from BControl"))
         Dim screen As FrmGiftIssueT = OpenGiftIssue(f)
         Try
             Pick(screen.CboCashCounter, "COUNTER 1`C1")
             screen.CboSavNo.Text = acc.SavNo
             Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.Yes, Sub() TaggingTests.Key(screen, "CboSavNo_KeyDown", screen.CboSavNo, Keys.Enter))
             Assert.Contains("Issue No : " & (before + 1), seen)
-            Assert.Equal(1, CInt(Exec(conset.TRANDB, "select count(*) from GiftTrans where Savno=@v and SchemeCode=@s and isnull(de,'')<>'Y' and RecIss='I'", P("@v", acc.SavNo), P("@s", acc.Scheme))))
-            Assert.Equal(CDec(acc.CusCode), CDec(Exec(conset.TRANDB, "select CusCode from GiftTrans where Savno=@v", P("@v", acc.SavNo))))
-            Assert.Equal(before + 1, CInt(Exec(conset.TRANDB, "select RecIssNo from GiftTrans where Savno=@v", P("@v", acc.SavNo))))
+            Assert.Equal(1, CInt(Scalar(conset.TRANDB, "select count(*) from GiftTrans where Savno=@v and SchemeCode=@s and isnull(de,'')<>'Y' and RecIss='I'", P("@v", acc.SavNo), P("@s", acc.Scheme))))
+            Assert.Equal(CDec(acc.CusCode), CDec(Scalar(conset.TRANDB, "select CusCode from GiftTrans where Savno=@v", P("@v", acc.SavNo))))
+            Assert.Equal(before + 1, CInt(Scalar(conset.TRANDB, "select RecIssNo from GiftTrans where Savno=@v", P("@v", acc.SavNo))))
             ' The screen is ready for the next issue.
             Assert.Equal(0, screen.LstSavings.Items.Count)
         Finally
@@ -273,7 +259,7 @@ Public Class SavingsTests
             screen.CboSavNo.Text = acc.SavNo
             Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "CboSavNo_KeyDown", screen.CboSavNo, Keys.Enter))
             Assert.Contains("This Savings No " & acc.SavNo & " Already Gift Issue On 01/May/2026", seen)
-            Assert.Equal(1, CInt(Exec(conset.TRANDB, "select count(*) from GiftTrans where Savno=@v", P("@v", acc.SavNo))))
+            Assert.Equal(1, CInt(Scalar(conset.TRANDB, "select count(*) from GiftTrans where Savno=@v", P("@v", acc.SavNo))))
             Assert.Equal(0, screen.LstSavings.Items.Count)
         Finally
             screen.Close()

@@ -51,45 +51,11 @@ End Class
 ''' other parts' test modules.)
 ''' </summary>
 Public MustInherit Class GoScreens
-    Protected Const Server As String = "Data Source=127.0.0.1,14330;User ID=sa;Password=obvito;Initial Catalog="
-
-    Protected Shared Function Rows(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter) As DataTable
-        Using con As New SqlConnection(Server & db)
-            con.Open()
-            Dim cmd As New SqlCommand(sql, con)
-            cmd.Parameters.AddRange(params)
-            Dim t As New DataTable
-            t.Load(cmd.ExecuteReader())
-            Return t
-        End Using
-    End Function
-
-    Protected Shared Function Scalar(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter) As Object
-        Using con As New SqlConnection(Server & db)
-            con.Open()
-            Dim cmd As New SqlCommand(sql, con)
-            cmd.Parameters.AddRange(params)
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
-
-    Protected Shared Sub Exec(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter)
-        Using con As New SqlConnection(Server & db)
-            con.Open()
-            Dim cmd As New SqlCommand(sql, con)
-            cmd.Parameters.AddRange(params)
-            cmd.ExecuteNonQuery()
-        End Using
-    End Sub
 
     ''' <summary>Calls a screen's own (private) handler as its event would.</summary>
     Protected Shared Sub Raise(ByVal screen As Object, ByVal handler As String, ByVal sender As Object, ByVal e As EventArgs)
         screen.GetType.GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(screen, New Object() {sender, e})
     End Sub
-
-    Protected Shared Function P(ByVal name As String, ByVal value As Object) As SqlParameter
-        Return New SqlParameter(name, value)
-    End Function
 
     ''' <summary>A number no other test run has used, for codes the test owns.</summary>
     Protected Shared Function UniqueCode() As Long

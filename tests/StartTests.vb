@@ -78,15 +78,6 @@ Public Class StartTests
         Return conset.frmSKSUNMAIN
     End Function
 
-    Private Shared Function Scalar(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter) As Object
-        Using con As New SqlConnection(Master & db)
-            con.Open()
-            Dim cmd As New SqlCommand(sql, con)
-            cmd.Parameters.AddRange(params)
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
-
     <Fact>
     Public Sub LoginAcceptsTheRightPasswordAndRefusesAWrongOne()
         NewMainForm()

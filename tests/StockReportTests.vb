@@ -18,15 +18,6 @@ Public Class StockReportTests
         End Using
     End Function
 
-    Private Shared Sub Exec(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter)
-        Using con As New SqlConnection(Master & db)
-            con.Open()
-            Dim cmd As New SqlCommand(sql, con)
-            cmd.Parameters.AddRange(params)
-            cmd.ExecuteNonQuery()
-        End Using
-    End Sub
-
     ''' <summary>
     ''' A branch, and a chain stock type > stock group (in a section) > product group > product >
     ''' sub-product under GOLD, all named after the code; returns the sub-product code.

@@ -6,29 +6,6 @@ Imports OBVITO
 ' databases. Each test makes its own products, tags and lots with codes of its own.
 Public Class TaggingTests
 
-    Friend Const Master As String = "Data Source=127.0.0.1,14330;User ID=sa;Password=obvito;Initial Catalog="
-
-    Friend Shared Function Scalar(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter) As Object
-        Using con As New SqlConnection(Master & db)
-            con.Open()
-            Dim cmd As New SqlCommand(sql, con)
-            cmd.Parameters.AddRange(params)
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
-
-    Friend Shared Sub Exec(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter)
-        Using con As New SqlConnection(Master & db)
-            con.Open()
-            Dim cmd As New SqlCommand(sql, con)
-            cmd.Parameters.AddRange(params)
-            cmd.ExecuteNonQuery()
-        End Using
-    End Sub
-
-    Friend Shared Function P(ByVal name As String, ByVal value As Object) As SqlParameter
-        Return New SqlParameter(name, value)
-    End Function
 
     ''' <summary>A code no other test run has used: product, sub-product and customer codes.</summary>
     Friend Shared Function NewCode() As Integer
