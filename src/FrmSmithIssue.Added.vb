@@ -39,8 +39,8 @@ Partial Public Class FrmSmithIssue
             .Text = .Items.Item(0)
         End With
         CboMetal = FillComboBoxNormal(CboMetal, "Select MetalName Name from Metal where isnull(Active,'')<>'N' Order by Name", MainCon, "")
-        CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and CompCode='" & Trim(compcode) & "'", MainCon, "")
-        CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id='" & Trim(Node_ID) & "'", MainCon, "")
+        CboBranch = SKFillCombo(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and CompCode=@CompCode", MainCon, "", "@CompCode", Trim(compcode))
+        CboCashCounter = SKFillCombo(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id=@Node", MainCon, "", "@Node", Trim(Node_ID))
         If CboBranch.Items.Count > 0 Then
             CboBranch.Text = CboBranch.Items.Item(0)
         Else
@@ -119,7 +119,7 @@ Partial Public Class FrmSmithIssue
     ''' <summary>The smiths of the metal chosen (AcHeadMaster.Metals holds the metal's code).</summary>
     Private Sub CboMetal_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboMetal.SelectedIndexChanged
         Metals = Mid(Trim(CboMetal.Text), 1, 1)
-        Me.CmbParty = FillComboBox1(CmbParty, "select B.CUSNAME Name,A.CusCode Code from AcHeadMaster  A INNER JOIN " & MAINDB & ".dbo.customer B ON B.cuscode =a.cuscode  where isnull(A.de,'')<>'Y' AND ISNULL(B.DE,'')<>'Y' and isnull(A.Metals,'') in('" & Replace(Metals, "'", "''") & "') Order By B.CusName", TranCon, "", 1)
+        Me.CmbParty = SKFillCombo1(CmbParty, "select B.CUSNAME Name,A.CusCode Code from AcHeadMaster  A INNER JOIN " & MAINDB & ".dbo.customer B ON B.cuscode =a.cuscode  where isnull(A.de,'')<>'Y' AND ISNULL(B.DE,'')<>'Y' and isnull(A.Metals,'') in(@Metals) Order By B.CusName", TranCon, "", 1, "@Metals", Metals)
     End Sub
 
     Private Sub CmbParty_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbParty.Enter
@@ -427,8 +427,9 @@ Partial Public Class FrmSmithIssue
         CboMetal.Text = Trim(MsfShow(MsfShow.Row, "MetalName") & "")
         DtpBillDate.Value = Format(MsfShow(MsfShow.Row, "RDate"), "dd/MMM/yyyy")
         TxtRecIssNo.Text = Val(MsfShow(MsfShow.Row, "BillNo") & "")
-        Dim Bill As String = " and isnull(De,'')<>'Y' and Flag='D' and EntryPoint='SMITH ISSUE' and RefNo=" & Val(MsfShow(MsfShow.Row, "RefNo") & "") & " and BillNo='" & Replace(Trim(MsfShow(MsfShow.Row, "BillNos") & ""), "'", "''") & "' and YearControl='" & Replace(Trim(MsfShow(MsfShow.Row, "YearControl") & ""), "'", "''") & "' and RecIssNo=" & Val(MsfShow(MsfShow.Row, "BillNo") & "") & " order by IntLineSet"
-        Dim Dc As SqlDataReader = SKDATA("Select (select top 1 CusName from " & MAINDB & ".Dbo.Customer where CusCode=D.AgainstCusCode) AcName,* from DPurchase D where BillType='CPAY'" & Bill, TranCon)
+        Dim Bill As String = " and isnull(De,'')<>'Y' and Flag='D' and EntryPoint='SMITH ISSUE' and RefNo=@RefNo and BillNo=@BillNo and YearControl=@YearControl and RecIssNo=@RecIssNo order by IntLineSet"
+        Dim BillValues() As Object = {"@RefNo", Val(MsfShow(MsfShow.Row, "RefNo") & ""), "@BillNo", Trim(MsfShow(MsfShow.Row, "BillNos") & ""), "@YearControl", Trim(MsfShow(MsfShow.Row, "YearControl") & ""), "@RecIssNo", Val(MsfShow(MsfShow.Row, "BillNo") & "")}
+        Dim Dc As SqlDataReader = SKReader("Select (select top 1 CusName from " & MAINDB & ".Dbo.Customer where CusCode=D.AgainstCusCode) AcName,* from DPurchase D where BillType='CPAY'" & Bill, TranCon, BillValues)
         With MsfAmount
             .Rows.Count = 1
             Do While Dc.Read
@@ -443,7 +444,7 @@ Partial Public Class FrmSmithIssue
             Loop
         End With
         Dc.Close()
-        Dc = SKDATA("Select (select top 1 SubShName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) AcName,* from DPurchase D where BillType='OLD'" & Bill, TranCon)
+        Dc = SKReader("Select (select top 1 SubShName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) AcName,* from DPurchase D where BillType='OLD'" & Bill, TranCon, BillValues)
         With MsfSeperate
             .Rows.Count = 1
             Do While Dc.Read
@@ -465,7 +466,7 @@ Partial Public Class FrmSmithIssue
             Loop
         End With
         Dc.Close()
-        Dc = SKDATA("Select (select top 1 SubShName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) AcName,* from DPurchase D where BillType='BARC'" & Bill, TranCon)
+        Dc = SKReader("Select (select top 1 SubShName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) AcName,* from DPurchase D where BillType='BARC'" & Bill, TranCon, BillValues)
         With MsfTagNonTag
             .Rows.Count = 1
             Do While Dc.Read
@@ -556,7 +557,7 @@ Partial Public Class FrmSmithIssue
         With MsfTagNonTag
             For I = 1 To .Rows.Count - 1
                 If Val(.Item(I, 11) & "") > 0 Or Val(.Item(I, 9) & "") > 0 Then
-                    RsCategory = SKDATA("Select ProCode,(Select top 1 Category from Product where ProCode=D.ProCode) Category,(Select top 1 PurReturnCode from Category where CategoryCode=(Select top 1 Category from Product where ProCode=D.ProCode)) PurAcCode,(Select top 1 Metal from Product where ProCode=D.ProCode) MetalCode from SubProduct D where subcode=" & Val(.Item(I, 12) & ""), MainCon)
+                    RsCategory = SKReader("Select ProCode,(Select top 1 Category from Product where ProCode=D.ProCode) Category,(Select top 1 PurReturnCode from Category where CategoryCode=(Select top 1 Category from Product where ProCode=D.ProCode)) PurAcCode,(Select top 1 Metal from Product where ProCode=D.ProCode) MetalCode from SubProduct D where subcode=@SubCode", MainCon, "@SubCode", Val(.Item(I, 12) & ""))
                     If RsCategory.Read Then
                         .Item(I, 17) = Val(RsCategory!ProCode & "")
                         .Item(I, 18) = Trim(RsCategory!Category & "")
@@ -589,6 +590,7 @@ Partial Public Class FrmSmithIssue
             .AddWithValue("@RDate", Format(DtpBillDate.Value, "dd/MMM/yyyy"))
             .AddWithValue("@Updated", Now.ToString("dd/MMM/yyyy"))
             .AddWithValue("@UpTime", Now.Hour & ":" & Now.Minute & ":" & Now.Second)
+            .AddWithValue("@Staff", Val(lblUserCode.Text))
         End With
         If RadioModify.Checked = True Then
             ' The issue keeps its numbers; its old lines are marked deleted and its barcodes taken back.
@@ -596,30 +598,34 @@ Partial Public Class FrmSmithIssue
             RETURNNO = MsfShow.Item(MsfShow.Row, "BillNo")
             YEARCODE1 = Trim(MsfShow.Item(MsfShow.Row, "YearControl") & "")
             MainForm.StrSqlT.Parameters("@BillNo").Value = Trim(MsfShow.Item(MsfShow.Row, "BillNos") & "")
-            MainForm.StrSqlT.CommandText = "Update DPurchase set de='Y',DelReason='EDIT',Transfered='',DeDated=@Updated,DeTime=@UpTime,DeStaff=" & Val(lblUserCode.Text) & " where BillNo=@BillNo and RefNo=" & OPENWEIGHT & " and RecIssNo=" & RETURNNO & " and EntryPoint='SMITH ISSUE' and isnull(de,'')<>'Y'"
+            SKParams(MainForm.StrSqlT, "@RefNo", OPENWEIGHT, "@RecIssNo", RETURNNO)
+            MainForm.StrSqlT.CommandText = "Update DPurchase set de='Y',DelReason='EDIT',Transfered='',DeDated=@Updated,DeTime=@UpTime,DeStaff=@Staff where BillNo=@BillNo and RefNo=@RefNo and RecIssNo=@RecIssNo and EntryPoint='SMITH ISSUE' and isnull(de,'')<>'Y'"
             MainForm.StrSqlT.ExecuteNonQuery()
-            MainForm.StrSqlT.CommandText = "Update [" & HOServer & "]." & STOCKDB & ".Dbo.Taged set IDate=Null,Transfered='',IRefNo=0,RecIssNo=0 where BillNo=@BillNo and IRefNo=" & OPENWEIGHT & " and RecIssNo=" & RETURNNO & " and Itype='SI'"
+            MainForm.StrSqlT.CommandText = "Update [" & HOServer & "]." & STOCKDB & ".Dbo.Taged set IDate=Null,Transfered='',IRefNo=0,RecIssNo=0 where BillNo=@BillNo and IRefNo=@RefNo and RecIssNo=@RecIssNo and Itype='SI'"
             MainForm.StrSqlT.ExecuteNonQuery()
         Else
-            MainForm.StrSqlT.CommandText = "Update Bcontrol set SuspRecNo=" & RETURNNO & ",RefNo=" & OPENWEIGHT
+            SKParams(MainForm.StrSqlT, "@RefNo", OPENWEIGHT, "@RecIssNo", RETURNNO)
+            MainForm.StrSqlT.CommandText = "Update Bcontrol set SuspRecNo=@RecIssNo,RefNo=@RefNo"
             MainForm.StrSqlT.ExecuteNonQuery()
             MainForm.StrSqlT.Parameters("@BillNo").Value = "SI" & Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)) & Val(RETURNNO) & "-" & YEARCODE1 & Branch
         End If
         ' Every row of the bill shares these columns.
-        Dim Common As String = "RDate,BillDate,BillNo,Remarks,Node_Id,CashCounterCode,RefNo,RecIssNo,YearControl,Branch,updated,uptime,edi,de,Projectcode,EntryPoint"
-        Dim CommonValues As String = "@RDate,@RDate,@BillNo,@Remarks,'" & Node_ID & "',@CashCounter," & OPENWEIGHT & "," & RETURNNO & ",'" & Replace(YEARCODE1, "'", "''") & "'," & Branch & ",@Updated,@UpTime,'" & IIf(RadioModify.Checked, "Y", "N") & "','N',4,'SMITH ISSUE'"
+        Dim Pm As SqlParameterCollection = MainForm.StrSqlT.Parameters
+        Dim Common As New Dictionary(Of String, Object) From {{"RDate", Pm("@RDate").Value}, {"BillDate", Pm("@RDate").Value}, {"BillNo", Pm("@BillNo").Value}, {"Remarks", Pm("@Remarks").Value},
+            {"Node_Id", Node_ID}, {"CashCounterCode", Pm("@CashCounter").Value}, {"RefNo", OPENWEIGHT}, {"RecIssNo", RETURNNO}, {"YearControl", YEARCODE1}, {"Branch", Branch},
+            {"updated", Pm("@Updated").Value}, {"uptime", Pm("@UpTime").Value}, {"edi", IIf(RadioModify.Checked, "Y", "N")}, {"de", "N"}, {"Projectcode", 4}, {"EntryPoint", "SMITH ISSUE"}}
         Dim Metal As String = UCase(Mid(Trim(CboMetal.Text), 1, 1))
+        Dim Row As Dictionary(Of String, Object)
         ' Cash and cheques paid: the smith's side and the account's side.
         With MsfAmount
             For I = 1 To .Rows.Count - 1
                 If Val(.Item(I, 2) & "") > 0 And .Rows(I).Visible = True Then
-                    StrColumn = "Purity,Pieces,BillType,ChqNo,Weight,PureWeight,Rate,Amount,TotalAmt,metal,IntLineSet,TranType,TaxPer,Tax,ConvertString,"
-                    StrInsert = "100,0,'CPAY','" & Replace(Trim(.Item(I, 3) & ""), "'", "''") & "',0,0,0," & Format(Val(.Item(I, 2) & ""), "0.00") & "," & Format(Val(.Item(I, 2) & ""), "0.00") & ",'" & Metal & "'," & I & ",'MF',0,0,'',"
+                    Row = New Dictionary(Of String, Object)(Common) From {{"Purity", 100}, {"Pieces", 0}, {"BillType", "CPAY"}, {"ChqNo", Trim(.Item(I, 3) & "")}, {"Weight", 0}, {"PureWeight", 0}, {"Rate", 0},
+                        {"Amount", CDec(Format(Val(.Item(I, 2) & ""), "0.00"))}, {"TotalAmt", CDec(Format(Val(.Item(I, 2) & ""), "0.00"))}, {"metal", Metal}, {"IntLineSet", I}, {"TranType", "MF"}, {"TaxPer", 0}, {"Tax", 0}, {"ConvertString", ""}}
                     If IsDate(SKDateMachineNew(Trim(.Item(I, 4) & ""))) = True Then
-                        StrColumn = StrColumn & "ChqDate,"
-                        StrInsert = StrInsert & "'" & SKDateMachineNew(Trim(.Item(I, 4) & "")) & "',"
+                        Row("ChqDate") = SKDateMachineNew(Trim(.Item(I, 4) & "")) & ""
                     End If
-                    InsertPair(Smith, Val(.Item(I, 5) & ""), Common, CommonValues)
+                    InsertPair(Smith, Val(.Item(I, 5) & ""), Row)
                 End If
             Next
         End With
@@ -630,23 +636,30 @@ Partial Public Class FrmSmithIssue
             Dim ConvAmt As Double = IIf(CashToWeight, Val(TxtIssueAmt.Text), Val(Format(Val(TxtIssuePureWt.Text) * Val(TxtRate.Text), "0.00")))
             Dim RecIss As String = IIf(CashToWeight, "I", "R")
             For Line As Integer = 1 To 3
-                StrColumn = "CusCode,TranType,Weight,LessWeight,NetWeight,PureWeight,Rate,Amount,metal,pcg,Tax,ConvertString,RecIss,AdjFlag,Flag,"
-                StrInsert = IIf(Line = 3, TransferCode, Smith) & ",'MF'," & Format(IIf(Line = 1, 0, ConvWt), "0.000") & ",0," & Format(IIf(Line = 1, 0, ConvWt), "0.000") & "," & Format(IIf(Line = 1, 0, ConvWt), "0.000") & "," & Format(Val(TxtRate.Text), "0.00") & "," & Format(IIf(Line = 2, 0, ConvAmt), "0.00") & ",'" & Metal & "','G',0,'WR','" & RecIss & "','A','" & IIf(Line = 3, "P", "D") & "',"
-                MainForm.StrSqlT.CommandText = "insert into DPurchase(" & StrColumn & Common & ") values (" & StrInsert & Replace(CommonValues, "@Remarks", "'" & IIf(CashToWeight, "Cash To Weight", "Weight To Cash") & "'") & ")"
-                MainForm.StrSqlT.ExecuteNonQuery()
+                Row = New Dictionary(Of String, Object)(Common) From {{"CusCode", IIf(Line = 3, TransferCode, Smith)}, {"TranType", "MF"}, {"Weight", CDec(Format(IIf(Line = 1, 0, ConvWt), "0.000"))}, {"LessWeight", 0},
+                    {"NetWeight", CDec(Format(IIf(Line = 1, 0, ConvWt), "0.000"))}, {"PureWeight", CDec(Format(IIf(Line = 1, 0, ConvWt), "0.000"))}, {"Rate", CDec(Format(Val(TxtRate.Text), "0.00"))},
+                    {"Amount", CDec(Format(IIf(Line = 2, 0, ConvAmt), "0.00"))}, {"metal", Metal}, {"pcg", "G"}, {"Tax", 0}, {"ConvertString", "WR"}, {"RecIss", RecIss}, {"AdjFlag", "A"}, {"Flag", IIf(Line = 3, "P", "D")}}
+                Row("Remarks") = IIf(CashToWeight, "Cash To Weight", "Weight To Cash")
+                SKInsertRow(New SqlCommand("", TranCon, TRANS), "DPurchase", Row)
             Next
         End If
         ' Barcodes issued: both sides, and the tag marked issued to the smith.
+        SKParams(MainForm.StrSqlT, "@Branch", Branch, "@Smith", Smith, "@YearControl", YEARCODE1, "@Node", Trim(Node_ID))
         With MsfTagNonTag
             For I = 1 To .Rows.Count - 1
                 If Val(.Item(I, 9) & "") > 0 Or Val(.Item(I, 11) & "") > 0 Then
-                    StrColumn = "TagID,ProCode,SubCode,Purity,Pieces,BillType,Weight,NetWeight,PureWeight,Rate,Amount,TotalAmt,IntLineSet,TranType,TaxPer,Metal,MetalType,Categorycode,PurchaseCode,Tax,ConvertString,"
-                    StrInsert = "'" & Replace(Trim(.Item(I, 1) & ""), "'", "''") & "'," & Val(.Item(I, 17) & "") & "," & Val(.Item(I, 12) & "") & "," & Format(Val(.Item(I, 8) & ""), "0.00") & "," & Format(Val(.Item(I, 4) & ""), "0.0") & ",'BARC'," & Format(Val(.Item(I, 5) & ""), "0.000") & "," & Format(Val(.Item(I, 7) & ""), "0.000") & "," & Format(Val(.Item(I, 9) & ""), "0.000") & "," & Format(Val(.Item(I, 10) & ""), "0.00") & "," & Format(Val(.Item(I, 11) & ""), "0.00") & "," & Format(Val(.Item(I, 11) & ""), "0.00") & "," & I & ",'MF',0,'" & Replace(Trim(.Item(I, 20) & ""), "'", "''") & "','O','" & Replace(Trim(.Item(I, 18) & ""), "'", "''") & "'," & Val(.Item(I, 19) & "") & ",0,'WC',"
-                    InsertPair(Smith, Val(.Item(I, 19) & ""), Common, CommonValues)
+                    Row = New Dictionary(Of String, Object)(Common) From {{"TagID", Trim(.Item(I, 1) & "")}, {"ProCode", Val(.Item(I, 17) & "")}, {"SubCode", Val(.Item(I, 12) & "")}, {"Purity", CDec(Format(Val(.Item(I, 8) & ""), "0.00"))},
+                        {"Pieces", CDec(Format(Val(.Item(I, 4) & ""), "0.0"))}, {"BillType", "BARC"}, {"Weight", CDec(Format(Val(.Item(I, 5) & ""), "0.000"))}, {"NetWeight", CDec(Format(Val(.Item(I, 7) & ""), "0.000"))},
+                        {"PureWeight", CDec(Format(Val(.Item(I, 9) & ""), "0.000"))}, {"Rate", CDec(Format(Val(.Item(I, 10) & ""), "0.00"))}, {"Amount", CDec(Format(Val(.Item(I, 11) & ""), "0.00"))},
+                        {"TotalAmt", CDec(Format(Val(.Item(I, 11) & ""), "0.00"))}, {"IntLineSet", I}, {"TranType", "MF"}, {"TaxPer", 0}, {"Metal", Trim(.Item(I, 20) & "")}, {"MetalType", "O"},
+                        {"Categorycode", Trim(.Item(I, 18) & "")}, {"PurchaseCode", Val(.Item(I, 19) & "")}, {"Tax", 0}, {"ConvertString", "WC"}}
+                    InsertPair(Smith, Val(.Item(I, 19) & ""), Row)
+                    SKParams(MainForm.StrSqlT, "@TagID", Trim(.Item(I, 1) & ""), "@SubCode", Val(.Item(I, 12) & ""))
                     For Each Tbl As String In New String() {"Taged", "TagStone"}
-                        MainForm.StrSqlT.CommandText = "UpDate [" & HOServer & "]." & STOCKDB & ".Dbo." & Tbl & " Set Transfered='',BillNo=@BillNo,IBranch=" & Branch & ",TCuscode=" & Smith & ",IDate=@RDate,Itype='SI',RecIssNo=" & RETURNNO & ",IYearControl='" & Replace(YEARCODE1, "'", "''") & "',IRefNo=" & OPENWEIGHT & ",INode_Id='" & Trim(Node_ID) & "',IUpDated=@Updated,IUpTime=@UpTime,IStaff=" & Val(lblUserCode.Text) & " where TagID='" & Replace(Trim(.Item(I, 1) & ""), "'", "''") & "' and SubCode=" & Val(.Item(I, 12) & "") & " and isnull(Idate,'')=''"
+                        MainForm.StrSqlT.CommandText = "UpDate [" & HOServer & "]." & STOCKDB & ".Dbo." & Tbl & " Set Transfered='',BillNo=@BillNo,IBranch=@Branch,TCuscode=@Smith,IDate=@RDate,Itype='SI',RecIssNo=@RecIssNo,IYearControl=@YearControl,IRefNo=@RefNo,INode_Id=@Node,IUpDated=@Updated,IUpTime=@UpTime,IStaff=@Staff where TagID=@TagID and SubCode=@SubCode and isnull(Idate,'')=''"
                         MainForm.StrSqlT.ExecuteNonQuery()
                     Next
+                    Pm.RemoveAt("@TagID") : Pm.RemoveAt("@SubCode")
                 End If
             Next
         End With
@@ -654,9 +667,11 @@ Partial Public Class FrmSmithIssue
         With MsfSeperate
             For I = 1 To .Rows.Count - 1
                 If Val(.Item(I, 6) & "") > 0 And .Rows(I).Visible = True Then
-                    StrColumn = "ProCode,SubCode,Purity,Pieces,Weight,LessWeight,NetWeight,PureWeight,BillType,Rate,Amount,TotalAmt,IntLineSet,TranType,TaxPer,Metal,MetalType,Categorycode,PurchaseCode,Tax,ConvertString,"
-                    StrInsert = Val(.Item(I, 7) & "") & "," & Val(.Item(I, 9) & "") & "," & Format(Val(.Item(I, 5) & ""), "0.00") & "," & Val(.Item(I, 8) & "") & "," & Format(Val(.Item(I, 2) & ""), "0.000") & "," & Format(Val(.Item(I, 3) & ""), "0.000") & "," & Format(Val(.Item(I, 4) & ""), "0.000") & "," & Format(Val(.Item(I, 6) & ""), "0.000") & ",'OLD',0," & Format(Val(.Item(I, 12) & ""), "0.00") & "," & Format(Val(.Item(I, 12) & ""), "0.00") & "," & I & ",'MF',0,'" & Metal & "','" & Replace(Trim(.Item(I, 11) & ""), "'", "''") & "','" & Replace(Trim(.Item(I, 10) & ""), "'", "''") & "'," & TransferCode & ",0,'WC',"
-                    InsertPair(Smith, TransferCode, Common, CommonValues)
+                    Row = New Dictionary(Of String, Object)(Common) From {{"ProCode", Val(.Item(I, 7) & "")}, {"SubCode", Val(.Item(I, 9) & "")}, {"Purity", CDec(Format(Val(.Item(I, 5) & ""), "0.00"))}, {"Pieces", Val(.Item(I, 8) & "")},
+                        {"Weight", CDec(Format(Val(.Item(I, 2) & ""), "0.000"))}, {"LessWeight", CDec(Format(Val(.Item(I, 3) & ""), "0.000"))}, {"NetWeight", CDec(Format(Val(.Item(I, 4) & ""), "0.000"))},
+                        {"PureWeight", CDec(Format(Val(.Item(I, 6) & ""), "0.000"))}, {"BillType", "OLD"}, {"Rate", 0}, {"Amount", CDec(Format(Val(.Item(I, 12) & ""), "0.00"))}, {"TotalAmt", CDec(Format(Val(.Item(I, 12) & ""), "0.00"))},
+                        {"IntLineSet", I}, {"TranType", "MF"}, {"TaxPer", 0}, {"Metal", Metal}, {"MetalType", Trim(.Item(I, 11) & "")}, {"Categorycode", Trim(.Item(I, 10) & "")}, {"PurchaseCode", TransferCode}, {"Tax", 0}, {"ConvertString", "WC"}}
+                    InsertPair(Smith, TransferCode, Row)
                 End If
             Next
         End With
@@ -679,14 +694,11 @@ ERR1:
 
     ''' <summary>
     ''' One line of the bill on both sides: the smith's (Flag D, issued) and the other account's
-    ''' (Flag P, received), each naming the other. StrColumn and StrInsert hold the line's own
-    ''' columns.
+    ''' (Flag P, received), each naming the other. Row holds the line's own columns and the bill's.
     ''' </summary>
-    Private Sub InsertPair(ByVal Smith As Double, ByVal Against As Double, ByVal Common As String, ByVal CommonValues As String)
-        MainForm.StrSqlT.CommandText = "insert into DPurchase(CusCode,AgainstCusCode,Flag,RecIss," & StrColumn & Common & ") values (" & Smith & "," & Against & ",'D','I'," & StrInsert & CommonValues & ")"
-        MainForm.StrSqlT.ExecuteNonQuery()
-        MainForm.StrSqlT.CommandText = "insert into DPurchase(CusCode,AgainstCusCode,Flag,RecIss," & StrColumn & Common & ") values (" & Against & "," & Smith & ",'P','R'," & StrInsert & CommonValues & ")"
-        MainForm.StrSqlT.ExecuteNonQuery()
+    Private Sub InsertPair(ByVal Smith As Double, ByVal Against As Double, ByVal Row As Dictionary(Of String, Object))
+        SKInsertRow(New SqlCommand("", TranCon, TRANS), "DPurchase", New Dictionary(Of String, Object)(Row) From {{"CusCode", Smith}, {"AgainstCusCode", Against}, {"Flag", "D"}, {"RecIss", "I"}})
+        SKInsertRow(New SqlCommand("", TranCon, TRANS), "DPurchase", New Dictionary(Of String, Object)(Row) From {{"CusCode", Against}, {"AgainstCusCode", Smith}, {"Flag", "P"}, {"RecIss", "R"}})
     End Sub
 #End Region
 End Class

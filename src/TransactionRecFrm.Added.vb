@@ -17,7 +17,7 @@ Partial Public Class TransactionRecFrm
     Private Bcount As Integer
 
     Private Sub TransactionRecFrm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id='" & Replace(Trim(Node_ID), "'", "''") & "'", MainCon, "")
+        CboCashCounter = SKFillCombo(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id=@Node", MainCon, "", "@Node", Trim(Node_ID))
         CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch where isnull(active,'')<>'N' order by BranchCode", MainCon, "")
         If CboBranch.Items.Count > 0 Then CboBranch.Text = CboBranch.Items(0)
         CboTrantype.Items.Clear()
@@ -52,7 +52,7 @@ Partial Public Class TransactionRecFrm
             TxtPurity.Focus()
             TxtPurity_KeyDown(TxtPurity, e)
         ElseIf e.KeyCode = Keys.F1 Then
-            CmbSubProduct = FillComboBox1(CmbSubProduct, "select SubProName Name,SubCode Code from .dbo.SubProduct with (nolock) where isnull(active,'')<>'N' and Procode=" & Val(Mid(CmbProduct.Text, InStr(CmbProduct.Text, "`") + 1)) & " order by SubProName", MainCon, "", 1)
+            CmbSubProduct = SKFillCombo1(CmbSubProduct, "select SubProName Name,SubCode Code from .dbo.SubProduct with (nolock) where isnull(active,'')<>'N' and Procode=@Procode order by SubProName", MainCon, "", 1, "@Procode", Val(Mid(CmbProduct.Text, InStr(CmbProduct.Text, "`") + 1)))
         End If
     End Sub
 

@@ -62,19 +62,19 @@ Partial Public Class frmTaged
                 ' With EntMode 2 there is no Completed or piece-balance filter, so a fully tagged
                 ' lot still loads here. Other modes find a row only while Piece > CPiece.
                 If EntMode = 2 Then
-                    qrylot = "select L.WasPer,L.WasGm,L.WasFix,L.WasPcs,L.MCPer,L.MCGm,L.MCFix,L.MCPcs,L.HMPer,L.HMGm,L.HMFix,L.HMPcs,L.PPurity,L.PRate,L.PRG,L.Piece,L.PurRate,L.SalRate,L.CusCode,L.LotNo,convert(varchar, Idate, 103) LotDate,Proname,SubProName,isnull(Piece,0) Piece,isnull(GrsWeight,0)GrsWeight,isnull(NetWeight,0)NetWeight,isnull((select counter from " & MAINDB & ".dbo.PCounter where Countercode=L.Counter),'') CounterName,isnull(Amount,0)Amount,isnull((select Branch from " & MAINDB & ".dbo.Branch where Branchcode=L.Branch),'') BranchName,isnull(CPiece,0)CPiece,isnull(CGrsWeight,0)CGrsWeight,isnull(CNetWeight,0)CNetWeight,isnull(CAmount,0)CAmount,isnull(Completed,'')Completed,L.Rno,isnull(L.Branch,0)Branch,isnull(Counter,0)Counter,isnull(L.Procode,0)Procode,isnull(L.Subcode,0)Subcode,Maker,OrderNo,StoneLine from Lot L inner join " & MAINDB & ".dbo.Product P on p.procode=l.procode left outer join " & MAINDB & ".dbo.SubProduct S on S.Procode=P.Procode and S.Subcode=L.Subcode where L.intlineset=" & Val(lblRno.Text) & " and lotno=" & Val(CboLot.Text) & "  and isnull(L.de,'')<>'Y'  order by Lotno,Proname"
+                    qrylot = "select L.WasPer,L.WasGm,L.WasFix,L.WasPcs,L.MCPer,L.MCGm,L.MCFix,L.MCPcs,L.HMPer,L.HMGm,L.HMFix,L.HMPcs,L.PPurity,L.PRate,L.PRG,L.Piece,L.PurRate,L.SalRate,L.CusCode,L.LotNo,convert(varchar, Idate, 103) LotDate,Proname,SubProName,isnull(Piece,0) Piece,isnull(GrsWeight,0)GrsWeight,isnull(NetWeight,0)NetWeight,isnull((select counter from " & MAINDB & ".dbo.PCounter where Countercode=L.Counter),'') CounterName,isnull(Amount,0)Amount,isnull((select Branch from " & MAINDB & ".dbo.Branch where Branchcode=L.Branch),'') BranchName,isnull(CPiece,0)CPiece,isnull(CGrsWeight,0)CGrsWeight,isnull(CNetWeight,0)CNetWeight,isnull(CAmount,0)CAmount,isnull(Completed,'')Completed,L.Rno,isnull(L.Branch,0)Branch,isnull(Counter,0)Counter,isnull(L.Procode,0)Procode,isnull(L.Subcode,0)Subcode,Maker,OrderNo,StoneLine from Lot L inner join " & MAINDB & ".dbo.Product P on p.procode=l.procode left outer join " & MAINDB & ".dbo.SubProduct S on S.Procode=P.Procode and S.Subcode=L.Subcode where L.intlineset=@Line and lotno=@LotNo  and isnull(L.de,'')<>'Y'  order by Lotno,Proname"
                 Else
                     ' Rows are split in two. Ordinary lots join Product and SubProduct. Lots whose
                     ' BillNo starts with ME or whose BType is Part come from Lot alone with null
                     ' product names, so they load even without a Product row.
-                    qrylot = "select L.WasPer,L.WasGm,L.WasFix,L.WasPcs,L.MCPer,L.MCGm,L.MCFix,L.MCPcs,L.HMPer,L.HMGm,L.HMFix,L.HMPcs,L.PPurity,L.PRate,L.PRG,L.Piece,L.PurRate,L.SalRate,L.CusCode,L.LotNo,convert(varchar, Idate, 103) LotDate,Proname,SubProName,isnull(Piece,0) Piece,isnull(GrsWeight,0)GrsWeight,isnull(NetWeight,0)NetWeight,isnull((select counter from " & MAINDB & ".dbo.PCounter where Countercode=L.Counter),'') CounterName,isnull(Amount,0)Amount,isnull((select Branch from " & MAINDB & ".dbo.Branch where Branchcode=L.Branch),'') BranchName,isnull(CPiece,0)CPiece,isnull(CGrsWeight,0)CGrsWeight,isnull(CNetWeight,0)CNetWeight,isnull(CAmount,0)CAmount,isnull(Completed,'')Completed,L.Rno,isnull(L.Branch,0)Branch,isnull(Counter,0)Counter,isnull(L.Procode,0)Procode,isnull(L.Subcode,0)Subcode,Maker,OrderNo,StoneLine from Lot L inner join " & MAINDB & ".dbo.Product P on p.procode=l.procode left outer join " & MAINDB & ".dbo.SubProduct S on S.Procode=P.Procode and S.Subcode=L.Subcode where L.intlineset=" & Val(lblRno.Text) & " and lotno=" & Val(CboLot.Text) & " and isnull(Completed,'')<>'Y' and isnull(L.Piece,0)>isnull(L.CPiece,0) and isnull(L.de,'')<>'Y' and isnull(BillNo,'') not like 'ME%' and isnull(BType,'')<>'PART' "
+                    qrylot = "select L.WasPer,L.WasGm,L.WasFix,L.WasPcs,L.MCPer,L.MCGm,L.MCFix,L.MCPcs,L.HMPer,L.HMGm,L.HMFix,L.HMPcs,L.PPurity,L.PRate,L.PRG,L.Piece,L.PurRate,L.SalRate,L.CusCode,L.LotNo,convert(varchar, Idate, 103) LotDate,Proname,SubProName,isnull(Piece,0) Piece,isnull(GrsWeight,0)GrsWeight,isnull(NetWeight,0)NetWeight,isnull((select counter from " & MAINDB & ".dbo.PCounter where Countercode=L.Counter),'') CounterName,isnull(Amount,0)Amount,isnull((select Branch from " & MAINDB & ".dbo.Branch where Branchcode=L.Branch),'') BranchName,isnull(CPiece,0)CPiece,isnull(CGrsWeight,0)CGrsWeight,isnull(CNetWeight,0)CNetWeight,isnull(CAmount,0)CAmount,isnull(Completed,'')Completed,L.Rno,isnull(L.Branch,0)Branch,isnull(Counter,0)Counter,isnull(L.Procode,0)Procode,isnull(L.Subcode,0)Subcode,Maker,OrderNo,StoneLine from Lot L inner join " & MAINDB & ".dbo.Product P on p.procode=l.procode left outer join " & MAINDB & ".dbo.SubProduct S on S.Procode=P.Procode and S.Subcode=L.Subcode where L.intlineset=@Line and lotno=@LotNo and isnull(Completed,'')<>'Y' and isnull(L.Piece,0)>isnull(L.CPiece,0) and isnull(L.de,'')<>'Y' and isnull(BillNo,'') not like 'ME%' and isnull(BType,'')<>'PART' "
                     ' This ORDER BY sorts the whole union, and SQL Server puts NULL first in
                     ' ascending order. If a lot has both kinds of row, the Part/ME row with null
                     ' Proname comes first, and that is the only row read below.
-                    qrylot = qrylot & " union all select L.WasPer,L.WasGm,L.WasFix,L.WasPcs,L.MCPer,L.MCGm,L.MCFix,L.MCPcs,L.HMPer,L.HMGm,L.HMFix,L.HMPcs,L.PPurity,L.PRate,L.PRG,L.Piece,L.PurRate,L.SalRate,L.CusCode,L.LotNo,convert(varchar, Idate, 103) LotDate,Null Proname,Null SubProName,isnull(Piece,0) Piece,isnull(GrsWeight,0)GrsWeight,isnull(NetWeight,0)NetWeight,isnull((select counter from " & MAINDB & ".dbo.PCounter where Countercode=L.Counter),'') CounterName,isnull(Amount,0)Amount,isnull((select Branch from " & MAINDB & ".dbo.Branch where Branchcode=L.Branch),'') BranchName,isnull(CPiece,0)CPiece,isnull(CGrsWeight,0)CGrsWeight,isnull(CNetWeight,0)CNetWeight,isnull(CAmount,0)CAmount,isnull(Completed,'')Completed,L.Rno,isnull(L.Branch,0)Branch,isnull(Counter,0)Counter,isnull(L.Procode,0)Procode,isnull(L.Subcode,0)Subcode,Maker,OrderNo,StoneLine from Lot L  where L.intlineset=" & Val(lblRno.Text) & " and lotno=" & Val(CboLot.Text) & " and isnull(Completed,'')<>'Y' and isnull(L.Piece,0)>isnull(L.CPiece,0)  and isnull(L.de,'')<>'Y'  and (isnull(BillNo,'')  like 'ME%' or BType='Part') order by Lotno,Proname"
+                    qrylot = qrylot & " union all select L.WasPer,L.WasGm,L.WasFix,L.WasPcs,L.MCPer,L.MCGm,L.MCFix,L.MCPcs,L.HMPer,L.HMGm,L.HMFix,L.HMPcs,L.PPurity,L.PRate,L.PRG,L.Piece,L.PurRate,L.SalRate,L.CusCode,L.LotNo,convert(varchar, Idate, 103) LotDate,Null Proname,Null SubProName,isnull(Piece,0) Piece,isnull(GrsWeight,0)GrsWeight,isnull(NetWeight,0)NetWeight,isnull((select counter from " & MAINDB & ".dbo.PCounter where Countercode=L.Counter),'') CounterName,isnull(Amount,0)Amount,isnull((select Branch from " & MAINDB & ".dbo.Branch where Branchcode=L.Branch),'') BranchName,isnull(CPiece,0)CPiece,isnull(CGrsWeight,0)CGrsWeight,isnull(CNetWeight,0)CNetWeight,isnull(CAmount,0)CAmount,isnull(Completed,'')Completed,L.Rno,isnull(L.Branch,0)Branch,isnull(Counter,0)Counter,isnull(L.Procode,0)Procode,isnull(L.Subcode,0)Subcode,Maker,OrderNo,StoneLine from Lot L  where L.intlineset=@Line and lotno=@LotNo and isnull(Completed,'')<>'Y' and isnull(L.Piece,0)>isnull(L.CPiece,0)  and isnull(L.de,'')<>'Y'  and (isnull(BillNo,'')  like 'ME%' or BType='Part') order by Lotno,Proname"
                 End If
                 Dim drLot As SqlDataReader
-                drLot = SKDATA(qrylot, TranCon)
+                drLot = SKReader(qrylot, TranCon, "@Line", Val(lblRno.Text), "@LotNo", Val(CboLot.Text))
                 ' Only the first row is used. No row here means the lot has no balance left or
                 ' does not exist; the Else branch tells the two apart.
                 If drLot.Read Then
@@ -153,7 +153,7 @@ Partial Public Class frmTaged
 
                     ' The maker list holds at most the matching customer. When no customer
                     ' matches, the list is empty and the text is left unchanged.
-                    CboDesiner = FillComboBox1(CboDesiner, "Select CusName Name,CusCode Code from Customer where cuscode =" & Val(drLot.Item("Maker") & ""), MainCon, "", 1)
+                    CboDesiner = SKFillCombo1(CboDesiner, "Select CusName Name,CusCode Code from Customer where cuscode =@Cuscode", MainCon, "", 1, "@Cuscode", Val(drLot.Item("Maker") & ""))
                     If CboDesiner.Items.Count > 0 Then
                         CboDesiner.Text = CboDesiner.Items(0)
                     End If
@@ -172,8 +172,8 @@ Partial Public Class frmTaged
                         ' Items come from both Taged and NonTaged for this lot and line set,
                         ' skipping deleted rows and rows flagged STKI. Sno is a blank placeholder
                         ' filled in below.
-                        qrytaged = "select Null Sno,TagID,Pieces,GrsWeight,LessWeight,NetWeight,RateID,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) ProductName,convert(varchar,RDate,103) PlusDate,RDate,stockdate,stocktime from Taged D where isnull(flag,'') not in('STKI') and isnull(de,'')<>'Y' and LotNo=" & Val(CboLot.Text) & " and LotIntLineSet=" & Val(lblRno.Text) & " "
-                        qrytaged = qrytaged & " union all select Null Sno,TagID,Pieces,GrsWeight,LessWeight,NetWeight,RateID,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) ProductName,convert(varchar,RDate,103) PlusDate,RDate,stockdate,stocktime from NonTaged D where isnull(flag,'') not in('STKI') and isnull(de,'')<>'Y' and LotNo=" & Val(CboLot.Text) & " and LotIntLineSet=" & Val(lblRno.Text) & " "
+                        qrytaged = "select Null Sno,TagID,Pieces,GrsWeight,LessWeight,NetWeight,RateID,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) ProductName,convert(varchar,RDate,103) PlusDate,RDate,stockdate,stocktime from Taged D where isnull(flag,'') not in('STKI') and isnull(de,'')<>'Y' and LotNo=@LotNo and LotIntLineSet=@Line "
+                        qrytaged = qrytaged & " union all select Null Sno,TagID,Pieces,GrsWeight,LessWeight,NetWeight,RateID,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) ProductName,convert(varchar,RDate,103) PlusDate,RDate,stockdate,stocktime from NonTaged D where isnull(flag,'') not in('STKI') and isnull(de,'')<>'Y' and LotNo=@LotNo and LotIntLineSet=@Line "
                         ' This ORDER BY covers both tables, so items appear by RDate, then stock
                         ' date and time, whichever table they come from.
                         qrytaged = qrytaged & " Order by RDate,stockdate,stocktime,TagId,ProductName"
@@ -181,6 +181,8 @@ Partial Public Class frmTaged
                         ConTaged.ConnectionString = TranStr
                         ConTaged.Open()
                         Dim DaTaged As New SqlDataAdapter(qrytaged, ConTaged)
+                        DaTaged.SelectCommand.Parameters.AddWithValue("@LotNo", Val(CboLot.Text))
+                        DaTaged.SelectCommand.Parameters.AddWithValue("@Line", Val(lblRno.Text))
                         Dim DsTaged As New DataSet
                         DaTaged.Fill(DsTaged, "SKTagedPC" & Node_ID)
                         .DataSource = Nothing
@@ -199,13 +201,15 @@ Partial Public Class frmTaged
                     ' when the lot turns out to be over or missing.
                     With MsfTaged
                         Dim qrytaged As String = ""
-                        qrytaged = "select Null Sno,TagID,Pieces,GrsWeight,LessWeight,NetWeight,RateID,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) ProductName,convert(varchar,RDate,103) PlusDate,RDate,stockdate,stocktime from Taged D where isnull(flag,'') not in('STKI') and isnull(de,'')<>'Y' and LotNo=" & Val(CboLot.Text) & " and LotIntLineSet=" & Val(lblRno.Text) & " "
-                        qrytaged = qrytaged & " union all select Null Sno,TagID,Pieces,GrsWeight,LessWeight,NetWeight,RateID,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) ProductName,convert(varchar,RDate,103) PlusDate,RDate,stockdate,stocktime from NonTaged D where isnull(flag,'') not in('STKI') and isnull(de,'')<>'Y' and LotNo=" & Val(CboLot.Text) & " and LotIntLineSet=" & Val(lblRno.Text) & " "
+                        qrytaged = "select Null Sno,TagID,Pieces,GrsWeight,LessWeight,NetWeight,RateID,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) ProductName,convert(varchar,RDate,103) PlusDate,RDate,stockdate,stocktime from Taged D where isnull(flag,'') not in('STKI') and isnull(de,'')<>'Y' and LotNo=@LotNo and LotIntLineSet=@Line "
+                        qrytaged = qrytaged & " union all select Null Sno,TagID,Pieces,GrsWeight,LessWeight,NetWeight,RateID,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) ProductName,convert(varchar,RDate,103) PlusDate,RDate,stockdate,stocktime from NonTaged D where isnull(flag,'') not in('STKI') and isnull(de,'')<>'Y' and LotNo=@LotNo and LotIntLineSet=@Line "
                         qrytaged = qrytaged & " Order by RDate,stockdate,stocktime,TagId,ProductName"
                         Dim ConTaged As New SqlConnection
                         ConTaged.ConnectionString = TranStr
                         ConTaged.Open()
                         Dim DaTaged As New SqlDataAdapter(qrytaged, ConTaged)
+                        DaTaged.SelectCommand.Parameters.AddWithValue("@LotNo", Val(CboLot.Text))
+                        DaTaged.SelectCommand.Parameters.AddWithValue("@Line", Val(lblRno.Text))
                         Dim DsTaged As New DataSet
                         DaTaged.Fill(DsTaged, "SKTagedPC" & Node_ID)
                         .DataSource = Nothing
@@ -220,15 +224,15 @@ Partial Public Class frmTaged
                     ' With EntMode 2 this is the same query as the first one, so it finds a row
                     ' only if the first did. The usual result in that mode is "Lot not Found".
                     If EntMode = 2 Then
-                        qrylot = "select L.PRG,L.Piece,L.PurRate,L.SalRate,L.CusCode,L.LotNo,convert(varchar, Idate, 103) LotDate,Proname,SubProName,isnull(Piece,0) Piece,isnull(GrsWeight,0)GrsWeight,isnull(NetWeight,0)NetWeight,isnull((select counter from " & MAINDB & ".dbo.PCounter where Countercode=L.Counter),'') CounterName,isnull(Amount,0)Amount,isnull((select Branch from " & MAINDB & ".dbo.Branch where Branchcode=L.Branch),'') BranchName,isnull(CPiece,0)CPiece,isnull(CGrsWeight,0)CGrsWeight,isnull(CNetWeight,0)CNetWeight,isnull(CAmount,0)CAmount,isnull(Completed,'')Completed,L.Rno,isnull(L.Branch,0)Branch,isnull(Counter,0)Counter,isnull(L.Procode,0)Procode,isnull(L.Subcode,0)Subcode,Maker,OrderNo,StoneLine from Lot L inner join " & MAINDB & ".dbo.Product P on p.procode=l.procode left outer join " & MAINDB & ".dbo.SubProduct S on S.Procode=P.Procode and S.Subcode=L.Subcode where L.intlineset=" & Val(lblRno.Text) & " and lotno=" & Val(CboLot.Text) & "  and isnull(L.de,'')<>'Y'  order by Lotno,Proname"
+                        qrylot = "select L.PRG,L.Piece,L.PurRate,L.SalRate,L.CusCode,L.LotNo,convert(varchar, Idate, 103) LotDate,Proname,SubProName,isnull(Piece,0) Piece,isnull(GrsWeight,0)GrsWeight,isnull(NetWeight,0)NetWeight,isnull((select counter from " & MAINDB & ".dbo.PCounter where Countercode=L.Counter),'') CounterName,isnull(Amount,0)Amount,isnull((select Branch from " & MAINDB & ".dbo.Branch where Branchcode=L.Branch),'') BranchName,isnull(CPiece,0)CPiece,isnull(CGrsWeight,0)CGrsWeight,isnull(CNetWeight,0)CNetWeight,isnull(CAmount,0)CAmount,isnull(Completed,'')Completed,L.Rno,isnull(L.Branch,0)Branch,isnull(Counter,0)Counter,isnull(L.Procode,0)Procode,isnull(L.Subcode,0)Subcode,Maker,OrderNo,StoneLine from Lot L inner join " & MAINDB & ".dbo.Product P on p.procode=l.procode left outer join " & MAINDB & ".dbo.SubProduct S on S.Procode=P.Procode and S.Subcode=L.Subcode where L.intlineset=@Line and lotno=@LotNo  and isnull(L.de,'')<>'Y'  order by Lotno,Proname"
                     Else
                         ' Same split as the first query but without the Completed and balance
                         ' filters, so a fully tagged lot is found here.
-                        qrylot = "select L.PRG,L.Piece,L.PurRate,L.SalRate,L.CusCode,L.LotNo,convert(varchar, Idate, 103) LotDate,Proname,SubProName,isnull(Piece,0) Piece,isnull(GrsWeight,0)GrsWeight,isnull(NetWeight,0)NetWeight,isnull((select counter from " & MAINDB & ".dbo.PCounter where Countercode=L.Counter),'') CounterName,isnull(Amount,0)Amount,isnull((select Branch from " & MAINDB & ".dbo.Branch where Branchcode=L.Branch),'') BranchName,isnull(CPiece,0)CPiece,isnull(CGrsWeight,0)CGrsWeight,isnull(CNetWeight,0)CNetWeight,isnull(CAmount,0)CAmount,isnull(Completed,'')Completed,L.Rno,isnull(L.Branch,0)Branch,isnull(Counter,0)Counter,isnull(L.Procode,0)Procode,isnull(L.Subcode,0)Subcode,Maker,OrderNo,StoneLine from Lot L inner join " & MAINDB & ".dbo.Product P on p.procode=l.procode left outer join " & MAINDB & ".dbo.SubProduct S on S.Procode=P.Procode and S.Subcode=L.Subcode where L.intlineset=" & Val(lblRno.Text) & " and lotno=" & Val(CboLot.Text) & " and isnull(L.de,'')<>'Y' and isnull(BillNo,'') not like 'ME%' and isnull(BType,'')<>'PART' "
-                        qrylot = qrylot & " union all select L.PRG,L.Piece,L.PurRate,L.SalRate,L.CusCode,L.LotNo,convert(varchar, Idate, 103) LotDate,Null Proname,Null SubProName,isnull(Piece,0) Piece,isnull(GrsWeight,0)GrsWeight,isnull(NetWeight,0)NetWeight,isnull((select counter from " & MAINDB & ".dbo.PCounter where Countercode=L.Counter),'') CounterName,isnull(Amount,0)Amount,isnull((select Branch from " & MAINDB & ".dbo.Branch where Branchcode=L.Branch),'') BranchName,isnull(CPiece,0)CPiece,isnull(CGrsWeight,0)CGrsWeight,isnull(CNetWeight,0)CNetWeight,isnull(CAmount,0)CAmount,isnull(Completed,'')Completed,L.Rno,isnull(L.Branch,0)Branch,isnull(Counter,0)Counter,isnull(L.Procode,0)Procode,isnull(L.Subcode,0)Subcode,Maker,OrderNo,StoneLine from Lot L  where L.intlineset=" & Val(lblRno.Text) & " and lotno=" & Val(CboLot.Text) & " and isnull(L.de,'')<>'Y'  and (isnull(BillNo,'')  like 'ME%' or BType='Part') order by Lotno,Proname"
+                        qrylot = "select L.PRG,L.Piece,L.PurRate,L.SalRate,L.CusCode,L.LotNo,convert(varchar, Idate, 103) LotDate,Proname,SubProName,isnull(Piece,0) Piece,isnull(GrsWeight,0)GrsWeight,isnull(NetWeight,0)NetWeight,isnull((select counter from " & MAINDB & ".dbo.PCounter where Countercode=L.Counter),'') CounterName,isnull(Amount,0)Amount,isnull((select Branch from " & MAINDB & ".dbo.Branch where Branchcode=L.Branch),'') BranchName,isnull(CPiece,0)CPiece,isnull(CGrsWeight,0)CGrsWeight,isnull(CNetWeight,0)CNetWeight,isnull(CAmount,0)CAmount,isnull(Completed,'')Completed,L.Rno,isnull(L.Branch,0)Branch,isnull(Counter,0)Counter,isnull(L.Procode,0)Procode,isnull(L.Subcode,0)Subcode,Maker,OrderNo,StoneLine from Lot L inner join " & MAINDB & ".dbo.Product P on p.procode=l.procode left outer join " & MAINDB & ".dbo.SubProduct S on S.Procode=P.Procode and S.Subcode=L.Subcode where L.intlineset=@Line and lotno=@LotNo and isnull(L.de,'')<>'Y' and isnull(BillNo,'') not like 'ME%' and isnull(BType,'')<>'PART' "
+                        qrylot = qrylot & " union all select L.PRG,L.Piece,L.PurRate,L.SalRate,L.CusCode,L.LotNo,convert(varchar, Idate, 103) LotDate,Null Proname,Null SubProName,isnull(Piece,0) Piece,isnull(GrsWeight,0)GrsWeight,isnull(NetWeight,0)NetWeight,isnull((select counter from " & MAINDB & ".dbo.PCounter where Countercode=L.Counter),'') CounterName,isnull(Amount,0)Amount,isnull((select Branch from " & MAINDB & ".dbo.Branch where Branchcode=L.Branch),'') BranchName,isnull(CPiece,0)CPiece,isnull(CGrsWeight,0)CGrsWeight,isnull(CNetWeight,0)CNetWeight,isnull(CAmount,0)CAmount,isnull(Completed,'')Completed,L.Rno,isnull(L.Branch,0)Branch,isnull(Counter,0)Counter,isnull(L.Procode,0)Procode,isnull(L.Subcode,0)Subcode,Maker,OrderNo,StoneLine from Lot L  where L.intlineset=@Line and lotno=@LotNo and isnull(L.de,'')<>'Y'  and (isnull(BillNo,'')  like 'ME%' or BType='Part') order by Lotno,Proname"
                     End If
 
-                    drLot = SKDATA(qrylot, TranCon)
+                    drLot = SKReader(qrylot, TranCon, "@Line", Val(lblRno.Text), "@LotNo", Val(CboLot.Text))
                     If drLot.Read Then
                         TxtLotPcs.Text = drLot.Item("Piece")
                         TxtLotWt.Text = drLot.Item("GrsWeight")
@@ -405,19 +409,18 @@ Partial Public Class frmTaged
             tab = 0
             ' Only live, unissued rows match: de is not 'Y' and IDate is empty. TotGrsWt and
             ' TotPcs net receipts against issues for the tag, so 10.5 g received and 2.0 g issued
-            ' gives 8.5. Quotes in the tag number are doubled before it is placed in the SQL
-            ' literal.
+            ' gives 8.5.
             st = "Select (select Top 1 SizeName from " & MAINDB & ".dbo.SizeMaster where sizecode=t.sizecode and isnull(SizeName,'')<>'NONE') SizeName," & _
                     "(select Top 1 ColourName from " & MAINDB & ".dbo.ColourMaster where Colourcode=t.Colourcode and isnull(ColourName,'')<>'NONE') ColourName," & _
                     " (select Top 1 Type from " & MAINDB & ".dbo.tagtype where tagtypecode=t.tagtype and isnull(Type,'')<>'NONE') TagTypeName," & _
                     "(select Top 1 SubProName from " & MAINDB & ".dbo.SubProduct where subcode=t.subcode) SubProName," & _
                     "isnull((select sum(case when reciss='R' then GrsWeight else - GrsWeight end) from Taged where tagid=t.tagid and isnull(de,'')<>'Y'),0) TotGrsWt," & _
                     "isnull((select sum(case when reciss='R' then Pieces else - Pieces end) from Taged where tagid=t.tagid and isnull(de,'')<>'Y'),0) TotPcs,* " & _
-                    "from Taged T where isnull(de,'')<>'Y' and isnull(IDate,'')='' and TagId='" & Replace(Trim(TxtBarTagNo.Text), "'", "''") & "'"
+                    "from Taged T where isnull(de,'')<>'Y' and isnull(IDate,'')='' and TagId=@TagId"
 ' Each pass runs the query now in st. The first table that returns a row is the one printed, and
 ' later tables are not searched.
 TagWorn:
-            Rs = SKDATA(st, TranCon)
+            Rs = SKReader(st, TranCon, "@TagId", Trim(TxtBarTagNo.Text))
             If Rs.Read Then GoTo PRINT_TAG
 
             If tab = 0 Then
@@ -427,7 +430,7 @@ TagWorn:
                     "(select Top 1 SubProName from " & MAINDB & ".dbo.SubProduct where subcode=t.subcode) SubProName," & _
                     "isnull((select sum(case when reciss='R' then GrsWeight else - GrsWeight end) from NonTaged where tagid=t.tagid and isnull(de,'')<>'Y'),0) TotGrsWt," & _
                     "isnull((select sum(case when reciss='R' then Pieces else - Pieces end) from NonTaged where tagid=t.tagid and isnull(de,'')<>'Y'),0) TotPcs,* " & _
-                    "from NonTaged T where isnull(de,'')<>'Y' and isnull(IDate,'')='' and TagId='" & Replace(Trim(TxtBarTagNo.Text), "'", "''") & "'"
+                    "from NonTaged T where isnull(de,'')<>'Y' and isnull(IDate,'')='' and TagId=@TagId"
                 tab = tab + 1
                 GoTo TagWorn
             ElseIf tab = 1 Then
@@ -438,8 +441,8 @@ TagWorn:
                     "(select Top 1 SubProName from " & MAINDB & ".dbo.SubProduct where subcode=t.subcode) SubProName," & _
                     "isnull((select sum(case when reciss='R' then GrsWeight else - GrsWeight end) from TagStone where tagid=t.tagid and isnull(de,'')<>'Y'),0) TotGrsWt," & _
                     "isnull((select sum(case when reciss='R' then Pieces else - Pieces end) from TagStone where tagid=t.tagid and isnull(de,'')<>'Y'),0) TotPcs,* " & _
-                    "from TagStone T where isnull(de,'')<>'Y' and isnull(IDate,'')='' and TagId='" & Replace(Trim(TxtBarTagNo.Text), "'", "''") & "'"
-                Rs = SKDATA(st, TranCon)
+                    "from TagStone T where isnull(de,'')<>'Y' and isnull(IDate,'')='' and TagId=@TagId"
+                Rs = SKReader(st, TranCon, "@TagId", Trim(TxtBarTagNo.Text))
                 tab = tab + 1
                 GoTo TagWorn
             ElseIf tab = 2 Then
@@ -449,8 +452,8 @@ TagWorn:
                     "(select Top 1 SubProName from " & MAINDB & ".dbo.SubProduct where subcode=t.subcode) SubProName," & _
                     "isnull((select sum(case when reciss='R' then GrsWeight else - GrsWeight end) from NonTagStone where tagid=t.tagid and isnull(de,'')<>'Y'),0) TotGrsWt," & _
                     "isnull((select sum(case when reciss='R' then Pieces else - Pieces end) from NonTagStone where tagid=t.tagid and isnull(de,'')<>'Y'),0) TotPcs,* " & _
-                    "from NonTagStone T where isnull(de,'')<>'Y' and isnull(IDate,'')='' and TagId='" & Replace(Trim(TxtBarTagNo.Text), "'", "''") & "'"
-                Rs = SKDATA(st, TranCon)
+                    "from NonTagStone T where isnull(de,'')<>'Y' and isnull(IDate,'')='' and TagId=@TagId"
+                Rs = SKReader(st, TranCon, "@TagId", Trim(TxtBarTagNo.Text))
                 tab = tab + 1
                 GoTo TagWorn
             Else
@@ -611,61 +614,61 @@ ERR1:
     Private Sub TagUpDate(ByVal SubCode As Integer)
         ' Each call halves the pieces of every Taged row for this subcode again, so repeated calls
         ' compound: 8 becomes 4, then 2. Rows at 1 or fewer pieces are left as they are.
-        If SKCREATE("UpDate Taged Set Pieces=Pieces/2 where Pieces>1 and Subcode=" & SubCode & "", BackCon) = False Then
+        If SKRun("UpDate Taged Set Pieces=Pieces/2 where Pieces>1 and Subcode=@SubCode", BackCon, "@SubCode", SubCode) = False Then
             MsgBox("Error Tag Update, Kindly ReTry")
         End If
     End Sub
 
     Private Sub TagStoneUpDate(ByVal SubCode As Integer)
-        If SKCREATE("UpDate TagStone Set Pieces=Pieces/2 where Pieces>1 and Subcode=" & SubCode & "", BackCon) = False Then
+        If SKRun("UpDate TagStone Set Pieces=Pieces/2 where Pieces>1 and Subcode=@SubCode", BackCon, "@SubCode", SubCode) = False Then
             MsgBox("Error TagStone Update, Kindly ReTry")
         End If
     End Sub
 
     Private Sub NonTagUpDate(ByVal SubCode As Integer)
-        If SKCREATE("UpDate NonTaged Set Pieces=Pieces/2 where Pieces>1 and Subcode=" & SubCode & "", BackCon) = False Then
+        If SKRun("UpDate NonTaged Set Pieces=Pieces/2 where Pieces>1 and Subcode=@SubCode", BackCon, "@SubCode", SubCode) = False Then
             MsgBox("Error NnoTag Update, Kindly ReTry")
         End If
     End Sub
 
     Private Sub NonTagStoneUpDate(ByVal SubCode As Integer)
-        If SKCREATE("UpDate NonTagStone Set Pieces=Pieces/2 where Pieces>1 and Subcode=" & SubCode & "", BackCon) = False Then
+        If SKRun("UpDate NonTagStone Set Pieces=Pieces/2 where Pieces>1 and Subcode=@SubCode", BackCon, "@SubCode", SubCode) = False Then
             MsgBox("Error NonTagStone Update, Kindly ReTry")
         End If
     End Sub
 
     Private Sub SalUpDate(ByVal SubCode As Integer)
-        If SKCREATE("UpDate Sales Set Pieces=Pieces/2 where Pieces>1 and Subcode=" & SubCode & "", BackCon) = False Then
+        If SKRun("UpDate Sales Set Pieces=Pieces/2 where Pieces>1 and Subcode=@SubCode", BackCon, "@SubCode", SubCode) = False Then
             MsgBox("Error Sales Update, Kindly ReTry")
         End If
     End Sub
 
     Private Sub SalStoneUpDate(ByVal SubCode As Integer)
-        If SKCREATE("UpDate SalesStone Set Pieces=Pieces/2 where Pieces>1 and Subcode=" & SubCode & "", BackCon) = False Then
+        If SKRun("UpDate SalesStone Set Pieces=Pieces/2 where Pieces>1 and Subcode=@SubCode", BackCon, "@SubCode", SubCode) = False Then
             MsgBox("Error SalesStone Update, Kindly ReTry")
         End If
     End Sub
 
     Private Sub OthUpDate(ByVal SubCode As Integer)
-        If SKCREATE("UpDate OthIssue Set Pieces=Pieces/2 where Pieces>1 and Subcode=" & SubCode & "", BackCon) = False Then
+        If SKRun("UpDate OthIssue Set Pieces=Pieces/2 where Pieces>1 and Subcode=@SubCode", BackCon, "@SubCode", SubCode) = False Then
             MsgBox("Error OthIssue Update, Kindly ReTry")
         End If
     End Sub
 
     Private Sub OthStoneUpDate(ByVal SubCode As Integer)
-        If SKCREATE("UpDate OthIssueStone Set Pieces=Pieces/2 where Pieces>1 and Subcode=" & SubCode & "", BackCon) = False Then
+        If SKRun("UpDate OthIssueStone Set Pieces=Pieces/2 where Pieces>1 and Subcode=@SubCode", BackCon, "@SubCode", SubCode) = False Then
             MsgBox("Error OtherissueStone Update, Kindly ReTry")
         End If
     End Sub
 
     Private Sub InspUpDate(ByVal SubCode As Integer)
-        If SKCREATE("UpDate InspTrans Set Pieces=Pieces/2 where Pieces>1 and Subcode=" & SubCode & "", BackCon) = False Then
+        If SKRun("UpDate InspTrans Set Pieces=Pieces/2 where Pieces>1 and Subcode=@SubCode", BackCon, "@SubCode", SubCode) = False Then
             MsgBox("Error InspTrans Update, Kindly ReTry")
         End If
     End Sub
 
     Private Sub InspStoneUpDate(ByVal SubCode As Integer)
-        If SKCREATE("UpDate InspTransStone Set Pieces=Pieces/2 where Pieces>1 and Subcode=" & SubCode & "", BackCon) = False Then
+        If SKRun("UpDate InspTransStone Set Pieces=Pieces/2 where Pieces>1 and Subcode=@SubCode", BackCon, "@SubCode", SubCode) = False Then
             MsgBox("Error InspTransStone Update, Kindly ReTry")
         End If
     End Sub
@@ -1011,7 +1014,7 @@ ERR1:
     Private Sub CboStProcode_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboStProcode.KeyDown
         If e.KeyCode = Keys.Enter Then
             If Trim(CboStProcode.Text) = "" Then MsgBox("Invalid Stone Name") : Exit Sub
-            CboStSubcode = FillComboBox1(CboStSubcode, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('D','T') and procode=" & Val(Trim(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))) & " order by SubProName", MainCon, "", 1)
+            CboStSubcode = SKFillCombo1(CboStSubcode, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('D','T') and procode=@Procode order by SubProName", MainCon, "", 1, "@Procode", Val(Trim(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))))
             CboStSubcode.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
             CboStProcode = FillComboBox1(CboStProcode, "select ProName Name,ProCode Code from Product where isnull(active,'')<>'N' and isnull(metal,'') in('T','D') order by ProName", MainCon, "", 1)
