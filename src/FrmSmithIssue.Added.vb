@@ -622,8 +622,9 @@ Partial Public Class FrmSmithIssue
                 If Val(.Item(I, 2) & "") > 0 And .Rows(I).Visible = True Then
                     Row = New Dictionary(Of String, Object)(Common) From {{"Purity", 100}, {"Pieces", 0}, {"BillType", "CPAY"}, {"ChqNo", Trim(.Item(I, 3) & "")}, {"Weight", 0}, {"PureWeight", 0}, {"Rate", 0},
                         {"Amount", CDec(Format(Val(.Item(I, 2) & ""), "0.00"))}, {"TotalAmt", CDec(Format(Val(.Item(I, 2) & ""), "0.00"))}, {"metal", Metal}, {"IntLineSet", I}, {"TranType", "MF"}, {"TaxPer", 0}, {"Tax", 0}, {"ConvertString", ""}}
-                    If IsDate(SKDateMachineNew(Trim(.Item(I, 4) & ""))) = True Then
-                        Row("ChqDate") = SKDateMachineNew(Trim(.Item(I, 4) & "")) & ""
+                    ' SKDateMachineNew checks the dd/mm/yyyy cheque date and leaves it in chkdate.
+                    If SKDateMachineNew(Trim(.Item(I, 4) & "")) Then
+                        Row("ChqDate") = CDate(chkdate)
                     End If
                     InsertPair(Smith, Val(.Item(I, 5) & ""), Row)
                 End If

@@ -444,7 +444,7 @@ Public Class SmithTests
         End With
         With screen.MsfAmount
             .Rows.Count = 2
-            .Item(1, 1) = "CASH" : .Item(1, 2) = "1500" : .Item(1, 5) = 999000002
+            .Item(1, 1) = "CASH" : .Item(1, 2) = "1500" : .Item(1, 4) = "05/09/2026" : .Item(1, 5) = 999000002
         End With
         screen.cmdSave.PerformClick()
         screen.Close()
@@ -476,6 +476,7 @@ Public Class SmithTests
             Assert.Equal("I", cash("RecIss"))
             Assert.Equal(1500D, CDec(cash("Amount")))
             Assert.Equal(999000002D, CDec(cash("AgainstCusCode")))
+            Assert.Equal(New Date(2026, 9, 5), CDate(cash("ChqDate")))
             Assert.Equal("R", t.Select("BillType='CPAY' and Flag='P'")(0)("RecIss"))
             ' The old metal: issued to the smith against the transfer account, as the assembling
             ' screen reads it.
