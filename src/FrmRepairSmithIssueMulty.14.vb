@@ -7,7 +7,7 @@ Partial Public Class FrmRepairSmithIssueMulty
         With MsfView
             CurViewRow = .Row
             Dim Party As Double = ShowRepairSmithBill(MsfView, MsfSA, "0 Ch1,0 Ch2")
-            CmbParty = FillComboBox1(CmbParty, "Select CusName Name,CusCode Code from Customer where CusCode=" & Party, MainCon, "", 1)
+            CmbParty = SKFillCombo1(CmbParty, "Select CusName Name,CusCode Code from Customer where CusCode=@Party", MainCon, "", 1, "@Party", Party)
             If CmbParty.Items.Count > 0 Then CmbParty.Text = CmbParty.Items(0)
             TxtRecIssNo.Text = Val(.Item(.Row, "BillNo") & "")
             DtpBillDate.Value = Format(.Item(.Row, "RDate"), "dd/MMM/yyyy")
