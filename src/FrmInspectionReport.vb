@@ -37,7 +37,7 @@ Partial Public Class FrmInspectionReport
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents TxtDays As System.Windows.Forms.TextBox
 
-    Private Sub FrmInspectionReport_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FrmInspectionReport_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         ' Size is set again on every activation, so the form comes back at 1030 x 600.
         Me.Width = 1030
         Me.Height = 600
@@ -51,7 +51,7 @@ Partial Public Class FrmInspectionReport
         MainForm.ViewSet()
     End Sub
 
-    Private Sub FrmInspectionReport_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub FrmInspectionReport_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         MainForm.Picture1.Visible = True
         ' The open flag is cleared only on a real close, not on Exit.
         VFrmInspectionReport = False
@@ -59,7 +59,7 @@ Partial Public Class FrmInspectionReport
 
     End Sub
 
-    Private Sub FrmInspectionReport_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FrmInspectionReport_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Width = 1030
         Me.Height = 600
         Me.KeyPreview = True

@@ -293,13 +293,15 @@ Public Class OtherSalesTests
             End Using
         End Try
     End Sub
-    ''' <summary>Enters the tag on a new line of the sales bill and the staff, then saves (no print).</summary>
-    Private Shared Function BillTag(ByVal s As FrmSales, ByVal tag As String, ByVal staff As String) As List(Of String)
-        Using New Answers("OK")
-            Run(s, "MsfSalEstimate_KeyDown", s.MsfSA, New KeyEventArgs(Keys.F6))
-            s.MsfSA(s.MsfSA.Row, 78) = tag
-            Run(s, "MsfSalEstimate_KeyDown", s.MsfSA, Enter())
-        End Using
+    ''' <summary>Enters the tags on new lines of the sales bill and the staff, then saves (no print).</summary>
+    Private Shared Function BillTags(ByVal s As FrmSales, ByVal staff As String, ParamArray tags() As String) As List(Of String)
+        For Each tag As String In tags
+            Using New Answers("OK")
+                Run(s, "MsfSalEstimate_KeyDown", s.MsfSA, New KeyEventArgs(Keys.F6))
+                s.MsfSA(s.MsfSA.Row, 78) = tag
+                Run(s, "MsfSalEstimate_KeyDown", s.MsfSA, Enter())
+            End Using
+        Next
         s.TxtStaffName.Text = staff
         Using a As New Answers("Yes", "No")
             Run(s, "cmdSave_Click", s.cmdSave, EventArgs.Empty)
@@ -308,36 +310,94 @@ Public Class OtherSalesTests
     End Function
 
     ''' <summary>
-    ''' The approval issue menu item opens the sales bill as an approval issue (SKSalesMode): the
-    ''' tag goes out of stock on an issue line (RecIss I). The approval receipt takes the same tag
-    ''' back: its line (RecIss R) reads back what the issue wrote, and the tag is in stock again.
+    ''' The approval report as MnuApprovalReport opens it, viewed tag by tag for item n on the day:
+    ''' each tag still out with its pieces, weight and issue number.
+    ''' </summary>
+    Private Shared Function OutOnApproval(ByVal f As MainForm, ByVal n As Integer, ByVal day As Date) As Dictionary(Of String, Double())
+        f.MnuApprovalReport_Click(f.MnuApprovalReport, EventArgs.Empty)
+        Dim r As FrmInspectionReport = Global.OBVITO.My.MyProject.Forms.FrmInspectionReport
+        r.CboProName.Text = "PR" & n & "`" & n
+        r.DtpFrDate.Value = day : r.DtpToDate.Value = day
+        r.ChkDetails.Checked = True
+        Run(r, "DtpToDate_KeyDown", r.DtpToDate, Enter())
+        r.CmdView.PerformClick()
+        Dim Out As New Dictionary(Of String, Double())
+        For i As Integer = 1 To r.Msf.Rows.Count - 1
+            If Trim(r.Msf(i, "TagID") & "") <> "" Then Out(CStr(r.Msf(i, "TagID"))) = {Val(r.Msf(i, "Pieces") & ""), Val(r.Msf(i, "Weight") & ""), Val(r.Msf(i, "InspNo") & "")}
+        Next
+        r.Close()
+        Return Out
+    End Function
+
+    ''' <summary>
+    ''' The approval issue menu item opens the sales bill as an approval issue: two tags go out of
+    ''' stock on issue rows (InspTrans, RecIss I) with no payment; the approval report lists them
+    ''' out with their weights and the sales report does not count them. The approval receipt
+    ''' takes one back (a return row against the issue, the tag in stock again, no payment): the
+    ''' report shows only the other still out. A tag that is not out is refused on the receipt.
     ''' </summary>
     <Fact>
-    Public Sub ApprovalIssueTakesTheTagOutOfStockAndItsReceiptBringsItBack()
+    Public Sub ApprovalIssueAndReceiptAreWhatTheApprovalReportShows()
         Dim f As MainForm = StartTests.MainWindow()
         TaggingTests.PhotosForNativeGdi()
         Dim n As Integer = Unique()
-        Dim tag As String = TaggedItem(n, CDate(Scalar(conset.TRANDB, "select max(CurDate) from DateSession where ProjectCode=4")))
+        Dim day As Date = CDate(Scalar(conset.TRANDB, "select max(CurDate) from DateSession where ProjectCode=4"))
+        Dim a As String = TaggedItem(n, day), b As String = "U" & n
+        Exec(conset.TRANDB, "update Taged set GrsWeight=3.64,NetWeight=3.64 where TagId=@t", P("@t", a))
+        Exec(conset.TRANDB, "insert into Taged (TagId,SubCode,Procode,Branch,Pieces,GrsWeight,NetWeight,RDate,de) values (@t,@n,@n,1,1,8.1,8.1,@d,'N')", P("@t", b), P("@n", n), P("@d", day))
         Exec(conset.MAINDB, "if not exists (select * from PARAMCONTROL where ParamCode='CASHCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('CASHCODE',9)")
+        Dim Payments As Object = Scalar(conset.TRANDB, "select count(*) from Collection")
         Dim s As FrmSales = Global.OBVITO.My.MyProject.Forms.FrmSales
-        Using New Answers("OK")
-            OpenAsMenu(f, s)
-        End Using
         Try
-            conset.SKSalesMode(s, "APPROVAL ISSUE")
-            Dim Shown As List(Of String) = BillTag(s, tag, "S" & n)
-            Assert.Equal("I", CStr(Scalar(conset.TRANDB, "select RecIss from Sales where TagId=@t and isnull(de,'')<>'Y'", P("@t", tag))))
-            Assert.False(IsDBNull(Scalar(conset.TRANDB, "select IDate from Taged where TagId=@t", P("@t", tag))), String.Join(" | ", Shown))
-            conset.SKSalesMode(s, "APPROVAL RECEIPT")
-            Shown = BillTag(s, tag, "S" & n)
-            Dim Lines As DataTable = Rows(conset.TRANDB, "select RecIss,Weight,NetWeight,Rate from Sales where TagId=@t and isnull(de,'')<>'Y' order by RecIss", P("@t", tag))
-            Assert.Equal(2, Lines.Rows.Count)
-            Assert.Equal("I", CStr(Lines.Rows(0)("RecIss")))
-            Assert.Equal("R", CStr(Lines.Rows(1)("RecIss")))
-            For Each C As String In {"Weight", "NetWeight", "Rate"}
-                Assert.Equal(CDec(Lines.Rows(0)(C)), CDec(Lines.Rows(1)(C)))
+            Using New Answers("OK")
+                f.MnuApprovalIssue_Click(f.MnuApprovalIssue, EventArgs.Empty)
+            End Using
+            Dim Shown As List(Of String) = BillTags(s, "S" & n, a, b)
+            Dim Issue As DataTable = Rows(conset.TRANDB, "select TagId,BillNo,RecIssNo,Weight,Branch from InspTrans where TagId in (@a,@b) and RecIss='I' order by TagId", P("@a", a), P("@b", b))
+            Assert.True(Issue.Rows.Count = 2, String.Join(" | ", Shown))
+            Assert.Equal(Issue.Rows(0)("BillNo"), Issue.Rows(1)("BillNo"))
+            For Each t As String In {a, b}
+                Assert.False(IsDBNull(Scalar(conset.TRANDB, "select IDate from Taged where TagId=@t", P("@t", t))))
             Next
-            Assert.True(IsDBNull(Scalar(conset.TRANDB, "select IDate from Taged where TagId=@t", P("@t", tag))), String.Join(" | ", Shown))
+            Assert.Equal(Payments, Scalar(conset.TRANDB, "select count(*) from Collection"))
+            Dim Out As Dictionary(Of String, Double()) = OutOnApproval(f, n, day)
+            Assert.Equal({1.0, 3.64, CDbl(Issue.Rows(0)("RecIssNo"))}, Out(a))
+            Assert.Equal({1.0, 8.1, CDbl(Issue.Rows(0)("RecIssNo"))}, Out(b))
+            ' The sales report of the day and branch has no sale of the item.
+            f.Picture1.Visible = False : f.VISIBLES()
+            Dim sr As FrmSalesReport = Global.OBVITO.My.MyProject.Forms.FrmSalesReport
+            sr.Show()
+            sr.DtpFrDate.Value = day : sr.DtpToDate.Value = day
+            For Each it As ListViewItem In sr.CboBranch.Items
+                it.Checked = False
+            Next
+            sr.CboBranch.Items.Add("BR`" & CInt(Issue.Rows(0)("Branch"))).Checked = True
+            sr.ChkStock.Checked = False
+            sr.CmdView.PerformClick()
+            Assert.Empty(SalesReportTests.RowsWith(sr.Msf, 4, "T" & n))
+            sr.Close()
+
+            Using New Answers("OK")
+                f.MnuApprovalReceipt_Click(f.MnuApprovalReceipt, EventArgs.Empty)
+            End Using
+            Shown = BillTags(s, "S" & n, a)
+            Dim Back As DataTable = Rows(conset.TRANDB, "select BillNo,Weight from InspTrans where TagId=@t and RecIss='R'", P("@t", a))
+            Assert.True(Back.Rows.Count = 1, String.Join(" | ", Shown))
+            Assert.Equal(Issue.Rows(0)("BillNo"), Back.Rows(0)("BillNo"))
+            Assert.True(IsDBNull(Scalar(conset.TRANDB, "select IDate from Taged where TagId=@t", P("@t", a))))
+            Assert.False(IsDBNull(Scalar(conset.TRANDB, "select IDate from Taged where TagId=@t", P("@t", b))))
+            Assert.Equal(Payments, Scalar(conset.TRANDB, "select count(*) from Collection"))
+            Out = OutOnApproval(f, n, day)
+            Assert.False(Out.ContainsKey(a))
+            Assert.Equal(8.1, Out(b)(1))
+            ' The tag received is in stock: the receipt does not take it again.
+            Using m As New Answers("OK")
+                Run(s, "MsfSalEstimate_KeyDown", s.MsfSA, New KeyEventArgs(Keys.F6))
+                s.MsfSA(s.MsfSA.Row, 78) = a
+                Run(s, "MsfSalEstimate_KeyDown", s.MsfSA, Enter())
+                Assert.Contains("TagNo is Not Valid One", m.Shown)
+            End Using
+            Assert.Equal(0, s.LstSales.Items.Count)
         Finally
             conset.SKSalesMode(s, "SALES")
             Using New Answers("Yes")
