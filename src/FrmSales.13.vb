@@ -218,8 +218,8 @@ SkipRepeatCheck:
         Else
             StrItem = "Select P.ProName,S.SubProName,T.* from " & StrEstimate & "Taged T inner join " & conset.MAINDB & ".DBO.Product P on P.Procode=T.Procode left Outer Join " & conset.MAINDB & ".DBO.SubProduct S on S.Procode=T.Procode and S.Subcode=T.Subcode where T.tagid='" & TagIdSql & "' and isnull(Idate,'')=''  and isnull(OIdate,'')='' and isnull(T.De,'')<>'Y'  and T.Branch=" & StockBranch & ""
         End If
-        ' An approval receipt takes back a tag that is out, as its save puts the tag back in stock.
-        If Trim(CboOnlineType.Text) = "APPROVAL RECEIPT" Then StrItem = Replace(StrItem, "isnull(Idate,'')=''", "isnull(Idate,'')<>''")
+        ' An approval receipt takes back a tag that is out on approval (OIdate), as its save puts the tag back in stock.
+        If Trim(CboOnlineType.Text) = "APPROVAL RECEIPT" Then StrItem = Replace(StrItem, "isnull(OIdate,'')=''", "isnull(OIdate,'')<>''")
         DaItem = New SqlDataAdapter()
         Dim cont As Integer = 0
 StartFill:

@@ -353,7 +353,8 @@ Public Class OtherSalesTests
             Assert.True(Issue.Rows.Count = 2, String.Join(" | ", Shown))
             Assert.Equal(Issue.Rows(0)("BillNo"), Issue.Rows(1)("BillNo"))
             For Each t As String In {a, b}
-                Assert.False(IsDBNull(Scalar(conset.TRANDB, "select IDate from Taged where TagId=@t", P("@t", t))))
+                ' Out on approval (OIDate), not sold (IDate), as the tag screens tell them apart.
+                Assert.Equal({False, True}, {IsDBNull(Scalar(conset.TRANDB, "select OIDate from Taged where TagId=@t", P("@t", t))), IsDBNull(Scalar(conset.TRANDB, "select IDate from Taged where TagId=@t", P("@t", t)))})
             Next
             Assert.Equal(Payments, Scalar(conset.TRANDB, "select count(*) from Collection"))
             Dim Out As Dictionary(Of String, Double()) = OutOnApproval(f, n, day)
@@ -380,8 +381,8 @@ Public Class OtherSalesTests
             Dim Back As DataTable = Rows(conset.TRANDB, "select BillNo,Weight from InspTrans where TagId=@t and RecIss='R'", P("@t", a))
             Assert.True(Back.Rows.Count = 1, String.Join(" | ", Shown))
             Assert.Equal(Issue.Rows(0)("BillNo"), Back.Rows(0)("BillNo"))
-            Assert.True(IsDBNull(Scalar(conset.TRANDB, "select IDate from Taged where TagId=@t", P("@t", a))))
-            Assert.False(IsDBNull(Scalar(conset.TRANDB, "select IDate from Taged where TagId=@t", P("@t", b))))
+            Assert.True(IsDBNull(Scalar(conset.TRANDB, "select OIDate from Taged where TagId=@t", P("@t", a))))
+            Assert.False(IsDBNull(Scalar(conset.TRANDB, "select OIDate from Taged where TagId=@t", P("@t", b))))
             Assert.Equal(Payments, Scalar(conset.TRANDB, "select count(*) from Collection"))
             Out = OutOnApproval(f, n, day)
             Assert.False(Out.ContainsKey(a))
