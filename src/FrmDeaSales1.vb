@@ -106,6 +106,7 @@ L1:
                 ' The counters are read through MainCon, outside TRANS. Only the writes go through
                 ' the transaction.
                 MainForm.StrSql = New SqlClient.SqlCommand("Select GetDate() ServerDates,* from " & TRANDB & ".Dbo.BControl", MainCon)
+                If MainForm.StrSql.Connection.State Then MainForm.StrSql.Connection.Close()
                 MainForm.StrSql.Connection.Open()
                 MainForm.StrSql.ExecuteNonQuery()
                 MainForm.RSS = MainForm.StrSql.ExecuteReader

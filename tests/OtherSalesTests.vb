@@ -209,6 +209,8 @@ Public Class OtherSalesTests
             Using a As New Answers("Yes")
                 screen.cmdSave.PerformClick()
                 Assert.Contains(a.Shown, Function(s) s.StartsWith("Issue No : "))
+                ' Saved at the first pass, with no error to retry.
+                Assert.DoesNotContain(a.Shown, Function(s) s.EndsWith("Are You Continue"))
             End Using
             Dim Row As DataTable = Rows(conset.TRANDB, "select RecIss,Weight,Pieces,flag,EntryPoint from DPurchase where CusCode=@n and isnull(de,'')<>'Y'", P("@n", n))
             Assert.True(Row.Rows.Count >= 1)

@@ -307,10 +307,7 @@ Public Class SmithTests
 
     <Fact>
     Public Sub SmithJournalMovesWeightFromOneSmithToAnother()
-        ' The save closes the shared command's connection before it opens MainCon; when another
-        ' screen left that command on another connection, MainCon is found open, and the save asks
-        ' to continue and starts again, as the user answers.
-        Using d As New Dialogs(DialogResult.Yes, DialogResult.Yes)
+        Using d As New Dialogs(DialogResult.Yes)
             Dim f As MainForm = StartTests.MainWindow()
             CashCounterNamed()
             TransferAccount()
