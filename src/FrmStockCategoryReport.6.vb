@@ -13,7 +13,6 @@ Partial Public Class FrmStockCategoryReport
     End Sub
 
     Private Sub FrmStockCategoryReport_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.MdiParent = MainForm
         Me.Msf.Clear()
         Call emp()
         With CboWeight

@@ -9,6 +9,8 @@ Partial Public Class FrmStockCategoryReport
     <System.Diagnostics.DebuggerNonUserCode()> _
     Public Sub New()
         InitializeComponent()
+        ' The parent is set before the form is shown, as the sibling stock screens set it.
+        Me.MdiParent = MainForm
     End Sub
 
     'Form overrides dispose to clean up the component list.
