@@ -372,7 +372,7 @@ Public Class FrmBarcodeRackPrint
                 ' Photos are looked up under the folder typed in TxtPictPath, and Dir returns an
                 ' empty string when the file does not exist.
                 If Dir(Trim(TxtPictPath.Text) + "\" + Trim(PP), FileAttribute.Normal) <> "" Then
-                    PhotoPicture.Load(Trim(TxtPictPath.Text) + "\" + Trim(PP))
+                    PhotoPicture.Load(Trim(TxtPictPath.Text) + "/" + Trim(PP))
                 Else
                     PhotoPicture.Load(SKCurDir & "\sksun.jpg")
                 End If

@@ -59,7 +59,7 @@ ReadTag:
                     ' TAG1.Jpg, exists in the picture folder.
                     PictCnt = Not Dir(Trim(TxtPictPath.Text) & "\" & Trim(SavFileName), FileAttribute.Normal) = ""
                     If PictCnt = True Then
-                        PhotoPicture.Load(Trim(TxtPictPath.Text) & "\" & Trim(SavFileName))
+                        PhotoPicture.Load(Trim(TxtPictPath.Text) & "/" & Trim(SavFileName))
                     Else
                         PhotoPicture.Load(SKCurDir & "\sksun.jpg")
                     End If

@@ -584,7 +584,7 @@ TaggedStone:
                     PhotoPicture.Load(SKCurDir & "\sksun.jpg")
                     If Trim(PictPath) <> "" Then
                         If Dir(Trim(TxtPictPath.Text) & "\" & Trim(PictPath), FileAttribute.Normal) <> "" Then
-                            PhotoPicture.Load(Trim(TxtPictPath.Text) & "\" & Trim(PictPath))
+                            PhotoPicture.Load(Trim(TxtPictPath.Text) & "/" & Trim(PictPath))
                         Else
                             PhotoPicture.Load(SKCurDir & "\sksun.jpg")
                         End If

@@ -105,7 +105,7 @@ Partial Public Class FrmGiftIssueT
                         ' Dir returns an empty string when the file is missing, which gives the
                         ' default picture.
                         If Dir(PICTPATH & "\" & PICTURENAME) <> "" Then
-                            PhotoPicture.Load(PICTPATH & "\" & PICTURENAME)
+                            PhotoPicture.Load(PICTPATH & "/" & PICTURENAME)
                         Else
                             PhotoPicture.Load(SKCurDir & "\sksun.jpg")
                         End If

@@ -104,7 +104,7 @@ Partial Public Class FrmGiftIssueT
                         ' Dir returns an empty string when the file is absent, and then the
                         ' default picture is shown.
                         If Dir(PICTPATH & "\" & cons) <> "" Then
-                            PhotoPicture.Load(PICTPATH & "\" & cons)
+                            PhotoPicture.Load(PICTPATH & "/" & cons)
                         Else
                             PhotoPicture.Load(SKCurDir & "\sksun.jpg")
                         End If

@@ -104,7 +104,7 @@ Partial Public Class FrmGiftIssued
                         If rs.Item("pictpath") Is DBNull.Value = False Then
                             PICTPATH1 = rs.Item("pictpath")
                             If Dir(conset.PICTPATH & "\" & PICTPATH1) <> "" Then
-                                PhotoPicture.Load(conset.PICTPATH & "\" & PICTPATH1)
+                                PhotoPicture.Load(conset.PICTPATH & "/" & PICTPATH1)
                             Else
                                 PhotoPicture.Load(conset.SKCurDir & "\sksun.jpg")
                             End If

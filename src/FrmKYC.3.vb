@@ -120,8 +120,8 @@ Partial Public Class FrmKYC
                             PictSavname = MainForm.RSS!pictpath
                             If Not Trim(PictSavname) = "" Then
                                 If Not Dir$(PICTPATH & "\" & PictSavname) = "" Then
-                                    PhotoPicture.Load(PICTPATH & "\" & PictSavname)
-                                    PhotoPicture1.Load(PICTPATH & "\" & PictSavname)
+                                    PhotoPicture.Load(PICTPATH & "/" & PictSavname)
+                                    PhotoPicture1.Load(PICTPATH & "/" & PictSavname)
                                 Else
                                     PhotoPicture.Load(SKCurDir & "\sksun.jpg")
                                     PhotoPicture1.Load(SKCurDir & "\sksun.jpg")

@@ -76,7 +76,7 @@ Partial Public Class FrmKYC
         SendMessage(hCap, WM_CAP_SET_PREVIEW, PREVIEWMODE, 0)
         ' This loads the file just saved, so it must run after the save. Windows paths ignore
         ' case, so ".jpg" here names the same file as ".JPG" above.
-        PhotoPicture.Load(SKCurDir & "\" & Node_ID & "CustImg.jpg")
+        PhotoPicture.Load(SKCurDir & "/" & Node_ID & "CustImg.jpg")
         ' Closing disconnects the driver and swaps the live view back to the stored photo.
         cmdCloseCamara_Click(cmdCloseCamara, e)
         TxtName.Focus()
@@ -96,7 +96,7 @@ Partial Public Class FrmKYC
             ' Copying to the per-node file means a loaded photo and a camera shot end up at the
             ' same path.
             FileCopy(SKOpenFileDialog.FileName, SKCurDir & "\" & Node_ID & "CustImg.jpg")
-            PhotoPicture.Load(SKCurDir & "\" & Node_ID & "CustImg.jpg")
+            PhotoPicture.Load(SKCurDir & "/" & Node_ID & "CustImg.jpg")
         End If
         PhotoPicture.Visible = True
         PhotoPicture1.Visible = False

@@ -37,7 +37,7 @@ Partial Public Class FrmOrderDelivery
 
                 ' The logo is loaded from CompLogo.jpg in SKCurDir every time a page prints. Load
                 ' throws if the file is missing.
-                PhotoPictureLogo.Load(SKCurDir & "\CompLogo.jpg")
+                PhotoPictureLogo.Load(SKCurDir & "/CompLogo.jpg")
                 PhotoPictureLogo.Refresh()
                 e.Graphics.DrawImage(PhotoPictureLogo.Image, 10, 5, 50, 50)
 
@@ -839,7 +839,7 @@ Partial Public Class FrmOrderDelivery
             Dim X1 As Integer = -10
             D = 0
 
-            PhotoPictureLogo.Load(SKCurDir & "\CompLogo.jpg")
+            PhotoPictureLogo.Load(SKCurDir & "/CompLogo.jpg")
             PhotoPictureLogo.Refresh()
             e.Graphics.DrawImage(PhotoPictureLogo.Image, 10, 5, 50, 50)
 

@@ -158,15 +158,15 @@ NextCopy:
         ElseIf UCase(Trim(compcode)) = "SRRB8" Then
             ' The logo files are read from SKCurDir on every pass, so each copy loads them again.
             ' A missing file stops the print.
-            PhotoPictureLogo.Load(SKCurDir & "\CompLogo1.png")
+            PhotoPictureLogo.Load(SKCurDir & "/CompLogo1.png")
             PhotoPictureLogo.Refresh()
             e.Graphics.DrawImage(PhotoPictureLogo.Image, ColPosTo - 15, 15, 20, 15)
 
-            PhotoPictureLogo1.Load(SKCurDir & "\CompLogo2.png")
+            PhotoPictureLogo1.Load(SKCurDir & "/CompLogo2.png")
             PhotoPictureLogo1.Refresh()
             e.Graphics.DrawImage(PhotoPictureLogo1.Image, ColPosTo - 15, 30, 20, 15)
 
-            PhotoPictureLogo2.Load(SKCurDir & "\CompLogo.png")
+            PhotoPictureLogo2.Load(SKCurDir & "/CompLogo.png")
             PhotoPictureLogo2.Refresh()
             e.Graphics.DrawImage(PhotoPictureLogo2.Image, ColPosTo - 60, 5, 225, 175)
 
@@ -226,7 +226,7 @@ NextCopy:
             ARowPos = ARowPos + 1
             e.Graphics.DrawLine(Pens.Gray, ColPosTo - (27), (ARowPos * 20) + RowPosTo + 10, 760, (ARowPos * 20) + RowPosTo + 10) '95
         ElseIf UCase(Trim(compcode)) = "SRRB2" Then
-            PhotoPictureLogo.Load(SKCurDir & "\CompLogo.jpg")
+            PhotoPictureLogo.Load(SKCurDir & "/CompLogo.jpg")
             PhotoPictureLogo.Refresh()
             e.Graphics.DrawImage(PhotoPictureLogo.Image, ColPosTo + 15, 15, 100, 100)
 
@@ -274,7 +274,7 @@ NextCopy:
 
             e.Graphics.DrawLine(Pens.Gray, ColPosTo - (27), (ARowPos * 20) + RowPosTo + 10, 760, (ARowPos * 20) + RowPosTo + 10) '95
         ElseIf UCase(Trim(compcode)) = "BRIROVEL12" Or UCase(Trim(compcode)) = "SRRG0" Then
-            PhotoPictureLogo.Load(SKCurDir & "\CompLogo.jpg")
+            PhotoPictureLogo.Load(SKCurDir & "/CompLogo.jpg")
             PhotoPictureLogo.Refresh()
             ' Offset 140 centres the 100-wide logo in a 380-wide copy, since (380 - 100) / 2 =
             ' 140.

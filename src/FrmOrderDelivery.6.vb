@@ -395,7 +395,7 @@ Repeat:
             PhotoPicture.Visible = True : PhotoPicture.Load(conset.SKCurDir & "\sksun.jpg")
             If Trim(StrPictPath) <> "" Then
                 If Dir(Trim(TxtPictPath.Text) & "\" & Trim(StrPictPath), FileAttribute.Normal) <> "" Then
-                    PhotoPicture.Load(Trim(TxtPictPath.Text) & "\" & Trim(StrPictPath))
+                    PhotoPicture.Load(Trim(TxtPictPath.Text) & "/" & Trim(StrPictPath))
                 Else : PhotoPicture.Load(conset.SKCurDir & "\sksun.jpg")
                 End If
             Else

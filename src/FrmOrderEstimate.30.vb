@@ -20,7 +20,7 @@ Partial Public Class FrmOrderEstimate
             ' These four codes print no logo or shop header. Instead l starts at 5, so the
             ' customer block begins lower on the page.
             If UCase(Trim(compcode)) <> "SRR69" And UCase(Trim(compcode)) <> "SRR70" And UCase(Trim(compcode)) <> "SRR87" And UCase(Trim(compcode)) <> "SRR88" Then
-                PhotoPictureLogo.Load(SKCurDir & "\CompLogo.jpg")
+                PhotoPictureLogo.Load(SKCurDir & "/CompLogo.jpg")
                 PhotoPictureLogo.Refresh()
                 e.Graphics.DrawImage(PhotoPictureLogo.Image, 10, 5, 50, 50)
                 If UCase(Trim(compcode)) = "ANNAI" Then
@@ -575,7 +575,7 @@ Partial Public Class FrmOrderEstimate
         ' end of the block above, with no further pages requested.
         Dim Y As Integer : Y = -10
         Dim H As Integer : H = 0
-        PhotoPictureLogo.Load(SKCurDir & "\CompLogo.jpg")
+        PhotoPictureLogo.Load(SKCurDir & "/CompLogo.jpg")
         PhotoPictureLogo.Refresh()
         e.Graphics.DrawImage(PhotoPictureLogo.Image, 10, 5, 50, 50)
         If UCase(Trim(compcode)) = "ANNAI" Then

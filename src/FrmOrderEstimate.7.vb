@@ -592,7 +592,7 @@ DispTag:
             PhotoPicture.Load(SKCurDir & "\sksun.jpg")
             If Trim(Pic) <> "" Then
                 If Dir(Trim(TxtPictPath.Text) & "\" & Trim(Pic), FileAttribute.Normal) <> "" Then
-                    PhotoPicture.Load(Trim(TxtPictPath.Text) & "\" & Trim(Pic))
+                    PhotoPicture.Load(Trim(TxtPictPath.Text) & "/" & Trim(Pic))
                 Else
                     PhotoPicture.Load(SKCurDir & "\sksun.jpg")
                 End If

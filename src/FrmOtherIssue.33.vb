@@ -38,7 +38,7 @@ Partial Public Class FrmOtherIssue
         ' of rows the header leaves, so the customer block starts at the same height either way.
         ' The logo is loaded from CompLogo.jpg in conset.SKCurDir on every page.
         If UCase(Trim(conset.compcode)) <> "SRR69" And UCase(Trim(conset.compcode)) <> "SRR70" And UCase(Trim(conset.compcode)) <> "SRR87" And UCase(Trim(conset.compcode)) <> "SRR88" Then
-            PhotoPictureLogo.Load(conset.SKCurDir & "\CompLogo.jpg")
+            PhotoPictureLogo.Load(conset.SKCurDir & "/CompLogo.jpg")
             PhotoPictureLogo.Refresh()
             e.Graphics.DrawImage(PhotoPictureLogo.Image, 10, 5, 50, 50)
             If UCase(Trim(conset.compcode)) = "ANNAI" Then
@@ -838,7 +838,7 @@ Line21:
         ' signatures sit on fixed rows.
         Top = -10
         I = 0
-        PhotoPictureLogo.Load(conset.SKCurDir & "\CompLogo.jpg")
+        PhotoPictureLogo.Load(conset.SKCurDir & "/CompLogo.jpg")
         PhotoPictureLogo.Refresh()
         e.Graphics.DrawImage(PhotoPictureLogo.Image, 10, 5, 50, 50)
         If UCase(Trim(conset.compcode)) = "ANNAI" Then

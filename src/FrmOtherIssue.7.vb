@@ -500,7 +500,7 @@ BSBSBSBS:
                 PhotoPicture.Load(conset.SKCurDir & "\sksun.jpg")
                 If Trim(PictPath) <> "" Then
                     If Dir(Trim(TxtPictPath.Text) & "\" & Trim(PictPath), vbNormal) <> "" Then
-                        PhotoPicture.Load(Trim(TxtPictPath.Text) & "\" & Trim(PictPath))
+                        PhotoPicture.Load(Trim(TxtPictPath.Text) & "/" & Trim(PictPath))
                     Else
                         PhotoPicture.Load(conset.SKCurDir & "\sksun.jpg")
                     End If

@@ -217,7 +217,7 @@ Public Class FrmProduct
             PictSavname = Val(TxtSubCode.Text) & ".jpg"
             If Trim(TxtPictPath.Text) = "" Then Exit Sub
             If Dir(Trim(TxtPictPath.Text) & "\" & PictSavname) <> "" Then
-                PhotoPicture.Load(Trim(TxtPictPath.Text) & "\" & PictSavname)
+                PhotoPicture.Load(Trim(TxtPictPath.Text) & "/" & PictSavname)
             Else
                 PhotoPicture.Load(SKCurDir & "\sksun.jpg")
             End If
@@ -740,7 +740,7 @@ ErrDesc:
         SendMessage(hCap, WM_CAP_SET_PREVIEW, False, 0)
         obj.SKWeb(hCap, WM_CAP_FILE_SAVEDIB, 0, SKCurDir & "\" & Node_ID & "SpDr.JPG")
         SendMessage(hCap, WM_CAP_SET_PREVIEW, True, 0)
-        PhotoPicture.Load(SKCurDir & "\" & Node_ID & "SpDr.jpg")
+        PhotoPicture.Load(SKCurDir & "/" & Node_ID & "SpDr.jpg")
         cmdCloseCamara_Click(cmdCloseCamara, e)
         Me.Msf.Focus()
     End Sub
@@ -756,7 +756,7 @@ ErrDesc:
         Else
             PhotoPicture.Load(SKCurDir & "\sksun.jpg")
             FileCopy(SKOpenFileDialog.FileName, SKCurDir & "\" & Node_ID & "SpDr.jpg")
-            PhotoPicture.Load(SKCurDir & "\" & Node_ID & "SpDr.jpg")
+            PhotoPicture.Load(SKCurDir & "/" & Node_ID & "SpDr.jpg")
         End If
         PhotoPicture.Visible = True
         PhotoPicture1.Visible = False

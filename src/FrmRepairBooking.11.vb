@@ -35,7 +35,7 @@ Partial Public Class FrmRepairBooking
             If UCase(Trim(conset.compcode)) <> "SRR69" And UCase(Trim(conset.compcode)) <> "SRR70" And UCase(Trim(conset.compcode)) <> "SRR87" And UCase(Trim(conset.compcode)) <> "SRR88" Then
                 ' PictureBox.Load throws if CompLogo.jpg is not in SKCurDir. The logo is reloaded
                 ' on every page and scaled into a 50 x 50 box at (10, 5).
-                PhotoPictureLogo.Load(conset.SKCurDir & "\CompLogo.jpg")
+                PhotoPictureLogo.Load(conset.SKCurDir & "/CompLogo.jpg")
                 PhotoPictureLogo.Refresh()
                 e.Graphics.DrawImage(PhotoPictureLogo.Image, 10, 5, 50, 50)
                 If UCase(Trim(conset.compcode)) = "ANNAI" Then
@@ -770,7 +770,7 @@ Partial Public Class FrmRepairBooking
         ' header is on the left and the customer block is at x = 460 on rows 1 to 4.
         StartY = -10
         K = 0
-        PhotoPictureLogo.Load(conset.SKCurDir & "\CompLogo.jpg")
+        PhotoPictureLogo.Load(conset.SKCurDir & "/CompLogo.jpg")
         PhotoPictureLogo.Refresh()
         e.Graphics.DrawImage(PhotoPictureLogo.Image, 10, 5, 50, 50)
         If UCase(Trim(conset.compcode)) = "ANNAI" Then

@@ -536,7 +536,7 @@ SkipCheck1:
         PhotoPicture.Load(conset.SKCurDir & "\sksun.jpg")
         If Trim(Strpath) <> "" Then
             If Dir(Trim(TxtPictPath.Text) & "\" & Trim(Strpath), FileAttribute.Normal) <> "" Then
-                PhotoPicture.Load(Trim(TxtPictPath.Text) & "\" & Trim(Strpath))
+                PhotoPicture.Load(Trim(TxtPictPath.Text) & "/" & Trim(Strpath))
             Else
                 PhotoPicture.Load(conset.SKCurDir & "\sksun.jpg")
             End If

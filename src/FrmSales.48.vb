@@ -31,7 +31,7 @@ Partial Public Class FrmSales
             If UCase(Trim(compcode)) <> "SRR69" And UCase(Trim(compcode)) <> "SRR70" And UCase(Trim(compcode)) <> "SRR87" And UCase(Trim(compcode)) <> "SRR88" Then
                 ' CompLogo.jpg must be present in SKCurDir. It is reloaded into the form's picture
                 ' box on every page and drawn at 50 × 50 at (10, 5).
-                PhotoPictureLogo.Load(SKCurDir & "\CompLogo.jpg")
+                PhotoPictureLogo.Load(SKCurDir & "/CompLogo.jpg")
                 PhotoPictureLogo.Refresh()
                 e.Graphics.DrawImage(PhotoPictureLogo.Image, 10, 5, 50, 50)
 
@@ -965,7 +965,7 @@ Partial Public Class FrmSales
 
             ' Compact layout: the shop details go on the left at x 60, and the customer block on
             ' the right at x 460.
-            PhotoPictureLogo.Load(SKCurDir & "\CompLogo.jpg")
+            PhotoPictureLogo.Load(SKCurDir & "/CompLogo.jpg")
             PhotoPictureLogo.Refresh()
             e.Graphics.DrawImage(PhotoPictureLogo.Image, 10, 5, 50, 50)
 

@@ -220,16 +220,16 @@ Partial Public Class FrmSales
 
                 ' PictureBox.Load throws if the image file is missing from SKCurDir. The three
                 ' logos are reloaded on each pass.
-                PhotoPictureLogo.Load(SKCurDir & "\CompLogo1.png")
+                PhotoPictureLogo.Load(SKCurDir & "/CompLogo1.png")
                 PhotoPictureLogo.Refresh()
                 e.Graphics.DrawImage(PhotoPictureLogo.Image, ColCnt - 15, 15, 20, 15)
 
-                PhotoPictureLogo1.Load(SKCurDir & "\CompLogo2.png")
+                PhotoPictureLogo1.Load(SKCurDir & "/CompLogo2.png")
                 PhotoPictureLogo1.Refresh()
                 e.Graphics.DrawImage(PhotoPictureLogo1.Image, ColCnt - 15, 30, 20, 15)
 
 
-                PhotoPictureLogo2.Load(SKCurDir & "\CompLogo.png")
+                PhotoPictureLogo2.Load(SKCurDir & "/CompLogo.png")
                 PhotoPictureLogo2.Refresh()
                 e.Graphics.DrawImage(PhotoPictureLogo2.Image, ColCnt - 60, 5, 225, 175)
 
@@ -282,7 +282,7 @@ Partial Public Class FrmSales
                 e.Graphics.DrawLine(System.Drawing.Pens.Gray, ColCnt + -27, (RowCnt * 20) + RowMrgBillHdr + 10, 760, (RowCnt * 20) + RowMrgBillHdr + 10)
 
             ElseIf UCase(Trim(compcode)) = "SRRB2" Then
-                PhotoPictureLogo.Load(SKCurDir & "\CompLogo.jpg")
+                PhotoPictureLogo.Load(SKCurDir & "/CompLogo.jpg")
                 PhotoPictureLogo.Refresh()
                 e.Graphics.DrawImage(PhotoPictureLogo.Image, ColCnt + 15, 15, 100, 100)
 
@@ -329,7 +329,7 @@ Partial Public Class FrmSales
                 e.Graphics.DrawLine(System.Drawing.Pens.Gray, ColCnt + -27, (RowCnt * 20) + RowMrgBillHdr + 10, 760, (RowCnt * 20) + RowMrgBillHdr + 10)
 
             ElseIf UCase(Trim(compcode)) = "AEJ12" Or UCase(Trim(compcode)) = "SRRG0" Then
-                PhotoPictureLogo.Load(SKCurDir & "\CompLogo.jpg")
+                PhotoPictureLogo.Load(SKCurDir & "/CompLogo.jpg")
                 PhotoPictureLogo.Refresh()
                 e.Graphics.DrawImage(PhotoPictureLogo.Image, ColCnt + 140, RowMrgBillHdr, 100, 100)
                 ' Jumps to row 5 so the text starts below the 100-high logo drawn at y=30. The

@@ -114,15 +114,15 @@ Partial Public Class FrmSales
         ElseIf UCase(Trim(compcode)) = "SRRB8" Then
             ' The logo files are loaded from SKCurDir on every page. PictureBox.Load raises an
             ' exception when the file is missing, which would stop the page from printing.
-            PhotoPictureLogo.Load(SKCurDir + "\CompLogo1.png")
+            PhotoPictureLogo.Load(SKCurDir + "/CompLogo1.png")
             PhotoPictureLogo.Refresh()
             e.Graphics.DrawImage(PhotoPictureLogo.Image, ColX - 15, 15, 20, 15)
 
-            PhotoPictureLogo1.Load(SKCurDir + "\CompLogo2.png")
+            PhotoPictureLogo1.Load(SKCurDir + "/CompLogo2.png")
             PhotoPictureLogo1.Refresh()
             e.Graphics.DrawImage(PhotoPictureLogo1.Image, ColX - 15, 30, 20, 15)
 
-            PhotoPictureLogo2.Load(SKCurDir + "\CompLogo.png")
+            PhotoPictureLogo2.Load(SKCurDir + "/CompLogo.png")
             PhotoPictureLogo2.Refresh()
             ' The large logo is drawn before the shop name so the text paints over it. At x = 0,
             ' 225 by 175, it overlaps the header area and the top of the rates block.
@@ -206,7 +206,7 @@ Partial Public Class FrmSales
             e.Graphics.DrawLine(Pens.Gray, ColX - 27, LineCount * 15 + (FirstLineFeed + 10), 760, LineCount * 15 + (FirstLineFeed + 10))
 
         ElseIf UCase(Trim(compcode)) = "AEJ12" Then
-            PhotoPictureLogo.Load(SKCurDir + "\CompLogo.jpg")
+            PhotoPictureLogo.Load(SKCurDir + "/CompLogo.jpg")
             PhotoPictureLogo.Refresh()
             e.Graphics.DrawImage(PhotoPictureLogo.Image, ColX + 15, 15, 100, 100)
             StrPrint = "SAMPLE ORNAMENTS FIVE"

@@ -211,12 +211,12 @@ Partial Public Class FrmSavClosing
                         ' prefixed by Sign. A missing file or customer row falls back to sksun.jpg
                         ' in SKCurDir.
                         If Dir(PICTPATH & "\" & PictSavname) <> "" Then
-                            PhotoPicture.Load(PICTPATH & "\" & PictSavname)
+                            PhotoPicture.Load(PICTPATH & "/" & PictSavname)
                         Else
                             PhotoPicture.Load(SKCurDir & "\sksun.jpg")
                         End If
                         If Dir(PICTPATH & "\Sign" & PictSavname) <> "" Then
-                            PhotoSignature.Load(PICTPATH & "\Sign" & PictSavname)
+                            PhotoSignature.Load(PICTPATH & "/Sign" & PictSavname)
                         Else
                             PhotoSignature.Load(SKCurDir & "\sksun.jpg")
                         End If

@@ -400,12 +400,12 @@ ChEck:
                         PictSavname = tr("pictpath")
                         If Trim(PictSavname) <> "" Then
                             If Dir(PICTPATH & "\" & PictSavname) <> "" Then
-                                PhotoPicture.Load(PICTPATH & "\" & PictSavname)
+                                PhotoPicture.Load(PICTPATH & "/" & PictSavname)
                             Else
                                 PhotoPicture.Load(SKCurDir & "\lantalor.jpg")
                             End If
                             If Dir(PICTPATH & "\Sign" & PictSavname) <> "" Then
-                                PhotoSignature.Load(PICTPATH & "\Sign" & PictSavname)
+                                PhotoSignature.Load(PICTPATH & "/Sign" & PictSavname)
                             Else
                                 PhotoSignature.Load(SKCurDir & "\lantalor.jpg")
                             End If

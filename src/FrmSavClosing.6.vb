@@ -262,12 +262,12 @@ lb1:
                     PictSavname = RDR!pictpath
                     If Not Trim(PictSavname) = "" Then
                         If Not Dir(PICTPATH & "\" & PictSavname) = "" Then
-                            PhotoPicture.Load(PICTPATH & "\" & PictSavname)
+                            PhotoPicture.Load(PICTPATH & "/" & PictSavname)
                         Else
                             PhotoPicture.Load(SKCurDir & "\" & "lantalor.jpg")
                         End If
                         If Not Dir(PICTPATH & "\" & "Sign" & PictSavname) = "" Then
-                            PhotoSignature.Load(PICTPATH & "\" & "Sign" & PictSavname)
+                            PhotoSignature.Load(PICTPATH & "/" & "Sign" & PictSavname)
                         Else
                             PhotoSignature.Load(SKCurDir & "\" & "lantalor.jpg")
                         End If

@@ -324,7 +324,7 @@ Public Class FrmSavCustomerLedger
                     If RsTemp.Item("pictpath") IsNot DBNull.Value Then
                         PhotoFile = RsTemp.Item("pictpath")
                         If Dir(PICTPATH & "\" & PhotoFile, FileAttribute.Normal) <> "" Then
-                            PhotoPicture.Load(PICTPATH & "\" & PhotoFile)
+                            PhotoPicture.Load(PICTPATH & "/" & PhotoFile)
                         Else : PhotoPicture.Load(SKCurDir & "\lantalor.jpg")
                         End If
                     Else : PhotoPicture.Load(SKCurDir & "\lantalor.jpg")
@@ -393,7 +393,7 @@ Public Class FrmSavCustomerLedger
                         If RsTemp.Item("pictpath") IsNot DBNull.Value Then
                             PhotoFile = RsTemp.Item("pictpath")
                             If Dir(PICTPATH & "\" & PhotoFile, FileAttribute.Normal) <> "" Then
-                                PhotoPicture.Load(PICTPATH & "\" & PhotoFile)
+                                PhotoPicture.Load(PICTPATH & "/" & PhotoFile)
                             Else : PhotoPicture.Load(SKCurDir & "\lantalor.jpg")
                             End If
                         Else : PhotoPicture.Load(SKCurDir & "\lantalor.jpg")
@@ -502,7 +502,7 @@ Public Class FrmSavCustomerLedger
                 If RsCon.Item("pictpath") IsNot DBNull.Value Then
                     strPhotoFileName = RsCon.Item("pictpath")
                     If Dir(PICTPATH & "\" & strPhotoFileName, FileAttribute.Normal) <> "" Then
-                        PhotoPicture.Load(PICTPATH & "\" & strPhotoFileName)
+                        PhotoPicture.Load(PICTPATH & "/" & strPhotoFileName)
                     Else : PhotoPicture.Load(SKCurDir & "\lantalor.jpg")
                     End If
                 Else : PhotoPicture.Load(SKCurDir & "\lantalor.jpg")

@@ -343,7 +343,7 @@ Partial Public Class FrmTagInternalTransfer
         ' names ignore case, so both refer to the same file.
         objSKWEBCAM.SKWeb(hCap, 1049, 0, SKCurDir & "\" & Node_ID & ".JPG")
         a = SendMessage(hCap, WM_CAP_SET_PREVIEW, True, 0)
-        PhotoPicture.Load(SKCurDir & "\" & Node_ID & ".jpg")
+        PhotoPicture.Load(SKCurDir & "/" & Node_ID & ".jpg")
         ' Closing the camera switches the display back to PhotoPicture, which now shows the shot.
         cmdCloseCamara_Click(cmdCloseCamara, e)
         TxtRemarks.Focus()
@@ -366,7 +366,7 @@ Partial Public Class FrmTagInternalTransfer
             ' A chosen file and a webcam shot share the Node_ID.jpg name, so whichever comes later
             ' replaces the earlier one.
             FileCopy(SKOpenFileDialog.FileName, SKCurDir & "\" & Node_ID & ".jpg")
-            PhotoPicture.Load(SKCurDir & "\" & Node_ID & ".jpg")
+            PhotoPicture.Load(SKCurDir & "/" & Node_ID & ".jpg")
         End If
         PhotoPicture.Visible = True
         PhotoPicture1.Visible = False

@@ -275,7 +275,7 @@ Partial Public Class FrmTagInternalTransfer
                 PhotoPicture.Load(SKCurDir + "\sksun.jpg")
                 If Trim(PicPath) <> "" Then
                     If Dir(Trim(TxtPictPath.Text) + "\" + Trim(PicPath)) <> "" Then
-                        PhotoPicture.Load(Trim(TxtPictPath.Text) + "\" + Trim(PicPath))
+                        PhotoPicture.Load(Trim(TxtPictPath.Text) + "/" + Trim(PicPath))
                     Else
                         PhotoPicture.Load(SKCurDir + "\sksun.jpg")
                     End If

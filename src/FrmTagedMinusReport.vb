@@ -251,7 +251,7 @@ Partial Public Class FrmTagedMinusReport
                 ' Dir returns an empty string when the file is absent, so a listed but missing
                 ' photo falls back to the placeholder.
                 If Dir(Trim(TxtPictPath.Text) & "\" & Trim(SKS)) <> "" Then
-                    PhotoPicture.Load(Trim(TxtPictPath.Text) & "\" & Trim(SKS))
+                    PhotoPicture.Load(Trim(TxtPictPath.Text) & "/" & Trim(SKS))
                 Else
                     PhotoPicture.Load(conset.SKCurDir & "\lantalor.jpg")
                 End If

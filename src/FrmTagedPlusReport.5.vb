@@ -36,7 +36,7 @@ Partial Public Class FrmTagedPlusReport
             Str = Trim(.Item(.Row, "PictPath") & "")
             If Trim(Str) <> "" Then
                 If Dir(Trim(TxtPictPath.Text) & "\" & Trim(Str), FileAttribute.Normal) <> "" Then
-                    PhotoPicture.Load(Trim(TxtPictPath.Text) & "\" & Trim(Str))
+                    PhotoPicture.Load(Trim(TxtPictPath.Text) & "/" & Trim(Str))
                 Else
                     PhotoPicture.Load(SKCurDir & "\sksun.jpg")
                 End If

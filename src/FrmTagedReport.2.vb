@@ -528,7 +528,7 @@ Partial Public Class FrmTagedReport
                 ' back to the default instead of failing in Load. The path is the folder in
                 ' TxtPictPath plus the file name from the grid.
                 If Dir(Trim(TxtPictPath.Text) & "\" & Trim(Str), FileAttribute.Normal) <> "" Then
-                    PhotoPicture.Load(Trim(TxtPictPath.Text) & "\" & Trim(Str))
+                    PhotoPicture.Load(Trim(TxtPictPath.Text) & "/" & Trim(Str))
                 Else
                     PhotoPicture.Load(SKCurDir & "\sksun.jpg")
                 End If

@@ -110,7 +110,7 @@ Partial Public Class FrmTagedScan
             Path = Trim((.Item(.Row, "PictPath") & ""))
             If Trim(Path) <> "" Then
                 If Dir$(Trim(TxtPictPath.Text) & "\" & Trim(Path), FileAttribute.Normal) <> "" Then
-                    Me.PhotoPicture.Load(Trim(TxtPictPath.Text) & "\" & Trim(Path))
+                    Me.PhotoPicture.Load(Trim(TxtPictPath.Text) & "/" & Trim(Path))
                 Else
                     Me.PhotoPicture.Load(SKCurDir & "\sksun.jpg")
                 End If

@@ -235,7 +235,7 @@ Partial Public Class FrmTagedStockClear
                 ' case the default photo is used instead.
                 Dim B As String = Dir(Trim(Me.TxtPictPath.Text) & "\" & Trim(StrPicture), vbNormal)
                 If Not B = "" Then
-                    PhotoPicture.Load(Trim(Me.TxtPictPath.Text) & "\" & Trim(StrPicture))
+                    PhotoPicture.Load(Trim(Me.TxtPictPath.Text) & "/" & Trim(StrPicture))
                 Else
                     PhotoPicture.Load(conset.SKCurDir & "\" & "lantalor.jpg")
                 End If

@@ -53,7 +53,7 @@ Partial Public Class frmSavNewSavings
             ' that to have happened first.
             Camera.Stop()
             PhotoPicture1.Image.Save(SKCurDir & "\" & Node_ID & ".jpg")
-            PhotoPicture.Load(SKCurDir & "\" & Node_ID & ".jpg")
+            PhotoPicture.Load(SKCurDir & "/" & Node_ID & ".jpg")
             PhotoPicture.Visible = True
             PhotoPicture1.Visible = False
             PhotoPicture.Refresh()
@@ -68,7 +68,7 @@ Partial Public Class frmSavNewSavings
             SendMessage(hCap, 1074, -1, 0)
             ' The file was written as .JPG; Windows file names ignore case, so the .jpg path finds
             ' it.
-            PhotoPicture.Load(SKCurDir & "\" & Node_ID & ".jpg")
+            PhotoPicture.Load(SKCurDir & "/" & Node_ID & ".jpg")
             ' The close handler is reused to restore the picture boxes.
             cmdCloseCamara_Click(cmdCloseCamara, e)
             CboScheme.Focus()
@@ -88,7 +88,7 @@ Partial Public Class frmSavNewSavings
             ' The chosen file is copied to the same Node_ID name the camera uses, so cmdPictSet
             ' reads both sources the same way.
             FileCopy(SKOpenFileDialog.FileName, SKCurDir & "\" & Node_ID & ".jpg")
-            PhotoPicture.Load(SKCurDir & "\" & Node_ID & ".jpg")
+            PhotoPicture.Load(SKCurDir & "/" & Node_ID & ".jpg")
         End If
         PhotoPicture.Visible = True
         PhotoPicture1.Visible = False

@@ -114,15 +114,15 @@ Partial Public Class frmSavNewSavings
                 If Not MainForm.RSS!pictpath Is System.DBNull.Value Then
                     PictSavname = MainForm.RSS!pictpath
                     If Not Dir(PICTPATH & "\" & PictSavname) = "" Then
-                        PhotoPicture.Load(PICTPATH & "\" & PictSavname)
-                        PhotoPicture1.Load(PICTPATH & "\" & PictSavname)
+                        PhotoPicture.Load(PICTPATH & "/" & PictSavname)
+                        PhotoPicture1.Load(PICTPATH & "/" & PictSavname)
                     Else
                         PhotoPicture.Load(SKCurDir & "\sksun.jpg")
                         PhotoPicture1.Load(SKCurDir & "\sksun.jpg")
                     End If
                     If Not Dir(PICTPATH & "\Sign" & PictSavname) = "" Then
-                        PhotoSignature.Load(PICTPATH & "\Sign" & PictSavname)
-                        PhotoSignature1.Load(PICTPATH & "\Sign" & PictSavname)
+                        PhotoSignature.Load(PICTPATH & "/Sign" & PictSavname)
+                        PhotoSignature1.Load(PICTPATH & "/Sign" & PictSavname)
                     Else
                         PhotoSignature.Load(SKCurDir & "\sksun.jpg")
                         PhotoSignature1.Load(SKCurDir & "\sksun.jpg")

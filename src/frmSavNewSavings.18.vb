@@ -271,7 +271,7 @@ Partial Public Class frmSavNewSavings
             ' The chosen file is copied to the same Node_ID-based name the camera snapshot writes,
             ' so both sources leave the signature in one file.
             FileCopy(SKOpenFileDialog.FileName, SKCurDir & "\" & Node_ID & "Sign.jpg")
-            PhotoSignature.Load(SKCurDir & "\" & Node_ID & "Sign.jpg")
+            PhotoSignature.Load(SKCurDir & "/" & Node_ID & "Sign.jpg")
         End If
         PhotoSignature.Visible = True
         PhotoSignature1.Visible = False
@@ -311,7 +311,7 @@ Partial Public Class frmSavNewSavings
         ' case, so both refer to the same file.
         SKSnapshot.SKWeb(hCap, WM_CAP_FILE_SAVEDIB, 0, SKCurDir & "\" & Node_ID & "Sign.JPG")
         SendMessage(hCap, WM_CAP_SET_OVERLAY, -1, 0)
-        PhotoSignature.Load(SKCurDir & "\" & Node_ID & "Sign.jpg")
+        PhotoSignature.Load(SKCurDir & "/" & Node_ID & "Sign.jpg")
         PhotoSignature.Refresh()
         ' After a snapshot the camera is closed and the normal signature box is shown again.
         cmdSignCloseCamara_Click(cmdSignCloseCamara, e)

@@ -67,7 +67,7 @@ Partial Public Class frmSavTransaction
                         ' Dir returns "" for a missing file, so a stored name with no file behind
                         ' it falls back to sksun.jpg like a null one.
                         If Not Dir(PICTPATH & "\" & strValue) = "" Then
-                            PhotoPicture.Load(PICTPATH & "\" & strValue)
+                            PhotoPicture.Load(PICTPATH & "/" & strValue)
                         Else
                             PhotoPicture.Load(SKCurDir & "\sksun.jpg")
                         End If
@@ -135,7 +135,7 @@ Partial Public Class frmSavTransaction
                         If Not MyData.Item("pictpath") Is System.DBNull.Value Then
                             strValue = MyData.Item("pictpath")
                             If Not Dir(PICTPATH & "\" & strValue) = "" Then
-                                PhotoPicture.Load(PICTPATH & "\" & strValue)
+                                PhotoPicture.Load(PICTPATH & "/" & strValue)
                             Else
                                 PhotoPicture.Load(SKCurDir & "\sksun.jpg")
                             End If

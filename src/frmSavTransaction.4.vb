@@ -158,7 +158,7 @@ Partial Public Class frmSavTransaction
                         ' back to lantalor.jpg. The same fallback is used when pictpath is null or
                         ' there is no customer row.
                         If Dir(conset.PICTPATH & "\" & ImageName) <> "" Then
-                            PhotoPicture.Load(conset.PICTPATH & "\" & ImageName)
+                            PhotoPicture.Load(conset.PICTPATH & "/" & ImageName)
                         Else
                             PhotoPicture.Load(conset.SKCurDir & "\lantalor.jpg")
                         End If

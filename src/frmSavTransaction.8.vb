@@ -180,7 +180,7 @@ Partial Public Class frmSavTransaction
                                     ' Dir returns an empty string when the file is missing, so the
                                     ' default picture is used instead.
                                     If Dir(PICTPATH & "\" & strval) <> "" Then
-                                        PhotoPicture.Load(PICTPATH & "\" & strval & "")
+                                        PhotoPicture.Load(PICTPATH & "/" & strval & "")
                                     Else
                                         PhotoPicture.Load(SKCurDir & "\lantalor.jpg")
                                     End If

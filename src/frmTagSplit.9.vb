@@ -164,7 +164,7 @@ Partial Public Class frmTagSplit
             PhotoPicture.Load(SKCurDir & "\sksun.jpg")
             If Trim(PictName) <> "" Then
                 If Dir(Trim(TxtPictPath.Text) & "\" & Trim(PictName)) <> "" Then
-                    PhotoPicture.Load(Trim(TxtPictPath.Text) & "\" & Trim(PictName))
+                    PhotoPicture.Load(Trim(TxtPictPath.Text) & "/" & Trim(PictName))
                 Else
                     PhotoPicture.Load(SKCurDir & "\sksun.jpg")
                 End If

@@ -459,7 +459,7 @@ ERR1:
                 PhotoPicture.Load(SKCurDir & "\sksun.jpg")
                 If Trim(PictName) <> "" Then
                     If Dir(Trim(TxtPictPath.Text) & "\" & Trim(PictName), FileAttribute.Normal) <> "" Then
-                        PhotoPicture.Load(Trim(TxtPictPath.Text) & "\" & Trim(PictName))
+                        PhotoPicture.Load(Trim(TxtPictPath.Text) & "/" & Trim(PictName))
                     Else
                         PhotoPicture.Load(SKCurDir & "\sksun.jpg")
                     End If

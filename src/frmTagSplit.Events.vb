@@ -793,7 +793,7 @@ Partial Class frmTagSplit
             ' The picked file is copied, so later changes to the source do not alter the
             ' stored photo.
             FileCopy(SKOpenFileDialog.FileName, SKCurDir & "\" & Node_ID & ".jpg")
-            PhotoPicture.Load(SKCurDir & "\" & Node_ID & ".jpg")
+            PhotoPicture.Load(SKCurDir & "/" & Node_ID & ".jpg")
         End If
 
         PhotoPicture.Visible = True
@@ -863,7 +863,7 @@ Partial Class frmTagSplit
         ' case, so it is the same file.
         Web.SKWeb(hCap, WM_SAVEDIB, 0, SKCurDir & "\" & Node_ID & ".JPG")
         SendMessage(hCap, WM_CAP_SET_PREVIEW, True, Nothing)
-        PhotoPicture.Load(SKCurDir & "\" & Node_ID & ".jpg")
+        PhotoPicture.Load(SKCurDir & "/" & Node_ID & ".jpg")
         ' Closing the camera after the snap shows the saved photo in PhotoPicture in place of
         ' the live preview.
         cmdCloseCamara_Click(cmdCloseCamara, e)

@@ -278,7 +278,7 @@ Partial Public Class frmTaged
                 PhotoPicture.Load(SKCurDir & "\sksun.jpg")
                 If Trim(PictName) <> "" Then
                     If Dir(Trim(TxtPictPath.Text) & "\" & Trim(PictName), FileAttribute.Normal) <> "" Then
-                        PhotoPicture.Load(Trim(TxtPictPath.Text) & "\" & Trim(PictName))
+                        PhotoPicture.Load(Trim(TxtPictPath.Text) & "/" & Trim(PictName))
                     Else
                         PhotoPicture.Load(SKCurDir & "\sksun.jpg")
                     End If

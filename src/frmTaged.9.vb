@@ -252,7 +252,7 @@ Partial Public Class frmTaged
                 ' Dir returns an empty string when the file does not exist under the picture
                 ' folder.
                 If Dir(Trim(TxtPictPath.Text) & "\" & Trim(StrImage)) <> "" Then
-                    PhotoPicture.Load(Trim(TxtPictPath.Text) & "\" & Trim(StrImage))
+                    PhotoPicture.Load(Trim(TxtPictPath.Text) & "/" & Trim(StrImage))
                 Else
                     PhotoPicture.Load(SKCurDir & "\sksun.jpg")
                 End If

@@ -154,7 +154,7 @@ Partial Public Class frmTagedPCUpDate
             PhotoPicture.Load(SKCurDir & "\sksun.jpg")
             If VB.Trim(pictPath) <> "" Then
                 If VB.Dir(VB.Trim(TxtPictPath.Text) & "\" & VB.Trim(pictPath), vbNormal) <> "" Then
-                    PhotoPicture.Load(VB.Trim(TxtPictPath.Text) & "\" & VB.Trim(pictPath))
+                    PhotoPicture.Load(VB.Trim(TxtPictPath.Text) & "/" & VB.Trim(pictPath))
                 Else
                     PhotoPicture.Load(SKCurDir & "\sksun.jpg")
                 End If

@@ -106,7 +106,7 @@ Partial Public Class FrmTagedScan
                 ' missing. Dir returns "" when nothing matches.
                 If Not Trim(StrPict) = "" Then
                     If Not Dir(Trim(Me.TxtPictPath.Text) & "\" & Trim(StrPict)) = "" Then
-                        Me.PhotoPicture.Load(Trim(Me.TxtPictPath.Text) & "\" & Trim(StrPict))
+                        Me.PhotoPicture.Load(Trim(Me.TxtPictPath.Text) & "/" & Trim(StrPict))
                     Else
                         Me.PhotoPicture.Load(SKCurDir & "\sksun.jpg")
                     End If

@@ -524,8 +524,9 @@ Public Class CustomerTests
     Public Sub KycEntersACustomerWithTheFamilyWhomTheDetailFindsAndTheViewBringsBackToEdit()
         Dim f As MainForm = StartTests.MainWindow()
         Dim n As Integer = Unique()
-        ' Adding needs the customers' picture folder (PICTUREPATH), which the screen reads as it loads.
-        Exec("DDDDDMAIN", "insert into PARAMCONTROL (paramcode,paramtext) values ('PICTUREPATH',@p)", P("@p", AppDomain.CurrentDomain.BaseDirectory & "photos"))
+        ' Adding needs the customers' picture folder (PICTUREPATH), a new one, which the screen reads as it loads.
+        Dim photos As String = IO.Path.Combine(IO.Path.GetTempPath(), "obvito-photos" & n)
+        Exec("DDDDDMAIN", "insert into PARAMCONTROL (paramcode,paramtext) values ('PICTUREPATH',@p)", P("@p", photos))
         Dim screen As FrmKYC = Global.OBVITO.My.MyProject.Forms.FrmKYC
         Try
             OpenAsMenu(f, screen)
@@ -547,6 +548,21 @@ Public Class CustomerTests
             screen.TxtChildName.Text = "Latha" & n : screen.DtpChildDob.Text = "04-03-1990" : screen.CboBloodGroup.Text = "O+" : screen.CboOccupation.Text = "TEACHER"
             Run(screen, "CboOccupation_KeyDown", screen.CboOccupation, Enter())
             Assert.Equal(1, screen.ChildBirth.Items.Count)
+            ' The photo is picked through the file button: its name typed in the file dialog, then Open.
+            Dim picked As String = photos & "-picked.jpg"
+            Using b As New Bitmap(8, 6)
+                b.Save(picked, Imaging.ImageFormat.Jpeg)
+            End Using
+            Using t As New Timer With {.Interval = 200}
+                AddHandler t.Tick, Sub()
+                                       Dim field = Function(name As String) GetType(FileDialog).GetField(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(screen.SKOpenFileDialog)
+                                       If Not CType(field("form"), Form).Visible Then Return
+                                       CType(field("fileNameComboBox"), ComboBox).Text = picked
+                                       CType(field("openSaveButton"), Button).PerformClick()
+                                   End Sub
+                t.Start()
+                Run(screen, "cmdFile_Click", screen.cmdFile, EventArgs.Empty)
+            End Using
             Using New Answers("Yes", "No")
                 Run(screen, "CmdSave_Click", screen.CmdSave, EventArgs.Empty)
             End Using
@@ -565,6 +581,8 @@ Public Class CustomerTests
             Assert.Equal(CStr(code), screen.cusflx.Items(0).SubItems(6).Text)
             Run(screen, "cusflx_KeyDown", screen.cusflx, Enter())
             Assert.Equal("9000" & n, screen.TxtCellNo.Text)
+            ' The save kept the photo in the folder as <cuscode>.jpg, and the pick shows it.
+            Assert.Equal(New Size(8, 6), screen.PhotoPicture.Image.Size)
             screen.TxtCellNo.Text = "9100" & n
             ' Editing a customer is the right SK6.
             Exec("DDDDDMAIN", "if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK6') insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK6',1,'Y','Y','Y')")
