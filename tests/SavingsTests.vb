@@ -406,7 +406,7 @@ Public Class SavingsTests
     <Fact>
     Public Sub TransactionTakesTwoMoreInstalmentsThatTheLedgerReadsBack()
         Dim f As MainForm = StartTests.MainWindow()
-        Dim cash As Integer = Code("SAVCASHCODE", 9104) : Code("SAVBANKCODE", 9105) : Code("SAVINGSAMTRESTRICTVALUE", 0)
+        Dim cash As Integer = Code("SAVCASHCODE", 9104) : Code("SAVBANKCODE", 9105)
         Dim acc As New Account(New Date(2026, 3, 1), 1500D, 1)
         Dim screen As frmSavTransaction = Global.OBVITO.My.MyProject.Forms.frmSavTransaction
         MuaScreens.OpenAsMenu(f, screen)

@@ -20,6 +20,9 @@ insert into PARAMCONTROL (ParamCode,ParamLong) values ('DEFAULTBRANCHCODE',1)
 -- IGICHARGESSUBCODE: the tagging screens read it as a number on load; 0 = no IGI charge sub-product.
 if not exists (select * from PARAMCONTROL where ParamCode='IGICHARGESSUBCODE')
 insert into PARAMCONTROL (ParamCode,ParamLong) values ('IGICHARGESSUBCODE',0)
+-- SAVINGSAMTRESTRICTVALUE: the savings instalment reads it as a number; 0 = no restriction.
+if not exists (select * from PARAMCONTROL where ParamCode='SAVINGSAMTRESTRICTVALUE')
+insert into PARAMCONTROL (ParamCode,ParamDouble) values ('SAVINGSAMTRESTRICTVALUE',0)
 GO
 
 -- The first user. The login asks only for the password: admin.
