@@ -98,7 +98,7 @@ Partial Public Class TransactionRecFrm
 
     Private Sub TxtTaxPer_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtTaxPer.KeyDown
         If e.KeyCode = Keys.Enter Then
-            TxtTax.Text = Format(Val(TxtAmount.Text) * Val(TxtTaxPer.Text) / 100 + Val(TxtDiaTax.Text) + Val(TxtStnTax.Text), "0.00")
+            TxtTax.Text = Format(Val(Val(TxtAmount.Text) - Val(TxtTotDiaAmt.Text) + Val(TxtDiaTax.Text) - Val(TxtTotStAmt.Text) + Val(TxtStnTax.Text)) * Val(TxtTaxPer.Text) / 100 + Val(TxtDiaTax.Text) + Val(TxtStnTax.Text), "0.00")
             TxtTax.Focus()
         End If
     End Sub

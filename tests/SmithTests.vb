@@ -701,9 +701,9 @@ Public Class SmithTests
     End Sub
 
     ''' <summary>
-    ''' Saves a receipt of two chains from a supplier of the test's own (TransactionRecFrm as
-    ''' MnuOrnamentMetalEntry opens it, 3% purchase tax), each line's amount worked out by Enter on
-    ''' the rate; returns the open screen and the supplier's code.
+    ''' Saves a receipt of two chains and a ring with a ruby from a supplier of the test's own
+    ''' (TransactionRecFrm as MnuOrnamentMetalEntry opens it, 3% purchase tax), each line's amount
+    ''' worked out by Enter on the rate; returns the open screen and the supplier's code.
     ''' </summary>
     Private Shared Function OrnamentReceipt(ByVal f As MainForm, ByRef code As Integer) As TransactionRecFrm
         code = CInt(UniqueCode())
@@ -722,6 +722,24 @@ Public Class SmithTests
             Raise(screen, "TxtRate_KeyDown", screen.TxtRate, New KeyEventArgs(Keys.Enter))
             Raise(screen, "TxtRemarks_KeyDown", screen.TxtRemarks, New KeyEventArgs(Keys.Enter))
         Next
+        ' A ring with a ruby at 945 that holds its own tax of 45: the ring is taxed on its amount
+        ' before the stone, and the stone's own tax is added, on Enter on the rate and on the tax %.
+        Dim ruby As Integer = CInt(UniqueCode())
+        Exec("DDDDDMAIN", "insert into Product (Procode,ProName,Metal,Active,Category) values (@p,@n,'T','Y',@c)", P("@p", ruby), P("@n", "RUBY" & ruby), P("@c", "C" & code))
+        screen.CmbProduct.Text = "ORN" & code & "`" & code
+        screen.CmbSubProduct.Text = "ORN" & code & " SUB`" & code
+        screen.TxtPieces.Text = "1" : screen.TxtWeight.Text = "8.25" : screen.TxtNetWt.Text = "8.25"
+        screen.TxtPurity.Text = "91.6" : screen.TxtPureWeight.Text = "7.557" : screen.TxtMCgm.Text = "45" : screen.TxtHMfix.Text = "80"
+        screen.CboStProcode.Text = "RUBY" & ruby & "`" & ruby
+        screen.TxtStPcs.Text = "3" : screen.TxtStWt.Text = "0.6" : screen.TxtStAmt.Text = "945" : screen.TxtStTax.Text = "45" : screen.TxtStTaxPer.Text = "5"
+        Raise(screen, "TxtStAmt_KeyDown", screen.TxtStAmt, New KeyEventArgs(Keys.Enter))
+        screen.TxtRate.Text = "6235.50"
+        Raise(screen, "TxtRate_KeyDown", screen.TxtRate, New KeyEventArgs(Keys.Enter))
+        Assert.Equal("48472.92|1472.19|49945.11", screen.TxtAmount.Text & "|" & screen.TxtTax.Text & "|" & screen.TxtTotal.Text)
+        Raise(screen, "TxtTaxPer_KeyDown", screen.TxtTaxPer, New KeyEventArgs(Keys.Enter))
+        Raise(screen, "TxtTax_KeyDown", screen.TxtTax, New KeyEventArgs(Keys.Enter))
+        Assert.Equal("1472.19|49945.11", screen.TxtTax.Text & "|" & screen.TxtTotal.Text)
+        Raise(screen, "TxtRemarks_KeyDown", screen.TxtRemarks, New KeyEventArgs(Keys.Enter))
         Raise(screen, "CmbProduct_KeyDown", screen.CmbProduct, New KeyEventArgs(Keys.Escape))
         Return screen
     End Function
@@ -736,9 +754,9 @@ Public Class SmithTests
             ' The view (as FrmSmithDetails narrows it): the amount before tax, the tax and the total.
             screen.TxtFilters.Text = " and isnull(D.CusCode,0)=" & code & " "
             screen.CmdView_Click(screen.CmdView, EventArgs.Empty)
-            Assert.Equal({207917.0, 6237.51, 214154.51}, {Val(screen.Msf.Item(1, "Amount")), Val(screen.Msf.Item(1, "Tax")), Val(screen.Msf.Item(1, "Total"))})
+            Assert.Equal({256389.92, 7709.7, 264099.62}, {Val(screen.Msf.Item(1, "Amount")), Val(screen.Msf.Item(1, "Tax")), Val(screen.Msf.Item(1, "Total"))})
             screen.Close()
-            ' The ledger: each chain at its total, and the supplier's balance at the bill's total.
+            ' The ledger: each line at its total, and the supplier's balance at the bill's total.
             Dim ledger As FrmSmithLedger = Global.OBVITO.My.MyProject.Forms.FrmSmithLedger
             OpenAsMenu(f, ledger)
             ledger.CmbParty.Text = "SUPPLIER" & code & "`" & code
@@ -749,8 +767,8 @@ Public Class SmithTests
                 For r As Integer = 1 To .Rows.Count - 1
                     If CStr(.Item(r, 2) & "").StartsWith("ORNAMENTS") Then amounts.Add(CStr(.Item(r, 4)))
                 Next
-                Assert.Equal({"147222.84", "66931.67"}, amounts.ToArray())
-                Assert.Equal("CLOSING|214154.51", .Item(.Rows.Count - 1, 2) & "|" & .Item(.Rows.Count - 1, 6))
+                Assert.Equal({"147222.84", "66931.67", "49945.11"}, amounts.ToArray())
+                Assert.Equal("CLOSING|264099.62", .Item(.Rows.Count - 1, 2) & "|" & .Item(.Rows.Count - 1, 6))
             End With
             ledger.Close()
         End Using
