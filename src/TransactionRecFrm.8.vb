@@ -38,11 +38,11 @@ Partial Public Class TransactionRecFrm
             ' An exempted tax type forces zero tax whatever the category holds.
             If UCase(Trim(CboTaxType.Text)) = "EXEMPTED" Then Taxrate = 0
             TxtTaxPer.Text = Taxrate
-            ' Taxed before the stones and diamonds, then their own tax added on, as Esc on the stones taxes it.
-            If Val(Taxrate) <> 0 And Val(TxtAmount.Text) <> 0 Then TxtTax.Text = Format(Val(Val(TxtAmount.Text) - Val(Val(Val(TxtTotStAmt.Text) + Val(TxtTotDiaAmt.Text)) - Val(Val(TxtStnTax.Text) + Val(TxtDiaTax.Text)))) * Taxrate / 100 + Val(TxtStnTax.Text) + Val(TxtDiaTax.Text), "0.00")
             ' Metal-only value: the amount less the stone and diamond amounts net of their own
             ' tax. Example: 50000 - ((2000 + 8000) - (60 + 240)) = 40300.
             TxtSAmount = Val(TxtAmount.Text) - Val(Val(Val(TxtTotStAmt.Text) + Val(TxtTotDiaAmt.Text)) - Val(Val(TxtStnTax.Text) + Val(TxtDiaTax.Text)))
+            ' Taxed before the stones and diamonds, then their own tax added on, as Esc on the stones taxes it.
+            If Val(Taxrate) <> 0 And Val(TxtAmount.Text) <> 0 Then TxtTax.Text = Format(TxtSAmount * Taxrate / 100 + Val(TxtStnTax.Text) + Val(TxtDiaTax.Text), "0.00")
             TxtSTax = Val(TxtTax.Text) - Val(Val(TxtStnTax.Text) + Val(TxtDiaTax.Text))
             ' Calc runs before the purchase code check, so totals refresh even when the message
             ' stops focus from moving on.
