@@ -560,6 +560,9 @@ Public Class CustomerTests
                                        CType(field("fileNameComboBox"), ComboBox).Text = picked
                                        CType(field("openSaveButton"), Button).PerformClick()
                                    End Sub
+                ' The dialog opens in the folder of its last use, kept in ~/.mono; where that folder is gone
+                ' it falls back to a Desktop folder this machine lacks, and refuses every name.
+                screen.SKOpenFileDialog.InitialDirectory = AppDomain.CurrentDomain.BaseDirectory
                 t.Start()
                 Run(screen, "cmdFile_Click", screen.cmdFile, EventArgs.Empty)
             End Using
