@@ -172,6 +172,8 @@ Partial Public Class FrmGeneralSms
         If LstAll.SelectedItems.Count = 0 Then MsgBox("No Customer Selected") : Exit Sub
         Dim Mobile As String = Trim(LstAll.SelectedItems(0).SubItems(9).Text)
         If Len(Mobile) < 10 Then MsgBox("Invalid CellNo") : Exit Sub
-        Process.Start("https://wa.me/91" & Microsoft.VisualBasic.Right(Mobile, 10) & "?text=" & Uri.EscapeDataString(Trim(TxtSMSmsg.Text)))
+        Dim Url As String = "https://wa.me/91" & Microsoft.VisualBasic.Right(Mobile, 10) & "?text=" & Uri.EscapeDataString(Trim(TxtSMSmsg.Text))
+        ' Mono 6 no longer hands an address to the desktop's opener: there xdg-open is called.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then Process.Start("xdg-open", Url) Else Process.Start(Url)
     End Sub
 End Class

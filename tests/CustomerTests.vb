@@ -439,6 +439,31 @@ Public Class CustomerTests
     End Sub
 
     <Fact>
+    Public Sub GeneralSmsWhatsAppHandsTheChatAddressWithNumberAndMessageOn()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Exec("DDDDDMAIN", "insert into Customer (cuscode,CusName,Category,Cell,Oper_ShName,de) values (@n,@c,'CUSTOMER',@m,@i,'N')", P("@n", n), P("@c", "WA" & n), P("@m", "9000" & n), P("@i", "C" & n))
+        ' With no desktop to open it, xdg-open hands the address to the command in BROWSER, which writes it down.
+        Dim got As String = IO.Path.Combine(IO.Path.GetTempPath(), "wa" & n)
+        IO.File.WriteAllText(got & ".sh", "printf '%s' ""$1"" > " & got & ".tmp && mv " & got & ".tmp " & got & vbLf)
+        Environment.SetEnvironmentVariable("BROWSER", "sh " & got & ".sh")
+        Dim screen As FrmGeneralSms = Global.OBVITO.My.MyProject.Forms.FrmGeneralSms
+        OpenAsMenu(f, screen)
+        Try
+            Run(screen, "LstCategory_KeyDown", screen.LstCategory, Enter())
+            screen.LstAll.Items.Cast(Of ListViewItem).Single(Function(it) it.SubItems(9).Text = "9000" & n).Selected = True
+            screen.TxtSMSmsg.Text = "Offer & 10% off"
+            Run(screen, "PictWhatsApp_Click", screen.PictWhatsApp, EventArgs.Empty)
+            Dim until As Date = Now.AddSeconds(20)
+            Do Until IO.File.Exists(got) OrElse Now > until : Threading.Thread.Sleep(100) : Loop
+            Assert.Equal("https://wa.me/919000" & n & "?text=Offer%20%26%2010%25%20off", IO.File.ReadAllText(got))
+        Finally
+            Environment.SetEnvironmentVariable("BROWSER", Nothing) : IO.File.Delete(got) : IO.File.Delete(got & ".sh")
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub VisitReportPrintsAnAddressStickerForEachCustomerVisited()
         Dim f As MainForm = StartTests.MainWindow()
         Dim n As Integer = Unique()
