@@ -6,6 +6,8 @@ cd "$(dirname "$0")"
 export MONO_IOMAP=all
 # The SQL Server replacement over MariaDB, and the databases from src/Database.
 if [ -x stubs/SqlServer/start.sh ]; then stubs/SqlServer/start.sh; fi
+# The mail server replacement, which the mail tests send to (settings EMAILSERVERNAME localhost, port 2526).
+if [ -x stubs/Smtp/start.sh ]; then stubs/Smtp/start.sh; fi
 if [ -x src/Database/load.sh ]; then src/Database/load.sh; fi
 dotnet build tests/OBVITO.Tests.vbproj -nologo -v q
 # The runner runs from the tests' folder without an app domain of its own: the tests find the
