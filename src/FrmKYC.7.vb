@@ -72,10 +72,10 @@ Partial Public Class FrmKYC
         Dim SKWebCam As New SKWEBCAMARA.SKWEBCAM
         SendMessage(hCap, WM_CAP_SET_PREVIEW, CAPTUREMODE, 0)
         ' The file name is prefixed with Node_ID, so each node keeps its own customer image file.
-        SKWebCam.SKWeb(hCap, WM_CAP_SAVEDIB, 0, SKCurDir & "\" & Node_ID & "CustImg.JPG")
+        SKWebCam.SKWeb(hCap, WM_CAP_SAVEDIB, 0, SKCurDir & "\" & Node_ID & "CustImg.jpg")
         SendMessage(hCap, WM_CAP_SET_PREVIEW, PREVIEWMODE, 0)
-        ' This loads the file just saved, so it must run after the save. Windows paths ignore
-        ' case, so ".jpg" here names the same file as ".JPG" above.
+        ' This loads the file just saved, so it must run after the save; both name it ".jpg", as
+        ' names differ by case outside Windows.
         PhotoPicture.Load(SKCurDir & "/" & Node_ID & "CustImg.jpg")
         ' Closing disconnects the driver and swaps the live view back to the stored photo.
         cmdCloseCamara_Click(cmdCloseCamara, e)

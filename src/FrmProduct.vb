@@ -738,7 +738,7 @@ ErrDesc:
     Private Sub cmdSnap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSnap.Click
         Dim obj As New SKWEBCAMARA.SKWEBCAM
         SendMessage(hCap, WM_CAP_SET_PREVIEW, False, 0)
-        obj.SKWeb(hCap, WM_CAP_FILE_SAVEDIB, 0, SKCurDir & "\" & Node_ID & "SpDr.JPG")
+        obj.SKWeb(hCap, WM_CAP_FILE_SAVEDIB, 0, SKCurDir & "\" & Node_ID & "SpDr.jpg")
         SendMessage(hCap, WM_CAP_SET_PREVIEW, True, 0)
         PhotoPicture.Load(SKCurDir & "/" & Node_ID & "SpDr.jpg")
         cmdCloseCamara_Click(cmdCloseCamara, e)

@@ -339,9 +339,8 @@ Partial Public Class FrmTagInternalTransfer
 
         ' Preview is stopped while the frame is saved, then restarted.
         a = SendMessage(hCap, WM_CAP_SET_PREVIEW, 0, 0)
-        ' The shot is saved as Node_ID.JPG in SKCurDir and loaded below as .jpg. Windows file
-        ' names ignore case, so both refer to the same file.
-        objSKWEBCAM.SKWeb(hCap, 1049, 0, SKCurDir & "\" & Node_ID & ".JPG")
+        ' The shot is saved as Node_ID.jpg in SKCurDir and loaded below under the same name.
+        objSKWEBCAM.SKWeb(hCap, 1049, 0, SKCurDir & "\" & Node_ID & ".jpg")
         a = SendMessage(hCap, WM_CAP_SET_PREVIEW, True, 0)
         PhotoPicture.Load(SKCurDir & "/" & Node_ID & ".jpg")
         ' Closing the camera switches the display back to PhotoPicture, which now shows the shot.

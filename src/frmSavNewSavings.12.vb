@@ -64,10 +64,9 @@ Partial Public Class frmSavNewSavings
             ' 1074 is sent as 0 around the save and restored to -1 afterwards, the value set when
             ' the camera opened.
             SendMessage(hCap, 1074, 0, 0)
-            SkWebcam.SKWeb(hCap, 1049, 0, SKCurDir & "\" & Node_ID & ".JPG")
+            SkWebcam.SKWeb(hCap, 1049, 0, SKCurDir & "\" & Node_ID & ".jpg")
             SendMessage(hCap, 1074, -1, 0)
-            ' The file was written as .JPG; Windows file names ignore case, so the .jpg path finds
-            ' it.
+            ' The file was written as .jpg, the name loaded here.
             PhotoPicture.Load(SKCurDir & "/" & Node_ID & ".jpg")
             ' The close handler is reused to restore the picture boxes.
             cmdCloseCamara_Click(cmdCloseCamara, e)

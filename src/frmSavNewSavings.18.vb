@@ -307,9 +307,8 @@ Partial Public Class frmSavNewSavings
         Dim SKSnapshot As New SKWEBCAMARA.SKWEBCAM
         ' The overlay is switched off while the frame is saved and switched on again afterwards.
         SendMessage(hCap, WM_CAP_SET_OVERLAY, 0, 0)
-        ' This saves as "Sign.JPG" while the load below uses "Sign.jpg". Windows file names ignore
-        ' case, so both refer to the same file.
-        SKSnapshot.SKWeb(hCap, WM_CAP_FILE_SAVEDIB, 0, SKCurDir & "\" & Node_ID & "Sign.JPG")
+        ' This saves as "Sign.jpg", the name the load below uses.
+        SKSnapshot.SKWeb(hCap, WM_CAP_FILE_SAVEDIB, 0, SKCurDir & "\" & Node_ID & "Sign.jpg")
         SendMessage(hCap, WM_CAP_SET_OVERLAY, -1, 0)
         PhotoSignature.Load(SKCurDir & "/" & Node_ID & "Sign.jpg")
         PhotoSignature.Refresh()

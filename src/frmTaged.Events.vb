@@ -1549,10 +1549,9 @@ REMOVE_ADDITIONAL:
         Dim Web As New SKWEBCAMARA.SKWEBCAMClass
         ' Preview is paused while the frame is saved, then resumed.
         SendMessage(hCap, WM_CAP_SET_PREVIEW, 0, Nothing)
-        ' The photo is stored as <SKCurDir>\<Node_ID>.JPG. Each snap or file pick on the same
-        ' node overwrites the last one. The load below uses ".jpg"; Windows file names ignore
-        ' case, so it is the same file.
-        Web.SKWeb(hCap, WM_SAVEDIB, 0, SKCurDir & "\" & Node_ID & ".JPG")
+        ' The photo is stored as <SKCurDir>\<Node_ID>.jpg. Each snap or file pick on the same
+        ' node overwrites the last one. The load below names it with the same case.
+        Web.SKWeb(hCap, WM_SAVEDIB, 0, SKCurDir & "\" & Node_ID & ".jpg")
         SendMessage(hCap, WM_CAP_SET_PREVIEW, True, Nothing)
         PhotoPicture.Load(SKCurDir & "/" & Node_ID & ".jpg")
         ' Closing the camera after the snap shows the saved photo in PhotoPicture in place of

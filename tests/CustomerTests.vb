@@ -587,13 +587,27 @@ Public Class CustomerTests
             ' The save kept the photo in the folder as <cuscode>.jpg, and the pick shows it.
             Assert.Equal(New Size(8, 6), screen.PhotoPicture.Image.Size)
             screen.TxtCellNo.Text = "9100" & n
+            ' A new photo from the camera (no device: the stand-in's blank 320 x 240 frame), snapped
+            ' into this node's photo file, here none yet: the camera button, Snap and Close show it.
+            IO.File.Delete(conset.SKCurDir & "/" & conset.Node_ID & "CustImg.jpg")
+            Run(screen, "cmdCamara_Click", screen.cmdCamara, EventArgs.Empty)
+            Run(screen, "cmdSnap_Click", screen.cmdSnap, EventArgs.Empty)
+            Run(screen, "cmdCloseCamara_Click", screen.cmdCloseCamara, EventArgs.Empty)
+            Assert.Equal(New Size(320, 240), screen.PhotoPicture.Image.Size)
             ' Editing a customer is the right SK6.
             Exec("DDDDDMAIN", "if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK6') insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK6',1,'Y','Y','Y')")
-            Using New Answers("Yes", "No")
+            ' Edit, replace the photo kept, no print.
+            Using New Answers("Yes", "Yes", "No")
                 Run(screen, "CmdSave_Click", screen.CmdSave, EventArgs.Empty)
             End Using
             Assert.Equal("9100" & n, Scalar("DDDDDMAIN", "select Cell from Customer where cuscode=@c", P("@c", code)))
             Assert.Equal(1, CInt(Scalar("DDDDDMAIN", "select count(*) from CustomerDetails where CusCode=@c and PersonName=@m and isnull(de,'')<>'Y'", P("@c", code), P("@m", "LATHA" & n))))
+            ' Reopened, the customer shows the snapped photo.
+            screen.CmdView.PerformClick()
+            screen.TxtName.Text = "KYC" & n
+            Run(screen, "TxtName_KeyDown", screen.TxtName, Enter())
+            Run(screen, "cusflx_KeyDown", screen.cusflx, Enter())
+            Assert.Equal(New Size(320, 240), screen.PhotoPicture.Image.Size)
         Finally
             screen.Close()
             ' The pick leaves MainForm's reader open on MainCon for the next screen that uses it to
