@@ -54,9 +54,8 @@ Public Class StartTests
     Private Shared Watchdog As Timer
 
     ''' <summary>
-    ''' Under Xvfb nobody answers a message box that a test does not expect, nor Mono's dialog for
-    ''' an exception that a handler let through, and the whole run would wait there. One left open
-    ''' for 20 seconds is answered No, and its text written out.
+    ''' Under Xvfb nobody answers a message box that a test does not expect, and the whole run
+    ''' would wait there. One left open for 20 seconds is answered No, and its text written out.
     ''' </summary>
     Private Shared Sub StartWatchdog()
         If Watchdog IsNot Nothing Then Watchdog.Dispose()
@@ -64,7 +63,7 @@ Public Class StartTests
         Watchdog = New Timer With {.Interval = 1000}
         AddHandler Watchdog.Tick, Sub()
                                       For Each box As Form In Application.OpenForms
-                                          If (box.GetType().Name.Contains("MessageBox") OrElse TypeOf box Is ThreadExceptionDialog) AndAlso box.Visible Then
+                                          If box.GetType().Name.Contains("MessageBox") AndAlso box.Visible Then
                                               If Not seen.ContainsKey(box) Then seen(box) = Now
                                               If Now.Subtract(seen(box)).TotalSeconds > 20 Then
                                                   Console.WriteLine("Unanswered message box closed: " & TaggingTests.BoxText(box))
