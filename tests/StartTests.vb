@@ -31,10 +31,6 @@ Public Class StartTests
     ''' handler does.
     ''' </summary>
     Public Shared Function MainWindow() As MainForm
-        ' The forms that earlier tests left behind (message boxes above all, which Mono neither
-        ' disposes nor frees of their owner) are finalized now, while this thread waits: their
-        ' finalizers lay out the owner through GDI+, which is not safe beside this thread's own.
-        GC.Collect() : GC.WaitForPendingFinalizers()
         Dim f As MainForm = NewMainForm()
         Assert.True(Start())
         conset.ComputerName = Environment.MachineName
