@@ -18,8 +18,15 @@ cp "$pkgs"/xunit.runner.console/2.9.3/tools/net472/* "$out/"
 mkdir -p tests/results
 rm -f tests/results/results.xml
 # The results file is written once every test has run. Mono may still end the process with an
-# error afterwards, while it finalizes the screens' forms; the results file decides.
-(cd "$out" && xvfb-run -a mono xunit.console.exe OBVITO.Tests.dll -noshadow -noappdomain -parallel none -xml ../../../results/results.xml "$@") || true
+# error afterwards, while it finalizes the screens' forms; the results file decides. A native crash
+# there (libgdiplus freeing a font) leaves Mono spinning in its crash reporter, so once the file is
+# written the run has a minute to end before its mono is stopped.
+(cd "$out" && exec xvfb-run -a mono xunit.console.exe OBVITO.Tests.dll -noshadow -noappdomain -parallel none -xml ../../../results/results.xml "$@") &
+run=$!
+while kill -0 "$run" 2>/dev/null && [ ! -s tests/results/results.xml ]; do sleep 2; done
+for _ in $(seq 30); do kill -0 "$run" 2>/dev/null || break; sleep 2; done
+pkill -KILL -f '^mono xunit.console.exe OBVITO.Tests.dll' || true
+wait "$run" || true
 python3 - <<'PY'
 import xml.etree.ElementTree as ET
 r = ET.parse('tests/results/results.xml').getroot()

@@ -77,7 +77,7 @@ Partial Public Class FrmSalesReport
                     mail.Attachments.Add(New System.Net.Mail.Attachment(SKCurDir & "\SalesReport.Xls"))
                 End If
                 mail.DeliveryNotificationOptions = System.Net.Mail.DeliveryNotificationOptions.OnFailure
-                mail.ReplyTo = New System.Net.Mail.MailAddress(TXTEMAIL.Text)
+                mail.ReplyToList.Add(TXTEMAIL.Text)
                 SMTPControl.Send(mail)
             Catch ex As Exception
                 MsgBox(ex.Message)

@@ -64,7 +64,7 @@ Partial Public Class FrmSalesReportSalesManWise
                     If Dir(SKCurDir & "\SalesReport.Xls") <> "" Then mail.Attachments.Add(New System.Net.Mail.Attachment(SKCurDir & "\SalesReport.Xls"))
 
                     mail.DeliveryNotificationOptions = DeliveryNotificationOptions.OnFailure
-                    mail.ReplyTo = New MailAddress(TXTEMAIL.Text)
+                    mail.ReplyToList.Add(TXTEMAIL.Text)
                     ' If sending fails, the error is shown and the sub exits without showing
                     ' "Finished".
                     SmtpMail.Send(mail)

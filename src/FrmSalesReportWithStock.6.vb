@@ -77,7 +77,7 @@ Partial Public Class FrmSalesReportWithStock
 
                 ' The server is asked for a notice only when delivery fails.
                 mail.DeliveryNotificationOptions = Net.Mail.DeliveryNotificationOptions.OnFailure
-                mail.ReplyTo = New Net.Mail.MailAddress(TXTEMAIL.Text)
+                mail.ReplyToList.Add(TXTEMAIL.Text)
                 sc.Send(mail)
             Catch ex As Exception
                 ' Any failure while building or sending is only shown to the user. "Finished" is
