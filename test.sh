@@ -21,7 +21,7 @@ rm -f tests/results/results.xml
 # error afterwards, while it finalizes the screens' forms; the results file decides. A native crash
 # there (libgdiplus freeing a font) leaves Mono spinning in its crash reporter, so once the file is
 # written the run has a minute to end before its mono is stopped.
-(cd "$out" && exec xvfb-run -a mono xunit.console.exe OBVITO.Tests.dll -noshadow -noappdomain -parallel none -xml ../../../results/results.xml "$@") &
+(cd "$out" && xvfb-run -a mono xunit.console.exe OBVITO.Tests.dll -noshadow -noappdomain -parallel none -xml ../../../results/results.xml "$@") &
 run=$!
 while kill -0 "$run" 2>/dev/null && [ ! -s tests/results/results.xml ]; do sleep 2; done
 for _ in $(seq 30); do kill -0 "$run" 2>/dev/null || break; sleep 2; done
