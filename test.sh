@@ -16,18 +16,17 @@ out=tests/bin/Debug/net48
 pkgs=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
 cp "$pkgs"/xunit.runner.console/2.9.3/tools/net472/* "$out/"
 mkdir -p tests/results
-rm -f tests/results/results.xml
+rm -f tests/results/results.xml tests/results/runner.pid
 # The results file is written once every test has run. Mono may still end the process with an
 # error afterwards, while it finalizes the screens' forms; the results file decides. A native crash
 # there (libgdiplus freeing a font) leaves Mono spinning in its crash reporter, so once the file is
 # written the run has a minute to end; if it is still running then, the mono that this run started
 # (its id is written to runner.pid before it starts) is stopped, and nothing else.
-rm -f tests/results/runner.pid
 (cd "$out" && xvfb-run -a sh -c 'echo $$ >../../../results/runner.pid; exec mono xunit.console.exe OBVITO.Tests.dll -noshadow -noappdomain -parallel none -xml ../../../results/results.xml "$@"' runner "$@") &
 run=$!
 while kill -0 "$run" 2>/dev/null && [ ! -s tests/results/results.xml ]; do sleep 2; done
 for _ in $(seq 30); do kill -0 "$run" 2>/dev/null || break; sleep 2; done
-if kill -0 "$run" 2>/dev/null && [ -s tests/results/runner.pid ]; then kill -KILL "$(cat tests/results/runner.pid)" 2>/dev/null || true; fi
+if kill -0 "$run" 2>/dev/null; then kill -KILL "$(cat tests/results/runner.pid)" 2>/dev/null || true; fi
 wait "$run" || true
 python3 - <<'PY'
 import xml.etree.ElementTree as ET
