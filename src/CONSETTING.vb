@@ -18,6 +18,7 @@ Partial Module conset
         If ConLoc.State Then ConLoc.Close()
         ConLoc.ConnectionString = "provider=sqloledb;server=" & StrServer & ";database=" & STRDataBase & ";uid=sa;password=" & pass
         ConLoc.Open()
+        Try
         FetchColRstlocAD.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         FetchColRstlocAD.CursorType = CursorTypeEnum.adOpenStatic
         FetchColRstlocAD.LockType = LockTypeEnum.adLockBatchOptimistic
@@ -53,8 +54,10 @@ Partial Module conset
         ' Drops the trailing comma, e.g. "a.Id,a.Name," becomes "a.Id,a.Name". An empty list stays
         ' "".
         If Len(StrColname) > 1 Then StrColname = Mid(StrColname, 1, Len(StrColname) - 1)
+        Finally
         If FetchColRstlocAD.State Then FetchColRstlocAD.Close()
         If ConLoc.State Then ConLoc.Close()
+        End Try
         Return StrColname
     End Function
 

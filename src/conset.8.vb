@@ -277,6 +277,7 @@ Partial Module conset
         If Cnfig.State Then Cnfig.Close()
         Cnfig.ConnectionString = "provider=sqloledb;server=" & server & ";database=" & STRDATA.Database & ";uid=sa;password=" & pass
         Cnfig.Open()
+        Try
         If FRs.State Then FRs.Close()
         FRs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         FRs.CursorType = ADODB.CursorTypeEnum.adOpenStatic
@@ -306,7 +307,9 @@ Partial Module conset
             Loop
         End If
         If Len(FetchCol) > 1 Then FetchCol = Mid(FetchCol, 1, Len(FetchCol) - 1)
+        Finally
         If FRs.State Then FRs.Close()
         If Cnfig.State Then Cnfig.Close()
+        End Try
     End Function
 End Module
