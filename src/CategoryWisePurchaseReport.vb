@@ -274,7 +274,7 @@ Public Class CategoryWisePurchaseReport
                 Dim I As Integer
                 ' Ctrl+A checks each ledger but clears item 0, so View goes through the per-ledger
                 ' table instead of the all-ledgers path.
-                .Items(0).Checked = False
+                If .Items.Count > 0 Then .Items(0).Checked = False
                 For I = 1 To .Items.Count - 1
                     .Items(I).Checked = True
                 Next
@@ -282,7 +282,7 @@ Public Class CategoryWisePurchaseReport
         ElseIf e.KeyCode = Keys.R And e.Modifiers = Keys.Control Then
             With CmbLedger
                 Dim I As Integer
-                .Items(0).Checked = False
+                If .Items.Count > 0 Then .Items(0).Checked = False
                 For I = 1 To .Items.Count - 1
                     .Items(I).Checked = False
                 Next
@@ -343,6 +343,7 @@ Public Class CategoryWisePurchaseReport
         If Cn.State Then Cn.Close()
         Cn.ConnectionString = MainStr
         Cn.Open()
+        Cn.Close()
         SKCLEAR("SKTranIss" & Node_ID, RepTranCon)
         Dim Str, Str3 As String
         Str = ""

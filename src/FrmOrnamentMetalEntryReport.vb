@@ -264,14 +264,14 @@ Public Class FrmOrnamentMetalEntryReport
             CboMetalType.Focus()
         ElseIf e.KeyCode = Keys.A And e.Modifiers = Keys.Control Then
             With Me.CmbLedger
-                .Items(0).Checked = False
+                If .Items.Count > 0 Then .Items(0).Checked = False
                 For i = 1 To .Items.Count - 1
                     .Items(i).Checked = True
                 Next
             End With
         ElseIf e.KeyCode = Keys.R And e.Modifiers = Keys.Control Then
             With Me.CmbLedger
-                .Items(0).Checked = False
+                If .Items.Count > 0 Then .Items(0).Checked = False
                 For q = 1 To .Items.Count - 1
                     .Items(q).Checked = False
                 Next
