@@ -5,6 +5,8 @@ Partial Public Class FrmDeliveryChallan
     Inherits System.Windows.Forms.Form
 
     Public WithEvents CmdView As System.Windows.Forms.Button
+    Private RndOffApplied As Double
+    Private RndOffAmount As String
 
     Private Sub TxtTagNo_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtTagNo.Leave
         BackColorSk(sender, 0)
@@ -55,9 +57,13 @@ Partial Public Class FrmDeliveryChallan
 
     Private Sub TxtRndOff_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtRndOff.KeyDown
         If e.KeyCode = Keys.Enter Then
-            ' The round-off is folded into the amount itself. Each further Enter here adds it
-            ' again.
-            TxtAmount.Text = Format(Val(TxtAmount.Text) + Val(TxtRndOff.Text), "0.00")
+            ' The round-off is folded into the amount itself. A further Enter here, or one after
+            ' Calc, replaces the round-off applied before, as long as the amount has not changed since.
+            Dim BaseAmt As Double = Val(TxtAmount.Text)
+            If TxtAmount.Text = RndOffAmount Then BaseAmt = BaseAmt - RndOffApplied
+            TxtAmount.Text = Format(BaseAmt + Val(TxtRndOff.Text), "0.00")
+            RndOffApplied = Val(TxtRndOff.Text)
+            RndOffAmount = TxtAmount.Text
             ' The grand total is amount + tax + TCS + TDS, and TDS is added. For example: 1000 +
             ' 30 + 10.30 + 1.00 = 1041.30.
             TxtTotal.Text = Format(Val(Val(TxtAmount.Text) + Val(TxtTax.Text) + Val(TxtTcs.Text) + Val(TxtTds.Text)), "0.00")

@@ -110,6 +110,7 @@ Partial Public Class FrmDeliveryChallan
         If Val(TxtTdsPer.Text) <> 0 Then TxtTds.Text = Format(((Val(Val(TxtAmount.Text))) * Val(TxtTdsPer.Text)) / 100, "0.00")
         ' Round-off is added after TCS and TDS, so neither is charged on it.
         TxtAmount.Text = Format(Val(TxtAmount.Text) + Val(TxtRndOff.Text), "0.00")
+        RndOffApplied = Val(TxtRndOff.Text) : RndOffAmount = TxtAmount.Text
         ' The grand total adds amount, tax, TCS and TDS.
         TxtTotal.Text = Format(Val(Val(TxtAmount.Text) + Val(TxtTax.Text) + Val(TxtTcs.Text) + Val(TxtTds.Text)), "0.00")
     End Sub

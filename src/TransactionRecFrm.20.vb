@@ -2,6 +2,8 @@ Partial Public Class TransactionRecFrm
     Inherits System.Windows.Forms.Form
 
     Public WithEvents CmdView As System.Windows.Forms.Button
+    Private RndOffApplied As Double
+    Private RndOffAmount As String
 
     Private Sub TxtTagNo_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtTagNo.Leave
         BackColorSk(sender, 0)
@@ -55,8 +57,13 @@ Partial Public Class TransactionRecFrm
     Private Sub TxtRndOff_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtRndOff.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' The round-off is added into the amount box itself, so the amount shown afterwards
-            ' already includes it.
-            TxtAmount.Text = Format(Val(TxtAmount.Text) + Val(TxtRndOff.Text), "0.00")
+            ' already includes it. A further Enter here, or one after Calc, replaces the round-off
+            ' applied before, as long as the amount has not changed since.
+            Dim BaseAmt As Double = Val(TxtAmount.Text)
+            If TxtAmount.Text = RndOffAmount Then BaseAmt = BaseAmt - RndOffApplied
+            TxtAmount.Text = Format(BaseAmt + Val(TxtRndOff.Text), "0.00")
+            RndOffApplied = Val(TxtRndOff.Text)
+            RndOffAmount = TxtAmount.Text
             ' The total is recomputed after the amount changes so it carries the round-off.
             TxtTotal.Text = Format(Val(Val(TxtAmount.Text) + Val(TxtTax.Text) + Val(TxtTcs.Text) + Val(TxtTds.Text)), "0.00")
             TxtRemarks.Focus()

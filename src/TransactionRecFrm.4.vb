@@ -112,6 +112,7 @@ Partial Public Class TransactionRecFrm
         ' Round-off is applied only after TCS and TDS, so neither is affected by it. For example,
         ' 1000.40 with -0.40 gives 1000.00.
         TxtAmount.Text = Format(Val(TxtAmount.Text) + Val(TxtRndOff.Text), "0.00")
+        RndOffApplied = Val(TxtRndOff.Text) : RndOffAmount = TxtAmount.Text
         ' TCS and TDS are both added. With amount 1000, tax 30, TCS 10.30 and no TDS, the total is
         ' 1040.30.
         TxtTotal.Text = Format(Val(Val(TxtAmount.Text) + Val(TxtTax.Text) + Val(TxtTcs.Text) + Val(TxtTds.Text)), "0.00")

@@ -187,6 +187,25 @@ Public Class OtherSalesTests
         End Try
     End Sub
     <Fact>
+    Public Sub DeliveryChallanRoundOffIsAddedToTheAmountOnce()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As FrmDeliveryChallan = Global.OBVITO.My.MyProject.Forms.FrmDeliveryChallan
+        OpenAsMenu(f, screen)
+        Try
+            ' Pure weight 10 at 100 is 1000, and Calc adds the round-off 0.40 once.
+            screen.TxtPureWeight.Text = "10" : screen.TxtRate.Text = "100" : screen.TxtRndOff.Text = "0.40"
+            screen.Calc()
+            Assert.Equal("1000.40", screen.TxtAmount.Text)
+            ' Enter in the round-off, and again on coming back to it, keeps it added once.
+            Run(screen, "TxtRndOff_KeyDown", screen.TxtRndOff, Enter())
+            Run(screen, "TxtRndOff_KeyDown", screen.TxtRndOff, Enter())
+            Assert.Equal("1000.40", screen.TxtAmount.Text)
+            Assert.Equal("1000.40", screen.TxtTotal.Text)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+    <Fact>
     Public Sub DealerSaleVoucherIsSavedWithItsStockIssue()
         Dim f As MainForm = StartTests.MainWindow()
         Dim n As Integer = Unique()
