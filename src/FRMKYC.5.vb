@@ -10,9 +10,10 @@ Partial Public Class FrmKYC
         ' Quotes are doubled to keep the entered number inside the SQL literal; rows marked de =
         ' 'Y' are excluded.
         rs = SKDATA("Select * from Customer where isnull(de,'')<>'Y' and isnull(KYCNo,'')='" & Replace(Trim(TxtKYCNo.Text), "'", "''") & "'", MainCon)
-        If rs.Read = False Then MsgBox("Invalid KYC No") : Exit Sub
+        If rs.Read = False Then rs.Close() : MsgBox("Invalid KYC No") : Exit Sub
+        rs.Close()
         PrintCount = 0
-        SKPrintDialog.ShowDialog()
+        If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
         SKPrint.PrinterSettings.Copies = 1
         SKPrint.Print()
