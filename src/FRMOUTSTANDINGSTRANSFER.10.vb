@@ -43,8 +43,8 @@ Partial Public Class FrmOutStandingsTransfer
         FileOpen(1, SKCurDir & "\SupSales.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
         C2 = Trim(COM)
         ' The name is centred by padding 18 minus half its length. For example, a 10-character
-        ' name gets 13 spaces. A name over 37 characters makes the count negative.
-        PrintLine(1, Space(Format((18 - (Len(Trim(C2)) / 2)), "0")) & Chr(27) & "!" & " " & Trim(C2) & Chr(27) & "!" & Chr(2))
+        ' name gets 13 spaces. A name over 37 characters gets no padding.
+        PrintLine(1, Space(Math.Max(0, CInt(Format((18 - (Len(Trim(C2)) / 2)), "0")))) & Chr(27) & "!" & " " & Trim(C2) & Chr(27) & "!" & Chr(2))
         C2 = IIf(Trim(add1) = "", "", add1 & ", ") & IIf(Trim(add2) = "", "", add2 & ",")
         BK(0) = Microsoft.VisualBasic.LSet(C2, 26)
         If UCase(Trim(compcode)) = "YERCD" Or UCase(Trim(compcode)) = "SRR59" Or UCase(Trim(compcode)) = "SRR60" Or UCase(Trim(compcode)) = "SRR73" Or UCase(Trim(compcode)) = "SRR50" Or UCase(Trim(compcode)) = "SRR75" Or UCase(Trim(compcode)) = "SRR49" Or UCase(Trim(compcode)) = "SRR68" Or UCase(Trim(compcode)) = "HEADS" Or UCase(Trim(compcode)) = "GIRIS" Then
@@ -124,12 +124,12 @@ Partial Public Class FrmOutStandingsTransfer
         ' 'Q', else CASH. Card is tested first, so a receipt with both kinds prints CARD.
         Rs = SKDATA("Select * from Collection S where refno=" & Val(Refno) & " and RecIssNo=" & Val(BI) & " and yearcontrol='" & Replace(Trim(YearCtrl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & AccDate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='R'", TranCon)
         If Rs.Read Then
-            PayMode = "CARD"
+            PayMode = "CARD" : Rs.Close()
         Else
             Rs.Close()
             Rs = SKDATA("Select * from Collection S where refno=" & Val(Refno) & " and RecIssNo=" & Val(BI) & " and yearcontrol='" & Replace(Trim(YearCtrl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & AccDate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='Q'", TranCon)
             If Rs.Read Then
-                PayMode = "CHEQUE"
+                PayMode = "CHEQUE" : Rs.Close()
             Else
                 Rs.Close() : PayMode = "CASH"
             End If
@@ -146,9 +146,9 @@ Partial Public Class FrmOutStandingsTransfer
         ' rows negative. Discount nets the Collection rows flagged 'LS'. The printed figure is
         ' their sum, for example 9500 + 500 = 10000.
         Rs = SKDATA("Select sum(case when reciss='R' then amount else -amount end) Amount,(Select sum(case when reciss='R' then amount else -amount end) from Collection where flag='LS' and refno=" & Val(Refno) & " and RecIssNo=" & Val(BI) & " and yearcontrol='" & Replace(Trim(YearCtrl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & AccDate.ToString("dd/MMM/yyyy") & "' ) Discount " & _
-        " from Outstanding S where refno=" & Val(Refno) & " and RecIssNo=" & Val(BI) & " and yearcontrol='" & Replace(Trim(YearCtrl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & AccDate.ToString("dd/MMM/yyyy") & "' ", TranCon)
+        " from Outstanding S where refno=" & Val(Refno) & " and RecIssNo=" & Val(BI) & " and yearcontrol='" & Replace(Trim(YearCtrl), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & AccDate.ToString("dd/MMM/yyyy") & "' having count(*)>0", TranCon)
         If Rs.Read Then
-            ' SUM over no matching rows still returns one row holding NULL; appending "" and
+            ' A SUM over no matching rows holds NULL; appending "" and
             ' applying Val turns those NULLs into 0.
             C2 = Val((Rs("Amount") & "")) + Val((Rs("Discount") & ""))
             CCb = Val(Rs("discount") & "")
@@ -216,6 +216,7 @@ Partial Public Class FrmOutStandingsTransfer
             C2 = ""
             PrintLine(1, BK(0) & BK(1) & BK(2) & BK(3))
         End While
+        Rs.Close()
         C2 = "----------------------------------------------"
         PrintLine(1, C2)
         BK(0) = Microsoft.VisualBasic.LSet("", 5)
@@ -259,6 +260,7 @@ Partial Public Class FrmOutStandingsTransfer
                 PrintLine(1, BK(0) & BK(1) & BK(2) & BK(3))
             End If
         End If
+        Rs.Close()
         PrintLine(1, " ")
         PrintLine(1, " ")
         PrintLine(1, " ")

@@ -98,8 +98,8 @@ Partial Public Class FrmOutStandingsInternalTransfer
         FileOpen(1, SKCurDir & "\SupSales.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
         C2 = Trim(COM)
         ' The name is centred by padding 18 minus half its length. For example, a 10-character
-        ' name gets 13 spaces. A name over 37 characters makes the count negative.
-        PrintLine(1, Space(Format((18 - (Len(Trim(C2)) / 2)), "0")) & Chr(27) & "!" & " " & Trim(C2) & Chr(27) & "!" & Chr(2))
+        ' name gets 13 spaces. A name over 37 characters gets no padding.
+        PrintLine(1, Space(Math.Max(0, CInt(Format((18 - (Len(Trim(C2)) / 2)), "0")))) & Chr(27) & "!" & " " & Trim(C2) & Chr(27) & "!" & Chr(2))
         C2 = IIf(Trim(add1) = "", "", add1 & ", ") & IIf(Trim(add2) = "", "", add2 & ",")
         BK(0) = Microsoft.VisualBasic.LSet(C2, 26)
         If UCase(Trim(compcode)) = "YERCD" Or UCase(Trim(compcode)) = "SRR59" Or UCase(Trim(compcode)) = "SRR60" Or UCase(Trim(compcode)) = "SRR73" Or UCase(Trim(compcode)) = "SRR50" Or UCase(Trim(compcode)) = "SRR75" Or UCase(Trim(compcode)) = "SRR49" Or UCase(Trim(compcode)) = "SRR68" Or UCase(Trim(compcode)) = "HEADS" Or UCase(Trim(compcode)) = "GIRIS" Then
@@ -179,12 +179,12 @@ Partial Public Class FrmOutStandingsInternalTransfer
         ' 'Q', else CASH. Card is tested first, so a receipt with both kinds prints CARD.
         Rs = SKReader("Select * from Collection S where refno=@RefNo and RecIssNo=@No and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate and isnull(Flag,'')='R'", TranCon, "@RefNo", Val(Refno), "@No", Val(BI), "@YearControl", Trim(YearCtrl), "@RDate", AccDate.Date)
         If Rs.Read Then
-            PayMode = "CARD"
+            PayMode = "CARD" : Rs.Close()
         Else
             Rs.Close()
             Rs = SKReader("Select * from Collection S where refno=@RefNo and RecIssNo=@No and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate and isnull(Flag,'')='Q'", TranCon, "@RefNo", Val(Refno), "@No", Val(BI), "@YearControl", Trim(YearCtrl), "@RDate", AccDate.Date)
             If Rs.Read Then
-                PayMode = "CHEQUE"
+                PayMode = "CHEQUE" : Rs.Close()
             Else
                 Rs.Close() : PayMode = "CASH"
             End If
@@ -201,9 +201,9 @@ Partial Public Class FrmOutStandingsInternalTransfer
         ' rows negative. Discount nets the Collection rows flagged 'LS'. The printed figure is
         ' their sum, for example 9500 + 500 = 10000.
         Rs = SKReader("Select sum(case when reciss='R' then amount else -amount end) Amount,(Select sum(case when reciss='R' then amount else -amount end) from Collection where flag='LS' and refno=@RefNo and RecIssNo=@No and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate ) Discount " & _
-        " from Outstanding S where refno=@RefNo and RecIssNo=@No and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate ", TranCon, "@RefNo", Val(Refno), "@No", Val(BI), "@YearControl", Trim(YearCtrl), "@RDate", AccDate.Date)
+        " from Outstanding S where refno=@RefNo and RecIssNo=@No and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate having count(*)>0", TranCon, "@RefNo", Val(Refno), "@No", Val(BI), "@YearControl", Trim(YearCtrl), "@RDate", AccDate.Date)
         If Rs.Read Then
-            ' SUM over no matching rows still returns one row holding NULL; appending "" and
+            ' A SUM over no matching rows holds NULL; appending "" and
             ' applying Val turns those NULLs into 0.
             C2 = Val((Rs("Amount") & "")) + Val((Rs("Discount") & ""))
             CCb = Val(Rs("discount") & "")
@@ -271,6 +271,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
             C2 = ""
             PrintLine(1, BK(0) & BK(1) & BK(2) & BK(3))
         End While
+        Rs.Close()
         C2 = "----------------------------------------------"
         PrintLine(1, C2)
         BK(0) = Microsoft.VisualBasic.LSet("", 5)
@@ -314,6 +315,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
                 PrintLine(1, BK(0) & BK(1) & BK(2) & BK(3))
             End If
         End If
+        Rs.Close()
         PrintLine(1, " ")
         PrintLine(1, " ")
         PrintLine(1, " ")

@@ -346,6 +346,41 @@ Public Class AccountTests
     End Sub
 
     <Fact>
+    Public Sub OutstandingTransferReceiptPrintsForACompanyNameOverThirtySevenCharacters()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        OwingParty(code)
+        Dim discount As Boolean = NeedParam("DISCOUNTCODE", 9)
+        Dim company As String = conset.COM
+        conset.COM = "SRI LAKSHMI NARASIMHA JEWELLERY PALACE PRIVATE LIMITED"
+        Try
+            Dim screen As FrmOutStandingsTransfer = Global.OBVITO.My.MyProject.Forms.FrmOutStandingsTransfer
+            OpenAsMenu(f, screen)
+            Run(screen, "CmdAdd_Click", screen.CmdAdd, EventArgs.Empty)
+            screen.CboColl.Text = "OUTSTANDING"
+            screen.CmbParty.Text = "ZZ PARTY " & code & "`" & code
+            Run(screen, "CmbParty_KeyDown", screen.CmbParty, Enter())
+            screen.Msf.Row = 1
+            Run(screen, "Msf_KeyDown", screen.Msf, Enter())
+            Run(screen, "CboBranchTo_KeyDown", screen.CboBranchTo, New KeyEventArgs(Keys.F1))
+            Pick(screen.CboBranchTo, "`" & code)
+            IO.File.Delete(conset.SKCurDir & "/SupSales.txt")
+            ' Saved, then printed: the receipt is written in full, the long name unpadded.
+            Using New Answers("Yes", "Yes", "OK", "Yes", "No")
+                Run(screen, "CmdSave_Click", screen.CmdSave, EventArgs.Empty)
+            End Using
+            Dim text As String() = IO.File.ReadAllLines(conset.SKCurDir & "/SupSales.txt")
+            Assert.StartsWith(Chr(27) & "! " & conset.COM, text(0))
+            Assert.Contains("Received Rs 1000.00 /-", text)
+            screen.Close()
+        Finally
+            conset.COM = company
+            DropOwingParty(code)
+            DropParam("DISCOUNTCODE", discount)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub OutstandingInternalTransferTurnsTheBillIntoAnAdvance()
         Dim f As MainForm = StartTests.MainWindow()
         Dim code As Integer = Unique()
