@@ -50,6 +50,7 @@ Partial Public Class FrmReOrderLevelJewellers
             DbaseName(2) = "[203.0.113.20].ARJA" & Mid(TRANDB, 6, 4) + ".Dbo."
             DbaseName(0) = "Solrera_Tuty.AIJA" & Mid(TRANDB, 6, 4) + ".Dbo."
         ElseIf LstBranch.CheckedItems.Count <= 0 Then
+            i = 0
         Else
             ' Starting at -1 makes i the last filled slot, which the query loop uses as its upper
             ' bound.
@@ -167,7 +168,7 @@ Partial Public Class FrmReOrderLevelJewellers
             " Set CostCode='.' where isnull(Branch,0)<>0 " & StrBranch, TranCon)
 
             SKCREATE("delete from " & RepTranDB & ".Dbo.SKTAGCHPLUSS" & Trim(Node_ID) & _
-            " where CostCode<>'.' ", TranCon)
+            " where isnull(CostCode,'')<>'.' ", TranCon)
         End If
 
         ' Because this is set to True, TagId is always selected and grouped, and Remarks always
@@ -195,6 +196,7 @@ Partial Public Class FrmReOrderLevelJewellers
         ssql1 = ssql1 & " group by T.TagType,T.SizeCode,T.branch,proname,subproname,t.procode,t.subcode " & IIf(Tagtype = True, ",T.TagId", "")
         SKCLEAR("SKTAGCHPLUSS1" + Trim(Node_ID), RepTranCon)
         SKCREATE(ssql1, TranCon)
+        cn.Close()
 
 
     End Sub
