@@ -42,8 +42,8 @@ Partial Public Class FrmSales
                 ' The combo text keeps its code after a backtick. Mid starts just past it and Val
                 ' reads the leading number, so "RING`12" gives 12. With no backtick InStr returns
                 ' 0, the whole text is parsed, and text without a leading number gives 0.
-                .Items(.Items.Count - 1).SubItems(3).Text = Val(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))
-                .Items(.Items.Count - 1).SubItems(4).Text = Val(Mid(CboSubProName.Text, InStr(Trim(CboSubProName.Text), "`") + 1))
+                .Items(.Items.Count - 1).SubItems(3).Text = Val(Mid(Trim(CboProName.Text), InStr(Trim(CboProName.Text), "`") + 1))
+                .Items(.Items.Count - 1).SubItems(4).Text = Val(Mid(Trim(CboSubProName.Text), InStr(Trim(CboSubProName.Text), "`") + 1))
                 .Items(.Items.Count - 1).SubItems(5).Text = Format(Val(TxtStPcs.Text), "0")
                 .Items(.Items.Count - 1).SubItems(6).Text = Format(Val(TxtStWt.Text), "0.000")
                 .Items(.Items.Count - 1).SubItems(7).Text = Format(Val(TxtStRate.Text), "0.00")
@@ -58,44 +58,44 @@ Partial Public Class FrmSales
                 ' T. The first match replaces the product's own category with GWOUT, SWOUT, PWOUT,
                 ' DWOUT or TWOUT. Any other metal falls through to the product's own category.
                 If Trim(CboTransactionType.Text) = "PURCHASE" Or Trim(CboTransactionType.Text) = "EXCHANGE" Then
-                    Str = "Select * from Product with (nolock) where METAL='G' and Procode=" & Val(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))
+                    Str = "Select * from Product with (nolock) where METAL='G' and Procode=" & Val(Mid(Trim(CboStProcode.Text), InStr(Trim(CboStProcode.Text), "`") + 1))
                     SB = SKDATA(Str, MainCon)
                     If SB.Read Then
                         ' Each scalar subquery yields NULL when that category code has no row, but
                         ' the product row still comes back. That is why Category, Tax1 and PTax
                         ' are checked for DBNull below.
-                        Str = "Select (select top 1 Categorycode From Category with (nolock) where Categorycode='GWOUT') Category,(select top 1 Tax From Category with (nolock) where Categorycode='GWOUT') Tax1,(select top 1 PTax From Category with (nolock) where Categorycode='GWOUT') PTax,P.Metal from Product P where Procode=" & Val(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1)) & " "
+                        Str = "Select (select top 1 Categorycode From Category with (nolock) where Categorycode='GWOUT') Category,(select top 1 Tax From Category with (nolock) where Categorycode='GWOUT') Tax1,(select top 1 PTax From Category with (nolock) where Categorycode='GWOUT') PTax,P.Metal from Product P where Procode=" & Val(Mid(Trim(CboStProcode.Text), InStr(Trim(CboStProcode.Text), "`") + 1)) & " "
                     Else
-                        Str = "Select * from Product with (nolock) where METAL='S' and Procode=" & Val(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))
+                        Str = "Select * from Product with (nolock) where METAL='S' and Procode=" & Val(Mid(Trim(CboStProcode.Text), InStr(Trim(CboStProcode.Text), "`") + 1))
                         SB = SKDATA(Str, MainCon)
                         If SB.Read Then
-                            Str = "Select (select top 1 Categorycode From Category with (nolock) where Categorycode='SWOUT') Category,(select top 1 Tax From Category with (nolock) where Categorycode='SWOUT') Tax1,(select top 1 PTax From Category with (nolock) where Categorycode='SWOUT') PTax,P.Metal from Product P where Procode=" & Val(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1)) & " "
+                            Str = "Select (select top 1 Categorycode From Category with (nolock) where Categorycode='SWOUT') Category,(select top 1 Tax From Category with (nolock) where Categorycode='SWOUT') Tax1,(select top 1 PTax From Category with (nolock) where Categorycode='SWOUT') PTax,P.Metal from Product P where Procode=" & Val(Mid(Trim(CboStProcode.Text), InStr(Trim(CboStProcode.Text), "`") + 1)) & " "
                         Else
-                            Str = "Select * from Product with (nolock) where METAL='P' and Procode=" & Val(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))
+                            Str = "Select * from Product with (nolock) where METAL='P' and Procode=" & Val(Mid(Trim(CboStProcode.Text), InStr(Trim(CboStProcode.Text), "`") + 1))
                             SB = SKDATA(Str, MainCon)
                             If SB.Read Then
-                                Str = "Select (select top 1 Categorycode From Category with (nolock) where Categorycode='PWOUT') Category,(select top 1 Tax From Category with (nolock) where Categorycode='PWOUT') Tax1,(select top 1 PTax From Category with (nolock) where Categorycode='PWOUT') PTax,P.Metal from Product P where Procode=" & Val(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1)) & " "
+                                Str = "Select (select top 1 Categorycode From Category with (nolock) where Categorycode='PWOUT') Category,(select top 1 Tax From Category with (nolock) where Categorycode='PWOUT') Tax1,(select top 1 PTax From Category with (nolock) where Categorycode='PWOUT') PTax,P.Metal from Product P where Procode=" & Val(Mid(Trim(CboStProcode.Text), InStr(Trim(CboStProcode.Text), "`") + 1)) & " "
                             Else
-                                Str = "Select * from Product with (nolock) where METAL='D' and Procode=" & Val(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))
+                                Str = "Select * from Product with (nolock) where METAL='D' and Procode=" & Val(Mid(Trim(CboStProcode.Text), InStr(Trim(CboStProcode.Text), "`") + 1))
                                 SB = SKDATA(Str, MainCon)
                                 If SB.Read Then
-                                    Str = "Select (select top 1 Categorycode From Category with (nolock) where Categorycode='DWOUT') Category,(select top 1 Tax From Category with (nolock) where Categorycode='DWOUT') Tax1,(select top 1 PTax From Category with (nolock) where Categorycode='DWOUT') PTax,P.Metal from Product P where Procode=" & Val(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1)) & " "
+                                    Str = "Select (select top 1 Categorycode From Category with (nolock) where Categorycode='DWOUT') Category,(select top 1 Tax From Category with (nolock) where Categorycode='DWOUT') Tax1,(select top 1 PTax From Category with (nolock) where Categorycode='DWOUT') PTax,P.Metal from Product P where Procode=" & Val(Mid(Trim(CboStProcode.Text), InStr(Trim(CboStProcode.Text), "`") + 1)) & " "
                                 Else
-                                    Str = "Select * from Product with (nolock) where METAL='T' and Procode=" & Val(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))
+                                    Str = "Select * from Product with (nolock) where METAL='T' and Procode=" & Val(Mid(Trim(CboStProcode.Text), InStr(Trim(CboStProcode.Text), "`") + 1))
                                     SB = SKDATA(Str, MainCon)
                                     If SB.Read Then
-                                        Str = "Select (select top 1 Categorycode From Category with (nolock) where Categorycode='TWOUT') Category, (select top 1 Tax From Category with (nolock) where Categorycode='TWOUT') Tax1,(select top 1 PTax From Category with (nolock) where Categorycode='TWOUT') PTax,P.Metal from Product P where Procode=" & Val(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1)) & " "
+                                        Str = "Select (select top 1 Categorycode From Category with (nolock) where Categorycode='TWOUT') Category, (select top 1 Tax From Category with (nolock) where Categorycode='TWOUT') Tax1,(select top 1 PTax From Category with (nolock) where Categorycode='TWOUT') PTax,P.Metal from Product P where Procode=" & Val(Mid(Trim(CboStProcode.Text), InStr(Trim(CboStProcode.Text), "`") + 1)) & " "
                                     Else
                                         ' The inner join returns no row when the product's
                                         ' category has no matching Category record.
-                                        Str = "Select C.Tax Tax1,C.PTax,C.Category,P.Metal from Product P with (nolock) inner join Category C with (nolock) on C.CategoryCode=P.Category where Procode=" & Val(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1)) & " "
+                                        Str = "Select C.Tax Tax1,C.PTax,C.Category,P.Metal from Product P with (nolock) inner join Category C with (nolock) on C.CategoryCode=P.Category where Procode=" & Val(Mid(Trim(CboStProcode.Text), InStr(Trim(CboStProcode.Text), "`") + 1)) & " "
                                     End If
                                 End If
                             End If
                         End If
                     End If
                 Else
-                    Str = "select C.Tax Tax1,C.PTax,* from Product P with (nolock) inner join Category C with (nolock) on C.CategoryCode=P.Category Where procode=" & Val(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))
+                    Str = "select C.Tax Tax1,C.PTax,* from Product P with (nolock) inner join Category C with (nolock) on C.CategoryCode=P.Category Where procode=" & Val(Mid(Trim(CboStProcode.Text), InStr(Trim(CboStProcode.Text), "`") + 1))
                 End If
                 SB = SKDATA(Str, MainCon)
                 If SB.Read Then
@@ -108,16 +108,16 @@ Partial Public Class FrmSales
                 Else
                     ' With no product row, this column takes the number after the backtick in the
                     ' stone sub code instead of a metal letter.
-                    .Items(.Items.Count - 1).SubItems(14).Text = Val(Mid(CboStSubCode.Text, InStr(Trim(CboStSubCode.Text), "`") + 1))
+                    .Items(.Items.Count - 1).SubItems(14).Text = Val(Mid(Trim(CboStSubCode.Text), InStr(Trim(CboStSubCode.Text), "`") + 1))
                 End If
-                If SB.Item("Category") IsNot DBNull.Value Then
+                If SB.HasRows AndAlso SB.Item("Category") IsNot DBNull.Value Then
                     .Items(.Items.Count - 1).SubItems(15).Text = (SB.Item("Category"))
                 End If
                 ' Val gives 0 for empty or non-numeric text, and 0 counts as False. Those cases
                 ' take the untaxed branch, with a tax rate and tax amount of 0.
                 If Val(TxtStTaxs.Text) Then
                     If Trim(CboTransactionType.Text) = "PURCHASE" Or Trim(CboTransactionType.Text) = "EXCHANGE" Then
-                        If SB.Item("PTax") IsNot DBNull.Value Then
+                        If SB.HasRows AndAlso SB.Item("PTax") IsNot DBNull.Value Then
                             .Items(.Items.Count - 1).SubItems(16).Text = (SB.Item("PTax"))
                         End If
                         ' Column 16 keeps the category's purchase tax rate, or stays blank when
@@ -129,7 +129,7 @@ Partial Public Class FrmSales
                         ' with 30.00 tax gives 970.00.
                         .Items(.Items.Count - 1).SubItems(18).Text = Format(Val(.Items(.Items.Count - 1).SubItems(8).Text) - Val(.Items(.Items.Count - 1).SubItems(17).Text), "0.00")
                     Else
-                        If SB.Item("Tax1") IsNot DBNull.Value Then
+                        If SB.HasRows AndAlso SB.Item("Tax1") IsNot DBNull.Value Then
                             .Items(.Items.Count - 1).SubItems(16).Text = (SB.Item("Tax1"))
                         End If
                         STax = CDbl(Format(Val(TxtStTaxs.Text), "0.00"))
@@ -180,9 +180,9 @@ Partial Public Class FrmSales
                 .Items(.Items.Count - 1).SubItems.Add(22).Text = SalesCode
                 .Items(.Items.Count - 1).SubItems.Add(23).Text = STaxCode
                 .Items(.Items.Count - 1).SubItems.Add(24).Text = CounterCode
-                .Items(.Items.Count - 1).SubItems.Add(25).Text = Val(Mid(CboSize.Text, InStr(Trim(CboSize.Text), "`") + 1))
-                .Items(.Items.Count - 1).SubItems.Add(26).Text = Val(Mid(CboStSize.Text, InStr(Trim(CboStSize.Text), "`") + 1))
-                .Items(.Items.Count - 1).SubItems.Add(27).Text = Val(Mid(CboTagType.Text, InStr(Trim(CboTagType.Text), "`") + 1))
+                .Items(.Items.Count - 1).SubItems.Add(25).Text = Val(Mid(Trim(CboSize.Text), InStr(Trim(CboSize.Text), "`") + 1))
+                .Items(.Items.Count - 1).SubItems.Add(26).Text = Val(Mid(Trim(CboStSize.Text), InStr(Trim(CboStSize.Text), "`") + 1))
+                .Items(.Items.Count - 1).SubItems.Add(27).Text = Val(Mid(Trim(CboTagType.Text), InStr(Trim(CboTagType.Text), "`") + 1))
                 .Items(.Items.Count - 1).SubItems.Add(28).Text = 0
                 .Items(.Items.Count - 1).SubItems.Add(29).Text = Trim(MsfSA.Item(MsfSA.Row, 58) & "")
                 .Items(.Items.Count - 1).SubItems.Add(30).Text = ""

@@ -293,4 +293,27 @@ Public Class SalesTests
             End Using
         End Try
     End Sub
+
+    <Fact>
+    Public Sub StoneLineOfAStoneWithoutACategoryIsAddedToTheBill()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim tag As String = Stock(n)
+        ' A stone product whose category has no Category record.
+        Exec(Main, "insert into Product (Procode,Active,Metal,ProName) values (@n,'Y','T',@s)", P("@n", n + 300000), P("@s", "STONE" & n))
+        Dim s As FrmSales = Bill(f)
+        Try
+            Line(s, tag)
+            Dim before As Integer = s.LstSt.Items.Count
+            s.CboStProcode.Text = "STONE" & n & "`" & (n + 300000)
+            s.TxtStPcs.Text = "2" : s.TxtStWt.Text = "0.5" : s.CboPCW.Text = "GRAM" : s.TxtStAmtWOTax.Text = "300"
+            Run(s, "TxtStAmt_KeyDown", s.TxtStAmt, Enter())
+            Assert.Equal(before + 1, s.LstSt.Items.Count)
+            Assert.Equal("300.00", s.LstSt.Items(before).SubItems(18).Text)
+        Finally
+            Using New Answers("Yes")
+                s.Close()
+            End Using
+        End Try
+    End Sub
 End Class
