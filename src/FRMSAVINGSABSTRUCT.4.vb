@@ -326,14 +326,14 @@ Partial Public Class frmSavingsAbstruct
                 ' With CheckBox1, each branch and scheme gets three kinds of row. Sno 0 is a
                 ' name-only header with all counts Null. Sno 1 rows repeat the counts for each
                 ' distinct Amount, showing the amount in the name column. Sno 2 is the scheme
-                ' total. Ordering by SchemeCode, then Sno, keeps header, amount rows and total in
-                ' that order.
+                ' total. Ordering by Branch, then SchemeCode, then Sno, keeps each branch together
+                ' and header, amount rows and total in that order.
                 opSavCode = "select 0 Sno,Branch,(Select top 1 Branch from " & MAINDB & ".Dbo.Branch where BranchCode=M.Branch) BranchName,(SELECT SCHEMENAME FROM " & MAINDB & ".Dbo.SCHEME WHERE SCHEMECODE=M.SCHEMECODE) SchemeName,Null Opening,Null Sh_Book,Null Ag_Book,Null Closing,Null Running,SchemeCode from  " & RepTranDB & ".Dbo.SKSavMastAB" & Node_ID & " M group by Branch,SCHEMECODE "
                 ' sum(case ... then 1 end) counts the accounts in a bucket and gives Null rather
                 ' than 0 when there are none, which shows as a blank cell.
                 opSavCode = opSavCode & " union all select 2 Sno,Branch,(Select top 1 Branch from " & MAINDB & ".Dbo.Branch where BranchCode=M.Branch) BranchName,'Total' SchemeName,sum(case when isnull(Details,'')='OPENING' then 1 end) Opening,sum(case when isnull(Details,'')='SH_BOOKING' then 1 end) Sh_Book,sum(case when isnull(Details,'')='AG_BOOKING' then 1 end) Ag_Book,sum(case when isnull(Details,'')='CLOSING' then 1 end) Closing,sum(case when isnull(Details,'')='RUNNING' then 1 end) Running,SchemeCode from  " & RepTranDB & ".Dbo.SKSavMastAB" & Node_ID & " M group by Branch,SCHEMECODE "
                 opSavCode = opSavCode & " union all select 1 Sno,Branch,(Select top 1 Branch from " & MAINDB & ".Dbo.Branch where BranchCode=M.Branch) BranchName,cast(Amount as varchar(50)) SchemeName,sum(case when isnull(Details,'')='OPENING' then 1 end) Opening,sum(case when isnull(Details,'')='SH_BOOKING' then 1 end) Sh_Book,sum(case when isnull(Details,'')='AG_BOOKING' then 1 end) Ag_Book,sum(case when isnull(Details,'')='CLOSING' then 1 end) Closing,sum(case when isnull(Details,'')='RUNNING' then 1 end) Running,SchemeCode from  " & RepTranDB & ".Dbo.SKSavMastAB" & Node_ID & " M group by Branch,Amount,SCHEMECODE"
-                opSavCode = opSavCode & " ORDER BY SCHEMECODE,Sno "
+                opSavCode = opSavCode & " ORDER BY Branch,SCHEMECODE,Sno "
             Else
                 ' Without CheckBox1 there is one row per branch and scheme, tagged Sno 3. Ordering
                 ' by branch makes the branch break below fire once per branch.
@@ -672,14 +672,15 @@ Partial Public Class frmSavingsAbstruct
                     .Row = .Rows.Count - 1
                     .Item(.Row, 0) = Trim(DtSav!BranchName)
                     Col = Val(DtSav!Branch & "")
+                    CurDate = ""
                     For C As Integer = 0 To .Cols.Count - 1
                         .SetCellStyle(.Row, C, PStyle)
                     Next
                 End If
 
                 ' CurDate holds the scheme code of the current grid row here, not a date. A new
-                ' grid row starts only when the scheme code changes, and a DBNull code counts as
-                ' an empty string.
+                ' grid row starts when the scheme code changes or a new branch begins, and a
+                ' DBNull code counts as an empty string.
                 If Not DtSav!SchemeCode Is DBNull.Value Then opSavCode = DtSav!SchemeCode
                 If Trim(CurDate) <> Trim(opSavCode) Then
                     CurDate = opSavCode
@@ -1378,8 +1379,8 @@ Partial Public Class frmSavingsAbstruct
                 R = 0
                 CurDate = ""
                 opSavCode = ""
-                ' cmpSav holds the account number of the last grid row opened. As long as no SavNo
-                ' equals this start value, the first result opens a new row.
+                ' cmpSav holds the account number and date of the last grid row opened. As long as
+                ' no key equals this start value, the first result opens a new row.
                 Dim cmpSav As String = "xxxxxxxxxxxxxxxxxx"
                 Do While DtSav.Read
                     opSavCode = ""
@@ -1417,14 +1418,15 @@ Partial Public Class frmSavingsAbstruct
                         Next
                     End If
                     ''Amt Details Start
-                    If UCase(Trim(cmpSav)) <> UCase(Trim(DtSav!SavNo & "")) Then
-                        ' Consecutive results for the same account share one grid row, so its
+                    If UCase(Trim(cmpSav)) <> UCase(Trim(DtSav!SavNo & "")) & "|" & Format(DtSav!RecDate, "dd/MMM/yyyy") Then
+                        ' Consecutive results for the same account on the same date share one
+                        ' grid row, so its
                         ' prize, bonus and close amount line up in columns 3 to 5. Example: a
                         ' close of 10000 and a bonus of 500 for one account on one date make a
                         ' single line.
                         .Rows.Count = .Rows.Count + 1
                         .Row = .Rows.Count - 1
-                        cmpSav = UCase(Trim(DtSav!SavNo & ""))
+                        cmpSav = UCase(Trim(DtSav!SavNo & "")) & "|" & Format(DtSav!RecDate, "dd/MMM/yyyy")
                     End If
                     opSavCode = ""
                     ' Columns 0 to 2 and 6 to 9 are overwritten by each merged result, so on a

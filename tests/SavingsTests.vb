@@ -217,6 +217,44 @@ Public Class SavingsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub AmountWiseAbstractHeadsEachBranchOnceWithItsOwnRows()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 9, 15), 1000D, 1)
+        ' The same scheme booked at a second branch too.
+        Dim other As Integer = acc.Scheme
+        Exec(conset.MAINDB, "insert into Branch (BranchCode,Branch,compcode,active) values (@b,@n,'DDDDD','Y')", P("@b", other), P("@n", "ZZ BRANCH " & other))
+        Exec(conset.TRANDB, "insert into SavMaster (SavNo,SchemeCode,Cuscode,branch,Jdate,Amount,AgentCode,de,closed) values (@v,@s,@c,@b,'2026-09-16',1000,0,'N','N')", P("@v", acc.SavNo & "B"), P("@s", acc.Scheme), P("@c", acc.CusCode), P("@b", other))
+        f.Picture1.Visible = False
+        f.VISIBLES()
+        conset.HeadOffice = True
+        Dim screen As frmSavingsAbstruct = Global.OBVITO.My.MyProject.Forms.frmSavingsAbstruct
+        screen.Show()
+        Try
+            Check(screen.CboScheme, acc.Scheme)
+            Check(screen.CboBranch, 1)
+            screen.DtpFrDate.Value = New Date(2026, 9, 1)
+            screen.DtpToDate.Value = New Date(2026, 9, 30)
+            screen.ChkAbstruct.Checked = True
+            screen.CheckBox1.Checked = True
+            TaggingTests.Answering(Function(t) DialogResult.No, Sub() screen.CmdOk.PerformClick())
+            Dim g As C1.Win.C1FlexGrid.C1FlexGrid = screen.MsfReport
+            Dim heads As Integer = 0
+            For r As Integer = 0 To g.Rows.Count - 1
+                If Trim(g.Item(r, 0) & "") = "ZZ BRANCH " & other Then heads += 1
+            Next
+            Assert.Equal(1, heads)
+            ' Under its heading: the scheme, its amount and its total of one booking.
+            Dim row As Integer = FindRow(g, 0, "ZZ BRANCH " & other)
+            Assert.Equal({acc.SchemeName, "1000", "Total"}, {Trim(g.Item(row + 1, 0) & ""), Val(g.Item(row + 2, 0) & "").ToString(), Trim(g.Item(row + 3, 0) & "")})
+            Assert.Equal("1", Trim(g.Item(row + 3, 2) & ""))
+        Finally
+            screen.Close()
+            conset.HeadOffice = False
+            Exec(conset.MAINDB, "delete from Branch where BranchCode=@b", P("@b", other))
+        End Try
+    End Sub
+
     ' ---- Savings gift issue (MnuGiftIssueNew) ----
 
     Private Shared Function OpenGiftIssue(ByVal f As MainForm) As FrmGiftIssueT
