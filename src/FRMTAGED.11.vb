@@ -31,6 +31,7 @@ Partial Public Class frmTaged
         Dim TamltagDate As String = ""
         TCon.ConnectionString = conset.TranStr
         TCon.Open()
+        Try
         Dim bk As Integer = 0
         bk = 0
         Dim strint() As String = New String(100) {}
@@ -40,6 +41,7 @@ Partial Public Class frmTaged
             bk = 1
         End If
         TamltagDate = ""
+        Dim ProFilter As String = ""
         ' Metal is always set here, so every Trim(Metal) check below is true and each branch keeps
         ' only products of these metals.
         Metal = "'G','D','C','M','O','P','T'"
@@ -63,9 +65,10 @@ Partial Public Class frmTaged
                 ' Procode=12. With no backtick, InStr gives 0 and Mid returns the whole text; text
                 ' without leading digits then gives Val 0, and no product filter is added.
                 If Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) > 0 Then
-                    TamltagDate = TamltagDate & " and t.Procode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
+                    ProFilter = " and t.Procode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
                 End If
             End If
+            TamltagDate = TamltagDate & ProFilter
             TamltagDate = TamltagDate & " union all Select T.Maker,T.WasPer,T.WasGm,T.MCGm,T.MCFix,RDate,De,TagId,Pieces,GrsWeight,NetWeight,LessWeight,RateId,OpenCloseSet,0 StnWtCt,0 DiaWtCt,0 StnWtGm,0 DiaWtGm,0 StonePcs,0 DiamondPcs,0 StoneAmt,0 DiamondAmt,OrderRepairNo,0 StnWt,0 DiaWt,IDate,LotNo,0 Rno,Procode,SubCode,TagType,SizeCode,Branch,PictPath from " & strint(i) & "NonTaged T with (nolock) where Rdate Between '" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y' "
             ' Untagged rows, and the untagged stones below, also drop backed-up rows and keep only
             ' receipts (RecIss 'R').
@@ -74,6 +77,7 @@ Partial Public Class frmTaged
             If Trim(Metal) <> "" Then
                 TamltagDate = TamltagDate & " and t.Procode in(select Procode from " & conset.MAINDB & ".Dbo.Product with (nolock) where Metal in(" & Metal & "))"
             End If
+            TamltagDate = TamltagDate & ProFilter
             ' Stone rows carry zero pieces and zero metal weights. Once they are grouped by tag in
             ' the report query, they add only stone figures and never double the metal weight.
             ' DiaStone 'T' feeds the stone columns and 'D' feeds the diamond columns.
@@ -81,6 +85,7 @@ Partial Public Class frmTaged
             If Trim(Metal) <> "" Then
                 TamltagDate = TamltagDate & " and t.Procode in(select Procode from " & conset.MAINDB & ".Dbo.Product with (nolock) where Metal in(" & Metal & "))"
             End If
+            TamltagDate = TamltagDate & ProFilter
             ' The group by matches the non-aggregated columns of this SELECT, so there is one
             ' summed stone line per tag and lot.
             TamltagDate = TamltagDate & " group by T.Maker,RDate,De,TagId,OpenCloseSet,OrderRepairNo,IDate,LotNo,ProCode,SubCode,TagType,SizeCode,Branch,PictPath"
@@ -88,6 +93,7 @@ Partial Public Class frmTaged
             If Trim(Metal) <> "" Then
                 TamltagDate = TamltagDate & " and t.Procode in(select Procode from " & conset.MAINDB & ".Dbo.Product with (nolock) where Metal in(" & Metal & "))"
             End If
+            TamltagDate = TamltagDate & ProFilter
             TamltagDate = TamltagDate & " group by T.Maker,RDate,De,TagId,OpenCloseSet,OrderRepairNo,IDate,LotNo,ProCode,SubCode,TagType,SizeCode,Branch,PictPath"
             TamltagDate = TamltagDate & " union all Select T.Maker,Null WasPer,Null WasGm,Null MCGm,Null MCFix,RDate,De,TagId,0 Pieces,0 GrsWeight,0 NetWeight,0 LessWeight,0 RateId,OpenCloseSet,sum(isnull(DiaStnWtCt,0)) StnWtCt,0 DiaWtCt,sum(isnull(DiaStnWtGm,0)) StnWtGm,0 DiaWtGm,sum(isnull(Pieces,0)) StonePcs,0 DiamondPcs,sum(isnull(Amount,0)) StoneAmt,0 DiamondAmt,OrderRepairNo,sum(isnull(DiaStnWt,0)) StnWt,0 DiaWt,IDate,LotNo,0 Rno,Procode,SubCode,TagType,SizeCode,Branch,PictPath from " & strint(i) & "NonTagStone T with (nolock) where isnull(DiaStone,'')='T' and  Rdate Between '" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y'  "
             TamltagDate = TamltagDate & " AND ISNULL(T.BckUp,'')<>'Y' "
@@ -95,6 +101,7 @@ Partial Public Class frmTaged
             If Trim(Metal) <> "" Then
                 TamltagDate = TamltagDate & " and t.Procode in(select Procode from " & conset.MAINDB & ".Dbo.Product with (nolock) where Metal in(" & Metal & "))"
             End If
+            TamltagDate = TamltagDate & ProFilter
             TamltagDate = TamltagDate & " group by T.Maker,RDate,De,TagId,OpenCloseSet,OrderRepairNo,IDate,LotNo,ProCode,SubCode,TagType,SizeCode,Branch,PictPath"
             TamltagDate = TamltagDate & " union all Select T.Maker,Null WasPer,Null WasGm,Null MCGm,Null MCFix,RDate,De,TagId,0 Pieces,0 GrsWeight,0 NetWeight,0 LessWeight,0 RateId,OpenCloseSet,0 StnWtCt,sum(isnull(DiaStnWtCt,0)) DiaWtCt,0 StnWtGm,sum(isnull(DiaStnWtGm,0)) DiaWtGm,0 StonePcs,sum(isnull(Pieces,0)) DiamondPcs,0 StoneAmt,sum(isnull(Amount,0)) DiamondAmt,OrderRepairNo,0 StnWt,sum(isnull(DiaStnWt,0)) DiaWt,IDate,LotNo,0 Rno,Procode,SubCode,TagType,SizeCode,Branch,PictPath from " & strint(i) & "NonTagStone T with (nolock) where isnull(DiaStone,'')='D' and  Rdate Between '" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y'  "
             TamltagDate = TamltagDate & " AND ISNULL(T.BckUp,'')<>'Y' "
@@ -102,6 +109,7 @@ Partial Public Class frmTaged
             If Trim(Metal) <> "" Then
                 TamltagDate = TamltagDate & " and t.Procode in(select Procode from " & conset.MAINDB & ".Dbo.Product with (nolock) where Metal in(" & Metal & "))"
             End If
+            TamltagDate = TamltagDate & ProFilter
             TamltagDate = TamltagDate & " group by T.Maker,RDate,De,TagId,OpenCloseSet,OrderRepairNo,IDate,LotNo,ProCode,SubCode,TagType,SizeCode,Branch,PictPath"
         Next
 
@@ -156,5 +164,8 @@ Partial Public Class frmTaged
         Msf.Refresh()
         Msf.Focus()
         DataFind = True
+        Finally
+            TCon.Close()
+        End Try
     End Sub
 End Class

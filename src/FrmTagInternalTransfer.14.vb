@@ -44,6 +44,8 @@ Partial Public Class FrmTagInternalTransfer
         SSQL = ""
         EsCon.ConnectionString = conset.TranStr
         EsCon.Open()
+        Try
+        Dim ProFilter As String = ""
         LoopCount = 0
         Dim ItemName(100) As String
         LoopCount = 0
@@ -73,8 +75,9 @@ Partial Public Class FrmTagInternalTransfer
                 ' The product code is the text after the backtick in the combo text, so "RING`12"
                 ' filters on Procode 12. With no backtick InStr gives 0 and the whole text is
                 ' read; a value of 0 adds no filter.
-                If Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) > 0 Then SSQL = SSQL & " and t.Procode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
+                If Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) > 0 Then ProFilter = " and t.Procode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
             End If
+            SSQL = SSQL & ProFilter
             SSQL = SSQL & " union all Select T.Maker,T.WasPer,T.WasGm,T.MCGm,T.MCFix,RDate,De,TagId,Pieces" & _
                           ",GrsWeight,NetWeight,LessWeight,RateId,OpenCloseSet,0 StnWtCt" & _
                           ",0 DiaWtCt,0 StnWtGm,0 DiaWtGm,0 StonePcs,0 DiamondPcs,0 StoneAmt,0 DiamondAmt" & _
@@ -86,6 +89,7 @@ Partial Public Class FrmTagInternalTransfer
             SSQL = SSQL & " AND ISNULL(T.BckUp,'')<>'Y' "
             SSQL = SSQL & "  and RecIss='R' "
             If Trim(esmeltype) <> "" Then SSQL = SSQL & " and t.Procode in(select Procode from " & conset.MAINDB & ".Dbo.Product where Metal in(" & esmeltype & "))"
+            SSQL = SSQL & ProFilter
             ' Stone rows with DiaStone 'T' fill only the stone columns, summed per tag. Pieces,
             ' weights and rate are zero so the metal figures are not counted twice when rows are
             ' merged per tag below.
@@ -96,6 +100,7 @@ Partial Public Class FrmTagInternalTransfer
                           ",TagType,SizeCode,Branch,PictPath" & _
                           " from " & ItemName(hh) & "TagStone T where isnull(DiaStone,'')='T' and Rdate Between '" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y' "
             If Trim(esmeltype) <> "" Then SSQL = SSQL & " and t.Procode in(select Procode from " & conset.MAINDB & ".Dbo.Product where Metal in(" & esmeltype & "))"
+            SSQL = SSQL & ProFilter
             SSQL = SSQL & " group by T.Maker,RDate,De,TagId,OpenCloseSet,OrderRepairNo,IDate,LotNo,ProCode,SubCode,TagType,SizeCode,Branch,PictPath"
             ' Same as the stone branch, but rows with DiaStone 'D' fill only the diamond columns.
             SSQL = SSQL & " union all Select T.Maker,Null WasPer,Null WasGm,Null MCGm,Null MCFix,RDate,De,TagId,0 Pieces" & _
@@ -105,6 +110,7 @@ Partial Public Class FrmTagInternalTransfer
                           ",TagType,SizeCode,Branch,PictPath" & _
                           " from " & ItemName(hh) & "TagStone T where isnull(DiaStone,'')='D' and  Rdate Between '" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y' "
             If Trim(esmeltype) <> "" Then SSQL = SSQL & " and t.Procode in(select Procode from " & conset.MAINDB & ".Dbo.Product where Metal in(" & esmeltype & "))"
+            SSQL = SSQL & ProFilter
             SSQL = SSQL & " group by T.Maker,RDate,De,TagId,OpenCloseSet,OrderRepairNo,IDate,LotNo,ProCode,SubCode,TagType,SizeCode,Branch,PictPath"
             SSQL = SSQL & " union all Select T.Maker,Null WasPer,Null WasGm,Null MCGm,Null MCFix,RDate,De,TagId,0 Pieces" & _
                           ",0 GrsWeight,0 NetWeight,0 LessWeight,0 RateId,OpenCloseSet,sum(isnull(DiaStnWtCt,0)) StnWtCt" & _
@@ -115,6 +121,7 @@ Partial Public Class FrmTagInternalTransfer
             SSQL = SSQL & " AND ISNULL(T.BckUp,'')<>'Y' "
             SSQL = SSQL & "   and RecIss='R' "
             If Trim(esmeltype) <> "" Then SSQL = SSQL & " and t.Procode in(select Procode from " & conset.MAINDB & ".Dbo.Product where Metal in(" & esmeltype & "))"
+            SSQL = SSQL & ProFilter
             SSQL = SSQL & " group by T.Maker,RDate,De,TagId,OpenCloseSet,OrderRepairNo,IDate,LotNo,ProCode,SubCode,TagType,SizeCode,Branch,PictPath"
             SSQL = SSQL & " union all Select T.Maker,Null WasPer,Null WasGm,Null MCGm,Null MCFix,RDate,De,TagId,0 Pieces" & _
                           ",0 GrsWeight,0 NetWeight,0 LessWeight,0 RateId,OpenCloseSet,0 StnWtCt" & _
@@ -125,6 +132,7 @@ Partial Public Class FrmTagInternalTransfer
             SSQL = SSQL & " AND ISNULL(T.BckUp,'')<>'Y' "
             SSQL = SSQL & "  and RecIss='R' "
             If Trim(esmeltype) <> "" Then SSQL = SSQL & " and t.Procode in(select Procode from " & conset.MAINDB & ".Dbo.Product where Metal in(" & esmeltype & "))"
+            SSQL = SSQL & ProFilter
             SSQL = SSQL & " group by T.Maker,RDate,De,TagId,OpenCloseSet,OrderRepairNo,IDate,LotNo,ProCode,SubCode,TagType,SizeCode,Branch,PictPath"
         Next
         ' This must run before SKCREATE, because SELECT ... INTO fails when the target table
@@ -196,6 +204,9 @@ Partial Public Class FrmTagInternalTransfer
         End With
         ' This is reached only after the grid has been filled.
         DataFind = True
+        Finally
+            EsCon.Close()
+        End Try
     End Sub
 
 End Class

@@ -27,6 +27,8 @@ Partial Public Class frmTagSplit
         Dim PlusQry As String = ""
         CN.ConnectionString = (conset.TranStr)
         CN.Open()
+        Try
+        Dim ProFilter As String = ""
         Dim Qry, Metal As String
         Dim xCnt As Integer = 0
         Dim Chitser(100) As String
@@ -54,37 +56,43 @@ Partial Public Class frmTagSplit
             If Trim(CboProName.Text) <> "" Then
                 ' The product code is read after the backtick, so "RING `12" filters on 12. With
                 ' no backtick, InStr gives 0 and the whole text goes to Val. A zero or non-numeric
-                ' result adds no filter. This filter is attached only to the Taged branch.
-                If Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) > 0 Then PlusQry = PlusQry & " and t.Procode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
+                ' result adds no filter. Every branch below takes the same filter.
+                If Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) > 0 Then ProFilter = " and t.Procode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
             End If
+            PlusQry = PlusQry & ProFilter
             PlusQry = PlusQry & " union all Select T.Maker,T.WasPer,T.WasGm,T.MCGm,T.MCFix,RDate,De,TagId,Pieces,GrsWeight,NetWeight,LessWeight,RateId,OpenCloseSet,0 StnWtCt,0 DiaWtCt,0 StnWtGm,0 DiaWtGm,0 StonePcs,0 DiamondPcs,0 StoneAmt,0 DiamondAmt,OrderRepairNo,0 StnWt,0 DiaWt,IDate,LotNo,0 Rno,Procode,SubCode,TagType,SizeCode,Branch,PictPath from " & Chitser(Cnti) & "NonTaged T where Rdate Between '" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y' "
             ' BckUp and RecIss='R' apply only to the NonTaged branch, because they follow its
             ' WHERE.
             PlusQry = PlusQry & " AND ISNULL(T.BckUp,'')<>'Y' "
             PlusQry = PlusQry & "  and RecIss='R' "
             If Trim(Metal) <> "" Then PlusQry = PlusQry & " and t.Procode in(select Procode from " & conset.MAINDB & ".Dbo.Product where Metal in(" & Metal & "))"
+            PlusQry = PlusQry & ProFilter
             ' Stones ('T') and diamonds ('D') fill separate columns and leave the other's columns
             ' zero. GROUP BY collapses each tag's stone rows to one row that the report later
             ' merges with the tag row.
             PlusQry = PlusQry & " union all Select T.Maker,Null WasPer,Null WasGm,Null MCGm,Null MCFix,RDate,De,TagId,0 Pieces,0 GrsWeight,0 NetWeight,0 LessWeight,0 RateId,OpenCloseSet,sum(isnull(DiaStnWtCt,0)) StnWtCt,0 DiaWtCt,sum(isnull(DiaStnWtGm,0)) StnWtGm,0 DiaWtGm,sum(isnull(Pieces,0)) StonePcs,0 DiamondPcs,sum(isnull(Amount,0)) StoneAmt,0 DiamondAmt,OrderRepairNo,sum(isnull(DiaStnWt,0)) StnWt,0 DiaWt,IDate,LotNo,0 Rno,Procode,SubCode,TagType,SizeCode,Branch,PictPath from " & Chitser(Cnti) & "TagStone T where isnull(DiaStone,'')='T' and Rdate Between '" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y' "
             If Trim(Metal) <> "" Then PlusQry = PlusQry & " and t.Procode in(select Procode from " & conset.MAINDB & ".Dbo.Product where Metal in(" & Metal & "))"
+            PlusQry = PlusQry & ProFilter
             ' Every non-aggregated column in the SELECT must appear here.
             PlusQry = PlusQry & " group by T.Maker,RDate,De,TagId,OpenCloseSet,OrderRepairNo,IDate,LotNo,ProCode,SubCode,TagType,SizeCode,Branch,PictPath"
 
             PlusQry = PlusQry & " union all Select T.Maker,Null WasPer,Null WasGm,Null MCGm,Null MCFix,RDate,De,TagId,0 Pieces,0 GrsWeight,0 NetWeight,0 LessWeight,0 RateId,OpenCloseSet,0 StnWtCt,sum(isnull(DiaStnWtCt,0)) DiaWtCt,0 StnWtGm,sum(isnull(DiaStnWtGm,0)) DiaWtGm,0 StonePcs,sum(isnull(Pieces,0)) DiamondPcs,0 StoneAmt,sum(isnull(Amount,0)) DiamondAmt,OrderRepairNo,0 StnWt,sum(isnull(DiaStnWt,0)) DiaWt,IDate,LotNo,0 Rno,Procode,SubCode,TagType,SizeCode,Branch,PictPath from " & Chitser(Cnti) & "TagStone T where isnull(DiaStone,'')='D' and  Rdate Between '" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y' "
             If Trim(Metal) <> "" Then PlusQry = PlusQry & " and t.Procode in(select Procode from " & conset.MAINDB & ".Dbo.Product where Metal in(" & Metal & "))"
+            PlusQry = PlusQry & ProFilter
             PlusQry = PlusQry & " group by T.Maker,RDate,De,TagId,OpenCloseSet,OrderRepairNo,IDate,LotNo,ProCode,SubCode,TagType,SizeCode,Branch,PictPath"
 
             PlusQry = PlusQry & " union all Select T.Maker,Null WasPer,Null WasGm,Null MCGm,Null MCFix,RDate,De,TagId,0 Pieces,0 GrsWeight,0 NetWeight,0 LessWeight,0 RateId,OpenCloseSet,sum(isnull(DiaStnWtCt,0)) StnWtCt,0 DiaWtCt,sum(isnull(DiaStnWtGm,0)) StnWtGm,0 DiaWtGm,sum(isnull(Pieces,0)) StonePcs,0 DiamondPcs,sum(isnull(Amount,0)) StoneAmt,0 DiamondAmt,OrderRepairNo,sum(isnull(DiaStnWt,0)) StnWt,0 DiaWt,IDate,LotNo,0 Rno,Procode,SubCode,TagType,SizeCode,Branch,PictPath from " & Chitser(Cnti) & "NonTagStone T where isnull(DiaStone,'')='T' and  Rdate Between '" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y'  "
             PlusQry = PlusQry & " AND ISNULL(T.BckUp,'')<>'Y' "
             PlusQry = PlusQry & "   and RecIss='R' "
             If Trim(Metal) <> "" Then PlusQry = PlusQry & " and t.Procode in(select Procode from " & conset.MAINDB & ".Dbo.Product where Metal in(" & Metal & "))"
+            PlusQry = PlusQry & ProFilter
             PlusQry = PlusQry & " group by T.Maker,RDate,De,TagId,OpenCloseSet,OrderRepairNo,IDate,LotNo,ProCode,SubCode,TagType,SizeCode,Branch,PictPath"
 
             PlusQry = PlusQry & " union all Select T.Maker,Null WasPer,Null WasGm,Null MCGm,Null MCFix,RDate,De,TagId,0 Pieces,0 GrsWeight,0 NetWeight,0 LessWeight,0 RateId,OpenCloseSet,0 StnWtCt,sum(isnull(DiaStnWtCt,0)) DiaWtCt,0 StnWtGm,sum(isnull(DiaStnWtGm,0)) DiaWtGm,0 StonePcs,sum(isnull(Pieces,0)) DiamondPcs,0 StoneAmt,sum(isnull(Amount,0)) DiamondAmt,OrderRepairNo,0 StnWt,sum(isnull(DiaStnWt,0)) DiaWt,IDate,LotNo,0 Rno,Procode,SubCode,TagType,SizeCode,Branch,PictPath from " & Chitser(Cnti) & "NonTagStone T where isnull(DiaStone,'')='D' and  Rdate Between '" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y'  "
             PlusQry = PlusQry & " AND ISNULL(T.BckUp,'')<>'Y' "
             PlusQry = PlusQry & "  and RecIss='R' "
             If Trim(Metal) <> "" Then PlusQry = PlusQry & " and t.Procode in(select Procode from " & conset.MAINDB & ".Dbo.Product where Metal in(" & Metal & "))"
+            PlusQry = PlusQry & ProFilter
             PlusQry = PlusQry & " group by T.Maker,RDate,De,TagId,OpenCloseSet,OrderRepairNo,IDate,LotNo,ProCode,SubCode,TagType,SizeCode,Branch,PictPath"
         Next
         ' SELECT INTO fails if its target exists, so the per-node table is cleared before PlusQry
@@ -145,6 +153,9 @@ Partial Public Class frmTagSplit
         End With
         ' DataFind is set only when the grid has been filled by this method.
         DataFind = True
+        Finally
+            CN.Close()
+        End Try
     End Sub
 
 End Class
