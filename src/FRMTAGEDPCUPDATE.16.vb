@@ -59,6 +59,7 @@ Partial Public Class frmTagedPCUpDate
         Dim TransDB() As String
         MyCon.ConnectionString = conSet.TranStr
         MyCon.Open()
+        Try
 
         Dim VarMetal As String
         j = 0
@@ -114,6 +115,9 @@ Partial Public Class frmTagedPCUpDate
             ' Untagged rows count only as receipts (RecIss 'R') that are not marked as backed up.
             StrQry = StrQry & " AND ISNULL(T.BckUp,'')<>'Y' "
             StrQry = StrQry & "  and RecIss='R' "
+            If Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) > 0 Then
+                StrQry = StrQry & " and t.Procode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
+            End If
 
             If Trim(VarMetal) <> "" Then
                 StrQry = StrQry & " and t.Procode in(select Procode from " & conSet.MainDB & ".Dbo.Product where Metal in(" & VarMetal & "))"
@@ -128,6 +132,10 @@ Partial Public Class frmTagedPCUpDate
                 StrQry = StrQry & " and t.Procode in(select Procode from " & conSet.MainDB & ".Dbo.Product where Metal in(" & VarMetal & "))"
             End If
 
+            If Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) > 0 Then
+                StrQry = StrQry & " and t.Procode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
+            End If
+
             StrQry = StrQry & " group by T.Maker,RDate,De,TagId,OpenCloseSet,OrderRepairNo,IDate,LotNo,ProCode,SubCode,TagType,SizeCode,Branch,PictPath"
 
             ' Diamond lines (DiaStone 'D') go into the Dia columns, mirroring the stone branch
@@ -138,11 +146,18 @@ Partial Public Class frmTagedPCUpDate
                 StrQry = StrQry & " and t.Procode in(select Procode from " & conSet.MainDB & ".Dbo.Product where Metal in(" & VarMetal & "))"
             End If
 
+            If Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) > 0 Then
+                StrQry = StrQry & " and t.Procode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
+            End If
+
             StrQry = StrQry & " group by T.Maker,RDate,De,TagId,OpenCloseSet,OrderRepairNo,IDate,LotNo,ProCode,SubCode,TagType,SizeCode,Branch,PictPath"
 
             StrQry = StrQry & " union all Select T.Maker,Null WasPer,Null WasGm,Null MCGm,Null MCFix,RDate,De,TagId,0 Pieces,0 GrsWeight,0 NetWeight,0 LessWeight,0 RateId,OpenCloseSet,sum(isnull(DiaStnWtCt,0)) StnWtCt,0 DiaWtCt,sum(isnull(DiaStnWtGm,0)) StnWtGm,0 DiaWtGm,sum(isnull(Pieces,0)) StonePcs,0 DiamondPcs,sum(isnull(Amount,0)) StoneAmt,0 DiamondAmt,OrderRepairNo,sum(isnull(DiaStnWt,0)) StnWt,0 DiaWt,IDate,LotNo,0 Rno,Procode,SubCode,TagType,SizeCode,Branch,PictPath from " + TransDB(i) + "NonTagStonePC T where isnull(DiaStone,'')='T' and  Rdate Between '" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y'  "
             StrQry = StrQry & " AND ISNULL(T.BckUp,'')<>'Y' "
             StrQry = StrQry & "   and RecIss='R' "
+            If Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) > 0 Then
+                StrQry = StrQry & " and t.Procode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
+            End If
 
 
             If Trim(VarMetal) <> "" Then
@@ -157,6 +172,10 @@ Partial Public Class frmTagedPCUpDate
 
             If Trim(VarMetal) <> "" Then
                 StrQry = StrQry & " and t.Procode in(select Procode from " & conSet.MainDB & ".Dbo.Product where Metal in(" & VarMetal & "))"
+            End If
+
+            If Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) > 0 Then
+                StrQry = StrQry & " and t.Procode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
             End If
 
             StrQry = StrQry & " group by T.Maker,RDate,De,TagId,OpenCloseSet,OrderRepairNo,IDate,LotNo,ProCode,SubCode,TagType,SizeCode,Branch,PictPath"
@@ -243,6 +262,10 @@ Partial Public Class frmTagedPCUpDate
 
         ' Set only on this path; the ViewsSRRA4 path exits before reaching it.
         DataFind = True
+
+        Finally
+            MyCon.Close()
+        End Try
 
     End Sub
 
