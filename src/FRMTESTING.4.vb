@@ -43,6 +43,7 @@ Partial Public Class FrmTesting
                 .Item(.Row, 14) = Val(Dr("CusCode") & "")
             End With
         End If
+        Dr.Close()
         Dim Sql As String
         Sql = ""
 
@@ -58,6 +59,7 @@ Partial Public Class FrmTesting
             Dim CN1 As New SqlConnection
             CN1.ConnectionString = conset.TranStr
             CN1.Open()
+            Try
             Dim ad As New SqlDataAdapter(Sql, CN1)
             ad.SelectCommand.Parameters.AddWithValue("@MetalName", Trim(CboMetal.Text))
             ad.SelectCommand.Parameters.AddWithValue("@SettBillNo", Trim(MsfShow.Item(MsfShow.Row, "BillNos") & ""))
@@ -75,11 +77,15 @@ Partial Public Class FrmTesting
             .Cols(6).Visible = False
             .Cols(7).Visible = False
             ' Row 1 is the earliest batch by RDate, then RecIssNo, from the query's ordering.
+            If .Rows.Count > 1 Then
             .Row = 1
             TxtMeltingNo.Text = Val(.Item(.Row, "MeltingNo"))
+            End If
             ' The grid is only used to read the batch number, so it is hidden again.
             .Visible = False
+            Finally
             CN1.Close()
+            End Try
         End With
         TxtRecIssNo.Text = Val(MsfShow.Item(MsfShow.Row, "BillNo") & "")
         Call Calc()
