@@ -43,10 +43,14 @@ Public Class FrmAgeWiseReport
                  "" & conset.MAINDB & ".Dbo.Customer B on A.CusCode=B.CusCode where isnull(a.de,'')<>'Y' and isnull(b.de,'')<>'Y' "
 
             ' The filter applies only when either bound is nonzero, so blank or zero in both boxes
-            ' lists every customer. With only From Age set, say 30, this becomes "between 30 and
-            ' 0", which matches no rows.
+            ' lists every customer. With only From Age set, say 30, every customer aged 30 or
+            ' more is listed.
             If Val(TxtFrAge.Text) <> 0 Or Val(TxtToAge.Text) <> 0 Then
-                Str = Str & " and datediff(Year,A.DateOfBirth,GETDATE()) between " & Val(TxtFrAge.Text) & " and " & Val(TxtToAge.Text)
+                If Val(TxtToAge.Text) = 0 Then
+                    Str = Str & " and datediff(Year,A.DateOfBirth,GETDATE()) >= " & Val(TxtFrAge.Text)
+                Else
+                    Str = Str & " and datediff(Year,A.DateOfBirth,GETDATE()) between " & Val(TxtFrAge.Text) & " and " & Val(TxtToAge.Text)
+                End If
             End If
             Str = Str & " order by Age,B.City,B.Area,CusName"
             Dim Con As New SqlClient.SqlConnection
@@ -56,7 +60,11 @@ Public Class FrmAgeWiseReport
             Dim ds As New DataSet
             ' The table name includes Node_ID, and the binding below must look it up by the same
             ' name.
-            Da.Fill(ds, "SKCustAge" & conset.Node_ID)
+            Try
+                Da.Fill(ds, "SKCustAge" & conset.Node_ID)
+            Finally
+                Con.Dispose()
+            End Try
             With MsfReport
                 .DataSource = Nothing
                 .DataSource = ds.Tables("SKCustAge" & conset.Node_ID)
