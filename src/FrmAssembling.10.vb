@@ -120,7 +120,11 @@ Partial Public Class FrmAssembling
             ' Metal.MetalCode, and the top matching Metal_Code then filters the chain.
             Da.SelectCommand.Parameters.AddWithValue("@MetalCode", Mid(Trim(CboMetal.Text), 1, 1))
             Ds = New DataSet
-            Da.Fill(Ds, "SKSalProduct" & Node_ID)
+            Try
+                Da.Fill(Ds, "SKSalProduct" & Node_ID)
+            Finally
+                Con.Close()
+            End Try
             .DataSource = Nothing
             .DataSource = Ds.Tables("SKSalProduct" & Node_ID)
             .Cols(0).Width = 40
