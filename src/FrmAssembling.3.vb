@@ -59,6 +59,7 @@ Partial Public Class FrmAssembling
         ' literal.
         Rs = SKDATA("Select * from metal where MetalName='" & Replace(Trim(CboMetal.Text), "'", "''") & "'", MainCon)
         If Rs.Read Then MetalCode = Trim(Rs!MetalCode & "")
+        Rs.Close()
         If Trim(MetalCode) = "" Then MsgBox("Invalid Metal") : Exit Sub
         ' The smith number is the text after the backtick, for example "Name`12" gives 12. Without
         ' a backtick, InStr returns 0 and the whole text is read, so a plain name gives 0 and is
