@@ -40,7 +40,11 @@ Partial Public Class FrmAssembling
             SQL = SQL & " order by RDate Desc, SettRecIssNo Desc"
             DAB = New SqlDataAdapter(SQL, cn)
             DSB = New DataSet
-            DAB.Fill(DSB, "SKSMRecS" & Node_ID)
+            Try
+                DAB.Fill(DSB, "SKSMRecS" & Node_ID)
+            Finally
+                cn.Dispose()
+            End Try
             ' The grid is cleared first so it rebinds to the fresh table.
             .DataSource = Nothing
             .DataSource = DSB.Tables("SKSMRecS" & Node_ID)
