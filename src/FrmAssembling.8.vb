@@ -125,7 +125,7 @@ Partial Public Class FrmAssembling
                 sql = sql & " union all select sum(case when RecIss='R' then Weight Else -Weight end) Weight,SubCode from " & TRANDB & ".Dbo.DPurchase D where isnull(de,'')<>'Y' and RecIss='I' and Flag='D' and EntryPoint='SMITH ISSUE'  and isnull(BillType,'')='OLD' "
                 sql = sql & " group by SubCode "
 
-                If SKCREATE(sql, BackCon) = False Then MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "A.Ramesh") : Exit Sub
+                If SKCREATE(sql, BackCon) = False Then cn.Dispose() : .Visible = False : MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "A.Ramesh") : Exit Sub
 
                 sql = "Select 0 Sno,SubShName Item,SubProName Description,ProCode,(select top 1 Purity from StockType where StockTypeCode="
                 sql = sql & "(Select top 1 StockTypeCode from stockgroup where StockGroupCode="
@@ -139,6 +139,7 @@ Partial Public Class FrmAssembling
                 Dim ds As New DataSet
 
                 cmd1.Fill(ds, "SKOldItems" & Node_ID)
+                cn.Dispose()
                 .DataSource = Nothing
                 .DataSource = ds.Tables("SKOldItems" & Node_ID)
                 .Cols(0).Width = 30
