@@ -58,8 +58,12 @@ Partial Public Class FrmAssembling
 
         Dim ad As New SqlClient.SqlDataAdapter(StrStr, MainCon)
         Dim ds As New DataSet
-        ' The table name includes the node id.
-        ad.Fill(ds, "SKSMRecS" & conset.Node_ID)
+        Try
+            ' The table name includes the node id.
+            ad.Fill(ds, "SKSMRecS" & conset.Node_ID)
+        Finally
+            MainCon.Dispose()
+        End Try
 
         With MsfShow
             .DataSource = Nothing
@@ -145,8 +149,7 @@ Again:
                         MsgBox("Invalid Metal " & Trim(tagdr!Metal & ""))
                         Exit Sub
                     End If
-                    ' The tag details always go into the last grid row.
-                    .Row = .Rows.Count - 1
+                    ' The tag details go into the grid's current row, the one being edited.
                     .Item(.Row, 0) = Format(DtpBillDate.Value, "dd/MMM/yyyy")
                     .Item(.Row, 1) = "Y"
                     .Item(.Row, 3) = Trim(tagdr!Product & "")
@@ -170,6 +173,8 @@ Again:
                     If I < 1 Then
                         I = I + 1
                         StrTaged = "Select (select top 1 Metal from " & conset.MAINDB & ".Dbo.Product where Procode=(select top 1 Procode from " & conset.MAINDB & ".Dbo.SubProduct where SubCode=T.Subcode)) Metal,(select top 1 SubShName from " & conset.MAINDB & ".Dbo.SubProduct where SubCode=T.SubCode) Product,(select top 1 CusName from " & conset.MAINDB & ".Dbo.Customer where Cuscode=T.Maker) Smith,"
+                        StrTaged = StrTaged & "(Select top 1 Category from " & conset.MAINDB & ".Dbo.Product where Procode=(Select top 1 ProCode from " & conset.MAINDB & ".Dbo.SubProduct where SubCode=T.SubCode)) Categorys,(Select top 1 MetalType from " & conset.MAINDB & ".Dbo.Product where Procode=(Select top 1 ProCode from " & conset.MAINDB & ".Dbo.SubProduct where SubCode=T.SubCode)) MetalType,(Select top 1 ProCode from " & conset.MAINDB & ".Dbo.SubProduct where SubCode=T.SubCode) Procodes,"
+                        StrTaged = StrTaged & "(select top 1 Purity from " & conset.MAINDB & ".Dbo.StockType where StockTypeCode=(Select top 1 StockTypeCode from " & conset.MAINDB & ".Dbo.stockgroup where StockGroupCode=(Select top 1 StockGroupCode from " & conset.MAINDB & ".Dbo.ProductGroup where ProductGroupCode=(Select top 1 ProductGroupCode from " & conset.MAINDB & ".Dbo.Product where Procode=(select top 1 Procode from " & conset.MAINDB & ".Dbo.SubProduct where SubCode=T.SubCode))))) Puritys,"
                         ' Balances count receipts ('R') as positive and every other row as
                         ' negative. For example, 5 pieces received and 2 issued gives 3.
                         StrTaged = StrTaged & "(Select sum(Case when RecIss='R' then t.Pieces else -t.Pieces end) from [" & conset.HOServer & "]." & conset.STOCKDB & ".Dbo.NonTaged T inner join " & conset.MAINDB & ".DBO.Product P on P.Procode=T.Procode left Outer Join " & conset.MAINDB & ".DBO.SubProduct S on S.Procode=T.Procode and S.Subcode=T.Subcode where T.tagid='" & TagNoSql & "' and isnull(T.De,'')<>'Y' group by TagId) Pieces,"
@@ -233,7 +238,11 @@ Again:
                 Dim ad As New SqlClient.SqlDataAdapter(stfil, MCons)
                 ad.SelectCommand.Parameters.AddWithValue("@MetalName", Trim(CboMetal.Text))
                 Dim ds As New DataSet
-                ad.Fill(ds, "SKSubProName" & conset.Node_ID)
+                Try
+                    ad.Fill(ds, "SKSubProName" & conset.Node_ID)
+                Finally
+                    MCons.Dispose()
+                End Try
                 .DataSource = Nothing
                 .DataSource = ds.Tables("SKSubProName" & conset.Node_ID)
                 .Cols(0).Width = 30

@@ -372,6 +372,40 @@ Public Class OldGoldTests
     End Sub
 
     <Fact>
+    Public Sub AssemblingTakesAnUntaggedItemIntoTheRowBeingEditedOnce()
+        Using d As New Dialogs()
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            Dim no As Long = UniqueCode() Mod 1000000000L
+            Exec("DDDDDMAIN", "insert into Product (Procode,ProName,Metal,Active) values (@n,@p,'G','Y')", P("@n", no), P("@p", "PR" & no))
+            Exec("DDDDDMAIN", "insert into SubProduct (SubCode,Procode,SubShName,SubProName,Active) values (@n,@n,@s,@s,'Y')", P("@n", no), P("@s", "NT" & no))
+            Dim screen As FrmAssembling = Global.OBVITO.My.MyProject.Forms.FrmAssembling
+            OpenAsMenu(f, screen)
+            screen.CboMetal.Text = "GOLD"
+            Raise(screen, "CboMetal_KeyDown", screen.CboMetal, New KeyEventArgs(Keys.Enter))
+            Dim branch As Integer = CInt(Val(Mid(screen.CboBranchS.Text, InStr(screen.CboBranchS.Text, "`") + 1)))
+            ' Untagged stock under a tag number: found by the second (NonTaged) query only.
+            Exec("DDDDD2627", "insert into NonTaged (de,tagid,SubCode,Procode,RDate,RecIss,Pieces,GrsWeight,NetWeight,Branch) values ('N',@t,@n,@n,'2026-04-01','R',2,6.5,6.5,@b)", P("@t", "NT" & no), P("@n", no), P("@b", branch))
+            With screen.MsfTaged
+                .Rows.Add() : .Rows.Add()
+                ' The tag is entered on a row that is not the last.
+                .Row = .Rows.Count - 2
+                Dim row As Integer = .Row
+                For k As Integer = 1 To 2
+                    screen.TxtTagNo.Text = "NT" & no
+                    Raise(screen, "TxtTagNo_KeyDown", screen.TxtTagNo, New KeyEventArgs(Keys.Enter))
+                    .Item(row, 2) = "NT" & no
+                Next
+                Assert.DoesNotContain(d.Texts, Function(m) m.Contains("Already Exist") Or m.Contains("Invalid TagNo"))
+                Assert.Equal("NT" & no, CStr(.Item(row, 3) & ""))
+                Assert.Equal(6.5D, CDec(Val(.Item(row, 5) & "")))
+                Assert.Equal("", CStr(.Item(.Rows.Count - 1, 3) & ""))
+            End With
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub OldItemMasterAddsChangesAndDeletesAnItem()
         Using d As New Dialogs(DialogResult.Yes)
             Dim f As MainForm = StartTests.MainWindow()
