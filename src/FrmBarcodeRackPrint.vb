@@ -108,6 +108,7 @@ Public Class FrmBarcodeRackPrint
         RS1 = New SqlDataAdapter(Strsql, CN1)
         DS1 = New DataSet
         RS1.Fill(DS1, "SKTagedRackPrint" + Node_ID)
+        CN1.Close()
         With MsfTaged
             .DataSource = Nothing
             .DataSource = DS1.Tables("SKTagedRackPrint" + Node_ID)
@@ -209,6 +210,7 @@ Public Class FrmBarcodeRackPrint
         RS1 = New SqlDataAdapter(Strsql, CN1)
         DS1 = New DataSet
         RS1.Fill(DS1, "SKTagedRackPrint" + Node_ID)
+        CN1.Close()
         With MsfTaged
             .DataSource = Nothing
             .DataSource = DS1.Tables("SKTagedRackPrint" + Node_ID)
@@ -385,7 +387,7 @@ Public Class FrmBarcodeRackPrint
 
     Private Sub CmdPrint_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdPrint.Click
         Dim Cpy As Integer
-        SKPrintDialog.ShowDialog()
+        If SKPrintDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
         SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
         ' A blank, cancelled or non-numeric entry gives 0 here, and the next line turns that into
         ' a single copy.
@@ -431,6 +433,7 @@ Public Class FrmBarcodeRackPrint
         DesignPen = New Pen(Color.Black, 1)
         SKPrint.DefaultPageSettings.Margins.Top = 0
         SKPrint.DefaultPageSettings.Margins.Left = 0
+        Rate_Font.Dispose()
         Rate_Font = New Font("Arial", 10, FontStyle.Bold)
         Dim Y As Integer = 0, k As Integer = 0, l As Integer = 0
         Dim T1 As Integer = 0, IdxOne As Integer = 0
@@ -444,6 +447,7 @@ Public Class FrmBarcodeRackPrint
         VerySmall = New Font("Arial", 8, FontStyle.Bold)
         Tagfont = New Font("Times New Roman", 22, FontStyle.Bold)
         SmallBody = New Font("Lucida Console", 8, FontStyle.Regular)
+        Rate_Font.Dispose()
         Rate_Font = New Font("Arial", 10, FontStyle.Regular)
         Dim T As Integer = -100
         Dim J1 As Integer = 75
@@ -528,6 +532,7 @@ Public Class FrmBarcodeRackPrint
                             Else
                                 e.HasMorePages = False
                             End If
+                            DisposeAll(DesignPen, BodyLineFont, BodyFont, DetailFont, SmallFont, TitleFont, SummaryFont, LargeFont, Tagfont, VerySmall, Rate_Font, SmallBody)
                             Exit Sub
                         End If
                         i1 = 0
@@ -540,6 +545,13 @@ Public Class FrmBarcodeRackPrint
         e.PageSettings.Landscape = False
         SKPrint.DefaultPageSettings.Landscape = False
         e.HasMorePages = False
+        DisposeAll(DesignPen, BodyLineFont, BodyFont, DetailFont, SmallFont, TitleFont, SummaryFont, LargeFont, Tagfont, VerySmall, Rate_Font, SmallBody)
+    End Sub
+
+    Private Sub DisposeAll(ByVal ParamArray Items() As IDisposable)
+        For Each Item As IDisposable In Items
+            If Item IsNot Nothing Then Item.Dispose()
+        Next
     End Sub
 
 
