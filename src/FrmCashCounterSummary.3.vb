@@ -86,6 +86,7 @@ Partial Public Class FrmCashCounterSummary
                     Dim da1 As New SqlClient.SqlDataAdapter("select * from SKCashBank" & Node_ID & " order by YearControl,RefNo,RecIssNo,RecIss", TranCon)
                     Dim ds1 As New DataSet
                     da1.Fill(ds1, "SKCashBank" & Node_ID)
+                    TrnCon.Close()
                     With FrmJournalTallyMethod.DataGrid.ColumnHeadersDefaultCellStyle
                         .Alignment = DataGridViewContentAlignment.TopLeft
                         .BackColor = Color.Yellow
@@ -280,6 +281,7 @@ Partial Public Class FrmCashCounterSummary
             DaDbl.SelectCommand.Parameters.AddWithValue("@CounterName", Trim(MsfReport.Item(MsfReport.Row, 3)))
             DsDbl = New DataSet
             DaDbl.Fill(DsDbl, "SKSavDaysVDbl" & Node_ID)
+            CnDbl.Close()
             With MsfDetail
                 .Visible = True
                 .Left = 750
