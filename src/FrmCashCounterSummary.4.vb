@@ -45,14 +45,18 @@ Partial Public Class FrmCashCounterSummary
             stror.Filter = "(*.xls)|*.xls"
             If stror.ShowDialog = Windows.Forms.DialogResult.OK Then
                 strfile = stror.FileName
-                stror.Dispose()
             End If
+            stror.Dispose()
             ' A cancelled dialog leaves strfile empty.
             If Trim(strfile) = "" Then MsgBox("InValid File") : Exit Sub
             ' IncludeFixedCells also writes the heading rows.
             MsfDetail.SaveExcel(strfile, "CASHCOUNTER", FileFlags.IncludeFixedCells)
             Dim xlapp As Object
-            xlapp = CreateObject("Excel.Application", "")
+            Try
+                xlapp = CreateObject("Excel.Application", "")
+            Catch
+                xlapp = Nothing
+            End Try
             If xlapp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
