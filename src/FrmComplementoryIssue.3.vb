@@ -93,7 +93,7 @@ ReadTag:
                 ' number. With no backtick, InStr returns 0 and the whole text is used.
                 DtR = SKDATA("Select * from ComplementTrans where isnull(SavNo,'')='" & Replace(Trim(Mid(Trim(TxtBillNo.Text), InStr(Trim(TxtBillNo.Text), "`") + 1)), "'", "''") & "' and isnull(de,'')<>'Y' ", TranCon)
                 If DtR.Read Then
-                    MsgBox("Complement Already Issue in this BillNo " & Trim(Mid(Trim(TxtBillNo.Text), 1, InStr(Trim(TxtBillNo.Text), "`") - 1)) & " at IssueNo " & Val(DtR("RecIssNo") & "") & " on " & Format(DtR("TranDate"), "dd/MMM/yyyy"))
+                    MsgBox("Complement Already Issue in this BillNo " & Trim(Mid(Trim(TxtBillNo.Text), 1, If(InStr(Trim(TxtBillNo.Text), "`") > 0, InStr(Trim(TxtBillNo.Text), "`") - 1, Len(Trim(TxtBillNo.Text))))) & " at IssueNo " & Val(DtR("RecIssNo") & "") & " on " & Format(DtR("TranDate"), "dd/MMM/yyyy"))
                     Exit Sub
                 End If
                 DtR = SKDATA("Select * from Sales where isnull(Billno,'')='" & Replace(Trim(Mid(Trim(TxtBillNo.Text), InStr(Trim(TxtBillNo.Text), "`") + 1)), "'", "''") & "' and isnull(de,'')<>'Y' ", TranCon)
@@ -160,7 +160,7 @@ ReadTag:
             If Not Trim(TxtBillNo.Text) = "" Then
                 DtR = SKDATA("Select * from ComplementTrans where isnull(SavNo,'')='" & Replace(Trim(Mid(Trim(TxtBillNo.Text), InStr(Trim(TxtBillNo.Text), "`") + 1)), "'", "''") & "' and isnull(de,'')<>'Y' ", TranCon)
                 If DtR.Read Then
-                    MsgBox("Complement Already Issue in this BillNo " & Trim(Mid(Trim(TxtBillNo.Text), 1, InStr(Trim(TxtBillNo.Text), "`") - 1)) & " at IssueNo " & Val(DtR("RecIssNo") & "") & " on " & Format(DtR("TranDate"), "dd/MMM/yyyy"))
+                    MsgBox("Complement Already Issue in this BillNo " & Trim(Mid(Trim(TxtBillNo.Text), 1, If(InStr(Trim(TxtBillNo.Text), "`") > 0, InStr(Trim(TxtBillNo.Text), "`") - 1, Len(Trim(TxtBillNo.Text))))) & " at IssueNo " & Val(DtR("RecIssNo") & "") & " on " & Format(DtR("TranDate"), "dd/MMM/yyyy"))
                     Exit Sub
                 End If
                 DtR = SKDATA("Select * from Sales where isnull(Billno,'')='" & Replace(Trim(Mid(Trim(TxtBillNo.Text), InStr(Trim(TxtBillNo.Text), "`") + 1)), "'", "''") & "' and isnull(de,'')<>'Y' ", TranCon)

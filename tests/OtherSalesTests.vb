@@ -58,6 +58,12 @@ Public Class OtherSalesTests
                 Run(screen, "TxtBillNo_KeyDown", screen.TxtBillNo, Enter())
                 Assert.StartsWith("Complement Already Issue in this BillNo", a.Shown(0))
             End Using
+            ' Typed as the bill number alone, without the backtick, it is refused the same way.
+            screen.TxtBillNo.Text = "CB" & n
+            Using a As New Answers("OK")
+                Run(screen, "TxtBillNo_KeyDown", screen.TxtBillNo, Enter())
+                Assert.StartsWith("Complement Already Issue in this BillNo CB" & n & " at IssueNo " & IssueNo, a.Shown(0))
+            End Using
         Finally
             screen.Close()
         End Try
