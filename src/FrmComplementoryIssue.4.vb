@@ -33,8 +33,8 @@ Partial Public Class FrmComplementoryIssue
 
             If OSave.ShowDialog = Windows.Forms.DialogResult.OK Then
                 FilePath = OSave.FileName
-                OSave.Dispose()
             End If
+            OSave.Dispose()
             ' A cancelled dialog leaves FilePath empty, so cancelling also shows this message and
             ' nothing is saved.
             If Trim(FilePath) = "" Then
