@@ -25,6 +25,7 @@ Partial Public Class FrmContra
             MsgBox("Date Session Failed")
             Me.Close()
         End If
+        Reader.Close()
 
         With Msf
             ' Setting the row count to 1 keeps only header row 0 and drops any earlier entry rows.
