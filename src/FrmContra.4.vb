@@ -43,11 +43,13 @@ Partial Public Class FrmContra
                             ' Cleared first so the previous customer's balance is not left showing
                             ' if no row is read.
                             TxtCusBalance.Text = ""
+                            R.Close()
                             R = conset.SKDATA("Select sum(case when RecIss='R' then Amount else -Amount end) Amount from Outstanding where CusCode=" & Val(.Item(.Row, 12) & "") & " and isnull(de,'')<>'Y'", conset.TranCon) : If R.Read Then TxtCusBalance.Text = Format(Val(R("Amount") & ""), "0.00")
                             R.Close()
                             .Col = 5
                             .Focus()
                         Else
+                            R.Close()
                             MsgBox("Invalid Customer ID")
                         End If
                     Else
@@ -64,11 +66,13 @@ Partial Public Class FrmContra
                             .Item(.Row, 4) = Trim(R("CusName") & "")
                             .Item(.Row, 12) = Val(R("Cuscode") & "")
                             TxtCusBalance.Text = ""
+                            R.Close()
                             R = conset.SKDATA("Select sum(case when RecIss='R' then Amount else -Amount end) Amount from Outstanding where CusCode=" & Val(.Item(.Row, 12) & "") & " and isnull(de,'')<>'Y'", conset.TranCon) : If R.Read Then TxtCusBalance.Text = Format(Val(R("Amount") & ""), "0.00")
                             R.Close()
                             .Col = 5
                             .Focus()
                         Else
+                            R.Close()
                             MsgBox("Invalid Cell")
                         End If
                     Else
