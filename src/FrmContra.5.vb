@@ -40,6 +40,7 @@ Partial Public Class FrmContra
             oDataAdapter = New SqlClient.SqlDataAdapter(Str, Con)
             oDs = New DataSet
             oDataAdapter.Fill(oDs, "SKSalProduct" & conset.Node_ID)
+            Con.Close()
             Ac.DataSource = Nothing
             Ac.DataSource = oDs.Tables("SKSalProduct" & conset.Node_ID)
             Ac.Cols(0).Width = 40
@@ -87,10 +88,10 @@ Partial Public Class FrmContra
                     If Val(Trim(Mid(CboBank.Text, InStr(Trim(CboBank.Text), "`") + 1))) = Val(.Item(i, 11) & "") Then MsgBox("Debit And Credit Account Same") : Exit Sub
                     If Val(.Item(i, 13) & "") <= 0 Or Val(.Item(i, 14) & "") <= 0 Then MsgBox("Invalid Staff") : Exit Sub
                     If Trim(.Item(i, 5) & "") = "" Then MsgBox("Invalid Staff") : Exit Sub
-                    If Val(Msf.Item(Msf.Row, 11) & "") = 547.00004 And Val(.Item(.Row, 12) & "") <= 0 Then
+                    If Val(.Item(i, 11) & "") = 547.00004 And Val(.Item(i, 12) & "") <= 0 Then
                         MsgBox("Invalid Customer") : Exit Sub
                     End If
-                    If Val(Msf.Item(Msf.Row, 11) & "") = 547.00004 Or Val(Msf.Item(Msf.Row, 11) & "") = 429.00004 Then
+                    If Val(.Item(i, 11) & "") = 547.00004 Or Val(.Item(i, 11) & "") = 429.00004 Then
                         If Not conset.SKDate(Trim(.Item(i, 8) & "")) Then MsgBox("Invalid Due Date") : Exit Sub
                     End If
                     ' The cheque date is required only when the cheque column (9) is filled.
@@ -137,6 +138,7 @@ Partial Public Class FrmContra
             oDataAdapter = New SqlClient.SqlDataAdapter(BillNoStr, Con)
             oDs = New DataSet
             oDataAdapter.Fill(oDs, "SKSMRecS" & conset.Node_ID)
+            Con.Close()
             .DataSource = Nothing
             .DataSource = oDs.Tables("SKSMRecS" & conset.Node_ID)
             .Cols(0).Width = 100

@@ -140,6 +140,33 @@ Public Class AccountTests
     End Sub
 
     <Fact>
+    Public Sub ContraRefusesACustomerAccountLineWithoutTheCustomer()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        Ledgers(code, True)
+        Try
+            Dim screen As FrmContra = Global.OBVITO.My.MyProject.Forms.FrmContra
+            OpenAsMenu(f, screen)
+            Run(screen, "CboCashCounter_KeyDown", screen.CboCashCounter, New KeyEventArgs(Keys.F1))
+            Pick(screen.CboCashCounter, "`T" & code)
+            Pick(screen.CboBank, "`" & code)
+            Line(screen.Msf, 1, code + 1, 200, code + 2)
+            ' The second line is on the customer account but names no customer; the first is selected.
+            Line(screen.Msf, 2, 547.00004, 100, code + 2)
+            screen.Msf.Row = 1
+            Dim box As New Answers("OK")
+            Using box
+                Run(screen, "cmdSave_Click", screen.cmdSave, EventArgs.Empty)
+            End Using
+            Assert.Equal({"Invalid Customer"}, box.Shown.ToArray())
+            Assert.Equal(0, CInt(Scalar("DDDDD2627", "select count(*) from Collection where CusCode=@c or AgainstCusCode=@c", P("@c", code))))
+            screen.Close()
+        Finally
+            DropLedgers(code)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub JournalCreditTurnsTheSidesAndWritesTheStaffOutstanding()
         Dim f As MainForm = StartTests.MainWindow()
         Dim code As Integer = Unique()
