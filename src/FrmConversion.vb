@@ -209,13 +209,13 @@ Public Class FrmConversion
         RSS2 = StrSql2.ExecuteReader
         If RSS2.IsClosed = False Then RSS2.Close()
         Dim io2 As Integer
-        ' Re-reads BControl until a row comes back, asking the operator after each 1000 empty
-        ' reads whether to keep trying. RefNo is taken here as stored, replacing the +1 value from
+        ' Re-reads BControl until a row with Lok not 'Y' comes back, asking the operator after each
+        ' 1000 unusable reads whether to keep trying. RefNo is taken here as stored, replacing the +1 value from
         ' the first read. The per-row increment at 594 then makes the first account use stored
         ' RefNo + 1.
         Do
             RSS = conset.SKDATA("Select * from BControl ", conset.TranCon)
-            If RSS.Read Then
+            If RSS.Read AndAlso RSS.Item("Lok") & "" <> "Y" Then
                 If RSS.Item("RefNo") Is DBNull.Value Then Else refno = RSS.Item("RefNo")
                 accyear = IIf(RSS.Item("YearControl") & "" = "", "", RSS.Item("YearControl"))
                 If RSS.IsClosed = False Then RSS.Close()
@@ -230,6 +230,8 @@ Public Class FrmConversion
                     io2 = 0
                 Else
                     MsgBox("Sorry this Record Not Save")
+                    MainCon.Close()
+                    TranCon.Close()
                     Exit Sub
                 End If
             End If
@@ -262,6 +264,12 @@ Public Class FrmConversion
         'Locking Main Table for month end
         StrSql2.CommandText = "Update Bcontrol set Lok='Y'"
         StrSql2.ExecuteNonQuery()
+        StrSql2.CommandText = "Select RefNo from Bcontrol"
+        RSS2 = StrSql2.ExecuteReader
+        If RSS2.Read Then
+            If RSS2.Item("RefNo") Is DBNull.Value Then Else refno = RSS2.Item("RefNo")
+        End If
+        RSS2.Close()
         'ReduceKeyNo Start
         StrSql1.CommandText = "update Code set cuscode=" & Val(CustomerCode) & " "
         StrSql1.ExecuteNonQuery()
@@ -405,6 +413,7 @@ Public Class FrmConversion
                     If RSS1.Read = True Then
                         RSS1.Close()
                         MsgBox("This Savings No Already Exist")
+                        Err.Raise(vbObjectError + 513, , "This Savings No Already Exist")
                     Else
                         Exit Do
                     End If
@@ -644,9 +653,6 @@ Public Class FrmConversion
                     StrSql2.CommandText = "insert into " & BACKDB & ".Dbo.SavTran(" & StrColumn & ") values (" & StrInsert & ")"
                     StrSql2.ExecuteNonQuery()
 
-                    StrSql2.CommandText = "insert into " & BACKDB & ".Dbo.SavTran(" & StrColumn & ") values (" & StrInsert & ")"
-                    StrSql2.ExecuteNonQuery()
-
                 Next qty
             End If
 
@@ -663,13 +669,17 @@ Public Class FrmConversion
 ' Code update.
 L0:
         If Trim(Err.Description) <> "" Then
-            TranTran.Rollback()
-            MainsTran.Rollback()
+            If TranTran IsNot Nothing Then TranTran.Rollback()
+            If MainsTran IsNot Nothing Then MainsTran.Rollback()
             Err.Description = ""
+            If MainCon IsNot Nothing Then MainCon.Close()
+            If TranCon IsNot Nothing Then TranCon.Close()
             Exit Sub
         End If
         TranTran.Commit()
         MainsTran.Commit()
+        MainCon.Close()
+        TranCon.Close()
         SkPrgBar.Value = SkPrgBar.Maximum
         MsgBox("Process Finished")
         SkPrgBar.Value = SkPrgBar.Maximum
