@@ -153,7 +153,7 @@ Public Class FrmCustomerDetail
                 TxtCusCode.Text = Val(sk!CusCode & "")
             End With
         Else
-            MsgBox("Invalid Customer ID")
+            MsgBox("Invalid Customer ID") : Exit Sub
         End If
         If Val(TxtCusCode.Text) <= 0 Then
             MsgBox("Invalid Customer") : Exit Sub
@@ -279,14 +279,14 @@ Public Class FrmCustomerDetail
             ' Builds the ledger as two SELECTs joined by UNION ALL. Both must keep the same column
             ' count, order and types, which is why the first part fills the columns it lacks with
             ' Null. The first part nets everything before the from-date into one "Opening Balance"
-            ' row: issues count positive and anything else counts negative. The second part lists
+            ' row: receipts count negative and anything else counts positive. The second part lists
             ' each entry in the date range.
             SKStr = "select Null YearControl,Null Branch, Null RefNo,Null Remarks,Null RecIss,Null RecIssNo,(select top 1 (case when ISNUMERIC(Oper_ShName) = 1 then cast(floor(oper_shname) as decimal(20,5)) else 9999999999 end) "
             SKStr = SKStr & " from " & MAINDB & ".Dbo.Customer where CusCode=D.CusCode) CusID,(select top 1 Oper_ShName from " & MAINDB & ".Dbo.Customer where CusCode=D.CusCode) CustID,(select top 1 CusName from " & MAINDB & ".Dbo.Customer where CusCode=D.CusCode) CusName,"
             ' Sno is 0 for the opening row and 1 for period entries, so "Order by Sno,BillDate"
             ' always puts the opening balance first. The running balance below depends on that
             ' order.
-            SKStr = SKStr & " (select top 1 Cell from " & MAINDB & ".Dbo.Customer where CusCode=D.CusCode) Cell,MIN(RDate) BillDate,Null BillNo,'Opening Balance' Particulars,CusCode,sum(Case when RecIss='I' then Amount else -Amount end) Amount,0 Sno,Null Flags "
+            SKStr = SKStr & " (select top 1 Cell from " & MAINDB & ".Dbo.Customer where CusCode=D.CusCode) Cell,MIN(RDate) BillDate,Null BillNo,'Opening Balance' Particulars,CusCode,sum(Case when UPPER(LTRIM(RTRIM(RecIss)))='R' then -Amount else Amount end) Amount,0 Sno,Null Flags "
             ' The group by yields no row when the customer has nothing before the from-date, so
             ' the ledger then starts without an opening line.
             SKStr = SKStr & " from Outstanding D  where isnull(de,'')<>'Y'  and RDate<'" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "'  and cuscode =" & Val(TxtCusCode.Text) & " group by CusCode"
@@ -557,6 +557,7 @@ Public Class FrmCustomerDetail
             .Refresh()
             .Focus()
         End With
+        SKSelectCon.Close()
     End Sub
 
     Private Sub Msf_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Msf.KeyDown
@@ -823,6 +824,7 @@ Public Class FrmCustomerDetail
                 ' The table name given here must match the one read back when binding the grid
                 ' below.
                 da.Fill(ds, "SKSalesView" & Node_ID)
+                cn.Close()
 
                 With FrmSales.MsfView
                     .Visible = True
@@ -837,7 +839,7 @@ Public Class FrmCustomerDetail
                     For I As Integer = 2 To .Cols.Count - 1
                         .Cols(I).Visible = False
                     Next
-                    If FrmSales.MsfView.Rows.Count >= 1 Then
+                    If FrmSales.MsfView.Rows.Count > 1 Then
                         FrmSales.MsfView.Row = 1
                         FrmSales.MsfView.Col = 2
                         FrmSales.MsfView.Focus()

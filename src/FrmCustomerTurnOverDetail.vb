@@ -1030,7 +1030,7 @@ NextCustomer:
                     For MI = 2 To .Cols.Count - 1
                         .Cols(MI).Visible = False
                     Next
-                    If FrmSales.MsfView.Rows.Count >= 1 Then
+                    If FrmSales.MsfView.Rows.Count > 1 Then
                         FrmSales.MsfView.Row = 1
                         FrmSales.MsfView.Col = 2
                         FrmSales.MsfView.Focus()

@@ -175,7 +175,7 @@ Partial Public Class FrmSavingsClosed
                             For I = 2 To .Cols.Count - 1
                                 .Cols(I).Visible = False
                             Next
-                            If FrmSales.MsfView.Rows.Count >= 1 Then
+                            If FrmSales.MsfView.Rows.Count > 1 Then
                                 FrmSales.MsfView.Row = 1
                                 FrmSales.MsfView.Col = 2
                                 FrmSales.MsfView.Focus()

@@ -101,6 +101,27 @@ Public Class CustomerTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub CustomerDetailOpeningCountsAnEntryWithoutRecIssAsADebitAsThePeriodDoes()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim day As New Date(2026, 6, 9)
+        Customer(n)
+        Due(n, n - 1, day.AddDays(-3), "", 300)
+        Due(n, n, day, "I", 500)
+        Dim screen As FrmCustomerDetail = Global.OBVITO.My.MyProject.Forms.FrmCustomerDetail
+        OpenAsMenu(f, screen)
+        Try
+            screen.DtpFrDate.Value = day : screen.DtpToDate.Value = day.AddDays(5)
+            screen.TxtCusID.Text = "C" & n
+            screen.CmdView.PerformClick()
+            Assert.Equal("300.00", CStr(screen.Msf(RowsWith(screen.Msf, 6, "Opening Balance")(0), 7)))
+            Assert.Equal("800.00 Dr", CStr(screen.Msf(RowsWith(screen.Msf, 1, "TOTAL")(0), 9)))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
     ''' <summary>Answers the next date dialog (FrmMsgBox) with the given day, as Enter in its date does.</summary>
     Private Shared Function DateAnswer(ByVal day As Date) As Timer
         Dim t As New Timer With {.Interval = 200}
