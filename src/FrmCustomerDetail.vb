@@ -585,7 +585,12 @@ Public Class FrmCustomerDetail
             If Trim(TmpFileName) = "" Then MsgBox("InValid File") : Exit Sub
             Msf.SaveExcel(TmpFileName, "CUSTOMERDETAILS", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
 
-            Dim objExcel = CreateObject("Excel.Application")
+            Dim objExcel
+            Try
+                objExcel = CreateObject("Excel.Application")
+            Catch ex As Exception
+                objExcel = Nothing
+            End Try
 
             If objExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)

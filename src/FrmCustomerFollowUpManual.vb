@@ -310,6 +310,7 @@ Public Class FrmCustomerFollowUpManual
             .Refresh()
             .Focus()
         End With
+        SqlConn.Close()
     End Sub
     Private Sub Msf_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Msf.KeyDown
         Dim StrDate, ReturnDateFormat As String
@@ -326,7 +327,7 @@ Public Class FrmCustomerFollowUpManual
                 MsgReturn = ""
                 MsgMessage = "ENTER THE DUE DATE"
                 MsgTitle = "S.Solsatro"
-                FrmMsgBox.DtpFrDate.Value = .Item(.Row, 5)
+                If IsDate(.Item(.Row, 5) & "") Then FrmMsgBox.DtpFrDate.Value = .Item(.Row, 5)
                 MsgShow = "4"
                 FrmMsgBox.ShowDialog()
                 If Trim(MsgReturn) = "" Then
@@ -402,7 +403,11 @@ Public Class FrmCustomerFollowUpManual
             ' Fixed cells are included so the title and header rows go into the file.
             Msf.SaveExcel(FileSpec, "CUSTOMERFOLLOWUP", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             ' Excel is started late-bound and the saved file is opened in a visible window.
-            aP_APP = CreateObject("Excel.Application")
+            Try
+                aP_APP = CreateObject("Excel.Application")
+            Catch ex As Exception
+                aP_APP = Nothing
+            End Try
             If aP_APP Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -295,7 +295,11 @@ Public Class FrmCustomerIDProof
             ' The file is written first, then opened in Excel for viewing.
             MsfReport.SaveExcel(StrFile, "CUSTOMERIDPROOFREREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim oExcel As Object
-            oExcel = CreateObject("Excel.Application")
+            Try
+                oExcel = CreateObject("Excel.Application")
+            Catch ex As Exception
+                oExcel = Nothing
+            End Try
             'Test for no value
             If oExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This " & _

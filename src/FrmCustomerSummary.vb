@@ -579,7 +579,12 @@ Public Class FrmCustomerSummary
             If Trim(BrowsedPath) = "" Then MsgBox("InValid File") : Exit Sub
 
             Msf.SaveExcel(BrowsedPath, "CUSTOMERSUMMARY", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Dim excel As Object = CreateObject("Excel.Application")
+            Dim excel As Object
+            Try
+                excel = CreateObject("Excel.Application")
+            Catch ex As Exception
+                excel = Nothing
+            End Try
             If excel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Return

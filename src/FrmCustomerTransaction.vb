@@ -562,7 +562,12 @@ Public Class FrmCustomerTransaction
             'Execute and View the Excel File
 
             ' Create the Excel Instance
-            Dim xlApp = CreateObject("Excel.Application")
+            Dim xlApp
+            Try
+                xlApp = CreateObject("Excel.Application")
+            Catch ex As Exception
+                xlApp = Nothing
+            End Try
 
             If (xlApp Is Nothing) Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)

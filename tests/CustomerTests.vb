@@ -174,6 +174,14 @@ Public Class CustomerTests
                 Run(manual, "Msf_KeyDown", manual.Msf, New KeyEventArgs(Keys.F3))
             End Using
             Assert.Equal(day.AddDays(5), CDate(Scalar(Tran, "select max(DueDate) from OutStanding where CusCode=@n", P("@n", n))))
+            ' F3 on the total line is refused.
+            manual.Msf.Row = RowsWith(manual.Msf, 3, "Total")(0)
+            Using a As New Answers("OK")
+                Using DateAnswer(day)
+                    Run(manual, "Msf_KeyDown", manual.Msf, New KeyEventArgs(Keys.F3))
+                End Using
+                Assert.Contains("Invaid Data", a.Shown)
+            End Using
         Finally
             manual.Close()
         End Try
