@@ -291,6 +291,7 @@ Public Class FrmCustomerFollowUpReport
             .Refresh()
             .Focus()
         End With
+        Cn3.Close()
     End Sub
 
     Private Sub Msf_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Msf.KeyDown
@@ -299,6 +300,7 @@ Public Class FrmCustomerFollowUpReport
         If e.KeyCode = Keys.F3 Then
             With Msf
                 MsgReturn = "" : MsgMessage = "ENTER THE DUE DATE" : MsgTitle = "A.Sample"
+                If .Row < .Rows.Fixed OrElse Val(.Item(.Row, 7) & "") <= 0 OrElse Trim(.Item(.Row, 6) & "") = "" Then MsgBox("Invaid Data") : Exit Sub
                 FrmMsgBox.DtpFrDate.Value = .Item(.Row, 4) : MsgShow = "4"
                 FrmMsgBox.ShowDialog()
                 ' The dialog leaves MsgReturn empty when no date is entered or it is cancelled.
@@ -339,7 +341,11 @@ Public Class FrmCustomerFollowUpReport
             Msf.SaveExcel(FName, "CUSTOMERFOLLOWUP", FileFlags.IncludeFixedCells)
             Dim oXL
             ''----------------------------------EXCEL OPEN-----------------------------
-            oXL = CreateObject("Excel.Application")
+            Try
+                oXL = CreateObject("Excel.Application")
+            Catch ex As Exception
+                oXL = Nothing
+            End Try
             If oXL Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. " & "This operation requires MS Excel to be installed " & "on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

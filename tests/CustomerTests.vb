@@ -196,6 +196,12 @@ Public Class CustomerTests
             Dim row As Integer = RowsWith(report.Msf, 0, "C" & n)(0)
             Assert.Equal("14/Jun/2026", CStr(report.Msf(row, 4)))
             Assert.Equal("5000.00", CStr(report.Msf(row, 5)))
+            ' F3 on the total line is refused.
+            report.Msf.Row = RowsWith(report.Msf, 2, "Total")(0)
+            Using a As New Answers("OK")
+                Run(report, "Msf_KeyDown", report.Msf, New KeyEventArgs(Keys.F3))
+                Assert.Contains("Invaid Data", a.Shown)
+            End Using
             ' A double-click shows the customer's account from the bill date.
             report.Msf.Row = row
             Run(report, "Msf_MouseDoubleClick", report.Msf, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))
