@@ -177,7 +177,7 @@ Public Class FrmCustomerIDProof
                 ' dates.
                 Str = Str & " and JDate Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
             End If
-            Str = Str & BranchStr
+            Str = Str & BranchStr1
             Str = Str & ") "
         End If
         Str = Str & WhereStr
@@ -226,6 +226,7 @@ Public Class FrmCustomerIDProof
             Dim SqlDa As New SqlDataAdapter(Str, RepTranCon)
             Dim DsIC As New DataSet
             SqlDa.Fill(DsIC, "SKCusIDProofView" & Node_ID)
+            RepTranCon.Dispose()
             ' Clearing DataSource first makes the grid rebind to the new table's columns.
             .DataSource = Nothing
             .DataSource = DsIC.Tables("SKCusIDProofView" & Node_ID)
