@@ -60,8 +60,8 @@ Public Class FrmCustomerSummary
     End Sub
     ''' <summary>
     ''' Builds the whole report on each click. The grid is rebuilt from scratch, and the rows come
-    ''' from a work table that is recreated on every run. CnTran is opened here, but the queries
-    ''' below go through TranCon and RepTranCon.
+    ''' from a work table that is recreated on every run. CnTran is opened and closed here; the
+    ''' queries below go through TranCon and RepTranCon.
     ''' </summary>
     Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
         Dim DateCondStr, DbM, DbMC, StrTran As String
@@ -70,6 +70,7 @@ Public Class FrmCustomerSummary
         Dim StrTranDetail As String : StrTranDetail = ""
         CnTran.ConnectionString = TranStr
         CnTran.Open()
+        CnTran.Close()
 
         With Msf
             Dim CsTitle1, CsHead1, CsLeft, CsRight, CsCenter, CsLeftBold, CsRightBold, CsFont2, CSfont3, SmallFont As C1.Win.C1FlexGrid.CellStyle
@@ -301,7 +302,7 @@ Public Class FrmCustomerSummary
                 For i As Integer = 0 To CboBranch.Items.Count - 1
                     If .Items(i).Checked = True Then
                         If Trim(Mid(Trim(CboBranch.Items(i).Text), 1, 10)) <> "ALL" Then
-                            BranchStr2 = BranchStr2 + Val(Trim(Mid(CboBranch.Items(i).Text, InStr(Trim(CboBranch.Items(i).Text), "`") + 1))) & ","
+                            BranchStr2 = BranchStr2 & Val(Trim(Mid(CboBranch.Items(i).Text, InStr(Trim(CboBranch.Items(i).Text), "`") + 1))) & ","
                         End If
                     End If
                 Next i

@@ -232,6 +232,11 @@ Public Class CustomerTests
             ' One line for the customer (Summary is ticked as the screen opens).
             Dim line As Integer = RowsWith(summary.Msf, 0, "C" & n).Single()
             Assert.Equal({"1000.00", "", "200.00", "400.00", "800.00"}, Enumerable.Range(6, 5).Select(Function(c) CStr(summary.Msf(line, c) & "")))
+            ' With the customer's branch ticked the line stays.
+            summary.CboBranch.Items.Add("BR1`1").Checked = True
+            summary.CmdView.PerformClick()
+            line = RowsWith(summary.Msf, 0, "C" & n).Single()
+            Assert.Equal("800.00", CStr(summary.Msf(line, 10)))
             ' Enter on the total line opens nothing; on the customer's line, the detail.
             summary.Msf.Row = RowsWith(summary.Msf, 1, "TOTAL")(0)
             Run(summary, "Msf_KeyDown", summary.Msf, Enter())
