@@ -85,6 +85,7 @@ Public Class FrmCustomerTransaction
         Dim EstServConn As New SqlConnection
         EstServConn.ConnectionString = TranStr
         EstServConn.Open()
+        EstServConn.Close()
         Dim oRow As C1.Win.C1FlexGrid.CellStyle
         With Msf
             Dim MyFont As New Font("Times New Roman", 12, FontStyle.Regular)
