@@ -600,6 +600,7 @@ Public Class FrmCustomerTurnOverDetail
 
             End If
         End With
+        Con2.Close()
     End Sub
 
 
@@ -1019,6 +1020,7 @@ NextCustomer:
                 Da2 = New SqlClient.SqlDataAdapter(StrSql, Con2)
                 Ds2 = New DataSet
                 Da2.Fill(Ds2, "SKSalesView" & Node_ID)
+                Con2.Close()
                 With FrmSales.MsfView
                     .Visible = True
                     .DataSource = Nothing
@@ -1062,7 +1064,7 @@ NextCustomer:
             CmdView_Click(CmdView, SKClick)
         ElseIf e.KeyCode = Keys.Delete Then
             ' The remaining rows keep their old Rno numbers.
-            CusFlx.RemoveItem(CusFlx.Row)
+            If CusFlx.Row > 0 Then CusFlx.RemoveItem(CusFlx.Row)
         ElseIf e.KeyCode = Keys.Escape Then
             TxtSearch.Focus()
         ElseIf e.KeyCode = Keys.F3 Then
@@ -1121,6 +1123,7 @@ NextCustomer:
             Da3.SelectCommand.Parameters.AddWithValue("@Search", Trim(TxtSearch.Text) & "%")
             Ds3 = New DataSet
             Da3.Fill(Ds3, "SKCUSREPO" & Node_ID)
+            Con1.Close()
             .DataSource = Nothing
             .DataSource = Ds3.Tables("SKCUSREPO" & Node_ID)
             .Refresh()
