@@ -94,5 +94,6 @@ Partial Public Class FrmCustomerTurnOverSummary
         SKCLEAR("SKCTOSRLUSS1" & Trim(Node_ID), RepTranCon)
 
         SKCREATE(StrSql1, TranCon)
+        ObjTranCon.Close()
     End Sub
 End Class
