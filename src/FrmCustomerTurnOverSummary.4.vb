@@ -27,6 +27,7 @@ Partial Public Class FrmCustomerTurnOverSummary
         Dim StockGroups As String = ""
         SQLConnection.ConnectionString = TranStr
         SQLConnection.Open()
+        SQLConnection.Close()
         With Msf
             .Clear()
             Dim rs As SqlClient.SqlDataReader
@@ -302,7 +303,7 @@ Partial Public Class FrmCustomerTurnOverSummary
             ' rows of the customer. DATEDIFF(YEAR) counts year boundaries, so it can be one above
             ' the completed age before a birthday. It is Null when no such row exists.
             Where = "select TCusCode SalesMan,RDate,BillNo,sum(Pieces) Qty,SUM(Weight) Weight,SUM(Total) Amount," +
-            "(select top 1 datediff(YEAR,DateofBirth,getdate()) from " & MAINDB & ".Dbo.CustomerDetails Where CusCode=D.TCusCode and Person='PERSON' and isnull(de,'')<>'Y' order by DateOfBirth) Ages,"
+            "(select top 1 datediff(YEAR,DateofBirth,getdate()) from " & MAINDB & ".Dbo.CustomerDetails Where CusCode=D.TCusCode and Person='PERSON' and isnull(de,'')<>'Y' and DateofBirth is not null order by DateOfBirth) Ages,"
             If RadioStockGroup.Checked = True Or RadioCityProduct.Checked = True Or RadioMonthWithProduct.Checked = True Then
                 Where = Where & "(select top 1 StockGroup from " & MAINDB & ".Dbo.StockGroup " & _
                             "where StockGroupCode=(select top 1 StockGroupCode from " & MAINDB & ".Dbo.ProductGroup " & _
@@ -366,7 +367,7 @@ Partial Public Class FrmCustomerTurnOverSummary
             If ChkSR.Checked = True Then
                 Where = Where & " union all "
                 Where = Where & " select TCusCode SalesMan,RDate,BillNo,sum(Pieces)*-1 Qty,SUM(Weight)*-1 Weight,SUM(Total)*-1 Amount," +
-                "(select top 1 datediff(YEAR,DateofBirth,getdate()) from " & MAINDB & ".Dbo.CustomerDetails Where CusCode=D.TCusCode and Person='PERSON' and isnull(de,'')<>'Y' order by DateOfBirth) Ages,"
+                "(select top 1 datediff(YEAR,DateofBirth,getdate()) from " & MAINDB & ".Dbo.CustomerDetails Where CusCode=D.TCusCode and Person='PERSON' and isnull(de,'')<>'Y' and DateofBirth is not null order by DateOfBirth) Ages,"
                 If RadioStockGroup.Checked = True Or RadioCityProduct.Checked = True Or RadioMonthWithProduct.Checked = True Then
                     Where = Where & "(select top 1 StockGroup from " & MAINDB & ".Dbo.StockGroup " & _
                                 "where StockGroupCode=(select top 1 StockGroupCode from " & MAINDB & ".Dbo.ProductGroup " & _
@@ -966,12 +967,12 @@ Partial Public Class FrmCustomerTurnOverSummary
                     .Cols(1).AllowMerging = True
                     .Cols(1).TextAlign = C1.Win.C1FlexGrid.TextAlignEnum.LeftTop
                 End If
-                If Amt <> 0 Or TotWt <> 0 Or TotNos <> 0 Then
+                If (Amt <> 0 Or TotWt <> 0 Or TotNos <> 0) And (RadioCityProduct.Checked = True Or RadioMonthWithProduct.Checked = True) Then
                     .Rows.Count = .Rows.Count + 1
                     .Row = .Rows.Count - 1
                     .Item(.Row, 1) = UCase(Trim(Whr2)) + "{TOTAL}"
                     .Item(.Row, 4) = IIf(Val(TotNos) <> 0, Val(TotNos), "")
-                    .Item(.Row, 6) = IIf(Val(TotWt1) <> 0, Format(Val(TotWt1), "0.00"), "")
+                    .Item(.Row, 6) = IIf(Val(TotWt1) <> 0, Format(Val(TotWt1), "0.000"), "")
                     .Item(.Row, 7) = IIf(Val(StockAmt) <> 0, Format(Val(StockAmt), "0.00"), "")
                     For c1 As Integer = 0 To .Cols.Count - 1
                         .SetCellStyle(.Row, c1, cy)
@@ -988,7 +989,7 @@ Partial Public Class FrmCustomerTurnOverSummary
                 .Row = .Rows.Count - 1
                 .Item(.Row, 1) = "TOTAL"
                 .Item(.Row, 4) = IIf(Val(TotNs1) <> 0, Val(TotNs1), "")
-                .Item(.Row, 6) = IIf(Val(TotWt1) <> 0, Format(Val(TotWt1), "0.00"), "")
+                .Item(.Row, 6) = IIf(Val(TotWt1) <> 0, Format(Val(TotWt1), "0.000"), "")
                 .Item(.Row, 7) = IIf(Val(StockAmt) <> 0, Format(Val(StockAmt), "0.00"), "")
 
                 For c1 As Integer = 0 To .Cols.Count - 1
