@@ -578,8 +578,8 @@ Public Class FrmCustomerDetail
             sSaveFileName.Filter = "(*.xls)|*.xls"
             If sSaveFileName.ShowDialog = Windows.Forms.DialogResult.OK Then
                 TmpFileName = sSaveFileName.FileName
-                sSaveFileName.Dispose()
             End If
+            sSaveFileName.Dispose()
 
             ' A cancelled save dialog leaves the file name empty, and the export stops here.
             If Trim(TmpFileName) = "" Then MsgBox("InValid File") : Exit Sub

@@ -393,8 +393,8 @@ Public Class FrmCustomerFollowUpManual
             s.Filter = "(*.xls)|*.xls"
             If s.ShowDialog = Windows.Forms.DialogResult.OK Then
                 FileSpec = s.FileName
-                s.Dispose()
             End If
+            s.Dispose()
             ' A cancelled save dialog leaves FileSpec empty and stops the export here.
             If Trim(FileSpec) = "" Then
                 MsgBox("InValid File")

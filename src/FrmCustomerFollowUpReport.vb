@@ -332,8 +332,8 @@ Public Class FrmCustomerFollowUpReport
             Dlg.Filter = "(*.xls)|*.xls"
             If Dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 FName = Dlg.FileName
-                Dlg.Dispose()
             End If
+            Dlg.Dispose()
             ' A cancelled dialog leaves the name empty and ends here without saving.
             If Trim(FName) = "" Then MsgBox("InValid File") : Exit Sub
 

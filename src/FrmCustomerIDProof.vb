@@ -286,8 +286,8 @@ Public Class FrmCustomerIDProof
             ' Call the ShowDialog method to show the dialog box. 
             If SaveFile.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 StrFile = SaveFile.FileName
-                SaveFile.Dispose()
             End If
+            SaveFile.Dispose()
             ' A cancelled dialog leaves StrFile empty, which ends here with a message.
             If Trim(StrFile) = "" Then
                 MsgBox("InValid File")

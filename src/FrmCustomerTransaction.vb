@@ -549,8 +549,8 @@ Public Class FrmCustomerTransaction
             SaveFileDia.Filter = "(*.xls)|*.xls"
             If SaveFileDia.ShowDialog = Windows.Forms.DialogResult.OK Then
                 FilePath = SaveFileDia.FileName
-                SaveFileDia.Dispose()
             End If
+            SaveFileDia.Dispose()
             ' A cancelled dialog leaves the path empty, so nothing is saved.
             If Trim(FilePath) = "" Then
                 MsgBox("InValid File")

@@ -619,8 +619,8 @@ Public Class FrmCustomerTurnOverDetail
             savefile.Filter = "(*.xls)|*.xls"
             If savefile.ShowDialog = Windows.Forms.DialogResult.OK Then
                 SaveF = savefile.FileName
-                savefile.Dispose()
             End If
+            savefile.Dispose()
             ' Cancelling the dialog leaves the name empty and stops here.
             If Trim(SaveF) = "" Then
                 MsgBox("InValid File")

@@ -32,6 +32,7 @@ Partial Public Class FrmCustomerVisitReport
             ' The table is filled under the SKDailyVisRep name, and binding must use the same
             ' name, or Tables() returns Nothing.
             tDa.Fill(tDs, "SKDailyVisRep" & Node_ID)
+            MainCon.Dispose()
             ' Clearing the source first makes the grid rebuild its columns from the new table.
             .DataSource = Nothing
             .DataSource = tDs.Tables("SKDailyVisRep" & Node_ID)
@@ -195,8 +196,8 @@ Partial Public Class FrmCustomerVisitReport
             ' If the dialog is cancelled, FileName stays "" and the check below ends the export.
             If SFD.ShowDialog = Windows.Forms.DialogResult.OK Then
                 FileName = SFD.FileName
-                SFD.Dispose()
             End If
+            SFD.Dispose()
             If Trim(FileName) = "" Then
                 MsgBox("InValid File")
                 Exit Sub

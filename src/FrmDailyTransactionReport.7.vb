@@ -110,8 +110,8 @@ Partial Public Class FrmDailyTransactionReport
             fd.Filter = "(*.xls)|*.xls"
             If fd.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Filename = fd.FileName
-                fd.Dispose()
             End If
+            fd.Dispose()
             ' Cancelling the dialog leaves Filename empty, which shows the message and stops
             ' before any save.
             If Trim(Filename) = "" Then MsgBox("InValid File") : Exit Sub
