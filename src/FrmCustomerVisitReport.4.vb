@@ -27,7 +27,7 @@ Partial Public Class FrmCustomerVisitReport
 		Else
 		End If
 		tempSQL = "select distinct isnull(Cell,'') Name,0 Code from Customer where isnull(de,'')<>'Y' "
-		tempSQL = tempSQL & ") Order By Name"
+		tempSQL = tempSQL & " Order By Name"
 		LstCell = FillListView(LstCell, 550, tempSQL, MainCon, "ALL            SAVINGS CUSTOMER MOBILE")
 		LstCell.Focus()
 	End Sub
