@@ -112,15 +112,18 @@ Partial Public Class FrmDailyTransactionReport
             MainForm.StrSql.ExecuteNonQuery()
             MainForm.RSS = MainForm.StrSql.ExecuteReader
             If MainForm.RSS.Read = False Then
+                MainForm.RSS.Close()
                 MsgBox("Party Name Invalid")
                 CmbLedger.Focus()
                 Exit Sub
             End If
+            MainForm.RSS.Close()
             MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbLedger.Text, InStr(Trim(CmbLedger.Text), "`") + 1))).ToString, MainCon)
             If MainForm.StrSql.Connection.State Then MainForm.StrSql.Connection.Close()
             MainForm.StrSql.Connection.Open()
             MainForm.StrSql.ExecuteNonQuery()
             MainForm.RSS = MainForm.StrSql.ExecuteReader
+            MainForm.RSS.Close()
             ChkCategoryWiseOld.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
             FillPartys()
