@@ -274,7 +274,7 @@ Partial Public Class FrmDailyTransactionReport
         ' parties (1), then TOTAL (2). SQL Server sorts NULL first, so the Sno 98 row, whose
         ' category is NULL, leads the Sno 99 lines.
         SqlStr = SqlStr & " order by Rno,categorycode,Sno,Details "
-        Dim Cn As New SqlConnection
+        Using Cn As New SqlConnection
         Cn.ConnectionString = conset.TranStr
         Cn.Open()
         Dim da As New SqlDataAdapter(SqlStr, Cn)
@@ -390,6 +390,7 @@ Partial Public Class FrmDailyTransactionReport
             Next
             .AllowMerging = C1.Win.C1FlexGrid.AllowMergingEnum.Free
         End With
+        End Using
 
         MsgBox("Process Finished")
     End Sub
