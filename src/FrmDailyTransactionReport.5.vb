@@ -121,6 +121,7 @@ Partial Public Class FrmDailyTransactionReport
                 ' exactly. Rows whose code parses to 0 add nothing.
                 If Val(Trim(DR("Cuscode") & "")) <> 0 Then strCusCode = strCusCode & Val(Trim(DR("Cuscode") & ""))
             Loop
+            DR.Close()
             ' When no customer is found, a fixed code is put in the list so the IN clause stays
             ' valid SQL.
             If Trim(strCusCode) = "" Then strCusCode = "999.9999"
@@ -179,7 +180,7 @@ Partial Public Class FrmDailyTransactionReport
             Else
                 Dwd = Dwd & " and d.cuscode in(select distinct cuscode from " & MAINDB & ".Dbo.Customer where Category in('" & Replace(Trim(CboType.Text), "'", "''") & "')) "
             End If
-            If Trim(CmbLedger.Text) <> "ALL" Then
+            If Trim(CmbLedger.Text) <> "ALL" And Trim(CmbLedger.Text) <> "" Then
                 ' The customer code is the text after the backtick in the ledger entry. Val keeps
                 ' its decimal part.
                 Dwd = Dwd & " and d.cuscode=" & Val(Trim(Mid(CmbLedger.Text, InStr(Trim(CmbLedger.Text), "`") + 1))) & " "
@@ -224,7 +225,7 @@ Partial Public Class FrmDailyTransactionReport
             Else
                 Dwd = Dwd & " and d.cuscode in(select distinct cuscode from " & MAINDB & ".Dbo.Customer where Category in('" & Replace(Trim(CboType.Text), "'", "''") & "')) "
             End If
-            If Trim(CmbLedger.Text) <> "ALL" Then
+            If Trim(CmbLedger.Text) <> "ALL" And Trim(CmbLedger.Text) <> "" Then
                 Dwd = Dwd & " and d.cuscode=" & Val(Trim(Mid(CmbLedger.Text, InStr(Trim(CmbLedger.Text), "`") + 1))) & " "
             End If
             If Trim(CboMetal.Text) <> "" Then
@@ -261,7 +262,7 @@ Partial Public Class FrmDailyTransactionReport
             Else
                 Dwd = Dwd & " and d.cuscode in(select distinct cuscode from " & MAINDB & ".Dbo.Customer where Category in('" & Replace(Trim(CboType.Text), "'", "''") & "')) "
             End If
-            If Trim(CmbLedger.Text) <> "ALL" Then
+            If Trim(CmbLedger.Text) <> "ALL" And Trim(CmbLedger.Text) <> "" Then
                 Dwd = Dwd & " and d.cuscode=" & Val(Trim(Mid(CmbLedger.Text, InStr(Trim(CmbLedger.Text), "`") + 1))) & " "
             End If
             ' No metal filter is added to the collection branches; their rows are written with an
@@ -360,14 +361,16 @@ Partial Public Class FrmDailyTransactionReport
         SKCREATE(Dwd, TranCon)
         ' For these four compcode values the work table is adjusted before any report query runs.
         ' Without the category-wise option, rows of customers named 'OPENING' are deleted. With
-        ' it, every GrsWeight changes sign, so the category-wise query takes received gross weight
-        ' from negative GrsWeight and issued gross weight from positive.
+        ' it, for every company code, every GrsWeight changes sign, so the category-wise query takes
+        ' received gross weight from negative GrsWeight and issued gross weight from positive.
         If UCase(Trim(compcode)) = "SRR84" Or UCase(Trim(compcode)) = "SRRAL" Or UCase(Trim(compcode)) = "SRRAM" Or UCase(Trim(compcode)) = "SRR85" Then
             If ChkCategoryWise.Checked = False Then
                 SKCREATE("Delete from  " & RepTranDB & ".Dbo.SKLed" & Node_ID & " where CusCode in(select CusCode from " & MAINDB & ".Dbo.Customer where isnull(Cusname,'') in ('OPENING'))", TranCon)
             Else
                 SKCREATE("Update  " & RepTranDB & ".Dbo.SKLed" & Node_ID & " set Grsweight=isnull(Grsweight,0)*-1 ", TranCon)
             End If
+        ElseIf ChkCategoryWise.Checked = True Then
+            SKCREATE("Update  " & RepTranDB & ".Dbo.SKLed" & Node_ID & " set Grsweight=isnull(Grsweight,0)*-1 ", TranCon)
         End If
         ' Unless metal-wise is chosen, each row's Metal is replaced by the customer's Metals value
         ' from AcHeadMaster, so figures group by the customer's metal rather than the transaction
@@ -416,10 +419,10 @@ Partial Public Class FrmDailyTransactionReport
                     Dwd = Dwd & " having (cast(isnull(sum(case when sno=1 and isnull(Pcs,0)>0 then isnull(Pcs,0) else 0 end),0) as int)<>0 or cast(isnull(sum(case when sno=1 and isnull(Grsweight,0)>0 then isnull(GrsWeight,0) else 0 end),0) as Decimal(20,3))<>0 or cast(isnull(sum(case when sno=1 and isnull(Grsweight,0)<0 then isnull(GrsWeight,0)*-1 else 0 end),0) as Decimal(20,3))<>0)"
                 End If
                 Dwd = Dwd & " union all "
-                Dwd = Dwd & " Select top 1 1 Sno,isnull((select MetalOrder from " & MAINDB & ".Dbo.Metal where Metalcode=D.Metal),999) MetalOrder,Metal,Null Category,"
+                Dwd = Dwd & " Select 1 Sno,isnull((select MetalOrder from " & MAINDB & ".Dbo.Metal where Metalcode=D.Metal),999) MetalOrder,Metal,Null Category,"
                 Dwd = Dwd & "Null EntryDate,isnull((select Top 1 MetalName from " & MAINDB & ".Dbo.metal where metalcode=D.Metal),'OTHERS') CusName,0 CusCode,Null OP_PureWt,Null OP_Amt,Null RQty,Null R_GrsWt,Null R_PureWt,Null R_Amt,Null I_GrsWt,Null I_PureWt,Null I_Amt,Null Clo_PureWt,Null Clo_Amt  "
                 Dwd = Dwd & " from  " & RepTranDB & ".Dbo.SKLed" & Trim(Node_ID) & "  D "
-                Dwd = Dwd & "inner join " & MAINDB & ".Dbo.customer c on c.cuscode=d.cuscode where isnull(Trantype,'') not in('AP','RE')  group by Metal,category"
+                Dwd = Dwd & "inner join " & MAINDB & ".Dbo.customer c on c.cuscode=d.cuscode where isnull(Trantype,'') not in('AP','RE')  group by Metal"
                 Dwd = Dwd & " union all "
                 ' BALANCE is grouped by metal over every customer row, before any HAVING. It
                 ' therefore also counts customers whose own rows were filtered out.
@@ -657,6 +660,7 @@ Partial Public Class FrmDailyTransactionReport
                 ' If the view cannot be created, the run stops before the grid is rebound.
                 If SKCREATE(strView, TranCon) = False Then
                     MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Anand")
+                    Repcon.Close()
                     Exit Sub
                 End If
                 Dwd = Dwd & " union all "
@@ -970,7 +974,7 @@ Partial Public Class FrmDailyTransactionReport
         ' (sno = 1) of ordinary transactions count. The 'GST3P' category and rows with an empty
         ' category code are left out, which includes all collection rows. Received gross weight
         ' comes from negative GrsWeight and issued from positive, matching the sign change applied
-        ' earlier for the four compcode values.
+        ' earlier to the work table.
         If ChkCategoryWise.Checked = True Then
             Dwd = ""
             Dwd = Dwd & " Select top 1 1 Sno,0 MetalOrder,'' Metal,'' Category,'CATEGORY WISE DETAILS' CusName,"
@@ -1132,6 +1136,7 @@ Partial Public Class FrmDailyTransactionReport
         ' If the copy fails, the run stops before the grid is rebound.
         If SKCREATE("Select * into " & RepTranDB & ".Dbo.SmithSRR" & Trim(Node_ID) & " from (" & Dwd & ") as b where ISNULL(cuscode,0)<>0 ", TranCon) = False Then
             MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Anand")
+            Repcon.Close()
             Exit Sub
         End If
         ' ORDER BY is appended only after the copy into SmithSRR<Node_ID>, because SQL Server
@@ -1142,6 +1147,7 @@ Partial Public Class FrmDailyTransactionReport
         Da = New SqlClient.SqlDataAdapter(Dwd, Repcon)
         Ds = New DataSet
         Da.Fill(Ds, "SKLedView" + Node_ID)
+        Repcon.Close()
         Msf.DataSource = Nothing
         Msf.DataSource = Ds.Tables("SKLedView" + Node_ID)
         ' Columns are addressed by position, and positions follow the SELECT list of the query
