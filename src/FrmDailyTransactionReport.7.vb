@@ -22,10 +22,10 @@ Partial Public Class FrmDailyTransactionReport
                     Dim ps As System.Drawing.Printing.PageSettings = pset.DefaultPageSettings
                     ps.Landscape = False
                     ' PageSettings margins are in hundredths of an inch, so 100 is one inch.
-                    ps.Margins.Left = 600
+                    ps.Margins.Left = 60
                     ps.Margins.Top = 100
                     ps.Margins.Bottom = 100
-                    ps.Margins.Right = 700
+                    ps.Margins.Right = 70
                     ps = Nothing
                     ' The screen font is saved so it can be restored after printing at Arial 9.
                     Dim vOldFnt As System.Drawing.Font = Msf.Font
@@ -36,6 +36,7 @@ Partial Public Class FrmDailyTransactionReport
                     ' on the right, with the page number and page count filled in by the grid.
                     Msf.PrintGrid("CLOSINGREPORT", C1.Win.C1FlexGrid.PrintGridFlags.FitToPage Or C1.Win.C1FlexGrid.PrintGridFlags.ShowPageSetupDialog Or C1.Win.C1FlexGrid.PrintGridFlags.ShowPreviewDialog Or C1.Win.C1FlexGrid.PrintGridFlags.ShowPrintDialog, vbTab + strgrpby, vbTab + "Page {0} of {1}")
                     Msf.Font = vOldFnt
+                    vNewFnt.Dispose()
                 Else
                     If ChkCategoryWiseOld.Checked = True Then
                         Dim pset As System.Drawing.Printing.PrintDocument = Msf.PrintParameters.PrintDocument
@@ -239,7 +240,7 @@ Partial Public Class FrmDailyTransactionReport
                 End If
                 If Trim(CboTranType.Text) <> "" Then STRSQL = STRSQL + " and isnull(TranType,'') in('" & Replace(Trim(Mid(CboTranType.Text, InStr(CboTranType.Text, "`") + 1)), "'", "''") + "') "
                 If Trim(CboMetal.Text) <> "" Then STRSQL = STRSQL + " and isnull(Metal,'') in (Select Top 1 MetalCode from " & MAINDB & ".Dbo.Metal where MetalName='" & Replace(Trim(CboMetal.Text), "'", "''") & "') "
-                If SKCREATE("Update " + Str + ".Dbo.OpeningBal set Transfered='',De='Y' where isnull(De,'')<>'Y' and isnull(Amount,0)<>0 " & STRSQL & " and Branch=" & Val(Branch) & " and ProjectCode=" & Val(Project), TranCon) = False Then MsgBox("UpDate Error") : Exit Sub
+                If SKCREATE("Update " + Str + ".Dbo.OpeningBal set Transfered='',De='Y' where isnull(De,'')<>'Y' and isnull(Amount,0)<>0 " & STRSQL & " and Branch=" & Val(Branch) & " and ProjectCode=" & Val(Project), TranCon) = False Then MsgBox("UpDate Error") : mcon.Dispose() : Exit Sub
                 ' A fresh table keeps weight rows out of the amount pass.
                 MastTable = New DataTable
                 mdataadapter = New SqlClient.SqlDataAdapter("Select * from SmithSRR" & Trim(Node_ID) + " where isnull(Clo_Amt,0)<>0 and isnull(CusCode,0)<>0 Order by CusCode", mcon)
@@ -283,6 +284,7 @@ Partial Public Class FrmDailyTransactionReport
                         MsgBox("Failed")
                     End If
                 Next
+                mcon.Dispose()
                 MsgBox("Process Over")
             Else
                 MsgBox("Invalid Password")
