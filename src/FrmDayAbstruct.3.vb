@@ -96,8 +96,8 @@ Partial Public Class FrmDayAbstruct
             CDF.Filter = "(*.xls)|*.xls"
             If CDF.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Fpath = CDF.FileName
-                CDF.Dispose()
             End If
+            CDF.Dispose()
             ' A cancelled dialog leaves Fpath empty, so nothing is saved.
             If Trim(Fpath) = "" Then
                 MsgBox("InValid File", MsgBoxStyle.Critical, "J.Doe")
@@ -129,9 +129,9 @@ Partial Public Class FrmDayAbstruct
                 Loc = False
                 ' Starting one row below the current row makes a repeated Ctrl+F move on to the
                 ' next match, not the one already selected.
-                .Row = .Row + 1
+                Dim r0 As Integer = .Row + 1
                 Do
-                    For r = .Row To .Rows.Count - 1
+                    For r = r0 To .Rows.Count - 1
                         ' The match is a case-insensitive substring test on the current column
                         ' only, and both sides are trimmed.
                         If InStr(UCase(Trim(.Item(r, .Col) & "")), UCase(Trim(StrFind))) > 0 Then
@@ -146,7 +146,7 @@ Partial Public Class FrmDayAbstruct
                         If MsgBox("No Record Found as Below the Line of " & .Row & "." & vbCrLf & "Are You Check from the Begining", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "J.Doe") = vbYes Then
                             ' Restarting at row 0 searches the grid from the top, including the
                             ' fixed rows.
-                            .Row = 0
+                            .Row = 0 : r0 = 0
                         Else
                             Exit Do
                         End If
