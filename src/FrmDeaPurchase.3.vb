@@ -210,6 +210,7 @@ Partial Public Class FrmDeaPurchase
             Next
             .Focus()
         End With
+        CON.Close()
     End Sub
 #End Region
 #End Region
