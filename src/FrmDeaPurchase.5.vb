@@ -76,6 +76,7 @@ Partial Public Class FrmDeaPurchase
                 ' The table name carries Node_ID, and the DataSource line below must use the same
                 ' name.
                 da.Fill(ds, "SKSuperEstimateV" & Node_ID)
+                con.Dispose()
                 With DataProducts.ColumnHeadersDefaultCellStyle
                     .Alignment = DataGridViewContentAlignment.TopLeft
                     .Font = New Font(.Font.FontFamily, 10, .Font.Style Or FontStyle.Bold, GraphicsUnit.Point)
@@ -139,6 +140,7 @@ Partial Public Class FrmDeaPurchase
                     da = New SqlClient.SqlDataAdapter(strSQL, con)
                     ds = New DataSet
                     da.Fill(ds, "SKSuperEstimateV" & Node_ID)
+                    con.Dispose()
                     With DataProducts.ColumnHeadersDefaultCellStyle
                         .Alignment = DataGridViewContentAlignment.TopLeft
                         .Font = New Font(.Font.FontFamily, 10, .Font.Style Or FontStyle.Bold, GraphicsUnit.Point)
@@ -250,6 +252,7 @@ Partial Public Class FrmDeaPurchase
                 da = New SqlClient.SqlDataAdapter(strSQL, con)
                 ds = New DataSet
                 da.Fill(ds, "SKSuperEstimateV" & Node_ID)
+                con.Dispose()
                 With DataProducts.ColumnHeadersDefaultCellStyle
                     .Alignment = DataGridViewContentAlignment.TopLeft
                     .Font = New Font(.Font.FontFamily, 10, .Font.Style Or FontStyle.Bold, GraphicsUnit.Point)
