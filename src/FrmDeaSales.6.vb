@@ -122,6 +122,7 @@ Partial Public Class FrmDeaSales
             Next i
             .Focus()
         End With
+        DtTrans.Close()
 
     End Sub
     Private Sub TxtSearch_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtSearch.Enter
@@ -176,6 +177,7 @@ Partial Public Class FrmDeaSales
                     DsSt = New DataSet
                     ' The table name only has to match the one read back when the grid is bound.
                     DaSt.Fill(DsSt, "SKSuperEstimateV" & Node_ID)
+                    DSearchCon.Close()
                     With DataProducts.ColumnHeadersDefaultCellStyle
                         .Alignment = DataGridViewContentAlignment.TopLeft
                         .Font = New Font(.Font.FontFamily, 10, .Font.Style Or FontStyle.Bold, GraphicsUnit.Point)
@@ -238,6 +240,7 @@ Partial Public Class FrmDeaSales
                         DaSt = New SqlDataAdapter(SelectCmd, DSearchCon)
                         DsSt = New DataSet
                         DaSt.Fill(DsSt, "SKSuperEstimateV" & Node_ID)
+                        DSearchCon.Close()
                         With DataProducts.ColumnHeadersDefaultCellStyle
                             .Alignment = DataGridViewContentAlignment.TopLeft
                             .Font = New Font(.Font.FontFamily, 10, .Font.Style Or FontStyle.Bold, GraphicsUnit.Point)
@@ -355,6 +358,7 @@ Partial Public Class FrmDeaSales
                 DaSt.SelectCommand.Parameters.AddWithValue("@SearchStr", SearchStr)
                 DsSt = New DataSet
                 DaSt.Fill(DsSt, "SKSuperEstimateV" & Node_ID)
+                DSearchCon.Close()
                 With DataProducts.ColumnHeadersDefaultCellStyle
                     .Alignment = DataGridViewContentAlignment.TopLeft
                     .Font = New Font(.Font.FontFamily, 10, .Font.Style Or FontStyle.Bold, GraphicsUnit.Point)
