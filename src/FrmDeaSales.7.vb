@@ -10,16 +10,16 @@ Partial Public Class FrmDeaSales
 
             ' Input has the form "name`code". The part before the backtick goes to the search box,
             ' so "Ring`12" puts "Ring" there.
-            If InStr(Trim(CmbSubProduct.Text), "`") > 0 Then TxtSearch.Text = Trim(Mid(CmbSubProduct.Text, 1, InStr(Trim(CmbSubProduct.Text), "`") - 1))
+            If InStr(Trim(CmbSubProduct.Text), "`") > 0 Then TxtSearch.Text = Trim(Mid(Trim(CmbSubProduct.Text), 1, InStr(Trim(CmbSubProduct.Text), "`") - 1))
             Dim RSCSP As SqlDataReader = Nothing
             ' With no backtick, the whole text goes to the search handler as if Enter had been
             ' pressed there.
             If Val(InStr(Trim(CmbSubProduct.Text), "`")) = 0 Then
                 TxtSearch.Text = CmbSubProduct.Text : TxtSearch_KeyDown(TxtSearch, e)
-            ElseIf Val(Trim(Mid(CmbSubProduct.Text, InStr(Trim(CmbSubProduct.Text), "`") + 1))) = 0 Then
+            ElseIf Val(Trim(Mid(Trim(CmbSubProduct.Text), InStr(Trim(CmbSubProduct.Text), "`") + 1))) = 0 Then
                 TxtSearch.Text = CmbSubProduct.Text : TxtSearch_KeyDown(TxtSearch, e) : CmbSubProduct.Focus()
             Else
-                MainForm.StrSql = New SqlCommand("select * from SubProduct   WITH (NOLOCK) where subcode=" & Val(Trim(Mid(CmbSubProduct.Text, InStr(Trim(CmbSubProduct.Text), "`") + 1))), conset.MainCon)
+                MainForm.StrSql = New SqlCommand("select * from SubProduct   WITH (NOLOCK) where subcode=" & Val(Trim(Mid(Trim(CmbSubProduct.Text), InStr(Trim(CmbSubProduct.Text), "`") + 1))), conset.MainCon)
                 ' The connection is shared, and Open on an open connection throws, so it is closed
                 ' first.
                 If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then MainForm.StrSql.Connection.Close()
