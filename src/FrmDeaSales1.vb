@@ -23,7 +23,7 @@ Partial Public Class FrmDeaSales
         '------------------------------------------------
         Dim SetAmount As Boolean = False
         ' The loops start at row 1, so row 0 is never saved.
-        If Msf.Rows.Count < 1 Then
+        If Msf.Rows.Count < 2 Then
             MsgBox("Invalid Details")
             Exit Sub
         End If
@@ -51,6 +51,7 @@ Partial Public Class FrmDeaSales
         If Rs_Time.Read Then
             ServerTime = Format(Rs_Time("ServerDates"), "HHmmss")
         Else
+            Rs_Time.Close()
             MsgBox("Generate Error Kindly ReTry")
             Exit Sub
         End If
@@ -810,6 +811,7 @@ L1:
                     If Val(.Item(I, 4) & "") <> 0 Then
                         '==============================================================================
 
+                        If Rs_Time.IsClosed = False Then Rs_Time.Close()
                         Rs_Time = SKDATA("Select * from " & MAINDB & ".Dbo.SubProduct where Subcode=" & Val(.Item(I, 4) & "") & " and isnull(Taged,'')<>'Y'", MainCon)
                         ' Only subproducts not marked Taged='Y' get a NonTaged row. Rows with
                         ' SubCode 0 are skipped.
@@ -967,6 +969,7 @@ L1:
                             MainForm.StrSqlT.ExecuteNonQuery()
                             '---------------------------------------
                         End If
+                        Rs_Time.Close()
                         '------------------------------------------------------------------------------------
 
                     End If
@@ -989,14 +992,15 @@ herr:
                 If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = vbYes Then
                     If TranFlag = 1 Then TRANS.Rollback()
                     Err.Description = ""
-                    GoTo L1
+                    Resume L1
                 Else
-                    TRANS.Rollback()
+                    If TranFlag = 1 Then TRANS.Rollback()
                     Err.Description = ""
                 End If
             Else
                 ' The commit happens before the messages and the print file are written.
                 TRANS.Commit()
+                On Error Resume Next
                 If Trim(CboRecIss.Text) = "RECEIPT" Then
                     MsgBox("Receipt No : " & RecNo, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "R.Anand")
                 Else

@@ -257,6 +257,27 @@ Public Class OtherSalesTests
             screen.Close()
         End Try
     End Sub
+    <Fact>
+    Public Sub DealerSaleVoucherRefusesToSaveWithoutARow()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        NewDealerAndProduct(n)
+        Exec(conset.MAINDB, "if not exists (select * from PARAMCONTROL where ParamCode='CASHCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('CASHCODE',1)")
+        Dim screen As FrmDeaSales = Global.OBVITO.My.MyProject.Forms.FrmDeaSales
+        OpenAsMenu(f, screen)
+        Try
+            screen.CmbParty.Text = "PARTY " & n & "`" & n
+            Run(screen, "CmbParty_KeyDown", screen.CmbParty, Enter())
+            Assert.Equal(1, screen.Msf.Rows.Count)
+            Using a As New Answers("Yes", "OK")
+                screen.cmdSave.PerformClick()
+                Assert.Equal("Invalid Details", a.Shown(a.Shown.Count - 1))
+            End Using
+            Assert.Equal(0, CInt(Scalar(conset.TRANDB, "select count(*) from OutStanding where CusCode=@n", P("@n", n))))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
     ''' <summary>
     ''' A gold item n (SalesReportTests.Item) whose category has its ledger codes, the rate of the
     ''' day 5000 a gram, a staff S{n}, and its tag T{n} of 10 g in stock at branch 1.
