@@ -362,7 +362,7 @@ Partial Public Class FrmDeleteTransaction
 
             ' Lot and tag sections have no De condition and filter on Idate. They are grouped
             ' without a date, so the Date column stays blank.
-            rs = conset.SKDATA("Select (select top 1 Branch from .dbo.Branch with (nolock) where BranchCode=d.Branch) BranchName,count(*) cnt,Null RDate,isnull(Transfered,'') Transfered  from " & HeadDB & ".Dbo.LOT D where Idate<='" & Format(Me.DtpBillDate.Value, "dd/MMM/yyyy") & "' group by Branch,isnull(Transfered,'') Order By BranchName,Transfered ", conset.MainCon)
+            rs = conset.SKDATA("Select (select top 1 Branch from .dbo.Branch with (nolock) where BranchCode=d.Branch) BranchName,count(*) cnt,Null RDate,isnull(Transfered,'') Transfered  from " & HeadDB & ".Dbo.LOT D where Idate<='" & Format(Me.DtpBillDate.Value, "dd/MMM/yyyy") & "' and Branch in(" & Val(Trim(Mid(Me.CboBranch.Text, InStr(Trim(Me.CboBranch.Text), "`") + 1))) & ") group by Branch,isnull(Transfered,'') Order By BranchName,Transfered ", conset.MainCon)
             While rs.Read
                 .Rows.Count = .Rows.Count + 1
                 .Row = .Rows.Count - 1
@@ -390,7 +390,7 @@ Partial Public Class FrmDeleteTransaction
             rs = Nothing
             ' This reads from StrEstimate, so the row goes to MsfMainDB rather than Msf.
             ' StrEstimate already ends in ".Dbo.", so the table name is appended directly.
-            rs = conset.SKDATA("Select (select top 1 Branch from .dbo.Branch with (nolock) where BranchCode=d.Branch) BranchName,count(*) cnt,Null RDate,isnull(Transfered,'') Transfered  from " & StrEstimate & "Lot D where Idate<='" & Format(Me.DtpBillDate.Value, "dd/MMM/yyyy") & "' group by Branch,isnull(Transfered,'') Order By BranchName,Transfered ", conset.MainCon)
+            rs = conset.SKDATA("Select (select top 1 Branch from .dbo.Branch with (nolock) where BranchCode=d.Branch) BranchName,count(*) cnt,Null RDate,isnull(Transfered,'') Transfered  from " & StrEstimate & "Lot D where Idate<='" & Format(Me.DtpBillDate.Value, "dd/MMM/yyyy") & "' and Branch in(" & Val(Trim(Mid(Me.CboBranch.Text, InStr(Trim(Me.CboBranch.Text), "`") + 1))) & ") group by Branch,isnull(Transfered,'') Order By BranchName,Transfered ", conset.MainCon)
             While rs.Read
                 ' MsfMainDB is addressed by name because the With block refers to Msf.
                 MsfMainDB.Rows.Count = MsfMainDB.Rows.Count + 1
