@@ -49,11 +49,13 @@ Partial Public Class FrmDeleteTransaction
 
                 Else
                     MsgBox("Current Date is " & Format(RS!Dates, "dd/MMM/yyyy"))
+                    TranCon.Close()
                     Exit Sub
 
                 End If
             Else
                 MsgBox("Date Session Failed")
+                TranCon.Close()
                 Exit Sub
             End If
             ' OK starts true and every failed step clears it. A failure does not stop the later
@@ -84,7 +86,7 @@ Partial Public Class FrmDeleteTransaction
                     TTstr = TTstr & " union all select Branch,30 Sno,RDate,(select Top 1 StockTypeCode from " & MAINDB & ".Dbo.STockType where StockTypeCode=(Select Top 1 StockTypeCode from " & MAINDB & ".Dbo.StockGroup where StockGroupCode=(select top 1 StockGroupCode from " & MAINDB & ".Dbo.ProductGroup where ProductGroupCode="
                     TTstr = TTstr & " (select top 1 ProductGroupCode from " & MAINDB & ".Dbo.Product where Procode="
                     TTstr = TTstr & " D.ProCode)))) StockGroupCode,'PS' BillType,sum(isnull(TagGrsWeight,0)-isnull(Weight,0)) RGrsWt,sum(isnull(TagNetWeight,0)-isnull(NetWeight,0)) RNetWt,Null ITotal,Sum((isnull(TagRateID,0)*isnull(TagPieces,0))-(isnull(RateID,0)*isnull(Pieces,0))) RateItems " & _
-                    " from Sales D where ISNULL(De,'')<>'Y' and RDate <='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' and RecIss='R' and BillType not in('SR') " & _
+                    " from Sales D where ISNULL(De,'')<>'Y' and RDate <='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' and BillType not in('SR') " & _
                     Str & " and branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & ""
                     ' This keeps only rows where some tag value exceeds the sold value. Lines
                     ' where sold matches the tag add nothing.
@@ -301,6 +303,7 @@ Partial Public Class FrmDeleteTransaction
                 ' The grid is refreshed whether the run succeeded or failed.
                 FillView()
             End If
+            TranCon.Close()
         End If
     End Sub
 
