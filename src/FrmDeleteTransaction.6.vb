@@ -80,9 +80,9 @@ Partial Public Class FrmDeleteTransaction
             MsgBox("UpDate Failed")
             BlnSuccess = False
         Else
-            ' The head-office delete has no Transfered filter, so it removes every row for the
-            ' branch up to the date.
-            If SKCREATE("Delete from TAGED where isnull(IDate,'')<>'' and IDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' AND Ibranch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & "", HeadTranCon) = False Then
+            ' The head-office delete uses the same Transfered filter, so it removes only the rows
+            ' for the branch up to the date that were moved.
+            If SKCREATE("Delete from TAGED where isnull(IDate,'')<>'' and IDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' " & StrBilled & " AND Ibranch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & "", HeadTranCon) = False Then
                 MsgBox("UpDate Failed")
                 BlnSuccess = False
             End If
@@ -97,7 +97,7 @@ Partial Public Class FrmDeleteTransaction
             MsgBox("UpDate Failed")
             BlnSuccess = False
         Else
-            If SKCREATE("Delete from TagStone where isnull(IDate,'')<>'' and IDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' AND Ibranch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & "", HeadTranCon) = False Then
+            If SKCREATE("Delete from TagStone where isnull(IDate,'')<>'' and IDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' " & StrBilled & " AND Ibranch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & "", HeadTranCon) = False Then
                 MsgBox("UpDate Failed")
                 BlnSuccess = False
             End If
@@ -113,7 +113,7 @@ Partial Public Class FrmDeleteTransaction
             MsgBox("UpDate Failed")
             BlnSuccess = False
         Else
-            If SKCREATE("Delete from NonTaged where RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' AND Ibranch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & "", HeadTranCon) = False Then
+            If SKCREATE("Delete from NonTaged where RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' " & StrBilled & " AND Ibranch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & "", HeadTranCon) = False Then
                 MsgBox("UpDate Failed")
                 BlnSuccess = False
             End If
@@ -127,7 +127,7 @@ Partial Public Class FrmDeleteTransaction
             MsgBox("UpDate Failed")
             BlnSuccess = False
         Else
-            If SKCREATE("Delete from NonTagStone where RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' AND Ibranch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & "", HeadTranCon) = False Then
+            If SKCREATE("Delete from NonTagStone where RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' " & StrBilled & " AND Ibranch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & "", HeadTranCon) = False Then
                 MsgBox("UpDate Failed")
                 BlnSuccess = False
             End If
