@@ -50,6 +50,7 @@ Partial Public Class FrmDeleteTransaction
             ' plain name gives 0.
             If Val(Trim(VB.Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) <> 2 Then
                 MsgBox("Invalid Branch Selection")
+                CancelNonTagPosting(AdoTransDel, AdoDel)
                 Exit Sub
             End If
             StrEstimate = ""
@@ -76,6 +77,7 @@ Partial Public Class FrmDeleteTransaction
         ElseIf UCase(Trim(compcode)) = "SRRL0" Then
             If Val(Trim(VB.Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) <> 5 Then
                 MsgBox("Invalid Branch Selection")
+                CancelNonTagPosting(AdoTransDel, AdoDel)
                 Exit Sub
             End If
             StrEstimate = ""
@@ -104,6 +106,7 @@ Partial Public Class FrmDeleteTransaction
 		' allowed.
 		If Val(Trim(VB.Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) <= 0 Then
 			MsgBox("Invalid Branch")
+			CancelNonTagPosting(AdoTransDel, AdoDel)
 			Exit Sub
 		End If
 		AdoDel = New ADODB.Connection
@@ -128,10 +131,12 @@ Partial Public Class FrmDeleteTransaction
                 If conset.SKCREATE("Delete from " & StrEstimate & "Lot where IDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' " & StrDataBase & " and isnull(Completed,'')='Y' ", conset.TranCon) = True Then
                 Else
                     MsgBox("UpDate Failed")
+                    CancelNonTagPosting(AdoTransDel, AdoDel)
                     Exit Sub
                 End If
             Else
                 MsgBox("UpDate Failed")
+                CancelNonTagPosting(AdoTransDel, AdoDel)
                 Exit Sub
             End If
         End If
@@ -146,14 +151,17 @@ Partial Public Class FrmDeleteTransaction
                 If conset.SKCREATE("Delete from NonTaged where RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' " & StrDataBase & StrBranch & " and isnull(ITYPE,'')<>'IP' ", conset.HeadTranCon) = True Then
                 Else
                     MsgBox("UpDate Failed")
+                    CancelNonTagPosting(AdoTransDel, AdoDel)
                     Exit Sub
                 End If
             Else
                 MsgBox("UpDate Failed")
+                CancelNonTagPosting(AdoTransDel, AdoDel)
                 Exit Sub
             End If
         Else
             MsgBox("UpDate Failed")
+            CancelNonTagPosting(AdoTransDel, AdoDel)
             Exit Sub
         End If
         Fields = FetchColADODB("NonTagStone", "", TRANDB, server, 1)
@@ -162,14 +170,17 @@ Partial Public Class FrmDeleteTransaction
                 If conset.SKCREATE("Delete from NonTagStone where RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' " & StrDataBase & StrBranch & " and isnull(ITYPE,'')<>'IP' ", conset.HeadTranCon) = True Then
                 Else
                     MsgBox("UpDate Failed")
+                    CancelNonTagPosting(AdoTransDel, AdoDel)
                     Exit Sub
                 End If
             Else
                 MsgBox("UpDate Failed")
+                CancelNonTagPosting(AdoTransDel, AdoDel)
                 Exit Sub
             End If
         Else
             MsgBox("UpDate Failed")
+            CancelNonTagPosting(AdoTransDel, AdoDel)
             Exit Sub
         End If
         ' A company code listed in more than one group takes only the first matching branch.
@@ -301,6 +312,19 @@ Partial Public Class FrmDeleteTransaction
         ' The estimate side commits first, then the main-side flag updates.
         AdoDel.CommitTrans()
         AdoTransDel.CommitTrans()
+        AdoDel.Close()
+        AdoTransDel.Close()
         MsgBox("NonTag Posting Over")
     End Sub
+
+	Private Sub CancelNonTagPosting(ByVal TransCon As ADODB.Connection, ByVal EstCon As ADODB.Connection)
+		If Not EstCon Is Nothing AndAlso EstCon.State Then
+			EstCon.RollbackTrans()
+			EstCon.Close()
+		End If
+		If Not TransCon Is Nothing AndAlso TransCon.State Then
+			TransCon.RollbackTrans()
+			TransCon.Close()
+		End If
+	End Sub
 End Class
