@@ -105,6 +105,7 @@ Partial Public Class FrmDeleteTransactions
             SerServer = SerServer & " order by RDate,RecIssNo"
             Dim rsServ As New SqlDataAdapter(SerServer, TranCon)
             Dim DS As New DataSet : rsServ.Fill(DS, "SKSalDel" & conset.Node_ID) : .DataSource = Nothing
+            TranCon.Close() : TranCon.Dispose()
             ' The column indexes follow the order of the select list. Changing the query means
             ' updating these widths and hidden columns.
             .DataSource = DS.Tables("SKSalDel" & conset.Node_ID) : .Refresh() : .Cols(0).Width = 75 : .Cols(1).Width = 200
