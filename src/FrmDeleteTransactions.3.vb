@@ -9,7 +9,11 @@ Partial Public Class FrmDeleteTransactions
             If Trim(CboBranch.Text) <> "" Then
                 ' The branch text holds the name before the first backtick, and only that part
                 ' goes into the print title.
-                TitBra = Trim(Mid(CboBranch.Text, 1, InStr(Trim(CboBranch.Text), "`") - 1))
+                If InStr(Trim(CboBranch.Text), "`") > 0 Then
+                    TitBra = Trim(Mid(CboBranch.Text, 1, InStr(Trim(CboBranch.Text), "`") - 1))
+                Else
+                    TitBra = Trim(CboBranch.Text)
+                End If
             Else
                 TitBra = "ALL BRANCH"
             End If
