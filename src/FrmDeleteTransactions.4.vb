@@ -8,6 +8,14 @@ Partial Public Class FrmDeleteTransactions
         Cmd.Parameters.AddWithValue("@YearControl", YearControl)
     End Sub
 
+    Private Sub RollbackIfOpen(ByVal Tran As SqlTransaction)
+        Try
+            If Tran IsNot Nothing AndAlso Tran.Connection IsNot Nothing Then Tran.Rollback()
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+    End Sub
+
     Private Sub ReSetNo()
         Dim ServerName As String
         Dim SqlTran As SqlTransaction
@@ -169,18 +177,22 @@ Partial Public Class FrmDeleteTransactions
             Try
                 If fn > 0 Then
 
-                    SqlTrnTran.Rollback()
-                    SqlTran.Rollback()
-                    SqlHsnTran.Rollback()
+                    RollbackIfOpen(SqlTrnTran)
+                    RollbackIfOpen(SqlTran)
+                    RollbackIfOpen(SqlHsnTran)
 
                 End If
 
-                MsgBox(Err.Description)
+                MsgBox(ex.Message)
 
             Catch ex1 As Exception
                 ' This reports an error raised by one of the rollbacks.
                 MsgBox(Err.Description)
             End Try
+        Finally
+            SqlCon.Dispose()
+            SqlTrnCon.Dispose()
+            SqlStCon.Dispose()
         End Try
     End Sub
 
