@@ -107,6 +107,9 @@ Partial Public Class FrmDeleteTransactions
                 Catch ex1 As Exception
                     MsgBox(Err.Description)
                 End Try
+            Finally
+                StrCon.Close()
+                TmpStrCon.Close()
             End Try
         End If
     End Sub
@@ -230,6 +233,9 @@ Partial Public Class FrmDeleteTransactions
                 Catch ex2 As Exception
                     SKCREATE1("INSERT INTO ERRTABLE (Module,MESSAGE,UPDATED,UPTIME) VALUES('LOANCALDOWNLOAD','" & BranchCode & "-" & SKERRMSG(Trim(Mid(Err.Description(), 1, 400))) & "','" & Format(Now, "dd/MMM/yyyy") & "','" & Now.ToLongTimeString & "')", MainCon)
                 End Try
+            Finally
+                If MainConN IsNot Nothing Then MainConN.Close()
+                If TranConN IsNot Nothing Then TranConN.Close()
             End Try
         End If
     End Sub
@@ -313,6 +319,9 @@ Partial Public Class FrmDeleteTransactions
                 Catch ex2 As Exception
                     SKCREATE1("INSERT INTO ERRTABLE (Module,MESSAGE,UPDATED,UPTIME) VALUES('LOANTRANDOWNLOAD','" & BranchCode & "-" & SKERRMSG(Trim(Mid(Err.Description(), 1, 400))) & "','" & Format(Now, "dd/MMM/yyyy") & "','" & Now.ToLongTimeString & "')", MainCon)
                 End Try
+            Finally
+                If MainConN IsNot Nothing Then MainConN.Close()
+                If TranConN IsNot Nothing Then TranConN.Close()
             End Try
         End If
     End Sub
