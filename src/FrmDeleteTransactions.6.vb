@@ -109,7 +109,13 @@ Partial Public Class FrmDeleteTransactions
                 Try
                     ' After the central commit, TRANS.Rollback throws. The inner Catch then logs
                     ' the same message.
-                    If Cond > 0 Then TRANS.Rollback() : MAINS.Rollback()
+                    If Cond > 0 Then
+                        Try
+                            TRANS.Rollback()
+                        Finally
+                            MAINS.Rollback()
+                        End Try
+                    End If
                     ' The message is cut to 400 characters before it is logged, and the row goes
                     ' to ERRTABLE through MainCon.
                     SKCREATE1("INSERT INTO ERRTABLE (Module,MESSAGE,UPDATED,UPTIME) VALUES('LOANTRANLDOWNLOAD','" & BranchCode & "-" & SKERRMSG(Trim(Mid(Err.Description, 1, 400))) & "','" & Format(Now, "dd/MMM/yyyy") & "','" & System.DateTime.Now.ToLongTimeString & "')", MainCon)
@@ -117,6 +123,8 @@ Partial Public Class FrmDeleteTransactions
                     SKCREATE1("INSERT INTO ERRTABLE (Module,MESSAGE,UPDATED,UPTIME) VALUES('LOANTRANLDOWNLOAD','" & BranchCode & "-" & SKERRMSG(Trim(Mid(Err.Description, 1, 400))) & "','" & Format(Now, "dd/MMM/yyyy") & "','" & System.DateTime.Now.ToLongTimeString & "')", MainCon)
                 End Try
             End Try
+        Else
+            RSS.Close()
         End If
     End Sub
     Private Sub LOANDETAILSDOWNLOAD()
@@ -196,12 +204,20 @@ Partial Public Class FrmDeleteTransactions
 
             Catch ex As Exception
                 Try
-                    If Cond > 0 Then TRANS.Rollback() : MAINS.Rollback()
+                    If Cond > 0 Then
+                        Try
+                            TRANS.Rollback()
+                        Finally
+                            MAINS.Rollback()
+                        End Try
+                    End If
                     SKCREATE1("INSERT INTO ERRTABLE (Module,MESSAGE,UPDATED,UPTIME) VALUES('LOANDETAILSDOWNLOAD','" & BranchCode & "-" & SKERRMSG(Trim(Mid(Err.Description, 1, 400))) & "','" & Format(Now, "dd/MMM/yyyy") & "','" & System.DateTime.Now.ToLongTimeString & "')", MainCon)
                 Catch Ex1 As Exception
                     SKCREATE1("INSERT INTO ERRTABLE (Module,MESSAGE,UPDATED,UPTIME) VALUES('LOANDETAILSDOWNLOAD','" & BranchCode & "-" & SKERRMSG(Trim(Mid(Err.Description, 1, 400))) & "','" & Format(Now, "dd/MMM/yyyy") & "','" & System.DateTime.Now.ToLongTimeString & "')", MainCon)
                 End Try
             End Try
+        Else
+            RSS.Close()
         End If
     End Sub
     Private Sub LOANDETAILSLDOWNLOAD()
@@ -280,12 +296,20 @@ Partial Public Class FrmDeleteTransactions
 
             Catch ex As Exception
                 Try
-                    If Cond > 0 Then TRANS.Rollback() : MAINS.Rollback()
+                    If Cond > 0 Then
+                        Try
+                            TRANS.Rollback()
+                        Finally
+                            MAINS.Rollback()
+                        End Try
+                    End If
                     SKCREATE1("INSERT INTO ERRTABLE (Module,MESSAGE,UPDATED,UPTIME) VALUES('LOANDETAILSLDOWNLOAD','" & BranchCode & "-" & SKERRMSG(Trim(Mid(Err.Description, 1, 400))) & "','" & Format(Now, "dd/MMM/yyyy") & "','" & System.DateTime.Now.ToLongTimeString & "')", MainCon)
                 Catch Ex1 As Exception
                     SKCREATE1("INSERT INTO ERRTABLE (Module,MESSAGE,UPDATED,UPTIME) VALUES('LOANDETAILSLDOWNLOAD','" & BranchCode & "-" & SKERRMSG(Trim(Mid(Err.Description, 1, 400))) & "','" & Format(Now, "dd/MMM/yyyy") & "','" & System.DateTime.Now.ToLongTimeString & "')", MainCon)
                 End Try
             End Try
+        Else
+            RSS.Close()
         End If
     End Sub
 End Class
