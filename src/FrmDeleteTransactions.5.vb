@@ -212,7 +212,7 @@ Partial Public Class FrmDeleteTransactions
                 StrsqlTN.ExecuteNonQuery()
                 ' Only branch rows found in the snapshot are flagged as transferred, so rows added
                 ' after the snapshot wait for the next run.
-                StrsqlN.CommandText = "Update LOANCAL set Transfered='Y',TransferedDate='" & Format(Now, "dd/MMM/yyyy") & "',TransferedTime='" & Format(Now, "hh:mm:ss") & "' from LOANCAL A,CentralizedData B  with (NoLock) Where isnull(B.Transfered,'')<>'Y' and isnull(a.recissno,0)=isnull(b.recissno,0) and isnull(a.branch,0)=isnull(b.branch,0) and isnull(a.yearcontrol,'')=isnull(b.yearcontrol,'') and isnull(a.LOANNO,'')=isnull(b.LOANNO,'') and isnull(a.refno,0)=isnull(b.refno,0) and  isnull(a.TmpRNo,0)=isnull(B.TmpRno,0)  "
+                StrsqlN.CommandText = "Update LOANCAL set Transfered='Y',TransferedDate='" & Format(Now, "dd/MMM/yyyy") & "',TransferedTime='" & Format(Now, "HH:mm:ss") & "' from LOANCAL A,CentralizedData B  with (NoLock) Where isnull(B.Transfered,'')<>'Y' and isnull(a.recissno,0)=isnull(b.recissno,0) and isnull(a.branch,0)=isnull(b.branch,0) and isnull(a.yearcontrol,'')=isnull(b.yearcontrol,'') and isnull(a.LOANNO,'')=isnull(b.LOANNO,'') and isnull(a.refno,0)=isnull(b.refno,0) and  isnull(a.TmpRNo,0)=isnull(B.TmpRno,0)  "
                 StrsqlN.ExecuteNonQuery()
 
                 ' The central side commits before the branch side. If the branch commit fails, the
@@ -303,7 +303,7 @@ Partial Public Class FrmDeleteTransactions
                 StrsqlTN.ExecuteNonQuery()
                 ' The extra A.Transfered check leaves rows already flagged on the branch
                 ' untouched, so their transfer date and time are kept.
-                StrsqlN.CommandText = "Update LoanTRAN set Transfered='Y',TransferedDate='" & Format(Now, "dd/MMM/yyyy") & "',TransferedTime='" & Format(Now, "hh:mm:ss") & "' from LOANTRAN A,CentralizedData B Where isnull(B.Transfered,'')<>'Y' and isnull(a.recissno,0)=isnull(b.recissno,0) and isnull(a.branch,0)=isnull(b.branch,0) and isnull(a.yearcontrol,'')=isnull(b.yearcontrol,'') and isnull(a.LOANNO,'')=isnull(b.LOANNO,'') and isnull(a.refno,0)=isnull(b.refno,0) and isnull(a.TmpRNo,0)=isnull(B.TmpRNo,0)  and isnull(B.TmpRno,0)<>0 and isnull(A.Transfered,'')<>'Y' "
+                StrsqlN.CommandText = "Update LoanTRAN set Transfered='Y',TransferedDate='" & Format(Now, "dd/MMM/yyyy") & "',TransferedTime='" & Format(Now, "HH:mm:ss") & "' from LOANTRAN A,CentralizedData B Where isnull(B.Transfered,'')<>'Y' and isnull(a.recissno,0)=isnull(b.recissno,0) and isnull(a.branch,0)=isnull(b.branch,0) and isnull(a.yearcontrol,'')=isnull(b.yearcontrol,'') and isnull(a.LOANNO,'')=isnull(b.LOANNO,'') and isnull(a.refno,0)=isnull(b.refno,0) and isnull(a.TmpRNo,0)=isnull(B.TmpRNo,0)  and isnull(B.TmpRno,0)<>0 and isnull(A.Transfered,'')<>'Y' "
                 StrsqlN.ExecuteNonQuery()
 
                 TRANS.Commit()

@@ -95,7 +95,7 @@ Partial Public Class FrmDeleteTransactions
 
                 ' The branch rows are stamped through the same snapshot and key, so only rows
                 ' actually sent are marked Transfered.
-                StrsqlN.CommandText = "Update LOANTRANL set Transfered='Y',TransferedDate='" & Format(Now, "dd/MMM/yyyy") & "',TransferedTime='" & Format(Now, "hh:mm:ss") & "' from LOANTRANL A,CentralizedData B  with (NoLock) Where isnull(B.Transfered,'')<>'Y' and isnull(a.recissno,0)=isnull(b.recissno,0) and isnull(a.branch,0)=isnull(b.branch,0) and isnull(a.yearcontrol,'')=isnull(b.yearcontrol,'') and isnull(a.LOANNO,'')=isnull(b.LOANNO,'') and isnull(a.refno,0)=isnull(b.refno,0) and  isnull(a.TmpRNo,0)=isnull(B.TmpRno,0)  "
+                StrsqlN.CommandText = "Update LOANTRANL set Transfered='Y',TransferedDate='" & Format(Now, "dd/MMM/yyyy") & "',TransferedTime='" & Format(Now, "HH:mm:ss") & "' from LOANTRANL A,CentralizedData B  with (NoLock) Where isnull(B.Transfered,'')<>'Y' and isnull(a.recissno,0)=isnull(b.recissno,0) and isnull(a.branch,0)=isnull(b.branch,0) and isnull(a.yearcontrol,'')=isnull(b.yearcontrol,'') and isnull(a.LOANNO,'')=isnull(b.LOANNO,'') and isnull(a.refno,0)=isnull(b.refno,0) and  isnull(a.TmpRNo,0)=isnull(B.TmpRno,0)  "
                 StrsqlN.ExecuteNonQuery()
 
                 ' Central commits before branch. If the branch commit then fails, the central rows
@@ -194,7 +194,7 @@ Partial Public Class FrmDeleteTransactions
 
                 ' The stamp is limited to rows in the snapshot. Anything added after it stays
                 ' pending.
-                StrsqlN.CommandText = "Update LOANDETAILS set Transfered='Y',TransferedDate='" & Format(Now, "dd/MMM/yyyy") & "',TransferedTime='" & Format(Now, "hh:mm:ss") & "' from LOANDETAILS A,CentralizedData B  with (NoLock) Where isnull(B.Transfered,'')<>'Y' and isnull(a.branch,0)=isnull(b.branch,0) and isnull(a.yearcontrol,'')=isnull(b.yearcontrol,'') and isnull(a.LOANNO,'')=isnull(b.LOANNO,'') and isnull(a.refno,0)=isnull(b.refno,0) and  isnull(a.TmpRNo,0)=isnull(B.TmpRno,0)  "
+                StrsqlN.CommandText = "Update LOANDETAILS set Transfered='Y',TransferedDate='" & Format(Now, "dd/MMM/yyyy") & "',TransferedTime='" & Format(Now, "HH:mm:ss") & "' from LOANDETAILS A,CentralizedData B  with (NoLock) Where isnull(B.Transfered,'')<>'Y' and isnull(a.branch,0)=isnull(b.branch,0) and isnull(a.yearcontrol,'')=isnull(b.yearcontrol,'') and isnull(a.LOANNO,'')=isnull(b.LOANNO,'') and isnull(a.refno,0)=isnull(b.refno,0) and  isnull(a.TmpRNo,0)=isnull(B.TmpRno,0)  "
                 StrsqlN.ExecuteNonQuery()
 
                 ' Central commits first. A failed branch commit leaves the rows pending, and they
@@ -286,7 +286,7 @@ Partial Public Class FrmDeleteTransactions
 
                 ' Only snapshot rows are stamped as transferred. Later branch rows wait for the
                 ' next run.
-                StrsqlN.CommandText = "Update LOANDETAILSL set Transfered='Y',TransferedDate='" & Format(Now, "dd/MMM/yyyy") & "',TransferedTime='" & Format(Now, "hh:mm:ss") & "' from LOANDETAILSL A,CentralizedData B  with (NoLock) Where isnull(B.Transfered,'')<>'Y' and isnull(a.branch,0)=isnull(b.branch,0) and isnull(a.yearcontrol,'')=isnull(b.yearcontrol,'') and isnull(a.LOANNO,'')=isnull(b.LOANNO,'') and isnull(a.refno,0)=isnull(b.refno,0) and  isnull(a.TmpRNo,0)=isnull(B.TmpRno,0)  "
+                StrsqlN.CommandText = "Update LOANDETAILSL set Transfered='Y',TransferedDate='" & Format(Now, "dd/MMM/yyyy") & "',TransferedTime='" & Format(Now, "HH:mm:ss") & "' from LOANDETAILSL A,CentralizedData B  with (NoLock) Where isnull(B.Transfered,'')<>'Y' and isnull(a.branch,0)=isnull(b.branch,0) and isnull(a.yearcontrol,'')=isnull(b.yearcontrol,'') and isnull(a.LOANNO,'')=isnull(b.LOANNO,'') and isnull(a.refno,0)=isnull(b.refno,0) and  isnull(a.TmpRNo,0)=isnull(B.TmpRno,0)  "
                 StrsqlN.ExecuteNonQuery()
 
                 ' Central commits first. A failed branch commit leaves the rows pending, and they

@@ -89,7 +89,7 @@ Partial Public Class FrmDeleteTransactions
                 StrsqlTN.ExecuteNonQuery()
 
                 ' Only branch rows present in the snapshot are marked as sent.
-                StrsqlN.CommandText = "Update LOANMASTER set " & Trim(Strfno) & "='Y',TransferedDate='" & Format(Now, "dd/MMM/yyyy") & "',TransferedTime='" & Format(Now, "hh:mm:ss") & "' from LOANMASTER A,CentralizedData B  with (NoLock) Where isnull(B." & Trim(Strfno) & ",'')<>'Y' and isnull(a.branch,0)=isnull(b.branch,0) and isnull(a.yearcontrol,'')=isnull(b.yearcontrol,'') and isnull(a.LOANNO,'')=isnull(b.LOANNO,'') and isnull(a.refno,0)=isnull(b.refno,0) "
+                StrsqlN.CommandText = "Update LOANMASTER set " & Trim(Strfno) & "='Y',TransferedDate='" & Format(Now, "dd/MMM/yyyy") & "',TransferedTime='" & Format(Now, "HH:mm:ss") & "' from LOANMASTER A,CentralizedData B  with (NoLock) Where isnull(B." & Trim(Strfno) & ",'')<>'Y' and isnull(a.branch,0)=isnull(b.branch,0) and isnull(a.yearcontrol,'')=isnull(b.yearcontrol,'') and isnull(a.LOANNO,'')=isnull(b.LOANNO,'') and isnull(a.refno,0)=isnull(b.refno,0) "
                 StrsqlN.ExecuteNonQuery()
 
                 ' Central commits first. If the branch commit then fails, the rows stay unsent
@@ -177,7 +177,7 @@ Partial Public Class FrmDeleteTransactions
                 StrsqlTN.CommandText = "Update LOANSELFCLOSEDETAILS set BR" & Val(BranchCode) & "='Y' from LOANSELFCLOSEDETAILS A,CentralizedData B  with (NoLock) Where isnull(B.Transfered,'')<>'Y' and isnull(a.branch,0)=isnull(b.branch,0) and isnull(a.yearcontrol,'')=isnull(b.yearcontrol,'') and isnull(a.LOANNO,'')=isnull(b.LOANNO,'') and isnull(a.refno,0)=isnull(b.refno,0) "
                 StrsqlTN.ExecuteNonQuery()
 
-                StrsqlN.CommandText = "Update LOANSELFCLOSEDETAILS set Transfered='Y',TransferedDate='" & Format(Now, "dd/MMM/yyyy") & "',TransferedTime='" & Format(Now, "hh:mm:ss") & "' from LOANSELFCLOSEDETAILS A,CentralizedData B  with (NoLock) Where isnull(B.Transfered,'')<>'Y' and isnull(a.branch,0)=isnull(b.branch,0) and isnull(a.yearcontrol,'')=isnull(b.yearcontrol,'') and isnull(a.LOANNO,'')=isnull(b.LOANNO,'') and isnull(a.refno,0)=isnull(b.refno,0) "
+                StrsqlN.CommandText = "Update LOANSELFCLOSEDETAILS set Transfered='Y',TransferedDate='" & Format(Now, "dd/MMM/yyyy") & "',TransferedTime='" & Format(Now, "HH:mm:ss") & "' from LOANSELFCLOSEDETAILS A,CentralizedData B  with (NoLock) Where isnull(B.Transfered,'')<>'Y' and isnull(a.branch,0)=isnull(b.branch,0) and isnull(a.yearcontrol,'')=isnull(b.yearcontrol,'') and isnull(a.LOANNO,'')=isnull(b.LOANNO,'') and isnull(a.refno,0)=isnull(b.refno,0) "
                 StrsqlN.ExecuteNonQuery()
 
                 TRANS.Commit()
