@@ -38,7 +38,7 @@ LOOP1:
                 ' Totals are recalculated after both the line and its stones are gone, so the
                 ' removed stones are not counted.
                 Calc()
-            ElseIf e.KeyCode = Keys.Enter Then
+            ElseIf e.KeyCode = Keys.Enter And .SelectedItems.Count > 0 Then
                 l = .SelectedItems(0).Index
                 ' cls runs before the fields are filled, so anything it sets is overwritten by the
                 ' values copied below.

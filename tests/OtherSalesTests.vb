@@ -193,6 +193,47 @@ Public Class OtherSalesTests
         End Try
     End Sub
     <Fact>
+    Public Sub DeliveryChallanEnterOnTheLineListWithNoLineChosenDoesNothing()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As FrmDeliveryChallan = Global.OBVITO.My.MyProject.Forms.FrmDeliveryChallan
+        OpenAsMenu(f, screen)
+        Try
+            Run(screen, "LstAdd_KeyDown", screen.LstAdd, Enter())
+            Assert.Equal(0, screen.LstAdd.Items.Count)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DeliveryChallanLedgerCountsTheOpeningBalanceInPiecesAndWeight()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        NewDealerAndProduct(n)
+        ' An opening balance of 2 pieces, 5 g, and a receipt of 1 piece, 10 g on the day.
+        Exec(conset.TRANDB, "insert into OpeningBal (cuscode,metal,Pieces,Weight,Pureweight,RecIss,de) values (@n,'G',2,5,4.5,'R','N')", P("@n", n))
+        Exec(conset.TRANDB, "insert into DeliveryChallan (cuscode,metal,SubCode,Pieces,Weight,NetWeight,PureWeight,Amount,RecIss,Flag,de,rdate) values (@n,'G',@n,1,10,10,9,0,'R','D','N','2026-05-04')", P("@n", n))
+        Dim screen As FrmDeliveryChallan = Global.OBVITO.My.MyProject.Forms.FrmDeliveryChallan
+        OpenAsMenu(f, screen)
+        Try
+            screen.CmbParty.Text = "PARTY " & n & "`" & n
+            screen.DtpFrDate.Value = New Date(2026, 5, 4) : screen.DtpToDate.Value = New Date(2026, 5, 4)
+            Using a As New Answers("Yes", "No")
+                screen.cmdReport.PerformClick()
+            End Using
+            Dim Opening As Integer = -1, Closing As Integer = -1
+            For r As Integer = 1 To screen.Msf.Rows.Count - 1
+                If CStr(screen.Msf(r, 0) & "") = "Opening" Then Opening = r
+                If CStr(screen.Msf(r, 0) & "") = "Closing" Then Closing = r
+            Next
+            Assert.True(Opening > 0 And Closing > 0)
+            Assert.Equal({"2", "5.000", "4.500"}, {CStr(screen.Msf(Opening, 1)), CStr(screen.Msf(Opening, 2)), CStr(screen.Msf(Opening, 7))})
+            Assert.Equal({"3", "15.000", "13.500"}, {CStr(screen.Msf(Closing, 1)), CStr(screen.Msf(Closing, 2)), CStr(screen.Msf(Closing, 7))})
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+    <Fact>
     Public Sub DeliveryChallanRoundOffIsAddedToTheAmountOnce()
         Dim f As MainForm = StartTests.MainWindow()
         Dim screen As FrmDeliveryChallan = Global.OBVITO.My.MyProject.Forms.FrmDeliveryChallan
