@@ -81,6 +81,7 @@ Partial Public Class FrmDeliveryChallan
             End If
         End If
         FileOpen(1, SKCurDir & "\ISSPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+        Try
 
         If UCase(Trim(compcode)) = "AEJ12" Or UCase(Trim(compcode)) = "SRRG0" Or UCase(Trim(compcode)) = "MMMMM" Or UCase(Trim(compcode)) = "IIIII" Or UCase(Trim(compcode)) = "RRRRR" Or UCase(Trim(compcode)) = "JJJJJ" Or UCase(Trim(compcode)) = "NNNNN" Then
             SqlStr = "SAMPLE GOLD HOUSE"
@@ -257,7 +258,7 @@ Partial Public Class FrmDeliveryChallan
             NetWt = RSet(Trim(NetWt), 14)
             SpName = LSet("", 21)
             If Val(Less) <> 0 Or Val(Excessdiff) <> 0 Then
-                SpName = LSet("L_Wt:" & Trim(NetWt) & IIf(da.Item("ThreadWeight") = 0, "", "+" & Format(da.Item("ThreadWeight"), "0.000")), 21)
+                SpName = LSet("L_Wt:" & Trim(NetWt) & IIf(Val(da.Item("ThreadWeight") & "") = 0, "", "+" & Format(Val(da.Item("ThreadWeight") & ""), "0.000")), 21)
 
                 If Not (da.Item("NetWeight") Is System.DBNull.Value) Then NetWt = IIf(da.Item("NetWeight") = 0, "", Format(da.Item("NetWeight"), "0.000"))
                 NetWt = RSet(Trim(NetWt), 14)
@@ -339,8 +340,8 @@ Partial Public Class FrmDeliveryChallan
                 If Not (da.Item("othRemarks") Is System.DBNull.Value) Then AreaVal = da.Item("othRemarks")
                 If Trim(AreaVal) <> "" Then PrintLine(1, Mid(Trim(AreaVal), 1, 60))
             End If
-            TotMc = Val(TotMc) + Val(NetWt)
-            TotPwt = Val(TotPwt) + Val(PurWt)
+            TotMc = Val(TotMc) + Val(MCVal)
+            TotPwt = Val(TotPwt) + Val(Othr)
             AreaVal = ""
             If Not (da.Item("Remarks") Is System.DBNull.Value) Then AreaVal = da.Item("Remarks")
             If Trim(AreaVal) <> "" Then PrintLine(1, Mid(Trim(AreaVal), 1, 60))
@@ -880,14 +881,16 @@ Partial Public Class FrmDeliveryChallan
         PrintLine(1, " ")
         PrintLine(1, Chr(27) & Chr(105))
 
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
         If Dir(SKCurDir & "\SKPrint.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, SKCurDir & "\SKPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & SKCurDir & "\ISSPrint.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\ISSPrint.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
-        Call Shell(SKCurDir & "\SKPrint.Bat", AppWinStyle.MinimizedFocus, False)
+        Call Shell("""" & SKCurDir & "\SKPrint.Bat""", AppWinStyle.MinimizedFocus, False)
     End Sub
 #End Region
 End Class

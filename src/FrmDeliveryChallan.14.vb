@@ -1063,12 +1063,12 @@ Partial Public Class FrmDeliveryChallan
 
         If Dir(SKCurDir & "\SKPrint.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, SKCurDir & "\SKPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & SKCurDir & "\ISSPrint.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\ISSPrint.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
         Do
-            Shell(SKCurDir & "\SKPrint.Bat", AppWinStyle.MinimizedFocus, False, -1)
+            Shell("""" & SKCurDir & "\SKPrint.Bat""", AppWinStyle.MinimizedFocus, False, -1)
         Loop While MsgBox("Do You Want Another Print", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "K.Arun") = MsgBoxResult.Yes
     End Sub
 

@@ -214,7 +214,7 @@ Partial Public Class FrmDeliveryChallan
             rd = RSet(Trim(rd), 14)
             ra = LSet("", 18)
             If Val(ri) <> 0 Or Val(ru) <> 0 Then
-                ra = LSet("L_Wt:" & Trim(rd) & (IIf(Dr!ThreadWeight = 0, "", "+" & Format(Dr!ThreadWeight, "0.000"))), 21)
+                ra = LSet("L_Wt:" & Trim(rd) & (IIf(Val(Dr!ThreadWeight & "") = 0, "", "+" & Format(Val(Dr!ThreadWeight & ""), "0.000"))), 21)
                 If Not IsDBNull(Dr!NetWeight) Then rd = (IIf(Dr!NetWeight = 0, "", Format(Dr!NetWeight, "0.000")))
                 rd = RSet(Trim(rd), 14)
                 rs = ""
@@ -726,12 +726,12 @@ Partial Public Class FrmDeliveryChallan
 
         If Dir(SKCurDir + "\SKPrint.Bat") = "" Then
             FileOpen(1, SKCurDir + "\SKPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & SKCurDir & "\ISSPrint.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\ISSPrint.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
 Abc:
-        Shell(SKCurDir & "\SKPrint.Bat", AppWinStyle.MinimizedFocus)
+        Shell("""" & SKCurDir & "\SKPrint.Bat""", AppWinStyle.MinimizedFocus)
         If (MsgBox("Do You Want Another Print", MsgBoxStyle.Question + vbYesNo, "M.Ravi") = vbYes) Then GoTo Abc
     End Sub
 #End Region

@@ -83,6 +83,7 @@ Partial Public Class FrmSmithReceiptBalance
         CHECK = TCmd.ExecuteReader()
         ' Output mode replaces the print file on every run, so each slip holds only this voucher.
         FileOpen(1, conset.SKCurDir & "\ISSPrint.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
+        Try
         If UCase(Trim(Trantype)) = "R" Then
             ' The escape bytes around the title are printer control codes. They take no print
             ' columns, so they are left out of the column widths.
@@ -243,7 +244,7 @@ Partial Public Class FrmSmithReceiptBalance
             HName = LSet("", 18)
             If Val(ISSWt) <> 0 Or Val(RecLwt) <> 0 Then
                 ' The thread weight is appended after a "+" only when it is nonzero.
-                HName = LSet("L_Wt:" & Trim(Adquery) & IIf(CHECK("ThreadWeight") = 0, "", "+" & Format(CHECK("ThreadWeight"), "0.000")), 21)
+                HName = LSet("L_Wt:" & Trim(Adquery) & IIf(Val(CHECK("ThreadWeight") & "") = 0, "", "+" & Format(Val(CHECK("ThreadWeight") & ""), "0.000")), 21)
 
                 If CHECK("NetWeight") IsNot DBNull.Value Then Adquery = IIf(CHECK("NetWeight") = 0, "", Format(CHECK("NetWeight"), "0.000"))
                 Adquery = RSet(Trim(Adquery), 14)
@@ -333,8 +334,8 @@ Partial Public Class FrmSmithReceiptBalance
                 ' Remark lines are cut to 60 characters.
                 If Trim(Ssql) <> "" Then PrintLine(1, Mid(Trim(Ssql), 1, 60))
             End If
-            RecOtherAmt = Val(RecOtherAmt) + Val(Adquery)
-            TotTWt = Val(TotTWt) + Val(HPWt)
+            RecOtherAmt = Val(RecOtherAmt) + Val(MC)
+            TotTWt = Val(TotTWt) + Val(Othamt)
             Ssql = ""
             If CHECK("Remarks") IsNot DBNull.Value Then Ssql = CHECK("Remarks")
             If Trim(Ssql) <> "" Then PrintLine(1, Mid(Trim(Ssql), 1, 60))
@@ -423,7 +424,9 @@ Partial Public Class FrmSmithReceiptBalance
         ' ESC i is the ESC/POS cut command. The blank lines before it feed the last printed line
         ' past the cutter.
         PrintLine(1, Chr(27) & "i")
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
         ' The batch file is written only when it does not exist yet. An existing SKPrint.Bat is
         ' run as it is, so a change to its text takes effect only after the file is removed. It
         ' copies ISSPrint.txt to the PRN device.

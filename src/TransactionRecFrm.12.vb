@@ -125,6 +125,7 @@ Partial Public Class TransactionRecFrm
 
         ' ISSPrint.txt is overwritten on every print.
         FileOpen(1, SKCurDir & "\ISSPrint.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
+        Try
         ' Only these company codes print the shop header. The comparison ignores case and
         ' surrounding spaces. Any other code starts the slip at the RECEIPT/ISSUE title.
         If UCase(Trim(compcode)) = "AEJ12" Or UCase(Trim(compcode)) = "SRRG0" Or UCase(Trim(compcode)) = "MMMMM" Or UCase(Trim(compcode)) = "IIIII" Or UCase(Trim(compcode)) = "RRRRR" Or UCase(Trim(compcode)) = "JJJJJ" Or UCase(Trim(compcode)) = "NNNNN" Then
@@ -396,7 +397,7 @@ Partial Public Class TransactionRecFrm
             ' goes on this line unless there is wastage, in which case it moves to the wastage
             ' line.
             If Not Val(Muly) = 0 Or Not Val(Twastage) = 0 Then
-                Bline = LSet("L_Wt:" & Trim(WtTxt) & IIf(dr.Item("ThreadWeight") = 0, "", "+" & Format(dr.Item("ThreadWeight"), "0.000")), 21)
+                Bline = LSet("L_Wt:" & Trim(WtTxt) & IIf(Val(dr.Item("ThreadWeight") & "") = 0, "", "+" & Format(Val(dr.Item("ThreadWeight") & ""), "0.000")), 21)
                 If Not dr.Item("NetWeight") Is DBNull.Value Then WtTxt = IIf(dr.Item("NetWeight") = 0, "", Format(dr.Item("NetWeight"), "0.000"))
                 WtTxt = RSet(Trim(WtTxt), 14)
 
@@ -509,11 +510,9 @@ Partial Public Class TransactionRecFrm
 
             End If
 
-            ' These add whatever WtTxt and Prate hold after the last line printed for this
-            ' row, so changing the order of the charge blocks changes the Making and Others
-            ' totals. Val skips the padding spaces: Val("   12.50") is 12.5.
-            PMakCharge = Val(PMakCharge) + Val(WtTxt)
-            PCwt = Val(PCwt) + Val(Prate)
+            ' These add the row's making charge to Making and its other charges to Others.
+            PMakCharge = Val(PMakCharge) + Val(TMC)
+            PCwt = Val(PCwt) + Val(Other)
             Remark = ""
             If Not dr.Item("Remarks") Is DBNull.Value Then Remark = dr.Item("Remarks")
             If Not Trim(Remark) = "" Then
@@ -1237,7 +1236,9 @@ Partial Public Class TransactionRecFrm
         PrintLine(1, Chr(27) & Chr(105))
         ' The file must be closed before the batch file runs, so the copy to the printer reads
         ' the complete slip.
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
         ' The batch file is written only when it does not exist. An existing SKPrint.Bat is
         ' run as it is, with whatever path it already holds.
         If Dir(SKCurDir & "\SKPrint.Bat", FileAttribute.Normal) = "" Then

@@ -117,6 +117,7 @@ Partial Public Class TransactionRecFrm
         reader = Command.ExecuteReader
 
         FileOpen(1, SKCurDir & "\ISSPrint.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
+        Try
         If UCase(Trim(metal_Renamed)) = "R" Then
             ' A RecIss of "R" in any case gives the receipt heading, and every other value gives
             ' the issue heading. Lines opened with Chr(27) & Chr(14) end with Chr(27) & Chr(18),
@@ -318,7 +319,7 @@ Partial Public Class TransactionRecFrm
             ' weight is blanked when there is wastage, because the wastage line prints it instead.
             If Val(Lesswt) <> 0 Or Val(SthreadWeight) <> 0 Then
 
-                Sdate = LSet("L_Wt:" & Trim(amthead) & IIf(reader.Item("ThreadWeight") = 0, "", "+" & Format(reader.Item("ThreadWeight"), "0.000")), 21)
+                Sdate = LSet("L_Wt:" & Trim(amthead) & IIf(Val(reader.Item("ThreadWeight") & "") = 0, "", "+" & Format(Val(reader.Item("ThreadWeight") & ""), "0.000")), 21)
                 If IsDBNull(reader("NetWeight")) = False Then amthead = IIf(reader.Item("NetWeight") = 0, "", Format(reader.Item("NetWeight"), "0.000"))
                 amthead = RSet(Trim(amthead), 14)
                 diamondrate = ""
@@ -424,10 +425,10 @@ Partial Public Class TransactionRecFrm
                 ' Only the first 60 characters of the remark are printed.
                 If Trim(strng) <> "" Then PrintLine(1, Mid(Trim(strng), 1, 60))
             End If
-            ' Val reads the leading number of the padded text: "    450.00" gives 450 and blank
-            ' gives 0. These running sums appear beside the conversion block as Making and Others.
-            ThreadChargeAmt = Val(ThreadChargeAmt) + Val(amthead)
-            ThreadPures = Val(ThreadPures) + Val(Meltingweight)
+            ' The row's making charge and other charges. These running sums appear beside the
+            ' conversion block as Making and Others.
+            ThreadChargeAmt = Val(ThreadChargeAmt) + Val(thicc)
+            ThreadPures = Val(ThreadPures) + Val(thiccfix)
             strng = ""
             If IsDBNull(reader("Remarks")) = False Then strng = reader("Remarks")
 
@@ -1136,7 +1137,9 @@ Partial Public Class TransactionRecFrm
         PrintLine(1, " ")
         PrintLine(1, Chr(27) & "i")
 
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
         ' The batch file is written only when it is missing. An existing SKPrint.Bat is reused
         ' unchanged, so a changed SKCurDir needs the old file removed.
         If Dir(SKCurDir & "\SKPrint.Bat") = "" Then

@@ -113,6 +113,7 @@ Partial Public Class TransactionRecFrm
 
         'Printing Started
         FileOpen(1, conset.SKCurDir & "\ISSPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+        Try
 
         ' Only "R" (any case, trimmed) gives the receipt heading. Any other value, including
         ' empty, prints the issue heading.
@@ -343,7 +344,7 @@ Partial Public Class TransactionRecFrm
             ' prints it.
             If Val(PrtPht) <> 0 Or Val(StpRcvRead) <> 0 Then
 
-                EP = LSet("L_Wt:" & Trim(EP1) & IIf(Rs1!ThreadWeight = 0, "", "+" & Format(Rs1!ThreadWeight, "0.000")), 21)
+                EP = LSet("L_Wt:" & Trim(EP1) & IIf(Val(Rs1!ThreadWeight & "") = 0, "", "+" & Format(Val(Rs1!ThreadWeight & ""), "0.000")), 21)
                 If Rs1!NetWeight Is System.DBNull.Value = False Then
                     EP1 = IIf(Rs1!NetWeight = 0, "", Format(Rs1!NetWeight, "0.000"))
                 End If
@@ -511,12 +512,10 @@ Partial Public Class TransactionRecFrm
                     PrintLine(1, Mid(Trim(PNTRemarks), 1, 60))
                 End If
             End If
-            ' This adds whatever numeric text EP1 holds at this point. The order of the charge
-            ' blocks above decides which value reaches the Making total, and the same holds for
-            ' EP6 and Others.
-            tcPrAmt = Val(tcPrAmt) + Val(EP1)
+            ' The row's making charge goes to the Making total and its other charges to Others.
+            tcPrAmt = Val(tcPrAmt) + Val(EPCgAmt)
 
-            tcPrPwt = Val(tcPrPwt) + Val(EP6)
+            tcPrPwt = Val(tcPrPwt) + Val(EpMiscAmt)
 
             PNTRemarks = ""
             If Rs1!Remarks Is System.DBNull.Value = False Then
@@ -1028,7 +1027,9 @@ Partial Public Class TransactionRecFrm
 
         PrintLine(1, Chr(27) & Chr(105))
         'Printing End
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
         ' The batch file is written only when it is absent. An existing SKPrint.Bat is used as it
         ' is, so a changed SKCurDir is not picked up by it.
         If Dir(conset.SKCurDir & "\SKPrint.Bat", FileAttribute.Normal) = "" Then

@@ -82,6 +82,7 @@ Partial Public Class TransactionRecFrm
         rs = cmd.ExecuteReader()
 
         FileOpen(1, SKCurDir & "\ISSPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+        Try
         If UCase(Trim(RecIss)) = "R" Then
             CurRefNo = "RECEIPT"
         Else
@@ -210,7 +211,7 @@ Partial Public Class TransactionRecFrm
 
             Vat = LSet("", 38)
             If Val(OldMety) <> 0 Or Val(OldRate) <> 0 Then
-                Vat = LSet("L_Wt:" & Trim(Narr) & IIf(rs.Item("ThreadWeight") = 0, "", "+" & Format(rs.Item("ThreadWeight"), "0.000")), 38)
+                Vat = LSet("L_Wt:" & Trim(Narr) & IIf(Val(rs.Item("ThreadWeight") & "") = 0, "", "+" & Format(Val(rs.Item("ThreadWeight") & ""), "0.000")), 38)
                 If rs.Item("NetWeight") Is DBNull.Value = False Then Narr = IIf(rs.Item("NetWeight") = 0, "", Format(rs.Item("NetWeight"), "0.000"))
                 Narr = RSet(Trim(Narr), 14)
 
@@ -296,8 +297,8 @@ Partial Public Class TransactionRecFrm
                 If Trim(CrWtPL) <> "" Then PrintLine(1, Mid(Trim(CrWtPL), 1, 60))
             End If
 
-            MekCharge = Val(MekCharge) + Val(Narr)
-            OthAmt = Val(OthAmt) + Val(Npoint)
+            MekCharge = Val(MekCharge) + Val(TotWeight)
+            OthAmt = Val(OthAmt) + Val(OthCharge)
 
             CrWtPL = ""
             If rs.Item("Remarks") Is DBNull.Value = False Then CrWtPL = rs.Item("Remarks")
@@ -872,7 +873,9 @@ Partial Public Class TransactionRecFrm
         PrintLine(1, Chr(27) & "!" & "  " & Chr(27) & "!" & Chr(2))
         PrintLine(1, Chr(27) & "!" & "  " & Chr(27) & "!" & Chr(2))
         PrintLine(1, Chr(27) & "i")
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
 
         If Dir(SKCurDir & "\SKPrint.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, SKCurDir & "\SKPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))

@@ -11,7 +11,7 @@
 ' above its own for its base and not find its libraries.
 Public Module PrinterStandIn
     Public Function Shell(ByVal PathName As String, Optional ByVal Style As AppWinStyle = AppWinStyle.MinimizedFocus, Optional ByVal Wait As Boolean = False, Optional ByVal Timeout As Integer = -1) As Integer
-        If LCase(Trim(PathName)).EndsWith(".bat") Then Return 0
+        If LCase(Trim(Replace(PathName, """", ""))).EndsWith(".bat") Then Return 0
         Return Interaction.Shell(Replace(PathName, "\", "/"), Style, Wait, Timeout)
     End Function
 End Module
