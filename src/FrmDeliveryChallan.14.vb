@@ -103,6 +103,7 @@ Partial Public Class FrmDeliveryChallan
         datarow = mcmd.ExecuteReader
 
         FileOpen(1, SKCurDir & "\ISSPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+        Try
         If UCase(Trim(RecIss)) = "R" Then
             PrintLine(1, Chr(27) & Chr(&HE) & "    RECEIPT DETAILS" & Chr(27) & Chr(18))
         Else
@@ -135,9 +136,9 @@ Partial Public Class FrmDeliveryChallan
                 If datarow("Rdate") IsNot DBNull.Value Then
                     NameStr = Format(datarow("Rdate"), "dd/MMM/yyyy")
                 End If
-                LSet(NameStr = IIf(Trim(NameStr) = "", "", Format(datarow("rdate"), "dd/MMM/yyyy")), 12)
+                NameStr = LSet(IIf(Trim(NameStr) = "", "", Format(datarow("rdate"), "dd/MMM/yyyy")), 12)
                 If datarow("uptime") IsNot DBNull.Value Then
-                    strQRead = Format(datarow("updated"), "dd/MMM/yyyy") & "  " & Format(datarow("uptime"), "HH:MM")
+                    strQRead = Format(datarow("updated"), "dd/MMM/yyyy") & "  " & Format(datarow("uptime"), "HH:mm")
                 End If
                 LSet(strQRead = IIf(Trim(strQRead) = "", "", Trim(strQRead)), 12)
                 mystr = "select * from paramcontrol where paramcode='RECISSPRINTDATE'"
@@ -269,7 +270,7 @@ Partial Public Class FrmDeliveryChallan
             strQRead = RSet(Trim(strQRead), 14)
             NameStr = LSet("", 18)
             If Val(LessWeight) <> 0 Or Val(thw) <> 0 Then
-                NameStr = LSet("L_Wt:" & Trim(strQRead) & IIf(datarow("ThreadWeight") = 0, "", "+" & Format(datarow("ThreadWeight"), "0.000")), 21)
+                NameStr = LSet("L_Wt:" & Trim(strQRead) & IIf(Val(thw) = 0, "", "+" & Format(thw, "0.000")), 21)
                 If datarow("NetWeight") IsNot DBNull.Value Then
                     strQRead = IIf(datarow("NetWeight") = 0, "", Format(datarow("NetWeight"), "0.000"))
                 End If
@@ -393,8 +394,8 @@ Partial Public Class FrmDeliveryChallan
                     PrintLine(1, Mid(Trim(strForXtraLine), 1, 60))
                 End If
             End If
-            sp = Val(sp) + Val(strQRead)
-            othamt = Val(othamt) + Val(NpHead)
+            sp = Val(sp) + Val(mcw)
+            othamt = Val(othamt) + Val(othersw)
             strForXtraLine = ""
             If datarow("Remarks") IsNot DBNull.Value Then
                 strForXtraLine = datarow("Remarks")
@@ -1059,7 +1060,9 @@ Partial Public Class FrmDeliveryChallan
         PrintLine(1, " ")
         PrintLine(1, Chr(27) & "i")
 
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
 
         If Dir(SKCurDir & "\SKPrint.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, SKCurDir & "\SKPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))

@@ -126,7 +126,7 @@ Partial Public Class FrmSmithReceiptBalance
                 If CHECK("Rdate") IsNot DBNull.Value Then HName = Format(CHECK("Rdate"), "dd/MMM/yyyy")
                 LSet(HName = IIf(Trim(HName) = "", "", Format(CHECK("rdate"), "dd/MMM/yyyy")), 12)
 
-                If CHECK("uptime") IsNot DBNull.Value Then Adquery = Format(CHECK("updated"), "dd/MMM/yyyy") & "  " & Format(CHECK("uptime"), "HH:MM")
+                If CHECK("uptime") IsNot DBNull.Value Then Adquery = Format(CHECK("updated"), "dd/MMM/yyyy") & "  " & Format(CHECK("uptime"), "HH:mm")
                 LSet(Adquery = IIf(Trim(Adquery) = "", "", Trim(Adquery)), 12)
                 SqlP = "select * from paramcontrol where paramcode='RECISSPRINTDATE'"
                 CR1 = SKDATA(SqlP, MainCon)

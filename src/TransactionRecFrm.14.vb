@@ -162,7 +162,7 @@ Partial Public Class TransactionRecFrm
                 Call LSet(EP = IIf(Trim(EP) = "", "", Format(Rs1!rdate, "dd/MMM/yyyy")), 12)
 
                 If Rs1!uptime Is System.DBNull.Value = False Then
-                    EP1 = Format(Rs1!updated, "dd/MMM/yyyy") + "  " + Format(Rs1!uptime, "HH:MM")
+                    EP1 = Format(Rs1!updated, "dd/MMM/yyyy") + "  " + Format(Rs1!uptime, "HH:mm")
                 End If
                 Call LSet(EP1 = IIf(Trim(EP1) = "", "", Trim(EP1)), 12)
                 ' The date line prints only when ParamText for RECISSPRINTDATE is exactly "Y". The

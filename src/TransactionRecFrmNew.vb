@@ -116,7 +116,7 @@ Partial Public Class TransactionRecFrm
                 PrintLine(1, "")
                 If rs.Item("Rdate") Is DBNull.Value = False Then Vat = Format(rs.Item("Rdate"), "dd/MMM/yyyy")
                 LSet(Vat = IIf(Trim(Vat) = "", "", Format(rs.Item("rdate"), "dd/MMM/yyyy")), 12)
-                If rs.Item("uptime") Is DBNull.Value = False Then Narr = Format(rs.Item("updated"), "dd/MMM/yyyy") & "  " & Format(rs.Item("uptime"), "HH:MM")
+                If rs.Item("uptime") Is DBNull.Value = False Then Narr = Format(rs.Item("updated"), "dd/MMM/yyyy") & "  " & Format(rs.Item("uptime"), "HH:mm")
                 LSet(Narr = IIf(Trim(Narr) = "", "", Trim(Narr)), 12)
                 CurRefNo = "select * from paramcontrol where paramcode='RECISSPRINTDATE'"
                 rs1 = SKDATA(CurRefNo, MainCon)
