@@ -305,7 +305,7 @@ Partial Public Class FrmDeliveryChallan
                         strQRead = IIf(datarow("WasGM") = 0, "", Format(datarow("WasGM"), "0.000") & " /G")
                     End If
                 End If
-                NameStr = LSet("Wastage : ", 12)
+                NameStr = LSet("Wastage :" & Trim(strQRead), 18)
                 If datarow("Wastage") IsNot DBNull.Value Then
                     strQRead = IIf(datarow("Wastage") = 0, "", Format(datarow("Wastage"), "0.000"))
                 End If

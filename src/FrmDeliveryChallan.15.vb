@@ -96,6 +96,7 @@ Partial Public Class FrmDeliveryChallan
         Cmd.ExecuteNonQuery()
         Dr = Cmd.ExecuteReader
         FileOpen(1, SKCurDir & "\ISSPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+        Try
         If UCase(Trim(Rec)) = "R" Then
             PrintLine(1, Chr(&H1B) & Chr(14) & "    RECEIPT DETAILS" & Chr(&H1B) & Chr(18))
         Else
@@ -126,8 +127,8 @@ Partial Public Class FrmDeliveryChallan
                 PrintLine(1, Chr(&H1B) & Chr(14) & ra & Chr(&H1B) & Chr(18))
                 PrintLine(1, "")
                 If Not IsDBNull(Dr!Rdate) Then ra = Format(Dr!Rdate, "dd/MMM/yyyy")
-                LSet((ra = IIf(Trim(ra) = "", "", Format(Dr!rdate, "dd/MMM/yyyy"))), 12)
-                If Not IsDBNull(Dr!uptime) Then rd = Format(Dr!updated, "dd/MMM/yyyy") & "  " & Format(Dr!uptime, "HH:MM")
+                ra = LSet(IIf(Trim(ra) = "", "", Format(Dr!rdate, "dd/MMM/yyyy")), 12)
+                If Not IsDBNull(Dr!uptime) Then rd = Format(Dr!updated, "dd/MMM/yyyy") & "  " & Format(Dr!uptime, "HH:mm")
                 LSet((rd = IIf(Trim(rd) = "", "", Trim(rd))), 12)
 
                 strsql = "select * from paramcontrol where paramcode='RECISSPRINTDATE'"
@@ -235,7 +236,7 @@ Partial Public Class FrmDeliveryChallan
                 If Trim(rd) = "" Then
                     If Not IsDBNull(Dr!WasGM) Then rd = (IIf(Dr!WasGM = 0, "", Format(Dr!WasGM, "0.000") & " /G"))
                 End If
-                ra = LSet("Wastage : ", 12)
+                ra = LSet("Wastage :" & Trim(rd), 18)
                 If Not IsDBNull(Dr!Wastage) Then rd = (IIf(Dr!Wastage = 0, "", Format(Dr!Wastage, "0.000")))
                 rd = RSet(Trim(rd), 11)
                 rs = RSet("", 5)
@@ -298,8 +299,8 @@ Partial Public Class FrmDeliveryChallan
                 End If
             End If
 
-            rj = Val(rj) + Val(rd)
-            rc = Val(rc) + Val(rr)
+            rj = Val(rj) + Val(rq)
+            rc = Val(rc) + Val(rp)
             rkd = ""
             If Not IsDBNull(Dr!Remarks) Then rkd = Dr!Remarks
             If Not Trim(rkd) = "" Then
@@ -722,7 +723,9 @@ Partial Public Class FrmDeliveryChallan
         PrintLine(1, " ")
 
         PrintLine(1, Chr(&H1B) & Chr(105))
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
 
         If Dir(SKCurDir + "\SKPrint.Bat") = "" Then
             FileOpen(1, SKCurDir + "\SKPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))

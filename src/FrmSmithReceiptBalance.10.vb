@@ -268,7 +268,7 @@ Partial Public Class FrmSmithReceiptBalance
                 If Trim(Adquery) = "" Then
                     If CHECK("WasGM") IsNot DBNull.Value Then Adquery = IIf(CHECK("WasGM") = 0, "", Format(CHECK("WasGM"), "0.000") & " /G")
                 End If
-                HName = LSet("Wastage : ", 12)
+                HName = LSet("Wastage :" & Trim(Adquery), 18)
                 If CHECK("Wastage") IsNot DBNull.Value Then Adquery = IIf(CHECK("Wastage") = 0, "", Format(CHECK("Wastage"), "0.000"))
                 Adquery = RSet(Trim(Adquery), 11)
 

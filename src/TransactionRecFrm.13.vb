@@ -346,7 +346,7 @@ Partial Public Class TransactionRecFrm
                 If Trim(amthead) = "" Then
                     If IsDBNull(reader("WasGM")) = False Then amthead = IIf(reader.Item("WasGM") = 0, "", Format(reader.Item("WasGM"), "0.000") & " /G")
                 End If
-                Sdate = LSet("Wastage : ", 12)
+                Sdate = LSet("Wastage :" & Trim(amthead), 18)
                 ' The printed figure is the wastage weight itself. The pure weight goes in the
                 ' last column.
                 If IsDBNull(reader("Wastage")) = False Then amthead = IIf(reader.Item("Wastage") = 0, "", Format(reader.Item("Wastage"), "0.000"))

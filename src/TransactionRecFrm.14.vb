@@ -387,7 +387,7 @@ Partial Public Class TransactionRecFrm
                     End If
                 End If
 
-                EP = LSet("Wastage : ", 12)
+                EP = LSet("Wastage :" & Trim(EP1), 18)
 
                 If Rs1!Wastage Is System.DBNull.Value = False Then
                     EP1 = IIf(Rs1!Wastage = 0, "", Format(Rs1!Wastage, "0.000"))
