@@ -18,7 +18,8 @@ Partial Public Class FrmDeliveryChallan
             ' connection would throw.
             If MainForm.StrSql.Connection.State Then MainForm.StrSql.Connection.Close()
             MainForm.StrSql.Connection.Open() : MainForm.StrSql.ExecuteNonQuery() : MainForm.RSS = MainForm.StrSql.ExecuteReader
-            If Not MainForm.RSS.Read Then MsgBox("Party Name Invalid") : CmbStParty.Focus() : Exit Sub
+            Dim Found As Boolean = MainForm.RSS.Read : MainForm.RSS.Close() : MainForm.StrSql.Connection.Close()
+            If Not Found Then MsgBox("Party Name Invalid") : CmbStParty.Focus() : Exit Sub
             ' F4 drops down the product list, so the user can pick straight away.
             CboStProcode.Focus() : SendKeys.Send("{F4}")
         ElseIf e.KeyCode = Windows.Forms.Keys.Escape Then
@@ -39,6 +40,7 @@ Partial Public Class FrmDeliveryChallan
                     .Items.Add(IIf(Trim(MainForm.RSS("CusName") & "") = "", "", Trim(MainForm.RSS("CusName") & "") & "`" & IIf(MainForm.RSS("CusCode") & "" = "", "", MainForm.RSS("CusCode") & "")))
                     R = R + 1
                 Loop
+                MainForm.RSS.Close() : MainForm.StrSql.Connection.Close()
                 If R > 0 Then
                     .Text = .Items(0) : .Focus()
                 Else
@@ -99,7 +101,11 @@ Partial Public Class FrmDeliveryChallan
             If Trim(P) = "" Then MsgBox("InValid File") : Exit Sub
             ' IncludeFixedCells keeps the header row in the saved sheet.
             Msf.SaveExcel(P, "DailyTransaction", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            APP1 = CreateObject("Excel.Application")
+            Try
+                APP1 = CreateObject("Excel.Application")
+            Catch ex As Exception
+                APP1 = Nothing
+            End Try
             If APP1 Is Nothing Then MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical) : Exit Sub
             APP1.Workbooks.Open(P)
             APP1.Visible = True
