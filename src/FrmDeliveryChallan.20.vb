@@ -19,7 +19,7 @@ Partial Public Class FrmDeliveryChallan
             ' These values are captured once because each tag lookup replaces the product list and
             ' can overwrite TxtRate. They are written back for every estimate row.
             Rate = Val(TxtRate.Text)
-            Tax = Val(TxtTax.Text)
+            Tax = Val(TxtTaxPer.Text)
             SubProdu = Trim(CmbSubProduct.Text)
             Produ = Trim(CmbProduct.Text)
             Dim cmd As SqlCommandBuilder = New SqlCommandBuilder()
@@ -35,6 +35,7 @@ Partial Public Class FrmDeliveryChallan
             dataadp = New SqlDataAdapter("Select * from Estimate where  isnull(de,'')<>'Y' and EstNo=" & Val(EstNo) & " and isnull(RefNo,0)=0 and EstDate='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "' and RecIss='I' and isnull(TagID,'')<>'' ", con)
             cmd = New SqlCommandBuilder(dataadp)
             dataadp.Fill(dt)
+            con.Close()
             For i = 0 To dt.Rows.Count - 1
                 TxtTagNo.Text = Trim(dt.Rows(i).Item("TagID") & "")
                 ' Each estimate tag replays the handlers a user would trigger field by field, in
@@ -90,24 +91,31 @@ Partial Public Class FrmDeliveryChallan
 
                     If drlistck.Read = True Then
                         If UCase(Trim(drlistck("Taged") & "")) = "N" Then
+                            drlistck.Close()
                             GoTo NonTagProduct
                         End If
                     Else
+                        drlistck.Close()
                         drlistck = SKDATA("select * from SubProduct where Subcode=(select top 1 Subcode from " & StrEstimate & "TagStone where TagId='" & TagNoSql & "' and isnull(de,'')<>'Y' and isnull(IDate,'')='' and Branch=" & StockBranch & ")", conset.MainCon)
                         If drlistck.Read = True Then
                             If UCase(Trim(drlistck("Taged") & "")) = "N" Then
+                                drlistck.Close()
                                 GoTo NonTagProduct
                             End If
                         Else
+                            drlistck.Close()
                             drlistck = SKDATA("select * from SubProduct where Subcode=(select top 1 Subcode from " & StrEstimate & "NonTagStone where TagId='" & TagNoSql & "' and isnull(de,'')<>'Y' and Branch=" & StockBranch & ")", conset.MainCon)
                             If drlistck.Read = True Then
                                 If UCase(Trim(drlistck("Taged") & "")) = "N" Then
+                                    drlistck.Close()
                                     GoTo NonTagProduct
                                 End If
                             Else
+                                drlistck.Close()
                                 drlistck = SKDATA("select * from SubProduct where Subcode=(select top 1 Subcode from " & StrEstimate & "NonTaged where TagId='" & TagNoSql & "' and isnull(de,'')<>'Y' and Branch=" & StockBranch & ")", conset.MainCon)
                                 If drlistck.Read = True Then
                                     If UCase(Trim(drlistck("Taged") & "")) = "N" Then
+                                        drlistck.Close()
                                         GoTo NonTagProduct
                                     End If
                                 Else
@@ -115,6 +123,7 @@ Partial Public Class FrmDeliveryChallan
                             End If
                         End If
                     End If
+                    drlistck.Close()
 
                     ' ItemThere is always False here. SubItems(62) of each LstAdd row holds its
                     ' tag number, so a tag already listed is refused. Tags whose subproduct has
@@ -153,6 +162,7 @@ HeadAgn:
                 Dim DtReg As New DataTable
                 On Error GoTo Header
                 DaReg.Fill(DtReg)
+                cn.Close()
 
                 If DtReg.Rows.Count = 0 Then
                     If CHk = 0 Then
@@ -245,6 +255,7 @@ HeadAgn:
 ' This is reached after an error and also by falling through after a normal lookup. In the normal
 ' case Err.Description is empty, so nothing is shown.
 Header:
+                cn.Close()
                 ' Errors are matched by exact message text. For the open DataReader case the user
                 ' chooses whether to retry, while the uninitialised SelectCommand case retries
                 ' without asking. CHk is not reset, so a retry reruns the current query.
