@@ -143,6 +143,7 @@ Partial Public Class FrmDeliveryChallan
                 .Item(.Row, 26) = Format(Val(TagSrno("PPurity") & ""), "0.00")
                 .Item(.Row, 27) = Format(Val(TagSrno("PRate") & ""), "0.00")
             Loop
+            TagSrno.Close()
             .AutoSizeCols()
         End With
         CalcLot()
