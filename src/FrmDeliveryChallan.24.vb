@@ -203,6 +203,7 @@ Partial Public Class FrmDeliveryChallan
                 Dim Con As New SqlConnection
                 Con.ConnectionString = conset.TranStr
                 Con.Open()
+                Try
                 Adp = New SqlDataAdapter(Str, Con)
                 Adp.SelectCommand.Parameters.AddWithValue("@YearControl", Trim(MsfTaged.Item(MsfTaged.Row, 9) & ""))
                 ds = New DataSet
@@ -226,7 +227,9 @@ Partial Public Class FrmDeliveryChallan
                 .Cols(28).Visible = False
 
                 .AutoSizeCols()
+                Finally
                 Con.Close()
+                End Try
 
             End With
 
