@@ -142,6 +142,7 @@ Partial Public Class FrmDeliveryChallan
 
         ' Output mode replaces any previous ISSPrint.txt.
         FileOpen(1, SKCurDir & "\ISSPrint.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
+        Try
         If UCase(Trim(Riss)) = "R" Then
             Qry = "RECEIPT"
         Else
@@ -212,14 +213,17 @@ Partial Public Class FrmDeliveryChallan
                 Cur = IIf(Rs1.Item("Rate") = 0, "", Format(Rs1.Item("Rate"), "0.00"))
             End If
             Cur = RSet(Trim(Cur), 9)
+            Str = ""
             If Not Rs1.Item("Weight") Is DBNull.Value Then
                 Str = IIf(Rs1.Item("Weight") = 0, "", Format(Rs1.Item("Weight"), "0.000"))
             End If
             Str = RSet(Trim(Str), 11)
+            Cur = ""
             If Not Rs1.Item("Purity") Is DBNull.Value Then
                 Cur = IIf(Rs1.Item("Purity") = 0, "", Format(Rs1.Item("Purity"), "0.00"))
             End If
             Cur = RSet(Trim(Cur), 10)
+            Pwt = ""
             If Not Rs1.Item("PureWeight") Is DBNull.Value Then
                 Pwt = IIf(Rs1.Item("PureWeight") = 0, "", Format(Rs1.Item("PureWeight"), "0.000"))
             End If
@@ -336,7 +340,7 @@ Partial Public Class FrmDeliveryChallan
             ' The L_Wt line prints only when less weight or thread weight is non-zero. Thread
             ' weight is appended after a "+".
             If Val(PW) <> 0 Or Val(Tw) <> 0 Then
-                TDate = LSet("L_Wt:" & Trim(Str) & IIf(Rs1.Item("ThreadWeight") = 0, "", "+" & Format(Rs1.Item("ThreadWeight"), "0.000")), 38)
+                TDate = LSet("L_Wt:" & Trim(Str) & IIf(Val(Tw) = 0, "", "+" & Format(Val(Tw), "0.000")), 38)
 
                 If Not Rs1.Item("NetWeight") Is DBNull.Value Then
                     Str = IIf(Rs1.Item("NetWeight") = 0, "", Format(Rs1.Item("NetWeight"), "0.000"))
@@ -480,11 +484,10 @@ Partial Public Class FrmDeliveryChallan
                 End If
             End If
 
-            ' Adds whatever numeric text Str and Pwt hold after the row's last printed line. Val
-            ' of blank or padded text gives 0, so a blank column adds nothing. These sums print
-            ' below as Making and Others.
-            TWA = Val(TWA) + Val(Str)
-            TWt = Val(TWt) + Val(Pwt)
+            ' Adds the row's making and hallmark charges to TWA and its other charges to TWt. A
+            ' missing charge is 0, so it adds nothing. These sums print below as Making and Others.
+            TWA = Val(TWA) + Val(Wst) + Val(Mamt)
+            TWt = Val(TWt) + Val(Artiest)
 
             Remarks = ""
             If Not Rs1.Item("Remarks") Is DBNull.Value Then
@@ -1061,18 +1064,20 @@ Partial Public Class FrmDeliveryChallan
 
         ' ISSPrint.txt must be closed before the batch file types it. Closing it also frees file
         ' number 1 for the batch file.
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
         ' The batch file is written only when it is missing. An existing SKPrint.Bat is reused as
         ' it is, so a changed path in it will not be picked up.
         If Dir(SKCurDir & "\SKPrint.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, SKCurDir & "\SKPrint.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
             ' The batch file copies ISSPrint.txt to the PRN device.
-            PrintLine(1, "type " & SKCurDir & "\ISSPrint.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\ISSPrint.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
         ' Shell returns without waiting for the batch file to finish printing.
-        Shell(SKCurDir & "\SKPrint.Bat")
+        Shell("""" & SKCurDir & "\SKPrint.Bat""")
 
     End Sub
 
