@@ -25,15 +25,20 @@ Partial Public Class FrmDeliveryChallan
                 DtpTranDate.Value = Format(DrDate("Dates"), "dd/MMM/yyyy")
                 DateSessionDate = Format(DrDate("Dates"), "dd/MMM/yyyy")
             Else
+                DrDate.Close()
                 MsgBox("Date Session Failed")
                 VFrmDeliveryChallan = False
                 Me.Close()
+                Exit Sub
             End If
         Else
+            DrDate.Close()
             MsgBox("Date Session Failed")
             VFrmDeliveryChallan = False
             Me.Close()
+            Exit Sub
         End If
+        DrDate.Close()
 
         ' Only the header row is built here; the grid starts with no data rows.
         With MsfOutStanding

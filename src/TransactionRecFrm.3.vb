@@ -26,15 +26,20 @@ Partial Public Class TransactionRecFrm
                 DtpTranDate.Value = Format(rsTemp!Dates, "dd/MMM/yyyy")
                 DateSessionDate = Format(rsTemp!Dates, "dd/MMM/yyyy")
             Else
+                rsTemp.Close()
                 MsgBox("Date Session Failed")
                 VTransactionRecFrm = False
                 Me.Close()
+                Exit Sub
             End If
         Else
+            rsTemp.Close()
             MsgBox("Date Session Failed")
             VTransactionRecFrm = False
             Me.Close()
+            Exit Sub
         End If
+        rsTemp.Close()
 
         ' Clear wipes the cell contents. Setting Rows.Count to 1 then leaves only the header row
         ' at index 0, so outstanding rows added later start at index 1.
