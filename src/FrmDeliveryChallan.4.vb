@@ -128,6 +128,7 @@ Partial Public Class FrmDeliveryChallan
         TxtTotAm.Text = ""
         TxtTotTax.Text = ""
         TxtTotTcs.Text = ""
+        TxtTotTds.Text = ""
         TxtTotCAmount.Text = ""
         txtTotMc.Text = ""
         TxtTotOthers.Text = ""

@@ -126,6 +126,7 @@ Partial Public Class TransactionRecFrm
         TxtTotAm.Text = ""
         TxtTotTax.Text = ""
         TxtTotTcs.Text = ""
+        TxtTotTds.Text = ""
         TxtTotCAmount.Text = ""
         txtTotMc.Text = ""
         TxtTotOthers.Text = ""
