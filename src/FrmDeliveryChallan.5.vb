@@ -72,7 +72,7 @@ Partial Public Class FrmDeliveryChallan
                 Li.Clear()
                 Li.Columns.Add(VB.IIf(MainForm.RSS("cusname") & "" = "", "", MainForm.RSS("cusname")), 500, HorizontalAlignment.Left)
                 Add1 = "GST : "
-                Add1 = VB.IIf(MainForm.RSS("GstNos") & "" = "", "", MainForm.RSS("GstNos"))
+                Add1 = VB.IIf(MainForm.RSS("GstNos") & "" = "", "", "GST : " & MainForm.RSS("GstNos"))
                 If Trim(Add1) <> "" Then
                     Li.Items.Add(Trim(Add1))
                 End If
@@ -134,13 +134,15 @@ Partial Public Class FrmDeliveryChallan
                     Li.Items.Add("Pan No : " & Trim(Add1))
                 End If
                 Add1 = ""
-                ' This replaces the credit days set above in every entry mode, and leaves the box
+                ' In EntMode 1 this replaces the credit days set above, and leaves the box
                 ' empty when the customer has none.
-                TxtCreditDays.Text = ""
-                Add1 = ""
-                Add1 = VB.IIf(MainForm.RSS("CreditDays") & "" = "", "", MainForm.RSS("CreditDays"))
-                If Trim(Add1) <> "" Then
-                    TxtCreditDays.Text = Val(Trim(Add1))
+                If EntMode = 1 Then
+                    TxtCreditDays.Text = ""
+                    Add1 = ""
+                    Add1 = VB.IIf(MainForm.RSS("CreditDays") & "" = "", "", MainForm.RSS("CreditDays"))
+                    If Trim(Add1) <> "" Then
+                        TxtCreditDays.Text = Val(Trim(Add1))
+                    End If
                 End If
                 Add1 = ""
                 ' " A/c No" is appended only when an account number exists, so a bank name alone
