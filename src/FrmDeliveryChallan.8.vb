@@ -58,6 +58,7 @@ Partial Public Class FrmDeliveryChallan
                     TxtStTaxPer.Text = mrs!Tax1
                 End If
             End If
+            mrs.Close()
             If Trim(CboStProcode.Text) = "" Then
                 MsgBox("Invalid Stone Name")
                 Exit Sub
