@@ -59,6 +59,7 @@ Partial Public Class FrmDeliveryChallan
                         MetalType = Trs!metaltype
                     End If
                 End If
+                Trs.Close()
                 If Trim(Category) <> "" Then
                     ' Doubling single quotes keeps a category code containing a quote inside the
                     ' SQL literal.
@@ -98,6 +99,7 @@ Partial Public Class FrmDeliveryChallan
                             End If
                         End If
                     End If
+                    Trs.Close()
                 End If
 
                 .Items(.Items.Count - 1).SubItems.Add(8).Text = 0
