@@ -88,7 +88,6 @@ Partial Public Class FrmDiscountMaster
 
                 CnTemp = New SqlConnection
                 CnTemp.ConnectionString = MainStr
-                CnTemp.Open()
                 Dim StrRroductGroupCodes As String
                 Dim StrQry As String
                 Dim z As Integer
@@ -179,7 +178,12 @@ Partial Public Class FrmDiscountMaster
                 DaTemp = New SqlDataAdapter(StrQry, CnTemp)
                 DsTemp = New DataSet
 
-                DaTemp.Fill(DsTemp, "SKROLV" & Node_ID)
+                CnTemp.Open()
+                Try
+                    DaTemp.Fill(DsTemp, "SKROLV" & Node_ID)
+                Finally
+                    CnTemp.Close()
+                End Try
                 ' Clearing the source first makes the grid rebind from scratch when the new table
                 ' is set.
                 .DataSource = Nothing
