@@ -215,7 +215,7 @@ Partial Public Class FrmDiscountMaster
         Dim Ada1 As SqlClient.SqlDataAdapter
         SQl = "Select Distinct Ranges from DiscMaster T where ISNULL(de,'')<>'Y' "
         SQl = SQl & BranchFlag & SGroupFlag & " Group by Ranges order by Ranges "
-        Dim Thiscon As New SqlClient.SqlConnection
+        Using Thiscon As New SqlClient.SqlConnection
         Thiscon.ConnectionString = MainStr
         Thiscon.Open()
         rsd = New DataTable()
@@ -377,6 +377,7 @@ Partial Public Class FrmDiscountMaster
         For ii As Int32 = 0 To MsfReport.Cols.Count - 1
             MsfReport.AutoSizeCol(ii)
         Next
+        End Using
     End Sub
 
 End Class
