@@ -27,6 +27,7 @@ Partial Public Class FrmDiscountMaster
         Dim MCdition As String
         tran.ConnectionString = TranStr
         tran.Open()
+        tran.Close()
         cntTbl = 0
         ReDim MyTblSql(100)
         cntTbl = 0
