@@ -282,13 +282,13 @@ Public Class FrmDiscountReport
                     If Trim(EstDB(I) & "") = "" Then
                         strsql = strsql + "sum(AmtBeforedisc) TotalBeforedisc,sum(isnull(Discount,0)-isnull(TaxBeforedisc,0)) Discount,"
                         strsql = strsql + "RDate,cast(Avg(Rate) as decimal(15,2)) Rate,"
-                        strsql = strsql + " cast((case when isnull(sum(isnull(NetWeight,0)),0)<>0 then isnull(SUM(isnull((isnull(Discount,0)-isnull(TaxBeforedisc,0)),0)),0)/isnull(SUM(isnull(NetWeight,0)),0) end) as decimal(15,2)) PerGm,"
-                        strsql = strsql + " (case when ISNULL(Metal,'')='G' then cast(cast((case when isnull(sum(isnull(NetWeight,0)),0)<>0 and isnull(Avg(ISNULL(Rate,0)),0)<>0 then isnull(SUM(isnull((isnull(Discount,0)-isnull(TaxBeforedisc,0)),0)),0)/isnull(SUM(isnull(NetWeight,0)),0) end) as decimal(15,2)) /isnull(AVG(isnull(Rate,0)),0)*100 as decimal(15,2)) end) Percentage,"
+                        strsql = strsql + " cast((case when isnull(sum(isnull((Case when isnull(StoneCalc,'')='C' then DiaStnWtCt else DiaStnWt end),0)),0)<>0 then isnull(SUM(isnull((isnull(Discount,0)-isnull(TaxBeforedisc,0)),0)),0)/isnull(SUM(isnull((Case when isnull(StoneCalc,'')='C' then DiaStnWtCt else DiaStnWt end),0)),0) end) as decimal(15,2)) PerGm,"
+                        strsql = strsql + " (case when ISNULL(DiaStone,'')='G' then cast(cast((case when isnull(sum(isnull((Case when isnull(StoneCalc,'')='C' then DiaStnWtCt else DiaStnWt end),0)),0)<>0 and isnull(Avg(ISNULL(Rate,0)),0)<>0 then isnull(SUM(isnull((isnull(Discount,0)-isnull(TaxBeforedisc,0)),0)),0)/isnull(SUM(isnull((Case when isnull(StoneCalc,'')='C' then DiaStnWtCt else DiaStnWt end),0)),0) end) as decimal(15,2)) /isnull(AVG(isnull(Rate,0)),0)*100 as decimal(15,2)) end) Percentage,"
                     Else
                         strsql = strsql + "sum(TotalBeforedisc) TotalBeforedisc,sum(Discount) Discount,"
                         strsql = strsql + "RDate,cast(Avg(Rate) as decimal(15,2)) Rate,"
-                        strsql = strsql + " cast((case when isnull(sum(isnull(NetWeight,0)),0)<>0 then isnull(SUM(isnull(Discount,0)),0)/isnull(SUM(isnull(NetWeight,0)),0) end) as decimal(15,2)) PerGm,"
-                        strsql = strsql + " (case when ISNULL(Metal,'')='G' then cast(cast((case when isnull(sum(isnull(NetWeight,0)),0)<>0 and isnull(Avg(ISNULL(Rate,0)),0)<>0 then isnull(SUM(isnull(Discount,0)),0)/isnull(SUM(isnull(NetWeight,0)),0) end) as decimal(15,2)) /isnull(AVG(isnull(Rate,0)),0)*100 as decimal(15,2)) end) Percentage,"
+                        strsql = strsql + " cast((case when isnull(sum(isnull((Case when isnull(StoneCalc,'')='C' then DiaStnWtCt else DiaStnWt end),0)),0)<>0 then isnull(SUM(isnull(Discount,0)),0)/isnull(SUM(isnull((Case when isnull(StoneCalc,'')='C' then DiaStnWtCt else DiaStnWt end),0)),0) end) as decimal(15,2)) PerGm,"
+                        strsql = strsql + " (case when ISNULL(DiaStone,'')='G' then cast(cast((case when isnull(sum(isnull((Case when isnull(StoneCalc,'')='C' then DiaStnWtCt else DiaStnWt end),0)),0)<>0 and isnull(Avg(ISNULL(Rate,0)),0)<>0 then isnull(SUM(isnull(Discount,0)),0)/isnull(SUM(isnull((Case when isnull(StoneCalc,'')='C' then DiaStnWtCt else DiaStnWt end),0)),0) end) as decimal(15,2)) /isnull(AVG(isnull(Rate,0)),0)*100 as decimal(15,2)) end) Percentage,"
                     End If
                 Else
                     strsql = strsql + "sum(TotalBeforedisc) TotalBeforedisc,sum(Discount) Discount,"
@@ -363,6 +363,7 @@ Public Class FrmDiscountReport
         Dim SAdapper As New SqlClient.SqlDataAdapter(strsql, Rdocon)
         Dim SDs As New DataSet
         SAdapper.Fill(SDs, "SKDisc")
+        Rdocon.Close()
         With MsfReport
             .DataSource = Nothing
             .DataSource = SDs.Tables("SKDisc")
