@@ -447,7 +447,7 @@ Partial Public Class FrmEstimate
 
             ' The offer applies only for these two compcode values, and only when the bill date
             ' lies between Dat2 and Dat1 inclusive, as assigned just above.
-            If (UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0") And DtpBillDate.Value >= Dat2 And DtpBillDate.Value <= Dat1 Then
+            If (UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0") And DtpBillDate.Value.Date >= Dat2 And DtpBillDate.Value.Date <= Dat1 Then
                 WasExc = 0
                 PerExc = 0
                 PerExc2 = 0
@@ -632,14 +632,16 @@ LblSave:
                     If Not SqlReaderEST.Item("SalTaxCode") Is DBNull.Value Then STaxCode = Val(SqlReaderEST.Item("SalTaxCode") & "")
                 End If
             End If
-            ' Stopping here leaves the stones copied so far in LstStone and skips the reset and
-            ' the clearing of LstSt below.
+            ' Stopping here drops the half-copied stone but leaves the stones copied before it in
+            ' LstStone, and skips the reset and the clearing of LstSt below.
             If Val(SalesCode) = 0 Then
                 MsgBox("Invalid Sales Ac in Category")
+                LstStone.Items.RemoveAt(LstStone.Items.Count - 1)
                 Exit Sub
             End If
             If Val(STaxCode) = 0 Then
                 MsgBox("Invalid SalesTax Ac in Category")
+                LstStone.Items.RemoveAt(LstStone.Items.Count - 1)
                 Exit Sub
             End If
             ' From here each LstSt column lands two places later, because the type code and the

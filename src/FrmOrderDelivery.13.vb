@@ -628,10 +628,10 @@ L1:     Dim I1 As Integer, M As Integer
                     End If
                 End If
 
-                ' Leaving here keeps the grid row and the stones added so far. The recalculation
-                ' below does not run.
-                If Val(SalesCode) = 0 Then MsgBox("Invalid Sales Ac in Category") : Exit Sub
-                If Val(STaxCode) = 0 Then MsgBox("Invalid SalesTax Ac in Category") : Exit Sub
+                ' Leaving here drops the half-copied stone but keeps the grid row and the stones
+                ' added before it. The recalculation below does not run.
+                If Val(SalesCode) = 0 Then MsgBox("Invalid Sales Ac in Category") : .Items.RemoveAt(.Items.Count - 1) : Exit Sub
+                If Val(STaxCode) = 0 Then MsgBox("Invalid SalesTax Ac in Category") : .Items.RemoveAt(.Items.Count - 1) : Exit Sub
 
                 .Items(.Items.Count - 1).SubItems.Add(20).Text = Trim(LstSt.Items(I1).SubItems(19).Text)
                 .Items(.Items.Count - 1).SubItems.Add(21).Text = Trim(LstSt.Items(I1).SubItems(20).Text)

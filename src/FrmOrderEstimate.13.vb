@@ -528,10 +528,10 @@ bb:
                         If Not SRS1.Item("SalTaxCode") Is DBNull.Value Then STaxCode = Val(SRS1.Item("SalTaxCode") & "")
                     End If
                 End If
-                ' Exiting here leaves the stones added so far in the list and skips the
-                ' recalculation and the panel step below.
-                If Val(SalesCode) = 0 Then MsgBox("Invalid Sales Ac in Category") : Exit Sub
-                If Val(STaxCode) = 0 Then MsgBox("Invalid SalesTax Ac in Category") : Exit Sub
+                ' Exiting here drops the half-copied stone, leaves the stones added before it in the
+                ' list and skips the recalculation and the panel step below.
+                If Val(SalesCode) = 0 Then MsgBox("Invalid Sales Ac in Category") : .Items.RemoveAt(.Items.Count - 1) : Exit Sub
+                If Val(STaxCode) = 0 Then MsgBox("Invalid SalesTax Ac in Category") : .Items.RemoveAt(.Items.Count - 1) : Exit Sub
                 .Items(.Items.Count - 1).SubItems.Add(20).Text = Trim(LstSt.Items(I).SubItems(19).Text)
                 .Items(.Items.Count - 1).SubItems.Add(21).Text = Trim(LstSt.Items(I).SubItems(20).Text)
                 .Items(.Items.Count - 1).SubItems.Add(22).Text = Trim(LstSt.Items(I).SubItems(21).Text)

@@ -517,10 +517,10 @@ Jump1:
                 End If
             End If
 
-            ' Exiting here leaves the stones already copied in LstStone and skips the
-            ' recalculation and clearing below.
-            If Val(SalesCode) = 0 Then MsgBox("Invalid Sales Ac in Category") : Exit Sub
-            If Val(STaxCode) = 0 Then MsgBox("Invalid SalesTax Ac in Category") : Exit Sub
+            ' Exiting here drops the half-copied stone, leaves the stones copied before it in
+            ' LstStone and skips the recalculation and clearing below.
+            If Val(SalesCode) = 0 Then MsgBox("Invalid Sales Ac in Category") : LstSearch.Items.RemoveAt(LstSearch.Items.Count - 1) : Exit Sub
+            If Val(STaxCode) = 0 Then MsgBox("Invalid SalesTax Ac in Category") : LstSearch.Items.RemoveAt(LstSearch.Items.Count - 1) : Exit Sub
             LstSearch.Items.Item(LstSearch.Items.Count - 1).SubItems.Add(20).Text = Trim(LstSt.Items.Item(I).SubItems(19).Text)
             LstSearch.Items.Item(LstSearch.Items.Count - 1).SubItems.Add(21).Text = Trim(LstSt.Items.Item(I).SubItems(20).Text)
             LstSearch.Items.Item(LstSearch.Items.Count - 1).SubItems.Add(22).Text = Trim(LstSt.Items.Item(I).SubItems(21).Text)

@@ -677,15 +677,16 @@ Label0:
                         End If
                     End If
                 End If
-                ' An exit here leaves the stone just added in LstStone with only the sub-items
-                ' written so far. It also skips the recalculation and clearing at the end of the
-                ' method.
+                ' An exit here drops the stone just added to LstStone. It also skips the
+                ' recalculation and clearing at the end of the method.
                 If Val(SalesCode) = 0 Then
                     MsgBox("Invalid Sales Ac in Category")
+                    .Items.RemoveAt(.Items.Count - 1)
                     Exit Sub
                 End If
                 If Val(STaxCode) = 0 Then
                     MsgBox("Invalid SalesTax Ac in Category")
+                    .Items.RemoveAt(.Items.Count - 1)
                     Exit Sub
                 End If
                 .Items(.Items.Count - 1).SubItems.Add(20).Text = Trim(LstSt.Items(i).SubItems(19).Text)
