@@ -61,13 +61,13 @@ Partial Public Class FrmEstimate
                     ' only a period as the decimal point and stops at the first other character,
                     ' so these running totals need Format to write plain digits and a period with
                     ' no group separators.
-                    TxtTSalTotal.Text = Val(TxtTSalTotal.Text) + Val(.Item(iCnt, 39) & "")
+                    TxtTSalTotal.Text = (Val(TxtTSalTotal.Text) + Val(.Item(iCnt, 39) & "")).ToString("0.##########", Globalization.CultureInfo.InvariantCulture)
                     TxtTSalTax.Text = Val(TxtTSalTax.Text) + Val(.Item(iCnt, 38) & "")
                     TxtTSalAmt.Text = Val(TxtTSalAmt.Text) + Val(.Item(iCnt, 36) & "")
                     TxtTSalGrsWt.Text = Val(TxtTSalGrsWt.Text) + Val(.Item(iCnt, 3) & "")
                     TxtTSalNetWt.Text = Val(TxtTSalNetWt.Text) + Val(.Item(iCnt, 5) & "")
                     TxtTSalPcs.Text = Val(TxtTSalPcs.Text) + Val(.Item(iCnt, 6) & "")
-                    TxtSalAmtWODiaSt.Text = Val(.Item(iCnt, 36) & "") - Val(Val(.Item(iCnt, 32) & "") + Val(.Item(iCnt, 33) & ""))
+                    TxtSalAmtWODiaSt.Text = Val(TxtSalAmtWODiaSt.Text) + (Val(.Item(iCnt, 36) & "") - Val(Val(.Item(iCnt, 32) & "") + Val(.Item(iCnt, 33) & "")))
                     TxtTSalStWt.Text = Val(TxtTSalStWt.Text) + Val(.Item(iCnt, 30) & "")
                     TxtTSalDiaWt.Text = Val(TxtTSalDiaWt.Text) + Val(.Item(iCnt, 31) & "")
                     TxtTSalStAmt.Text = Val(TxtTSalStAmt.Text) + Val(.Item(iCnt, 32) & "")
@@ -79,7 +79,7 @@ Partial Public Class FrmEstimate
                     TxtPurGrsWt.Text = Val(TxtPurGrsWt.Text) + Val(.Item(iCnt, 3) & "")
                     TxtPurNetWt.Text = Val(TxtPurNetWt.Text) + Val(.Item(iCnt, 5) & "")
                     TxtPurPcs.Text = Val(TxtPurPcs.Text) + Val(.Item(iCnt, 6) & "")
-                    TxtPurAmtWODiaSt.Text = Val(.Item(iCnt, 36) & "") - Val(Val(.Item(iCnt, 32) & "") + Val(.Item(iCnt, 33) & ""))
+                    TxtPurAmtWODiaSt.Text = Val(TxtPurAmtWODiaSt.Text) + (Val(.Item(iCnt, 36) & "") - Val(Val(.Item(iCnt, 32) & "") + Val(.Item(iCnt, 33) & "")))
                     TxtPurStWt.Text = Val(TxtPurStWt.Text) + Val(.Item(iCnt, 30) & "")
                     TxtPurDiaWt.Text = Val(TxtPurDiaWt.Text) + Val(.Item(iCnt, 31) & "")
                     TxtPurStAmt.Text = Val(TxtPurStAmt.Text) + Val(.Item(iCnt, 32) & "")
@@ -97,7 +97,7 @@ Partial Public Class FrmEstimate
                 TxtTSalGrsWtSR.Text = Val(TxtTSalGrsWtSR.Text) + Val(.Item(iCnt, 82) & "")
                 TxtTSalNetWtSR.Text = Val(TxtTSalNetWtSR.Text) + Val(.Item(iCnt, 84) & "")
                 TxtTSalPcsSR.Text = Val(TxtTSalPcsSR.Text) + Val(.Item(iCnt, 81) & "")
-                TxtSalAmtWODiaStSr.Text = Val(.Item(iCnt, 92) & "") - Val(Val(.Item(iCnt, 32) & "") + Val(.Item(iCnt, 33) & ""))
+                TxtSalAmtWODiaStSr.Text = Val(TxtSalAmtWODiaStSr.Text) + (Val(.Item(iCnt, 92) & "") - Val(Val(.Item(iCnt, 32) & "") + Val(.Item(iCnt, 33) & "")))
 
                 TxtTSalStWtSR.Text = Val(TxtTSalStWtSR.Text) + Val(.Item(iCnt, 30) & "")
                 TxtTSalDiaWtSR.Text = Val(TxtTSalDiaWtSR.Text) + Val(.Item(iCnt, 31) & "")
@@ -116,7 +116,7 @@ Partial Public Class FrmEstimate
                 TxtPurGrsWt.Text = Val(TxtPurGrsWt.Text) + Val(.Item(iCnt, 6) & "")
                 TxtPurNetWt.Text = Val(TxtPurNetWt.Text) + Val(.Item(iCnt, 11) & "")
                 TxtPurPcs.Text = Val(TxtPurPcs.Text) + Val(.Item(iCnt, 5) & "")
-                TxtPurAmtWODiaSt.Text = Val(.Item(iCnt, 14) & "") - Val(.Item(iCnt, 12) & "")
+                TxtPurAmtWODiaSt.Text = Val(TxtPurAmtWODiaSt.Text) + (Val(.Item(iCnt, 14) & "") - Val(.Item(iCnt, 12) & ""))
                 TxtPurStAmt.Text = Val(TxtPurStAmt.Text) + Val(.Item(iCnt, 12) & "")
             Next
         End With

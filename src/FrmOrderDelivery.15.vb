@@ -70,7 +70,7 @@ Partial Public Class FrmOrderDelivery
                     TxtTSalGrsWt.Text = Val(TxtTSalGrsWt.Text) + Val(.Item(iCntr, 3) & "")
                     TxtTSalNetWt.Text = Val(TxtTSalNetWt.Text) + Val(.Item(iCntr, 5) & "")
                     TxtTSalPcs.Text = Val(TxtTSalPcs.Text) + Val(.Item(iCntr, 6) & "")
-                    TxtSalAmtWODiaSt.Text = Val(.Item(iCntr, 36) & "") - Val(Val(.Item(iCntr, 32) & "") + Val(.Item(iCntr, 33) & ""))
+                    TxtSalAmtWODiaSt.Text = Val(TxtSalAmtWODiaSt.Text) + (Val(.Item(iCntr, 36) & "") - Val(Val(.Item(iCntr, 32) & "") + Val(.Item(iCntr, 33) & "")))
 
                     TxtTSalStWt.Text = Val(TxtTSalStWt.Text) + Val(.Item(iCntr, 30) & "")
                     TxtTSalDiaWt.Text = Val(TxtTSalDiaWt.Text) + Val(.Item(iCntr, 31) & "")
@@ -84,7 +84,7 @@ Partial Public Class FrmOrderDelivery
                     TxtPurGrsWt.Text = Val(TxtPurGrsWt.Text) + Val(.Item(iCntr, 3) & "")
                     TxtPurNetWt.Text = Val(TxtPurNetWt.Text) + Val(.Item(iCntr, 5) & "")
                     TxtPurPcs.Text = Val(TxtPurPcs.Text) + Val(.Item(iCntr, 6) & "")
-                    TxtPurAmtWODiaSt.Text = Val(.Item(iCntr, 36) & "") - Val(Val(.Item(iCntr, 32) & "") + Val(.Item(iCntr, 33) & ""))
+                    TxtPurAmtWODiaSt.Text = Val(TxtPurAmtWODiaSt.Text) + (Val(.Item(iCntr, 36) & "") - Val(Val(.Item(iCntr, 32) & "") + Val(.Item(iCntr, 33) & "")))
 
                     TxtPurStWt.Text = Val(TxtPurStWt.Text) + Val(.Item(iCntr, 30) & "")
                     TxtPurDiaWt.Text = Val(TxtPurDiaWt.Text) + Val(.Item(iCntr, 31) & "")
@@ -105,7 +105,7 @@ Partial Public Class FrmOrderDelivery
                 TxtTSalGrsWtSR.Text = Val(TxtTSalGrsWtSR.Text) + Val(.Item(iCntr, 3) & "")
                 TxtTSalNetWtSR.Text = Val(TxtTSalNetWtSR.Text) + Val(.Item(iCntr, 5) & "")
                 TxtTSalPcsSR.Text = Val(TxtTSalPcsSR.Text) + Val(.Item(iCntr, 6) & "")
-                TxtSalAmtWODiaStSr.Text = Val(.Item(iCntr, 36) & "") - Val(Val(.Item(iCntr, 32) & "") + Val(.Item(iCntr, 33) & ""))
+                TxtSalAmtWODiaStSr.Text = Val(TxtSalAmtWODiaStSr.Text) + (Val(.Item(iCntr, 36) & "") - Val(Val(.Item(iCntr, 32) & "") + Val(.Item(iCntr, 33) & "")))
 
                 TxtTSalStWtSR.Text = Val(TxtTSalStWtSR.Text) + Val(.Item(iCntr, 30) & "")
                 TxtTSalDiaWtSR.Text = Val(TxtTSalDiaWtSR.Text) + Val(.Item(iCntr, 31) & "")
@@ -127,7 +127,7 @@ Partial Public Class FrmOrderDelivery
                 TxtPurGrsWt.Text = Val(TxtPurGrsWt.Text) + Val(.Item(iCntr, 6) & "")
                 TxtPurNetWt.Text = Val(TxtPurNetWt.Text) + Val(.Item(iCntr, 11) & "")
                 TxtPurPcs.Text = Val(TxtPurPcs.Text) + Val(.Item(iCntr, 5) & "")
-                TxtPurAmtWODiaSt.Text = Val(.Item(iCntr, 14) & "") - Val(.Item(iCntr, 12) & "")
+                TxtPurAmtWODiaSt.Text = Val(TxtPurAmtWODiaSt.Text) + (Val(.Item(iCntr, 14) & "") - Val(.Item(iCntr, 12) & ""))
 
                 TxtPurStAmt.Text = Val(TxtPurStAmt.Text) + Val(.Item(iCntr, 12) & "")
             Next

@@ -174,6 +174,59 @@ Public Class EstimateTests
         screen.Close()
     End Sub
     <Fact>
+    Public Sub TheSalesReturnSearchListsBillsUpToItsOwnToDate()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim sold As Date = BillDate().AddDays(-10)
+        Exec(conset.TRANDB, "insert into Sales (RecIss,RDate,de,SubCode,BillType,Branch,RecIssNo,RefNo,Pieces,Weight,NetWeight,Rate,Amount,Tax,Total,BillNo,TCusCode) values ('I',@d,'N',0,'SA',1,@n,@n,1,5,5,6000,30000,900,30900,@b,0)", P("@d", sold), P("@n", n), P("@b", CStr(n)))
+        Dim screen As FrmEstimate = OpenEstimate(f)
+        ' The order panel's to-date lies before the bill; the sales return search has its own.
+        screen.DtpToDate.Value = sold.AddDays(-5)
+        screen.DtpSRFrDate.Value = sold.AddDays(-1)
+        screen.DtpSRToDate.Value = sold.AddDays(1)
+        screen.TxtSRBillNo.Text = CStr(n)
+        Run(screen, "cmdSR_Click", screen.cmdSR, EventArgs.Empty)
+        Dim listed As Integer = 0
+        For r As Integer = screen.MsfSRDetails.Rows.Fixed To screen.MsfSRDetails.Rows.Count - 1
+            If Val(screen.MsfSRDetails(r, "BillNo") & "") = n Then listed += 1
+        Next
+        Assert.Equal(1, listed)
+        screen.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AStoneOfAProductWithoutACategoryIsAddedToTheSale()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Exec(conset.MAINDB, "insert into Product (Procode,ProductGroupCode,StockGroupCode,Active,Metal,ProName) values (@n,@n,@n,'Y','T',@s)", P("@n", n), P("@s", "EST PEARL " & n))
+        Dim screen As FrmEstimate = OpenEstimate(f)
+        screen.CboStProcode.Text = "EST PEARL " & n & "`" & n
+        screen.TxtStPcs.Text = "2" : screen.TxtStWt.Text = "0.5" : screen.TxtStRate.Text = "1000" : screen.TxtStAmtWOTax.Text = "500"
+        Run(screen, "TxtStAmt_KeyDown", screen.TxtStAmt, Enter())
+        Assert.Equal(1, screen.LstSt.Items.Count)
+        Assert.Equal("500.00", screen.LstSt.Items(0).SubItems(8).Text)
+        Assert.Equal("", screen.LstSt.Items(0).SubItems(15).Text)
+        screen.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AnEstimateAddsUpTheSaleAmountWithoutStonesOverAllItsLines()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim tag1 As String = GoldTag(n), tag2 As String = GoldTag(n + 2)
+        Dim screen As FrmEstimate = OpenEstimate(f)
+        EnterTag(screen, tag1)
+        screen.MsfSA.Item(1, 97) = "ADMIN"
+        Run(screen, "MsfSalEstimate_KeyDown", screen.MsfSA, Enter())
+        EnterTag(screen, tag2)
+        screen.MsfSA.Item(2, 97) = "ADMIN"
+        Run(screen, "MsfSalEstimate_KeyDown", screen.MsfSA, Enter())
+        ' Each line is 60500 with a stone of 500, so 60000 each without stones.
+        Assert.Equal(120000.0, Val(screen.TxtSalAmtWODiaSt.Text))
+        screen.Close()
+    End Sub
+
+    <Fact>
     Public Sub AnOrderEstimateIsSavedAndShown()
         Dim f As MainForm = StartTests.MainWindow()
         Dim n As Integer = Unique()
