@@ -204,7 +204,7 @@ Partial Public Class FrmEstimate
             If EntMode = 1 Then
                 Dim cm As C1.Win.C1FlexGrid.C1FlexGrid
                 cm = MsfSA
-                On Error GoTo 0
+                On Error GoTo ErrTran
 
 
                 ' The last EstNo in BControl is read before the transaction begins. It defaults to
@@ -2266,6 +2266,7 @@ L0:
                 End If
 
 0:
+ErrTran:
 
                 ' Before commit, a non-empty Err.Description with sj = 1 rolls the whole
                 ' transaction back, shows the message and leaves without printing or resetting the
@@ -2275,6 +2276,7 @@ L0:
                     If sj = 1 Then
                         SQLTran.Rollback()
                     End If
+                    If ConYear IsNot Nothing Then ConYear.Close()
 
                     MsgBox(Err.Description)
                     Exit Sub
@@ -2283,6 +2285,8 @@ L0:
                 ' Commit makes the Bcontrol number, the customer update and all inserted rows
                 ' visible together.
                 SQLTran.Commit()
+                ConYear.Close()
+                On Error GoTo 0
 
 
                 If MsgBox("Saved Estimate No  " & txtEstNo.Text & "  Print", MsgBoxStyle.Information + MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro") = MsgBoxResult.Yes Then
