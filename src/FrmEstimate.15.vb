@@ -53,6 +53,7 @@ Partial Public Class FrmEstimate
                     ' receipt of 2000 give 3000. The HAVING clause returns no row when the sum is
                     ' zero, which leaves the balance box blank. This query reads TxtCusCode, so
                     ' that box must be filled first.
+                    RsCus.Close()
                     RsCus = SKDATA("Select sum(case when RecIss='I' then Amount else -Amount end) Amount from OutStanding with (nolock) where isnull(de,'')<>'Y' and CusCode=" & Val(TxtCusCode.Text) & " having isnull(sum(case when RecIss='I' then Amount else -Amount end),0)<>0 ", TranCon)
                     If RsCus.Read = True Then
                         TxtCrOpeBalance.Text = Format(Val(RsCus("Amount") & ""), "0.00")
@@ -63,6 +64,7 @@ Partial Public Class FrmEstimate
                     RsCus.Close()
                 End With
             Else
+                RsCus.Close()
 
             End If
         End If
