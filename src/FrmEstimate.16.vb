@@ -42,7 +42,7 @@ Partial Public Class FrmEstimate
                 MsfSA(scnt, 95) = SalManCod
             Next scnt
 
-            For scnt = 0 To MsfSR.Rows.Count - 1
+            For scnt = 1 To MsfSR.Rows.Count - 1
                 MsfSR(scnt, 95) = SalManCod
             Next scnt
 
@@ -100,8 +100,10 @@ Partial Public Class FrmEstimate
                     PrnStr = Trim(RSTcus("GstNos") & "")
                     If Trim(PrnStr) <> "" Then .Items.Add(PrnStr)
                 End With
-                ' This replaces the customer code that the return check above compared against.
+                ' This replaces the customer code that the return check above compared against, so
+                ' the returns are checked again against the new code.
                 TxtCusCode.Text = Val(RSTcus!Cuscode & "")
+                If Val(Tcusb) <> 0 And Val(Tcusb) <> Val(TxtCusCode.Text) Then MsgBox("Sales Return Customer Mismatch.", MsgBoxStyle.Critical, "J.Doe") : Exit Sub
             Else
                 ' The save carries on after this message.
                 MsgBox("Invalid Customer")
