@@ -23,7 +23,8 @@ Partial Public Class FrmEstimate
         Dim TotCash, TotExp, TotRndOff, HSNNo, BDisc, GTot, RndTotal, Rate As Double
         Dim TotWast, TotMC, TotMak, TotOth, Tothm, XMaking, XOthers, XStnAmt As Double
         Dim StnTotAmt, DiaAmt, TotsAmt, TotDAmt, TotsSaleAmt, TotDSaleAmt As Double
-        Dim SNo, TotAdvMtl, RefPrnt, tit, ss As Integer
+        Dim SNo, RefPrnt, tit, ss As Integer
+        Dim TotAdvMtl As Double
         Dim TRepIssue, frmSSC As Boolean
 
         ' Answering No blanks the tag id in every group summary, on both the sale and the received
@@ -50,6 +51,7 @@ Partial Public Class FrmEstimate
             TotMC = 0 : Tothm = 0 : SMC = 0 : TotMak = 0 : XMaking = 0 : Smaking = 0 : TotOth = 0 : XOthers = 0 : SOthers = 0
             StnTotAmt = 0 : TotsAmt = 0 : TotsSaleAmt = 0 : SRate = 0 : DiaAmt = 0 : TotDAmt = 0 : TotDSaleAmt = 0
             FileOpen(1, conset.SKCurDir & "\EstPrint.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
+            Try
             ' The header is chosen from the BillType of the first row only. PU, SR, PUR and EXR
             ' get the purity column heading. EXR prints the same title as PUR.
             If UCase(Trim(.Item("BillType", 0).Value & "")) = "PU" Then
@@ -199,7 +201,7 @@ Partial Public Class FrmEstimate
                         If Not (PrePrinted) Then
                             TagNo1 = ""
                         Else
-                            TagNo1 = Trim(.Item("TagId", SNo).Value & "")
+                            If Trim(.Item("TagId", SNo).Value & "") <> "" Then TagNo1 = Trim(.Item("TagId", SNo).Value & "")
                         End If
 
                         PType = Trim(.Item("TagTypeName", SNo).Value & "")
@@ -248,7 +250,7 @@ Partial Public Class FrmEstimate
                         End If
 
 
-                        SArr(4) = RSet(IIf(Val(.Item("Amount", SNo).Value) - Val(.Item("StoneAmt", SNo).Value) - Val(.Item("DiamondAmt", SNo).Value) - Val(.Item("Making", SNo).Value & "") - Val(.Item("HM", SNo).Value & "") - Val(.Item("OTHERS", SNo).Value & "") = 0, "", Format(Val(.Item("Amount", SNo).Value) - Val(.Item("StoneAmt", SNo).Value) - Val(.Item("DiamondAmt", SNo).Value) - Val(.Item("Making", SNo).Value & "") - Val(.Item("HM", SNo).Value & "") - Val(.Item("OTHERS", SNo).Value & ""), "0.00")), 11)
+                        SArr(4) = RSet(IIf(Val(.Item("Amount", SNo).Value & "") - Val(.Item("StoneAmt", SNo).Value & "") - Val(.Item("DiamondAmt", SNo).Value & "") - Val(.Item("Making", SNo).Value & "") - Val(.Item("HM", SNo).Value & "") - Val(.Item("OTHERS", SNo).Value & "") = 0, "", Format(Val(.Item("Amount", SNo).Value & "") - Val(.Item("StoneAmt", SNo).Value & "") - Val(.Item("DiamondAmt", SNo).Value & "") - Val(.Item("Making", SNo).Value & "") - Val(.Item("HM", SNo).Value & "") - Val(.Item("OTHERS", SNo).Value & ""), "0.00")), 11)
                         PrintLine(1, SArr(0) & SArr(1) & SArr(2) & SArr(3))
 
                         If Not Val(.Item("HM", SNo).Value & "") = 0 Then
@@ -288,7 +290,7 @@ Partial Public Class FrmEstimate
                             SArr(4) = RSet(IIf(Val(.Item("OTHERS", SNo).Value & "") = 0, "", Format(Val(.Item("OTHERS", SNo).Value & ""), "0.00")), 11)
                             PrintLine(1, SArr(0) & SArr(1) & SArr(2) & SArr(4))
                         End If
-                        SArr(4) = RSet(IIf(Val(.Item("Amount", SNo).Value) - Val(.Item("StoneAmt", SNo).Value) - Val(.Item("DiamondAmt", SNo).Value) = 0, "", Format((Val(.Item("Amount", SNo).Value) - Val(.Item("StoneAmt", SNo).Value) - Val(.Item("DiamondAmt", SNo).Value)), "0.00")), 11)
+                        SArr(4) = RSet(IIf(Val(.Item("Amount", SNo).Value & "") - Val(.Item("StoneAmt", SNo).Value & "") - Val(.Item("DiamondAmt", SNo).Value & "") = 0, "", Format((Val(.Item("Amount", SNo).Value & "") - Val(.Item("StoneAmt", SNo).Value & "") - Val(.Item("DiamondAmt", SNo).Value & "")), "0.00")), 11)
                         If Not Val(.Item("DiscVal", SNo).Value & "") = 0 Then
                             If UCase(Trim(.Item("DiscFlag", SNo).Value & "")) = "PER" Then
 
@@ -465,7 +467,7 @@ Partial Public Class FrmEstimate
                 If UCase(Trim(.Item("RecIss", SNo).Value & "")) = "R" Then
                     ' The section heading prints while no receipt amount has been added yet, and
                     ' only when the slip has a sale total.
-                    If Val(TotalAmount) <> 0 And TotRTNAmt = 0 Then
+                    If Val(TotalAmount) <> 0 And TotRTNAmt = 0 And TotCGST = 0 Then
                         PrintLine(1, "")
                         ' SALES RETURN is used whenever any SR row exists, even if the
                         ' sales-return format was declined.
@@ -653,6 +655,7 @@ Partial Public Class FrmEstimate
                         TAmount = Val(TAmount) + Val(SArr(4))
                         TotRTNAmt = Val(TotRTNAmt) + Val(SArr(4))
                         TotVAT = Val(TotVAT) + Val(.Item("Tax", SNo).Value & "")
+                        If Val(.Item("Tax", SNo).Value & "") <> 0 Then TaxPer = Val(Trim(.Item("TaxPer", SNo).Value & ""))
                         TotWVAT = Val(TotWVAT) + Val(.Item("Wastage", SNo).Value & "")
                         Tothm = Val(Tothm) + Val(.Item("HM", SNo).Value & "")
                         XMaking = Val(XMaking) + Val(.Item("Making", SNo).Value & "")
@@ -681,7 +684,7 @@ Partial Public Class FrmEstimate
             SArr(2) = RSet(IIf(Val(TNetWt) = 0, "Total", Format(Val(TNetWt), "0.000")), 9)
             SArr(1) = RSet(TDiaPcs, 8)
             SArr(3) = RSet(Format(Val(TotRTNAmt), "0.00"), 20)
-            If Val(TGrsWt) <> 0 Or Val(TDiaPcs) <> 0 Or Trim(TotRTNAmt) = 0 Then
+            If Val(TGrsWt) <> 0 Or Val(TDiaPcs) <> 0 Or Val(TotRTNAmt) <> 0 Then
                 ' The columns are printed as gross weight, net weight, pieces and amount, which is
                 ' not the slot order.
                 PrintLine(1, SArr(0) & SArr(2) & SArr(1) & SArr(3))
@@ -853,7 +856,9 @@ Partial Public Class FrmEstimate
 
             ' File number 1 is reused for the batch file. The slip file must also be closed before
             ' the batch copies it.
-            FileClose(1)
+            Finally
+                FileClose(1)
+            End Try
 
             ' The batch file is written only when it is missing. An existing file is never
             ' rewritten, so a change to the two lines below does not reach machines that already

@@ -15,7 +15,7 @@ Partial Public Class FrmEstimate
         Dim LnStone As Integer = 0, I As Integer = 1
         Dim TagIDPrint As Boolean = True
         Dim Amounts, TotRecIssAmt As Double, HUIDNumber As String, DisAmtceu As Double
-        Dim vbRow, CopySok, AdvAmount As Integer
+        Dim vbRow, CopySok As Integer, AdvAmount As Double
         Dim GStamt, Qty, NetTot, PurQty, PStoneamt As Double, PurTagId As String
         Dim TotGSAmt, GrsTot, QtyTot As Double, Purity As String, TotalIGSTAMt As Double, ItemRemark As String, DiaWt As Double, DateFlag As Boolean, MetalAmt As Double
         Dim RedeemName, ItemName As String
@@ -98,8 +98,7 @@ Partial Public Class FrmEstimate
                 ' The first non-empty OrderNo from any row, sale or purchase, becomes the label of
                 ' the advance line printed later.
                 If Trim(RedeemName) = "" Then RedeemName = .Item("OrderNo", vbRow).Value & ""
-                ' AdvAmount is an Integer, so a fractional Advance is rounded to a whole number
-                ' when stored. Only the first non-zero value is kept.
+                ' Only the first non-zero Advance is kept in AdvAmount.
                 If Val(AdvAmount) = 0 Then AdvAmount = Val(.Item("Advance", vbRow).Value & "")
                 If UCase(Trim(.Item("RecIss", vbRow).Value & "")) = "I" Then
                     If Val(.Item("DiscVal", vbRow).Value & "") <> 0 Then
@@ -364,9 +363,10 @@ Partial Public Class FrmEstimate
                     ' the purchase total.
                     GStamt = Val(GStamt) + Val(columns(4))
                     TotGSAmt = Val(TotGSAmt) + Val(columns(4))
-                    ' Purchase tax is summed separately from sale tax and printed under the fixed
-                    ' CGST/SGST label.
+                    ' Purchase tax is summed separately from sale tax and printed under the CGST/SGST
+                    ' label of its rate.
                     TotalIGSTAMt = Val(TotalIGSTAMt) + Val(.Item("Tax", vbRow).Value & "")
+                    If Val(.Item("Tax", vbRow).Value & "") <> 0 Then TaxPers = Val(Trim(.Item("TaxPer", vbRow).Value & ""))
                     LnStone = Val(.Item("StoneLine", vbRow).Value & "")
                 End If
             Next

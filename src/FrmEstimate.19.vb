@@ -185,7 +185,7 @@ Partial Public Class FrmEstimate
                     PsWt = Val(DataSalView("PSWt", R1).Value & "")
                     TotPsWt = Val(TotPsWt) + Val(DataSalView("PSWt", R1).Value & "")
                     If Trim(TagID) = "" Then TagID = "[H]" & Trim(DataSalView("VendorName", R1).Value & "")
-                    If Not TagIDIsTrue Then TagID = "" Else TagID = Trim(DataSalView("TagId", R1).Value & "")
+                    If Not TagIDIsTrue Then TagID = ""
                     Remark1 = Trim(DataSalView("TagTypeName", R1).Value & "")
                     SalePcs = Val(DataSalView("Pieces", R1).Value & "")
                     TotSalPcs = TotSalPcs + SalePcs
@@ -398,9 +398,9 @@ Partial Public Class FrmEstimate
         For R3 As Integer = 0 To DataSalView.RowCount - 2
             If UCase(Trim(DataSalView("RecIss", R3).Value & "")) = "R" Then
                 ' The purchase or sales-return heading is printed for a receipt row only while
-                ' ChkMtotal is still zero. It also needs a sale total. The heading reads "SALES
+                ' ChkMtotal and VeriTotalTotal are still zero. It also needs a sale total. The heading reads "SALES
                 ' RETURN" when any row in the grid is a sales return.
-                If Not Val(EstTotAmount) = 0 And ChkMtotal = 0 Then
+                If Not Val(EstTotAmount) = 0 And ChkMtotal = 0 And VeriTotalTotal = 0 Then
                     PrintLine(1, "")
                     If DealSale Then
                         PrintLine(1, "SALES RETURN")
@@ -555,6 +555,7 @@ Partial Public Class FrmEstimate
                     PurAmount = Val(PurAmount) + Val(EstAmt(4))
                     ChkMtotal = Val(ChkMtotal) + Val(EstAmt(4))
                     ROCoin = Val(ROCoin) + Val(DataSalView("Tax", R3).Value & "")
+                    If Val(DataSalView("Tax", R3).Value & "") <> 0 Then SalTuWt = Val(Trim(DataSalView("TaxPer", R3).Value & ""))
                     ROWastage = Val(ROWastage) + Val(DataSalView("Wastage", R3).Value & "") : ROHM = Val(ROHM) + Val(DataSalView("HM", R3).Value & "")
                     ROMaking = Val(ROMaking) + Val(DataSalView("Making", R3).Value & "") : ROOthers = Val(ROOthers) + Val(DataSalView("Others", R3).Value & "")
                 End If

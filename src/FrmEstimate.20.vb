@@ -38,7 +38,7 @@ Partial Public Class FrmEstimate
         Dim TagNos As String = "", PurTagId As String = "", TagNod As String = "", Tagid1 As String = "", TagNam As String = "", LessPuri As String = "", Tag1 As String = ""
         Dim Giwt As Double = 0, Giwt1 As Double = 0, LabRat As Double = 0, PcsExp As Double = 0, PurPcs As Double = 0, PsPcs As Double = 0, PsPcs1 As Double = 0, SrPcs As Double = 0
         Dim RatDis As Double = 0, ExPayment1 As Double = 0, Gine As Double = 0, Gine1 As Double = 0, SrGine As Double = 0, TotalBillVal As Double = 0, PurTax As Double = 0, SrTax As Double = 0
-        Dim Amt3 As Double = 0, Amt4 As Double = 0, SrAmt As Double = 0, GrossWt As Double = 0, NetWt As Double = 0, PurGrsWt As Double = 0, SrGrsWt As Double = 0, BalNet As Integer = 0
+        Dim Amt3 As Double = 0, Amt4 As Double = 0, SrAmt As Double = 0, GrossWt As Double = 0, NetWt As Double = 0, PurGrsWt As Double = 0, SrGrsWt As Double = 0, BalNet As Double = 0
         Dim DiscVal As Double = 0, PurNetWt As Double = 0, SrNetWt As Double = 0, SalWast As Double = 0, SrWast As Double = 0, PurWast As Double = 0
         Dim TagHM As Double = 0, PurHM As Double = 0, SrHM As Double = 0, TagMC As Double = 0, PurMC As Double = 0, SrMC As Double = 0, TagOth As Double = 0, PurOth As Double = 0, SrOth As Double = 0
         Dim ExReceipt1 As Double = 0, PurStone As Double = 0, SrStone As Double = 0, SellRat As Double = 0, LastNet As Double = 0, PurDia As Double = 0, SrDia As Double = 0
@@ -110,9 +110,7 @@ Partial Public Class FrmEstimate
             ' The first non-blank OrderNo from any row, issue or received, labels the advance line
             ' near the foot.
             If Trim(Tag1) = "" Then Tag1 = FlxBill.Item("OrderNo", r).Value & ""
-            ' BalNet takes the first nonzero Advance in any row. It is an Integer, so the value is
-            ' rounded to the nearest whole number with ties to even: 1500.5 gives 1500 and 1501.5
-            ' gives 1502.
+            ' BalNet takes the first nonzero Advance in any row.
             If Val(BalNet) = 0 Then BalNet = Val(FlxBill.Item("Advance", r).Value & "")
             If UCase(Trim(FlxBill.Item("RecIss", r).Value & "")) = "I" Then
                 If Val(FlxBill.Item("DiscVal", r).Value & "") <> 0 Then
@@ -176,8 +174,8 @@ Partial Public Class FrmEstimate
                     PsPcs1 = Val(PsPcs1) + Val(FlxBill.Item("PSWt", r).Value & "")
                     If Trim(TagNos) = "" Then TagNos = "[H]" & Trim(FlxBill.Item("VendorName", r).Value & "")
                     ' A No at the TAGID PRINT prompt blanks the tag; a Yes prints TagId exactly as
-                    ' stored.
-                    If PesVal = False Then TagNos = "" Else TagNos = Trim(FlxBill.Item("TagId", r).Value & "")
+                    ' stored, or the vendor fallback when it has none.
+                    If PesVal = False Then TagNos = ""
                     TagNam = Trim(FlxBill.Item("TagTypeName", r).Value & "")
                     Giwt = Val(FlxBill.Item("Pieces", r).Value & "") : PcsExp += Giwt
                     GrossWt = GrossWt + Val(FlxBill.Item("GrsWeight", r).Value & "")
@@ -529,6 +527,7 @@ Partial Public Class FrmEstimate
                     Gine1 = Val(Gine1) + Val(StrArray(4))
                     Amt4 = Val(Amt4) + Val(StrArray(4))
                     PurTax = Val(PurTax) + Val(FlxBill.Item("Tax", r).Value & "")
+                    If Val(FlxBill.Item("Tax", r).Value & "") <> 0 Then Tax1 = Val(Trim(FlxBill.Item("TaxPer", r).Value & ""))
                     PurWast = Val(PurWast) + Val(FlxBill.Item("Wastage", r).Value & "")
                     PurHM = Val(PurHM) + Val(FlxBill.Item("HM", r).Value & "")
                     PurMC = Val(PurMC) + Val(FlxBill.Item("Making", r).Value & "")

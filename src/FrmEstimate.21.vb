@@ -553,6 +553,7 @@ Partial Public Class FrmEstimate
                     W_TotalAmt = Val(W_TotalAmt) + Val(W_StkRef(4))
                     W_BalGrs = Val(W_BalGrs) + Val(W_StkRef(4))
                     W_BalTotGwt = Val(W_BalTotGwt) + Val(.Item("Tax", w_grsnoalo).Value & "")
+                    If Val(.Item("Tax", w_grsnoalo).Value & "") <> 0 Then nn = Val(Trim(.Item("TaxPer", w_grsnoalo).Value & ""))
                     NoofLines = Val(.Item("StoneLine", w_grsnoalo).Value & "")
                 End If
             Next

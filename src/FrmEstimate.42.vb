@@ -189,9 +189,8 @@ StartPrint:
                         PSTot = Val(.Item("PSWt", sr).Value & "")
                         PSWtTot = Val(PSWtTot) + Val(.Item("PSWt", sr).Value & "")
                         If Trim(AllTagId) = "" Then AllTagId = "[H]" & Trim(.Item("VendorName", sr).Value & "")
-                        ' Either branch assigns AllTagId, so LNo alone decides whether the footer
-                        ' shows the tag id.
-                        If Not LNo Then AllTagId = "" Else AllTagId = Trim(.Item("TagId", sr).Value & "")
+                        ' A No blanks AllTagId; otherwise it keeps the tag id or the vendor fallback.
+                        If Not LNo Then AllTagId = ""
                         ItmName = Trim(.Item("TagTypeName", sr).Value & "")
                         PCs = Val(.Item("Pieces", sr).Value & "")
                         PcsTot = PcsTot + PCs
@@ -441,11 +440,11 @@ StartPrint:
             RemKarat = "" : i = 0
             For sr = 0 To .RowCount - 2
                 If UCase(Trim(.Item("RecIss", sr).Value & "")) = "R" Then
-                    ' The heading is printed before each receipt row while PurAmtTot is still 0
-                    ' and there are sale lines. It stops once a purchase amount has been added.
+                    ' The heading is printed before the first receipt row, while PurAmtTot and
+                    ' SRAmtTot are still 0 and there are sale lines.
                     ' Its text follows isSalesReturn (any SR row in the grid), not this row's
                     ' BillType.
-                    If Not Val(StoneTot) = 0 And PurAmtTot = 0 Then
+                    If Not Val(StoneTot) = 0 And PurAmtTot = 0 And SRAmtTot = 0 Then
                         PrintLine(1, "")
                         If isSalesReturn Then
                             PrintLine(1, "SALES RETURN")

@@ -576,7 +576,7 @@ Partial Public Class FrmEstimate
         SubDesc(2) = RSet(IIf(Val(PurNetWt) = 0, "Total", Format(Val(PurNetWt), "0.000")), 9)
         SubDesc(1) = RSet(PurPcs, 8)
         SubDesc(3) = RSet(Format(Val(PurAmt), "0.00"), 20)
-        If Val(PurGrsWt) <> 0 Or Val(PurPcs) <> 0 Or Trim(PurAmt) = 0 Then
+        If Val(PurGrsWt) <> 0 Or Val(PurPcs) <> 0 Or Val(PurAmt) <> 0 Then
             ' Columns print as gross, net, pieces, then amount.
             PrintLine(1, SubDesc(0) & SubDesc(2) & SubDesc(1) & SubDesc(3))
         End If
