@@ -866,7 +866,7 @@ Partial Public Class FrmEstimate
             If Dir(conset.SKCurDir & "\EstimatePrint.Bat") = "" Then
                 FileOpen(1, conset.SKCurDir & "\EstimatePrint.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
                 ' The DOS type command copies the slip text to the PRN device.
-                PrintLine(1, "type " & conset.SKCurDir & "\EstPrint.txt>Prn")
+                PrintLine(1, "type """ & conset.SKCurDir & "\EstPrint.txt"">Prn")
                 PrintLine(1, "Exit")
                 FileClose(1)
             End If
@@ -882,7 +882,7 @@ Partial Public Class FrmEstimate
                         Next ss
                     Next tit
                 End If
-                Shell(conset.SKCurDir & "\EstimatePrint.Bat", AppWinStyle.MinimizedFocus, False)
+                Shell("""" & conset.SKCurDir & "\EstimatePrint.Bat""", AppWinStyle.MinimizedFocus, False)
             Next SNo
         End With
     End Sub

@@ -40,6 +40,7 @@ Partial Public Class FrmEstimate
             ' Output mode replaces the previous slip. File number 1 is reused for the batch file
             ' below, so it must be closed before that point.
             FileOpen(1, SKCurDir & "\EstPrint.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
+            Try
             '--------------------------------------------------------------------------------------
             If UCase(Trim(compcode)) = "SRRA7" Or UCase(Trim(compcode)) = "KKKKK" Then PrintLine(1, "") : PrintLine(1, "")
             '--------------------------------------------------------------------------------------
@@ -141,7 +142,7 @@ Partial Public Class FrmEstimate
                         PStoneamt = Val(.Item("PSWt", vbRow).Value & "")
                         TotalStoneAmt = Val(TotalStoneAmt) + Val(.Item("PSWt", vbRow).Value & "")
                         If Trim(ItemName) = "" Then ItemName = "[H]" & Trim(.Item("VendorName", vbRow).Value & "")
-                        If Not TagIDPrint Then ItemName = "" Else ItemName = Trim(.Item("TagId", vbRow).Value & "")
+                        If Not TagIDPrint Then ItemName = ""
                         ItemType = Trim(.Item("TagTypeName", vbRow).Value & "") : Qty = Val(.Item("Pieces", vbRow).Value & "") : TotQty = TotQty + Qty : TotGrsWt = TotGrsWt + Val(.Item("GrsWeight", vbRow).Value & "") : TotNetWt = TotNetWt + Val(.Item("NetWeight", vbRow).Value & "")
                         PrintLine(1, columns(0) & columns(1))
                         ' Zero weights print as blanks rather than 0.000.
@@ -167,7 +168,7 @@ Partial Public Class FrmEstimate
                                 columns(3) = RSet("@" & Format(Val(.Item("MCPER", vbRow).Value & ""), "0.00") & "%", 11)
                             End If
                         End If
-                        columns(4) = RSet(IIf((Val(.Item("Amount", vbRow).Value) - Val(.Item("StoneAmt", vbRow).Value) - Val(.Item("DiamondAmt", vbRow).Value) - Val(.Item("Making", vbRow).Value & "") - Val(.Item("HM", vbRow).Value & "") - Val(.Item("OTHERS", vbRow).Value & "")) = 0, "", Format(Val(.Item("Amount", vbRow).Value) - Val(.Item("StoneAmt", vbRow).Value) - Val(.Item("DiamondAmt", vbRow).Value) - Val(.Item("Making", vbRow).Value & "") - Val(.Item("HM", vbRow).Value & "") - Val(.Item("OTHERS", vbRow).Value & ""), "0.00")), 11)
+                        columns(4) = RSet(IIf((Val(.Item("Amount", vbRow).Value & "") - Val(.Item("StoneAmt", vbRow).Value & "") - Val(.Item("DiamondAmt", vbRow).Value & "") - Val(.Item("Making", vbRow).Value & "") - Val(.Item("HM", vbRow).Value & "") - Val(.Item("OTHERS", vbRow).Value & "")) = 0, "", Format(Val(.Item("Amount", vbRow).Value & "") - Val(.Item("StoneAmt", vbRow).Value & "") - Val(.Item("DiamondAmt", vbRow).Value & "") - Val(.Item("Making", vbRow).Value & "") - Val(.Item("HM", vbRow).Value & "") - Val(.Item("OTHERS", vbRow).Value & ""), "0.00")), 11)
                         PrintLine(1, columns(0) & columns(1) & columns(2) & columns(3))
                         ' The hallmark basis is chosen in the same order as making. A fixed
                         ' hallmark shows no rate, only the amount.
@@ -191,7 +192,7 @@ Partial Public Class FrmEstimate
                             columns(0) = LSet("OTHERS", 9) : columns(1) = RSet("", 9) : columns(2) = RSet("", 9) : columns(4) = RSet(IIf(Val(.Item("OTHERS", vbRow).Value & "") = 0, "", Format(Val(.Item("OTHERS", vbRow).Value & ""), "0.00")), 11)
                             PrintLine(1, columns(0) & columns(1) & columns(2) & columns(4))
                         End If
-                        columns(4) = RSet(IIf((Val(.Item("Amount", vbRow).Value) - Val(.Item("StoneAmt", vbRow).Value) - Val(.Item("DiamondAmt", vbRow).Value)) = 0, "", Format(Val(.Item("Amount", vbRow).Value) - Val(.Item("StoneAmt", vbRow).Value) - Val(.Item("DiamondAmt", vbRow).Value), "0.00")), 11)
+                        columns(4) = RSet(IIf((Val(.Item("Amount", vbRow).Value & "") - Val(.Item("StoneAmt", vbRow).Value & "") - Val(.Item("DiamondAmt", vbRow).Value & "")) = 0, "", Format(Val(.Item("Amount", vbRow).Value & "") - Val(.Item("StoneAmt", vbRow).Value & "") - Val(.Item("DiamondAmt", vbRow).Value & ""), "0.00")), 11)
                     ElseIf Trim(.Item("StoneCalc", vbRow).Value & "") = "P" Then
                         columns(0) = LSet(.Item("ItemName", vbRow).Value & "", 9)
                         ' The match is case-insensitive. This row prints only its name and amount.
@@ -494,12 +495,14 @@ Partial Public Class FrmEstimate
             PrintLine(1, Chr(27) & "i")
             ' The file must be closed here so that file number 1 is free for the batch file and
             ' the slip is complete before it is printed.
-            FileClose(1)
+            Finally
+                FileClose(1)
+            End Try
             '-----------------------------------------------------------------------------------
             If Dir(SKCurDir & "\EstimatePrint.Bat") = "" Then
                 FileOpen(1, SKCurDir & "\EstimatePrint.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
                 ' The type command copies the slip to the PRN device.
-                PrintLine(1, "type " & SKCurDir & "\EstPrint.txt>Prn")
+                PrintLine(1, "type """ & SKCurDir & "\EstPrint.txt"">Prn")
                 PrintLine(1, "Exit")
                 FileClose(1)
             End If
@@ -512,7 +515,7 @@ Partial Public Class FrmEstimate
                     For CopyChange = 1 To 10000 : For yz = 1 To 150000 : Next : Next
                 End If
                 ' Each run sends the same EstPrint.txt again.
-                Shell(SKCurDir & "\EstimatePrint.Bat")
+                Shell("""" & SKCurDir & "\EstimatePrint.Bat""")
             Next
         End With
     End Sub

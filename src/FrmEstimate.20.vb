@@ -751,7 +751,7 @@ Partial Public Class FrmEstimate
             FileOpen(1, conset.SKCurDir & "\" & "EstimatePrint.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
             ' Copies the slip text to the PRN device. FileOpen in Output mode has already replaced
             ' any earlier EstPrint.txt.
-            PrintLine(1, "type " & conset.SKCurDir & "\EstPrint.txt" & ">Prn")
+            PrintLine(1, "type """ & conset.SKCurDir & "\EstPrint.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
@@ -768,7 +768,7 @@ Partial Public Class FrmEstimate
                     Next
                 Next
             End If
-            Shell(conset.SKCurDir & "\" & "EstimatePrint.Bat")
+            Shell("""" & conset.SKCurDir & "\" & "EstimatePrint.Bat""")
         Next
         ' Only the local reference is cleared; DataSalView keeps its rows.
         FlxBill = Nothing
