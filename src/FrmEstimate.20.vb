@@ -45,6 +45,7 @@ Partial Public Class FrmEstimate
         ' File number 1 stays open until the slip is complete. It is reused for the batch file
         ' after FileClose, so no other code may hold number 1 meanwhile.
         FileOpen(1, conset.SKCurDir & "\EstPrint.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
+        Try
         ' These two company codes get two blank lines above the title.
         If UCase(Trim(conset.compcode)) = "SRRA7" Or UCase(Trim(conset.compcode)) = "KKKKK" Then
             PrintLine(1, "")
@@ -208,7 +209,7 @@ Partial Public Class FrmEstimate
                             StrArray(3) = RSet("@" & Format(Val(FlxBill.Item("MCPER", r).Value & ""), "0.00") & "%", 11)
                         End If
                     End If
-                    StrArray(4) = RSet(IIf((Val(FlxBill.Item("Amount", r).Value) - Val(FlxBill.Item("StoneAmt", r).Value) - Val(FlxBill.Item("DiamondAmt", r).Value) - Val(FlxBill.Item("Making", r).Value & "") - Val(FlxBill.Item("HM", r).Value & "") - Val(FlxBill.Item("OTHERS", r).Value & "")) = Nothing, "", Format(Val(FlxBill.Item("Amount", r).Value) - Val(FlxBill.Item("StoneAmt", r).Value) - Val(FlxBill.Item("DiamondAmt", r).Value) - Val(FlxBill.Item("Making", r).Value & "") - Val(FlxBill.Item("HM", r).Value & "") - Val(FlxBill.Item("OTHERS", r).Value & ""), "0.00")), 11)
+                    StrArray(4) = RSet(IIf((Val(FlxBill.Item("Amount", r).Value & "") - Val(FlxBill.Item("StoneAmt", r).Value & "") - Val(FlxBill.Item("DiamondAmt", r).Value & "") - Val(FlxBill.Item("Making", r).Value & "") - Val(FlxBill.Item("HM", r).Value & "") - Val(FlxBill.Item("OTHERS", r).Value & "")) = Nothing, "", Format(Val(FlxBill.Item("Amount", r).Value & "") - Val(FlxBill.Item("StoneAmt", r).Value & "") - Val(FlxBill.Item("DiamondAmt", r).Value & "") - Val(FlxBill.Item("Making", r).Value & "") - Val(FlxBill.Item("HM", r).Value & "") - Val(FlxBill.Item("OTHERS", r).Value & ""), "0.00")), 11)
                     PrintLine(1, StrArray(0) & StrArray(1) & StrArray(2) & StrArray(3))
                     ' The hallmark basis follows the same first-nonzero order: per piece, per
                     ' gram, fixed, percent. A fixed charge shows no rate.
@@ -243,7 +244,7 @@ Partial Public Class FrmEstimate
                     ' For a metal row, the amount that goes into the totals is Amount less
                     ' StoneAmt and DiamondAmt. It is set after the row's lines are printed, so it
                     ' feeds the group and bill totals only.
-                    StrArray(4) = RSet(IIf((Val(FlxBill.Item("Amount", r).Value) - Val(FlxBill.Item("StoneAmt", r).Value) - Val(FlxBill.Item("DiamondAmt", r).Value)) = Nothing, "", Format(Val(FlxBill.Item("Amount", r).Value) - Val(FlxBill.Item("StoneAmt", r).Value) - Val(FlxBill.Item("DiamondAmt", r).Value), "0.00")), 11)
+                    StrArray(4) = RSet(IIf((Val(FlxBill.Item("Amount", r).Value & "") - Val(FlxBill.Item("StoneAmt", r).Value & "") - Val(FlxBill.Item("DiamondAmt", r).Value & "")) = Nothing, "", Format(Val(FlxBill.Item("Amount", r).Value & "") - Val(FlxBill.Item("StoneAmt", r).Value & "") - Val(FlxBill.Item("DiamondAmt", r).Value & ""), "0.00")), 11)
                 ElseIf Trim(FlxBill.Item("StoneCalc", r).Value & "") = "P" Then
                     StrArray(0) = LSet(FlxBill.Item("ItemName", r).Value & "", 9)
                     ' An IGI CHARGES row prints only its name and amount.
@@ -286,6 +287,10 @@ Partial Public Class FrmEstimate
                 Amt3 = Val(Amt3) + Val(StrArray(4))
                 ' Despite its name, TotalBillVal sums the Tax column of issued rows.
                 TotalBillVal = Val(TotalBillVal) + Val(FlxBill.Item("Tax", r).Value & "")
+                SalWast = Val(SalWast) + Val(FlxBill.Item("Wastage", r).Value & "")
+                TagHM = Val(TagHM) + Val(FlxBill.Item("HM", r).Value & "")
+                TagMC = Val(TagMC) + Val(FlxBill.Item("Making", r).Value & "")
+                TagOth = Val(TagOth) + Val(FlxBill.Item("OTHERS", r).Value & "")
                 n = Val(FlxBill.Item("StoneLine", r).Value & "")
             End If
         Next
@@ -366,7 +371,7 @@ Partial Public Class FrmEstimate
                 ' The PURCHASE header is printed while Amt4 is still zero, before the first
                 ' received row adds its amount. It appears only when there were sales; otherwise
                 ' the top header already carries these columns.
-                If Val(Amt3) <> 0 And Amt4 = 0 Then
+                If Val(Amt3) <> 0 And Amt4 = 0 And SrAmt = 0 Then
                     PrintLine(1, "") : PrintLine(1, "PURCHASE") : PrintLine(1, "------------------------------------------------------------------")
                     PrintLine(1, "DESC/WEIGHT                              PURITY             AMOUNT")
                     PrintLine(1, "------------------------------------------------------------------")
@@ -744,7 +749,9 @@ Partial Public Class FrmEstimate
             PrintLine(1, "----------------------------------------------")
         End If
         PrintLine(1, Chr(27) & "i")
+        Finally
         FileClose(1)
+        End Try
         ' The batch file is written only when absent. An existing file is used exactly as it
         ' stands, even if SKCurDir has since changed.
         If Dir(conset.SKCurDir & "\" & "EstimatePrint.Bat", FileAttribute.Normal) = "" Then
