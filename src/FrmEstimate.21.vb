@@ -69,7 +69,7 @@ Partial Public Class FrmEstimate
             Dim W_TotalNwt As Double
             W_TotalNwt = 0
             TotGwt = 0
-            Dim W_sn As Integer
+            Dim W_sn As Double
             W_sn = 0
             Dim W_AmtOnlytot As Double
             W_AmtOnlytot = 0
@@ -78,7 +78,9 @@ Partial Public Class FrmEstimate
 
             ' File number 1 is reused later for the batch file, so this file must be closed first.
             ' OpenMode.Output replaces the slip from the previous run.
+            Dim w_grsnoalo As Integer
             FileOpen(1, SKCurDir + "\EstPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+            Try
 
 
             ' The heading depends only on row 0's BillType. EXR uses the same PURCHASE ESTIMATE
@@ -134,7 +136,6 @@ Partial Public Class FrmEstimate
                 PrintLine(1, "DESC/WT               WAST  MC/HM/OTH   AMOUNT")
                 PrintLine(1, "----------------------------------------------")
             End If
-            Dim w_grsnoalo As Integer
             ' The last grid row is never read. With RowCount of 1 or less the body does not run
             ' and only the heading and footer are printed.
             For w_grsnoalo = 0 To .RowCount - 2
@@ -249,8 +250,8 @@ Partial Public Class FrmEstimate
                         ' Printed metal value is Amount less stone, diamond, making, hallmark and
                         ' other charges. For example, 70000 − 2000 − 0 − 3000 − 45 − 0 gives
                         ' 64955.00.
-                        W_StkRef(4) = RSet(IIf((Val(.Item("Amount", w_grsnoalo).Value) - Val(.Item("StoneAmt", w_grsnoalo).Value) - Val(.Item("DiamondAmt", w_grsnoalo).Value) - Val(.Item("Making", w_grsnoalo).Value & "") - Val(.Item("HM", w_grsnoalo).Value & "") - Val(.Item("OTHERS", w_grsnoalo).Value & "")) = 0, "", Format((Val(.Item("Amount", w_grsnoalo).Value) - Val(.Item("StoneAmt", w_grsnoalo).Value) - Val(.Item("DiamondAmt", w_grsnoalo).Value) - Val(.Item("Making", w_grsnoalo).Value & "") - Val(.Item("HM", w_grsnoalo).Value & "") - Val(.Item("OTHERS", w_grsnoalo).Value & "")), "0.00")), 11)
-                        PrintLine(1, W_StkRef(0) + W_StkRef(1) + W_StkRef(2) + W_StkRef(3))
+                        W_StkRef(4) = RSet(IIf((Val(.Item("Amount", w_grsnoalo).Value & "") - Val(.Item("StoneAmt", w_grsnoalo).Value & "") - Val(.Item("DiamondAmt", w_grsnoalo).Value & "") - Val(.Item("Making", w_grsnoalo).Value & "") - Val(.Item("HM", w_grsnoalo).Value & "") - Val(.Item("OTHERS", w_grsnoalo).Value & "")) = 0, "", Format((Val(.Item("Amount", w_grsnoalo).Value & "") - Val(.Item("StoneAmt", w_grsnoalo).Value & "") - Val(.Item("DiamondAmt", w_grsnoalo).Value & "") - Val(.Item("Making", w_grsnoalo).Value & "") - Val(.Item("HM", w_grsnoalo).Value & "") - Val(.Item("OTHERS", w_grsnoalo).Value & "")), "0.00")), 11)
+                        PrintLine(1, W_StkRef(0) + W_StkRef(1) + W_StkRef(2) + W_StkRef(3) + W_StkRef(4))
 
                         If Not (Val(.Item("HM", w_grsnoalo).Value & "") = 0) Then
 
@@ -308,7 +309,7 @@ Partial Public Class FrmEstimate
                         ' Column 4 is overwritten after printing, so the group and sales totals
                         ' count the full row value: Amount less stone and diamond, with making,
                         ' hallmark and other charges still included.
-                        W_StkRef(4) = RSet(IIf((Val(.Item("Amount", w_grsnoalo).Value) - Val(.Item("StoneAmt", w_grsnoalo).Value) - Val(.Item("DiamondAmt", w_grsnoalo).Value)) = 0, "", Format((Val(.Item("Amount", w_grsnoalo).Value) - Val(.Item("StoneAmt", w_grsnoalo).Value) - Val(.Item("DiamondAmt", w_grsnoalo).Value)), "0.00")), 11)
+                        W_StkRef(4) = RSet(IIf((Val(.Item("Amount", w_grsnoalo).Value & "") - Val(.Item("StoneAmt", w_grsnoalo).Value & "") - Val(.Item("DiamondAmt", w_grsnoalo).Value & "")) = 0, "", Format((Val(.Item("Amount", w_grsnoalo).Value & "") - Val(.Item("StoneAmt", w_grsnoalo).Value & "") - Val(.Item("DiamondAmt", w_grsnoalo).Value & "")), "0.00")), 11)
 
 
                     ElseIf Trim(.Item("StoneCalc", w_grsnoalo).Value & "") = "P" Then
@@ -649,14 +650,16 @@ Partial Public Class FrmEstimate
             PrintLine(1, (Chr(27) & "!") & "  " & (Chr(27) & "!") & (Chr(2)))
             PrintLine(1, (Chr(27) & "!") & "  " & (Chr(27) & "!") & (Chr(2)))
             PrintLine(1, (Chr(27) & "i"))
-            FileClose(1)
+            Finally
+                FileClose(1)
+            End Try
             ' The batch file is written only when it is missing. An existing EstimatePrint.Bat is
             ' used unchanged, even if SKCurDir has moved.
             If Dir(SKCurDir + "\EstimatePrint.Bat", FileAttribute.Normal) = "" Then
                 FileOpen(1, SKCurDir + "\EstimatePrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
                 ' type … > Prn sends the text file unchanged to the PRN device, so the control
                 ' characters in it reach the printer as written.
-                PrintLine(1, "type " + SKCurDir + "\EstPrint.txt>Prn")
+                PrintLine(1, "type """ + SKCurDir + "\EstPrint.txt"">Prn")
                 PrintLine(1, "Exit")
                 FileClose(1)
             End If
@@ -678,7 +681,7 @@ Partial Public Class FrmEstimate
 
                 ' Every copy reprints the same EstPrint.txt. The slip is built once, before the
                 ' copies loop.
-                Shell(SKCurDir + "\EstimatePrint.Bat")
+                Shell("""" + SKCurDir + "\EstimatePrint.Bat""")
             Next
 
         End With
