@@ -39,7 +39,7 @@ Partial Public Class FrmEstimate
         Dim SalePcs, EstPcs, SRPcs, TotSalPcs, TotEstPcs, PsWt, TotPsWt, TotSRPcs As Double
         Dim EstAmount, PurAmount, SRAmount, TaxAmt, ROCoin, ROTax, EstTotAmount, ChkMtotal, VeriTotalTotal As Double
         Dim TotSalGWt, TotSalNWt, TotEstGWt, TotSRGWt, TotEstNWt, TotSRNWt As Double
-        Dim DeliDetails As Integer
+        Dim DeliDetails As Double
         Dim SalWastage, SRWastage, ROWastage, HM, ROHM, SRHM, Making, ROMaking, SRMaking, Others, ROOthers, SROthers As Double
         Dim StnAmt, SlsStnAmt, SRStnAmt, SrRate, DiaAmt, SlsDiaAmt, SRDiaAmt As Double
         Dim DiaCts, TotDiscAmt, CollAmt As Double

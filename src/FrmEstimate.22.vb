@@ -18,7 +18,7 @@ Partial Public Class FrmEstimate
         Dim FPONO, RoundMTag, RoundMItemCode, RoundMRemarks, CurentMetal1, TAdvance As String
         Dim TTDays As Double
         Dim TDiaWeight, TPurPieces, TPurNetWt, TPSWt, DelChgTotal, Diff, TTAX, TGTAX As Double
-        Dim Tdaysa As Integer
+        Dim Tdaysa As Double
         With DataSalView
             ReDim OStr(10)
             CurentMetal1 = "" : RoundMItemCode = "" : RoundMRemarks = "" : RoundMTag = "" : FPONO = "" : TAdvance = ""
@@ -27,7 +27,9 @@ Partial Public Class FrmEstimate
             TGrsWeight = 0 : TNetWt = 0 : TDiaWeight = 0 : Tdaysa = 0 : TTDays = 0 : TPurNetWt = 0
             ' File number 1 is used again for the batch file below, so this file must be closed
             ' before that. Output mode replaces the previous slip.
+            Dim I As Integer
             FileOpen(1, SKCurDir & "\EstPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+            Try
             ' Estimate-level fields (BillType, EstDate, UpTime, GRATE, SRATE, EstNo, Node_ID) are
             ' read from row 0 only, so the grid needs at least one row.
             If UCase(Trim(.Item("BillType", 0).Value & "")) = "PU" Then
@@ -78,7 +80,6 @@ Partial Public Class FrmEstimate
                 PrintLine(1, "DESC         WEIGHT   WAST  MC/HM/OTH                       AMOUNT")
                 PrintLine(1, "------------------------------------------------------------------")
             End If
-            Dim I As Integer
             Dim CGST As Double
 
             I = 0 : CGST = 0
@@ -88,9 +89,7 @@ Partial Public Class FrmEstimate
                 ' Only the first non-blank OrderNo is kept. It becomes the label of the advance
                 ' line.
                 If Trim(TAdvance) = "" Then TAdvance = .Item("OrderNo", I).Value & ""
-                ' Tdaysa is an Integer, so the advance is rounded to a whole number when stored,
-                ' with halves going to even: 1000.5 becomes 1000. Only the first row with a
-                ' nonzero Advance counts.
+                ' Only the first row with a nonzero Advance counts.
                 If Val(Tdaysa) = 0 Then Tdaysa = Val(.Item("Advance", I).Value & "")
 
                 If UCase(Trim(.Item("RecIss", I).Value & "")) = "I" Then
@@ -126,15 +125,14 @@ Partial Public Class FrmEstimate
                             OStr(1) = RSet("", 8)
                         Else : OStr(1) = RSet("@" & .Item("Rate", I).Value & "", 8)
                         End If
-                        ' CurentMetal1 ends as the TagId, and it heads this group's footer line.
+                        ' CurentMetal1 ends as the TagId, or the vendor fallback when it has none,
+                        ' and it heads this group's footer line.
                         CurentMetal1 = Trim(.Item("TagId", I).Value & "")
                         RoundMNetWt = Val(.Item("PSWt", I).Value & "")
                         TPSWt = Val(TPSWt) + Val(.Item("PSWt", I).Value & "")
                         If Trim(CurentMetal1) = "" Then CurentMetal1 = "[H]" & Trim(.Item("VendorName", I).Value & "")
                         If Not QMNEW Then
                             CurentMetal1 = ""
-                        Else
-                            CurentMetal1 = Trim(.Item("TagId", I).Value & "")
                         End If
                         RoundMTag = Trim(.Item("TagTypeName", I).Value & "")
                         RoundMPieces = Val(.Item("Pieces", I).Value & "")
@@ -153,6 +151,7 @@ Partial Public Class FrmEstimate
                             OStr(0) = LSet("LessWt", 9) : OStr(1) = RSet(IIf(Val(.Item("LESSWEIGHT", I).Value & "") = 0, "", Format(Val(.Item("LESSWEIGHT", I).Value & ""), "0.000")), 9)
                             PrintLine(1, OStr(0) & OStr(1))
                             OStr(0) = LSet("Net.Wt", 9) : OStr(1) = RSet(IIf(Val(.Item("NetWeight", I).Value & "") = 0, "", Format(Val(.Item("NetWeight", I).Value & ""), "0.000")), 9)
+                            PrintLine(1, OStr(0) & OStr(1))
                         End If
                         ' A wastage percent takes precedence over a wastage weight.
                         If Val(.Item("WasPer", I).Value & "") <> 0 Then
@@ -176,7 +175,7 @@ Partial Public Class FrmEstimate
                                 OStr(3) = RSet(Format(Val(.Item("MCPER", I).Value & ""), "0.00") & " %", 12)
                             End If
                         End If
-                        OStr(4) = RSet(IIf(Val(.Item("Amount", I).Value) - Val(.Item("StoneAmt", I).Value) - Val(.Item("DiamondAmt", I).Value) - Val(.Item("Making", I).Value & "") - Val(.Item("HM", I).Value & "") - Val(.Item("OTHERS", I).Value & "") = 0, "", Format(Val(.Item("Amount", I).Value) - Val(.Item("StoneAmt", I).Value) - Val(.Item("DiamondAmt", I).Value) - Val(.Item("Making", I).Value & "") - Val(.Item("HM", I).Value & "") - Val(.Item("OTHERS", I).Value & ""), "0.00")), 11)
+                        OStr(4) = RSet(IIf(Val(.Item("Amount", I).Value & "") - Val(.Item("StoneAmt", I).Value & "") - Val(.Item("DiamondAmt", I).Value & "") - Val(.Item("Making", I).Value & "") - Val(.Item("HM", I).Value & "") - Val(.Item("OTHERS", I).Value & "") = 0, "", Format(Val(.Item("Amount", I).Value & "") - Val(.Item("StoneAmt", I).Value & "") - Val(.Item("DiamondAmt", I).Value & "") - Val(.Item("Making", I).Value & "") - Val(.Item("HM", I).Value & "") - Val(.Item("OTHERS", I).Value & ""), "0.00")), 11)
                         PrintLine(1, Space(17) & OStr(2) & OStr(3))
 
                         If Val(.Item("HM", I).Value & "") <> 0 Then
@@ -212,7 +211,7 @@ Partial Public Class FrmEstimate
                         ' For plain rows the amount summed is Amount less StoneAmt and DiamondAmt.
                         ' The P, C and G stone rows then add their own Amount to the same group
                         ' total and slip total.
-                        OStr(4) = RSet(IIf(Val(.Item("Amount", I).Value) - Val(.Item("StoneAmt", I).Value) - Val(.Item("DiamondAmt", I).Value) = 0, "", Format(Val(.Item("Amount", I).Value) - Val(.Item("StoneAmt", I).Value) - Val(.Item("DiamondAmt", I).Value), "0.00")), 11)
+                        OStr(4) = RSet(IIf(Val(.Item("Amount", I).Value & "") - Val(.Item("StoneAmt", I).Value & "") - Val(.Item("DiamondAmt", I).Value & "") = 0, "", Format(Val(.Item("Amount", I).Value & "") - Val(.Item("StoneAmt", I).Value & "") - Val(.Item("DiamondAmt", I).Value & ""), "0.00")), 11)
                     ElseIf Trim(.Item("StoneCalc", I).Value & "") = "P" Then
                         OStr(0) = LSet(.Item("ItemName", I).Value & "", 9)
                         ' IGI CHARGES rows print only their name and amount.
@@ -396,6 +395,7 @@ Partial Public Class FrmEstimate
                     DelChg = Val(DelChg) + Val(OStr(4))
                     RoundMetal = Val(RoundMetal) + Val(OStr(4))
                     TGTAX = Val(TGTAX) + Val(.Item("Tax", I).Value & "")
+                    If Val(.Item("Tax", I).Value & "") <> 0 Then GstPer = Val(Trim(.Item("TaxPer", I).Value & ""))
                     StoneLineno = Val(.Item("StoneLine", I).Value & "")
                 End If
             Next
@@ -420,7 +420,6 @@ Partial Public Class FrmEstimate
                 If GstPer = 12 Then
                     OStr(0) = LSet("CGST 6%  SGST 6%", 25)
                 Else
-                    ' The purchase tax label does not read TaxPer from the rows.
                     OStr(0) = LSet("CGST 1.5%  SGST 1.5%", 25)
                 End If
                 OStr(1) = RSet("", 1) : OStr(3) = RSet(Format(TGTAX, "0.00"), 40)
@@ -481,13 +480,15 @@ Partial Public Class FrmEstimate
             PrintLine(1, "")
             ' This sequence goes out last, after all the feed lines and before the file is closed.
             PrintLine(1, Chr(27) & "i")
-            FileClose(1)
+            Finally
+                FileClose(1)
+            End Try
             ' The batch file is written only when missing, so an existing one is used as it
             ' stands, with the folder path it was first written with. It sends the slip to Prn
             ' with the type command.
             If Dir(SKCurDir & "\EstimatePrint.Bat", vbNormal) = "" Then
                 FileOpen(1, SKCurDir & "\EstimatePrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-                PrintLine(1, "type " & SKCurDir & "\EstPrint.txt>Prn")
+                PrintLine(1, "type " & Chr(34) & SKCurDir & "\EstPrint.txt" & Chr(34) & ">Prn")
                 PrintLine(1, "Exit")
                 FileClose(1)
             End If
@@ -505,7 +506,7 @@ Partial Public Class FrmEstimate
                         Next
                     Next
                 End If
-                Shell(SKCurDir & "\EstimatePrint.Bat")
+                Shell(Chr(34) & SKCurDir & "\EstimatePrint.Bat" & Chr(34))
             Next
         End With
 

@@ -19,7 +19,7 @@ Partial Public Class FrmEstimate
         ' Only a No answer hides tag ids on the item footers.
         LNo = Not (MsgBox("TAGID PRINT", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "M.Arjun") = vbNo)
         Dim AmtTot As Double, HUID As String, TotTaxPer As Double
-        Dim Advance As Integer
+        Dim Advance As Double
         Dim PurAmt, PCs, PurNetTot, PurPcs, PSTot As Double
         Dim PurTagId As String
         Dim PurAmtTot, PurGWTTot, PurPcsTot As Double
@@ -119,8 +119,7 @@ StartPrint:
             For sr = 0 To .RowCount - 2
                 If Trim(OrdNo) = "" Then OrdNo = .Item("OrderNo", sr).Value & ""
                 ' The order number and advance come from the first row that has them, whatever its
-                ' RecIss. Advance is an Integer, so a fractional advance is rounded to a whole
-                ' number on assignment.
+                ' RecIss.
                 If Val(Advance) = 0 Then Advance = Val(.Item("Advance", sr).Value & "")
                 ' The first pass takes only issue rows ("I"). Receipt rows ("R") are printed in
                 ' the second pass.

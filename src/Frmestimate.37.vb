@@ -19,7 +19,7 @@ Partial Public Class FrmEstimate
         StLine = 0
         Dim TotalAmount As Double
         Dim HUIDNo As String
-        Dim ItemLoop, AdvAmt As Integer
+        Dim ItemLoop As Integer, AdvAmt As Double
         Dim CumAmt, TotalPcs, PurNetWt, CumWt, ClTotalMC As Double
         Dim TPurity As String
         Dim PurAmt, PurGrsWt, PurPcs As Double
@@ -100,9 +100,8 @@ Partial Public Class FrmEstimate
             If Trim(OrdNo) = "" Then
                 OrdNo = GridVw.Item("OrderNo", ItemLoop).Value & ""
             End If
-            ' AdvAmt is Integer, so the first non-zero Advance is rounded to whole units with ties
-            ' to even: 1500.50 becomes 1500 and 1501.50 becomes 1502. Order number and advance
-            ' come from the first row that has one, whether it is an issue or a receipt row.
+            ' Order number and advance come from the first row that has one, whether it is an
+            ' issue or a receipt row.
             If Val(AdvAmt) = 0 Then AdvAmt = Val(GridVw.Item("Advance", ItemLoop).Value & "")
             If UCase(Trim(GridVw.Item("RecIss", ItemLoop).Value & "")) = "I" Then
                 ' A change in StoneLine closes the previous tag group and prints its subtotal.
