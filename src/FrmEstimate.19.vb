@@ -52,6 +52,7 @@ Partial Public Class FrmEstimate
         ' File number 1 is opened in Output mode, so each slip replaces the previous EstPrint.txt.
         ' The number is freed at FileClose before the batch file reuses it.
         FileOpen(1, conset.SKCurDir + "\EstPrint.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
+        Try
         ' Row 0 must exist. Its BillType alone picks the heading. "PUR" and "EXR" both print
         ' "PURCHASE ESTIMATE".
         If UCase(Trim(DataSalView("BillType", 0).Value & "")) = "PU" Then
@@ -224,7 +225,7 @@ Partial Public Class FrmEstimate
                     ElseIf Val(DataSalView("procode", R1).Value & "") >= 147 And Val(DataSalView("procode", R1).Value & "") <= 161 Then
                         EstAmt(3) = LSet("", 11)
                     End If
-                    EstAmt(4) = RSet(IIf(Val(DataSalView("Amount", R1).Value) - Val(DataSalView("StoneAmt", R1).Value) - Val(DataSalView("DiamondAmt", R1).Value) - Val(DataSalView("Making", R1).Value & "") - Val(DataSalView("HM", R1).Value & "") - Val(DataSalView("OTHERS", R1).Value & "") = 0, "", Format(Val(DataSalView("Amount", R1).Value) - Val(DataSalView("StoneAmt", R1).Value) - Val(DataSalView("DiamondAmt", R1).Value) - Val(DataSalView("Making", R1).Value & "") - Val(DataSalView("HM", R1).Value & "") - Val(DataSalView("OTHERS", R1).Value & ""), "0.00")), 11)
+                    EstAmt(4) = RSet(IIf(Val(DataSalView("Amount", R1).Value & "") - Val(DataSalView("StoneAmt", R1).Value & "") - Val(DataSalView("DiamondAmt", R1).Value & "") - Val(DataSalView("Making", R1).Value & "") - Val(DataSalView("HM", R1).Value & "") - Val(DataSalView("OTHERS", R1).Value & "") = 0, "", Format(Val(DataSalView("Amount", R1).Value & "") - Val(DataSalView("StoneAmt", R1).Value & "") - Val(DataSalView("DiamondAmt", R1).Value & "") - Val(DataSalView("Making", R1).Value & "") - Val(DataSalView("HM", R1).Value & "") - Val(DataSalView("OTHERS", R1).Value & ""), "0.00")), 11)
                     PrintLine(1, EstAmt(0) & EstAmt(1) & EstAmt(2) & EstAmt(3))
                     If Not Val(DataSalView("HM", R1).Value & "") = 0 Then
                         EstAmt(0) = LSet("Hallmark", 9)
@@ -263,7 +264,7 @@ Partial Public Class FrmEstimate
                     ' The metal row adds Amount minus StoneAmt and DiamondAmt to the block total.
                     ' Its stone rows then add their own Amount. For example, Amount 52000 with
                     ' StoneAmt 2000 adds 50000 here, and the stone row adds the other 2000.
-                    EstAmt(4) = RSet(IIf(Val(DataSalView("Amount", R1).Value) - Val(DataSalView("StoneAmt", R1).Value) - Val(DataSalView("DiamondAmt", R1).Value) = 0, "", Format(Val(DataSalView("Amount", R1).Value) - Val(DataSalView("StoneAmt", R1).Value) - Val(DataSalView("DiamondAmt", R1).Value), "0.00")), 11)
+                    EstAmt(4) = RSet(IIf(Val(DataSalView("Amount", R1).Value & "") - Val(DataSalView("StoneAmt", R1).Value & "") - Val(DataSalView("DiamondAmt", R1).Value & "") = 0, "", Format(Val(DataSalView("Amount", R1).Value & "") - Val(DataSalView("StoneAmt", R1).Value & "") - Val(DataSalView("DiamondAmt", R1).Value & ""), "0.00")), 11)
                 ElseIf Trim(DataSalView("StoneCalc", R1).Value & "") = "P" Then
                     EstAmt(0) = LSet(DataSalView("ItemName", R1).Value & "", 9)
                     If UCase(Trim(DataSalView("ItemName", R1).Value & "")) = "IGI CHARGES" Then
@@ -712,7 +713,9 @@ Partial Public Class FrmEstimate
         PrintLine(1, Chr(27) & "!" & "  " & Chr(27) & "!" & Chr(2)) : PrintLine(1, Chr(27) & "!" & "  " & Chr(27) & "!" & Chr(2))
         PrintLine(1, "")
         PrintLine(1, Chr(27) & "i")
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
         Dim IntCnt, FunCnt As Integer
         Dim Dint_NoPrint As Integer
         ' The batch file is written only when it is missing. A machine that already has
@@ -721,7 +724,7 @@ Partial Public Class FrmEstimate
         If Dir(conset.SKCurDir + "\EstimatePrint.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, conset.SKCurDir + "\EstimatePrint.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
             ' The "type" command copies the text file to the PRN device.
-            PrintLine(1, "type " + conset.SKCurDir + "\EstPrint.txt>Prn")
+            PrintLine(1, "type " + Chr(34) + conset.SKCurDir + "\EstPrint.txt" + Chr(34) + ">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
@@ -742,7 +745,7 @@ Partial Public Class FrmEstimate
             ' Shell starts the batch and returns without waiting for it. Each copy is a separate
             ' run of "type EstPrint.txt>Prn". EstPrint.txt must not be rewritten while a run may
             ' still be reading it.
-            Call Shell(conset.SKCurDir + "\EstimatePrint.Bat", AppWinStyle.MinimizedFocus)
+            Call Shell(Chr(34) + conset.SKCurDir + "\EstimatePrint.Bat" + Chr(34), AppWinStyle.MinimizedFocus)
         Next R1
     End Sub
 End Class

@@ -37,10 +37,11 @@ Partial Public Class FrmEstimate
             Dim Stone_Det As String = "", PurStoneDet As String = "", DGTagDetStr As String = "", TagTypeStr As String = "", PurTagTypeStr As String = "", Advance As String = ""
             Dim PieceNo As Double = 0, PurPieceNo As Double = 0, TagTotQty As Double = 0, PurTotQty As Double = 0, ItemPc As Double = 0, PurPc As Double = 0
             Dim ItemTax As Double = 0, PrTotTax As Double = 0, ItemTot As Double = 0, TagTotAmt As Double = 0, ItemGrs As Double = 0, PrTotGrs As Double = 0
-            Dim NoLines As Integer = 0
+            Dim NoLines As Double = 0
             Dim DRAGENT As SqlDataReader
             ' OpenMode.Output replaces the previous slip in EstPrint.txt on every call.
             FileOpen(1, SKCurDir & "\EstPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+            Try
             ' The title, date, time and rate lines all come from row 0, so the grid must have a
             ' row 0 before this runs.
             If UCase(Trim(DgdEst.Item("BillType", 0).Value & "")) = "PU" Then
@@ -118,7 +119,7 @@ Partial Public Class FrmEstimate
                         TextLine(3) = RSet(IIf(Val(DgdEst.Item("Making", K).Value & "") + Val(DgdEst.Item("HM", K).Value & "") + Val(DgdEst.Item("OTHERS", K).Value & "") = 0, "", Format((Val(DgdEst.Item("Making", K).Value & "") + Val(DgdEst.Item("HM", K).Value & "") + Val(DgdEst.Item("OTHERS", K).Value & "")), "0")), 8)
                         ' The metal amount leaves out StoneAmt and DiamondAmt. An amount of 50,000
                         ' with 4,000 in stones and 6,000 in diamonds prints 40000.00.
-                        TextLine(4) = RSet(IIf(Val(DgdEst.Item("Amount", K).Value) - Val(DgdEst.Item("StoneAmt", K).Value) - Val(DgdEst.Item("DiamondAmt", K).Value) = 0, "", Format((Val(DgdEst.Item("Amount", K).Value) - Val(DgdEst.Item("StoneAmt", K).Value) - Val(DgdEst.Item("DiamondAmt", K).Value)), "0.00")), 11)
+                        TextLine(4) = RSet(IIf(Val(DgdEst.Item("Amount", K).Value & "") - Val(DgdEst.Item("StoneAmt", K).Value & "") - Val(DgdEst.Item("DiamondAmt", K).Value & "") = 0, "", Format((Val(DgdEst.Item("Amount", K).Value & "") - Val(DgdEst.Item("StoneAmt", K).Value & "") - Val(DgdEst.Item("DiamondAmt", K).Value & "")), "0.00")), 11)
                         PrintLine(1, TextLine(1) & TextLine(2) & TextLine(3) & TextLine(4))
                         If Val(DgdEst.Item("LESSWEIGHT", K).Value & "") > 0 Then
                             PrintLine(1, "Less Wt : " & Format(Val(DgdEst.Item("LESSWEIGHT", K).Value & ""), "0.000") & "  Net Wt : " & Format(Val(DgdEst.Item("NETWEIGHT", K).Value & ""), "0.000"))
@@ -400,6 +401,8 @@ Partial Public Class FrmEstimate
                     PrintLine(1, "")
                     PrintLine(1, "C/o       :")
                     PrintLine(1, "")
+                    PrintLine(1, "Address   :")
+                    PrintLine(1, "")
                     PrintLine(1, "Street    :")
                     PrintLine(1, "")
                     PrintLine(1, "Landmark  :")
@@ -443,6 +446,10 @@ Partial Public Class FrmEstimate
                     PrintLine(1, Chr(27) & "i")
                 End If
             End If
+            Catch
+                FileClose(1)
+                Throw
+            End Try
             ' The slip must be closed before file number 1 is opened again for the batch, and
             ' before the batch reads the slip.
             FileClose(1)
@@ -452,12 +459,12 @@ Partial Public Class FrmEstimate
                 FileOpen(1, SKCurDir & "\EstimatePrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
                 ' "type ... >Prn" copies the text to the PRN device unchanged, escape codes
                 ' included.
-                PrintLine(1, "type " & SKCurDir & "\EstPrint.txt>Prn")
+                PrintLine(1, "type """ & SKCurDir & "\EstPrint.txt"">Prn")
                 PrintLine(1, "Exit")
                 FileClose(1)
             End If
             ' Shell starts the batch and returns without waiting for printing to finish.
-            Shell(SKCurDir & "\EstimatePrint.Bat", AppWinStyle.MinimizedFocus)
+            Shell("""" & SKCurDir & "\EstimatePrint.Bat""", AppWinStyle.MinimizedFocus)
             DgdEst = Nothing
         End If
     End Sub

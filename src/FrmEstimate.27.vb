@@ -38,6 +38,7 @@ Partial Public Class FrmEstimate
                 ' CboTransactionType.
                 If MsgBox("Are You Customer Address Slip Print", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "R.Mohan") = MsgBoxResult.No Then Exit Sub
                 FileOpen(1, conset.SKCurDir & "\EstPrint.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
+                Try
                 PrintLine(1, "")
                 PrintLine(1, "")
                 PrintLine(1, "Cus.ID    :")
@@ -89,18 +90,20 @@ Partial Public Class FrmEstimate
                 PrintLine(1, Chr(27) & "!  " & Chr(27) & "!" & Chr(2))
                 PrintLine(1, Chr(27) & "!  " & Chr(27) & "!" & Chr(2))
                 PrintLine(1, Chr(27) + "i")
-                FileClose(1)
+                Finally
+                    FileClose(1)
+                End Try
                 ' The batch file is written only when absent, so an existing one is reused
                 ' unchanged even if SKCurDir moves.
                 If Dir(conset.SKCurDir & "\EstimatePrint.Bat", FileAttribute.Normal) = "" Then
                     FileOpen(1, conset.SKCurDir & "\EstimatePrint.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
-                    PrintLine(1, "type " & conset.SKCurDir & "\EstPrint.txt>Prn")
+                    PrintLine(1, "type " & Chr(34) & conset.SKCurDir & "\EstPrint.txt" & Chr(34) & ">Prn")
                     PrintLine(1, "Exit")
                     FileClose(1)
                 End If
                 ' Shell does not wait for the batch to finish, so EstPrint.txt must be closed
                 ' before this call.
-                Shell(conset.SKCurDir & "\EstimatePrint.Bat", vbMinimizedFocus)
+                Shell(Chr(34) & conset.SKCurDir & "\EstimatePrint.Bat" & Chr(34), vbMinimizedFocus)
             End If
         End If
 

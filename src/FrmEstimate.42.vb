@@ -60,6 +60,7 @@ StartPrint:
             ' Channel 1 is reused for the batch file, so this file must be closed first. The slip
             ' file is overwritten on every print.
             FileOpen(1, conset.SKCurDir & "\EstPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+            Try
             ' Page title and column headings follow only the first row's BillType. EXR prints the
             ' same title as PUR.
             If UCase(Trim(.Item("BillType", 0).Value & "")) = "PU" Then
@@ -224,7 +225,7 @@ StartPrint:
                                 StoneDesc(3) = RSet("@" & Format((Val(.Item("MCPER", sr).Value & "")), "0.00") & "%", 11)
                             End If
                         End If
-                        StoneDesc(4) = RSet(IIf(Val(.Item("Amount", sr).Value) - Val(.Item("StoneAmt", sr).Value) - Val(.Item("DiamondAmt", sr).Value) - Val(.Item("Making", sr).Value & "") - Val(.Item("HM", sr).Value & "") - Val(.Item("OTHERS", sr).Value & "") = 0, "", Format(Val(.Item("Amount", sr).Value) - Val(.Item("StoneAmt", sr).Value) - Val(.Item("DiamondAmt", sr).Value) - Val(.Item("Making", sr).Value & "") - Val(.Item("HM", sr).Value & "") - Val(.Item("OTHERS", sr).Value & ""), "0.00")), 11)
+                        StoneDesc(4) = RSet(IIf(Val(.Item("Amount", sr).Value & "") - Val(.Item("StoneAmt", sr).Value & "") - Val(.Item("DiamondAmt", sr).Value & "") - Val(.Item("Making", sr).Value & "") - Val(.Item("HM", sr).Value & "") - Val(.Item("OTHERS", sr).Value & "") = 0, "", Format(Val(.Item("Amount", sr).Value & "") - Val(.Item("StoneAmt", sr).Value & "") - Val(.Item("DiamondAmt", sr).Value & "") - Val(.Item("Making", sr).Value & "") - Val(.Item("HM", sr).Value & "") - Val(.Item("OTHERS", sr).Value & ""), "0.00")), 11)
                         PrintLine(1, StoneDesc(0) & StoneDesc(1) & StoneDesc(2) & StoneDesc(3))
                         ' The hallmark basis follows the same order, and the fixed basis shows no
                         ' rate.
@@ -269,7 +270,7 @@ StartPrint:
                         ' the item's P, C and G rows add their own Amount to the same sums.
                         ' Example: Amount 50,000, StoneAmt 3,000 and DiamondAmt 0 give 47,000.00
                         ' here.
-                        StoneDesc(4) = RSet(IIf(Val(.Item("Amount", sr).Value) - Val(.Item("StoneAmt", sr).Value) - Val(.Item("DiamondAmt", sr).Value) = 0, "", Format(Val(.Item("Amount", sr).Value) - Val(.Item("StoneAmt", sr).Value) - Val(.Item("DiamondAmt", sr).Value), "0.00")), 11)
+                        StoneDesc(4) = RSet(IIf(Val(.Item("Amount", sr).Value & "") - Val(.Item("StoneAmt", sr).Value & "") - Val(.Item("DiamondAmt", sr).Value & "") = 0, "", Format(Val(.Item("Amount", sr).Value & "") - Val(.Item("StoneAmt", sr).Value & "") - Val(.Item("DiamondAmt", sr).Value & ""), "0.00")), 11)
                     ElseIf Trim(.Item("StoneCalc", sr).Value & "") = "P" Then
                         StoneDesc(0) = LSet(.Item("ItemName", sr).Value & "", 9)
                         ' IGI CHARGES rows print only the name and the amount.
@@ -727,18 +728,20 @@ StartPrint:
             PrintLine(1, Chr(27) & "i")
             ' Closing writes the slip out and frees channel 1 before the batch file and Shell use
             ' it.
-            FileClose(1)
+            Finally
+                FileClose(1)
+            End Try
             ' The batch file is written only when it is missing, and an existing one runs as it
             ' stands. It copies the slip to the PRN device with type.
             If Dir(conset.SKCurDir & "\EstimatePrint.Bat") = "" Then
                 FileOpen(1, conset.SKCurDir & "\EstimatePrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-                PrintLine(1, "type " & conset.SKCurDir & "\EstPrint.txt" & ">Prn")
+                PrintLine(1, "type " & Chr(34) & conset.SKCurDir & "\EstPrint.txt" & Chr(34) & ">Prn")
                 PrintLine(1, "Exit")
                 FileClose(1)
             End If
             ' Shell does not wait, so this method returns while the batch may still be sending the
             ' slip. EstPrint.txt is rewritten on the next print.
-            Shell(conset.SKCurDir & "\EstimatePrint.Bat", AppWinStyle.MinimizedFocus, False)
+            Shell(Chr(34) & conset.SKCurDir & "\EstimatePrint.Bat" & Chr(34), AppWinStyle.MinimizedFocus, False)
         End With
     End Sub
 End Class

@@ -1374,6 +1374,7 @@ NextRemoveAt:
         Dim R, K As Integer
         Dim RecIss() As String = {"I", "R"}
         FileOpen(1, SKCurDir & "\EstPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+        Try
         PrintLine(1, Chr(27) & "! " & Space(2) & "ESTIMATE SLIP" & Chr(27) & "!" & Chr(2))
         PrintLine(1, "")
         PrintLine(1, "DATE : " & Format(GridVw("EstDate", 0).Value, "dd/MMM/yyyy") & Space(9) & "TIME   : " & GridVw("UpTime", 0).Value)
@@ -1399,14 +1400,16 @@ NextRemoveAt:
         PrintLine(1, "[EstNo-" & Trim(GridVw.Item("EstNo", 0).Value & "") & "]" & "    [" & Trim(GridVw.Item("Node_ID", 0).Value & "") & "]")
         PrintLine(1, "")
         PrintLine(1, Chr(27) & "i")
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
         If Dir(SKCurDir & "\EstimatePrint.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, SKCurDir & "\EstimatePrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & SKCurDir & "\EstPrint.txt>Prn")
+            PrintLine(1, "type " & Chr(34) & SKCurDir & "\EstPrint.txt" & Chr(34) & ">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
-        Shell(SKCurDir & "\EstimatePrint.Bat")
+        Shell(Chr(34) & SKCurDir & "\EstimatePrint.Bat" & Chr(34))
         GridVw = Nothing
     End Sub
 

@@ -44,6 +44,7 @@ Partial Public Class FrmEstimate
         ' File number 1 is used for both the slip and the batch file, so it must not be open
         ' elsewhere when this runs. Output mode replaces any earlier slip.
         FileOpen(1, conset.SKCurDir & "\EstPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+        Try
         PrintLine(1, "")
         PrintLine(1, "")
         ' Only the BillType of row 0 picks the heading, and the comparison ignores case and
@@ -233,7 +234,7 @@ Partial Public Class FrmEstimate
                             SubDesc(3) = RSet("@" & Format(Val(GridVw.Item("MCPER", ItemLoop).Value & ""), "0.00") & "%", 11)
                         End If
                     End If
-                    SubDesc(4) = RSet(IIf(Val(GridVw.Item("Amount", ItemLoop).Value) - Val(GridVw.Item("StoneAmt", ItemLoop).Value) - Val(GridVw.Item("DiamondAmt", ItemLoop).Value) - Val(GridVw.Item("Making", ItemLoop).Value & "") - Val(GridVw.Item("HM", ItemLoop).Value & "") - Val(GridVw.Item("OTHERS", ItemLoop).Value & "") = 0, "", Format(Val(GridVw.Item("Amount", ItemLoop).Value) - Val(GridVw.Item("StoneAmt", ItemLoop).Value) - Val(GridVw.Item("DiamondAmt", ItemLoop).Value) - Val(GridVw.Item("Making", ItemLoop).Value & "") - Val(GridVw.Item("HM", ItemLoop).Value & "") - Val(GridVw.Item("OTHERS", ItemLoop).Value & ""), "0.00")), 11)
+                    SubDesc(4) = RSet(IIf(Val(GridVw.Item("Amount", ItemLoop).Value & "") - Val(GridVw.Item("StoneAmt", ItemLoop).Value & "") - Val(GridVw.Item("DiamondAmt", ItemLoop).Value & "") - Val(GridVw.Item("Making", ItemLoop).Value & "") - Val(GridVw.Item("HM", ItemLoop).Value & "") - Val(GridVw.Item("OTHERS", ItemLoop).Value & "") = 0, "", Format(Val(GridVw.Item("Amount", ItemLoop).Value & "") - Val(GridVw.Item("StoneAmt", ItemLoop).Value & "") - Val(GridVw.Item("DiamondAmt", ItemLoop).Value & "") - Val(GridVw.Item("Making", ItemLoop).Value & "") - Val(GridVw.Item("HM", ItemLoop).Value & "") - Val(GridVw.Item("OTHERS", ItemLoop).Value & ""), "0.00")), 11)
                     PrintLine(1, SubDesc(0) & SubDesc(1) & SubDesc(2) & SubDesc(3))
                     If Val(GridVw("HM", ItemLoop).Value & "") <> 0 Then
                         ' These codes print the hallmark charge on its own. Other codes also show
@@ -280,7 +281,7 @@ Partial Public Class FrmEstimate
                     ' total below adds. Stone and diamond values are left out because the P, C and
                     ' G rows add their own Amount to the same total. It must stay after the HM and
                     ' OTHERS lines, since they reuse SubDesc(4).
-                    SubDesc(4) = RSet(IIf(Val(GridVw("Amount", ItemLoop).Value) - Val(GridVw("StoneAmt", ItemLoop).Value) - Val(GridVw("DiamondAmt", ItemLoop).Value) = 0, "", Format(Val(GridVw("Amount", ItemLoop).Value) - Val(GridVw("StoneAmt", ItemLoop).Value) - Val(GridVw("DiamondAmt", ItemLoop).Value), "0.00")), 11)
+                    SubDesc(4) = RSet(IIf(Val(GridVw("Amount", ItemLoop).Value & "") - Val(GridVw("StoneAmt", ItemLoop).Value & "") - Val(GridVw("DiamondAmt", ItemLoop).Value & "") = 0, "", Format(Val(GridVw("Amount", ItemLoop).Value & "") - Val(GridVw("StoneAmt", ItemLoop).Value & "") - Val(GridVw("DiamondAmt", ItemLoop).Value & ""), "0.00")), 11)
 
                 ElseIf Trim(GridVw.Item("StoneCalc", ItemLoop).Value & "") = "P" Then
                     SubDesc(0) = LSet(GridVw.Item("ItemName", ItemLoop).Value & "", 9)
@@ -669,18 +670,20 @@ Partial Public Class FrmEstimate
         ' ESC i is the ESC/POS paper cut command.
         PrintLine(1, Chr(27) & "i")
 
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
         ' The batch file is written only when missing, so an existing one keeps its old path and
         ' command.
         If Dir(conset.SKCurDir & "\EstimatePrint.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, conset.SKCurDir & "\EstimatePrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
             ' type copies the slip to the PRN device, the default printer port.
-            PrintLine(1, "type " & conset.SKCurDir & "\EstPrint.txt>Prn")
+            PrintLine(1, "type " & Chr(34) & conset.SKCurDir & "\EstPrint.txt" & Chr(34) & ">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
         ' Shell returns without waiting for the batch to finish.
-        Shell(conset.SKCurDir & "\EstimatePrint.Bat")
+        Shell(Chr(34) & conset.SKCurDir & "\EstimatePrint.Bat" & Chr(34))
         ' This clears only the local reference. DataSalView itself is untouched.
         GridVw = Nothing
     End Sub
