@@ -55,6 +55,7 @@ Partial Public Class FrmEstimate
             Else
                 MsgBox("Invalid CustomerID")
             End If
+            DR.Close()
         End If
     End Sub
 
