@@ -55,6 +55,8 @@ Partial Public Class FrmEstimate
             ' The table name carries Node_ID, and the DataSource lookup below uses the same name,
             ' so the two must stay identical.
             DataAdapter.Fill(Ds, "SKSalProduct" + conset.Node_ID)
+            Cn.Close()
+            Cn.Dispose()
             ' The old binding is dropped before the new table is attached.
             SKSalProduct.DataSource = Nothing
 
@@ -160,7 +162,7 @@ Partial Public Class FrmEstimate
                 TxtMaker.Text = Val(.Item(.Row, 72) & "")
             End With
             'Product
-            LblProduct.Text = Trim(Mid(Trim(MsfSA(MsfSA.Row, 11) & ""), 1, InStr(Trim(MsfSA(MsfSA.Row, 11) & ""), "`") - 1))
+            LblProduct.Text = Trim(Split(Trim(MsfSA(MsfSA.Row, 11) & ""), "`")(0))
 
             ' The panel is shown and sized before its lists are filled.
             PnlLstView = FrameWastage
