@@ -34,7 +34,7 @@ Partial Public Class FrmEstimate
         DRS = SKDATA("Select Max(CurDate) Dates from DateSession where ProjectCode=4", TranCon)
 
         ' If the reader returns no row at all, this falls to the second "Date Session Failed"
-        ' branch. That branch does not set DateValid.
+        ' branch. That branch also clears DateValid.
         If DRS.Read = True Then
             ' A Max over no matching rows still returns one row, holding NULL. Appending "" turns
             ' a DBNull into an empty string, so that case is caught here instead of failing in
@@ -52,7 +52,14 @@ Partial Public Class FrmEstimate
             End If
         Else
             MsgBox("Date Session Failed")
+            DateValid = False
             Me.Close()
+        End If
+        If DRS.IsClosed = False Then
+            DRS.Close()
+        End If
+        If DateValid = False Then
+            Exit Sub
         End If
 
         LstAddress.Items.Clear()
