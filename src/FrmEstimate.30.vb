@@ -148,7 +148,7 @@ Partial Public Class FrmEstimate
             ' widths below, and BillNos onward (13 and up) are hidden but still read by name
             ' later.
             mSRCmd = "Select '' Sele,convert(varchar,RDate,103) Dates,(Select Top 1 CusName from " & MAINDB & ".Dbo.customer with (nolock) where CusCode=D.TCusCode) CusName,(Select Top 1 Cell from " & MAINDB & ".Dbo.customer with (nolock) where CusCode=D.TCusCode) CellNo,RecIssNo BillNo,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=D.SubCode) ProductName,Pieces Qty,Weight,NetWeight,Rate,Amount,Tax,Total,BillNo BillNos,RDate,RefNo,YearControl,Branch,CashCounterCode,Rno,SalesMan,ProCode From Sales D where isnull(de,'')<>'Y' and RecIss='I' and BillType in('SA','OD') and isnull(Adjt,'')<>'Y' "
-            mSRCmd = mSRCmd & " and RDate Between '" & Format(DtpSRFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
+            mSRCmd = mSRCmd & " and RDate Between '" & Format(DtpSRFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpSRToDate.Value, "dd/MMM/yyyy") & "' "
             ' Each filter's parameter is added below under the same blank-text test as its SQL
             ' fragment, so the two tests must stay identical.
             If Not Trim(CboSubProduct.Text) = "" Then mSRCmd = mSRCmd & " and D.SubCode=(select top 1 SubCode from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubProName=@SubProName) "
@@ -162,6 +162,7 @@ Partial Public Class FrmEstimate
             If Not Trim(TxtCusID.Text) = "" Then mInsDataAdp.SelectCommand.Parameters.AddWithValue("@CusID", Trim(TxtCusID.Text))
             mInsDs = New DataSet
             mInsDataAdp.Fill(mInsDs, "SKSREst" & Node_ID)
+            mInsCon.Close()
             .DataSource = Nothing
             .DataSource = mInsDs.Tables("SKSREst" & Node_ID)
             .Cols(0).Width = 40
@@ -244,8 +245,10 @@ Partial Public Class FrmEstimate
                     .Row = mRow
                     RDR = SKDATA("Select * from Sales where Rno=" & Val(.Item(.Row, "Rno") & ""), TranCon)
                     If RDR.Read = True Then
+                        RDR.Close()
                         FillSR()
                     Else
+                        RDR.Close()
                         MsgBox("Invalid Data")
                         Exit Sub
                     End If

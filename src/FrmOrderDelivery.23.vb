@@ -60,9 +60,9 @@ Partial Public Class FrmOrderDelivery
             ' depend on this column order.
             Str = "Select '' Sele,convert(varchar,RDate,103) Dates,(Select Top 1 CusName from " & MAINDB & ".Dbo.customer with (nolock) where CusCode=D.TCusCode) CusName,(Select Top 1 Cell from " & MAINDB & ".Dbo.customer with (nolock) where CusCode=D.TCusCode) CellNo,RecIssNo BillNo,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=D.SubCode) ProductName,Pieces Qty,Weight,NetWeight,Rate,Amount,Tax,Total,BillNo BillNos,RDate,RefNo,YearControl,Branch,CashCounterCode,Rno,D.SalesMan,D.Procode From Sales D where isnull(de,'')<>'Y' and RecIss='I' and BillType in('SA','OD') and isnull(Adjt,'')<>'Y' "
 
-            ' The lower bound comes from DtpSRFrDate but the upper bound from DtpToDate. The
+            ' The bounds come from DtpSRFrDate and DtpSRToDate. The
             ' dd/MMM/yyyy text month keeps day and month order unambiguous.
-            Str = Str & " and RDate Between '" & Format(DtpSRFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
+            Str = Str & " and RDate Between '" & Format(DtpSRFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpSRToDate.Value, "dd/MMM/yyyy") & "' "
 
             If Trim(CboSubProduct.Text) <> "" Then
                 ' TOP 1 picks a single code when names repeat. An unknown name gives NULL, so no

@@ -36,7 +36,7 @@ Partial Public Class FrmOrderEstimate
             ' Column order matters. Widths are set by index for Sele through Total (0–12), and
             ' BillNos onward (13+) is hidden. Sele starts blank so Space can mark it.
             STRSSQL = "Select '' Sele,convert(varchar,RDate,103) Dates,(Select Top 1 CusName from " & MAINDB & ".Dbo.Customer where CusCode=D.TCusCode) CusName,(Select Top 1 Cell from " & MAINDB & ".Dbo.Customer where CusCode=D.TCusCode) CellNo,RecIssNo BillNo,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) ProductName,Pieces Qty,Weight,NetWeight,Rate,Amount,Tax,Total,BillNo BillNos,RDate,RefNo,YearControl,Branch,CashCounterCode,Rno,D.SalesMan From EstSales D where isnull(de,'')<>'Y' and RecIss='I' and BillType in('SA','OD') and isnull(Adjt,'')<>'Y' "
-            STRSSQL = STRSSQL & " and RDate Between '" & Format(DtpSRFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
+            STRSSQL = STRSSQL & " and RDate Between '" & Format(DtpSRFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpSRToDate.Value, "dd/MMM/yyyy") & "' "
             ' A blank product lists all products. A name with no match makes the subquery NULL, so
             ' no rows are returned.
             If Trim(CboSubProduct.Text) <> "" Then STRSSQL = STRSSQL & " and D.SubCode=(select top 1 SubCode from " & MAINDB & ".Dbo.SubProduct where SubProName=@SubProName) "

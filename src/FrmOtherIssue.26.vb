@@ -43,7 +43,7 @@ Partial Public Class FrmOtherIssue
             ' The widths below and the hide-from-13 loop follow this select-list order. Moving a
             ' column would size or hide the wrong one.
             SSrSQls = "Select '' Sele,convert(varchar,RDate,103) Dates,(Select Top 1 CusName from " & MAINDB & ".Dbo.customer with (nolock) where CusCode=D.TCusCode) CusName,(Select Top 1 Cell from " & MAINDB & ".Dbo.customer with (nolock) where CusCode=D.TCusCode) CellNo,RecIssNo BillNo,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=D.SubCode) ProductName,Pieces Qty,Weight,NetWeight,Rate,Amount,Tax,Total,BillNo BillNos,RDate,RefNo,YearControl,Branch,CashCounterCode,Rno From Sales D where isnull(de,'')<>'Y' and RecIss='I' and BillType ='SA' and isnull(Adjt,'')<>'Y' "
-            SSrSQls = SSrSQls & " and RDate Between '" & Format(DtpSRFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
+            SSrSQls = SSrSQls & " and RDate Between '" & Format(DtpSRFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpSRToDate.Value, "dd/MMM/yyyy") & "' "
             If Not Trim(CboSubProduct.Text) = "" Then
                 ' A name shared by several sub-products matches only the first SubCode returned.
                 SSrSQls = SSrSQls & " and D.SubCode=(select top 1 SubCode from " & MAINDB & ".Dbo.SubProduct with (nolock) where SubProName=@SubProName) "
