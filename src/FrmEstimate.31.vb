@@ -1057,7 +1057,7 @@ Partial Public Class FrmEstimate
                     .Item(.Row, 35) = Trim(RsTemp("CategoryCode") & "")
                     .Item(.Row, 40) = Format(Val(RsTemp("GRate") & ""), "0.00")
                     .Item(.Row, 41) = Format(Val(RsTemp("SRate") & ""), "0.00")
-                    .Item(.Row, 42) = UCase(Trim(RsTemp("Metal")))
+                    .Item(.Row, 42) = UCase(Trim(RsTemp("Metal") & ""))
                     .Item(.Row, 43) = Format(Val(RsTemp("StoneTax") & ""), "0.00")
                     .Item(.Row, 44) = Format(Val(RsTemp("DiamondTax") & ""), "0.00")
                     ' Column 45 is always SR, since only SR rows reach this branch.
