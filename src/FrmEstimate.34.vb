@@ -110,9 +110,9 @@ Partial Public Class FrmEstimate
                     ' instead of a metal.
                     .Items(.Items.Count - 1).SubItems(14).Text = Val(Mid(CboStSubcode.Text, InStr(Trim(CboStSubcode.Text), "`") + 1))      'PUR,WOUT
                 End If
-                ' The category is written only when the column is not null; otherwise the column
-                ' stays blank.
-                If Not DtTemp.Item("Category") Is DBNull.Value Then
+                ' The category is written only when a row was found and the column is not null;
+                ' otherwise the column stays blank.
+                If DtTemp.HasRows AndAlso Not DtTemp.Item("Category") Is DBNull.Value Then
                     .Items(.Items.Count - 1).SubItems(15).Text = DtTemp.Item("Category")     ' category
                 End If
 
@@ -121,7 +121,7 @@ Partial Public Class FrmEstimate
                     If Trim(CboTransactionType.Text) = "PURCHASE" Or Trim(CboTransactionType.Text) = "EXCHANGE" Then
                         ' Purchase and exchange show the category's PTax rate, while sales show
                         ' Tax1 below.
-                        If Not DtTemp.Item("PTax") Is DBNull.Value Then
+                        If DtTemp.HasRows AndAlso Not DtTemp.Item("PTax") Is DBNull.Value Then
                             .Items(.Items.Count - 1).SubItems(16).Text = DtTemp.Item("PTax")
                         End If
                         ' The formatted text is converted back into the Double STax.
@@ -131,7 +131,7 @@ Partial Public Class FrmEstimate
                         ' gives 970.00.
                         .Items(.Items.Count - 1).SubItems(18).Text = Format(Val(.Items(.Items.Count - 1).SubItems(8).Text) - Val(.Items(.Items.Count - 1).SubItems(17).Text), "0.00")
                     Else
-                        If Not DtTemp.Item("Tax1") Is DBNull.Value Then
+                        If DtTemp.HasRows AndAlso Not DtTemp.Item("Tax1") Is DBNull.Value Then
                             .Items(.Items.Count - 1).SubItems(16).Text = DtTemp.Item("Tax1")
                         End If
                         STax = Format(Val(TxtStTaxs.Text), "0.00")
