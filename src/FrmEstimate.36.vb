@@ -137,8 +137,8 @@ Partial Public Class FrmEstimate
                 End If
 
 
-                If Val(SalesCode) = 0 Then MsgBox("Invalid Sales Ac in Category") : Exit Sub
-                If Val(STaxCode) = 0 Then MsgBox("Invalid SalesTax Ac in Category") : Exit Sub
+                If Val(SalesCode) = 0 Then MsgBox("Invalid Sales Ac in Category") : .Items.RemoveAt(.Items.Count - 1) : Exit Sub
+                If Val(STaxCode) = 0 Then MsgBox("Invalid SalesTax Ac in Category") : .Items.RemoveAt(.Items.Count - 1) : Exit Sub
 
 
                 ' SalesCode is set only from a row that was read, and the check above exits while
@@ -199,9 +199,9 @@ Partial Public Class FrmEstimate
                 .Items(.Items.Count - 1).SubItems.Add(29).Text = Val(Mid(CboTagType.Text, InStr(Trim(CboTagType.Text), "`") + 1))
                 .Items(.Items.Count - 1).SubItems.Add(30).Text = 0
                 .Items(.Items.Count - 1).SubItems.Add(31).Text = ""
-                ' The subcode text must contain a backtick here. Without one, InStr gives 0, the
-                ' length becomes -1 and Mid raises an ArgumentException.
-                .Items(.Items.Count - 1).SubItems.Add(32).Text = Trim(Mid(CboStSubcodeP.Text, 1, InStr(Trim(CboStSubcodeP.Text), "`") - 1))
+                ' Without a backtick in the subcode text, InStr gives 0 and the length is held at
+                ' 0, so this column is left blank.
+                .Items(.Items.Count - 1).SubItems.Add(32).Text = Trim(Mid(CboStSubcodeP.Text, 1, Math.Max(0, InStr(Trim(CboStSubcodeP.Text), "`") - 1)))
                 .Items(.Items.Count - 1).SubItems.Add(33).Text = Val(TxtMakerP.Text)
                 .Items(.Items.Count - 1).SubItems.Add(34).Text = 0
                 .Items(.Items.Count - 1).SubItems.Add(35).Text = ""
