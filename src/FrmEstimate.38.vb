@@ -32,7 +32,7 @@ Partial Public Class FrmEstimate
         Dim TmpStr As String
         Dim HalfFlag As Boolean
         Dim TotalTax As Double
-        Dim CashAdvance As Integer
+        Dim CashAdvance As Double
         Dim VendorTotPcs As Double
         Dim PgrsCount As Double
         Dim PnetCount As Double
@@ -61,6 +61,7 @@ Partial Public Class FrmEstimate
         ' The file is opened in Output mode, so each call rewrites EstPrint.txt from the start.
         ' File number 1 is used throughout, including for the batch file.
         FileOpen(1, SKCurDir & "\EstPrint.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
+        Try
 
         PrintLine(1, "")
         PrintLine(1, "")
@@ -122,8 +123,7 @@ Partial Public Class FrmEstimate
         For I = 0 To DGrid.RowCount - 2
             ' The bill number is the first non-empty OrderNo found in the rows.
             If Trim(BillNo) = "" Then BillNo = DGrid.Item("OrderNo", I).Value & ""
-            ' CashAdvance takes the first non-zero Advance. Because it is an Integer, the value is
-            ' rounded to a whole number on assignment.
+            ' CashAdvance takes the first non-zero Advance.
             If Val(CashAdvance) = 0 Then CashAdvance = Val(DGrid.Item("Advance", I).Value & "")
             If UCase(Trim(DGrid.Item("RecIss", I).Value & "")) = "I" Then
                 ' Rows sharing a StoneLine form one item group. When StoneLine changes, the
@@ -320,7 +320,7 @@ Partial Public Class FrmEstimate
                             Line(3) = RSet("@" & Format(Val(DGrid.Item("MCPER", I).Value & ""), "0.00") & "%", 11)
                         End If
                     End If
-                    Line(4) = RSet(IIf(Val(DGrid.Item("Amount", I).Value) - Val(DGrid.Item("StoneAmt", I).Value) - Val(DGrid.Item("DiamondAmt", I).Value) - Val(DGrid.Item("Making", I).Value & "") - Val(DGrid.Item("HM", I).Value & "") - Val(DGrid.Item("OTHERS", I).Value & "") = 0, "", Format(Val(DGrid.Item("Amount", I).Value) - Val(DGrid.Item("StoneAmt", I).Value) - Val(DGrid.Item("DiamondAmt", I).Value) - Val(DGrid.Item("Making", I).Value & "") - Val(DGrid.Item("HM", I).Value & "") - Val(DGrid.Item("OTHERS", I).Value & ""), "0.00")), 11)
+                    Line(4) = RSet(IIf(Val(DGrid.Item("Amount", I).Value & "") - Val(DGrid.Item("StoneAmt", I).Value & "") - Val(DGrid.Item("DiamondAmt", I).Value & "") - Val(DGrid.Item("Making", I).Value & "") - Val(DGrid.Item("HM", I).Value & "") - Val(DGrid.Item("OTHERS", I).Value & "") = 0, "", Format(Val(DGrid.Item("Amount", I).Value & "") - Val(DGrid.Item("StoneAmt", I).Value & "") - Val(DGrid.Item("DiamondAmt", I).Value & "") - Val(DGrid.Item("Making", I).Value & "") - Val(DGrid.Item("HM", I).Value & "") - Val(DGrid.Item("OTHERS", I).Value & ""), "0.00")), 11)
 
                     ' The metal row prints the weight label, weight, wastage and making rate. Its
                     ' amount goes into the totals but is not printed on this line.
@@ -365,12 +365,12 @@ Partial Public Class FrmEstimate
                         Line(4) = RSet(IIf(Val(DGrid.Item("OTHERS", I).Value & "") = 0, "", Format(Val(DGrid.Item("OTHERS", I).Value & ""), "0.00")), 11)
                         PrintLine(1, Line(0) & Line(1) & Line(2) & Line(4))
                     End If
-                    Line(4) = RSet(IIf(Val(DGrid.Item("Amount", I).Value) - Val(DGrid.Item("StoneAmt", I).Value) - Val(DGrid.Item("DiamondAmt", I).Value) = 0, "", Format(Val(DGrid.Item("Amount", I).Value) - Val(DGrid.Item("StoneAmt", I).Value) - Val(DGrid.Item("DiamondAmt", I).Value), "0.00")), 11)
+                    Line(4) = RSet(IIf(Val(DGrid.Item("Amount", I).Value & "") - Val(DGrid.Item("StoneAmt", I).Value & "") - Val(DGrid.Item("DiamondAmt", I).Value & "") = 0, "", Format(Val(DGrid.Item("Amount", I).Value & "") - Val(DGrid.Item("StoneAmt", I).Value & "") - Val(DGrid.Item("DiamondAmt", I).Value & ""), "0.00")), 11)
                     ' This is the value that gets added into the item group and slip totals:
                     ' AmtBeforeDisc less StoneAmt and DiamondAmt. For example, 52000 - 1500 - 0
                     ' gives 50500.00. The discount is taken off once, from the slip total, after
                     ' tax.
-                    Line(4) = RSet(IIf(Val(DGrid.Item("AmtBeforeDisc", I).Value) - Val(DGrid.Item("StoneAmt", I).Value) - Val(DGrid.Item("DiamondAmt", I).Value) = 0, "", Format(Val(DGrid.Item("AmtBeforeDisc", I).Value) - Val(DGrid.Item("StoneAmt", I).Value) - Val(DGrid.Item("DiamondAmt", I).Value), "0.00")), 11)
+                    Line(4) = RSet(IIf(Val(DGrid.Item("AmtBeforeDisc", I).Value & "") - Val(DGrid.Item("StoneAmt", I).Value & "") - Val(DGrid.Item("DiamondAmt", I).Value & "") = 0, "", Format(Val(DGrid.Item("AmtBeforeDisc", I).Value & "") - Val(DGrid.Item("StoneAmt", I).Value & "") - Val(DGrid.Item("DiamondAmt", I).Value & ""), "0.00")), 11)
 
                 Else
                     ' Stone rows are laid out by StoneCalc. "P" shows pieces, "C" shows pieces and
@@ -611,7 +611,7 @@ Partial Public Class FrmEstimate
                         ' When the stored net weight, rounded to 3 decimals, differs from gross
                         ' less less-weight, that difference is printed after the name. For
                         ' example, gross 10.000 and less 0.500 with net 9.200 prints 9.500.
-                        If Not Val(Format(Val(DGrid.Item("NetWeight", I).Value & ""), "0.000")) = Val(Val(DGrid.Item("GrsWeight", I).Value & "") - Val(DGrid.Item("LessWeight", I).Value & "")) Then
+                        If Not Val(Format(Val(DGrid.Item("NetWeight", I).Value & ""), "0.000")) = Val(Format(Val(DGrid.Item("GrsWeight", I).Value & "") - Val(DGrid.Item("LessWeight", I).Value & ""), "0.000")) Then
                             Line(0) = LSet(IIf(Trim(Remark) = "", IIf(Trim(DGrid.Item("ItemName", I).Value & "") = "", DGrid.Item("StockType", I).Value & "", Trim(DGrid.Item("ItemName", I).Value & "")), Remark), 21) & RSet(Format(Val(DGrid.Item("GrsWeight", I).Value & "") - Val(DGrid.Item("LessWeight", I).Value & ""), "0.000"), 8)
                         Else
                             Line(0) = LSet(IIf(Trim(Remark) = "", IIf(Trim(DGrid.Item("ItemName", I).Value & "") = "", DGrid.Item("StockType", I).Value & "", Trim(DGrid.Item("ItemName", I).Value & "")), Remark), 29)
@@ -857,12 +857,14 @@ Partial Public Class FrmEstimate
         End If
         PrintLine(1, Chr(27) & "i")
         ' The file must be closed before the batch runs, because the batch reads EstPrint.txt.
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
         ' The batch is written only when it is missing, so an existing EstimatePrint.Bat is used
         ' as it stands. It copies EstPrint.txt to PRN with "type".
         If Dir(SKCurDir & "\EstimatePrint.Bat") = "" Then
             FileOpen(1, SKCurDir & "\EstimatePrint.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
-            PrintLine(1, "type " & SKCurDir & "\EstPrint.txt>Prn")
+            PrintLine(1, "type " & Chr(34) & SKCurDir & "\EstPrint.txt" & Chr(34) & ">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
@@ -887,7 +889,7 @@ Partial Public Class FrmEstimate
                     Next
                 Next
             End If
-            Shell(SKCurDir & "\EstimatePrint.Bat", AppWinStyle.MinimizedFocus, False)
+            Shell(Chr(34) & SKCurDir & "\EstimatePrint.Bat" & Chr(34), AppWinStyle.MinimizedFocus, False)
 
         Next
         ' This clears only the local reference, and DataSalView itself is untouched.
