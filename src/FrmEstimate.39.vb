@@ -16,7 +16,7 @@ Partial Public Class FrmEstimate
         Dim StoneNames, VendorNames, Remarks, StockType, PostPrice, OrderNo As String
         Dim Pieces, StockWt, Sales, PurQty, PSWt, PStones, stnrate, Net_Amount, Wastage, InVat As Double
         Dim Amount, TotAmount, SpAMT, GrsNetTot, Purity, Disc, PureWt, BalanceAMT As Double
-        Dim Advance As Integer
+        Dim Advance As Double
         Dim line2 As Integer
         Dim i As Integer
 
@@ -56,6 +56,7 @@ Partial Public Class FrmEstimate
             ' OpenMode.Output replaces the earlier EstPrint.txt, so only the latest slip is kept
             ' on disk. Every line of the slip goes to file number 1.
             FileOpen(1, SKCurDir & "\EstPrint.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
+            Try
             PrintLine(1, "")
             PrintLine(1, "")
 
@@ -183,9 +184,7 @@ Partial Public Class FrmEstimate
             ' Both loops stop at RowCount - 2, so the last grid row is never read.
             For i = 0 To .RowCount - 2
                 If Trim(OrderNo) = "" Then OrderNo = .Rows(i).Cells("OrderNo").Value & ""
-                ' Advance is an Integer, so a fractional advance is rounded when stored; 1500.5
-                ' becomes 1500 under banker's rounding. Only the first non-zero advance and the
-                ' first non-empty order number are kept.
+                ' Only the first non-zero advance and the first non-empty order number are kept.
                 If Val(Advance) = 0 Then Advance = Val(.Rows(i).Cells("Advance").Value & "")
                 ' This pass takes only rows whose RecIss is "I"; rows marked "R" are printed in
                 ' the second pass.
@@ -309,7 +308,7 @@ Partial Public Class FrmEstimate
                                 End If
                             End If
                         End If
-                        ST(4) = RSet(IIf((Val(.Rows(i).Cells("Amount").Value) - Val(.Rows(i).Cells("StoneAmt").Value) - Val(.Rows(i).Cells("DiamondAmt").Value) - Val(.Rows(i).Cells("Making").Value & "") - Val(.Rows(i).Cells("HM").Value & "") - Val(.Rows(i).Cells("OTHERS").Value & "")) = 0, "", Format((Val(.Rows(i).Cells("Amount").Value) - Val(.Rows(i).Cells("StoneAmt").Value) - Val(.Rows(i).Cells("DiamondAmt").Value) - Val(.Rows(i).Cells("Making").Value & "") - Val(.Rows(i).Cells("HM").Value & "") - Val(.Rows(i).Cells("OTHERS").Value & "")), "0.00")), 11)
+                        ST(4) = RSet(IIf((Val(.Rows(i).Cells("Amount").Value & "") - Val(.Rows(i).Cells("StoneAmt").Value & "") - Val(.Rows(i).Cells("DiamondAmt").Value & "") - Val(.Rows(i).Cells("Making").Value & "") - Val(.Rows(i).Cells("HM").Value & "") - Val(.Rows(i).Cells("OTHERS").Value & "")) = 0, "", Format((Val(.Rows(i).Cells("Amount").Value & "") - Val(.Rows(i).Cells("StoneAmt").Value & "") - Val(.Rows(i).Cells("DiamondAmt").Value & "") - Val(.Rows(i).Cells("Making").Value & "") - Val(.Rows(i).Cells("HM").Value & "") - Val(.Rows(i).Cells("OTHERS").Value & "")), "0.00")), 11)
                         PrintLine(1, ST(0) & ST(1) & ST(2) & ST(3))
                         If Not Val(.Rows(i).Cells("HM").Value & "") = 0 Then
                             ' These codes print the hallmark as a plain amount. Others also show
@@ -354,7 +353,7 @@ Partial Public Class FrmEstimate
                         ' StoneAmt and DiamondAmt. Making, HM and OTHERS stay in it, so stones
                         ' enter the total only through their own P, C or G rows. For example,
                         ' Amount 52000 with StoneAmt 1500 adds 50500 here.
-                        ST(4) = RSet(IIf(Val(.Rows(i).Cells("Amount").Value) - Val(.Rows(i).Cells("StoneAmt").Value) - Val(.Rows(i).Cells("DiamondAmt").Value) = 0, "", Format(Val(.Rows(i).Cells("Amount").Value) - Val(.Rows(i).Cells("StoneAmt").Value) - Val(.Rows(i).Cells("DiamondAmt").Value), "0.00")), 11)
+                        ST(4) = RSet(IIf(Val(.Rows(i).Cells("Amount").Value & "") - Val(.Rows(i).Cells("StoneAmt").Value & "") - Val(.Rows(i).Cells("DiamondAmt").Value & "") = 0, "", Format(Val(.Rows(i).Cells("Amount").Value & "") - Val(.Rows(i).Cells("StoneAmt").Value & "") - Val(.Rows(i).Cells("DiamondAmt").Value & ""), "0.00")), 11)
                     ElseIf Trim(.Rows(i).Cells("StoneCalc").Value & "") = "P" Then
                         ST(0) = LSet(.Rows(i).Cells("ItemName").Value & "", 9)
                         ' IGI CHARGES rows print only their amount, with no quantity or rate.
@@ -541,7 +540,7 @@ Partial Public Class FrmEstimate
                         ' When net weight, rounded to 3 places, differs from gross less less
                         ' weight, the difference prints after the description in 21 plus 8
                         ' columns.
-                        If Not Val(Format(Val(.Rows(i).Cells("NetWeight").Value & ""), "0.000")) = Val(Val(.Rows(i).Cells("GrsWeight").Value & "") - Val(.Rows(i).Cells("LessWeight").Value & "")) Then
+                        If Not Val(Format(Val(.Rows(i).Cells("NetWeight").Value & ""), "0.000")) = Val(Format(Val(.Rows(i).Cells("GrsWeight").Value & "") - Val(.Rows(i).Cells("LessWeight").Value & ""), "0.000")) Then
                             ' The description falls back from Remarks to ItemName to StockType,
                             ' using the first one that is not empty.
                             ST(0) = LSet(IIf(Trim(Remarks) = "", (IIf(Trim(.Rows(i).Cells("ItemName").Value & "") = "", .Rows(i).Cells("StockType").Value & "", .Rows(i).Cells("ItemName").Value & "")), Remarks), 21) & RSet(Format(Val(.Rows(i).Cells("GrsWeight").Value & "") - Val(.Rows(i).Cells("LessWeight").Value & ""), "0.000"), 8)
@@ -762,7 +761,9 @@ Partial Public Class FrmEstimate
             PrintLine(1, Chr(27) & Chr(105)) 'PAPER CUTTER
             ' The slip must be closed before the batch file reads it. File number 1 is then free
             ' for writing the batch file.
-            FileClose(1)
+            Finally
+                FileClose(1)
+            End Try
             ' The batch file is written only when it does not exist. An existing EstimatePrint.Bat
             ' is used as it is, so changing the lines below has no effect where the file is
             ' already present.
@@ -770,13 +771,13 @@ Partial Public Class FrmEstimate
                 FileOpen(1, (SKCurDir & "\EstimatePrint.Bat"), OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
                 ' type sends the file's bytes unchanged to the PRN device, so the escape sequences
                 ' reach the printer as written.
-                PrintLine(1, "type " & SKCurDir & "\EstPrint.txt>Prn")
+                PrintLine(1, "type " & Chr(34) & SKCurDir & "\EstPrint.txt" & Chr(34) & ">Prn")
                 PrintLine(1, "Exit")
                 FileClose(1)
             End If
             ' Shell returns without waiting for the batch file to finish, so this method can end
             ' while the slip is still being sent.
-            Shell(SKCurDir & "\EstimatePrint.Bat", AppWinStyle.MinimizedFocus)
+            Shell(Chr(34) & SKCurDir & "\EstimatePrint.Bat" & Chr(34), AppWinStyle.MinimizedFocus)
         End With
 
     End Sub
