@@ -38,7 +38,7 @@ first_point:
                 LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(9).Text = Trim(LstStone.Items(j).SubItems(10).Text)
                 LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(10).Text = Trim(LstStone.Items(j).SubItems(11).Text)
                 LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(11).Text = Trim(LstStone.Items(j).SubItems(12).Text)
-                LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(12).Text = IntLineSet
+                LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(12).Text = Val(MsfSA.Item(i, 76) & "")
                 LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(13).Text = Trim(LstStone.Items(j).SubItems(14).Text)
                 LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(14).Text = Trim(LstStone.Items(j).SubItems(15).Text)
                 LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(15).Text = Trim(LstStone.Items(j).SubItems(16).Text)
@@ -220,6 +220,7 @@ first_point:
                 If RsCategory.Item("purity") IsNot DBNull.Value Then Purity = RsCategory.Item("Purity")
                 If RsCategory.Item("Tax") IsNot DBNull.Value Then Tax = RsCategory.Item("Tax")
                 If RsCategory.Item("Category") IsNot DBNull.Value Then CategoryCode = RsCategory.Item("Category")
+                RsCategory.Close()
                 ' The rate source depends on the company code. For the second group, products 1
                 ' and 25 take the rate of stock type 26 rather than their own stock type.
                 If UCase(Trim(conset.compcode)) = "SRRA4" Or UCase(Trim(conset.compcode)) = "SRRE8" Or UCase(Trim(conset.compcode)) = "SRRH0" Or UCase(Trim(conset.compcode)) = "SRRI0" Or UCase(Trim(conset.compcode)) = "SRRC8" Or UCase(Trim(conset.compcode)) = "SRR83" Or UCase(Trim(conset.compcode)) = "SRRL0" Then
@@ -251,6 +252,7 @@ first_point:
                 ' With no sub-product row, the rate is blank, so Val gives 0 and every rate-based
                 ' amount below becomes zero.
                 TxtRate.Text = ""
+                RsCategory.Close()
             End If
 
             ' Calculation order is % first, then fixed, then per gram, then per piece. Only % and
