@@ -34,7 +34,7 @@ Partial Public Class FrmEstimate
         Dim dispary(10) As String
         Dim ItmName, SRat1, RDA, Gm1, IGI As String
         Dim TTG1, SRT, TTGN, SLS1, TTP1, PS1, TTGN1, SRT1, CRT1, MT1, TTG, TTSCA1, TTN, PC1, LBAL, PS, BTYP1 As Double
-        Dim ADV As Integer
+        Dim ADV As Double
         Dim TS99, TS98, TS97 As Double
 
         ItmName = ""
@@ -64,6 +64,7 @@ Partial Public Class FrmEstimate
         ' File number 1 is fixed, so FileOpen raises an error if number 1 is already open
         ' elsewhere. OpenMode.Output replaces any EstPrint.txt left from the previous print.
         FileOpen(1, conset.SKCurDir & "\EstPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+        Try
 
         PrintLine(1, "")
         PrintLine(1, "")
@@ -275,7 +276,7 @@ Partial Public Class FrmEstimate
 
                     dispary(4) = RSet(Format(Val(dg.Item("Amount", cnt1).Value), "0.00"), 13)
                     PrintLine(1, dispary(0) & dispary(1) & dispary(2) & dispary(3) & dispary(4))
-                    dispary(4) = RSet(IIf((Val(dg.Item("Amount", cnt1).Value) - Val(dg.Item("StoneAmt", cnt1).Value) - Val(dg.Item("DiamondAmt", cnt1).Value) - Val(dg.Item("Making", cnt1).Value & "") - Val(dg.Item("HM", cnt1).Value & "") - Val(dg.Item("OTHERS", cnt1).Value & "")) = 0, "", Format(Val(dg.Item("Amount", cnt1).Value) - Val(dg.Item("StoneAmt", cnt1).Value) - Val(dg.Item("DiamondAmt", cnt1).Value) - Val(dg.Item("Making", cnt1).Value & "") - Val(dg.Item("HM", cnt1).Value & "") - Val(dg.Item("OTHERS", cnt1).Value & ""), "0.00")), 15)
+                    dispary(4) = RSet(IIf((Val(dg.Item("Amount", cnt1).Value & "") - Val(dg.Item("StoneAmt", cnt1).Value & "") - Val(dg.Item("DiamondAmt", cnt1).Value & "") - Val(dg.Item("Making", cnt1).Value & "") - Val(dg.Item("HM", cnt1).Value & "") - Val(dg.Item("OTHERS", cnt1).Value & "")) = 0, "", Format(Val(dg.Item("Amount", cnt1).Value & "") - Val(dg.Item("StoneAmt", cnt1).Value & "") - Val(dg.Item("DiamondAmt", cnt1).Value & "") - Val(dg.Item("Making", cnt1).Value & "") - Val(dg.Item("HM", cnt1).Value & "") - Val(dg.Item("OTHERS", cnt1).Value & ""), "0.00")), 15)
                     If Not Val(dg.Item("HM", cnt1).Value & "") = 0 Then
                         ' These company codes print hallmark as a plain "HM" amount line. The
                         ' others also show the basis, checked in the order per piece, per gram,
@@ -331,7 +332,7 @@ Partial Public Class FrmEstimate
                     ' amounts, because the stone rows add their own amounts. Example: Amount 50000
                     ' with StoneAmt 3000 gives 47000 here, and the stone row adds 3000, for 50000
                     ' in all.
-                    dispary(4) = RSet(IIf(Val(dg.Item("Amount", cnt1).Value) - Val(dg.Item("StoneAmt", cnt1).Value) - Val(dg.Item("DiamondAmt", cnt1).Value) = 0, "", Format(Val(dg.Item("Amount", cnt1).Value) - Val(dg.Item("StoneAmt", cnt1).Value) - Val(dg.Item("DiamondAmt", cnt1).Value), "0.00")), 11)
+                    dispary(4) = RSet(IIf(Val(dg.Item("Amount", cnt1).Value & "") - Val(dg.Item("StoneAmt", cnt1).Value & "") - Val(dg.Item("DiamondAmt", cnt1).Value & "") = 0, "", Format(Val(dg.Item("Amount", cnt1).Value & "") - Val(dg.Item("StoneAmt", cnt1).Value & "") - Val(dg.Item("DiamondAmt", cnt1).Value & ""), "0.00")), 11)
                 Else
                     If Trim(dg.Item("StoneCalc", cnt1).Value & "") = "P" Then
                         dispary(0) = LSet(dg.Item("ItemName", cnt1).Value & "", 9)
@@ -692,7 +693,7 @@ Partial Public Class FrmEstimate
             PrintLine(1, dispary(0) + dispary(1) + dispary(3))
         End If
 
-        ' ADV is an Integer, so a fractional advance was rounded to whole when it was read.
+        ' Remaining takes MT1, BTYP1 and the advance ADV off TTG.
         ' Example: 48845.01 - (20600 + 5000) gives 23245.01.
         If Not Val(ADV) = 0 Then
             PrintLine(1, "----------------------------------------------")
@@ -724,18 +725,20 @@ Partial Public Class FrmEstimate
         PrintLine(1, Chr(27) & "!  " & Chr(27) & "!" & Chr(2))
         PrintLine(1, Chr(27) & "!  " & Chr(27) & "!" & Chr(2))
         PrintLine(1, Chr(27) & "i")
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
         ' The batch file is written only when it is missing, so an existing EstimatePrint.Bat is
         ' run as it stands. It copies EstPrint.txt to the printer device with type so the escape
         ' bytes reach the printer unchanged.
         If Dir(conset.SKCurDir & "\EstimatePrint.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, conset.SKCurDir & "\EstimatePrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & conset.SKCurDir & "\EstPrint.txt>Prn")
+            PrintLine(1, "type """ & conset.SKCurDir & "\EstPrint.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
         ' Shell starts the batch and returns without waiting for printing to finish.
-        Shell(conset.SKCurDir & "\EstimatePrint.Bat", AppWinStyle.MinimizedFocus)
+        Shell("""" & conset.SKCurDir & "\EstimatePrint.Bat""", AppWinStyle.MinimizedFocus)
         dg = Nothing
 
 
