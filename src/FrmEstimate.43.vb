@@ -84,6 +84,7 @@ Partial Public Class FrmEstimate
                 ' For a new estimate the date comes from the latest session date, not the picker.
                 rs = SKDATA("Select Max(CurDate) Dates from DateSession where ProjectCode=4", TranCon)
                 If rs.Read Then BillDates = Format(rs!Dates, "dd/MMM/yyyy") Else BillDates = Format(DtpBillDate.Value, "dd/MMM/yyyy")
+                rs.Close()
             Else
                 BillDates = Format(DtpBillDate.Value, "dd/MMM/yyyy")
             End If
@@ -97,7 +98,9 @@ Partial Public Class FrmEstimate
             ' next.
             If rsChit.Read Then
                 TxtSavNo.Text = Trim(rsChit!SavNo & "")
+                rsChit.Close()
             Else
+                rsChit.Close()
                 MsgBox("Invalid SlipNo")
                 Exit Sub
 
@@ -144,6 +147,7 @@ Partial Public Class FrmEstimate
             If rsCmi.Read Then
                 If rsCmi!paramlong IsNot DBNull.Value Then CmiVal = rsCmi!ParamLong
             End If
+            rsCmi.Close()
             If Val(CmiVal) = 0 Then
                 MsgBox("Please Fill ParamControl Set SAVINGS CLOSING Account Code")
                 TxtSlipNo.Focus()
@@ -167,6 +171,7 @@ Partial Public Class FrmEstimate
             If RadioNew.Checked = True Then
                 rs = SKDATA("Select Max(CurDate) Dates from DateSession where ProjectCode=4", TranCon)
                 If rs.Read Then BillDates = Format(rs!Dates, "dd/MMM/yyyy") Else BillDates = Format(DtpBillDate.Value, "dd/MMM/yyyy")
+                rs.Close()
             Else
                 BillDates = Format(DtpBillDate.Value, "dd/MMM/yyyy")
             End If
@@ -194,6 +199,7 @@ Partial Public Class FrmEstimate
                 LstV.Items(LstV.Items.Count - 1).SubItems.Add(9).Text = "CH"
                 LstV.Items(LstV.Items.Count - 1).SubItems.Add(10).Text = Format(Val(rsChit!DiffAmt & ""), "0.00")
                 TxtCusCode.Text = Val(rsChit!CusCode & "")
+                rsChit.Close()
                 Coll()
                 TxtSlipNo.Text = ""
                 ' Passes on this Enter key event so the customer loads as if Enter were pressed in
@@ -202,6 +208,7 @@ Partial Public Class FrmEstimate
                 ' The slip field is cleared and refocused so further slips can be added.
                 TxtSlipNo.Focus()
             Else
+                rsChit.Close()
                 MsgBox("Invalid Savings")
 
             End If
