@@ -18,7 +18,7 @@ Partial Public Class FrmEstimate
             Dim p As Double
             Dim t As Double
             k = 0
-            If Val(TxtDisc.Text) > 0 Then
+            If Val(TxtDisc.Text) <> 0 Then
                 ' Answering No keeps the issued discount. A typed non-zero amount is cleared so
                 ' the user can re-enter it; otherwise, focus moves on to the staff name.
                 If MsgBox("Already Discount Issued Rs." & Val(TxtDisc.Text) & " Are You Release Previous Discount", vbYesNo + vbDefaultButton2, "R.Anand") = vbNo Then

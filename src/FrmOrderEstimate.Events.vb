@@ -10,9 +10,9 @@ Partial Public Class FrmOrderEstimate
         If e.KeyCode <> 13 Then TxtKeyPress_KeyDown(TxtKeyPress, e) : Exit Sub
         Dim p As Integer
         p = 0
-        ' TxtDisc holds the amount applied last time. Only a positive earlier amount leads to the
+        ' TxtDisc holds the amount applied last time. Any non-zero earlier amount leads to the
         ' release prompt, and answering No leaves every value as it is.
-        If Val(TxtDisc.Text) > 0 Then
+        If Val(TxtDisc.Text) <> 0 Then
             If MsgBox("Already Discount Issued Rs." & Val(TxtDisc.Text) & " Are You Release Previous Discount", vbYesNo + vbDefaultButton2, "J.Smith") = vbNo Then
                 ' A typed amount is cleared so it cannot be applied on top of the earlier
                 ' discount.

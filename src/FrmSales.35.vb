@@ -16,9 +16,9 @@ Partial Public Class FrmSales
                 TxtCash.Focus()
             End If
             i = 0
-            ' A positive TxtDisc means a bill discount is already spread over the lines. A second
+            ' A non-zero TxtDisc means a bill discount is already spread over the lines. A second
             ' discount is never stacked on top of it; the user can only release the existing one.
-            If Val(TxtDisc.Text) > 0 Then
+            If Val(TxtDisc.Text) <> 0 Then
                 ' Answering No keeps the existing discount. A typed amount is cleared for
                 ' re-entry; otherwise focus moves on to cash.
                 If MsgBox("Already Discount Issued Rs." & Val(TxtDisc.Text) & " Are You Release Previous Discount", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "A.Ravindran") = MsgBoxResult.No Then
