@@ -18,7 +18,7 @@ LoopStart:
         For i = 0 To LstText.Items.Count - 1
             If LstText.Items.Item(i).SubItems(0).Text = "" Then
                 LstText.Items.Item(i).Selected = True
-                LstText.SelectedItems.Item(0).Remove()
+                LstText.Items.Item(i).Remove()
                 GoTo LoopStart
             End If
         Next
@@ -102,6 +102,8 @@ LoopStart:
                         TxtCrOpeBalance.Text = Format(Val(dr!Amount & ""), "0.00")
                         If Val(TxtCrOpeBalance.Text) > 0 Then TxtCrOpeBalance.ForeColor = Color.Red Else TxtCrOpeBalance.ForeColor = Color.Green
                     End If
+                    dr.Close()
+                Else
                     dr.Close()
                 End If
             End If
