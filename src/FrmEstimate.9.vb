@@ -39,6 +39,7 @@ Partial Public Class FrmEstimate
             ' Quotes are doubled so a typed apostrophe stays inside the literal.
             RsOperator = SKDATA("SELECT * FROM Operator with (nolock) where OPER_SHNAME='" & Replace(Trim(TxtSalManCodeS.Text), "'", "''") & "' AND ISNULL(DE,'')<>'Y' AND ISNULL(RETD,'')<>'Y' ", MainCon)
             If RsOperator.Read = False Then
+                RsOperator.Close()
                 MsgBox("INVALID SALESMAN")
                 With MsfSA
                     .Row = .Row
@@ -51,6 +52,7 @@ Partial Public Class FrmEstimate
                 ' Val keeps only the leading number of the code, so "12A" becomes 12, and an empty
                 ' or NULL code becomes 0.
                 TxtSalManCodeS.Text = Val(RsOperator!Oper_Code & "")
+                RsOperator.Close()
                 MsfSA.Item(MsfSA.Row, 95) = TxtSalManCodeS.Text
                 With MsfSA
                     I = .Row
