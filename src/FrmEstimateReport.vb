@@ -652,6 +652,7 @@ Public Class FrmEstimateReport
                 End If
             Next
         End If
+        SqlCon.Close()
         MsfReport.Focus()
     End Sub
     Private Sub MsfReport_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MsfReport.KeyDown
@@ -800,13 +801,13 @@ Public Class FrmEstimateReport
         ' copies EstPrint.txt to the Prn device.
         If Dir(SKCurDir & "\EstimatePrint.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, SKCurDir & "\EstimatePrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & SKCurDir & "\EstPrint.txt>Prn")
+            PrintLine(1, "type " & Chr(34) & SKCurDir & "\EstPrint.txt" & Chr(34) & ">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
         ' Shell does not wait for the batch to finish, so the text file has to be closed before
         ' this call.
-        Call Shell(SKCurDir & "\EstimatePrint.Bat", AppWinStyle.MinimizedFocus, False)
+        Call Shell(Chr(34) & SKCurDir & "\EstimatePrint.Bat" & Chr(34), AppWinStyle.MinimizedFocus, False)
 
     End Sub
     Private Sub DtpFrDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpFrDate.KeyDown
