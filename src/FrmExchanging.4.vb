@@ -61,6 +61,7 @@ Partial Public Class FrmExchanging
             adp = New SqlDataAdapter(Str, Sqlcon)
             Ds = New DataSet
             adp.Fill(Ds, "SKMeltS" & conset.Node_ID)
+            Sqlcon.Close()
             ' Clearing the source first makes the grid rebuild its columns from the new table.
             .DataSource = Nothing
             .DataSource = Ds.Tables("SKMeltS" & conset.Node_ID)
@@ -168,8 +169,10 @@ Partial Public Class FrmExchanging
             TxtMDWt.Text = Format(Val(Cmd("StnWt") & ""), "0.000")
             ' Filtered to the saved CusCode and to EXCHANGER customers. A party that was deleted
             ' or recategorised leaves the combo empty.
+            Dim CusCd As Double = Val(Cmd("CusCode") & "")
+            Cmd.Close()
             CmbParty = conset.FillComboBox1(CmbParty, "select B.CUSNAME Name,A.CusCode Code from AcHeadMaster  A INNER JOIN " & conset.MAINDB & ".dbo.customer B ON B.cuscode =a.cuscode " & _
-            " where isnull(A.de,'')<>'Y' AND ISNULL(B.DE,'')<>'Y' and isnull(B.Category,'') = 'EXCHANGER' and A.CusCode=" & Val(Cmd("CusCode") & "") & _
+            " where isnull(A.de,'')<>'Y' AND ISNULL(B.DE,'')<>'Y' and isnull(B.Category,'') = 'EXCHANGER' and A.CusCode=" & CusCd & _
             " Order By B.CusName", conset.TranCon, "", 1)
             If CmbParty.Items.Count > 0 Then
                 CmbParty.Text = (CmbParty.Items(0))
@@ -180,6 +183,7 @@ Partial Public Class FrmExchanging
                 CboOld.Text = (CboOld.Items(0))
             End If
         End If
+        Cmd.Close()
         Dim Mstr As String = ""
         With MsfMeltNo
             .Visible = True
@@ -210,10 +214,12 @@ Partial Public Class FrmExchanging
             .Cols(7).Visible = False
             ' Row 0 is the header row, so this takes the first batch, which is the earliest by
             ' date and number.
-            .Row = 1
+            If .Rows.Count > 1 Then
+                .Row = 1
 
-            ' Val keeps only the numeric melting number.
-            TxtMeltingNo.Text = Val(.Item(.Row, "MeltingNo"))
+                ' Val keeps only the numeric melting number.
+                TxtMeltingNo.Text = Val(.Item(.Row, "MeltingNo"))
+            End If
             .Visible = False
             Sqlcon.Close()
         End With
