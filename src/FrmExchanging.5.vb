@@ -25,7 +25,7 @@ Partial Public Class FrmExchanging
         YrCont = ""
         ' Answering No leaves every table unchanged.
         If MsgBox("Do You Want Delete", vbYesNo, "P.Raman") = vbNo Then MsgBox("No Record Delete", vbInformation + vbMsgBoxSetForeground, "P.Raman") : Exit Sub
-        On Error GoTo 0
+        On Error GoTo ErrDelete
         ' With no BControl row or a null value, the number stays 0 and RefNo stays 1.
         DupPan = SKDATA("Select * from BControl", TranCon)
         TxtRecIssNo.Text = 0
@@ -87,7 +87,7 @@ Partial Public Class FrmExchanging
         ' give "EXA25-Y13". With no backtick, InStr returns 0 and the whole text is used.
         ComBack.CommandText = "update Melting set SettRefNo=" & RefNo & ",SettRecIssNo=" & Val(TxtRecIssNo.Text) & ",SettDate='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "',SettBillNo='EX" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & Val(TxtRecIssNo.Text) & "-" & Replace(YrCont, "'", "''") & (Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))) & "',SettYearControl='" & Replace(YrCont, "'", "''") & "',SettBranch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & ",Transfered='' where BillNo='" & Replace(Trim(MsfMeltNo.Item(MsfMeltNo.Row, "BillNo") & ""), "'", "''") & "' and RefNo=" & Val(MsfMeltNo.Item(MsfMeltNo.Row, "RefNo") & "") & " and RecIssNo=" & Val(MsfMeltNo.Item(MsfMeltNo.Row, "MeltingNo") & "") & " and YearControl='" & Replace(Trim(MsfMeltNo.Item(MsfMeltNo.Row, "YearControl") & ""), "'", "''") & "' and RDate='" & Format(MsfMeltNo.Item(MsfMeltNo.Row, "RDate"), "dd/MMM/yyyy") & "'  and Branch=" & Val(MsfMeltNo.Item(MsfMeltNo.Row, "Branch") & "") & " and isnull(de,'')<>'Y' and EntryPoint='Melting' "
         ComBack.ExecuteNonQuery()
-0:      If Trim(Err.Description) <> "" Then
+ErrDelete: If Trim(Err.Description) <> "" Then
             ' A non-empty Err.Description is treated as failure, and nothing is committed.
             If I = 1 Then Tran.Rollback()
             MsgBox(Err.Description)
@@ -98,6 +98,8 @@ Partial Public Class FrmExchanging
             ' After a commit, the form returns to new-entry mode.
             RadioNew_Click(RadioNew, SKClick)
         End If
+        If ComBack IsNot Nothing Then ComBack.Dispose()
+        If Connect IsNot Nothing Then Connect.Close()
     End Sub
 
 End Class
