@@ -48,6 +48,7 @@ Partial Public Class FrmFinalAc
         Stradd = ""
         ADoConn.ConnectionString = TranStr
         ADoConn.Open()
+        Try
         ' Opening runs from the fixed start date to the day before DtpFrDate. Period runs from
         ' DtpFrDate to DtpToDate. Closing runs from the fixed start date to DtpToDate.
         For LoopI = 1 To 3
@@ -232,6 +233,9 @@ Partial Public Class FrmFinalAc
             SKCREATE(Stradd, TranCon)
 
         Next LoopI
+        Finally
+            ADoConn.Dispose()
+        End Try
     End Sub
 
 End Class
