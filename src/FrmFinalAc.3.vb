@@ -236,7 +236,7 @@ Partial Public Class FrmFinalAc
                                 ' The margin is clamped to 0..100 spaces. An entry of "250" gives
                                 ' 100, "-5" gives 0, and non-numeric text gives 0.
                                 spaceL = Space(CInt(Math.Min(Math.Max(Val(InputBox("How Many Space in Left Margin", "PRINTSETUP", "0")), 0), 100)))
-                                SKPrintDialog.ShowDialog()
+                                If SKPrintDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
                                 ' The printer picked in the dialog is copied onto the document,
                                 ' and copies are forced to 1.
                                 PrintName = SKPrintDialog.PrinterSettings.PrinterName
@@ -337,6 +337,7 @@ Partial Public Class FrmFinalAc
                                     ' CompanyHead resets LineCount, so this limit of 70 also
                                     ' counts the header lines.
                                     If LineCount > 70 Then
+                                        PrintLine(1, Chr(12))
                                         Call CompanyHead()
 
                                         ' The repeated header left-aligns columns 2-5 at 12
@@ -408,13 +409,13 @@ Partial Public Class FrmFinalAc
                                 ' the PRN device.
                                 If Dir$(SKCurDir & "\" & "SKDay.Bat", FileAttribute.Normal) = "" Then
                                     FileOpen(1, SKCurDir & "\" & "SKDay.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-                                    PrintLine(1, "type " & SKCurDir & "\" & "SKDAY.txt>Prn")
+                                    PrintLine(1, "type """ & SKCurDir & "\" & "SKDAY.txt"">Prn")
                                     PrintLine(1, "Exit")
                                     FileClose(1)
                                 End If
                                 ' Shell starts the batch and returns without waiting for it to
                                 ' finish.
-                                Shell(SKCurDir & "\" & "SKDay.Bat")
+                                Shell("""" & SKCurDir & "\" & "SKDay.Bat""")
 
 
                             End If
