@@ -600,9 +600,11 @@ Partial Public Class FrmFinalAc
                     ' inserted.
                     Drcheck = SKDATA("Select * from Master.Dbo.SysDatabases where name='" & Trim(TrDb) & "'", MainCon)
                     If Drcheck.Read = False Then
+                        Drcheck.Close()
                         MsgBox("This " & TrDb & " Not Exist")
                         Exit Sub
                     End If
+                    Drcheck.Close()
                     Dim PrjCode As Integer = 0
                     Dim BraCode As Integer = 0
                     ' Exactly one branch and one project must be checked. More than one stops
