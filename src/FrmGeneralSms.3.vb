@@ -23,6 +23,7 @@ Partial Public Class FrmGeneralSms
                 Next
                 LblRecords.Text = "Total Records : " & LstAll.Items.Count & "  Selected Records : " & LstAll.CheckedItems.Count
             ElseIf e.KeyCode = Keys.Space Then
+                If LstAll.SelectedItems.Count = 0 Then e.Handled = True : Exit Sub
                 I = LstAll.SelectedItems(0).Index
                 If LstAll.Items(I).Checked = False Then
                     LstAll.Items(I).Checked = True
@@ -147,6 +148,8 @@ Partial Public Class FrmGeneralSms
                         PrintLine(1, "")
 
                     End While
+                    MainForm.RSS.Close()
+                    MainForm.StrSql.Connection.Close()
 N1:             Next
                 ' File number 1 must be closed here because the batch file below reuses it.
                 FileClose(1)
@@ -157,11 +160,11 @@ N1:             Next
                         FileOpen(1, SKCurDir & "\" & "SKAddress.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
                         ' This sends the text file to the printer device through the shell's type
                         ' command.
-                        PrintLine(1, "type " & SKCurDir & "\" & "Address.txt>Prn")
+                        PrintLine(1, "type """ & SKCurDir & "\" & "Address.txt"">Prn")
                         PrintLine(1, "Exit")
                         FileClose(1)
                     End If
-                    Shell(SKCurDir & "\" & "SKAddress.Bat", AppWinStyle.MinimizedFocus)
+                    Shell("""" & SKCurDir & "\" & "SKAddress.Bat""", AppWinStyle.MinimizedFocus)
                 End If
             ElseIf e.KeyCode = Keys.F2 Then '''''RECORD COUNT
                 MsgBox("No Of Records [ " & LstAll.Items.Count & " ]")
@@ -231,6 +234,7 @@ N1:             Next
                 RsCdm = SKDATA(StrStr, MainCon)
                 With LstAll
                     .Clear() : .Items.Clear()
+                    MsfAll.Rows.Count = MsfAll.Rows.Fixed
                     .Columns.Add("RNo", 20, HorizontalAlignment.Left) '0
                     .Columns.Add("Person Name", 300, HorizontalAlignment.Left) '1
                     .Columns.Add("Sof", 0, HorizontalAlignment.Left) '''2

@@ -69,4 +69,28 @@ Public Class MailTests
             Next
         End Try
     End Sub
+    <Fact>
+    Public Sub GeneralSmsLoadedTwiceExportsEachCustomerOnceAndSpaceWithNoRowChangesNothing()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Exec("DDDDDMAIN", "insert into Customer (cuscode,CusName,Category,Cell,de) values (@n,@c,'CUSTOMER',@m,'N')", P("@n", n), P("@c", "LIST" & n), P("@m", "9200" & n))
+        Dim screen As FrmGeneralSms = Global.OBVITO.My.MyProject.Forms.FrmGeneralSms
+        OpenAsMenu(f, screen)
+        Try
+            ' Enter on the categories loads the list; a second load gives the export grid one row
+            ' a customer, as the list has.
+            Run(screen, "LstCategory_KeyDown", screen.LstCategory, Enter())
+            Run(screen, "LstCategory_KeyDown", screen.LstCategory, Enter())
+            Assert.NotEqual(0, screen.LstAll.Items.Count)
+            Assert.Equal(screen.LstAll.Items.Count + screen.MsfAll.Rows.Fixed, screen.MsfAll.Rows.Count)
+            ' Space with no row selected ticks nothing.
+            screen.LstAll.SelectedItems.Clear()
+            Dim ticked As Integer = screen.LstAll.CheckedItems.Count
+            Run(screen, "LstAll_KeyDown", screen.LstAll, New KeyEventArgs(Keys.Space))
+            Assert.Equal(ticked, screen.LstAll.CheckedItems.Count)
+        Finally
+            screen.Close()
+            Exec("DDDDDMAIN", "delete from Customer where cuscode=@n", P("@n", n))
+        End Try
+    End Sub
 End Class
