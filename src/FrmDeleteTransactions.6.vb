@@ -109,13 +109,7 @@ Partial Public Class FrmDeleteTransactions
                 Try
                     ' After the central commit, TRANS.Rollback throws. The inner Catch then logs
                     ' the same message.
-                    If Cond > 0 Then
-                        Try
-                            TRANS.Rollback()
-                        Finally
-                            MAINS.Rollback()
-                        End Try
-                    End If
+                    If Cond > 0 Then RollbackBoth(TRANS, MAINS)
                     ' The message is cut to 400 characters before it is logged, and the row goes
                     ' to ERRTABLE through MainCon.
                     SKCREATE1("INSERT INTO ERRTABLE (Module,MESSAGE,UPDATED,UPTIME) VALUES('LOANTRANLDOWNLOAD','" & BranchCode & "-" & SKERRMSG(Trim(Mid(Err.Description, 1, 400))) & "','" & Format(Now, "dd/MMM/yyyy") & "','" & System.DateTime.Now.ToLongTimeString & "')", MainCon)
@@ -204,13 +198,7 @@ Partial Public Class FrmDeleteTransactions
 
             Catch ex As Exception
                 Try
-                    If Cond > 0 Then
-                        Try
-                            TRANS.Rollback()
-                        Finally
-                            MAINS.Rollback()
-                        End Try
-                    End If
+                    If Cond > 0 Then RollbackBoth(TRANS, MAINS)
                     SKCREATE1("INSERT INTO ERRTABLE (Module,MESSAGE,UPDATED,UPTIME) VALUES('LOANDETAILSDOWNLOAD','" & BranchCode & "-" & SKERRMSG(Trim(Mid(Err.Description, 1, 400))) & "','" & Format(Now, "dd/MMM/yyyy") & "','" & System.DateTime.Now.ToLongTimeString & "')", MainCon)
                 Catch Ex1 As Exception
                     SKCREATE1("INSERT INTO ERRTABLE (Module,MESSAGE,UPDATED,UPTIME) VALUES('LOANDETAILSDOWNLOAD','" & BranchCode & "-" & SKERRMSG(Trim(Mid(Err.Description, 1, 400))) & "','" & Format(Now, "dd/MMM/yyyy") & "','" & System.DateTime.Now.ToLongTimeString & "')", MainCon)
@@ -296,13 +284,7 @@ Partial Public Class FrmDeleteTransactions
 
             Catch ex As Exception
                 Try
-                    If Cond > 0 Then
-                        Try
-                            TRANS.Rollback()
-                        Finally
-                            MAINS.Rollback()
-                        End Try
-                    End If
+                    If Cond > 0 Then RollbackBoth(TRANS, MAINS)
                     SKCREATE1("INSERT INTO ERRTABLE (Module,MESSAGE,UPDATED,UPTIME) VALUES('LOANDETAILSLDOWNLOAD','" & BranchCode & "-" & SKERRMSG(Trim(Mid(Err.Description, 1, 400))) & "','" & Format(Now, "dd/MMM/yyyy") & "','" & System.DateTime.Now.ToLongTimeString & "')", MainCon)
                 Catch Ex1 As Exception
                     SKCREATE1("INSERT INTO ERRTABLE (Module,MESSAGE,UPDATED,UPTIME) VALUES('LOANDETAILSLDOWNLOAD','" & BranchCode & "-" & SKERRMSG(Trim(Mid(Err.Description, 1, 400))) & "','" & Format(Now, "dd/MMM/yyyy") & "','" & System.DateTime.Now.ToLongTimeString & "')", MainCon)
@@ -311,5 +293,14 @@ Partial Public Class FrmDeleteTransactions
         Else
             RSS.Close()
         End If
+    End Sub
+    ' The branch transaction is rolled back even when the central one throws (after its commit,
+    ' say); the error still reaches the caller.
+    Private Sub RollbackBoth(ByVal Central As SqlClient.SqlTransaction, ByVal Branch As SqlClient.SqlTransaction)
+        Try
+            Central.Rollback()
+        Finally
+            Branch.Rollback()
+        End Try
     End Sub
 End Class

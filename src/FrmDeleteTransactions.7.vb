@@ -99,13 +99,7 @@ Partial Public Class FrmDeleteTransactions
                 MAINS.Commit()
             Catch EX As Exception
                 Try
-                    If Cond > 0 Then
-                        Try
-                            TRANS.Rollback()
-                        Finally
-                            MAINS.Rollback()
-                        End Try
-                    End If
+                    If Cond > 0 Then RollbackBoth(TRANS, MAINS)
                     ' The message is cut to 400 characters and at its first apostrophe, because it
                     ' is placed inside a quoted SQL literal. It is logged through MainCon, not
                     ' through the connections that failed.
@@ -184,13 +178,7 @@ Partial Public Class FrmDeleteTransactions
                 MAINS.Commit()
             Catch EX As Exception
                 Try
-                    If Cond > 0 Then
-                        Try
-                            TRANS.Rollback()
-                        Finally
-                            MAINS.Rollback()
-                        End Try
-                    End If
+                    If Cond > 0 Then RollbackBoth(TRANS, MAINS)
                     SKCREATE1("INSERT INTO ERRTABLE (Module,MESSAGE,UPDATED,UPTIME) VALUES('LOANSELFCLOSEDETAILSDOWNLOAD','" & BranchCode & "-" & SKERRMSG(Trim(Mid(Err.Description, 1, 400))) & "','" & Format(Now(), "dd/MMM/yyyy") & "','" & System.DateTime.Now.ToLongTimeString & "')", MainCon)
                 Catch EX1 As Exception
                     SKCREATE1("INSERT INTO ERRTABLE (Module,MESSAGE,UPDATED,UPTIME) VALUES('LOANSELFCLOSEDETAILSDOWNLOAD','" & BranchCode & "-" & SKERRMSG(Trim(Mid(Err.Description, 1, 400))) & "','" & Format(Now(), "dd/MMM/yyyy") & "','" & System.DateTime.Now.ToLongTimeString & "')", MainCon)
