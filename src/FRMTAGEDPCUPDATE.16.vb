@@ -62,6 +62,7 @@ Partial Public Class frmTagedPCUpDate
         Try
 
         Dim VarMetal As String
+        Dim ProFilter As String = ""
         j = 0
         ReDim TransDB(100)
 
@@ -107,17 +108,16 @@ Partial Public Class frmTagedPCUpDate
                 ' backtick, Val reads the whole text, usually gives 0, and no product filter is
                 ' added.
                 If Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) > 0 Then
-                    StrQry = StrQry & " and t.Procode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
+                    ProFilter = " and t.Procode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
                 End If
             End If
+            StrQry = StrQry & ProFilter
 
             StrQry = StrQry & " union all Select T.Maker,T.WasPer,T.WasGm,T.MCGm,T.MCFix,RDate,De,TagId,Pieces,GrsWeight,NetWeight,LessWeight,RateId,OpenCloseSet,0 StnWtCt,0 DiaWtCt,0 StnWtGm,0 DiaWtGm,0 StonePcs,0 DiamondPcs,0 StoneAmt,0 DiamondAmt,OrderRepairNo,0 StnWt,0 DiaWt,IDate,LotNo,0 Rno,Procode,SubCode,TagType,SizeCode,Branch,PictPath from " + TransDB(i) + "NonTagedPC T where Rdate Between '" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y' "
             ' Untagged rows count only as receipts (RecIss 'R') that are not marked as backed up.
             StrQry = StrQry & " AND ISNULL(T.BckUp,'')<>'Y' "
             StrQry = StrQry & "  and RecIss='R' "
-            If Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) > 0 Then
-                StrQry = StrQry & " and t.Procode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
-            End If
+            StrQry = StrQry & ProFilter
 
             If Trim(VarMetal) <> "" Then
                 StrQry = StrQry & " and t.Procode in(select Procode from " & conSet.MainDB & ".Dbo.Product where Metal in(" & VarMetal & "))"
@@ -132,9 +132,7 @@ Partial Public Class frmTagedPCUpDate
                 StrQry = StrQry & " and t.Procode in(select Procode from " & conSet.MainDB & ".Dbo.Product where Metal in(" & VarMetal & "))"
             End If
 
-            If Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) > 0 Then
-                StrQry = StrQry & " and t.Procode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
-            End If
+            StrQry = StrQry & ProFilter
 
             StrQry = StrQry & " group by T.Maker,RDate,De,TagId,OpenCloseSet,OrderRepairNo,IDate,LotNo,ProCode,SubCode,TagType,SizeCode,Branch,PictPath"
 
@@ -146,18 +144,14 @@ Partial Public Class frmTagedPCUpDate
                 StrQry = StrQry & " and t.Procode in(select Procode from " & conSet.MainDB & ".Dbo.Product where Metal in(" & VarMetal & "))"
             End If
 
-            If Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) > 0 Then
-                StrQry = StrQry & " and t.Procode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
-            End If
+            StrQry = StrQry & ProFilter
 
             StrQry = StrQry & " group by T.Maker,RDate,De,TagId,OpenCloseSet,OrderRepairNo,IDate,LotNo,ProCode,SubCode,TagType,SizeCode,Branch,PictPath"
 
             StrQry = StrQry & " union all Select T.Maker,Null WasPer,Null WasGm,Null MCGm,Null MCFix,RDate,De,TagId,0 Pieces,0 GrsWeight,0 NetWeight,0 LessWeight,0 RateId,OpenCloseSet,sum(isnull(DiaStnWtCt,0)) StnWtCt,0 DiaWtCt,sum(isnull(DiaStnWtGm,0)) StnWtGm,0 DiaWtGm,sum(isnull(Pieces,0)) StonePcs,0 DiamondPcs,sum(isnull(Amount,0)) StoneAmt,0 DiamondAmt,OrderRepairNo,sum(isnull(DiaStnWt,0)) StnWt,0 DiaWt,IDate,LotNo,0 Rno,Procode,SubCode,TagType,SizeCode,Branch,PictPath from " + TransDB(i) + "NonTagStonePC T where isnull(DiaStone,'')='T' and  Rdate Between '" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y'  "
             StrQry = StrQry & " AND ISNULL(T.BckUp,'')<>'Y' "
             StrQry = StrQry & "   and RecIss='R' "
-            If Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) > 0 Then
-                StrQry = StrQry & " and t.Procode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
-            End If
+            StrQry = StrQry & ProFilter
 
 
             If Trim(VarMetal) <> "" Then
@@ -174,9 +168,7 @@ Partial Public Class frmTagedPCUpDate
                 StrQry = StrQry & " and t.Procode in(select Procode from " & conSet.MainDB & ".Dbo.Product where Metal in(" & VarMetal & "))"
             End If
 
-            If Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) > 0 Then
-                StrQry = StrQry & " and t.Procode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1)))
-            End If
+            StrQry = StrQry & ProFilter
 
             StrQry = StrQry & " group by T.Maker,RDate,De,TagId,OpenCloseSet,OrderRepairNo,IDate,LotNo,ProCode,SubCode,TagType,SizeCode,Branch,PictPath"
 
