@@ -52,11 +52,7 @@ Partial Public Class FrmCashCounterSummary
             ' IncludeFixedCells also writes the heading rows.
             MsfDetail.SaveExcel(strfile, "CASHCOUNTER", FileFlags.IncludeFixedCells)
             Dim xlapp As Object
-            Try
-                xlapp = CreateObject("Excel.Application", "")
-            Catch
-                xlapp = Nothing
-            End Try
+            xlapp = StartExcel()
             If xlapp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

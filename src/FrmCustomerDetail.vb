@@ -586,11 +586,7 @@ Public Class FrmCustomerDetail
             Msf.SaveExcel(TmpFileName, "CUSTOMERDETAILS", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
 
             Dim objExcel
-            Try
-                objExcel = CreateObject("Excel.Application")
-            Catch ex As Exception
-                objExcel = Nothing
-            End Try
+            objExcel = StartExcel()
 
             If objExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)

@@ -403,11 +403,7 @@ Public Class FrmCustomerFollowUpManual
             ' Fixed cells are included so the title and header rows go into the file.
             Msf.SaveExcel(FileSpec, "CUSTOMERFOLLOWUP", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             ' Excel is started late-bound and the saved file is opened in a visible window.
-            Try
-                aP_APP = CreateObject("Excel.Application")
-            Catch ex As Exception
-                aP_APP = Nothing
-            End Try
+            aP_APP = StartExcel()
             If aP_APP Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -341,11 +341,7 @@ Public Class FrmCustomerFollowUpReport
             Msf.SaveExcel(FName, "CUSTOMERFOLLOWUP", FileFlags.IncludeFixedCells)
             Dim oXL
             ''----------------------------------EXCEL OPEN-----------------------------
-            Try
-                oXL = CreateObject("Excel.Application")
-            Catch ex As Exception
-                oXL = Nothing
-            End Try
+            oXL = StartExcel()
             If oXL Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. " & "This operation requires MS Excel to be installed " & "on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

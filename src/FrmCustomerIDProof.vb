@@ -296,11 +296,7 @@ Public Class FrmCustomerIDProof
             ' The file is written first, then opened in Excel for viewing.
             MsfReport.SaveExcel(StrFile, "CUSTOMERIDPROOFREREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim oExcel As Object
-            Try
-                oExcel = CreateObject("Excel.Application")
-            Catch ex As Exception
-                oExcel = Nothing
-            End Try
+            oExcel = StartExcel()
             'Test for no value
             If oExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This " & _

@@ -581,11 +581,7 @@ Public Class FrmCustomerSummary
 
             Msf.SaveExcel(BrowsedPath, "CUSTOMERSUMMARY", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim excel As Object
-            Try
-                excel = CreateObject("Excel.Application")
-            Catch ex As Exception
-                excel = Nothing
-            End Try
+            excel = StartExcel()
             If excel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Return

@@ -564,11 +564,7 @@ Public Class FrmCustomerTransaction
 
             ' Create the Excel Instance
             Dim xlApp
-            Try
-                xlApp = CreateObject("Excel.Application")
-            Catch ex As Exception
-                xlApp = Nothing
-            End Try
+            xlApp = StartExcel()
 
             If (xlApp Is Nothing) Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)

@@ -631,11 +631,7 @@ Public Class FrmCustomerTurnOverDetail
             Dim xlApp As Object
             ' Excel is late-bound through COM, so building needs no Excel reference. The saved
             ' file is then opened for the user.
-            Try
-                xlApp = CreateObject("Excel.Application")
-            Catch ex As Exception
-                xlApp = Nothing
-            End Try
+            xlApp = StartExcel()
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

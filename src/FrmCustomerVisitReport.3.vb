@@ -207,11 +207,7 @@ Partial Public Class FrmCustomerVisitReport
             Msf.SaveExcel(FileName, "CUSTOMERVISITREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim appObject As Object
             ' Late binding through CreateObject needs no Excel reference at build time.
-            Try
-                appObject = CreateObject("Excel.Application")
-            Catch ex As Exception
-                appObject = Nothing
-            End Try
+            appObject = StartExcel()
             ' Check whether the object is nothing or not.
             If appObject Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)

@@ -107,11 +107,7 @@ Partial Public Class FrmDayAbstruct
             Msf.SaveExcel(Fpath, "DAYABSTRACTREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim XL As Object
             ' Excel is late-bound and is only used to open the saved file.
-            Try
-                XL = CreateObject("Excel.Application")
-            Catch ex As Exception
-                XL = Nothing
-            End Try
+            XL = StartExcel()
             If XL Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed " & _
                         "on this machine.", MsgBoxStyle.Critical, "J.Doe")

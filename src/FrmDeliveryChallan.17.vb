@@ -101,11 +101,7 @@ Partial Public Class FrmDeliveryChallan
             If Trim(P) = "" Then MsgBox("InValid File") : Exit Sub
             ' IncludeFixedCells keeps the header row in the saved sheet.
             Msf.SaveExcel(P, "DailyTransaction", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Try
-                APP1 = CreateObject("Excel.Application")
-            Catch ex As Exception
-                APP1 = Nothing
-            End Try
+            APP1 = StartExcel()
             If APP1 Is Nothing Then MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical) : Exit Sub
             APP1.Workbooks.Open(P)
             APP1.Visible = True

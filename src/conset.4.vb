@@ -278,4 +278,13 @@ Sp:
         Return flg
 
     End Function
+    ' Excel is started late-bound. Where it is not installed CreateObject throws; Nothing is
+    ' returned then, so that the caller shows its "Excel is not installed" message.
+    Public Function StartExcel() As Object
+        Try
+            Return CreateObject("Excel.Application")
+        Catch ex As Exception
+            Return Nothing
+        End Try
+    End Function
 End Module
