@@ -507,7 +507,8 @@ Public Class CustomerTests
     Public Sub VisitReportPrintsAnAddressStickerForEachCustomerVisited()
         Dim f As MainForm = StartTests.MainWindow()
         Dim n As Integer = Unique()
-        Dim day As New Date(2026, 6, 9)
+        ' A day on which no other test sells: the page holds the day's customers only while they are few.
+        Dim day As New Date(2026, 6, 18)
         Exec("DDDDDMAIN", "insert into Customer (cuscode,CusName,Category,Cell,DoorNo,Add1,City,de) values (@n,@c,'CUSTOMER',@m,'12','MAIN ROAD','MADURAI','N')", P("@n", n), P("@c", "VISIT" & n), P("@m", "9000" & n))
         For Each bill As Integer In {n, n + 1}
             Exec(Tran, "insert into Sales (RecIss,RDate,Branch,Pieces,Weight,Amount,Total,RecIssNo,RefNo,BillNo,SerNo,TCusCode,Metal,BillType,YearControl,de) values ('I',@d,1,1,5,30000,30900,@b,@b,@bn,@b,@n,'G','SA','2627','N')",
@@ -538,6 +539,9 @@ Public Class CustomerTests
             Assert.False(screen.PanelStickerPrint.Visible)
         Finally
             screen.Close()
+            ' The next run finds the day as this one did.
+            Exec(Tran, "delete from Sales where TCusCode=@n", P("@n", n))
+            Exec("DDDDDMAIN", "delete from Customer where cuscode=@n", P("@n", n))
         End Try
     End Sub
 
@@ -626,8 +630,10 @@ Public Class CustomerTests
                                        CType(field("openSaveButton"), Button).PerformClick()
                                    End Sub
                 ' The dialog opens in the folder of its last use, kept in ~/.mono; where that folder is gone
-                ' it falls back to a Desktop folder this machine lacks, and refuses every name.
-                screen.SKOpenFileDialog.InitialDirectory = AppDomain.CurrentDomain.BaseDirectory
+                ' it falls back to a Desktop folder this machine lacks, and refuses every name. So it opens in a
+                ' new folder with no pictures: Mono's dialog draws their thumbnails on a thread of its own, and
+                ' closing it while that thread waits for the screen deadlocks both.
+                screen.SKOpenFileDialog.InitialDirectory = IO.Directory.CreateDirectory(photos & "-pick").FullName
                 t.Start()
                 Run(screen, "cmdFile_Click", screen.cmdFile, EventArgs.Empty)
             End Using
