@@ -10,6 +10,10 @@ Partial Public Class MainForm
 	Inherits System.Windows.Forms.Form
 
 	Private am As Integer
+	' The clock reads the server date on a connection of its own. SKDATA closes and reopens the
+	' connection it is given, and a tick comes while any message box waits: on the shared MainCon it
+	' would end the transaction that a screen holds open behind the box, and leave its reader open.
+	Private TimerCon As New SqlConnection
 
 	Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
 		' The interval is reset to 6000 ms on every tick, so one tick is six seconds. BckTime
@@ -32,7 +36,9 @@ Partial Public Class MainForm
 		' When DbAttach is False, DtpFrDate keeps its last value. The day count then uses the last
 		' server date that was read.
 		If DbAttach = True Then
-			RdView = SKDATA("select getdate() CurDate from .dbo.Code with (nolock)", MainCon)
+			TimerCon.Close()
+			TimerCon.ConnectionString = MainStr
+			RdView = SKDATA("select getdate() CurDate from .dbo.Code with (nolock)", TimerCon)
 			' On a failed read the tick exits before the status bar is refreshed, but BckTime has
 			' already been incremented.
 			If RdView.Read = False Then

@@ -667,6 +667,12 @@ Public Class CustomerTests
             Assert.Equal(New Size(320, 240), screen.PhotoPicture.Image.Size)
             ' Editing a customer is the right SK6.
             Exec("DDDDDMAIN", "if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SK6') insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SK6',1,'Y','Y','Y')")
+            ' The main window's clock (Timer1, every six seconds) also ticks while the replace question
+            ' waits inside the save's transaction on MainCon: a tick leaves such a transaction usable.
+            conset.MainCon.Close() : conset.MainCon.Open()
+            Dim pending As SqlTransaction = conset.MainCon.BeginTransaction()
+            Run(f, "Timer1_Tick", f.Timer1, EventArgs.Empty)
+            pending.Rollback()
             ' Edit, replace the photo kept, no print.
             Using New Answers("Yes", "Yes", "No")
                 Run(screen, "CmdSave_Click", screen.CmdSave, EventArgs.Empty)
