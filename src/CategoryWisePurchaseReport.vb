@@ -980,8 +980,8 @@ Metaltype:
             SaveExcel.Filter = "(*.xls)|*.xls"
             If SaveExcel.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 VFileName = SaveExcel.FileName
-                SaveExcel.Dispose()
             End If
+            SaveExcel.Dispose()
             ' A cancelled dialog leaves VFileName empty and stops here, before any file is
             ' written.
             If Trim(VFileName) = "" Then

@@ -102,8 +102,8 @@ Public Class FrmAgeWiseReport
             objSavefile.Filter = "(*.xls)|*.xls"
             If objSavefile.ShowDialog() = DialogResult.OK Then
                 StrFileName = objSavefile.FileName
-                objSavefile.Dispose()
             End If
+            objSavefile.Dispose()
             ' A cancelled dialog leaves the name empty, so nothing is saved.
             If Trim(StrFileName) = "" Then
                 MsgBox("InValid File")

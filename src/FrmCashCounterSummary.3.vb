@@ -38,9 +38,9 @@ Partial Public Class FrmCashCounterSummary
             oFileDiag.Filter = "(*.xls)|*.xls"
             If oFileDiag.ShowDialog() = DialogResult.OK Then
                 sFile = oFileDiag.FileName
-                oFileDiag.Dispose()
 
             End If
+            oFileDiag.Dispose()
             ' A cancelled dialog leaves sFile empty, so nothing is saved and Excel is not opened.
             If Trim(sFile) = "" Then
                 MsgBox("InValid File")

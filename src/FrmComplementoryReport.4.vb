@@ -47,8 +47,8 @@ Partial Public Class FrmComplementoryReport
             Save_Dlg.Filter = "(*.xls)|*.xls"
             If Save_Dlg.ShowDialog = DialogResult.OK Then
                 FilNam = Save_Dlg.FileName
-                Save_Dlg.Dispose()
             End If
+            Save_Dlg.Dispose()
             If Trim(FilNam) = "" Then MsgBox("InValid File") : Exit Sub
             Msf.SaveExcel(FilNam, "COMPLEMENTORYREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim xlApp = CreateObject("Excel.Application")

@@ -575,8 +575,8 @@ Public Class FrmCustomerSummary
             SFD.Filter = "(*.xls)|*.xls"
             If SFD.ShowDialog() = DialogResult.OK Then
                 BrowsedPath = SFD.FileName
-                SFD.Dispose()
             End If
+            SFD.Dispose()
             If Trim(BrowsedPath) = "" Then MsgBox("InValid File") : Exit Sub
 
             Msf.SaveExcel(BrowsedPath, "CUSTOMERSUMMARY", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)

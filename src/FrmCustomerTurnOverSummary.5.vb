@@ -21,8 +21,8 @@ Partial Public Class FrmCustomerTurnOverSummary
                 obj.Filter = "(*.xls)|*.xls"
                 If obj.ShowDialog() = DialogResult.OK Then
                     Filetoopen = obj.FileName
-                    obj.Dispose()
                 End If
+                obj.Dispose()
                 ' A cancelled dialog leaves the name empty, and nothing is exported.
                 If Trim(Filetoopen) = "" Then MsgBox("InValid File") : Exit Sub
                 Msf.SaveExcel(Filetoopen, "CUSTOMERTURNOVERSUMMARY", FileFlags.IncludeFixedCells)

@@ -28,7 +28,8 @@ Partial Public Class FrmDeaPurchase
             Dim SFD As New SaveFileDialog
             Dim FilePath As String = ""
             SFD.Filter = "(*.xls)|*.xls"
-            If SFD.ShowDialog = Windows.Forms.DialogResult.OK Then FilePath = SFD.FileName : SFD.Dispose()
+            If SFD.ShowDialog = Windows.Forms.DialogResult.OK Then FilePath = SFD.FileName
+            SFD.Dispose()
             ' A cancelled dialog leaves FilePath empty and stops here.
             If Trim(FilePath) = "" Then MsgBox("InValid File") : Exit Sub
             ' IncludeFixedCells writes the header rows into the sheet too.

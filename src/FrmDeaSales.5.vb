@@ -29,8 +29,9 @@ Partial Public Class FrmDeaSales
             FileN = ""
             FilUD.Filter = "(*.xls)|*.xls"
             If FilUD.ShowDialog() = DialogResult.OK Then
-                FileN = FilUD.FileName : FilUD.Dispose()
+                FileN = FilUD.FileName
             End If
+            FilUD.Dispose()
             ' Cancelling the dialog leaves FileN empty, which this check rejects.
             If Trim(FileN) = "" Then MsgBox("InValid File") : Exit Sub
             ' The grid, fixed header cells included, is saved before Excel is started, so the file

@@ -30,8 +30,8 @@ Partial Public Class FrmDeleteTransactions
             ssd.Filter = "(*.xls)|*.xls"
             If ssd.ShowDialog() = DialogResult.OK Then
                 FilNam = ssd.FileName
-                ssd.Dispose()
             End If
+            ssd.Dispose()
             ' Cancelling the dialog leaves the name empty, which ends up here.
             If Trim(FilNam) = "" Then
                 MsgBox("InValid File")

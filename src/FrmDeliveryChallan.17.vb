@@ -97,7 +97,8 @@ Partial Public Class FrmDeliveryChallan
             Dim APP1 As Object
             FD.Filter = "(*.xls)|*.xls"
             ' If the dialog is cancelled, P stays empty and the next check stops the export.
-            If FD.ShowDialog = Windows.Forms.DialogResult.OK Then P = FD.FileName : FD.Dispose()
+            If FD.ShowDialog = Windows.Forms.DialogResult.OK Then P = FD.FileName
+            FD.Dispose()
             If Trim(P) = "" Then MsgBox("InValid File") : Exit Sub
             ' IncludeFixedCells keeps the header row in the saved sheet.
             Msf.SaveExcel(P, "DailyTransaction", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)

@@ -29,8 +29,8 @@ Partial Public Class FrmDiscountMaster
             sfd.Filter = "(*.xls)|*.xls"
             If sfd.ShowDialog = Windows.Forms.DialogResult.OK Then
                 sName = sfd.FileName
-                sfd.Dispose()
             End If
+            sfd.Dispose()
             ' A cancelled dialog leaves sName empty, so nothing is saved.
             If Trim(sName) = "" Then MsgBox("InValid File") : Exit Sub
             ' The file is written before Excel is looked for, so it stays on disk even when Excel

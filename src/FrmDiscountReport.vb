@@ -581,8 +581,8 @@ Public Class FrmDiscountReport
             PrintDialog1.Filter = "(*.xls)|*.xls"
             If PrintDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Filename = PrintDialog1.FileName
-                PrintDialog1.Dispose()
             End If
+            PrintDialog1.Dispose()
             If Trim(Filename) = "" Then MsgBox("InValid File") : Exit Sub
             MsfReport.SaveExcel(Filename, "DiscountReport", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim xlApp As Object

@@ -272,8 +272,8 @@ Partial Public Class FrmEstimate
                 If fName.ShowDialog = DialogResult.OK Then
                     strPath = fName.FileName
                     ' Cancel leaves strPath empty, which the next line reports.
-                    fName.Dispose()
                 End If
+                fName.Dispose()
                 If Trim(strPath) = "" Then MsgBox("InValid File") : Exit Sub
                 ' Fixed cells are written too, so the sheet keeps the column headers.
                 MsfPU.SaveExcel(strPath, "ESTIMATEPURCHASE", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)

@@ -702,8 +702,8 @@ Public Class FrmEstimateReport
                 SavOp.Filter = "(*.xls)|*.xls"
                 If SavOp.ShowDialog = Windows.Forms.DialogResult.OK Then
                     ChkFilePath = SavOp.FileName
-                    SavOp.Dispose()
                 End If
+                SavOp.Dispose()
                 ' A cancelled dialog leaves the path empty and ends here before anything is
                 ' written.
                 If Trim(ChkFilePath) = "" Then

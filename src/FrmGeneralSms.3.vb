@@ -299,8 +299,8 @@ N1:             Next
                 SaveDLG.Filter = "(*.xls)|*.xls"
                 If SaveDLG.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                     BudFile = SaveDLG.FileName
-                    SaveDLG.Dispose()
                 End If
+                SaveDLG.Dispose()
                 ' A cancelled dialog leaves BudFile empty, so the export stops here.
                 If Trim(BudFile) = "" Then MsgBox("InValid File", MsgBoxStyle.Critical, "J.Smith") : Exit Sub
                 ' IncludeFixedCells writes the header row too. The file is saved before Excel is

@@ -98,6 +98,8 @@ Public Class FrmGiftCouponReport
             End If
             mybrush1 = New Drawing2D.LinearGradientBrush(.DisplayRectangle, newupperColor, newlowerColor, Drawing2D.LinearGradientMode.Vertical)
             tempsurface1.FillRectangle(mybrush1, .DisplayRectangle)
+            mybrush1.Dispose()
+            tempsurface1.Dispose()
             .BackgroundImage = tempimage1
             .Image = Nothing
         End With
@@ -361,6 +363,7 @@ Public Class FrmGiftCouponReport
                 End If
                 r = r + 1
             Loop
+            RSet.Close()
             .AutoSizeCols()
         End With
     End Sub
@@ -417,8 +420,8 @@ Public Class FrmGiftCouponReport
             SaveFileDlg.Filter = "(*.xls)|*.xls"
             If SaveFileDlg.ShowDialog() = DialogResult.OK Then
                 SavePath = SaveFileDlg.FileName
-                SaveFileDlg.Dispose()
             End If
+            SaveFileDlg.Dispose()
             ' A cancelled dialog leaves SavePath empty, and nothing is written.
             If Trim(SavePath) = "" Then
                 MsgBox("InValid File")
@@ -531,6 +534,7 @@ Public Class FrmGiftCouponReport
             ' CboProName is set in the same "name`code" form, so the product filter in CmdView
             ' matches the chosen sub-product.
             CboProName.Text = Trim(RsPro("ProName") & "") & "`" & Val(RsPro("ProCode") & "")
+            RsPro.Close()
         Else
             RsPro.Close()
             MsgBox("Invalid SubProName")

@@ -148,10 +148,9 @@ Ok2:
             SaveToExcel.Filter = "(*.xls)|*.xls"
             If SaveToExcel.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 Str_Store = SaveToExcel.FileName
-                ' The dialog is disposed only on OK. On cancel Str_Store stays empty and is
-                ' rejected below.
-                SaveToExcel.Dispose()
+                ' On cancel Str_Store stays empty and is rejected below.
             End If
+            SaveToExcel.Dispose()
             If Trim(Str_Store) = "" Then
                 MsgBox("InValid File")
                 Exit Sub

@@ -34,8 +34,8 @@ Partial Public Class FrmGiftIssued
             Sf.Filter = "(*.xls)|*.xls"
             If Sf.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Savefile = Sf.FileName
-                Sf.Dispose()
             End If
+            Sf.Dispose()
             ' A cancelled dialog leaves Savefile empty.
             If Trim(Savefile) = "" Then
                 MsgBox("InValid File")

@@ -949,8 +949,8 @@ Herr:
                 FIL1.Filter = "(*.xls)|*.xls"
                 If FIL1.ShowDialog = Windows.Forms.DialogResult.OK Then
                     FName = FIL1.FileName
-                    FIL1.Dispose()
                 End If
+                FIL1.Dispose()
                 ' Cancelling the dialog leaves the name empty, and the export is abandoned.
                 If Trim(FName) = "" Then
                     MsgBox("InValid File")

@@ -30,8 +30,8 @@ Partial Public Class FrmIncentiveMasterS
             DIS.Filter = "(*.xls)|*.xls"
             If DIS.ShowDialog = Windows.Forms.DialogResult.OK Then
                 FILENAME = DIS.FileName
-                DIS.Dispose()
             End If
+            DIS.Dispose()
             ' A cancelled dialog leaves the name empty, so nothing is saved.
             If Trim(FILENAME) = "" Then MsgBox("InValid File") : Exit Sub
             ' Fixed cells are written too, so the column headings appear in the workbook.

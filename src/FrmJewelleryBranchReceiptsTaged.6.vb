@@ -132,8 +132,8 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
             sf.Filter = "(*.xls)|*.xls"
             If sf.ShowDialog() = DialogResult.OK Then
                 strt = sf.FileName
-                sf.Dispose()
             End If
+            sf.Dispose()
             If Trim(strt) = "" Then
                 MsgBox("InValid File")
                 Exit Sub

@@ -370,8 +370,8 @@ Public Class FrmLotCompare
             opensave.Filter = "(*.xls)|*.xls"
             If opensave.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 strFileName = opensave.FileName
-                opensave.Dispose()
             End If
+            opensave.Dispose()
             ' Cancelling the save dialog leaves the name empty, and the export stops here.
             If Trim(strFileName) = "" Then
                 MsgBox("InValid File")

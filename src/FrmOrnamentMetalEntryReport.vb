@@ -879,8 +879,8 @@ Public Class FrmOrnamentMetalEntryReport
             NewFile.Filter = "(*.xls)|*.xls"
             If NewFile.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Sk = NewFile.FileName
-                NewFile.Dispose()
             End If
+            NewFile.Dispose()
             ' Sk stays empty when the dialog is cancelled, so the method ends here before anything
             ' is written.
             If Trim(Sk) = "" Then

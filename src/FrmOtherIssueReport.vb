@@ -487,8 +487,8 @@ Public Class FrmOtherIssueReport
             save.Filter = "(*.xls)|*.xls"
             If save.ShowDialog = Windows.Forms.DialogResult.OK Then
                 fName = save.FileName
-                save.Dispose()
             End If
+            save.Dispose()
 
             ' A cancelled dialog leaves fName empty and ends here.
             If Trim(fName) = "" Then

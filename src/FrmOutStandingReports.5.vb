@@ -95,8 +95,8 @@ Partial Public Class FrmOutStandingReports
             saveExcel.Filter = "(*.xls)|*.xls"
             If saveExcel.ShowDialog() = DialogResult.OK Then
                 Exlname = saveExcel.FileName
-                saveExcel.Dispose()
             End If
+            saveExcel.Dispose()
             ' A cancelled dialog leaves the name blank, so the method stops before anything is
             ' saved.
             If (Trim(Exlname) = "") Then MsgBox("InValid File") : Exit Sub

@@ -146,8 +146,8 @@ Partial Public Class FrmOutStandingReports
             sfd.Filter = "(*.xls)|*.xls"
             If sfd.ShowDialog = Windows.Forms.DialogResult.OK Then
                 FilNam = sfd.FileName
-                sfd.Dispose()
             End If
+            sfd.Dispose()
             ' Cancelling the dialog leaves the name empty, which ends here.
             If Trim(FilNam) = "" Then MsgBox("InValid File") : Exit Sub
 
@@ -200,8 +200,8 @@ Partial Public Class FrmOutStandingReports
             sfd.Filter = "(*.xls)|*.xls"
             If sfd.ShowDialog = Windows.Forms.DialogResult.OK Then
                 FilNam = sfd.FileName
-                sfd.Dispose()
             End If
+            sfd.Dispose()
             If Trim(FilNam) = "" Then MsgBox("InValid File") : Exit Sub
 
             MsfTrans.SaveExcel(FilNam, "OUTSTANDINGREPORT", FileFlags.IncludeFixedCells)

@@ -35,8 +35,8 @@ Partial Public Class FrmOutStandingsTransfer
             SaveFile.Filter = "(*.xls)|*.xls"
             If SaveFile.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 xlsfile = SaveFile.FileName
-                SaveFile.Dispose()
             End If
+            SaveFile.Dispose()
             If Trim(xlsfile) = "" Then
                 MsgBox("InValid File")
                 Exit Sub

@@ -733,8 +733,8 @@ Public Class FrmPartlySalesReport
             fd.Filter = "(*.xls)|*.xls"
             If fd.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 FileName = fd.FileName
-                fd.Dispose()
             End If
+            fd.Dispose()
             ' A cancelled dialog leaves FileName empty, which ends the export here.
             If Trim(FileName) = "" Then MsgBox("InValid File") : Exit Sub
             ' The file is saved with header cells first, then opened in Excel through late

@@ -290,8 +290,8 @@ Public Class FrmProduct
         SaveFileDialog1.Filter = "(*.xls)|*.xls"
         If SaveFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             FlName = SaveFileDialog1.FileName
-            SaveFileDialog1.Dispose()
         End If
+        SaveFileDialog1.Dispose()
         If Trim(FlName) = "" Then
             MsgBox("InValid File")
             Exit Sub

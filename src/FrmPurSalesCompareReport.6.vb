@@ -92,7 +92,8 @@ Partial Public Class FrmPurSalesCompareReport
             Dim SfdGpFile As New SaveFileDialog
             Dim SfdGp As String = ""
             SfdGpFile.Filter = "(*.xls)|*.xls"
-            If SfdGpFile.ShowDialog() = DialogResult.OK Then SfdGp = SfdGpFile.FileName : SfdGpFile.Dispose()
+            If SfdGpFile.ShowDialog() = DialogResult.OK Then SfdGp = SfdGpFile.FileName
+            SfdGpFile.Dispose()
             ' A cancelled dialog leaves the name empty and ends the export here.
             If Trim(SfdGp) = "" Then MsgBox("InValid File") : Exit Sub
             ' The file is written before Excel is checked, so it is kept even when Excel cannot be

@@ -109,8 +109,8 @@ Partial Public Class FrmPurSalesCompareReport
             f.Filter = "(*.xls)|*.xls"
             If f.ShowDialog = Windows.Forms.DialogResult.OK Then
                 sFileName = f.FileName
-                f.Dispose()
             End If
+            f.Dispose()
             ' A cancelled dialog leaves the name empty, so cancelling also shows this message.
             If Trim(sFileName) = "" Then
                 MsgBox("InValid File") : Exit Sub

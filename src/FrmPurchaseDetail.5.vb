@@ -78,8 +78,8 @@ Partial Public Class FrmPurchaseDetail
             SaveFD.Filter = "(*.xls)|*.xls"
             If SaveFD.ShowDialog = Windows.Forms.DialogResult.OK Then
                 strFile = SaveFD.FileName
-                SaveFD.Dispose()
             End If
+            SaveFD.Dispose()
             ' A cancelled dialog leaves strFile empty, so it is caught here.
             If Trim(strFile) = "" Then
                 MsgBox("InValid File")

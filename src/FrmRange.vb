@@ -255,8 +255,8 @@ Public Class FrmRange
         sfd.Filter = "(*.xls)|*.xls"
         If sfd.ShowDialog = Windows.Forms.DialogResult.OK Then
             Strpath = sfd.FileName
-            sfd.Dispose()
         End If
+        sfd.Dispose()
         If Trim(Strpath) = "" Then
             MsgBox("InValid File")
             Exit Sub

@@ -183,8 +183,8 @@ Public Class FrmRateHistory
             saveFileDialog1.Filter = "(*.xls)|*.xls"
             If saveFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 filename = saveFileDialog1.FileName
-                saveFileDialog1.Dispose()
             End If
+            saveFileDialog1.Dispose()
             ' A cancelled dialog leaves filename empty, so nothing is saved.
             If Trim(filename) = "" Then MsgBox("InValid File") : Exit Sub
             Msf.SaveExcel(filename, "RATEHISTORY", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)

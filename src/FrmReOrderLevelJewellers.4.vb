@@ -27,8 +27,8 @@ Partial Public Class FrmReOrderLevelJewellers
             sfd.Filter = "(*.xls)|*.xls"
             If sfd.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 str = sfd.FileName
-                sfd.Dispose()
             End If
+            sfd.Dispose()
             ' A cancelled dialog leaves str empty, so nothing is saved or opened.
             If Trim(str) = "" Then MsgBox("InValid File") : Exit Sub
             ' The file is written before Excel is started, so the opened workbook shows this grid

@@ -296,8 +296,8 @@ Partial Public Class FrmReOrderLevelJewellers
             SetExeCel.Filter = "(*.xls)|*.xls"
             If SetExeCel.ShowDialog() = DialogResult.OK Then
                 FileName = SetExeCel.FileName
-                SetExeCel.Dispose()
             End If
+            SetExeCel.Dispose()
 
 
             ' FileName stays empty when the save dialog is cancelled, and this check stops the

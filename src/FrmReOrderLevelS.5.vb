@@ -300,8 +300,8 @@ Partial Public Class FrmReOrderLevelS
             If sfd.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
 
                 sSpredName = sfd.FileName
-                sfd.Dispose()
             End If
+            sfd.Dispose()
 
             ' The name stays empty when the dialog is cancelled, so nothing is saved.
             If Trim(sSpredName) = "" Then MsgBox("InValid File") : Exit Sub

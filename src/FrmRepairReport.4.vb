@@ -194,8 +194,8 @@ Partial Public Class FrmRepairReport
             opfd.Filter = "(*.xls)|*.xls"
             If opfd.ShowDialog = Windows.Forms.DialogResult.OK Then
                 FilNam = opfd.FileName
-                opfd.Dispose()
             End If
+            opfd.Dispose()
 
             ' Cancelling the dialog leaves FilNam empty, which ends here before anything is saved.
             If Trim(FilNam) = "" Then

@@ -117,8 +117,8 @@ Public Class FrmRepairSmithReceiptReport
             ofd.Filter = "(*.xls)|*.xls"
             If ofd.ShowDialog() = DialogResult.OK Then
                 SelectedFile = ofd.FileName
-                ofd.Dispose()
             End If
+            ofd.Dispose()
             ' A cancelled save dialog leaves SelectedFile empty, so the export stops here.
             If Trim(SelectedFile) = "" Then MsgBox("InValid File") : Exit Sub
             ' IncludeFixedCells keeps the column header row in the sheet.

@@ -43,8 +43,8 @@ Partial Public Class FrmSalesGP
             FilD.Filter = "(*.xls)|*.xls"
             If FilD.ShowDialog = Windows.Forms.DialogResult.OK Then
                 FInam = FilD.FileName
-                FilD.Dispose()
             End If
+            FilD.Dispose()
             ' A cancelled dialog leaves FInam empty, so the export stops here.
             If Trim(FInam) = "" Then MsgBox("InValid File") : Exit Sub
             Dim ReportPrintHead As String = ""

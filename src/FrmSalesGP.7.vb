@@ -51,8 +51,8 @@ Partial Public Class FrmSalesGP
             FlNm.Filter = "(*.xls)|*.xls"
             If FlNm.ShowDialog = Windows.Forms.DialogResult.OK Then
                 StrFileNm = FlNm.FileName
-                FlNm.Dispose()
             End If
+            FlNm.Dispose()
             ' A cancelled dialog or a blank name leaves StrFileNm empty and stops here, before
             ' anything is written.
             If Trim(StrFileNm) = "" Then MsgBox("InValid File") : Exit Sub

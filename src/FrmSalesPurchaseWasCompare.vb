@@ -143,8 +143,8 @@ Public Class FrmSalesPurchaseWasCompare
             Dlg.Filter = "(*.xls)|*.xls"
             If Dlg.ShowDialog() = DialogResult.OK Then
                 Str = Dlg.FileName
-                Dlg.Dispose()
             End If
+            Dlg.Dispose()
             ' A cancelled dialog leaves Str empty and ends here without saving.
             If Trim(Str) = "" Then
                 Call MsgBox("InValid File")

@@ -227,8 +227,8 @@ Partial Public Class FrmSalesReport
 
             If fd.ShowDialog = DialogResult.OK Then
                 FileStr = fd.FileName
-                fd.Dispose()
             End If
+            fd.Dispose()
             ' Cancelling the dialog leaves FileStr empty, so the export stops here.
             If Trim(FileStr) = "" Then
                 MsgBox("InValid File")

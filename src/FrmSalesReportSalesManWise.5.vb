@@ -196,8 +196,8 @@ Partial Public Class FrmSalesReportSalesManWise
             SaveFile.Filter = "(*.xls)|*.xls"
             If SaveFile.ShowDialog = Windows.Forms.DialogResult.OK Then
                 FileName = SaveFile.FileName
-                SaveFile.Dispose()
             End If
+            SaveFile.Dispose()
             ' A cancelled dialog leaves FileName empty, so nothing is saved.
             If Trim(FileName) = "" Then
                 MsgBox("InValid File", MsgBoxStyle.OkOnly)

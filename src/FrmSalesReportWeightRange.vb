@@ -551,8 +551,8 @@ MayLoop:
                 SnewFile.Filter = "(*.xls)|*.xls"
                 If SnewFile.ShowDialog() = DialogResult.OK Then
                     TempDocNoPass = SnewFile.FileName
-                    SnewFile.Dispose()
                 End If
+                SnewFile.Dispose()
                 If Trim(TempDocNoPass) = "" Then MsgBox("InValid File") : Exit Sub
                 MsfReport.SaveExcel(TempDocNoPass, "CUSTOMERCOMPAREREPORT", FileFlags.IncludeFixedCells)
                 ObjExcel = CreateObject("Excel.Application")

@@ -43,8 +43,8 @@ Partial Public Class FrmSalesReportWithStockT
             XlsDest.Filter = "(*.xls)|*.xls"
             If XlsDest.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 XlsInput = XlsDest.FileName
-                XlsDest.Dispose()
             End If
+            XlsDest.Dispose()
             ' A cancelled dialog leaves the name empty and stops here.
             If Trim(XlsInput) = "" Then
                 MsgBox("InValid File")

@@ -282,8 +282,8 @@ Public Class FrmSalesReturnDetail
             ofdOpen.Filter = "(*.xls)|*.xls"
             If ofdOpen.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Opnpath = ofdOpen.FileName
-                ofdOpen.Dispose()
             End If
+            ofdOpen.Dispose()
             ' Cancelling the dialog leaves the path empty, so the export stops here.
             If Trim(Opnpath) = "" Then MsgBox("InValid File") : Exit Sub
             MsfReport.SaveExcel(Opnpath, "SALESRETURN", FileFlags.IncludeFixedCells)

@@ -89,7 +89,8 @@ Partial Public Class FrmSalesSectionWise
             End If
         ElseIf e.KeyCode = Keys.F4 Then
             Dim ObjDlg As New SaveFileDialog, FilNam As String = "", XlObj As Object
-            ObjDlg.Filter = "(*.xls)|*.xls" : If ObjDlg.ShowDialog = Windows.Forms.DialogResult.OK Then FilNam = ObjDlg.FileName : ObjDlg.Dispose()
+            ObjDlg.Filter = "(*.xls)|*.xls" : If ObjDlg.ShowDialog = Windows.Forms.DialogResult.OK Then FilNam = ObjDlg.FileName
+            ObjDlg.Dispose()
             ' FilNam stays empty when the dialog is cancelled.
             If Trim(FilNam) = "" Then MsgBox("InValid File") : Exit Sub
             ' IncludeFixedCells also exports the header rows.

@@ -73,9 +73,9 @@ Partial Public Class FrmSalesSectionWiseSummary
             D.Filter = "(*.xls)|*.xls"
             If D.ShowDialog = Windows.Forms.DialogResult.OK Then
                 FileName = D.FileName
-                D.Dispose()
             Else
             End If
+            D.Dispose()
             ' A cancelled dialog leaves the name empty, so nothing is saved.
             If Trim(FileName) = "" Then
                 MsgBox("InValid File")

@@ -93,10 +93,9 @@ Partial Public Class FrmSalesTimeBySummary
 
                 ImportFileName = SaveFileDialog1.FileName
 
-                'Destroy or Dispose the instance of SaveFileDialog class.  
-                SaveFileDialog1.Dispose()
-
             End If
+            'Destroy or Dispose the instance of SaveFileDialog class.  
+            SaveFileDialog1.Dispose()
 
             'Here we check file name is selected or not. If it is NOT selected then return back from here.  
             If Trim(ImportFileName) = "" Then

@@ -73,8 +73,8 @@ Partial Public Class FrmSavingsClosed
             sfd.Filter = "(*.xls)|*.xls"
             If sfd.ShowDialog = Windows.Forms.DialogResult.OK Then
                 fname = sfd.FileName
-                sfd.Dispose()
             End If
+            sfd.Dispose()
             ' A cancelled dialog leaves fname empty, so nothing is saved.
             If Trim(fname) = "" Then
                 MsgBox("InValid File")

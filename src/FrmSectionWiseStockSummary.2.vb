@@ -130,8 +130,8 @@ Partial Public Class FrmSectionWiseStockSummary
             FilPath.Filter = "(*.xls)|*.xls"
             If FilPath.ShowDialog = Windows.Forms.DialogResult.OK Then
                 fil = FilPath.FileName
-                FilPath.Dispose()
             End If
+            FilPath.Dispose()
             ' A cancelled dialog leaves fil empty, which ends here before anything is saved.
             If Trim(fil) = "" Then MsgBox("InValid File") : Exit Sub
             ' IncludeFixedCells keeps the heading row in the saved sheet.

@@ -145,8 +145,8 @@ Partial Public Class FrmSmithBalance
             ' message.
             If dlg.ShowDialog = DialogResult.OK Then
                 FileStr = dlg.FileName
-                dlg.Dispose()
             End If
+            dlg.Dispose()
             If Trim(FileStr) = "" Then
                 MsgBox("InValid File")
                 Exit Sub

@@ -44,8 +44,8 @@ Partial Public Class FrmSmithDetails
             FileDLG.Filter = "(*.xls)|*.xls"
             If FileDLG.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 strfile = FileDLG.FileName
-                FileDLG.Dispose()
             End If
+            FileDLG.Dispose()
             ' strfile stays empty when the dialog is cancelled.
             If Trim(strfile) = "" Then
                 MsgBox("InValid File")

@@ -418,8 +418,8 @@ Public Class FrmSmithWastage
         ' File" message.
         If ofd1.ShowDialog = Windows.Forms.DialogResult.OK Then
             FilePath = ofd1.FileName
-            ofd1.Dispose()
         End If
+        ofd1.Dispose()
         If Trim(FilePath) = "" Then
             MsgBox("InValid File")
             Exit Sub

@@ -577,8 +577,8 @@ Public Class FrmStaffDetail
             Str.Filter = "(*.xls)|*.xls"
             If Str.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 StrStart = Str.FileName
-                Str.Dispose()
             End If
+            Str.Dispose()
             ' Cancelling the dialog leaves the name empty and stops here.
             If Trim(StrStart) = "" Then
                 MsgBox("InValid File")

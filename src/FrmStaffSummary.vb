@@ -414,8 +414,8 @@ Public Class FrmStaffSummary
             ObjSave.Filter = "(*.xls)|*.xls"
             If ObjSave.ShowDialog = Windows.Forms.DialogResult.OK Then
                 FilNam = ObjSave.FileName
-                ObjSave.Dispose()
             End If
+            ObjSave.Dispose()
             ' A cancelled save dialog leaves the name empty and stops here without exporting.
             If Trim(FilNam) = "" Then
                 MsgBox("InValid File")

@@ -376,8 +376,8 @@ Public Class FrmStaffTransaction
             If saveFileDialog1.ShowDialog() = DialogResult.OK Then
 
                 fileName = saveFileDialog1.FileName
-                saveFileDialog1.Dispose()
             End If
+            saveFileDialog1.Dispose()
             ' A cancelled dialog leaves fileName empty, so nothing is saved.
             If Trim(fileName) = "" Then MsgBox("InValid File") : Exit Sub
 

@@ -420,7 +420,8 @@ Public Class FrmStaffTurnOverDetails
             Dim myOpenFileDialog As New SaveFileDialog()
             Dim strFileName As String = ""
             myOpenFileDialog.Filter = "(*.xls)|*.xls"
-            If myOpenFileDialog.ShowDialog() = DialogResult.OK Then strFileName = myOpenFileDialog.FileName : myOpenFileDialog.Dispose()
+            If myOpenFileDialog.ShowDialog() = DialogResult.OK Then strFileName = myOpenFileDialog.FileName
+            myOpenFileDialog.Dispose()
             If Trim(strFileName) = "" Then MsgBox("InValid File") : Exit Sub
             Dim Tit As String = ""
             If ChkRefID.Checked Then Tit = "REFSTAFF" Else Tit = "STAFF"

@@ -49,8 +49,8 @@ Partial Public Class FrmStaffTurnOverSummary
             sffName.Filter = "(*.xls)|*.xls"
             If sffName.ShowDialog = Windows.Forms.DialogResult.OK Then
                 FileName = sffName.FileName
-                sffName.Dispose()
             End If
+            sffName.Dispose()
             ' Cancelling the dialog leaves FileName empty, so the export stops here.
             If Trim(FileName) = "" Then
                 MsgBox("InValid File") : Exit Sub

@@ -74,8 +74,8 @@ Partial Public Class FrmStockCategoryReport
                 objSaveFileDialog.Filter = "(*.xls)|*.xls"
                 If objSaveFileDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     xlsFileName = objSaveFileDialog.FileName
-                    objSaveFileDialog.Dispose()
                 End If
+                objSaveFileDialog.Dispose()
                 ' Cancelling the dialog leaves the name empty, so nothing is saved.
                 If Trim(xlsFileName) = "" Then
                     MsgBox("InValid File")

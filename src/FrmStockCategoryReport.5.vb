@@ -17,8 +17,8 @@ Partial Public Class FrmStockCategoryReport
             SaveFileName.Filter = "(*.xls)|*.xls"
             If SaveFileName.ShowDialog = Windows.Forms.DialogResult.OK Then
                 MFlagX = SaveFileName.FileName
-                SaveFileName.Dispose()
             End If
+            SaveFileName.Dispose()
             ' A blank path means the dialog was cancelled, so nothing is exported.
             If Trim(MFlagX) = "" Then MsgBox("InValid File") : Exit Sub
             ' IncludeFixedCells also writes the grid's fixed header rows and columns.

@@ -128,8 +128,8 @@ Partial Public Class FrmStockInWardReport
             chooserDlg.Filter = "(*.xls)|*.xls"
             If chooserDlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 myWorkSheet = chooserDlg.FileName
-                chooserDlg.Dispose()
             End If
+            chooserDlg.Dispose()
             If Trim(myWorkSheet) = "" Then
                 MsgBox("InValid File")
                 Exit Sub

@@ -281,8 +281,8 @@ Partial Public Class FrmStockStatement
             dlgSave.Filter = "(*.xls)|*.xls"
             If dlgSave.ShowDialog() = DialogResult.OK Then
                 fileName = dlgSave.FileName
-                dlgSave.Dispose()
             End If
+            dlgSave.Dispose()
             ' Cancelling the dialog leaves fileName empty and ends the export here.
             If Trim(fileName) = "" Then
                 MsgBox("InValid File")

@@ -102,8 +102,8 @@ Partial Public Class FrmStockSummary
             Save_Dlg.Filter = "(*.xls)|*.xls"
             If Save_Dlg.ShowDialog = DialogResult.OK Then
                 FilNam = Save_Dlg.FileName
-                Save_Dlg.Dispose()
             End If
+            Save_Dlg.Dispose()
             If Trim(FilNam) = "" Then MsgBox("InValid File") : Exit Sub
             Msf.SaveExcel(FilNam, "STOCKSTATEMENT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim xlApp = CreateObject("Excel.Application")

@@ -352,8 +352,8 @@ Public Class FrmStoneMaster
         ' A cancelled dialog leaves Fpath empty, which is reported below as an invalid file.
         If f.ShowDialog = DialogResult.OK Then
             Fpath = f.FileName
-            f.Dispose()
         End If
+        f.Dispose()
         If Trim(Fpath) = "" Then
             MsgBox("InValid File", MsgBoxStyle.OkOnly)
             Exit Sub

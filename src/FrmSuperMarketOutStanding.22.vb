@@ -30,8 +30,9 @@ Partial Public Class FrmSuperMarketOutStanding
             End With
             SaveDio.Filter = "(*.xls)|*.xls"
             If SaveDio.ShowDialog = Windows.Forms.DialogResult.OK Then
-                Filepath = SaveDio.FileName : SaveDio.Dispose()
+                Filepath = SaveDio.FileName
             End If
+            SaveDio.Dispose()
             If Trim(Filepath) = "" Then MsgBox("InValid File") : Exit Sub
             MsfView.SaveExcel(Filepath, "OUTSTANDINGRECEIPTS", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells) : Dim SheetPath As Object
             SheetPath = CreateObject("Excel.Application") : If SheetPath Is Nothing Then

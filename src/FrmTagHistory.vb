@@ -740,8 +740,8 @@ Public Class FrmTagHistory
 
             If sfd.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 FileName = sfd.FileName
-                sfd.Dispose()
             End If
+            sfd.Dispose()
 
             ' A cancelled dialog leaves FileName empty, which ends the export here.
             If Trim(FileName) = "" Then

@@ -239,8 +239,8 @@ Public Class FrmTagType
         SaveFile.Filter = "(*.xls)|*.xls"
         If SaveFile.ShowDialog = DialogResult.OK Then
             ExFile = SaveFile.FileName
-            SaveFile.Dispose()
         End If
+        SaveFile.Dispose()
         ' Cancelling the dialog leaves the name empty, which ends here.
         If Trim(ExFile) = "" Then Call MsgBox("InValid File") : Exit Sub
         With Msf

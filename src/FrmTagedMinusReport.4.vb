@@ -175,8 +175,8 @@ Partial Public Class FrmTagedMinusReport
             objSaveFile.Filter = "(*.xls)|*.xls"
             If objSaveFile.ShowDialog() = DialogResult.OK Then
                 sFileName = objSaveFile.FileName
-                objSaveFile.Dispose()
             End If
+            objSaveFile.Dispose()
 
             ' A cancelled save dialog leaves sFileName empty, which ends the export here.
             If Trim(sFileName) = "" Then

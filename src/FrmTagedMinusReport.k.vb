@@ -27,8 +27,8 @@ Partial Public Class FrmTagedMinusReport
             SaveDlg.Filter = "(*.xls)|*.xls"
             If SaveDlg.ShowDialog() = DialogResult.OK Then
                 FileName = SaveDlg.FileName
-                SaveDlg.Dispose()
             End If
+            SaveDlg.Dispose()
             If Trim(FileName) = "" Then MsgBox("InValid File") : Exit Sub
             Msf.SaveExcel(FileName, "STOCKMINUSREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim objApp As Object = CreateObject("Excel.Application")

@@ -187,8 +187,8 @@ Partial Public Class FrmTagedPlusReport
 
             If save.ShowDialog = Windows.Forms.DialogResult.OK Then
                 FileName = save.FileName
-                save.Dispose()
             End If
+            save.Dispose()
             If Trim(FileName) = "" Then
                 MsgBox("InValid File")
                 Exit Sub

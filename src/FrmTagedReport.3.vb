@@ -119,8 +119,8 @@ Partial Public Class FrmTagedReport
             ' On Cancel the file name stays empty and the export stops with "InValid File".
             If SaveDlg.ShowDialog() = DialogResult.OK Then
                 strXcelfilename = SaveDlg.FileName
-                SaveDlg.Dispose()
             End If
+            SaveDlg.Dispose()
             If Trim(strXcelfilename) = "" Then
                 MsgBox("InValid File")
                 Exit Sub

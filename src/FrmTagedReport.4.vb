@@ -106,8 +106,8 @@ Partial Public Class FrmTagedReport
             SaveFile.Filter = "(*.xls)|*.xls"
             If SaveFile.ShowDialog = DialogResult.OK Then
                 SaveFileStr = SaveFile.FileName
-                SaveFile.Dispose()
             End If
+            SaveFile.Dispose()
             ' Cancelling the dialog leaves the name empty, so the export stops here.
             If Trim(SaveFileStr) = "" Then
                 MsgBox("InValid File")

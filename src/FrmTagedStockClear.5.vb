@@ -178,8 +178,8 @@ PrintOver1:
             SaveFileDialog.Filter = "(*.xls)|*.xls"
             If SaveFileDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
                 FileRe = SaveFileDialog.FileName
-                SaveFileDialog.Dispose()
             End If
+            SaveFileDialog.Dispose()
             If Trim(FileRe) = "" Then
                 MsgBox("InValid File", MsgBoxStyle.OkOnly)
                 Exit Sub

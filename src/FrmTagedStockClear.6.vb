@@ -199,7 +199,8 @@ Partial Public Class FrmTagedStockClear
             Dim dlgSave As New SaveFileDialog
             Dim Str As String = ""
             dlgSave.Filter = "(*.xls)|*.xls"
-            If dlgSave.ShowDialog = Windows.Forms.DialogResult.OK Then Str = dlgSave.FileName : dlgSave.Dispose()
+            If dlgSave.ShowDialog = Windows.Forms.DialogResult.OK Then Str = dlgSave.FileName
+            dlgSave.Dispose()
             ' A cancelled dialog leaves Str empty, which ends the export here.
             If Trim(Str) = "" Then MsgBox("InValid File") : Exit Sub
             ' The file is written before Excel is started, so it remains on disk even when Excel

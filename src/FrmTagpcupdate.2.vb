@@ -224,8 +224,8 @@ Partial Public Class FrmTagPCUpdate
                 dlgSave.Filter = "(*.xls)|*.xls"
                 If dlgSave.ShowDialog = DialogResult.OK Then
                     mstrTempFile = dlgSave.FileName
-                    dlgSave.Dispose()
                 End If
+                dlgSave.Dispose()
                 ' A cancelled dialog leaves the name empty, so cancelling ends here with a
                 ' message.
                 If Trim(mstrTempFile) = "" Then

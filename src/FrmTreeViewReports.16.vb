@@ -33,8 +33,8 @@ Partial Public Class FrmTreeViewReports
             xlSave.Filter = "(*.xls)|*.xls"
             If xlSave.ShowDialog = Windows.Forms.DialogResult.OK Then
                 strExcelFileName = xlSave.FileName
-                xlSave.Dispose()
             End If
+            xlSave.Dispose()
             ' A cancelled dialog leaves the name empty, so nothing is saved.
             If Trim(strExcelFileName) = "" Then
                 MsgBox("InValid File")

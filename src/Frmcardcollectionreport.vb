@@ -506,8 +506,8 @@ Public Class FrmCardCollectionReport
             If SS.ShowDialog = Windows.Forms.DialogResult.OK Then
 
                 ChackFileName = SS.FileName
-                SS.Dispose()
             End If
+            SS.Dispose()
             ' Cancelling the dialog leaves the name empty, and the method ends here without
             ' saving.
             If Trim(ChackFileName) = "" Then

@@ -115,8 +115,8 @@ Partial Public Class TransactionRecFrm
             SF.Filter = "(*.xls)|*.xls"
             If SF.ShowDialog = Windows.Forms.DialogResult.OK Then
                 FilePath = SF.FileName
-                SF.Dispose()
             End If
+            SF.Dispose()
             ' A cancelled dialog leaves FilePath empty, so nothing is saved.
             If Trim(FilePath) = "" Then
                 MsgBox("InValid File")

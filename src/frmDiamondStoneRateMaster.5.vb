@@ -33,8 +33,8 @@ Partial Public Class frmDiamondStoneRateMaster
                 mySaveDialog.Filter = "(*.xls)|*.xls"
                 If mySaveDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
                     xlsPath = mySaveDialog.FileName
-                    mySaveDialog.Dispose()
                 End If
+                mySaveDialog.Dispose()
                 ' If the dialog is cancelled, xlsPath stays empty and no export is made.
                 If Trim(xlsPath) = "" Then MsgBox("InValid File") : Exit Sub
                 ' IncludeFixedCells writes the header row into the sheet as well.

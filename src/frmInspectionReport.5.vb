@@ -62,8 +62,8 @@ Partial Public Class FrmInspectionReport
                 SaveFile.Filter = "(*.xls)|*.xls"
                 If SaveFile.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                     FName = SaveFile.FileName
-                    SaveFile.Dispose()
                 End If
+                SaveFile.Dispose()
                 If Trim(FName) = "" Then
                     MsgBox("InValid File")
                     Exit Sub

@@ -228,8 +228,8 @@ Partial Public Class frmLot
                 ' handler.
                 If SaveDia.ShowDialog = Windows.Forms.DialogResult.OK Then
                     FileName = SaveDia.FileName
-                    SaveDia.Dispose()
                 End If
+                SaveDia.Dispose()
                 If Trim(FileName) = "" Then
                     MsgBox("InValid File")
                     Exit Sub

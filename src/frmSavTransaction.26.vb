@@ -22,8 +22,8 @@ Partial Public Class frmSavTransaction
             OBJSFD.Filter = "(*.xls)|*.xls"
             If OBJSFD.ShowDialog = Windows.Forms.DialogResult.OK Then
                 xlpath = OBJSFD.FileName
-                OBJSFD.Dispose()
             End If
+            OBJSFD.Dispose()
             ' Cancelling the save dialog leaves xlpath empty, so the method ends here before
             ' anything is saved.
             If Trim(xlpath) = "" Then

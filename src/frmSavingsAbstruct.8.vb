@@ -135,8 +135,8 @@ Partial Public Class frmSavingsAbstruct
             Save.Filter = "(*.xls)|*.xls"
             If Save.ShowDialog() = DialogResult.OK Then
                 FileToSave = Save.FileName
-                Save.Dispose()
             End If
+            Save.Dispose()
             If Trim(FileToSave) = "" Then
                 MsgBox("InValid File")
                 Exit Sub

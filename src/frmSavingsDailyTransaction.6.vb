@@ -49,8 +49,8 @@ Partial Public Class frmSavingsDailyTransaction
             Save.Filter = "(*.xls)|*.xls"
             If Save.ShowDialog() = DialogResult.OK Then
                 FileToSave = Save.FileName
-                Save.Dispose()
             End If
+            Save.Dispose()
             ' A cancelled dialog leaves FileToSave empty, so the export stops here.
             If Trim(FileToSave) = "" Then
                 MsgBox("InValid File")

@@ -189,8 +189,8 @@ Partial Public Class frmTaged
             sf.Filter = "(*.xls)|*.xls"
             If sf.ShowDialog = DialogResult.OK Then
                 FileNme = sf.FileName
-                sf.Dispose()
             End If
+            sf.Dispose()
             If Trim(FileNme) = "" Then
                 MsgBox("InValid File")
                 Exit Sub

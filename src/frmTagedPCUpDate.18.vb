@@ -188,8 +188,8 @@ Partial Public Class frmTagedPCUpDate
             Fs.Filter = "(*.xls)|*.xls"
             If Fs.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 Filename = Fs.FileName
-                Fs.Dispose()
             End If
+            Fs.Dispose()
             ' A cancelled dialog leaves Filename empty and ends here.
             If Trim(Filename) = "" Then
                 MsgBox("InValid File") : Exit Sub

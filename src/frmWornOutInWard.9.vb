@@ -144,8 +144,8 @@ Partial Public Class FrmWornOutInWard
 
             If sav.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 filename = sav.FileName
-                sav.Dispose()
             End If
+            sav.Dispose()
             ' Cancelling the dialog leaves filename empty and ends here.
             If Trim(filename) = "" Then
                 MsgBox("InValid File") : Exit Sub

@@ -688,8 +688,8 @@ Public Class FrmRepairWODelivered
             FS.Filter = "(*.xls)|*.xls"
             If FS.ShowDialog = Windows.Forms.DialogResult.OK Then
                 strFile = FS.FileName
-                FS.Dispose()
             End If
+            FS.Dispose()
             ' A cancelled dialog leaves strFile empty, so nothing is saved.
             If Trim(strFile) = "" Then MsgBox("InValid File") : Exit Sub
             If RadioAll.Checked = True Then

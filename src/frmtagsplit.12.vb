@@ -203,8 +203,8 @@ Partial Public Class frmTagSplit
             SaveExcel.Filter = "(*.xls)|*.xls"
             If SaveExcel.ShowDialog = Windows.Forms.DialogResult.OK Then
                 strFileName = SaveExcel.FileName
-                SaveExcel.Dispose()
             End If
+            SaveExcel.Dispose()
             ' A cancelled dialog leaves the name empty and lands here.
             If Trim(strFileName) = "" Then
                 MsgBox("InValid File")
