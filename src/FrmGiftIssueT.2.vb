@@ -115,7 +115,7 @@ Retry:          Rs = SKDATA("Select * from BControl where isnull(Lok,'')<>'Y'", 
                 Else
                     If Rs.IsClosed = False Then Rs.Close()
                     UNLOK = UNLOK + 1
-                    If UNLOK < 1000 Then GoTo Retry Else RetryAns = MsgBox("Another Processing Going Do You Want Retry", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "T.RAVI") : If RetryAns = vbYes Then GoTo Retry Else MsgBox("Sorry this Record Not Save") : Exit Sub
+                    If UNLOK < 1000 Then GoTo Retry Else RetryAns = MsgBox("Another Processing Going Do You Want Retry", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "T.RAVI") : If RetryAns = vbYes Then GoTo Retry Else MsgBox("Sorry this Record Not Save") : Con.Close() : NewCon.Close() : Exit Sub
                 End If
                 Tran = NewCon.BeginTransaction
                 ' cond = 1 tells Errs that Tran exists and must be rolled back.
@@ -125,6 +125,13 @@ Retry:          Rs = SKDATA("Select * from BControl where isnull(Lok,'')<>'Y'", 
                 ' final update sets it back to 'N' in this same transaction.
                 Cmd1.CommandText = "Update Bcontrol set Lok='Y'"
                 Cmd1.ExecuteNonQuery()
+                Cmd1.CommandText = "Select * from BControl"
+                Rs = Cmd1.ExecuteReader
+                If Rs.Read Then
+                    If Not Rs.Item("GiftIssueNo") Is DBNull.Value Then CurserId = Rs.Item("GiftIssueNo")
+                    If Not Rs.Item("RefNo") Is DBNull.Value Then SavingAmount = Rs.Item("RefNo")
+                End If
+                If Rs.IsClosed = False Then Rs.Close()
                 '==================================================
                 Dim SAMT As Double = SavingAmount + 1
                 Dim CurID As Long = CurserId + 1
@@ -201,14 +208,19 @@ Errs:
                     ' connections and counters.
                     If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                         If cond = 1 Then Tran.Rollback()
+                        If Not Con Is Nothing Then Con.Close()
+                        NewCon.Close()
                         Err.Description = ""
-                        GoTo SaveTran
+                        Resume SaveTran
                     End If
                     If cond = 1 Then Tran.Rollback()
+                    If Not Con Is Nothing Then Con.Close()
+                    NewCon.Close()
                     Err.Description = ""
                     Exit Sub
                 End If
                 Tran.Commit()
+                Con.Close() : NewCon.Close()
                 MsgBox("Issue No : " & Val(CurserId))
                 ' After commit the form is cleared and reset through CmdAdd_Click for the next
                 ' entry.
