@@ -132,6 +132,7 @@ Partial Public Class FrmGiftIssueT
                 TranSqlAdp = New SqlDataAdapter("Select floor(No_Ins) No,convert(varchar, Recdate, 103) RDate,Amount,Weight,Rate,Flag,RecIssNo,Remarks,convert(varchar, Chqdate, 103) ChqDate,ChQNo,Node_Id,(Select top 1 Branch from " & MAINDB & ".dbo.Branch where BranchCode=S.Branch)Branch,RefNo,Rno,isnull((select sum(isnull(Weight,0)) from  " & RepTranDB & ".Dbo.SKSavTran" & Node_ID & " where Cuscode=" & savCode & " and Savno=S.Savno and SchemeCode=S.SchemeCode and no_ins<=s.no_ins and recdate<=s.recdate),0) TotWt,UpStaff from  " & RepTranDB & ".Dbo.SKSavTran" & Node_ID & " S where Cuscode=" & savCode & " and SavNo='" & Replace(Trim(CboSavNo.Text), "'", "''") & "' and schemecode=" & Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) & " order by RecDate,No_Ins", SavCon)
                 TranDs = New DataSet
                 TranSqlAdp.Fill(TranDs, "SKSavTranl" & Node_ID)
+                SavCon.Close()
                 With DataProduct
                     ' The old binding is dropped before rebinding so that the grid builds its
                     ' columns afresh.
