@@ -66,7 +66,7 @@ Partial Public Class FrmGiftIssueT
         SSQL = ""
         EntMode = 3
         Dim ConAdapter As SqlDataAdapter
-        Dim Con As New SqlConnection
+        Using Con As New SqlConnection
         Con.ConnectionString = TranStr
         Con.Open()
         If ChkSummary.Checked = False Then
@@ -144,6 +144,7 @@ Partial Public Class FrmGiftIssueT
         End With
         obj = Nothing
         Exit Sub
+        End Using
     End Sub
     
     ''' <summary>

@@ -186,6 +186,7 @@ Partial Public Class FrmGiftIssued
         ' The table name carries Node_ID. The DataSource line below must build the same name or it
         ' binds nothing.
         ConAdapter.Fill(RsTemp, "SKGiftTranT" & Node_ID)
+        Con.Close()
         obj = Msf
         With obj
             .Visible = True
