@@ -103,7 +103,7 @@ Partial Public Class FrmDeliveryChallan
                         While MainForm.RSS.Read
                             ' Items use the same "Name`Code" form as the other combos, so the code
                             ' can be read after the backtick.
-                            .Items.Add(IIf(MainForm.RSS.Item("SubProName") & "" = "", "", Trim(MainForm.RSS.Item("SubProName"))) & "`" & IIf(MainForm.RSS.Item("SubCode") & "" = "", "", MainForm.RSS.Item("SubCode")))
+                            .Items.Add(IIf(MainForm.RSS.Item("SubProName") & "" = "", "", Trim(MainForm.RSS.Item("SubProName") & "")) & "`" & IIf(MainForm.RSS.Item("SubCode") & "" = "", "", MainForm.RSS.Item("SubCode")))
                             R = R + 1
                         End While
                         If R > 0 Then
