@@ -138,6 +138,8 @@ Partial Public Class FrmGiftIssueT
             adapter = New SqlDataAdapter(SqlS, connection)
             dataset = New DataSet()
             adapter.Fill(dataset, "SKSavTranl" & Node_ID)
+            connection.Close()
+            connection.Dispose()
             With DataProduct
                 ' The grid is unbound before rebinding so the previous account's columns are
                 ' dropped. The widths below follow the column order of the query.
