@@ -286,11 +286,11 @@ UnLockPro:
                             ' there is nothing to undo.
                             If LockCnt = 1 Then TRANS.Rollback()
                             Err.Description = ""
-                            GoTo Start
+                            Resume Start
                         Else
                             Err.Description = ""
 TransLok:
-                            TRANS.Rollback()
+                            If LockCnt = 1 Then TRANS.Rollback()
                         End If
                     Else
                         TRANS.Commit()
