@@ -24,6 +24,7 @@ Partial Public Class FrmGiftIssueT
                     CboSavNo.Items.Add(DrSch!SavNo) : R = R + 1
                 End If
             Loop
+            DrSch.Close()
             If R = 0 Then
                 MsgBox("No Savings Found") : CboScheme.Focus() : Exit Sub
             Else
