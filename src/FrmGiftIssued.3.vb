@@ -131,7 +131,11 @@ Partial Public Class FrmGiftIssued
                     ' example, weights 1.0, 0.5 and 0.8 in date order show 1.0, 1.5 and 2.3.
                     Dim odmx As SqlDataAdapter = New SqlDataAdapter("Select floor(No_Ins) No,convert(varchar, Recdate, 103) RDate,Amount,Weight,Rate,Flag,RecIssNo,Remarks,convert(varchar, Chqdate, 103) ChqDate,ChQNo,Node_Id,(Select top 1 Branch from " & conset.MAINDB & ".dbo.Branch where BranchCode=S.Branch)Branch,RefNo,Rno,isnull((select sum(isnull(Weight,0)) from  " & conset.RepTranDB & ".Dbo.SKSavTran" & conset.Node_ID & " where Cuscode=" & savCode & " and Savno=S.Savno and SchemeCode=S.SchemeCode and no_ins<=s.no_ins and recdate<=s.recdate),0) TotWt,UpStaff from  " & conset.RepTranDB & ".Dbo.SKSavTran" & conset.Node_ID & " S where Cuscode=" & savCode & " and SavNo='" & Replace(Trim(CboSavNo.Text), "'", "''") & "' and schemecode=" & Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) & " order by RecDate,No_Ins", ccms)
                     Dim ds As DataSet = New DataSet()
-                    odmx.Fill(ds, "SKSavTranl" & conset.Node_ID)
+                    Try
+                        odmx.Fill(ds, "SKSavTranl" & conset.Node_ID)
+                    Finally
+                        ccms.Dispose()
+                    End Try
                     With DataProduct
                         ' Clearing the source first drops the old columns. The fixed widths below
                         ' assume the column order of the SELECT: No, RDate, Amount, Weight, Rate,
