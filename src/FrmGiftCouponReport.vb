@@ -430,7 +430,7 @@ Public Class FrmGiftCouponReport
             ' The workbook is written by the grid itself, header row included. Excel is started
             ' only to open and show the saved file.
             MsfReport.SaveExcel(SavePath, "GIFTCOUPON", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            SqlRet = CreateObject("Excel.Application")
+            SqlRet = StartExcel()
             If SqlRet Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -158,7 +158,7 @@ Ok2:
             Msf.SaveExcel(Str_Store, "GIFTISSUEREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim objExcel
 
-            objExcel = CreateObject("Excel.Application")
+            objExcel = StartExcel()
             If objExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

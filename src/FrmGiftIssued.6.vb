@@ -44,7 +44,7 @@ Partial Public Class FrmGiftIssued
             Msf.SaveExcel(Savefile, "GIFTISSUEREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             ' The file is already written before Excel is looked for, so the export exists even if
             ' Excel cannot be opened.
-            Dim xlApp4 As Object = CreateObject("Excel.Application")
+            Dim xlApp4 As Object = StartExcel()
             If xlApp4 Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
@@ -203,10 +203,12 @@ L1:
                         TRANS.Rollback()
                     End If
                     Err.Description = ""
-                    GoTo L0
+                    Resume L0
                 Else
                     Err.Description = ""
-                    TRANS.Rollback()
+                    If TransFlag = 1 Then
+                        TRANS.Rollback()
+                    End If
                     Exit Sub
                 End If
             Else
