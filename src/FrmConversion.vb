@@ -85,9 +85,9 @@ Public Class FrmConversion
     Dim b As String
     ''' <summary>
     ''' The password is built from key codes, not from the typed text. Keys 48 to 57 add 186 and
-    ''' every other key adds 138, so KeyCode 65 becomes Chr(203). Shift, Backspace and similar keys
-    ''' are appended as well. On Enter the buffer replaces the textbox text and is cleared, so each
-    ''' attempt starts empty.
+    ''' every other key adds 138, so KeyCode 65 becomes Chr(203). Backspace takes the last one off,
+    ''' and Shift and the arrow keys add nothing. On Enter the buffer replaces the textbox text
+    ''' and is cleared, so each attempt starts empty.
     ''' </summary>
     Private Sub TxtOper_Pass_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtOper_Pass.KeyDown
         Dim mChar As String
@@ -98,6 +98,11 @@ Public Class FrmConversion
             Exit Sub
         ElseIf e.KeyCode > 47 And e.KeyCode < 58 Then
             mChar = e.KeyCode + 138 + 48
+        ElseIf e.KeyCode = Keys.Back Then
+            If Len(b) > 0 Then b = Mid(b, 1, Len(b) - 1)
+            Exit Sub
+        ElseIf e.KeyCode = Keys.ShiftKey Or e.KeyCode = Keys.Left Or e.KeyCode = Keys.Right Or e.KeyCode = Keys.Up Or e.KeyCode = Keys.Down Then
+            Exit Sub
         Else
             mChar = e.KeyCode + 138
         End If

@@ -70,6 +70,7 @@ Public Class FrmImportMasters
         SQLADP.Fill(SQLDS, "UOMMASTER")
         Label2.Refresh()
         Label2.Text = "Product Counter DownLoad "
+        Label2.Visible = True
         Label2.Refresh()
         SkPrgBar.Visible = True
         SkPrgBar.Refresh()
@@ -494,7 +495,7 @@ Public Class FrmImportMasters
 EXIT1:
         If Trim(Err.Description) <> "" Then
             MsgBox(Err.Description, MsgBoxStyle.Critical, "ABC Warning")
-            TSql.Rollback()
+            If Not TSql Is Nothing Then TSql.Rollback()
             SkPrgBar.Visible = False
             Label2.Visible = False
             SkPrgBar.Refresh()
@@ -507,6 +508,9 @@ EXIT1:
             Label2.Refresh()
             MsgBox("UPDATE OVER")
         End If
+        If Not HeadConnection Is Nothing Then HeadConnection.Close()
+        If Not BrConnection Is Nothing Then BrConnection.Close()
+        Consor.Close()
     End Sub
 
 
@@ -519,6 +523,9 @@ EXIT1:
             Dim KAS As String
             KAS = e.KeyCode + 138 + 48
             TmpStr = TmpStr & Chr(KAS)
+        ElseIf e.KeyCode = Keys.Back Then
+            If Len(TmpStr) > 0 Then TmpStr = Mid(TmpStr, 1, Len(TmpStr) - 1)
+        ElseIf e.KeyCode = Keys.ShiftKey Or e.KeyCode = Keys.Left Or e.KeyCode = Keys.Right Or e.KeyCode = Keys.Up Or e.KeyCode = Keys.Down Then
         Else
             Dim KAS As String
             KAS = e.KeyCode + 138

@@ -286,6 +286,9 @@ Partial Public Class FrmSavClosing
             Cmd.Connection.Close()
         ElseIf e.KeyCode = Keys.Escape Then
             cmdPwdClear_Click(cmdPwdClear, e)
+        ElseIf e.KeyCode = Keys.Back Then
+            If Len(b) > 0 Then b = Mid(b, 1, Len(b) - 1)
+        ElseIf e.KeyCode = Keys.ShiftKey Or e.KeyCode = Keys.Left Or e.KeyCode = Keys.Right Or e.KeyCode = Keys.Up Or e.KeyCode = Keys.Down Then
         Else
             b = b & Chr(IIf(e.KeyCode > 47 And e.KeyCode < 58, e.KeyCode + 186, e.KeyCode + 138))
         End If

@@ -285,6 +285,9 @@ Partial Public Class FrmTagInternalTransfer
             lblUserCode.Text = ""
             lblUserName.Text = ""
             CmdAdd.Focus()
+        ElseIf e.KeyCode = Keys.Back Then
+            If Len(b) > 0 Then b = Mid(b, 1, Len(b) - 1)
+        ElseIf e.KeyCode = Keys.ShiftKey Or e.KeyCode = Keys.Left Or e.KeyCode = Keys.Right Or e.KeyCode = Keys.Up Or e.KeyCode = Keys.Down Then
         Else
             If (Keys.D0 <= e.KeyCode) AndAlso (Keys.D9 >= e.KeyCode) Then
                 st = e.KeyCode + 138 + 48

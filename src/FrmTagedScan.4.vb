@@ -180,6 +180,9 @@ Partial Public Class FrmTagedScan
             lblUserCode.Text = ""
             lblUserName.Text = ""
             CmdAdd.Focus()
+        ElseIf e.KeyCode = Keys.Back Then
+            If Len(b) > 0 Then b = Mid(b, 1, Len(b) - 1)
+        ElseIf e.KeyCode = Keys.ShiftKey Or e.KeyCode = Keys.Left Or e.KeyCode = Keys.Right Or e.KeyCode = Keys.Up Or e.KeyCode = Keys.Down Then
         Else
             ' Digit keys (codes 48-57) get a different offset from every other key. operpass is
             ' matched against this encoded string, not against the typed characters, so changing

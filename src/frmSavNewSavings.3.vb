@@ -194,6 +194,11 @@ Partial Public Class frmSavNewSavings
 
         If e.KeyCode > 47 And e.KeyCode < 58 Then
             z = CStr(e.KeyCode + 138 + 48)
+        ElseIf e.KeyCode = Keys.Back Then
+            If Len(b) > 0 Then b = Mid(b, 1, Len(b) - 1)
+            Exit Sub
+        ElseIf e.KeyCode = Keys.ShiftKey Or e.KeyCode = Keys.Left Or e.KeyCode = Keys.Right Or e.KeyCode = Keys.Up Or e.KeyCode = Keys.Down Then
+            Exit Sub
         Else
             z = CStr(e.KeyCode + 138)
         End If

@@ -124,6 +124,9 @@ Partial Public Class frmTagSplit
             lblUserCode.Text = ""
             lblUserName.Text = ""
             CmdAdd.Focus()
+        ElseIf e.KeyCode = Keys.Back Then
+            If Len(b) > 0 Then b = Mid(b, 1, Len(b) - 1)
+        ElseIf e.KeyCode = Keys.ShiftKey Or e.KeyCode = Keys.Left Or e.KeyCode = Keys.Right Or e.KeyCode = Keys.Up Or e.KeyCode = Keys.Down Then
         Else
             ' Each key code is shifted before it is stored. Digit keys 48 to 57 get 186 added and
             ' all other keys get 138, so Keys.A (65) becomes Chr(203). The operpass column has to

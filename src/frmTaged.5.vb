@@ -193,6 +193,9 @@ Partial Public Class frmTaged
             lblUserCode.Text = ""
             lblUserName.Text = ""
             CmdAdd.Focus()
+        ElseIf e.KeyCode = Keys.Back Then
+            If Len(b) > 0 Then b = Mid(b, 1, Len(b) - 1)
+        ElseIf e.KeyCode = Keys.ShiftKey Or e.KeyCode = Keys.Left Or e.KeyCode = Keys.Right Or e.KeyCode = Keys.Up Or e.KeyCode = Keys.Down Then
         Else
             If e.KeyCode > 47 And e.KeyCode < 58 Then
                 CurrKey = e.KeyCode + 138 + 48

@@ -198,6 +198,9 @@ Partial Public Class frmTagedPCUpDate
             lblUserCode.Text = ""
             lblUserName.Text = ""
             CmdAdd.Focus()
+        ElseIf e.KeyCode = Keys.Back Then
+            If Len(Str_Names) > 0 Then Str_Names = Mid(Str_Names, 1, Len(Str_Names) - 1)
+        ElseIf e.KeyCode = Keys.ShiftKey Or e.KeyCode = Keys.Left Or e.KeyCode = Keys.Right Or e.KeyCode = Keys.Up Or e.KeyCode = Keys.Down Then
         Else
             Dim strnames As String
             If e.KeyCode > 47 And e.KeyCode < 58 Then

@@ -923,6 +923,23 @@ Public Class SavingsTests
     End Sub
 
     <Fact>
+    Public Sub ClosingTakesAPasswordCorrectedWithBackspace()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As FrmSavClosing = OpenClosing(f, "SAVINGS CLOSING")
+        Try
+            TaggingTests.Invoke(screen, "cmdPwdClear_Click", screen.cmdPwdClear, EventArgs.Empty)
+            TaggingTests.Invoke(screen, "Field_GotFocus", screen.TxtOper_Pass, EventArgs.Empty)
+            For Each k As Keys In {Keys.A, Keys.D, Keys.M, Keys.X, Keys.Back, Keys.I, Keys.N}
+                TaggingTests.Key(screen, "TxtOper_Pass_KeyDown", screen.TxtOper_Pass, k)
+            Next
+            Assert.Empty(TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "TxtOper_Pass_KeyDown", screen.TxtOper_Pass, Keys.Enter)))
+            Assert.True(screen.PanelSavMast.Enabled)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub NameWiseFilterListsTheValuesOfTheChosenColumn()
         Dim f As MainForm = StartTests.MainWindow()
         Dim acc As New Account(New Date(2026, 5, 16), 1000D, 1)

@@ -534,6 +534,23 @@ Public Class TaggingTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub BarcodeGenerationTakesAPasswordTypedWithShiftAndCorrectedWithBackspace()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim f As frmTaged = OpenBarcodeGeneration(main)
+        Try
+            Using a As New Answers("OK")
+                For Each k As Keys In {Keys.ShiftKey, Keys.A, Keys.D, Keys.M, Keys.X, Keys.Back, Keys.I, Keys.N, Keys.Enter}
+                    Key(f, "TxtOper_Pass_KeyDown", f.TxtOper_Pass, k)
+                Next
+                Assert.Empty(a.Shown)
+            End Using
+            Assert.Equal("ADMIN", f.lblUserName.Text)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
     ' ---- frmTagSplit: one tag split in two ----
 
     <Fact>

@@ -99,6 +99,24 @@ Public Class UtilityTests
     End Sub
 
     <Fact>
+    Public Sub ImportMastersTakesAPasswordCorrectedWithBackspace()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As FrmImportMasters = Global.OBVITO.My.MyProject.Forms.FrmImportMasters
+        OpenAsMenu(f, screen)
+        Try
+            Using a As New Answers("OK")
+                For Each k As Keys In {Keys.A, Keys.D, Keys.M, Keys.X, Keys.Back, Keys.I, Keys.N, Keys.Enter}
+                    Run(screen, "TxtOper_Pass_KeyDown", screen.TxtOper_Pass, New KeyEventArgs(k))
+                Next
+                Assert.Empty(a.Shown)
+            End Using
+            Assert.True(screen.cmdStart.Enabled)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub BackUpWritesTheChosenDatabaseIntoThePath()
         Dim f As MainForm = StartTests.MainWindow()
         Dim screen As FrmBackUp = Global.OBVITO.My.MyProject.Forms.FrmBackUp
