@@ -338,11 +338,11 @@ Public Class FrmIncentiveMaster
                         For i = 1 To .Rows.Count - 1
                             If UCase(Trim(.Item(i, "Sele") & "")) = "Y" Then
 
-                                ' A live master counts as a clash when the new from date falls
-                                ' between its FromDate and ToDate, both ends inclusive, for the
+                                ' A live master counts as a clash when its FromDate to ToDate
+                                ' range overlaps the new period, both ends inclusive, for the
                                 ' same branch and a shared product group. The to date is checked
                                 ' separately below.
-                                rsTemp = SKDATA("Select * from IncSecMaster where isnull(de,'')<>'Y' and code in(Select Code from IncSecMastPG where isnull(de,'')<>'Y' and ProductGroupCode=" & Val(.Item(i, "Code") & "") & ") and '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' Between FromDate and ToDate and Branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), HeadTranCon)
+                                rsTemp = SKDATA("Select * from IncSecMaster where isnull(de,'')<>'Y' and code in(Select Code from IncSecMastPG where isnull(de,'')<>'Y' and ProductGroupCode=" & Val(.Item(i, "Code") & "") & ") and FromDate<='" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and ToDate>='" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and Branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), HeadTranCon)
                                 If rsTemp.Read = True Then
                                     MsgBox("This Product Group ( " & UCase(Trim((.Item(i, "Name") & ""))) & " )" & vbCrLf & "Already Found Another Incentive Master. Kindly Check")
                                     Exit Sub
@@ -402,6 +402,7 @@ Public Class FrmIncentiveMaster
         Adp = New SqlDataAdapter(Strsql, con)
         DS = New DataSet
         Adp.Fill(DS, "SKPGIncentive" & Node_ID)
+        con.Close()
         With MsfProductGroup
             .DataSource = Nothing
             .DataSource = DS.Tables("SKPGIncentive" & Node_ID)
@@ -438,6 +439,7 @@ Public Class FrmIncentiveMaster
         Adp = New SqlDataAdapter(Strsql, con)
         DS = New DataSet
         Adp.Fill(DS, "SKStaffMIncentive" & Node_ID)
+        con.Close()
         With MsfStaff
             .DataSource = Nothing
             .DataSource = DS.Tables("SKStaffMIncentive" & Node_ID)
@@ -496,9 +498,9 @@ Public Class FrmIncentiveMaster
                     Exit Sub
                 End If
                 If EntMode = 1 Then
-                    ' Section names clash only within the same branch, and only when the new from
-                    ' date or to date falls inside a live master's range.
-                    rsTemp = SKDATA("Select * from IncSecMaster where isnull(de,'')<>'Y' and SectionName='" & Replace(Trim(CboSectionName.Text), "'", "''") & "' and '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' Between FromDate and ToDate and Branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), HeadTranCon)
+                    ' Section names clash only within the same branch, and only when the new
+                    ' period overlaps a live master's range.
+                    rsTemp = SKDATA("Select * from IncSecMaster where isnull(de,'')<>'Y' and SectionName='" & Replace(Trim(CboSectionName.Text), "'", "''") & "' and FromDate<='" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and ToDate>='" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and Branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), HeadTranCon)
                     If rsTemp.Read = True Then
                         MsgBox("This Section Name Already Found Another Incentive Master. Kindly Check")
                         Exit Sub
@@ -511,7 +513,7 @@ Public Class FrmIncentiveMaster
                     With MsfProductGroup
                         For i = 1 To .Rows.Count - 1
                             If UCase(Trim(.Item(i, "Sele") & "")) = "Y" Then
-                                rsTemp = SKDATA("Select * from IncSecMaster where isnull(de,'')<>'Y' and code in(Select Code from IncSecMastPG where isnull(de,'')<>'Y' and ProductGroupCode=" & Val(.Item(i, "Code") & "") & ") and '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' Between FromDate and ToDate and Branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), HeadTranCon)
+                                rsTemp = SKDATA("Select * from IncSecMaster where isnull(de,'')<>'Y' and code in(Select Code from IncSecMastPG where isnull(de,'')<>'Y' and ProductGroupCode=" & Val(.Item(i, "Code") & "") & ") and FromDate<='" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and ToDate>='" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and Branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), HeadTranCon)
                                 If rsTemp.Read = True Then
                                     MsgBox("This Product Group ( " & UCase(Trim((.Item(i, "Name") & ""))) & " )" & vbCrLf & "Already Found Another Incentive Master. Kindly Check")
                                     Exit Sub
@@ -584,6 +586,7 @@ Public Class FrmIncentiveMaster
         Adp = New SqlDataAdapter(Qry, con)
         DS = New DataSet
         Adp.Fill(DS, "SKIncMasLiness" & Node_ID)
+        con.Close()
         With MsfReport
             .Visible = True
             .Top = 35
@@ -708,6 +711,7 @@ Public Class FrmIncentiveMaster
                 Adp = New SqlDataAdapter("Select * from branch Order by BranchCode", conn1)
                 cmd = New SqlCommandBuilder(Adp)
                 Adp.Fill(dt)
+                conn1.Close()
                 For R = 0 To dt.Rows.Count - 1
                     If Val(dt.Rows(R)("BranchCode") & "") <> 0 Then
                         ' This builds one reset per branch column, skipping branch code 0.
@@ -837,10 +841,12 @@ Public Class FrmIncentiveMaster
 exithere:
             If Trim(Err.Description) <> "" Then
                 MsgBox(Err.Description)
-                TRANS.Rollback()
+                If TRANS IsNot Nothing AndAlso TRANS.Connection IsNot Nothing Then TRANS.Rollback()
+                If Conn IsNot Nothing Then Conn.Close()
                 Exit Sub
             Else
                 TRANS.Commit()
+                Conn.Close()
                 MsgBox("Saved", MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "J.Doe")
                 ' The list is reloaded first, and then the form is reset to add mode. That reset
                 ' hides the list again and clears the selections.
@@ -916,6 +922,7 @@ Herr:
                 Adp1 = New SqlDataAdapter("Select * from branch Order by BranchCode", conn1)
                 cmd = New SqlCommandBuilder(Adp1)
                 Adp1.Fill(dt)
+                conn1.Close()
                 For R = 0 To dt.Rows.Count - 1
                     If Val(dt.Rows(R)("BranchCode") & "") <> 0 Then
                         SrStr = SrStr & "BR" & Val(dt.Rows(R)("BranchCode") & "") & "='',"

@@ -211,6 +211,34 @@ Public Class MasterTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub SectionIncentiveMasterRefusesAPeriodThatEnclosesALiveMasterOfTheGroup()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        Exec("DDDDDMAIN", "insert into ProductGroup (StockGroupCode,Productgroupcode,Active,ProductGroup) values (@c,@c,'Y',@n)", P("@c", code), P("@n", "SIM PG " & code))
+        Exec("DDDDD2627", "insert into IncSecMaster (Code,Branch,SectionName,FromDate,ToDate,de) values (@c,1,@n,'2026-05-10','2026-05-20','N'); insert into IncSecMastPG (Code,ProductGroupCode,de) values (@c,@c,'N')", P("@c", code), P("@n", "SIM " & code))
+        Try
+            Using New Answers("OK")
+                OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmIncentiveMaster)
+            End Using
+            Dim screen As FrmIncentiveMaster = Global.OBVITO.My.MyProject.Forms.FrmIncentiveMaster
+            Run(screen, "CmdAdd_Click", screen.CmdAdd, EventArgs.Empty)
+            screen.DtpFrDate.Value = #5/1/2026# : screen.DtpToDate.Value = #5/31/2026#
+            screen.CboBranch.Text = "MAIN`1"
+            Dim r As Integer = FindRow(screen.MsfProductGroup, "Code", code)
+            screen.MsfProductGroup.Item(r, "Sele") = "Y"
+            screen.MsfProductGroup.Row = r
+            Using a As New Answers("OK")
+                Run(screen, "MsfProductGroup_KeyDown", screen.MsfProductGroup, New KeyEventArgs(Keys.Escape))
+                Assert.Equal({"This Product Group ( SIM PG " & code & " )" & vbCrLf & "Already Found Another Incentive Master. Kindly Check"}, a.Shown.ToArray())
+            End Using
+            screen.Close()
+        Finally
+            Exec("DDDDDMAIN", "delete from ProductGroup where Productgroupcode=@c", P("@c", code))
+            Exec("DDDDD2627", "delete from IncSecMaster where Code=@c; delete from IncSecMastPG where Code=@c", P("@c", code))
+        End Try
+    End Sub
+
     ''' <summary>Answers the next password dialog (FrmMsgBox) with the text, as Enter in it does.</summary>
     Private Shared Function Password(ByVal text As String) As Timer
         Dim t As New Timer With {.Interval = 200}
