@@ -965,7 +965,7 @@ Herr:
                 End If
                 ' The file is written first and then opened in Excel for viewing.
                 MsfReport.SaveExcel(FName, "SECTIONINCENTIVEMASTER", FileFlags.IncludeFixedCells)
-                Dim ObjExcel As Object = CreateObject("Excel.Application")
+                Dim ObjExcel As Object = StartExcel()
                 If ObjExcel Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                     Exit Sub

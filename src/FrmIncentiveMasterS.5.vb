@@ -38,7 +38,7 @@ Partial Public Class FrmIncentiveMasterS
             MsfReport.SaveExcel(FILENAME, "IncentiveMaster", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
 
             Dim xlApp As Object = Nothing
-            xlApp = CreateObject("Excel.Application")
+            xlApp = StartExcel()
 
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
