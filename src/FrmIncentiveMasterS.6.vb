@@ -81,6 +81,7 @@ Partial Public Class FrmIncentiveMasterS
                 CheckCond = Not SKCREATE("UpDate SKTAGCHPLUSS" & Trim(Node_ID) & " Set SizeCode=0 ", RepTranCon)
                 If CheckCond = True Then
                     MsgBox("Create Error. Kindly ReTry", vbCritical, "A.Developer")
+                    ConStock.Close()
                     Exit Sub
                 End If
             End If
@@ -90,6 +91,7 @@ Partial Public Class FrmIncentiveMasterS
             CheckCond = Not SKCREATE("UpDate SKTAGCHPLUSS" & Trim(Node_ID) & " Set Branch=1 ", RepTranCon)
             If CheckCond = True Then
                 MsgBox("Create Error. Kindly ReTry", vbCritical, "A.Developer")
+                ConStock.Close()
                 Exit Sub
             End If
         End If
@@ -103,6 +105,7 @@ Partial Public Class FrmIncentiveMasterS
         Repquery = Repquery & " group by T.TagType,T.SizeCode,T.branch,proname,subproname,t.procode,t.subcode " & IIf(StockOrder = True, ",T.TagId", "")
         SKCLEAR("SKTAGCHPLUSS1" & Trim(Node_ID), RepTranCon)
         SKCREATE(Repquery, TranCon)
+        ConStock.Close()
 
     End Sub
 
