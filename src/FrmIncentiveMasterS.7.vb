@@ -42,6 +42,7 @@ Partial Public Class FrmIncentiveMasterS
 
         Con.ConnectionString = TranStr
         Con.Open()
+        Con.Dispose()
 
         cnt = 0
         ReDim TableName(100)
