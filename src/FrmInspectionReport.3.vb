@@ -3,6 +3,13 @@ Imports System.Data.SqlClient
 Partial Public Class FrmInspectionReport
     Inherits System.Windows.Forms.Form
 
+    Private InspStyleFont As Font
+
+    Private Sub FrmInspectionReport_InspFontDisposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If InspStyleFont IsNot Nothing Then InspStyleFont.Dispose()
+        InspStyleFont = Nothing
+    End Sub
+
     Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
         Dim OrdCriteria As String = ""
         Dim OrdCriteria1 As String = ""
@@ -167,7 +174,11 @@ Partial Public Class FrmInspectionReport
         ' The INTO target is qualified with RepTranDB, so the table lands in the report database
         ' although this runs on TranCon. The deletes below and the final read use the report
         ' connections.
-        SKCREATE(TranDBStr, TranCon)
+        If SKCREATE(TranDBStr, TranCon) = False Then
+            MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Mohan")
+            RepTranConNew.Close()
+            Exit Sub
+        End If
         If ChkNil.Checked = False Then
             ' With ChkNil off, this drops every line of a bill whose issued minus returned pieces,
             ' weight, net weight and amount are all zero. 'I' rows count plus and every other
@@ -175,6 +186,7 @@ Partial Public Class FrmInspectionReport
             ' 10.5 g net to 0, so the bill goes.
             If SKCREATE("Delete from SKInsRep" & Trim(Node_ID) & " where BillNo not in(Select Billno from SKInsRep" & Trim(Node_ID) & " group by billno having (sum(case when reciss='I' then Pieces else -Pieces end)<>0 or sum(case when reciss='I' then Weight else -Weight end)<>0 or sum(case when reciss='I' then NetWeight else -NetWeight end)<>0 or sum(case when reciss='I' then Amount else -Amount end)<>0))", RepTranCon) = False Then
                 MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Mohan")
+                RepTranConNew.Close()
                 Exit Sub
             End If
         End If
@@ -185,6 +197,7 @@ Partial Public Class FrmInspectionReport
             ' into 0, which skips this delete.
             If SKCREATE("Delete from SKInsRep" & Trim(Node_ID) & " where isnull(Days,0)<" & Val(TxtDays.Text), RepTranCon) = False Then
                 MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Mohan")
+                RepTranConNew.Close()
                 Exit Sub
             End If
 
@@ -248,6 +261,7 @@ Partial Public Class FrmInspectionReport
         Dim Cmd As SqlDataAdapter = New SqlDataAdapter(OrdCriteria, RepTranConNew)
         Dim ds As DataSet = New DataSet()
         Cmd.Fill(ds, "SKInsRepORT" & Node_ID)
+        RepTranConNew.Close()
 
         With Msf
             .DataSource = Nothing
@@ -310,7 +324,8 @@ Partial Public Class FrmInspectionReport
             StyleCyan = .Styles.Add("Cyan")
             StyleCyan.BackColor = Color.LightCyan
             ' This one bold font is shared by the Cyan and Green styles.
-            StyleFont = New Font("BebasNeue-Bold", 10, FontStyle.Bold)
+            If InspStyleFont Is Nothing Then InspStyleFont = New Font("BebasNeue-Bold", 10, FontStyle.Bold)
+            StyleFont = InspStyleFont
             StyleCyan.Font = StyleFont
 
             StyleWhite = .Styles.Add("White")
