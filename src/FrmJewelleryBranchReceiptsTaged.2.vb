@@ -32,6 +32,7 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
         End If
         Dim Drd As SqlDataReader
         CompanyCode = ""
+        TransferCompCode = ""
         ' The part before the backtick is the branch name. Quotes are doubled so the name can sit
         ' inside the SQL literal.
         Drd = SKDATA("Select * from .dbo.Branch with (nolock) where Branch='" & Replace(Trim(Mid(CboBranch.Text, 1, InStr(Trim(CboBranch.Text), "`") - 1)), "'", "''") & "' ", MainCon)
@@ -59,6 +60,9 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
         ' This is cleared first so that a receiving branch with no Branch row stops at the company
         ' check below.
         StkCompCode = ""
+        If InStr(Trim(CboToBranch.Text), "`") = 0 Then
+            MsgBox("Invalid Branch Selection") : Exit Sub
+        End If
         Drd = SKDATA("Select * from .dbo.Branch with (nolock) where Branch='" & Replace(Trim(Mid(CboToBranch.Text, 1, InStr(Trim(CboToBranch.Text), "`") - 1)), "'", "''") & "' ", MainCon)
         If Drd.Read Then
             StkBranch = CInt(Val(Drd.Item("BranchCode") & ""))
@@ -1047,7 +1051,7 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
         SKCLEAR("SKTAGEDBRANCHRecd" & Trim(Node_ID), TransferTranCon)
         ' A failed create stops the view with a message, so no later step runs on a partly built
         ' table.
-        If SKCREATE(Srclse, TransferTranCon) = False Then MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "M.Raman") : Exit Sub
+        If SKCREATE(Srclse, TransferTranCon) = False Then MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "M.Raman") : SRcon.Close() : Exit Sub
         ' The local copy below is also a SELECT INTO, so the local table with the same name is
         ' cleared first.
         SKCLEAR("SKTAGEDBRANCHRecd" & Trim(Node_ID), TranCon)
@@ -1057,14 +1061,14 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
         Srclse = "Select * into SKTAGEDBRANCHRecd" & Trim(Node_ID) & " from [" & TransferServer & "]." & TransferTranDB & ".Dbo.SKTAGEDBRANCHRecd" & Trim(Node_ID) & " T Where IDATE Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y' "
         ' The copy must succeed before the summary and detail queries run, because they read only
         ' the local table.
-        If SKCREATE(Srclse, TranCon) = False Then MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "M.Raman") : Exit Sub
+        If SKCREATE(Srclse, TranCon) = False Then MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "M.Raman") : SRcon.Close() : Exit Sub
 
         SKCLEAR("SKTAGEDBRANCHRecdSKSKSK" & Trim(Node_ID), TranCon)
         ' This table has one row per TagId, Idate, ProCode and SubCode. A tag with metal, stone
         ' and diamond rows collapses to a single row.
         Srclse = "Select T.TagId,Idate,T.ProCode,T.SubCode into SKTAGEDBRANCHRecdSKSKSK" & Trim(Node_ID) & " from SKTAGEDBRANCHRecd" & Trim(Node_ID) & " T Where IDATE Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y' "
         Srclse = Srclse & " group by TagId,idate,t.procode,t.subcode "
-        If SKCREATE(Srclse, TranCon) = False Then MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "M.Raman") : Exit Sub
+        If SKCREATE(Srclse, TranCon) = False Then MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "M.Raman") : SRcon.Close() : Exit Sub
 
         Dim Da As SqlDataAdapter
         Dim ds As DataSet
@@ -1165,6 +1169,7 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
         Dt = New SqlDataAdapter(SSQL, SRcon)
         Dtst = New DataSet
         Dt.Fill(Dtst, "SKTAGEDBRANCHRecd" & Node_ID)
+        SRcon.Close()
         With Msf
             .DataSource = Nothing
             .DataSource = Dtst.Tables("SKTAGEDBRANCHRecd" & Node_ID)
@@ -1216,12 +1221,11 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
                     Dim strbi As String = ""
                     Dim strr As String = ""
                     strda = Trim(.Item(i, "Remarks") & "")
-                    ' Remarks containing a backtick are rewritten as field1/last two characters of
-                    ' field3/field4, with the fields split on the backtick. For example,
-                    ' 'AB`CD`EFG`HI`JK' becomes 'AB/FG/HI', and field2 is skipped. The text needs
-                    ' at least four backticks: with fewer, Mid gets a length of -1 and raises an
-                    ' error.
-                    If InStr(Trim(strda), "`") > 0 Then
+                    ' Remarks containing at least four backticks are rewritten as field1/last two
+                    ' characters of field3/field4, with the fields split on the backtick. For
+                    ' example, 'AB`CD`EFG`HI`JK' becomes 'AB/FG/HI', and field2 is skipped. Text
+                    ' with fewer backticks is kept as it is.
+                    If Len(Trim(strda)) - Len(Replace(Trim(strda), "`", "")) >= 4 Then
                         If Trim(strda) <> "" Then
                             strbi = Mid(Trim(strda), 1, InStr(Trim(strda), "`") - 1) & "/"
                             strda = Mid(Trim(strda), InStr(Trim(strda), "`") + 1)

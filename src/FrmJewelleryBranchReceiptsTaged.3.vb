@@ -29,6 +29,7 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
             ' any lookup is done.
             If Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) = 0 Then MsgBox("Invalid Branch Selection") : Exit Sub
             CompanyCode = ""
+            TransferCompCode = ""
             Dim SKCMD As SqlClient.SqlDataReader
             ' The part before the backtick is the branch name, and single quotes are doubled so a
             ' name with an apostrophe stays a valid literal. ".dbo.Branch" with no database part

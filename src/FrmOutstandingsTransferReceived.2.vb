@@ -28,6 +28,7 @@ Partial Public Class FrmOutstandingsTransferReceived
         ' passes and "Main`0" is rejected.
         If Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) = 0 Then MsgBox("Invalid Branch Selection") : Exit Sub
         CompanyCode = ""
+        TransferCompCode = ""
         AdoRs = SKDATA("Select * from .dbo.Branch with (nolock) where Branch='" & Replace(Trim(Mid(CboBranch.Text, 1, InStr(Trim(CboBranch.Text), "`") - 1)), "'", "''") & "' ", MainCon)
         If AdoRs.Read Then
             TransferCompCode = UCase(Trim(AdoRs!compcode & ""))
@@ -44,6 +45,9 @@ Partial Public Class FrmOutstandingsTransferReceived
         If TransferConChk = False Then MsgBox("Transfer Branch Invalid") : Exit Sub
 
         StkCompCode = ""
+        If InStr(Trim(CboToBranch.Text), "`") = 0 Then
+            MsgBox("Invalid Branch Selection") : Exit Sub
+        End If
         AdoRs = SKDATA("Select * from .dbo.Branch with (nolock) where Branch='" & Replace(Trim(Mid(CboToBranch.Text, 1, InStr(Trim(CboToBranch.Text), "`") - 1)), "'", "''") & "' ", MainCon)
         If AdoRs.Read Then
             StkBranch = Val(AdoRs!BranchCode & "")

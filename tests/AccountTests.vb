@@ -483,6 +483,15 @@ Public Class AccountTests
             Pick(screen.CboBranch, "`" & code)
             screen.DtpFrDate.Value = New Date(2026, 4, 1)
             screen.DtpToDate.Value = New Date(2026, 4, 1)
+            ' A receiving branch typed without its code is refused, not cut at a missing backtick.
+            Dim toBranch As String = screen.CboToBranch.Text
+            screen.CboToBranch.Text = "MAIN BRANCH"
+            Dim noCode As New Answers("OK")
+            Using noCode
+                Run(screen, "CmdView_Click", screen.CmdView, EventArgs.Empty)
+            End Using
+            Assert.Equal({"Invalid Branch Selection"}, noCode.Shown.ToArray())
+            screen.CboToBranch.Text = toBranch
             Run(screen, "CmdView_Click", screen.CmdView, EventArgs.Empty)
             Assert.Equal(3, screen.Msf.Rows.Count)
             Assert.Equal("OB" & code, CStr(screen.Msf.Item(1, "BillNo")))

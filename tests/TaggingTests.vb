@@ -285,6 +285,17 @@ Public Class TaggingTests
             f.CboBranch.Text = "NO BRANCH"
             seen = Answering(Function(t) DialogResult.OK, Sub() f.CmdView.PerformClick())
             Assert.Equal({"Invalid Branch Selection"}, seen.ToArray())
+            ' A valid sending branch (branch 1, on this server) with no receiving branch chosen.
+            Dim server As Object = Scalar(conset.MAINDB, "select ServerName from Branch where BranchCode=1")
+            Exec(conset.MAINDB, "update Branch set ServerName=@s where BranchCode=1", P("@s", conset.server))
+            Try
+                f.CboBranch.Text = "MAIN BRANCH`1"
+                f.CboToBranch.Text = ""
+                seen = Answering(Function(t) DialogResult.OK, Sub() f.CmdView.PerformClick())
+                Assert.Equal({"Invalid Branch Selection"}, seen.ToArray())
+            Finally
+                Exec(conset.MAINDB, "update Branch set ServerName=@s where BranchCode=1", P("@s", server))
+            End Try
         Finally
             f.Close()
         End Try
