@@ -57,6 +57,7 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
             If TransferConChk = False Then MsgBox("Transfer Branch Invalid") : Exit Sub
 
             StkCompCode = ""
+            If InStr(Trim(CboToBranch.Text), "`") = 0 Then MsgBox("Invalid Branch Selection") : Exit Sub
             ' This is the same lookup for the receiving branch. Its company code becomes
             ' TransCompCode in every block, so a blank one stops here.
             SKCMD = SKDATA("Select * from .dbo.Branch with (nolock) where Branch='" & Replace(Trim(Mid(CboToBranch.Text, 1, InStr(Trim(CboToBranch.Text), "`") - 1)), "'", "''") & "' ", MainCon)
@@ -639,6 +640,7 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
 
                 TmpStr = TmpStr & " group by T.RecIssNo,IDATE"
             Next
+            UpSQLCon.Close()
             ' SELECT INTO fails if the target table already exists, so the node's work table is
             ' cleared before it is rebuilt. The table name carries Node_ID so different nodes do
             ' not overwrite each other's lists.
