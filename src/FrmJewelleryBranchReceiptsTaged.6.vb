@@ -24,6 +24,7 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
             ' Output mode truncates StkReport.txt, so each print replaces the previous report.
             ' File number 1 must be free here and is reused for the batch file below.
             FileOpen(1, SKCurDir & "\StkReport.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
+            Try
             Str1_Renamed = ""
             Str2_Renamed = ""
             Str1_Renamed = "STOCK INWARD REPORT"
@@ -75,15 +76,15 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
                 StrArr_Renamed(0) = LSet(Trim(MsfSummary.Item(I, "TagId") & ""), 20)
                 StrArr_Renamed(1) = RSet(Format(Val(Trim(MsfSummary.Item(I, "Pieces") & "")), "0.0"), 10)
                 StrArr_Renamed(2) = RSet(Format(Val(Trim(MsfSummary.Item(I, "GrsWeight") & "")), "0.000"), 14)
-                ' Rows with zero weight show RateID in the weight column instead. That value is
-                ' also added to TotWt, so a row with RateID 250 adds 250 to the group total.
+                ' Rows with zero weight show RateID in the weight column instead. Only the gross
+                ' weight is added to TotWt.
                 If Val(StrArr_Renamed(2)) = 0 Then
                     StrArr_Renamed(2) = RSet(Format(Val(Trim(MsfSummary.Item(I, "RateID") & "")), "0.000"), 14)
                 End If
                 ' Totals add up the formatted strings, so each row counts at 1 decimal for pieces
                 ' and 3 decimals for weight.
                 TotPcs = TotPcs + Val(StrArr_Renamed(1))
-                TotWt = TotWt + Val(StrArr_Renamed(2))
+                TotWt = TotWt + Val(Format(Val(Trim(MsfSummary.Item(I, "GrsWeight") & "")), "0.000"))
                 PrintLine(1, Chr(27) + "!" + Chr(14) + StrArr_Renamed(0) + StrArr_Renamed(1) + StrArr_Renamed(2))
             Next
             If Val(TotPcs) <> 0 Or Val(TotWt) <> 0 Then
@@ -111,7 +112,9 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
             PrintLine(1, " ")
             PrintLine(1, " ")
             PrintLine(1, Chr(27) + Chr(105))
-            FileClose(1)
+            Finally
+                FileClose(1)
+            End Try
 
             ' The batch file is only written when it is missing. An existing one is never
             ' rewritten, even if SKCurDir changes.
@@ -143,7 +146,11 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
             ' The .xls file is written before Excel is started, so it exists even when Excel
             ' cannot be opened.
             MsfSummary.SaveExcel(strt, "STOCKINWARDREPORT", FileFlags.IncludeFixedCells)
-            xlApp = CreateObject("Excel.Application")
+            Try
+                xlApp = CreateObject("Excel.Application")
+            Catch ex As Exception
+                xlApp = Nothing
+            End Try
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
