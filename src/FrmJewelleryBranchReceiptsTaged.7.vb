@@ -129,7 +129,7 @@ JAI:
 
             Errtrap = 0
 
-            On Error GoTo 0
+            On Error GoTo AuditErr
 
             AuditCon = New SqlClient.SqlConnection(TransferTranStr) 'New added on 03-03-2016
             ReAuditCon = New SqlClient.SqlConnection(TranStr) 'New added on 03-03-2016
@@ -206,7 +206,7 @@ JAI:
             AuditCMD.CommandText = "UpDate " & TODBNAME & "NonTagStoneBranch set AuditDate='" & Format(DTPBillDate.Value, "dd/MMM/yyyy") & "',AuditTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',AuditStaff=" & Val(frmSKSUNMAIN.lblusercode.Text) & " from " & TODBNAME & "NonTagStoneBranch T," & TRANTABLE2 & "SKTAGEDBRANCHRecdSKSKSK" & Trim(Node_ID) & " S  with (nolock) where S.TagId=T.TagId and S.Procode=T.Procode and S.Subcode=T.Subcode and T.IDate=S.IDate   and TransBranch=" & Val(StkBranch) & " and isnull(SendRefNo,0)<>0 and isnull(De,'')<>'Y' and isnull(BRecdRefNo,0)=0  and isnull(TransCompCode,'')=@StkCompCode and CompCode=@TransferCompCode "
             AuditCMD.ExecuteNonQuery()
 
-0:
+AuditErr:
             ' The two transactions are committed or rolled back as a pair. Errtrap becomes 1 only
             ' once both transactions exist, so rollback is attempted only then.
             If Trim(Err.Description) <> "" Then
@@ -219,12 +219,15 @@ JAI:
             Else
                 ReAuditTran.Commit()
                 AuditTran.Commit()
+                Errtrap = 0
                 LblProcessing.Text = "Audit Completed"
                 LblProcessing.Refresh()
                 MsgBox("Audit Over")
                 ' Reloads the grid so the audited rows show their new state.
                 CmdView_Click(CmdView, SKClick)
             End If
+            If ReAuditCon IsNot Nothing Then ReAuditCon.Close()
+            If AuditCon IsNot Nothing Then AuditCon.Close()
         End If
 
     End Sub
