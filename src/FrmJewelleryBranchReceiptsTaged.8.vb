@@ -155,6 +155,7 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
             .DataSource = SelDs.Tables("SKOnlColView0" & Trim(Node_ID) & Trim(ComputerID))
             .Refresh()
         End With
+        SelCom.Close()
         Estno = ""
         StrSql = "select SEstNo from " & strTable & " C where refno=" & Val(RefNo) & " and RecIssNo=" & Val(RecIssNo) & " and yearcontrol='" & Trim(YearControl) & "' and isnull(de,'')<>'Y' and rdate='" & RDate.ToString("dd/MMM/yyyy") & "' "
         StrSql = StrSql & " union "
@@ -234,9 +235,9 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
         End If
 
         If UCase(Trim(compcode)) = "SRRD0" Or UCase(Trim(compcode)) = "SRRB4" Or UCase(Trim(compcode)) = "SRRB5" Or UCase(Trim(compcode)) = "SRRR0" Then
-            StrSql = "Select * from SKSalsPrint1" & Trim(Node_ID) & Trim(ComputerID) & " C  where isnull(reciss,'')<>'R' "
+            StrSql = "Select * into SKSalsPrint" & Trim(Node_ID) & Trim(ComputerID) & " from SKSalsPrint1" & Trim(Node_ID) & Trim(ComputerID) & " C  where isnull(reciss,'')<>'R' "
             StrSql = StrSql & " union all"
-            StrSql = StrSql & " Select PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff,MetalName,BillRemarks,RecIssNo,sum(Amtbeforedisc) Amtbeforedisc,sum(taxbeforedisc) taxbeforedisc,RDate,Null StockType,KaratName,TagTypeName,"
+            StrSql = StrSql & " Select LRNo,LRDate,VehicleNo,PONo,TransportName,PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff,MetalName,BillRemarks,RecIssNo,sum(Amtbeforedisc) Amtbeforedisc,sum(taxbeforedisc) taxbeforedisc,RDate,Null StockType,KaratName,TagTypeName,"
             StrSql = StrSql & "sum(PSWt) PSWt,Null SalesSHName,TaxType,999999999 Stoneline,RecIss,0 Sno,Null StoneCalc,DiaStone,serno,Null ItemName,"
             StrSql = StrSql & "Null HSNCode,Null TagId,sum(Pieces) Pieces,sum(Weight) Weight,sum(NetWeight) NetWeight,0 Rate,"
             StrSql = StrSql & "sum(Amount) Amount,sum(Tax) Tax,sum(Total) Total,sum(DiaWtCt) DiaWtCt,sum(StnWt) StnWt,sum(DiamondAmt) DiamondAmt,sum(StoneAmt) StoneAmt,"
@@ -246,8 +247,13 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
             StrSql = StrSql & ",Salutation,PartyNAme,DoorNo,Add1,Add2,Add3,Area,City,PinCode,GstNos,PanNo,Phone,Cell,sum(TCSPer) TCSPer,sum(TCS) TCS,TaxPer,sum(IGST) IGST,sum(CGST) CGST,sum(SGST) SGST"
             StrSql = StrSql & " from SKSalsPrint1" & Trim(Node_ID) & Trim(ComputerID) & " C where isnull(reciss,'')='R' "
             StrSql = StrSql & " group by MetalName,BillRemarks,RecIssNo,RDate,KaratName,TagTypeName,TaxType,RecIss,DiaStone,SerNo,GRate,SRate,TCusCode,Metal"
-            StrSql = StrSql & ",TaxPer ,Salutation,PartyNAme,DoorNo,Add1,Add2,Add3,Area,City,PinCode,GstNos,PanNo,Phone,Cell,PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff"
+            StrSql = StrSql & ",TaxPer ,Salutation,PartyNAme,DoorNo,Add1,Add2,Add3,Area,City,PinCode,GstNos,PanNo,Phone,Cell,PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff,LRNo,LRDate,VehicleNo,PONo,TransportName"
             StrSql = StrSql & " Order by C.RecIss,StoneLine,Sno "
+            If SKCREATE(StrSql, RepTranCon) = False Then
+                MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Kannan")
+                Exit Sub
+            End If
+            StrSql = "Select * from SKSalsPrint" & Trim(Node_ID) & Trim(ComputerID) & " C Order by C.RecIss,StoneLine,Sno,ItemName "
         Else
             ' Yes keeps only the issued rows and groups them per HSNCode, stock type and the
             ' header columns. Received rows are not copied. ItemName takes the stock type, Rate
@@ -382,6 +388,7 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
         SelCmd3 = New SqlDataAdapter(StrSql, SelCom)
         SelDs3 = New DataSet
         SelCmd3.Fill(SelDs3, "SKOnlSalViewP" & Trim(Node_ID) & Trim(ComputerID))
+        SelCom.Close()
         With MsfP
             .DataSource = Nothing
             .DataSource = SelDs3.Tables("SKOnlSalViewP" & Trim(Node_ID) & Trim(ComputerID))
