@@ -555,7 +555,7 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
                 If copy <= 0 Then
                     copy = 1
                 End If
-                SKPrintDialog.ShowDialog()
+                If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                 PTaxPer = 0
                 PrnSalDisc = 0
                 PrnPurDisc = 0
@@ -593,7 +593,7 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
                 ' With MultyPrint set, the dialog is skipped and SKPrint keeps whatever printer
                 ' settings it already has.
                 If MultyPrint = False Then
-                    SKPrintDialog.ShowDialog()
+                    If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                     SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
                     SKPrint.PrinterSettings.Copies = 1
                 End If

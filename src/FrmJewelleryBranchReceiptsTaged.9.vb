@@ -101,7 +101,7 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
             IGST = True
         End If
         TaxReader.Close()
-        SKPrintDialog.ShowDialog()
+        If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         SKPrintB.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
         Dim NoofCopys As Integer = Val(InputBox("Enter the No of Copys"))
         ' A blank, non-numeric or negative entry falls back to one copy.
@@ -264,6 +264,7 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
             PrintProductSummary = False
             With MsfView
                 FileOpen(1, (conset.SKCurDir & "\SupSalPrint.txt"), OpenMode.Output, OpenAccess.Write, , Len(1))
+                Try
                 ' The grid's BillNo column is the RecIssNo alias, which is why it is written under
                 ' the RecIssNo label. The labels are padded so that each colon falls at position
                 ' 13.
@@ -273,7 +274,9 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
                 PrintLine(1, ("BillType" & Space(4) & ":R"))
                 PrintLine(1, ("YearControl" & Space(1) & ":" & Trim(.Item(.Row, "YearControl") & "")))
                 PrintLine(1, ("BillDate" & Space(4) & ":" & Format(.Item(.Row, "RDate"), "dd/MMM/yyyy")))
-                FileClose(1)
+                Finally
+                    FileClose(1)
+                End Try
                 RecPrint()
 
                 PrintProductSummary = False

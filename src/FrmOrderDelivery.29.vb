@@ -97,8 +97,7 @@ Partial Public Class FrmOrderDelivery
             Str = "select * from GiftCoupon C with (nolock) where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "' "
             MyDataReader = SKDATA(Str, TranCon)
             If MyDataReader.Read Then
-                If MsgBox("Do You Want Gift Coupon Print", MsgBoxStyle.Question + vbYesNo, "J.Doe") = MsgBoxResult.Yes Then
-                    SKPrintDialog.ShowDialog()
+                If MsgBox("Do You Want Gift Coupon Print", MsgBoxStyle.Question + vbYesNo, "J.Doe") = MsgBoxResult.Yes AndAlso SKPrintDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                     SKGiftCouponPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
                     SKGiftCouponPrint.PrinterSettings.Copies = 1
                     SKGiftCouponPrint.Print()
@@ -613,7 +612,7 @@ Partial Public Class FrmOrderDelivery
                         End If
                         If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Then
                         End If
-                        SKPrintDialog.ShowDialog()
+                        If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                         PrintSales = False
                         PrintPurchase = False
                         PrintCollection = False
@@ -649,7 +648,7 @@ Partial Public Class FrmOrderDelivery
                         ' Laser codes outside the list above always print one copy through
                         ' SKPrint.
                         StartLine = 0
-                        SKPrintDialog.ShowDialog()
+                        If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                         SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
                         SKPrint.PrinterSettings.Copies = 1
                         SKPrint.Print()

@@ -12,7 +12,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
         ' The company code is trimmed and uppercased before matching, so case and padding don't
         ' matter. Listed codes pick the printer and copy count interactively.
         If UCase(Trim(conset.compcode)) = "SRRAQ" Or UCase(Trim(conset.compcode)) = "SRRAR" Or UCase(Trim(conset.compcode)) = "SRRA0" Or UCase(Trim(conset.compcode)) = "SRRD0" Or UCase(Trim(conset.compcode)) = "SRRB4" Or UCase(Trim(conset.compcode)) = "SRRB5" Or UCase(Trim(conset.compcode)) = "SRRR0" Or UCase(Trim(conset.compcode)) = "SRRA4" Or UCase(Trim(conset.compcode)) = "SRRE8" Or UCase(Trim(conset.compcode)) = "SRRH0" Or UCase(Trim(conset.compcode)) = "SRRI0" Or UCase(Trim(conset.compcode)) = "SRRC8" Then
-            SKPrintDialog.ShowDialog()
+            If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
             I = Val(InputBox("Enter The Copys", "R.Anand", 1))
             ' Val gives 0 for blank, cancelled or non-numeric input, so those cases and negatives

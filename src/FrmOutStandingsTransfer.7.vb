@@ -12,7 +12,7 @@ Partial Public Class FrmOutStandingsTransfer
            Or UCase(Trim(compcode)) = "SRRR0" Or UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" _
            Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Then
             Dim Copy As Integer
-            SKPrintDialog.ShowDialog()
+            If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
             Copy = CInt(Val(InputBox("Enter The Copys", "A.Sample", CStr(1))))
             ' Val gives 0 for blank or non-numeric input, so a cancelled or mistyped entry still

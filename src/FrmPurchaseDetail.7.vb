@@ -86,7 +86,7 @@ Partial Public Class FrmPurchaseDetail
             .Refresh()
         End With
         Con1.Close()
-        SKPrintDialog.ShowDialog()
+        If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         SKPrintB.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
         ' A blank or non-numeric answer gives 0 from Val, which falls back to one copy.
         Dim TNoCopys As Integer = Val(InputBox("Enter the No of Copys", "", "", -1, -1))

@@ -191,7 +191,7 @@ Partial Public Class FrmRepairBooking
             If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" _
                   Or UCase(Trim(compcode)) = "SRRB8" Or UCase(Trim(compcode)) = "SRRC7" Or UCase(Trim(compcode)) = "SRRD4" Or UCase(Trim(compcode)) = "SRRC9" Then
                 StartLine = 0
-                SKPrintDialog.ShowDialog()
+                If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                 SKPrint1.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
 
                 ' Val gives 0 for a cancelled or non-numeric entry, so "abc" or an empty box
@@ -204,7 +204,7 @@ Partial Public Class FrmRepairBooking
                 SKPrint1.Print()
             Else
                 StartLine = 0
-                SKPrintDialog.ShowDialog()
+                If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                 SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
                 SKPrint.PrinterSettings.Copies = 1
                 SKPrint.Print()

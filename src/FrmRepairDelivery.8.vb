@@ -336,10 +336,9 @@ Partial Public Class FrmRepairDelivery
             ' Only these five branches print a separate customer copy and accounts copy, each with
             ' a printer and copy count chosen at the prompts.
             If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Then
-                If MsgBox("Customer Print", MsgBoxStyle.YesNo, "T.Murugan") = MsgBoxResult.Yes Then
+                If MsgBox("Customer Print", MsgBoxStyle.YesNo, "T.Murugan") = MsgBoxResult.Yes AndAlso SKPrintDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                     CusPrint = True
                     StartLine = 0
-                    SKPrintDialog.ShowDialog()
                     SKPrint1.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
 
                     Dim Copys As Integer
@@ -371,7 +370,7 @@ Partial Public Class FrmRepairDelivery
                 CusPrint = False
                 If MsgBox("Accounts Print", MsgBoxStyle.YesNo, "T.Murugan") = MsgBoxResult.Yes Then
                     StartLine = 0
-                    SKPrintDialog.ShowDialog()
+                    If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                     SKPrint1.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
 
                     Dim Copys As Integer
@@ -387,7 +386,7 @@ Partial Public Class FrmRepairDelivery
             Else
                 ' Every other laser branch prints a single copy through SKPrint.
                 StartLine = 0
-                SKPrintDialog.ShowDialog()
+                If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                 SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
                 SKPrint.PrinterSettings.Copies = 1
 

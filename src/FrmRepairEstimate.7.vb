@@ -199,7 +199,7 @@ Partial Public Class FrmRepairEstimate
                 Next
             End With
             StartLine = 0
-            SKPrintDialog.ShowDialog()
+            If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
             SKPrint.PrinterSettings.Copies = 1
             SKPrint.Print()

@@ -150,7 +150,7 @@ Partial Public Class FrmRepairSmithIssueMulty
                 Next
             End With
             StartLine = 0
-            SKPrintDialog.ShowDialog()
+            If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             ' The printer chosen in the dialog is copied to the document, and a single copy is
             ' printed.
             SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName

@@ -208,7 +208,7 @@ Partial Public Class FrmRepairSmithReceipt
                 Next
             End With
             StartLine = 0
-            SKPrintDialog.ShowDialog()
+            If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             ' Only the printer name chosen in the dialog is carried over, and a single copy is
             ' always printed.
             SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName

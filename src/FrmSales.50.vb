@@ -444,7 +444,7 @@ ErrHandB:
         If e.KeyCode = Keys.F3 Then
             Dim TmpNoofCopys, NoofBill, Nos As Integer
             PrintProductSummary = False
-            SKPrintDialog.ShowDialog()
+            If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
             TmpNoofCopys = Val(InputBox("Enter the No of Copys"))
             If Val(TmpNoofCopys) <= 0 Then TmpNoofCopys = 1

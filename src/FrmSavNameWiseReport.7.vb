@@ -115,7 +115,7 @@ MSG:
                         LazPrint = True
                         PrintAdd = False
                         PrintAdd1 = False
-                        SKPrintDialog.ShowDialog()
+                        If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                         ' The chosen printer name is kept in PrintName as well as applied to
                         ' SKPrint.
                         PrintName = SKPrintDialog.PrinterSettings.PrinterName

@@ -152,7 +152,7 @@ Partial Public Class FrmSavTrialBalance
                     If MsgBox("Do You Want Lazer Print", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2) = MsgBoxResult.Yes Then
                         CmdSts = True
                         spaceL = Space(CInt(Math.Min(Math.Max(Val(InputBox("How Many Space in Left Margin", "LANTALOR", "0")), 0), 100)))
-                        SKPrintDialog.ShowDialog()
+                        If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                         PrintName = SKPrintDialog.PrinterSettings.PrinterName
                         SKPrint.PrinterSettings.PrinterName = PrintName
                         SKPrint.PrinterSettings.Copies = 1

@@ -79,7 +79,7 @@ Partial Public Class FrmStockInWardReport
         ' A single OTHERSTATE line marks the whole receipt as interstate.
         If rs2.Read Then IGST = True
 
-        SKPrintDialog.ShowDialog()
+        If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         SKPrintB.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
 
         noofcopy = Val(InputBox("Enter the No of Copys"))

@@ -563,7 +563,7 @@ Partial Public Class FrmStockInWardReport
                 Copys = Val(InputBox("Enter The Copys", "S.Solsatro", Copys))
                 If Copys <= 0 Then Copys = 1
                 ' The printer chosen here is copied into whichever document prints below.
-                SKPrintDialog.ShowDialog()
+                If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
                 PTaxPer = 0
                 PrnSalDisc = 0
@@ -598,7 +598,7 @@ Partial Public Class FrmStockInWardReport
                 ' With MultyPrint set, the dialog is skipped and SKPrint keeps the printer and
                 ' copy count it already has.
                 If MultyPrint = False Then
-                    SKPrintDialog.ShowDialog()
+                    If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                     SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
                     SKPrint.PrinterSettings.Copies = 1
                 End If

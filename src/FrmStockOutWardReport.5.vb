@@ -605,7 +605,7 @@ Partial Public Class FrmStockOutWardReport
                 If ch <= 0 Then
                     ch = 1
                 End If
-                SKPrintDialog.ShowDialog()
+                If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                 PTaxPer = 0
                 PrnSalDisc = 0
                 PrnPurDisc = 0
@@ -639,7 +639,7 @@ Partial Public Class FrmStockOutWardReport
                 ' With MultyPrint set, the dialog is skipped and SKPrint keeps whatever printer
                 ' and copy count it already has.
                 If MultyPrint = False Then
-                    SKPrintDialog.ShowDialog()
+                    If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                     SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
                     SKPrint.PrinterSettings.Copies = 1
                 End If

@@ -82,7 +82,7 @@ Partial Public Class FrmStockOutWardReport
 
         ' A single OTHERSTATE row is enough to mark the whole voucher as IGST.
         If Dreader.Read Then IGST = True
-        SKPrintDialog.ShowDialog()
+        If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         SKPrintB.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
 
         i = Val(InputBox("Enter the No of Copys"))

@@ -12,7 +12,7 @@ Partial Public Class FrmSuperMarketOutStanding
     ''' </summary>
     Private Sub RecPrint()
         If UCase(Trim(compcode)) = "SRRAQ" Or UCase(Trim(compcode)) = "SRRAR" Or UCase(Trim(compcode)) = "SRRA0" Or UCase(Trim(compcode)) = "SRRD0" Or UCase(Trim(compcode)) = "SRRB4" Or UCase(Trim(compcode)) = "SRRB5" Or UCase(Trim(compcode)) = "SRRR0" Or UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Then
-            SKPrintDialog.ShowDialog()
+            If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             ' Only the printer name is taken from the dialog; the copy count is set separately
             ' below.
             SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
@@ -28,7 +28,7 @@ Partial Public Class FrmSuperMarketOutStanding
             SKPrint.Print()
         Else
             If UCase(Trim(compcode)) = "SRRD8" Or UCase(Trim(compcode)) = "SRRE5" Or UCase(Trim(compcode)) = "SRRE1" Or UCase(Trim(compcode)) = "IIIII" Or UCase(Trim(compcode)) = "RRRRR" Or UCase(Trim(compcode)) = "JJJJJ" Or UCase(Trim(compcode)) = "SRRD9" Then
-                SKPrintDialog.ShowDialog()
+                If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                 SKPrint1.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
                 Dim Ncopy As Integer
                 Ncopy = Val(InputBox("Enter The Copys", "S.Solsatro", 1))
@@ -40,7 +40,7 @@ Partial Public Class FrmSuperMarketOutStanding
             Else
                 ' This group prints SKPrint1 exactly as the group above does.
                 If UCase(Trim(compcode)) = "SRRC7" Or UCase(Trim(compcode)) = "SRRD4" Then
-                    SKPrintDialog.ShowDialog()
+                    If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                     SKPrint1.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
                     Dim Ncopy As Integer
                     Ncopy = Val(InputBox("Enter The Copys", "S.Solsatro", 1))

@@ -105,7 +105,7 @@ Partial Public Class FrmWornOutInWard
         End With
         SqlCon.Close()
 
-        SKPrintDialog.ShowDialog()
+        If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         SKPrintB.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
         Dim PrintCopy As Integer = Val(InputBox("Enter the No of Copys", , ))
         ' Blank or non-numeric input gives 0, which becomes one copy.

@@ -604,7 +604,7 @@ Partial Public Class FrmWornOutInWard
                 If Cop <= 0 Then
                     Cop = 1
                 End If
-                Me.SKPrintDialog.ShowDialog()
+                If Me.SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
                 PTaxPer = 0.0
                 PrnSalDisc = 0.0
@@ -646,7 +646,7 @@ Partial Public Class FrmWornOutInWard
                 ' With MultyPrint set, no printer dialog is shown and the printer settings already
                 ' on SKPrint are used.
                 If MultyPrint = False Then
-                    Me.SKPrintDialog.ShowDialog()
+                    If Me.SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                     SKPrint.PrinterSettings.PrinterName = Me.SKPrintDialog.PrinterSettings.PrinterName
                     SKPrint.PrinterSettings.Copies = 1
                 End If

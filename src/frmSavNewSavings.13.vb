@@ -71,7 +71,8 @@ Partial Public Class frmSavNewSavings
                 Rs = SKDATA(strSql, TranCon)
                 If Rs.Read Then
                     UndertakingForm = True
-                    SKPrintDialog.ShowDialog() : SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName : SKPrint.PrinterSettings.Copies = 1 : PrintCount = 0
+                    If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
+                    SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName : SKPrint.PrinterSettings.Copies = 1 : PrintCount = 0
                     If UCase(Trim(compcode)) = "SRR52" Then
                         ' Only SRR52 changes orientation, landscape for scheme codes 1 and 9. For
                         ' other codes, SKPrint keeps whatever orientation was last set.
@@ -110,7 +111,8 @@ Partial Public Class frmSavNewSavings
                 strSql = "select D.SchemeCode,s.cusname,s.add1,s.add2,s.Sof,s.area,s.city,s.Cell mobile,s.phone,s.pincode,D.AgentCode,Amount,JDate Rdate,SavNo,isnull((select Metal from " & MAINDB & ".dbo.scheme where schemecode=d.schemecode),'') SchemeName from SavMaster D inner join " & MAINDB & ".dbo.customer s on s.cuscode=d.cuscode where isnull(d.de,'')<>'Y' and savno='" & Replace(Trim(cboDubSavNo.Text), "'", "''") & "' "
                 Rs = SKDATA(strSql, TranCon)
                 If Rs.Read Then
-                    SKPrintDialog.ShowDialog() : SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
+                    If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
+                    SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
                     ' savno here is a copy count, not a savings number. A blank or zero entry
                     ' falls back to one copy.
                     Dim savno As Integer = 1
@@ -155,12 +157,14 @@ Partial Public Class frmSavNewSavings
                     If CurPrint - Val(Int(CurPrint / 2) * 2) = 1 And CurPrint > 0 Then startodd = False
                     ' After the inside print, cls and CmdAdd_Click reset the screen before
                     ' returning.
-                    Currow = 0 : StrTotWt = 0 : StrTotAmt = 0 : SKPrintDialog.ShowDialog() : SKPrintTran.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName : SKPrintTran.PrinterSettings.Copies = 1 : SKPrintTran.Print() : cls() : CmdAdd_Click(CmdAdd, SKClick) : LstAll.Focus()
+                    If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
+                    Currow = 0 : StrTotWt = 0 : StrTotAmt = 0 : SKPrintTran.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName : SKPrintTran.PrinterSettings.Copies = 1 : SKPrintTran.Print() : cls() : CmdAdd_Click(CmdAdd, SKClick) : LstAll.Focus()
                 End If
                 If UCase(Trim(compcode)) = "SRRD8" Or UCase(Trim(compcode)) = "IIIII" Then
                     ' Answering No ends the handler without the undertaking form.
                     If MsgBox("Under Taking Form Print", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "M.Arun") = MsgBoxResult.No Then Exit Sub
-                    UndertakingForm = True : SKPrintDialog.ShowDialog() : SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName : SKPrint.PrinterSettings.Copies = 1 : SKPrint.Print() : UndertakingForm = False
+                    If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
+                    UndertakingForm = True : SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName : SKPrint.PrinterSettings.Copies = 1 : SKPrint.Print() : UndertakingForm = False
                 End If
                 Exit Sub
             End If
@@ -172,7 +176,8 @@ Partial Public Class frmSavNewSavings
                 strSql = "select D.SchemeCode,s.cusname,s.add1,s.add2,s.Sof,s.area,s.city,s.Cell mobile,s.phone,s.pincode,D.AgentCode,Amount,JDate Rdate,SavNo,isnull((select Metal from " & MAINDB & ".dbo.scheme where schemecode=d.schemecode),'') SchemeName from SavMaster D inner join " & MAINDB & ".dbo.customer s on s.cuscode=d.cuscode where isnull(d.de,'')<>'Y' and savno='" & Replace(Trim(cboDubSavNo.Text), "'", "''") & "' "
                 Rs = SKDATA(strSql, TranCon)
                 If Rs.Read Then
-                    SKPrintDialog.ShowDialog() : SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName : SKPrint.PrinterSettings.Copies = 1 : PrintCount = 0
+                    If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
+                    SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName : SKPrint.PrinterSettings.Copies = 1 : PrintCount = 0
                     If UCase(Trim(compcode)) = "SRR52" Then
                         If Val(Rs!Schemecode & "") = 1 Or Val(Rs!Schemecode & "") = 9 Then SKPrint.DefaultPageSettings.Landscape = True Else SKPrint.DefaultPageSettings.Landscape = False
                     End If

@@ -327,7 +327,8 @@ Partial Public Class frmSavNewSavings
     Private Sub cmdphotoprint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdphotoprint.Click
         If Trim(cboDubSavNo.Text) = "" Then MsgBox("Invalid Savings No") : Exit Sub
         StrSavNo = Trim(cboDubSavNo.Text) : PhotoPrint = True
-        SKPrintDialog.ShowDialog() : SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
+        If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then PhotoPrint = False : Exit Sub
+        SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
         SKPrint.Print()
         PhotoPrint = False
     End Sub
