@@ -37,6 +37,7 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
                     TxtBalPcs.Text = Val(TxtLotPcs.Text) - Val(TxtPlusPcs.Text)
                     TxtBalWt.Text = Val(TxtLotWt.Text) - Val(TxtPlusWt.Text)
                 End If
+                Data_Reader.Close()
             End If
             ' Focus moves on even when no lot was read.
             TxtNode_Id.Focus()
