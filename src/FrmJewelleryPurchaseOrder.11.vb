@@ -38,7 +38,11 @@ Partial Public Class FrmJewelleryPurchaseOrder
             sqlda = New SqlDataAdapter(Qr, Constr)
             sqlda.SelectCommand.Parameters.AddWithValue("@MetalName", Trim(CboMetal.Text))
             ds = New DataSet
-            sqlda.Fill(ds, "SKOldItems" & Node_ID)
+            Try
+                sqlda.Fill(ds, "SKOldItems" & Node_ID)
+            Finally
+                Constr.Dispose()
+            End Try
             obj.DataSource = Nothing
 
             obj.DataSource = ds.Tables("SKOldItems" & Node_ID)
