@@ -44,6 +44,8 @@ Partial Public Class FrmJewelleryPurchaseOrder
             MsgBox("Date Session Failed")
         End If
 
+        If Not (RsCode.IsClosed) Then RsCode.Close()
+
         CboMetal = conset.FillComboBoxNormal(CboMetal, "Select MetalName Name from Metal Order by Name", conset.MainCon, "")
         ' Starting at 0 means an empty BControl or a null maximum gives order number 1.
         TxtRecIssNo.Text = 0
@@ -114,6 +116,7 @@ Partial Public Class FrmJewelleryPurchaseOrder
                 .Item(.Row, .Cols.Count - 1) = Trim(RsBranch("Branch") & "")
                 .Item(.Row - 1, .Cols.Count - 1) = Trim(RsBranch("BranchCode") & "")
             End While
+            If Not (RsBranch.IsClosed) Then RsBranch.Close()
             .Rows.Count = .Rows.Count + 1
             .Row = .Rows.Count - 1
             ' The first item row is row 2, so it is numbered 1.
