@@ -83,7 +83,7 @@ Partial Public Class FrmJewelleryPurchaseOrder
             DtpBillDate.Focus()
             Exit Sub
         End If
-        ' From here on, any runtime error jumps to L1. Choosing to continue there re-runs
+        ' Until the commit, any runtime error jumps to L1. Choosing to continue there re-runs
         ' everything from L0.
         On Error GoTo L1
 L0:
@@ -99,7 +99,13 @@ L0:
             TRANS = SaveScope.BeginTransaction
             ' Marks that TRANS exists, so L1 rolls back only after BeginTransaction has succeeded.
             R1 = 1
-            CmpReFnoDr = SKDATA("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
+            ' This self-assignment changes no values but holds the BControl lock until commit or
+            ' rollback, so two saves cannot read the same PONO.
+            Cmd = New SqlCommand("Update Bcontrol set PONO=PONO", SaveScope)
+            Cmd.Transaction = TRANS
+            Cmd.ExecuteNonQuery()
+            Cmd.CommandText = "Select * from " & TRANDB & ".Dbo.BControl"
+            CmpReFnoDr = Cmd.ExecuteReader
             ' Counters default to 1 when BControl has no row or a null value; otherwise they are
             ' the stored value plus one, e.g. PONO 41 gives Bno 42.
             Bno = 1
@@ -239,19 +245,23 @@ L1:
                 If R1 = 1 Then
                     TRANS.Rollback()
                 End If
+                SaveScope.Close()
                 ' Cleared so that a retry which then succeeds reaches the commit branch instead of
                 ' the error branch.
                 Err.Description = ""
-                GoTo L0
+                Resume L0
             Else
                 If R1 = 1 Then
                     TRANS.Rollback()
                 End If
+                SaveScope.Close()
                 Err.Description = ""
                 Exit Sub
             End If
         Else
             TRANS.Commit()
+            SaveScope.Close()
+            On Error GoTo L2
             If MsgBox("PO No : " & Bno & vbNewLine & "Do You Want Print", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "S.Solsatro") = MsgBoxResult.Yes Then
                 ' Writes key/value lines for RecPrint. The labels are padded to 12 characters so
                 ' that every colon lines up.
@@ -269,6 +279,11 @@ L1:
             RadioNew_Click(RadioNew, SKClick)
             Exit Sub
         End If
+L2:
+        ' Reached when writing the print file or printing fails after the commit.
+        MsgBox(Err.Description)
+        FileClose(1)
+        RadioNew_Click(RadioNew, SKClick)
     End Sub
     Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
 
