@@ -73,6 +73,7 @@ Partial Public Class FrmJewelleryPurchaseOrder
             SKDA2 = New SqlDataAdapter(Str2, SKCmd2)
             SKDS2 = New DataSet
             SKDA2.Fill(SKDS2, "SKPOIssS" & Node_ID)
+            SKCmd2.Close()
             ' Clears the old binding first so the new table's columns replace the previous ones.
             .DataSource = Nothing
             .DataSource = SKDS2.Tables("SKPOIssS" & Node_ID)
