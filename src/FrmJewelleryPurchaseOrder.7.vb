@@ -75,6 +75,7 @@ Partial Public Class FrmJewelleryPurchaseOrder
         Else : Exit Sub
         End If
         TRANS.Commit()
+        Tranct = 0
         ' Turned back off after commit so that later work on TranCon is unaffected.
         MainForm.RSS = SKDATA("SET XACT_ABORT OFF", TranCon)
         ' After a successful delete the form resets to New mode.
