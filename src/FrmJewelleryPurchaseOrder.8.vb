@@ -18,6 +18,7 @@ Partial Public Class FrmJewelleryPurchaseOrder
         Else
             MsgBox("Date Session Failed")
         End If
+        DR.Close()
         CboMetal = FillComboBoxNormal(CboMetal, "Select MetalName Name from Metal where isnull(Active,'')<>'N' Order by Name", MainCon, "")
         CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and CompCode='" & Replace(Trim(compcode), "'", "''") & "'", MainCon, "")
         CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id='" & Replace(Trim(Node_ID), "'", "''") & "'", MainCon, "")
@@ -68,6 +69,7 @@ Partial Public Class FrmJewelleryPurchaseOrder
         End With
 L1:
         FileClose(1)
+        MsgBox(Err.Description)
     End Sub
     Private Sub MsfSaProduct_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MsfSaProduct.KeyDown
         If e.KeyCode = Keys.Escape Then
