@@ -159,6 +159,7 @@ Partial Public Class FrmJewelleryPurchaseOrder
                         End If
                         r = r + 1
                     End While
+                    MainForm.RSS.Close()
                     ' r counts the customer rows read. With none, the message shows and focus does
                     ' not move to the due date.
                     If r = 0 Then MsgBox("Delivery Address Invalid") : Exit Sub
