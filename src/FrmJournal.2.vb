@@ -25,6 +25,7 @@ Partial Public Class FrmJournal
             MsgBox("Date Session Failed")
             Me.Close()
         End If
+        DR.Close()
         With Msf
             ' Only the header row is kept on reset. Row 0 holds the column titles.
             .Rows.Count = 1
