@@ -45,6 +45,7 @@ Partial Public Class FrmJournal
                             .Item(.Row, 3) = Trim(Rs("Cell") & "")
                             .Item(.Row, 4) = Trim(Rs("CusName") & "")
                             .Item(.Row, 12) = Val(Rs("Cuscode") & "")
+                            Rs.Close()
                             TxtCusBalance.Text = ""
                             Rs = conset.SKDATA("Select sum(case when RecIss='R' then Amount else -Amount end) Amount from Outstanding where CusCode=" & Val(.Item(.Row, 12) & "") & " and isnull(de,'')<>'Y'", conset.TranCon)
                             If Rs.Read Then
@@ -53,6 +54,7 @@ Partial Public Class FrmJournal
                             Rs.Close()
                             .Col = 5 : .Focus()
                         Else
+                            Rs.Close()
                             MsgBox("Invalid Customer ID")
                         End If
                     Else
@@ -66,6 +68,7 @@ Partial Public Class FrmJournal
                             .Item(.Row, 2) = Trim(Rs("Oper_ShName") & "")
                             .Item(.Row, 4) = Trim(Rs("CusName") & "")
                             .Item(.Row, 12) = Val(Rs("Cuscode") & "")
+                            Rs.Close()
                             TxtCusBalance.Text = ""
                             Rs = conset.SKDATA("Select sum(case when RecIss='R' then Amount else -Amount end) Amount from Outstanding where CusCode=" & Val(.Item(.Row, 12) & "") & " and isnull(de,'')<>'Y'", conset.TranCon)
                             If Rs.Read Then
@@ -74,6 +77,7 @@ Partial Public Class FrmJournal
                             Rs.Close()
                             .Col = 5 : .Focus()
                         Else
+                            Rs.Close()
                             MsgBox("Invalid Cell")
                         End If
                     Else
@@ -190,13 +194,17 @@ TryAgain:
         ' becomes 'Y'.
         Rs = conset.SKDATA("Select * from SMSTable where Mobile='" & Trim(mobile) & "'  and Message like '" & Replace(App_OTP, "'", "''") & "%' and insertDate='" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and isnull(Send,'')<>'Y' and PortNo='" & Trim(conset.Node_ID) & "JOURNAL' ", conset.MainCon)
         If Rs.Read Then
+            Rs.Close()
             MsgBox("Invalid Code") : GoTo TryAgain
         End If
+        Rs.Close()
         ' This needs an exact match, including the two spaces before "OTP :" as built above.
         Rs = conset.SKDATA("Select * from SMSTable where Mobile='" & Trim(mobile) & "' and insertDate='" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and isnull(Send,'')='Y' and PortNo='" & Trim(conset.Node_ID) & "JOURNAL' and Message='" & Replace(App_OTP, "'", "''") & "  OTP : " & Replace(Trim(ValidateID), "'", "''") & "'", conset.MainCon)
         If Rs.Read Then
+            Rs.Close()
             OTPPass = True : Exit Sub
         End If
+        Rs.Close()
         MsgBox("Invalid Code") : GoTo TryAgain
     End Sub
 
