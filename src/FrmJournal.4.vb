@@ -43,6 +43,7 @@ Partial Public Class FrmJournal
                 Dup = New SqlDataAdapter(StrSql, Con)
                 Ds = New DataSet
                 Dup.Fill(Ds, "SKSalProduct" & Node_ID & "")
+                Con.Close()
                 .DataSource = Nothing
                 .DataSource = Ds.Tables("SKSalProduct" & Node_ID & "")
 
@@ -179,6 +180,7 @@ Partial Public Class FrmJournal
             Dup = New SqlDataAdapter(StrSql, Con)
             Ds = New DataSet
             Dup.Fill(Ds, "SKSMRecS" & Node_ID & "")
+            Con.Close()
             .DataSource = Nothing
             .DataSource = Ds.Tables("SKSMRecS" & Node_ID & "")
             ' The bill number column is hidden only for these two company codes.
