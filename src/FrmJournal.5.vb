@@ -33,13 +33,13 @@ Partial Public Class FrmJournal
                 If CboBank.Items.Count = 1 Then
                     CboBank.Text = CboBank.Items(0)
                 Else
-                    MsgBox("Invalid Account Details") : Exit Sub
+                    MsgBox("Invalid Account Details") : RS.Close() : Exit Sub
                 End If
                 CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and CashcounterCode='" & Replace(Trim(RS("CashCounterCode") & ""), "'", "''") & "'", MainCon, "")
                 If CboCashCounter.Items.Count = 1 Then
                     CboCashCounter.Text = CboCashCounter.Items(0)
                 Else
-                    MsgBox("Invalid CashCounter Details") : Exit Sub
+                    MsgBox("Invalid CashCounter Details") : RS.Close() : Exit Sub
                 End If
 
                 ' This replaces the date set from MsfShow with the line's own RDate.
@@ -75,6 +75,7 @@ Partial Public Class FrmJournal
                 CboTranType.Text = CboTranType.Items(0)
             End If
         End While
+        RS.Close()
 
     End Sub
     Private Sub RadioModify_Click(ByVal sender As System.Object, ByVal e1 As System.EventArgs) Handles RadioModify.Click
@@ -176,6 +177,8 @@ Partial Public Class FrmJournal
                 Dim da As New SqlDataAdapter(Msg, SKStaff)
                 Dim DSF As New DataSet
                 da.Fill(DSF, "SKStaff" & Node_ID)
+                SKStaff.Close()
+                SKStaff.Dispose()
                 .DataSource = Nothing
                 .DataSource = DSF.Tables("SKStaff" & Node_ID)
                 .Cols(0).Width = 40 : .Cols(1).Width = 100 : .Cols(2).Width = 250
