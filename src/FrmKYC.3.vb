@@ -9,7 +9,7 @@ Partial Public Class FrmKYC
             With cusflx
                 ' Only rows with a name in column 1 and a positive code in column 6 load a
                 ' customer. Val gives 0 for non-numeric text, so such rows are ignored.
-                If (Trim(.SelectedItems(0).SubItems(1).Text) <> "" And Val(.SelectedItems(0).SubItems(6).Text) > 0) Then
+                If .SelectedItems.Count > 0 AndAlso (Trim(.SelectedItems(0).SubItems(1).Text) <> "" And Val(.SelectedItems(0).SubItems(6).Text) > 0) Then
                     ' An open reader on the shared connection must be closed before the connection
                     ' is reset and reused.
                     If MainForm.RSS IsNot Nothing AndAlso MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()
@@ -158,8 +158,8 @@ Partial Public Class FrmKYC
             .Items.Add(.Items.Count + 1)
             .Items(.Items.Count - 1).SubItems.Add(0).Text = UCase(Trim(TxtChildName.Text))
             If Trim(DtpChildDob.Text) <> "-  -" Then
-                ' The birth date column is added only when SKDate returns True.
-                If SKDate(DtpChildDob.Text) = True Then .Items(.Items.Count - 1).SubItems.Add(1).Text = chkdate.ToString("dd/MMM/yyyy")
+                ' The birth date column is left blank when SKDate returns False.
+                If SKDate(DtpChildDob.Text) = True Then .Items(.Items.Count - 1).SubItems.Add(1).Text = chkdate.ToString("dd/MMM/yyyy") Else .Items(.Items.Count - 1).SubItems.Add(1).Text = ""
             Else
                 .Items(.Items.Count - 1).SubItems.Add(1).Text = ""
             End If
@@ -167,7 +167,7 @@ Partial Public Class FrmKYC
             .Items(.Items.Count - 1).SubItems.Add(3).Text = UCase(Trim(CboBloodGroup.Text))
             .Items(.Items.Count - 1).SubItems.Add(4).Text = UCase(Trim(CboOccupation.Text))
             If Trim(DtpWeddingDate.Text) <> "-  -" Then
-                If SKDate(DtpWeddingDate.Text) = True Then .Items(.Items.Count - 1).SubItems.Add(5).Text = chkdate.ToString("dd/MMM/yyyy")
+                If SKDate(DtpWeddingDate.Text) = True Then .Items(.Items.Count - 1).SubItems.Add(5).Text = chkdate.ToString("dd/MMM/yyyy") Else .Items(.Items.Count - 1).SubItems.Add(5).Text = ""
             Else
                 .Items(.Items.Count - 1).SubItems.Add(5).Text = ""
             End If

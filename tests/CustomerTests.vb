@@ -617,6 +617,10 @@ Public Class CustomerTests
             screen.TxtChildName.Text = "Latha" & n : screen.DtpChildDob.Text = "04-03-1990" : screen.CboBloodGroup.Text = "O+" : screen.CboOccupation.Text = "TEACHER"
             Run(screen, "CboOccupation_KeyDown", screen.CboOccupation, Enter())
             Assert.Equal(1, screen.ChildBirth.Items.Count)
+            ' A birth date that is no date (31 February) leaves its column blank, the relation in its own.
+            screen.cbomember.Text = "SON" : screen.TxtChildName.Text = "Ravi" & n : screen.DtpChildDob.Text = "31-02-2001"
+            Run(screen, "CboOccupation_KeyDown", screen.CboOccupation, Enter())
+            Assert.Equal({"", "SON"}, {screen.ChildBirth.Items(1).SubItems(2).Text, screen.ChildBirth.Items(1).SubItems(3).Text})
             ' The photo is picked through the file button: its name typed in the file dialog, then Open.
             Dim picked As String = photos & "-picked.jpg"
             Using b As New Bitmap(8, 6)
@@ -647,6 +651,7 @@ Public Class CustomerTests
             Dim member As DataRow = Rows("DDDDDMAIN", "select Person,PersonName,DateOfBirth,Occupation from CustomerDetails where CusCode=@c and PersonName=@m", P("@c", code), P("@m", "LATHA" & n)).Rows.Cast(Of DataRow).Single()
             Assert.Equal({"WIFE", "LATHA" & n, "TEACHER"}, {member("Person"), member("PersonName"), member("Occupation")})
             Assert.Equal(New Date(1990, 3, 4), member("DateOfBirth"))
+            Assert.Equal("SON", Scalar("DDDDDMAIN", "select Person from CustomerDetails where CusCode=@c and PersonName=@m", P("@c", code), P("@m", "RAVI" & n)))
 
             ' In view the name lists the customer; picked, they come back to be edited, family and all.
             screen.CmdView.PerformClick()
