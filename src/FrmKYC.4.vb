@@ -305,7 +305,9 @@ Partial Public Class FrmKYC
                     ' Appending "" turns a DBNull pincode into an empty string, so Trim does not
                     ' fail on it.
                     TxtPincodeP.Text = Trim(Read("PinCode") & "")
+                    Read.Close()
                 Else
+                    Read.Close()
                     MsgBox("Please Create Area in Area Master")
                     ' Exit Sub here skips the focus change below, so the user stays on the area
                     ' box to correct it.
@@ -351,7 +353,9 @@ Partial Public Class FrmKYC
                 Read = SKDATA("select * from Params where isnull(city,'')='" & Replace(Trim(CboCityP.Text), "'", "''") & "' and isnull(Active,'')<>'N' ", conset.MainCon)
                 If Read.Read = True Then
                     CboDistrictP.Text = Trim(Read("District") & "")
+                    Read.Close()
                 Else
+                    Read.Close()
                     MsgBox("Please Create City in City Master")
                     Exit Sub
                 End If
@@ -405,7 +409,7 @@ Partial Public Class FrmKYC
     End Sub
 
     Private Sub ChkSameAddress_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChkSameAddress.Leave
-        Call BackColorSk(sender, 2)
+        Call BackColorSk(sender, 0)
     End Sub
     Private Sub CboTaluca_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CboTaluca.SelectedIndexChanged
 

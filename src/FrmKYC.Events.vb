@@ -114,8 +114,8 @@ Partial Public Class FrmKYC
         If e.KeyCode = Keys.Enter Then
             If Trim(CboArea.Text) <> "" Then
                 Dim Read As SqlDataReader = SKReader("select * from Params where isnull(area,'')=@Area and isnull(Active,'')<>'N' ", MainCon, "@Area", Trim(CboArea.Text))
-                If Read.Read = False Then MsgBox("Please Create Area in Area Master") : Exit Sub
-                TxtPincode.Text = Trim(Read("PinCode") & "")
+                If Read.Read = False Then Read.Close() : MsgBox("Please Create Area in Area Master") : Exit Sub
+                TxtPincode.Text = Trim(Read("PinCode") & "") : Read.Close()
             End If
             If CboCity.Enabled Then CboCity.Focus() Else CboTaluca.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
@@ -129,8 +129,8 @@ Partial Public Class FrmKYC
         If e.KeyCode = Keys.Enter Then
             If Trim(CboCity.Text) <> "" Then
                 Dim Read As SqlDataReader = SKReader("select * from Params where isnull(city,'')=@City and isnull(Active,'')<>'N' ", MainCon, "@City", Trim(CboCity.Text))
-                If Read.Read = False Then MsgBox("Please Create City in City Master") : Exit Sub
-                CboDistrict.Text = Trim(Read("District") & "")
+                If Read.Read = False Then Read.Close() : MsgBox("Please Create City in City Master") : Exit Sub
+                CboDistrict.Text = Trim(Read("District") & "") : Read.Close()
             End If
             CboTaluca.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
