@@ -37,6 +37,7 @@ Partial Public Class FrmKYC
 
         ' This replaces the near-aligned format built above with a centred one. Only the centred
         ' one is used for the titles.
+        cenfmt.Dispose()
         cenfmt = New StringFormat
         cenfmt.Alignment = StringAlignment.Center
         cenfmt.FormatFlags = StringFormatFlags.LineLimit
@@ -55,6 +56,10 @@ Partial Public Class FrmKYC
         ' the job ends after this page.
         If SalesRs.Read = False Then
             MsgBox("Invalid KYC No")
+            penBlack.Dispose()
+            penBlue.Dispose()
+            cenfmt.Dispose()
+            ryt.Dispose()
             Exit Sub
         End If
 
@@ -676,6 +681,16 @@ Partial Public Class FrmKYC
             ' False ends the job after this page. PrintCount is left at 1.
             e.HasMorePages = False
         End If
+        FontRegular.Dispose()
+        FontBold.Dispose()
+        FontRegular10.Dispose()
+        FontRegular12.Dispose()
+        FontBold10.Dispose()
+        FontBold12.Dispose()
+        penBlack.Dispose()
+        penBlue.Dispose()
+        cenfmt.Dispose()
+        ryt.Dispose()
     End Sub
 
 End Class
