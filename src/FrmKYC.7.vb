@@ -33,6 +33,7 @@ Partial Public Class FrmKYC
         BackColorSk(sender, 0)
     End Sub
     Private Sub cmdCamara_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdCamara.Click
+        If hCap <> 0 Then cmdCloseCamara_Click(cmdCloseCamara, e)
         PhotoPicture.Visible = False
         PhotoPicture1.Visible = True
 
@@ -60,6 +61,9 @@ Partial Public Class FrmKYC
         Dim Ret As Integer
 
         Ret = SendMessage(hCap, WM_CAP_DRIVER_DISCONNECT, 0, 0)
+        ' WM_CLOSE destroys the capture window so the next open creates a fresh one.
+        SendMessage(hCap, &H10, 0, 0)
+        hCap = 0
         PhotoPicture.Visible = True
         PhotoPicture1.Visible = False
 
@@ -70,13 +74,17 @@ Partial Public Class FrmKYC
     Private Sub cmdSnap_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSnap.Click
 
         Dim SKWebCam As New SKWEBCAMARA.SKWEBCAM
+        ' A snap that saves nothing (no capture window) leaves the file as it was, or missing; the
+        ' file's time tells a new shot from an older photo.
+        Dim Shot As Date = Nothing
+        If Dir(SKCurDir & "\" & Node_ID & "CustImg.jpg") <> "" Then Shot = FileDateTime(SKCurDir & "\" & Node_ID & "CustImg.jpg")
         SendMessage(hCap, WM_CAP_SET_PREVIEW, CAPTUREMODE, 0)
         ' The file name is prefixed with Node_ID, so each node keeps its own customer image file.
         SKWebCam.SKWeb(hCap, WM_CAP_SAVEDIB, 0, SKCurDir & "\" & Node_ID & "CustImg.jpg")
         SendMessage(hCap, WM_CAP_SET_PREVIEW, PREVIEWMODE, 0)
         ' This loads the file just saved, so it must run after the save; both name it ".jpg", as
         ' names differ by case outside Windows.
-        PhotoPicture.Load(SKCurDir & "/" & Node_ID & "CustImg.jpg")
+        If Dir(SKCurDir & "\" & Node_ID & "CustImg.jpg") <> "" AndAlso FileDateTime(SKCurDir & "\" & Node_ID & "CustImg.jpg") <> Shot Then PhotoPicture.Load(SKCurDir & "/" & Node_ID & "CustImg.jpg")
         ' Closing disconnects the driver and swaps the live view back to the stored photo.
         cmdCloseCamara_Click(cmdCloseCamara, e)
         TxtName.Focus()
@@ -86,9 +94,8 @@ Partial Public Class FrmKYC
 
     End Sub
     Private Sub cmdFile_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdFile.Click
-        SKOpenFileDialog.ShowDialog()
-        ' A cancelled dialog leaves an empty name, and a path Dir cannot find also falls back to
-        ' the default picture.
+        If SKOpenFileDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
+        ' An empty name or a path Dir cannot find falls back to the default picture.
         If Trim(SKOpenFileDialog.FileName) = "" Or Dir(SKOpenFileDialog.FileName) = "" Then
             PhotoPicture.Load(SKCurDir & "\lantalor.jpg")
 
