@@ -547,7 +547,7 @@ L0:
 1:
                 If Trim(Err.Description) <> "" Then
                     MsgBox(Err.Description)
-                    TRANS.Rollback()
+                    If TRANS IsNot Nothing AndAlso TRANS.Connection IsNot Nothing Then TRANS.Rollback()
                 Else
                     TRANS.Commit()
                     If MsgBox("Edit Success KYC NO " & TxtKYCNo.Text & " Do You Want Print", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "R.Anand") = vbYes Then

@@ -84,7 +84,7 @@ Partial Public Class FrmKYC
         ' TxtPictPath; without it the form closes instead of starting an add.
         If Trim(TxtPictPath.Text) = "" Then
             MsgBox("Customer Picture Path Set in Controls")
-            VfrmOperator = False
+            VFrmKYC = False
             Me.Close()
             Exit Sub
         End If
@@ -164,7 +164,7 @@ Partial Public Class FrmKYC
         MainForm.StrSql.ExecuteNonQuery()
 L0:
         If Trim(Err.Description) <> "" Then
-            MsgBox(Err.Description) : TRANS.Rollback()
+            MsgBox(Err.Description) : If TRANS IsNot Nothing AndAlso TRANS.Connection IsNot Nothing Then TRANS.Rollback()
         Else
             TRANS.Commit()
             MsgBox("Delete Sucess", MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "M.Raman")
