@@ -78,6 +78,7 @@ Public Class FrmLinkSizeMaster
         da = New SqlClient.SqlDataAdapter("Select * from branch Order by BranchCode", con1)
         cb = New SqlClient.SqlCommandBuilder(da)
         da.Fill(dt)
+        con1.Close()
         Str3 = "BCKUP='',"
         ' Builds one entry per nonzero branch code, e.g. codes 0, 1, 3 give
         ' "BCKUP='',BR1='',BR3='',".
@@ -160,9 +161,9 @@ Err1:
         ' error, so the transactions commit.
         If Trim(Err.Description) <> "" Then
             MsgBox(Err.Description, MsgBoxStyle.Critical, "LANVALIO Warning")
-            Tran1.Rollback()
+            If Not Tran1 Is Nothing Then Tran1.Rollback()
             If conset.HeadOffice = False Then
-                Tran2.Rollback()
+                If Not Tran2 Is Nothing Then Tran2.Rollback()
             End If
         Else
             Tran1.Commit()
@@ -171,6 +172,8 @@ Err1:
             End If
             Saved = True
         End If
+        If Not con2 Is Nothing Then con2.Close()
+        con1.Close()
     End Sub
 
     Private Sub HoConChk()
