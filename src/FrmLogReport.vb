@@ -211,8 +211,8 @@ Public Class FrmLogReport
                 sev.Filter = "(*.xls)|*.xls"
                 If sev.ShowDialog = DialogResult.OK Then
                     flnme = sev.FileName
-                    sev.Dispose()
                 End If
+                sev.Dispose()
                 ' A cancelled dialog leaves the name empty, which ends here before anything is
                 ' saved.
                 If Trim(flnme) = "" Then
@@ -223,7 +223,12 @@ Public Class FrmLogReport
                 ' be opened.
                 MsfReport.SaveExcel(flnme, "LOGREPORT", FileFlags.IncludeFixedCells)
 
-                Dim x As Object = CreateObject("Excel.Application")
+                Dim x As Object = Nothing
+                Try
+                    x = CreateObject("Excel.Application")
+                Catch
+                    x = Nothing
+                End Try
                 If x Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this " & _
                         "machine. This operation requires MS Excel to be " & _
