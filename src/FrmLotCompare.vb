@@ -172,6 +172,7 @@ Public Class FrmLotCompare
         SKCLEAR("SKVLOTREP" & Trim(Node_ID), RepTranCon)
         If SKCREATE(SqlStr, TranCon) = False Then
             MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "A.Developer")
+            Con.Close()
             Exit Sub
         End If
 
@@ -291,6 +292,7 @@ Public Class FrmLotCompare
                 End If
             Next
         End With
+        Con.Close()
 
     End Sub
     ''' <summary>
@@ -456,13 +458,15 @@ Public Class FrmLotCompare
                 Sharecount = Val(dset("SAmt") & "")
                 SharePORes = Format(Val(dset("STot") & ""), "0.000")
             End If
+            dset.Close()
             dset = SKDATA("Select sum(isnull(PAmount,0)) SAmt,(select sum(isnull(PAmount,0)) PAmt from SKVLOTREP" & Trim(Node_ID) & ") STot from SKVLOTREP" & Trim(Node_ID) & " group by VendorName order by SAmt desc", RepTranCon)
             If dset.Read = True Then
+                Sharepuntil = Format(Val(dset("STot") & ""), "0.000")
                 If Val(Sharecount) < Val(dset("SAmt") & "") Then
                     Sharecount = Val(dset("SAmt") & "")
-                    Sharepuntil = Format(Val(dset("STot") & ""), "0.000")
                 End If
             End If
+            dset.Close()
         Else
             StrStr = "select top 25 0 TCusCode,Null CustomerName,0 ProCode,0 SubCode,Null ProName,Null SubProName,Null RDate,maker,VendorName,sum((case when isnull(PQty,0)<0 then 0 else PQty end)) PurQty,sum(SalQty) SalQty,sum(PAmount) PurAmount,sum(SalAmount) SalAmount from SKVLOTREP" & Trim(Node_ID) & " "
             StrStr = CStr(StrStr) & " where isnull(maker,0)<>0  group by maker,VendorName Order by SalQty Desc "
@@ -471,13 +475,15 @@ Public Class FrmLotCompare
                 Sharecount = Val(dset("SAmt") & "")
                 SharePORes = Val(dset("STot") & "")
             End If
+            dset.Close()
             dset = SKDATA("Select sum(isnull(PQty,0)) SAmt,(select sum(isnull(PQty,0)) SAmt from SKVLOTREP" & Trim(Node_ID) & ") STot from SKVLOTREP" & Trim(Node_ID) & " group by VendorName order by SAmt desc", RepTranCon)
             If dset.Read = True Then
+                Sharepuntil = Val(dset("STot") & "")
                 If Val(Sharecount) < Val(dset("SAmt") & "") Then
                     Sharecount = Val(dset("SAmt") & "")
-                    Sharepuntil = Val(dset("STot") & "")
                 End If
             End If
+            dset.Close()
         End If
         Dim DSET1 As SqlDataReader = SKDATA(StrStr, RepTranCon)
         Dim str As String
@@ -512,11 +518,12 @@ Public Class FrmLotCompare
                 str = ""
                 ' This shows sell-through per vendor, so 45 sold of 60 received shows 75.00 %. It
                 ' is added only when total sales are positive.
-                If Val(SharePORes) > 0 Then str = Format(((Val(DSET1("SalQty") & "") / Val(DSET1("PurQty"))) * 100), "0.00") & " %"
+                If Val(SharePORes) > 0 AndAlso Val(DSET1("PurQty") & "") > 0 Then str = Format(((Val(DSET1("SalQty") & "") / Val(DSET1("PurQty"))) * 100), "0.00") & " %"
                 .Series(0).Points.AddXY(Trim(CStr(DSET1("VendorName") & "")) & vbCrLf & str, Format(Val(DSET1("SalQty") & ""), "0"))
                 .Series(1).Points.AddXY(Trim(CStr(DSET1("VendorName") & "")), Format(Val(DSET1("PurQty") & ""), "0"))
             End While
         End With
+        DSET1.Close()
     End Sub
 
     Private Sub CmbParty_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CmbParty.SelectedIndexChanged
@@ -552,7 +559,7 @@ Public Class FrmLotCompare
         Dim pds As New System.Drawing.Printing.PrintDocument
         AddHandler pds.PrintPage, New System.Drawing.Printing.PrintPageEventHandler(AddressOf pds_PrintPage)
         pds.DefaultPageSettings.Landscape = True
-        PrintDialog1.Document = pds : PrintDialog1.ShowDialog()
+        PrintDialog1.Document = pds : If PrintDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         PrintDialog1.PrinterSettings.PrinterName = PrintDialog1.PrinterSettings.PrinterName
         Chart1.Printing.PrintDocument.DefaultPageSettings.Landscape = True
         pds.Print()
