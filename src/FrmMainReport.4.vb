@@ -17,8 +17,8 @@ Partial Public Class FrmMainReport
 
         StockOutward = False
         Field = ""
-        ' For tagged rows this column is cast as it is, but for untagged rows it is multiplied by
-        ' Pieces first. For example, 150.50 with 4 pieces gives 602.00.
+        ' For tagged and untagged rows alike this column is cast as it is, so it holds the rate
+        ' per piece and Amount below multiplies it by Pieces.
         Field = "RateID"
 
         Dim QurAll As String
@@ -53,7 +53,7 @@ Partial Public Class FrmMainReport
             QurAll = QurAll & " Select T.Maker,T.WasPer,T.WasGm,T.MCGm,T.MCFix,LRNo,TransPort,LRDate,No_Bags,FormType,FormNo,CompCode,TransCompCode,Remarks,IDate RDate,De,TagId,T.TagNo,Pieces,GrsWeight,NetWeight,LessWeight,cast(" & Trim(Field) & " as Decimal(15,2)) RateId,OpenCloseSet,0 StnWtCt,0 DiaWtCt,0 StnWtGm,0 DiaWtGm,0 StonePcs,0 DiamondPcs,0 StoneAmt,0 DiamondAmt,OrderRepairNo,0 StnWt,0 DiaWt,IDate,LotNo,0 Rno,Procode,SubCode,TagType,SizeCode,Branch,PictPath " & IIf(ii = 0, " into " & RepTranDB & ".Dbo.SKTagOutWard" & Trim(Node_ID) & " ", "") & " from " & Split1(ii) & "TagedBranch T where IDate Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y' and isnull(T.IType,'') in('BI','BS') "
             ' Only issue rows (RecIss='I') of types BI or BS are taken. The BckUp filter applies
             ' only on the StrEstimate pass.
-            QurAll = QurAll & " union all Select T.Maker,T.WasPer,T.WasGm,T.MCGm,T.MCFix,LRNo,TransPort,LRDate,No_Bags,FormType,FormNo,CompCode,TransCompCode,Null Remarks,IDate RDate,De,TagId,T.TagNo,Pieces,GrsWeight,NetWeight,LessWeight,cast(isnull(" & Trim(Field) & ",0)*isnull(Pieces,0) as decimal(15,2)) RateId,OpenCloseSet,0 StnWtCt,0 DiaWtCt,0 StnWtGm,0 DiaWtGm,0 StonePcs,0 DiamondPcs,0 StoneAmt,0 DiamondAmt,OrderRepairNo,0 StnWt,0 DiaWt,IDate,LotNo,0 Rno,Procode,SubCode,TagType,SizeCode,Branch,PictPath from " & Split1(ii) & "NonTagedBranch T where IDate Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y'  " & IIf(ii > 0, " AND ISNULL(T.BckUp,'')<>'Y' ", "") & "   and RecIss='I'  and isnull(T.IType,'') in('BI','BS') "
+            QurAll = QurAll & " union all Select T.Maker,T.WasPer,T.WasGm,T.MCGm,T.MCFix,LRNo,TransPort,LRDate,No_Bags,FormType,FormNo,CompCode,TransCompCode,Null Remarks,IDate RDate,De,TagId,T.TagNo,Pieces,GrsWeight,NetWeight,LessWeight,cast(isnull(" & Trim(Field) & ",0) as decimal(15,2)) RateId,OpenCloseSet,0 StnWtCt,0 DiaWtCt,0 StnWtGm,0 DiaWtGm,0 StonePcs,0 DiamondPcs,0 StoneAmt,0 DiamondAmt,OrderRepairNo,0 StnWt,0 DiaWt,IDate,LotNo,0 Rno,Procode,SubCode,TagType,SizeCode,Branch,PictPath from " & Split1(ii) & "NonTagedBranch T where IDate Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y'  " & IIf(ii > 0, " AND ISNULL(T.BckUp,'')<>'Y' ", "") & "   and RecIss='I'  and isnull(T.IType,'') in('BI','BS') "
 
             ' Stone rows ('T') fill only the stone columns and report 0 pieces and weights, so
             ' they add to stone totals without adding to item counts.

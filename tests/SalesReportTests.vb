@@ -343,6 +343,9 @@ Public Class SalesReportTests
              P("@t", "A" & n), P("@n", n), P("@r", day.AddDays(-10)), P("@i", day))
         Exec("DDDDD2627", "insert into Taged (TagId,SubCode,Procode,Branch,Pieces,GrsWeight,NetWeight,RateID,RDate) values (@t,@n,@n,@n,1,7,7,1000,@r)",
              P("@t", "B" & n), P("@n", n), P("@r", day))
+        ' Three untagged pieces at 100 each sent out to a branch in the period.
+        Exec("DDDDD2627", "insert into NonTagedBranch (TagId,SubCode,Procode,Branch,Pieces,GrsWeight,NetWeight,RateID,IDate,RecIss,IType) values (@t,@n,@n,@n,3,6,6,100,@i,'I','BI')",
+             P("@t", "U" & n), P("@n", n), P("@i", day))
         ' As MnuMainReport_Click opens it.
         f.Picture1.Visible = False : f.VISIBLES()
         Dim screen As FrmMainReport = Global.OBVITO.My.MyProject.Forms.FrmMainReport
@@ -373,6 +376,10 @@ Public Class SalesReportTests
         Assert.Equal({1.0, 1.0, 1.0, 1.0}, {Val(viewer.Msf(line, "OpPieces")), Val(viewer.Msf(line, "RPieces")), Val(viewer.Msf(line, "IPieces")), Val(viewer.Msf(line, "BalPieces"))})
         Assert.Equal("GOLD", CStr(viewer.Msf(line, "Details")))
         Assert.Equal(7.0, Val(viewer.Msf(line, "BalGrsWeight")))
+        ' The outward part: the untagged pieces come to pieces times their rate.
+        viewer.CboPart.Text = "SKTagOutWardRepPrint"
+        Dim outward As List(Of Integer) = RowsWith(viewer.Msf, viewer.Msf.Cols("Branch").Index, CStr(n))
+        Assert.Equal({300.0}, outward.Select(Function(r) Val(viewer.Msf(r, "Amount"))).ToArray())
         viewer.Close()
         screen.Close()
         For Each code As String In added
