@@ -117,7 +117,7 @@ Partial Public Class FrmMainReport
         SqlQrys1 = SqlQrys1 & " group by RDate,TagId,Branch,SubCode,Maker " & SQLQrys
         ' On failure the function exits with Stock still False.
         If Not SKCREATE(SqlQrys1, TranCon) Then
-            MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Anand") : Exit Function
+            SqlConn.Dispose() : MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Anand") : Exit Function
         End If
 
 
@@ -142,9 +142,10 @@ Partial Public Class FrmMainReport
         End If
 
         If Not SKCREATE(SqlQrys1, RepTranCon) Then
-            MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Anand") : Exit Function
+            SqlConn.Dispose() : MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Anand") : Exit Function
         End If
 
+        SqlConn.Dispose()
         Stock = True
     End Function
 End Class
