@@ -17,6 +17,7 @@ Partial Public Class FrmMainReport
         Dim Cn As SqlConnection
         Cn = New SqlConnection(RepTranStr)
         Cn.Open()
+        Try
         Dim TCuscodeCon, TCuscodeBCon As String
         TCuscodeCon = ""
         TCuscodeBCon = ""
@@ -105,6 +106,9 @@ Partial Public Class FrmMainReport
         ' The table names here are unqualified, so this runs on RepTranCon's database.
         SKCREATE(StrTable, RepTranCon)
         InspectionStockSum = True
+        Finally
+            Cn.Close()
+        End Try
 
     End Function
 End Class
