@@ -27,6 +27,7 @@ Partial Public Class FrmMainReport
         End If
         Dim Cusw As String = ""
         TCuscodeB = ""
+        TCuscodeD = "" : TCuscodeS = "" : TCuscodeT = ""
         With CboBranch
             For i = 0 To .Items.Count - 1
                 If .Items(i).Checked = True Then
@@ -42,8 +43,8 @@ Partial Public Class FrmMainReport
                 End If
             Next
         End With
-        ' Only this branch assigns TCuscodeD, TCuscodeS and TCuscodeT. Unlike TCuscodeB they are
-        ' not reset when no branch is picked.
+        ' Only this branch assigns TCuscodeD, TCuscodeS and TCuscodeT. Like TCuscodeB they are
+        ' reset above, so they stay empty when no branch is picked.
         If Trim(TCuscodeB) <> "" Then
             If Trim(TCuscodeB) = "0" Then
             ElseIf Mid(Trim(TCuscodeB), Len(Trim(TCuscodeB)), 1) = "," Then
@@ -244,7 +245,7 @@ Partial Public Class FrmMainReport
             ' only entries with no weight, while weights count every entry. Example: R 5000 before
             ' the range, then R 2000 and I 3000 inside it, gives Ope_Amt 5000, Rec_Amount 2000,
             ' Iss_Amount 3000 and Clo_Amt 4000.
-            Vstr11 = Vstr11 & " Select isnull((select Top 1 Metal from " & NCon(i) & "JewelOrder where isnull(de,'')<>'Y' and BillNo=T.BillNo union select Top 1 Metal from " & NCon(i) & "JewelOrderStone where isnull(de,'')<>'Y' and BillNo=T.BillNo),'') Metal,"
+            Vstr11 = Vstr11 & " Select isnull(isnull((select Top 1 Metal from " & NCon(i) & "JewelOrder where isnull(de,'')<>'Y' and BillNo=T.BillNo),(select Top 1 Metal from " & NCon(i) & "JewelOrderStone where isnull(de,'')<>'Y' and BillNo=T.BillNo)),'') Metal,"
             Vstr11 = Vstr11 & " Branch,sum(case when RDate<'" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and isnull(Weight,0)=0 then (Case when RecIss='R' then Amount else -Amount end) else 0 end) Ope_Amt,"
             Vstr11 = Vstr11 & " sum(case when RDate<'" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' then (Case when RecIss='R' then Weight else -Weight end) else 0 end) Ope_Wt,"
             Vstr11 = Vstr11 & " sum(case when RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(Weight,0)=0 and RecIss='R' then Amount else 0 end) Rec_Amount,"
@@ -374,8 +375,8 @@ Partial Public Class FrmMainReport
             " sum(case when RDate<'" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "'  and (ISNULL(DeliveryDate,'')='' or ISNULL(DeliveryDate,'')>='" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "') then (Case when RecIss='R' then Weight else -Weight end) else 0 end) Ope_Wt," & _
             " sum(case when RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(Weight,0)=0 and RecIss='R' then Amount else 0 end) Rec_Amount," & _
             " sum(case when RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and RecIss='R' then Weight else 0 end) Rec_Wt," & _
-            " sum(case when DeliveryDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(Weight,0)=0 and RecIss='I' then Amount else 0 end) Iss_Amount," & _
-            " sum(case when DeliveryDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and RecIss='I' then Weight else 0 end) Iss_Wt," & _
+            " sum(case when DeliveryDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(Weight,0)=0 then (Case when RecIss='R' then Amount else -Amount end) else 0 end) Iss_Amount," & _
+            " sum(case when DeliveryDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' then (Case when RecIss='R' then Weight else -Weight end) else 0 end) Iss_Wt," & _
             " sum(case when RDate<='" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "'  and (ISNULL(DeliveryDate,'')='' or ISNULL(DeliveryDate,'')>'" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "') and isnull(Weight,0)=0 then (Case when RecIss='R' then Amount else -Amount end) else 0 end) Clo_Amt," & _
             " sum(case when RDate<='" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and (ISNULL(DeliveryDate,'')='' or ISNULL(DeliveryDate,'')>'" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "') then (Case when RecIss='R' then Weight else -Weight end) else 0 end) Clo_Wt"
             Vstr11 = Vstr11 & " " & IIf(i = 0, " into " + RepTranDB + ".Dbo.SKORepAllOB" & Trim(Node_ID) & " ", "") & _
@@ -687,7 +688,7 @@ Partial Public Class FrmMainReport
                 Vstr1 = Vstr1 & " union all "
             End If
             ' Gives one row per TaxPer per source. With the estimate database the same TaxPer can
-            ' appear twice, and the later copy into SKMainSalTaxSum does not regroup.
+            ' appear twice, and the later copy into SKMainSalTaxSum regroups them.
             Vstr1 = Vstr1 & " select '" & Trim(PrintDates) & "' PrintDates,0 Branch,TaxPer" & _
             ",sum(case when isnull(TaxType,'')<>'OTHERSTATE' then (case when isnull(Tax,0)<>0 then isnull(Tax,0)/2 else 0 end) else 0 end) CGST" & _
             ",sum(case when isnull(TaxType,'')<>'OTHERSTATE' then (case when isnull(Tax,0)<>0 then isnull(Tax,0)/2 else 0 end) else 0 end) SGST" & _
@@ -789,10 +790,10 @@ Partial Public Class FrmMainReport
             ",sum(case when isnull(TaxType,'')<>'OTHERSTATE' then (case when isnull(Tax,0)<>0 then isnull(Tax,0)/2 else 0 end) else 0 end) SGST" & _
             ",sum(case when isnull(TaxType,'')='OTHERSTATE' then Tax else 0 end) IGST" & _
             ",' % ' Details" & _
-            ",SUM(case when RecIss='I' then Amount else -Amount end) Amount"
+            ",SUM(case when RecIss='R' then Amount else -Amount end) Amount"
             Vstr1 = Vstr1 & ",'' BranchName "
-            ' Only RecIss='R' rows are read, so Amount, which is positive for 'I', always comes
-            ' out as the negated receipt total.
+            ' Only RecIss='R' rows are read, so Amount, which is positive for 'R', comes out as
+            ' the receipt total.
             Vstr1 = Vstr1 & IIf(i = 0, " into " + RepTranDB + ".Dbo.SKMainPurTaxSum" & Trim(Node_ID) & " ", "") & _
             " from " & NCon(i) & "Sales D where ISNULL(De,'')<>'Y' and RecIss='R'  and RDate Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
             Vstr1 = Vstr1 + TCuscodeD
@@ -1159,7 +1160,7 @@ Partial Public Class FrmMainReport
             MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Mohan") : Exit Sub
         End If
 
-        Vstr1 = "Select * into SKMainSalTaxSum from SKMainSalTaxSum" & Trim(Node_ID) & " "
+        Vstr1 = "Select PrintDates,Branch,TaxPer,sum(CGST) CGST,sum(SGST) SGST,sum(IGST) IGST,Details,sum(Amount) Amount,BranchName into SKMainSalTaxSum from SKMainSalTaxSum" & Trim(Node_ID) & " group by PrintDates,Branch,TaxPer,Details,BranchName "
         If SKCREATE(Vstr1, RepTranCon) = False Then
             MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Mohan") : Exit Sub
         End If
@@ -1181,7 +1182,7 @@ Partial Public Class FrmMainReport
             MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Mohan") : Exit Sub
         End If
 
-        Vstr1 = "Select * into SKMainPurTaxSum from SKMainPurTaxSum" & Trim(Node_ID) & " "
+        Vstr1 = "Select PrintDates,Branch,TaxPer,sum(CGST) CGST,sum(SGST) SGST,sum(IGST) IGST,Details,sum(Amount) Amount,BranchName into SKMainPurTaxSum from SKMainPurTaxSum" & Trim(Node_ID) & " group by PrintDates,Branch,TaxPer,Details,BranchName "
         If SKCREATE(Vstr1, RepTranCon) = False Then
             MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Mohan") : Exit Sub
         End If

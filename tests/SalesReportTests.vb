@@ -330,6 +330,8 @@ Public Class SalesReportTests
         Dim name As String = Item(n)
         Dim day As New Date(2026, 5, 18)
         Sale(n, n, day, 2, 10.5, 60000)
+        ' A purchase in the period.
+        Sale(n, n + 1, day, 1, 2.5, 15000, "R")
         ' The savings accounts the report reads, where the database has none yet.
         Dim added As New List(Of String)
         For Each code As String In {"SAVINGSCODE", "SAVINGSBONUSCODE", "SAVINGSDIFFCODE"}
@@ -365,6 +367,9 @@ Public Class SalesReportTests
         Assert.Contains("SKMainSalSum", viewer.CboPart.Items.Cast(Of String)())
         Assert.Equal("SKMainSalSum", viewer.CboPart.Text)
         Assert.Equal(60000.0, Val(viewer.Msf(1, "Total")))
+        ' The purchases per tax rate come to the purchase's own amount.
+        viewer.CboPart.Text = "SKMainPurTaxSum"
+        Assert.Equal(15000.0, Val(viewer.Msf(1, "Amount")))
         ' The stock summary part (per metal, the screen's summary being ticked): the old tag opens
         ' the day and is issued, the new one received and kept.
         viewer.CboPart.Text = "SKMAINStockSum"
