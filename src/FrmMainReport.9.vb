@@ -134,10 +134,14 @@ Partial Public Class FrmMainReport
 
             StrSQL = StrSQL & " and isnull(cuscode,0) in(" & SavCode & "," & SAvBonusCode & "," & SavDiff & ") and savno in(select distinct savno from " & Estimate(I) & "savmaster " & DisStr & " ) "
             StrSQL1 = StrSQL1 & " and isnull(cuscode,0) in(" & SavCode & "," & SAvBonusCode & "," & SavDiff & ") and savno in(select distinct savno from " & Estimate(I) & "savmaster " & DisStr & " ) "
-            conset.SKCREATE("Insert into  " & conset.RepTranDB & ".Dbo.SKSavTranAB" & conset.Node_ID & " " & StrSQL, conset.TranCon)
+            If conset.SKCREATE("Insert into  " & conset.RepTranDB & ".Dbo.SKSavTranAB" & conset.Node_ID & " " & StrSQL, conset.TranCon) = False Then
+                MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Mehta") : Return Bool
+            End If
             ' Rows from savtran and savtranl go into the same table. Only the three parameter
             ' codes and accounts listed in savmaster are kept.
-            conset.SKCREATE("Insert into  " & conset.RepTranDB & ".Dbo.SKSavTranAB" & conset.Node_ID & " " & StrSQL1, conset.TranCon)
+            If conset.SKCREATE("Insert into  " & conset.RepTranDB & ".Dbo.SKSavTranAB" & conset.Node_ID & " " & StrSQL1, conset.TranCon) = False Then
+                MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Mehta") : Return Bool
+            End If
         Next
 
         If Trim(StrEstimate) <> "" Then J = 1
