@@ -58,10 +58,12 @@ Partial Public Class FrmMarketRate
             Else
                 MsgBox("Date Session Failed")
                 Me.Close()
+                Exit Sub
             End If
         Else
             MsgBox("Date Session Failed")
             Me.Close()
+            Exit Sub
         End If
 
 
@@ -286,8 +288,8 @@ Partial Public Class FrmMarketRate
 
         If ExDia.ShowDialog() = DialogResult.OK Then
             fileName = ExDia.FileName
-            ExDia.Dispose()
         End If
+        ExDia.Dispose()
 
         ' Cancelling the dialog leaves fileName empty, so nothing is exported.
         If Trim(fileName) = "" Then : MsgBox("InValid File") : Exit Sub : End If

@@ -364,9 +364,9 @@ AFk2:
 
             If dlgSave.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 FileNew = dlgSave.FileName
-                dlgSave.Dispose()
 
             End If
+            dlgSave.Dispose()
 
             ' A cancelled dialog leaves FileNew empty, so nothing is saved.
             If Trim(FileNew) = "" Then

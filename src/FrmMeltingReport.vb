@@ -1006,8 +1006,8 @@ Public Class FrmMeltingReport
             SFD.Filter = "(*.xls)|*.xls"
             If SFD.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 strFileName = SFD.FileName
-                SFD.Dispose()
             End If
+            SFD.Dispose()
             ' A cancelled dialog leaves the name empty and stops before saving.
             If Trim(strFileName) = "" Then MsgBox("InValid File") : Exit Sub
             Msf.SaveExcel(strFileName, "MELTINGREPORT", 1)

@@ -569,8 +569,8 @@ ERR1:
             SD.Filter = "(*.xls)|*.xls"
             If SD.ShowDialog() = DialogResult.OK Then
                 FName = SD.FileName
-                SD.Dispose()
             End If
+            SD.Dispose()
             If Trim(FName) = "" Then MsgBox("InValid File") : Exit Sub
 
             ' The grid is written to the chosen file first, including fixed cells. Excel is then

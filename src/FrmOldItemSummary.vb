@@ -114,9 +114,9 @@ Public Class FrmOldItemSummary
 
             If FilDia.ShowDialog = Windows.Forms.DialogResult.OK Then
                 XcelFile = FilDia.FileName
-                FilDia.Dispose()
 
             End If
+            FilDia.Dispose()
 
             ' A cancelled dialog leaves the name empty.
             If Trim(XcelFile) = "" Then

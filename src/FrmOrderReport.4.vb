@@ -243,8 +243,8 @@ Partial Public Class FrmOrderReport
             fs.Filter = "(*.xls)|*.xls"
             If fs.ShowDialog = DialogResult.OK Then
                 newFile = fs.FileName
-                fs.Dispose()
             End If
+            fs.Dispose()
             ' A cancelled dialog leaves newFile empty, so nothing is saved.
             If Trim(newFile) = "" Then MsgBox("InValid File") : Exit Sub
             If RadioAll.Checked Then

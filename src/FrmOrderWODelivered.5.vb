@@ -68,8 +68,8 @@ Partial Public Class FrmOrderWODelivered
             F.Filter = "(*.xls)|*.xls"
             If F.ShowDialog = DialogResult.OK Then
                 Fname = F.FileName
-                F.Dispose()
             End If
+            F.Dispose()
             ' A cancelled dialog leaves the name empty, so nothing is saved.
             If Trim(Fname) = "" Then MsgBox("InValid File") : Exit Sub
 
