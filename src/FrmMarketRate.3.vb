@@ -68,7 +68,7 @@ Partial Public Class FrmMarketRate
             For i = 1 To .Rows.Count - 1
                 ' Row 0 is the header. Lines with a blank or zero stock type (column 8) are not
                 ' saved.
-                If Val(Trim(.Item(i, 8) & "")) <> 0 Then
+                If Val(Trim(.Item(i, 8) & "")) <> 0 AndAlso .Rows(i).Visible Then
                     StrColumn = "Branch,"
                     StrInsert = "" & Cn & ","
                     StrColumn = StrColumn & "RateGroup,"
@@ -149,11 +149,12 @@ err:
         ' after a commit.
         If Trim(Err.Description) <> "" Then
             MsgBox(Err.Description, MsgBoxStyle.Critical, "LANVALIO Warning")
-            Trans.Rollback()
+            If Trans IsNot Nothing Then Trans.Rollback()
         Else
             Trans.Commit()
             Saved = True
         End If
+        If Con IsNot Nothing Then Con.Close()
     End Sub
 
 
