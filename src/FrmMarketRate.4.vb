@@ -88,7 +88,11 @@ Partial Public Class FrmMarketRate
         QryStr = QryStr & " Order by Metal_Code,StockType"
         adp = New SqlDataAdapter(QryStr, cn)
         cmDCB = New SqlCommandBuilder(adp)
-        adp.Fill(dt1)
+        Try
+            adp.Fill(dt1)
+        Finally
+            cn.Close()
+        End Try
 
         r = 0
         ' A stock type with no matching rate still gets a row, with its name and hidden codes but
