@@ -36,6 +36,7 @@ Partial Public Class FrmMarketRate
         Dim msda As New SqlClient.SqlDataAdapter(MaisStr, mcn)
         Dim mds As New DataSet
         msda.Fill(mds, "SKBullion" & conset.Node_ID)
+        mcn.Close()
 
 
         With Me.DataProduct.ColumnHeadersDefaultCellStyle
@@ -119,6 +120,7 @@ Partial Public Class FrmMarketRate
                 Next
                 If Trim(mfilterStr) = "" Then
                     MsgBox("Please Select Any Stock Type")
+                    conREP.Close()
                     Exit Sub
                 End If
             End If
@@ -149,26 +151,29 @@ Partial Public Class FrmMarketRate
         Dim dcom As New SqlClient.SqlDataAdapter(mLastEntrystr, conREP)
         Dim objDataSet As New DataSet
         dcom.Fill(objDataSet, "SKBullion" & conset.Node_ID)
+        conREP.Close()
         With MsfReport
             .DataSource = Nothing
             .DataSource = objDataSet.Tables("SKBullion" & conset.Node_ID)
 
             .AllowMerging = C1.Win.C1FlexGrid.AllowMergingEnum.Free
-            .Cols(1).AllowMerging = True
-            .Cols(1).TextAlign = C1.Win.C1FlexGrid.TextAlignEnum.LeftTop
+            .Cols("Dates").AllowMerging = True
+            .Cols("Dates").TextAlign = C1.Win.C1FlexGrid.TextAlignEnum.LeftTop
 
             .Cols(0).Visible = False
-            .Cols(1).Width = 100 'Date
-            .Cols(2).Width = 075 'time
-            .Cols(3).Width = 150 'Bran
-            .Cols(4).Width = 125 'Metal
-            .Cols(5).Width = 200 'StockType
-            .Cols(6).Width = 100 'SaleRate
-            .Cols(7).Width = 075 'ERatePer
-            .Cols(8).Width = 100 'Erate
-            .Cols(9).Width = 075  'CRatePer
-            .Cols(10).Width = 100 'CRate
-            .Cols(11).Width = 100 'GroupName
+            .Cols("IDate").Visible = False
+            .Cols("UpTime").Visible = False
+            .Cols("Dates").Width = 100 'Date
+            .Cols("Times").Width = 075 'time
+            .Cols("BranchName").Width = 150 'Bran
+            .Cols("Metal").Width = 125 'Metal
+            .Cols("StockType").Width = 200 'StockType
+            .Cols("SalesRate").Width = 100 'SaleRate
+            .Cols("ERatePer").Width = 075 'ERatePer
+            .Cols("ERate").Width = 100 'Erate
+            .Cols("CRatePer").Width = 075  'CRatePer
+            .Cols("CRate").Width = 100 'CRate
+            .Cols("RateGroup").Width = 100 'GroupName
             .Refresh()
         End With
 
@@ -282,6 +287,7 @@ Partial Public Class FrmMarketRate
                 mQry = "select (select top 1 cusname from " & conset.MAINDB & ".dbo.customer where cell=d.cell) CusName,(select top 1 Cuscode from " & conset.MAINDB & ".dbo.customer where cell=d.cell) Cuscode,Cell into GENERALRATE" & Trim(conset.Node_ID) & " from " & conset.MAINDB & ".dbo.customer d where isnull(de,'')<>'Y' and isnull(CusName,'')<>'' and isnull(Cell,'')<>'' and isnull(SMS,'')<>'N' group by Cell "
             End If
             If conset.SKCREATE(mQry, conset.TranCon) = False Then
+                MAINS.Rollback()
                 MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "M.Ravi")
                 Exit Sub
             End If
@@ -310,6 +316,7 @@ Partial Public Class FrmMarketRate
 
             Loop
 AFk2:
+            If mRs IsNot Nothing AndAlso mRs.IsClosed = False Then mRs.Close()
             ' A normal loop end also falls through to here; an empty Err.Description means no
             ' error, so the inserts are committed.
             If Trim(Err.Description) <> "" Then
