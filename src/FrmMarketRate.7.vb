@@ -65,7 +65,7 @@ Partial Public Class FrmMarketRate
             .ChartAreas("ChartArea1").AxisX2.LabelStyle.Angle = -90
             TStr = ""
             ' A blank, zero or non-numeric count falls back to the top 25 rows.
-            drs = "select top " & IIf(Val(TxtCount.Text) <= 0, "25", Val(TxtCount.Text)) & " Dates,SalesRate Amount,SalesRate Weight,IDate,UpTime,RateGroup,StockType from " & RepTranDB & ".Dbo.SKMarketRateS" & Node_ID & " "
+            drs = "select top " & IIf(Int(Val(TxtCount.Text)) <= 0, "25", Int(Val(TxtCount.Text))) & " Dates,SalesRate Amount,SalesRate Weight,IDate,UpTime,RateGroup,StockType from " & RepTranDB & ".Dbo.SKMarketRateS" & Node_ID & " "
             ' TOP takes the earliest rows under this ordering, so the dates run oldest first.
             drs = drs & " Order by IDate,UpTime,Rno,RateGroup,StockType,SalesRate"
             rs = SKDATA(drs, BackCon)
