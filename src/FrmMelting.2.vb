@@ -87,8 +87,6 @@ Partial Public Class FrmMelting
         TxtTotalSepStnWt.Text = ""
         TxtMeltables.Text = ""
 
-        TxtOldWeight.Text = ""
-
         ' Sums MsfBarCode columns 2, 3, 4 and 6 as gross, stone, net and pure weight. The running
         ' total is kept in the textbox text and re-read each row, rounded to 3 decimals.
         For i = 1 To MsfBarCode.Rows.Count - 1
@@ -112,7 +110,7 @@ Partial Public Class FrmMelting
         TxtMeltables.Text = Val(TxtMeltables.Text) + Val(TxtTotalSepGrsWt.Text)
 
         ' Melted equals meltable minus wastage, loss and old weight, where an empty box counts as
-        ' 0. TxtOldWeight is cleared at the top of Calc, so here it adds 0. For example, 12.75 -
+        ' 0. TxtOldWeight keeps the weight the user entered. For example, 12.75 -
         ' (0.300 + 0.050) = 12.400.
         TxtMelted.Text = Format(Val(TxtMeltables.Text) - Val(Val(TxtWastage.Text) + Val(TxtLoss.Text) + Val(TxtOldWeight.Text)), "0.000")
     End Sub
@@ -230,6 +228,7 @@ Partial Public Class FrmMelting
         If RsTemp.Read Then
             MetalCode = Trim(RsTemp("MetalCode") & "")
         End If
+        RsTemp.Close()
         If Trim(MetalCode) = "" Then
             MsgBox("Invalid Metal")
 

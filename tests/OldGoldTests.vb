@@ -295,6 +295,32 @@ Public Class OldGoldTests
     End Sub
 
     <Fact>
+    Public Sub MeltingTakesTheOldWeightOffTheMeltedWeight()
+        Using d As New Dialogs(DialogResult.Yes, DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            Dim no As Long = UniqueCode() Mod 1000000000L
+            Dim bill As String = Separate(f, no, no)
+            Dim melting As FrmMelting = Global.OBVITO.My.MyProject.Forms.FrmMelting
+            OpenAsMenu(f, melting)
+            melting.CboMetal.Text = "GOLD"
+            Raise(melting, "CboMetal_KeyDown", melting.CboMetal, New KeyEventArgs(Keys.Enter))
+            With melting.MsfSeperating
+                For r As Integer = 1 To .Rows.Count - 1
+                    .Item(r, "Sele") = If(CStr(.Item(r, "BillNo") & "") = bill, "Y", "")
+                Next
+            End With
+            ' Of the 15 g left to melt, 1 g is old metal: 14 g is melted.
+            melting.TxtOldWeight.Text = "1"
+            melting.cmdSave.PerformClick()
+            melting.Close()
+            Dim melt As String = CStr(Scalar("DDDDD2627", "select SettBillNo from Melting where BillNo=@b and EntryPoint='MELTING' and BType='SEP' and isnull(de,'')<>'Y'", P("@b", bill)))
+            Assert.Equal(14D, CDec(Scalar("DDDDD2627", "select Weight from Melting where BillNo=@m and BType='MT' and isnull(de,'')<>'Y'", P("@m", melt))))
+            Assert.Equal(1D, CDec(Scalar("DDDDD2627", "select Weight from Melting where BillNo=@m and BType='OLD' and isnull(de,'')<>'Y'", P("@m", melt))))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SeparatingIsRefusedWithoutAMetal()
         Using d As New Dialogs(DialogResult.Yes)
             Dim f As MainForm = StartTests.MainWindow()
