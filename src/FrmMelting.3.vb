@@ -75,7 +75,7 @@ Partial Public Class FrmMelting
 ' MeltingNo 41 tries 42, and if a matching row for 42 exists it tries 43. The lookup runs on
 ' TranCon, not Sqlcon, so it is outside SqlTran.
 TopExist:       TxtRecIssNo.Text = Val(TxtRecIssNo.Text) + 1
-                Reader = SKDATA("Select * from Melting with (nolock) where RecIssNo=" & (Val(TxtRecIssNo.Text)) & " and isnull(BType,'')='MELT' and EntryPoint='MELTING' ", TranCon)
+                Reader = SKDATA("Select * from Melting with (nolock) where RecIssNo=" & (Val(TxtRecIssNo.Text)) & " and isnull(Flag,'')='MT' and EntryPoint='MELTING' ", TranCon)
                 If Reader.Read() Then GoTo TopExist
                 ' RefNo goes up by exactly one for each new entry, for example 250 becomes 251.
                 ' Both counters are stored in the same transaction as the rows that use them.
@@ -110,6 +110,7 @@ TopExist:       TxtRecIssNo.Text = Val(TxtRecIssNo.Text) + 1
                 ' Rewritten rows take the edited entry's RefNo, not the Bcontrol counter, so the
                 ' entry keeps its reference across edits.
                 RefNo = Val(MsfShow.Item(MsfShow.Row, "RefNo") & "")
+                TxtRecIssNo.Text = Val(MsfShow.Item(MsfShow.Row, "BillNo") & "")
             End If
             ' Val of a blank or non-numeric box is 0, so an empty field writes no row. Purity is
             ' fixed at 100, so Weight, NetWeight and PureWeight all get the same figure. Format
@@ -631,11 +632,13 @@ TopExist:       TxtRecIssNo.Text = Val(TxtRecIssNo.Text) + 1
 ' back together.
 ErrHand:        If Trim(Err.Description) <> "" Then
                 If ErrHandle = 1 Then SqlTran.Rollback()
+                If Sqlcon IsNot Nothing Then Sqlcon.Close()
                 MsgBox(Err.Description)
                 Exit Sub
             Else
                 ' After the commit, RadioNew_Click resets the screen to a new entry.
                 SqlTran.Commit()
+                Sqlcon.Close()
                 If RadioNew.Checked = True Then
                     MsgBox("Saved")
                 Else
