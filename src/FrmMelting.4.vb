@@ -86,6 +86,7 @@ Partial Public Class FrmMelting
             .Item(.Row, 0) = "Sno"
             .Item(.Row, 1) = "Wastage"
             .Item(.Row, 2) = "Weight"
+            .Rows.Count = .Rows.Count + 1
             .Row = .Rows.Count - 1
             .Item(.Row, 0) = .Row
         End With
@@ -105,11 +106,11 @@ Partial Public Class FrmMelting
             .Item(.Row, 3) = "LessWt"
             .Cols(3).Width = 75
             .Item(.Row, 4) = "NetWt"
-            .Cols(3).Width = 75
+            .Cols(4).Width = 75
             .Item(.Row, 5) = "Purity"
-            .Cols(3).Width = 75
+            .Cols(5).Width = 75
             .Item(.Row, 6) = "PureWeight"
-            .Cols(4).Width = 80
+            .Cols(6).Width = 80
             .Item(.Row, 7) = "ProCode"
             .Cols(7).Visible = False
             .Item(.Row, 8) = "Qty"
