@@ -37,7 +37,7 @@ Partial Public Class FrmMelting
                 SSQL = SSQL & " group by SubCode "
 
             If SKCREATE(SSQL, BackCon) = False Then
-                MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "Melting") : Exit Sub
+                ConSKOp.Dispose() : MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "Melting") : Exit Sub
             End If
 
             ' The Enter handler on MsfSaProduct copies fields by column position, so this column
@@ -59,6 +59,7 @@ Partial Public Class FrmMelting
             CmdSKOp.SelectCommand.Parameters.AddWithValue("@MetalName", Trim(CboMetal.Text))
             Dim DSSKOp As New DataSet
             CmdSKOp.Fill(DSSKOp, "SKOldItems" & Node_ID)
+            ConSKOp.Dispose()
             MSFVEN.DataSource = Nothing
             MSFVEN.DataSource = DSSKOp.Tables("SKOldItems" & Node_ID)
             MSFVEN.Cols(0).Width = 30
@@ -154,6 +155,7 @@ Partial Public Class FrmMelting
         Dim CmdSKOp As New SqlClient.SqlDataAdapter(SSQL, ConSKOp)
         Dim DSSKOp As New DataSet
         CmdSKOp.Fill(DSSKOp, "SKMeltS" & Node_ID)
+        ConSKOp.Dispose()
 
         MSFVEN.DataSource = Nothing
         MSFVEN.DataSource = DSSKOp.Tables("SKMeltS" & Node_ID)
