@@ -67,6 +67,7 @@ Partial Public Class FrmMelting
             .Cols(0).Width = 30 : .Cols(1).Width = 30 : .Cols(2).Visible = False : .Cols(3).Width = 75
             .Cols(4).Visible = False : .Cols(5).Width = 65 : .Cols(6).Visible = False : .Cols(7).Width = 90
             .Cols(8).Visible = False : .Cols(9).Visible = False : .Cols(10).Visible = False
+            SKCMDOut.Close()
         End With
 
         Dim SaleDr As SqlDataReader
