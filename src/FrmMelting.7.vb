@@ -90,11 +90,13 @@ Partial Public Class FrmMelting
 ErrorHand:
                     If Trim(Err.Description) <> "" Then
                         If i = 1 Then SqlTran.Rollback()
+                        If Not SqlCon Is Nothing Then SqlCon.Close()
                         MsgBox(Err.Description)
 
                         Exit Sub
                     End If
                     SqlTran.Commit()
+                    SqlCon.Close()
                     MsgBox("Delete Success")
                     RadioNew.Focus()
                     ' This puts the screen back into new-entry mode after a successful delete.
@@ -126,6 +128,7 @@ ErrorHand:
         Dim SkDataSet As New DataSet()
         ' The table name carries Node_ID.
         SkDataAdapter.Fill(SkDataSet, "SKMeltS" & Node_ID)
+        conection.Close()
         MeltedShow.DataSource = Nothing
         MeltedShow.DataSource = SkDataSet.Tables("SKMeltS" & Node_ID)
         MeltedShow.Cols(0).Width = 100
