@@ -555,7 +555,7 @@ Public Class FrmMeltingReport
                         Str = Str & " and Melbillno='" & RefNoSql & "'"
                     End If
                     Str = Str & "  group by MelBillNo,MelRefNo,MelRecIssNo "
-                    Str = Str & " Order By Sno"
+                    Str = Str & " Order By MeltBillNos,Sno"
                     SmdsA = SKDATA(Str, RepTranCon)
 
                     Do While SmdsA.Read
