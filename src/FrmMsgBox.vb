@@ -5,6 +5,8 @@
 ''' </summary>
 Public Class FrmMsgBox
 
+    Private DateTimeReset As Boolean
+
     Private Sub CmdYes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         MsgReturn = "Yes"
         Me.Close()
@@ -97,9 +99,12 @@ Public Class FrmMsgBox
             CboName.Refresh()
             DtpFrDate.Visible = False
             DtpFrDateTime.Visible = True
-            ' The picker is reset to the current time on each activation, so a value picked
-            ' earlier is lost if the dialog loses and regains focus.
-            DtpFrDateTime.Value = Now.ToString("dd/MMM/yyyy hh : mm tt")
+            ' The picker is reset to the current time on the first activation only, so a value
+            ' picked earlier is kept if the dialog loses and regains focus.
+            If Not DateTimeReset Then
+                DtpFrDateTime.Value = Now.ToString("dd/MMM/yyyy hh : mm tt")
+                DateTimeReset = True
+            End If
             DtpFrDateTime.Focus()
         ElseIf MsgShow = "6" Then
             PanelOK.Visible = False
@@ -188,6 +193,12 @@ Public Class FrmMsgBox
             PanelYesNo.Refresh()
             CboName.Focus()
         End If
+    End Sub
+
+    ' The dialog is reused after it closes, so the next date-time question starts from the
+    ' current time again.
+    Private Sub FrmMsgBox_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        DateTimeReset = False
     End Sub
 
     Private Sub TxtInput_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtInput.KeyDown
