@@ -439,11 +439,12 @@ L99:        'Fetching last No
         MainForm.StrSqlT.ExecuteNonQuery()
 
 ' Both paths end here. An empty Err.Description means no error occurred, so the transaction is
-' committed. Otherwise Yes restarts at L10 and No rolls back.
+' committed. Otherwise any open transaction is rolled back, and Yes restarts at L10.
 ERR1:
         If Trim(Err.Description) <> "" Then
             Ans = MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo)
-            If Ans = vbYes Then Err.Description = "" : GoTo L10 Else Err.Description = "" : SaveTrans.Rollback()
+            If Not SaveTrans Is Nothing AndAlso Not SaveTrans.Connection Is Nothing Then SaveTrans.Rollback()
+            If Ans = vbYes Then Err.Description = "" : GoTo L10 Else Err.Description = ""
         Else
             SaveTrans.Commit()
             If RadioNew.Checked Then
@@ -543,7 +544,7 @@ ERR1:
             Dim Strh As String = ""
             Dim SHead As String = ""
             ' The heading uses the branch text before the first backtick.
-            SHead = Trim(Mid(Trim(CboBranch.Text), 1, InStr(Trim(CboBranch.Text), "`") - 1))
+            SHead = Trim(Mid(Trim(CboBranch.Text), 1, If(InStr(Trim(CboBranch.Text), "`") > 0, InStr(Trim(CboBranch.Text), "`") - 1, Len(Trim(CboBranch.Text)))))
             Strh = strRecord2 & " NON CONVERSATION " & Format(DtpFrDate.Value, "dd/MMM/yyyy   hh:mm tt") & " - " & Format(DtpToDate.Value, "dd/MMM/yyyy   hh:mm tt")
             Dim TRECT As String = ""
 
@@ -600,6 +601,7 @@ ERR1:
         Dim Con As New SqlClient.SqlConnection
         Con.ConnectionString = RepTranStr
         Con.Open()
+        Con.Close()
         SKCLEAR("SKNonCon" & Node_ID, RepTranCon)
         ' SELECT ... INTO creates SKNonCon<Node_ID> per machine, and it fails if that table
         ' already exists. Only rows not marked de='Y' with RecIss='R' are copied.
