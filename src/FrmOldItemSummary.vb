@@ -188,6 +188,7 @@ Public Class FrmOldItemSummary
             ' On failure the grid keeps its previous contents.
             If SKCREATE(strSql, BackCon) = False Then
                 MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "A.Developer")
+                mCon2.Close()
                 Exit Sub
             End If
             ' A Procode can appear once from each source table, so it is grouped again to give one
@@ -197,6 +198,7 @@ Public Class FrmOldItemSummary
             mDa = New SqlClient.SqlDataAdapter(strSql, mCon2)
             mDs = New DataSet
             mDa.Fill(mDs, "SKOldItemSummary" & Node_ID)
+            mCon2.Close()
             .DataSource = Nothing
 
             ' Grid column indexes follow the SELECT order above: 0 Sno, 1 ItemType, 2 to 5
