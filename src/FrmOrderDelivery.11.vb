@@ -161,6 +161,7 @@ RESTART:
                             MsfSA.Item(i, 73) = Val(ss)
                         End If
                     End If
+                    rss.Close()
 
                     ' The item text is a running number from 1 taken from the current count, so it
                     ' stays unbroken even where grid rows are skipped.
@@ -600,6 +601,7 @@ RESTART:
                         Metal_code = Val(Trim(rs.Item("Metal_code") & ""))
                         StockTypeCode = Val(Trim(rs.Item("StockTypeCode") & ""))
                     End If
+                    rs.Close()
 
                     tn = ""
 
@@ -630,6 +632,7 @@ RESTART:
                         If Not (rs.Item("PurTaxCode") Is DBNull.Value) Then STaxCode = Val(rs.Item("PurTaxCode") & "")
                         CategoryCode = Trim(rs.Item("CategoryCode") & "")
                     End If
+                    rs.Close()
 
                     ' A failed check leaves the fill half done. Earlier purchase rows are already
                     ' in the list, but later ones and all sales returns are not. CalcS, the
@@ -1158,6 +1161,7 @@ RESTART:
             TxtAdvance.Text = Val(TxtAdvance.Text) + Val(k.Item("Amt") & "")
             AdvWt = Val(AdvWt) + Val(k.Item("Wt") & "")
         End While
+        k.Close()
 
         ' OrdAdvance takes the summed value before the box is reformatted, so it is set even when
         ' the box ends up empty.
