@@ -69,6 +69,7 @@ Partial Public Class FrmOrderDelivery
             Else
 
             End If
+            rs.Close()
         End If
     End Sub
 
