@@ -60,6 +60,7 @@ Partial Public Class FrmOrderDelivery
             Else
                 MsgBox("Invalid CustomerID")
             End If
+            DrCus.Close()
         End If
     End Sub
 
