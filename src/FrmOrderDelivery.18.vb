@@ -62,6 +62,7 @@ Partial Public Class FrmOrderDelivery
                     If RdrG.Read Then
                         lnGrpId = Val(RdrG("StockTypeCode") & "")
                     End If
+                    RdrG.Close()
 
                     Dim altMetalRate As Double
                     ' "BY %" uses the CRatePer rate and other methods use CRate. Formatting the
@@ -173,6 +174,7 @@ Partial Public Class FrmOrderDelivery
                         End If
                     End If
                 End If
+                G2.Close()
                 ' Fine weight is pure weight plus making allowance.
                 .Item(.Row, 11) = Format(Val(.Item(.Row, 9) & "") + Val(.Item(.Row, 10) & ""), "0.000")
                 ' Amount is fine weight times rate plus round-off, rounded to a whole number and
