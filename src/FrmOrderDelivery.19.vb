@@ -54,6 +54,7 @@ Partial Public Class FrmOrderDelivery
             ' The table name carries the Node_ID suffix, and the same name must be used when the
             ' table is read back just below.
             Da.Fill(DtSSA, "SKSalProduct" & conset.Node_ID)
+            Cn.Close()
             MyGrid.DataSource = Nothing
             MyGrid.DataSource = DtSSA.Tables("SKSalProduct" & conset.Node_ID)
             MyGrid.Cols(0).Width = 40
