@@ -58,6 +58,7 @@ Partial Public Class FrmOrderDelivery
             Dim UseOrderNoParam As Boolean = False
             cn.ConnectionString = conset.TranStr
             cn.Open()
+            Try
             Str = ""
             Str = "Select 0 SNo,'' Sele,convert(varchar," & _
                   "RDate,103) OrderDate,OrderNo,RecIssno BillNo,StoneLine," & _
@@ -67,7 +68,7 @@ Partial Public Class FrmOrderDelivery
                   "SubCode,Pieces,Weight,LessWeight DustWt,NetWeight," & _
                   "Remarks Work,convert(varchar,DueDate,103) DueDates,DueDate," & _
                   "(select top 1 Category from " & conset.MAINDB & ".Dbo.Product with (nolock) where Procode=" & _
-                  "(select top 1 Procode from " & conset.MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=D.ProCode)) Category," & _
+                  "(select top 1 Procode from " & conset.MAINDB & ".Dbo.SubProduct with (nolock) where SubCode=D.SubCode)) Category," & _
                   "Metal,Procode,RefNo,YearControl,Branch,RDate," & _
                   "TagGrsWeight,TagNetWeight,Wastage,Pc,Amount,TCusCode,(Select top 1 Cusname from " & conset.MAINDB & ".Dbo.customer with (nolock) where " & _
                   "CusCode=D.TCusCode) CusName,TagID,isnull(BType,'') BType,Rate From JewelOrder D "
@@ -202,6 +203,9 @@ Partial Public Class FrmOrderDelivery
             Else
                 .Focus()
             End If
+            Finally
+                cn.Dispose()
+            End Try
 
         End With
     End Sub
