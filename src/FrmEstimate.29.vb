@@ -83,7 +83,7 @@ Partial Public Class FrmEstimate
     Private Sub MsfWastage_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles MsfWastage.KeyDown
         With MsfWastage
             If e.KeyCode = Keys.Enter Then
-                .Row = .Row + 1
+                If .Row < .Rows.Count - 1 Then .Row = .Row + 1
                 .Col = 2
                 .Focus()
             ElseIf e.KeyCode = Keys.Escape Then
@@ -95,7 +95,7 @@ Partial Public Class FrmEstimate
     Private Sub MsfWastage_KeyDownEdit(sender As Object, e As C1.Win.C1FlexGrid.KeyEditEventArgs) Handles MsfWastage.KeyDownEdit
         With MsfWastage
             If e.KeyCode = Keys.Enter Then
-                .Row = .Row + 1
+                If .Row < .Rows.Count - 1 Then .Row = .Row + 1
                 .Col = 2
                 .Focus()
             ' Only column 2 of the wastage grid is editable.

@@ -10,7 +10,7 @@ Partial Public Class FrmOrderDelivery
     Private Sub MsfWastage_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MsfWastage.KeyDown
         With MsfWastage
             If e.KeyCode = Keys.Enter Then
-                .Row += 1
+                If .Row < .Rows.Count - 1 Then .Row += 1
                 ' Enter always lands on column 2 of the next row, the one column that accepts
                 ' typing.
                 .Col = 2
@@ -25,7 +25,7 @@ Partial Public Class FrmOrderDelivery
     Private Sub MsfWastage_KeyDownEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyEditEventArgs) Handles MsfWastage.KeyDownEdit
         With MsfWastage
             If e.KeyCode = Keys.Enter Then
-                .Row += 1
+                If .Row < .Rows.Count - 1 Then .Row += 1
                 .Col = 2
                 .Focus()
             ' Only column 2 is editable, so marking keys handled in any other column stops the

@@ -11,7 +11,7 @@ Partial Public Class FrmOrderEstimate
     Private Sub MsfWastage_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MsfWastage.KeyDown
         With MsfWastage
             If e.KeyCode = Keys.Enter Then
-                .Row = .Row + 1
+                If .Row < .Rows.Count - 1 Then .Row = .Row + 1
                 .Col = 2
                 .Focus()
             ElseIf e.KeyCode = Keys.Escape Then
@@ -26,7 +26,7 @@ Partial Public Class FrmOrderEstimate
     Private Sub MsfWastage_KeyDownEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyEditEventArgs) Handles MsfWastage.KeyDownEdit
         With MsfWastage
             If e.KeyCode = Keys.Enter Then
-                .Row = .Row + 1
+                If .Row < .Rows.Count - 1 Then .Row = .Row + 1
                 .Col = 2
                 .Focus()
             Else

@@ -13,7 +13,7 @@ Partial Public Class FrmOtherIssue
         With MsfWastage
             Select Case e.KeyCode
                 Case Keys.Enter
-                    .Row = .Row + 1
+                    If .Row < .Rows.Count - 1 Then .Row = .Row + 1
                     .Col = 2
                     .Focus()
                 Case Keys.Escape
@@ -30,7 +30,7 @@ Partial Public Class FrmOtherIssue
         With MsfWastage
             Select Case e.KeyCode
                 Case Keys.Enter
-                    .Row = .Row + 1
+                    If .Row < .Rows.Count - 1 Then .Row = .Row + 1
                     .Col = 2
                     .Focus()
                 Case Else

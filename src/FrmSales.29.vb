@@ -16,7 +16,7 @@ Partial Public Class FrmSales
     Private Sub MsfWastage_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MsfWastage.KeyDown
         With MsfWastage
             If e.KeyCode = Keys.Enter Then
-                .Row = .Row + 1
+                If .Row < .Rows.Count - 1 Then .Row = .Row + 1
                 ' Column 2 is the only editable wastage column, so Enter always lands there on the
                 ' next row.
                 .Col = 2
@@ -34,7 +34,7 @@ Partial Public Class FrmSales
     Private Sub MsfWastage_KeyDownEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyEditEventArgs) Handles MsfWastage.KeyDownEdit
         With MsfWastage
             If e.KeyCode = Keys.Enter Then
-                .Row = .Row + 1
+                If .Row < .Rows.Count - 1 Then .Row = .Row + 1
                 .Col = 2
                 .Focus()
             ' Keys in any column but 2 are swallowed here and in KeyPressEdit, so only column 2
