@@ -186,6 +186,7 @@ Ok2:
                 RS = SKDATA(StrSql, TranCon)
                 If RS.Read Then
                     MsgBox("Not Allow Delete")
+                    RS.Close()
                     Exit Sub
                 End If
                 If MsgBox("Confirm Delete", MsgBoxStyle.YesNo, "J.Smith") = MsgBoxResult.Yes Then

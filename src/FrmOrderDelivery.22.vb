@@ -62,6 +62,7 @@ Partial Public Class FrmOrderDelivery
         RRS = SKDATA(TrnRefNo, TranCon)
         If RRS.Read = True Then
             MsgBox("Not Allow Delete")
+            RRS.Close()
             Exit Sub
         End If
         TrnRefNo = "Select * from Sales where isnull(billtype,'') not in('SR') and reciss='R' and ISNULL(de,'')<>'Y'  and isnull(MelRefNo,0)<>0 and refno=" & Val(DataView.Item("RefNo", DataView.CurrentRow.Index).Value) & " and RecIssNo=" & Val(DataView.Item("BillNo", DataView.CurrentRow.Index).Value) & " and YearControl='" & Replace(Trim(DataView.Item("YearControl", DataView.CurrentRow.Index).Value), "'", "''") & "' and RDate='" & Format(DataView.Item("RDate", DataView.CurrentRow.Index).Value, "dd/MMM/yyyy") & "' "
@@ -112,6 +113,7 @@ L11:            RS3 = SKDATA("Select * from BControl where isnull(Lok,'')<>'Y'",
                 MainForm.RSS = SqlCmd.ExecuteReader
                 If MainForm.RSS.Read = True Then
                     MsgBox("Delete Not Allow")
+                    MainForm.RSS.Close()
                     Exit Sub
                 End If
                 If MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()
@@ -255,17 +257,20 @@ L1:
                             RTRANS.Rollback()
                         End If
                         Err.Description = ""
-                        GoTo RETRY
+                        If AdoCon IsNot Nothing Then AdoCon.Dispose()
+                        Resume RETRY
                     Else
                         Err.Description = ""
                         If Nrec = 1 Then
                             TRANS.Rollback()
                             RTRANS.Rollback()
                         End If
+                        If AdoCon IsNot Nothing Then AdoCon.Dispose()
                     End If
                 Else
                     TRANS.Commit()
                     RTRANS.Commit()
+                    AdoCon.Dispose()
                     On Error Resume Next
                     MsgBox("Delete Success", vbInformation + vbMsgBoxSetForeground, "J.Doe")
                     RadioShow_Click(RadioShow, SKClick)

@@ -489,6 +489,7 @@ Partial Public Class FrmOutStandingsTransfer
                 Reader = SKDATA(SSQL, TranCon)
                 If Reader.Read Then
                     MsgBox("Not Allow Delete")
+                    Reader.Close()
                     Exit Sub
                 End If
                 If MsgBox("Confirm Delete", MsgBoxStyle.YesNo, "M.Ravindran") = MsgBoxResult.Yes Then

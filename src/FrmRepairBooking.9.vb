@@ -80,6 +80,7 @@ Partial Public Class FrmRepairBooking
       Rs1 = conset.SKDATA(strDate, conset.TranCon)
       If Rs1.Read Then
         MsgBox("Not Allow Delete")
+        Rs1.Close()
         Exit Sub
       End If
       If MsgBox("Confirm Delete", MsgBoxStyle.YesNo, "J.Doe") = MsgBoxResult.Yes Then

@@ -50,6 +50,7 @@ Partial Public Class FrmRepairDelivery
             RSori = conset.SKDATA(mStr, conset.TranCon)
             If RSori.Read Then
                 MsgBox("Not Allow Delete")
+                RSori.Close()
                 Exit Sub
             End If
 

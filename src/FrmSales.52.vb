@@ -71,6 +71,7 @@ Partial Public Class FrmSales
         RFALL = SKDATA(SS, TranCon)
         If RFALL.Read = True Then
             MsgBox("Not Allow Delete")
+            RFALL.Close()
             Exit Sub
         End If
         SS = "Select * from Sales where isnull(billtype,'') not in('SR') and reciss='R' and ISNULL(de,'')<>'Y'  and isnull(MelRefNo,0)<>0 and refno=" & Val(Val(Me.MsfView(Me.MsfView.Row, "RefNo") & "")) & " and RecIssNo=" & Val(Me.MsfView(Me.MsfView.Row, "BillNo") & "") & " and YearControl='" & Trim(Me.MsfView(Me.MsfView.Row, "YearControl") & "") & "' and RDate='" & Format(Me.MsfView(Me.MsfView.Row, "RDate"), "dd/MMM/yyyy") & "' and Branch=" & Val(Me.MsfView(Me.MsfView.Row, "Branch") & "") & ""
@@ -131,6 +132,7 @@ ExitPut:
             MainForm.RSS = SqlComm1.ExecuteReader
             If MainForm.RSS.Read = True Then
                 MsgBox("Delete Not Allow")
+                MainForm.RSS.Close()
                 Exit Sub
             End If
             If MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()

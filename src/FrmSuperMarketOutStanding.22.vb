@@ -444,7 +444,7 @@ Partial Public Class FrmSuperMarketOutStanding
                     " and node_id='" & Trim(DataView("Node_Id", DataView.CurrentRow.Index).Value) & "' and isnull(bckup,'')='Y'"
             RsData = SKDATA(MySql, conset.TranCon)
             If RsData.Read = True Then
-                MsgBox("Not Allow Delete") : Exit Sub
+                MsgBox("Not Allow Delete") : RsData.Close() : Exit Sub
             End If
             If MsgBox("Confirm Delete", MsgBoxStyle.YesNo, "M.Raman") = MsgBoxResult.Yes Then
                 Dim DayCheck As String = ""
