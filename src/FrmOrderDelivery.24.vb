@@ -31,8 +31,8 @@ Partial Public Class FrmOrderDelivery
             strBillDate = Format(MRd("RDate"), "dd/MMM/yyyy")
             ' RefNo and StoneLine, together with BillNo and RDate, form the key that the stone
             ' query uses to find the stones of this item.
-            dblSRefNo = MRd("RefNo") & ""
-            iStoneLine = MRd("StoneLine") & ""
+            dblSRefNo = Val(MRd("RefNo") & "")
+            iStoneLine = Val(MRd("StoneLine") & "")
 
             ' The product is found through the sale's SubCode, because the Sales row is read here
             ' only for SubCode and not for a product code.
@@ -294,8 +294,8 @@ Partial Public Class FrmOrderDelivery
             If MRd.Read Then
                 strBillNo = MRd("BillNo") & ""
                 strBillDate = Format(MRd("RDate"), "dd/MMM/yyyy")
-                dblSRefNo = MRd("RefNo") & ""
-                iStoneLine = MRd("StoneLine") & ""
+                dblSRefNo = Val(MRd("RefNo") & "")
+                iStoneLine = Val(MRd("StoneLine") & "")
             End If
         End If
 
