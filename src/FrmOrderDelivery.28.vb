@@ -83,6 +83,7 @@ Partial Public Class FrmOrderDelivery
         dsView = New DataSet
         ' The table name carries Node_ID, so each node fills a table under its own name.
         SqlCmd.Fill(dsView, "SKOnlColView" & conset.Node_ID)
+        SqlConn.Close()
         With DataColl
             With .ColumnHeadersDefaultCellStyle
                 .Alignment = DataGridViewContentAlignment.TopLeft
@@ -129,6 +130,7 @@ Partial Public Class FrmOrderDelivery
         End With
         dsView11 = New DataSet
         SqlCmd11.Fill(dsView11, "SKOnlSalView" & conset.Node_ID)
+        SqlConn11.Close()
         With DataSalView
             With .ColumnHeadersDefaultCellStyle
                 .Alignment = DataGridViewContentAlignment.TopLeft
