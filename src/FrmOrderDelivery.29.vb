@@ -226,6 +226,7 @@ Partial Public Class FrmOrderDelivery
             DaSalViewP1 = New SqlDataAdapter(Str, Dsql)
             DsSalViewP1 = New DataSet
             DaSalViewP1.Fill(DsSalViewP1, "SKOnlColView" & Node_ID)
+            Dsql.Close()
             With MsfC
                 .DataSource = Nothing
                 .DataSource = DsSalViewP1.Tables("SKOnlColView" & Node_ID)
@@ -374,6 +375,7 @@ Partial Public Class FrmOrderDelivery
                 DaSalViewP = New SqlDataAdapter(Str, Dsql1)
                 DsSalViewP = New DataSet
                 DaSalViewP.Fill(DsSalViewP, "SKOnlSalViewP" & Node_ID)
+                Dsql1.Close()
                 With MsfP
                     .DataSource = Nothing
                     .DataSource = DsSalViewP.Tables("SKOnlSalViewP" & Node_ID)
@@ -557,7 +559,7 @@ Partial Public Class FrmOrderDelivery
                             ' Separate breakup for the codes listed. Issue lines are grouped by
                             ' rate with zero-rate lines left out. Receipt lines are grouped below,
                             ' zero rate included. TaxSCnt and TaxPCnt count the rows stored.
-                            Str = "select Sum(case when RecIss='I' then Tax else -Tax end) Tax,Sum(case when RecIss='I' then Amount else -Amount end) Amount,isnull(TaxPer,0) TaxPer from " & Capty & " S  with (nolock) where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "' and RecIss='I' and isnull(TaxPer,0)<>0 group by isnull(TaxPer,0)  "
+                            Str = "select Sum(case when RecIss='I' then Tax else -Tax end) Tax,Sum(case when RecIss='I' then Amount else -Amount end) Amount,isnull(TaxPer,0) TaxPer from " & Capty & " S  with (nolock) where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "' and RecIss='I' and isnull(TaxPer,0)<>0 group by isnull(TaxPer,0)  "
                             MyDataReader = SKDATA(Str, TranCon)
                             r = 0
                             While MyDataReader.Read
@@ -567,7 +569,7 @@ Partial Public Class FrmOrderDelivery
                                 TaxArraySTax(r) = Format(Val(MyDataReader("Tax") & ""), "0.00")
                                 r = r + 1
                             End While
-                            Str = "select Sum(case when RecIss='R' then Tax else -Tax end) Tax,Sum(case when RecIss='R' then Amount else -Amount end) Amount,isnull(TaxPer,0) TaxPer from " & Capty & " S  with (nolock) where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "' and RecIss='R' group by isnull(TaxPer,0)  "
+                            Str = "select Sum(case when RecIss='R' then Tax else -Tax end) Tax,Sum(case when RecIss='R' then Amount else -Amount end) Amount,isnull(TaxPer,0) TaxPer from " & Capty & " S  with (nolock) where refno=" & Val(TxtPrnRefNo) & " and RecIssNo=" & Val(TxtPrnBillNo) & " and yearcontrol='" & Trim(TxtPrnYearControl) & "' and isnull(de,'')<>'Y' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "' and RecIss='R' group by isnull(TaxPer,0)  "
                             MyDataReader = SKDATA(Str, TranCon)
                             r = 0
                             While MyDataReader.Read
