@@ -50,12 +50,17 @@ Partial Public Class FrmOrderDelivery
             Else
                 MsgBox("Date Session Failed")
                 DateValid = False
+                MasterContactDate.Close()
                 Close()
+                Exit Sub
             End If
         Else
             MsgBox("Date Session Failed")
+            MasterContactDate.Close()
             Close()
+            Exit Sub
         End If
+        MasterContactDate.Close()
 
         With CboTaxType
             .Items.Clear()
