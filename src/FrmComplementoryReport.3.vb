@@ -82,7 +82,7 @@ Partial Public Class FrmComplementoryReport
         ' The batch file is written only if it is missing, and an existing one is reused as it is.
         If Dir(SKCurDir & "\StkReport.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, SKCurDir & "\StkReport.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & SKCurDir & "\StkReport.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\StkReport.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

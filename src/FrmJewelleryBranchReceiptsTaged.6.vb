@@ -122,7 +122,7 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
                 FileOpen(1, SKCurDir & "\StkReport.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
                 ' The report is copied to PRN unchanged, so the embedded ESC sequences reach the
                 ' printer as raw bytes.
-                PrintLine(1, "type " & SKCurDir & "\StkReport.txt>Prn")
+                PrintLine(1, "type """ & SKCurDir & "\StkReport.txt"">Prn")
                 PrintLine(1, "Exit")
                 FileClose(1)
             End If

@@ -412,10 +412,8 @@ Partial Public Class FrmOrderDelivery
 
                         StrRecAmt = Val(StrRecAmt) + Val(Trim(.Item("Amounts", Ind).Value & ""))
                     Else
-                        ' StrNameAddr2(0) still holds the Details label set on the previous pass,
-                        ' or the last label built above on the first pass. It is not this row's
-                        ' label.
-                        If UCase(Trim(StrNameAddr2(0))) = "ORDER" And UCase(Trim(.Item("RecIss", Ind).Value & "")) = "I" Then
+                        ' The Details label is read from this row, cut to 7 characters as below.
+                        If UCase(Trim(LSet(Trim(.Item("Details", Ind).Value & ""), 7))) = "ORDER" And UCase(Trim(.Item("RecIss", Ind).Value & "")) = "I" Then
                         Else
                             StrAdvAmt = Val(StrAdvAmt) + Val(Trim(.Item("Amounts", Ind).Value & ""))
                         End If
@@ -524,7 +522,7 @@ Partial Public Class FrmOrderDelivery
             FileOpen(1, conset.SKCurDir & "\SKBill.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
 
             ' The batch types SKBill.txt to the DOS device PRN, the default parallel printer port.
-            PrintLine(1, "type " & conset.SKCurDir & "\SKBill.txt" & ">" & "Prn")
+            PrintLine(1, "type """ & conset.SKCurDir & "\SKBill.txt""" & ">" & "Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

@@ -256,7 +256,7 @@ Partial Public Class FrmOrderDelivery
         ' reused as it stands. It sends SKCou.txt to the Prn device.
         If Dir(SKCurDir + "\SKCou.Bat") = "" Then
             FileOpen(1, SKCurDir + "\SKCou.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & SKCurDir & "\SKCou.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\SKCou.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

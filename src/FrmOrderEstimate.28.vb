@@ -483,7 +483,7 @@ Partial Public Class FrmOrderEstimate
         ' as it stands. Its "type ... >Prn" line copies the text file to the PRN device.
         If Dir(conset.SKCurDir & "\SKBill.Bat") = "" Then
             FileOpen(1, conset.SKCurDir & "\SKBill.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & conset.SKCurDir & "\SKBill.txt>Prn")
+            PrintLine(1, "type """ & conset.SKCurDir & "\SKBill.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

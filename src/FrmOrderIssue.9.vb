@@ -342,7 +342,7 @@ Partial Public Class FrmOrderIssue
         ' When created, it types SKBill.txt to Prn.
         If Dir(conset.SKCurDir & "\SKBill.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, conset.SKCurDir & "\SKBill.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
-            PrintLine(1, "type " & conset.SKCurDir & "\SKBill.txt>Prn")
+            PrintLine(1, "type """ & conset.SKCurDir & "\SKBill.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

@@ -328,7 +328,7 @@ Partial Public Class FrmOrderSmithReceipt
             FileOpen(1, SKCurDir & "\SKBill.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
             ' The batch copies SKBill.txt to the PRN device as raw text, so the embedded control
             ' characters reach the printer unchanged.
-            PrintLine(1, ("type " & SKCurDir & "\SKBill.txt" + ">Prn"))
+            PrintLine(1, ("type """ & SKCurDir & "\SKBill.txt""" + ">Prn"))
             PrintLine(1, ("Exit"))
             FileClose(1)
         End If

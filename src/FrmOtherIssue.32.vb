@@ -414,7 +414,7 @@ Partial Public Class FrmOtherIssue
             FileOpen(1, conset.SKCurDir & "\SKBill.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
             ' The type command redirected to Prn sends the text file unchanged to the printer
             ' device.
-            PrintLine(1, "type " & conset.SKCurDir & "\SKBill.txt>Prn")
+            PrintLine(1, "type """ & conset.SKCurDir & "\SKBill.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

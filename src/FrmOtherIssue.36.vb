@@ -379,7 +379,7 @@ jump2:
         If FileSystem.Dir(SKCurDir & "\SKBill.Bat") = "" Then
             FileOpen(1, SKCurDir & "\SKBill.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
             ' "type ... >Prn" copies the bill text to the PRN printer device.
-            PrintLine(1, "type " & SKCurDir & "\SKBill.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\SKBill.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

@@ -340,7 +340,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
             FileOpen(1, SKCurDir & "\OutStandPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
             ' "type ... >Prn" copies the text file byte for byte to the printer port, which is how
             ' the escape sequences reach the printer.
-            PrintLine(1, "type " & SKCurDir & "\OutStandPrint.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\OutStandPrint.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

@@ -329,7 +329,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
         ' It copies SupSales.txt to the PRN device.
         If Dir(SKCurDir & "\SupSalPrint.Bat") = "" Then
             FileOpen(1, SKCurDir & "\SupSalPrint.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
-            PrintLine(1, "type " & SKCurDir & "\SupSales.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\SupSales.txt"">Prn")
             PrintLine(1, "Exit") : FileClose({1})
         End If
         ' No is the default button. Each Yes resends the same file, so the receipt can be

@@ -318,7 +318,7 @@ Partial Public Class FrmOutStandingsTransfer
             FileOpen(1, conset.SKCurDir & "\OutStandPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
             ' "type ... >Prn" copies the text byte for byte to the printer device, which keeps the
             ' escape codes intact.
-            PrintLine(1, "type " & conset.SKCurDir & "\OutStandPrint.txt>Prn")
+            PrintLine(1, "type """ & conset.SKCurDir & "\OutStandPrint.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

@@ -413,7 +413,7 @@ Partial Public Class FrmOutStandingsTransfer
                         FileClose(1)
                         If Dir(SKCurDir & "\SupSalPrint.Bat", vbNormal) = "" Then
                             FileOpen(1, SKCurDir & "\SupSalPrint.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
-                            PrintLine(1, "type " & SKCurDir & "\SupSales.txt>Prn")
+                            PrintLine(1, "type """ & SKCurDir & "\SupSales.txt"">Prn")
                             PrintLine(1, "Exit")
                             FileClose(1)
                         End If

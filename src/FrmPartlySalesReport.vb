@@ -716,7 +716,7 @@ Public Class FrmPartlySalesReport
                 ' unchanged.
                 If Dir(conset.SKCurDir & "\EstimatePrint.Bat") = "" Then
                     FileOpen(1, conset.SKCurDir & "\EstimatePrint.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
-                    PrintLine(1, "type " & conset.SKCurDir & "\EstPrint.txt>Prn")
+                    PrintLine(1, "type """ & conset.SKCurDir & "\EstPrint.txt"">Prn")
                     PrintLine(1, "Exit")
                     FileClose(1)
                 End If

@@ -164,7 +164,7 @@ Partial Public Class FrmPurchaseDetail
             ' as it stands. It copies EstPrint.txt to PRN.
             If Dir(SKCurDir & "\EstimatePrint.Bat") = "" Then
                 FileOpen(1, SKCurDir & "\EstimatePrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-                PrintLine(1, "type " & SKCurDir & "\EstPrint.txt>Prn")
+                PrintLine(1, "type """ & SKCurDir & "\EstPrint.txt"">Prn")
                 PrintLine(1, "Exit")
                 FileClose(1)
             End If

@@ -433,7 +433,7 @@ Partial Public Class FrmRepairBooking
         ' device, and Exit closes the console.
         If Dir(conset.SKCurDir & "\SKBill.Bat") = "" Then
             FileOpen(1, conset.SKCurDir & "\SKBill.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & conset.SKCurDir & "\SKBill.txt>Prn")
+            PrintLine(1, "type """ & conset.SKCurDir & "\SKBill.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

@@ -407,7 +407,7 @@ Partial Public Class FrmRepairDelivery
             FileOpen(1, SKCurDir & "\SKBill.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
             ' Typing the text file to the Prn device sends the raw characters, escape codes and
             ' form feeds included, straight to the printer.
-            PrintLine(1, "type " & SKCurDir & "\SKBill.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\SKBill.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

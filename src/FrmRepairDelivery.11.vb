@@ -307,7 +307,7 @@ NxtLoop:
             FileOpen(1, SKCurDir & "\SKBill.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
             ' Redirecting type to the PRN device sends the raw text, escape codes included, to the
             ' default parallel printer.
-            PrintLine(1, "type " & SKCurDir & "\SKBill.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\SKBill.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

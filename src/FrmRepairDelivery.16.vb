@@ -394,7 +394,7 @@ Node:
         ' it is, so a change to SKCurDir never rewrites its "type ... >Prn" line.
         If Dir(conset.SKCurDir & "\SKBill.Bat") = "" Then
             FileOpen(1, conset.SKCurDir & "\SKBill.Bat", OpenMode.Output)
-            PrintLine(1, "type " & conset.SKCurDir & "\SKBill.txt" & ">" & "Prn")
+            PrintLine(1, "type """ & conset.SKCurDir & "\SKBill.txt""" & ">" & "Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

@@ -273,7 +273,7 @@ Partial Public Class FrmRepairEstimate
         FileClose(1)
         If Dir(conset.SKCurDir & "\SKBill.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, conset.SKCurDir & "\SKBill.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
-            PrintLine(1, "type " & conset.SKCurDir & "\SKBill.txt>Prn")
+            PrintLine(1, "type """ & conset.SKCurDir & "\SKBill.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

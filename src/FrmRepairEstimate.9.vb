@@ -360,7 +360,7 @@ Partial Public Class FrmRepairEstimate
             FileOpen(1, SKCurDir & "\SKBill.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
             ' type copies the text file unchanged to the PRN device, so the control characters in
             ' the lines reach the printer as they are.
-            PrintLine(1, "type " & SKCurDir & "\SKBill.txt" & ">Prn")
+            PrintLine(1, "type """ & SKCurDir & "\SKBill.txt""" & ">Prn")
             PrintLine(1, "Exit")
             FileClose(FILENO)
         End If

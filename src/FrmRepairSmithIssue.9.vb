@@ -352,7 +352,7 @@ Partial Public Class FrmRepairSmithIssue
             FileOpen(1, SKCurDir & "\SKBill.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
             ' Copies SKBill.txt to the DOS PRN device, the default printer port, as plain
             ' text, so the control codes above reach the printer unchanged.
-            PrintLine(1, "type " & SKCurDir & "\SKBill.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\SKBill.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

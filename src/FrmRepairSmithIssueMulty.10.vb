@@ -280,7 +280,7 @@ Partial Public Class FrmRepairSmithIssueMulty
         ' the PRN device.
         If Dir(SKCurDir & "\" & "SKBill.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, SKCurDir & "\" & "SKBill.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & SKCurDir & "\" & "SKBill.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\" & "SKBill.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

@@ -782,7 +782,7 @@ Partial Public Class FrmSales
             FileOpen(1, SKCurDir & "\SKBill.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
             ' "type ... >Prn" copies the text file unchanged to the PRN device. The escape codes
             ' in the text therefore reach the printer as raw bytes.
-            PrintLine(1, "type " & SKCurDir & "\SKBill.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\SKBill.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

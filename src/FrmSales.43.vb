@@ -621,7 +621,7 @@ Partial Public Class FrmSales
         ' the PRN device.
         If Dir(conset.SKCurDir & "\SKBill.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, conset.SKCurDir & "\SKBill.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
-            PrintLine(1, "type " & conset.SKCurDir & "\SKBill.txt>Prn")
+            PrintLine(1, "type """ & conset.SKCurDir & "\SKBill.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

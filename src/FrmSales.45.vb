@@ -746,7 +746,7 @@ Partial Public Class FrmSales
                 FileOpen(1, conset.SKCurDir & "\SKBill.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
                 ' "type ... >Prn" copies the text file to the PRN device. This is what actually
                 ' sends the bill to the printer.
-                PrintLine(1, "type " & conset.SKCurDir & "\SKBill.txt>Prn")
+                PrintLine(1, "type """ & conset.SKCurDir & "\SKBill.txt"">Prn")
                 PrintLine(1, "Exit")
                 FileClose(1)
             End If

@@ -240,7 +240,7 @@ Partial Public Class FrmSales
         ' it was created with.
         If Dir(SKCurDir & "\SKCou.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, SKCurDir & "\SKCou.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & SKCurDir & "\SKCou.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\SKCou.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

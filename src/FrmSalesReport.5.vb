@@ -189,7 +189,7 @@ Partial Public Class FrmSalesReport
         ' as it stands. It copies the text file to the Prn device.
         If Dir(SKCurDir & "\StkReport.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, SKCurDir & "\StkReport.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & SKCurDir & "\StkReport.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\StkReport.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

@@ -154,7 +154,7 @@ Partial Public Class FrmSalesReportSalesManWise
         ' StkReport.Bat is reused unchanged. It copies the text file to the Prn device.
         If Dir(conset.SKCurDir & "\StkReport.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, conset.SKCurDir & "\StkReport.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & conset.SKCurDir & "\StkReport.txt" & ">" & "Prn")
+            PrintLine(1, "type """ & conset.SKCurDir & "\StkReport.txt""" & ">" & "Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

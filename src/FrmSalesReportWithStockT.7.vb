@@ -148,7 +148,7 @@ Partial Public Class FrmSalesReportWithStockT
         If Dir(SKCurDir & "\StkReport.Bat") = "" Then
             FileOpen(1, SKCurDir & "\StkReport.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
             ' This copies the text file to the DOS printer device.
-            PrintLine(1, "type " & SKCurDir & "\StkReport.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\StkReport.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

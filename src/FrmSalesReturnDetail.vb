@@ -341,7 +341,7 @@ Public Class FrmSalesReturnDetail
             ' unchanged.
             If Dir(SkCurDir & "\EstimatePrint.Bat") = "" Then
                 FileOpen(1, SkCurDir & "\EstimatePrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-                PrintLine(1, "type " & SkCurDir & "\EstPrint.txt>Prn")
+                PrintLine(1, "type """ & SkCurDir & "\EstPrint.txt"">Prn")
                 PrintLine(1, "Exit")
                 FileClose(1)
             End If

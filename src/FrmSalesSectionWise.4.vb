@@ -79,7 +79,7 @@ Partial Public Class FrmSalesSectionWise
                         ' unchanged, along with the SKCurDir path stored inside it.
                         FileOpen(1, SKCurDir + "\EstimatePrint.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
                         ' Sends the text file straight to the PRN device.
-                        PrintLine(1, "type " + SKCurDir + "\EstPrint.txt" + ">" + "Prn")
+                        PrintLine(1, "type """ + SKCurDir + "\EstPrint.txt""" + ">" + "Prn")
                         PrintLine(1, "Exit")
                         FileClose(1)
                     End If

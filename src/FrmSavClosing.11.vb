@@ -495,7 +495,7 @@ Partial Public Class FrmSavClosing
         ' printer as raw bytes.
         If Dir(SKCurDir & "\SKSavClose.Bat") = "" Then
             FileOpen(1, SKCurDir & "\SKSavClose.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & SKCurDir & "\SKSAVClose.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\SKSAVClose.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

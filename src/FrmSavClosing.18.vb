@@ -96,7 +96,7 @@ Partial Public Class FrmSavClosing
                 ' it stands.
                 If Dir(SKCurDir & "\SKSavClose.Bat", FileAttribute.Normal) = "" Then
                     FileOpen(1, SKCurDir & "\SKSavClose.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-                    PrintLine(1, "type " & SKCurDir & "\SKSAVClose.txt>Prn")
+                    PrintLine(1, "type """ & SKCurDir & "\SKSAVClose.txt"">Prn")
 
                     PrintLine(1, "Exit")
                     FileClose(1)

@@ -119,7 +119,7 @@ Partial Public Class FrmSavClosing
         ' The batch is created only when missing, so an existing SKSav.Bat is reused unchanged.
         If Dir(SKCurDir & "\SKSav.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, SKCurDir & "\SKSav.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
-            PrintLine(1, "type " & SKCurDir & "\SKSAV.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\SKSAV.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

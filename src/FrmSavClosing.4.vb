@@ -1118,7 +1118,7 @@ ankk1:
                     ' deleted. It copies the receipt text to PRN.
                     If Dir(SKCurDir & "\SKSavClose.Bat") = "" Then
                         FileOpen(1, SKCurDir & "\SKSavClose.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
-                        PrintLine(1, "type " & SKCurDir & "\SKSAVClose.txt>Prn")
+                        PrintLine(1, "type """ & SKCurDir & "\SKSAVClose.txt"">Prn")
                         PrintLine(1, "Exit")
                         FileClose(1)
                     End If

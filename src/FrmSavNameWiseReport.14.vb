@@ -86,7 +86,7 @@ Partial Public Class FrmSavNameWiseReport
                     If Dir(SKCurDir & "\SKSavName.Bat") = "" Then
                         FileOpen(1, SKCurDir & "\SKSavName.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
                         ' Sends the text file to the PRN device, the default printer port.
-                        PrintLine(1, "type " & SKCurDir & "\SKSavName.txt>Prn")
+                        PrintLine(1, "type """ & SKCurDir & "\SKSavName.txt"">Prn")
                         PrintLine(1, "Exit")
                         FileClose(1)
                     End If

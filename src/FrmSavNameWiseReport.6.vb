@@ -134,7 +134,7 @@ Partial Public Class FrmSavNameWiseReport
             ' content takes effect only after the old file is deleted.
             If Dir(SKCurDir & "\SKSavName.Bat") = "" Then
                 FileOpen(1, SKCurDir & "\SKSavName.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-                PrintLine(1, "type " & SKCurDir & "\SKSavName.txt>Prn")
+                PrintLine(1, "type """ & SKCurDir & "\SKSavName.txt"">Prn")
                 PrintLine(1, "Exit")
                 FileClose(1)
             End If

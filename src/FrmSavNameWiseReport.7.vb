@@ -337,7 +337,7 @@ MSG:
                         ' folders.
                         If Dir(conset.SKCurDir & "\SKSavName.Bat", FileAttribute.Normal) = "" Then
                             FileOpen(1, conset.SKCurDir & "\SKSavName.Bat", OpenMode.Output, OpenAccess.Write,, Len(1))
-                            PrintLine(1, "type " & conset.SKCurDir & "\SKSavName.txt" & ">Prn")
+                            PrintLine(1, "type """ & conset.SKCurDir & "\SKSavName.txt""" & ">Prn")
                             PrintLine(1, "Exit")
                             FileClose(1)
                         End If

@@ -278,7 +278,7 @@ Partial Public Class FrmSavTrialBalance
                         FileClose(1)
                         If Dir(conset.SKCurDir & "\SKDay.Bat", FileAttribute.Normal) = "" Then
                             FileOpen(1, conset.SKCurDir & "\SKDay.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-                            PrintLine(1, "type " & conset.SKCurDir & "\SKDAY.txt>Prn")
+                            PrintLine(1, "type """ & conset.SKCurDir & "\SKDAY.txt"">Prn")
                             PrintLine(1, "Exit")
                             FileClose(1)
                         End If

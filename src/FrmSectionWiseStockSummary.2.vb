@@ -245,7 +245,7 @@ Partial Public Class FrmSectionWiseStockSummary
             FileOpen(1, conset.SKCurDir & "\StkReport.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
             ' Copies the report file to the PRN device, so the plain text goes straight to the
             ' default printer port.
-            PrintLine(1, "type " + conset.SKCurDir + "\StkReport.txt>Prn")
+            PrintLine(1, "type """ + conset.SKCurDir + "\StkReport.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

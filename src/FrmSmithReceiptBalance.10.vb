@@ -432,7 +432,7 @@ Partial Public Class FrmSmithReceiptBalance
         ' copies ISSPrint.txt to the PRN device.
         If Dir(conset.SKCurDir & "\SKPrint.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, conset.SKCurDir & "\SKPrint.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
-            PrintLine(1, "type " & conset.SKCurDir & "\ISSPrint.txt>Prn")
+            PrintLine(1, "type """ & conset.SKCurDir & "\ISSPrint.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

@@ -326,7 +326,7 @@ Partial Public Class FrmSmithReceiptBalance
         If Dir$(conset.SKCurDir & "\SupSalPrint.Bat", vbNormal) = "" Then
             FileOpen(1, conset.SKCurDir & "\SupSalPrint.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
             ' type copies the text file, control codes included, straight to the PRN device.
-            PrintLine(1, "type " & conset.SKCurDir & "\SupSales.txt" & ">Prn")
+            PrintLine(1, "type """ & conset.SKCurDir & "\SupSales.txt""" & ">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

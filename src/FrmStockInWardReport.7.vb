@@ -114,7 +114,7 @@ Partial Public Class FrmStockInWardReport
                 FileClose(1)
                 If Dir(conset.SKCurDir & "\StkReport.Bat", FileAttribute.Normal) = "" Then
                     FileOpen(1, conset.SKCurDir & "\StkReport.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
-                    PrintLine(1, "type " & conset.SKCurDir & "\StkReport.txt>Prn")
+                    PrintLine(1, "type """ & conset.SKCurDir & "\StkReport.txt"">Prn")
                     PrintLine(1, "Exit")
                     FileClose(1)
                 End If

@@ -200,7 +200,7 @@ Partial Public Class FrmStockStatement
                 MenpView = Dir(SKCurDir + "\EstimatePrint.Bat", FileAttribute.Normal) = ""
                 If MenpView = True Then
                     FileOpen(1, SKCurDir + "\EstimatePrint.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
-                    PrintLine(1, "type " & SKCurDir & "\EstPrint.txt>Prn")
+                    PrintLine(1, "type """ & SKCurDir & "\EstPrint.txt"">Prn")
                     PrintLine(1, "Exit")
                     FileClose(1)
                 End If

@@ -90,7 +90,7 @@ Partial Public Class FrmStockStatement
         If Dir(SKCurDir & "\StkReport.Bat") = "" Then
             FileOpen(1, SKCurDir & "\StkReport.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
             ' The type command sends the text file to the PRN device.
-            PrintLine(1, "type " & SKCurDir & "\StkReport.txt" & ">Prn")
+            PrintLine(1, "type """ & SKCurDir & "\StkReport.txt""" & ">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

@@ -387,7 +387,7 @@ Partial Public Class FrmSuperMarketOutStanding
                     FileClose(1) : DataV = Nothing
                     If Dir(conset.SKCurDir & "\SupSalPrint.Bat") = "" Then
                         FileOpen(1, conset.SKCurDir & "\SupSalPrint.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
-                        PrintLine(1, "type " & conset.SKCurDir & "\SupSales.txt" & ">Prn")
+                        PrintLine(1, "type """ & conset.SKCurDir & "\SupSales.txt""" & ">Prn")
                         PrintLine(1, "Exit")
                         FileClose(1)
                     End If

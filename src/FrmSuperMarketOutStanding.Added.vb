@@ -311,7 +311,7 @@ Partial Public Class FrmSuperMarketOutStanding
         ' It copies SupSales.txt to the PRN device.
         If Dir(SKCurDir & "\SupSalPrint.Bat") = "" Then
             FileOpen(1, SKCurDir & "\SupSalPrint.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
-            PrintLine(1, "type " & SKCurDir & "\SupSales.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\SupSales.txt"">Prn")
             PrintLine(1, "Exit") : FileClose({1})
         End If
         ' No is the default button. Each Yes resends the same file, so the receipt can be
@@ -582,7 +582,7 @@ Partial Public Class FrmSuperMarketOutStanding
         ' The batch file is written only when missing, so an existing one is reused as it is.
         If Dir(SKCurDir & "\SupSalPrint.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, SKCurDir & "\SupSalPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & SKCurDir & "\SupSales.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\SupSales.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If
@@ -934,7 +934,7 @@ NewPrint:
             FileOpen(1, SKCurDir & "\OutStandPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
             ' "type ... >Prn" copies the text file byte for byte to the printer port, which is how
             ' the escape sequences reach the printer.
-            PrintLine(1, "type " & SKCurDir & "\OutStandPrint.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\OutStandPrint.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

@@ -178,7 +178,7 @@ Partial Public Class FrmTagInternalTransfer
                 ' unchanged, even if SKCurDir has since changed.
                 If Dir(conset.SKCurDir & "\StkReport40.Bat", vbNormal) = "" Then
                     FileOpen(1, conset.SKCurDir & "\StkReport40.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-                    PrintLine(1, "type " & conset.SKCurDir & "\StkReport.txt" & ">Prn")
+                    PrintLine(1, "type """ & conset.SKCurDir & "\StkReport.txt""" & ">Prn")
                     PrintLine(1, "Exit")
                     FileClose(1)
                 End If

@@ -304,7 +304,7 @@ Partial Class FrmTagInternalTransfer
             ' The batch file is written only when missing, so an existing one is kept as it is.
             If Dir(SKCurDir & "\BarCode.Bat") = "" Then
                 FileOpen(1, SKCurDir & "\BarCode.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-                PrintLine(1, "type " & SKCurDir & "\BarCode.txt>Prn")
+                PrintLine(1, "type """ & SKCurDir & "\BarCode.txt"">Prn")
                 PrintLine(1, "Exit")
                 FileClose(1)
             End If

@@ -171,7 +171,7 @@ Partial Public Class FrmTagedPlusReport
                 FileClose(1)
                 If Dir(SKCurDir & "\StkReport40.Bat", FileAttribute.Normal) = "" Then
                     FileOpen(1, SKCurDir & "\StkReport40.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-                    PrintLine(1, "type " & SKCurDir & "\StkReport.txt" & ">Prn")
+                    PrintLine(1, "type """ & SKCurDir & "\StkReport.txt""" & ">Prn")
                     PrintLine(1, "Exit")
                     FileClose(1)
                 End If

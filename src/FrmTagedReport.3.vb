@@ -102,7 +102,7 @@ Partial Public Class FrmTagedReport
                 ' does not reach machines that already have one.
                 If Dir(SKCurDir + "\StkReport40.Bat") = "" Then
                     FileOpen(1, SKCurDir + "\StkReport40.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
-                    PrintLine(1, "type " & SKCurDir & "\StkReport.txt>Prn")
+                    PrintLine(1, "type """ & SKCurDir & "\StkReport.txt"">Prn")
                     PrintLine(1, "Exit")
                     FileClose(1)
                 End If

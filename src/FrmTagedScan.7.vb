@@ -77,7 +77,7 @@ Partial Public Class FrmTagedScan
         ' so edits to these two lines don't reach a folder that already has it.
         If Dir(SKCurDir & "\StkReport.Bat") = "" Then
             FileOpen(1, SKCurDir & "\StkReport.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & SKCurDir & "\StkReport.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\StkReport.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

@@ -158,7 +158,7 @@ Partial Public Class FrmTagedStockClear
             ' unchanged.
             If Dir(conSet.SKCurDir & "\StkReport40.Bat", vbNormal) = "" Then
                 FileOpen(1, SKCurDir & "\StkReport40.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-                PrintLine(1, "type " & SKCurDir & "\StkReport.txt" & ">Prn")
+                PrintLine(1, "type """ & SKCurDir & "\StkReport.txt""" & ">Prn")
                 PrintLine(1, "Exit")
                 FileClose(1)
             End If

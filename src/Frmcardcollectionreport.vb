@@ -619,7 +619,7 @@ Public Class FrmCardCollectionReport
             ' unchanged.
             If Dir(SKCurDir & "\EstimatePrint.Bat", vbNormal) = "" Then
                 FileOpen(1, SKCurDir & "\EstimatePrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-                PrintLine(1, "type " & SKCurDir & "\EstPrint.txt" & ">Prn")
+                PrintLine(1, "type """ & SKCurDir & "\EstPrint.txt""" & ">Prn")
                 PrintLine(1, "Exit")
                 FileClose(1)
             End If

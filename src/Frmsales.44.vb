@@ -887,7 +887,7 @@ Partial Public Class FrmSales
         ' "type ...>Prn" sends the text file to the DOS PRN device.
         If Dir(SKCurDir & "\SKBill.Bat", vbNormal) = "" Then
             FileOpen(1, SKCurDir & "\SKBill.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
-            PrintLine(1, "type " & SKCurDir & "\SKBill.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\SKBill.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

@@ -1244,7 +1244,7 @@ Partial Public Class TransactionRecFrm
         If Dir(SKCurDir & "\SKPrint.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, SKCurDir & "\SKPrint.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
             ' This copies ISSPrint.txt to the Prn device.
-            PrintLine(1, "type " & SKCurDir & "\ISSPrint.txt" & ">Prn")
+            PrintLine(1, "type """ & SKCurDir & "\ISSPrint.txt""" & ">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

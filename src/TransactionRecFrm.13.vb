@@ -1145,7 +1145,7 @@ Partial Public Class TransactionRecFrm
         If Dir(SKCurDir & "\SKPrint.Bat") = "" Then
             FileOpen(1, SKCurDir & "\SKPrint.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
             ' This copies the slip to the PRN device.
-            PrintLine(1, "type " & SKCurDir & "\" & "ISSPrint.txt" & ">Prn")
+            PrintLine(1, "type """ & SKCurDir & "\" & "ISSPrint.txt""" & ">Prn")
 
             PrintLine(1, "Exit")
             FileClose(1)

@@ -1036,7 +1036,7 @@ Partial Public Class TransactionRecFrm
             FileOpen(1, conset.SKCurDir & "\SKPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
             ' The batch file copies ISSPrint.txt to the PRN device, so the slip goes straight to
             ' the printer on that port.
-            PrintLine(1, "type " & conset.SKCurDir & "\ISSPrint.txt>Prn")
+            PrintLine(1, "type """ & conset.SKCurDir & "\ISSPrint.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

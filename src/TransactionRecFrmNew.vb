@@ -879,7 +879,7 @@ Partial Public Class TransactionRecFrm
 
         If Dir(SKCurDir & "\SKPrint.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, SKCurDir & "\SKPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & SKCurDir & "\ISSPrint.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\ISSPrint.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

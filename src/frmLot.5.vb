@@ -131,7 +131,7 @@ Partial Public Class frmLot
             ' is kept as it is. It copies EstPrint.txt to PRN.
             If Dir(SkCurDir & "\EstimatePrint.Bat", FileAttribute.Normal) = "" Then
                 FileOpen(1, SkCurdir & "\EstimatePrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-                PrintLine(1, "type " & SkCurDir & "\EstPrint.txt>Prn")
+                PrintLine(1, "type """ & SkCurDir & "\EstPrint.txt"">Prn")
                 PrintLine(1, "Exit")
                 FileClose(1)
             End If

@@ -43,7 +43,7 @@ Partial Public Class frmSavNewSavings
                     ' An existing BarCode.Bat is reused unchanged. A change to the command line
                     ' written here only takes effect where the file does not exist yet.
                     If Dir(SKCurDir & "\BarCode.Bat", FileAttribute.Normal) = "" Then
-                        FileOpen(1, SKCurDir & "\BarCode.Bat", OpenMode.Output, OpenAccess.Write, , Len(1)) : PrintLine(1, "type " & SKCurDir & "\BarCode.txt>Prn") : PrintLine(1, "Exit") : FileClose(1)
+                        FileOpen(1, SKCurDir & "\BarCode.Bat", OpenMode.Output, OpenAccess.Write, , Len(1)) : PrintLine(1, "type """ & SKCurDir & "\BarCode.txt"">Prn") : PrintLine(1, "Exit") : FileClose(1)
                     End If
                     ' Shell returns immediately and does not wait for the label to reach the
                     ' printer.

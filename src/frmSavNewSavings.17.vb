@@ -143,7 +143,7 @@ Partial Public Class frmSavNewSavings
         ' The batch file is written only when it is missing, so an existing one is used as it is.
         If Dir(SKCurDir & "\SKSav.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, SKCurDir & "\SKSav.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-            PrintLine(1, "type " & SKCurDir & "\SKSAV.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\SKSAV.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

@@ -1005,7 +1005,7 @@ Partial Public Class frmSavNewSavings
                 FileOpen(1, SKCurDir & "\SKSav.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
                 ' "type ... >Prn" copies the receipt file to the PRN device, so the escape codes
                 ' reach the printer unchanged.
-                PrintLine(1, "type " & SKCurDir & "\SKSAV.txt>Prn")
+                PrintLine(1, "type """ & SKCurDir & "\SKSAV.txt"">Prn")
                 PrintLine(1, "Exit")
                 FileClose(1)
             End If

@@ -154,7 +154,7 @@ Partial Public Class frmSavTransaction
                 ' The batch is written only when absent. An existing SKSav.Bat is run unchanged.
                 If Dir(SKCurDir & "\SKSav.Bat", FileAttribute.Normal) = "" Then
                     FileOpen(1, SKCurDir & "\SKSav.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-                    PrintLine(1, "type " & SKCurDir & "\SKSAV.txt>Prn")
+                    PrintLine(1, "type """ & SKCurDir & "\SKSAV.txt"">Prn")
                     PrintLine(1, "Exit")
                     FileClose(1)
                 End If

@@ -790,7 +790,7 @@ L5:
             End If
             If Dir(SKCurDir & "\SKSav.Bat") = "" Then
                 FileOpen(1, SKCurDir & "\" & "SKSav.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-                PrintLine(1, "type " & SKCurDir & "\SKSAV.txt>Prn")
+                PrintLine(1, "type """ & SKCurDir & "\SKSAV.txt"">Prn")
                 PrintLine(1, "Exit")
                 FileClose(1)
             End If

@@ -138,7 +138,7 @@ Partial Public Class frmSavTransaction
         If Dir(SKCurDir & "\SKSav.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, SKCurDir + "\" & "SKSav.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
             ' Copying to Prn passes the control codes to the printer unchanged.
-            PrintLine(1, "type " & SKCurDir & "\SKSAV.txt>Prn")
+            PrintLine(1, "type """ & SKCurDir & "\SKSAV.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

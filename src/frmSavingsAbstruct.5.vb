@@ -91,7 +91,7 @@ Partial Public Class frmSavingsAbstruct
         If Dir(conset.SKCurDir & "\SKSavName.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, conset.SKCurDir & "\SKSavName.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
             ' The batch copies the report text to the Prn device.
-            PrintLine(1, "type " & conset.SKCurDir & "\SKSavName.txt>Prn")
+            PrintLine(1, "type """ & conset.SKCurDir & "\SKSavName.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
         End If

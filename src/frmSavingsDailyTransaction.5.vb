@@ -89,7 +89,7 @@ Partial Public Class frmSavingsDailyTransaction
             ' unchanged even if SKCurDir now points elsewhere.
             If Dir(SKCurDir & "\SKSavName.Bat", FileAttribute.Normal) = "" Then
                 FileOpen(1, SKCurDir & "\SKSavName.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-                PrintLine(1, "type " & SKCurDir & "\SKSavName.txt>Prn")
+                PrintLine(1, "type """ & SKCurDir & "\SKSavName.txt"">Prn")
                 PrintLine(1, "Exit")
                 FileClose(1)
             End If

@@ -176,7 +176,7 @@ Partial Public Class frmTaged
                 FileClose(1)
                 If Dir$(SKCurDir & "\StkReport40.Bat") = "" Then
                     FileOpen(1, SKCurDir & "\StkReport40.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-                    PrintLine(1, "type " & SKCurDir & "\StkReport.txt>Prn")
+                    PrintLine(1, "type """ & SKCurDir & "\StkReport.txt"">Prn")
                     PrintLine(1, "Exit")
                     FileClose(1)
                 End If

@@ -140,7 +140,7 @@ Partial Public Class frmTaged
             If Dir(SKCurDir & "\BarCode.Bat") = "" Then
                 ' File number 1 can be reused here only because the label file was closed above.
                 FileOpen(1, SKCurDir & "\BarCode.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
-                PrintLine(1, "type " & SKCurDir & "\BarCode.txt>Prn")
+                PrintLine(1, "type """ & SKCurDir & "\BarCode.txt"">Prn")
                 PrintLine(1, "Exit")
                 FileClose(1)
             End If

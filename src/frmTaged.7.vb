@@ -128,7 +128,7 @@ Partial Public Class frmTaged
                 ' stands, even if SKCurDir has changed.
                 If Dir(SKCurDir & "\BarCode.Bat") = "" Then
                     FileOpen(1, SKCurDir & "\BarCode.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-                    PrintLine(1, "type " & SKCurDir & "\BarCode.txt>Prn")
+                    PrintLine(1, "type """ & SKCurDir & "\BarCode.txt"">Prn")
                     PrintLine(1, "Exit")
                     FileClose(1)
                 End If

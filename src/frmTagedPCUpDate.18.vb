@@ -173,7 +173,7 @@ Partial Public Class frmTagedPCUpDate
                     FileOpen(1, conset.SKCurDir & "\StkReport40.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
                     ' Redirecting to Prn sends the raw text, escape codes included, to the default
                     ' printer port.
-                    PrintLine(1, "type " & conset.SKCurDir & "\StkReport.txt>Prn")
+                    PrintLine(1, "type """ & conset.SKCurDir & "\StkReport.txt"">Prn")
                     PrintLine(1, "Exit")
                     FileClose(1)
                 End If

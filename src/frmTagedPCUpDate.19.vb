@@ -144,7 +144,7 @@ Partial Public Class frmTagedPCUpDate
             ' The batch file is written only when missing, so an existing one is kept as it is.
             If Dir(SKCurDir & "\BarCode.Bat") = "" Then
                 FileOpen(1, SKCurDir & "\BarCode.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-                PrintLine(1, "type " & SKCurDir & "\BarCode.txt>Prn")
+                PrintLine(1, "type """ & SKCurDir & "\BarCode.txt"">Prn")
                 PrintLine(1, "Exit")
                 FileClose(1)
             End If

@@ -128,7 +128,7 @@ Partial Public Class FrmWornOutInWard
                 ' the DOS printer device.
                 If Dir(SKCurDir & "\StkReport.Bat", FileAttribute.Normal) = "" Then
                     FileOpen(1, SKCurDir & "\StkReport.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
-                    PrintLine(1, "type " & SKCurDir & "\StkReport.txt" + ">Prn")
+                    PrintLine(1, "type """ & SKCurDir & "\StkReport.txt""" + ">Prn")
                     PrintLine(1, "Exit")
                     FileClose(1)
                 End If

@@ -479,7 +479,7 @@ Partial Public Class FrmSales
         If Dir(conset.SKCurDir & "\SKBill.Bat") = "" Then
             FileOpen(1, conset.SKCurDir & "\SKBill.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
             ' The "type ... >Prn" command copies the text file to the DOS PRN printer device.
-            PrintLine(1, "type " & conset.SKCurDir & "\SKBill.txt>Prn")
+            PrintLine(1, "type """ & conset.SKCurDir & "\SKBill.txt"">Prn")
             PrintLine(1, "Exit")
             FileClose(1)
 

@@ -106,7 +106,7 @@ Partial Public Class frmTaged
                                     ' existing BarCode.Bat runs unchanged.
                                     If Dir(SKCurDir & "\BarCode.Bat") = "" Then
                                         FileOpen(1, SKCurDir & "\BarCode.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
-                                        PrintLine(1, "type " & SKCurDir & "\BarCode.txt>Prn")
+                                        PrintLine(1, "type """ & SKCurDir & "\BarCode.txt"">Prn")
                                         PrintLine(1, "Exit")
                                         FileClose(1)
                                     End If

@@ -186,7 +186,7 @@ Partial Public Class frmTagSplit
                 ' it was created with.
                 If Dir(conset.SKCurDir & "\StkReport40.Bat") = "" Then
                     FileOpen(1, conset.SKCurDir & "\StkReport40.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
-                    PrintLine(1, "type " & conset.SKCurDir & "\StkReport.txt>Prn")
+                    PrintLine(1, "type """ & conset.SKCurDir & "\StkReport.txt"">Prn")
                     PrintLine(1, "Exit")
                     FileClose(1)
                 End If
