@@ -66,7 +66,7 @@ Partial Public Class FrmOrderDelivery
                     .Items(.Items.Count - 1).SubItems.Add(6).Text = ""
                 End If
                 If Val(TxtChitDiscount.Text) Then
-                    sql = "select * from paramcontrol where paramcode='CHITDISCOUNTCODE'"
+                    sql = "select * from paramcontrol where paramcode='CHITDISCOUNTCODE'" : VCheck = 0
 
                     DRSS = SKDATA(sql, MainCon)
                     If DRSS.Read Then
@@ -88,8 +88,8 @@ Partial Public Class FrmOrderDelivery
                     .Items(.Items.Count - 1).SubItems.Add(5).Text = ""
                     .Items(.Items.Count - 1).SubItems.Add(6).Text = ""
                 End If
-                If Val(TxtDiscount.Text) And CboOnlineType.Text <> "ORDER BOOKING" And CboOnlineType.Text <> "REPAIR BOOKING" Then
-                    sql = "select * from paramcontrol where paramcode='DISCOUNTCODE'"
+                If Val(TxtDiscount.Text) <> 0 And CboOnlineType.Text <> "ORDER BOOKING" And CboOnlineType.Text <> "REPAIR BOOKING" Then
+                    sql = "select * from paramcontrol where paramcode='DISCOUNTCODE'" : VCheck = 0
 
                     DRSS = SKDATA(sql, MainCon)
                     If DRSS.Read Then
@@ -112,7 +112,7 @@ Partial Public Class FrmOrderDelivery
                     .Items(.Items.Count - 1).SubItems.Add(6).Text = ""
                 End If
                 If Val(TxtRoundOff.Text) <> 0 And CboOnlineType.Text <> "ORDER BOOKING" And CboOnlineType.Text <> "REPAIR BOOKING" Then
-                    sql = "select * from paramcontrol where paramcode='ROUNDOFFCODE'"
+                    sql = "select * from paramcontrol where paramcode='ROUNDOFFCODE'" : VCheck = 0
                     DRSS = SKDATA(sql, MainCon)
                     If DRSS.Read Then
                         If DRSS.Item("paramlong") Is DBNull.Value = False Then VCheck = DRSS.Item("ParamLong")
@@ -143,7 +143,7 @@ Partial Public Class FrmOrderDelivery
                 ' finds no code, it stops at the zero check instead of reusing a code from another
                 ' row.
                 VCheck = 0
-                If Val(TxtToBeBalance.Text) And CboOnlineType.Text <> "ORDER BOOKING" And CboOnlineType.Text <> "REPAIR BOOKING" Then
+                If Val(TxtToBeBalance.Text) <> 0 And CboOnlineType.Text <> "ORDER BOOKING" And CboOnlineType.Text <> "REPAIR BOOKING" Then
                     ' For these three types, the account is the selected party's own code, not a
                     ' parameter code. A name must be chosen before a to-be row can be written.
                     If CboOnlineType.Text = "DEALER RETURN" Or CboOnlineType.Text = "BRANCH ISSUE" Or CboOnlineType.Text = "MELTING" Then
@@ -210,7 +210,7 @@ Partial Public Class FrmOrderDelivery
                     .Items(.Items.Count - 1).SubItems.Add(6).Text = ""
                 End If
                 VCheck = 0
-                If Val(TxtCreditBalance.Text) And CboOnlineType.Text <> "ORDER BOOKING" And CboOnlineType.Text <> "REPAIR BOOKING" Then
+                If Val(TxtCreditBalance.Text) <> 0 And CboOnlineType.Text <> "ORDER BOOKING" And CboOnlineType.Text <> "REPAIR BOOKING" Then
                     ' This follows the same rule as the to-be row: dealer return, branch issue and
                     ' melting post against the selected party's code.
                     If CboOnlineType.Text = "DEALER RETURN" Or CboOnlineType.Text = "BRANCH ISSUE" Or CboOnlineType.Text = "MELTING" Then

@@ -263,7 +263,7 @@ Partial Public Class FrmRepairDelivery
                     .Items(.Items.Count - 1).SubItems.Add(5).Text = ""
                     .Items(.Items.Count - 1).SubItems.Add(6).Text = ""
                 End If
-                If Val(TxtDiscount.Text) And "REPAIR DELIVERY" <> "ORDER BOOKING" And "REPAIR DELIVERY" <> "REPAIR BOOKING" Then
+                If Val(TxtDiscount.Text) <> 0 And "REPAIR DELIVERY" <> "ORDER BOOKING" And "REPAIR DELIVERY" <> "REPAIR BOOKING" Then
                     sql = "select * from paramcontrol where paramcode='DISCOUNTCODE'"
 
                     DRSS = SKDATA(sql, MainCon)
@@ -318,7 +318,7 @@ Partial Public Class FrmRepairDelivery
                 ' finds no code, it stops at the zero check instead of reusing a code from another
                 ' row.
                 VCheck = 0
-                If Val(TxtToBeBalance.Text) And "REPAIR DELIVERY" <> "ORDER BOOKING" And "REPAIR DELIVERY" <> "REPAIR BOOKING" Then
+                If Val(TxtToBeBalance.Text) <> 0 And "REPAIR DELIVERY" <> "ORDER BOOKING" And "REPAIR DELIVERY" <> "REPAIR BOOKING" Then
                     ' For these three types, the account is the selected party's own code, not a
                     ' parameter code. A name must be chosen before a to-be row can be written.
                     If "REPAIR DELIVERY" = "DEALER RETURN" Or "REPAIR DELIVERY" = "BRANCH ISSUE" Or "REPAIR DELIVERY" = "MELTING" Then
@@ -385,7 +385,7 @@ Partial Public Class FrmRepairDelivery
                     .Items(.Items.Count - 1).SubItems.Add(6).Text = ""
                 End If
                 VCheck = 0
-                If Val(TxtCreditBalance.Text) And "REPAIR DELIVERY" <> "ORDER BOOKING" And "REPAIR DELIVERY" <> "REPAIR BOOKING" Then
+                If Val(TxtCreditBalance.Text) <> 0 And "REPAIR DELIVERY" <> "ORDER BOOKING" And "REPAIR DELIVERY" <> "REPAIR BOOKING" Then
                     ' This follows the same rule as the to-be row: dealer return, branch issue and
                     ' melting post against the selected party's code.
                     If "REPAIR DELIVERY" = "DEALER RETURN" Or "REPAIR DELIVERY" = "BRANCH ISSUE" Or "REPAIR DELIVERY" = "MELTING" Then

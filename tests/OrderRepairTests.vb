@@ -431,6 +431,33 @@ Public Class OrderRepairTests
         screen.Close()
     End Sub
 
+    <Fact>
+    Public Sub OrderDeliveryPostsADiscountBelowOneRupee()
+        Dim f As MainForm = StartTests.MainWindow()
+        Scalar("DDDDDMAIN", "if not exists (select * from PARAMCONTROL where ParamCode='CASHCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('CASHCODE',1)")
+        Dim added As Boolean = CInt(Scalar("DDDDDMAIN", "select count(*) from PARAMCONTROL where ParamCode='DISCOUNTCODE'")) = 0
+        If added Then Scalar("DDDDDMAIN", "insert into PARAMCONTROL (ParamCode,ParamLong) values ('DISCOUNTCODE',9)")
+        Try
+            Dim screen As FrmOrderDelivery
+            Using a As New Answers("OK")
+                screen = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderDelivery)
+            End Using
+            ' A bill of 1000 with 0.40 off and the rest in cash: both tenders are posted.
+            screen.TxtTotal.Text = "1000" : screen.TxtDiscount.Text = "0.40" : screen.TxtCash.Text = "999.60"
+            Using a As New Answers("OK")
+                Run(screen, "TxtCash_KeyDown", screen.TxtCash, Enter())
+            End Using
+            Dim posted As New List(Of String)
+            For Each row As ListViewItem In screen.LstCollection.Items
+                posted.Add(row.SubItems(3).Text & " " & row.SubItems(2).Text)
+            Next
+            Assert.Equal({"C 999.6", "LS 0.4"}, posted.ToArray())
+            screen.Close()
+        Finally
+            If added Then Scalar("DDDDDMAIN", "delete from PARAMCONTROL where ParamCode='DISCOUNTCODE'")
+        End Try
+    End Sub
+
     ' ---- FrmOrderBooking, FrmOrderAdvance and the order reports ---------------------------------
 
     <Fact>
