@@ -239,9 +239,9 @@ Partial Public Class FrmOrderDelivery
                     TranDate = Format(DtpBillDate.Value, "dd/MMM/yyyy")
                 End If
                 TranDate = " and isnull(ClosedDate,'')='" & Trim(TranDate) & "' "
-                ' This repeats the slip lookup and also matches SavNo, but it does not filter on
-                ' CashPaid. The quote doubling keeps the typed SavNo inside its string literal.
-                strsql = "Select (select top 1 schemename from " & MAINDB & ".Dbo.Scheme where schemecode=D.Schemecode) SchemeName,* from " & TRANDB & ".Dbo.SavMaster D where isnull(de,'')<>'Y' and isnull(Closed,'')='Y' and isnull(OnRefNo,0)=0 and SavNo='" & Replace(Trim(TxtSavNo.Text), "'", "''") & "' and CBranch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " and CRecIssNo=" & Val(TxtSlipNo.Text) & TranDate
+                ' This repeats the slip lookup, including its CashPaid filter, and also matches
+                ' SavNo. The quote doubling keeps the typed SavNo inside its string literal.
+                strsql = "Select (select top 1 schemename from " & MAINDB & ".Dbo.Scheme where schemecode=D.Schemecode) SchemeName,* from " & TRANDB & ".Dbo.SavMaster D where isnull(de,'')<>'Y' and isnull(CashPaid,'')<>'Y' and isnull(Closed,'')='Y' and isnull(OnRefNo,0)=0 and SavNo='" & Replace(Trim(TxtSavNo.Text), "'", "''") & "' and CBranch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " and CRecIssNo=" & Val(TxtSlipNo.Text) & TranDate
                 RsOrd = SKDATA(strsql, MainCon)
                 If RsOrd.Read Then
                     .Items.Add(CStr(.Items.Count + 1))
