@@ -147,8 +147,8 @@ Partial Public Class FrmOrderDelivery
                     ' "2%" on 1000 stores 2 and 20.00, and on -1000 it gives -20.00. Any other
                     ' text is a flat charge with rate 0.
                     If InStr(Trim(TxtBankCharge.Text), "%") > 0 Then
-                        .Items(.Items.Count - 1).SubItems.Add(5).Text = Val(Trim(Mid(TxtBankCharge.Text, 1, InStr(Trim(TxtBankCharge.Text), "%") - 1)))
-                        .Items(.Items.Count - 1).SubItems.Add(6).Text = Format((Val((Val(TxtChqAmt.Text) * Val(Trim(Mid(TxtBankCharge.Text, 1, InStr(Trim(TxtBankCharge.Text), "%") - 1))))) / 100), "0.00")
+                        .Items(.Items.Count - 1).SubItems.Add(5).Text = Val(Trim(Mid(Trim(TxtBankCharge.Text), 1, InStr(Trim(TxtBankCharge.Text), "%") - 1)))
+                        .Items(.Items.Count - 1).SubItems.Add(6).Text = Format((Val((Val(TxtChqAmt.Text) * Val(Trim(Mid(Trim(TxtBankCharge.Text), 1, InStr(Trim(TxtBankCharge.Text), "%") - 1))))) / 100), "0.00")
                     Else
                         .Items(.Items.Count - 1).SubItems.Add(5).Text = 0
                         .Items(.Items.Count - 1).SubItems.Add(6).Text = Format(Val(TxtBankCharge.Text), "0.00")

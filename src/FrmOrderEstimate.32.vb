@@ -94,8 +94,8 @@ Partial Public Class FrmOrderEstimate
                         ' charge. The charge uses the signed amount, so -5000 at 2% gives -100.00
                         ' while the amount column holds 5000.
                         If InStr(Trim(TxtCreditCardCharge.Text), "%") > 0 Then
-                            .Items(.Items.Count - 1).SubItems.Add(5).Text = Val(Trim(Mid(TxtCreditCardCharge.Text, 1, InStr(Trim(TxtCreditCardCharge.Text), "%") - 1)))
-                            .Items(.Items.Count - 1).SubItems.Add(6).Text = Format(Val(Val(TxtCreditCardAmt.Text) * Val(Trim(Mid(TxtCreditCardCharge.Text, 1, InStr(Trim(TxtCreditCardCharge.Text), "%") - 1)))) / 100, "0.00")
+                            .Items(.Items.Count - 1).SubItems.Add(5).Text = Val(Trim(Mid(Trim(TxtCreditCardCharge.Text), 1, InStr(Trim(TxtCreditCardCharge.Text), "%") - 1)))
+                            .Items(.Items.Count - 1).SubItems.Add(6).Text = Format(Val(Val(TxtCreditCardAmt.Text) * Val(Trim(Mid(Trim(TxtCreditCardCharge.Text), 1, InStr(Trim(TxtCreditCardCharge.Text), "%") - 1)))) / 100, "0.00")
                         Else
                             ' Without "%", the text is taken as a fixed charge amount and the
                             ' percent column is 0.

@@ -153,10 +153,10 @@ Partial Public Class FrmOrderEstimate
                     ' the charge is computed from the amount. Otherwise the rate is 0 and the text
                     ' is taken as a flat charge.
                     If InStr(Trim(TxtBankCharge.Text), "%") > 0 Then
-                        .Items(.Items.Count - 1).SubItems.Add(5).Text = Val(Trim(Mid(TxtBankCharge.Text, 1, InStr(Trim(TxtBankCharge.Text), "%") - 1)))
+                        .Items(.Items.Count - 1).SubItems.Add(5).Text = Val(Trim(Mid(Trim(TxtBankCharge.Text), 1, InStr(Trim(TxtBankCharge.Text), "%") - 1)))
                         ' The charge uses the signed amount, so 10000 with "1.5%" gives 150.00,
                         ' while an R row entered as -10000 gives -150.00.
-                        .Items(.Items.Count - 1).SubItems.Add(6).Text = Format((Val(TxtChqAmt.Text) * Val(Trim(Mid(TxtBankCharge.Text, 1, InStr(Trim(TxtBankCharge.Text), "%") - 1))) / 100), "0.00")
+                        .Items(.Items.Count - 1).SubItems.Add(6).Text = Format((Val(TxtChqAmt.Text) * Val(Trim(Mid(Trim(TxtBankCharge.Text), 1, InStr(Trim(TxtBankCharge.Text), "%") - 1))) / 100), "0.00")
                     Else
                         .Items(.Items.Count - 1).SubItems.Add(5).Text = 0
                         .Items(.Items.Count - 1).SubItems.Add(6).Text = Format(Val(TxtBankCharge.Text), "0.00")

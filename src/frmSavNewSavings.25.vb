@@ -132,10 +132,10 @@ Partial Public Class frmSavNewSavings
                     ' Column 5 holds the percentage rate, or 0 when the charge was typed as a flat
                     ' amount. Column 6 always holds the charge amount.
                     If InStr(Trim(TxtCreditCardCharge.Text), "%") > 0 Then
-                        .Items(.Items.Count - 1).SubItems.Add(5).Text = Val(Trim(Mid(TxtCreditCardCharge.Text, 1, InStr(Trim(TxtCreditCardCharge.Text), "%") - 1)))
+                        .Items(.Items.Count - 1).SubItems.Add(5).Text = Val(Trim(Mid(Trim(TxtCreditCardCharge.Text), 1, InStr(Trim(TxtCreditCardCharge.Text), "%") - 1)))
                         Dim BChrg As Double = 0
 
-                        BChrg = Val(Trim(Mid(TxtCreditCardCharge.Text, 1, InStr(Trim(TxtCreditCardCharge.Text), "%") - 1)))
+                        BChrg = Val(Trim(Mid(Trim(TxtCreditCardCharge.Text), 1, InStr(Trim(TxtCreditCardCharge.Text), "%") - 1)))
                         Dim TotChqChrgPer As Double = 0, TotChqChrgAmt As Double = 0
                         ' A percentage charge is taken as already included in the amount: base =
                         ' amount / (1 + rate/100), rounded to one decimal, and the charge is what

@@ -135,9 +135,9 @@ Partial Public Class frmSavTransaction
                     ' A charge containing "%" is a percentage of the amount. Otherwise the text is
                     ' a flat charge, and the percentage column gets 0.
                     If InStr(Trim(TxtCreditCardCharge.Text), "%") > 0 Then
-                        .Items(.Items.Count - 1).SubItems.Add(5).Text = Val(Trim(Mid(TxtCreditCardCharge.Text, 1, InStr(Trim(TxtCreditCardCharge.Text), "%") - 1)))
+                        .Items(.Items.Count - 1).SubItems.Add(5).Text = Val(Trim(Mid(Trim(TxtCreditCardCharge.Text), 1, InStr(Trim(TxtCreditCardCharge.Text), "%") - 1)))
 
-                        strPer = Val(Trim(Mid(TxtCreditCardCharge.Text, 1, InStr(Trim(TxtCreditCardCharge.Text), "%") - 1)))
+                        strPer = Val(Trim(Mid(Trim(TxtCreditCardCharge.Text), 1, InStr(Trim(TxtCreditCardCharge.Text), "%") - 1)))
                         strPerChg = 0
                         StrChgAmt = 0
 
