@@ -21,7 +21,9 @@ Partial Public Class FrmOrderDelivery
                     ' Appending "" turns a null code into an empty string, so Val gives 0 instead
                     ' of failing.
                     SalManCod = Val(RsTmp.Item("Oper_Code") & "")
+                    RsTmp.Close()
                 Else
+                    RsTmp.Close()
                     MsgBox("Invalid Staff Name Kindly Check", MsgBoxStyle.OkOnly)
                     Exit Sub
                 End If
