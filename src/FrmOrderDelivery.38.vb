@@ -9,7 +9,7 @@ Partial Public Class FrmOrderDelivery
     ''' <summary>
     ''' Draws the whole receipt in one pass on a grid of 20-unit rows. Row N lands at y = N * 20 +
     ''' STopMargin, so row 10 prints at y = 230. HasMorePages is set to True only when a section's
-    ''' item rows end past row 40.
+    ''' item rows run past row 40.
     ''' </summary>
     Private Sub SKPrint1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles SKPrint1.PrintPage
         Dim StringF As StringFormat, rectF As RectangleF
@@ -125,6 +125,7 @@ Partial Public Class FrmOrderDelivery
             ' heading lands where it would for a customer with only a name.
             PrintLineNo = PrintLineNo + 4
         End If
+        rsP.Close()
         ' Slot numbers do not follow print order. Item and header rows join slots 0, 1, 2, 6, 3,
         ' 4, 7. Summary rows join 0, 1, 2, 3, 4, 6, 7, with slot 6 as the label. Both come to
         ' 7+24+4+14+10+10+13 plus six gaps, which is 88 characters, so every right-aligned amount
@@ -171,6 +172,10 @@ Partial Public Class FrmOrderDelivery
             ' moves with R, so after the loop it points past every row, and a repeated call draws
             ' none of these rows again.
             For R = StartLine To DataSalView.RowCount - 2
+                If PrintLineNo > 40 Then
+                    e.HasMorePages = True
+                    Return
+                End If
                 ' Only rows marked "R" in RecIss belong here. Sno 0 marks a main item line, and
                 ' any other Sno is a detail line. A detail line is printed only when DiaStone is
                 ' "D", with its amount placed in the description column.
@@ -239,7 +244,7 @@ Partial Public Class FrmOrderDelivery
                         PrnSLessWt = PrnSLessWt + Val(Trim(DataSalView.Item("LessWeight", R).Value & ""))
                         PrnSNetWt = PrnSNetWt + Val(Trim(DataSalView.Item("NetWeight", R).Value & ""))
                         PrintLineNo = PrintLineNo + 1
-                        Font10M = New Font("Lucida Console", 9, FontStyle.Regular)
+                        Font10M.Dispose() : Font10M = New Font("Lucida Console", 9, FontStyle.Regular)
                         e.Graphics.DrawString(Line, Font10M, Brushes.Black, CInt(SalesStartP + 5), CInt(PrintLineNo * 20 + STopMargin))
                     Else
                         If UCase(Trim(DataSalView.Item("DiaStone", R).Value & "")) = "D" Then
@@ -254,7 +259,7 @@ Partial Public Class FrmOrderDelivery
                             Delimiters(7) = RSet("", 13)
                             Line = Delimiters(0) + " " + Delimiters(1) + " " + Delimiters(2) + " " + Delimiters(6) + " " + Delimiters(3) + " " + Delimiters(4) + " " + Delimiters(7)
                             PrintLineNo = PrintLineNo + 1
-                            Font10M = New Font("Lucida Console", 9, FontStyle.Regular)
+                            Font10M.Dispose() : Font10M = New Font("Lucida Console", 9, FontStyle.Regular)
                             e.Graphics.DrawString(Line, Font10M, Brushes.Black, CInt(SalesStartP + 5), CInt(PrintLineNo * 20 + STopMargin))
                         End If
                     End If
@@ -408,10 +413,10 @@ Partial Public Class FrmOrderDelivery
                     End If
                 End If
             End If
-            ' Unlike the bill amount above, TotSalesAmount adds the discount instead of
-            ' subtracting it: 50,000.00 + 0.40 + 500.00 = 50,500.40. It is set whenever SalesP is
+            ' Like the bill amount above, TotSalesAmount subtracts the discount:
+            ' 50,000.00 + 0.40 - 500.00 = 49,500.40. It is set whenever SalesP is
             ' true, including the EQ layout where no tax or bill lines print.
-            TotSalesAmount = Format(Val(PrnTotal) + Val(PrnRndOff) + Val(PrnDiscount), "0.00")
+            TotSalesAmount = Format(Val(PrnTotal) + Val(PrnRndOff) - Val(PrnDiscount), "0.00")
         End If
         LineAmount = 0
         ' Amount, tax and total restart at zero so the purchase section sums only its own rows.
@@ -680,6 +685,7 @@ Partial Public Class FrmOrderDelivery
                 Line = Delimiters(0) + " " + Delimiters(1) + " " + Delimiters(2) + " " + Delimiters(3) + " " + Delimiters(4) + " " + Delimiters(6) + " " + Delimiters(7)
                 PrintLineNo = PrintLineNo + 1
                 Font10M = New Font("Lucida Console", 9, FontStyle.Regular)
+                e.Graphics.DrawString(Line, Font10M, Brushes.Black, CInt(SalesStartP + 5), CInt(PrintLineNo * 20 + STopMargin))
             End If
             ' Payment lines come from DataColl, again skipping its last row. Details is compared
             ' after Trim and UCase. For RecIss "R" the amount prints negated, CASH becomes TO PAY
@@ -760,7 +766,7 @@ Partial Public Class FrmOrderDelivery
             Next
         End If
         PrintLineNo = 52
-        ' Reaching the end finishes the document. Only the two row-40 checks ask for another page.
+        ' Reaching the end finishes the document. Only the row-40 checks ask for another page.
         e.HasMorePages = False
     End Sub
 End Class
