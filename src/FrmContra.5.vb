@@ -34,7 +34,7 @@ Partial Public Class FrmContra
             ' The debit account code is read from the text after the backtick in CboBank, e.g.
             ' "Cash`12" gives 12. This account is left out of the list, so a line cannot pick it
             ' as its credit account.
-            Str = "Select 0 SNo,CusName Ledgers,'' Description,CusCode From Customer where CusCode in(Select CusCode from " & conset.TRANDB & ".Dbo.AcHeadMaster where isnull(de,'')<>'Y' AND (ISNULL(AcSubGroup,'') like 'CASH%' or ISNULL(AcSubGroup,'') like 'Bank%')) and isnull(CusCode,0) <>" & Val(Trim(Mid(CboBank.Text, InStr(Trim(CboBank.Text), "`") + 1)))
+            Str = "Select 0 SNo,CusName Ledgers,'' Description,CusCode From Customer where CusCode in(Select CusCode from " & conset.TRANDB & ".Dbo.AcHeadMaster where isnull(de,'')<>'Y' AND (ISNULL(AcSubGroup,'') like 'CASH%' or ISNULL(AcSubGroup,'') like 'Bank%')) and isnull(CusCode,0) <>" & Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
             Str = Str & " and isnull(de,'')<>'Y' "
             Str = Str & " order by CusName"
             oDataAdapter = New SqlClient.SqlDataAdapter(Str, Con)
@@ -77,7 +77,7 @@ Partial Public Class FrmContra
         calc()
         ' calc runs first so the total being checked matches the grid as it is now.
         If Val(TxtAmount.Text) <= 0 Then MsgBox("Invalid Amount") : Exit Sub
-        If Val(Trim(Mid(CboBank.Text, InStr(Trim(CboBank.Text), "`") + 1))) = 0 Then MsgBox("Invalid Debit Account") : Exit Sub
+        If Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1))) = 0 Then MsgBox("Invalid Debit Account") : Exit Sub
         Dim i As Integer
         With Msf
             For i = 1 To .Rows.Count - 1
@@ -85,7 +85,7 @@ Partial Public Class FrmContra
                 ' must have an account, staff and dates.
                 If Val(.Item(i, 7) & "") > 0 Then
                     If Val(.Item(i, 11) & "") <= 0 Then MsgBox("Invalid Account") : Exit Sub
-                    If Val(Trim(Mid(CboBank.Text, InStr(Trim(CboBank.Text), "`") + 1))) = Val(.Item(i, 11) & "") Then MsgBox("Debit And Credit Account Same") : Exit Sub
+                    If Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1))) = Val(.Item(i, 11) & "") Then MsgBox("Debit And Credit Account Same") : Exit Sub
                     If Val(.Item(i, 13) & "") <= 0 Or Val(.Item(i, 14) & "") <= 0 Then MsgBox("Invalid Staff") : Exit Sub
                     If Trim(.Item(i, 5) & "") = "" Then MsgBox("Invalid Staff") : Exit Sub
                     If Val(.Item(i, 11) & "") = 547.00004 And Val(.Item(i, 12) & "") <= 0 Then

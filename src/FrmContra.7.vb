@@ -67,7 +67,7 @@ Partial Public Class FrmContra
         If Branch = 0 Then Branch = CInt(Val(Trim(SKPARAMCONTROL("DEFAULTBRANCHCODE", "PARAMLONG"))))
         Dim ModifyRow As C1.Win.C1FlexGrid.C1FlexGrid = Nothing
         If RadioModify.Checked And MsfShow.Rows.Count > 1 And MsfShow.Row > 0 Then ModifyRow = MsfShow
-        Dim No As Long = SaveAccountsVoucher("CONTRA", "CON", Msf, Val(Trim(Mid(CboBank.Text, InStr(Trim(CboBank.Text), "`") + 1))),
+        Dim No As Long = SaveAccountsVoucher("CONTRA", "CON", Msf, Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1))),
                                              Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), Branch, DtpDate.Value, ModifyRow)
         If No = 0 Then Exit Sub
         TxtRecIssNo.Text = No

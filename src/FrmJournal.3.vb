@@ -137,7 +137,7 @@ Partial Public Class FrmJournal
         End If
         ' The bank name is the text before the first backtick. If there is no backtick, InStr
         ' returns 0 and Mid gets a length of -1, which raises an error.
-        App_OTP = App_OTP & Trim(Mid(CboBank.Text, 1, InStr(Trim(CboBank.Text), "`") - 1)) & " Amount : " & Format(Val((TxtAmount.Text)), "0.00") & " App_Journal_No : " & Trim(App_Journal_No)
+        App_OTP = App_OTP & Trim(Mid(Trim(CboBank.Text), 1, InStr(Trim(CboBank.Text), "`") - 1)) & " Amount : " & Format(Val((TxtAmount.Text)), "0.00") & " App_Journal_No : " & Trim(App_Journal_No)
         ' Earlier pending rows for this mobile are marked sent and moved to the "...JOURNALS"
         ' port. Doing this before the insert leaves the new row as the only one the lookups below
         ' can match.

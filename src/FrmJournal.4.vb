@@ -36,7 +36,7 @@ Partial Public Class FrmJournal
                 ' The debit account code is the number after the backtick in the bank combo text,
                 ' and that account is left out of the list. Cash and bank subgroups and rows
                 ' flagged de = 'Y' are also left out.
-                StrSql = "Select 0 SNo,CusName Ledgers,'' Description,CusCode From Customer where CusCode in(Select CusCode from " & TRANDB & ".Dbo.AcHeadMaster where isnull(de,'')<>'Y' AND ISNULL(AcSubGroup,'') not like 'CASH%' and ISNULL(AcSubGroup,'') not like 'Bank%') and isnull(CusCode,0) <>" & Val(Trim(Mid(CboBank.Text, InStr(Trim(CboBank.Text), "`") + 1))) & ""
+                StrSql = "Select 0 SNo,CusName Ledgers,'' Description,CusCode From Customer where CusCode in(Select CusCode from " & TRANDB & ".Dbo.AcHeadMaster where isnull(de,'')<>'Y' AND ISNULL(AcSubGroup,'') not like 'CASH%' and ISNULL(AcSubGroup,'') not like 'Bank%') and isnull(CusCode,0) <>" & Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1))) & ""
                 StrSql = StrSql & " and isnull(de,'')<>'Y' "
 
                 StrSql = StrSql & " order by CusName"
@@ -88,7 +88,7 @@ Partial Public Class FrmJournal
             MsgBox("Invalid Amount")
             Exit Sub
         End If
-        If Val(Trim(Mid(CboBank.Text, InStr(Trim(CboBank.Text), "`") + 1))) = 0 Then
+        If Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1))) = 0 Then
             MsgBox("Invalid Debit Account")
             Exit Sub
         End If
@@ -104,7 +104,7 @@ Partial Public Class FrmJournal
                         Exit Sub
                     End If
 
-                    If Val(Trim(Mid(CboBank.Text, InStr(Trim(CboBank.Text), "`") + 1))) = Val(.Item(I, 11) & "") Then
+                    If Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1))) = Val(.Item(I, 11) & "") Then
                         MsgBox("Debit And Credit Account Same")
                         Exit Sub
                     End If

@@ -108,7 +108,7 @@ Partial Public Class FrmOrderDelivery
                 ' A zero or blank amount adds no row and leaves focus where it is.
                 If Not (Val(TxtCreditCardAmt.Text) = 0) Then
                     If InStr(Trim(CboCreditCard.Text), "`") > 0 Then
-                        ACCODE = Val(Trim(Mid(CboCreditCard.Text, InStr(Trim(CboCreditCard.Text), "`") + 1)))
+                        ACCODE = Val(Trim(Mid(Trim(CboCreditCard.Text), InStr(Trim(CboCreditCard.Text), "`") + 1)))
                     Else
                         STR = "select * from paramcontrol where paramcode='CREDITCARDCODE'"
                         RSTEMP = conset.SKDATA(STR, conset.MainCon)
@@ -157,7 +157,7 @@ Partial Public Class FrmOrderDelivery
                     ' overwritten at once.
                     .Items.Add(.Items.Count + 1)
                     If InStr(Trim(CboCreditCard.Text), "`") > 0 Then
-                        .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(Mid(CboCreditCard.Text, 1, InStr(Trim(CboCreditCard.Text), "`") - 1))
+                        .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(Mid(Trim(CboCreditCard.Text), 1, InStr(Trim(CboCreditCard.Text), "`") - 1))
                     Else
                         .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(CboCreditCard.Text)
                     End If

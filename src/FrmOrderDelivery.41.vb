@@ -54,7 +54,7 @@ Partial Public Class FrmOrderDelivery
         With LstBank
             If e.KeyCode = Keys.Escape Then
                 CboChequeBank.Focus()
-            ElseIf e.KeyCode = Keys.Delete And .Items.Count > 0 Then
+            ElseIf e.KeyCode = Keys.Delete And .Items.Count > 0 And .SelectedItems.Count > 0 Then
                 ' Rows are renumbered from 1 so serials stay contiguous after a removal. Coll runs
                 ' after the list has changed.
                 .SelectedItems(0).Remove()
@@ -85,7 +85,7 @@ Partial Public Class FrmOrderDelivery
                 ' goes through.
                 If Val(TxtChqAmt.Text) Then
                     If InStr(Trim(CboBank.Text), "`") > 0 Then
-                        bamtacc = Val(Trim(Mid(CboBank.Text, InStr(Trim(CboBank.Text), "`") + 1)))
+                        bamtacc = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                     Else
                         sq = "select * from paramcontrol where paramcode='BANKCODE'"
                         rs = SKDATA(sq, MainCon)
@@ -127,7 +127,7 @@ Partial Public Class FrmOrderDelivery
                         ' bank name, amount, I/R, cheque no, date, rate, charge, bank account,
                         ' charges account, flag, code, cheque bank. Anything reading these rows
                         ' depends on this order.
-                        .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(Mid(CboBank.Text, 1, InStr(Trim(CboBank.Text), "`") - 1))
+                        .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(Mid(Trim(CboBank.Text), 1, InStr(Trim(CboBank.Text), "`") - 1))
                     Else
                         .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(CboBank.Text)
                     End If

@@ -592,7 +592,7 @@ JUMP:
                 ' goes through.
                 If Val(TxtChqAmt.Text) Then
                     If InStr(Trim(CboBank.Text), "`") > 0 Then
-                        bamtacc = Val(Trim(Mid(CboBank.Text, InStr(Trim(CboBank.Text), "`") + 1)))
+                        bamtacc = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                     Else
                         sq = "select * from paramcontrol where paramcode='BANKCODE'"
                         rs = SKDATA(sq, MainCon)
@@ -633,7 +633,7 @@ JUMP:
                         ' bank name, amount, I/R, cheque no, date, rate, charge, bank account,
                         ' charges account, flag, code, cheque bank. Anything reading these rows
                         ' depends on this order.
-                        .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(Mid(CboBank.Text, 1, InStr(Trim(CboBank.Text), "`") - 1))
+                        .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(Mid(Trim(CboBank.Text), 1, InStr(Trim(CboBank.Text), "`") - 1))
                     Else
                         .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(CboBank.Text)
                     End If
@@ -810,7 +810,7 @@ JUMP:
                 ' A zero or blank amount adds no row and leaves focus where it is.
                 If Not (Val(TxtCreditCardAmt.Text) = 0) Then
                     If InStr(Trim(CboCreditCard.Text), "`") > 0 Then
-                        ACCODE = Val(Trim(Mid(CboCreditCard.Text, InStr(Trim(CboCreditCard.Text), "`") + 1)))
+                        ACCODE = Val(Trim(Mid(Trim(CboCreditCard.Text), InStr(Trim(CboCreditCard.Text), "`") + 1)))
                     Else
                         STR = "select * from paramcontrol where paramcode='CREDITCARDCODE'"
                         RSTEMP = conset.SKDATA(STR, conset.MainCon)
@@ -859,7 +859,7 @@ JUMP:
                     ' overwritten at once.
                     .Items.Add(.Items.Count + 1)
                     If InStr(Trim(CboCreditCard.Text), "`") > 0 Then
-                        .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(Mid(CboCreditCard.Text, 1, InStr(Trim(CboCreditCard.Text), "`") - 1))
+                        .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(Mid(Trim(CboCreditCard.Text), 1, InStr(Trim(CboCreditCard.Text), "`") - 1))
                     Else
                         .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(CboCreditCard.Text)
                     End If

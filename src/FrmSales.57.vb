@@ -98,7 +98,7 @@ Partial Public Class FrmSales
             ' A zero or non-numeric amount adds nothing.
             If Val(TxtChqAmt.Text) <> 0 Then
                 If InStr(Trim(CboBank.Text), "`") > 0 Then
-                    VBankAccCode = Val(Trim(Mid(CboBank.Text, InStr(Trim(CboBank.Text), "`") + 1)))
+                    VBankAccCode = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                 Else
                     TmStr = "select * from paramcontrol where paramcode='" & "BANKCODE" & "'"
                     RsCodes = SKDATA(TmStr, MainCon)
@@ -140,7 +140,7 @@ Partial Public Class FrmSales
                     ' then overwrites. Column position comes from the order of the Add calls, so
                     ' keep this order: bank name, amount, I/R, cheque no, date, percent, charge,
                     ' bank account, charge account, flag, code, cheque bank.
-                    LstBank.Items(LstBank.Items.Count - 1).SubItems.Add(0).Text = Trim(Mid(CboBank.Text, 1, InStr(Trim(CboBank.Text), "`") - 1))
+                    LstBank.Items(LstBank.Items.Count - 1).SubItems.Add(0).Text = Trim(Mid(Trim(CboBank.Text), 1, InStr(Trim(CboBank.Text), "`") - 1))
                 Else
                     LstBank.Items(LstBank.Items.Count - 1).SubItems.Add(0).Text = Trim(CboBank.Text)
                 End If

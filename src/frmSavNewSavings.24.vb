@@ -127,7 +127,7 @@ Partial Public Class frmSavNewSavings
                 ' A zero or blank amount adds no row.
                 If Val(TxtChqAmt.Text) <> 0 Then
                     If InStr(Trim(CboBank.Text), "`") > 0 Then
-                        I = Val(Trim(Mid(CboBank.Text, InStr(Trim(CboBank.Text), "`") + 1)))
+                        I = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                     Else
                         Str = "select * from paramcontrol where paramcode='BANKCODE'"
                         Rs = SKDATA(Str, MainCon)
@@ -169,7 +169,7 @@ Partial Public Class frmSavNewSavings
                     ' which Coll reads as amount, I/R flag and charge.
                     .Items.Add(.Items.Count + 1)
                     If InStr(Trim(CboBank.Text), "`") > 0 Then
-                        .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(Mid(CboBank.Text, 1, InStr(Trim(CboBank.Text), "`") - 1))
+                        .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(Mid(Trim(CboBank.Text), 1, InStr(Trim(CboBank.Text), "`") - 1))
                     Else
                         .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(CboBank.Text)
                     End If

@@ -150,7 +150,7 @@ Partial Public Class frmSavTransaction
             ' A zero or blank amount adds nothing, so every list row has a non-zero amount.
             If Val(TxtChqAmt.Text) <> 0 Then
                 If InStr(Trim(CboBank.Text), "`") > 0 Then
-                    BankAcCode = Val(Trim(Mid(CboBank.Text, InStr(Trim(CboBank.Text), "`") + 1)))
+                    BankAcCode = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                 Else
                     Sql = "select * from paramcontrol where paramcode='BANKCODE'"
                     Dim RsParam As SqlDataReader
@@ -207,7 +207,7 @@ Partial Public Class frmSavTransaction
                         ' account in 9, the flag in 10, the code in 11 and the cheque bank in 12.
                         ' Coll reads sub-items 2, 3 and 7, so any reordering here must be matched
                         ' there.
-                        LvColl.Items(LvColl.Items.Count - 1).SubItems.Add(0).Text = Trim(Mid(CboBank.Text, 1, InStr(Trim(CboBank.Text), "`") - 1))
+                        LvColl.Items(LvColl.Items.Count - 1).SubItems.Add(0).Text = Trim(Mid(Trim(CboBank.Text), 1, InStr(Trim(CboBank.Text), "`") - 1))
                     Else
                         LvColl.Items(LvColl.Items.Count - 1).SubItems.Add(0).Text = Trim(CboBank.Text)
                     End If
