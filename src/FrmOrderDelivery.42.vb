@@ -71,8 +71,8 @@ Partial Public Class FrmOrderDelivery
             If Not conset.SKCREATE("insert into SMSTable(" & SSQL & ") values (" & SVALUES & ",'" & Trim(Cell2) & "')", conset.MainCon) Then MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "S.Solsatro") : Exit Sub
         End If
         ' The log row goes through TranCon, not MainCon, and takes Cell2 as its Mobile value,
-        ' which is blank for single-phone branches.
-        If Not conset.SKCREATE("insert into LogReport(" & SSQL & ") values (" & SVALUES & ",'" & Trim(Cell2) & "')", conset.TranCon) Then MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "S.Solsatro") : Exit Sub
+        ' or Cell1 for single-phone branches, where Cell2 is blank.
+        If Not conset.SKCREATE("insert into LogReport(" & SSQL & ") values (" & SVALUES & ",'" & Trim(IIf(Trim(Cell2) = "", Cell1, Cell2)) & "')", conset.TranCon) Then MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "S.Solsatro") : Exit Sub
 ReEnterOTP:
         conset.MsgMessage = "Enter OTP " & AlertMsg
         conset.MsgTitle = "S.Solsatro"

@@ -74,7 +74,7 @@ Partial Public Class FrmSales
             End If
         End If
 
-        If SKCREATE("insert into LogReport(" & SqlField & ") values (" & SqlValues & ",'" & Trim(MsgCode1) & "')", TranCon) = False Then
+        If SKCREATE("insert into LogReport(" & SqlField & ") values (" & SqlValues & ",'" & Trim(IIf(Trim(MsgCode1) = "", MsgCode, MsgCode1)) & "')", TranCon) = False Then
             MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Anand")
             Exit Sub
         End If

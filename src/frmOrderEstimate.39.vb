@@ -52,7 +52,7 @@ Partial Public Class FrmOrderEstimate
         If Trim(T2_Str) <> "" Then
             If conset.SKCREATE(("insert into SMSTable(" & InsertSTR & ") values (" & TotalInsertSTR & ",'" & Trim(T2_Str) & "')"), conset.MainCon) = False Then MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "M.Raman") : Exit Sub
         End If
-        If conset.SKCREATE(("insert into LogReport(" & InsertSTR & ") values (" & TotalInsertSTR & ",'" & Trim(T2_Str) & "')"), conset.TranCon) = False Then MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "M.Raman") : Exit Sub
+        If conset.SKCREATE(("insert into LogReport(" & InsertSTR & ") values (" & TotalInsertSTR & ",'" & Trim(IIf(Trim(T2_Str) = "", ToMobileNO, T2_Str)) & "')"), conset.TranCon) = False Then MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "M.Raman") : Exit Sub
 
         Do
             conset.MsgMessage = "Enter OTP " & AlertMsg
