@@ -37,6 +37,7 @@ Partial Public Class FrmOrderDelivery
         ' written.
         If Trim(StrBillNo) = "" Then
             MsgBox("BillNo Generate Error. Kindly ReTry")
+            MainRd.Close()
             Exit Sub
         End If
         MainRd.Close()
@@ -431,7 +432,7 @@ Partial Public Class FrmOrderDelivery
                 Values = Values & "@Release,"
                 TranCmd.Parameters.AddWithValue("@Release", Trim(ConSet.TimeCaption))
 
-                If Trim(StrDueDate) <> "" And Trim(CboOnlineType.Text) = "ORDER BOOKING" And Trim(CboOnlineType.Text) = "REPAIR BOOKING" Then
+                If Trim(StrDueDate) <> "" And (Trim(CboOnlineType.Text) = "ORDER BOOKING" Or Trim(CboOnlineType.Text) = "REPAIR BOOKING") Then
                     Fields = Fields & "DueDate,"
                     Values = Values & "@DueDate,"
                     TranCmd.Parameters.AddWithValue("@DueDate", Trim(StrDueDate))
@@ -789,7 +790,7 @@ Partial Public Class FrmOrderDelivery
                 Values = Values & "'N',"
 
                 'Expected Release Date Update
-                If Trim(StrDueDate) <> "" And Trim(CboOnlineType.Text) = "ORDER BOOKING" And Trim(CboOnlineType.Text) = "REPAIR BOOKING" Then
+                If Trim(StrDueDate) <> "" And (Trim(CboOnlineType.Text) = "ORDER BOOKING" Or Trim(CboOnlineType.Text) = "REPAIR BOOKING") Then
                     Fields = Fields & "DueDate,"
                     Values = Values & "@DueDate,"
                     TranCmd.Parameters.AddWithValue("@DueDate", Trim(StrDueDate))
@@ -836,6 +837,8 @@ Partial Public Class FrmOrderDelivery
         ' Callers tell success from failure by this flag, because ErrHand clears the error and
         ' does not raise it.
         AuthenticationTF = True
+        MainCon.Close()
+        TranCon.Close()
 
         Exit Sub
 
@@ -843,9 +846,11 @@ ErrHand:
         ' Rollback runs only when the error carries a description. The description is then
         ' cleared, so the error does not reach the caller.
         If Trim(Err.Description) <> "" Then
-            TTran.Rollback()
-            Mtran.Rollback()
+            If Not TTran Is Nothing Then TTran.Rollback()
+            If Not Mtran Is Nothing Then Mtran.Rollback()
         End If
+        MainCon.Close()
+        TranCon.Close()
         Err.Description = ""
     End Sub
 End Class
