@@ -28,14 +28,18 @@ LOOPX:
         ' Change them all together. Adjt='Y' marks an approval that has already been used.
         dr = SKDATA("select * From Authentication with (nolock) where InsertDate='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' and Details='" & Trim(SendMessages) & "' and  Node_ID='" & StrNodeId & "' and AgentName='" & StrAgentName & "' and Oper_Code=" & Val(frmSKSUNMAIN.lblusercode.Text) & " and isnull(AcceptYN,'')='R' and isnull(Adjt,'')<>'Y' and ModuleName='SALES' and RequestType='DISCOUNT AUTHENTICATION' and RequestValue=" & Format(Val(TotDisVal), "0.00") & " and isnull(BillNo,'')='" & Trim(StrBillNo) & "' and isnull(YearControl,'')='" & Trim(YearControl) & "' and isnull(Branch,0)=" & Val(Branch), BackCon)
         If dr.Read() Then
+            dr.Close()
             MsgBox("Your Authentication Rejected." + vbCrLf + "Kindly ReGenerate Authentication.", MsgBoxStyle.Critical, "M.Sample")
             Exit Sub
         Else
+            dr.Close()
             ' An approved row or a pending one (AcceptYN empty or null) counts as already
             ' requested, so a retry adds no duplicate.
             dr = SKDATA("select * From Authentication with (nolock) where InsertDate='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' and Details='" & Trim(SendMessages) & "' and  Node_ID='" & StrNodeId & "' and AgentName='" & StrAgentName & "' and Oper_Code=" & Val(frmSKSUNMAIN.lblusercode.Text) & " and isnull(AcceptYN,'') in('Y','') and isnull(Adjt,'')<>'Y' and ModuleName='SALES' and RequestType='DISCOUNT AUTHENTICATION' and RequestValue=" & Format(Val(TotDisVal), "0.00") & " and isnull(BillNo,'')='" & Trim(StrBillNo) & "' and isnull(YearControl,'')='" & Trim(YearControl) & "' and isnull(Branch,0)=" & Val(Branch), BackCon)
             If dr.Read() Then
+                dr.Close()
             Else
+                dr.Close()
                 ' AcceptYN and Adjt are left unset, so the new row is pending. InsertTime is not
                 ' zero-padded, so it can read 9:5:7.
                 If Not SKCREATE("Insert into Authentication (InsertDate,InsertTime,Node_ID,AgentName,Oper_Code,Details,RequestTo,ModuleName,RequestType,RequestValue,BillNo,YearControl,Branch) values('" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "','" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "','" & StrNodeId & "','" & StrAgentName & "'," & Val(frmSKSUNMAIN.lblusercode.Text) & ",'" & Trim(SendMessages) & "'," & RequestTo & ",'" & "SALES" & "','" & "DISCOUNT AUTHENTICATION" & "'," & Format(Val(TotDisVal), "0.00") & ",'" & Trim(StrBillNo) & "','" & Trim(YearControl) & "'," & Val(Branch) & ")", BackCon) Then
@@ -48,6 +52,7 @@ LOOPX:
                 ' Any reject reason is appended after a hyphen, giving OperName-Reason.
                 AuthenticationShName = Trim(dr("OperName") & "") & IIf(Trim(dr("RejectReason") & "") = "", "", "-" & Trim(dr("RejectReason") & ""))
                 AuthenticationStaffCode = Val(Trim(dr("AcceptOper_Code") & ""))
+                dr.Close()
                 ' Setting Adjt='Y' consumes the approval, so it cannot authorise a second
                 ' discount.
                 If Not SKCREATE("UpDate Authentication Set Adjt='Y' where InsertDate='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' and Details='" & Trim(SendMessages) & "' and  Node_ID='" & StrNodeId & "' and AgentName='" & StrAgentName & "' and Oper_Code=" & Val(frmSKSUNMAIN.lblusercode.Text) & " and isnull(AcceptYN,'')='Y' and isnull(Adjt,'')<>'Y' and ModuleName='SALES' and RequestType='DISCOUNT AUTHENTICATION' and RequestValue=" & Format(Val(TotDisVal), "0.00") & " and isnull(BillNo,'')='" & Trim(StrBillNo) & "' and isnull(YearControl,'')='" & Trim(YearControl) & "' and isnull(Branch,0)=" & Val(Branch), BackCon) Then
@@ -57,6 +62,7 @@ LOOPX:
                     AuthenticationTF = True
                 End If
             Else
+                dr.Close()
                 If MsgBox("Your Discount Not Authorised From Your Admin," + vbCrLf + "Kindly Call Your Admin. Are You ReTry", MsgBoxStyle.Question + vbYesNo, "M.Sample") = vbYes Then
                     GoTo LOOPX
                 Else
