@@ -494,8 +494,8 @@ Partial Public Class FrmOrderDelivery
     Private Sub TxtQtyCoin_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtQtyCoin.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' The coin entry is copied unchanged into the coin total, with no denomination
-            ' multiplier. Tot then adds it as an amount. This copy happens only on Enter, so
-            ' leaving the coin field by Tab or mouse does not update the coin total.
+            ' multiplier. Tot then adds it as an amount. Leaving the coin field by Tab or mouse
+            ' also updates the coin total through the Leave handler.
             TxtTotCoins.Text = TxtQtyCoin.Text
             TxtTotCoins.Focus()
         End If
@@ -601,14 +601,14 @@ Partial Public Class FrmOrderDelivery
 
     Private Sub TxtQtyCoin_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtQtyCoin.Leave
         BackColorSk(sender, 0)
-        ' A positive coin entry recalculates the 1000 line from its own count and value. A zero or
+        ' A positive coin entry is copied into the coin total as an amount. A zero or
         ' non-numeric coin entry is blanked, but the coin total is left as it is.
         If Val(TxtQtyCoin.Text) > 0 Then
-            TxtTot1000.Text = Format(Val(TxtQty1000.Text) * Val(Txt1000.Text), "0.00")
+            TxtTotCoins.Text = Format(Val(TxtQtyCoin.Text), "0.00")
 
         Else
             ' Only the coin field is cleared here. The coin total keeps whatever was last copied
-            ' into it on Enter.
+            ' into it.
             TxtQtyCoin.Text = ""
         End If
         Tot()
