@@ -337,6 +337,7 @@ Partial Public Class FrmOrderDelivery
                         CusDs = New DataSet
                         ' The table name carries Node_ID.
                         CusDa.Fill(CusDs, "SKCUSREPO" & Node_ID)
+                        MainCon.Dispose()
                         .DataSource = Nothing
                         .DataSource = CusDs.Tables("SKCUSREPO" & Node_ID)
                         .Refresh()
