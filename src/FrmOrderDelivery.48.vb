@@ -63,6 +63,7 @@ Partial Public Class FrmOrderDelivery
             BranchCode = Val(DtCustName("Branch") & "")
             CustCode = Val(DtCustName("CusCode") & "")
         End If
+        DtCustName.Close()
         Dim RowPosTo As Integer = 30
         Dim ColPosTo As Integer = 60
         If UCase(Trim(compcode)) = "SRRC4" Then
@@ -136,25 +137,25 @@ NextCopy:
         ' header is drawn, so the coupon title starts near the top of the box.
         If UCase(Trim(compcode)) = "SRRA7" Then
             StrPrint = "ORCHID GEM HOUSE"
-            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, 675, 40)
+            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, CheckBoxX, 40)
             e.Graphics.DrawString(StrPrint, CompFont, Brushes.Black, CompanyPrnRec, AligCenter)
             ARowPos = ARowPos + 2
 
             StrPrint = "12, Example Street, Sample Town - 600 001."
-            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, 675, 40)
+            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, CheckBoxX, 40)
             e.Graphics.DrawString(StrPrint, Fnt11, Brushes.Black, CompanyPrnRec, AligCenter)
             ARowPos = ARowPos + 1
 
             StrPrint = "PH : 00000 00001, 00000 00002"
-            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo + 5, 675, 40)
+            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo + 5, CheckBoxX, 40)
             e.Graphics.DrawString(StrPrint, Fnt11, Brushes.Black, CompanyPrnRec, AligCenter)
             ARowPos = ARowPos + 1
 
             StrPrint = "GSTIN : 00AAAAA0000A1Z1"
-            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo + 10, 675, 40)
+            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo + 10, CheckBoxX, 40)
             e.Graphics.DrawString(StrPrint, Fnt13, Brushes.Black, CompanyPrnRec, AligCenter)
             ARowPos = ARowPos + 2
-            e.Graphics.DrawLine(Pens.Gray, ColPosTo - (27), (ARowPos * 20) + RowPosTo + 10, 760, (ARowPos * 20) + RowPosTo + 10) '95
+            e.Graphics.DrawLine(Pens.Gray, ColPosTo, (ARowPos * 20) + RowPosTo + 10, CheckBoxX + ColPosTo, (ARowPos * 20) + RowPosTo + 10) '95
         ElseIf UCase(Trim(compcode)) = "SRRB8" Then
             ' The logo files are read from SKCurDir on every pass, so each copy loads them again.
             ' A missing file stops the print.
@@ -171,108 +172,108 @@ NextCopy:
             e.Graphics.DrawImage(PhotoPictureLogo2.Image, ColPosTo - 60, 5, 225, 175)
 
             StrPrint = "LOTUS ORNAMENTS"
-            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, 675, 40)
+            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, CheckBoxX, 40)
             e.Graphics.DrawString(StrPrint, CompFont, Brushes.Black, CompanyPrnRec, AligCenter)
             ARowPos = ARowPos + 2
 
             StrPrint = "Regd. Office : 1/1, Sample Complex, Example Street, Sample Town - 600 002."
-            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, 675, 40)
+            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, CheckBoxX, 40)
             e.Graphics.DrawString(StrPrint, Fnt11, Brushes.Black, CompanyPrnRec, AligCenter)
             ARowPos = ARowPos + 1
 
             StrPrint = "Showroom : Example Nagar, Sample Main Road, Sample Town - 600 003."
-            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, 675, 40)
+            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, CheckBoxX, 40)
             e.Graphics.DrawString(StrPrint, Fnt11, Brushes.Black, CompanyPrnRec, AligCenter)
             ARowPos = ARowPos + 1
 
             StrPrint = "CELL : 00000 00003"
-            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo + 5, 675, 40)
+            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo + 5, CheckBoxX, 40)
             e.Graphics.DrawString(StrPrint, Fnt11, Brushes.Black, CompanyPrnRec, AligCenter)
             ARowPos = ARowPos + 1
 
             StrPrint = "GSTIN : 00AAAAA0000A2Z2"
-            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo + 10, 675, 40)
+            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo + 10, CheckBoxX, 40)
             e.Graphics.DrawString(StrPrint, Fnt13, Brushes.Black, CompanyPrnRec, AligCenter)
             ARowPos = ARowPos + 2
 
             ARowPos = ARowPos + 1
-            e.Graphics.DrawLine(Pens.Gray, ColPosTo - (27), (ARowPos * 20) + RowPosTo + 10, 760, (ARowPos * 20) + RowPosTo + 10) '95
+            e.Graphics.DrawLine(Pens.Gray, ColPosTo, (ARowPos * 20) + RowPosTo + 10, CheckBoxX + ColPosTo, (ARowPos * 20) + RowPosTo + 10) '95
         ElseIf UCase(Trim(compcode)) = "SRRC7" Or UCase(Trim(compcode)) = "SRRD4" Then
             StrPrint = "Maple Bullion Co"
-            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, 675, 40)
+            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, CheckBoxX, 40)
             e.Graphics.DrawString(StrPrint, CompFont, Brushes.Black, CompanyPrnRec, AligCenter)
             ARowPos = ARowPos + 2
 
             StrPrint = "5/1, Example Nagar,"
-            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, 675, 40)
+            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, CheckBoxX, 40)
             e.Graphics.DrawString(StrPrint, Fnt11, Brushes.Black, CompanyPrnRec, AligCenter)
             ARowPos = ARowPos + 1
 
             StrPrint = "Sample Town - 600 004."
-            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, 675, 40)
+            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, CheckBoxX, 40)
             e.Graphics.DrawString(StrPrint, Fnt11, Brushes.Black, CompanyPrnRec, AligCenter)
             ARowPos = ARowPos + 1
 
             StrPrint = "CELL : +00-00000-00004"
-            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo + 5, 675, 40)
+            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo + 5, CheckBoxX, 40)
             e.Graphics.DrawString(StrPrint, Fnt11, Brushes.Black, CompanyPrnRec, AligCenter)
             ARowPos = ARowPos + 1
 
             StrPrint = "GSTIN : 00AAAAA0000A3Z3"
-            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo + 10, 675, 40)
+            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo + 10, CheckBoxX, 40)
             e.Graphics.DrawString(StrPrint, Fnt13, Brushes.Black, CompanyPrnRec, AligCenter)
             ARowPos = ARowPos + 2
 
             ARowPos = ARowPos + 1
-            e.Graphics.DrawLine(Pens.Gray, ColPosTo - (27), (ARowPos * 20) + RowPosTo + 10, 760, (ARowPos * 20) + RowPosTo + 10) '95
+            e.Graphics.DrawLine(Pens.Gray, ColPosTo, (ARowPos * 20) + RowPosTo + 10, CheckBoxX + ColPosTo, (ARowPos * 20) + RowPosTo + 10) '95
         ElseIf UCase(Trim(compcode)) = "SRRB2" Then
             PhotoPictureLogo.Load(SKCurDir & "/CompLogo.jpg")
             PhotoPictureLogo.Refresh()
             e.Graphics.DrawImage(PhotoPictureLogo.Image, ColPosTo + 15, 15, 100, 100)
 
             StrPrint = "RIVERSIDE GEM STUDIO"
-            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, 675, 40)
+            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, CheckBoxX, 40)
             e.Graphics.DrawString(StrPrint, CompFont, Brushes.Black, CompanyPrnRec, AligCenter)
             ARowPos = ARowPos + 2
 
             StrPrint = "7/1, Sample Road, Example Area, Sample City - 600 005."
-            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, 675, 40)
+            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, CheckBoxX, 40)
             e.Graphics.DrawString(StrPrint, Fnt11, Brushes.Black, CompanyPrnRec, AligCenter)
             ARowPos = ARowPos + 1
 
             StrPrint = "CELL : 00000 00005"
-            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo + 5, 675, 40)
+            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo + 5, CheckBoxX, 40)
             e.Graphics.DrawString(StrPrint, Fnt11, Brushes.Black, CompanyPrnRec, AligCenter)
             ARowPos = ARowPos + 1
 
             StrPrint = "GSTIN : 00AAAAA0000A4Z4"
-            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo + 10, 675, 40)
+            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo + 10, CheckBoxX, 40)
             e.Graphics.DrawString(StrPrint, Fnt13, Brushes.Black, CompanyPrnRec, AligCenter)
             ARowPos = ARowPos + 2
 
-            e.Graphics.DrawLine(Pens.Gray, ColPosTo - (27), (ARowPos * 20) + RowPosTo + 10, 760, (ARowPos * 20) + RowPosTo + 10) '95
+            e.Graphics.DrawLine(Pens.Gray, ColPosTo, (ARowPos * 20) + RowPosTo + 10, CheckBoxX + ColPosTo, (ARowPos * 20) + RowPosTo + 10) '95
         ElseIf UCase(Trim(compcode)) = "SRRP0" Then
             StrPrint = "GOLDEN LEAF ORNAMENTS"
-            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, 675, 40)
+            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, CheckBoxX, 40)
             e.Graphics.DrawString(StrPrint, CompFont, Brushes.Black, CompanyPrnRec, AligCenter)
             ARowPos = ARowPos + 2
 
             StrPrint = "9-1/100. Sample Main Road, Example Village, SAMPLE TOWN - 600 006."
-            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, 675, 40)
+            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, CheckBoxX, 40)
             e.Graphics.DrawString(StrPrint, Fnt11, Brushes.Black, CompanyPrnRec, AligCenter)
             ARowPos = ARowPos + 1
 
             StrPrint = "PH : 0000 - 000 0006, 00000 00007, 00000 00008"
-            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo + 5, 675, 40)
+            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo + 5, CheckBoxX, 40)
             e.Graphics.DrawString(StrPrint, Fnt11, Brushes.Black, CompanyPrnRec, AligCenter)
             ARowPos = ARowPos + 1
 
             StrPrint = "GSTIN : 00AAAAA0000A5Z5"
-            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo + 10, 675, 40)
+            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo + 10, CheckBoxX, 40)
             e.Graphics.DrawString(StrPrint, Fnt13, Brushes.Black, CompanyPrnRec, AligCenter)
             ARowPos = ARowPos + 2
 
-            e.Graphics.DrawLine(Pens.Gray, ColPosTo - (27), (ARowPos * 20) + RowPosTo + 10, 760, (ARowPos * 20) + RowPosTo + 10) '95
+            e.Graphics.DrawLine(Pens.Gray, ColPosTo, (ARowPos * 20) + RowPosTo + 10, CheckBoxX + ColPosTo, (ARowPos * 20) + RowPosTo + 10) '95
         ElseIf UCase(Trim(compcode)) = "BRIROVEL12" Or UCase(Trim(compcode)) = "SRRG0" Then
             PhotoPictureLogo.Load(SKCurDir & "/CompLogo.jpg")
             PhotoPictureLogo.Refresh()
@@ -311,26 +312,26 @@ NextCopy:
             e.Graphics.DrawLine(Pens.Gray, ColPosTo, (ARowPos * 20) + RowPosTo + 10, CheckBoxX + ColPosTo, (ARowPos * 20) + RowPosTo + 10) '95
         ElseIf UCase(Trim(compcode)) = "SRRV0" Then
             StrPrint = "CRESCENT ORNAMENTS"
-            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, 675, 40)
+            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, CheckBoxX, 40)
             e.Graphics.DrawString(StrPrint, CompFont, Brushes.Black, CompanyPrnRec, AligCenter)
             ARowPos = ARowPos + 2
 
             StrPrint = "No1. Near Sample Temple, Example Street, SAMPLE TOWN - 600 008."
-            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, 675, 40)
+            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo, CheckBoxX, 40)
             e.Graphics.DrawString(StrPrint, Fnt11, Brushes.Black, CompanyPrnRec, AligCenter)
             ARowPos = ARowPos + 1
 
             StrPrint = "PH : 00000 00010"
-            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo + 5, 675, 40)
+            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo + 5, CheckBoxX, 40)
             e.Graphics.DrawString(StrPrint, Fnt11, Brushes.Black, CompanyPrnRec, AligCenter)
             ARowPos = ARowPos + 1
 
             StrPrint = "GSTIN : "
-            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo + 10, 675, 40)
+            CompanyPrnRec = New RectangleF(ColPosTo + 5, ARowPos * 20 + RowPosTo + 10, CheckBoxX, 40)
             e.Graphics.DrawString(StrPrint, Fnt13, Brushes.Black, CompanyPrnRec, AligCenter)
             ARowPos = ARowPos + 2
 
-            e.Graphics.DrawLine(Pens.Gray, ColPosTo - (27), (ARowPos * 20) + RowPosTo + 10, 760, (ARowPos * 20) + RowPosTo + 10) '95
+            e.Graphics.DrawLine(Pens.Gray, ColPosTo, (ARowPos * 20) + RowPosTo + 10, CheckBoxX + ColPosTo, (ARowPos * 20) + RowPosTo + 10) '95
         ElseIf UCase(Trim(compcode)) = "SRRC4" Then
 
         End If
