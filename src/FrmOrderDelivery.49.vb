@@ -74,6 +74,7 @@ Partial Public Class FrmOrderDelivery
                     Else
                         MsgBox("Invalid CustomerID")
                     End If
+                    rs.Close()
                 End If
             End With
         End If
