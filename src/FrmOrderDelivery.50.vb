@@ -67,6 +67,7 @@ Partial Public Class FrmOrderDelivery
             CouAmt = Val(CRrd("Amount") & "")
             TCusCode = Val(CRrd("TCusCode") & "")
         End If
+        CRrd.Close()
         ' The 1 is added before the threshold test and is also part of the printed amount and the
         ' coupon count. For example, a sum of 4999 becomes 5000, passes the check and prints one
         ' coupon.
@@ -210,6 +211,7 @@ Partial Public Class FrmOrderDelivery
             End If
             PrintLine(1, "----------------------------------------------")
         End If
+        CRrd.Close()
 
         StrPo = "GIFT COUPON "
         ' Only the length is halved here, so the pad is 17 minus half the text length rather than
