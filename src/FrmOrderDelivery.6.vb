@@ -208,6 +208,7 @@ Repeat:
         ' stone code further down.
         On Error GoTo EscapeRow
         Da.Fill(Dt)
+        TagCon.Close()
         Opt = "'"
         ' For the company codes listed, the vendor prompt repeats until StrMakerCode is set or the
         ' user answers Yes or Cancel. No reruns FillNonTagIDs and asks again. DefaultButton2 makes
@@ -436,9 +437,8 @@ Repeat:
                 StrRateTypes = StrRateTypes & "ProCode  from SubProduct D with (nolock) where subcode =" & Dt.Rows(K).Item("SubCode")
                 RsCategory = conset.SKDATA(StrRateTypes, conset.MainCon)
                 ' This reset runs before the read, so a missing row or a null column leaves zero
-                ' or blank. Tax is not reset here, so a null Tax keeps the value from the previous
-                ' tag.
-                Metal_code = 0 : MetalCode = "" : StockTypeCode = 0 : ProCode = 0 : Purity = 0 : CategoryCode = ""
+                ' or blank. Tax is reset here too, so a null Tax gives zero.
+                Metal_code = 0 : MetalCode = "" : StockTypeCode = 0 : ProCode = 0 : Purity = 0 : CategoryCode = "" : Tax = 0
                 If RsCategory.Read = True Then
                     If Not (RsCategory.Item("metalcode") Is DBNull.Value) Then MetalCode = RsCategory.Item("metalcode")
                     If Not (RsCategory.Item("metal_code") Is DBNull.Value) Then Metal_code = Val(RsCategory.Item("metal_code") & "")
@@ -895,8 +895,9 @@ EscapeRow:
                 Do While rI <= 90000000
                     rI = rI + 1
                 Loop
-                GoTo Repeat
+                Resume Repeat
             Else
+                TagCon.Close()
                 Exit Sub
             End If
         ElseIf Err.Description = "The SelectCommand property has not been initialized before calling 'Fill'." Then
@@ -909,5 +910,6 @@ EscapeRow:
         End If
 
         If Trim(Err.Description) <> "" Then MsgBox(Err.Description, MsgBoxStyle.Exclamation)
+        TagCon.Close()
     End Sub
 End Class
