@@ -129,6 +129,7 @@ Partial Public Class FrmOrderDelivery
                     TxtPanNo_KeyDown(TxtPanNo, e)
                     Exit Sub
                 End If
+                rs.Close()
             Else
                 MsgBox("Invalid Customer")
                 TxtCusID.Focus()
