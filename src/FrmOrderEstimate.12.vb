@@ -67,12 +67,14 @@ Partial Public Class FrmOrderEstimate
                 ' are excluded, and NULL in those columns counts as not flagged.
                 itemrs = conset.SKDATA("SELECT * FROM OPERATOR WHERE OPER_SHNAME='" & Replace(Trim(TxtSalManCodeS.Text), "'", "''") & "' AND ISNULL(DE,'')<>'Y' AND ISNULL(RETD,'')<>'Y' ", MainCon)
                 If Not itemrs.Read Then
+                    itemrs.Close()
                     MsgBox("INVALID SALESMAN")
                     Exit Sub
                 Else
                     ' Val turns Oper_Code into a number, so NULL or non-numeric text becomes 0.
                     ' The box then shows the code, not the short name typed.
                     TxtSalManCodeS.Text = Val(itemrs.Item("Oper_Code") & "")
+                    itemrs.Close()
                     MsfSA(MsfSA.Row, 95) = TxtSalManCodeS.Text
                 End If
             End If
