@@ -57,6 +57,7 @@ Partial Public Class FrmOrderEstimate
                     TxtCusCode.Text = Val(dtReader.Item("CusCode") & "")
                 End With
             End If
+            dtReader.Close()
 
         End If
     End Sub
