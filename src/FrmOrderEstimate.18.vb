@@ -90,6 +90,7 @@ Partial Public Class FrmOrderEstimate
             Else
                 MsgBox("Invalid CustomerID")
             End If
+            drv.Close()
         End If
     End Sub
 
