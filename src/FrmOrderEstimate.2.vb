@@ -50,13 +50,14 @@ Partial Public Class FrmOrderEstimate
         SqlCon = New SqlConnection
         SqlCon.ConnectionString = TranStr
         SqlCon.Open()
+        Try
 
         Dim Qry As String = ""
 
 
         ' The grid sets widths and visibility by column position, so adding, removing or
         ' reordering fields in this select list shifts every index used below.
-        Qry = "Select 0 SNo,'' Sele,convert(varchar,RDate,103) OrderDate,OrderNo,RecIssno BillNo,StoneLine,(select top 1 SubSHName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) Product,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) Description,SubCode,Pieces,Weight,LessWeight DustWt,NetWeight,Remarks Work,convert(varchar,DueDate,103) DueDates,DueDate,(select top 1 Category from " & MAINDB & ".Dbo.Product where Procode=(select top 1 Procode from " & MAINDB & ".Dbo.SubProduct where SubCode=D.ProCode)) Category,Metal,Procode,RefNo,YearControl,Branch,RDate,TagGrsWeight,TagNetWeight,Wastage,Pc,Amount,TCusCode,(Select top 1 Cusname from " & MAINDB & ".Dbo.Customer where CusCode=D.TCusCode) CusName,TagID,isnull(BType,'') BType,Rate From JewelOrder D "
+        Qry = "Select 0 SNo,'' Sele,convert(varchar,RDate,103) OrderDate,OrderNo,RecIssno BillNo,StoneLine,(select top 1 SubSHName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) Product,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) Description,SubCode,Pieces,Weight,LessWeight DustWt,NetWeight,Remarks Work,convert(varchar,DueDate,103) DueDates,DueDate,(select top 1 Category from " & MAINDB & ".Dbo.Product where Procode=(select top 1 Procode from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode)) Category,Metal,Procode,RefNo,YearControl,Branch,RDate,TagGrsWeight,TagNetWeight,Wastage,Pc,Amount,TCusCode,(Select top 1 Cusname from " & MAINDB & ".Dbo.Customer where CusCode=D.TCusCode) CusName,TagID,isnull(BType,'') BType,Rate From JewelOrder D "
         ' Deleted rows (de = 'Y') are left out, and only order numbers starting with JO are
         ' listed.
         Qry = Qry & " where isnull(de,'')<>'Y' and isnull(OrderNo,'') Like 'JO%' "
@@ -154,6 +155,9 @@ Partial Public Class FrmOrderEstimate
 
             .Focus()
         End With
+        Finally
+            SqlCon.Close()
+        End Try
     End Sub
 
 End Class

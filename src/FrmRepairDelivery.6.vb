@@ -54,7 +54,7 @@ Partial Public Class FrmRepairDelivery
                       "(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) Description," &
                       "SubCode,Pieces,Weight,LessWeight DustWt,NetWeight,Remarks Work,convert(varchar,DueDate,103) DueDates,DueDate," &
                       "(select top 1 Category from " & MAINDB & ".Dbo.Product where Procode=(select top 1 Procode from " &
-                      "" & MAINDB & ".Dbo.SubProduct where SubCode=D.ProCode)) Category," &
+                      "" & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode)) Category," &
                       "Metal,Procode,RefNo,YearControl,Branch,RDate,TagGrsWeight,TagNetWeight,Wastage,Pc,Amount,TCusCode," &
                       "(Select top 1 Cusname from " & MAINDB & ".Dbo.Customer where CusCode=D.TCusCode) CusName "
 
