@@ -41,6 +41,7 @@ Partial Public Class FrmOrderEstimate
                 SqlStr = SqlStr + " order by SubShName"
                 Dim da As New SqlDataAdapter(SqlStr, cn) : Dim dt As New DataSet
                 da.Fill(dt, "SKSalProduct" + Node_ID)
+                cn.Close() : cn.Dispose()
                 ' Clearing the source first makes the grid rebind even when the new table has the
                 ' same shape.
                 .DataSource = Nothing
@@ -62,10 +63,11 @@ Partial Public Class FrmOrderEstimate
                 TxtWasgm.Text = Val(.Item(.Row, 27) & "") : TxtWasPcs.Text = Val(.Item(.Row, 28) & "") : TxtWasPer.Text = Val(.Item(.Row, 29) & "")
                 TxtMaker.Text = Val(.Item(.Row, 72) & "")
             End With
-            ' Column 11 must hold the name and the code separated by a backtick, and the text
-            ' before it becomes the label. Without a backtick, InStr gives 0, the length passed to
-            ' Mid is -1 and Mid throws. The wastage frame and stone list are then never shown.
-            LblProduct.Text = Trim(Mid(Trim(MsfSA.Item(MsfSA.Row, 11) & ""), 1, InStr(Trim(MsfSA.Item(MsfSA.Row, 11) & ""), "`") - 1))
+            ' Column 11 holds the name and the code separated by a backtick, and the text
+            ' before it becomes the label. Without a backtick, the whole trimmed text is used.
+            Dim StrPro As String = Trim(MsfSA.Item(MsfSA.Row, 11) & "")
+            If InStr(StrPro, "`") > 0 Then StrPro = Mid(StrPro, 1, InStr(StrPro, "`") - 1)
+            LblProduct.Text = Trim(StrPro)
             With FrameWastage : .Visible = True : .Top = 2 : .Left = 1
                 .Width = 1230 : .Height = 485 : .Refresh()
             End With
@@ -178,9 +180,10 @@ Partial Public Class FrmOrderEstimate
                 If ds.Item("CusCode") IsNot DBNull.Value Then fixCustomer = Val(ds.Item("cuscode"))
                 ' A FIXWASTAGE customer with a null or zero code stops here, leaving the wastage
                 ' grid with only its header row.
-                If Val(fixCustomer) = 0 Then MsgBox("Create First this Head FIXWASTAGE in AcHeadMaster ") : Exit Sub
+                If Val(fixCustomer) = 0 Then ds.Close() : MsgBox("Create First this Head FIXWASTAGE in AcHeadMaster ") : Exit Sub
                 ' SubProductWiseWastage decides whether slabs are looked up by sub-product code or
                 ' by product code.
+                ds.Close()
                 If SubProductWiseWastage = True Then
                     ' Only the code after the backtick in column 11 picks the slab. With no
                     ' backtick, Mid starts at 1 and takes the whole text, so Val usually gives 0.
@@ -291,6 +294,7 @@ Partial Public Class FrmOrderEstimate
                     MsfWastage.Item(MsfWastage.Row, 2) = Val(MsfSA.Item(MsfSA.Row, 34) & "")
                 End If
             End If
+            ds.Close()
         End If
     End Sub
 
