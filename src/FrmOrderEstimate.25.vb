@@ -63,6 +63,7 @@ Partial Public Class FrmOrderEstimate
         adapter.SelectCommand.Parameters.AddWithValue("@YearControl", Trim(StrYearControl))
         Dim ds As New DataSet
         adapter.Fill(ds, "SKOnlColView" & Node_ID)
+        cn.Close()
         With Me.DataColl.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
             .Font = New Font(.Font.FontFamily, 10, .Font.Style Or FontStyle.Bold, GraphicsUnit.Point)
@@ -95,6 +96,7 @@ Partial Public Class FrmOrderEstimate
         adapter1.SelectCommand.Parameters.AddWithValue("@YearControl", Trim(StrYearControl))
         Dim ds1 As New DataSet
         adapter1.Fill(ds1, "SKOnlSalView" & Node_ID)
+        cn1.Close()
         With Me.DataSalView.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
             .Font = New Font(.Font.FontFamily, 10, .Font.Style Or FontStyle.Bold, GraphicsUnit.Point)
