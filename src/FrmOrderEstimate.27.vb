@@ -28,7 +28,7 @@ Partial Public Class FrmOrderEstimate
 
             ' Chr(14) prints the line in wide characters and Chr(18) returns to normal pitch, so
             ' the control codes must surround the text.
-            PrintLine(1, Chr(14) + conset.COM + Chr(18))
+            PrintLine(1, Chr(14) + Aol + Chr(18))
             ' Val turns a blank customer code into 0. If no row matches, Read returns False and
             ' the address block is skipped.
             Rssql1 = conset.SKDATA("Select * from Customer where cuscode=" & Val(Trim(DataSalView.Item("TCusCode", 0).Value & "")), conset.MainCon)
