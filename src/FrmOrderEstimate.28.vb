@@ -117,6 +117,11 @@ Partial Public Class FrmOrderEstimate
                                 Colmn = Colmn + 1
                                 PrintLine(1, Space(3) & Trim(StnRem))
                             End If
+                            If Colmn >= 5 + 12 Then
+                                PrintLine(1, Chr(12))
+                                CompanyHead()
+                                Colmn = 0
+                            End If
                         ElseIf Trim(.Item("StoneCalc", M).Value & "") = "P" Then
                             Prn(0) = LSet(.Item("ItemName", M).Value & "", 9)
                             If UCase(Trim(.Item("ItemName", M).Value & "")) = "IGI CHARGES" Then
@@ -371,7 +376,7 @@ Partial Public Class FrmOrderEstimate
                     If UCase(Trim(.Item("RecIss", M).Value & "")) = "R" Then
                         SPc = Val(SPc) + Val(Trim(.Item("Amounts", M).Value & ""))
                     Else
-                        If UCase(Trim(Prn(0))) = "ORDER" And UCase(Trim(.Item("RecIss", M).Value & "")) = "I" Then
+                        If UCase(Trim(LSet(Trim(.Item("Details", M).Value & ""), 7))) = "ORDER" And UCase(Trim(.Item("RecIss", M).Value & "")) = "I" Then
                         Else
                             SOAmt = Val(SOAmt) + Val(Trim(.Item("Amounts", M).Value & ""))
                         End If
