@@ -53,6 +53,7 @@ Partial Public Class FrmOrderEstimate
                         Pcode = rs("ParamLong")
                     End If
                 End If
+                rs.Close()
                 If Val(Pcode) = 0 Then
                     MsgBox("Please Fill ParamControl Set Cash Account Code")
                     TxtBalance.Focus()
@@ -81,6 +82,7 @@ Partial Public Class FrmOrderEstimate
                 LvAddItem.Items(LvAddItem.Items.Count - 1).SubItems.Add(6).Text = ""
             End If
             If Val(TxtDiscount.Text) <> 0 And CboOnlineType.Text <> "ORDER BOOKING" And CboOnlineType.Text <> "REPAIR BOOKING" Then
+                Pcode = 0
                 sql = "select * from paramcontrol where paramcode='DISCOUNTCODE'"
                 rs = SKDATA(sql, MainCon)
                 If rs.Read Then
@@ -88,6 +90,7 @@ Partial Public Class FrmOrderEstimate
                         Pcode = rs("ParamLong")
                     End If
                 End If
+                rs.Close()
                 If Val(Pcode) = 0 Then
                     MsgBox("Please Fill ParamControl Set Discount Account Code")
                     TxtBalance.Focus()
@@ -109,6 +112,7 @@ Partial Public Class FrmOrderEstimate
                 LvAddItem.Items(LvAddItem.Items.Count - 1).SubItems.Add(6).Text = ""
             End If
             If Val(TxtRoundOff.Text) <> 0 And CboOnlineType.Text <> "ORDER BOOKING" And CboOnlineType.Text <> "REPAIR BOOKING" Then
+                Pcode = 0
                 sql = "select * from paramcontrol where paramcode='ROUNDOFFCODE'"
                 rs = SKDATA(sql, MainCon)
                 If rs.Read Then
@@ -116,6 +120,7 @@ Partial Public Class FrmOrderEstimate
                         Pcode = rs("ParamLong")
                     End If
                 End If
+                rs.Close()
                 If Val(Pcode) = 0 Then
                     MsgBox("Please Fill ParamControl Set ROUNDOFFCODE Account Code")
                     TxtBalance.Focus()
@@ -162,6 +167,7 @@ Partial Public Class FrmOrderEstimate
                             Pcode = rs("ParamLong")
                         End If
                     End If
+                    rs.Close()
                     If Val(Pcode) = 0 Then
                         MsgMessage = "Please Fill ParamControl Set TOBE Account Code"
                         MsgTitle = "J.Doe"
@@ -232,6 +238,7 @@ Partial Public Class FrmOrderEstimate
                             Pcode = rs("ParamLong")
                         End If
                     End If
+                    rs.Close()
                     If Val(Pcode) = 0 Then
                         MsgMessage = "Please Fill ParamControl Set CREDIT Account Code"
                         MsgTitle = "J.Doe"
