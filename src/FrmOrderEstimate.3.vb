@@ -51,10 +51,12 @@ Partial Public Class FrmOrderEstimate
                 MsgBox("Date Session Failed")
                 DateValid = False
                 Close()
+                Exit Sub
             End If
         Else
             MsgBox("Date Session Failed")
             Close()
+            Exit Sub
         End If
 
 
