@@ -1034,9 +1034,9 @@ JUMP:
                 Else
                     TranDate = Format(DtpBillDate.Value, "dd/MMM/yyyy")
                 End If
-                ' This repeats the slip lookup and also matches SavNo, but it does not filter on
-                ' CashPaid.
-                strsql = "Select (select top 1 schemename from " & MAINDB & ".Dbo.Scheme where schemecode=D.Schemecode) SchemeName,* from " & TRANDB & ".Dbo.SavMaster D where isnull(de,'')<>'Y' and isnull(Closed,'')='Y' and isnull(OnRefNo,0)=0 and SavNo=@SavNo and CBranch=@Branch and CRecIssNo=@SlipNo and isnull(ClosedDate,'')=@ClosedDate "
+                ' This repeats the slip lookup, including its CashPaid filter, and also matches
+                ' SavNo.
+                strsql = "Select (select top 1 schemename from " & MAINDB & ".Dbo.Scheme where schemecode=D.Schemecode) SchemeName,* from " & TRANDB & ".Dbo.SavMaster D where isnull(de,'')<>'Y' and isnull(CashPaid,'')<>'Y' and isnull(Closed,'')='Y' and isnull(OnRefNo,0)=0 and SavNo=@SavNo and CBranch=@Branch and CRecIssNo=@SlipNo and isnull(ClosedDate,'')=@ClosedDate "
                 RsOrd = SKReader(strsql, MainCon, "@SavNo", Trim(TxtSavNo.Text), "@Branch", Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))), "@SlipNo", Val(TxtSlipNo.Text), "@ClosedDate", Trim(TranDate))
                 If RsOrd.Read Then
                     .Items.Add(CStr(.Items.Count + 1))

@@ -55,6 +55,17 @@ Public Class EstimateTests
         End With
     End Sub
 
+    ''' <summary>The order estimate screen as its menu opens it, with the workstation's branch picked.</summary>
+    Private Shared Function OpenOrderEstimate(ByVal f As MainForm) As FrmOrderEstimate
+        Dim screen As FrmOrderEstimate = Global.OBVITO.My.MyProject.Forms.FrmOrderEstimate
+        Using New Answers("OK")
+            OpenAsMenu(f, screen)
+            Application.DoEvents()
+        End Using
+        screen.CboBranch.Text = screen.CboBranch.Items(0)
+        Return screen
+    End Function
+
     <Fact>
     Public Sub AnEstimateOfATaggedItemWithAStoneIsSavedListedAndDeleted()
         Dim f As MainForm = StartTests.MainWindow()
@@ -293,6 +304,25 @@ Public Class EstimateTests
             Assert.Equal({"Invalid Customer"}, a.Shown.ToArray())
         End Using
         Assert.Equal(before, CInt(Scalar(conset.TRANDB, "select count(*) from EstSales")))
+        screen.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AnOrderEstimateRefusesASavingAlreadyPaidInCash()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Exec(conset.MAINDB, "if not exists (select * from PARAMCONTROL where ParamCode='SAVINGSCLOSINGCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('SAVINGSCLOSINGCODE',1)")
+        Dim screen As FrmOrderEstimate = OpenOrderEstimate(f)
+        Dim branch As Integer = CInt(Val(Mid(screen.CboBranch.Text, InStr(screen.CboBranch.Text, "`") + 1)))
+        ' A saving closed on slip n and already paid out in cash.
+        Exec(conset.TRANDB, "insert into SavMaster (SavNo,SchemeCode,Cuscode,branch,de,closed,CashPaid,CBranch,CRecIssNo,CTotAmount) values (@v,0,0,@b,'N','Y','Y',@b,@n,5000)", P("@v", "EST" & n), P("@b", branch), P("@n", n))
+        screen.TxtSlipNo.Text = CStr(n)
+        screen.TxtSavNo.Text = "EST" & n
+        Using a As New Answers("OK")
+            Run(screen, "TxtSavNo_KeyDown", screen.TxtSavNo, Enter())
+            Assert.Equal({"Invalid Savings"}, a.Shown.ToArray())
+        End Using
+        Assert.Equal(0, screen.LstChit.Items.Count)
         screen.Close()
     End Sub
 End Class
