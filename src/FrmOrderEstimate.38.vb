@@ -89,7 +89,7 @@ Partial Public Class FrmOrderEstimate
                     If InStr(Trim(CboBank.Text), "`") > 0 Then
                         ' Takes the account code from after the backtick, e.g. "City Bank`1204"
                         ' gives 1204.
-                        Commissionaccode = Val(Trim(Mid(CboBank.Text, InStr(Trim(CboBank.Text), "`") + 1)))
+                        Commissionaccode = Val(Trim(Mid(Trim(CboBank.Text), InStr(Trim(CboBank.Text), "`") + 1)))
                     Else
                         sSql = "select * from paramcontrol where paramcode='BANKCODE'"
                         RsAcc = conset.SKDATA(sSql, conset.MainCon)
@@ -132,7 +132,7 @@ Partial Public Class FrmOrderEstimate
                     .Items.Add(.Items.Count + 1)
                     If InStr(Trim(CboBank.Text), "`") > 0 Then
 
-                        .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(Mid(CboBank.Text, 1, InStr(Trim(CboBank.Text), "`") - 1))
+                        .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(Mid(Trim(CboBank.Text), 1, InStr(Trim(CboBank.Text), "`") - 1))
                     Else
                         .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(CboBank.Text)
                     End If

@@ -512,7 +512,7 @@ NextRemoveAt:
                     ' A zero or blank amount adds nothing and shows no message.
                     If Val(TxtCreditCardAmt.Text) <> 0 Then
                         If InStr(Trim(CboCreditCard.Text), "`") > 0 Then
-                            CreditCardCode = Val(Trim(Mid(CboCreditCard.Text, InStr(Trim(CboCreditCard.Text), "`") + 1)))
+                            CreditCardCode = Val(Trim(Mid(Trim(CboCreditCard.Text), InStr(Trim(CboCreditCard.Text), "`") + 1)))
                         Else
                             PACCODE = "select * from paramcontrol where paramcode='CREDITCARDCODE'"
                             Dim CREDITCARDDR As SqlDataReader
@@ -562,7 +562,7 @@ NextRemoveAt:
                         ' index depends on this order.
                         .Items.Add(.Items.Count + 1)
                         If InStr(Trim(CboCreditCard.Text), "`") > 0 Then
-                            .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(Mid(CboCreditCard.Text, 1, InStr(Trim(CboCreditCard.Text), "`") - 1))
+                            .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(Mid(Trim(CboCreditCard.Text), 1, InStr(Trim(CboCreditCard.Text), "`") - 1))
                         Else
                             .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(CboCreditCard.Text)
                         End If

@@ -57,7 +57,7 @@ Partial Public Class frmSavNewSavings
                 ' A zero or blank amount adds no row.
                 If Val(TxtCreditCardAmt.Text) <> 0 Then
                     If InStr(Trim(CboCreditCard.Text), "`") > 0 Then
-                        CrAcCode = Val(Trim(Mid(CboCreditCard.Text, InStr(Trim(CboCreditCard.Text), "`") + 1)))
+                        CrAcCode = Val(Trim(Mid(Trim(CboCreditCard.Text), InStr(Trim(CboCreditCard.Text), "`") + 1)))
                     Else
                         SSQL = "select * from paramcontrol where paramcode='CREDITCARDCODE'"
                         Dim aRdR As SqlClient.SqlDataReader
@@ -113,7 +113,7 @@ Partial Public Class frmSavNewSavings
                     ' later column.
                     .Items.Add(.Items.Count + 1)
                     If InStr(Trim(CboCreditCard.Text), "`") > 0 Then
-                        .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(Mid(CboCreditCard.Text, 1, InStr(Trim(CboCreditCard.Text), "`") - 1))
+                        .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(Mid(Trim(CboCreditCard.Text), 1, InStr(Trim(CboCreditCard.Text), "`") - 1))
                     Else
                         .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(CboCreditCard.Text)
                     End If

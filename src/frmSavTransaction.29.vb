@@ -63,7 +63,7 @@ Partial Public Class frmSavTransaction
                 ' A zero or non-numeric amount adds nothing and shows no message.
                 If Val(TxtCreditCardAmt.Text) <> 0 Then
                     If InStr(Trim(CboCreditCard.Text), "`") > 0 Then
-                        ACCODE = Val(Trim(Mid(CboCreditCard.Text, InStr(Trim(CboCreditCard.Text), "`") + 1)))
+                        ACCODE = Val(Trim(Mid(Trim(CboCreditCard.Text), InStr(Trim(CboCreditCard.Text), "`") + 1)))
                     Else
                         stk = "select * from paramcontrol where paramcode='CREDITCARDCODE'"
                         RsAcc = SKDATA(stk, MainCon)
@@ -114,7 +114,7 @@ Partial Public Class frmSavTransaction
                     ' index depends on this order.
                     .Items.Add(.Items.Count + 1)
                     If InStr(Trim(CboCreditCard.Text), "`") > 0 Then
-                        .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(Mid(CboCreditCard.Text, 1, InStr(Trim(CboCreditCard.Text), "`") - 1))
+                        .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(Mid(Trim(CboCreditCard.Text), 1, InStr(Trim(CboCreditCard.Text), "`") - 1))
                     Else
                         .Items(.Items.Count - 1).SubItems.Add(0).Text = Trim(CboCreditCard.Text)
                     End If
