@@ -271,6 +271,10 @@ Partial Public Class FrmOrderEstimate
 
                 End If
                 StartLine = StartLine + 1
+                If tprnline1 > 40 Then
+                    e.HasMorePages = True   'New page
+                    Return
+                End If
             Next
             If tprnline1 > 40 Then
                 e.HasMorePages = True   'New page
@@ -420,7 +424,7 @@ Partial Public Class FrmOrderEstimate
                     End If
                 End If
             End If
-            TotSalesAmount = Format(Val(PrnTotal) + Val(PrnRndOff) + Val(PrnDiscount), "0.00")
+            TotSalesAmount = Format(Val(PrnTotal) + Val(PrnRndOff) - Val(PrnDiscount), "0.00")
         End If
         'Printing Purchase Details
         amt = 0
@@ -706,6 +710,7 @@ Partial Public Class FrmOrderEstimate
                 CustomerDetails = tarray(0) & " " & tarray(1) & " " & tarray(2) & " " & tarray(3) & " " & tarray(4) & " " & tarray(6) & " " & tarray(7)
                 tprnline1 = tprnline1 + 1
                 BILLHead = New Font("Lucida Console", 9, FontStyle.Regular)
+                e.Graphics.DrawString(CustomerDetails, BILLHead, Brushes.Black, TIndent + 5, (tprnline1 * 20) + TPrnLine)
 
             End If
             For Cnt = 0 To DataColl.RowCount - 2
