@@ -130,12 +130,12 @@ Partial Public Class FrmOrderEstimate
         End If
 
         ' Raises RadioNew's Click event so its handler runs as if the user had clicked it.
-        RadioNew.PerformClick()
+        Me.InvokeOnClick(RadioNew, EventArgs.Empty)
         ' This second pass runs after CboBranch has been filled, so the fallback reads the branch
         ' loaded for this node and overwrites the value set on entry. It takes the number after
         ' the first "`" in the branch text, so "MAIN`3" gives 3. With no "`", Val reads the whole
         ' text and a plain name gives 0.
-        If UCase(Trim(compcode)) = "SRR83" Or UCase(Trim(compcode)) = "SRRG0" Or UCase(Trim(compcode)) = "MMMMM" Or UCase(Trim(compcode)) = "IIIII" Or UCase(Trim(compcode)) = "RRRRR" Or UCase(Trim(compcode)) = "JJJJJ" Or UCase(Trim(compcode)) = "NNNNN" Or UCase(Trim(compcode)) = "SRRQ0" Or UCase(Trim(compcode)) = "SRRE0" Or UCase(Trim(compcode)) = "DDDDD" Or UCase(Trim(compcode)) = "KKKKK" Then
+        If UCase(Trim(compcode)) = "SRR83" Or UCase(Trim(compcode)) = "SRRG0" Or UCase(Trim(compcode)) = "MMMMM" Or UCase(Trim(compcode)) = "IIIII" Or UCase(Trim(compcode)) = "RRRRR" Or UCase(Trim(compcode)) = "JJJJJ" Or UCase(Trim(compcode)) = "NNNNN" Or UCase(Trim(compcode)) = "SRRQ0" Or UCase(Trim(compcode)) = "SRRE0" Or UCase(Trim(compcode)) = "DDDDD" Or UCase(Trim(compcode)) = "KKKKK" Or UCase(Trim(compcode)) = "SRR86" Then
             StockBranch = 1
         ElseIf UCase(Trim(compcode)) = "SRRL0" Then
             StockBranch = 4
