@@ -122,7 +122,8 @@ Partial Public Class FrmOrderEstimate
                              "Where procode=" & Val(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1)) & ""
                 End If
                 rass = SKDATA(strsql, MainCon)
-                If rass.Read Then
+                Dim HasRow As Boolean = rass.Read
+                If HasRow Then
                     If Not rass("Metal") Is DBNull.Value Then
                         .Items(.Items.Count - 1).SubItems(14).Text = UCase(Trim(rass("Metal")))
                     Else
@@ -134,14 +135,14 @@ Partial Public Class FrmOrderEstimate
                     ' a metal letter.
                     .Items(.Items.Count - 1).SubItems(14).Text = Val(Mid(CboStSubcode.Text, InStr(Trim(CboStSubcode.Text), "`") + 1))
                 End If
-                If Not rass("Category") Is DBNull.Value Then
+                If HasRow AndAlso Not rass("Category") Is DBNull.Value Then
                     .Items(.Items.Count - 1).SubItems(15).Text = rass("Category")
                 End If
                 ' A non-zero tax amount fills subitem 16 with the category's rate: PTax for
                 ' purchase and exchange, Tax1 otherwise. A null rate leaves it blank.
                 If Not Val(TxtStTaxs.Text) = 0 Then
                     If Trim(CboTransactionType.Text) = "PURCHASE" Or Trim(CboTransactionType.Text) = "EXCHANGE" Then
-                        If Not rass("PTax") Is DBNull.Value Then
+                        If HasRow AndAlso Not rass("PTax") Is DBNull.Value Then
                             .Items(.Items.Count - 1).SubItems(16).Text = rass("PTax")
                         End If
                         STax = Format(Val(TxtStTaxs.Text), "0.00")
@@ -150,7 +151,7 @@ Partial Public Class FrmOrderEstimate
                         ' (8) minus tax (17). For example, 1000.00 - 30.00 gives 970.00.
                         .Items(.Items.Count - 1).SubItems(18).Text = Format(Val(.Items(.Items.Count - 1).SubItems(8).Text) - Val(.Items(.Items.Count - 1).SubItems(17).Text), "0.00")
                     Else
-                        If Not rass("Tax1") Is DBNull.Value Then
+                        If HasRow AndAlso Not rass("Tax1") Is DBNull.Value Then
                             .Items(.Items.Count - 1).SubItems(16).Text = rass("Tax1")
                         End If
                         STax = Format(Val(TxtStTaxs.Text), "0.00")

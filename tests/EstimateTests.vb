@@ -325,4 +325,39 @@ Public Class EstimateTests
         Assert.Equal(0, screen.LstChit.Items.Count)
         screen.Close()
     End Sub
+    <Fact>
+    Public Sub AnOrderEstimateRefusesAStoneTagOfAnotherBranch()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        GoldTag(n)
+        ' A loose stone tag of the item's stone, held at branch 2.
+        Exec(conset.TRANDB, "insert into TagStone (TagId,Procode,SubCode,StoneProcode,StoneSubcode,Branch,Pieces,GrsWeight,Rate,Amount,RDate,De,DiaStone) values (@t,@s,@s,@s,@s,2,2,0.5,1000,500,@d,'N','S')", P("@t", "S" & n), P("@s", n + 1), P("@d", BillDate()))
+        Dim screen As FrmOrderEstimate = OpenOrderEstimate(f)
+        screen.TxtOrderNo.Text = "JO" & n
+        screen.TxtTagNo.Text = "S" & n
+        Using a As New Answers("OK")
+            Run(screen, "TxtTagNo_KeyDown", screen.TxtTagNo, Enter())
+            Assert.Equal({"TagNo is Not Valid One"}, a.Shown.ToArray())
+        End Using
+        screen.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AStoneOfAProductWithoutACategoryIsAddedToTheOrderEstimate()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Exec(conset.MAINDB, "insert into Product (Procode,ProductGroupCode,StockGroupCode,Active,Metal,ProName) values (@n,@n,@n,'Y','T',@s)", P("@n", n), P("@s", "EST PEARL " & n))
+        Dim screen As FrmOrderEstimate = OpenOrderEstimate(f)
+        ' F1 lists the stone products; the pearl is picked from the list.
+        Run(screen, "CboStProcode_KeyDown", screen.CboStProcode, New KeyEventArgs(Keys.F1))
+        For Each item As Object In screen.CboStProcode.Items
+            If CStr(item).EndsWith("`" & n) Then screen.CboStProcode.Text = CStr(item)
+        Next
+        screen.TxtStPcs.Text = "2" : screen.TxtStWt.Text = "0.5" : screen.TxtStRate.Text = "1000" : screen.TxtStAmtWOTax.Text = "500"
+        Run(screen, "TxtStAmt_KeyDown", screen.TxtStAmt, Enter())
+        Assert.Equal(1, screen.LstSt.Items.Count)
+        Assert.Equal("500.00", screen.LstSt.Items(0).SubItems(8).Text)
+        Assert.Equal("", screen.LstSt.Items(0).SubItems(15).Text)
+        screen.Close()
+    End Sub
 End Class
