@@ -156,6 +156,7 @@ Partial Public Class FrmOrderEstimate
             End If
 
             If e.KeyCode = Windows.Forms.Keys.Delete Or (e.KeyCode = Windows.Forms.Keys.D AndAlso e.Modifiers = Windows.Forms.Keys.Alt) Then
+                If .Row < .Rows.Fixed Then Exit Sub
                 I = 0
 NextRemoveAt:
                 For I = 0 To LstStone.Items.Count - 1
