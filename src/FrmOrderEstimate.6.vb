@@ -22,6 +22,7 @@ Partial Public Class FrmOrderEstimate
 
         Dim cn As SqlConnection
         cn = New SqlConnection
+        Using cn
         cn.ConnectionString = TranStr
         cn.Open()
 
@@ -82,6 +83,7 @@ Partial Public Class FrmOrderEstimate
         End If
         ' Each output row is one bill, grouped by bill number, date, node, customer and reference.
         strsql += " group by upstaff,billtype,CashCounterCode,branch,RecIssNo,Rdate,Node_ID,TCusCode,RefNo,YearControl"
+        If Not Val(TxtFrAmt.Text) = 0 Then strsql = strsql & " having isnull(sum(Total),0) between " & Val(TxtFrAmt.Text) & " and " & Val(TxtToAmt.Text) & " "
 
         ' This second half must keep the same column order as the first for UNION ALL. Rows with
         ' Metal 'D' count as diamond and all others as stone. These sums have no isnull, so they
@@ -166,6 +168,7 @@ Partial Public Class FrmOrderEstimate
             ' Rows are ordered by RecIssNo, so this scrolls to the highest bill number.
             If .RowCount > 0 Then .FirstDisplayedScrollingRowIndex = .RowCount - 1
         End With
+        End Using
         ViewShowTF = True
     End Sub
 
