@@ -264,6 +264,7 @@ CallTagSate:
     ' handler also lands at ErrLoop, not only a failing Fill.
     On Error GoTo ErrLoop
         FindMaxLineNoAdpt.Fill(Xs)
+        ConnectSales.Close()
         Dim ioq As String
         ioq = "'"
 
@@ -332,7 +333,7 @@ SkipGen02:
                 str = "Select P.ProName,S.SubProName,T.* " & _
                     "from " & StrEstimate & "TagStone T " & _
                     "inner join " & MAINDB & ".DBO.Product P on P.Procode=T.Procode " & _
-                    "left Outer Join " & MAINDB & ".DBO.SubProduct S on S.Procode=T.Procode and S.Subcode=T.Subcode where T.tagid='" & Replace(Trim(TxtTagNo.Text), "'", "''") & "' and isnull(Idate,'')=''   and isnull(OIdate,'')='' and isnull(T.De,'')<>'Y' "
+                    "left Outer Join " & MAINDB & ".DBO.SubProduct S on S.Procode=T.Procode and S.Subcode=T.Subcode where T.tagid='" & Replace(Trim(TxtTagNo.Text), "'", "''") & "' and isnull(Idate,'')=''   and isnull(OIdate,'')='' and isnull(T.De,'')<>'Y' and T.Branch=" & StockBranch & ""
                 GoTo CallTagSate
             Else
                 MsgBox("TagNo is Not Valid One")
@@ -1230,6 +1231,7 @@ GridDispay:
 
         Exit Sub
 ErrLoop:
+        ConnectSales.Close()
         ' This branch matches the exact message text; any other wording falls through to the
         ' general box at the end. This case asks the user before running the same query again.
         If Trim(Err.Description) = "There is already an open DataReader associated with this Command which must be closed first." Then
@@ -1241,7 +1243,7 @@ ErrLoop:
                 ' The empty loop only delays the retry. The form does not respond while it runs.
                 For mnk = 0 To 90000000
                 Next
-                GoTo CallTagSate
+                Resume CallTagSate
             Else
                 Exit Sub
             End If
@@ -1251,7 +1253,7 @@ ErrLoop:
             Dim mnk1 As Integer
             For mnk1 = 0 To 90000000
             Next
-            GoTo CallTagSate
+            Resume CallTagSate
         End If
         If Trim(Err.Description) <> "" Then MsgBox(Err.Description)
     End Sub
