@@ -18,6 +18,7 @@ Partial Public Class FrmOrderEstimate
                 ' code whose Person is 'Person' and whose de flag is not 'Y'; a NULL de counts as
                 ' not 'Y'.
                 Dim Dr As SqlDataReader = SKDATA("select (select Top 1 WeddingDate from CustomerDetails where isnull(de,'')<>'Y' and Person='Person' and CusCode=D.CusCode) WeddingDate,(select Top 1 DateOfBirth from CustomerDetails where isnull(de,'')<>'Y' and Person='Person' and CusCode=D.CusCode) DOB,* from Customer D  where cuscode=" & Val(TxtCusCode.Text), MainCon)
+                Try
                 If Dr.Read Then
                     TxtCusID.Text = Dr("Oper_ShName") & ""
                     TxtNames.Text = Trim(Dr("CusName") & "")
@@ -100,6 +101,9 @@ Partial Public Class FrmOrderEstimate
                     TxtPanNo_KeyDown(TxtPanNo, e)
                     Return
                 End If
+                Finally
+                    Dr.Close()
+                End Try
             Else
                 MsgBox("Invalid Customer")
                 TxtCusID.Focus()
