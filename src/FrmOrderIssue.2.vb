@@ -20,6 +20,7 @@ Partial Public Class FrmOrderIssue
         Else
             MsgBox("Date Session Failed") : Me.Close()
         End If
+        DRData.Close()
         ' Single quotes in the node id are doubled so the id stays inside the SQL string literal.
         CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Replace(Trim(Node_ID), "'", "''") & "' and isnull(active,'')<>'N')", MainCon, "")
         CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id='" & Replace(Trim(Node_ID), "'", "''") & "'", MainCon, "")
