@@ -84,6 +84,17 @@ Partial Public Class FrmOrderIssue
                 trans = BillCon.BeginTransaction
                 I = 1
                 SqlCmd.Transaction = trans
+                ' The last used numbers are read again inside the transaction under an update
+                ' lock, so another save waits here until this one commits.
+                SqlCmd.CommandText = "select RefNo,SOrdIssNO from Bcontrol with (updlock)"
+                dbread1 = SqlCmd.ExecuteReader
+                TxtRecIssNo.Text = 0
+                REFNO = 1
+                If dbread1.Read Then
+                    If dbread1.Item("RefNo") Is DBNull.Value = False Then REFNO = Val(dbread1.Item("RefNo")) + 1
+                    If dbread1.Item("SOrdIssNO") Is DBNull.Value = False Then TxtRecIssNo.Text = Val(dbread1.Item("SOrdIssNO"))
+                End If
+                If dbread1.IsClosed = False Then dbread1.Close()
                 ' This update runs inside the transaction, so SQL Server keeps the BControl rows
                 ' locked until commit or rollback.
                 SqlCmd.CommandText = "update Bcontrol Set SOrdIssNO=" & Val(TxtRecIssNo.Text) & ",RefNo=" & REFNO
@@ -401,10 +412,13 @@ DbErrHand:
                     If I = 1 Then
                         trans.Rollback()
                     End If
+                    If BillCon IsNot Nothing Then BillCon.Close()
                     MsgBox(Err.Description) : Exit Sub
                 End If
                 ' The commit makes the new counter and all lines visible together.
                 trans.Commit()
+                I = 0
+                BillCon.Close()
 
                 If MsgBox("Saved Order Issue No  " & TxtRecIssNo.Text & "  Print", MsgBoxStyle.YesNo + MsgBoxStyle.Information + MsgBoxStyle.DefaultButton1 + MsgBoxStyle.MsgBoxSetForeground, ("T.Arun")) = MsgBoxResult.Yes Then
                     ' OpenMode.Output replaces any earlier print file, so it holds only this

@@ -107,15 +107,6 @@ Partial Public Class FrmOrderSmithReceipt
         Dim FlxGrid As C1.Win.C1FlexGrid.C1FlexGrid = MsfSA
         I = 0
         Try
-            dbread1 = SKDATA("Select * from BControl", TranCon)
-            TxtRecIssNo.Text = 0
-            REFNO = 1
-            If dbread1.Read Then
-                If dbread1.Item("RefNo") Is DBNull.Value = False Then REFNO = Val(dbread1.Item("RefNo")) + 1
-                If dbread1.Item("SOrdRecNO") Is DBNull.Value = False Then TxtRecIssNo.Text = Val(dbread1.Item("SOrdRecNO"))
-            End If
-            If dbread1.IsClosed = False Then dbread1.Close()
-
             YearCode = ""
             BillCon = New SqlConnection(TranStr)
             BillCon.Open()
@@ -126,6 +117,17 @@ Partial Public Class FrmOrderSmithReceipt
             trans = BillCon.BeginTransaction
             I = 1
             SqlCmd.Transaction = trans
+            ' The last used numbers are read inside the transaction under an update lock, so
+            ' another save waits here until this one commits.
+            SqlCmd.CommandText = "select RefNo,SOrdRecNO from Bcontrol with (updlock)"
+            dbread1 = SqlCmd.ExecuteReader
+            TxtRecIssNo.Text = 0
+            REFNO = 1
+            If dbread1.Read Then
+                If dbread1.Item("RefNo") Is DBNull.Value = False Then REFNO = Val(dbread1.Item("RefNo")) + 1
+                If dbread1.Item("SOrdRecNO") Is DBNull.Value = False Then TxtRecIssNo.Text = Val(dbread1.Item("SOrdRecNO"))
+            End If
+            If dbread1.IsClosed = False Then dbread1.Close()
             Do
                 TxtRecIssNo.Text = Val(TxtRecIssNo.Text) + 1
                 DbRead = SKReader("Select * from JewelRepairSmith with (nolock) where RecIssNo=@No and EntryPoint='ORDER SMITH RECEIPT' and YearControl=@YearControl", TranCon, "@No", Val(TxtRecIssNo.Text), "@YearControl", YearCode)
