@@ -52,7 +52,7 @@ Partial Public Class FrmOrderIssue
                 CN.Open()
                 Dim SSQL As String = ""
                 SSQL = "Select 0 SNo,'' Sele,convert(varchar,RDate,103) OrderDate,OrderNo,RecIssno BillNo,StoneLine,(select top 1 SubSHName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) Product,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) Description,SubCode,Pieces,Weight,LessWeight DustWt,NetWeight," & _
-                 "Remarks,convert(varchar,DueDate,103) DueDates,DueDate,(select top 1 Category from " & MAINDB & ".Dbo.Product where Procode=(select top 1 Procode from " & MAINDB & ".Dbo.SubProduct where SubCode=D.ProCode)) Category,Metal,Procode,RefNo,YearControl,Branch,RDate From JewelOrder D "
+                 "Remarks,convert(varchar,DueDate,103) DueDates,DueDate,(select top 1 Category from " & MAINDB & ".Dbo.Product where Procode=(select top 1 Procode from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode)) Category,Metal,Procode,RefNo,YearControl,Branch,RDate From JewelOrder D "
                 ' Only orders numbered JO..., with no issue date and not deleted, can be picked.
                 SSQL = SSQL & " where isnull(OrderNo,'') Like 'JO%' and  isnull(SIDate,'')='' and isnull(de,'')<>'Y' "
                 ' For these company codes the list is narrowed to the party's metal and to sub
@@ -68,6 +68,8 @@ Partial Public Class FrmOrderIssue
                 ds = New DataSet
                 ' The table name carries Node_ID so each node's data set table has its own name.
                 Da.Fill(ds, "SKSalProduct" & Node_ID)
+                CN.Close()
+                CN.Dispose()
                 .DataSource = Nothing
                 .DataSource = ds.Tables("SKSalProduct" & Node_ID)
                 .Cols(0).Width = 40

@@ -179,7 +179,7 @@ Partial Public Class FrmRepairSmithIssueMulty
                             "(select top 1 SubSHName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) Product," & _
                             "(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) Description," & _
                             "SubCode,Pieces,TagGrsWeight Weight,0 DustWt,TagGrsWeight NetWeight,Remarks Work," & _
-                            "convert(varchar,DueDate,103) DueDates,DueDate,(select top 1 Category from " & MAINDB & ".Dbo.Product where Procode=(select top 1 Procode from " & MAINDB & ".Dbo.SubProduct where SubCode=D.ProCode)) Category," & _
+                            "convert(varchar,DueDate,103) DueDates,DueDate,(select top 1 Category from " & MAINDB & ".Dbo.Product where Procode=(select top 1 Procode from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode)) Category," & _
                             "Metal,Procode,RefNo,YearControl,Branch,RDate From JewelOrder D "
                 ' Only orders numbered JR, with SRDate set and not deleted, are listed.
                 SqlStr = SqlStr + " where isnull(OrderNo,'') Like 'JR%' and isnull(SRDate,'')<>'' and isnull(de,'')<>'Y'"

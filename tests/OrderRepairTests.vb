@@ -169,6 +169,38 @@ Public Class OrderRepairTests
         Assert.Equal("SMITH 0", OrderReportRow(f, no, New Date(2026, 6, 6)))
     End Sub
 
+    <Fact>
+    Public Sub OrderLookupsShowTheCategoryOfTheItemsProduct()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim no As Integer = Unique(), prod As Integer = no + 1000000
+        BookRepair(no, New Date(2026, 6, 6), 5.5, "JO")
+        ' The item (sub product no) belongs to product prod, whose category is CAT no.
+        Scalar("DDDDDMAIN", "insert into Product (ProCode,ProName,Category) values (@p,@n,@c)", P("@p", prod), P("@n", "RP" & prod), P("@c", "CAT" & no))
+        Scalar("DDDDDMAIN", "update SubProduct set ProCode=@p where SubCode=@n", P("@p", prod), P("@n", no))
+        Scalar("DDDDD2627", "update JewelOrder set ProCode=@p where OrderNo=@o", P("@p", prod), P("@o", "JO" & no))
+        Dim issue As FrmOrderIssue
+        Using a As New Answers("OK")
+            issue = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderIssue)
+        End Using
+        issue.MsfSA.Rows.Count = 2 : issue.MsfSA.Row = 1 : issue.MsfSA.Col = 1
+        Run(issue, "CboSASubName_Click", issue.CboSASubName, EventArgs.Empty)
+        Dim pick As Integer = -1
+        For i As Integer = 1 To issue.MsfSaProduct.Rows.Count - 1
+            If CStr(issue.MsfSaProduct.Item(i, "OrderNo")) = "JO" & no Then pick = i
+        Next
+        Assert.Equal("CAT" & no, CStr(issue.MsfSaProduct.Item(pick, "Category") & ""))
+        issue.Close()
+        ' Once with a smith, the receipt's list of the order shows the same category.
+        Scalar("DDDDD2627", "update JewelOrder set SIDate='2026-06-07',SmithCode=1 where OrderNo=@o", P("@o", "JO" & no))
+        Dim receipt As FrmOrderSmithReceipt = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderSmithReceipt)
+        receipt.RadioNew.Checked = True
+        receipt.RadioNew.PerformClick()
+        receipt.TxtOrderNo.Text = CStr(no)
+        Run(receipt, "TxtOrderNo_KeyDown", receipt.TxtOrderNo, Enter())
+        Assert.Equal("CAT" & no, CStr(receipt.MsfSaProduct.Item(1, "Category") & ""))
+        receipt.Close()
+    End Sub
+
     ' ---- FrmRepairSmithReceipt (MnuRepairReceipt) ---------------------------------------------
 
     <Fact>
