@@ -99,6 +99,7 @@ Partial Public Class FrmOrderIssue
             MsgBox("Date Session Failed")
             Me.Close()
         End If
+        If Dr.IsClosed = False Then Dr.Close()
 
         TxtRecIssNo.Text = 0
 
@@ -162,6 +163,7 @@ Partial Public Class FrmOrderIssue
         Dim ProdDA As New SqlDataAdapter(QryStockView, ProdCon)
         Dim ProdDS As New DataSet
         ProdDA.Fill(ProdDS, "SKOrdSmithIssView" & Node_ID)
+        ProdCon.Close()
         With MsfView
             .Visible = True
             .DataSource = Nothing

@@ -114,6 +114,7 @@ Partial Public Class FrmOrderSmithReceipt
         Else
             MsgBox("Date Session Failed") : Me.Close()
         End If
+        If Not RdDate.IsClosed Then RdDate.Close()
 
         ' Start from 0 so a missing or NULL counter still yields a usable number after the
         ' increment.
