@@ -136,6 +136,7 @@ Partial Public Class FrmOrderIssue
         Da = New SqlDataAdapter(vStr, Cn)
         Ds = New DataSet
         Da.Fill(Ds, "SKOnlColView" & Node_ID)
+        Cn.Close()
 
         With DataColl
 
@@ -167,6 +168,7 @@ Partial Public Class FrmOrderIssue
         Das = New SqlDataAdapter(vStr, Cns)
         Dss = New DataSet
         Das.Fill(Dss, "SKOnlSalView" & Node_ID)
+        Cns.Close()
 
         With DataSalView
 
@@ -248,7 +250,9 @@ Partial Public Class FrmOrderIssue
             StartLine = 0
             StartLine = 0
             StartLinePur = 0
-            SKPrintDialog.ShowDialog()
+            If SKPrintDialog.ShowDialog() <> DialogResult.OK Then
+                Exit Sub
+            End If
             SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
             Dim i3 As Integer = 1
             If UCase(Trim(compcode)) = "SRRV0" Or UCase(Trim(compcode)) = "SRR11" Or UCase(Trim(compcode)) = "SRRB8" Or UCase(Trim(compcode)) = "SRRC7" _
@@ -290,7 +294,7 @@ Partial Public Class FrmOrderIssue
             End If
 
             ''purchase Items
-            vStr = "select refno from sales C where refno=" & Val(vRefNoStr) & " and RecIssNo=" & Val(vBillNoStr) & " and yearcontrol='" & Strings.Replace(Trim(vYrConStr), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & vSysDate.ToString("dd/MMM/yyyy") & "'  and reciss='R' "
+            vStr = "select refno from " & vTabFrom & " C where refno=" & Val(vRefNoStr) & " and RecIssNo=" & Val(vBillNoStr) & " and yearcontrol='" & Strings.Replace(Trim(vYrConStr), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & vSysDate.ToString("dd/MMM/yyyy") & "'  and reciss='R' "
             Dr = SKDATA(vStr, TranCon)
             If Dr.Read = True Then
                 PrnAmount = 0
