@@ -65,9 +65,19 @@ Partial Public Class FrmOrderIssue
 
                         i = i + 1
                         PrintLine(1, Chr(27) & Chr(18) & TStr)
+                        If i >= 17 Then
+                            PrintLine(1, Chr(12))
+                            CompanyHead()
+                            i = 0
+                        End If
                         If Not Trim(Str1) = "" Then
                             i = i + 1
                             PrintLine(1, Space(3) & Trim(Str1))
+                            If i >= 17 Then
+                                PrintLine(1, Chr(12))
+                                CompanyHead()
+                                i = 0
+                            End If
                         End If
                     End If
                 End If
@@ -288,7 +298,7 @@ Partial Public Class FrmOrderIssue
                 For currRow = 0 To .RowCount - 2
                     If UCase(Trim(.Item("RecIss", currRow).Value & "")) = "R" Then
                         b1 = Val(b1) + Val(Trim(.Item("Amounts", currRow).Value & ""))
-                    ElseIf UCase(Trim(PrnStr(0))) = "ORDER" And UCase(Trim(.Item("RecIss", currRow).Value & "")) = "I" Then
+                    ElseIf UCase(Trim(LSet(Trim((.Item("Details", currRow).Value & "")), 7))) = "ORDER" And UCase(Trim(.Item("RecIss", currRow).Value & "")) = "I" Then
                     Else
                         b2 = Val(b2) + Val(Trim(.Item("Amounts", currRow).Value & ""))
                     End If

@@ -61,6 +61,11 @@ Partial Public Class FrmOrderSmithReceipt
                         ' first to three decimals. For example, 8.2504 + 0.4 adds 8.650.
                         If Val(.Item("Rate", J).Value & "") = 0 Then PrnAddWt = Val(PrnAddWt) + Val(Format(Val(.Item("TagGrsWeight", J).Value & "") + Val(.Item("Wastage", J).Value & ""), "0.000"))
                         If Trim(ExScr) <> "" Then I = I + 1 : PrintLine(1, Space(3) & Trim(ExScr))
+                        If I >= 17 Then
+                            PrintLine(1, Chr(12))
+                            CompanyHead()
+                            I = 0
+                        End If
                     End If
                 End If
 
