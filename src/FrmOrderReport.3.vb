@@ -183,6 +183,7 @@ Partial Public Class FrmOrderReport
         Con = New SqlConnection
         Con.ConnectionString = ConSet.RepTranStr
         Con.Open()
+        Try
         ' ViewState is False while the report is built. It is set True only after the grid is
         ' filled, and stays False when the work table cannot be created.
         ViewState = False
@@ -577,6 +578,9 @@ Partial Public Class FrmOrderReport
             Msf.Focus()
             MsgBox("Process Finished")
         End If
+        Finally
+            Con.Close()
+        End Try
     End Sub
 
 End Class
