@@ -156,15 +156,13 @@ Partial Public Class FrmOrderSmithReceipt
             ColPos(7) = RSet(IIf(Val(PrnDiscount) = 0, "", Format(Val(PrnDiscount), "0.00")), 11)
             PrnRemark = ColPos(0) & " " & ColPos(1) & " " & ColPos(2) & " " & ColPos(3) & " " & ColPos(4) & " " & ColPos(5) & " " & ColPos(6) & " " & ColPos(7)
             I = I + 1
-            PrintLine(1, Chr(27) & Chr(18) & ColPos(6) & ColPos(7))
+            PrintLine(1, Chr(27) & Chr(18) & Space(62) & ColPos(6) & ColPos(7))
             If I >= 17 Then
                 PrintLine(1, Chr(12))
                 CompanyHead()
                 I = 0
             End If
-            ' From here on PrnDiscount is zero, so the net figures below subtract nothing for
-            ' discount.
-            PrnDiscount = 0
+            ' PrnDiscount keeps its value, so the net figures below subtract the discount.
         End If
         If Val(PrnTax) <> 0 Then
             ColPos(0) = LSet("", 4)
@@ -276,7 +274,7 @@ Partial Public Class FrmOrderSmithReceipt
                     If UCase(Trim(.Item("RecIss", J).Value & "")) = "R" Then
                         TotalAmount = Val(TotalAmount) + Val(Trim(.Item("Amounts", J).Value & ""))
                     Else
-                        If UCase(Trim(ColPos(0))) = "ORDER" And UCase(Trim(.Item("RecIss", J).Value & "")) = "I" Then
+                        If UCase(Trim(Mid$(Trim(.Item("Details", J).Value & ""), 1, 7))) = "ORDER" And UCase(Trim(.Item("RecIss", J).Value & "")) = "I" Then
                         Else
                             TotalRec = Val(TotalRec) + Val(Trim(.Item("Amounts", J).Value & ""))
                         End If
