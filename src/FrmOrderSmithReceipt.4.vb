@@ -190,7 +190,11 @@ Partial Public Class FrmOrderSmithReceipt
                 GoldSql = GoldSql & " order by RDate,RecIssNo"
                 GoldAdp = New SqlClient.SqlDataAdapter(GoldSql, GoldCon)
                 GoldDs = New DataSet
-                GoldAdp.Fill(GoldDs, "SKSalProduct" & Node_ID)
+                Try
+                    GoldAdp.Fill(GoldDs, "SKSalProduct" & Node_ID)
+                Finally
+                    GoldCon.Dispose()
+                End Try
 
                 .DataSource = Nothing
                 .DataSource = GoldDs.Tables("SKSalProduct" & Node_ID)
