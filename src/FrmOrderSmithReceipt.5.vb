@@ -186,7 +186,7 @@ Partial Public Class FrmOrderSmithReceipt
                                 ' stone line (col 15) match a row whose SRDate is not empty.
                                 Rssm = SKDATA("Select * from JewelOrder where isnull(de,'')<>'Y' and Orderno='" & Replace(Trim(.Item(i, 14) & ""), "'", "''") & "' and Stoneline=" & Val(.Item(i, 15) & "") & " and isnull(SRDate,'')<>''", TranCon)
                                 If Rssm.Read = True Then
-                                    MsgBox("This Item Already Received On " & Format(Rssm.Item("SIDate"), "dd/MMM/yyyy")) : Exit Sub
+                                    MsgBox("This Item Already Received On " & Format(Rssm.Item("SRDate"), "dd/MMM/yyyy")) : Exit Sub
                                 End If
                             Next i
                         End If
