@@ -176,6 +176,7 @@ Partial Public Class FrmOrderSmithReceipt
         CmdRe = New SqlClient.SqlDataAdapter(StrQry, CONRE)
         DsRe = New DataSet
         CmdRe.Fill(DsRe, "SKRepSmithRecView" & Node_ID)
+        CONRE.Close()
         With MsfView
             .Visible = True
             .DataSource = Nothing
