@@ -17,7 +17,7 @@ Partial Public Class FrmOrderSmithReceipt
         Dim Cons As SqlConnection
         Dim j As Integer, Rs As SqlClient.SqlDataReader
 
-        Dim Maindb As String
+        Dim SmithTable As String
         Dim TrnDate As Date
 
         Dim RefNo As Double
@@ -62,9 +62,9 @@ Partial Public Class FrmOrderSmithReceipt
 
         FileClose(1)
 
-        ' VB names are case-insensitive, so MAINDB and Maindb are this one variable. It is used as
-        ' a database prefix in the subqueries and as the table name in the FROM clause.
-        Maindb = " JewelRepairSmith"
+        ' SmithTable holds the table name for the FROM clause. MAINDB stays the database prefix
+        ' used in the subqueries.
+        SmithTable = " JewelRepairSmith"
         Sql = "select sum(Amount) Amounts,RecIss,flag Flags,(Select flagdetail from " & MAINDB & ".Dbo.Flag where flag=c.flag COLLATE Latin1_General_CI_AI) Details" &
                               " from collection C where refno=" & Val(RefNo) &
                               " and RecIssNo=" & Val(Supcode) & " and yearcontrol='" & Replace(Trim(yearcontrol), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & TrnDate.ToString("dd/MMM/yyyy") & "' and flag not in('RO','LS','S','T') and 1=2 group By RecIss,Flag Order by Details "
@@ -74,6 +74,7 @@ Partial Public Class FrmOrderSmithReceipt
         Dim CmdColl As New SqlDataAdapter(Sql, Cons)
         Dim DsColl As New DataSet
         CmdColl.Fill(DsColl, "SKOnlColView" & Node_ID)
+        Cons.Close()
         With DataColl.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
             .Font = New Font(.Font.FontFamily, 10, .Font.Style Or FontStyle.Bold, GraphicsUnit.Point)
@@ -105,7 +106,7 @@ Partial Public Class FrmOrderSmithReceipt
                    "BillType,(case when RecIss='R' then 'I' else 'R' end) RecIss,Purity,Wastage,LessWeight," &
                    "MakCharge,HM,Others,WasFix,WasGm,WasPcs,WasPer,McFix,McGm,McPcs,McPer,HMFix,HMGm,HMPcs,HMPer,GRate,SRate," &
                     "OpenCloseSet,CusCode TCusCode,Remarks,Discount,Metal,(select top 1 Oper_SHName from " & MAINDB & ".Dbo.Operator where Oper_Code=C.SalesMan) SalesMans " &
-                              "from " & Maindb & " C where refno=" & Val(RefNo) &
+                              "from " & SmithTable & " C where refno=" & Val(RefNo) &
                               " and RecIssNo=" & Val(Supcode) & " and yearcontrol='" & Replace(Trim(yearcontrol), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & TrnDate.ToString("dd/MMM/yyyy") & "' Order by RecIss,StoneLine "
 
         Dim Cons1 = New SqlConnection
@@ -114,6 +115,7 @@ Partial Public Class FrmOrderSmithReceipt
         Dim Cmdsal As New SqlDataAdapter(Sql, Cons1)
         Dim Dssal As New DataSet
         Cmdsal.Fill(Dssal, "SKOnlSalView" & Node_ID)
+        Cons1.Close()
         With DataSalView.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
             .Font = New Font(.Font.FontFamily, 10, .Font.Style Or FontStyle.Bold, GraphicsUnit.Point)
@@ -178,7 +180,7 @@ Partial Public Class FrmOrderSmithReceipt
         End While
 
         ' Only the presence of a row matters here. Any match means a sales bill is written.
-        Sql = "select refno from " & Maindb & " C where refno=" & Val(RefNo) &
+        Sql = "select refno from " & SmithTable & " C where refno=" & Val(RefNo) &
                               " and RecIssNo=" & Val(Supcode) & " and yearcontrol='" & Replace(Trim(yearcontrol), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & TrnDate.ToString("dd/MMM/yyyy") & "' "
         TotSalesAmount = 0
         TotPurchaseAmount = 0
@@ -196,7 +198,9 @@ Partial Public Class FrmOrderSmithReceipt
                 End If
             Next
             StartLine = 0
-            SKPrintDialog.ShowDialog()
+            If SKPrintDialog.ShowDialog() <> DialogResult.OK Then
+                Exit Sub
+            End If
             ' The printer chosen in the dialog is copied to the document, and exactly one copy is
             ' printed.
             SKPrint.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
