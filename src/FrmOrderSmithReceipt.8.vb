@@ -10,12 +10,14 @@ Partial Public Class FrmOrderSmithReceipt
         Dim SqlStr As String = ""
         If SKAccess("SK20", Val(Trim(frmSKSUNMAIN.lblusercode.Text))) = False Then MsgBox("You Are Not Authorised") : Exit Sub
         ' Any linked order that is delivered and not itself deleted blocks the delete.
-        SqlStr = "select * from JewelOrder C where isnull(Delivered,'')='Y' and SIRefno=" & Val(MsfView(MsfView.Row, "RefNo") & "") & " and SIRecIssNo=" & Val(MsfView(MsfView.Row, "BillNo") & "") & " and SIYearControl='" & Trim(MsfView(MsfView.Row, "YearControl") & "").Replace("'", "''") & "' and SIDate='" & Format(MsfView(MsfView.Row, "RDate"), "dd/MMM/yyyy") & "' and isnull(de,'')<>'Y' "
+        SqlStr = "select * from JewelOrder C where isnull(Delivered,'')='Y' and SRRefno=" & Val(MsfView(MsfView.Row, "RefNo") & "") & " and SRRecIssNo=" & Val(MsfView(MsfView.Row, "BillNo") & "") & " and SRYearControl='" & Trim(MsfView(MsfView.Row, "YearControl") & "").Replace("'", "''") & "' and SRDate='" & Format(MsfView(MsfView.Row, "RDate"), "dd/MMM/yyyy") & "' and isnull(de,'')<>'Y' "
         RS = SKDATA(SqlStr, TranCon)
         If RS.Read = True Then
+            RS.Close()
             MsgBox("Not Allow Delete, Some Order Delivered")
             Exit Sub
         End If
+        RS.Close()
 
         Dim I As Integer
         Dim SANGU As Boolean
@@ -122,10 +124,12 @@ L1:
                         TRANS.Rollback()
                     End If
                     Err.Description = ""
-                    GoTo L0
+                    Resume L0
                 Else
                     Err.Description = ""
-                    TRANS.Rollback()
+                    If I = 1 Then
+                        TRANS.Rollback()
+                    End If
                 End If
             Else
                 TRANS.Commit()

@@ -58,15 +58,17 @@ Partial Public Class FrmRepairSmithReceipt
         End If
         ' The delete is blocked if any non-deleted order linked to this receipt is marked
         ' Delivered='Y'.
-        Str = "select * from JewelOrder C where isnull(Delivered,'')='Y' and SIRefno=" & Val(MsfView.Item(MsfView.Row, "RefNo") & "") & " and SIRecIssNo=" & Val(MsfView.Item(MsfView.Row, "BillNo") & "") & " and SIYearControl=@YearControl and SIDate='" & Format(MsfView.Item(MsfView.Row, "RDate"), "dd/MMM/yyyy") & "' and isnull(de,'')<>'Y' "
+        Str = "select * from JewelOrder C where isnull(Delivered,'')='Y' and SRRefno=" & Val(MsfView.Item(MsfView.Row, "RefNo") & "") & " and SRRecIssNo=" & Val(MsfView.Item(MsfView.Row, "BillNo") & "") & " and SRYearControl=@YearControl and SRDate='" & Format(MsfView.Item(MsfView.Row, "RDate"), "dd/MMM/yyyy") & "' and isnull(de,'')<>'Y' "
         Dim DelvCmd As New SqlCommand(Str, TranCon)
         DelvCmd.Parameters.AddWithValue("@YearControl", Trim(MsfView.Item(MsfView.Row, "YearControl") & ""))
         If DelvCmd.Connection.State <> ConnectionState.Closed Then DelvCmd.Connection.Close()
         DelvCmd.Connection.Open()
         RSRV = DelvCmd.ExecuteReader
         If RSRV.Read = True Then
+            RSRV.Close()
             MsgBox("Not Allow Delete, Some Repair Delivered") : Exit Sub
         End If
+        RSRV.Close()
 
         If MsgBox("Confirm Delete the Bill " & Val(MsfView.Item(MsfView.Row, "BillNo") & ""), vbYesNo, "S.Solsatro") = vbYes Then
             Dim TmpStr As String

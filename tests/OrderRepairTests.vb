@@ -237,6 +237,34 @@ Public Class OrderRepairTests
         screen.Close()
     End Sub
 
+    <Fact>
+    Public Sub RepairReceiptDeleteRefusesAReceiptWhoseRepairIsDelivered()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim no As Integer = Unique(), smith As Integer = 800000 + no Mod 100000
+        Dim day As New Date(2026, 6, 12)
+        BookRepair(no, New Date(2026, 6, 11))
+        ' Receipt no took the repair back from the smith (its line and the repair's receipt link),
+        ' and the repair has since been delivered.
+        Scalar("DDDDD2627", "insert into JewelRepairSmith (OrderNo,StoneLine,RecIssNo,RefNo,YearControl,RDate,Branch,CusCode,BillNo,Weight,NetWeight,RecIss,EntryPoint) values (@o,1,@n,@n,'2627',@d,1,@s,@b,3.2,3.2,'R','REPAIR SMITH RECEIPT')",
+               P("@o", "JR" & no), P("@n", no), P("@d", day), P("@s", smith), P("@b", "RR" & no))
+        Scalar("DDDDD2627", "update JewelOrder set SIDate=@d,SmithCode=@s,SRDate=@d,SRRecIssNo=@n,SRRefNo=@n,SRYearControl='2627',Delivered='Y' where OrderNo=@o",
+               P("@d", day), P("@s", smith), P("@n", no), P("@o", "JR" & no))
+        Dim screen As FrmRepairSmithReceipt = Open(f, Global.OBVITO.My.MyProject.Forms.FrmRepairSmithReceipt)
+        Using New Answers("OK")
+            screen.RadioModify.Checked = True
+            Run(screen, "RadioModify_Click", screen.RadioModify, EventArgs.Empty)
+            For r As Integer = 1 To screen.MsfView.Rows.Count - 1
+                If Val(screen.MsfView.Item(r, "BillNo") & "") = no AndAlso Val(screen.MsfView.Item(r, "RefNo") & "") = no Then screen.MsfView.Row = r
+            Next
+        End Using
+        Using a As New Answers("No")
+            Run(screen, "Button3_Click", screen.Button3, EventArgs.Empty)
+            Assert.Equal({"Not Allow Delete, Some Repair Delivered"}, a.Shown)
+        End Using
+        Assert.Equal(no, CInt(Scalar("DDDDD2627", "select SRRecIssNo from JewelOrder where OrderNo=@o", P("@o", "JR" & no))))
+        screen.Close()
+    End Sub
+
     ' ---- FrmOrderSmithReceipt (MnuOrderReceipt) -----------------------------------------------
 
     <Fact>
@@ -269,6 +297,34 @@ Public Class OrderRepairTests
         Assert.Equal(1, CInt(Scalar("DDDDD2627", "select count(*) from DPurchase where CusCode=@s and RecIssNo=@i and Amount=900 and PureWeight=0.4 and EntryPoint='ORDER SMITH RECEIPT'", P("@s", smith), P("@i", recNo))))
         screen.Close()
         Assert.Equal("READY 0", OrderReportRow(f, no, New Date(2026, 6, 9)))
+    End Sub
+
+    <Fact>
+    Public Sub OrderReceiptDeleteRefusesAReceiptWhoseOrderIsDelivered()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim no As Integer = Unique(), smith As Integer = 800000 + no Mod 100000
+        Dim day As New Date(2026, 6, 12)
+        BookRepair(no, New Date(2026, 6, 11), 8, "JO")
+        ' Receipt no took the order back from the smith (its line and the order's receipt link),
+        ' and the order has since been delivered.
+        Scalar("DDDDD2627", "insert into JewelRepairSmith (OrderNo,StoneLine,RecIssNo,RefNo,YearControl,RDate,Branch,CusCode,BillNo,Weight,NetWeight,RecIss,EntryPoint) values (@o,1,@n,@n,'2627',@d,1,@s,@b,8,8,'R','ORDER SMITH RECEIPT')",
+               P("@o", "JO" & no), P("@n", no), P("@d", day), P("@s", smith), P("@b", "OR" & no))
+        Scalar("DDDDD2627", "update JewelOrder set SIDate=@d,SmithCode=@s,SRDate=@d,SRRecIssNo=@n,SRRefNo=@n,SRYearControl='2627',Delivered='Y' where OrderNo=@o",
+               P("@d", day), P("@s", smith), P("@n", no), P("@o", "JO" & no))
+        Dim screen As FrmOrderSmithReceipt = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderSmithReceipt)
+        Using New Answers("OK")
+            screen.RadioModify.Checked = True
+            Run(screen, "RadioModify_Click", screen.RadioModify, EventArgs.Empty)
+            For r As Integer = 1 To screen.MsfView.Rows.Count - 1
+                If Val(screen.MsfView.Item(r, "BillNo") & "") = no AndAlso Val(screen.MsfView.Item(r, "RefNo") & "") = no Then screen.MsfView.Row = r
+            Next
+        End Using
+        Using a As New Answers("No")
+            Run(screen, "Button3_Click", screen.Button3, EventArgs.Empty)
+            Assert.Equal({"Not Allow Delete, Some Order Delivered"}, a.Shown)
+        End Using
+        Assert.Equal(no, CInt(Scalar("DDDDD2627", "select SRRecIssNo from JewelOrder where OrderNo=@o", P("@o", "JO" & no))))
+        screen.Close()
     End Sub
 
     ' ---- FrmRepairSmithIssueMulty (MnuRepairReIssue) -----------------------------------------
