@@ -16,7 +16,7 @@ Partial Public Class FrmOrderSmithReceipt
             Else
                 Str = conset.COM
             End If
-            PrintLine(1, Chr(14) + (conset.COM) + Chr(18))
+            PrintLine(1, Chr(14) + (Str) + Chr(18))
             Dim drscomp As SqlDataReader = conset.SKDATA("Select * from Customer where cuscode=" & Val(Trim((DataSalView.Item("TCusCode", 0).Value) & "")) & "", conset.MainCon)
             PrintLine(1, "")
             If drscomp.Read Then
@@ -45,6 +45,7 @@ Partial Public Class FrmOrderSmithReceipt
                 CUST = LSet(CUST, 38)
                 If Trim(CUST) <> "" Then EndVal = EndVal + 1 : PrintLine(1, Chr(27) + Chr(18) + (CUST))
             End If
+            drscomp.Close()
 
             PrintLine(1, "----------------------------------------")
             Dim Str1(10) As String
@@ -121,6 +122,7 @@ Partial Public Class FrmOrderSmithReceipt
                 CUST = LSet(CUST, 38)
                 If Trim(CUST) <> "" Then EndVal = EndVal + 1 : PrintLine(1, Chr(27) + Chr(18) + Space(42) + (CUST))
             End If
+            drscomp.Close()
 
 
             For i As Integer = EndVal To 7
