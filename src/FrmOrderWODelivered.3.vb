@@ -171,7 +171,7 @@ Partial Public Class FrmOrderWODelivered
         ' This ORDER BY applies to the whole UNION ALL, not only to the last SELECT.
         ConStr = ConStr & " order by Sno,RDate,RecIssNo "
         If SKCREATE(ConStr, TranCon) = False Then
-            MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "P.Arul") : Exit Sub
+            MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "P.Arul") : SKCnt.Close() : Exit Sub
         End If
         ' For these company codes the report is grouped by ExName, which comes from ProCode (13,
         ' 89, 234, else GENERAL). Each group sorts as a header row (sno -1, group name in
@@ -210,6 +210,7 @@ Partial Public Class FrmOrderWODelivered
         SKDa = New SqlDataAdapter(ConStr, SKCnt)
         SKDs = New DataSet
         SKDa.Fill(SKDs, "SKOrdRepWODeliveredView" & Node_ID)
+        SKCnt.Close()
         With Msf
             .DataSource = Nothing
             .DataSource = SKDs.Tables("SKOrdRepWODeliveredView" & Node_ID)
@@ -393,7 +394,7 @@ Partial Public Class FrmOrderWODelivered
                     .Item(i, "Adv_Wt") = .Item(i, "Adv_Wt")
                     AutoNO = AutoNO + 1
                     .Item(i, 0) = AutoNO
-                    .Item(i, 40) = AutoNO
+                    .Item(i, 41) = AutoNO
                 Else
                     If (Val(.Item(i, "Sno") & "") = -1 Or Val(.Item(i, "Sno") & "") = 999 Or Val(.Item(i, "Sno") & "") = 10) Then
                     Else
@@ -407,12 +408,12 @@ Partial Public Class FrmOrderWODelivered
                         .Item(i, "Status") = ""
                     End If
                 End If
-                If UCase(Trim(.Item(i, 4) & "")) = "DELIVERED" Then
-                    .SetCellStyle(i, 4, EstCell4)
-                ElseIf UCase(Trim(.Item(i, 4) & "")) = "SMITH" Then
-                    .SetCellStyle(i, 4, EstCell0)
-                ElseIf UCase(Trim(.Item(i, 4) & "")) = "READY" Then
-                    .SetCellStyle(i, 4, EstCell3)
+                If UCase(Trim(.Item(i, 9) & "")) = "DELIVERED" Then
+                    .SetCellStyle(i, 9, EstCell4)
+                ElseIf UCase(Trim(.Item(i, 9) & "")) = "SMITH" Then
+                    .SetCellStyle(i, 9, EstCell0)
+                ElseIf UCase(Trim(.Item(i, 9) & "")) = "READY" Then
+                    .SetCellStyle(i, 9, EstCell3)
                 End If
                 SOU = UCase(Trim(.Item(i, "OrderNos") & ""))
             Next
