@@ -78,6 +78,7 @@ Partial Public Class FrmOrderDelivery
             End If
             Dim Ds As DataSet = New DataSet
             Da.Fill(Ds, "SKSREst" & Node_ID)
+            TranConn.Dispose()
             ' The grid is unbound first so it rebinds to the new table in full.
             .DataSource = Nothing
             .DataSource = Ds.Tables("SKSREst" & Node_ID)
