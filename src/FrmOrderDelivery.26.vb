@@ -140,7 +140,7 @@ BK:
                         ' Q1 holds the part of the discount not yet handed out.
                         Q1 = Val(Q1) - Val(Q)
                     Else
-                        If LstSales.Items.Count > 0 Then
+                        If LstSales.Items.Count > 0 And Q1 > Val(Format(Val(Val(Q2) * Val(Q6)), "0")) Then
                             GoTo BK
                         End If
                         .Items(k).SubItems(41).Text = Q1
@@ -163,6 +163,7 @@ BK:
                             .Items(k).SubItems(17).Text = Val(Q5)
                             .Items(k).SubItems(18).Text = Val(Q6)
                         End If
+                        Q1 = 0
                         Exit For
                     End If
                 Next
@@ -178,7 +179,7 @@ BK:
                     Q6 = Val(.Items(k).SubItems(39).Text) - (Val(.Items(k).SubItems(32).Text) + Val(.Items(k).SubItems(33).Text) + Val(.Items(k).SubItems(47).Text) + Val(.Items(k).SubItems(48).Text))
                     Q7 = Val(.Items(k).SubItems(39).Text)
                     ' The last row, or any row whose rounded share would use up all of the
-                    ' remaining Q1, takes the whole remainder and the loop stops. This way the
+                    ' remaining Q1, takes the whole remainder and later rows take nothing. This way the
                     ' shares add up exactly to the entered amount despite rounding to whole
                     ' rupees. Example: 100 over three rows of 100 each (total 300) gives 33, 33
                     ' and 34.
@@ -226,7 +227,7 @@ BK:
                             .Items(k).SubItems(38).Text = Val(Q5)
                             .Items(k).SubItems(39).Text = Val(Q6)
                         End If
-                        Exit For
+                        Q1 = 0
                     End If
                 Next
                 ' The applied amount is kept in TxtDisc, and the release prompt checks it next
@@ -316,7 +317,7 @@ BK:
                             .Items(k).SubItems(38).Text = Val(Q5)
                             .Items(k).SubItems(39).Text = Val(Q6)
                         End If
-                        Exit For
+                        Q1 = 0
                     End If
                 Next
                 TxtDisc.Text = TxtDiscount.Text

@@ -546,6 +546,31 @@ Public Class OrderRepairTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub OrderDeliveryDiscountComesOffTheBillOnce()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As FrmOrderDelivery
+        Using a As New Answers("OK")
+            screen = Open(f, Global.OBVITO.My.MyProject.Forms.FrmOrderDelivery)
+        End Using
+        ' Two made items without tax: 10000, and 200 of which 100 is the stone of line 2.
+        With screen.MsfSA
+            .Rows.Count = 3
+            .Item(1, 13) = "1" : .Item(1, 36) = "10000" : .Item(1, 39) = "10000" : .Item(1, 46) = "I" : .Item(1, 76) = "1" : .Item(1, 94) = "10000"
+            .Item(2, 13) = "2" : .Item(2, 32) = "100" : .Item(2, 36) = "200" : .Item(2, 39) = "200" : .Item(2, 46) = "I" : .Item(2, 76) = "2" : .Item(2, 94) = "200"
+        End With
+        Dim stone As ListViewItem = screen.LstStone.Items.Add("1")
+        For k As Integer = 1 To 45 : stone.SubItems.Add("") : Next
+        stone.SubItems(5).Text = "1" : stone.SubItems(6).Text = "0.100" : stone.SubItems(8).Text = "100" : stone.SubItems(13).Text = "2" : stone.SubItems(14).Text = "S" : stone.SubItems(18).Text = "100"
+        Run(screen, "MsfSalEstimate_KeyDown", screen.MsfSA, New KeyEventArgs(Keys.Escape))
+        Assert.Equal("10200.00", screen.TxtTotal.Text)
+        ' A discount of 3: the first line's rounded share takes all of it, the second line keeps its price.
+        screen.TxtDiscount.Text = "3"
+        Run(screen, "TxtDiscount_KeyDown", screen.TxtDiscount, Enter())
+        Assert.Equal("10197.00", screen.TxtTotal.Text)
+        screen.Close()
+    End Sub
+
     ' ---- FrmOrderBooking, FrmOrderAdvance and the order reports ---------------------------------
 
     <Fact>
