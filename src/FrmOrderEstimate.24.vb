@@ -45,6 +45,7 @@ Partial Public Class FrmOrderEstimate
             If Trim(CboSubProduct.Text) <> "" Then DAcc.SelectCommand.Parameters.AddWithValue("@SubProName", Trim(CboSubProduct.Text))
             Dim DSacc As New DataSet
             DAcc.Fill(DSacc, "SKSREst" & Node_ID)
+            CONS.Close()
             .DataSource = Nothing
             .DataSource = DSacc.Tables("SKSREst" & Node_ID)
             .Cols(0).Width = 40
@@ -101,8 +102,10 @@ Partial Public Class FrmOrderEstimate
                     Dim REC As SqlDataReader
                     REC = SKDATA("Select * from EstSales where Rno=" & Val(.Item(.Row, "Rno") & ""), TranCon)
                     If REC.Read Then
+                        REC.Close()
                         FillSR()
                     Else
+                        REC.Close()
                         MsgBox("Invalid Data")
                         ' Stops at the first missing sale; rows already passed to FillSR stay
                         ' filled.
