@@ -146,11 +146,7 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
             ' The .xls file is written before Excel is started, so it exists even when Excel
             ' cannot be opened.
             MsfSummary.SaveExcel(strt, "STOCKINWARDREPORT", FileFlags.IncludeFixedCells)
-            Try
-                xlApp = CreateObject("Excel.Application")
-            Catch ex As Exception
-                xlApp = Nothing
-            End Try
+            xlApp = StartExcel()
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

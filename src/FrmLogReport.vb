@@ -223,12 +223,7 @@ Public Class FrmLogReport
                 ' be opened.
                 MsfReport.SaveExcel(flnme, "LOGREPORT", FileFlags.IncludeFixedCells)
 
-                Dim x As Object = Nothing
-                Try
-                    x = CreateObject("Excel.Application")
-                Catch
-                    x = Nothing
-                End Try
+                Dim x As Object = StartExcel()
                 If x Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this " & _
                         "machine. This operation requires MS Excel to be " & _
