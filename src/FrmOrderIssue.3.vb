@@ -57,18 +57,6 @@ Partial Public Class FrmOrderIssue
 
                 Dim FlxGrid As C1.Win.C1FlexGrid.C1FlexGrid = MsfSA
                 On Error GoTo DbErrHand
-                ' The last used numbers are read on TranCon, outside the transaction. RefNo is
-                ' advanced by one, or starts at 1 when missing. SOrdIssNO starts at 0 when
-                ' missing.
-                dbread1 = SKDATA("Select * from BControl", TranCon)
-                TxtRecIssNo.Text = 0
-                REFNO = 1
-                If dbread1.Read Then
-                    If dbread1.Item("RefNo") Is DBNull.Value = False Then REFNO = Val(dbread1.Item("RefNo")) + 1
-                    If dbread1.Item("SOrdIssNO") Is DBNull.Value = False Then TxtRecIssNo.Text = Val(dbread1.Item("SOrdIssNO"))
-                End If
-                If dbread1.IsClosed = False Then dbread1.Close()
-
                 YearCode = ""
                 BillCon = New SqlConnection(TranStr)
                 BillCon.Open()
@@ -84,8 +72,9 @@ Partial Public Class FrmOrderIssue
                 trans = BillCon.BeginTransaction
                 I = 1
                 SqlCmd.Transaction = trans
-                ' The last used numbers are read again inside the transaction under an update
-                ' lock, so another save waits here until this one commits.
+                ' The last used numbers are read inside the transaction under an update lock, so
+                ' another save waits here until this one commits. RefNo is advanced by one, or
+                ' starts at 1 when missing. SOrdIssNO starts at 0 when missing.
                 SqlCmd.CommandText = "select RefNo,SOrdIssNO from Bcontrol with (updlock)"
                 dbread1 = SqlCmd.ExecuteReader
                 TxtRecIssNo.Text = 0
