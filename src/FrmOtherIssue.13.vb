@@ -79,11 +79,13 @@ Or UCase(Trim(compcode)) = "SRRB7" Or UCase(Trim(compcode)) = "SRRB2" Or UCase(T
                     ' the cursor stays on the same row for another try.
                     If SalErr.Read = False Then
                         MsgBox("INVALID SALESMAN")
+                        SalErr.Close()
                         Exit Sub
                     End If
                     ' Appending "" turns a null Oper_Code into an empty string, which Val reads as
                     ' 0.
                     TxtSalManCodeS.Text = Val(SalErr.Item("Oper_Code") & "")
+                    SalErr.Close()
                     MsfSA.Item(MsfSA.Row, 95) = TxtSalManCodeS.Text
                 End If
             End If
