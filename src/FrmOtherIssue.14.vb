@@ -542,8 +542,8 @@ Jump1:
             LstSearch.Items.Item(LstSearch.Items.Count - 1).SubItems.Add(38).Text = ""
             LstSearch.Items.Item(LstSearch.Items.Count - 1).SubItems.Add(39).Text = ""
             LstSearch.Items.Item(LstSearch.Items.Count - 1).SubItems.Add(40).Text = ""
-            ' Index 42 copies index 8, index 43 copies index 17 and index 44 copies the type code
-            ' at index 18, so these three lines must stay after those subitems are filled.
+            ' Index 42 copies the amount at index 8, index 43 the tax at index 17 and index 44 the
+            ' total at index 18, so these three lines must stay after those subitems are filled.
             LstSearch.Items.Item(LstSearch.Items.Count - 1).SubItems.Add(41).Text = LstSearch.Items.Item(LstSearch.Items.Count - 1).SubItems.Item(8).Text
             LstSearch.Items.Item(LstSearch.Items.Count - 1).SubItems.Add(42).Text = LstSearch.Items.Item(LstSearch.Items.Count - 1).SubItems.Item(17).Text
             LstSearch.Items.Item(LstSearch.Items.Count - 1).SubItems.Add(43).Text = LstSearch.Items.Item(LstSearch.Items.Count - 1).SubItems.Item(18).Text
