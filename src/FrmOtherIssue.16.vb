@@ -67,7 +67,7 @@ Partial Public Class FrmOtherIssue
                     TxtTSalGrsWt.Text = Val(TxtTSalGrsWt.Text) + Val(.TextMatrix(i, 3) & "")
                     TxtTSalNetWt.Text = Val(TxtTSalNetWt.Text) + Val(.TextMatrix(i, 5) & "")
                     TxtTSalPcs.Text = Val(TxtTSalPcs.Text) + Val(.TextMatrix(i, 6) & "")
-                    TxtSalAmtWODiaSt.Text = Val(.TextMatrix(i, 36) & "") - Val(Val(.TextMatrix(i, 32) & "") + Val(.TextMatrix(i, 33) & ""))
+                    TxtSalAmtWODiaSt.Text = Val(TxtSalAmtWODiaSt.Text) + Val(.TextMatrix(i, 36) & "") - Val(Val(.TextMatrix(i, 32) & "") + Val(.TextMatrix(i, 33) & ""))
 
                     TxtTSalStWt.Text = Val(TxtTSalStWt.Text) + Val(.TextMatrix(i, 30) & "")
                     TxtTSalDiaWt.Text = Val(TxtTSalDiaWt.Text) + Val(.TextMatrix(i, 31) & "")
@@ -80,7 +80,7 @@ Partial Public Class FrmOtherIssue
                     TxtPurGrsWt.Text = Val(TxtPurGrsWt.Text) + Val(.TextMatrix(i, 3) & "")
                     TxtPurNetWt.Text = Val(TxtPurNetWt.Text) + Val(.TextMatrix(i, 5) & "")
                     TxtPurPcs.Text = Val(TxtPurPcs.Text) + Val(.TextMatrix(i, 6) & "")
-                    TxtPurAmtWODiaSt.Text = Val(.TextMatrix(i, 36) & "") - Val(Val(.TextMatrix(i, 32) & "") + Val(.TextMatrix(i, 33) & ""))
+                    TxtPurAmtWODiaSt.Text = Val(TxtPurAmtWODiaSt.Text) + Val(.TextMatrix(i, 36) & "") - Val(Val(.TextMatrix(i, 32) & "") + Val(.TextMatrix(i, 33) & ""))
 
                     TxtPurStWt.Text = Val(TxtPurStWt.Text) + Val(.TextMatrix(i, 30) & "")
                     TxtPurDiaWt.Text = Val(TxtPurDiaWt.Text) + Val(.TextMatrix(i, 31) & "")
@@ -100,7 +100,7 @@ Partial Public Class FrmOtherIssue
                 TxtTSalGrsWtSR.Text = Val(TxtTSalGrsWtSR.Text) + Val(.TextMatrix(i, 3) & "")
                 TxtTSalNetWtSR.Text = Val(TxtTSalNetWtSR.Text) + Val(.TextMatrix(i, 5) & "")
                 TxtTSalPcsSR.Text = Val(TxtTSalPcsSR.Text) + Val(.TextMatrix(i, 6) & "")
-                TxtSalAmtWODiaStSr.Text = Val(.TextMatrix(i, 36) & "") - Val(Val(.TextMatrix(i, 32) & "") + Val(.TextMatrix(i, 33) & ""))
+                TxtSalAmtWODiaStSr.Text = Val(TxtSalAmtWODiaStSr.Text) + Val(.TextMatrix(i, 36) & "") - Val(Val(.TextMatrix(i, 32) & "") + Val(.TextMatrix(i, 33) & ""))
 
                 TxtTSalStWtSR.Text = Val(TxtTSalStWtSR.Text) + Val(.TextMatrix(i, 30) & "")
                 TxtTSalDiaWtSR.Text = Val(TxtTSalDiaWtSR.Text) + Val(.TextMatrix(i, 31) & "")
@@ -120,7 +120,7 @@ Partial Public Class FrmOtherIssue
                 TxtPurGrsWt.Text = Val(TxtPurGrsWt.Text) + Val(.TextMatrix(i, 6) & "")
                 TxtPurNetWt.Text = Val(TxtPurNetWt.Text) + Val(.TextMatrix(i, 11) & "")
                 TxtPurPcs.Text = Val(TxtPurPcs.Text) + Val(.TextMatrix(i, 5) & "")
-                TxtPurAmtWODiaSt.Text = Val(.TextMatrix(i, 14) & "") - Val(.TextMatrix(i, 12) & "")
+                TxtPurAmtWODiaSt.Text = Val(TxtPurAmtWODiaSt.Text) + Val(.TextMatrix(i, 14) & "") - Val(.TextMatrix(i, 12) & "")
 
                 ' MsfPU feeds only stone amount from column 12. Its stone weight, diamond weight
                 ' and diamond amount totals come only from MsfSA.
