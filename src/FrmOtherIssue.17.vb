@@ -74,6 +74,7 @@ Partial Public Class FrmOtherIssue
                 End With
             Else
             End If
+            RsCus.Close()
         End If
     End Sub
 
