@@ -70,6 +70,7 @@ Partial Public Class FrmOtherIssue
                 ' The fields filled earlier keep their values.
                 MsgBox("Invalid CustomerID")
             End If
+            DR.Close()
         End If
     End Sub
     Private Sub RadioNew_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioNew.CheckedChanged
