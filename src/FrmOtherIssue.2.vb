@@ -55,12 +55,17 @@ Partial Public Class FrmOtherIssue
             Else
                 MsgBox("Date Session Failed")
                 DateValid = False
+                RsDate.Close()
                 Me.Close()
+                Exit Sub
             End If
         Else
             MsgBox("Date Session Failed")
+            RsDate.Close()
             Me.Close()
+            Exit Sub
         End If
+        RsDate.Close()
         Cls()
         FrameView.Visible = False
         If Trim(CboCashCounter.Text) = "" Then
