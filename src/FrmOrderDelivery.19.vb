@@ -143,9 +143,9 @@ Partial Public Class FrmOrderDelivery
             TxtWasPcs.Text = Val(MyGrid.Item(MyGrid.Row, 28) & "")
             TxtWasPer.Text = Val(MyGrid.Item(MyGrid.Row, 29) & "")
             MyGrid = Nothing
-            ' Column 11 must contain a backtick in "name`code" form. The label takes the text
-            ' before it, and the lookup below takes the number after it.
-            LblProduct.Text = Trim(Mid(Trim(MsfSA.Item(MsfSA.Row, 11) & ""), 1, InStr(Trim(MsfSA.Item(MsfSA.Row, 11) & ""), "`") - 1))
+            ' Column 11 holds "name`code". The label takes the text before the backtick (empty
+            ' when there is none), and the lookup below takes the number after it.
+            LblProduct.Text = Trim(Mid(Trim(MsfSA.Item(MsfSA.Row, 11) & ""), 1, Math.Max(0, InStr(Trim(MsfSA.Item(MsfSA.Row, 11) & ""), "`") - 1)))
             Dim FDG As Panel
             FDG = FrameWastage
             FDG.Visible = True

@@ -45,6 +45,7 @@ Partial Public Class FrmOtherIssue
                 ' The table name carries Node_ID, and the grid is bound by that same name two
                 ' lines down, so both names must stay the same.
                 Da.Fill(Ds, "SKSalProduct" & conset.Node_ID)
+                CmdTmp.Close()
                 .DataSource = Nothing
                 .DataSource = Ds.Tables("SKSalProduct" & conset.Node_ID)
                 .Cols(0).Width = 40
@@ -81,8 +82,8 @@ Partial Public Class FrmOtherIssue
             End With
 
             ' Column 11 holds "name`code", and the label takes the part before the backtick. If
-            ' the backtick is missing, the length becomes -1, which Mid rejects.
-            LblProduct.Text = Trim(Mid(Trim(MsfSA.Item(MsfSA.Row, 11) & ""), 1, InStr(Trim(MsfSA.Item(MsfSA.Row, 11) & ""), "`") - 1))
+            ' the backtick is missing, the label is left empty.
+            LblProduct.Text = Trim(Mid(Trim(MsfSA.Item(MsfSA.Row, 11) & ""), 1, Math.Max(0, InStr(Trim(MsfSA.Item(MsfSA.Row, 11) & ""), "`") - 1)))
 
             With FrameWastage
                 .Visible = True

@@ -379,6 +379,28 @@ Public Class OtherSalesTests
             End Using
         End Try
     End Sub
+    <Fact>
+    Public Sub OtherIssueChargesOfANewLineOpenBeforeItsTag()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim s As FrmOtherIssue = Global.OBVITO.My.MyProject.Forms.FrmOtherIssue
+        Using New Answers("OK")
+            OpenAsMenu(f, s)
+        End Using
+        Try
+            ' A new line's charges column (88), opened before any tag is on the line.
+            Using New Answers("OK")
+                Run(s, "MsfSalEstimate_KeyDown", s.MsfSA, New KeyEventArgs(Keys.F6))
+                s.MsfSA.Col = 88
+                Run(s, "MsfSA_MouseDoubleClick", s.MsfSA, Nothing)
+            End Using
+            Assert.True(s.FrameWastage.Visible)
+            Assert.Equal("", s.LblProduct.Text)
+        Finally
+            Using New Answers("Yes")
+                s.Close()
+            End Using
+        End Try
+    End Sub
     ''' <summary>Enters the tags on new lines of the sales bill and the staff, then saves (no print).</summary>
     Private Shared Function BillTags(ByVal s As FrmSales, ByVal staff As String, ParamArray tags() As String) As List(Of String)
         For Each tag As String In tags
