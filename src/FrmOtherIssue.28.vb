@@ -177,6 +177,7 @@ OTPP1:
               " and Message like '" & Replace(Messages, "'", "''") & "%' and insertDate='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' and isnull(Send,'')<>'Y' and PortNo='" & Trim(Node_ID) & "OTHISS' "
         Rs = SKDATA(StrQuery, MainCon)
         Bender = Rs.Read
+        Rs.Close()
         If Bender = True Then
             MsgBox("Invalid Code")
             GoTo OTPP1
@@ -188,6 +189,7 @@ OTPP1:
               "and Message='" & Replace(Messages, "'", "''") & "  OTP : " & Replace(Trim(CS2), "'", "''") & "'"
         Rs = SKDATA(StrQuery, MainCon)
         Bender = Rs.Read
+        Rs.Close()
         If Bender = True Then
             OTPPass = True
             Exit Sub
