@@ -60,6 +60,7 @@ Partial Public Class FrmOtherIssue
 
         ' The table name carries Node_ID, and the grid binds to that same name further down.
         Ada.Fill(DtSet, "SKOnlColView" & Node_ID)
+        ACn.Dispose()
 
         With DataColl
             .ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.TopLeft
@@ -92,6 +93,7 @@ Partial Public Class FrmOtherIssue
         Dim BDtSet As New DataSet
 
         BDpt.Fill(BDtSet, "SKOnlSalView" & Node_ID)
+        BCn.Dispose()
 
         With DataSalView
             .ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.TopLeft
