@@ -108,6 +108,7 @@ UPJMP:
                 End If
 
             End If
+            rs.Close()
 
             ' Pads the address block to exactly 8 lines so the title row always lands at the
             ' same height. Seven printed lines get one blank; no customer row (prnlines 0)
@@ -212,6 +213,7 @@ UPJMP:
                 End If
 
             End If
+            rs.Close()
 
             For prnwant = prnlines To 7
                 PrintLine(1, "")

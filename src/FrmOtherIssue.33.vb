@@ -151,6 +151,7 @@ Partial Public Class FrmOtherIssue
                 I = I + 6
             End If
         End If
+        SqlSkCommand.Close()
         Dim DCave As String()
         ' DCave holds the padded column strings of one printed row, indices 0 to 7. The entries
         ' are reused from row to row, so any index not reset keeps the text of the row before.
@@ -890,6 +891,7 @@ Line21:
             I = 4
 
         End If
+        SqlSkCommand.Close()
 
         ReDim DCave(10)
         I = I + 1
