@@ -356,7 +356,7 @@ Partial Public Class FrmOtherIssue
                 For i = 0 To .RowCount - 2
                     If UCase(Trim(.Item("RecIss", i).Value & "")) = "R" Then
                         RBalTot = Val(RBalTot) + Val(Trim(.Item("Amounts", i).Value & ""))
-                    ElseIf UCase(Trim(PrnStr(0))) = "ORDER" And UCase(Trim(.Item("RecIss", i).Value & "")) = "I" Then
+                    ElseIf UCase(Trim(LSet(Trim(.Item("Details", i).Value & ""), 7))) = "ORDER" And UCase(Trim(.Item("RecIss", i).Value & "")) = "I" Then
                     Else
                         pBal = Val(pBal) + Val(Trim(.Item("Amounts", i).Value & ""))
                     End If
