@@ -326,7 +326,7 @@ jump2:
                 If UCase(Trim(DataColl.Item("RecIss", z).Value & "")) = "R" Then
                     CashRec = Val(CashRec) + Val(Trim(DataColl.Item("Amounts", z).Value & ""))
                 Else
-                    If UCase(Trim(Prnstr(0))) = "ORDER" And UCase(Trim(DataColl.Item("RecIss", z).Value & "")) = "I" Then
+                    If UCase(Trim(LSet(Trim(DataColl.Item("Details", z).Value & ""), 7))) = "ORDER" And UCase(Trim(DataColl.Item("RecIss", z).Value & "")) = "I" Then
                     Else
                         CashIss = Val(CashIss) + Val(Trim(DataColl.Item("Amounts", z).Value & ""))
                     End If
@@ -358,10 +358,10 @@ jump2:
             ' For order booking the balance is the net total minus issued payments, e.g. 6500.40 -
             ' 2000.00 = 4500.40. It is printed only when nonzero.
             If Trim(CboViewType.Text) = "ORDER BOOKING" Then
-                If Val(PrnTotal) - Val(CashIss) <> 0 Then
+                If Val(PrnTotal) + Val(PrnRndOff) - Val(PrnDiscount) - Val(CashIss) <> 0 Then
                     I = I + 1
                     Prnstr(0) = LSet("Balance", 7)
-                    Prnstr(1) = RSet(Format(Val(PrnTotal) - Val(CashIss), "0.00"), 11)
+                    Prnstr(1) = RSet(Format(Val(PrnTotal) + Val(PrnRndOff) - Val(PrnDiscount) - Val(CashIss), "0.00"), 11)
                     PrintLine(1, Chr(27) & Chr(18) & Space(28) & Prnstr(0) & Prnstr(1))
                 End If
             End If
