@@ -172,6 +172,7 @@ Partial Public Class FrmOtherIssue
             MsgBox("Date Session Failed")
             Me.Close()
         End If
+        rs.Close()
     End Sub
 
     Private Sub SkTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SkTimer.Tick
