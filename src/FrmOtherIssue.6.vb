@@ -25,8 +25,11 @@ Partial Public Class FrmOtherIssue
 
         ' A row is deleted only when de is 'Y'. A NULL de counts as live. BillDate is text in
         ' style 103 (dd/mm/yyyy), so sorting uses the raw Rdate instead.
-        StrSql = "select RecIssNo BillNo,CONVERT(VARCHAR(10), RDATE, 103) BillDate,Node_ID,BillNo BillNos,RefNo,YearControl,S.TCusCode,branch,CashCounterCode,Rdate,(Select Top 1 Oper_SHName from " & MAINDB & ".Dbo.Operator with (nolock) where Oper_code=S.SalesMan) StaffName from " & TblBName & " S where isnull(de,'')<>'Y' "
+        StrSql = "select RecIssNo BillNo,CONVERT(VARCHAR(10), RDATE, 103) BillDate,Node_ID,BillNo BillNos,RefNo,YearControl,S.TCusCode,branch,CashCounterCode,Rdate,(Select Top 1 Oper_SHName from " & MAINDB & ".Dbo.Operator with (nolock) where Oper_code=S.SalesMan) StaffName from " & TblBName & " S where isnull(de,'')<>'Y' and Rdate between @FrDate and @ToDate "
         StrSql += " group by S.SalesMan,CashCounterCode,branch,RecIssNo,Rdate,Node_ID,TCusCode,BillNo,RefNo,YearControl"
+        If Val(TxtFrAmt.Text) <> 0 Then
+            StrSql += " having isnull(sum(Total),0) between @FrAmt and @ToAmt "
+        End If
         StrSql += " union select RecIssNo BillNo,CONVERT(VARCHAR(10), RDATE, 103) BillDate,Node_ID,BillNo BillNos,RefNo,YearControl,S.TCusCode,branch,CashCounterCode,Rdate,(Select Top 1 Oper_SHName from " & MAINDB & ".Dbo.Operator with (nolock) where Oper_code=S.SalesMan) StaffName from SalesStone S where isnull(de,'')<>'Y' and Rdate between @FrDate and @ToDate "
         ' Stone sales whose RefNo is already on a non-deleted Sales row count as billed and are
         ' left out.
@@ -49,7 +52,11 @@ Partial Public Class FrmOtherIssue
             Da.SelectCommand.Parameters.AddWithValue("@ToAmt", Val(TxtToAmt.Text))
         End If
         Dim Ds As New DataSet
-        Da.Fill(Ds, "SKSalesView" & Node_ID)
+        Try
+            Da.Fill(Ds, "SKSalesView" & Node_ID)
+        Finally
+            Cn.Close()
+        End Try
         With MsfView
             .Visible = True
             .DataSource = Nothing

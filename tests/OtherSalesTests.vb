@@ -337,7 +337,8 @@ Public Class OtherSalesTests
     Public Sub OtherIssueIsSavedAndShownAgain()
         Dim f As MainForm = StartTests.MainWindow()
         Dim n As Integer = Unique()
-        Dim tag As String = TaggedItem(n, CDate(Scalar(conset.TRANDB, "select max(CurDate) from DateSession where ProjectCode=4")))
+        Dim day As Date = CDate(Scalar(conset.TRANDB, "select max(CurDate) from DateSession where ProjectCode=4"))
+        Dim tag As String = TaggedItem(n, day)
         Dim s As FrmOtherIssue = Global.OBVITO.My.MyProject.Forms.FrmOtherIssue
         Using New Answers("OK")
             OpenAsMenu(f, s)
@@ -365,14 +366,18 @@ Public Class OtherSalesTests
             Assert.Equal(10D, CDec(Issue.Rows(0)("Weight")))
             ' The tag has left the stock under the issue's reference.
             Assert.Equal(CDbl(Issue.Rows(0)("RefNo")), CDbl(Scalar(conset.TRANDB, "select IRefNo from Taged where TagId=@t", P("@t", tag))))
-            ' Show lists the issue again.
+            ' Show lists the issue again for its day's dates, and not for the next day's.
             s.RadioShow.Checked = True
-            Run(s, "RadioShow_Click", s.RadioShow, EventArgs.Empty)
-            Dim Found As Boolean = False
-            For r As Integer = 1 To s.MsfView.Rows.Count - 1
-                If Val(s.MsfView(r, "RefNo") & "") = CDbl(Issue.Rows(0)("RefNo")) Then Found = True
-            Next
-            Assert.True(Found)
+            Dim Listed = Function(d As Date) As Boolean
+                             s.DtpView.Value = d : s.DtpViewTo.Value = d
+                             Run(s, "RadioShow_Click", s.RadioShow, EventArgs.Empty)
+                             For r As Integer = 1 To s.MsfView.Rows.Count - 1
+                                 If Val(s.MsfView(r, "RefNo") & "") = CDbl(Issue.Rows(0)("RefNo")) Then Return True
+                             Next
+                             Return False
+                         End Function
+            Assert.True(Listed(day))
+            Assert.False(Listed(day.AddDays(1)))
         Finally
             Using New Answers("Yes")
                 s.Close()
