@@ -231,7 +231,7 @@ OutTagNo:
         Dim flag As Integer = 0
         ' Each pass runs TagSqry, and on no rows the next source is tried. After a successful
         ' fill, flag names the source: 0 Taged, 1 NonTaged, 2 NonTagStone, 3 TagStone. No rows
-        ' after flag 3 reports an invalid tag. The loop ends only through Exit Sub, Exit While or
+        ' after flag 3 reports an invalid tag. The loop ends only through GoTo EndTran, Exit While or
         ' the error handler.
         While True
             cmd = New SqlDataAdapter(TagSqry, Cns)
@@ -251,7 +251,7 @@ ASASASAS:
                     If UCase(Trim(conset.compcode)) = "AEJ12" Or UCase(Trim(conset.compcode)) = "SRRG0" Then
                         If Trim(StrMakerCode) = "" Then
                             Cmdss = MsgBox("Invalid Vendor." & vbCrLf & "Are You Allow [Yes]" & vbCrLf & "ReGenerate [No]" & vbCrLf & "Exit [Cancel]", vbQuestion + vbYesNoCancel + vbDefaultButton2, "K.Arun")
-                            If Cmdss = vbCancel Then Exit Sub
+                            If Cmdss = vbCancel Then GoTo EndTran
                             If Cmdss = vbNo Then FillNonTagIDs() : GoTo ASASASAS
                         End If
                     End If
@@ -271,7 +271,7 @@ BSBSBSBS:
                     If UCase(Trim(conset.compcode)) = "AEJ12" Or UCase(Trim(conset.compcode)) = "SRRG0" Then
                         If Trim(StrMakerCode) = "" Then
                             Cmdss = MsgBox("Invalid Vendor." & vbCrLf & "Are You Allow [Yes]" & vbCrLf & "ReGenerate [No]" & vbCrLf & "Exit [Cancel]", vbQuestion + vbYesNoCancel + vbDefaultButton2, "K.Arun")
-                            If Cmdss = vbCancel Then Exit Sub
+                            If Cmdss = vbCancel Then GoTo EndTran
                             If Cmdss = vbNo Then FillNonTagIDs() : GoTo BSBSBSBS
                         End If
                     End If
@@ -294,12 +294,12 @@ BSBSBSBS:
                     MsfSA.Row = MsfSA.Row
                     MsfSA.Col = 78
                     MsfSA.Focus()
-                    Exit Sub
+                    GoTo EndTran
                 End If
             ElseIf Pcards.Rows.Count > 1 And flag = 0 Then
                 ' A tagged item must be unique for the tag number in this branch. Several
                 ' non-tagged receipt rows are expected, and row 0 is used.
-                MsgBox("Multy Record Found") : TxtTagNo.Focus() : Exit Sub
+                MsgBox("Multy Record Found") : TxtTagNo.Focus() : GoTo EndTran
             ElseIf flag > 1 Then
             Else
                 ' Only flag 0 and 1 reach this block. A stone found by its tag (flag 2 or 3) loads
@@ -512,7 +512,7 @@ BSBSBSBS:
                 End If
                 ProCode = 0
                 ' ProCode is taken from the sub product, not from the tag row.
-                RsCategory = conset.SKDATA("select top 1 Procode from SubProduct D with (nolock) where subcode =" & Pcards.Rows(KProcode)("SubCode") & "", conset.MainCon)
+                RsCategory = conset.SKDATA("select top 1 Procode from SubProduct D with (nolock) where subcode =" & Val(Pcards.Rows(KProcode)("SubCode") & "") & "", conset.MainCon)
                 If RsCategory.Read Then
                     ProCode = Val(RsCategory("Procode") & "")
                     CboSubProName = conset.FillComboBox(CboSubProName, "select SubProName Name,SubCode Code from SubProduct with (nolock) where isnull(Subcode,0)=" & Val(Pcards.Rows(KProcode)("SubCode")) & "", conset.MainCon, "")
@@ -576,7 +576,7 @@ BSBSBSBS:
                         End If
                         ' A zero rate stops the load unless the metal code is "O". Fields filled
                         ' so far stay on screen.
-                        If Val(TxtRate.Text) = 0 And MetalCode <> "O" Then MsgBox("Invalid Rate Master") : Exit Sub
+                        If Val(TxtRate.Text) = 0 And MetalCode <> "O" Then MsgBox("Invalid Rate Master") : GoTo EndTran
 
                         ' A fixed PlusRate takes precedence over the percentage PlusRatePer.
                         ' Example: a rate of 5000.00 with PlusRate 50 becomes 5050.00; with
@@ -1043,9 +1043,9 @@ BSBSBSBS:
 
             ' Product, sub product and size combos come from row 0 of the main lookup, also for
             ' stones found by their tag. A null size code selects size 1.
-            CboProName = conset.FillComboBox(CboProName, "select Proname Name,ProCode Code from Product with (nolock) where Procode=(Select top 1 ProCode from SubProduct with (nolock) where isnull(Subcode,0)=" & Val(Pcards.Rows(KProcode)("SubCode")) & ")", conset.MainCon, "")
+            CboProName = conset.FillComboBox(CboProName, "select Proname Name,ProCode Code from Product with (nolock) where Procode=(Select top 1 ProCode from SubProduct with (nolock) where isnull(Subcode,0)=" & Val(Pcards.Rows(KProcode)("SubCode") & "") & ")", conset.MainCon, "")
             If CboProName.Items.Count > 0 Then CboProName.Text = CboProName.Items(0)
-            CboSubProName = conset.FillComboBox(CboSubProName, "select SubProName Name,SubCode Code from SubProduct with (nolock) where isnull(Subcode,0)=" & Val(Pcards.Rows(KProcode)("SubCode")) & "", conset.MainCon, "")
+            CboSubProName = conset.FillComboBox(CboSubProName, "select SubProName Name,SubCode Code from SubProduct with (nolock) where isnull(Subcode,0)=" & Val(Pcards.Rows(KProcode)("SubCode") & "") & "", conset.MainCon, "")
             If CboSubProName.Items.Count > 0 Then CboSubProName.Text = CboSubProName.Items(0)
             If Not Pcards.Rows(KProcode)("SizeCode") Is DBNull.Value Then
                 CboSize = conset.FillComboBox(CboSize, "select Sizename Name,SizeCode Code from SizeMaster with (nolock) where isnull(sizecode,0)=" & Val(Pcards.Rows(KProcode)("SizeCode")) & "", conset.MainCon, "")
@@ -1069,7 +1069,7 @@ BSBSBSBS:
                     MsfSalEstimate_KeyDown(MsfSA, conset.E1)
                 End If
             End If
-            Exit Sub
+            GoTo EndTran
 ' Error handler for the Fill above. It matches on the exact error text.
 ExitTran:
             ' On an open-DataReader error the user is asked to retry. Yes waits in a counting loop
@@ -1079,6 +1079,7 @@ ExitTran:
                 Pcards.Dispose() : cmd.Dispose()
                 If MsgBox(Err.Description & "  Are You Retry", vbYesNo) = vbYes Then
                     For I = 0 To 90000000 Step 1 : Next
+                    On Error GoTo -1
                     Continue While
                 End If
                 GoTo EndTran
@@ -1090,6 +1091,7 @@ ExitTran:
         End While
         If Trim(Err.Description) <> "" Then MsgBox(Err.Description)
 EndTran:
+        Cns.Close()
     End Sub
   
 End Class
