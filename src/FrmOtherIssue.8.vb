@@ -16,7 +16,7 @@ Partial Public Class FrmOtherIssue
                 ' date is NULL when there is none.
                 rsCus = SKDATA("select (select Top 1 WeddingDate from CustomerDetails where isnull(de,'')<>'Y' and Person='Person' and CusCode=D.CusCode) WeddingDate,(select Top 1 DateOfBirth from CustomerDetails where isnull(de,'')<>'Y' and Person='Person' and CusCode=D.CusCode) DOB,* from Customer D  where cuscode=" & Val(TxtCusCode.Text), MainCon)
 
-                ' With no match the reader is left open, the panel stays visible and saving is not
+                ' With no match the reader is closed, the panel stays visible and saving is not
                 ' enabled; control drops to the EntMode line below.
                 If rsCus.Read Then
                     TxtCusID.Text = rsCus.Item("Oper_ShName") & ""
@@ -99,6 +99,7 @@ Partial Public Class FrmOtherIssue
                     ' unchanged; only an unmatched positive code reaches that line.
                     Exit Sub
                 End If
+                rsCus.Close()
             Else
                 ' For these company codes a zero, negative or non-numeric code is refused. Any
                 ' other company carries on to save with that value as the customer code.
