@@ -103,7 +103,6 @@ Public Class FrmOtherIssueReport
         Dim DataSet1 As DataSet
         Dim StrReport As String = ""
         Rs.ConnectionString = TranStr
-        Rs.Open()
         Dim CashCounterCondition As String = ""
         ' If no cash counter has that name, the subquery yields NULL and the equality matches no
         ' rows at all. This combo is only filled by F1, so until then its text is blank and no
@@ -183,13 +182,18 @@ Public Class FrmOtherIssueReport
         StrReport &= " union all"
         ' Sno 1 with Rno 2 is the product-group heading.
         StrReport &= " Select 1 Sno,Metal,MetalOrder,Null Dates,ProductGroup ItemName,Null TagID,Null TagPieces,Null Pieces,Null TagWeight,Null SalesWt,Null DiffWt,Null TagNetWeight,Null NetWeight,Null TagRateId,Null RateId,Null TagDiaPcs,Null DiaPcs,Null TagDiaWt,Null DiaWt,Null TagDiaAmt,Null DiaAmt,Null TagStnPcs,Null StnPcs,Null TagStnWt,Null StnWt,Null TagStnAmt,Null StnAmt,Null Remarks,ProductGroup,2 Rno from SKOISSUEREP" & Trim(Node_ID) & " S left join " & MAINDB & ".Dbo.Metal M on M.MetalCode=S.Metal group by metal,ProductGroup,metalorder,StoneCalc  "
-        ' Rno is the first sort key, so every metal heading sorts ahead of all group rows and
-        ' every metal total after them. Within one metal and group, Sno puts the heading (1)
-        ' before the details (2) and the group total (4).
-        StrReport &= " order by Rno,metalorder,ProductGroup,sno,itemname "
+        ' Rows are kept together per metal, and within a metal Rno puts the metal heading ahead of
+        ' its group rows and the metal total after them. Within one metal and group, Sno puts the
+        ' heading (1) before the details (2) and the group total (4).
+        StrReport &= " order by metalorder,metal,Rno,ProductGroup,sno,itemname "
         DAdapt = New SqlDataAdapter(StrReport, Rs)
         DataSet1 = New DataSet
-        DAdapt.Fill(DataSet1, "SKOISSUEREPORT" & Node_ID)
+        Try
+            Rs.Open()
+            DAdapt.Fill(DataSet1, "SKOISSUEREPORT" & Node_ID)
+        Finally
+            Rs.Dispose()
+        End Try
         With Msf
             ' Cleared first so that a second View binds the new table from scratch.
             .DataSource = Nothing
