@@ -662,12 +662,12 @@ NxtStep1:
                         If i = 1 Then
                             SSQL = SSQL & "(case when " & StrHead & "<" & Val(.Item(i, 0)) & " then isnull(sum(Amount),0) else 0 end) [Under " & Val(.Item(i, 0)) & "],"
                         Else
-                            ' Middle buckets run from the previous limit to one below the current
-                            ' one. With limits 30, 60, 90 in MsfRange the columns are: Under 30
-                            ' (<30), Under 60 (30..59), Under 90 (60..89), then 90 and Above
-                            ' (>=90). Limits must be in ascending order or the buckets overlap or
-                            ' come out empty.
-                            SSQL = SSQL & "(case when " & StrHead & " between " & Val(.Item(i - 1, 0)) & " and " & Val(.Item(i, 0)) - 1 & " then isnull(sum(Amount),0) else 0 end) [Under " & Val(.Item(i, 0)) & "],"
+                            ' Middle buckets run from the previous limit up to, but not including,
+                            ' the current one. With limits 30, 60, 90 in MsfRange the columns are:
+                            ' Under 30 (<30), Under 60 (30 to <60), Under 90 (60 to <90), then 90
+                            ' and Above (>=90). Limits must be in ascending order or the buckets
+                            ' overlap or come out empty.
+                            SSQL = SSQL & "(case when " & StrHead & ">=" & Val(.Item(i - 1, 0)) & " and " & StrHead & "<" & Val(.Item(i, 0)) & " then isnull(sum(Amount),0) else 0 end) [Under " & Val(.Item(i, 0)) & "],"
                         End If
                     Next
                     ' After the For loop, i equals .Rows.Count, so .Item(i - 1, 0) is the last
@@ -681,7 +681,7 @@ NxtStep1:
                         If i = 1 Then
                             SSQL = SSQL & "(case when " & StrHead & "<" & Val(.Item(i, 0)) & " then isnull(sum(Amount),0) else 0 end) [Under " & Val(.Item(i, 0)) & "],"
                         Else
-                            SSQL = SSQL & "(case when " & StrHead & " between " & Val(.Item(i - 1, 0)) & " and " & Val(.Item(i, 0)) - 1 & " then isnull(sum(Amount),0) else 0 end) [Under " & Val(.Item(i, 0)) & "],"
+                            SSQL = SSQL & "(case when " & StrHead & ">=" & Val(.Item(i - 1, 0)) & " and " & StrHead & "<" & Val(.Item(i, 0)) & " then isnull(sum(Amount),0) else 0 end) [Under " & Val(.Item(i, 0)) & "],"
                         End If
                     Next
                     SSQL = SSQL & "(case when " & StrHead & ">=" & Val(.Item(i - 1, 0)) & " then isnull(sum(Amount),0) else 0 end) [" & Val(.Item(i - 1, 0)) & " and Above],1 Rno,Null cuscode "
