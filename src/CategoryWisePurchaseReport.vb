@@ -992,7 +992,7 @@ Metaltype:
             ' Excel through late-bound COM.
             Msf.SaveExcel(VFileName, "CATEGORYPURCHASEREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim exc As Object
-            exc = CreateObject("Excel.Application")
+            exc = StartExcel()
             If exc Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -110,7 +110,7 @@ Public Class FrmAgeWiseReport
                 Exit Sub
             End If
             MsfReport.SaveExcel(StrFileName, "AGEWISEREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Dim objExcel As Object = CreateObject("Excel.Application")
+            Dim objExcel As Object = StartExcel()
             ' If this is Nothing, Excel is not installed on the machine.
             If objExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine." + " This operation requires MS Excel to be installed " + "on this machine.", MsgBoxStyle.Critical)

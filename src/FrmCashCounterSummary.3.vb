@@ -51,7 +51,7 @@ Partial Public Class FrmCashCounterSummary
             Dim oApp As Object
             ' Excel is late-bound through CreateObject, so the project needs no compile-time Excel
             ' reference.
-            oApp = CreateObject("Excel.Application")
+            oApp = StartExcel()
             If oApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine." & " This operation requires MS Excel to be installed on" & " this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -29,7 +29,7 @@ Partial Public Class FrmCustomerTurnOverSummary
 
                 ' The workbook is opened from the file saved just above, so the export must finish
                 ' before Excel is started. Excel is bound late through its ProgID.
-                Dim objx As Object = CreateObject("Excel.Application")
+                Dim objx As Object = StartExcel()
                 If objx Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                     Exit Sub

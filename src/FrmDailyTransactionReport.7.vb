@@ -120,7 +120,7 @@ Partial Public Class FrmDailyTransactionReport
             Msf.SaveExcel(Filename, "DailyTransaction", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             ' Excel is late-bound, so this only opens the saved file for viewing. Nothing is
             ' written through this object.
-            Dim app As Object = CreateObject("Excel.Application", "")
+            Dim app As Object = StartExcel()
             If app Is Nothing Then MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical) : Exit Sub
             app.Workbooks.Open(Filename)
             'Make it visible...

@@ -34,7 +34,7 @@ Partial Public Class FrmDeaPurchase
             If Trim(FilePath) = "" Then MsgBox("InValid File") : Exit Sub
             ' IncludeFixedCells writes the header rows into the sheet too.
             MsfView.SaveExcel(FilePath, "Report", FileFlags.IncludeFixedCells)
-            Dim ExcelSheet = CreateObject("Excel.Application")
+            Dim ExcelSheet = StartExcel()
             If ExcelSheet Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

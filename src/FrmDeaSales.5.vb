@@ -38,7 +38,7 @@ Partial Public Class FrmDeaSales
             ' exists even when Excel cannot be opened.
             MsfView.SaveExcel(FileN, "Report", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             ' Late binding through Object lets this compile without an Excel reference.
-            XlApp = CreateObject("Excel.Application")
+            XlApp = StartExcel()
             If XlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

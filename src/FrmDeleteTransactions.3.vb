@@ -40,7 +40,7 @@ Partial Public Class FrmDeleteTransactions
             ' The file is written before Excel is started, so the export is saved even when Excel
             ' cannot be opened.
             Msf.SaveExcel(FilNam, "SALESSUMMARY", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            xlApp = CreateObject("Excel.Application")
+            xlApp = StartExcel()
             If (xlApp Is Nothing) Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
             Else

@@ -586,7 +586,7 @@ Public Class FrmDiscountReport
             If Trim(Filename) = "" Then MsgBox("InValid File") : Exit Sub
             MsfReport.SaveExcel(Filename, "DiscountReport", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim xlApp As Object
-            xlApp = CreateObject("Excel.Application")
+            xlApp = StartExcel()
             If xlApp Is Nothing Then MsgBox("It appears that Excel is not installed on this " & _
                  "machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical) : Exit Sub
             xlApp.Workbooks.Open(Filename)

@@ -279,7 +279,7 @@ Partial Public Class FrmEstimate
                 MsfPU.SaveExcel(strPath, "ESTIMATEPURCHASE", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
 
                 ' Excel is bound late through COM, so no interop reference is needed.
-                Dim ExcelSheet = CreateObject("Excel.Application")
+                Dim ExcelSheet = StartExcel()
 
                 If ExcelSheet Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine." _

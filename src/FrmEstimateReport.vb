@@ -717,7 +717,7 @@ Public Class FrmEstimateReport
                 Dim APP As Object
                 ' Excel is created late bound, so no interop reference is needed. The saved file
                 ' is then opened and shown to the user.
-                APP = CreateObject("Excel.Application")
+                APP = StartExcel()
 
                 If APP Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine." & " This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical, Nothing)

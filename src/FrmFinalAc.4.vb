@@ -908,7 +908,7 @@ Partial Public Class FrmFinalAc
                     MsfReport.SaveExcel(file_name, "REPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
                     Dim oApp As Object
                     ' Excel is started by late binding only to open the saved file for viewing.
-                    oApp = CreateObject("Excel.Application")
+                    oApp = StartExcel()
                     If oApp Is Nothing Then
                         MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                         Exit Sub

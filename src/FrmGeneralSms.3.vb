@@ -307,7 +307,7 @@ N1:             Next
                 ' started, so it exists even if opening fails.
                 MsfAll.SaveExcel(BudFile, "GENERALSMS", FileFlags.IncludeFixedCells)
                 Dim ObjEXL As Object
-                ObjEXL = CreateObject("Excel.Application")
+                ObjEXL = StartExcel()
                 If ObjEXL Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical, "J.Smith")
                     Exit Sub

@@ -382,7 +382,7 @@ Public Class FrmLotCompare
             ' The workbook is written before Excel is started, so the file stays on disk even when
             ' opening it fails.
             Msf.SaveExcel(strFileName, "VENDORPURSALESREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Dim xlApp As Object = CreateObject("Excel.Application")
+            Dim xlApp As Object = StartExcel()
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine." & " This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

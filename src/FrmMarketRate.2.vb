@@ -299,7 +299,7 @@ Partial Public Class FrmMarketRate
 
         ' Excel is late-bound, so the saved file is only opened when Excel can be created on this
         ' machine.
-        objExcel = CreateObject("Excel.Application")
+        objExcel = StartExcel()
         If objExcel Is Nothing Then
             MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
         Else

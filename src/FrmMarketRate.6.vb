@@ -385,7 +385,7 @@ AFk2:
             ' The grid writes the file first; Excel is then started only to open and show it.
             MsfReport.SaveExcel(FileNew, "RATEHISTORY", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
 
-            xPro = CreateObject("Excel.Application")    ' create a new instance of the application object
+            xPro = StartExcel()    ' create a new instance of the application object
 
             If xPro Is Nothing Then
                 MsgBox("It appears that Excel is not installed on " & _

@@ -1012,7 +1012,7 @@ Public Class FrmMeltingReport
             If Trim(strFileName) = "" Then MsgBox("InValid File") : Exit Sub
             Msf.SaveExcel(strFileName, "MELTINGREPORT", 1)
             ' See if we can start Excel
-            Dim appExcel = CreateObject("Excel.Application")
+            Dim appExcel = StartExcel()
             If appExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This " & "operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -577,7 +577,7 @@ ERR1:
             ' The grid is written to the chosen file first, including fixed cells. Excel is then
             ' started through late-bound COM to open it.
             Msf.SaveExcel(FName, "NON CONVERSATION", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Dim objExcel As Object = CreateObject("Excel.Application", "")
+            Dim objExcel As Object = StartExcel()
 
             If objExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)

@@ -126,7 +126,7 @@ Public Class FrmOldItemSummary
             ' The file is written before Excel is started, so the export exists even if Excel
             ' cannot open it.
             MsfReport.SaveExcel(XcelFile, "OLDITEM", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            XCELAPP = CreateObject("Excel.Application")
+            XCELAPP = StartExcel()
             If XCELAPP Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", vbCritical)
                 Exit Sub

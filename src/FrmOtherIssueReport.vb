@@ -502,7 +502,7 @@ Public Class FrmOtherIssueReport
             ' The grid is saved first. Excel is then only used to open the saved file for viewing.
             Msf.SaveExcel(fName, "OTHERISSUEREPORT", 1)
             Dim ExcelSheet As Object
-            ExcelSheet = CreateObject("Excel.Application")
+            ExcelSheet = StartExcel()
             ' If there is an error then exit.
             If ExcelSheet Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this " & _

@@ -11,9 +11,9 @@ Partial Public Class FrmOutStandingReports
         If e.KeyCode = 13 Then
             With CmbParty
                 .Items.Clear()
-                ' The category condition is added only when a category is typed, so a blank
-                ' category lists every customer whose DE flag is not 'Y'.
-                MainForm.StrSql = New SqlCommand("select B.CUSNAME,B.CusCode from " & MAINDB & ".dbo.customer B where ISNULL(B.DE,'')<>'Y' " & IIf(Trim(CboCategory.Text) = "", "", " and isnull(B.Category,'')=@Category") & " Order By B.CusName", TranCon)
+                ' The category condition is added only when a category other than ALL is typed, so a
+                ' blank or ALL category lists every customer whose DE flag is not 'Y'.
+                MainForm.StrSql = New SqlCommand("select B.CUSNAME,B.CusCode from " & MAINDB & ".dbo.customer B where ISNULL(B.DE,'')<>'Y' " & IIf(Trim(CboCategory.Text) = "" Or UCase(Trim(CboCategory.Text)) = "ALL", "", " and isnull(B.Category,'')=@Category") & " Order By B.CusName", TranCon)
                 MainForm.StrSql.Parameters.AddWithValue("@Category", Trim(CboCategory.Text))
                 ' A nonzero State means the shared connection is still open, so it is closed first
                 ' to keep Open from failing.
@@ -102,7 +102,7 @@ Partial Public Class FrmOutStandingReports
             If (Trim(Exlname) = "") Then MsgBox("InValid File") : Exit Sub
             Msf.SaveExcel(Exlname, "OUTSTANDINGREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             ' After saving, the file is opened in a visible Excel window.
-            appexcel = CreateObject("Excel.Application")
+            appexcel = StartExcel()
             If appexcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
@@ -307,7 +307,7 @@ Chk:
             MsfRange.Rows.Count = 1
             MsfRange.Item(0, 0) = "RANGE VALUE"
         ElseIf e.KeyCode = Keys.Delete Then
-            MsfRange.RemoveItem(MsfRange.Row)
+            If MsfRange.Row > 0 Then MsfRange.RemoveItem(MsfRange.Row)
         End If
     End Sub
 

@@ -247,13 +247,13 @@ FileErr:
             Dim Msg As String = ""
             If Trim(CboMetal.Text) <> "" Then
                 ' The metal filter is applied only when the user answers Yes, and the default
-                ' button is No. The category filter is always added when a category is set. This
-                ' block is repeated in CboMetal_KeyDown, so keep the two in step.
+                ' button is No. The category filter is added when a category other than ALL is
+                ' set. This block is repeated in CboMetal_KeyDown, so keep the two in step.
                 If MsgBox("Metal Wise Filter", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "S.Solsatro") = MsgBoxResult.Yes Then
                     Msg = " and isnull(A.Metals,'')=(select top 1 MetalCode from " & MAINDB & ".Dbo.Metal where MetalName='" & Trim(CboMetal.Text).Replace("'", "''") & "') "
                 End If
             End If
-            If Trim(CboCategory.Text) <> "" Then
+            If Trim(CboCategory.Text) <> "" And Trim(CboCategory.Text) <> "ALL" Then
                 Msg = Msg + " and  isnull(B.Category,'')='" & Trim(CboCategory.Text).Replace("'", "''") & "' "
             End If
             CmbParty = FillComboBox1(CmbParty, "select B.CUSNAME Name,A.CusCode Code from AcHeadMaster  A INNER JOIN " & MAINDB & ".dbo.customer B ON B.cuscode =a.cuscode  where isnull(A.de,'')<>'Y' AND ISNULL(B.DE,'')<>'Y' " & Msg & " Order By B.CusName", TranCon, "", 1)
@@ -280,7 +280,7 @@ FileErr:
                     Msg = " and isnull(A.Metals,'')=(select top 1 MetalCode from " & MAINDB & ".Dbo.Metal where MetalName='" & Trim(CboMetal.Text).Replace("'", "''") & "') "
                 End If
             End If
-            If Trim(CboCategory.Text) <> "" Then
+            If Trim(CboCategory.Text) <> "" And Trim(CboCategory.Text) <> "ALL" Then
                 Msg = Msg + " and  isnull(B.Category,'')='" & Trim(CboCategory.Text).Replace("'", "''") & "' "
             End If
             CmbParty = FillComboBox1(CmbParty, "select B.CUSNAME Name,A.CusCode Code from AcHeadMaster  A INNER JOIN " & MAINDB & ".dbo.customer B ON B.cuscode =a.cuscode  where isnull(A.de,'')<>'Y' AND ISNULL(B.DE,'')<>'Y' " & Msg & " Order By B.CusName", TranCon, "", 1)

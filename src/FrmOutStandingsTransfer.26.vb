@@ -42,7 +42,7 @@ Partial Public Class FrmOutStandingsTransfer
                 Exit Sub
             End If
             MsfView.SaveExcel(xlsfile, "OutStandingsTransfer", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            File2Create = CreateObject("Excel.Application")
+            File2Create = StartExcel()
             If File2Create Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -741,7 +741,7 @@ Public Class FrmPartlySalesReport
             ' binding.
             Msf.SaveExcel(FileName, "PARTLYSALESREPORT", FileFlags.IncludeFixedCells)
 
-            Excel = CreateObject("Excel.Application")
+            Excel = StartExcel()
             If Excel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

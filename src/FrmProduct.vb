@@ -298,7 +298,7 @@ Public Class FrmProduct
         End If
         Msf.SaveExcel(FlName, "STOCKTYPEMASTER", FileFlags.IncludeFixedCells)
         Dim ExcelObj As Object
-        ExcelObj = CreateObject("Excel.Application")
+        ExcelObj = StartExcel()
         If ExcelObj Is Nothing Then
             MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
             Exit Sub

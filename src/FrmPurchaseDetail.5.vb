@@ -91,7 +91,7 @@ Partial Public Class FrmPurchaseDetail
             ' only opens it.
             MsfReport.SaveExcel(strFile, "PURCHASE", Ftyp)
             Dim Excel As Object
-            Excel = CreateObject("Excel.Application")
+            Excel = StartExcel()
             If Excel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

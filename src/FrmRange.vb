@@ -265,7 +265,7 @@ Public Class FrmRange
         Msf.SaveExcel(Strpath, "RANGEMASTER", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
 
         Dim appl As Object
-        appl = CreateObject("Excel.Application")
+        appl = StartExcel()
         If appl Is Nothing Then
             MsgBox("It appears that Excel is not installed on this machine. " & _
                            "This operation requires MS Excel to be installed on this machine.", vbCritical)

@@ -221,7 +221,7 @@ Partial Public Class FrmRepairReport
 
             Dim xlApp As Object
             ' Excel is reached by late binding so that the saved file opens for the user.
-            xlApp = CreateObject("Excel.Application")
+            xlApp = StartExcel()
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly)
                 Exit Sub

@@ -61,7 +61,7 @@ Partial Public Class FrmSalesGP
             Dim objExcel As Object
             ' Excel is late-bound through Object, so no interop reference is needed at compile
             ' time.
-            objExcel = CreateObject("Excel.Application")
+            objExcel = StartExcel()
             If objExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. " & "This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

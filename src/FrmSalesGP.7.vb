@@ -67,7 +67,7 @@ Partial Public Class FrmSalesGP
             ' The file is written before Excel is started, so it stays on disk even when Excel
             ' cannot be opened.
             MsfSalesMan.SaveExcel(StrFileNm, StrHead, C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            ExcelObj = CreateObject("Excel.Application")
+            ExcelObj = StartExcel()
             If (ExcelObj Is Nothing) Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

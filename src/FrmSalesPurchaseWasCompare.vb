@@ -154,7 +154,7 @@ Public Class FrmSalesPurchaseWasCompare
             Call Msf.SaveExcel(Str, "SALPURPLREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim excelApp As Object
             ' Excel is opened late-bound, so no interop reference is needed at build time.
-            excelApp = CreateObject("Excel.Application")
+            excelApp = StartExcel()
             If excelApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This " & _
                 "operation requires MS Excel to be installed on this machine.", _

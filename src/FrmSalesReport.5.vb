@@ -238,7 +238,7 @@ Partial Public Class FrmSalesReport
             ' cannot be opened. Fixed cells are included so the heading row goes into the sheet.
             Msf.SaveExcel(FileStr, "SALESREPORT", FileFlags.IncludeFixedCells)
             ' Excel is late bound, so no Excel reference is needed when building.
-            Dim xlApp As Object = CreateObject("Excel.Application")
+            Dim xlApp As Object = StartExcel()
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -207,7 +207,7 @@ Partial Public Class FrmSalesReportSalesManWise
             Msf.SaveExcel(FileName, "SALESREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim xlApp As Object
             ' Excel is reached through late binding, which relies on Option Strict Off.
-            xlApp = CreateObject("Excel.Application") : If xlApp Is Nothing Then MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical) : Exit Sub
+            xlApp = StartExcel() : If xlApp Is Nothing Then MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical) : Exit Sub
             xlApp.Workbooks.Open(FileName)
             xlApp.Visible = True
         End If

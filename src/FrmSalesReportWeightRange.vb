@@ -555,7 +555,7 @@ MayLoop:
                 SnewFile.Dispose()
                 If Trim(TempDocNoPass) = "" Then MsgBox("InValid File") : Exit Sub
                 MsfReport.SaveExcel(TempDocNoPass, "CUSTOMERCOMPAREREPORT", FileFlags.IncludeFixedCells)
-                ObjExcel = CreateObject("Excel.Application")
+                ObjExcel = StartExcel()
                 If ObjExcel Is Nothing Then MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical) : Exit Sub
                 ObjExcel.Workbooks.Open(TempDocNoPass)
                 ObjExcel.Visible = True

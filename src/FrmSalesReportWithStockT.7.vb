@@ -53,7 +53,7 @@ Partial Public Class FrmSalesReportWithStockT
             MsfReport.SaveExcel(XlsInput, "SALESREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim xlApp As Object
             ' Late binding, so Excel only has to be present at run time.
-            xlApp = CreateObject("Excel.Application")
+            xlApp = StartExcel()
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -289,7 +289,7 @@ Public Class FrmSalesReturnDetail
             MsfReport.SaveExcel(Opnpath, "SALESRETURN", FileFlags.IncludeFixedCells)
             ' The sheet is already saved by this point, so it stays on disk even if Excel cannot
             ' be opened.
-            Dim objExcel As Object = CreateObject("Excel.Application")
+            Dim objExcel As Object = StartExcel()
             If objExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -96,7 +96,7 @@ Partial Public Class FrmSalesSectionWise
             ' IncludeFixedCells also exports the header rows.
             Msf.SaveExcel(FilNam, "SECTIONWISESALES", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             ' Excel is late-bound through COM and left open and visible for the user.
-            XlObj = CreateObject("Excel.Application")
+            XlObj = StartExcel()
             If XlObj Is Nothing Then MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical) : Exit Sub
             XlObj.Workbooks.Open(FilNam)
             XlObj.Visible = True

@@ -106,7 +106,7 @@ Partial Public Class FrmSalesTimeBySummary
             ' IncludeFixedCells writes the header rows into the sheet too.
             Msf.SaveExcel(ImportFileName, "SALESSUMMARYBYTIME", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             ' Excel is created late-bound, so no Excel reference is needed when building.
-            Dim ExcelApp = CreateObject("Excel.Application")
+            Dim ExcelApp = StartExcel()
             If ExcelApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

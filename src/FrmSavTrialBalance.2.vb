@@ -160,7 +160,7 @@ Partial Public Class FrmSavTrialBalance
             If Trim(FILENAME) = "" Then MsgBox("InValid File") : Exit Sub
             MsfReport.SaveExcel(FILENAME, "TRIAL BALANCE", FileFlags.IncludeFixedCells)
             Dim xlApp As Object
-            xlApp = CreateObject("Excel.Application")
+            xlApp = StartExcel()
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -84,7 +84,7 @@ Partial Public Class FrmSavingsClosed
             Dim oExc As Object
             ' Late binding through CreateObject, so no Excel interop reference is needed at build
             ' time.
-            oExc = CreateObject("Excel.Application")
+            oExc = StartExcel()
 
             If oExc Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine." & " This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)

@@ -138,7 +138,7 @@ Partial Public Class FrmSectionWiseStockSummary
             Msf.SaveExcel(fil, "SECTIONWISESTOCKSUMMARY", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim xlApp As Object
             ' Excel is bound late, so no Excel reference is needed to build this form.
-            xlApp = CreateObject("Excel.Application", "")
+            xlApp = StartExcel()
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -218,7 +218,7 @@ Public Class FrmSize
             ' IncludeFixedCells puts the header row into the file as well.
             Msf.SaveExcel(DesPath, "SIZEMASTER", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             'Open the file 
-            ExcelWAppName = CreateObject("Excel.Application")
+            ExcelWAppName = StartExcel()
             If ExcelWAppName Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical) : Exit Sub
             Else

@@ -154,7 +154,7 @@ Partial Public Class FrmSmithBalance
             ' The grid is saved before Excel is started, so the file exists even when Excel cannot
             ' be opened.
             Msf.SaveExcel(FileStr, "DailyTransaction", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            xlBk = CreateObject("Excel.Application")
+            xlBk = StartExcel()
             If xlBk Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. " & _
                        "This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)

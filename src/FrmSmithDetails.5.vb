@@ -57,7 +57,7 @@ Partial Public Class FrmSmithDetails
 
             Dim xlApp As Object
             ' Late binding, so no Excel interop reference is needed at build time.
-            xlApp = CreateObject("Excel.Application")
+            xlApp = StartExcel()
 
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This " & _

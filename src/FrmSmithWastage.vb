@@ -428,7 +428,7 @@ Public Class FrmSmithWastage
             ' cannot be opened.
             Msf.SaveExcel(FilePath, "PRODUCTSUBGROUPMASTER", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
 
-            Dim xlApp = CreateObject("Excel.Application")
+            Dim xlApp = StartExcel()
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -587,7 +587,7 @@ Public Class FrmStaffDetail
             ' The file is written before Excel is started, so the .xls exists even when Excel
             ' cannot be opened.
             Msf.SaveExcel(StrStart, "STAFFDETAILS", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            objEXcel = CreateObject("Excel.Application")
+            objEXcel = StartExcel()
             If objEXcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -386,7 +386,7 @@ Public Class FrmStaffTransaction
             Msf.SaveExcel(fileName, "STAFFTRANSACTION" _
              , C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim oExcel As Object
-            oExcel = CreateObject("Excel.Application")
+            oExcel = StartExcel()
             If oExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. " _
                     & "This operation requires MS Excel to be installed on this machine.", _

@@ -428,7 +428,7 @@ Public Class FrmStaffTurnOverDetails
             ' IncludeFixedCells writes the heading rows into the sheet as well.
             Msf.SaveExcel(strFileName, Tit & "TURNOVERDETAILS", FileFlags.IncludeFixedCells)
             Dim oApp As Object
-            oApp = CreateObject("Excel.Application")
+            oApp = StartExcel()
             If oApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -62,7 +62,7 @@ Partial Public Class FrmStaffTurnOverSummary
             Msf.SaveExcel(FileName, Str & "TURNOVERSUMMARY", FileFlags.IncludeFixedCells)
 
             Dim ExcelApp As Object
-            ExcelApp = CreateObject("Excel.Application")
+            ExcelApp = StartExcel()
 
             If ExcelApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)

@@ -82,7 +82,7 @@ Partial Public Class FrmStockCategoryReport
                     Exit Sub
                 End If
                 Msf.SaveExcel(xlsFileName, "STOCKBOOKREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-                Dim excelApp As Object = CreateObject("Excel.Application")
+                Dim excelApp As Object = StartExcel()
                 If excelApp Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                     Exit Sub

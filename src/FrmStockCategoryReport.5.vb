@@ -26,7 +26,7 @@ Partial Public Class FrmStockCategoryReport
 
             ' Excel is started only after the sheet is written, so the saved file remains even
             ' when Excel cannot open it.
-            obj = CreateObject("Excel.Application")
+            obj = StartExcel()
             If obj Is Nothing = True Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -136,7 +136,7 @@ Partial Public Class FrmStockInWardReport
             Else
                 Msf.SaveExcel(myWorkSheet, "StockInWardReport", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
                 Dim objExcel As Object
-                objExcel = CreateObject("Excel.Application")
+                objExcel = StartExcel()
                 If objExcel Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation " & "requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                     Exit Sub

@@ -293,7 +293,7 @@ Partial Public Class FrmStockStatement
             ' Excel cannot be opened.
             Msf.SaveExcel(fileName, "STOCKSTATEMENT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             'Get Excel Object
-            xlApp = CreateObject("Excel.Application")
+            xlApp = StartExcel()
 
             'If Excel Object is Nothing, Prompt user for Excel not installed
             If xlApp Is Nothing Then

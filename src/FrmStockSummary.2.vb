@@ -106,7 +106,7 @@ Partial Public Class FrmStockSummary
             Save_Dlg.Dispose()
             If Trim(FilNam) = "" Then MsgBox("InValid File") : Exit Sub
             Msf.SaveExcel(FilNam, "STOCKSTATEMENT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Dim xlApp = CreateObject("Excel.Application")
+            Dim xlApp = StartExcel()
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical) : Exit Sub
             Else

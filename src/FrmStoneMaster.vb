@@ -360,7 +360,7 @@ Public Class FrmStoneMaster
         End If
         Msf.SaveExcel(Fpath, "PRODUCTSUBGROUPMASTER", CType(1, C1.Win.C1FlexGrid.FileFlags))
         Dim xlApp As Object
-        xlApp = CreateObject("Excel.Application")
+        xlApp = StartExcel()
         If xlApp Is Nothing Then
             MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
         Else

@@ -35,7 +35,7 @@ Partial Public Class FrmSuperMarketOutStanding
             SaveDio.Dispose()
             If Trim(Filepath) = "" Then MsgBox("InValid File") : Exit Sub
             MsfView.SaveExcel(Filepath, "OUTSTANDINGRECEIPTS", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells) : Dim SheetPath As Object
-            SheetPath = CreateObject("Excel.Application") : If SheetPath Is Nothing Then
+            SheetPath = StartExcel() : If SheetPath Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
             End If

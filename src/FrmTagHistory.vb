@@ -754,7 +754,7 @@ Public Class FrmTagHistory
 
             ' Excel is reached through late binding, so the project needs no compile-time Excel
             ' reference.
-            Dim oExcel As Object = CreateObject("Excel.Application")
+            Dim oExcel As Object = StartExcel()
             If oExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. " & _
                        "This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)

@@ -208,7 +208,7 @@ Partial Public Class FrmTagInternalTransfer
 
                 ' The Excel object is late-bound, so this depends on Excel being registered on the
                 ' machine.
-                XLApp = CreateObject("Excel.Application")
+                XLApp = StartExcel()
                 If XLApp Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                     Exit Sub

@@ -247,7 +247,7 @@ Public Class FrmTagType
             ' Fixed cells are included so the header row and serial numbers reach the sheet.
             .SaveExcel(ExFile, "TagType", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim xlexcel As Object
-            xlexcel = CreateObject("Excel.Application")
+            xlexcel = StartExcel()
             If xlexcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
             Else

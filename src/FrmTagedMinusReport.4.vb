@@ -190,7 +190,7 @@ Partial Public Class FrmTagedMinusReport
 
             ' Excel is bound late through COM, so the project needs no Excel reference. Excel only
             ' opens the file, which SaveExcel has already written.
-            objApp = CreateObject("Excel.Application", "")
+            objApp = StartExcel()
 
             If objApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", vbCritical)

@@ -31,7 +31,7 @@ Partial Public Class FrmTagedMinusReport
             SaveDlg.Dispose()
             If Trim(FileName) = "" Then MsgBox("InValid File") : Exit Sub
             Msf.SaveExcel(FileName, "STOCKMINUSREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Dim objApp As Object = CreateObject("Excel.Application")
+            Dim objApp As Object = StartExcel()
             If objApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", vbCritical)
                 Exit Sub

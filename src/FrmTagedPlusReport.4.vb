@@ -196,7 +196,7 @@ Partial Public Class FrmTagedPlusReport
             Msf.SaveExcel(FileName, "PlusReport", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
 
             Dim App As Object
-            App = CreateObject("Excel.Application")
+            App = StartExcel()
             If App Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", vbCritical)
                 Exit Sub

@@ -130,7 +130,7 @@ Partial Public Class FrmTagedReport
             Msf.SaveExcel(strXcelfilename, "ViewReport", FileFlags.IncludeFixedCells)
             Dim oExcel As Object
             'Start Excel.
-            oExcel = CreateObject("Excel.Application")
+            oExcel = StartExcel()
             If oExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this " & _
                    "machine. This operation requires MS Excel to be installed " & _

@@ -116,7 +116,7 @@ Partial Public Class FrmTagedReport
             ' The file is written before Excel is started, so it exists even if Excel cannot be
             ' opened.
             MsfReport.SaveExcel(SaveFileStr, "ViewReport", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells Or C1.Win.C1FlexGrid.FileFlags.AsDisplayed)
-            Dim XcelAp As Object = CreateObject("Excel.Application")
+            Dim XcelAp As Object = StartExcel()
             If XcelAp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -187,7 +187,7 @@ PrintOver1:
             ' The sheet is saved before Excel is opened, so the file remains even if Excel cannot
             ' be started.
             msf.SaveExcel(FileRe, "MinusReport", 1)
-            Excelapp = CreateObject("Excel.Application")
+            Excelapp = StartExcel()
             If Excelapp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -207,7 +207,7 @@ Partial Public Class FrmTagedStockClear
             ' cannot be opened.
             MsfReport.SaveExcel(Str, "MinusReport", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim xlApp As Object
-            xlApp = CreateObject("Excel.Application")
+            xlApp = StartExcel()
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", vbCritical)
                 Exit Sub

@@ -236,7 +236,7 @@ Partial Public Class FrmTagPCUpdate
                 ' before Excel is started, so it exists even if opening Excel fails.
                 .SaveExcel(mstrTempFile, "PCReport", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
                 '------ OPEN EXCEL TO VIEW ---------
-                ExcelApp = CreateObject("Excel.Application")
+                ExcelApp = StartExcel()
                 If ExcelApp Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                     Exit Sub

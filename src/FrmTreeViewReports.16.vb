@@ -43,7 +43,7 @@ Partial Public Class FrmTreeViewReports
                 ' IncludeFixedCells keeps the header rows and columns in the sheet.
                 MsfReport.SaveExcel(strExcelFileName, "TREEVIEWREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
                 Dim appexcel As Object
-                appexcel = CreateObject("Excel.Application")
+                appexcel = StartExcel()
 
                 If appexcel Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)

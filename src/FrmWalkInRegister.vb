@@ -465,7 +465,7 @@ ErrGen:
             ' Fixed rows are included so the sheet keeps the column headings.
             Msf.SaveExcel(FileName, "WALKIN REGISTER", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             ' Opens the saved file in a visible Excel instance through late binding.
-            obj = CreateObject("Excel.Application")
+            obj = StartExcel()
             If obj Is Nothing Then
                 MsgBox("It appears that Excel is not installed on " & _
                     "this machine. This operation requires MS Excel " & _

@@ -516,7 +516,7 @@ Public Class FrmCardCollectionReport
             End If
             MsfReport.SaveExcel(ChackFileName, "CARDCOLLECTIONREPORT", FileFlags.IncludeFixedCells)
             ''*****To open the save Excel
-            xl = CreateObject("Excel.Application")
+            xl = StartExcel()
             If xl Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -127,7 +127,7 @@ Partial Public Class TransactionRecFrm
 
             Dim ObjExcel As Object
 
-            ObjExcel = CreateObject("Excel.Application")
+            ObjExcel = StartExcel()
 
             If ObjExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)

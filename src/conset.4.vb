@@ -24,7 +24,7 @@ Partial Module conset
         End If
 
         Dim xlApp As Object
-        xlApp = CreateObject("Excel.Application")
+        xlApp = StartExcel()
         If xlApp Is Nothing Then
             MsgBox("It appears that Excel is not installed on this machine. This " & "operation requires MS Excel to be installed on this " & "machine.", MsgBoxStyle.Critical)
         Else
@@ -261,7 +261,7 @@ Sp:
             Next
 
             Dim ExcelApp As Object
-            ExcelApp = CreateObject("Excel.Application")
+            ExcelApp = StartExcel()
             If ExcelApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This " & "operation requires MS Excel to be installed on this " & "machine.", MsgBoxStyle.Critical)
             Else

@@ -284,7 +284,7 @@ ER1:
             MsgBox("InValid File")
             Return False
         End If
-        Dim xlApp As Object = CreateObject("Excel.Application")
+        Dim xlApp As Object = StartExcel()
         If xlApp Is Nothing Then
             MsgBox("It appears that Excel is not installed on this machine. This " & "operation requires MS Excel to be installed on this " & "machine.", MsgBoxStyle.Critical)
             Return False

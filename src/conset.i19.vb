@@ -75,7 +75,7 @@ Partial Module conset
             Sfd.Dispose()
             If Trim(FileName) = "" Then MsgBox("InValid File") : Exit Sub
             Grid.SaveExcel(FileName, Title, C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Dim Xl As Object = CreateObject("Excel.Application")
+            Dim Xl As Object = StartExcel()
             If Xl Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -42,7 +42,7 @@ Partial Public Class frmDiamondStoneRateMaster
                 Dim xls
                 ' The file is already saved at this point, so it stays on disk even when Excel
                 ' cannot be started.
-                xls = CreateObject("Excel.Application")
+                xls = StartExcel()
                 If xls Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                     Exit Sub

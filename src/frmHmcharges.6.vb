@@ -164,7 +164,7 @@ Partial Public Class frmHmcharges
                 Msf.SaveExcel(strNewpath, "WASTAGEMASTER", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
                 ' The sheet is already written, so the file remains even if Excel cannot be
                 ' started.
-                Dim excel As Object = CreateObject("Excel.Application")
+                Dim excel As Object = StartExcel()
                 If excel Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                     Exit Sub

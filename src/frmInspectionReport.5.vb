@@ -71,7 +71,7 @@ Partial Public Class FrmInspectionReport
                 ' The file is written before Excel is started, so it stays saved even when Excel
                 ' cannot be opened.
                 Msf.SaveExcel(FName, "INSPECTIONREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-                xlApp = CreateObject("Excel.Application")
+                xlApp = StartExcel()
                 If xlApp Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                     Exit Sub

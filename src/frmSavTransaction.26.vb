@@ -33,7 +33,7 @@ Partial Public Class frmSavTransaction
             Msf.SaveExcel(xlpath, "SAVINGSREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim ObjExcel As Object
             ' A late-bound COM call that opens the saved file in a visible Excel window.
-            ObjExcel = CreateObject("Excel.Application")
+            ObjExcel = StartExcel()
             If (ObjExcel Is Nothing) Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

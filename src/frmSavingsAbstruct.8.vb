@@ -142,7 +142,7 @@ Partial Public Class frmSavingsAbstruct
                 Exit Sub
             End If
             MsfReport.SaveExcel(FileToSave, "SAVINGSABSTRUCT", FileFlags.IncludeFixedCells)
-            Dim ExcelObj As Object = VB.CreateObject("Excel.Application")
+            Dim ExcelObj As Object = StartExcel()
             If ExcelObj Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", vbCritical)
                 Exit Sub

@@ -59,7 +59,7 @@ Partial Public Class frmSavingsDailyTransaction
             ' IncludeFixedCells writes the header rows into the sheet along with the data.
             MsfReport.SaveExcel(FileToSave, "SAVINGSABSTRUCT", FileFlags.IncludeFixedCells)
             'Create Excel Conection
-            Dim ExcelObj As Object = VB.CreateObject("Excel.Application")
+            Dim ExcelObj As Object = StartExcel()
 
             If ExcelObj Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", vbCritical)

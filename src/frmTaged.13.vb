@@ -197,7 +197,7 @@ Partial Public Class frmTaged
             End If
             Msf.SaveExcel(FileNme, "PlusReport", FileFlags.IncludeFixedCells)
             Dim oXL As Object
-            oXL = CreateObject("Excel.Application")
+            oXL = StartExcel()
             If oXL Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", _
                 MsgBoxStyle.Critical)

@@ -198,7 +198,7 @@ Partial Public Class frmTagedPCUpDate
             Msf.SaveExcel(Filename, "PlusReport", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             Dim xlApp
             ' Excel is late bound through COM, so no Excel reference is needed at build time.
-            xlApp = CreateObject("Excel.Application")
+            xlApp = StartExcel()
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", 16) : Exit Sub
             End If

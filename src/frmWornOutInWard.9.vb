@@ -152,7 +152,7 @@ Partial Public Class FrmWornOutInWard
             End If
             ' IncludeFixedCells writes the heading row as well.
             Msf.SaveExcel(filename, "StockInWardReport", FileFlags.IncludeFixedCells)
-            Dim app = CreateObject("Excel.Application")
+            Dim app = StartExcel()
             If app Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -702,7 +702,7 @@ Public Class FrmRepairWODelivered
             ' Excel is started only after SaveExcel has written the file, and is used only to open
             ' it for viewing.
             Dim Appexcel As Object
-            Appexcel = CreateObject("Excel.Application")
+            Appexcel = StartExcel()
             If Appexcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

@@ -213,7 +213,7 @@ Partial Public Class frmTagSplit
                 ' The workbook is written before Excel is started, so the file exists even when
                 ' Excel cannot be opened.
                 Msf.SaveExcel(strFileName, "PlusReport", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-                XlsAppB = CreateObject("Excel.Application")
+                XlsAppB = StartExcel()
                 If XlsAppB Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                     Exit Sub
