@@ -161,7 +161,7 @@ Partial Public Class FrmOutStandingReports
             End If
             ' Excel is reached by late binding, so the project needs no Excel reference; it opens
             ' the saved file and is left visible for the user.
-            Dim XlObj = CreateObject("Excel.Application", "")
+            Dim XlObj = StartExcel()
             If XlObj Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly)
                 Exit Sub
@@ -207,7 +207,7 @@ Partial Public Class FrmOutStandingReports
             MsfTrans.SaveExcel(FilNam, "OUTSTANDINGREPORT", FileFlags.IncludeFixedCells)
 
 
-            Dim XlObj = CreateObject("Excel.Application", "")
+            Dim XlObj = StartExcel()
             If XlObj Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly)
                 Exit Sub
