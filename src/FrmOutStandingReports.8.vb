@@ -111,23 +111,23 @@ Partial Public Class FrmOutStandingReports
         SK = SK + "CompCode + CAST(branchcode as varchar(10)) from " & MAINDB & ".dbo.Branch where BranchCode=D.Branch))) BTINNO,"
         SK = SK + "(SELECT TOP 1 CUSNAME FROM " & MAINDB & ".dbo.Customer WHERE Cuscode=(select top 1 cuscode from " & MAINDB & ".dbo.Operator where "
         SK = SK + "oper_code=D.SalesMan))RepName,"
-        SK = SK + "(select top 1 DueDate from OutStanding where RefNo=D.RefNo and YearControl=YearControl and RecIssNo=d.RecIssNo and "
+        SK = SK + "(select top 1 DueDate from OutStanding where RefNo=D.RefNo and YearControl=D.YearControl and RecIssNo=d.RecIssNo and "
         SK = SK + "Branch=d.Branch and ISNULL(de,'')<>'Y' and Billno=D.Billno) DueDate,VehicleNo,BillTypes OrderType,TaxPer,"
         ' In Collection sums, 'R' rows add and all others subtract. R 1000 and I 200 give 800. The
         ' Flag picks the part: RO is round-off, T is tax, and Final takes S, T, RO, LS and SR
         ' together.
-        SK = SK + "(select sum(case when reciss='R' then Amount else -Amount end) from Collection where RefNo=D.RefNo and YearControl=YearControl and RecIssNo=d.RecIssNo and "
+        SK = SK + "(select sum(case when reciss='R' then Amount else -Amount end) from Collection where RefNo=D.RefNo and YearControl=D.YearControl and RecIssNo=d.RecIssNo and "
         SK = SK + "Branch=d.Branch and ISNULL(de,'')<>'Y' and Billno=D.Billno and Flag='RO') RndOff,"
-        SK = SK + "(select sum(case when reciss='R' then Amount else -Amount end) from Collection where RefNo=D.RefNo and YearControl=YearControl and RecIssNo=d.RecIssNo and "
+        SK = SK + "(select sum(case when reciss='R' then Amount else -Amount end) from Collection where RefNo=D.RefNo and YearControl=D.YearControl and RecIssNo=d.RecIssNo and "
         SK = SK + "Branch=d.Branch and ISNULL(de,'')<>'Y' and Billno=D.Billno and Flag='T') Tax,"
         ' The product discount per row is pieces x weight x PdiscAmt, rounded to 2 places, with
         ' weight taken as 1 when it is 0. Two pieces of weight 0 at 15 give 30.
-        SK = SK + "(select sum(isnull(round((isnull(pieces,0)*(case when isnull(weight,0) = 0 then 1 else ISNULL(Weight,0) end))*ISNULL(PdiscAmt,0),2),0)) from Sales where RefNo=D.RefNo and YearControl=YearControl and RecIssNo=d.RecIssNo and "
-        SK = SK + "Branch=d.Branch and ISNULL(de,'')<>'Y' and Billno=D.Billno) Disc,(select sum(isnull(CDiscAmt,0)) from Sales where RefNo=D.RefNo and YearControl=YearControl and RecIssNo=d.RecIssNo and "
-        SK = SK + "Branch=d.Branch and ISNULL(de,'')<>'Y' and Billno=D.Billno) CDiscAmt,(select top 1 isnull(CDiscPer,0) from Sales where RefNo=D.RefNo and YearControl=YearControl and RecIssNo=d.RecIssNo and "
-        SK = SK + "Branch=d.Branch and ISNULL(de,'')<>'Y' and Billno=D.Billno and isnull(CDiscPer,0)<>0) CDiscPer,(select sum(isnull(Discount,0)) from Sales where RefNo=D.RefNo and YearControl=YearControl and RecIssNo=d.RecIssNo and "
+        SK = SK + "(select sum(isnull(round((isnull(pieces,0)*(case when isnull(weight,0) = 0 then 1 else ISNULL(Weight,0) end))*ISNULL(PdiscAmt,0),2),0)) from Sales where RefNo=D.RefNo and YearControl=D.YearControl and RecIssNo=d.RecIssNo and "
+        SK = SK + "Branch=d.Branch and ISNULL(de,'')<>'Y' and Billno=D.Billno) Disc,(select sum(isnull(CDiscAmt,0)) from Sales where RefNo=D.RefNo and YearControl=D.YearControl and RecIssNo=d.RecIssNo and "
+        SK = SK + "Branch=d.Branch and ISNULL(de,'')<>'Y' and Billno=D.Billno) CDiscAmt,(select top 1 isnull(CDiscPer,0) from Sales where RefNo=D.RefNo and YearControl=D.YearControl and RecIssNo=d.RecIssNo and "
+        SK = SK + "Branch=d.Branch and ISNULL(de,'')<>'Y' and Billno=D.Billno and isnull(CDiscPer,0)<>0) CDiscPer,(select sum(isnull(Discount,0)) from Sales where RefNo=D.RefNo and YearControl=D.YearControl and RecIssNo=d.RecIssNo and "
         SK = SK + "Branch=d.Branch and ISNULL(de,'')<>'Y' and Billno=D.Billno) TokenAmt,"
-        SK = SK + "(select sum(case when reciss='R' then Amount else -Amount end) from Collection where RefNo=D.RefNo and YearControl=YearControl and RecIssNo=d.RecIssNo and "
+        SK = SK + "(select sum(case when reciss='R' then Amount else -Amount end) from Collection where RefNo=D.RefNo and YearControl=D.YearControl and RecIssNo=d.RecIssNo and "
         ' The empty varchar(200) cast makes SELECT INTO create a text column wide enough for the
         ' amount in words written later.
         SK = SK + "Branch=d.Branch and ISNULL(de,'')<>'Y' and Billno=D.Billno and Flag in('S','T','RO','LS','SR')) Final,cast('' as varchar(200)) AmtWord1"
@@ -146,6 +146,7 @@ Partial Public Class FrmOutStandingReports
                     Dim CusCode As String = ""
                     ' A null Final becomes "" and then 0 through Val.
                     AmtWord1 = SKPer.NoToWord(Val(Rect.Item("final") & ""))
+                    Rect.Close()
                     ' The update has no WHERE, so every row gets the same amount in words.
                     If SKCREATE("update sksalespaint" & Trim(Node_ID) & " set Amtword1='" & Trim(AmtWord1) & "'", TranCon) = True Then
 
@@ -153,6 +154,8 @@ Partial Public Class FrmOutStandingReports
                         MsgBox("Generate Problem Kindly Retry")
                         Exit Sub
                     End If
+                Else
+                    Rect.Close()
                 End If
             Else
                 MsgBox("Generate Problem Kindly Retry")
@@ -172,6 +175,7 @@ Partial Public Class FrmOutStandingReports
         End If
         Exit Sub
 FileErr:
+        FileClose(1)
     End Sub
 
     ''' <summary>
@@ -199,7 +203,7 @@ FileErr:
                             "Operator where isnull(de,'')<>'Y' Order by Name", MainCon, "ALL", 1)
             Else
                 CboStaff = FillComboBox1(CboStaff, "select OperName Name,Oper_Code Code from " & _
-                           "Operator where isnull(de,'')<>'Y' and Oper_Code in(select Oper_code from OperDepartment where isnull(de,'')<>'' and isnull(EndDate,'')='') Order by Name", MainCon, "ALL", 1)
+                           "Operator where isnull(de,'')<>'Y' and Oper_Code in(select Oper_code from OperDepartment where isnull(de,'')<>'Y' and isnull(EndDate,'')='') Order by Name", MainCon, "ALL", 1)
             End If
         End If
     End Sub
