@@ -11,6 +11,8 @@ Partial Public Class FrmOutStandingsInternalTransfer
         Dim Sqlds As DataSet
         Dim StrSql As String = ""
 
+        SqlCon = Nothing
+        Try
         FrameView.Visible = True
         MsfSpecial.Visible = False
         FrameView.Width = 999
@@ -392,6 +394,9 @@ Partial Public Class FrmOutStandingsInternalTransfer
             .Cols(17).Width = 300
             .Refresh()
         End With
+        Finally
+            If SqlCon IsNot Nothing Then SqlCon.Dispose()
+        End Try
     End Sub
 
 
