@@ -37,6 +37,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
             con.Open()
             Dr = SKDATA("Select getdate() from Bcontrol", TranCon)
             Dr.Close()
+            con.Close()
 
             ReDim no(6)
             ' The bill number goes in as a parameter, but the customer code is put into the SQL
