@@ -21,10 +21,11 @@ Partial Public Class FrmOutStandingsInternalTransfer
                     If Val(Trim(Mid(cboProject.Text, InStr(Trim(cboProject.Text), "`") + 1))) <> Val(.Item(.Row, 9)) Then
                         b = conset.SKDATA("Select * from Project with (nolock) where ProjectCode=" & Val(.Item(.Row, 9)), conset.MainCon)
                         If b.Read() Then
-                            MsgBox("Project Name Mismatch " & Trim(Mid(cboProject.Text, 1, InStr(Trim(cboProject.Text), "`") - 1)) & " - " & Trim(b("ProjectName") & ""))
+                            MsgBox("Project Name Mismatch " & Trim(Mid(cboProject.Text, 1, Math.Max(0, InStr(Trim(cboProject.Text), "`") - 1))) & " - " & Trim(b("ProjectName") & ""))
                         Else
                             MsgBox("Project Name Mismatch")
                         End If
+                        b.Close()
                         ' On a mismatch the row's transfer amount is left unchanged.
                         Exit Sub
                     End If
