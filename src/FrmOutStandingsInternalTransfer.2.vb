@@ -187,5 +187,6 @@ Partial Public Class FrmOutStandingsInternalTransfer
             MsgBox("Date Session Failed")
             Me.Close()
         End If
+        odr.Close()
     End Sub
 End Class

@@ -145,6 +145,7 @@ Partial Public Class FrmSuperMarketOutStanding
             MsgBox("Date Session Failed")
             Me.Close()
         End If
+        Rs.Close()
     End Sub
 
     Private Sub CmdAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdAdd.Click
