@@ -38,6 +38,8 @@ Partial Public Class FrmOutStandingsInternalTransfer
                     FileClose(1)
                     MyData.Close()
                     ViewShowTravels()
+                Else
+                    MyData.Close()
                 End If
             Else
                 MyData = SKDATA("Select top 1 RefNo,RecIssNo,YearControl,RDate from DPurchase with (nolock) where  isnull(de,'')<>'Y' and BillNo='" & Replace(Trim(.Item(.Row, 7)), "'", "''") & "' and Rdate='" & Replace(Trim(.Item(.Row, 0)), "'", "''") & "'", TranCon)
@@ -71,6 +73,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
                         SalesTable = "Sales"
                         ViewShowS()
                     Else
+                        MyData.Close()
                         MyData = SKDATA("Select top 1 RefNo,RecIssNo,YearControl,RDate from SalesTmp with (nolock) where isnull(de,'')<>'Y' and  BillNo='" & Replace(Trim(.Item(.Row, 7)), "'", "''") & "' and Rdate='" & Replace(Trim(.Item(.Row, 0)), "'", "''") & "'", TranCon)
                         If MyData.Read = True Then
                             FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
@@ -85,6 +88,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
                             SalesTable = "SalesTmp"
                             ViewShowS()
                         Else
+                            MyData.Close()
                             MyData = SKDATA("Select top 1 RefNo,RecIssNo,YearControl,RDate from SalesReturn with (nolock) where  isnull(de,'')<>'Y' and BillNo='" & Replace(Trim(.Item(.Row, 7)), "'", "''") & "' and Rdate='" & Replace(Trim(.Item(.Row, 0)), "'", "''") & "'", TranCon)
                             If MyData.Read = True Then
                                 FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
@@ -96,6 +100,8 @@ Partial Public Class FrmOutStandingsInternalTransfer
                                 FileClose(1)
                                 MyData.Close()
                                 ViewShowSR()
+                            Else
+                                MyData.Close()
                             End If
                         End If
                     End If
@@ -120,7 +126,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
             ' The party code is the text after the first backtick in CmbParty, so "PARTY`125"
             ' gives 125. With no backtick the whole text goes to Val, which gives 0 unless the
             ' text starts with digits.
-            MyData = SKDATA("Select * from OutStanding with (nolock) where isnull(de,'')<>'Y' and  BillNo='" & Replace(Trim(Msf.Item(Msf.Row, 7)), "'", "''") & "' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " Order by Rdate", TranCon)
+            MyData = SKDATA("Select * from OutStanding with (nolock) where isnull(de,'')<>'Y' and  BillNo='" & Replace(Trim(Msf.Item(Msf.Row, 7)), "'", "''") & "' and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " Order by Rdate", TranCon)
             While MyData.Read = True
                 ' The first column shows grid column 1, upper-cased, not the OutStanding BillNo.
                 LstDetails.Items.Add(UCase(Trim(Msf.Item(Msf.Row, 1))))
