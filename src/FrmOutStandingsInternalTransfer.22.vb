@@ -18,12 +18,13 @@ Partial Public Class FrmOutStandingsInternalTransfer
                     RsProject = SKDATA("Select * from Project with (nolock) where ProjectCode=" & Val(.Item(.Row, 9)), MainCon)
                     If RsProject.Read = True Then
                         ' The chosen project's name is the text before the backtick.
-                        MsgBox("Project Name Mismatch " & Trim(Mid(cboProject.Text, 1, InStr(Trim(cboProject.Text), "`") - 1)) & " - " & Trim(RsProject("ProjectName") & ""))
+                        MsgBox("Project Name Mismatch " & Trim(Mid(cboProject.Text, 1, Math.Max(0, InStr(Trim(cboProject.Text), "`") - 1))) & " - " & Trim(RsProject("ProjectName") & ""))
                         e.Handled = True
                     Else
                         MsgBox("Project Name Mismatch")
                         e.Handled = True
                     End If
+                    RsProject.Close()
                 End If
             End With
         End If
