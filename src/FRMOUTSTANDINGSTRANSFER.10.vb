@@ -110,8 +110,7 @@ Partial Public Class FrmOutStandingsTransfer
                 C2 = Microsoft.VisualBasic.LSet(Trim(C2), 46)
                 PrintLine(1, C2)
             End If
-            ' Phone and cell are joined with no separator.
-            C2 = Rs("phone") & "" & Rs("cell") & ""
+            C2 = Rs("phone") & " " & Rs("cell") & ""
             If Trim(C2) <> "" Then
                 C2 = Microsoft.VisualBasic.LSet(Trim(C2), 46)
                 PrintLine(1, C2)

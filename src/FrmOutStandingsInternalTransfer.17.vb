@@ -87,7 +87,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
                     PrintLine(1, Prnstr)
                 End If
 
-                Prnstr = CusRs("phone") & "" & CusRs("cell") & ""
+                Prnstr = CusRs("phone") & " " & CusRs("cell") & ""
                 If Trim(Prnstr) <> "" Then
                     Prnstr = LSet(Trim(Prnstr), 65)
                     PrintLine(1, Prnstr)
@@ -248,7 +248,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
                     PrintLine(1, Prnstr)
                 End If
 
-                Prnstr = CusRs("phone") & "" & CusRs("cell") & ""
+                Prnstr = CusRs("phone") & " " & CusRs("cell") & ""
                 If Trim(Prnstr) <> "" Then
                     Prnstr = LSet(Trim(Prnstr), 46)
                     PrintLine(1, Prnstr)

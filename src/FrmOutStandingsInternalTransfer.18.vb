@@ -400,13 +400,12 @@ Partial Public Class FrmOutStandingsInternalTransfer
                 If Trim(sFlag) <> "" Then
                     .Rows.Count = .Rows.Count + 1 : .Item(.Rows.Count - 1, 1) = sFlag
                 End If
-                ' City and pincode are joined with no separator, and the same applies to phone and
-                ' cell below.
+                ' City and pincode are joined with no separator.
                 sFlag = rd("city") & "" & rd("pincode") & ""
                 If Trim(sFlag) <> "" Then
                     .Rows.Count = .Rows.Count + 1 : .Item(.Rows.Count - 1, 1) = sFlag
                 End If
-                sFlag = rd("phone") & "" & rd("cell") & ""
+                sFlag = rd("phone") & " " & rd("cell") & ""
                 If Trim(sFlag) <> "" Then
                     .Rows.Count = .Rows.Count + 1 : .Item(.Rows.Count - 1, 1) = sFlag
                 End If

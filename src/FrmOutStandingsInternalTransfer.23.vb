@@ -193,7 +193,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
                 C1FlexGrid2.Item(C1FlexGrid2.Row, 0) = Tbstr
             End If
 
-            Tbstr = CusCon.Item("phone") & "" & CusCon.Item("cell") & ""
+            Tbstr = CusCon.Item("phone") & " " & CusCon.Item("cell") & ""
             If Trim(Tbstr) <> "" Then
                 Tbstr = LSet(Trim(Tbstr), 46)
                 C1FlexGrid2.Rows.Count = C1FlexGrid2.Rows.Count + 1
@@ -740,11 +740,16 @@ Partial Public Class FrmOutStandingsInternalTransfer
             C1FlexGrid2.Item(C1FlexGrid2.Row, 3) = Tbstr
         End If
 
+        BillCon.Close()
+        Bobj.Connection.Close()
         Exit Sub
 Err_Renamed:
         ' Clearing the description keeps this message from carrying over into later error reports.
         MsgBox(Err.Description)
         Err.Description = ""
+        If CusCon IsNot Nothing AndAlso Not CusCon.IsClosed Then CusCon.Close()
+        If BillCon IsNot Nothing AndAlso Not BillCon.IsClosed Then BillCon.Close()
+        If Bobj IsNot Nothing AndAlso Bobj.Connection.State <> 0 Then Bobj.Connection.Close()
 SKip_Renamed:
         ' This closes the input file when the error came while it was still open.
         SKFileClose(1)

@@ -78,7 +78,7 @@ Partial Public Class FrmOutStandingsTransfer
                     WStr = LSet(Trim(WStr), 65)
                     PrintLine(1, WStr)
                 End If
-                WStr = Rs("phone") & "" & Rs("cell") & ""
+                WStr = Rs("phone") & " " & Rs("cell") & ""
                 If Trim(WStr) <> "" Then
                     WStr = LSet(Trim(WStr), 65)
                     PrintLine(1, WStr)
@@ -231,7 +231,7 @@ Partial Public Class FrmOutStandingsTransfer
                     WStr = LSet(Trim(WStr), 46)
                     PrintLine(1, WStr)
                 End If
-                WStr = Rs("phone") & "" & Rs("cell") & ""
+                WStr = Rs("phone") & " " & Rs("cell") & ""
                 If Trim(WStr) <> "" Then
                     WStr = LSet(Trim(WStr), 46)
                     PrintLine(1, WStr)

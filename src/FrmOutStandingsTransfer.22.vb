@@ -440,13 +440,13 @@ Partial Public Class FrmOutStandingsTransfer
                     .Item(.Rows.Count - 1, 1) = tlno
                 End If
 
-                ' City and pincode are joined with no separator, and so are phone and cell below.
+                ' City and pincode are joined with no separator.
                 tlno = dbitems("city") & "" & dbitems("pincode") & ""
                 If Trim(tlno) <> "" Then
                     .Rows.Count = .Rows.Count + 1
                     .Item(.Rows.Count - 1, 1) = tlno
                 End If
-                tlno = dbitems("phone") & "" & dbitems("cell") & ""
+                tlno = dbitems("phone") & " " & dbitems("cell") & ""
                 If Trim(tlno) <> "" Then
                     .Rows.Count = .Rows.Count + 1
                     .Item(.Rows.Count - 1, 1) = tlno

@@ -266,13 +266,13 @@ Partial Public Class FrmOutStandingsTransfer
                     .Rows.Count = .Rows.Count + 1
                     .Item(.Rows.Count - 1, 1) = LabelGalveza
                 End If
-                ' City and pincode are joined with no separator, and so are phone and cell below.
+                ' City and pincode are joined with no separator.
                 LabelGalveza = rs("city") & "" & rs("pincode") & ""
                 If Trim(LabelGalveza) <> "" Then
                     .Rows.Count = .Rows.Count + 1
                     .Item(.Rows.Count - 1, 1) = LabelGalveza
                 End If
-                LabelGalveza = rs("phone") & "" & rs("cell") & ""
+                LabelGalveza = rs("phone") & " " & rs("cell") & ""
                 If Trim(LabelGalveza) <> "" Then
                     .Rows.Count = .Rows.Count + 1
                     .Item(.Rows.Count - 1, 1) = LabelGalveza

@@ -320,7 +320,7 @@ Partial Public Class FrmOutStandingsTransfer
                 If Not Trim(Ritem) = "" Then .Rows.Count = .Rows.Count + 1 : .Item(.Rows.Count - 1, 1) = Ritem
                 Ritem = res("city") & "" & res("pincode") & ""
                 If Not Trim(Ritem) = "" Then .Rows.Count = .Rows.Count + 1 : .Item(.Rows.Count - 1, 1) = Ritem
-                Ritem = res("phone") & "" & res("cell") & ""
+                Ritem = res("phone") & " " & res("cell") & ""
                 If Not Trim(Ritem) = "" Then .Rows.Count = .Rows.Count + 1 : .Item(.Rows.Count - 1, 1) = Ritem
             End If
             res.Close()

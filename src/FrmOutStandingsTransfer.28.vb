@@ -134,8 +134,7 @@ Partial Public Class FrmOutStandingsTransfer
                 ' The hyphen is added only when a pincode exists, so city X with pin 123 gives
                 ' "X-123".
                 bWork = "" & Dr.Item("city") & "" & IIf(Trim("" & Dr.Item("pincode") & "") = "", "", "-") & Dr.Item("pincode") & "" : If Not Trim(bWork) = "" Then bOpen = LSet(Trim(bWork), 46) : .Rows.Count = .Rows.Count + 1 : .Row = .Rows.Count - 1 : .Item(.Row, 0) = bOpen
-                ' Phone and cell are joined with no separator.
-                bWork = "" & Dr.Item("phone") & "" & Dr.Item("cell") & "" : If Not Trim(bWork) = "" Then bOpen = LSet(Trim(bWork), 46) : .Rows.Count = .Rows.Count + 1 : .Row = .Rows.Count - 1 : .Item(.Row, 0) = bOpen
+                bWork = "" & Dr.Item("phone") & " " & Dr.Item("cell") & "" : If Not Trim(bWork) = "" Then bOpen = LSet(Trim(bWork), 46) : .Rows.Count = .Rows.Count + 1 : .Row = .Rows.Count - 1 : .Item(.Row, 0) = bOpen
             End If
             Dr.Close()
 

@@ -109,7 +109,7 @@ Partial Public Class FrmOutStandingsTransfer
                 PV = LSet(Trim(PV), 46)
                 PrintLine(1, PV)
             End If
-            PV = sr!phone & "" & sr!Cell & ""
+            PV = sr!phone & " " & sr!Cell & ""
             If Not Trim(PV) = "" Then
                 PV = LSet(Trim(PV), 46)
                 PrintLine(1, PV)

@@ -123,7 +123,7 @@ Partial Public Class FrmOutStandingsTransfer
             If Not Trim(PrintWord) = "" Then PrintWord = LSet(Trim(PrintWord), 46) : PrintLine(1, PrintWord)
             PrintWord = Datareader.Item("city") & IIf(Trim(Datareader.Item("pincode") & "") = "", "", "-") & Datareader.Item("pincode") & ""
             If Not Trim(PrintWord) = "" Then PrintWord = LSet(Trim(PrintWord), 46) : PrintLine(1, PrintWord)
-            PrintWord = Datareader.Item("phone") & "" & Datareader.Item("cell") & ""
+            PrintWord = Datareader.Item("phone") & " " & Datareader.Item("cell") & ""
             If Not Trim(PrintWord) = "" Then PrintWord = LSet(Trim(PrintWord), 46) : PrintLine(1, PrintWord)
         End If
         Datareader.Close()

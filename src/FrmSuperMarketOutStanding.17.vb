@@ -536,7 +536,7 @@ Partial Public Class FrmSuperMarketOutStanding
                     C1FlexGrid2.Item(C1FlexGrid2.Rows.Count - 1, 1) = resp
 
                 End If
-                ' City and pincode are joined with no separator, and so are phone and cell below.
+                ' City and pincode are joined with no separator.
                 resp = TrnRs("city") & "" & TrnRs("pincode") & ""
                 If Trim(resp) <> "" Then
 
@@ -544,7 +544,7 @@ Partial Public Class FrmSuperMarketOutStanding
                     C1FlexGrid2.Item(C1FlexGrid2.Rows.Count - 1, 1) = resp
 
                 End If
-                resp = TrnRs("phone") & "" & TrnRs("cell") & ""
+                resp = TrnRs("phone") & " " & TrnRs("cell") & ""
                 If Trim(resp) <> "" Then
 
                     C1FlexGrid2.Rows.Count = C1FlexGrid2.Rows.Count + 1

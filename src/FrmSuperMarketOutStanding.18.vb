@@ -251,8 +251,7 @@ Partial Public Class FrmSuperMarketOutStanding
                     .Rows.Count = .Rows.Count + 1
                     .Item(.Rows.Count - 1, 1) = curyear
                 End If
-                ' City and pincode are joined with no separator. Phone and cell on the later line
-                ' are joined the same way.
+                ' City and pincode are joined with no separator.
                 curyear = rs!city & "" & rs!pincode & ""
                 If Trim(curyear) = "" Then
                 Else
@@ -260,7 +259,7 @@ Partial Public Class FrmSuperMarketOutStanding
                     .Item(.Rows.Count - 1, 1) = curyear
                 End If
 
-                curyear = rs!phone & "" & rs!cell & ""
+                curyear = rs!phone & " " & rs!cell & ""
                 If Trim(curyear) = "" Then
                 Else
                     .Rows.Count = .Rows.Count + 1

@@ -384,7 +384,7 @@ Partial Public Class FrmSuperMarketOutStanding
         sdr = Cmd.ExecuteReader
 
         ' Each address line is added only when it is not blank. Door number and add1 are joined
-        ' with a space. City with pincode, and phone with cell, are joined with no separator.
+        ' with a space, and so are phone and cell. City and pincode are joined with no separator.
         If sdr.Read = True Then
 
 
@@ -429,7 +429,7 @@ Partial Public Class FrmSuperMarketOutStanding
                 C1FlexGrid2.Rows.Count = C1FlexGrid2.Rows.Count + 1
                 C1FlexGrid2(C1FlexGrid2.Rows.Count - 1, 1) = Recipetst
             End If
-            Recipetst = sdr("phone") & "" & sdr("cell") & ""
+            Recipetst = sdr("phone") & " " & sdr("cell") & ""
             If Trim(Recipetst) <> "" Then
                 C1FlexGrid2.Rows.Count = C1FlexGrid2.Rows.Count + 1
                 C1FlexGrid2(C1FlexGrid2.Rows.Count - 1, 1) = Recipetst

@@ -119,7 +119,7 @@ Partial Public Class FrmSuperMarketOutStanding
                 custname = LSet(Trim(custname), 46)
                 C1FlexGrid2.Rows.Count += 1 : C1FlexGrid2.Row = C1FlexGrid2.Rows.Count - 1 : C1FlexGrid2(C1FlexGrid2.Row, 0) = custname
             End If
-            custname = reader("phone") & "" & reader("cell") & ""
+            custname = reader("phone") & " " & reader("cell") & ""
             If Trim(custname) <> "" Then
                 custname = LSet(Trim(custname), 46)
                 C1FlexGrid2.Rows.Count += 1 : C1FlexGrid2.Row = C1FlexGrid2.Rows.Count - 1 : C1FlexGrid2(C1FlexGrid2.Row, 0) = custname

@@ -119,7 +119,7 @@ Partial Public Class FrmSuperMarketOutStanding
                 PrintLine(1, lbTable)
             End If
 
-            lbTable = rd1("phone") & "" & rd1("cell") & ""
+            lbTable = rd1("phone") & " " & rd1("cell") & ""
             If Trim(lbTable) <> "" Then
                 lbTable = LSet(Trim(lbTable), 46)
                 PrintLine(1, lbTable)

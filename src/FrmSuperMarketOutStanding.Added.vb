@@ -147,8 +147,7 @@ Partial Public Class FrmSuperMarketOutStanding
                 C2 = Microsoft.VisualBasic.LSet(Trim(C2), 46)
                 PrintLine(1, C2)
             End If
-            ' Phone and cell are joined with no separator.
-            C2 = Rs("phone") & "" & Rs("cell") & ""
+            C2 = Rs("phone") & " " & Rs("cell") & ""
             If Trim(C2) <> "" Then
                 C2 = Microsoft.VisualBasic.LSet(Trim(C2), 46)
                 PrintLine(1, C2)
@@ -427,7 +426,7 @@ Partial Public Class FrmSuperMarketOutStanding
                 BookV = LSet(Trim(BookV), 46)
                 PrintLine(1, BookV)
             End If
-            BookV = rep!phone & "" & rep!cell & ""
+            BookV = rep!phone & " " & rep!cell & ""
             If Trim(BookV) <> "" Then
                 BookV = LSet(Trim(BookV), 46)
                 PrintLine(1, BookV)
@@ -681,7 +680,7 @@ NewPrint:
                     PrintLine(1, Prnstr)
                 End If
 
-                Prnstr = CusRs("phone") & "" & CusRs("cell") & ""
+                Prnstr = CusRs("phone") & " " & CusRs("cell") & ""
                 If Trim(Prnstr) <> "" Then
                     Prnstr = LSet(Trim(Prnstr), 65)
                     PrintLine(1, Prnstr)
@@ -842,7 +841,7 @@ NewPrint:
                     PrintLine(1, Prnstr)
                 End If
 
-                Prnstr = CusRs("phone") & "" & CusRs("cell") & ""
+                Prnstr = CusRs("phone") & " " & CusRs("cell") & ""
                 If Trim(Prnstr) <> "" Then
                     Prnstr = LSet(Trim(Prnstr), 46)
                     PrintLine(1, Prnstr)

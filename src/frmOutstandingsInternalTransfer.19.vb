@@ -301,7 +301,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
                     .Rows.Count = .Rows.Count + 1
                     .Item(.Rows.Count - 1, 1) = Descr
                 End If
-                Descr = rs!phone & "" & rs!cell & ""
+                Descr = rs!phone & " " & rs!cell & ""
                 If Not Trim(Descr) = "" Then
                     .Rows.Count = .Rows.Count + 1
                     .Item(.Rows.Count - 1, 1) = Descr
