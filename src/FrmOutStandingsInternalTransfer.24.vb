@@ -73,12 +73,12 @@ Partial Public Class FrmOutStandingsInternalTransfer
         Dim CName As String = ""
         If CMd.Read Then
 
-            FS5 = New Drawing.Font("Lucida Console", 12, FontStyle.Bold)
+            FS5 = SwapFont(FS5, New Drawing.Font("Lucida Console", 12, FontStyle.Bold))
             FSize = FSize + 4
             CenExc = "Mr/Ms : " & CMd.Item("Cusname") & ""
             CName = CenExc
             e.Graphics.DrawString(CenExc, FS5, System.Drawing.Brushes.Black, LeftMargin + 350, (FSize * 20) + RowHeight)
-            FS5 = New Drawing.Font("Lucida Console", 9, FontStyle.Bold)
+            FS5 = SwapFont(FS5, New Drawing.Font("Lucida Console", 9, FontStyle.Bold))
             CenExc = Trim(CMd.Item("Cof") & "")
             If Not Trim(CenExc) = "" Then
                 FSize = FSize + 1
@@ -125,22 +125,22 @@ Partial Public Class FrmOutStandingsInternalTransfer
             FSize = FSize + 4
         End If
         FSize = FSize + 2
-        FS5 = New Drawing.Font("Lucida Console", 9, FontStyle.Bold)
+        FS5 = SwapFont(FS5, New Drawing.Font("Lucida Console", 9, FontStyle.Bold))
         Dim Bill_Total As Double = 0
 
         FSize = FSize + 2
         CenExc = "OUTSTANDING RECEIPT"
-        FS5 = New Drawing.Font("Lucida Console", 12, FontStyle.Bold)
+        FS5 = SwapFont(FS5, New Drawing.Font("Lucida Console", 12, FontStyle.Bold))
         e.Graphics.DrawString(CenExc, FS5, System.Drawing.Brushes.Black, (LeftMargin + 250), (FSize * 20) + RowHeight)
 
-        FS5 = New Drawing.Font("Lucida Console", 9, FontStyle.Bold)
+        FS5 = SwapFont(FS5, New Drawing.Font("Lucida Console", 9, FontStyle.Bold))
         FSize = FSize + 2
         e.Graphics.DrawLine(System.Drawing.Pens.Gray, LeftMargin - 27, (FSize * 20) + RowHeight, 760, (((FSize) * 20) + RowHeight))
         FSize = FSize + 1
         ' CName already carries the "Mr/Ms : " prefix. It is empty when no customer was found.
         CenExc = "Received with thanks from " & CName
         FSize = FSize + 1
-        FS5 = New Drawing.Font("BebasNeue-Bold", 9, FontStyle.Regular)
+        FS5 = SwapFont(FS5, New Drawing.Font("BebasNeue-Bold", 9, FontStyle.Regular))
         e.Graphics.DrawString(CenExc, FS5, System.Drawing.Brushes.Black, (LeftMargin + 5), (FSize * 20) + RowHeight)
 
         Txp = 0
@@ -221,7 +221,7 @@ AfterNarr:
             CenExc = "Rs. " & Format(Val(Txp), "0.00")
             FSize = FSize + 2
 
-            FS5 = New Drawing.Font("BebasNeue-Bold", 12, FontStyle.Bold)
+            FS5 = SwapFont(FS5, New Drawing.Font("BebasNeue-Bold", 12, FontStyle.Bold))
             e.Graphics.DrawString(CenExc, FS5, System.Drawing.Brushes.Black, (LeftMargin + 5), (FSize * 20) + RowHeight)
             ' NoToWord is passed the absolute value, so a negative receipt shows its sign only in
             ' the figures.
@@ -231,7 +231,7 @@ AfterNarr:
                 CenExc = SKPer.NoToWord(Val(Txp))
             End If
             FSize = FSize + 2
-            FS5 = New Drawing.Font("BebasNeue-Bold", 9, FontStyle.Regular)
+            FS5 = SwapFont(FS5, New Drawing.Font("BebasNeue-Bold", 9, FontStyle.Regular))
             e.Graphics.DrawString("(" & CenExc & ")", FS5, System.Drawing.Brushes.Black, (LeftMargin + 5), (FSize * 20) + RowHeight)
 
             FSize = FSize + 2
@@ -248,7 +248,7 @@ AfterNarr:
             ARGLin(7) = RSet(Format(Val(Txp), "0.00"), 13)
             CenExc = ARGLin(0) & " " & ARGLin(6) & " " & ARGLin(7)
             FSize = FSize + 1
-            FS5 = New Drawing.Font("Lucida Console", 9, FontStyle.Regular)
+            FS5 = SwapFont(FS5, New Drawing.Font("Lucida Console", 9, FontStyle.Regular))
             e.Graphics.DrawString(CenExc, FS5, System.Drawing.Brushes.Black, (LeftMargin + 5), (FSize * 20) + RowHeight)
             FSize = FSize + 1
 
@@ -259,11 +259,11 @@ AfterNarr:
             If AcGrName = "CHEQUE" Then
                 CenExc = "Cheques Are Subjected To Realization"
                 FSize = FSize + 1
-                FS5 = New Drawing.Font("BebasNeue-Bold", 9, FontStyle.Bold)
+                FS5 = SwapFont(FS5, New Drawing.Font("BebasNeue-Bold", 9, FontStyle.Bold))
                 e.Graphics.DrawString(CenExc, FS5, System.Drawing.Brushes.Black, (LeftMargin + 5), (FSize * 20) + RowHeight)
 
             End If
-            FS5 = New Drawing.Font("Lucida Console", 9, FontStyle.Regular)
+            FS5 = SwapFont(FS5, New Drawing.Font("Lucida Console", 9, FontStyle.Regular))
             FSize = FSize + 2
             CenExc = "Against Bill Details"
             e.Graphics.DrawString(CenExc, FS5, System.Drawing.Brushes.Black, (LeftMargin + 5), (FSize * 20) + RowHeight)
@@ -286,6 +286,8 @@ AfterNarr:
             MsgBox("Invalid Entry")
             Mydr.Close()
             FileClose(1)
+            FS5.Dispose()
+            Ybr.Dispose()
             Exit Sub
         End If
         Mydr.Close()
@@ -359,5 +361,12 @@ AfterNarr:
         ' Everything is drawn on a single page. Rows that go past the page bottom are not carried
         ' over.
         e.HasMorePages = False
+        FS5.Dispose()
+        Ybr.Dispose()
     End Sub
+
+    Private Function SwapFont(ByVal OldFont As Font, ByVal NewFont As Font) As Font
+        OldFont.Dispose()
+        Return NewFont
+    End Function
 End Class
