@@ -134,6 +134,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
                 e.Graphics.DrawString(printline, BoldFont12, System.Drawing.Brushes.Black, rect, sf)
                 rect = New RectangleF(RowLine + 5 + 100, (linemin + 37) * (15) + dd, 475, 25)
                 e.Graphics.DrawString(printline, BoldFont12, System.Drawing.Brushes.Black, rect, sf)
+                Boldfont10.Dispose()
                 Boldfont10 = New Font("Lucida Console", 9, FontStyle.Bold)
 
                 printline = Trim(Rs!Cof & "")
@@ -292,6 +293,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
             ' The two-line step leaves a blank line before the rule.
             linemin = linemin + 2
 
+            Boldfont10.Dispose()
             Boldfont10 = New Font("Lucida Console", 9, FontStyle.Bold)
             e.Graphics.DrawLine(System.Drawing.Pens.Gray, RowLine + 0, linemin * 15 + dd, 790, linemin * 15 + dd)
             e.Graphics.DrawLine(System.Drawing.Pens.Gray, RowLine + 0, (linemin + 37) * 15 + dd, 790, (linemin + 37) * 15 + dd)
@@ -332,6 +334,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
                 acname = printline
                 rect = New RectangleF(RowLine + 5, linemin * billRow + dd, 475, 25)
                 e.Graphics.DrawString(printline, BoldFont12, System.Drawing.Brushes.Black, rect, sf)
+                Boldfont10.Dispose()
                 Boldfont10 = New Font("Lucida Console", 9, FontStyle.Bold)
 
 
@@ -422,6 +425,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
             ' The title comes from the Flag table's FlagDetail for this receipt's flag, with "
             ' RECEIPT" appended. A blank detail falls back to "OUTSTANDING RECEIPT".
             Rs = SKDATA("Select (Select top 1 FlagDetail from " + conset.MAINDB + ".Dbo.Flag where flag=s.flag) Types,* from Outstanding S where refno=" & Val(DRefNo) & " and RecIssNo=" & Val(DRecIssNo) & " and yearcontrol='" & Trim(YearFile) & "' and isnull(de,'')<>'Y' and rdate='" + prdate.ToString("dd/MMM/yyyy") + "' ", conset.TranCon)
+            printline = ""
             If Rs.Read = True Then
                 printline = Trim(Rs!types & "")
             End If
@@ -638,6 +642,7 @@ GetgoNext:
             ' The bill table uses 9-point regular Lucida Console, a fixed-width font, so the
             ' LSet/RSet widths (5 + 14 + 12 + 15 = 46 characters) line up as columns. A
             ' proportional font would break the alignment.
+            Boldfont10.Dispose()
             Boldfont10 = New Font("Lucida Console", 9, FontStyle.Regular)
             linemin = linemin + 1
             printline = "Against Bill Details"
@@ -676,6 +681,7 @@ GetgoNext:
             MsgBox("Invalid Entry")
             Rs.Close()
             FileClose(1)
+            DisposeAll(format1, format2, format3, format4, format5, format6, format7, format8, format10, BoldFont, boldfont21, BoldFont12, BoldFont16, BoldFontreport, boldfont18, Boldfont10, pen, Br, sf, sf1, sf3)
             Exit Sub
         End If
         Rs.Close()
@@ -784,6 +790,13 @@ GetgoNext:
         End If
         ' The receipt is always a single page.
         e.HasMorePages = False
+        DisposeAll(format1, format2, format3, format4, format5, format6, format7, format8, format10, BoldFont, boldfont21, BoldFont12, BoldFont16, BoldFontreport, boldfont18, Boldfont10, pen, Br, sf, sf1, sf3)
+    End Sub
+
+    Private Sub DisposeAll(ByVal ParamArray items() As IDisposable)
+        For Each item As IDisposable In items
+            If item IsNot Nothing Then item.Dispose()
+        Next
     End Sub
 
 End Class
