@@ -38,26 +38,9 @@ Partial Public Class FrmOutStandingsInternalTransfer
         ' cannot pass; if it is still False afterwards the form closes.
         DtpTranDate.Value = Now.ToString("dd/MMM/yyyy") : DateValid = False : DateSessionValid() : If DateValid = False Then Me.Close()
         DtpChqdate.Value = Now.ToString("dd/MMM/yyyy")
-        Dim Resu As New ADODB.Recordset
         ' Issue number 1 stays when no earlier number is found, either because there is no row or
         ' the stored value is null.
         TxtRecIssNo.Text = 1
-        ' For these company codes the issue number runs per cash counter; for all others it is the
-        ' highest value across BControl in TRANDB.
-        If UCase(Trim(COMPCODE)) = "GIRIS" Or UCase(Trim(COMPCODE)) = "YERCD" Or UCase(Trim(COMPCODE)) = "SRR59" Or UCase(Trim(COMPCODE)) = "SRR60" Or UCase(Trim(COMPCODE)) = "SRR73" Or UCase(Trim(COMPCODE)) = "SRR50" Or UCase(Trim(COMPCODE)) = "SRR75" Or UCase(Trim(COMPCODE)) = "SRR49" Or UCase(Trim(COMPCODE)) = "SRR68" Or UCase(Trim(COMPCODE)) = "HEADS" Then
-            ' The counter code is the text after the first backtick in the combo text, so
-            ' "MAIN`CC01" gives "CC01"; quotes are doubled before the text goes into the SQL.
-            Resu = SKDATAADODB("Select * from CashCounter where cashcountercode='" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & "'", ADOMainCon)
-            If Resu.BOF = False Then
-                ' The next number is the stored last number plus one, so 41 gives 42.
-                If Not IsDBNull(Resu.Fields("OutStandTransferIssueNo").Value) Then TxtRecIssNo.Text = Resu.Fields("OutStandTransferIssueNo").Value + 1
-            End If
-        Else
-            Dim RsTemp As SqlDataReader = SKDATA("Select max(OutStandTransferIssueNo) OutStandTransferIssueNo from " & TRANDB & ".Dbo.BControl", MainCon)
-            If RsTemp.Read Then
-                If Not IsDBNull(RsTemp("OutStandTransferIssueNo")) Then TxtRecIssNo.Text = RsTemp("OutStandTransferIssueNo") + 1
-            End If
-        End If
 
         cls()
         Me.Width = 1020 : Me.Height = 730
@@ -92,6 +75,24 @@ Partial Public Class FrmOutStandingsInternalTransfer
         If CboCashCounter.Text = "" Then
             ' Leaving here with no counter skips the branch selection and grid setup below.
             CboCashCounter = FillComboBox(CboCashCounter, cArr, MainCon, "") : If CboCashCounter.Items.Count > 0 Then CboCashCounter.Text = CboCashCounter.Items(0) Else MsgBox("Cash Counter Name Empty") : Exit Sub
+        End If
+
+        Dim Resu As New ADODB.Recordset
+        ' For these company codes the issue number runs per cash counter; for all others it is the
+        ' highest value across BControl in TRANDB.
+        If UCase(Trim(COMPCODE)) = "GIRIS" Or UCase(Trim(COMPCODE)) = "YERCD" Or UCase(Trim(COMPCODE)) = "SRR59" Or UCase(Trim(COMPCODE)) = "SRR60" Or UCase(Trim(COMPCODE)) = "SRR73" Or UCase(Trim(COMPCODE)) = "SRR50" Or UCase(Trim(COMPCODE)) = "SRR75" Or UCase(Trim(COMPCODE)) = "SRR49" Or UCase(Trim(COMPCODE)) = "SRR68" Or UCase(Trim(COMPCODE)) = "HEADS" Then
+            ' The counter code is the text after the first backtick in the combo text, so
+            ' "MAIN`CC01" gives "CC01"; quotes are doubled before the text goes into the SQL.
+            Resu = SKDATAADODB("Select * from CashCounter where cashcountercode='" & Replace(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)), "'", "''") & "'", ADOMainCon)
+            If Resu.BOF = False Then
+                ' The next number is the stored last number plus one, so 41 gives 42.
+                If Not IsDBNull(Resu.Fields("OutStandTransferIssueNo").Value) Then TxtRecIssNo.Text = Resu.Fields("OutStandTransferIssueNo").Value + 1
+            End If
+        Else
+            Dim RsTemp As SqlDataReader = SKDATA("Select max(OutStandTransferIssueNo) OutStandTransferIssueNo from " & TRANDB & ".Dbo.BControl", MainCon)
+            If RsTemp.Read Then
+                If Not IsDBNull(RsTemp("OutStandTransferIssueNo")) Then TxtRecIssNo.Text = RsTemp("OutStandTransferIssueNo") + 1
+            End If
         End If
 
         If CboBranch.Items.Count > 0 Then
