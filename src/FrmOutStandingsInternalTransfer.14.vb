@@ -18,7 +18,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
             ' The loop ends only when the text holds a backtick followed by a non-zero number,
             ' e.g. "ABC`105" stops it but "ABC" does not. Each pass tries one lookup: short name,
             ' then code, then phone.
-            Do While Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Or InStr(Trim(CmbParty.Text), "`") = 0
+            Do While Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Or InStr(Trim(CmbParty.Text), "`") = 0
                 If I = 0 Then
                     I = I + 1
                     ' Quotes are doubled so an apostrophe stays inside the SQL literal.

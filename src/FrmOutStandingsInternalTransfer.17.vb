@@ -40,7 +40,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
             ' The customer code is the number after the backtick in the party combo text. If no
             ' customer row is found, the address block is skipped and the rest of the statement
             ' still prints.
-            CusRs = SKDATA("Select * from customer where CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+            CusRs = SKDATA("Select * from customer where CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
             If CusRs.Read Then
                 Prnstr = "------------------------------------------------------------------"
                 PrintLine(1, Prnstr)
@@ -205,7 +205,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
             FormattedText(0) = LSet("PHONE: " & phone, 26)
             FormattedText(1) = LSet("Time  : " & Trim(Now.Hour & ":" & Now.Minute & ":" & Now.Second), 20)
             PrintLine(1, FormattedText(0) & FormattedText(1))
-            CusRs = SKDATA("Select * from customer where CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+            CusRs = SKDATA("Select * from customer where CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
             If CusRs.Read Then
                 Prnstr = "----------------------------------------------"
                 PrintLine(1, Prnstr)

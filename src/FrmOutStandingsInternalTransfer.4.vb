@@ -30,7 +30,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
             Sql = ""
             ' The party code is the number after the backtick in the party text. A result of 0
             ' means no usable code, so the load is refused.
-            If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+            If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
                 MsgBox("Party Name Invalid")
                 DtpTranDate.Value = Now.ToString("dd/MMM/yyyy")
                 DateValid = False
@@ -51,7 +51,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
             ' counted as positive and other types as negative; only then are rows limited to the
             ' chosen date. Ordering by RDate within each bill makes the first row of a group its
             ' earliest.
-            Sql = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>'' and RDate<='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "' Order by BillNo,Againstcuscode,RDate"
+            Sql = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>'' and RDate<='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "' Order by BillNo,Againstcuscode,ProjectCode,RDate"
             RS = SKDATA(Sql, TranCon)
             Dim VARBILL As String = ""
             Msf.Clear()
@@ -220,7 +220,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
             With LstName
                 .Items.Clear()
                 .Clear()
-                RS = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+                RS = SKDATA("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
                 ' r counts customer records, and none means the party code matched no customer.
                 ' Each record clears the list, so only the last one stays shown.
                 r = 0
