@@ -4,7 +4,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
 
     Private Sub LstAdd_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         Dim i As Integer
-        With LstName
+        With LstAdd
             If e.KeyCode = Keys.Delete And .Items.Count > 0 And .SelectedItems.Count > 0 Then
                 .SelectedItems(0).Remove()
                 ' Renumbers the remaining rows 1 to n; an emptied list skips the loop.
