@@ -153,7 +153,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
             DtpTranDate.Focus()
             Exit Sub
         End If
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+        If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
             MsgBox("Invalid Party Name")
             Exit Sub
         End If
@@ -187,7 +187,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
                     If Not Val(Trim(Mid(cboProject.Text, InStr(Trim(cboProject.Text), "`") + 1))) = Val(.Item(I, 9)) Then
                         Dim RsProject As SqlDataReader = SKDATA("Select * from Project with (nolock) where ProjectCode=" & Val(.Item(I, 9)) & "", MainCon)
                         If RsProject.Read Then
-                            MsgBox("Project Name Mismatch " & Trim(Mid(cboProject.Text, 1, InStr(Trim(cboProject.Text), "`") - 1)) & " - " & Trim(RsProject("ProjectName") & ""))
+                            MsgBox("Project Name Mismatch " & Trim(Mid(cboProject.Text, 1, Math.Max(0, InStr(Trim(cboProject.Text), "`") - 1))) & " - " & Trim(RsProject("ProjectName") & ""))
                             Exit Sub
                         Else
                             MsgBox("Project Name Mismatch")
@@ -264,7 +264,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
                     End If
                 End If
                 Dim I2 As Integer = 0
-                CUSTCODE = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+                CUSTCODE = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))
                 If Val(CUSTCODE) = 0 Then
                     MsgBox("Please Fill ParamControl Set CREDIT Account Code")
                     TxtBal.Focus()
@@ -417,7 +417,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
                     End If
                     StrColumn = StrColumn & "BillNo,"
                     Dim TranBillNo As String = ""
-                    TranBillNo = "CR" & Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)) & Val(CRefNo) & "-" & CTYear & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & ""
+                    TranBillNo = "TR" & Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)) & Val(CRefNo) & "-" & CTYear & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & ""
                     StrInsert = StrInsert & "'TR" & SqlText(Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1))) & Val(CRefNo) & "-" & CTYear & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & "',"
                     StrColumn = StrColumn & "BType,"
                     If Trim(CboColl.Text) = "ADVANCE" Then
@@ -452,7 +452,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
                     StrColumn = StrColumn & "flag,"
                     StrInsert = StrInsert & "'" & SqlText(Trim(LstAdd.Items(I).SubItems(3).Text)) & "',"
                     StrColumn = StrColumn & "TCusCode,"
-                    StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                    StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                     StrColumn = StrColumn & "RefNo,"
                     StrInsert = StrInsert & RpcRefNo & ","
                     StrColumn = StrColumn & "RecIssNo,"
@@ -554,7 +554,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
                         End If
                     End If
                     StrColumn = StrColumn & "TCusCode,"
-                    StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                    StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                     StrColumn = StrColumn & "RefNo,"
                     StrInsert = StrInsert & RpcRefNo & ","
                     StrColumn = StrColumn & "RecIssNo,"
@@ -646,7 +646,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
                         If Not Val(.Item(I, 6)) = 0 Then
                             CCount = CCount + 1
                             StrColumn = "CusCode,"
-                            StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                            StrInsert = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                             StrColumn = StrColumn & "AgainstCusCode,"
                             StrInsert = StrInsert & Val(.Item(I, 8)) & ","
                             StrColumn = StrColumn & "RDate,"
@@ -776,7 +776,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
                             MainForm.StrSqlT.ExecuteNonQuery()
 
                             StrColumn = "CusCode,"
-                            StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                            StrInsert = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                             StrColumn = StrColumn & "AgainstCusCode,"
                             StrInsert = StrInsert & Val(AdvanceCode) & ","
                             StrColumn = StrColumn & "RDate,"
@@ -918,7 +918,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
                             MainForm.StrSqlT.ExecuteNonQuery()
 
                             StrColumn = "CusCode,"
-                            StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                            StrInsert = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                             StrColumn = StrColumn & "AgainstCusCode,"
                             StrInsert = StrInsert & Val(.Item(I, 8)) & ","
                             StrColumn = StrColumn & "RDate,"
@@ -1025,7 +1025,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
                                 If Trim(CboCollTo.Text) = "ORDERADVANCE" Then
                                     StrInsert = StrInsert & "'TROR',"
                                 Else
-                                    If Trim(CboColl.Text) = "WORN OUT" Then
+                                    If Trim(CboCollTo.Text) = "WORN OUT" Then
                                         StrInsert = StrInsert & "'TRWO',"
                                     Else
                                         StrInsert = StrInsert & "'TROU',"
@@ -1066,7 +1066,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
                                 If CHKCUSTOMER.Checked = True Then
                                     StrInsert = CUSTCODE
                                 Else
-                                    StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+                                    StrInsert = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))
                                 End If
                             Else
                                 StrInsert = Val(Trim(CStr(.Item(I, 8))))
@@ -1126,7 +1126,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
                                 StrInsert = StrInsert & Format(Val(Val(.Item(I, 6))) * -1, "0.00") & ","
                             End If
                             StrColumn = StrColumn & "TCusCode,"
-                            StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                            StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                             StrColumn = StrColumn & "AgainstCusCode,"
                             StrInsert = StrInsert & Val(.Item(I, 8)) & ","
                             StrColumn = StrColumn & "RefNo,"
@@ -1230,7 +1230,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
                                 StrInsert = StrInsert & Format(Val(Val(.Item(I, 6))) * -1, "0.00") & ","
                             End If
                             StrColumn = StrColumn & "TCusCode,"
-                            StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                            StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                             StrColumn = StrColumn & "AgainstCusCode,"
                             StrInsert = StrInsert & Val(.Item(I, 8)) & ","
                             StrColumn = StrColumn & "RefNo,"
@@ -1280,7 +1280,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
                         End If
                     Next
                 End With
-                MainForm.StrSqlT.CommandText = "update " & MAINDB & ".Dbo.Customer set Transfered='',LastVisitTime='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & " " & Now.ToString("hh:mm tt") & "' where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and (LastVisitTime<'" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & " " & Now.ToString("hh:mm tt") & "' or isnull(LastVisitTime,'')='')"
+                MainForm.StrSqlT.CommandText = "update " & MAINDB & ".Dbo.Customer set Transfered='',LastVisitTime='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & " " & Now.ToString("hh:mm tt") & "' where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " and (LastVisitTime<'" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & " " & Now.ToString("hh:mm tt") & "' or isnull(LastVisitTime,'')='')"
                 MainForm.StrSqlT.ExecuteNonQuery()
                 MainForm.StrSqlT.CommandText = "Update Bcontrol set Lok='N'"
                 MainForm.StrSqlT.ExecuteNonQuery()
@@ -1296,12 +1296,14 @@ Partial Public Class FrmOutStandingsInternalTransfer
                         End If
                     End If
                     Err.Description = ""
-                    GoTo 1
+                    Resume 1
                 Else
                     Err.Description = ""
-                    TRANS.Rollback()
-                    If UCase(Trim(compcode)) = "GIRIS" Or UCase(Trim(compcode)) = "YERCD" Or UCase(Trim(compcode)) = "SRR59" Or UCase(Trim(compcode)) = "SRR60" Or UCase(Trim(compcode)) = "SRR73" Or UCase(Trim(compcode)) = "SRR50" Or UCase(Trim(compcode)) = "SRR75" Or UCase(Trim(compcode)) = "SRR49" Or UCase(Trim(compcode)) = "SRR68" Or UCase(Trim(compcode)) = "HEADS" Then
-                        ADOMainCon.RollbackTrans()
+                    If I1 = 1 AndAlso TRANS.Connection IsNot Nothing Then
+                        TRANS.Rollback()
+                        If UCase(Trim(compcode)) = "GIRIS" Or UCase(Trim(compcode)) = "YERCD" Or UCase(Trim(compcode)) = "SRR59" Or UCase(Trim(compcode)) = "SRR60" Or UCase(Trim(compcode)) = "SRR73" Or UCase(Trim(compcode)) = "SRR50" Or UCase(Trim(compcode)) = "SRR75" Or UCase(Trim(compcode)) = "SRR49" Or UCase(Trim(compcode)) = "SRR68" Or UCase(Trim(compcode)) = "HEADS" Then
+                            ADOMainCon.RollbackTrans()
+                        End If
                     End If
                 End If
             Else

@@ -373,7 +373,7 @@ Again:
                     End If
                     StrColumn = StrColumn & "BillNo,"
                     Dim BransferBillno As String = ""
-                    BransferBillno = "CR" & Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)) & Val(RecNumTran) & "-" & YearControl & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & ""
+                    BransferBillno = "TR" & Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)) & Val(RecNumTran) & "-" & YearControl & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & ""
                     StrInsert = StrInsert & "'" & "TR" & Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)) & Val(RecNumTran) & "-" & YearControl & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & "'" & ","
                     StrColumn = StrColumn & "BType,"
                     If Trim(CboColl.Text) = "ADVANCE" Then
