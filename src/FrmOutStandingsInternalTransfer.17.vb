@@ -11,6 +11,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
 
         ' A PrintFormat of 1 selects the wide layout, 66 columns. Any other value, including blank
         ' or non-numeric, selects the narrow 46-column layout.
+        Try
         If Val(PrintFormat) = 1 Then
             ' Output mode truncates the file, so every print starts from an empty statement. File
             ' number 1 is reused for the batch file below, so this file must be closed before
@@ -181,7 +182,6 @@ Partial Public Class FrmOutStandingsInternalTransfer
             PrintLine(1, " ")
             PrintLine(1, ".")
             PrintLine(1, Chr(27) & Chr(105))
-            FileClose(1)
         Else
 
             FileOpen(1, SKCurDir & "\OutStandPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
@@ -331,9 +331,10 @@ Partial Public Class FrmOutStandingsInternalTransfer
             PrintLine(1, " ")
             PrintLine(1, ".")
             PrintLine(1, Chr(27) & Chr(105))
-
-            FileClose(1)
         End If
+        Finally
+            FileClose(1)
+        End Try
         ' The batch file is written only when it does not exist yet. Changing its contents here
         ' has no effect until the existing file is deleted.
         If Dir(SKCurDir & "\OutStandPrint.Bat") = "" Then

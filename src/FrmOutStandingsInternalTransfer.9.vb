@@ -36,6 +36,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
         FileClose(1)
         CurYear = Replace(CurYear, "'", "''")
 
+        Try
         FileOpen(1, SKCurDir & "\SupSales.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
         Dim ps As String = ""
         ps = Trim(COM)
@@ -105,7 +106,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
                 ps = LSet(Trim(ps), 46)
                 PrintLine(1, ps)
             End If
-            ps = tr2("phone") & "" & tr2("cell") & ""
+            ps = tr2("phone") & " " & tr2("cell") & ""
             If Not Trim(ps) = "" Then
                 ps = LSet(Trim(ps), 46)
                 PrintLine(1, ps)
@@ -119,12 +120,14 @@ Partial Public Class FrmOutStandingsInternalTransfer
         tr2 = SKDATA(cmdstr, TranCon)
         If tr2.Read Then
             PaySts = "CARD"
+            tr2.Close()
         Else
             tr2.Close()
             cmdstr = "Select * from Collection S where refno=" & Val(TilBill) & " and RecIssNo=" & Val(CurBill) & " and yearcontrol='" & Trim(CurYear) & "' and isnull(de,'')<>'Y' and rdate='" & fromdate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='Q'"
             tr2 = SKDATA(cmdstr, TranCon)
             If tr2.Read Then
                 PaySts = "CHEQUE"
+                tr2.Close()
             Else
                 tr2.Close()
                 PaySts = "CASH"
@@ -206,6 +209,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
             ps = ""
             PrintLine(1, value(0) & value(1) & value(2) & value(3))
         Loop
+        tr2.Close()
         ps = "----------------------------------------------"
         PrintLine(1, ps)
 
@@ -245,7 +249,9 @@ Partial Public Class FrmOutStandingsInternalTransfer
         PrintLine(1, " ")
         PrintLine(1, ".")
         PrintLine(1, Chr(27) & "i")
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
         If Dir(SKCurDir & "\SupSalPrint.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, SKCurDir & "\SupSalPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
             PrintLine(1, "type """ & SKCurDir & "\SupSales.txt"">Prn")
@@ -254,7 +260,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
         End If
 line3:
 
-        Shell(SKCurDir & "\SupSalPrint.Bat")
+        Shell("""" & SKCurDir & "\SupSalPrint.Bat""")
         If MsgBox("Do You Want Another Print", MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo, "A.Example") = MsgBoxResult.Yes Then GoTo line3
     End Sub
 End Class

@@ -95,6 +95,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
         ' File number 1 must be closed here, because the receipt output reopens the same number.
         FileClose({1})
 
+        Try
         FileOpen(1, SKCurDir & "\SupSales.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
         C2 = Trim(COM)
         ' The name is centred by padding 18 minus half its length. For example, a 10-character
@@ -323,7 +324,9 @@ Partial Public Class FrmOutStandingsInternalTransfer
         PrintLine(1, " ") : PrintLine(1, " ")
         PrintLine(1, ".")
         PrintLine(1, Chr(27) & "i")
-        FileClose({1})
+        Finally
+            FileClose({1})
+        End Try
         ' The batch file is written only when it is absent, so an existing one is left as it is.
         ' It copies SupSales.txt to the PRN device.
         If Dir(SKCurDir & "\SupSalPrint.Bat") = "" Then
