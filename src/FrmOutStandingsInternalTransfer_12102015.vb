@@ -369,6 +369,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
 
             End If
 
+            cf.Close()
             ' This blank row separates the customer block from the totals.
             .Rows.Count = .Rows.Count + 1
             ' The customer lookup runs on MainCon through SKDATA, which takes plain SQL text. The
@@ -419,15 +420,14 @@ Partial Public Class FrmOutStandingsInternalTransfer
                     .Item(.Rows.Count - 1, 1) = msg
                 End If
 
-                ' City and pincode are joined with no separator; phone and cell below are joined
-                ' the same way.
+                ' City and pincode are joined with no separator.
                 msg = cf.Item("city") & "" & cf.Item("pincode") & ""
                 If Trim(msg) <> "" Then
                     .Rows.Count = .Rows.Count + 1
                     .Item(.Rows.Count - 1, 1) = msg
                 End If
 
-                msg = cf.Item("phone") & "" & cf.Item("cell") & ""
+                msg = cf.Item("phone") & " " & cf.Item("cell") & ""
                 If Trim(msg) <> "" Then
                     .Rows.Count = .Rows.Count + 1
                     .Item(.Rows.Count - 1, 1) = msg
