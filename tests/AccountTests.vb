@@ -455,6 +455,30 @@ Public Class AccountTests
     End Sub
 
     <Fact>
+    Public Sub OutstandingInternalTransferShowsABillOncePerProject()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        OwingParty(code)
+        ' The bill's later rows: 300 more under project 7, then 100 paid under project 4.
+        Exec("DDDDD2627", "insert into OutStanding (CusCode,Branch,BillNo,RecIss,Amount,RDate,ProjectCode,RecIssNo,refno,yearcontrol,de,AgainstCusCode) values (@c,1,@b,'I',300,'2026-04-02',7,2,2,'A','N',0),(@c,1,@b,'R',100,'2026-04-03',4,3,3,'A','N',0)",
+             P("@c", code), P("@b", "OB" & code))
+        Try
+            Dim screen As FrmOutStandingsInternalTransfer = Global.OBVITO.My.MyProject.Forms.FrmOutStandingsInternalTransfer
+            OpenAsMenu(f, screen)
+            Run(screen, "CmdAdd_Click", screen.CmdAdd, EventArgs.Empty)
+            screen.CboColl.Text = "OUTSTANDING"
+            screen.CmbParty.Text = "ZZ PARTY " & code & "`" & code
+            Run(screen, "CmbParty_KeyDown", screen.CmbParty, Enter())
+            ' One row per project: 1000 less the 100 paid, and the 300.
+            Assert.Equal(3, screen.Msf.Rows.Count)
+            Assert.Equal({-900.0, -300.0}, {Val(screen.Msf.Item(1, 5)), Val(screen.Msf.Item(2, 5))})
+            screen.Close()
+        Finally
+            DropOwingParty(code)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub OutstandingTransferReceivedBooksTheBillHere()
         Dim f As MainForm = StartTests.MainWindow()
         Dim code As Integer = Unique()
