@@ -95,7 +95,7 @@ Partial Public Class FrmOutStandingsTransfer
                 .Clear()
                 ' The customer code is the text after the backtick. With no backtick, Val reads
                 ' only the leading digits of the whole text.
-                rsact = conset.SKDATA("select *,(select Top 1 DealerSeal from " & conset.TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))), conset.MainCon)
+                rsact = conset.SKDATA("select *,(select Top 1 DealerSeal from " & conset.TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(Trim(CmbParty1.Text), InStr(Trim(CmbParty1.Text), "`") + 1))), conset.MainCon)
                 r = 0
                 Do While rsact.Read
                     ' Each row clears the list again, so only the last matching customer is shown.

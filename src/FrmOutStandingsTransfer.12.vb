@@ -13,7 +13,7 @@ Partial Public Class FrmOutStandingsTransfer
             ' The customer code is the number after the backtick in the combo text, e.g.
             ' "RAVI`105" gives 105. Val returns 0 when no leading digits follow. DealerSeal comes
             ' from the first matching row in AcHeadMaster in the TRANDB database.
-            RSAddr = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(CmbParty1.Text, InStr(Trim(CmbParty1.Text), "`") + 1))), MainCon)
+            RSAddr = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer D where cuscode=" & Val(Trim(Mid(Trim(CmbParty1.Text), InStr(Trim(CmbParty1.Text), "`") + 1))), MainCon)
             r = 0
             Do While RSAddr.Read
                 ' Clear removes both columns and items, so when several rows match, only the last
