@@ -21,6 +21,7 @@ Partial Public Class FrmOutStandingsTransfer
         Dim CnView As New SqlClient.SqlConnection
         CnView.ConnectionString = TranStr
         CnView.Open()
+        Try
 
         Dim DaMas As SqlClient.SqlDataAdapter
         Dim ms As DataSet
@@ -517,6 +518,9 @@ EndInsert:
             .Refresh()
         End With
 
+        Finally
+            CnView.Dispose()
+        End Try
     End Sub
 
 End Class
