@@ -7,16 +7,16 @@ Partial Public Class FrmOutStandingsTransfer
             ' from the previous bill.
             TxtTotCr.Text = "" : TxtTotDr.Text = "" : TxtTotBal.Text = ""
             TxtCr.Text = "" : TxtDr.Text = "" : TxtBal.Text = ""
-            If Trim(CboTranNo.Text) <> "" And Trim(CboTranNo.Text) <> "NONE" Then
+            If Trim(CboTranNo.Text) <> "" And Trim(CboTranNo.Text) <> "NONE" And InStr(CboTranNo.Text, "`") > 0 Then
                 Dim Cmd As SqlClient.SqlDataReader
                 Dim Cn As SqlClient.SqlConnection
                 Cn = New SqlClient.SqlConnection
                 If Cn.State Then Cn.Close()
-                Cn.ConnectionString = MainStr : Cn.Open()
+                Cn.ConnectionString = MainStr : Cn.Open() : Cn.Close()
                 Cmd = SKDATA("Select getdate() from Bcontrol", TranCon) : Cmd.Close()
                 Dim DaSep As SqlClient.SqlDataAdapter
-                ' The combo text must read as bill number, a backtick, then customer code. Without
-                ' a backtick, InStr gives 0, Mid is asked for length -1 and raises an error.
+                ' The combo text must read as bill number, a backtick, then customer code. An entry
+                ' without a backtick is skipped by the check above.
                 DaSep = New SqlClient.SqlDataAdapter("select CusName,RDate,Amount,Reciss,BillNo from outstanding O left join " & MAINDB & ".Dbo.Customer C on C.CusCode=O.CusCode where o.cuscode=" & Val(Mid(CboTranNo.Text, InStr(CboTranNo.Text, "`") + 1)) & " and Billno='" & Replace(Trim(Mid(CboTranNo.Text, 1, InStr(CboTranNo.Text, "`") - 1)), "'", "''") & "' Order By RDate ", TranCon)
                 Dim dsSep As New DataSet
                 DaSep.Fill(dsSep, "SKOutStanding" & Node_ID)
