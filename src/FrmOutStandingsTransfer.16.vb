@@ -28,6 +28,7 @@ Partial Public Class FrmOutStandingsTransfer
             If con.State <> ConnectionState.Closed Then con.Close()
             con.ConnectionString = MainStr
             con.Open()
+            con.Close()
             rs = SKDATA("Select getdate() from Bcontrol", TranCon)
             ' Each reader is closed before the next command on TranCon, because SqlClient allows
             ' only one open reader per connection unless MARS is enabled.
