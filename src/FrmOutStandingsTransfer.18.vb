@@ -25,14 +25,14 @@ Partial Public Class FrmOutStandingsTransfer
      "(Select distinct Billno from outstanding where isnull(de,'')<>'Y' " & _
      " and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & _
      " and isnull(Flag,'') not in('AD') group by billno having sum(case when reciss='R' then amount else -amount end)<>0)" & _
-     " and isnull(Billno,'')<>''  Order by  BillNo,Againstcuscode,RDate"
+     " and isnull(Billno,'')<>''  Order by  BillNo,Againstcuscode,ProjectCode,RDate"
         ElseIf UCase(Trim(CboColl.Text)) = "ADVANCE" Then
             StrQry = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & _
             Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in" & _
      "(Select distinct Billno from outstanding where isnull(de,'')<>'Y' " & _
      " and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & _
      " and isnull(Flag,'') in('AD') group by billno having sum(case when reciss='R' then amount else -amount end)<>0)" & _
-     " and isnull(Billno,'')<>''  Order by  BillNo,Againstcuscode,RDate"
+     " and isnull(Billno,'')<>''  Order by  BillNo,Againstcuscode,ProjectCode,RDate"
     ElseIf UCase(Trim(CboColl.Text)) = "ORDERADVANCE" Then
       ' Order advance keeps bills tied to undelivered JewelOrder entries whose OrderNo starts with
       ' 'JO'.
@@ -42,14 +42,14 @@ Partial Public Class FrmOutStandingsTransfer
     " and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & _
     " and isnull(BillNo,'') in(Select distinct BillNo from " & TRANDB & ".Dbo.JewelOrder where isnull(de,'')<>'Y'" & _
     " and isnull(OrderNo,'') like 'JO%' and isnull(delivered,'')<>'Y') group by billno having sum(case when reciss='R' then amount else -amount end)<>0)" & _
-    " and isnull(Billno,'')<>''  Order by  BillNo,Againstcuscode,RDate"
+    " and isnull(Billno,'')<>''  Order by  BillNo,Againstcuscode,ProjectCode,RDate"
         Else
             StrQry = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & _
             Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in" & _
      "(Select distinct Billno from outstanding where isnull(de,'')<>'Y' " & _
      " and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & _
      " group by billno having sum(case when reciss='R' then amount else -amount end)<>0)" & _
-     " and isnull(Billno,'')<>''  Order by  BillNo,Againstcuscode,RDate"
+     " and isnull(Billno,'')<>''  Order by  BillNo,Againstcuscode,ProjectCode,RDate"
     End If
     Rs = SKDATA(StrQry, TranCon)
       With Msf

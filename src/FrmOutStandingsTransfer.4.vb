@@ -45,9 +45,9 @@ Partial Public Class FrmOutStandingsTransfer
             TxtTotDr.Text = ""
             TxtTotBal.Text = ""
             ' Only bills whose receipts minus issues are non-zero and dated on or before the
-            ' transaction date are listed. The sort on BillNo, AgainstCusCode and RDate keeps each
-            ' bill's rows together, so the grouping loop below sees the earliest date first.
-            Str = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>'' and RDate<='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "' Order by BillNo,Againstcuscode,RDate"
+            ' transaction date are listed. Sorting on BillNo, AgainstCusCode, ProjectCode and RDate
+            ' keeps each group's rows together, so the loop below sees the earliest date first.
+            Str = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>'' and RDate<='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "' Order by BillNo,Againstcuscode,ProjectCode,RDate"
             dr = SKDATA(Str, TranCon)
             With Msf
                 .Clear()

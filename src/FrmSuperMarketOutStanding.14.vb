@@ -21,7 +21,7 @@ Partial Public Class FrmSuperMarketOutStanding
         ' minus. Entries marked deleted and blank bill numbers are dropped. The loop below opens a
         ' new grid row only when the key changes, so entries of one bill must arrive next to each
         ' other.
-        ssql = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>''  Order by  BillNo,Againstcuscode,RDate"
+        ssql = "Select * from Outstanding Where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and Billno in(Select distinct Billno from outstanding where isnull(de,'')<>'Y'  and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " group by billno having sum(case when reciss='R' then amount else -amount end)<>0) and isnull(Billno,'')<>''  Order by  BillNo,Againstcuscode,ProjectCode,RDate"
 
         Dim Rs As SqlClient.SqlDataReader
         Rs = SKDATA(ssql, TranCon)

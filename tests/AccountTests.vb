@@ -408,6 +408,31 @@ Public Class AccountTests
     End Sub
 
     <Fact>
+    Public Sub OutstandingTransferListsABillOnceForEachOfItsProjects()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        OwingParty(code)
+        ' The bill (project 4) was paid 200 under project 5, then 300 under project 4.
+        Exec("DDDDD2627", "insert into OutStanding (CusCode,Branch,BillNo,RecIss,Amount,RDate,BillDate,ProjectCode,RecIssNo,refno,yearcontrol,de,AgainstCusCode) values (@c,1,@b,'R',200,'2026-04-02','2026-04-01',5,2,2,'A','N',0),(@c,1,@b,'R',300,'2026-04-03','2026-04-01',4,3,3,'A','N',0)",
+             P("@c", code), P("@b", "OB" & code))
+        Try
+            Dim screen As FrmOutStandingsTransfer = Global.OBVITO.My.MyProject.Forms.FrmOutStandingsTransfer
+            OpenAsMenu(f, screen)
+            Run(screen, "CmdAdd_Click", screen.CmdAdd, EventArgs.Empty)
+            screen.CboColl.Text = "OUTSTANDING"
+            screen.CmbParty.Text = "ZZ PARTY " & code & "`" & code
+            Run(screen, "CmbParty_KeyDown", screen.CmbParty, Enter())
+            ' One row for each project, with the project's balance.
+            Assert.Equal(3, screen.Msf.Rows.Count)
+            Assert.Equal(-700.0, Val(screen.Msf.Item(1, 5) & ""))
+            Assert.Equal(200.0, Val(screen.Msf.Item(2, 5) & ""))
+            screen.Close()
+        Finally
+            DropOwingParty(code)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub OutstandingInternalTransferTurnsTheBillIntoAnAdvance()
         Dim f As MainForm = StartTests.MainWindow()
         Dim code As Integer = Unique()
