@@ -17,10 +17,11 @@ Partial Public Class FrmOutStandingsTransfer
                 If Val(Trim(Mid(cboProject.Text, InStr(Trim(cboProject.Text), "`") + 1))) <> Val(.Item(.Row, 9)) Then
                     RsProject = conset.SKDATA("Select * from Project with (nolock) where ProjectCode=" & Val(.Item(.Row, 9)), conset.MainCon)
                     If RsProject.Read Then
-                        MsgBox("Project Name Mismatch " & Trim(Mid(cboProject.Text, 1, InStr(Trim(cboProject.Text), "`") - 1)) & " - " & Trim(RsProject!ProjectName & ""))
+                        MsgBox("Project Name Mismatch " & Trim(Mid(cboProject.Text, 1, Math.Max(0, InStr(Trim(cboProject.Text), "`") - 1))) & " - " & Trim(RsProject!ProjectName & ""))
                     Else
                         MsgBox("Project Name Mismatch")
                     End If
+                    RsProject.Close()
                     ' On a mismatch the row's transfer is left unchanged.
                     Exit Sub
                 End If

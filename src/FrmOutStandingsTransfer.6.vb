@@ -152,10 +152,12 @@ Partial Public Class FrmOutStandingsTransfer
                         Dim drProjFind As SqlDataReader
                         drProjFind = SKDATA("Select * from Project with (nolock) where ProjectCode=" & Val(.Item(Row, 9)) & "", MainCon)
                         If drProjFind.Read Then
-                            MsgBox("Project Name Mismatch " & Trim(Mid(cboProject.Text, 1, InStr(Trim(cboProject.Text), "`") - 1)) & " - " & Trim(drProjFind("ProjectName") & ""))
+                            MsgBox("Project Name Mismatch " & Trim(Mid(cboProject.Text, 1, Math.Max(0, InStr(Trim(cboProject.Text), "`") - 1))) & " - " & Trim(drProjFind("ProjectName") & ""))
+                            drProjFind.Close()
                             Exit Sub
                         Else
                             MsgBox("Project Name Mismatch")
+                            drProjFind.Close()
                             Exit Sub
                         End If
                     End If

@@ -21,10 +21,12 @@ Partial Public Class FrmSuperMarketOutStanding
                     ' for the message and no payment is entered.
                     RSBAL = SKDATA("Select * from Project with (nolock) where ProjectCode=" & Val(.Item(.Row, 9)), MainCon)
                     If RSBAL.Read Then
-                        MsgBox("Project Name Mismatch " & Trim(Mid(cboProject.Text, 1, InStr(Trim(cboProject.Text), "`") - 1)) & " - " & Trim(RSBAL("ProjectName") & ""))
+                        MsgBox("Project Name Mismatch " & Trim(Mid(cboProject.Text, 1, Math.Max(0, InStr(Trim(cboProject.Text), "`") - 1))) & " - " & Trim(RSBAL("ProjectName") & ""))
+                        RSBAL.Close()
                         Exit Sub
                     Else
                         MsgBox("Project Name Mismatch")
+                        RSBAL.Close()
                         Exit Sub
                     End If
                 End If

@@ -15,12 +15,13 @@ Partial Public Class FrmSuperMarketOutStanding
                     Dim Ro As SqlDataReader = SKDATA("Select * from Project with (nolock) where ProjectCode=" & Val(.Item(.Row, 9)), MainCon)
                     If Ro.Read Then
                         ' Shows the combo's name part against the stored project name.
-                        MsgBox("Project Name Mismatch " & Trim(Mid(cboProject.Text, 1, InStr(Trim(cboProject.Text), "`") - 1)) & " - " & Trim(Ro("ProjectName") & ""))
+                        MsgBox("Project Name Mismatch " & Trim(Mid(cboProject.Text, 1, Math.Max(0, InStr(Trim(cboProject.Text), "`") - 1))) & " - " & Trim(Ro("ProjectName") & ""))
                         e.Handled = True
                     Else
                         MsgBox("Project Name Mismatch")
                         e.Handled = True
                     End If
+                    Ro.Close()
                     Exit Sub
                 End If
             End With

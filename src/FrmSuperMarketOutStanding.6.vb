@@ -267,7 +267,7 @@ Partial Public Class FrmSuperMarketOutStanding
                     If Not Val(Trim(Mid(cboProject.Text, InStr(Trim(cboProject.Text), "`") + 1))) = Val(.Item(vRow, 9)) Then
                         rsPro = SKDATA("Select * from Project with (nolock) where ProjectCode=" & Val(.Item(vRow, 9)), MainCon)
                         If rsPro.Read Then
-                            MsgBox("Project Name Mismatch " & Trim(Mid(cboProject.Text, 1, InStr(Trim(cboProject.Text), "`") - 1)) & " - " & Trim(rsPro!ProjectName & ""))
+                            MsgBox("Project Name Mismatch " & Trim(Mid(cboProject.Text, 1, Math.Max(0, InStr(Trim(cboProject.Text), "`") - 1))) & " - " & Trim(rsPro!ProjectName & ""))
                             If Not rsPro.IsClosed Then rsPro.Close()
                             Exit Sub
                         Else
