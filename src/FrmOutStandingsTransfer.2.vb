@@ -187,6 +187,7 @@ Partial Public Class FrmOutStandingsTransfer
             MsgBox("Date Session Failed")
             Me.Close()
         End If
+        RsGetDate.Close()
     End Sub
 
 
