@@ -55,8 +55,8 @@ Partial Public Class FrmOutStandingsTransfer
                 TxtRemarks.Focus()
             End If
         ElseIf e.KeyCode = Keys.F1 Then
-            ' F1 does not call calc2 first, so the discount comes off whatever TxtAmount holds at
-            ' that moment.
+            ' F1 also recomputes with calc2 first, so the discount comes off the grid total once.
+            Call calc2()
             TxtAmount.Text = Val(TxtAmount.Text) - Val(TxtDiscount.Text)
             With LstAdd
                 ' Clear drops the columns as well as the rows. That is why the columns are rebuilt
