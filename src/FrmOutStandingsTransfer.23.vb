@@ -197,6 +197,7 @@ Partial Public Class FrmOutStandingsTransfer
 
 
             Loop
+            rs.Close()
             FileOpen1 = FileOpen1 + 1
             H(0) = "Tot.Items: "
             H(1) = totitems
