@@ -37,6 +37,8 @@ Partial Public Class FrmOutStandingsTransfer
 
                     ViewShowTravels()
 
+                Else
+                    Rdr.Close()
                 End If
             Else
                 ' Purchase, sales, temporary sales and sales return all write the same
