@@ -288,6 +288,7 @@ Partial Public Class FrmOutStandingsTransfer
                 Ritem = ""
             End If
 
+            res.Close()
             ' A blank row separates the footers from the customer block.
             .Rows.Count = .Rows.Count + 1
             ' The customer is read from MainCon while SalesReturn is qualified with TRANDB. The
