@@ -380,7 +380,15 @@ Partial Public Class FrmOutStandingsTransfer
                                     CountLine = 0
                                     PrintLine(1, "--------------------------------------------------------------------------------")
                                     PrintLine(1, Chr(27) & Chr(18) & SSQL)
-                                    PrintLine(1, Chr(27) & Chr(18) & SSQL)
+                                    PrintStr = LSet("S.No", 5)
+                                    PrintStr = PrintStr & LSet("Date", 10)
+                                    PrintStr = PrintStr & Space(1) & LSet("Name", 27)
+                                    PrintStr = PrintStr & Space(1) & RSet("BillNo", 6)
+                                    PrintStr = PrintStr & Space(1) & RSet("Amount", 10)
+                                    PrintStr = PrintStr & Space(1) & LSet("Remarks", 10)
+                                    PrintStr = PrintStr & RSet("Invoice", 6)
+                                    PrintStr = PrintStr & RSet("F", 2)
+                                    PrintLine(1, PrintStr)
                                     CountLine = CountLine + 1
                                     PrintLine(1, "--------------------------------------------------------------------------------")
                                     PrintLine(1, Chr(27) & Chr(18) & SSQL)
