@@ -15,13 +15,14 @@ Partial Public Class FrmOutStandingsTransfer
                     ' Val keeps the value joined into the query numeric.
                     Dim rsProject As SqlDataReader = conset.SKDATA("Select * from Project with (nolock) where ProjectCode=" & Val(.Item(.Row, 9)) & "", conset.MainCon)
                     If rsProject.Read = True Then
-                        MsgBox("Project Name Mismatch " & Trim(Mid(cboproject.Text, 1, InStr(Trim(cboproject.Text), "`") - 1)) & " - " & Trim(rsProject("ProjectName") & ""))
+                        MsgBox("Project Name Mismatch " & Trim(Mid(cboproject.Text, 1, Math.Max(0, InStr(Trim(cboproject.Text), "`") - 1))) & " - " & Trim(rsProject("ProjectName") & ""))
                         e.Handled = True
 
                     Else
                         MsgBox("Project Name Mismatch")
                         e.Handled = True
                     End If
+                    rsProject.Close()
                     Exit Sub
                 End If
             End With
