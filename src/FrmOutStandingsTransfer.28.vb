@@ -556,6 +556,7 @@ Partial Public Class FrmOutStandingsTransfer
                 .Item(.Row, 1) = ArrBools(1)
                 .Item(.Row, 3) = bWork
             End If
+            Dr.Close()
 
         End With
         ' This keeps the normal path from running into the error handler.
@@ -566,6 +567,7 @@ e_Renamed:
         MsgBox(Err.Description)
         Err.Description = ""
         SKFileClose(1)
+        If Not Dr Is Nothing AndAlso Not Dr.IsClosed Then Dr.Close()
     End Sub
 
 End Class
