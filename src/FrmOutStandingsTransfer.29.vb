@@ -161,6 +161,7 @@ Partial Public Class FrmOutStandingsTransfer
             ' Keeps the rows below in the same place when no customer row is found.
             Y = Y + 4
         End If
+        Otable.Close()
         Y = Y + 2
         Fld = New Font("Lucida Console", 9, FontStyle.Bold)
         Dim TBName As String
@@ -193,6 +194,7 @@ Partial Public Class FrmOutStandingsTransfer
             OPayMode = "CARD"
             OPayMode1 = Trim(Recbook("ChqNo") & "")
             OPayDetail = Trim(Recbook("AcName") & "") & " " & Trim(Recbook("Remarks") & "")
+            Recbook.Close()
         Else
             Recbook.Close()
             ' Card and cheque take only the first matching row. The chit and worn-out branches
@@ -202,6 +204,7 @@ Partial Public Class FrmOutStandingsTransfer
                 OPayMode = "CHEQUE"
                 OPayMode1 = Trim(Recbook("ChqNo") & "")
                 OPayDetail = Trim(Recbook("AcName") & "") & " " & Trim(Recbook("Remarks") & "")
+                Recbook.Close()
             Else
                 Recbook.Close()
                 Recbook = SKDATA("Select (Select top 1 CusName from " & MAINDB & ".Dbo.Customer where CusCode=S.CusCode) AcName,* from Collection S where refno=" & Val(ORefNo) & " and RecIssNo=" & Val(OBillNo) & " and yearcontrol='" & Replace(Trim(YearCont), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & Obilldate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='CH'", TranCon)
@@ -359,6 +362,7 @@ loop1:
             Part_sam = Tax(0) & Tax(1) & Tax(2) & Tax(3)
             e.Graphics.DrawString(Part_sam, Fld, Brushes.Black, ch + 5, (Y * 20) + SZ)
         End While
+        RecBook1.Close()
         Y = Y + 1
         e.Graphics.DrawLine(Pens.Gray, ch - 27, (Y * 20) + SZ, 460, (Y * 20) + SZ)
         Tax(0) = LSet("", 5)
