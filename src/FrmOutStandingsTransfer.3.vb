@@ -62,8 +62,9 @@ Partial Public Class FrmOutStandingsTransfer
         ' DateValid is reset first so a True left from an earlier call cannot let the date pass.
         Call DateSessionValid()
         If DateValid = False Then
-            ' Close does not leave this Sub, so the steps below still run.
+            ' Close does not leave this Sub by itself, so Exit Sub follows it.
             Me.Close()
+            Exit Sub
         End If
         DtpChqdate.Value = Now.ToString("dd/MMM/yyyy")
         Dim Recor As New ADODB.Recordset

@@ -293,7 +293,7 @@ Partial Public Class FrmOutStandingsTransfer
             ' if DateValid stays False.
             DtpTranDate.Value = Now.ToString("dd/MMM/yyyy")
             DateValid = False : DateSessionValid()
-            If Not DateValid Then Me.Close()
+            If Not DateValid Then Me.Close() : Exit Sub
 
             Msf.Row = 1
             Msf.Col = 6
