@@ -227,6 +227,7 @@ Partial Public Class FrmOutStandingsTransfer
                 ' so the layout below stays in place.
                 LineCnt = 4
             End If
+            drr1.Close()
             ' The rule line is never drawn above row 5, which is y = 5 * 15 + 40 = 115,
             ' however short the address is.
             If LineCnt < 4 Then
@@ -404,6 +405,7 @@ Partial Public Class FrmOutStandingsTransfer
                 ' When no customer row is found, four address rows are skipped instead.
                 LineCnt = LineCnt + 4
             End If
+            drr1.Close()
             ' Row 7 is the lowest point the header can end on, so the rule below lands at y =
             ' 8 * 20 + 20 = 180 or lower.
             If LineCnt < 7 Then
@@ -523,6 +525,7 @@ Partial Public Class FrmOutStandingsTransfer
             End If
         End If
 ProcessCash:
+        drr.Close()
         PrintLine = "Receipt"
         MemoAmount = 0
         reccount = 0
