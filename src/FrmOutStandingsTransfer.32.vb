@@ -115,6 +115,7 @@ Partial Public Class FrmOutStandingsTransfer
             End While
             TxtTotBal.Text = Format(Val(TxtTotCr.Text) - Val(TxtTotDr.Text), "0.00")
         End With
+        RSPRNew.Close()
         Dim TmpI As Long
         TmpI = 0
         Dim nStrSql As String
@@ -229,6 +230,7 @@ Partial Public Class FrmOutStandingsTransfer
                 .TopRow = 1
             End While
         End With
+        RSPRNew.Close()
         TxtTotBal.Text = Format(Val(TxtTotCr.Text) - Val(TxtTotDr.Text), "0.00")
         cboProject = FillComboBox(cboProject, "select ProjectName Name,ProjectCode Code from Project  where projectCode=" & SeleProjectCodeS & "", MainCon, "")
         ' The first project in the list is selected. An empty list only raises a message.
@@ -263,6 +265,7 @@ Partial Public Class FrmOutStandingsTransfer
                     Next
                 End With
             End While
+            RS.Close()
 
             ' These run only after column 6 has been filled for every matching bill.
             calc1()
@@ -326,8 +329,8 @@ Partial Public Class FrmOutStandingsTransfer
         RSPRNew.Close()
         LData = Nothing
         ViewState = ViewTF
-        ' Focus goes to the first bill's column 6 only when ViewTF is True.
-        If ViewTF = True Then Msf.Row = 1 : Msf.Col = 6 : Msf.Focus()
+        ' Focus goes to the first bill's column 6 only when ViewTF is True and a bill row exists.
+        If ViewTF = True AndAlso Msf.Rows.Count > 1 Then Msf.Row = 1 : Msf.Col = 6 : Msf.Focus()
     End Sub
 
 End Class

@@ -295,9 +295,7 @@ Partial Public Class FrmOutStandingsTransfer
             DateValid = False : DateSessionValid()
             If Not DateValid Then Me.Close() : Exit Sub
 
-            Msf.Row = 1
-            Msf.Col = 6
-            Msf.Focus()
+            If Msf.Rows.Count > 1 Then Msf.Row = 1 : Msf.Col = 6 : Msf.Focus()
             Exit Sub
 
         End If
