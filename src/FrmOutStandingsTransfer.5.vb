@@ -4,8 +4,8 @@ Partial Public Class FrmOutStandingsTransfer
 #Region "GRID KEY DOWN"
     Private Sub LstAdd_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
         Dim i As Integer = 0
-        With LstName
-            If e.KeyCode = Keys.Delete And .Items.Count > 0 Then
+        With LstAdd
+            If e.KeyCode = Keys.Delete And .Items.Count > 0 And .SelectedItems.Count > 0 Then
 
                 .SelectedItems(0).Remove()
                 ' Renumbers the remaining items 1, 2, 3 in list order.
