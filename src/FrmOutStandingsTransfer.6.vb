@@ -895,12 +895,14 @@ Err_Handler:
                         End If
                     End If
                     Err.Description = ""
-                    GoTo Again
+                    Resume Again
                 Else
                     Err.Description = ""
+                    If i = 1 Then
                     TRANS.Rollback()
                     If UCase(Trim(compcode)) = "GIRIS" Or UCase(Trim(compcode)) = "YERCD" Or UCase(Trim(compcode)) = "SRR59" Or UCase(Trim(compcode)) = "SRR60" Or UCase(Trim(compcode)) = "SRR73" Or UCase(Trim(compcode)) = "SRR50" Or UCase(Trim(compcode)) = "SRR75" Or UCase(Trim(compcode)) = "SRR49" Or UCase(Trim(compcode)) = "SRR68" Or UCase(Trim(compcode)) = "HEADS" Then
                         ADOMainCon.RollbackTrans()
+                    End If
                     End If
                 End If
             Else
