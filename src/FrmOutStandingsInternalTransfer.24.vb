@@ -209,9 +209,10 @@ AfterNarr:
         Disc_Amt = 0
         ' Amount adds the Outstanding rows for this receipt, positive when RecIss is 'R' and
         ' negative otherwise. Discount does the same over the Collection rows flagged LS. An
-        ' aggregate with no matching rows gives NULL, which Val turns into 0.
+        ' aggregate with no matching rows gives NULL: a NULL Amount means no such receipt, a
+        ' NULL Discount reads as 0 through Val.
         Mydr = SKDATA("Select sum(case when reciss='R' then amount else -amount end) Amount,(Select sum(case when reciss='R' then amount else -amount end) from Collection where flag='LS' and refno=" & Val(tupno) & " and RecIssNo=" & Val(BillNo) & " and yearcontrol='" & Trim(YearContol) & "' and isnull(de,'')<>'Y' and rdate='" & BillDate.ToString("dd/MMM/yyyy") & "' ) Discount  from Outstanding S where refno=" & Val(tupno) & " and RecIssNo=" & Val(BillNo) & " and yearcontrol='" & Trim(YearContol) & "' and isnull(de,'')<>'Y' and rdate='" & BillDate.ToString("dd/MMM/yyyy") & "' ", TranCon)
-        If Mydr.Read Then
+        If Mydr.Read AndAlso Not Mydr.Item("Amount") Is DBNull.Value Then
             ' The printed figure is bills plus discount. For example, Amount 4800 and Discount 200
             ' print Rs. 5000.00.
             CenExc = Val(Mydr.Item("Amount") & "") + Val(Mydr.Item("Discount") & "")

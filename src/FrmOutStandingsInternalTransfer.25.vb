@@ -549,9 +549,10 @@ GetgoNext:
         ' Amount sums the Outstanding rows with RecIss R counted as positive and any other RecIss
         ' as negative. Discount is the same signed sum over the Collection rows flagged LS. The
         ' headline figure is Amount + Discount. Example: Amount 10000 and Discount -250 print Rs.
-        ' 9750.00. A NULL sum, as with no matching rows, reads as 0 through Val.
+        ' 9750.00. With no matching rows Amount is NULL and the entry is refused as invalid; a
+        ' NULL Discount reads as 0 through Val.
         Rs = SKDATA("Select sum(case when reciss='R' then amount else -amount end) Amount,(Select sum(case when reciss='R' then amount else -amount end) from Collection where flag='LS' and refno=" & Val(DRefNo) & " and RecIssNo=" & Val(DRecIssNo) & " and yearcontrol='" & Trim(YearFile) & "' and isnull(de,'')<>'Y' and rdate='" + prdate.ToString("dd/MMM/yyyy") + "' ) Discount  from Outstanding S where refno=" & Val(DRefNo) & " and RecIssNo=" & Val(DRecIssNo) & " and yearcontrol='" & Trim(YearFile) & "' and isnull(de,'')<>'Y' and rdate='" + prdate.ToString("dd/MMM/yyyy") + "' ", conset.TranCon)
-        If Rs.Read = True Then
+        If Rs.Read = True AndAlso Not Rs!Amount Is DBNull.Value Then
             printline = Val(Rs!Amount & "") + Val(Rs!Discount & "")
             LSDiscount = Val(Rs!discount & "")
             stdeposit = Val(printline)

@@ -160,7 +160,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
         ' the receipt prints "Received Rs 1000.00".
         CLs(0) = "Select sum(case when reciss='R' then amount else -amount end) Amount,(Select sum(case when reciss='R' then amount else -amount end) from Collection where flag='LS' and refno=" & Val(BalW) & " and RecIssNo=" & Val(Ho) & " and yearcontrol='" & YearCtl & "' and isnull(de,'')<>'Y' and rdate='" & RecDate.ToString("dd/MMM/yyyy") & "' ) Discount from Outstanding S where refno=" & Val(BalW) & " and RecIssNo=" & Val(Ho) & " and yearcontrol='" & YearCtl & "' and isnull(de,'')<>'Y' and rdate='" & RecDate.ToString("dd/MMM/yyyy") & "' "
         rep = SKDATA(CLs(0), TranCon)
-        If rep.Read = True Then
+        If rep.Read = True AndAlso Not rep!Amount Is DBNull.Value Then
             BookV = Val(rep!Amount & "") + Val(rep!Discount & "")
             Dis = Val(rep!discount & "")
             BookV = "Received Rs " & Format(Val(BookV), "0.00") & " /-"

@@ -142,7 +142,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
         Sno = 0 : RecAmt = 0 : total = 0 : TA1 = 0
         cmdstr = "Select sum(case when reciss='R' then amount else -amount end) Amount,(Select sum(case when reciss='R' then amount else -amount end) from Collection where flag='LS' and refno=" & Val(TilBill) & " and RecIssNo=" & Val(CurBill) & " and yearcontrol='" & Trim(CurYear) & "' and isnull(de,'')<>'Y' and rdate='" & fromdate.ToString("dd/MMM/yyyy") & "' ) Discount " & " from Outstanding S where refno=" & Val(TilBill) & " and RecIssNo=" & Val(CurBill) & " and yearcontrol='" & Trim(CurYear) & "' and isnull(de,'')<>'Y' and rdate='" & fromdate.ToString("dd/MMM/yyyy") & "' "
         tr2 = SKDATA(cmdstr, TranCon)
-        If tr2.Read Then
+        If tr2.Read AndAlso Not tr2("Amount") Is DBNull.Value Then
             ps = Val(tr2("Amount") & "") + Val(tr2("Discount") & "")
             TA1 = Val(tr2("discount") & "")
             ps = "Received Rs " & Format(Val(ps), "0.00") & " /-"

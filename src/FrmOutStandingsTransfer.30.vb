@@ -536,9 +536,9 @@ ProcessCash:
         ' Amount is the signed sum of the Outstanding rows for this receipt: R rows are added
         ' and all other rows are subtracted. Discount is the same signed sum over Collection
         ' rows flagged LS. With no GROUP BY, one row always comes back. When nothing matches,
-        ' the sums are NULL, Val turns them into 0, and the receipt shows Rs. 0.00.
+        ' Amount is NULL and the entry is refused as invalid.
         drr = SKDATA("Select sum(case when reciss='R' then amount else -amount end) Amount,(Select sum(case when reciss='R' then amount else -amount end) from Collection where flag='LS' and refno=" & Val(RefNo) & " and RecIssNo=" & Val(BillNo) & " and yearcontrol='" & Replace(Trim(EntryReason), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & dtPrintDate.ToString("dd/MMM/yyyy") & "' ) Discount  from Outstanding S where refno=" & Val(RefNo) & " and RecIssNo=" & Val(BillNo) & " and yearcontrol='" & Replace(Trim(EntryReason), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & dtPrintDate.ToString("dd/MMM/yyyy") & "' ", TranCon)
-        If drr.Read Then
+        If drr.Read AndAlso Not drr("Amount") Is DBNull.Value Then
             ' The amount received is the outstanding sum plus the discount. For example, R
             ' rows of 5000 and 2000 with an LS discount of 500 give 7000 + 500 = 7500.
             PrintLine = Val(drr("Amount") & "") + Val(drr("Discount") & "")

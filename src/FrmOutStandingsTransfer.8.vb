@@ -147,7 +147,7 @@ Partial Public Class FrmOutStandingsTransfer
         ' Discount.
         sr = SKDATA("Select sum(case when reciss='R' then amount else -amount end) Amount,(Select sum(case when reciss='R' then amount else -amount end) from Collection where flag='LS' and refno=" & Val(TAMT) & " and RecIssNo=" & Val(BNO) & " and yearcontrol='" & Trim(Pmon).Replace("'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & RDATE.ToString("dd/MMM/yyyy") & "' ) Discount from Outstanding S where refno=" & Val(TAMT) & " and RecIssNo=" & Val(BNO) & " and yearcontrol='" & Trim(Pmon).Replace("'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & RDATE.ToString("dd/MMM/yyyy") & "' ", TranCon)
 
-        If sr.Read Then
+        If sr.Read AndAlso Not sr!Amount Is DBNull.Value Then
             PV = Val(sr!Amount & "") + Val((sr!Discount & ""))
             disc = Val((sr!discount & ""))
             PV = "Received Rs " & Format(Val(PV), "0.00") & " /-"

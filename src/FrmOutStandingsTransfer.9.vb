@@ -161,10 +161,10 @@ Partial Public Class FrmOutStandingsTransfer
         xDiscount = 0
         ' Amount is the net of the outstanding rows, R positive and everything else negative.
         ' Discount is the same net over collection rows flagged LS with the same keys. A sum over
-        ' no rows is NULL, which Val turns into 0.
+        ' no rows is NULL: a NULL Amount means no such receipt, a NULL Discount reads as 0.
         Sql = "Select sum(case when reciss='R' then amount else -amount end) Amount,(Select sum(case when reciss='R' then amount else -amount end) from Collection where flag='LS' and refno=" & Val(BILLNO) & " and RecIssNo=" & Val(RECISSNO) & " and yearcontrol='" & Trim(SearchYearCodestr) & "' and isnull(de,'')<>'Y' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "' ) Discount  from Outstanding S where refno=" & Val(BILLNO) & " and RecIssNo=" & Val(RECISSNO) & " and yearcontrol='" & Trim(SearchYearCodestr) & "' and isnull(de,'')<>'Y' and rdate='" & StrDate.ToString("dd/MMM/yyyy") & "' "
         Datareader = SKDATA(Sql, TranCon)
-        If Datareader.Read = True Then
+        If Datareader.Read = True AndAlso Not Datareader.Item("Amount") Is DBNull.Value Then
 
             PrintWord = Val(Datareader.Item("Amount") & "") + Val(Datareader.Item("Discount") & "")
             xDiscount = Val(Datareader.Item("discount") & "")

@@ -480,10 +480,11 @@ jmp:
         Disc = 0
         ' Amount is the net of the outstanding rows for this receipt, with 'R' rows added and
         ' other rows subtracted. Discount nets collection rows flagged LS the same way. An
-        ' aggregate always returns one row, and NULL sums read as 0 through Val.
+        ' aggregate always returns one row; a NULL Amount means no such receipt, and a NULL
+        ' Discount reads as 0 through Val.
         Rs = SKDATA("Select sum(case when reciss='R' then amount else -amount end) Amount,(Select sum(case when reciss='R' then amount else -amount end) from Collection where flag='LS' and refno=" & Val(Reg) & " and RecIssNo=" & Val(BillNo) & " and yearcontrol='" & Replace(Trim(YrCode), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & VDate.ToString("dd/MMM/yyyy") & "' ) Discount  from Outstanding S where refno=" & Val(Reg) & " and RecIssNo=" & Val(BillNo) & " and yearcontrol='" & Replace(Trim(YrCode), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & VDate.ToString("dd/MMM/yyyy") & "' ", TranCon)
 
-        If Rs.Read Then
+        If Rs.Read AndAlso Not Rs!Amount Is DBNull.Value Then
             ' Printed amount = Amount + Discount. For example, R rows of 600 and 400 give Amount
             ' 1000, and one non-R LS row of 50 gives Discount -50, so 950.00 is printed. STitle is
             ' only a temporary holder for the number here.

@@ -504,9 +504,9 @@ again:
         ' is their sum, so Amount 4800 with Discount 200 prints Rs. 5000.00.
         rs1 = SKDATA("Select sum(case when reciss='R' then amount else -amount end) Amount,(Select sum(case when reciss='R' then amount else -amount end) from Collection where flag='LS' and refno=" & Val(PrRefNo) & " and RecIssNo=" & Val(PrBillNo) & " and yearcontrol='" & Replace(Trim(YMainDB), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & PrDate.ToString("dd/MMM/yyyy") & "' ) Discount " & _
         " from Outstanding S where refno=" & Val(PrRefNo) & " and RecIssNo=" & Val(PrBillNo) & " and yearcontrol='" & Replace(Trim(YMainDB), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & PrDate.ToString("dd/MMM/yyyy") & "' ", TranCon)
-        ' SUM without GROUP BY returns one row even when nothing matches. The NULL sums then
-        ' become 0 through Val, and the receipt shows Rs. 0.00.
-        If rs1.Read Then
+        ' SUM without GROUP BY returns one row even when nothing matches; its NULL Amount
+        ' marks the entry invalid.
+        If rs1.Read AndAlso Not rs1("Amount") Is DBNull.Value Then
             DisplayStr = CStr(Val(rs1("Amount") & "") + Val(rs1("Discount") & ""))
             CurDiscount = Val(rs1("discount") & "")
             curAmount = Val(DisplayStr)

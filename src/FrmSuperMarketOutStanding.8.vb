@@ -163,7 +163,7 @@ Partial Public Class FrmSuperMarketOutStanding
         ' collection rows flagged LS for the same receipt. The received figure is their sum.
         rd1 = SKDATA("Select sum(case when reciss='R' then amount else -amount end) Amount,(Select sum(case when reciss='R' then amount else -amount end) from Collection where flag='LS' and refno=" & Val(bt1) & " and RecIssNo=" & Val(st1) & " and yearcontrol='" & Replace(Trim(yCnt), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & adate.ToString("dd/MMM/yyyy") & "' ) Discount " & _
        " from Outstanding S where refno=" & Val(bt1) & " and RecIssNo=" & Val(st1) & " and yearcontrol='" & Replace(Trim(yCnt), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & adate.ToString("dd/MMM/yyyy") & "' ", TranCon)
-        If rd1.Read Then
+        If rd1.Read AndAlso Not rd1("Amount") Is DBNull.Value Then
             lbTable = Val((rd1("Amount") & "")) + Val((rd1("Discount") & ""))
             disc = Val((rd1("discount") & ""))
             lbTable = "Received Rs " & Format(Val(lbTable), "0.00") & " /-"

@@ -466,7 +466,7 @@ Partial Public Class FrmSuperMarketOutStanding
         ' the receipt prints "Received Rs 1000.00".
         CLs(0) = "Select sum(case when reciss='R' then amount else -amount end) Amount,(Select sum(case when reciss='R' then amount else -amount end) from Collection where flag='LS' and refno=@RefNo and RecIssNo=@No and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate ) Discount from Outstanding S where refno=@RefNo and RecIssNo=@No and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate "
         rep = SKReader(CLs(0), TranCon, "@RefNo", Val(BalW), "@No", Val(Ho), "@YearControl", YearCtl, "@RDate", RecDate.Date)
-        If rep.Read = True Then
+        If rep.Read = True AndAlso Not rep!Amount Is DBNull.Value Then
             BookV = Val(rep!Amount & "") + Val(rep!Discount & "")
             Dis = Val(rep!discount & "")
             BookV = "Received Rs " & Format(Val(BookV), "0.00") & " /-"
