@@ -147,6 +147,7 @@ Partial Public Class FrmOutStandingsTransfer
                 PayMode = "CASH"
             End If
         End If
+        Datareader.Close()
 
         PrintWord = "Receipt"
         ' (46-7)/2 = 19.5 is formatted with "0" to 20 spaces before "Receipt".
@@ -242,6 +243,7 @@ Partial Public Class FrmOutStandingsTransfer
             PrintLine(1, PrntStr(0) & PrntStr(1) & PrntStr(2) & PrntStr(3))
 
         Loop
+        Datareader.Close()
         PrintWord = "----------------------------------------------"
         PrintLine(1, PrintWord)
         PrntStr(0) = LSet("", 5)
