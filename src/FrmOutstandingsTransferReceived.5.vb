@@ -94,7 +94,7 @@ OK1:            SelStr = SelStr & "." & Trim(TransferTranDB) & ".Dbo." : OrgTabl
             Dim StrN As String = MsgBox("Do You Want Save", vbQuestion + vbYesNo, "R.PRAKASH")
             If StrN = vbYes Then
                 LblProcessing.Text = "Processing " & vbNewLine & "Start" : LblProcessing.Refresh() : i = 0
-                On Error GoTo 0
+                On Error GoTo 1
                 Dim TransTranCon As New SqlClient.SqlConnection(TransferTranStr)
                 Dim TransferCon As New SqlClient.SqlConnection(TranStr)
                 Dim Checktable As SqlClient.SqlCommand
@@ -211,7 +211,7 @@ OK1:            SelStr = SelStr & "." & Trim(TransferTranDB) & ".Dbo." : OrgTabl
                 ' Reads back the rows just finalised under this receipt's date, RefNo, RecIssNo
                 ' and counter. One pair of Collection entries is written per group of customer,
                 ' against-customer, flag, RecIss, type, metal, rate, invoice and order.
-                CusStr = "select InvoiceNo,RecIss,flag,BType BillType,ISNULL(CusCode,0) TCusCode,AgainstCusCode Code,sum(isnull(amount,0)) Amount,ISNULL(sum(ISNULL(weight,0)),0) Wt,Metal,Rate,OrderNo from OutStanding D with (nolock) where RDate='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' and refno=" & RefNoDate & " and recissno=" & RecIssNo & " and yearcontrol=@YearControl and branch=" & Val(Trim(Mid(CboToBranch.Text, InStr(Trim(CboToBranch.Text), "`") + 1))) & " and cashcountercode=@CashCounterCode group by cuscode,AgainstCusCode,Flag,RecIss,BType,Metal,Rate,InvoiceNo,OrderNo "
+                CusStr = "select InvoiceNo,RecIss,flag,BType BillType,ISNULL(CusCode,0) TCusCode,AgainstCusCode Code,sum(isnull(amount,0)) Amount,ISNULL(sum(ISNULL(weight,0)),0) Wt,Metal,Rate,OrderNo from " & OTag & "OutStanding D with (nolock) where RDate='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' and refno=" & RefNoDate & " and recissno=" & RecIssNo & " and yearcontrol=@YearControl and branch=" & Val(Trim(Mid(CboToBranch.Text, InStr(Trim(CboToBranch.Text), "`") + 1))) & " and cashcountercode=@CashCounterCode group by cuscode,AgainstCusCode,Flag,RecIss,BType,Metal,Rate,InvoiceNo,OrderNo "
                 Dim CusCmd As New SqlClient.SqlCommand(CusStr, TranCon)
                 CusCmd.Parameters.AddWithValue("@YearControl", YearControl)
                 CusCmd.Parameters.AddWithValue("@CashCounterCode", Trim(Mid(CboCashCounter.Text, InStr(Trim(CboCashCounter.Text), "`") + 1)))
@@ -497,7 +497,7 @@ OK1:            SelStr = SelStr & "." & Trim(TransferTranDB) & ".Dbo." : OrgTabl
                 Checktable.CommandText = "UpDate " & OrgTable & "OutstandingBranch set BRecdRefNo=" & RefNoDate & ",BRecdDate='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "',BRecdTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',BRecdBranch=T.Branch,BRecdCompCode=T.CompCode from " & OrgTable & "OutstandingBranch T," & TranSelect & "OutstandingSRR" & Trim(Node_ID) & " S with (nolock) where  S.BillNo=T.BillNo and S.CusCode=T.CusCode and T.RDate=S.AdjtDated and T.TransBranch=" & Val(StkBranch) & " and isnull(T.De,'')<>'Y' and isnull(T.BRecdRefNo,0)=0  and isnull(T.TransCompCode,'')=@StkCompCode and T.CompCode=@TransferCompCode "
                 Checktable.ExecuteNonQuery()
 
-0:
+1:
                 ' Both transactions are committed only when no error text is set. Rollback needs i
                 ' = 1, which is set only after both transactions have begun.
                 If Trim(Err.Description) <> "" Then
@@ -516,6 +516,8 @@ OK1:            SelStr = SelStr & "." & Trim(TransferTranDB) & ".Dbo." : OrgTabl
                     ' Reloads the view so received rows no longer show as pending.
                     CmdView_Click(CmdView, SKClick)
                 End If
+                If TransTranCon IsNot Nothing Then TransTranCon.Dispose()
+                If TransferCon IsNot Nothing Then TransferCon.Dispose()
             End If
 
         ElseIf e.KeyCode = Keys.F1 Then
