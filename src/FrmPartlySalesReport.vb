@@ -316,6 +316,7 @@ Public Class FrmPartlySalesReport
         SkDataAdapter = New SqlDataAdapter(StrBranch, SkConnect)
         SkDataSet = New DataSet()
         SkDataAdapter.Fill(SkDataSet, "SKPSALESREPORT" & Node_ID & "")
+        SkConnect.Dispose()
         With Msf
             .Font = New Font("BebasNeue-Bold", 10, FontStyle.Regular)
             ' Clearing DataSource first makes the grid take the new column set, since the two
@@ -660,6 +661,7 @@ Public Class FrmPartlySalesReport
                 Dim RowIndex As Integer = 0
                 Dim SelectedFields(10) As String
                 ' OpenMode.Output replaces EstPrint.txt on every print.
+                FileClose(1)
                 FileOpen(1, conset.SKCurDir & "\EstPrint.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
                 PrintLine(1, "" & Chr(27) & "!" & " PARTLY SALE REPORT" & Chr(27) & "!" & Chr(2))
                 PrintLine(1, "")
