@@ -228,6 +228,7 @@ Public Class FrmPaymentReport
         RptAdp.SelectCommand.Parameters.AddWithValue("@Remarks", Trim(CboRemarks.Text))
         RptDs = New DataSet
         RptAdp.Fill(RptDs, "SKPayREPs" & Node_ID)
+        RptSqlConn.Dispose()
 
         With MsfReport
             .DataSource = Nothing
@@ -760,7 +761,7 @@ Public Class FrmPaymentReport
             Dim OExcel As Object
             ' Excel is late bound, so no reference to it is needed at build time. The workbook
             ' just saved is then opened and shown.
-            OExcel = CreateObject("Excel.Application")
+            OExcel = StartExcel()
 
             If OExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
