@@ -4,6 +4,7 @@ Imports C1.Win.C1FlexGrid
 Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 Public Class FrmProduct
     Private hCap As Integer
+    Private Declare Function DestroyWindow Lib "user32" (ByVal hWnd As Integer) As Integer
     Private StrColumn, StrInsert, PictSavname As String
     Private HoCon, ViewShowTF As Boolean
     Private Saved As Boolean
@@ -52,6 +53,7 @@ Public Class FrmProduct
         If HoCon = False Then
             MsgBox("Head Office Not Set")
             Me.Close()
+            Exit Sub
         End If
         TxtPictPath.Text = SKPARAMCONTROL("PICTPATHSUBPRODUCT", "PARAMTEXT")
         If UCase(Trim(compcode)) = "AEJ12" Or UCase(Trim(compcode)) = "SRRG0" Or UCase(Trim(compcode)) = "MMMMM" Or UCase(Trim(compcode)) = "IIIII" Or UCase(Trim(compcode)) = "RRRRR" Or UCase(Trim(compcode)) = "JJJJJ" Or UCase(Trim(compcode)) = "NNNNN" Or UCase(Trim(compcode)) = "SRRQ0" Then
@@ -106,6 +108,7 @@ Public Class FrmProduct
             For I = 1 To .Rows.Count - 1
                 .Item(I, 0) = I
             Next I
+            PcadaptCon.Close()
         End With
     End Sub
     Public Sub New()
@@ -330,6 +333,7 @@ Public Class FrmProduct
         CBDa = New SqlDataAdapter("Select * from branch Order by BranchCode", CBCon)
         customCmdBuilder = New SqlClient.SqlCommandBuilder(CBDa)
         CBDa.Fill(CBDt)
+        CBCon.Close()
         Brstr = "BCKUP='',"
         Dim RJ As Integer
         For RJ = 0 To CBDt.Rows.Count - 1
@@ -540,8 +544,8 @@ UpdateErr:
 
         If Trim(Err.Description) <> "" Then
             MsgBox(Err.Description, MsgBoxStyle.Critical, "LANVALIO Warning")
-            MTrans.Rollback()
-            If HeadOffice = False Then MTrans1.Rollback()
+            If MTrans IsNot Nothing Then MTrans.Rollback()
+            If HeadOffice = False AndAlso MTrans1 IsNot Nothing Then MTrans1.Rollback()
         Else
             MCmd.CommandText = "UpDate Code Set SubCode=" & mbc
             MCmd.ExecuteNonQuery()
@@ -555,6 +559,8 @@ UpdateErr:
             Call cmdView_Click(cmdView, SKClick)
             Saved = True
         End If
+        If MCon IsNot Nothing Then MCon.Close()
+        If MCon1 IsNot Nothing Then MCon1.Close()
     End Sub
 
     Private Sub HoConChk()
@@ -599,6 +605,7 @@ ErrDesc:
         If HoCon = False Then
             MsgBox("Head Office Not Set")
             Me.Close()
+            Exit Sub
         End If
         With Msf
             Dim PcadaptCon As New SqlClient.SqlConnection
@@ -638,6 +645,7 @@ ErrDesc:
             For I = 1 To .Rows.Count - 1
                 .Item(I, 0) = I
             Next I
+            PcadaptCon.Close()
             ViewShowTF = True
         End With
     End Sub
@@ -718,6 +726,7 @@ ErrDesc:
         PhotoPicture1.Left = 0
         PhotoPicture.Refresh()
         PhotoPicture1.Refresh()
+        If hCap <> 0 Then DestroyWindow(hCap)
         hCap = capCreateCaptureWindow("Take a Camera Shot", WS_VISIBLE Or WS_CHILD, 0, 0, CInt(VB6.PixelsToTwipsX(PhotoPicture1.Width)), CInt(VB6.PixelsToTwipsY(PhotoPicture1.Height)), PhotoPicture1.Handle.ToInt32(), 0)
         If hCap <> 0 Then
             SendMessage(hCap, WM_CAP_DRIVER_CONNECT, 0, 0)
