@@ -311,7 +311,11 @@ Partial Public Class FrmPurSalesCompareReport
         Dim J As Integer
         Dim YS As CellStyle
 
-        DA.Fill(DS, "SKVSALESREPORT" & Node_ID)
+        Try
+            DA.Fill(DS, "SKVSALESREPORT" & Node_ID)
+        Finally
+            CN.Dispose()
+        End Try
         With Msf
             .DataSource = Nothing
 
