@@ -76,6 +76,7 @@ Partial Public Class FrmPurSalesCompareReport
         StrSQLQuery = ""
         MsqlCon.ConnectionString = ConSet.TranStr
         MsqlCon.Open()
+        MsqlCon.Close()
         i = 0
         ReDim TStr(100)
         i = 0
