@@ -9,7 +9,6 @@ Partial Public Class FrmPurSalesCompareReport
         Dim sqlconn As SqlClient.SqlConnection
         Dim sqladp As SqlClient.SqlDataAdapter
         Dim DS As System.Data.DataSet
-        Dim SRS As SqlClient.SqlDataReader
         Dim StrSRS As String = ""
         ' Column widths and visibility below are set by position, so the order of columns in this
         ' select must not change. A missing SizeCode is treated as 0. RateID is pieces times rate
@@ -23,7 +22,6 @@ Partial Public Class FrmPurSalesCompareReport
         ' Grouping also on GrsWeight and rate gives one row per size, gross weight and rate, not
         ' one row per size. Pieces counts the tags in each such row.
         StrSRS = StrSRS & " group by isnull(T.SizeCode,0),isnull(T.SizeCode,0),P.proname,SubShName,S.SubProName,t.procode,t.subcode,T.GrsWeight,isnull(T.RateID,0) Order by isnull(T.SizeCode,0),T.GrsWeight "
-        SRS = SKDATA(StrSRS, TranCon)
         sqlconn = New SqlClient.SqlConnection()
         sqlconn.ConnectionString = TranStr
         sqladp = New SqlClient.SqlDataAdapter(StrSRS, sqlconn)
@@ -99,7 +97,7 @@ Partial Public Class FrmPurSalesCompareReport
             ' The file is written before Excel is checked, so it is kept even when Excel cannot be
             ' started.
             Call Msf.SaveExcel(SfdGp, "VENDORPURSALESREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            ChkExcel = CreateObject("Excel.Application", "")
+            ChkExcel = StartExcel()
             If ChkExcel Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. " & _
                        "This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)

@@ -118,7 +118,7 @@ Partial Public Class FrmPurSalesCompareReport
             ' The file is written before Excel is started, so it exists even if Excel cannot be
             ' opened.
             Me.MsfExDetails.SaveExcel(sFileName, "SIZEWEIGHTSTOCKREPORT", FileFlags.IncludeFixedCells)
-            Dim objApp As Object : objApp = CreateObject("Excel.Application")
+            Dim objApp As Object : objApp = StartExcel()
             If objApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", vbCritical)
                 Exit Sub
