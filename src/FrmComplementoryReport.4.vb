@@ -35,7 +35,7 @@ Partial Public Class FrmComplementoryReport
     Private Sub Msf_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Msf.KeyDown
         If e.KeyCode = Windows.Forms.Keys.P AndAlso e.Modifiers = Windows.Forms.Keys.Control Then
             If MsgBox("Do You Want Lazer Print", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "P.Ramesh") = vbYes Then
-                Dim BranchStr As String = IIf(InStr(Trim(CboBranch.Text), "`") > 0, Trim(Mid$(CboBranch.Text, 1, InStr(Trim(CboBranch.Text), "`") - 1)), "ALL BRANCH")
+                Dim BranchStr As String = If(InStr(Trim(CboBranch.Text), "`") > 0, Trim(Mid$(CboBranch.Text, 1, InStr(Trim(CboBranch.Text), "`") - 1)), "ALL BRANCH")
                 Dim PrnStr As String = "COMPLEMENTORY REPORT [" & BranchStr & "] FROM " & Format(DtpFrDate.Value, "dd/MMM/yyyy") & " TO " & Format(DtpToDate.Value, "dd/MMM/yyyy")
                 Msf.PrintGrid("COMPLEMENTORYREPORT", C1.Win.C1FlexGrid.PrintGridFlags.FitToPage Or C1.Win.C1FlexGrid.PrintGridFlags.ShowPreviewDialog Or C1.Win.C1FlexGrid.PrintGridFlags.ShowPageSetupDialog Or C1.Win.C1FlexGrid.PrintGridFlags.ShowPrintDialog, PrnStr, "" & vbTab & vbTab & "Page {0} of {1}")
             Else

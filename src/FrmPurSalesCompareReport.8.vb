@@ -101,7 +101,7 @@ Partial Public Class FrmPurSalesCompareReport
             Dim S As String = ""
             ' The branch name is the text before the backtick, so "MAIN`2" prints as MAIN. Without
             ' a backtick the title says ALL.
-            S = "SIZE AND WEIGHT WISE STOCK REPORT [" & IIf(InStr(CboBranch.Text, "`") > 0, Trim(Mid(CboBranch.Text, 1, InStr(CboBranch.Text, "`") - 1)), "ALL") & "] FROM " & Format(DtpFrDate.Value, "dd/MMM/yyyy") & " TO " & Format(DtpToDate.Value, "dd/MMM/yyyy")
+            S = "SIZE AND WEIGHT WISE STOCK REPORT [" & If(InStr(CboBranch.Text, "`") > 0, Trim(Mid(CboBranch.Text, 1, InStr(CboBranch.Text, "`") - 1)), "ALL") & "] FROM " & Format(DtpFrDate.Value, "dd/MMM/yyyy") & " TO " & Format(DtpToDate.Value, "dd/MMM/yyyy")
             Me.MsfExDetails.PrintGrid("SIZEWEIGHTSTOCKREPORT", 1 + 4 + 16 + 8, S, vbTab & vbTab & "Page {0} of {1}")
         ElseIf e.KeyCode = Keys.F4 Then
             Dim f As New SaveFileDialog

@@ -84,7 +84,7 @@ Partial Public Class frmLot
             .Items(.Items.Count - 1).SubItems.Add(25).Text = Trim(TxtGrossWt.Text)
             .Items(.Items.Count - 1).SubItems.Add(26).Text = Trim(TxtNetWt.Text)
             .Items(.Items.Count - 1).SubItems.Add(27).Text = Trim(TxtRateId.Text)
-            .Items(.Items.Count - 1).SubItems.Add(28).Text = IIf(InStr(CboDesiner.Text, "`") > 0, Trim(Mid(CboDesiner.Text, 1, InStr(CboDesiner.Text, "`") - 1)), "")
+            .Items(.Items.Count - 1).SubItems.Add(28).Text = If(InStr(CboDesiner.Text, "`") > 0, Trim(Mid(CboDesiner.Text, 1, InStr(CboDesiner.Text, "`") - 1)), "")
 
             If InStr(CboBranch.Text, "`") > 0 Then
                 .Items(.Items.Count - 1).SubItems.Add(29).Text = Trim(Mid(CboBranch.Text, 1, InStr(CboBranch.Text, "`") - 1))
