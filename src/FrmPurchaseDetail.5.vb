@@ -153,23 +153,31 @@ Partial Public Class FrmPurchaseDetail
                 Tquery = Tquery & " and Metal=(select top 1 MetalCode from " & MAINDB & ".Dbo.Metal where MetalName='" & Replace(Trim(CboMetal.Text), "'", "''") & "')"
             End If
             Tquery = Tquery & BrCondt
-            ' If flagging fails, the insert below is skipped, so no new totals are added.
-            If Not SKCREATE(Tquery, TranCon) Then
-                MsgBox("Error. Kindly ReTry") : Exit Sub
-            End If
-            Tquery = "insert into MeltingProcess(RDate,Branch,Remark1,ProCode,Weight,LessWeight,NetWeight,PureWeight,PureWeights,Metal)"
-            Tquery = Tquery & "select RDate,Branch,StockType,Procode,SUM(Weight) GrsWeight,SUM(LessWeight) LessWeight,SUM(NetWeight) NetWeight,"
-            ' All rows of the node-specific table are inserted. The date, metal and branch filters
-            ' above do not apply here.
-            Tquery = Tquery & "Sum(PureWeight) PureWeight,Sum(PureWeights) PureWeights,Metalcode from " & RepTranDB & ".Dbo.PURSDET" & Trim(Node_ID) & ""
-            ' Each date, branch, stock type, product and metal gives one row with summed weights.
-            ' StockType goes into Remark1.
-            Tquery = Tquery & " group by RDate,StockType,Procode,Metalcode,Branch"
-            If Not SKCREATE(Tquery, TranCon) Then
-                MsgBox("Error. Kindly ReTry")
-            Else
+            ' The flagging and the insert below run in one transaction: if either fails, both are rolled back.
+            Dim PCmd As New SqlCommand(Tquery, TranCon)
+            PCmd.CommandTimeout = TranCon.ConnectionTimeout
+            If TranCon.State Then TranCon.Close()
+            TranCon.Open()
+            PCmd.Transaction = TranCon.BeginTransaction
+            Try
+                PCmd.ExecuteNonQuery()
+                Tquery = "insert into MeltingProcess(RDate,Branch,Remark1,ProCode,Weight,LessWeight,NetWeight,PureWeight,PureWeights,Metal)"
+                Tquery = Tquery & "select RDate,Branch,StockType,Procode,SUM(Weight) GrsWeight,SUM(LessWeight) LessWeight,SUM(NetWeight) NetWeight,"
+                ' All rows of the node-specific table are inserted. The date, metal and branch filters
+                ' above do not apply here.
+                Tquery = Tquery & "Sum(PureWeight) PureWeight,Sum(PureWeights) PureWeights,Metalcode from " & RepTranDB & ".Dbo.PURSDET" & Trim(Node_ID) & ""
+                ' Each date, branch, stock type, product and metal gives one row with summed weights.
+                ' StockType goes into Remark1.
+                Tquery = Tquery & " group by RDate,StockType,Procode,Metalcode,Branch"
+                PCmd.CommandText = Tquery
+                PCmd.ExecuteNonQuery()
+                PCmd.Transaction.Commit()
                 MsgBox("UpDate Over")
-            End If
+            Catch ex As Exception
+                If PCmd.Transaction.Connection IsNot Nothing Then PCmd.Transaction.Rollback()
+                MsgBox(ex.Message & " Error. Kindly ReTry")
+            End Try
+            TranCon.Close()
         ElseIf e.KeyCode = Keys.G Then
             ' Rows already marked GenYN = Y cannot be generated again.
             If UCase(Trim(MsfReport.Item(MsfReport.Row, "GenYN") & "")) = "Y" Then
@@ -187,14 +195,18 @@ Partial Public Class FrmPurchaseDetail
                 TransferCompCode = Trim(BR_LOCK.Item("CompCode") & "")
                 CboToBranch = FillComboBox1(CboToBranch, "SELECT BRANCH NAME,BRANCHCODE CODE FROM Branch with (nolock) where BRANCHCODE=" & Val(BR_LOCK.Item("BranchCode") & "") & " ORDER BY NAME", MainCon, "", 1)
                 If CboToBranch.Items.Count > 0 Then CboToBranch.Text = CboToBranch.Items(0)
+                BR_LOCK.Close()
                 BR_LOCK = SKDATA("Select * From AcHeadMaster where DealerSeal='" & Trim(BrCode) & "' and isnull(de,'')<>'Y' ", TranCon)
                 If BR_LOCK.Read Then
                     CmbParty = FillComboBox(CmbParty, "Select Top 1 CusName Name,CusCode Code from Customer with (nolock) where cuscode=" & Val(BR_LOCK.Item("cuscode") & "") & "", MainCon, "")
                     If CmbParty.Items.Count > 0 Then CmbParty.Text = CmbParty.Items(0)
+                    BR_LOCK.Close()
                 Else
+                    BR_LOCK.Close()
                     MsgBox("Branch Party Name Not Exist") : Exit Sub
                 End If
             Else
+                BR_LOCK.Close()
                 MsgBox("Invalid Head Office") : Exit Sub
             End If
             ' The caret moves to the transfer date so entry can go on from there.
