@@ -228,7 +228,11 @@ Partial Public Class FrmPurchaseDetail
         Adp = New SqlClient.SqlDataAdapter(MainStr, ACon)
         Ds = New DataSet
         ' The DataSet table is named per node, matching the per-node table read here.
-        Adp.Fill(Ds, "SKSlipDetails" & Node_ID)
+        Try
+            Adp.Fill(Ds, "SKSlipDetails" & Node_ID)
+        Finally
+            ACon.Close()
+        End Try
         With MsfReport
             ' Clearing DataSource first makes the grid rebuild its columns from the new table.
             .DataSource = Nothing
