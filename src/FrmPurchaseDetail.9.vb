@@ -51,7 +51,11 @@ Partial Public Class FrmPurchaseDetail
 
         ds = New DataSet
 
-        da.Fill(ds, "SKWOIssView" & Node_ID)
+        Try
+            da.Fill(ds, "SKWOIssView" & Node_ID)
+        Finally
+            cn.Close()
+        End Try
 
         With MsfView
             .Visible = True
@@ -106,19 +110,22 @@ Partial Public Class FrmPurchaseDetail
             With MsfView
                 ' Output mode replaces any earlier Print.txt.
                 FileOpen(1, SKCurDir & "\Print.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+                Try
 
-                ' Cells are read by column name. The grid's "BillNo" column holds RecIssNo. Val
-                ' turns a blank cell into 0.
-                PrintLine(1, "RefNo" & Space(7) & ":" & Val(.Item(.Row, "RefNo") & ""))
-                PrintLine(1, "RecIssNo" & Space(4) & ":" & Val(.Item(.Row, "BillNo") & ""))
-                PrintLine(1, "BillType" & Space(4) & ":" & "I")
+                    ' Cells are read by column name. The grid's "BillNo" column holds RecIssNo. Val
+                    ' turns a blank cell into 0.
+                    PrintLine(1, "RefNo" & Space(7) & ":" & Val(.Item(.Row, "RefNo") & ""))
+                    PrintLine(1, "RecIssNo" & Space(4) & ":" & Val(.Item(.Row, "BillNo") & ""))
+                    PrintLine(1, "BillType" & Space(4) & ":" & "I")
 
-                PrintLine(1, "YearControl" & Space(1) & ":" & Trim(.Item(.Row, "YearControl") & ""))
-                ' This reads the datetime RDate column, not the BillDate text.
-                PrintLine(1, "BillDate" & Space(4) & ":" & Format(.Item(.Row, "RDate"), "dd/MMM/yyyy"))
+                    PrintLine(1, "YearControl" & Space(1) & ":" & Trim(.Item(.Row, "YearControl") & ""))
+                    ' This reads the datetime RDate column, not the BillDate text.
+                    PrintLine(1, "BillDate" & Space(4) & ":" & Format(.Item(.Row, "RDate"), "dd/MMM/yyyy"))
 
-                ' The file is closed before RecPrint1 runs, so its contents are written out first.
-                FileClose(1)
+                    ' The file is closed before RecPrint1 runs, so its contents are written out first.
+                Finally
+                    FileClose(1)
+                End Try
                 RecPrint1()
 
                 PrintProductSummary = False
