@@ -55,6 +55,7 @@ Public Class FrmRange
         If HoCon = False Then
             MsgBox("Head Office Not Set")
             Me.Close()
+            Exit Sub
         End If
         Dim MsfSkGrid As C1.Win.C1FlexGrid.C1FlexGrid
         MsfSkGrid = Msf
@@ -73,6 +74,7 @@ Public Class FrmRange
         Dim Da As New SqlDataAdapter(StrVar, CN)
         Dim DSet As New DataSet
         Da.Fill(DSet, "SKRange" & Node_ID)
+        CN.Close()
         MsfSkGrid.DataSource = Nothing
         MsfSkGrid.DataSource = DSet.Tables("SKRange" & Node_ID)
 
@@ -320,6 +322,12 @@ Public Class FrmRange
                     Else
                         If Rs.IsClosed = False Then Rs.Close()
                     End If
+                    For k = 1 To i - 1
+                        If Val(MsfSkGrid.Item(k, "Code") & "") = 0 And UCase(Trim(MsfSkGrid.Item(k, "RangeName") & "")) = UCase(Trim(MsfSkGrid.Item(i, "RangeName") & "")) Then
+                            MsgBox("This RangeName [ " & Trim(MsfSkGrid.Item(i, "RangeName") & "") & " ] Already Exist", MsgBoxStyle.Information, "LANVALIO")
+                            Exit Sub
+                        End If
+                    Next
                 Else
                     Rs = SKDATA("Select * from RangeMaster with (nolock) Where RangeName='" & Replace(Trim(MsfSkGrid.Item(i, "RangeName") & ""), "'", "''") & "' and isnull(RangeCode,0)<>" & Val(MsfSkGrid.Item(i, "Code") & ""), HeadMainCon)
                     If Rs.Read Then
@@ -338,6 +346,7 @@ Public Class FrmRange
                 If Rs.Read Then
                     ProdCode = Rs!ProductGroupCode
                 End If
+                If Rs.IsClosed = False Then Rs.Close()
                 If Val(ProdCode) <= 0 Then
                     MsgBox("Select Valid ProductGroup in Line " & i, MsgBoxStyle.Critical, "LANVALIO Update Error")
                     Exit Sub
@@ -456,10 +465,11 @@ Public Class FrmRange
 ErrDetail:
         If Trim(Err.Description) <> "" Then
             MsgBox(Err.Description, MsgBoxStyle.Critical, "LANVALIO Warning")
-            Trans.Rollback()
-            If Not HeadOffice Then
+            If Trans IsNot Nothing Then Trans.Rollback()
+            If Not HeadOffice AndAlso TransH IsNot Nothing Then
                 TransH.Rollback()
             End If
+            If CN IsNot Nothing Then CN.Close()
             Exit Sub
         End If
 
@@ -467,6 +477,7 @@ ErrDetail:
         If Not HeadOffice Then
             TransH.Commit()
         End If
+        CN.Close()
         Saved = True
     End Sub
 
@@ -512,6 +523,7 @@ EndErr:
         If HoCon = False Then
             MsgBox("Head Office Not Set")
             Me.Close()
+            Exit Sub
         End If
         Dim MsfSkGrid As C1.Win.C1FlexGrid.C1FlexGrid
         MsfSkGrid = Msf
@@ -529,6 +541,7 @@ EndErr:
         Dim Da As New SqlDataAdapter(StrVar, CN)
         Dim DSet As New DataSet
         Da.Fill(DSet, "SKRange" & Node_ID)
+        CN.Close()
         MsfSkGrid.DataSource = Nothing
         MsfSkGrid.DataSource = DSet.Tables("SKRange" & Node_ID)
 
