@@ -55,6 +55,7 @@ Public Class FrmRateHistory
             dssupp = New DataSet
             ' The table name includes Node_ID and must match the name used to read it back below.
             dasupp.Fill(dssupp, "SKBullion" & conset.Node_ID)
+            connsupp.Close()
             .Visible = True
             .DataSource = Nothing
             .DataSource = dssupp.Tables("SKBullion" & conset.Node_ID)
@@ -191,7 +192,7 @@ Public Class FrmRateHistory
             Dim xlApp As Object
             ' The file is already written before Excel is started, so it exists even if opening it
             ' fails.
-            xlApp = CreateObject("Excel.Application")
+            xlApp = StartExcel()
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
