@@ -27,7 +27,11 @@ Partial Public Class FrmReOrderLevelJewellers
             End If
             Dim Brush As Drawing2D.LinearGradientBrush = New Drawing2D.LinearGradientBrush(.DisplayRectangle, C1, C2, Drawing2D.LinearGradientMode.Vertical)
             G.FillRectangle(Brush, .DisplayRectangle)
+            Brush.Dispose()
+            G.Dispose()
+            Dim OldImage As Image = .BackgroundImage
             .BackgroundImage = bm
+            If OldImage IsNot Nothing Then OldImage.Dispose()
             .Image = Nothing
         End With
     End Sub
