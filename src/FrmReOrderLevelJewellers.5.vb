@@ -25,7 +25,7 @@ Partial Public Class FrmReOrderLevelJewellers
                 DBStr = DBStr & Mid(Trim(conset.TRANDB), Len(Trim(conset.TRANDB)) - 3) & ".Dbo."
             End If
         End If
-        Dim ConStock As New SqlClient.SqlConnection
+        Using ConStock As New SqlClient.SqlConnection
         StrSql = ""
         ConStock.ConnectionString = conset.TranStr
         ConStock.Open()
@@ -241,6 +241,7 @@ Partial Public Class FrmReOrderLevelJewellers
         ' This table is also built by SELECT INTO, so it is cleared before being rebuilt.
         conset.SKCLEAR("SKTAGCHPLUSS1" & Trim(conset.Node_ID), conset.RepTranCon)
         conset.SKCREATE(StrSql, conset.TranCon)
+        End Using
 
     End Sub
 End Class
