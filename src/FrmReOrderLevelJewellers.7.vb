@@ -151,6 +151,7 @@ Partial Public Class FrmReOrderLevelJewellers
     Private Sub MsfReport_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MsfReport.MouseDoubleClick
         With MsfReport
             Dim FiltStr As String = ""
+            If .Col < 5 Then Exit Sub
             ' Column 1 of the clicked row holds the SubCode. Header row 0, five columns left of
             ' the clicked column, holds the branch; for column 8 that is the header of column 3.
             ' Column 6 holds the size code. A branch or size value of 0 leaves that condition out
@@ -256,6 +257,7 @@ Partial Public Class FrmReOrderLevelJewellers
             LoadDs = New DataSet
             ' The table name carries Node_ID, matching the per-node source table.
             LoadSA.Fill(LoadDs, "SKROLDetails" & Node_ID)
+            RepCon.Close()
             .DataSource = Nothing
             .DataSource = LoadDs.Tables("SKROLDetails" & Node_ID)
 

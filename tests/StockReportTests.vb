@@ -506,6 +506,10 @@ Public Class StockReportTests
             Assert.Equal(2.0, CDbl(s.MsfReport.Item(1, 9)))
             Assert.Equal(5.5, CDbl(s.MsfReport.Item(1, 10)), 3)
             Assert.Equal(3.0, CDbl(s.MsfReport.Item(1, 12)))
+            ' A double-click on the sub-product's own columns, left of the branches', drills nothing.
+            s.MsfReport.Row = 1 : s.MsfReport.Col = 1
+            Run(s, "MsfReport_MouseDoubleClick", s.MsfReport, Nothing)
+            Assert.False(s.FrameDetails.Visible)
             ' The order column drilled into: the branch's tags of the sub-product and their total.
             s.MsfReport.Row = 1 : s.MsfReport.Col = 12
             Run(s, "MsfReport_MouseDoubleClick", s.MsfReport, Nothing)
