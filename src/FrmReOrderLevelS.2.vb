@@ -81,7 +81,7 @@ Partial Public Class FrmReOrderLevelS
 
     Private Sub FillDatas(ByVal Filters As Boolean)
         With Msf
-            Dim con As New SqlConnection
+            Using con As New SqlConnection
             con.ConnectionString = conset.MainStr
             con.Open()
             Dim cmd As SqlDataAdapter
@@ -181,6 +181,7 @@ Partial Public Class FrmReOrderLevelS
             For J = 1 To .Rows.Count - 1
                 .Item(J, 0) = J
             Next
+            End Using
         End With
     End Sub
     Private Sub cls()
