@@ -83,7 +83,7 @@ UpdateStk:
 
                 ' Loops start at 1 because item 0 acts as select-all. When item 0 is checked,
                 ' every other item is processed. cntM is not used inside, so the inner writes
-                ' repeat once for each selected group.
+                ' run only once, for the first selected group.
                 For cntM = 1 To LstProductGroup.Items.Count - 1
                     If LstProductGroup.Items(cntM).Checked = True Or LstProductGroup.Items(0).Checked = True Then
                         For cntT = 1 To LstSubProduct.Items.Count - 1
@@ -190,6 +190,7 @@ UpdateStk:
                                 Next
                             End If
                         Next
+                        Exit For
                     End If
                 Next
 
@@ -206,10 +207,11 @@ err_Renamed:
                         Err.Description = ""
                         ' Yes retries the whole save from UpdateStk. It starts a new transaction
                         ' and re-reads ReOrderNo, so the retry gets a fresh reference number.
-                        GoTo UpdateStk
+                        Resume UpdateStk
                     Else
-                        TRANS.Rollback()
+                        If cntUpdate = 1 Then TRANS.Rollback()
                         Err.Description = ""
+                        Exit Sub
                     End If
                 Else
                     TRANS.Commit()
@@ -217,7 +219,7 @@ err_Renamed:
                 End If
 
                 FillDatas(True)
-                ' Runs after commit and after rollback alike. It starts the next range just above
+                ' Runs only after commit. It starts the next range just above
                 ' the last one: a To weight of 5.25 makes the next From weight 5.251.
                 TxtFrWt.Text = Val(TxtToWt.Text) + 0.001
                 TxtToWt.Text = ""
