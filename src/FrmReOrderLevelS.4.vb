@@ -178,8 +178,8 @@ Partial Public Class FrmReOrderLevelS
             oDlgSave.Filter = "(*.xls)|*.xls"
             If (oDlgSave.ShowDialog() = Windows.Forms.DialogResult.OK) Then
                 myFileName = oDlgSave.FileName
-                oDlgSave.Dispose()
             End If
+            oDlgSave.Dispose()
             ' A cancelled dialog leaves myFileName empty, and the export stops here.
             If Trim(myFileName) = "" Then
                 MsgBox("InValid File")
@@ -190,7 +190,7 @@ Partial Public Class FrmReOrderLevelS
             Dim xlsApp As Object
             ' The file is already saved at this point, so it stays on disk even when Excel cannot
             ' be started.
-            xlsApp = CreateObject("Excel.Application")
+            xlsApp = StartExcel()
             If xlsApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
