@@ -113,6 +113,7 @@ Partial Public Class FrmRepairBooking
         Dim da As New SqlClient.SqlDataAdapter(Sql, con)
         Dim ds As New DataSet()
         da.Fill(ds, "SKRepBookView" & Node_ID)
+        con.Dispose()
         With MsfView
             .Visible = True
             .DataSource = Nothing
