@@ -31,7 +31,7 @@ Partial Public Class FrmRepairBooking
             End If
             ' In ESC/P, Chr(14) prints the rest of the line double-width and Chr(18) cancels
             ' condensed mode.
-            PrintLine(1, Chr(14) & conset.COM & Chr(18))
+            PrintLine(1, Chr(14) & CompanyName & Chr(18))
 
             ' Only the customer code in the first grid row is used. Val turns an empty or
             ' non-numeric cell into 0, so the query still runs and simply may find no row.
@@ -89,6 +89,7 @@ Partial Public Class FrmRepairBooking
                     End If
 
                 End If
+                RdCusWiseLed.Close()
                 PrintLine(1, "----------------------------------------")
 
 
@@ -189,6 +190,8 @@ Partial Public Class FrmRepairBooking
             End If
 
         End If
+
+        RdCusWiseLed.Close()
 
         ' Pads with blank lines until Temp passes 7, so the bill heading always lands on the same
         ' row however many address lines were printed. With no customer row Temp stays 0 and eight
