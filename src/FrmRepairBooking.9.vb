@@ -20,13 +20,16 @@ Partial Public Class FrmRepairBooking
         If Trim(Rs1("Dates") & "") <> "" Then
           DateString = Format(Rs1("Dates"), "dd/MMM/yyyy")
         Else
+          Rs1.Close()
           MsgBox("Date Session Failed")
           Exit Sub
         End If
       Else
+        Rs1.Close()
         MsgBox("Date Session Failed")
         Exit Sub
       End If
+      Rs1.Close()
       ' A row dated on the latest session date needs the delete password. Any other date needs the
       ' previous-date password. Branch codes outside the list get no password prompt.
       If Format((.Item(.Row, "RDate")), "dd/MMM/yyyy") = DateString Then
@@ -68,6 +71,7 @@ Partial Public Class FrmRepairBooking
         Else
           MsgBox("This Repair Already Delivered")
         End If
+        Rs1.Close()
         Exit Sub
       End If
       Rs1.Close()
@@ -83,6 +87,7 @@ Partial Public Class FrmRepairBooking
         Rs1.Close()
         Exit Sub
       End If
+      Rs1.Close()
       If MsgBox("Confirm Delete", MsgBoxStyle.YesNo, "J.Doe") = MsgBoxResult.Yes Then
         Retflag = False
         StrDelReason = InputBox("Enter the Reason")
@@ -134,6 +139,8 @@ LP3:
         CMD1.ExecuteNonQuery()
         MainForm.RSS = CMD1.ExecuteReader
         If MainForm.RSS.Read Then
+          MainForm.RSS.Close()
+          CMD1.Connection.Close()
           MsgBox("Delete Not Allow")
           Exit Sub
         End If
@@ -172,7 +179,7 @@ L1:
             Err.Description = ""
             If ErrorFlag = 1 Then TRANS.Rollback()
             Err.Description = ""
-            GoTo LP1
+            Resume LP1
           Else
             Err.Description = ""
             If ErrorFlag = 1 Then TRANS.Rollback()
