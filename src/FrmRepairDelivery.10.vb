@@ -77,11 +77,21 @@ Partial Public Class FrmRepairDelivery
 
                         i = i + 1
                         PrintLine(1, Chr(27) & Chr(18) & s)
+                        If i >= 17 Then
+                            PrintLine(1, Chr(12))
+                            CompanyHead()
+                            i = 0
+                        End If
 
 
                         If Not Trim(sRemark) = "" Then
                             i = i + 1
                             PrintLine(1, Space(3) & Trim(sRemark))
+                            If i >= 17 Then
+                                PrintLine(1, Chr(12))
+                                CompanyHead()
+                                i = 0
+                            End If
                         End If
                     End If
                 End If
@@ -340,7 +350,7 @@ Partial Public Class FrmRepairDelivery
                 For k = 0 To .RowCount - 2
                     If UCase(Trim(.Item("RecIss", k).Value & "")) = "R" Then
                         stk = Val(stk) + Val(Trim(.Item("Amounts", k).Value & ""))
-                    ElseIf UCase(Trim(sS(0))) = "ORDER" And UCase(Trim(.Item("RecIss", k).Value & "")) = "I" Then
+                    ElseIf UCase(Trim(LSet(Trim(.Item("Details", k).Value & ""), 7))) = "ORDER" And UCase(Trim(.Item("RecIss", k).Value & "")) = "I" Then
                     Else
                         stt = Val(stt) + Val(Trim(.Item("Amounts", k).Value & ""))
                     End If
