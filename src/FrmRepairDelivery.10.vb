@@ -219,9 +219,6 @@ Partial Public Class FrmRepairDelivery
                 CompanyHead()
                 i = 0
             End If
-            ' From here PrnDiscount is zero, so the net figures worked out below do not subtract
-            ' it again.
-            PrnDiscount = 0
         End If
 
         If Not Val(PrnTax) = 0 Then

@@ -157,15 +157,14 @@ loop1:
         mBodies(7) = RSet(IIf(Val(PrnAmount) = 0, "", Format(Val(PrnAmount), "0.00")), 11)
         mPrintStr = mBodies(0) & " " & mBodies(1) & " " & mBodies(2) & " " & mBodies(3) & " " & mBodies(4) & " " & mBodies(5) & " " & mBodies(6) & " " & mBodies(7)
         mItemCount = mItemCount + 1
-        ' PrnDiscount is set to zero once this line is printed, so the net figures below subtract
-        ' no discount whenever it appeared.
+        ' PrnDiscount is set to zero only after the net figures below, so they subtract the
+        ' discount whenever it appeared.
         If Not Val(PrnDiscount) = 0 Then
             mBodies(0) = LSet("", 18)
             mBodies(1) = LSet("DISCOUNT", 15)
             mBodies(3) = RSet(IIf(Val(PrnDiscount) = 0, "", Format(Val(PrnDiscount), "0.00")), 11)
             mItemCount = mItemCount + 1
             PrintLine(1, mBodies(0) & mBodies(1) & mBodies(3))
-            PrnDiscount = 0
         End If
         ' GST and TOTAL print only with non-zero tax. TOTAL is PrnTotal as summed, with tax not
         ' added in.
@@ -249,7 +248,7 @@ loop1:
                 For I = 0 To .RowCount - 2
                     If UCase(Trim(.Item("RecIss", I).Value & "")) = "R" Then
                         mTot7 = Val(mTot7) + Val(Trim(.Item("Amounts", I).Value & ""))
-                    ElseIf (UCase(Trim(mBodies(0))) = "ORDER") And (UCase(Trim(.Item("RecIss", I).Value & "")) = "I") Then
+                    ElseIf (UCase(Trim(.Item("Details", I).Value & "")) = "ORDER") And (UCase(Trim(.Item("RecIss", I).Value & "")) = "I") Then
                     Else
                         mTot8 = Val(mTot8) + Val(Trim(.Item("Amounts", I).Value & ""))
                     End If
@@ -289,6 +288,7 @@ NxtLoop:
             End With
         Else
         End If
+        PrnDiscount = 0
         PrintLine(1, " ")
         PrintLine(1, " ")
         PrintLine(1, " ")

@@ -198,7 +198,6 @@ Partial Public Class FrmRepairDelivery
                 CompanyHead()
                 i = 0
             End If
-            PrnDiscount = 0
         End If
         If Not (Val(PrnTax) = 0) Then
             PrintField(0) = LSet("", 4)
