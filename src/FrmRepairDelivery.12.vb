@@ -121,6 +121,8 @@ RetryAll:
             ' This is a second backup-flag check, made just before the transaction begins.
             If MainForm.RSS.Read Then
                 MsgBox("Delete Not Allow")
+                MainForm.RSS.Close()
+                mCmd.Connection.Close()
                 Exit Sub
             End If
             If Not MainForm.RSS.IsClosed Then MainForm.RSS.Close()
@@ -164,7 +166,7 @@ BackupErrs:
                     Err.Description = ""
                     ' A retry starts again from SKQueryExec, which resets Res and cnt and waits
                     ' for the lock again.
-                    GoTo SKQueryExec
+                    Resume SKQueryExec
                 Else
                     Err.Description = ""
                     ' Choosing No rolls back and leaves without a message, and the grid is not
