@@ -99,9 +99,8 @@ Partial Public Class FrmRepairBooking
                     TxtCusCode.Text = Val(CusMast!Cuscode & "")
                 End With
             Else
-                ' An unknown customer ID only warns. Saving still goes on with whatever name,
-                ' phone and address the fields already hold.
                 MsgBox("Invalid Customer")
+                Exit Sub
             End If
         End If
         ' All seven codes exempted in the first check also appear in the list below. So a blank

@@ -92,6 +92,7 @@ Partial Public Class FrmRepairDelivery
             End With
         Else
             MsgBox("Invalid Customer")
+            Exit Sub
         End If
         ' SalManCod is a form field, so it is reset here to stop a code from an earlier save from
         ' carrying over.

@@ -666,6 +666,12 @@ Public Class OrderRepairTests
             delivery.cmdSave.PerformClick()
             Assert.Equal({"Invalid CustomerID"}, a.Shown)
         End Using
+        ' A code that matches no customer stops the save at once.
+        delivery.TxtCusCode.Text = "999999999"
+        Using a As New Answers("OK")
+            delivery.cmdSave.PerformClick()
+            Assert.Equal({"Invalid Customer"}, a.Shown)
+        End Using
         delivery.Close()
         ' A blank staff name on the order receipt, an unknown one on the repair receipt, and no
         ' item on the repair re-issue.
