@@ -265,6 +265,7 @@ Partial Public Class FrmRepairBooking
                 addressShow = True
             End If
         End With
+        Sqlc.Close()
 
     End Sub
 

@@ -166,6 +166,7 @@ Partial Public Class FrmRepairDelivery
         Dim SqlCmd As New SqlDataAdapter(WhereCondition, SqlCon)
         Dim MyDs As New DataSet
         SqlCmd.Fill(MyDs, "SKRepDelvView" & Node_ID)
+        SqlCon.Close()
         With MsfView
             .Visible = True
             .DataSource = Nothing
@@ -260,6 +261,7 @@ Partial Public Class FrmRepairDelivery
                 addressShow = True
             End If
         End With
+        Sqlc.Close()
 
     End Sub
 End Class

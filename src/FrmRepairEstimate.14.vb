@@ -241,6 +241,7 @@ Partial Public Class FrmRepairEstimate
                 addressShow = True
             End If
         End With
+        Sqlc.Close()
 
     End Sub
 
