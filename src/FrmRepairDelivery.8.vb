@@ -164,6 +164,7 @@ Partial Public Class FrmRepairDelivery
         Da2 = New SqlDataAdapter(BVAT, Conn2)
         Ds2 = New DataSet
         Da2.Fill(Ds2, "SKOnlColView" & Node_ID)
+        Conn2.Close()
         With Me.DataColl
             With .ColumnHeadersDefaultCellStyle
                 .Alignment = DataGridViewContentAlignment.TopLeft
@@ -197,6 +198,7 @@ Partial Public Class FrmRepairDelivery
         Da1 = New SqlDataAdapter(BVAT, Conn1)
         Ds1 = New DataSet
         Da1.Fill(Ds1, "SKOnlSalView" & Node_ID)
+        Conn1.Close()
         With Me.DataSalView
             With .ColumnHeadersDefaultCellStyle
                 .Alignment = DataGridViewContentAlignment.TopLeft
