@@ -28,7 +28,7 @@ aa:
             ' Branch SRRE0 prints no shop heading here.
             If UCase(Trim(compcode)) = "SRRE0" Then
             Else
-                PrintLine(1, Chr(14) & COM & Chr(18))
+                PrintLine(1, Chr(14) & TMpStr & Chr(18))
             End If
             ' Val turns an empty or non-numeric code into 0, so the query still runs and simply
             ' finds no row.
@@ -80,6 +80,7 @@ aa:
                     PrintLine(1, Chr(27) & Chr(18) & TMpStr)
                 End If
             End If
+            rsCom.Close()
             PrintLine(1, "----------------------------------------------")
             Dim StrW(10) As String
             If PURCHASE = False Then
@@ -181,6 +182,7 @@ aa:
                     PrintLine(1, Chr(27) & Chr(18) & Space(42) & TMpStr)
                 End If
             End If
+            rsCom.Close()
             ' This pads the customer block to at least 8 lines so the title row always lands on
             ' the same line. With no customer row, Cnt is 0 and 8 blank lines are printed. With
             ' Cnt above 7, nothing is added.
