@@ -143,7 +143,6 @@ Partial Public Class FrmRepairEstimate
             Prn(3) = RSet(IIf(Val(PrnDiscount) = 0, "", Format(Val(PrnDiscount), "0.00")), 11)
             Cnt = Cnt + 1
             PrintLine(1, Prn(0) & Prn(1) & Prn(3))
-            PrnDiscount = 0
         End If
         If Val(PrnTax) <> 0 Then
             Prn(0) = LSet("", 18)
@@ -217,7 +216,7 @@ Partial Public Class FrmRepairEstimate
                     If UCase(Trim(.Item("RecIss", i).Value & "")) = "R" Then
                         TotEsti = Val(TotEsti) + Val(Trim(.Item("Amounts", i).Value & ""))
                     Else
-                        If UCase(Trim(Prn(0))) = "ORDER" And UCase(Trim(.Item("RecIss", i).Value & "")) = "I" Then
+                        If UCase(Trim(.Item("Details", i).Value & "")) = "ORDER" And UCase(Trim(.Item("RecIss", i).Value & "")) = "I" Then
 
                         Else
                             TotAdvance = Val(TotAdvance) + Val(Trim(.Item("Amounts", i).Value & ""))
