@@ -28,6 +28,8 @@ Partial Public Class FrmRepairEstimate
                     TxtCusID_KeyDown(TxtCusID, E1)
                     TxtPanNo.Focus()
                     contxt.Close()
+                Else
+                    contxt.Close()
                 End If
             End If
             ' This is set whenever the code is positive, whether or not a customer row was found.
