@@ -9,6 +9,7 @@ Partial Public Class FrmRepairEstimate
         Dim DateRs As SqlDataReader
         Dim CmdDate As SqlCommand
         Dim TrnFlag As SqlTransaction
+        Dim DateCon As SqlConnection
         Dim i As Integer
 
         Dim StrQuery As String
@@ -122,7 +123,7 @@ Partial Public Class FrmRepairEstimate
         If SkCon = vbYes Then
 
             With MsfSA
-                On Error GoTo 0
+                On Error GoTo SaveError
 
                 '*************************************** BCONTROL START *****************************************
                 DateRs = conset.SKDATA("Select * from BControl", conset.TranCon)
@@ -140,7 +141,7 @@ Partial Public Class FrmRepairEstimate
                 VYearControl = ""
                 ' A separate connection carries the transaction. The BControl read above and the
                 ' Retry check below go through conset.TranCon and are not part of it.
-                Dim DateCon As New SqlConnection(conset.TranStr)
+                DateCon = New SqlConnection(conset.TranStr)
                 DateCon.Open()
                 CmdDate = New SqlCommand("select * from Bcontrol", DateCon)
                 DateRs = CmdDate.ExecuteReader
@@ -161,7 +162,8 @@ Partial Public Class FrmRepairEstimate
 
                 ' Modify takes a new RefNo and clears the delivery marks this bill set earlier,
                 ' matched on bill number, ref number, delivery number, year control and date. That
-                ' lets the same lines match the delivery updates below again.
+                ' lets the same lines match the delivery updates below again. The bill's old
+                ' estimate lines are removed, as the loop below writes them again.
                 If RadioModify.Checked = True Then
                     CmdDate.CommandText = "Update Bcontrol set RefNo=" & TRefNo
                     CmdDate.ExecuteNonQuery()
@@ -169,6 +171,13 @@ Partial Public Class FrmRepairEstimate
                     CmdDate.ExecuteNonQuery()
 
                     CmdDate.CommandText = "Update JewelOrderEstStone set Transfered='',DeliveryBillNo=Null,DeliveryRefNo=Null,DeliveryDate=Null,DeliveryNo=Null where DeliveryBillNo='" & Replace(Trim(StrStr), "'", "''") & "' and DeliveryRefNo=" & Val(Val(MsfView.Item(MsfView.Row, "RefNo") & "")) & " and DeliveryNo=" & Val(MsfView.Item(MsfView.Row, "BillNo") & "") & " and DeliveryYearControl='" & Replace(Trim(MsfView.Item(MsfView.Row, "YearControl") & ""), "'", "''") & "' and DeliveryDate='" & Format(MsfView.Item(MsfView.Row, "RDate"), "dd/MMM/yyyy") & "' "
+                    CmdDate.ExecuteNonQuery()
+
+                    CmdDate.CommandText = "Delete from JewelRepairSmithEst where BillNo=@OldBillNo and RefNo=@OldRefNo and RecIssNo=@OldRecIssNo and YearControl=@OldYearControl"
+                    CmdDate.Parameters.AddWithValue("@OldBillNo", Trim(StrStr))
+                    CmdDate.Parameters.AddWithValue("@OldRefNo", Val(MsfView.Item(MsfView.Row, "RefNo") & ""))
+                    CmdDate.Parameters.AddWithValue("@OldRecIssNo", Val(MsfView.Item(MsfView.Row, "BillNo") & ""))
+                    CmdDate.Parameters.AddWithValue("@OldYearControl", Trim(MsfView.Item(MsfView.Row, "YearControl") & ""))
                     CmdDate.ExecuteNonQuery()
 
                     ' In modify mode the estimate number stays the one shown in the grid.
@@ -584,15 +593,17 @@ Retry:
                 Next
             End With
 
-0:
+SaveError:
             ' Rollback runs only when i shows the transaction was begun. Otherwise all writes are
             ' committed together.
             If Trim(Err.Description) <> "" Then
                 If i = 1 Then TrnFlag.Rollback()
+                If DateCon IsNot Nothing Then DateCon.Dispose()
                 MsgBox(Err.Description)
                 Exit Sub
             Else
                 TrnFlag.Commit()
+                DateCon.Dispose()
                 If MsgBox("Saved Repair Estimate No  " & TxtRecIssNo.Text & "  Print", MsgBoxStyle.YesNo + MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "R.Admin") = MsgBoxResult.Yes Then
                     ' The print file is overwritten on each save and written in full before
                     ' RecPrint is called.

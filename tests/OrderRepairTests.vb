@@ -406,6 +406,17 @@ Public Class OrderRepairTests
             If CInt(screen.MsfView.Item(i, "BillNo")) = estNo Then listed = True
         Next
         Assert.True(listed)
+        ' Editing it writes its lines once more in place of the old ones, not beside them.
+        screen.RadioModify.Checked = True
+        Run(screen, "RadioModify_Click", screen.RadioModify, EventArgs.Empty)
+        For i As Integer = 1 To screen.MsfView.Rows.Count - 1
+            If CInt(screen.MsfView.Item(i, "BillNo")) = estNo Then screen.MsfView.Row = i
+        Next
+        PickRepairAndCharge(screen, no)
+        Using a As New Answers("Yes", "No")
+            screen.cmdSave.PerformClick()
+        End Using
+        Assert.Equal(1, CInt(Scalar("DDDDD2627", "select count(*) from JewelRepairSmithEst where OrderNo=@o and isnull(de,'')<>'Y'", P("@o", "JR" & no))))
         screen.Close()
     End Sub
 
