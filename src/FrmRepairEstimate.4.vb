@@ -95,6 +95,7 @@ Partial Public Class FrmRepairEstimate
                 End With
             Else
             End If
+            rs.Close()
         End If
     End Sub
     Private Sub TxtCusID_TextChanged(sender As System.Object, e As System.EventArgs) Handles TxtCusID.TextChanged
