@@ -90,6 +90,7 @@ Partial Public Class FrmRepairEstimate
             End With
         Else
             MsgBox("Invalid Customer")
+            Exit Sub
         End If
 
         SalManCod = 0
