@@ -154,7 +154,7 @@ e_L:
 
                         MsfSA.Item(MsfSA.Row, 27) = Format(Val(.Item(Row, "Amount") & ""), "0.00")
                         TmpOrderNo = Trim(.Item(Row, "OrderNo") & "")
-                        TxtCusCode.Text = Val(.Item(MsfSaProduct.Row, "TCusCode") & "")
+                        TxtCusCode.Text = Val(.Item(Row, "TCusCode") & "")
 NL:
                     End If
                 Next
