@@ -32,7 +32,7 @@ Partial Public Class FrmRepairEstimate
 
             Else
                 ' Chr(14) prints this line in double width and Chr(18) cancels condensed mode.
-                PrintLine(1, Chr(14) & conset.COM & Chr(18))  'Company Name
+                PrintLine(1, Chr(14) & PrnStr & Chr(18))  'Company Name
 
             End If
 
@@ -83,6 +83,7 @@ Partial Public Class FrmRepairEstimate
                     PrintLine(1, Chr(27) & Chr(18) & PrnStr)
                 End If
             End If
+            RowRead.Close()
             PrintLine(1, "----------------------------------------------")
             Dim ColoumnText(10) As String
             If PURCHASE = False Then
@@ -178,6 +179,7 @@ Partial Public Class FrmRepairEstimate
                     PrintLine(1, Chr(27) & Chr(18) & Space(42) & PrnStr)
                 End If
             End If
+            RowRead.Close()
             ' Pads with blank lines until 8 lines follow the opening blank one, so the title row
             ' does not move. Four customer lines leave i at 4 and add 4 blanks. With no customer
             ' row, i is 0 and 8 blanks print.
