@@ -63,9 +63,19 @@ Partial Public Class FrmRepairEstimate
                         PrnTax = Val(PrnTax) + Val(Trim(.Item("Tax", W).Value & ""))
                         I = I + 1
                         PrintLine(1, Chr(27) & Chr(18) & Det)
+                        If (I >= 17) Then
+                            PrintLine(1, vbFormFeed)
+                            CompanyHead()
+                            I = 0
+                        End If
                         If Not Trim(Tmp) = "" Then
                             I = I + 1
                             PrintLine(1, Space(3) & Trim(Tmp))
+                            If (I >= 17) Then
+                                PrintLine(1, vbFormFeed)
+                                CompanyHead()
+                                I = 0
+                            End If
                         End If
                     End If
                 End If
@@ -178,7 +188,6 @@ Partial Public Class FrmRepairEstimate
                 CompanyHead()
                 I = 0
             End If
-            PrnDiscount = 0
         End If
         If Not Val(PrnTax) = 0 Then
             ItemDetails(0) = LSet("", 4)
@@ -337,6 +346,7 @@ Partial Public Class FrmRepairEstimate
                 End If
             End With
         End If
+        PrnDiscount = 0
         ' The nine blank lines are written before the file is closed, so they go to the printer
         ' with the bill.
         PrintLine(1, " ")
