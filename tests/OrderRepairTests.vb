@@ -66,6 +66,8 @@ Public Class OrderRepairTests
         End Using
         Assert.Equal(1, GridRowsWith(screen.Msf, "OrderNo", CStr(no)))
         Assert.Equal(1, GridRowsWith(screen.Msf, "CusName", "BOOKING"))
+        ' Without the opening no receipt or payment section fills, so no TOTAL row stands empty.
+        Assert.Equal(0, GridRowsWith(screen.Msf, "CusName", "TOTAL"))
         screen.Close()
     End Sub
 
