@@ -28,6 +28,7 @@ Partial Public Class FrmOutStandingReports
                     .Items.Add(IIf(Trim(MainForm.RSS.Item("CusName") & "") = "", "", Trim(MainForm.RSS.Item("CusName") & "")) & "`" & IIf(MainForm.RSS.Item("CusCode") & "" = "", "", MainForm.RSS.Item("CusCode")))
                     R = R + 1
                 Loop
+                MainForm.RSS.Close()
                 If R > 0 Then
                     .Focus()
                 Else

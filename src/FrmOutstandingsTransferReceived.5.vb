@@ -532,6 +532,7 @@ OK1:            SelStr = SelStr & "." & Trim(TransferTranDB) & ".Dbo." : OrgTabl
                     .Items.Add(IIf(Trim(MainForm.RSS!CusName & "") = "", "", Trim(MainForm.RSS!CusName & "")) & "`" & IIf(MainForm.RSS!CusCode & "" = "", "", MainForm.RSS!CusCode))
                     r = r + 1
                 End While
+                MainForm.RSS.Close()
                 If r > 0 Then
                     .Focus()
                     ' Opens the drop-down once it has items.

@@ -270,6 +270,7 @@ Partial Public Class FrmRepairReport
                 .Items.Add(IIf(Trim(MainForm.RSS("CusName") & "") = "", "", Trim(MainForm.RSS("CusName") & "") & "`" & IIf(MainForm.RSS("CusCode") & "" = "", "", MainForm.RSS("CusCode") & "")))
                 r = r + 1
             Loop
+            MainForm.RSS.Close()
             ' The first party is selected by default. An empty result only shows a message.
             If r > 0 Then .Text = .Items(0) : .Focus() Else MsgBox("Party Name Empty")
             End With
