@@ -61,6 +61,7 @@ Partial Public Class FrmRepairSmithIssue
         Dim adapsal As New SqlDataAdapter(SS, PC)
         Dim DsSale As New DataSet
         adapsal.Fill(DsSale, "SKEstsSalView" + Node_ID)
+        PC.Close()
 
         Dim DgvFormatStyle As DataGridViewCellStyle = DataSalView.ColumnHeadersDefaultCellStyle
         DgvFormatStyle.Alignment = DataGridViewContentAlignment.TopLeft
@@ -101,6 +102,7 @@ Partial Public Class FrmRepairSmithIssue
         Dim adapsal As New SqlDataAdapter(SSQL, PC)
         Dim DsSale As New DataSet
         adapsal.Fill(DsSale, "SKRepSmithIssView" + Node_ID)
+        PC.Close()
         With MsfView
             .Visible = True
             .DataSource = Nothing
