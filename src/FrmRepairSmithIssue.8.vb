@@ -165,7 +165,7 @@ ErrLine:
                     Err.Description = ""
                     If TMAno = 1 Then TRANS.Rollback()
                     Err.Description = ""
-                    GoTo L2
+                    Resume L2
                 Else
                     Err.Description = ""
                     If TMAno = 1 Then TRANS.Rollback()
