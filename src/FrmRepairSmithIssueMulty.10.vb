@@ -54,9 +54,19 @@ Partial Public Class FrmRepairSmithIssueMulty
                         PrnTax = Val(PrnTax) + Val(Trim(.Item("Tax", Cnt).Value & ""))
                         i = i + 1
                         PrintLine(1, Chr(27) & Chr(18) & Cnprn)
+                        If i >= 17 Then
+                            PrintLine(1, Chr(12))
+                            CompanyHead()
+                            i = 0
+                        End If
                         If Trim(Remarks) <> "" Then
                             i = i + 1
                             PrintLine(1, Space(3) & Trim(Remarks))
+                            If i >= 17 Then
+                                PrintLine(1, Chr(12))
+                                CompanyHead()
+                                i = 0
+                            End If
                         End If
                     End If
                 End If
@@ -151,7 +161,6 @@ Partial Public Class FrmRepairSmithIssueMulty
                 CompanyHead()
                 i = 0
             End If
-            PrnDiscount = 0
         End If
         If Val(PrnTax) <> 0 Then
             strdata(0) = LSet("", 4) : strdata(1) = LSet("", 24) : strdata(2) = RSet("", 7) : strdata(3) = RSet("", 14) : strdata(4) = RSet("", 10) : strdata(5) = RSet("", 10)
@@ -221,7 +230,7 @@ Partial Public Class FrmRepairSmithIssueMulty
                     ' PrnRecAmt, which the balance below uses.
                     If UCase(Trim(.Item("RecIss", Cnt).Value & "")) = "R" Then
                         PrnCollectedAmt = Val(PrnCollectedAmt) + Val(Trim(.Item("Amounts", Cnt).Value & ""))
-                    ElseIf UCase(Trim(strdata(0))) = "ORDER" And UCase(Trim(.Item("RecIss", Cnt).Value & "")) = "I" Then
+                    ElseIf UCase(Trim(.Item("Details", Cnt).Value & "")) = "ORDER" And UCase(Trim(.Item("RecIss", Cnt).Value & "")) = "I" Then
                     Else
                         PrnRecAmt = Val(PrnRecAmt) + Val(Trim(.Item("Amounts", Cnt).Value & ""))
                     End If
@@ -263,6 +272,7 @@ Partial Public Class FrmRepairSmithIssueMulty
                 End If
             End With
         End If
+        PrnDiscount = 0
         ' Blank lines feed the paper past the last printed line before the file is closed and
         ' sent.
         PrintLine(1, " "c)
