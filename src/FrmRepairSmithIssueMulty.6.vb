@@ -77,6 +77,7 @@ Partial Public Class FrmRepairSmithIssueMulty
         Dim da As New SqlClient.SqlDataAdapter(SLQRY, SqlConnection1)
         Dim ds1 As New DataSet
         da.Fill(ds1, "SKEstsSalView" + Node_ID)
+        SqlConnection1.Dispose()
         With DataSalView.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft 'positions content to left
             .Font = New Font(.Font.FontFamily, 10, .Font.Style Or FontStyle.Bold, GraphicsUnit.Point)
@@ -127,6 +128,7 @@ Partial Public Class FrmRepairSmithIssueMulty
         Dim DA As New SqlClient.SqlDataAdapter(SQuery, CON)
         Dim DS As New DataSet
         DA.Fill(DS, "SKRepSmithIssView" + Node_ID)
+        CON.Dispose()
 
         With MsfView
             .Visible = True
