@@ -177,7 +177,7 @@ ErrDel:
                     Err.Description = ""
                     ' A retry starts over from nextdeltr, reopening the connection, waiting for
                     ' the lock again and beginning a new transaction.
-                    GoTo nextdeltr
+                    Resume nextdeltr
                 Else
                     Err.Description = ""
                     If TransFail = 1 Then TRANS.Rollback()
