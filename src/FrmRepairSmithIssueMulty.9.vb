@@ -24,7 +24,7 @@ Partial Public Class FrmRepairSmithIssueMulty
             End If
             ' Chr(14) prints the company name double-width on ESC/P printers, and Chr(18) returns
             ' to normal pitch for the following lines.
-            PrintLine(1, Chr(14) & conset.COM & Chr(18))
+            PrintLine(1, Chr(14) & TEXT & Chr(18))
 
             ' Val turns a blank customer code into 0. The query then finds no row, so the address
             ' block is skipped.
@@ -53,6 +53,7 @@ Partial Public Class FrmRepairSmithIssueMulty
                 TEXT = LSet(RSCom!Cell & "", 38)
                 If Trim(TEXT) <> "" Then CNT = CNT + 1 : PrintLine(1, Chr(27) & Chr(18) & TEXT)
             End If
+            RSCom.Close()
 
             PrintLine(1, "----------------------------------------")
             Dim acct(10) As String

@@ -24,7 +24,7 @@ Partial Public Class FrmRepairSmithReceipt
             Else
                 Addtxt = conset.COM
             End If
-            PrintLine(1, ChrW(14) + conset.COM + ChrW(18))
+            PrintLine(1, ChrW(14) + Addtxt + ChrW(18))
             ' Val turns an empty or non-numeric code into 0. Only the first grid row supplies the
             ' code, and if no customer matches, the address block is skipped.
             WTCusDR = conset.SKDATA("Select * from Customer where cuscode=" & Val(Trim(DataSalView.Item("TCusCode", 0).Value & "")), conset.MainCon)
