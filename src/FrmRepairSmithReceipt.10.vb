@@ -79,7 +79,7 @@ Partial Public Class FrmRepairSmithReceipt
                         StrLn(7) = RSet(IIf(Val(Trim(.Item("Amount", ln).Value & "")) = 0, "", Format(Val(Trim(.Item("Amount", ln).Value & "")), "0.00")), 11) 'AMOUNT
                         Line = StrLn(0) & StrLn(1) & StrLn(2) & StrLn(3) & StrLn(4) & " " & StrLn(5) & " " & StrLn(6) & StrLn(7)
 
-                        PrnAmount = Val(PrnAmount) + Val(Trim(.Item("Amount", ln).Value & ""))
+                        PrnAmount = Val(PrnAmount) + Val(Trim(.Item("Pieces", ln).Value & ""))
                         PrnTotal = Val(PrnTotal) + Val(Trim(.Item("Total", ln).Value & ""))
                         PrnTax = Val(PrnTax) + Val(Trim(.Item("Tax", ln).Value & ""))
 
@@ -146,7 +146,6 @@ Partial Public Class FrmRepairSmithReceipt
                 CompanyHead()
                 i = 0
             End If
-            PrnDiscount = 0
         End If
 
         If Val(PrnTax) <> 0 Then
@@ -261,7 +260,7 @@ Partial Public Class FrmRepairSmithReceipt
                     If UCase(Trim(.Item("RecIss", ln).Value & "")) = "R" Then
                         PrintTotal = Val(PrintTotal) + Val(Trim(.Item("Amounts", ln).Value & ""))
                     Else
-                        If UCase(Trim(StrLn(0))) = "ORDER" And UCase(Trim(.Item("RecIss", ln).Value & "")) = "I" Then
+                        If UCase(Trim(LSet(Trim(.Item("Details", ln).Value & ""), 7))) = "ORDER" And UCase(Trim(.Item("RecIss", ln).Value & "")) = "I" Then
                         Else
                             AdvaceOrd = Val(AdvaceOrd) + Val(Trim(.Item("Amounts", ln).Value & ""))
                         End If
@@ -300,6 +299,7 @@ Partial Public Class FrmRepairSmithReceipt
                 End If
             End With
         End If
+        PrnDiscount = 0
         PrintLine(1, " ")
         PrintLine(1, " ")
         PrintLine(1, " ")
