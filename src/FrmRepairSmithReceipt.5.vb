@@ -207,7 +207,7 @@ Partial Public Class FrmRepairSmithReceipt
                         For K = 1 To .Rows.Count - 1
                             RdrStaff = SKDATA("Select * from JewelOrder where isnull(de,'')<>'Y' and Orderno='" & Replace(Trim(.Item(K, 14) & ""), "'", "''") & "' and Stoneline=" & Val(.Item(K, 15) & "") & " and isnull(SRDate,'')<>''", TranCon)
                             If RdrStaff.Read = True Then
-                                MsgBox("This Item Already Received On " & Format(RdrStaff!SIDate, "dd/MMM/yyyy"))
+                                MsgBox("This Item Already Received On " & Format(RdrStaff!SRDate, "dd/MMM/yyyy"))
                                 Exit Sub
                             End If
 
