@@ -131,7 +131,11 @@ Partial Public Class FrmRepairSmithReceipt
         SQLQuery = SQLQuery & " group by S.SalesMan,CashCounterCode,branch,RecIssNo,Rdate,Node_ID,CusCode,BillNo,RefNo,YearControl"
         SQLQuery = SQLQuery & " order by RDate Desc, RecIssNo Desc"
         daSK = New SqlClient.SqlDataAdapter(SQLQuery, ConSK) : dsSK = New DataSet()
-        daSK.Fill(dsSK, "SKRepSmithRecView" & Node_ID)
+        Try
+            daSK.Fill(dsSK, "SKRepSmithRecView" & Node_ID)
+        Finally
+            daSK.Dispose() : ConSK.Dispose()
+        End Try
         With MsfView : .Visible = True
             .DataSource = Nothing : .DataSource = dsSK.Tables("SKRepSmithRecView" & Node_ID) : .Refresh()
             .Cols(0).Width = 100 : .Cols(0).TextAlign = C1.Win.C1FlexGrid.TextAlignEnum.LeftCenter
