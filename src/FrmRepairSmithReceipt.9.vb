@@ -71,6 +71,7 @@ Partial Public Class FrmRepairSmithReceipt
                     PrintLine(1, Chr(27) + ChrW(18) + Addtxt)
                 End If
             End If
+            WTCusDR.Close()
 
 
             PrintLine(1, "----------------------------------------")
@@ -169,6 +170,7 @@ Partial Public Class FrmRepairSmithReceipt
                     PrintLine(1, Chr(27) + ChrW(18) + Space(42) + Addtxt)
                 End If
             End If
+            WTCusDR.Close()
 
 
             Dim I As Integer
