@@ -123,7 +123,7 @@ Public Class FrmRepairSmithReceiptReport
             If Trim(SelectedFile) = "" Then MsgBox("InValid File") : Exit Sub
             ' IncludeFixedCells keeps the column header row in the sheet.
             Call Msf.SaveExcel(SelectedFile, "REPAIRSMITHRECEIPTREPORT", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
-            Dim excelappobj As Object = CreateObject("Excel.Application")
+            Dim excelappobj As Object = StartExcel()
             If excelappobj Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
@@ -329,7 +329,12 @@ Public Class FrmRepairSmithReceiptReport
         SqlConnection.Open()
         Dim DataAdapter As New SqlClient.SqlDataAdapter(SqlCommand, SqlConnection)
         Dim aDataSet As New DataSet()
-        DataAdapter.Fill(aDataSet, "SKORepView" & Node_ID)
+        Try
+            DataAdapter.Fill(aDataSet, "SKORepView" & Node_ID)
+        Finally
+            DataAdapter.Dispose()
+            SqlConnection.Dispose()
+        End Try
         With Msf
             .DataSource = Nothing
             .DataSource = aDataSet.Tables("SKORepView" & Node_ID)
