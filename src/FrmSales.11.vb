@@ -33,7 +33,7 @@ Partial Public Class FrmSales
 18:              LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(9).Text = Trim(LstStone.Items(Lstval).SubItems(10).Text)
 19:              LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(10).Text = Trim(LstStone.Items(Lstval).SubItems(11).Text)
 20:              LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(11).Text = Trim(LstStone.Items(Lstval).SubItems(12).Text)
-21:              LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(12).Text = IntLineSet
+21:              LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(12).Text = Val(MsfSA(m, 76) & "")
 22:              LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(13).Text = Trim(LstStone.Items(Lstval).SubItems(14).Text)
 23:              LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(14).Text = Trim(LstStone.Items(Lstval).SubItems(15).Text)
 24:              LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(15).Text = Trim(LstStone.Items(Lstval).SubItems(16).Text)
@@ -250,6 +250,7 @@ Partial Public Class FrmSales
             ' moved to LstSt and the grid values loaded, but wastage, charges, totals and FillSA
             ' are not run.
             If Val(TxtRate.Text) = 0 And MetalCode <> "O" Then
+                RsCategory.Close()
                 MsgBox("Invalid Rate Master")
                 Exit Sub
             End If
@@ -267,6 +268,7 @@ Partial Public Class FrmSales
             ' With no sub-product row the rate is blank, so every amount below treats it as 0.
             TxtRate.Text = ""
         End If
+        RsCategory.Close()
         ' Wastage is picked in the order percent, fixed, per gram, then per piece, and the first
         ' non-zero setting wins. The weight base is gross when ChkSalWasGrsWt is checked,
         ' otherwise net. For example, net 10.000 at 8 percent gives 0.800.
