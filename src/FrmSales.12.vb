@@ -115,6 +115,9 @@ Partial Public Class FrmSales
         ' StrFilter is added as raw SQL to both halves, so it must begin with " and ".
         StrSQL = StrSQL & StrFilter
         StrSQL = StrSQL & " group by isnull(S.SerNo,0),S.SalesMan,S.CrSalesMan,S.RefSalesMan,CashCounterCode,branch,RecIssNo,Rdate,Node_ID,TCusCode,BillNo,RefNo,YearControl"
+        If Val(TxtFrAmt.Text) <> 0 Then
+            StrSQL = StrSQL & " having isnull(sum(Total),0) between @FrAmt and @ToAmt "
+        End If
 
 
         StrSQL = StrSQL & " union select RecIssNo BillNo,CONVERT(VARCHAR(10), RDATE, 103) BillDate,Node_ID," & _
@@ -132,7 +135,7 @@ Partial Public Class FrmSales
         StrSQL = StrSQL & " and refno not in(select distinct refno from " & TRANDB & ".Dbo.Sales with (nolock) where  isnull(de,'')<>'Y')"
         StrSQL = StrSQL & " group by isnull(S.SerNo,0),S.SalesMan,S.CrSalesMan,S.RefSalesMan,CashCounterCode,branch,RecIssNo,Rdate,Node_ID,TCusCode,BillNo,RefNo,YearControl"
 
-        ' This HAVING follows the second GROUP BY, so it filters only the SalesStone rows. The
+        ' The same HAVING follows each GROUP BY, so it filters both halves of the union. The
         ' range is inclusive. A From amount of 0 turns the filter off, and a To amount below From
         ' matches nothing.
         If Val(TxtFrAmt.Text) <> 0 Then
@@ -144,8 +147,16 @@ Partial Public Class FrmSales
 
 
         Dim da As New SqlDataAdapter(StrSQL, Cn)
+        If Val(TxtFrAmt.Text) <> 0 Then
+            da.SelectCommand.Parameters.AddWithValue("@FrAmt", Val(TxtFrAmt.Text))
+            da.SelectCommand.Parameters.AddWithValue("@ToAmt", Val(TxtToAmt.Text))
+        End If
         Dim ds As New DataSet
-        da.Fill(ds, "SKSalesView" & Node_ID)
+        Try
+            da.Fill(ds, "SKSalesView" & Node_ID)
+        Finally
+            Cn.Dispose()
+        End Try
 
         With MsfView
 
@@ -189,8 +200,8 @@ Partial Public Class FrmSales
     End Sub
 
     Private Sub RadioModify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioModify.Click
-        EntMode = 2
         FillView("")
+        EntMode = 2
     End Sub
 
 End Class

@@ -94,6 +94,12 @@ Public Class SalesTests
             s.MsfView.Row = row
             Assert.Equal(tag, CStr(s.DataSalView.Item("TagId", 0).Value))
             Assert.Equal(51500D, CDec(s.DataColl.Item("Amounts", 0).Value))
+            ' An amount range that leaves its total out does not list it.
+            s.TxtFrAmt.Text = "1" : s.TxtToAmt.Text = "100"
+            Run(s, "RadioShow_Click", s.RadioShow, EventArgs.Empty)
+            For i As Integer = 1 To s.MsfView.Rows.Count - 1
+                Assert.NotEqual(CDbl(refNo), Val(s.MsfView(i, "RefNo") & ""))
+            Next
         Finally
             Using New Answers("Yes")
                 s.Close()
