@@ -334,6 +334,7 @@ Public Class FrmOrnamentMetalEntryReport
         If SqlConnect.State <> ConnectionState.Closed Then SqlConnect.Close()
         SqlConnect.ConnectionString = MainStr
         SqlConnect.Open()
+        SqlConnect.Close()
 
         ' SELECT ... INTO fails if the target table already exists, so the per-workstation table
         ' named with Node_ID is cleared before it is rebuilt below.
@@ -581,6 +582,7 @@ Public Class FrmOrnamentMetalEntryReport
         ' Only rows with flag D that are not marked deleted are reported.
         SSQL = SSQL & " into " & RepTranDB & ".Dbo.SKTranIss" & Node_ID & " from DPurchase d where isnull(d.de,'')<>'Y'  and d.flag in('D') "
         SSQL = SSQL & Catfilter
+        SSQL = SSQL & ProductfilterD
         ' Limits rows to those entered through the screen tagged ORNAMENTS RECEIPTS / ISSUE.
         If ChkEntrypoint.Checked = True Then
             SSQL = SSQL & " and isnull(D.EntryPoint,'') in('ORNAMENTS RECEIPTS / ISSUE')"
@@ -890,7 +892,7 @@ Public Class FrmOrnamentMetalEntryReport
             ' IncludeFixedCells writes the header row to the sheet as well.
             Msf.SaveExcel(Sk, "ORNAMENTTRANSACTIONREPORT", FileFlags.IncludeFixedCells)
             ' Excel is started through late-bound COM only to open the saved file for viewing.
-            MyObj = CreateObject("Excel.Application")
+            MyObj = StartExcel()
             If MyObj Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub
