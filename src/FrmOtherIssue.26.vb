@@ -65,6 +65,7 @@ Partial Public Class FrmOtherIssue
             End If
             DsTraSr = New DataSet
             DaTraSr.Fill(DsTraSr, "SKSREst" & Node_ID)
+            TrafcedSr.Close()
             ' The source is cleared before rebinding so the new result's columns replace the old
             ' ones.
             .DataSource = Nothing
