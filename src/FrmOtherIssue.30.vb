@@ -110,7 +110,7 @@ Partial Public Class FrmOtherIssue
             "when ISNULL(Flag,'')='O' then 3 else 998 end) Sno,sum(Amount) Amounts,RecIss,flag Flags" & _
             ",(Select flagdetail from " & MAINDB & ".Dbo.Flag with (nolock) where flag=c.flag COLLATE Latin1_General_CI_AI) Details" & _
             " from collection C with (nolock) where refno=" & Val(Refno) & " and RecIssNo=" & Val(BType) & " and yearcontrol='" & Trim(cYearC) & "' and isnull(de,'')<>'Y'" & _
-            " and rdate='" & BillDate.ToString("dd/MMM/yyyy") & "' and flag not in('RO','LS','S','T','Q')" & _
+            " and rdate='" & BillDate.ToString("dd/MMM/yyyy") & "' and flag not in('RO','LS','S','T')" & _
             " group By RecIss,Flag" & _
             " Order by sno,Details "
         Else
@@ -194,6 +194,7 @@ Partial Public Class FrmOtherIssue
 
         ' The table name carries Node_ID, so each node fills its own named table in the DataSet.
         Salviewda.Fill(SalViewds, "SKOnlColView" & Node_ID)
+        TranCon1.Close()
         With DataColl
             .ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.TopLeft
             .ColumnHeadersDefaultCellStyle.Font = New Font(.ColumnHeadersDefaultCellStyle.Font.FontFamily, 10, .ColumnHeadersDefaultCellStyle.Font.Style Or FontStyle.Bold, GraphicsUnit.Point)
@@ -306,7 +307,7 @@ Partial Public Class FrmOtherIssue
 
             ItemView += " ValueAdd " & _
             " from " & cTbl & " C with (nolock) where refno=" & Val(Refno) & " and RecIssNo=" & Val(BType) & " and yearcontrol='" & Trim(cYearC) & "' and isnull(de,'')<>'Y'" & _
-            " and rdate='" & BillDate.ToString("dd/MMM/yyyy") & "' Order by RecIss,StoneLine "
+            " and rdate='" & BillDate.ToString("dd/MMM/yyyy") & "' Order by C.RecIss,StoneLine "
 
 
         Else
@@ -401,6 +402,7 @@ Partial Public Class FrmOtherIssue
         Dim SalView As New SqlDataAdapter(ItemView, TranCon2)
         Dim SalesViewDs As New DataSet
         SalView.Fill(SalesViewDs, "SKOnlSalView" & Node_ID)
+        TranCon2.Close()
 
         With DataSalView
             .ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.TopLeft
@@ -677,8 +679,8 @@ Partial Public Class FrmOtherIssue
             Else
                 SALES = False
             End If
-            ' Received lines are looked up in OthIssue, whatever table cTbl names.
-            ItemView = "select refno from OthIssue C where refno=" & Val(Refno) & " and RecIssNo=" & Val(BType) & " and yearcontrol='" & Trim(cYearC) & "' and isnull(de,'')<>'Y'" & _
+            ' Received lines are looked up in the table that cTbl names.
+            ItemView = "select refno from " & cTbl & " C where refno=" & Val(Refno) & " and RecIssNo=" & Val(BType) & " and yearcontrol='" & Trim(cYearC) & "' and isnull(de,'')<>'Y'" & _
                    " and rdate='" & BillDate.ToString("dd/MMM/yyyy") & "'  and reciss='R' "
             rsBook = SKDATA(ItemView, TranCon)
             If rsBook.Read Then
