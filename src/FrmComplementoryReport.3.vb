@@ -88,7 +88,7 @@ Partial Public Class FrmComplementoryReport
         End If
         ' Shell returns once the batch starts, so the message can appear before printing has
         ' finished.
-        Shell(SKCurDir & "\StkReport.Bat", AppWinStyle.MinimizedFocus)
+        Shell("""" & SKCurDir & "\StkReport.Bat""", AppWinStyle.MinimizedFocus)
         MsgBox("Print Over")
     End Sub
 

@@ -127,7 +127,7 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
                 FileClose(1)
             End If
             ' Shell returns at once, so "Print Over" can appear before printing has finished.
-            Shell(SKCurDir & "\StkReport.Bat", AppWinStyle.MinimizedFocus)
+            Shell("""" & SKCurDir & "\StkReport.Bat""", AppWinStyle.MinimizedFocus)
             MsgBox("Print Over")
         ElseIf e.KeyCode = Keys.F4 Then
             Dim sf As New SaveFileDialog

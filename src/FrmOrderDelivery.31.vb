@@ -530,7 +530,7 @@ Partial Public Class FrmOrderDelivery
         If LazerPrint = False Then
             ' Shell returns without waiting for the batch to finish. With LazerPrint set, nothing
             ' is sent from here.
-            Shell(conset.SKCurDir & "\SKBill.Bat", AppWinStyle.MinimizedFocus)
+            Shell("""" & conset.SKCurDir & "\SKBill.Bat""", AppWinStyle.MinimizedFocus)
         End If
 
     End Sub

@@ -272,7 +272,7 @@ Partial Public Class FrmOrderDelivery
                     Next
                 Next
             End If
-            Shell(SKCurDir + "\SKCou.Bat", AppWinStyle.MinimizedFocus, False, -1)
+            Shell("""" + SKCurDir + "\SKCou.Bat""", AppWinStyle.MinimizedFocus, False, -1)
         Next
 
     End Sub

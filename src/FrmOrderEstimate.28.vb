@@ -496,7 +496,7 @@ Partial Public Class FrmOrderEstimate
         If LazerPrint = False Then
             ' Shell starts the batch file and returns without waiting for it to finish. It runs
             ' only when laser printing is off.
-            Shell(conset.SKCurDir & "\SKBill.Bat")
+            Shell("""" & conset.SKCurDir & "\SKBill.Bat""")
         End If
     End Sub
 End Class

@@ -358,6 +358,6 @@ Partial Public Class FrmOrderIssue
         End If
         ' Shell is called with Wait False, so this returns at once and does not wait for printing.
         ' When LazerPrint is True, the text file is left unprinted here.
-        If LazerPrint = False Then Shell(conset.SKCurDir & "\SKBill.Bat", AppWinStyle.MinimizedFocus, False, -1)
+        If LazerPrint = False Then Shell("""" & conset.SKCurDir & "\SKBill.Bat""", AppWinStyle.MinimizedFocus, False, -1)
     End Sub
 End Class

@@ -338,7 +338,7 @@ Partial Public Class FrmOrderSmithReceipt
         If Not LazerPrint Then
             ' When LazerPrint is set, the batch is not run. Shell returns without waiting for the
             ' batch to finish.
-            Shell(SKCurDir & "\SKBill.Bat", AppWinStyle.MinimizedFocus)
+            Shell("""" & SKCurDir & "\SKBill.Bat""", AppWinStyle.MinimizedFocus)
         End If
     End Sub
 End Class

@@ -421,7 +421,7 @@ Partial Public Class FrmOtherIssue
         If LazerPrint = False Then
             ' Shell returns without waiting for the batch, so this method can end while printing
             ' is still under way. The batch file is still created when LazerPrint is true.
-            Shell(conset.SKCurDir & "\SKBill.Bat", AppWinStyle.MinimizedFocus)
+            Shell("""" & conset.SKCurDir & "\SKBill.Bat""", AppWinStyle.MinimizedFocus)
         End If
     End Sub
 

@@ -385,7 +385,7 @@ jump2:
         End If
         ' Shell returns without waiting for the batch to finish. When LazerPrint is set, the text
         ' file is not sent to the printer here.
-        If LazerPrint = False Then Shell(SKCurDir & "\SKBill.Bat", AppWinStyle.MinimizedFocus)
+        If LazerPrint = False Then Shell("""" & SKCurDir & "\SKBill.Bat""", AppWinStyle.MinimizedFocus)
     End Sub
 
 End Class

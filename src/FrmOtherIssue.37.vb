@@ -674,7 +674,7 @@ Partial Public Class FrmOtherIssue
         End If
         If UCase(Trim(compcode)) = "SRR83" Or UCase(Trim(compcode)) = "SRRL0" Or UCase(Trim(compcode)) = "SRRG0" Or UCase(Trim(compcode)) = "MMMMM" Or UCase(Trim(compcode)) = "IIIII" Or UCase(Trim(compcode)) = "RRRRR" Or UCase(Trim(compcode)) = "JJJJJ" Or UCase(Trim(compcode)) = "NNNNN" Or UCase(Trim(compcode)) = "SRRQ0" Or UCase(Trim(compcode)) = "SRRE0" Then
             ' These codes always get exactly one copy, with no prompt.
-            Shell(SKCurDir & "\SKBill.Bat", AppWinStyle.MinimizedFocus, False)
+            Shell("""" & SKCurDir & "\SKBill.Bat""", AppWinStyle.MinimizedFocus, False)
         Else
             ' Val turns a blank entry, a cancelled dialog or non-numeric text into 0, and then no
             ' copy is printed. A number beyond the Integer range overflows on assignment.
@@ -692,7 +692,7 @@ Partial Public Class FrmOtherIssue
                         Next h
                     Next j
                 End If
-                Shell(SKCurDir & "\SKBill.Bat", AppWinStyle.MinimizedFocus, False)
+                Shell("""" & SKCurDir & "\SKBill.Bat""", AppWinStyle.MinimizedFocus, False)
             Next i
         End If
 

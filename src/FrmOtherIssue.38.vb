@@ -521,7 +521,7 @@ Partial Public Class FrmOtherIssue
                 ' Rows marked R go to TrecPay; every other row except an ORDER issue is added
                 ' to BalTW, which feeds the order booking balance.
                 TrecPay = Val(TrecPay) + Val(Trim(DbRowM.Item("Amounts", DbRow).Value & ""))
-            ElseIf UCase(Trim(SumStr(0))) = "ORDER" And UCase(Trim(DbRowM.Item("RecIss", DbRow).Value & "")) = "I" Then
+            ElseIf UCase(Trim(LSet(Trim(DbRowM.Item("Details", DbRow).Value & ""), 7))) = "ORDER" And UCase(Trim(DbRowM.Item("RecIss", DbRow).Value & "")) = "I" Then
             Else
                 BalTW = Val(BalTW) + Val(Trim(DbRowM.Item("Amounts", DbRow).Value & ""))
             End If
@@ -625,7 +625,7 @@ Partial Public Class FrmOtherIssue
             End If
             ' Each copy runs the same batch against the same SKBill.txt; nothing is
             ' regenerated between copies.
-            Shell(SKCurDir & "\SKBill.Bat", AppWinStyle.MinimizedFocus)
+            Shell("""" & SKCurDir & "\SKBill.Bat""", AppWinStyle.MinimizedFocus)
         Next
         DataSalesBill1 = Nothing
 

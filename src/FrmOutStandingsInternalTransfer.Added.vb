@@ -337,7 +337,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
         ' No is the default button. Each Yes resends the same file, so the receipt can be
         ' reprinted any number of times.
         Do While MsgBox("Do You Want Print", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "S.Solsatro") = vbYes
-            Shell(SKCurDir & "\SupSalPrint.Bat", AppWinStyle.MinimizedFocus)
+            Shell("""" & SKCurDir & "\SupSalPrint.Bat""", AppWinStyle.MinimizedFocus)
         Loop
     End Sub
 

@@ -723,7 +723,7 @@ Public Class FrmPartlySalesReport
                     FileClose(1)
                 End If
                 ' Shell returns at once without waiting for printing to finish.
-                Shell(conset.SKCurDir & "\EstimatePrint.Bat", AppWinStyle.MinimizedFocus, False)
+                Shell("""" & conset.SKCurDir & "\EstimatePrint.Bat""", AppWinStyle.MinimizedFocus, False)
                 GridPrint = Nothing
             End If
         ElseIf e.KeyCode = Keys.F4 Then

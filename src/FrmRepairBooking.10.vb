@@ -441,7 +441,7 @@ Partial Public Class FrmRepairBooking
         If LazerPrint = False Then
             ' Shell starts the batch without waiting, so this method returns before printing ends.
             ' When LazerPrint is True, nothing is sent to the printer from here.
-            Call Shell(conset.SKCurDir & "\SKBill.Bat")
+            Call Shell("""" & conset.SKCurDir & "\SKBill.Bat""")
         End If
     End Sub
 End Class

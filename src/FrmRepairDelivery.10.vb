@@ -422,7 +422,7 @@ Partial Public Class FrmRepairDelivery
         ' With LazerPrint set, the batch is not run and SKBill.txt is left in place.
         If LazerPrint = False Then
             ' Shell starts the batch and returns without waiting for printing to finish.
-            Shell(SKCurDir & "\SKBill.Bat", AppWinStyle.MinimizedFocus)
+            Shell("""" & SKCurDir & "\SKBill.Bat""", AppWinStyle.MinimizedFocus)
         End If
 
 

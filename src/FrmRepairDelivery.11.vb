@@ -313,7 +313,7 @@ NxtLoop:
         End If
         If LazerPrint = False Then
             ' Shell returns without waiting, so this method can end before printing has finished.
-            Call Shell(SKCurDir & "\SKBill.Bat")
+            Call Shell("""" & SKCurDir & "\SKBill.Bat""")
         End If
     End Sub
 

@@ -399,7 +399,7 @@ Node:
         End If
         ' Shell returns without waiting for the batch to finish. When LazerPrint is true nothing
         ' is sent to the printer, and only the text file remains.
-        If Not (LazerPrint = True) Then Shell(conset.SKCurDir & "\SKBill.Bat")
+        If Not (LazerPrint = True) Then Shell("""" & conset.SKCurDir & "\SKBill.Bat""")
     End Sub
 
 #End Region

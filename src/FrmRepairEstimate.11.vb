@@ -277,7 +277,7 @@ Partial Public Class FrmRepairEstimate
             FileClose(1)
         End If
         If Not LazerPrint Then
-            Shell(conset.SKCurDir & "\SKBill.Bat", AppWinStyle.MinimizedFocus, False, -1)
+            Shell("""" & conset.SKCurDir & "\SKBill.Bat""", AppWinStyle.MinimizedFocus, False, -1)
         End If
     End Sub
 

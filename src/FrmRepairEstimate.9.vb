@@ -376,6 +376,6 @@ Partial Public Class FrmRepairEstimate
         End If
         ' Shell returns without waiting for the batch, and nothing is sent this way when
         ' LazerPrint is set.
-        If Not LazerPrint Then Shell(SKCurDir & "\SKBill.Bat", AppWinStyle.MinimizedFocus)
+        If Not LazerPrint Then Shell("""" & SKCurDir & "\SKBill.Bat""", AppWinStyle.MinimizedFocus)
     End Sub
 End Class

@@ -789,7 +789,7 @@ Partial Public Class FrmSales
         If UCase(Trim(compcode)) = "SRR83" Or UCase(Trim(compcode)) = "SRRL0" Or UCase(Trim(compcode)) = "SRRG0" Or UCase(Trim(compcode)) = "MMMMM" Or UCase(Trim(compcode)) = "IIIII" _
             Or UCase(Trim(compcode)) = "RRRRR" Or UCase(Trim(compcode)) = "JJJJJ" Or UCase(Trim(compcode)) = "NNNNN" Or UCase(Trim(compcode)) = "SRRQ0" Or UCase(Trim(compcode)) = "SRRE0" Then
             ' For these codes exactly one copy is sent, with no prompt.
-            Shell(SKCurDir & "\SKBill.Bat", AppWinStyle.MinimizedFocus)
+            Shell("""" & SKCurDir & "\SKBill.Bat""", AppWinStyle.MinimizedFocus)
         Else
             Dim NoCopys, k, m As Integer
             ' Val of the reply sets the copy count. Cancel, an empty answer or non-numeric text
@@ -805,7 +805,7 @@ Partial Public Class FrmSales
                         Next
                     Next
                 End If
-                Shell(SKCurDir & "\SKBill.Bat", AppWinStyle.MinimizedFocus)
+                Shell("""" & SKCurDir & "\SKBill.Bat""", AppWinStyle.MinimizedFocus)
             Next
         End If
         DataSalGrid = Nothing

@@ -640,7 +640,7 @@ Partial Public Class FrmSales
                     Next j1
                 Next j2
             End If
-            Call Shell(conset.SKCurDir & "\SKBill.Bat", AppWinStyle.MinimizedFocus)
+            Call Shell("""" & conset.SKCurDir & "\SKBill.Bat""", AppWinStyle.MinimizedFocus)
         Next RowNo
         DataSalView = Nothing
     End Sub

@@ -755,7 +755,7 @@ Partial Public Class FrmSales
             If UCase(Trim(conset.compcode)) = "SRR83" Or UCase(Trim(conset.compcode)) = "SRRL0" Or UCase(Trim(conset.compcode)) = "SRRG0" Or UCase(Trim(conset.compcode)) = "MMMMM" Or UCase(Trim(conset.compcode)) = "IIIII" Or UCase(Trim(conset.compcode)) = "RRRRR" Or UCase(Trim(conset.compcode)) = "JJJJJ" Or UCase(Trim(conset.compcode)) = "NNNNN" Or UCase(Trim(conset.compcode)) = "SRRQ0" Or UCase(Trim(conset.compcode)) = "SRRE0" Then
                 ' These codes print one copy directly. All others are asked for a copy count
                 ' first.
-                Shell(conset.SKCurDir & "\SKBill.Bat", AppWinStyle.MinimizedFocus)
+                Shell("""" & conset.SKCurDir & "\SKBill.Bat""", AppWinStyle.MinimizedFocus)
             Else
                 Dim PrCopy As Integer
                 Dim loopCount As Integer, Loopcount2 As Integer
@@ -772,7 +772,7 @@ Partial Public Class FrmSales
                             Next
                         Next
                     End If
-                    Shell(conset.SKCurDir & "\SKBill.Bat", AppWinStyle.MinimizedFocus)
+                    Shell("""" & conset.SKCurDir & "\SKBill.Bat""", AppWinStyle.MinimizedFocus)
                 Next
 
             End If

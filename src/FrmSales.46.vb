@@ -425,7 +425,7 @@ DDnext1:
         End If
         ' Shell does not wait, so this method returns before printing ends. When LazerPrint is
         ' True the bill file is written but not sent to the printer.
-        If LazerPrint = False Then Call Shell(conset.SKCurDir & "\SKBill.Bat", AppWinStyle.MinimizedFocus)
+        If LazerPrint = False Then Call Shell("""" & conset.SKCurDir & "\SKBill.Bat""", AppWinStyle.MinimizedFocus)
 
     End Sub
 

@@ -254,7 +254,7 @@ Partial Public Class FrmSales
                     Next
                 Next
             End If
-            Call Shell(SKCurDir & "\SKCou.Bat", AppWinStyle.MinimizedFocus, False)
+            Call Shell("""" & SKCurDir & "\SKCou.Bat""", AppWinStyle.MinimizedFocus, False)
         Next
     End Sub
 End Class

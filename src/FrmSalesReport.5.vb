@@ -195,7 +195,7 @@ Partial Public Class FrmSalesReport
         End If
         ' Shell does not wait for the batch to finish, so "Print Over" can show before printing
         ' ends.
-        Shell(SKCurDir & "\StkReport.Bat")
+        Shell("""" & SKCurDir & "\StkReport.Bat""")
         MsgBox("Print Over")
     End Sub
     Private Sub Msf_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Msf.KeyDown

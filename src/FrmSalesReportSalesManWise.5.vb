@@ -161,7 +161,7 @@ Partial Public Class FrmSalesReportSalesManWise
 
         ' Shell returns without waiting for the batch to finish, so "Print Over" can appear while
         ' printing is still going on.
-        Shell(conset.SKCurDir & "\StkReport.Bat", AppWinStyle.MinimizedFocus)
+        Shell("""" & conset.SKCurDir & "\StkReport.Bat""", AppWinStyle.MinimizedFocus)
         MsgBox("Print Over", MsgBoxStyle.OkOnly)
 
     End Sub

@@ -154,7 +154,7 @@ Partial Public Class FrmSalesReportWithStockT
         End If
         ' Shell does not wait, so "Print Over" appears once the job starts, not when printing
         ' ends.
-        Shell(SKCurDir & "\StkReport.Bat", AppWinStyle.MinimizedFocus, False)
+        Shell("""" & SKCurDir & "\StkReport.Bat""", AppWinStyle.MinimizedFocus, False)
         MsgBox("Print Over")
 
     End Sub

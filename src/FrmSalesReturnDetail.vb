@@ -346,7 +346,7 @@ Public Class FrmSalesReturnDetail
                 FileClose(1)
             End If
             ' Shell starts the batch and returns without waiting for printing to finish.
-            Shell(SkCurDir & "\EstimatePrint.Bat")
+            Shell("""" & SkCurDir & "\EstimatePrint.Bat""")
         End With
     End Sub
     Private Sub DtpFrDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpFrDate.KeyDown

@@ -84,7 +84,7 @@ Partial Public Class FrmSalesSectionWise
                         FileClose(1)
                     End If
                     ' Wait is False, so the form does not block while printing.
-                    Shell(SKCurDir + "\EstimatePrint.Bat", AppWinStyle.MinimizedFocus, False)
+                    Shell("""" + SKCurDir + "\EstimatePrint.Bat""", AppWinStyle.MinimizedFocus, False)
                 End With
             End If
         ElseIf e.KeyCode = Keys.F4 Then

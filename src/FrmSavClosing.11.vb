@@ -503,7 +503,7 @@ Partial Public Class FrmSavClosing
         ' wait for the batch file to finish, so the prompt can appear while printing is still in
         ' progress.
         Do
-            Shell(SKCurDir & "\SKSavClose.Bat", AppWinStyle.MinimizedFocus)
+            Shell("""" & SKCurDir & "\SKSavClose.Bat""", AppWinStyle.MinimizedFocus)
         Loop While MsgBox("Do You Want Another Copy", MsgBoxStyle.YesNo) = MsgBoxResult.Yes
         DataGrid = Nothing
     End Sub

@@ -103,7 +103,7 @@ Partial Public Class FrmSavClosing
                 End If
                 ' Shell does not wait. The batch copies the text file to the default printer port
                 ' with type ... >Prn.
-                Shell(SKCurDir & "\SKSavClose.Bat", AppWinStyle.MinimizedFocus, False)
+                Shell("""" & SKCurDir & "\SKSavClose.Bat""", AppWinStyle.MinimizedFocus, False)
             End With
         End If
     End Sub

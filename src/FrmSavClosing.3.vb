@@ -124,7 +124,7 @@ Partial Public Class FrmSavClosing
             FileClose(1)
         End If
         ' Shell returns without waiting for printing to finish.
-        Shell(SKCurDir & "\SKSav.Bat", AppWinStyle.MinimizedFocus)
+        Shell("""" & SKCurDir & "\SKSav.Bat""", AppWinStyle.MinimizedFocus)
     End Sub
 #End Region
 

@@ -1125,7 +1125,7 @@ ankk1:
 PrintAgn:
                     ' Shell returns without waiting for the batch to finish. A further copy runs
                     ' the same batch again on the same text file.
-                    Shell(SKCurDir & "\SKSavClose.Bat", AppWinStyle.MinimizedFocus)
+                    Shell("""" & SKCurDir & "\SKSavClose.Bat""", AppWinStyle.MinimizedFocus)
                     If MsgBox("Do You Want Another Copy", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then GoTo PrintAgn
                     CboSavNo.Focus()
                 End If

@@ -91,7 +91,7 @@ Partial Public Class FrmSavNameWiseReport
                         FileClose(1)
                     End If
                     ' Wait is False, so the form does not wait for printing to finish.
-                    Shell(SKCurDir & "\SKSavName.Bat", AppWinStyle.MinimizedFocus, False)
+                    Shell("""" & SKCurDir & "\SKSavName.Bat""", AppWinStyle.MinimizedFocus, False)
                 End If
             End With
         End If

@@ -139,7 +139,7 @@ Partial Public Class FrmSavNameWiseReport
                 FileClose(1)
             End If
             ' The batch sends the closed text file to the Prn device with type, then runs Exit.
-            Shell(SKCurDir & "\SKSavName.Bat")
+            Shell("""" & SKCurDir & "\SKSavName.Bat""")
         End With
     End Sub
     Private Sub LstAll_ItemSelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.ListViewItemSelectionChangedEventArgs) Handles LstAll.ItemSelectionChanged

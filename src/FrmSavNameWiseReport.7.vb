@@ -343,7 +343,7 @@ MSG:
                         End If
                         ' Shell does not wait for the batch, so printing goes on after this
                         ' handler returns.
-                        Shell(conset.SKCurDir & "\SKSavName.Bat", AppWinStyle.MinimizedFocus)
+                        Shell("""" & conset.SKCurDir & "\SKSavName.Bat""", AppWinStyle.MinimizedFocus)
                     End If
                 End If
             End With

@@ -282,7 +282,7 @@ Partial Public Class FrmSavTrialBalance
                             PrintLine(1, "Exit")
                             FileClose(1)
                         End If
-                        Shell(conset.SKCurDir & "\SKDay.Bat", AppWinStyle.MinimizedFocus, False)
+                        Shell("""" & conset.SKCurDir & "\SKDay.Bat""", AppWinStyle.MinimizedFocus, False)
                     End If
                 End If
 

@@ -252,7 +252,7 @@ Partial Public Class FrmSectionWiseStockSummary
 
         ' Shell does not wait for the batch to finish, so "Print Over" appears once the copy
         ' starts, not when printing ends.
-        Shell((conset.SKCurDir & "\StkReport.Bat"), 2)
+        Shell(("""" & conset.SKCurDir & "\StkReport.Bat"""), 2)
 
         MsgBox("Print Over")
     End Sub

@@ -331,7 +331,7 @@ Partial Public Class FrmSmithIssue
             FileClose(1)
         End If
         ' Wait is False, so Shell returns before printing finishes.
-        Shell(SKCurDir & "\SupSalPrint.Bat", AppWinStyle.MinimizedFocus, False)
+        Shell("""" & SKCurDir & "\SupSalPrint.Bat""", AppWinStyle.MinimizedFocus, False)
         Exit Sub
 ErrHand:
         MsgBox(Err.Description)

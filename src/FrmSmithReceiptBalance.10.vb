@@ -436,7 +436,7 @@ Partial Public Class FrmSmithReceiptBalance
             PrintLine(1, "Exit")
             FileClose(1)
         End If
-10:     Shell(conset.SKCurDir & "\SKPrint.Bat")
+10:     Shell("""" & conset.SKCurDir & "\SKPrint.Bat""")
         If MsgBox("Do You Want Another Print", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton1, "M.Ravindran") = MsgBoxResult.Yes Then GoTo 10
 
     End Sub

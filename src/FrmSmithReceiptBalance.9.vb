@@ -332,7 +332,7 @@ Partial Public Class FrmSmithReceiptBalance
         End If
 
         ' Shell does not wait for printing to finish.
-        Shell(conset.SKCurDir & "\SupSalPrint.Bat", AppWinStyle.MinimizedFocus)
+        Shell("""" & conset.SKCurDir & "\SupSalPrint.Bat""", AppWinStyle.MinimizedFocus)
 
         Exit Sub
 ' Any error shows its message and closes file 1, whichever file is open. A partly written

@@ -118,7 +118,7 @@ Partial Public Class FrmStockInWardReport
                     PrintLine(1, "Exit")
                     FileClose(1)
                 End If
-                Shell(conset.SKCurDir & "\StkReport.Bat", AppWinStyle.MinimizedFocus)
+                Shell("""" & conset.SKCurDir & "\StkReport.Bat""", AppWinStyle.MinimizedFocus)
                 MsgBox("Print Over")
             End If
         ElseIf e.KeyCode = Keys.F4 Then

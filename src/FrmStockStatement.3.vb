@@ -215,7 +215,7 @@ Partial Public Class FrmStockStatement
                             Next
                         Next
                     End If
-                    Shell(SKCurDir + "\EstimatePrint.Bat", AppWinStyle.MinimizedFocus)
+                    Shell("""" + SKCurDir + "\EstimatePrint.Bat""", AppWinStyle.MinimizedFocus)
                 Next
                 Exit Sub
             End If

@@ -96,7 +96,7 @@ Partial Public Class FrmStockStatement
         End If
         ' Shell returns without waiting for the batch file to finish, so "Print Over" can appear
         ' before printing is done.
-        Shell(SKCurDir & "\StkReport.Bat")
+        Shell("""" & SKCurDir & "\StkReport.Bat""")
         MsgBox("Print Over")
     End Sub
     Private Sub Msf_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles Msf.KeyPress

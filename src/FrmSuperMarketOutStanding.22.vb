@@ -391,7 +391,7 @@ Partial Public Class FrmSuperMarketOutStanding
                         PrintLine(1, "Exit")
                         FileClose(1)
                     End If
-                    Shell(conset.SKCurDir & "\SupSalPrint.Bat", AppWinStyle.MinimizedFocus)
+                    Shell("""" & conset.SKCurDir & "\SupSalPrint.Bat""", AppWinStyle.MinimizedFocus)
                 End If
             End If
         ElseIf e.KeyCode = Keys.Escape Then

@@ -293,7 +293,7 @@ Partial Public Class FrmSuperMarketOutStanding
             FileClose(1)
         End If
 Print1:
-        Shell(SKCurDir & "\SupSalPrint.Bat", vbMinimizedFocus)
+        Shell("""" & SKCurDir & "\SupSalPrint.Bat""", vbMinimizedFocus)
         ' A repeat print resends the same SupSales.txt without rebuilding it. No is the default
         ' button.
         If MsgBox("Do You Want Another Print", MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo, "R.Anand") = MsgBoxResult.Yes Then GoTo Print1

@@ -316,7 +316,7 @@ Partial Public Class FrmSuperMarketOutStanding
         ' No is the default button. Each Yes resends the same file, so the receipt can be
         ' reprinted any number of times.
         Do While MsgBox("Do You Want Print", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "S.Solsatro") = vbYes
-            Shell(SKCurDir & "\SupSalPrint.Bat", AppWinStyle.MinimizedFocus)
+            Shell("""" & SKCurDir & "\SupSalPrint.Bat""", AppWinStyle.MinimizedFocus)
         Loop
     End Sub
 
@@ -588,7 +588,7 @@ Partial Public Class FrmSuperMarketOutStanding
 NewPrint:
         ' Shell does not wait. Each reprint sends the same SupSales.txt again without rebuilding
         ' it.
-        Shell(SKCurDir & "\SupSalPrint.Bat", AppWinStyle.MinimizedFocus, False)
+        Shell("""" & SKCurDir & "\SupSalPrint.Bat""", AppWinStyle.MinimizedFocus, False)
         ' DefaultButton2 makes No the default, so pressing Enter ends the reprints.
         If MsgBox("Do You Want Another Print", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "A.Raman") = MsgBoxResult.Yes Then GoTo NewPrint
 
@@ -939,7 +939,7 @@ NewPrint:
         End If
         ' Shell starts the batch file and returns without waiting for printing to finish. The text
         ' file is already closed by this point.
-        Shell(SKCurDir & "\OutStandPrint.Bat")
+        Shell("""" & SKCurDir & "\OutStandPrint.Bat""")
     End Sub
 
     ' The fields' focus colours, and the changes that nothing further hangs on.

@@ -184,7 +184,7 @@ Partial Public Class FrmTagInternalTransfer
                 End If
                 ' Shell returns without waiting, so "Print Over" can appear before the batch has
                 ' finished sending the file to the printer.
-                Shell(conset.SKCurDir & "\StkReport40.Bat")
+                Shell("""" & conset.SKCurDir & "\StkReport40.Bat""")
                 MsgBox("Print Over")
             End If
         Else

@@ -175,7 +175,7 @@ Partial Public Class FrmTagedPlusReport
                     PrintLine(1, "Exit")
                     FileClose(1)
                 End If
-                Shell(SKCurDir & "\StkReport40.Bat", 2)
+                Shell("""" & SKCurDir & "\StkReport40.Bat""", 2)
                 MsgBox("Print Over")
             End If
         ElseIf e.KeyCode = Keys.F4 Then

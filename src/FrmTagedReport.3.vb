@@ -108,7 +108,7 @@ Partial Public Class FrmTagedReport
                 End If
                 ' Shell returns without waiting, so "Print Over" appears once the batch starts,
                 ' not when printing ends.
-                Call Shell((SKCurDir + "\StkReport40.Bat"), AppWinStyle.MinimizedFocus)
+                Call Shell(("""" + SKCurDir + "\StkReport40.Bat"""), AppWinStyle.MinimizedFocus)
                 MsgBox("Print Over")
             End If
 

@@ -83,7 +83,7 @@ Partial Public Class FrmTagedScan
         End If
         ' Shell returns as soon as the batch starts, so "Print Over" can appear before the printer
         ' has finished.
-        Shell(SKCurDir & "\StkReport.Bat")
+        Shell("""" & SKCurDir & "\StkReport.Bat""")
         MsgBox("Print Over")
     End Sub
 

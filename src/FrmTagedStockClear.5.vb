@@ -164,7 +164,7 @@ Partial Public Class FrmTagedStockClear
             End If
             ' Shell does not wait for the batch to finish, so "Print Over" means the print was
             ' started, not that it completed.
-            Shell(SKCurDir & "\StkReport40.Bat", vbMinimizedFocus)
+            Shell("""" & SKCurDir & "\StkReport40.Bat""", vbMinimizedFocus)
             MsgBox("Print Over", vbOKOnly)
 PrintOver1:
             Exit Sub

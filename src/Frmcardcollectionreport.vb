@@ -623,7 +623,7 @@ Public Class FrmCardCollectionReport
                 PrintLine(1, "Exit")
                 FileClose(1)
             End If
-            Shell(SKCurDir & "\EstimatePrint.Bat")
+            Shell("""" & SKCurDir & "\EstimatePrint.Bat""")
         End With
     End Sub
     ''' <summary>

@@ -893,7 +893,7 @@ Partial Public Class FrmSales
         End If
         ' These codes print one copy without asking how many.
         If UCase(Trim(Compcode)) = "SRR83" Or UCase(Trim(Compcode)) = "SRRL0" Or UCase(Trim(Compcode)) = "SRRG0" Or UCase(Trim(Compcode)) = "MMMMM" Or UCase(Trim(Compcode)) = "IIIII" Or UCase(Trim(Compcode)) = "RRRRR" Or UCase(Trim(Compcode)) = "JJJJJ" Or UCase(Trim(Compcode)) = "NNNNN" Or UCase(Trim(Compcode)) = "SRRQ0" Or UCase(Trim(Compcode)) = "SRRE0" Then
-            Shell(SKCurDir & "\SKBill.Bat")
+            Shell("""" & SKCurDir & "\SKBill.Bat""")
         Else
             Dim copys As Integer
             Dim k, i1 As Integer
@@ -911,7 +911,7 @@ Partial Public Class FrmSales
                         Next
                     Next
                 End If
-                Shell(SKCurDir & "\SKBill.Bat")
+                Shell("""" & SKCurDir & "\SKBill.Bat""")
             Next
         End If
 

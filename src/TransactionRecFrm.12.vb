@@ -1250,7 +1250,7 @@ Partial Public Class TransactionRecFrm
         End If
         ' Shell returns without waiting for the batch file to finish. A second print started
         ' at once would overwrite ISSPrint.txt while it may still be in use.
-        Shell(SKCurDir & "\SKPrint.Bat", AppWinStyle.MinimizedFocus)
+        Shell("""" & SKCurDir & "\SKPrint.Bat""", AppWinStyle.MinimizedFocus)
 
     End Sub
 

@@ -1151,7 +1151,7 @@ Partial Public Class TransactionRecFrm
             FileClose(1)
         End If
 ss:
-        Shell(SKCurDir & "\SKPrint.Bat", vbMinimizedFocus)
+        Shell("""" & SKCurDir & "\SKPrint.Bat""", vbMinimizedFocus)
         ' Each Yes runs the batch again and reprints the same ISSPrint.txt.
         If MsgBox("Do You Want Another Print", vbYesNo + vbQuestion, "S.Solsatro") = vbYes Then GoTo ss
     End Sub

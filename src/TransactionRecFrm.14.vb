@@ -1043,7 +1043,7 @@ Partial Public Class TransactionRecFrm
 Print_950:
         ' ISSPrint.txt is closed above before the batch runs, so the batch reads the complete
         ' slip. Shell returns without waiting for the batch to finish.
-        Shell(conset.SKCurDir + "\SKPrint.Bat")
+        Shell("""" + conset.SKCurDir + "\SKPrint.Bat""")
         ' 36 is Yes/No with a question icon and Yes as the default. Each Yes resends the same
         ' ISSPrint.txt without rebuilding it.
         brs = MsgBox("Do You Want Another Print", 36, "A.Raman") = vbYes

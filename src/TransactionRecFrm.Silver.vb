@@ -1079,7 +1079,7 @@ Partial Public Class TransactionRecFrm
             FileClose(1)
         End If
         ' Shell returns without waiting for the batch file to finish printing.
-        Shell(SKCurDir & "\SKPrint.Bat")
+        Shell("""" & SKCurDir & "\SKPrint.Bat""")
 
     End Sub
 

@@ -883,6 +883,6 @@ Partial Public Class TransactionRecFrm
             PrintLine(1, "Exit")
             FileClose(1)
         End If
-        Shell(SKCurDir & "\SKPrint.Bat")
+        Shell("""" & SKCurDir & "\SKPrint.Bat""")
     End Sub
 End Class

@@ -136,7 +136,7 @@ Partial Public Class frmLot
                 FileClose(1)
             End If
             ' Shell starts the batch and returns without waiting for it to finish.
-            Shell(SkCurdir & "\EstimatePrint.Bat")
+            Shell("""" & SkCurdir & "\EstimatePrint.Bat""")
         End If
     End Sub
     Private Sub Msf_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Msf.KeyDown

@@ -47,7 +47,7 @@ Partial Public Class frmSavNewSavings
                     End If
                     ' Shell returns immediately and does not wait for the label to reach the
                     ' printer.
-                    Shell(SKCurDir & "\BarCode.Bat", , False)
+                    Shell("""" & SKCurDir & "\BarCode.Bat""", , False)
                     Exit Sub
                 End If
             End If

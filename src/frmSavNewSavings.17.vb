@@ -147,7 +147,7 @@ Partial Public Class frmSavNewSavings
             PrintLine(1, "Exit")
             FileClose(1)
         End If
-        Shell(SKCurDir & "\SKSav.Bat")
+        Shell("""" & SKCurDir & "\SKSav.Bat""")
 
 
 ' Normal completion also reaches this label with Err.Number 0, and then nothing is shown. Error 55

@@ -1011,7 +1011,7 @@ Partial Public Class frmSavNewSavings
             End If
             ' Shell returns without waiting for the batch to finish, so this method does not learn
             ' whether printing succeeded.
-            Shell(SKCurDir & "\SKSav.Bat", AppWinStyle.MinimizedFocus)
+            Shell("""" & SKCurDir & "\SKSav.Bat""", AppWinStyle.MinimizedFocus)
 ' A run without error also falls through to this label with Err.Number 0, so it takes the Exit Do
 ' branch. Only error 55 goes round the loop again.
 L4:

@@ -159,7 +159,7 @@ Partial Public Class frmSavTransaction
                     FileClose(1)
                 End If
                 ' Shell does not wait for the batch to finish copying the file to the printer.
-                Shell(SKCurDir & "\SKSav.Bat")
+                Shell("""" & SKCurDir & "\SKSav.Bat""")
 
 ERR1:
                 If Err.Number = 55 Then

@@ -794,7 +794,7 @@ L5:
                 PrintLine(1, "Exit")
                 FileClose(1)
             End If
-            Shell(SKCurDir & "\" & "SKSav.Bat", AppWinStyle.MinimizedFocus)
+            Shell("""" & SKCurDir & "\" & "SKSav.Bat""", AppWinStyle.MinimizedFocus)
 L8:
             If Err.Number = 55 Then
                 FileClose(1)

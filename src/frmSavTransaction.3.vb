@@ -143,7 +143,7 @@ Partial Public Class frmSavTransaction
             FileClose(1)
         End If
         ' Shell returns without waiting for printing to finish.
-        Shell(SKCurDir & "\SKSav.Bat", AppWinStyle.MinimizedFocus)
+        Shell("""" & SKCurDir & "\SKSav.Bat""", AppWinStyle.MinimizedFocus)
     End Sub
 
     Private Sub CboSavNo_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboSavNo.Enter

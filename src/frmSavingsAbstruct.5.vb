@@ -96,7 +96,7 @@ Partial Public Class frmSavingsAbstruct
             FileClose(1)
         End If
         ' Shell does not wait here, so this method returns while the batch is still printing.
-        Shell(conset.SKCurDir & "\SKSavName.Bat", AppWinStyle.MinimizedFocus, False, -1)
+        Shell("""" & conset.SKCurDir & "\SKSavName.Bat""", AppWinStyle.MinimizedFocus, False, -1)
         FlxGrd = Nothing
     End Sub
 End Class

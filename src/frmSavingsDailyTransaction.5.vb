@@ -95,7 +95,7 @@ Partial Public Class frmSavingsDailyTransaction
             End If
             ' Shell returns at once and does not wait for the batch file, so the routine ends
             ' before printing finishes.
-            Shell(SKCurDir & "\SKSavName.Bat", AppWinStyle.MinimizedFocus)
+            Shell("""" & SKCurDir & "\SKSavName.Bat""", AppWinStyle.MinimizedFocus)
         End With
     End Sub
     Private Sub CmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdOk.Click

@@ -180,7 +180,7 @@ Partial Public Class frmTaged
                     PrintLine(1, "Exit")
                     FileClose(1)
                 End If
-                Shell(SKCurDir & "\StkReport40.Bat", AppWinStyle.MinimizedFocus, False)
+                Shell("""" & SKCurDir & "\StkReport40.Bat""", AppWinStyle.MinimizedFocus, False)
                 MsgBox("Print Over")
             End If
         ElseIf e.KeyCode = Keys.F4 Then

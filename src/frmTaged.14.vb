@@ -147,7 +147,7 @@ Partial Public Class frmTaged
             ' Each pass launches the batch file separately, which sends BarCode.txt to Prn once
             ' per requested copy.
             For i = 1 To Print1
-                Shell(SKCurDir & "\BarCode.Bat", AppWinStyle.MinimizedFocus)
+                Shell("""" & SKCurDir & "\BarCode.Bat""", AppWinStyle.MinimizedFocus)
                 Binary = Binary + 1
                 ' After every tenth launch, an empty 10000-step loop runs before the counter
                 ' resets.

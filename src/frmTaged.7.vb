@@ -133,7 +133,7 @@ Partial Public Class frmTaged
                     FileClose(1)
                 End If
                 ' Shell starts the batch file and returns without waiting for it to finish.
-                Shell(SKCurDir & "\BarCode.Bat")
+                Shell("""" & SKCurDir & "\BarCode.Bat""")
             End If
 
         ElseIf e.KeyCode = Keys.F1 Or e.KeyCode = Keys.Enter Then

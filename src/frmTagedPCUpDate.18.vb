@@ -179,7 +179,7 @@ Partial Public Class frmTagedPCUpDate
                 End If
                 ' Shell returns without waiting for the batch, so "Print Over" can appear before
                 ' printing ends.
-                Shell(conset.SKCurDir & "\StkReport40.Bat")
+                Shell("""" & conset.SKCurDir & "\StkReport40.Bat""")
                 MsgBox("Print Over")
             End If
         ElseIf e.KeyCode = Keys.F4 Then

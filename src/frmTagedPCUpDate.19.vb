@@ -151,7 +151,7 @@ Partial Public Class frmTagedPCUpDate
 
             ' Each Shell call sends the same label file once and returns without waiting for it.
             For K = 1 To howmany
-                Call Shell(SKCurDir & "\BarCode.Bat", vbMinimizedFocus)
+                Call Shell("""" & SKCurDir & "\BarCode.Bat""", vbMinimizedFocus)
                 i = i + 1
                 ' After every tenth print job, a short empty loop runs before the next one.
                 If i = 10 Then

@@ -134,7 +134,7 @@ Partial Public Class FrmWornOutInWard
                 End If
                 ' Wait is False, so "Print Over" appears as soon as the batch starts, not when
                 ' printing ends.
-                Shell(SKCurDir & "\StkReport.Bat", AppWinStyle.MinimizedFocus, False)
+                Shell("""" & SKCurDir & "\StkReport.Bat""", AppWinStyle.MinimizedFocus, False)
                 MsgBox("Print Over")
             End If
         ElseIf e.KeyCode = Keys.F4 Then

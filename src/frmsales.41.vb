@@ -487,7 +487,7 @@ Partial Public Class FrmSales
         ' When LazerPrint is True the text file is still written but not sent. Shell returns
         ' without waiting for the batch to finish.
         If LazerPrint = False Then
-            Shell(conset.SKCurDir & "\SKBill.Bat", AppWinStyle.MinimizedFocus)
+            Shell("""" & conset.SKCurDir & "\SKBill.Bat""", AppWinStyle.MinimizedFocus)
         End If
     End Sub
 

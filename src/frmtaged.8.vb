@@ -110,7 +110,7 @@ Partial Public Class frmTaged
                                         PrintLine(1, "Exit")
                                         FileClose(1)
                                     End If
-                                    Call Shell(SKCurDir & "\BarCode.Bat", AppWinStyle.MinimizedFocus)
+                                    Call Shell("""" & SKCurDir & "\BarCode.Bat""", AppWinStyle.MinimizedFocus)
 
                                 End If
 

@@ -192,7 +192,7 @@ Partial Public Class frmTagSplit
                 End If
                 ' Shell returns without waiting, so "Print Over" can appear before the printer has
                 ' received the file.
-                Shell(conset.SKCurDir & "\StkReport40.Bat", AppWinStyle.MinimizedFocus)
+                Shell("""" & conset.SKCurDir & "\StkReport40.Bat""", AppWinStyle.MinimizedFocus)
                 MsgBox("Print Over")
             End If
         ElseIf e.KeyCode = Keys.F4 Then
