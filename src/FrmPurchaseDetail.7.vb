@@ -78,14 +78,17 @@ Partial Public Class FrmPurchaseDetail
         With MsfSales
             Dim DAdp As New SqlClient.SqlDataAdapter(sString, Con1)
             Dim DSet As New DataSet()
-            DAdp.Fill(DSet, "SKSalP" & Node_ID)
+            Try
+                DAdp.Fill(DSet, "SKSalP" & Node_ID)
+            Finally
+                Con1.Close()
+            End Try
             ' The grid is unbound first because the summary and detail queries return different
             ' column sets.
             .DataSource = Nothing
             .DataSource = DSet.Tables("SKSalP" & Node_ID)
             .Refresh()
         End With
-        Con1.Close()
         If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         SKPrintB.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
         ' A blank or non-numeric answer gives 0 from Val, which falls back to one copy.
@@ -169,7 +172,7 @@ Partial Public Class FrmPurchaseDetail
                 FileClose(1)
             End If
             ' Shell starts the batch file and returns without waiting for it to finish.
-            Shell(SKCurDir & "\EstimatePrint.Bat")
+            Shell("""" & SKCurDir & "\EstimatePrint.Bat""")
         End With
     End Sub
     Private Sub DtpFrDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DtpFrDate.KeyDown
