@@ -35,7 +35,7 @@ Partial Public Class FrmReOrderLevelJewellers
             ' with its fixed header cells.
             MsfReport.SaveExcel(str, "REORDER", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
             ' Excel is late-bound through COM, so no Excel reference is needed at build time.
-            Dim objXLBook As Object = CreateObject("Excel.Application")
+            Dim objXLBook As Object = StartExcel()
             If objXLBook Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Exit Sub

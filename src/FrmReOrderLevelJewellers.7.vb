@@ -312,7 +312,7 @@ Partial Public Class FrmReOrderLevelJewellers
                 ' IncludeFixedCells writes the header row into the file as well.
                 .SaveExcel(FileName, "REORDER", C1.Win.C1FlexGrid.FileFlags.IncludeFixedCells)
                 Dim ObjExcel As Object
-                ObjExcel = CreateObject("Excel.Application")
+                ObjExcel = StartExcel()
                 If ObjExcel Is Nothing Then
                     MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                     Exit Sub
