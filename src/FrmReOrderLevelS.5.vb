@@ -219,9 +219,10 @@ Partial Public Class FrmReOrderLevelS
                     thisMSF(i, al) = Val(rsd.Rows(r).Item("Ranges") & "")
 
 
-                    ' Every subproduct row from this header to the end of the grid is filled for
+                    ' Every subproduct row from this header to the next header row is filled for
                     ' this range.
                     For k = i To thisMSF.Rows.Count - 1
+                        If k > i AndAlso Trim(thisMSF(k, 0) & "") = "*" Then Exit For
                         If Val(thisMSF(k, 2) & "") > 0 And Trim(thisMSF(k, 0) & "") <> "*" Then
 
                             ' The left join keeps the reorder row even when no tag falls inside
@@ -245,6 +246,7 @@ Partial Public Class FrmReOrderLevelS
 
                                 End If
                             End If
+                            LRs.Close()
                         End If
                     Next k
 
@@ -311,7 +313,7 @@ Partial Public Class FrmReOrderLevelS
             Dim xlApp As Object
             ' Excel is started by late binding, so the project needs no Excel reference at compile
             ' time.
-            xlApp = CreateObject("Excel.Application")
+            xlApp = StartExcel()
             If xlApp Is Nothing Then
                 MsgBox("It appears that Excel is not installed on this machine. This operation requires MS Excel to be installed on this machine.", MsgBoxStyle.Critical)
                 Return
