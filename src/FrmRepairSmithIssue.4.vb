@@ -171,6 +171,7 @@ Partial Public Class FrmRepairSmithIssue
                 Dim SqlDataAdapter As New SqlDataAdapter(SqlText, SqlConnection)
                 Dim DataSet As New DataSet
                 SqlDataAdapter.Fill(DataSet, "SKSalProduct" & Node_ID)
+                SqlConnection.Dispose()
                 .DataSource = Nothing
                 .DataSource = DataSet.Tables("SKSalProduct" & Node_ID)
                 ' These indexes follow the order of the select list above, so reordering that list
