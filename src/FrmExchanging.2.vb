@@ -173,6 +173,7 @@ Partial Public Class FrmExchanging
             If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then MainForm.StrSql.Connection.Close()
             MainForm.StrSql.Connection.Open()
             MainForm.RSS = MainForm.StrSql.ExecuteReader
+            MainForm.RSS.Close()
 
             CboMetal.Focus()
 

@@ -105,6 +105,7 @@ Partial Public Class FrmOrderSmithReceipt
                 If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then MainForm.StrSql.Connection.Close()
                 MainForm.StrSql.Connection.Open()
                 MainForm.RSS = MainForm.StrSql.ExecuteReader()
+                MainForm.RSS.Close()
                 TxtStaffName.Focus()
 
             End If

@@ -98,6 +98,7 @@ Partial Public Class FrmRepairSmithIssue
                 If MainForm.StrSql.Connection.State Then MainForm.StrSql.Connection.Close()
                 MainForm.StrSql.Connection.Open()
                 MainForm.RSS = MainForm.StrSql.ExecuteReader
+                MainForm.RSS.Close()
                 TxtStaffName.Focus()
             End If
 

@@ -104,11 +104,12 @@ Partial Public Class FrmRepairSmithIssueMulty
             End If
 
 
-            ' The customer reader is opened here but nothing is read from it.
+            ' The customer reader is opened here, and closed at once as nothing is read from it.
             MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & "", MainCon)
             If MainForm.StrSql.Connection.State Then MainForm.StrSql.Connection.Close()
             MainForm.StrSql.Connection.Open()
             MainForm.RSS = MainForm.StrSql.ExecuteReader
+            MainForm.RSS.Close()
 
             TxtStaffName.Focus()
         ElseIf e.KeyCode = Keys.F1 Then
@@ -195,6 +196,7 @@ Partial Public Class FrmRepairSmithIssueMulty
                 SqlDS = New DataSet
                 ' The table name carries Node_ID, and the grid binds by that same name.
                 SqlDa.Fill(SqlDS, "SKSalProduct" & Node_ID)
+                Cnsal.Close()
                 .DataSource = Nothing
                 .DataSource = SqlDS.Tables("SKSalProduct" & Node_ID)
 

@@ -96,6 +96,7 @@ Partial Public Class FrmRepairSmithReceipt
                 If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then MainForm.StrSql.Connection.Close()
                 MainForm.StrSql.Connection.Open()
                 MainForm.RSS = MainForm.StrSql.ExecuteReader
+                MainForm.RSS.Close()
                 TxtStaffName.Focus()
             End If
         ElseIf e.KeyCode = Keys.F1 Then
