@@ -64,6 +64,7 @@ Partial Public Class FrmRepairSmithIssueMulty
         Dim adapColl As SqlDataAdapter
         adapColl = New SqlDataAdapter(sSql, conColl)
         Dim dsColl As New DataSet : adapColl.Fill(dsColl, "SKOnlColView" & Node_ID)
+        conColl.Close()
         With DataColl.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
             .Font = New System.Drawing.Font(.Font.FontFamily, 10, .Font.Style Or System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point)
@@ -93,6 +94,7 @@ Partial Public Class FrmRepairSmithIssueMulty
         Dim AdapSalView As SqlDataAdapter
         AdapSalView = New SqlDataAdapter(sSql, ConSalView)
         Dim DsOnlPrint As New DataSet : AdapSalView.Fill(DsOnlPrint, "SKOnlSalView" & Node_ID)
+        ConSalView.Close()
         With DataSalView.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
             .Font = New System.Drawing.Font(.Font.FontFamily, 10, .Font.Style Or System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point)
