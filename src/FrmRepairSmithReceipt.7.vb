@@ -98,6 +98,7 @@ Partial Public Class FrmRepairSmithReceipt
         DaTran = New SqlClient.SqlDataAdapter(strsql, CyTran)
         DsTran = New DataSet
         DaTran.Fill(DsTran, "SKOnlColView" & Node_ID)
+        CyTran.Close()
 
 
         With DataColl
@@ -132,6 +133,7 @@ Partial Public Class FrmRepairSmithReceipt
         DASTran = New SqlClient.SqlDataAdapter(strsql, CYSTran)
         DSSTran = New DataSet
         DASTran.Fill(DSSTran, "SKOnlSalView" & Node_ID)
+        CYSTran.Close()
 
 
         With DataSalView
