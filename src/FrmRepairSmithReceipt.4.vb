@@ -170,6 +170,7 @@ Partial Public Class FrmRepairSmithReceipt
             Dim DsRs As New DataSet
             ' The table is named with Node_ID, and the same name must be used when binding.
             Rs.Fill(DsRs, "SKSalProduct" & Node_ID)
+            cn.Close()
             MsfSaProduct.DataSource = Nothing
             MsfSaProduct.DataSource = DsRs.Tables("SKSalProduct" & Node_ID)
             With MsfSaProduct
