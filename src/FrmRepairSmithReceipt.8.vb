@@ -161,8 +161,8 @@ Lksk7:
             MainForm.StrSqlT.ExecuteNonQuery()
 
 ' Reached on any runtime error and after the last update. An empty Err.Description means every
-' step succeeded. On Yes, the open transaction is rolled back only when TranStep is 1, and the
-' whole sequence restarts from Lksk7.
+' step succeeded. Either answer rolls the open transaction back only when TranStep is 1, and Yes
+' restarts the whole sequence from Lksk7.
 Lksk9:
             If Trim(Err.Description) <> "" Then
                 If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = vbYes Then
@@ -171,10 +171,11 @@ Lksk9:
                         TRANS.Rollback()
                     End If
                     Err.Description = ""
-                    GoTo Lksk7
+                    Resume Lksk7
                 Else
                     Err.Description = ""
-                    TRANS.Rollback() : Exit Sub
+                    If TranStep = 1 Then TRANS.Rollback()
+                    Exit Sub
                 End If
             Else
                 ' Commits only when no error text is left.
