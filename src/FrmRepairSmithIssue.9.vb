@@ -69,9 +69,19 @@ Partial Public Class FrmRepairSmithIssue
                         PrnTax = Val(PrnTax) + Val(Trim(.Rows(RowNo).Cells("Tax").Value & ""))
                         i = i + 1
                         PrintLine(1, Chr(27) & Chr(18) & Billno)
+                        If i >= TotalLine Then
+                            PrintLine(1, Chr(12))
+                            CompanyHead()
+                            i = 0
+                        End If
                         If Trim(temp1) <> "" Then
                             i = i + 1
                             PrintLine(1, Space(3) & Trim(temp1))
+                            If i >= TotalLine Then
+                                PrintLine(1, Chr(12))
+                                CompanyHead()
+                                i = 0
+                            End If
                         End If
                     End If
                 End If
@@ -286,7 +296,7 @@ Partial Public Class FrmRepairSmithIssue
                     If UCase(Trim(.Rows(RowNo).Cells("RecIss").Value & "")) = "R" Then
                         TotAmount = Val(TotAmount) + Val(Trim(.Rows(RowNo).Cells("Amounts").Value & ""))
                     Else
-                        If UCase(Trim(StrTemp(0))) = "ORDER" And UCase(Trim(.Rows(RowNo).Cells("RecIss").Value & "")) = "I" Then
+                        If UCase(Trim(.Rows(RowNo).Cells("Details").Value & "")) = "ORDER" And UCase(Trim(.Rows(RowNo).Cells("RecIss").Value & "")) = "I" Then
                         Else
                             TotAmounts = Val(TotAmounts) + Val(Trim(.Rows(RowNo).Cells("Amounts").Value & ""))
                         End If
@@ -359,7 +369,7 @@ Partial Public Class FrmRepairSmithIssue
         ' When LazerPrint is set, the text file is left for printing by another route and is
         ' not sent to PRN.
         If Not LazerPrint Then
-            Shell(SKCurDir & "\SKBill.Bat")
+            Shell("""" & SKCurDir & "\SKBill.Bat""")
         End If
 
     End Sub

@@ -297,7 +297,7 @@ Partial Public Class FrmRepairSmithIssueMulty
         ' With laser printing the text file is left where it is and nothing is sent here. Shell
         ' returns without waiting for the batch file to finish.
         If LazerPrint = False Then
-            Shell(SKCurDir & "\" & "SKBill.Bat")
+            Shell("""" & SKCurDir & "\" & "SKBill.Bat""")
         End If
     End Sub
 End Class

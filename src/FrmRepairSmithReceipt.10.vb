@@ -317,7 +317,7 @@ Partial Public Class FrmRepairSmithReceipt
             FileClose(1)
         End If
         If LazerPrint = False Then
-            Shell(conset.SKCurDir & "\SKBill.Bat", AppWinStyle.MinimizedFocus)
+            Shell("""" & conset.SKCurDir & "\SKBill.Bat""", AppWinStyle.MinimizedFocus)
         End If
     End Sub
 End Class
