@@ -24,6 +24,10 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
             CboCashCounter.Text = CboCashCounter.Items.Item(0)
         End If
         Dim Ref As String = ""
+        ' Bill numbers are reduced to digits and commas, with empty entries dropped, so
+        ' '12,, 15a,' becomes '12,15'. Text with no digits gives NULL, which matches no bill.
+        Dim BillList As String = Regex.Replace(Regex.Replace(Trim(TxtBillNo.Text), "[^0-9,]", ""), ",+", ",").Trim(","c)
+        If BillList = "" Then BillList = "NULL"
         ' Combo texts hold 'name`code', and the number after the first backtick is the code. Text
         ' without a backtick passes the whole text to Val, which gives 0 for a name that starts
         ' with a letter, so the selection is rejected.
@@ -179,10 +183,7 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
                 Srclse = Srclse & " and isnull(T.Node_Id,'')='" & Replace(Trim(TxtNode_Id.Text), "'", "''") & "' "
             End If
             If Trim(TxtBillNo.Text) <> "" Then
-                ' Bill numbers are reduced to digits and commas, so '12, 15a' becomes '12,15'.
-                ' Text with no digits, or with a leading or trailing comma, leaves an IN list that
-                ' SQL Server cannot parse.
-                Srclse = Srclse & " and isnull(T.RecIssNo,0) in(" & Regex.Replace(Trim(TxtBillNo.Text), "[^0-9,]", "") & ") "
+                Srclse = Srclse & " and isnull(T.RecIssNo,0) in(" & BillList & ") "
             End If
             ' TransCompCode is the receiving company and CompCode the sending one, matching the
             ' two Branch lookups above.
@@ -345,7 +346,7 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
                 Srclse = Srclse & " and isnull(T.Node_Id,'')='" & Replace(Trim(TxtNode_Id.Text), "'", "''") & "' "
             End If
             If Trim(TxtBillNo.Text) <> "" Then
-                Srclse = Srclse & " and isnull(T.RecIssNo,0) in(" & Regex.Replace(Trim(TxtBillNo.Text), "[^0-9,]", "") & ") "
+                Srclse = Srclse & " and isnull(T.RecIssNo,0) in(" & BillList & ") "
             End If
             Srclse = Srclse & " and isnull(T.TransCompCode,'')='" & Trim(StkCompCode) & "' and CompCode='" & TransferCompCode & "' "
             If UCase(Trim(cboOnlineType.Text)) = "CONSIGNMENT SALES RETURN" Then
@@ -486,7 +487,7 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
                 Srclse = Srclse & " and isnull(T.Node_Id,'')='" & Replace(Trim(TxtNode_Id.Text), "'", "''") & "' "
             End If
             If Trim(TxtBillNo.Text) <> "" Then
-                Srclse = Srclse & " and isnull(T.RecIssNo,0) in(" & Regex.Replace(Trim(TxtBillNo.Text), "[^0-9,]", "") & ") "
+                Srclse = Srclse & " and isnull(T.RecIssNo,0) in(" & BillList & ") "
             End If
             Srclse = Srclse & " and isnull(T.TransCompCode,'')='" & Trim(StkCompCode) & "' and CompCode='" & TransferCompCode & "' "
             If UCase(Trim(cboOnlineType.Text)) = "CONSIGNMENT SALES RETURN" Then
@@ -627,7 +628,7 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
                 Srclse = Srclse & " and isnull(T.Node_Id,'')='" & Replace(Trim(TxtNode_Id.Text), "'", "''") & "' "
             End If
             If Trim(TxtBillNo.Text) <> "" Then
-                Srclse = Srclse & " and isnull(T.RecIssNo,0) in(" & Regex.Replace(Trim(TxtBillNo.Text), "[^0-9,]", "") & ") "
+                Srclse = Srclse & " and isnull(T.RecIssNo,0) in(" & BillList & ") "
             End If
             Srclse = Srclse & " and isnull(T.TransCompCode,'')='" & Trim(StkCompCode) & "' and CompCode='" & TransferCompCode & "' "
             If UCase(Trim(cboOnlineType.Text)) = "CONSIGNMENT SALES RETURN" Then
@@ -768,7 +769,7 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
                 Srclse = Srclse & " and isnull(T.Node_Id,'')='" & Replace(Trim(TxtNode_Id.Text), "'", "''") & "' "
             End If
             If Trim(TxtBillNo.Text) <> "" Then
-                Srclse = Srclse & " and isnull(T.RecIssNo,0) in(" & Regex.Replace(Trim(TxtBillNo.Text), "[^0-9,]", "") & ") "
+                Srclse = Srclse & " and isnull(T.RecIssNo,0) in(" & BillList & ") "
             End If
             Srclse = Srclse & " and isnull(T.TransCompCode,'')='" & Trim(StkCompCode) & "' and CompCode='" & TransferCompCode & "' "
             If UCase(Trim(cboOnlineType.Text)) = "CONSIGNMENT SALES RETURN" Then
@@ -909,7 +910,7 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
                 Srclse = Srclse & " and isnull(T.Node_Id,'')='" & Replace(Trim(TxtNode_Id.Text), "'", "''") & "' "
             End If
             If Trim(TxtBillNo.Text) <> "" Then
-                Srclse = Srclse & " and isnull(T.RecIssNo,0) in(" & Regex.Replace(Trim(TxtBillNo.Text), "[^0-9,]", "") & ") "
+                Srclse = Srclse & " and isnull(T.RecIssNo,0) in(" & BillList & ") "
             End If
             Srclse = Srclse & " and isnull(T.TransCompCode,'')='" & Trim(StkCompCode) & "' and CompCode='" & TransferCompCode & "' "
             If UCase(Trim(cboOnlineType.Text)) = "CONSIGNMENT SALES RETURN" Then

@@ -108,9 +108,11 @@ Partial Public Class FrmOutstandingsTransferReceived
             ' cannot swap day and month.
             RsPT = RsPT & " Select T.CusCode,T.BillNo,Remarks,RDATE,De,Weight,Amount,RDate IDate1,RecIssNo,0 Rno,Branch " & IIf(IND = 0, " into SKOutstandingsBranchRecd" & Trim(Node_ID) & " ", "") & " from " & TransferFromEst(IND) & "OutstandingBranch T where RDATE Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y'  and isnull(T.BRecdRefNo,0)=0 "
             If Trim(TxtNode_Id.Text) <> "" Then RsPT = RsPT & " and isnull(T.Node_Id,'')='" & Replace(Trim(TxtNode_Id.Text), "'", "''") & "' "
-            ' Everything except digits and commas is stripped before the IN list is built. For
-            ' example, "12, 15a" becomes "12,15".
-            If Trim(TxtBillNo.Text) <> "" Then RsPT = RsPT & " and isnull(T.RecIssNo,0) in(" & System.Text.RegularExpressions.Regex.Replace(Trim(TxtBillNo.Text), "[^0-9,]", "") & ") "
+            ' Everything except digits and commas is stripped before the IN list is built, and
+            ' empty entries are dropped. For example, "12,, 15a," becomes "12,15". Text with no
+            ' digits gives NULL, which matches no bill.
+            Dim StrBillList As String = System.Text.RegularExpressions.Regex.Replace(System.Text.RegularExpressions.Regex.Replace(Trim(TxtBillNo.Text), "[^0-9,]", ""), ",+", ",").Trim(","c)
+            If Trim(TxtBillNo.Text) <> "" Then RsPT = RsPT & " and isnull(T.RecIssNo,0) in(" & IIf(StrBillList = "", "NULL", StrBillList) & ") "
             RsPT = RsPT & " and isnull(T.TransCompCode,'')='" & Trim(StkCompCode) & "' and CompCode='" & TransferCompCode & "' "
             ' Any receipt type not named here falls through to TROU.
             If Trim(cboOnlineType.Text) = "ADVANCE" Then
@@ -140,6 +142,7 @@ Partial Public Class FrmOutstandingsTransferReceived
         SKCLEAR("SKOutstandingsBranchRecd" & Trim(Node_ID), TransferTranCon)
         If SKCREATE(RsPT, TransferTranCon) = False Then
             MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Anand")
+            AdoTranCon.Close()
             Exit Sub
         End If
 
@@ -243,6 +246,7 @@ Partial Public Class FrmOutstandingsTransferReceived
             .Focus()
         End With
 
+        AdoTranCon.Close()
         ' This is reached only after both grids load. Every early exit leaves DataFind as it was.
         DataFind = True
     End Sub

@@ -544,6 +544,14 @@ Public Class AccountTests
             Run(screen, "CmdView_Click", screen.CmdView, EventArgs.Empty)
             Assert.Equal(3, screen.Msf.Rows.Count)
             Assert.Equal("OB" & code, CStr(screen.Msf.Item(1, "BillNo")))
+            ' A bill-number list with a trailing comma still lists the bill.
+            screen.TxtBillNo.Text = "1,"
+            Using typo As New Answers("No", "OK")
+                Run(screen, "CmdView_Click", screen.CmdView, EventArgs.Empty)
+                Assert.Empty(typo.Shown)
+            End Using
+            Assert.Equal(3, screen.Msf.Rows.Count)
+            screen.TxtBillNo.Text = ""
             Run(screen, "CmbPartyP_KeyDown", screen.CmbPartyP, New KeyEventArgs(Keys.F1))
             Pick(screen.CmbPartyP, "`" & (code + 2))
             Dim box As New Answers("Yes", "OK")
