@@ -80,6 +80,7 @@ Partial Public Class FrmRepairBooking
         Dim DupcheckSet As New DataSet
         ' The Node_ID suffix gives each node its own table name.
         DupcheckAdapter.Fill(DupcheckSet, "SKOnlColView" & Node_ID)
+        DupcheckConn.Close()
         With DataColl.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
             .Font = New Font(.Font.FontFamily, 10, .Font.Style Or FontStyle.Bold, GraphicsUnit.Point)
@@ -112,6 +113,7 @@ Partial Public Class FrmRepairBooking
         Dim DupcheckAdapter1 As New SqlDataAdapter(Namelist1, DupcheckConn1)
         Dim DupcheckSet1 As New DataSet
         DupcheckAdapter1.Fill(DupcheckSet1, "SKOnlSalView" & Node_ID)
+        DupcheckConn1.Close()
         With DataSalView.ColumnHeadersDefaultCellStyle
             .Alignment = DataGridViewContentAlignment.TopLeft
             .Font = New Font(.Font.FontFamily, 10, .Font.Style Or FontStyle.Bold, GraphicsUnit.Point)
