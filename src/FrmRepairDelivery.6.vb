@@ -90,6 +90,7 @@ Partial Public Class FrmRepairDelivery
                 DaProduct = New SqlDataAdapter(str, con)
                 DsProduct = New DataSet
                 DaProduct.Fill(DsProduct, ("SKSalProduct" & Node_ID))
+                con.Close()
                 .DataSource = Nothing
                 .DataSource = DsProduct.Tables(("SKSalProduct" & Node_ID))
                 ' Column widths and visibility are set by position, so reordering the select list
