@@ -73,6 +73,7 @@ Partial Public Class FrmRepairEstimate
         CmAd = New SqlDataAdapter(SelectStr, ConPrint)
         Ds = New DataSet
         CmAd.Fill(Ds, "SKOnlColView" & Node_ID)
+        ConPrint.Close()
 
         Dim styCol As DataGridViewCellStyle
         styCol = Me.DataColl.ColumnHeadersDefaultCellStyle
@@ -130,6 +131,7 @@ Partial Public Class FrmRepairEstimate
         CmAd1 = New SqlDataAdapter(SelectStr, ConPrint1)
         Ds1 = New DataSet
         CmAd1.Fill(Ds1, "SKOnlSalView" & Node_ID)
+        ConPrint1.Close()
 
         styCol = Me.DataSalView.ColumnHeadersDefaultCellStyle
         styCol.Alignment = DataGridViewContentAlignment.TopLeft
