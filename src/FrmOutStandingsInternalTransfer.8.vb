@@ -48,6 +48,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
         Dim YearCtl As String = Replace(Trim(BillPrefix), "'", "''")
 
         ' Output mode replaces the previous receipt, so only the current one is ever sent.
+        Try
         FileOpen(1, SKCurDir & "\SupSales.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
         BookV = Trim(COM)
         If Len(BookV) <= 20 Then
@@ -120,7 +121,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
                 BookV = LSet(Trim(BookV), 46)
                 PrintLine(1, BookV)
             End If
-            BookV = rep!phone & "" & rep!cell & ""
+            BookV = rep!phone & " " & rep!cell & ""
             If Trim(BookV) <> "" Then
                 BookV = LSet(Trim(BookV), 46)
                 PrintLine(1, BookV)
@@ -135,12 +136,14 @@ Partial Public Class FrmOutStandingsInternalTransfer
         rep = SKDATA(CLs(0), TranCon)
         If rep.Read = True Then
             SettleBy = "CARD"
+            rep.Close()
         Else
             rep.Close()
             CLs(0) = "Select * from Collection S where refno=" & Val(BalW) & " and RecIssNo=" & Val(Ho) & " and yearcontrol='" & YearCtl & "' and isnull(de,'')<>'Y' and rdate='" & RecDate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='Q'"
             rep = SKDATA(CLs(0), TranCon)
             If rep.Read = True Then
                 SettleBy = "CHEQUE"
+                rep.Close()
             Else
                 rep.Close()
                 SettleBy = "CASH"
@@ -227,6 +230,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
             BookV = ""
             PrintLine(1, Chr(27) & "!" & Chr(14) & X(0) & X(1) & X(2) & X(3) & Chr(27) & "!" & Chr(1))
         Loop
+        rep.Close()
         BookV = "----------------------------------------------"
         PrintLine(1, BookV)
         X(0) = LSet("", 5)
@@ -271,7 +275,9 @@ Partial Public Class FrmOutStandingsInternalTransfer
         PrintLine(1, " ")
         ' ESC i is the cutter command on ESC/POS printers.
         PrintLine(1, Chr(27) & Chr(105))
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
         ' The batch file is written only when missing, so an existing one is reused as it is.
         If Dir(SKCurDir & "\SupSalPrint.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, SKCurDir & "\SupSalPrint.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
@@ -282,7 +288,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
 NewPrint:
         ' Shell does not wait. Each reprint sends the same SupSales.txt again without rebuilding
         ' it.
-        Shell(SKCurDir & "\SupSalPrint.Bat", AppWinStyle.MinimizedFocus, False)
+        Shell("""" & SKCurDir & "\SupSalPrint.Bat""", AppWinStyle.MinimizedFocus, False)
         ' DefaultButton2 makes No the default, so pressing Enter ends the reprints.
         If MsgBox("Do You Want Another Print", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "A.Raman") = MsgBoxResult.Yes Then GoTo NewPrint
 
