@@ -347,6 +347,6 @@ Partial Public Class FrmOutStandingsInternalTransfer
         End If
         ' Shell starts the batch file and returns without waiting for printing to finish. The text
         ' file is already closed by this point.
-        Shell(SKCurDir & "\OutStandPrint.Bat")
+        Shell("""" & SKCurDir & "\OutStandPrint.Bat""")
     End Sub
 End Class
