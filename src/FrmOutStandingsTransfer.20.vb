@@ -323,7 +323,7 @@ Partial Public Class FrmOutStandingsTransfer
             FileClose(1)
         End If
         ' Shell does not wait, so OutPrint returns before printing finishes.
-        Call Shell(conset.SKCurDir & "\OutStandPrint.Bat", AppWinStyle.MinimizedFocus, False)
+        Call Shell("""" & conset.SKCurDir & "\OutStandPrint.Bat""", AppWinStyle.MinimizedFocus, False)
     End Sub
 
 End Class

@@ -425,7 +425,7 @@ Partial Public Class FrmOutStandingsTransfer
                             PrintLine(1, "Exit")
                             FileClose(1)
                         End If
-                        Shell(SKCurDir & "\SupSalPrint.Bat", AppWinStyle.MinimizedFocus)
+                        Shell("""" & SKCurDir & "\SupSalPrint.Bat""", AppWinStyle.MinimizedFocus)
                     End With
                 End If
             End If

@@ -270,7 +270,7 @@ Partial Public Class FrmOutStandingsTransfer
             FileClose(1)
         End If
 LOOP1:
-        Shell(SKCurDir & "\SupSalPrint.Bat", AppWinStyle.MinimizedFocus)
+        Shell("""" & SKCurDir & "\SupSalPrint.Bat""", AppWinStyle.MinimizedFocus)
         ' No is the default button. Each Yes reruns the batch and sends the same file again.
         If MsgBox("Do You Want Another Print", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "T.Raman") = MsgBoxResult.Yes Then GoTo LOOP1
     End Sub

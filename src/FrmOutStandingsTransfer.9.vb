@@ -302,7 +302,7 @@ Partial Public Class FrmOutStandingsTransfer
 Re:
         ' Shell does not wait for the batch to finish. Each "Yes" reruns it and reprints the same
         ' SupSales.txt; the default answer is No.
-        Shell(SKCurDir & "\SupSalPrint.Bat", AppWinStyle.MinimizedFocus)
+        Shell("""" & SKCurDir & "\SupSalPrint.Bat""", AppWinStyle.MinimizedFocus)
         If MsgBox("Do You Want Another Print", MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, "Receipt Print") = MsgBoxResult.Yes Then
             GoTo Re
         End If
