@@ -157,8 +157,7 @@ loop1:
         mBodies(7) = RSet(IIf(Val(PrnAmount) = 0, "", Format(Val(PrnAmount), "0.00")), 11)
         mPrintStr = mBodies(0) & " " & mBodies(1) & " " & mBodies(2) & " " & mBodies(3) & " " & mBodies(4) & " " & mBodies(5) & " " & mBodies(6) & " " & mBodies(7)
         mItemCount = mItemCount + 1
-        ' PrnDiscount is set to zero only after the net figures below, so they subtract the
-        ' discount whenever it appeared.
+        ' The net figures below subtract PrnDiscount whenever it appeared.
         If Not Val(PrnDiscount) = 0 Then
             mBodies(0) = LSet("", 18)
             mBodies(1) = LSet("DISCOUNT", 15)
@@ -288,7 +287,6 @@ NxtLoop:
             End With
         Else
         End If
-        PrnDiscount = 0
         PrintLine(1, " ")
         PrintLine(1, " ")
         PrintLine(1, " ")

@@ -346,7 +346,6 @@ Partial Public Class FrmRepairEstimate
                 End If
             End With
         End If
-        PrnDiscount = 0
         ' The nine blank lines are written before the file is closed, so they go to the printer
         ' with the bill.
         PrintLine(1, " ")

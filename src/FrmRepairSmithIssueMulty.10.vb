@@ -272,7 +272,6 @@ Partial Public Class FrmRepairSmithIssueMulty
                 End If
             End With
         End If
-        PrnDiscount = 0
         ' Blank lines feed the paper past the last printed line before the file is closed and
         ' sent.
         PrintLine(1, " "c)

@@ -299,7 +299,6 @@ Partial Public Class FrmRepairSmithReceipt
                 End If
             End With
         End If
-        PrnDiscount = 0
         PrintLine(1, " ")
         PrintLine(1, " ")
         PrintLine(1, " ")
