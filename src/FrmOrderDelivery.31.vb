@@ -408,21 +408,20 @@ Partial Public Class FrmOrderDelivery
             With DataColl
                 ' This skips the last row of DataColl, in the same way as the item loop.
                 For Ind = 0 To .RowCount - 2
+                    ' Details is cut or padded to exactly 7 characters. This is why the purchase
+                    ' test below compares against the 7-letter "PURCHAS".
+                    StrNameAddr2(0) = LSet(Trim(.Item("Details", Ind).Value & ""), 7)
                     If UCase(Trim(.Item("RecIss", Ind).Value & "")) = "R" Then
 
                         StrRecAmt = Val(StrRecAmt) + Val(Trim(.Item("Amounts", Ind).Value & ""))
                     Else
-                        ' The Details label is read from this row, cut to 7 characters as below.
-                        If UCase(Trim(LSet(Trim(.Item("Details", Ind).Value & ""), 7))) = "ORDER" And UCase(Trim(.Item("RecIss", Ind).Value & "")) = "I" Then
+                        If UCase(Trim(StrNameAddr2(0))) = "ORDER" And UCase(Trim(.Item("RecIss", Ind).Value & "")) = "I" Then
                         Else
                             StrAdvAmt = Val(StrAdvAmt) + Val(Trim(.Item("Amounts", Ind).Value & ""))
                         End If
                     End If
 
                     CstLine = Trim(.Item(0, 0).Value & "")
-                    ' Details is cut or padded to exactly 7 characters. This is why the purchase
-                    ' test below compares against the 7-letter "PURCHAS".
-                    StrNameAddr2(0) = LSet(Trim(.Item("Details", Ind).Value & ""), 7)
                     If UCase(Trim(.Item("RecIss", Ind).Value & "")) = "R" Then
                         ' Received amounts are printed negated; issued amounts keep their sign.
                         StrNameAddr2(1) = RSet(IIf(Val(Trim(.Item("Amounts", Ind).Value & "")) = 0, "", Format(Val(Trim(.Item("Amounts", Ind).Value & "")) * -1, "0.00")), 11)

@@ -372,18 +372,18 @@ Partial Public Class FrmOrderEstimate
             ' into SOAmt, and SOAmt is what the balance lines deduct.
             With DataColl
                 For M = 0 To .RowCount - 2
+                    Prn(0) = LSet(Trim(.Item("Details", M).Value & ""), 7)
 
                     If UCase(Trim(.Item("RecIss", M).Value & "")) = "R" Then
                         SPc = Val(SPc) + Val(Trim(.Item("Amounts", M).Value & ""))
                     Else
-                        If UCase(Trim(LSet(Trim(.Item("Details", M).Value & ""), 7))) = "ORDER" And UCase(Trim(.Item("RecIss", M).Value & "")) = "I" Then
+                        If UCase(Trim(Prn(0))) = "ORDER" And UCase(Trim(.Item("RecIss", M).Value & "")) = "I" Then
                         Else
                             SOAmt = Val(SOAmt) + Val(Trim(.Item("Amounts", M).Value & ""))
                         End If
                     End If
 
                     PrnDetails = Trim(.Item(0, 0).Value & "")
-                    Prn(0) = LSet(Trim(.Item("Details", M).Value & ""), 7)
                     If UCase(Trim(.Item("RecIss", M).Value & "")) = "R" Then
                         ' Received amounts are printed negated, so they read as deductions under
                         ' the total.

@@ -296,14 +296,14 @@ Partial Public Class FrmOrderIssue
                 ' Same row limit as the item loop. Receipt rows go into b1 and print negated, e.g.
                 ' 2000 prints as -2000.00. All other rows go into b2.
                 For currRow = 0 To .RowCount - 2
+                    PrnStr(0) = LSet(Trim((.Item("Details", currRow).Value & "")), 7)
                     If UCase(Trim(.Item("RecIss", currRow).Value & "")) = "R" Then
                         b1 = Val(b1) + Val(Trim(.Item("Amounts", currRow).Value & ""))
-                    ElseIf UCase(Trim(LSet(Trim((.Item("Details", currRow).Value & "")), 7))) = "ORDER" And UCase(Trim(.Item("RecIss", currRow).Value & "")) = "I" Then
+                    ElseIf UCase(Trim(PrnStr(0))) = "ORDER" And UCase(Trim(.Item("RecIss", currRow).Value & "")) = "I" Then
                     Else
                         b2 = Val(b2) + Val(Trim(.Item("Amounts", currRow).Value & ""))
                     End If
                     TStr = Trim(.Item(0, 0).Value & "")
-                    PrnStr(0) = LSet(Trim((.Item("Details", currRow).Value & "")), 7)
                     If UCase(Trim(.Item("RecIss", currRow).Value & "")) = "R" Then
                         PrnStr(1) = RSet(IIf(Val(Trim(.Item("Amounts", currRow).Value & "")) = 0, "", Format((Val(Trim(.Item("Amounts", currRow).Value & "")) * -1), "0.00")), 11)
                     Else

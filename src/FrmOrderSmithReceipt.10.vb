@@ -271,16 +271,16 @@ Partial Public Class FrmOrderSmithReceipt
                 ' Uses the same one-short bound as the item grid. R rows add to TotalAmount and
                 ' all other rows to TotalRec.
                 For J = 0 To .RowCount - 2
+                    ColPos(0) = LSet(Trim(.Item("Details", J).Value & ""), 7)
                     If UCase(Trim(.Item("RecIss", J).Value & "")) = "R" Then
                         TotalAmount = Val(TotalAmount) + Val(Trim(.Item("Amounts", J).Value & ""))
                     Else
-                        If UCase(Trim(Mid$(Trim(.Item("Details", J).Value & ""), 1, 7))) = "ORDER" And UCase(Trim(.Item("RecIss", J).Value & "")) = "I" Then
+                        If UCase(Trim(ColPos(0))) = "ORDER" And UCase(Trim(.Item("RecIss", J).Value & "")) = "I" Then
                         Else
                             TotalRec = Val(TotalRec) + Val(Trim(.Item("Amounts", J).Value & ""))
                         End If
                     End If
                     PrnRemark = Trim(.Item(0, 0).Value & "")
-                    ColPos(0) = LSet(Trim(.Item("Details", J).Value & ""), 7)
                     If UCase(Trim(.Item("RecIss", J).Value & "")) = "R" Then
                         ' Received amounts print negated, e.g. 500 shows as -500.00.
                         ColPos(1) = RSet(IIf(Val(Trim(.Item("Amounts", J).Value & "")) = 0, "", Format(Val(Trim(.Item("Amounts", J).Value & "")) * -1, "0.00")), 11)

@@ -354,14 +354,14 @@ Partial Public Class FrmOtherIssue
             Dim pBal As Double = 0
             With DataColl
                 For i = 0 To .RowCount - 2
+                    PrnStr(0) = LSet(Trim(.Item("Details", i).Value & ""), 7)
                     If UCase(Trim(.Item("RecIss", i).Value & "")) = "R" Then
                         RBalTot = Val(RBalTot) + Val(Trim(.Item("Amounts", i).Value & ""))
-                    ElseIf UCase(Trim(LSet(Trim(.Item("Details", i).Value & ""), 7))) = "ORDER" And UCase(Trim(.Item("RecIss", i).Value & "")) = "I" Then
+                    ElseIf UCase(Trim(PrnStr(0))) = "ORDER" And UCase(Trim(.Item("RecIss", i).Value & "")) = "I" Then
                     Else
                         pBal = Val(pBal) + Val(Trim(.Item("Amounts", i).Value & ""))
                     End If
                     tmpStr = Trim(.Item(0, 0).Value & "")
-                    PrnStr(0) = LSet(Trim(.Item("Details", i).Value & ""), 7)
                     If UCase(Trim(.Item("RecIss", i).Value & "")) = "R" Then
                         ' Receipt rows print negated, so Amounts 2000 shows as -2000.00.
                         PrnStr(1) = RSet(IIf(Val(Trim(.Item("Amounts", i).Value & "")) = 0, "", Format(Val(Trim(.Item("Amounts", i).Value & "")) * -1, "0.00")), 11)

@@ -323,16 +323,16 @@ jump2:
             Dim CashRec As Double = 0
             Dim CashIss As Double = 0
             For z = 0 To DataColl.RowCount - 2
+                Prnstr(0) = LSet(Trim(DataColl.Item("Details", z).Value & ""), 7)
                 If UCase(Trim(DataColl.Item("RecIss", z).Value & "")) = "R" Then
                     CashRec = Val(CashRec) + Val(Trim(DataColl.Item("Amounts", z).Value & ""))
                 Else
-                    If UCase(Trim(LSet(Trim(DataColl.Item("Details", z).Value & ""), 7))) = "ORDER" And UCase(Trim(DataColl.Item("RecIss", z).Value & "")) = "I" Then
+                    If UCase(Trim(Prnstr(0))) = "ORDER" And UCase(Trim(DataColl.Item("RecIss", z).Value & "")) = "I" Then
                     Else
                         CashIss = Val(CashIss) + Val(Trim(DataColl.Item("Amounts", z).Value & ""))
                     End If
                 End If
                 StrPrint = Trim(DataColl.Item(0, 0).Value & "")
-                Prnstr(0) = LSet(Trim(DataColl.Item("Details", z).Value & ""), 7)
                 If UCase(Trim(DataColl.Item("RecIss", z).Value & "")) = "R" Then
                     ' Receipt rows print negated, and a CASH receipt is relabelled "TO PAY".
                     If UCase(Trim(Prnstr(0))) = "CASH" Then Prnstr(0) = LSet("TO PAY", 7)

@@ -517,16 +517,16 @@ Partial Public Class FrmOtherIssue
         Dim DbRowM As DataGridView
         DbRowM = DataColl
         For DbRow = 0 To DbRowM.RowCount - 2
+            SumStr(0) = LSet(Trim(DbRowM.Item("Details", DbRow).Value & ""), 7)
             If UCase(Trim(DbRowM.Item("RecIss", DbRow).Value & "")) = "R" Then
                 ' Rows marked R go to TrecPay; every other row except an ORDER issue is added
                 ' to BalTW, which feeds the order booking balance.
                 TrecPay = Val(TrecPay) + Val(Trim(DbRowM.Item("Amounts", DbRow).Value & ""))
-            ElseIf UCase(Trim(LSet(Trim(DbRowM.Item("Details", DbRow).Value & ""), 7))) = "ORDER" And UCase(Trim(DbRowM.Item("RecIss", DbRow).Value & "")) = "I" Then
+            ElseIf UCase(Trim(SumStr(0))) = "ORDER" And UCase(Trim(DbRowM.Item("RecIss", DbRow).Value & "")) = "I" Then
             Else
                 BalTW = Val(BalTW) + Val(Trim(DbRowM.Item("Amounts", DbRow).Value & ""))
             End If
             PStr = Trim(DbRowM.Item(0, 0).Value & "")
-            SumStr(0) = LSet(Trim(DbRowM.Item("Details", DbRow).Value & ""), 7)
             If UCase(Trim(DbRowM.Item("RecIss", DbRow).Value & "")) = "R" Then
                 If UCase(Trim(SumStr(0))) = "CASH" Then SumStr(0) = LSet("TO PAY", 7)
                 ' Received rows are printed with their sign reversed. CASH received is

@@ -345,15 +345,15 @@ Partial Public Class FrmRepairDelivery
             stt = 0
             With DataColl
                 For k = 0 To .RowCount - 2
+                    sS(0) = LSet(Trim(.Item("Details", k).Value & ""), 7)
                     If UCase(Trim(.Item("RecIss", k).Value & "")) = "R" Then
                         stk = Val(stk) + Val(Trim(.Item("Amounts", k).Value & ""))
-                    ElseIf UCase(Trim(LSet(Trim(.Item("Details", k).Value & ""), 7))) = "ORDER" And UCase(Trim(.Item("RecIss", k).Value & "")) = "I" Then
+                    ElseIf UCase(Trim(sS(0))) = "ORDER" And UCase(Trim(.Item("RecIss", k).Value & "")) = "I" Then
                     Else
                         stt = Val(stt) + Val(Trim(.Item("Amounts", k).Value & ""))
                     End If
                     s = Trim(.Item(0, 0).Value & "")
 
-                    sS(0) = LSet(Trim(.Item("Details", k).Value & ""), 7)
                     If UCase(Trim(.Item("RecIss", k).Value & "")) = "R" Then
                         ' Received amounts are printed negated, so they read as deductions.
                         sS(1) = RSet(IIf(Val(Trim(.Item("Amounts", k).Value & "")) = 0, "", Format(Val(Trim(.Item("Amounts", k).Value & "")) * -1, "0.00")), 11)

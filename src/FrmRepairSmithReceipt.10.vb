@@ -257,16 +257,16 @@ Partial Public Class FrmRepairSmithReceipt
             PrintTotal = 0 : AdvaceOrd = 0
             With DataColl
                 For ln = 0 To .RowCount - 2
+                    StrLn(0) = LSet(Trim(.Item("Details", ln).Value & ""), 7)       'DETAIL
                     If UCase(Trim(.Item("RecIss", ln).Value & "")) = "R" Then
                         PrintTotal = Val(PrintTotal) + Val(Trim(.Item("Amounts", ln).Value & ""))
                     Else
-                        If UCase(Trim(LSet(Trim(.Item("Details", ln).Value & ""), 7))) = "ORDER" And UCase(Trim(.Item("RecIss", ln).Value & "")) = "I" Then
+                        If UCase(Trim(StrLn(0))) = "ORDER" And UCase(Trim(.Item("RecIss", ln).Value & "")) = "I" Then
                         Else
                             AdvaceOrd = Val(AdvaceOrd) + Val(Trim(.Item("Amounts", ln).Value & ""))
                         End If
                     End If
                     Line = Trim(.Item(0, 0).Value & "")
-                    StrLn(0) = LSet(Trim(.Item("Details", ln).Value & ""), 7)       'DETAIL
                     If UCase(Trim(.Item("RecIss", ln).Value & "")) = "R" Then
                         StrLn(1) = RSet(IIf(Val(Trim(.Item("Amounts", ln).Value & "")) = 0, "", Format(Val(Trim(.Item("Amounts", ln).Value & "")) * -1, "0.00")), 11)       'AMOUNT
                     Else
