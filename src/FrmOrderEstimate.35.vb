@@ -276,10 +276,6 @@ Partial Public Class FrmOrderEstimate
                     Return
                 End If
             Next
-            If tprnline1 > 40 Then
-                e.HasMorePages = True   'New page
-                Return
-            End If
             tprnline1 = tprnline1 + 1
             ' The +10 offset places the rule between two text lines instead of on one.
             e.Graphics.DrawLine(Pens.Gray, TIndent - 27, (tprnline1 * 20) + TPrnLine + 10, 760, (tprnline1 * 20) + TPrnLine + 10)
