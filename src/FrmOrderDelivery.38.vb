@@ -244,7 +244,6 @@ Partial Public Class FrmOrderDelivery
                         PrnSLessWt = PrnSLessWt + Val(Trim(DataSalView.Item("LessWeight", R).Value & ""))
                         PrnSNetWt = PrnSNetWt + Val(Trim(DataSalView.Item("NetWeight", R).Value & ""))
                         PrintLineNo = PrintLineNo + 1
-                        Font10M.Dispose() : Font10M = New Font("Lucida Console", 9, FontStyle.Regular)
                         e.Graphics.DrawString(Line, Font10M, Brushes.Black, CInt(SalesStartP + 5), CInt(PrintLineNo * 20 + STopMargin))
                     Else
                         If UCase(Trim(DataSalView.Item("DiaStone", R).Value & "")) = "D" Then
@@ -259,7 +258,6 @@ Partial Public Class FrmOrderDelivery
                             Delimiters(7) = RSet("", 13)
                             Line = Delimiters(0) + " " + Delimiters(1) + " " + Delimiters(2) + " " + Delimiters(6) + " " + Delimiters(3) + " " + Delimiters(4) + " " + Delimiters(7)
                             PrintLineNo = PrintLineNo + 1
-                            Font10M.Dispose() : Font10M = New Font("Lucida Console", 9, FontStyle.Regular)
                             e.Graphics.DrawString(Line, Font10M, Brushes.Black, CInt(SalesStartP + 5), CInt(PrintLineNo * 20 + STopMargin))
                         End If
                     End If
