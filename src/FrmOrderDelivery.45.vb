@@ -27,19 +27,19 @@ LOOPX:
         ' These filters are repeated in every statement below, including the "0.00" value format.
         ' Change them all together. Adjt='Y' marks an approval that has already been used.
         dr = SKDATA("select * From Authentication with (nolock) where InsertDate='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' and Details='" & Trim(SendMessages) & "' and  Node_ID='" & StrNodeId & "' and AgentName='" & StrAgentName & "' and Oper_Code=" & Val(frmSKSUNMAIN.lblusercode.Text) & " and isnull(AcceptYN,'')='R' and isnull(Adjt,'')<>'Y' and ModuleName='SALES' and RequestType='DISCOUNT AUTHENTICATION' and RequestValue=" & Format(Val(TotDisVal), "0.00") & " and isnull(BillNo,'')='" & Trim(StrBillNo) & "' and isnull(YearControl,'')='" & Trim(YearControl) & "' and isnull(Branch,0)=" & Val(Branch), BackCon)
-        If dr.Read() Then
-            dr.Close()
+        Dim Rejected As Boolean = dr.Read()
+        dr.Close()
+        If Rejected Then
             MsgBox("Your Authentication Rejected." + vbCrLf + "Kindly ReGenerate Authentication.", MsgBoxStyle.Critical, "M.Sample")
             Exit Sub
         Else
-            dr.Close()
             ' An approved row or a pending one (AcceptYN empty or null) counts as already
             ' requested, so a retry adds no duplicate.
             dr = SKDATA("select * From Authentication with (nolock) where InsertDate='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' and Details='" & Trim(SendMessages) & "' and  Node_ID='" & StrNodeId & "' and AgentName='" & StrAgentName & "' and Oper_Code=" & Val(frmSKSUNMAIN.lblusercode.Text) & " and isnull(AcceptYN,'') in('Y','') and isnull(Adjt,'')<>'Y' and ModuleName='SALES' and RequestType='DISCOUNT AUTHENTICATION' and RequestValue=" & Format(Val(TotDisVal), "0.00") & " and isnull(BillNo,'')='" & Trim(StrBillNo) & "' and isnull(YearControl,'')='" & Trim(YearControl) & "' and isnull(Branch,0)=" & Val(Branch), BackCon)
-            If dr.Read() Then
-                dr.Close()
+            Dim Requested As Boolean = dr.Read()
+            dr.Close()
+            If Requested Then
             Else
-                dr.Close()
                 ' AcceptYN and Adjt are left unset, so the new row is pending. InsertTime is not
                 ' zero-padded, so it can read 9:5:7.
                 If Not SKCREATE("Insert into Authentication (InsertDate,InsertTime,Node_ID,AgentName,Oper_Code,Details,RequestTo,ModuleName,RequestType,RequestValue,BillNo,YearControl,Branch) values('" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "','" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "','" & StrNodeId & "','" & StrAgentName & "'," & Val(frmSKSUNMAIN.lblusercode.Text) & ",'" & Trim(SendMessages) & "'," & RequestTo & ",'" & "SALES" & "','" & "DISCOUNT AUTHENTICATION" & "'," & Format(Val(TotDisVal), "0.00") & ",'" & Trim(StrBillNo) & "','" & Trim(YearControl) & "'," & Val(Branch) & ")", BackCon) Then

@@ -178,12 +178,12 @@ Partial Public Class FrmOrderEstimate
             Dim ds As SqlDataReader = SKDATA("select * from customer with (nolock) where cusname='FIXWASTAGE'", MainCon)
             If ds.Read Then
                 If ds.Item("CusCode") IsNot DBNull.Value Then fixCustomer = Val(ds.Item("cuscode"))
+                ds.Close()
                 ' A FIXWASTAGE customer with a null or zero code stops here, leaving the wastage
                 ' grid with only its header row.
-                If Val(fixCustomer) = 0 Then ds.Close() : MsgBox("Create First this Head FIXWASTAGE in AcHeadMaster ") : Exit Sub
+                If Val(fixCustomer) = 0 Then MsgBox("Create First this Head FIXWASTAGE in AcHeadMaster ") : Exit Sub
                 ' SubProductWiseWastage decides whether slabs are looked up by sub-product code or
                 ' by product code.
-                ds.Close()
                 If SubProductWiseWastage = True Then
                     ' Only the code after the backtick in column 11 picks the slab. With no
                     ' backtick, Mid starts at 1 and takes the whole text, so Val usually gives 0.

@@ -27,10 +27,8 @@ Partial Public Class FrmRepairEstimate
                     TxtCusID.Text = contxt("Oper_SHName") & ""
                     TxtCusID_KeyDown(TxtCusID, E1)
                     TxtPanNo.Focus()
-                    contxt.Close()
-                Else
-                    contxt.Close()
                 End If
+                contxt.Close()
             End If
             ' This is set whenever the code is positive, whether or not a customer row was found.
             If Val(TxtCusCode.Text) > 0 Then EntMode = 1
