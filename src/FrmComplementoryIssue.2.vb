@@ -160,7 +160,7 @@ Partial Public Class FrmComplementoryIssue
                     While MainForm.RSS.Read = True
                         ' This uses the same name, backtick, code layout that the other handlers
                         ' split apart.
-                        .Items.Add(LSet(IIf(MainForm.RSS!SubProName & "" = "", "", Trim(MainForm.RSS!SubProName & "")), 100) & "`" & IIf(MainForm.RSS!SubCode & "" = "", "", MainForm.RSS!SubCode))
+                        .Items.Add(LSet(Trim(MainForm.RSS!SubProName & ""), 100) & "`" & IIf(MainForm.RSS!SubCode & "" = "", "", MainForm.RSS!SubCode))
                         R = R + 1
                     End While
                     If R > 0 Then
@@ -184,7 +184,7 @@ Partial Public Class FrmComplementoryIssue
                 MainForm.RSS = MainForm.StrSql.ExecuteReader
                 R = 0
                 While MainForm.RSS.Read = True
-                    .Items.Add(LSet(IIf(MainForm.RSS!ProName & "" = "", "", Trim(MainForm.RSS!ProName & "")), 100) & "`" & IIf(MainForm.RSS!ProCode & "" = "", "", MainForm.RSS!ProCode))
+                    .Items.Add(LSet(Trim(MainForm.RSS!ProName & ""), 100) & "`" & IIf(MainForm.RSS!ProCode & "" = "", "", MainForm.RSS!ProCode))
                     R = R + 1
                 End While
                 If R > 0 Then

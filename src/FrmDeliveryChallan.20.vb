@@ -209,7 +209,7 @@ HeadAgn:
                         CmbProduct.Items.Clear()
                         ' The entry uses the "Name`Code" form, the same backtick separator
                         ' CboBranch is parsed by.
-                        CmbProduct.Items.Add(IIf(drlistC("ProName") & "" = "", "", Trim(drlistC("ProName") & "")) & "`" & IIf(drlistC("ProCode") & "" = "", "", drlistC("ProCode")))
+                        CmbProduct.Items.Add(Trim(drlistC("ProName") & "") & "`" & IIf(drlistC("ProCode") & "" = "", "", drlistC("ProCode")))
                         CmbProduct.Text = CmbProduct.Items(0)
                         CmbSubProduct = conset.FillComboBox1(CmbSubProduct, "select SubProName Name,SubCode Code from SubProduct where isnull(Subcode,0)=" & Val(DtReg.Rows(Ik).Item("SubCode")), conset.MainCon, "", 0)
                         If CmbSubProduct.Items.Count > 0 Then

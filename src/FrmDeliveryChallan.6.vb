@@ -81,7 +81,7 @@ Partial Public Class FrmDeliveryChallan
                     If MainForm.RSS.Item("Purity") IsNot DBNull.Value Then TxtPurit.Text = Format(Val(MainForm.RSS.Item("Purity")), "0.00")
                     ' Only products flagged SubPro = "Y" list sub-products; all others take their
                     ' default purity, weight and pieces directly.
-                    If IIf(MainForm.RSS.Item("SubPro") & "" = "", "", Trim(MainForm.RSS.Item("SubPro") & "")) = "Y" Then
+                    If Trim(MainForm.RSS.Item("SubPro") & "") = "Y" Then
                         .Items.Clear()
                         ' Metal entries list every active sub-product; otherwise the vendor box
                         ' limits the list to sub-products with a live SmithHmMcWastage row for
@@ -103,7 +103,7 @@ Partial Public Class FrmDeliveryChallan
                         While MainForm.RSS.Read
                             ' Items use the same "Name`Code" form as the other combos, so the code
                             ' can be read after the backtick.
-                            .Items.Add(IIf(MainForm.RSS.Item("SubProName") & "" = "", "", Trim(MainForm.RSS.Item("SubProName") & "")) & "`" & IIf(MainForm.RSS.Item("SubCode") & "" = "", "", MainForm.RSS.Item("SubCode")))
+                            .Items.Add(Trim(MainForm.RSS.Item("SubProName") & "") & "`" & IIf(MainForm.RSS.Item("SubCode") & "" = "", "", MainForm.RSS.Item("SubCode")))
                             R = R + 1
                         End While
                         If R > 0 Then

@@ -34,7 +34,7 @@ Partial Public Class FrmGiftIssueT
                     While MainForm.RSS.Read
                         ' Same layout as the product list, so name and SubCode split at the
                         ' backtick.
-                        .Items.Add(LSet(IIf(MainForm.RSS.Item("SubProName") & "" = "", "", Trim(MainForm.RSS.Item("SubProName") & "")), 100) & "`" & IIf(MainForm.RSS.Item("SubCode") & "" = "", "", MainForm.RSS.Item("SubCode")))
+                        .Items.Add(LSet(Trim(MainForm.RSS.Item("SubProName") & ""), 100) & "`" & IIf(MainForm.RSS.Item("SubCode") & "" = "", "", MainForm.RSS.Item("SubCode")))
                         R = R + 1
                     End While
                     If R > 0 Then
@@ -65,7 +65,7 @@ Partial Public Class FrmGiftIssueT
                 While MainForm.RSS.Read
                     ' LSet pads or cuts the name to exactly 100 characters, fixing the backtick's
                     ' position.
-                    .Items.Add(LSet(IIf(MainForm.RSS.Item("ProName") & "" = "", "", Trim(MainForm.RSS.Item("ProName") & "")), 100) & "`" & IIf(MainForm.RSS.Item("ProCode") & "" = "", "", MainForm.RSS.Item("ProCode")))
+                    .Items.Add(LSet(Trim(MainForm.RSS.Item("ProName") & ""), 100) & "`" & IIf(MainForm.RSS.Item("ProCode") & "" = "", "", MainForm.RSS.Item("ProCode")))
 
                     R = R + 1
                 End While

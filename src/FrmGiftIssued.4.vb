@@ -30,7 +30,7 @@ Tag1:
                 If MainForm.RSS.Read = True Then
                     ' Same name-backtick-code layout as the product list. A null name or code
                     ' becomes an empty string.
-                    Ctrl.Items.Add(LSet(IIf(MainForm.RSS("SubProName") & "" = "", "", Trim(MainForm.RSS("SubProName") & "")), 100) & "`" & IIf(MainForm.RSS("SubCode") & "" = "", "", MainForm.RSS("SubCode")))
+                    Ctrl.Items.Add(LSet(Trim(MainForm.RSS("SubProName") & ""), 100) & "`" & IIf(MainForm.RSS("SubCode") & "" = "", "", MainForm.RSS("SubCode")))
                     R = R + 1
                     GoTo Tag1
                 End If
@@ -59,7 +59,7 @@ Tag1:
             R = 0
 Tag:
             If MainForm.RSS.Read = True Then
-                Ctrs.Items.Add(LSet(IIf(MainForm.RSS("ProName") & "" = "", "", Trim(MainForm.RSS("ProName") & "")), 100) & "`" & IIf(MainForm.RSS("ProCode") & "" = "", "", MainForm.RSS("ProCode")))
+                Ctrs.Items.Add(LSet(Trim(MainForm.RSS("ProName") & ""), 100) & "`" & IIf(MainForm.RSS("ProCode") & "" = "", "", MainForm.RSS("ProCode")))
                 R = R + 1
                 GoTo Tag
             End If

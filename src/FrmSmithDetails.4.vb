@@ -1216,7 +1216,7 @@ Partial Public Class FrmSmithDetails
                             .Rows.Count = .Rows.Count() + 1
                             .Row = .Rows.Count - 1
                             .Item(.Row, 0) = IIf(mainform.rss("cuscode") & "" = "", "", Trim(mainform.rss("cuscode")))
-                            .Item(.Row, 2) = IIf(mainform.rss("cusname1") & "" = "", "", Trim(mainform.rss("cusname1") & ""))
+                            .Item(.Row, 2) = Trim(mainform.rss("cusname1") & "")
                             .Item(.Row, 13) = "H"
                         End If
                         ' The new code is taken only after the previous party's rows are flushed.
@@ -1269,7 +1269,7 @@ Partial Public Class FrmSmithDetails
                     ' Every record, opening rows included, gets a grid row of its own.
                     .Rows.Count = .Rows.Count() + 1
                     .Row = .Rows.Count - 1
-                    .Item(.Row, 0) = IIf(mainform.rss("RefNo") & "" = "", "", Trim(mainform.rss("Refno") & ""))
+                    .Item(.Row, 0) = Trim(mainform.rss("Refno") & "")
                     .Item(.Row, 1) = mainform.rss("YearControl")
                     TipNar = ""
                     ' A NULL date leaves the date cell blank.

@@ -129,7 +129,7 @@ Partial Public Class FrmTagPCUpdate
             _Cbo.Items.Clear()
             R = 0
             While MainForm.RSS.Read
-                _Cbo.Items.Add(IIf((MainForm.RSS.Item("ProName") & "") = "", "", Trim(MainForm.RSS.Item("ProName") & "")) & "`" & IIf((MainForm.RSS.Item("ProCode") & "") = "", "", MainForm.RSS.Item("ProCode")))
+                _Cbo.Items.Add(Trim(MainForm.RSS.Item("ProName") & "") & "`" & IIf((MainForm.RSS.Item("ProCode") & "") = "", "", MainForm.RSS.Item("ProCode")))
                 R = R + 1
             End While
             ' The first product is preselected so that the product box always holds a "Name`Code"
@@ -193,7 +193,7 @@ Partial Public Class FrmTagPCUpdate
             _Cbo.Items.Clear()
             R = 0
             While MainForm.RSS.Read
-                _Cbo.Items.Add(IIf((MainForm.RSS.Item("SubProName") & "") = "", "", Trim(MainForm.RSS.Item("SubProName") & "")) & "`" & IIf(MainForm.RSS.Item("SubCode") & "" = "", "", MainForm.RSS.Item("SubCode")))
+                _Cbo.Items.Add(Trim(MainForm.RSS.Item("SubProName") & "") & "`" & IIf(MainForm.RSS.Item("SubCode") & "" = "", "", MainForm.RSS.Item("SubCode")))
                 R = R + 1
             End While
             ' As with products, the first sub-product is preselected when any exist.
@@ -219,7 +219,7 @@ Partial Public Class FrmTagPCUpdate
             Cbo.Items.Clear()
             R = 0
             While MainForm.RSS.Read
-                Cbo.Items.Add(IIf(MainForm.RSS.Item("ProName") & "" = "", "", Trim(MainForm.RSS.Item("ProName") & "")) & "`" & IIf(MainForm.RSS.Item("ProCode") & "" = "", "", MainForm.RSS.Item("ProCode")))
+                Cbo.Items.Add(Trim(MainForm.RSS.Item("ProName") & "") & "`" & IIf(MainForm.RSS.Item("ProCode") & "" = "", "", MainForm.RSS.Item("ProCode")))
                 R = R + 1
             End While
             If R > 0 Then Cbo.Text = Cbo.Items.Item(0)
@@ -270,7 +270,7 @@ Partial Public Class FrmTagPCUpdate
             _Cbo.Items.Clear()
             R = 0
             While MainForm.RSS.Read
-                _Cbo.Items.Add(IIf((MainForm.RSS.Item("SubProName") & "") = "", "", Trim(MainForm.RSS.Item("SubProName") & "")) & "`" & IIf(MainForm.RSS.Item("SubCode") & "" = "", "", MainForm.RSS.Item("SubCode")))
+                _Cbo.Items.Add(Trim(MainForm.RSS.Item("SubProName") & "") & "`" & IIf(MainForm.RSS.Item("SubCode") & "" = "", "", MainForm.RSS.Item("SubCode")))
                 R = R + 1
             End While
             If R > 0 Then _Cbo.Text = _Cbo.Items.Item(0)

@@ -194,7 +194,7 @@ Ontagchg:
                     If RD1.Read Then
                         Pcode = Val(RD1.Item("Procode") & "")
                         CmbProduct.Items.Clear()
-                        CmbProduct.Items.Add(IIf(RD1.Item("ProName") & "" = "", "", Trim(RD1.Item("ProName") & "")) & "`" & IIf(RD1.Item("ProCode") & "" = "", "", RD1.Item("ProCode")))
+                        CmbProduct.Items.Add(Trim(RD1.Item("ProName") & "") & "`" & IIf(RD1.Item("ProCode") & "" = "", "", RD1.Item("ProCode")))
                         CmbProduct.Text = CmbProduct.Items(0)
                         CmbSubProduct = conset.FillComboBox1(CmbSubProduct, "select SubProName Name,SubCode Code from SubProduct with (nolock) where isnull(Subcode,0)=" & Val(Dt.Rows(Ctr).Item("SubCode")), MainCon, "", 0)
                         If CmbSubProduct.Items.Count > 0 Then

@@ -113,7 +113,7 @@ Partial Public Class TransactionRecFrm
                         While MainForm.RSS.Read = True
                             ' Each entry is stored as "name`code" so the code can be read back
                             ' after the backtick.
-                            .Items.Add(IIf(MainForm.RSS!SubProName & "" = "", "", Trim(MainForm.RSS!SubProName & "")) & "`" & IIf(MainForm.RSS!SubCode & "" = "", "", MainForm.RSS!SubCode))
+                            .Items.Add(Trim(MainForm.RSS!SubProName & "") & "`" & IIf(MainForm.RSS!SubCode & "" = "", "", MainForm.RSS!SubCode))
                             R += 1
                         End While
                         If R > 0 Then

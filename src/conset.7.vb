@@ -270,7 +270,7 @@ Partial Module conset
             rsMetal = SKDATA(STRSTR, STRDATA)
             i = 0
             Do While rsMetal.Read
-                .Items.Add(LSet(IIf(rsMetal.Item("Name") & "" = "", "", Trim(rsMetal.Item("Name") & "")), 100) & "`" & IIf(rsMetal.Item("Code") & "" = "", "", rsMetal.Item("Code")))
+                .Items.Add(LSet(Trim(rsMetal.Item("Name") & ""), 100) & "`" & IIf(rsMetal.Item("Code") & "" = "", "", rsMetal.Item("Code")))
                 i = i + 1
             Loop
             If rsMetal.IsClosed = False Then rsMetal.Close()
