@@ -117,10 +117,8 @@ L0:
                 G_YearUpdate = IIf(CmpReFnoDr("YearControl") & "" = "", "", CmpReFnoDr("YearControl"))
             End If
             If CmpReFnoDr.IsClosed = False Then CmpReFnoDr.Close()
-            ' The command text is replaced below. Binding to TRANS puts every later statement on
-            ' this command inside the one transaction.
-            Cmd = New SqlCommand("select * from PurchaseOrder where 1=2", SaveScope)
-            Cmd.Transaction = TRANS
+            ' Cmd stays bound to TRANS, so every later statement on it runs inside the one
+            ' transaction; each use below sets its command text first.
             ' Modify keeps the selected order's PO number and advances only RefNo. The old lines
             ' are flagged deleted (de='Y') with the reason, and the edited lines are then inserted
             ' again under the same PO number with the new RefNo.
