@@ -157,17 +157,17 @@ Partial Public Class FrmKYC
             ' Add calls: name, birth date, relation, blood group, occupation, wedding date.
             .Items.Add(.Items.Count + 1)
             .Items(.Items.Count - 1).SubItems.Add(0).Text = UCase(Trim(TxtChildName.Text))
-            If Trim(DtpChildDob.Text) <> "-  -" Then
-                ' The birth date column is left blank when SKDate returns False.
-                If SKDate(DtpChildDob.Text) = True Then .Items(.Items.Count - 1).SubItems.Add(1).Text = chkdate.ToString("dd/MMM/yyyy") Else .Items(.Items.Count - 1).SubItems.Add(1).Text = ""
+            ' The birth date column is left blank when the date is empty or SKDate returns False.
+            If Trim(DtpChildDob.Text) <> "-  -" AndAlso SKDate(DtpChildDob.Text) = True Then
+                .Items(.Items.Count - 1).SubItems.Add(1).Text = chkdate.ToString("dd/MMM/yyyy")
             Else
                 .Items(.Items.Count - 1).SubItems.Add(1).Text = ""
             End If
             .Items(.Items.Count - 1).SubItems.Add(2).Text = UCase(Trim(cbomember.Text))
             .Items(.Items.Count - 1).SubItems.Add(3).Text = UCase(Trim(CboBloodGroup.Text))
             .Items(.Items.Count - 1).SubItems.Add(4).Text = UCase(Trim(CboOccupation.Text))
-            If Trim(DtpWeddingDate.Text) <> "-  -" Then
-                If SKDate(DtpWeddingDate.Text) = True Then .Items(.Items.Count - 1).SubItems.Add(5).Text = chkdate.ToString("dd/MMM/yyyy") Else .Items(.Items.Count - 1).SubItems.Add(5).Text = ""
+            If Trim(DtpWeddingDate.Text) <> "-  -" AndAlso SKDate(DtpWeddingDate.Text) = True Then
+                .Items(.Items.Count - 1).SubItems.Add(5).Text = chkdate.ToString("dd/MMM/yyyy")
             Else
                 .Items(.Items.Count - 1).SubItems.Add(5).Text = ""
             End If

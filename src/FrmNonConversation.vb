@@ -444,7 +444,7 @@ ERR1:
         If Trim(Err.Description) <> "" Then
             Ans = MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo)
             If Not SaveTrans Is Nothing AndAlso Not SaveTrans.Connection Is Nothing Then SaveTrans.Rollback()
-            If Ans = vbYes Then Err.Description = "" : GoTo L10 Else Err.Description = ""
+            Err.Description = "" : If Ans = vbYes Then GoTo L10
         Else
             SaveTrans.Commit()
             If RadioNew.Checked Then

@@ -22,13 +22,11 @@ Partial Public Class FrmSuperMarketOutStanding
                     RSBAL = SKDATA("Select * from Project with (nolock) where ProjectCode=" & Val(.Item(.Row, 9)), MainCon)
                     If RSBAL.Read Then
                         MsgBox("Project Name Mismatch " & Trim(Mid(cboProject.Text, 1, Math.Max(0, InStr(Trim(cboProject.Text), "`") - 1))) & " - " & Trim(RSBAL("ProjectName") & ""))
-                        RSBAL.Close()
-                        Exit Sub
                     Else
                         MsgBox("Project Name Mismatch")
-                        RSBAL.Close()
-                        Exit Sub
                     End If
+                    RSBAL.Close()
+                    Exit Sub
                 End If
 
                 ' Column 5 holds the open balance as a negative figure, so the payment is that
