@@ -3,12 +3,7 @@ Imports System.Data.SqlClient
 Partial Public Class FrmInspectionReport
     Inherits System.Windows.Forms.Form
 
-    Private InspStyleFont As Font
-
-    Private Sub FrmInspectionReport_InspFontDisposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
-        If InspStyleFont IsNot Nothing Then InspStyleFont.Dispose()
-        InspStyleFont = Nothing
-    End Sub
+    Private Shared ReadOnly InspStyleFont As New Font("BebasNeue-Bold", 10, FontStyle.Bold)
 
     Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
         Dim OrdCriteria As String = ""
@@ -323,8 +318,8 @@ Partial Public Class FrmInspectionReport
 
             StyleCyan = .Styles.Add("Cyan")
             StyleCyan.BackColor = Color.LightCyan
-            ' This one bold font is shared by the Cyan and Green styles.
-            If InspStyleFont Is Nothing Then InspStyleFont = New Font("BebasNeue-Bold", 10, FontStyle.Bold)
+            ' This one bold font, made once for every report form, is shared by the Cyan and Green
+            ' styles.
             StyleFont = InspStyleFont
             StyleCyan.Font = StyleFont
 
