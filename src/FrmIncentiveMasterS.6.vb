@@ -8,7 +8,6 @@ Partial Public Class FrmIncentiveMasterS
 
     Private Sub Stocks(ByVal StrFilter As String)
         Dim [Partial] As Boolean
-        Dim ConStock As SqlConnection
         Dim RateType As String
         Dim Repquery As String
         Dim Group As String
@@ -42,10 +41,7 @@ Partial Public Class FrmIncentiveMasterS
                 RepName = RepName & Mid(Trim(TRANDB), Len(Trim(TRANDB)) - 3) & ".Dbo."
             End If
         End If
-        ConStock = New SqlConnection
         Repquery = ""
-        ConStock.ConnectionString = TranStr
-        ConStock.Open()
         Dim k As Integer = 0
         ReDim DBArray(100)
         k = 0
@@ -81,7 +77,6 @@ Partial Public Class FrmIncentiveMasterS
                 CheckCond = Not SKCREATE("UpDate SKTAGCHPLUSS" & Trim(Node_ID) & " Set SizeCode=0 ", RepTranCon)
                 If CheckCond = True Then
                     MsgBox("Create Error. Kindly ReTry", vbCritical, "A.Developer")
-                    ConStock.Close()
                     Exit Sub
                 End If
             End If
@@ -91,7 +86,6 @@ Partial Public Class FrmIncentiveMasterS
             CheckCond = Not SKCREATE("UpDate SKTAGCHPLUSS" & Trim(Node_ID) & " Set Branch=1 ", RepTranCon)
             If CheckCond = True Then
                 MsgBox("Create Error. Kindly ReTry", vbCritical, "A.Developer")
-                ConStock.Close()
                 Exit Sub
             End If
         End If
@@ -105,7 +99,6 @@ Partial Public Class FrmIncentiveMasterS
         Repquery = Repquery & " group by T.TagType,T.SizeCode,T.branch,proname,subproname,t.procode,t.subcode " & IIf(StockOrder = True, ",T.TagId", "")
         SKCLEAR("SKTAGCHPLUSS1" & Trim(Node_ID), RepTranCon)
         SKCREATE(Repquery, TranCon)
-        ConStock.Close()
 
     End Sub
 

@@ -93,9 +93,7 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
                 ' resolve in the database of the connection the query runs on.
                 TransferStrEstimate = TransferStrEstimate & Mid(Trim(TRANDB), Len(Trim(TRANDB)) - 3) & ".Dbo."
             End If
-            Dim UpSQLCon As New SqlConnection, TmpStr As String = ""
-            UpSQLCon.ConnectionString = TransferTranStr
-            UpSQLCon.Open()
+            Dim TmpStr As String = ""
             Dim TB As Integer = 0, AryTrans() As String = New String(100) {}
             TB = 0 : TmpStr = ""
             Dim TZ As Integer
@@ -640,7 +638,6 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
 
                 TmpStr = TmpStr & " group by T.RecIssNo,IDATE"
             Next
-            UpSQLCon.Close()
             ' SELECT INTO fails if the target table already exists, so the node's work table is
             ' cleared before it is rebuilt. The table name carries Node_ID so different nodes do
             ' not overwrite each other's lists.

@@ -16,8 +16,7 @@ Partial Public Class FrmMainReport
 
         If Trim(ADAMANT) <> "" Then ADAMANT = " and isnull(T.Flag,'') in(" + ADAMANT + ") "
 
-        Dim SqlConn As New SqlConnection : SqlQryTemp = ""
-        SqlConn.ConnectionString = TranStr : SqlConn.Open()
+        SqlQryTemp = ""
         I = 0 : ReDim STRAdamantPur(100) : I = 0
         ' With an estimate prefix, the loop runs a second pass that reads the same tables under
         ' that prefix. Otherwise only J = 0 runs.
@@ -117,7 +116,7 @@ Partial Public Class FrmMainReport
         SqlQrys1 = SqlQrys1 & " group by RDate,TagId,Branch,SubCode,Maker " & SQLQrys
         ' On failure the function exits with Stock still False.
         If Not SKCREATE(SqlQrys1, TranCon) Then
-            SqlConn.Dispose() : MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Anand") : Exit Function
+            MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Anand") : Exit Function
         End If
 
 
@@ -142,10 +141,9 @@ Partial Public Class FrmMainReport
         End If
 
         If Not SKCREATE(SqlQrys1, RepTranCon) Then
-            SqlConn.Dispose() : MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Anand") : Exit Function
+            MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Anand") : Exit Function
         End If
 
-        SqlConn.Dispose()
         Stock = True
     End Function
 End Class

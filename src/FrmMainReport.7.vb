@@ -14,10 +14,6 @@ Partial Public Class FrmMainReport
     Private Function InspectionStockSum(ByVal PrintDates As String) As Object
         InspectionStockSum = False
         If Trim(CboWeight.Text) = "" Then CboWeight.Text = "NETWEIGHT"
-        Dim Cn As SqlConnection
-        Cn = New SqlConnection(RepTranStr)
-        Cn.Open()
-        Try
         Dim TCuscodeCon, TCuscodeBCon As String
         TCuscodeCon = ""
         TCuscodeBCon = ""
@@ -106,9 +102,6 @@ Partial Public Class FrmMainReport
         ' The table names here are unqualified, so this runs on RepTranCon's database.
         SKCREATE(StrTable, RepTranCon)
         InspectionStockSum = True
-        Finally
-            Cn.Close()
-        End Try
 
     End Function
 End Class

@@ -598,10 +598,6 @@ ERR1:
         Dim TStr As String = ""
 
 
-        Dim Con As New SqlClient.SqlConnection
-        Con.ConnectionString = RepTranStr
-        Con.Open()
-        Con.Close()
         SKCLEAR("SKNonCon" & Node_ID, RepTranCon)
         ' SELECT ... INTO creates SKNonCon<Node_ID> per machine, and it fails if that table
         ' already exists. Only rows not marked de='Y' with RecIss='R' are copied.

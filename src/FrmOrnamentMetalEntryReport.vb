@@ -329,12 +329,6 @@ Public Class FrmOrnamentMetalEntryReport
         Dim RecIssFilter As String = ""
         Dim BranchFilter As String = ""
         Dim MetalFilter As String = ""
-        Dim SqlConnect As New SqlConnection
-
-        If SqlConnect.State <> ConnectionState.Closed Then SqlConnect.Close()
-        SqlConnect.ConnectionString = MainStr
-        SqlConnect.Open()
-        SqlConnect.Close()
 
         ' SELECT ... INTO fails if the target table already exists, so the per-workstation table
         ' named with Node_ID is cleared before it is rebuilt below.

@@ -11,9 +11,8 @@ Partial Public Class FrmOutStandingsInternalTransfer
             ' The text must hold the bill number, a backtick, then the numeric customer code. Text
             ' with no backtick is not looked up.
             If Trim(CboTranNo.Text) <> "" And Trim(CboTranNo.Text) <> "NONE" And InStr(CboTranNo.Text, "`") > 0 Then
-                Dim RdrBal, RdrBill As SqlClient.SqlDataReader, OutStandingadp As SqlClient.SqlDataAdapter, ConTran As New SqlClient.SqlConnection, ds As DataSet, ds1 As DataSet
-                If ConTran.State Then ConTran.Close()
-                ConTran.ConnectionString = MainStr : ConTran.Open() : RdrBal = SKDATA("Select getdate() from Bcontrol", TranCon) : RdrBal.Close() : ConTran.Close()
+                Dim RdrBal, RdrBill As SqlClient.SqlDataReader, OutStandingadp As SqlClient.SqlDataAdapter, ds As DataSet, ds1 As DataSet
+                RdrBal = SKDATA("Select getdate() from Bcontrol", TranCon) : RdrBal.Close()
                 ' The customer code passes through Val, so only its number reaches the SQL. Quotes
                 ' in the bill number are doubled.
                 OutStandingadp = New SqlClient.SqlDataAdapter("select CusName,RDate,Amount,Reciss,BillNo from outstanding O left join " & MAINDB & ".Dbo.Customer C on C.CusCode=O.CusCode where o.cuscode=" & Val(Mid(CboTranNo.Text, InStr(CboTranNo.Text, "`") + 1)) & " and Billno='" & Replace(Trim(Mid(CboTranNo.Text, 1, InStr(CboTranNo.Text, "`") - 1)), "'", "''") & "' Order By RDate ", TranCon)

@@ -28,16 +28,10 @@ Partial Public Class FrmOutStandingsInternalTransfer
             Dim Ds1 As DataSet
             Dim Ds2 As DataSet
             Dim Dr As SqlDataReader
-            Dim con As SqlConnection
             Dim Amt As String
             Dim no() As String
-            con = New SqlConnection
-            If con.State Then con.Close()
-            con.ConnectionString = MainStr
-            con.Open()
             Dr = SKDATA("Select getdate() from Bcontrol", TranCon)
             Dr.Close()
-            con.Close()
 
             ReDim no(6)
             ' The bill number goes in as a parameter, but the customer code is put into the SQL

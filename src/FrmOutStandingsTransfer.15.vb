@@ -9,10 +9,6 @@ Partial Public Class FrmOutStandingsTransfer
             TxtCr.Text = "" : TxtDr.Text = "" : TxtBal.Text = ""
             If Trim(CboTranNo.Text) <> "" And Trim(CboTranNo.Text) <> "NONE" And InStr(CboTranNo.Text, "`") > 0 Then
                 Dim Cmd As SqlClient.SqlDataReader
-                Dim Cn As SqlClient.SqlConnection
-                Cn = New SqlClient.SqlConnection
-                If Cn.State Then Cn.Close()
-                Cn.ConnectionString = MainStr : Cn.Open() : Cn.Close()
                 Cmd = SKDATA("Select getdate() from Bcontrol", TranCon) : Cmd.Close()
                 Dim DaSep As SqlClient.SqlDataAdapter
                 ' The combo text must read as bill number, a backtick, then customer code. An entry

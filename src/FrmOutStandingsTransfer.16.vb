@@ -23,12 +23,6 @@ Partial Public Class FrmOutStandingsTransfer
             Dim cmd As SqlDataAdapter
             Dim ds As DataSet
             Dim rs As SqlDataReader
-            Dim con As SqlConnection
-            con = New SqlConnection
-            If con.State <> ConnectionState.Closed Then con.Close()
-            con.ConnectionString = MainStr
-            con.Open()
-            con.Close()
             rs = SKDATA("Select getdate() from Bcontrol", TranCon)
             ' Each reader is closed before the next command on TranCon, because SqlClient allows
             ' only one open reader per connection unless MARS is enabled.

@@ -9,7 +9,6 @@ Partial Public Class FrmPurSalesCompareReport
     ''' </summary>
     Private Sub Stocks(ByVal StrSCode As Integer)
         Dim MRetRes As Boolean
-        Dim MsqlCon As SqlConnection
         Dim i As Integer
         Dim StrRateFld As String
         Dim StrAddQuery As String = ""
@@ -71,12 +70,8 @@ Partial Public Class FrmPurSalesCompareReport
                 TStrTagchPlus = TStrTagchPlus & Mid(Trim(ConSet.TranDB), Len(Trim(ConSet.TranDB)) - 3) & ".Dbo."
             End If
         End If
-        MsqlCon = New SqlConnection
         Dim StrSQLQuery As String
         StrSQLQuery = ""
-        MsqlCon.ConnectionString = ConSet.TranStr
-        MsqlCon.Open()
-        MsqlCon.Close()
         i = 0
         ReDim TStr(100)
         i = 0

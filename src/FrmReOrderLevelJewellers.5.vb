@@ -25,10 +25,7 @@ Partial Public Class FrmReOrderLevelJewellers
                 DBStr = DBStr & Mid(Trim(conset.TRANDB), Len(Trim(conset.TRANDB)) - 3) & ".Dbo."
             End If
         End If
-        Using ConStock As New SqlClient.SqlConnection
         StrSql = ""
-        ConStock.ConnectionString = conset.TranStr
-        ConStock.Open()
         i = 0 : Dim DBArr(100) As String : i = 0
         If Trim(DBStr) <> "" Then i = 1
         StrSql = ""
@@ -241,7 +238,6 @@ Partial Public Class FrmReOrderLevelJewellers
         ' This table is also built by SELECT INTO, so it is cleared before being rebuilt.
         conset.SKCLEAR("SKTAGCHPLUSS1" & Trim(conset.Node_ID), conset.RepTranCon)
         conset.SKCREATE(StrSql, conset.TranCon)
-        End Using
 
     End Sub
 End Class
