@@ -122,8 +122,6 @@ Partial Public Class FrmIncentiveMasterS
 
             Dim ConR As New SqlClient.SqlConnection
             ConR.ConnectionString = conset.RepTranStr
-            ConR.Open()
-            Try
             Dim okk As String = ""
             ' Clears this node's work table before it is rebuilt below.
             conset.SKCLEAR("SKReOrdDat" & Trim(conset.Node_ID), conset.RepTranCon)
@@ -347,9 +345,6 @@ Partial Public Class FrmIncentiveMasterS
                 .SetCellStyle(.Row, K, stylCyan)
             Next
             .AutoSizeCols()
-            Finally
-                ConR.Close()
-            End Try
         End With
 
     End Sub

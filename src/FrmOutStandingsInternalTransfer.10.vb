@@ -11,8 +11,6 @@ Partial Public Class FrmOutStandingsInternalTransfer
         Dim Sqlds As DataSet
         Dim StrSql As String = ""
 
-        SqlCon = Nothing
-        Try
         FrameView.Visible = True
         MsfSpecial.Visible = False
         FrameView.Width = 999
@@ -21,7 +19,6 @@ Partial Public Class FrmOutStandingsInternalTransfer
         DataView.Height = 380 : DataView.Refresh()
         SqlCon = New SqlClient.SqlConnection
         SqlCon.ConnectionString = TranStr
-        SqlCon.Open()
 
         ' This must run before the SELECT ... INTO below. That statement creates SKOUTSTANDV plus
         ' Node_ID and fails if a table of that name already exists.
@@ -394,9 +391,6 @@ Partial Public Class FrmOutStandingsInternalTransfer
             .Cols(17).Width = 300
             .Refresh()
         End With
-        Finally
-            If SqlCon IsNot Nothing Then SqlCon.Dispose()
-        End Try
     End Sub
 
 

@@ -20,8 +20,6 @@ Partial Public Class FrmOutStandingsTransfer
         ' database where TranCon built it.
         Dim CnView As New SqlClient.SqlConnection
         CnView.ConnectionString = TranStr
-        CnView.Open()
-        Try
 
         Dim DaMas As SqlClient.SqlDataAdapter
         Dim ms As DataSet
@@ -518,9 +516,6 @@ EndInsert:
             .Refresh()
         End With
 
-        Finally
-            CnView.Dispose()
-        End Try
     End Sub
 
 End Class

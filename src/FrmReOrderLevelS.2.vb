@@ -81,9 +81,8 @@ Partial Public Class FrmReOrderLevelS
 
     Private Sub FillDatas(ByVal Filters As Boolean)
         With Msf
-            Using con As New SqlConnection
+            Dim con As New SqlConnection
             con.ConnectionString = conset.MainStr
-            con.Open()
             Dim cmd As SqlDataAdapter
             Dim ds As DataSet
             Dim Str As String = ""
@@ -181,7 +180,6 @@ Partial Public Class FrmReOrderLevelS
             For J = 1 To .Rows.Count - 1
                 .Item(J, 0) = J
             Next
-            End Using
         End With
     End Sub
     Private Sub cls()
