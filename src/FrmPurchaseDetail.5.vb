@@ -154,10 +154,8 @@ Partial Public Class FrmPurchaseDetail
             End If
             Tquery = Tquery & BrCondt
             ' The flagging and the insert below run in one transaction: if either fails, both are rolled back.
-            Dim PCmd As New SqlCommand(Tquery, TranCon)
+            Dim PCmd As SqlCommand = SKCommand(Tquery, TranCon)
             PCmd.CommandTimeout = TranCon.ConnectionTimeout
-            If TranCon.State Then TranCon.Close()
-            TranCon.Open()
             PCmd.Transaction = TranCon.BeginTransaction
             Try
                 PCmd.ExecuteNonQuery()
