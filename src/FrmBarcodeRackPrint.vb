@@ -548,11 +548,5 @@ Public Class FrmBarcodeRackPrint
         DisposeAll(DesignPen, BodyLineFont, BodyFont, DetailFont, SmallFont, TitleFont, SummaryFont, LargeFont, Tagfont, VerySmall, Rate_Font, SmallBody)
     End Sub
 
-    Private Sub DisposeAll(ByVal ParamArray Items() As IDisposable)
-        For Each Item As IDisposable In Items
-            If Item IsNot Nothing Then Item.Dispose()
-        Next
-    End Sub
-
 
 End Class

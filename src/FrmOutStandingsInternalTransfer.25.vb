@@ -794,10 +794,4 @@ GetgoNext:
         DisposeAll(format1, format2, format3, format4, format5, format6, format7, format8, format10, BoldFont, boldfont21, BoldFont12, BoldFont16, BoldFontreport, boldfont18, Boldfont10, pen, Br, sf, sf1, sf3)
     End Sub
 
-    Private Sub DisposeAll(ByVal ParamArray items() As IDisposable)
-        For Each item As IDisposable In items
-            If item IsNot Nothing Then item.Dispose()
-        Next
-    End Sub
-
 End Class

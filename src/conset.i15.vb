@@ -28,4 +28,11 @@ Partial Module conset
         e.HasMorePages = Row < Grid.Rows.Count
         If Not e.HasMorePages Then Row = 0
     End Sub
+
+    ''' <summary>Disposes each of the items that is not Nothing, in the order given.</summary>
+    Public Sub DisposeAll(ByVal ParamArray Items() As IDisposable)
+        For Each Item As IDisposable In Items
+            If Item IsNot Nothing Then Item.Dispose()
+        Next
+    End Sub
 End Module
