@@ -364,6 +364,7 @@ Partial Public Class FrmOutStandingsTransfer
                             PrintStr = PrintStr & Space(1) & LSet("Remarks", 10)
                             PrintStr = PrintStr & RSet("Invoice", 6)
                             PrintStr = PrintStr & RSet("F", 2)
+                            Dim HeadStr As String = PrintStr
                             PrintLine(1, PrintStr)
                             PrintLine(1, "--------------------------------------------------------------------------------")
                             PrintLine(1, Chr(27) & Chr(18) & SSQL)
@@ -380,15 +381,7 @@ Partial Public Class FrmOutStandingsTransfer
                                     CountLine = 0
                                     PrintLine(1, "--------------------------------------------------------------------------------")
                                     PrintLine(1, Chr(27) & Chr(18) & SSQL)
-                                    PrintStr = LSet("S.No", 5)
-                                    PrintStr = PrintStr & LSet("Date", 10)
-                                    PrintStr = PrintStr & Space(1) & LSet("Name", 27)
-                                    PrintStr = PrintStr & Space(1) & RSet("BillNo", 6)
-                                    PrintStr = PrintStr & Space(1) & RSet("Amount", 10)
-                                    PrintStr = PrintStr & Space(1) & LSet("Remarks", 10)
-                                    PrintStr = PrintStr & RSet("Invoice", 6)
-                                    PrintStr = PrintStr & RSet("F", 2)
-                                    PrintLine(1, PrintStr)
+                                    PrintLine(1, HeadStr)
                                     CountLine = CountLine + 1
                                     PrintLine(1, "--------------------------------------------------------------------------------")
                                     PrintLine(1, Chr(27) & Chr(18) & SSQL)
