@@ -12,7 +12,6 @@ Partial Public Class FrmOutStandingsInternalTransfer
         Dim CenExc As String = ""
         Dim FSize As Integer = 0
         Dim FS5 As Font = New Drawing.Font("Lucida Console", 10, FontStyle.Bold)
-        Dim Ybr As Drawing.SolidBrush = New Drawing.SolidBrush(Drawing.Color.Black)
         Dim ARGLin(10) As String
         Dim Mydr As SqlDataReader
         Dim MultiLineCode As Boolean = False
@@ -288,7 +287,6 @@ AfterNarr:
             Mydr.Close()
             FileClose(1)
             FS5.Dispose()
-            Ybr.Dispose()
             Exit Sub
         End If
         Mydr.Close()
@@ -363,7 +361,6 @@ AfterNarr:
         ' over.
         e.HasMorePages = False
         FS5.Dispose()
-        Ybr.Dispose()
     End Sub
 
     Private Function SwapFont(ByVal OldFont As Font, ByVal NewFont As Font) As Font
