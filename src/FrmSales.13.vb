@@ -208,7 +208,6 @@ SkipRepeatCheck:
         LstSt.Columns.Add("Certificate", 75, HorizontalAlignment.Left)
         LstSt.Columns.Add("PC", 75, HorizontalAlignment.Left)
         Con = New SqlConnection(conset.TranStr)
-        Con.Open()
         ' In modify mode the stock issued on the bill selected in MsfView is matched too, so a tag
         ' already saved on that bill is still found when the bill is edited. The match is on ref
         ' no, bill no, year control, date and branch.
@@ -257,10 +256,10 @@ SkipCheck:
                 ' balance columns come before T.*, so when the table is filled the duplicate names
                 ' in T.* get suffixed, and Item("Pieces"), Item("GrsWeight") and Item("NetWeight")
                 ' read the balance rather than a single receipt's figures.
-                StrItem = "Select (Select sum(Case when RecIss='R' then t.Pieces else -t.Pieces end) from " & StrEstimate & "NonTaged T inner join " & conset.MAINDB & ".DBO.Product P on P.Procode=T.Procode left Outer Join " & conset.MAINDB & ".DBO.SubProduct S on S.Procode=T.Procode and S.Subcode=T.Subcode where T.tagid='" & TagIdSql & "' and isnull(T.De,'')<>'Y' group by TagId) Pieces," &
-                    "(Select sum(Case when RecIss='R' then t.GrsWeight else -t.GrsWeight end) from " & StrEstimate & "NonTaged T inner join " & conset.MAINDB & ".DBO.Product P on P.Procode=T.Procode left Outer Join " & conset.MAINDB & ".DBO.SubProduct S on S.Procode=T.Procode and S.Subcode=T.Subcode where T.tagid='" & TagIdSql & "' and isnull(T.De,'')<>'Y' group by TagId) GrsWeight," &
-                    "(Select sum(Case when RecIss='R' then t.NetWeight else -t.NetWeight end) from " & StrEstimate & "NonTaged T inner join " & conset.MAINDB & ".DBO.Product P on P.Procode=T.Procode left Outer Join " & conset.MAINDB & ".DBO.SubProduct S on S.Procode=T.Procode and S.Subcode=T.Subcode where T.tagid='" & TagIdSql & "' and isnull(T.De,'')<>'Y' group by TagId) NetWeight," &
-                    "P.ProName,S.SubProName,T.* from " & StrEstimate & "NonTaged T inner join " & conset.MAINDB & ".DBO.Product P on P.Procode=T.Procode left Outer Join " & conset.MAINDB & ".DBO.SubProduct S on S.Procode=T.Procode and S.Subcode=T.Subcode where T.tagid='" & TagIdSql & "' and isnull(T.De,'')<>'Y' and TagId=(Select TagId from " & StrEstimate & "NonTaged T inner join " & conset.MAINDB & ".DBO.Product P on P.Procode=T.Procode left Outer Join " & conset.MAINDB & ".DBO.SubProduct S on S.Procode=T.Procode and S.Subcode=T.Subcode where T.tagid='" & TagIdSql & "' and isnull(T.De,'')<>'Y' group by TagId having sum(Case when RecIss='R' then t.Pieces else -t.Pieces end)>0) and T.RecIss='R'  and T.Branch=" & StockBranch & " Order By T.RDate"
+                StrItem = "Select (Select sum(Case when RecIss='R' then t.Pieces else -t.Pieces end) from " & StrEstimate & "NonTaged T inner join " & conset.MAINDB & ".DBO.Product P on P.Procode=T.Procode left Outer Join " & conset.MAINDB & ".DBO.SubProduct S on S.Procode=T.Procode and S.Subcode=T.Subcode where T.tagid='" & TagIdSql & "' and isnull(T.De,'')<>'Y' and T.Branch=" & StockBranch & " group by TagId) Pieces," &
+                    "(Select sum(Case when RecIss='R' then t.GrsWeight else -t.GrsWeight end) from " & StrEstimate & "NonTaged T inner join " & conset.MAINDB & ".DBO.Product P on P.Procode=T.Procode left Outer Join " & conset.MAINDB & ".DBO.SubProduct S on S.Procode=T.Procode and S.Subcode=T.Subcode where T.tagid='" & TagIdSql & "' and isnull(T.De,'')<>'Y' and T.Branch=" & StockBranch & " group by TagId) GrsWeight," &
+                    "(Select sum(Case when RecIss='R' then t.NetWeight else -t.NetWeight end) from " & StrEstimate & "NonTaged T inner join " & conset.MAINDB & ".DBO.Product P on P.Procode=T.Procode left Outer Join " & conset.MAINDB & ".DBO.SubProduct S on S.Procode=T.Procode and S.Subcode=T.Subcode where T.tagid='" & TagIdSql & "' and isnull(T.De,'')<>'Y' and T.Branch=" & StockBranch & " group by TagId) NetWeight," &
+                    "P.ProName,S.SubProName,T.* from " & StrEstimate & "NonTaged T inner join " & conset.MAINDB & ".DBO.Product P on P.Procode=T.Procode left Outer Join " & conset.MAINDB & ".DBO.SubProduct S on S.Procode=T.Procode and S.Subcode=T.Subcode where T.tagid='" & TagIdSql & "' and isnull(T.De,'')<>'Y' and TagId=(Select TagId from " & StrEstimate & "NonTaged T inner join " & conset.MAINDB & ".DBO.Product P on P.Procode=T.Procode left Outer Join " & conset.MAINDB & ".DBO.SubProduct S on S.Procode=T.Procode and S.Subcode=T.Subcode where T.tagid='" & TagIdSql & "' and isnull(T.De,'')<>'Y' and T.Branch=" & StockBranch & " group by TagId having sum(Case when RecIss='R' then t.Pieces else -t.Pieces end)>0) and T.RecIss='R'  and T.Branch=" & StockBranch & " Order By T.RDate"
                 GoTo StartFill
             ElseIf cont = 1 Then
 SkipPassword1:
@@ -549,7 +548,7 @@ SkipCheck1:
 
         ' ProCode from this lookup is what FillWastate sees. It is reset and read again from the
         ' category query below.
-        RsCategory = conset.SKDATA("select top 1 Procode from SubProduct D with (nolock) where subcode =" & DtItem.Rows(IC).Item("SubCode") & "", conset.MainCon)
+        RsCategory = conset.SKDATA("select top 1 Procode from SubProduct D with (nolock) where subcode =" & Val(DtItem.Rows(IC).Item("SubCode") & "") & "", conset.MainCon)
         If RsCategory.Read Then
             ProCode = Val(RsCategory!Procode & "")
             CboSubProName = conset.FillComboBox(CboSubProName, "select SubProName Name,SubCode Code from SubProduct with (nolock) where isnull(Subcode,0)=" & Val(DtItem.Rows(IC).Item("SubCode")), conset.MainCon, "")
@@ -970,9 +969,9 @@ SkipAloc:
         End If
         ' For stone stages, DtItem row 0 is the stone stock row, so these combos show the stone's
         ' product, subproduct and size. A null size code falls back to size code 1.
-        CboProName = conset.FillComboBox(CboProName, "select Proname Name,ProCode Code from Product with (nolock) where Procode=(Select top 1 ProCode from SubProduct with (nolock) where isnull(Subcode,0)=" & Val(DtItem.Rows(IC).Item("SubCode")) & ")", conset.MainCon, "")
+        CboProName = conset.FillComboBox(CboProName, "select Proname Name,ProCode Code from Product with (nolock) where Procode=(Select top 1 ProCode from SubProduct with (nolock) where isnull(Subcode,0)=" & Val(DtItem.Rows(IC).Item("SubCode") & "") & ")", conset.MainCon, "")
         If CboProName.Items.Count > 0 Then CboProName.Text = CboProName.Items(0)
-        CboSubProName = conset.FillComboBox(CboSubProName, "select SubProName Name,SubCode Code from SubProduct with (nolock) where isnull(Subcode,0)=" & Val(DtItem.Rows(IC).Item("SubCode")), conset.MainCon, "")
+        CboSubProName = conset.FillComboBox(CboSubProName, "select SubProName Name,SubCode Code from SubProduct with (nolock) where isnull(Subcode,0)=" & Val(DtItem.Rows(IC).Item("SubCode") & ""), conset.MainCon, "")
         If CboSubProName.Items.Count > 0 Then CboSubProName.Text = CboSubProName.Items(0)
         If Not DtItem.Rows(IC).Item("SizeCode") Is DBNull.Value Then
             CboSize = conset.FillComboBox(CboSize, "select Sizename Name,SizeCode Code from SizeMaster with (nolock) where isnull(sizecode,0)=" & Val(DtItem.Rows(IC).Item("SizeCode")), conset.MainCon, "")
@@ -999,14 +998,14 @@ ErrVen:
             DtItem.Dispose()
             DaItem.Dispose()
             If MsgBox(Err.Description & "  Are You Retry", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                ' The count to 90,000,000 is only a pause. GoTo StartFill then reruns the same
+                ' The count to 90,000,000 is only a pause. Resume StartFill then reruns the same
                 ' StrItem, so the retry repeats the current stage of the cascade without moving to
                 ' the next.
                 Dim pProceed As Integer = 0
                 Do While pProceed <= 90000000
                     pProceed = pProceed + 1
                 Loop
-                GoTo StartFill
+                Resume StartFill
             Else
                 Exit Sub
             End If
@@ -1016,7 +1015,7 @@ ErrVen:
             Do While pProceed <= 90000000
                 pProceed = pProceed + 1
             Loop
-            GoTo StartFill
+            Resume StartFill
         Else
         End If
         ' Any other error is shown and the method ends with the line partly filled.

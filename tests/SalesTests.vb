@@ -108,6 +108,30 @@ Public Class SalesTests
     End Sub
 
     ''' <summary>
+    ''' A loose (non-tagged) item held in two branches: its line on this branch's bill shows the
+    ''' pieces and weight that this branch holds, not both branches' together.
+    ''' </summary>
+    <Fact>
+    Public Sub LooseItemLineShowsOnlyThisBranchsStock()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Stock(n)
+        For Each b As Integer In New Integer() {1, 2}
+            Exec(Tran, "insert into NonTaged (TagId,SubCode,Procode,Branch,Pieces,GrsWeight,NetWeight,RecIss,RDate,de) values (@t,@n,@n,@b,@b*2,@b*4,@b*4,'R',@d,'N')", P("@t", "N" & n), P("@n", n), P("@b", b), P("@d", Today()))
+        Next
+        Dim s As FrmSales = Bill(f)
+        Try
+            Line(s, "N" & n)
+            Assert.Equal("2", s.TxtPcs.Text)
+            Assert.Equal("4.000", s.TxtGrsWt.Text)
+        Finally
+            Using New Answers("Yes")
+                s.Close()
+            End Using
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' A bill saved with Print = Yes: the bill's text is written to SKBill.txt and handed to the
     ''' printer (SKBill.Bat, whose run the printer's stand-in lets return), and the screen is
     ''' cleared for the next bill.
