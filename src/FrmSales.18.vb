@@ -51,7 +51,11 @@ Partial Public Class FrmSales
             End If
             textBrush = New Drawing2D.LinearGradientBrush(.DisplayRectangle, uperColor, lowerColor, Drawing2D.LinearGradientMode.Vertical)
             g.FillRectangle(textBrush, .DisplayRectangle)
+            textBrush.Dispose()
+            g.Dispose()
+            Dim oldImg As Image = .BackgroundImage
             .BackgroundImage = bmp
+            If oldImg IsNot Nothing Then oldImg.Dispose()
             ' The image is cleared so only the gradient background shows.
             .Image = Nothing
         End With
@@ -90,12 +94,14 @@ Partial Public Class FrmSales
             ' flagged.
             RsSalMaster = conset.SKDATA("SELECT * FROM Operator with (nolock) where OPER_SHNAME='" & Replace(Trim(TxtSalManCodeS.Text), "'", "''") & "' AND ISNULL(DE,'')<>'Y' AND ISNULL(RETD,'')<>'Y' ", conset.MainCon)
             If Not RsSalMaster.Read Then
+                RsSalMaster.Close()
                 MsgBox("INVALID SALESMAN")
                 Exit Sub
             Else
                 ' The typed short name is replaced by the numeric operator code. & "" turns a
                 ' DBNull into an empty string, so Val gives 0 instead of failing.
                 TxtSalManCodeS.Text = Val(RsSalMaster.Item("Oper_Code") & "")
+                RsSalMaster.Close()
                 Me.MsfSA(Me.MsfSA.Row, 95) = Me.TxtSalManCodeS.Text
                 With MsfSA
                     Dim nrow As Integer = .Row
