@@ -110,9 +110,8 @@ Partial Public Class FrmSales
                 TxtAadharNo.Text = Trim(rs("AadharNo") & "")
                 TxtGSTNo.Text = Trim(rs("GstNos") & "")
                 TxtLastVisitDate.Text = ""
-                ' The date comes from LastVisitTime, but the time shown is the current clock time
-                ' from Now, not the stored time.
-                If Trim(rs("LastVisitTime") & "") <> "" Then TxtLastVisitDate.Text = Format(rs("LastVisitTime"), "dd/MMM/yyyy") & " " & Now.ToString("hh:mm tt")
+                ' The date and time both come from the stored LastVisitTime.
+                If Trim(rs("LastVisitTime") & "") <> "" Then TxtLastVisitDate.Text = Format(rs("LastVisitTime"), "dd/MMM/yyyy hh:mm tt")
                 TxtCusCode.Text = Val(rs("CusCode") & "")
                 cuscode = Val(rs("CusCode") & "")
                 TxtCrOpeBalance.Text = ""
@@ -278,7 +277,7 @@ Partial Public Class FrmSales
                     TxtAadharNo.Text = Trim(rs("AadharNo") & "")
                     TxtGSTNo.Text = Trim(rs("GstNos") & "")
                     TxtLastVisitDate.Text = ""
-                    If Trim(rs("LastVisitTime") & "") <> "" Then TxtLastVisitDate.Text = Format(rs("LastVisitTime"), "dd/MMM/yyyy") & " " & Now.ToString("hh:mm tt")
+                    If Trim(rs("LastVisitTime") & "") <> "" Then TxtLastVisitDate.Text = Format(rs("LastVisitTime"), "dd/MMM/yyyy hh:mm tt")
                     TxtCusCode.Text = Val(rs("CusCode") & "")
                     cuscode = Val(rs("CusCode") & "")
                     TxtCrOpeBalance.Text = ""
@@ -446,6 +445,7 @@ Partial Public Class FrmSales
                 SqlStr = SqlStr & " group by EntryPoint,YearControl,Branch,RefNo,RecIssNo,TCusCode,RDate,BillNo"
                 If SKCREATE(SqlStr, conset.BackCon) = False Then
                     MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "A.Ravi")
+                    ConnTran.Close()
                     Exit Sub
                 End If
                 ' SalesMan holds TCusCode, so these subqueries fetch the customer's ID, name and
@@ -653,9 +653,9 @@ Partial Public Class FrmSales
                 .Row = .Rows.Count - 1
                 ' r counts the bill rows added, so no sales gives "TOTAL ( 0 )".
                 .Item(.Row, 2) = "TOTAL" & " ( " & r & " )"
-                ' The weight total is shown with two decimals although the rows show three: 1.234
-                ' + 2.345 = 3.579 appears as "3.58". A zero total is left blank.
-                .Item(.Row, 3) = IIf(Val(LstGold) <> 0, Format(Val(LstGold), "0.00"), "")
+                ' The weight total is shown with three decimals like the rows: 1.234
+                ' + 2.345 = 3.579 appears as "3.579". A zero total is left blank.
+                .Item(.Row, 3) = IIf(Val(LstGold) <> 0, Format(Val(LstGold), "0.000"), "")
                 .Item(.Row, 4) = IIf(Val(SSWt) <> 0, Format(Val(SSWt), "0.00"), "")
                 For J = 0 To .Cols.Count - 1
                     .SetCellStyle(.Row, J, Style2)
@@ -665,6 +665,7 @@ Partial Public Class FrmSales
 
                 .Refresh()
                 .Focus()
+                ConnTran.Close()
             End With
         ElseIf e.KeyCode = Keys.Escape Then
             ' Escape only hides the grid. The customer fields keep their values.

@@ -296,6 +296,36 @@ Public Class SalesTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The customer's ID shows the stored time of the last visit, and F3 totals the customer's
+    ''' bills to the grams' three places.
+    ''' </summary>
+    <Fact>
+    Public Sub CustomerIdShowsTheLastVisitAndTheBillsWeight()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim visit As New Date(2026, 5, 4, 9, 15, 0)
+        Exec(Main, "insert into Customer (cuscode,CusName,Oper_ShName,LastVisitTime,de) values (@n,@c,@c,@v,'N')", P("@n", n), P("@c", "C" & n), P("@v", visit))
+        For Each w As Decimal In {1.234D, 2.345D}
+            Exec(Tran, "insert into Sales (RecIss,RDate,de,RefNo,RecIssNo,BillNo,EntryPoint,YearControl,Branch,TCusCode,Pieces,Weight,Total) values ('I',@d,'N',@r,@r,@r,'SALES','2627',1,@n,1,@w,100)", P("@d", Today()), P("@r", n + CInt(w)), P("@n", n), P("@w", w))
+        Next
+        Dim s As FrmSales = Bill(f)
+        Try
+            s.TxtCusID.Text = "C" & n
+            Using New Answers("OK")
+                Run(s, "TxtCusID_KeyDown", s.TxtCusID, Enter())
+                Assert.Equal(Format(visit, "dd/MMM/yyyy hh:mm tt"), s.TxtLastVisitDate.Text)
+                Run(s, "TxtCusID_KeyDown", s.TxtCusID, New KeyEventArgs(Keys.F3))
+            End Using
+            Dim g As C1.Win.C1FlexGrid.C1FlexGrid = s.MsfCustomerDetails
+            Assert.Equal("TOTAL ( 2 )|3.579", g(g.Rows.Count - 1, 2) & "|" & g(g.Rows.Count - 1, 3))
+        Finally
+            Using New Answers("Yes")
+                s.Close()
+            End Using
+        End Try
+    End Sub
+
     <Fact>
     Public Sub NewCustomerFromTheBillIsSavedAndHandedBack()
         Dim f As MainForm = StartTests.MainWindow()
