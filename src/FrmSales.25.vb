@@ -81,6 +81,7 @@ Partial Public Class FrmSales
                     ' StocktypeCode stays 0 when the stock type has no row, and the rate lookup
                     ' then uses code 0.
                     If Rdr.Read Then StocktypeCode = Val(Rdr("StockTypeCode") & "")
+                    Rdr.Close()
                     ' With method "BY %", the purchase rate is the server gold rate times the
                     ' stock type percentage, rounded to a whole number. For example, 6000 × 90 /
                     ' 100 = 5400. A zero or missing percentage falls back to the stock type's
@@ -104,6 +105,7 @@ Partial Public Class FrmSales
                     If Not Trim(CboMethod.Text) = "" Then
                         Rdr = SKDATA("select * from StockType with (nolock) where stocktype='" & Replace(Trim(CboStockType.Text), "'", "''") & "'", MainCon)
                         If Rdr.Read Then StocktypeCode = Val(Rdr("StockTypeCode") & "")
+                        Rdr.Close()
                         If UCase(Trim(CboMethod.Text)) = "BY %" Then
                             CRate = Format(Val(bullionJewel(Format(DtpBillDate.Value, "dd/MMM/yyyy"), StocktypeCode, "CRatePer")), "0.00")
                             If Val(CRate) > 0 Then
@@ -216,6 +218,7 @@ Partial Public Class FrmSales
                         End If
                     End If
                 End If
+                RdrGold.Close()
                 ' Total weight in column 11 is pure or net weight plus wastage, so Return on
                 ' column 8 must fill columns 9 and 10 first.
                 MsfPU.Item(MsfPU.Row, 11) = Format(Val(MsfPU.Item(MsfPU.Row, 9) & "") + Val(MsfPU.Item(MsfPU.Row, 10) & ""), "0.000")
@@ -255,6 +258,7 @@ Partial Public Class FrmSales
                 Else
                     Rdr = SKDATA("select * from StockType with (nolock) where stocktype='" & Replace(Trim(CboStockType.Text), "'", "''") & "'", MainCon)
                     If Rdr.Read Then StocktypeCode = Val(Rdr("StockTypeCode") & "")
+                    Rdr.Close()
                     SRate = Format(Val(bullionJewel(Format(DtpBillDate.Value, "dd/MMM/yyyy"), StocktypeCode, "SRate")), "0.00")
                     ' A rate above the market selling rate is refused. The amount is left as it
                     ' was, and focus stays on the rate.
