@@ -64,6 +64,7 @@ Partial Public Class FrmSales
                 If Rs.Read Then
                     StockCode = Val(Rs!StockTypeCode & "")
                 End If
+                Rs.Close()
                 If Trim(CboCashExchange.Text) = "" Then
                     MsgBox("Invalid Selection CASH / EXCHANGE")
                     Exit Sub
@@ -117,6 +118,7 @@ Partial Public Class FrmSales
             If Rs.Read Then
                 StockCode = Val(Rs!StockTypeCode & "")
             End If
+            Rs.Close()
             If Trim(CboCashExchange.Text) = "" Then
                 MsgBox("Invalid Selection CASH / EXCHANGE")
                 Exit Sub
@@ -246,6 +248,8 @@ Partial Public Class FrmSales
         End With
         Exit Sub
 ErrHand:
+        DuplicatePrint = False
+        MsgBox(Err.Description)
         ' File handle 1 is released on error, so the next print can reopen it.
         FileClose(1)
 
