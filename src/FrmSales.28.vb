@@ -27,7 +27,6 @@ Partial Public Class FrmSales
                 .Visible = True
                 Dim con As New SqlConnection
                 con.ConnectionString = MainStr
-                con.Open()
                 Dim sql As String = ""
                 sql = "Select 0 SNo,SubShName Product,SubProName Description,SubCode From SubProduct "
                 ' A null Active counts as active, and only 'N' is excluded.
