@@ -63,7 +63,6 @@ Partial Public Class FrmSales
             .Height = 225
             SRCon = New SqlConnection
             SRCon.ConnectionString = TranStr
-            SRCon.Open()
             SQLStr = ""
             DtpSRFrDate.Enabled = True
             DtpSRToDate.Enabled = True
