@@ -27,8 +27,8 @@ Partial Public Class FrmSales
             BillNo = RDr.Item("BillNo") & ""
             RDate = Format(RDr.Item("RDate"), "dd/MMM/yyyy")
             ' Despite its name, Srate carries RefNo. It is used only to match stone rows later.
-            Srate = RDr.Item("RefNo") & ""
-            StoneLine1 = RDr.Item("StoneLine") & ""
+            Srate = Val(RDr.Item("RefNo") & "")
+            StoneLine1 = Val(RDr.Item("StoneLine") & "")
 
             CboProName = FillComboBox1(CboProName, "Select ProName Name,ProCode Code from Product with (nolock) where ProCode=(select top 1 ProCode from SubProduct with (nolock) where SubCode=" & Val(RDr.Item("SubCode") & "") & ")", MainCon, "", 1)
             If CboProName.Items.Count > 0 Then
@@ -289,8 +289,8 @@ Partial Public Class FrmSales
             If RDr.Read = True Then
                 BillNo = RDr.Item("BillNo") & ""
                 RDate = Format(RDr.Item("RDate"), "dd/MMM/yyyy")
-                Srate = RDr.Item("RefNo") & ""
-                StoneLine1 = RDr.Item("StoneLine") & ""
+                Srate = Val(RDr.Item("RefNo") & "")
+                StoneLine1 = Val(RDr.Item("StoneLine") & "")
             End If
         End If
         If Trim(BillNo) <> "" Then
