@@ -19,7 +19,13 @@ Partial Public Class FrmSales
                 .Col = 78
                 .Focus()
             ElseIf e.KeyCode = Keys.Delete Then
+                For K = LstPurStone.Items.Count - 1 To 0 Step -1
+                    If LstPurStone.Items.Item(K).SubItems(22).Text = Trim(.Item(.Row, 1) & "") And LstPurStone.Items.Item(K).SubItems(36).Text = Trim(.Item(.Row, 59) & "") Then
+                        LstPurStone.Items.RemoveAt(K)
+                    End If
+                Next
                 .Rows.Remove(.Row)
+                SnoFill(MsfSR)
             ElseIf e.KeyCode = Keys.Escape Then
                 TxtEstNos.Focus()
                 ' Passes the same Escape key args on so the estimate box reacts as if Escape was

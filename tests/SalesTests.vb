@@ -376,4 +376,38 @@ Public Class SalesTests
             End Using
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A sales-return row dropped with Delete takes its stones (the returned bill's SalesStone
+    ''' rows, listed in LstPurStone) out with it.
+    ''' </summary>
+    <Fact>
+    Public Sub SalesReturnRowDeletedTakesItsStonesOut()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim tag As String = Stock(n)
+        Exec(Main, "insert into Product (Procode,Active,Metal,ProName) values (@n,'Y','T',@s)", P("@n", n + 300000), P("@s", "STONE" & n))
+        Dim s As FrmSales = Bill(f)
+        Try
+            Sell(s, tag, "S" & n)
+            Dim sale As DataRow = Rows(Tran, "select BillNo,RefNo,RDate,StoneLine,RecIssNo,SerNo from Sales where TagId=@t and isnull(de,'')<>'Y'", P("@t", tag)).Rows(0)
+            Exec(Tran, "insert into SalesStone (BillNo,RefNo,RDate,RecIss,StoneLine,StoneProCode,TagId,RecIssNo,SerNo,Pieces,GrsWeight,Amount,Total,de) values (@b,@r,@d,'I',@l,@p,@t,@i,@s,1,0.5,300,300,'N')",
+                 P("@b", sale("BillNo")), P("@r", sale("RefNo")), P("@d", sale("RDate")), P("@l", sale("StoneLine")), P("@p", n + 300000), P("@t", tag), P("@i", sale("RecIssNo")), P("@s", sale("SerNo")))
+            s.TxtSRBillNo.Text = CStr(sale("RecIssNo"))
+            s.DtpSRFrDate.Value = Today() : s.DtpSRToDate.Value = Today()
+            Run(s, "cmdSR_Click", s.cmdSR, EventArgs.Empty)
+            s.MsfSRDetails.Row = s.MsfSRDetails.Rows.Count - 1
+            Run(s, "MsfSRDetails_KeyDown", s.MsfSRDetails, New KeyEventArgs(Keys.Space))
+            Run(s, "MsfSRDetails_KeyDown", s.MsfSRDetails, Enter())
+            Assert.Equal(1, s.LstPurStone.Items.Count)
+            s.MsfSR.Row = s.MsfSR.Rows.Count - 1
+            Run(s, "MsfSR_KeyDown", s.MsfSR, New KeyEventArgs(Keys.Delete))
+            Assert.Equal(1, s.MsfSR.Rows.Count)
+            Assert.Equal(0, s.LstPurStone.Items.Count)
+        Finally
+            Using New Answers("Yes")
+                s.Close()
+            End Using
+        End Try
+    End Sub
 End Class
