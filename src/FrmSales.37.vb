@@ -24,6 +24,7 @@ Partial Public Class FrmSales
         ' is opened, so nothing is written.
         If Trim(StrBillNo) = "" Then
             MsgBox("BillNo Generate Error. Kindly ReTry")
+            TRs.Close()
             Exit Sub
         End If
         TRs.Close()
@@ -617,12 +618,16 @@ Partial Public Class FrmSales
         ' AuthenticationTF is set only on this success path; the error path leaves it unchanged.
         ' The caller can read it to tell whether the rows were stored.
         AuthenticationTF = True
+        TStkCon.Close()
+        TStkCommon.Close()
         Exit Sub
 ErrHand:
         If Trim(Err.Description) <> "" Then
-            tsStkCommon.Rollback()
-            tsStkTrans.Rollback()
+            If tsStkCommon IsNot Nothing AndAlso tsStkCommon.Connection IsNot Nothing Then tsStkCommon.Rollback()
+            If tsStkTrans IsNot Nothing AndAlso tsStkTrans.Connection IsNot Nothing Then tsStkTrans.Rollback()
         End If
+        If TStkCon IsNot Nothing Then TStkCon.Close()
+        If TStkCommon IsNot Nothing Then TStkCommon.Close()
         ' The error description is cleared after rollback, so the caller sees no pending error
         ' text.
         Err.Description = ""
