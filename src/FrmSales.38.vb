@@ -97,7 +97,6 @@ Partial Public Class FrmSales
         Dim con2 As SqlClient.SqlConnection
         con2 = New SqlClient.SqlConnection
         con2.ConnectionString = TranStr
-        con2.Open()
 
         DataSalView.Visible = True
         DataColl.Visible = True
@@ -147,7 +146,6 @@ Partial Public Class FrmSales
         Dim con1 As SqlClient.SqlConnection
         con1 = New SqlClient.SqlConnection
         con1.ConnectionString = TranStr
-        con1.Open()
         Dim da As SqlClient.SqlDataAdapter
         Dim ds As DataSet
 
