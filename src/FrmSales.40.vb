@@ -104,6 +104,7 @@ Partial Public Class FrmSales
             iVal = iVal + 5
 
             iVal = 13
+            custREADER.Close()
         Else
             custREADER = SKDATA("Select * from customer with (nolock) where cuscode=" & Val(Trim(DataSalView.Item("TCusCode", 0).Value & "")), MainCon)
             PrintLine(1, "")
@@ -184,6 +185,7 @@ Partial Public Class FrmSales
             iVal = iVal + 5
 
             iVal = 13
+            custREADER.Close()
         End If
     End Sub
 End Class
