@@ -169,6 +169,7 @@ Partial Public Class FrmSales
                 End If
                 PrintLine(1, "----------------------------------------------")
             End If
+            DataRed.Close()
             ' The bill type in row 0 picks the title and the column heading. PUR and EXR both
             ' print "PURCHASE". Any other type gets the invoice or estimate layout with wastage
             ' and charge columns.
@@ -646,7 +647,7 @@ Partial Public Class FrmSales
                     If UCase(Trim(.Item("RecIss", slNo).Value & "")) = "R" Then
                         OrdStr = Val(OrdStr) + Val(Trim(.Item("Amounts", slNo).Value & ""))
                     Else
-                        If UCase(Trim(ret(0))) = "ORDER" And UCase(Trim(.Item("RecIss", slNo).Value & "")) = "I" Then
+                        If UCase(Trim(.Item("Details", slNo).Value & "")) = "ORDER" And UCase(Trim(.Item("RecIss", slNo).Value & "")) = "I" Then
                         Else
                             CollAmount = Val(CollAmount) + Val(Trim(.Item("Amounts", slNo).Value & ""))
                         End If
