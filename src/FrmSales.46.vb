@@ -355,9 +355,7 @@ l_Bill:
                         TcoTotal = Val(TcoTotal) + Val(Trim(.Item("Amounts", cntRow).Value & ""))
                         GoTo DDnext
                     Else
-                        ' At this point PrnLine(0) still holds the label set for the previous row.
-                        ' On the first row it holds the blank padding left from the totals.
-                        If UCase(Trim(PrnLine(0))) = "ORDER" And UCase(Trim(.Item("RecIss", cntRow).Value & "")) = "I" Then GoTo DDnext
+                        If UCase(Trim(LSet(Trim(.Item("Details", cntRow).Value & ""), 7))) = "ORDER" And UCase(Trim(.Item("RecIss", cntRow).Value & "")) = "I" Then GoTo DDnext
                         AdvTotal = Val(AdvTotal) + Val(Trim(.Item("Amounts", cntRow).Value & ""))
                     End If
 DDnext:
@@ -389,10 +387,10 @@ DDnext1:
                 ' For order booking the balance is the net bill less every non-"R" payment.
                 ' Nothing is printed when the balance is zero.
                 If Trim(CboViewType.Text) = "ORDER BOOKING" Then
-                    If Val(PrnTotal) - Val(AdvTotal) <> 0 Then
+                    If (Val(PrnTotal) + Val(PrnRndOff) - Val(PrnDiscount)) - Val(AdvTotal) <> 0 Then
                         Linecntr = Linecntr + 1
                         PrnLine(0) = LSet("Balance", 7)
-                        PrnLine(1) = RSet(Format(Val(PrnTotal) - Val(AdvTotal), "0.00"), 11)
+                        PrnLine(1) = RSet(Format((Val(PrnTotal) + Val(PrnRndOff) - Val(PrnDiscount)) - Val(AdvTotal), "0.00"), 11)
                         PrintLine(1, Chr(27) & Chr(18) & Space(28) & PrnLine(0) & PrnLine(1))
                     End If
                 End If
