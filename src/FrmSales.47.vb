@@ -89,6 +89,7 @@ Partial Public Class FrmSales
                 End If
 
                 If Val(TxtChitDiscount.Text) <> 0 Then
+                    InAc = 0
                     St = "select * from paramcontrol where paramcode='CHITDISCOUNTCODE'"
                     R = SKDATA(St, MainCon)
                     If R.Read = True Then
@@ -117,6 +118,7 @@ Partial Public Class FrmSales
                 End If
 
                 If Val(TxtDiscount.Text) <> 0 And CboOnlineType.Text <> "ORDER BOOKING" And CboOnlineType.Text <> "REPAIR BOOKING" Then
+                    InAc = 0
                     St = "select * from paramcontrol where paramcode='DISCOUNTCODE'"
                     R = SKDATA(St, MainCon)
                     If R.Read = True Then
@@ -144,6 +146,7 @@ Partial Public Class FrmSales
                     .Items(.Items.Count - 1).SubItems.Add(6).Text = ""
                 End If
                 If Val(TxtRoundOff.Text) <> 0 And CboOnlineType.Text <> "ORDER BOOKING" And CboOnlineType.Text <> "REPAIR BOOKING" Then
+                    InAc = 0
                     St = "select * from paramcontrol where paramcode='ROUNDOFFCODE'"
                     R = SKDATA(St, MainCon)
                     If R.Read = True Then

@@ -410,4 +410,34 @@ Public Class SalesTests
             End Using
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A chit discount on a cash bill, with no chit discount account set in ParamControl, is
+    ''' refused; it is not posted to the cash account.
+    ''' </summary>
+    <Fact>
+    Public Sub ChitDiscountWithoutItsAccountIsNotPostedToCash()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim tag As String = Stock(n)
+        Assert.Equal(0, CInt(Scalar(Main, "select count(*) from PARAMCONTROL where paramcode='CHITDISCOUNTCODE' and isnull(paramlong,0)<>0")))
+        Dim s As FrmSales = Bill(f)
+        Try
+            Line(s, tag)
+            s.TxtChitDiscount.Text = "500"
+            Run(s, "calcS")
+            Run(s, "CashFill")
+            Using a As New Answers("OK")
+                Run(s, "TxtBalance_KeyDown", s.TxtBalance, Enter())
+                Assert.Contains("Please Fill ParamControl Set CHIT DISCOUNT Account Code", a.Shown)
+            End Using
+            For Each It As ListViewItem In s.LstCollection.Items
+                Assert.NotEqual("CHD", It.SubItems(3).Text)
+            Next
+        Finally
+            Using New Answers("Yes")
+                s.Close()
+            End Using
+        End Try
+    End Sub
 End Class
