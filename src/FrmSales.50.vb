@@ -151,11 +151,14 @@ ErrHand:
                         RTRANS.Rollback()
                     End If
                     Err.Description = ""
+                    If Cn_RApprov IsNot Nothing Then Cn_RApprov.Dispose()
                     GoTo MovCn
                 Else
                     Err.Description = ""
-                    TRANS.Rollback()
-                    RTRANS.Rollback()
+                    If LokCnt = 1 Then
+                        TRANS.Rollback()
+                        RTRANS.Rollback()
+                    End If
                 End If
             Else
                 TRANS.Commit()
@@ -166,6 +169,7 @@ ErrHand:
                 RadioShow.Focus()
                 FillView(" and isnull(S.CashierApproved,'')='' ")
             End If
+            If Cn_RApprov IsNot Nothing Then Cn_RApprov.Dispose()
             Exit Sub
         End If
         If e.KeyCode = Keys.F6 Then
@@ -391,7 +395,7 @@ ReLocB:
                 ElseIf Trim(CboViewType.Text) = "ORDER DELIVERY" Or Trim(CboViewType.Text) = "REPAIR DELIVERY" Then
                     MainForm.StrSqlT.CommandText = "Update JewelOrder set Transfered='',DeliveryDate='" & StrBillDate & "',BillDate='" & StrBillDate & "',Edi='Y',Edidated='" & Now.ToString("dd/MMM/yyyy") & "',EdiStaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",EdiTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where Deliveryrefno=" & Val(Val(MsfView.Item(MsfView.Row, "RefNo") & "")) & " and DeliveryNo=" & Val(MsfView.Item(MsfView.Row, "BillNo") & "") & " and DeliveryYearControl='" & Trim(MsfView.Item(MsfView.Row, "YearControl") & "") & "' and DeliveryDate='" & Format((MsfView.Item(MsfView.Row, "RDate")), "dd/MMM/yyyy") & "' and DeliveryBranch=" & Val(MsfView.Item(MsfView.Row, "Branch") & "")
                     MainForm.StrSqlT.ExecuteNonQuery()
-                    MainForm.StrSqlT.CommandText = "Update JewelOrderStone set Transfered='',RDate='" & StrBillDate & "',BillDate='" & StrBillDate & "',Edi='Y',Edidated='" & Now.ToString("dd/MMM/yyyy") & "',EdiStaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",EdiTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where Deliveryrefno=" & Val(Val(MsfView.Item(MsfView.Row, "RefNo") & "")) & " and DeliveryNo=" & Val(MsfView.Item(MsfView.Row, "BillNo") & "") & " and DeliveryYearControl='" & Trim(MsfView.Item(MsfView.Row, "YearControl") & "") & "' and DeliveryDate='" & Format((MsfView.Item(MsfView.Row, "RDate")), "dd/MMM/yyyy") & "' and DeliveryBranch=" & Val(MsfView.Item(MsfView.Row, "Branch") & "")
+                    MainForm.StrSqlT.CommandText = "Update JewelOrderStone set Transfered='',DeliveryDate='" & StrBillDate & "',BillDate='" & StrBillDate & "',Edi='Y',Edidated='" & Now.ToString("dd/MMM/yyyy") & "',EdiStaff=" & Val(Trim(frmSKSUNMAIN.lblusercode.Text)) & ",EdiTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where Deliveryrefno=" & Val(Val(MsfView.Item(MsfView.Row, "RefNo") & "")) & " and DeliveryNo=" & Val(MsfView.Item(MsfView.Row, "BillNo") & "") & " and DeliveryYearControl='" & Trim(MsfView.Item(MsfView.Row, "YearControl") & "") & "' and DeliveryDate='" & Format((MsfView.Item(MsfView.Row, "RDate")), "dd/MMM/yyyy") & "' and DeliveryBranch=" & Val(MsfView.Item(MsfView.Row, "Branch") & "")
                     MainForm.StrSqlT.ExecuteNonQuery()
                 End If
                 MainForm.StrSqlT.CommandText = "UpDate SavMaster Set Transfered='',OnUpDated='" & StrBillDate & "' where isnull(de,'')<>'Y' and Onrefno=" & Val(Val(MsfView.Item(MsfView.Row, "RefNo") & "")) & " and OnRecIssNo=" & Val(MsfView.Item(MsfView.Row, "BillNo") & "") & " and OnYearControl='" & Trim(MsfView.Item(MsfView.Row, "YearControl") & "") & "' and OnUpDated='" & Format((MsfView.Item(MsfView.Row, "RDate")), "dd/MMM/yyyy") & "' and OnBranch=" & Val(MsfView.Item(MsfView.Row, "Branch") & "")
@@ -421,11 +425,14 @@ ErrHandB:
                             RTRANS.Rollback()
                         End If
                         Err.Description = ""
+                        If Cn_RApprov IsNot Nothing Then Cn_RApprov.Dispose()
                         GoTo MovCnB
                     Else
                         Err.Description = ""
-                        TRANS.Rollback()
-                        RTRANS.Rollback()
+                        If LokCnt = 1 Then
+                            TRANS.Rollback()
+                            RTRANS.Rollback()
+                        End If
                     End If
                 Else
                     TRANS.Commit()
@@ -436,6 +443,7 @@ ErrHandB:
                     RadioShow.Focus()
                     RadioShow_Click(RadioShow, SKClick)
                 End If
+                If Cn_RApprov IsNot Nothing Then Cn_RApprov.Dispose()
             Else
                 MsgBox("Failed")
             End If
