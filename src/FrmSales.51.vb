@@ -116,6 +116,7 @@ Partial Public Class FrmSales
                     ' negative count.
                     .Item(.Row, 2) = DateDiff(DateInterval.Day, StrDate, DtpBillDate.Value)
                 Loop
+                RsAdv.Close()
                 If MsfAdvance.Rows.Count > 1 Then
                     If RadioNew.Checked = False Then
                         ' Fetches this bill's own records against the listed advances, to fill the
@@ -140,6 +141,7 @@ Partial Public Class FrmSales
                                 Next
                             End With
                         Loop
+                        RsAdv.Close()
                     End If
                 End If
                 Call calcAdv()
