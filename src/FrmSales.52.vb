@@ -283,19 +283,22 @@ ErrLen:     If Trim(Err.Description) <> "" Then
                         TRANS.Rollback()
                         RTRANS.Rollback()
                     End If
+                    If SqlConn IsNot Nothing Then SqlConn.Close()
                     Err.Description = ""
-                    GoTo DelAgain
+                    Resume DelAgain
                 Else
                     Err.Description = ""
                     If Lens = 1 Then
                         TRANS.Rollback()
                         RTRANS.Rollback()
                     End If
+                    If SqlConn IsNot Nothing Then SqlConn.Close()
                 End If
                 Exit Sub
             Else
                 TRANS.Commit()
                 RTRANS.Commit()
+                SqlConn.Close()
                 On Error Resume Next
                 MsgBox("Delete Success", MsgBoxStyle.MsgBoxSetForeground + MsgBoxStyle.Information, "R.Anand")
                 Me.RadioShow.Checked = True
