@@ -63,6 +63,8 @@ Re_Chk:
                 ' a second bill.
                 ssql = "UpDate Authentication Set Adjt='Y' where InsertDate='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' and Details='" & SqlMessages & "' and  Node_ID='" & SqlNodeID & "' and AgentName='" & SqlUserName & "' and Oper_Code=" & Val(frmSKSUNMAIN.lblusercode.Text) & " and isnull(AcceptYN,'')='Y' and isnull(Adjt,'')<>'Y' and ModuleName='SALES' and RequestType='DISCOUNT AUTHENTICATION' and RequestValue=" & Format(Val(TotDisVal), "0.00") & " and isnull(BillNo,'')='" & SqlBillNo & "' and isnull(YearControl,'')='" & SqlYearControl & "' and isnull(Branch,0)=" & Val(Branch)
                 If SKCREATE(ssql, BackCon) = False Then
+                    AuthenticationShName = ""
+                    AuthenticationStaffCode = 0
                     MsgBox("UpDate Error. Kindly ReTry.")
                 Else
                     ' This is only set to True after the update succeeds. This method never sets
@@ -135,7 +137,6 @@ Re_Chk:
             ' The connection uses TranStr. The typed server and database are reached only through
             ' the bracketed names inside the query.
             SConn.ConnectionString = TranStr
-            SConn.Open()
 
             GrSql = ""
             DtpSRFrDate.Enabled = True
