@@ -205,9 +205,9 @@ Partial Public Class FrmSales
                     .Item(.Row, 6) = ""
                     calcAdv()
                 Else
-                    calcAdv()
                     ' The amount is stored with two decimals, e.g. 1500 becomes "1500.00".
                     .Item(.Row, 6) = Format(Val(.Item(.Row, 5) & ""), "0.00")
+                    calcAdv()
                 End If
             ElseIf e.KeyCode = Keys.Escape Then
                 calcAdv()

@@ -440,4 +440,25 @@ Public Class SalesTests
             End Using
         End Try
     End Sub
+
+    ''' <summary>An advance picked with Enter counts in the bill's advance at once.</summary>
+    <Fact>
+    Public Sub AdvancePickedWithEnterCountsInTheAdvance()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Exec(Tran, "insert into OutStanding (CusCode,Flag,RecIss,Amount,BillNo,RecIssNo,RDate,de) values (@n,'AD','R',1500,@b,1,@d,'N')", P("@n", n), P("@b", "A" & n), P("@d", Today()))
+        Dim s As FrmSales = Bill(f)
+        Try
+            s.TxtCusCode.Text = CStr(n)
+            Run(s, "TxtAdvance_DoubleClick", s.TxtAdvance, EventArgs.Empty)
+            Assert.Equal(2, s.MsfAdvance.Rows.Count)
+            s.MsfAdvance.Row = 1
+            Run(s, "MsfAdvance_KeyDown", s.MsfAdvance, Enter())
+            Assert.Equal(1500.0, Val(s.TxtAdvance.Text))
+        Finally
+            Using New Answers("Yes")
+                s.Close()
+            End Using
+        End Try
+    End Sub
 End Class
