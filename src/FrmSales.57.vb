@@ -51,6 +51,7 @@ Partial Public Class FrmSales
                     TxtBankCharge.Text = Val(RdbankCharges("Commission") & "")
                 End If
             Loop
+            RdbankCharges.Close()
             TxtChqNo.Text = ""
             TxtChqAmt.Text = ""
             DtpChqDate.Focus()
@@ -124,6 +125,7 @@ Partial Public Class FrmSales
                         VBnkFlag = RsCodes("Flag") & ""
                         VMaxBankCode = Val(RsCodes("Code") & "")
                     Loop
+                    RsCodes.Close()
                 End If
                 ' Both account codes are resolved before any row is added, so aborting here leaves
                 ' the list unchanged.
