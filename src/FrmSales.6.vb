@@ -25,12 +25,17 @@ Partial Public Class FrmSales
             Else
                 MsgBox("Date Session Failed")
                 DateValid = False
+                Var.Close()
                 Me.Close()
+                Exit Sub
             End If
         Else
             MsgBox("Date Session Failed")
+            Var.Close()
             Me.Close()
+            Exit Sub
         End If
+        Var.Close()
         With CboTaxType
             .Items.Clear()
             .Items.Add("LOCAL GST")
@@ -64,6 +69,7 @@ Partial Public Class FrmSales
             ' The branch number follows the backtick, so "CHENNAI`2" gives InStr 8, Mid from 9 and
             ' a result of 2. With no backtick, Val reads the leading digits of the whole text, and
             ' 0 if there are none.
+            If CboBranch.Items.Count > 0 And Trim(CboBranch.Text) = "" Then CboBranch.Text = CboBranch.Items(0)
             StockBranch = Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))
         End If
         ' This check runs last, so the form is fully set up even when the version is rejected.
