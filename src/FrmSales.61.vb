@@ -74,7 +74,7 @@ Partial Public Class FrmSales
         With L
             If e.KeyCode = Keys.Escape Then
                 CboStProcode.Focus()
-            ElseIf e.KeyCode = Keys.Return Then
+            ElseIf e.KeyCode = Keys.Return And .SelectedItems.Count > 0 Then
                 With LstSt
                     ' Every field is read from the row before it is removed further down, so this
                     ' order must stay.
@@ -112,9 +112,9 @@ Partial Public Class FrmSales
                     CboStSubcode = FillComboBox(CboStSubcode, "select SubProName Name,Subcode Code from SubProduct with (nolock) where isnull(Active,'')<>'N' and Subcode=" & Val(Mid(.Items(I).SubItems(10).Text, InStr(Trim(.Items(I).SubItems(10).Text), "`") + 1)) & " order by SubProName", MainCon, "")
                     If CboStSubcode.Items.Count > 0 Then CboStSubcode.Text = CboStSubcode.Items(0)
                     ' FillComboBox1 is passed "NONE" and 1 here, unlike the other two calls, so
-                    ' item 0 may not be the size from column 27.
+                    ' the size from column 27, when listed, is the last item.
                     CboStSize = FillComboBox1(CboStSize, "select SizeName Name,sizeCode Code from SizeMaster with (nolock) where isnull(Active,'')<>'N'  and SizeCode=" & Val(Mid(.Items(I).SubItems(27).Text, InStr(Trim(.Items(I).SubItems(27).Text), "`") + 1)) & " order by SizeName", MainCon, "NONE", 1)
-                    If CboStSize.Items.Count > 0 Then CboStSize.Text = CboStSize.Items(0)
+                    If CboStSize.Items.Count > 0 Then CboStSize.Text = CboStSize.Items(CboStSize.Items.Count - 1)
 
                     ' The edited line leaves the list while it is in the entry fields. Serial
                     ' numbers in column 0 are then rewritten from 1 so they stay contiguous, and
@@ -126,7 +126,7 @@ Partial Public Class FrmSales
                     Calc()
                     TxtStPcs.Focus()
                 End With
-            ElseIf e.KeyCode = Keys.Delete And .Items.Count > 0 Then
+            ElseIf e.KeyCode = Keys.Delete And .SelectedItems.Count > 0 Then
                 .SelectedItems(0).Remove()
                 ' After a removal the serial numbers are rewritten 1..n. For example, deleting row
                 ' 2 of 4 leaves 1, 2, 3.
@@ -265,7 +265,7 @@ Partial Public Class FrmSales
     Private Sub LstPurStone_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LstPurStone.KeyDown
         Dim I As Integer
         With LstPurStone
-            If e.KeyCode = Keys.Delete And .Items.Count > 0 Then
+            If e.KeyCode = Keys.Delete And .SelectedItems.Count > 0 Then
                 .SelectedItems(0).Remove()
                 For I = 1 To .Items.Count
                     .Items(I - 1).Text = I

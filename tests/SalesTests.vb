@@ -461,4 +461,19 @@ Public Class SalesTests
             End Using
         End Try
     End Sub
+
+    ''' <summary>Enter on the stone list with no line selected changes nothing.</summary>
+    <Fact>
+    Public Sub EnterOnTheStoneListWithoutASelectedLineChangesNothing()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim s As FrmSales = Bill(f)
+        Try
+            Run(s, "LstSt_KeyDown", s.LstSt, Enter())
+            Assert.Equal(0, s.LstSt.Items.Count)
+        Finally
+            Using New Answers("Yes")
+                s.Close()
+            End Using
+        End Try
+    End Sub
 End Class
