@@ -185,7 +185,7 @@ Partial Public Class FrmSales
     Private Sub TxtQtyCoin_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtQtyCoin.Leave
         Call BackColorSk(sender, 0)
         If Val(TxtQtyCoin.Text) > 0 Then
-            TxtTot1000.Text = Format(Val(TxtQty1000.Text) * Val(Txt1000.Text), "0.00")
+            TxtTotCoins.Text = Format(Val(TxtQtyCoin.Text), "0.00")
         Else
             TxtQtyCoin.Text = ""
         End If

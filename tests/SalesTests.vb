@@ -476,4 +476,21 @@ Public Class SalesTests
             End Using
         End Try
     End Sub
+
+    ''' <summary>The coins counted in the cash denominations go into the coin line and the total.</summary>
+    <Fact>
+    Public Sub CoinsCountedGoIntoTheDenominationTotal()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim s As FrmSales = Bill(f)
+        Try
+            s.TxtQtyCoin.Text = "25"
+            Run(s, "TxtQtyCoin_Leave", s.TxtQtyCoin, EventArgs.Empty)
+            Assert.Equal("25.00", s.TxtTotCoins.Text)
+            Assert.Equal("25.00", s.TxtTotalAmt.Text)
+        Finally
+            Using New Answers("Yes")
+                s.Close()
+            End Using
+        End Try
+    End Sub
 End Class
