@@ -89,6 +89,7 @@ Partial Public Class FrmSales
                     cuscode = 0
                     cuscode = Val(rs("CusCode") & "")
                     TxtPrivilegeName.Text = Trim(rs("CusName") & "")
+                    rs.Close()
                     ' The balance is received minus issued points. For example, R 500 and I 200
                     ' give 300.00. With no rows the sum is NULL, Val("") is 0, and "0.00" is
                     ' shown.
@@ -119,7 +120,6 @@ Partial Public Class FrmSales
                     cn = New SqlConnection
 
                     cn.ConnectionString = MainStr
-                    cn.Open()
                     Me.addressShow = False
                     Me.CusFlx1.Visible = True
                     Me.CusFlx1.Left = 5
