@@ -163,6 +163,7 @@ Partial Public Class FrmSales
 
         B18Brush = New SolidBrush(Color.Black)
 
+        Bold09.Dispose()
         Bold09 = New Font("Lucida Console", 8, FontStyle.Regular)
 
         ' Box geometry: each box is 380 wide and runs from y=19 to y=520. Box 1 spans x 19 to 399.
@@ -464,6 +465,7 @@ Partial Public Class FrmSales
             ' row*20 + margin + 10, and the text starts at (row+1)*20 + margin - 5, so the text
             ' sits 5 units inside the box.
             e.Graphics.DrawRectangle(pen3, ColCnt + 5 + 10 + 30, (RowCnt * 20) + RowMrgBillHdr + 10, 290, 40)
+            pen3.Dispose()
 
 
             RowCnt = RowCnt + 1
@@ -488,11 +490,16 @@ Partial Public Class FrmSales
             ' the same left edge used for Box 2 above.
             ColCnt = X1 + XLen + 10
             RowMrgBillHdr = 30
+            RowCnt = 0
 
             LoopChk = LoopChk + 1
         Loop While LoopChk = 1
         ' Everything fits on one page, so the print job ends after this page.
         e.HasMorePages = False
+
+        For Each ObjDraw As IDisposable In New IDisposable() {Bold04, Bold65, Bold08, Bold09, Bold10, Bold11, Bold18, Bold19, Bold20, Bold21, Bold12, Bold13, Bold14, Bold15, Bold16, Bold17, Bold1455, Bold63, BoldReg12, Bold67, BoldReg14, Bold62, B18Brush, PenBill}
+            ObjDraw.Dispose()
+        Next
 
     End Sub
 
