@@ -7,6 +7,7 @@ Partial Public Class FrmSales
 
         Dim cmd As SqlClient.SqlDataReader
         Dim dc As New Color
+        Dim BranchFromCombo As Boolean = False
 
         Me.Width = 1250
         Me.Height = 600
@@ -28,6 +29,8 @@ Partial Public Class FrmSales
             ' there is no backtick, the whole text is read, and Val gives 0 when it is not
             ' numeric.
             StockBranch = Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))
+            ' The value is read again from the counter's branch once the combo is filled.
+            BranchFromCombo = True
         End If
 
 
@@ -183,6 +186,10 @@ Partial Public Class FrmSales
         ' The subquery must match at most one active cash counter for this node, or SQL Server
         ' raises an error. No match leaves the branch list empty.
         CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter with (nolock) where node_id='" + Trim(Node_ID) + "' and isnull(active,'')<>'N')", MainCon, "")
+        If BranchFromCombo And CboBranch.Items.Count > 0 Then
+            Dim BranchItem As String = CboBranch.Items(0).ToString()
+            StockBranch = Val(Trim(Mid(BranchItem, InStr(Trim(BranchItem), "`") + 1)))
+        End If
 
         CboBranchV = FillComboBox(CboBranchV, "select Branch Name,BranchCode Code from Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter with (nolock) where node_id='" + Trim(Node_ID) + "' and isnull(active,'')<>'N')", MainCon, "")
         If CboBranchV.Items.Count > 0 Then
