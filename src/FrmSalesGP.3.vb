@@ -7,7 +7,6 @@ Partial Public Class FrmSalesGP
     Private Sub SalManRep()
         Dim AdoCon As New SqlConnection
         AdoCon.ConnectionString = ConSet.TranStr
-        AdoCon.Open()
 
         Dim DaSalMan As SqlDataAdapter
         Dim DsSalMan As DataSet
