@@ -155,6 +155,7 @@ Partial Public Class FrmSalesGP
                 .Item(.Row, 14) = Format(Val(RdoDetails.Item("Tax") & ""), "0.00")
                 .Item(.Row, 15) = Format(Val(RdoDetails.Item("Amount") & ""), "0.00")
             Loop
+            RdoDetails.Close()
         End With
     End Sub
 
