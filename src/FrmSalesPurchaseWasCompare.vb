@@ -121,10 +121,9 @@ Public Class FrmSalesPurchaseWasCompare
             Dim StrTit As String = "", StrTit1 As String = ""
 
             If Trim(CboBranch.Text) <> "" Then
-                ' The branch name is the text before the first backtick. The text must contain
-                ' one, because InStr returns 0 otherwise and Mid rejects the resulting length of
-                ' -1.
-                StrTit1 = Trim(Mid(CboBranch.Text, 1, InStr(Trim(CboBranch.Text), "`") - 1))
+                ' The branch name is the text before the first backtick, or the whole text
+                ' without one.
+                StrTit1 = Trim(Mid(Trim(CboBranch.Text), 1, InStr(Trim(CboBranch.Text) & "`", "`") - 1))
             Else
                 StrTit1 = "ALL BRANCH"
             End If
@@ -220,7 +219,6 @@ Public Class FrmSalesPurchaseWasCompare
         With Msf
             Dim SqlCon As New SqlClient.SqlConnection
             SqlCon.ConnectionString = RepTranStr
-            SqlCon.Open()
             Dim Str As String = ""
             ' Optional rate refresh, same statements as F3 but for the whole range. Taged rows are
             ' chosen by their issue date (IDate) while Sales rows are chosen by their sale date
@@ -271,11 +269,11 @@ Public Class FrmSalesPurchaseWasCompare
             If SKCREATE(Str, TranCon) = False Then
                 MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "A.Example") : Exit Sub
             End If
-            ' Per-gram step, e.g. 10 g × PWasGM 0.05 = 0.5. It only fills rows still at zero after
-            ' the percentage step. A nonzero PWastage from an earlier run is kept by this and the
-            ' following steps.
+            ' Per-gram step, e.g. 10 g × PWasGM 0.05 = 0.5. It fills rows the percentage step left
+            ' at zero. A PWastage from an earlier run is replaced by this and the following steps
+            ' when no higher-priority rate is set.
             Str = "Update Taged set PWastage=isnull(T.NetWeight,0)*isnull(T.PWasGM,0) from Taged T with (nolock) inner Join Sales D with (nolock) on D.TagId=T.TagId and D.RefNo=T.IRefNo and D.RDate=T.IDate and D.Branch=T.IBranch "
-            Str = Str & " where isnull(T.de,'')<>'Y' and isnull(T.PWastage,0)=0 and isnull(T.PWasGM,0)<>0 and D.reciss='I' and ISNULL(D.de,'')<>'Y' and D.RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
+            Str = Str & " where isnull(T.de,'')<>'Y' and (isnull(T.PWastage,0)=0 or isnull(T.PWasPer,0)=0) and isnull(T.PWasGM,0)<>0 and D.reciss='I' and ISNULL(D.de,'')<>'Y' and D.RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
             Str = Str & " and isnull(D.BillType,'')<>'BI' "
             If Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) > 0 Then Str = Str & " and D.Branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))
             If Trim(CboMetal.Text) <> "" Then Str = Str & " and D.Metal=(select top 1 MetalCode from " & MAINDB & ".Dbo.Metal where MetalName='" & Replace(Trim(CboMetal.Text), "'", "''") & "')"
@@ -290,7 +288,7 @@ Public Class FrmSalesPurchaseWasCompare
             ' Per-piece step, e.g. 2 pieces × PWasPcs 0.3 = 0.6. It applies only where neither the
             ' percentage nor the gram rate gave a value.
             Str = "Update Taged set PWastage=isnull(T.Pieces,0)*isnull(T.PWasPcs,0) from Taged T with (nolock) inner Join Sales D with (nolock) on D.TagId=T.TagId and D.RefNo=T.IRefNo and D.RDate=T.IDate and D.Branch=T.IBranch "
-            Str = Str & " where isnull(T.de,'')<>'Y' and isnull(T.PWastage,0)=0 and isnull(T.PWasPcs,0)<>0 and D.reciss='I' and ISNULL(D.de,'')<>'Y' and D.RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
+            Str = Str & " where isnull(T.de,'')<>'Y' and (isnull(T.PWastage,0)=0 or (isnull(T.PWasPer,0)=0 and isnull(T.PWasGM,0)=0)) and isnull(T.PWasPcs,0)<>0 and D.reciss='I' and ISNULL(D.de,'')<>'Y' and D.RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
             Str = Str & " and isnull(D.BillType,'')<>'BI' "
             If Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) > 0 Then Str = Str & " and D.Branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))
             If Trim(CboMetal.Text) <> "" Then Str = Str & " and D.Metal=(select top 1 MetalCode from " & MAINDB & ".Dbo.Metal where MetalName='" & Replace(Trim(CboMetal.Text), "'", "''") & "')"
@@ -304,9 +302,9 @@ Public Class FrmSalesPurchaseWasCompare
                 MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "A.Example") : Exit Sub
             End If
             Str = "Update Taged set PWastage=isnull(T.PWasFix,0) from Taged T with (nolock) inner Join Sales D with (nolock) on D.TagId=T.TagId and D.RefNo=T.IRefNo and D.RDate=T.IDate and D.Branch=T.IBranch "
-            ' The fixed wastage is copied as is. It is the last fallback, used only while PWastage
-            ' is still zero.
-            Str = Str & " where isnull(T.de,'')<>'Y' and isnull(T.PWastage,0)=0 and isnull(T.PWasFix,0)<>0 and D.reciss='I' and ISNULL(D.de,'')<>'Y' and D.RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
+            ' The fixed wastage is copied as is. It is the last fallback, used only when no
+            ' percentage, gram or piece rate gave a value.
+            Str = Str & " where isnull(T.de,'')<>'Y' and (isnull(T.PWastage,0)=0 or (isnull(T.PWasPer,0)=0 and isnull(T.PWasGM,0)=0 and isnull(T.PWasPcs,0)=0)) and isnull(T.PWasFix,0)<>0 and D.reciss='I' and ISNULL(D.de,'')<>'Y' and D.RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
             Str = Str & " and isnull(D.BillType,'')<>'BI' "
             If Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) > 0 Then Str = Str & " and D.Branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))
             If Trim(CboMetal.Text) <> "" Then Str = Str & " and D.Metal=(select top 1 MetalCode from " & MAINDB & ".Dbo.Metal where MetalName='" & Replace(Trim(CboMetal.Text), "'", "''") & "')"
@@ -540,10 +538,10 @@ Public Class FrmSalesPurchaseWasCompare
             ' NULL otherwise.
             Str = "Select BillDate,RecIssNo,ProductName,TagId,(Case when isnull(Flag,'') in('AS','ASSE') then 'A' end) Flag,Flags,Weight,PWasPer [Pur_Was %],SWasPer [Sal_Was %],PWasFix,SWasFix,PLPer [PL %],PLWt [PL_Wt],RDate,0 Sno,PurCost,SalCost,isnull(SalCost,0)-isnull(PurCost,0) PL,cast((case when isnull(PurCost,0)<>0 then ((isnull(SalCost,0)-isnull(PurCost,0))/isnull(PurCost,0))*100 end) as decimal(15,2)) [%],Discount from SKWasPSComp" & Trim(Node_ID) & " "
             ' The total PL % is weighted by weight, e.g. 0.4 g total PLWt / 10 g × 100 = 4.00. A
-            ' weight total of zero, such as returns exactly cancelling sales, makes this division
-            ' fail. An aggregate with no GROUP BY always returns one row, so TOTAL appears even
+            ' weight total of zero, such as returns exactly cancelling sales, leaves it NULL. An
+            ' aggregate with no GROUP BY always returns one row, so TOTAL appears even
             ' when no sale matches.
-            Str = Str & " union all Select Null BillDate,Null RecIssNo,'TOTAL' ProductName,Null TagId,Null Flag,Null Flags,cast(sum(Weight) as decimal(15,3)) Weight,Null [Pur_Was %],Null [Sal_Was %],Null PWasFix,Null SWasFix,Cast((sum(isnull(PlWt,0))/sum(isnull(Weight,1)))*100 as decimal(15,2)) [PL %],sum(PLWt) [PL_Wt],Null RDate,1 Sno,sum(PurCost) PurCost,sum(SalCost) SalCost,sum(isnull(SalCost,0)-isnull(PurCost,0)) PL,cast((case when isnull(sum(isnull(PurCost,0)),0)<>0 then (sum(isnull(SalCost,0)-isnull(PurCost,0))/isnull(sum(isnull(PurCost,0)),0))*100 end) as decimal(15,2)) [%],Null Discount from SKWasPSComp" & Trim(Node_ID) & " "
+            Str = Str & " union all Select Null BillDate,Null RecIssNo,'TOTAL' ProductName,Null TagId,Null Flag,Null Flags,cast(sum(Weight) as decimal(15,3)) Weight,Null [Pur_Was %],Null [Sal_Was %],Null PWasFix,Null SWasFix,Cast((sum(isnull(PlWt,0))/nullif(sum(isnull(Weight,1)),0))*100 as decimal(15,2)) [PL %],sum(PLWt) [PL_Wt],Null RDate,1 Sno,sum(PurCost) PurCost,sum(SalCost) SalCost,sum(isnull(SalCost,0)-isnull(PurCost,0)) PL,cast((case when isnull(sum(isnull(PurCost,0)),0)<>0 then (sum(isnull(SalCost,0)-isnull(PurCost,0))/isnull(sum(isnull(PurCost,0)),0))*100 end) as decimal(15,2)) [%],Null Discount from SKWasPSComp" & Trim(Node_ID) & " "
             Str = Str & " order by Sno,RDate,RecIssNo "
 
             Dim DaAvg As New SqlClient.SqlDataAdapter(Str, SqlCon)
