@@ -51,7 +51,6 @@ Public Class FrmSalesRateSettings
         With Msf
             Dim SqlCon As New SqlConnection
             SqlCon.ConnectionString = MainStr
-            SqlCon.Open()
             Dim StrQuery As String = ""
             ' SNo comes back as 0 and is filled with the row number below. The key handlers depend
             ' on this column order: 0 SNo, 1 Karat, 2 Code (hidden), 3 AscBy, 4 Active.
@@ -157,6 +156,12 @@ Public Class FrmSalesRateSettings
             ' Every row is checked for a duplicate name before anything is written. The first
             ' duplicate ends the save with nothing changed and Saved still False.
             For i = 1 To .Rows.Count - 1
+                For K = 1 To i - 1
+                    If Trim(.Item(i, "Karat") & "") <> "" And UCase(Trim(.Item(K, "Karat") & "")) = UCase(Trim(.Item(i, "Karat") & "")) Then
+                        MsgBox("This Karat [" & Trim(.Item(i, "Karat") & "") & "] Already Exist", MsgBoxStyle.Information, "LANVALIO")
+                        Exit Sub
+                    End If
+                Next
                 ' A Code of 0 marks a row not yet in the database, so any existing row with that
                 ' name counts as a duplicate.
                 If Val(.Item(i, "Code") & "") = 0 Then
@@ -273,9 +278,9 @@ Public Class FrmSalesRateSettings
         End With
 0:      If Trim(Err.Description) <> "" Then
             MsgBox(Err.Description, MsgBoxStyle.Critical, "LANVALIO Warning")
-            SqlTrn.Rollback()
+            If Not SqlTrn Is Nothing Then SqlTrn.Rollback()
             If HeadOffice = False Then
-                SqlTrnC.Rollback()
+                If Not SqlTrnC Is Nothing Then SqlTrnC.Rollback()
             End If
         Else
             SqlTrn.Commit()
@@ -284,6 +289,8 @@ Public Class FrmSalesRateSettings
             End If
             Saved = True
         End If
+        If Not ConS Is Nothing Then ConS.Close()
+        If Not CsC Is Nothing Then CsC.Close()
         Exit Sub
 ErrLoop:
         GoTo 0
