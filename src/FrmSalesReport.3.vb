@@ -96,6 +96,7 @@ Partial Public Class FrmSalesReport
         Dim sno1 As String = ""
         SqlConnectionobj.ConnectionString = conset.TranStr
         SqlConnectionobj.Open()
+        SqlConnectionobj.Dispose()
 
         Dim Count, EstCount As Integer
         Count = 0
