@@ -96,7 +96,7 @@ Partial Public Class FrmSalesReport
             If Trim(CboProName.Text) <> "" Then
                 ' Only the most specific filled field narrows the sub-products: product first,
                 ' then stock group, then metal.
-                If InStr(Trim(CboProName.Text), "`") > 0 Then StrStr = StrStr + " and ProCode in(Select Procode from Product where isnull(Active,'')<>'N' and ProductGroupCode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) & ") "
+                If InStr(Trim(CboProName.Text), "`") > 0 Then StrStr = StrStr + " and ProCode in(Select Procode from Product where isnull(Active,'')<>'N' and ProCode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) & ") "
             Else
                 If Trim(CboStockGroup.Text) <> "" Then
                     If InStr(Trim(CboStockGroup.Text), "`") > 0 Then StrStr = StrStr + " and ProCode in(Select Procode from " & MAINDB & ".Dbo.Product where ProductGroupCode in(select Productgroupcode from " & MAINDB & ".Dbo.ProductGroup where StockGroupCode=" & Val(Trim(Mid(CboStockGroup.Text, InStr(Trim(CboStockGroup.Text), "`") + 1))) & ")) "
@@ -146,7 +146,7 @@ Partial Public Class FrmSalesReport
         ElseIf e.KeyCode = Windows.Forms.Keys.F1 Then
             StrStr = ""
             If Trim(CboProName.Text) <> "" Then
-                If InStr(Trim(CboProName.Text), "`") > 0 Then StrStr = StrStr + " and ProCode in(Select Procode from Product where isnull(Active,'')<>'N' and ProductGroupCode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) & ") "
+                If InStr(Trim(CboProName.Text), "`") > 0 Then StrStr = StrStr + " and ProCode in(Select Procode from Product where isnull(Active,'')<>'N' and ProCode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) & ") "
             Else
                 If Trim(CboStockGroup.Text) <> "" Then
                     If InStr(Trim(CboStockGroup.Text), "`") > 0 Then StrStr = StrStr + " and ProCode in(Select Procode from " & MAINDB & ".Dbo.Product where ProductGroupCode in(select Productgroupcode from " & MAINDB & ".Dbo.ProductGroup where StockGroupCode=" & Val(Trim(Mid(CboStockGroup.Text, InStr(Trim(CboStockGroup.Text), "`") + 1))) & ")) "
