@@ -82,10 +82,13 @@ Partial Public Class FrmSalesReport
             Catch ex As Exception
                 MsgBox(ex.Message)
                 Exit Sub
+            Finally
+                mail.Dispose()
+                SMTPControl.Dispose()
             End Try
 
             MsgBox("Finished")
-            End
+            Me.Close()
         End If
 
 
