@@ -78,6 +78,7 @@ Partial Public Class FrmSalesReportSalesManWise
         SelCon = New SqlClient.SqlConnection
         SelCon.ConnectionString = TranStr
         SelCon.Open()
+        SelCon.Dispose()
         J = 0
 
         ' Slot 0 stays empty, so the first pass reads tables by bare name. Slot 1 holds the
