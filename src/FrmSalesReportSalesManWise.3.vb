@@ -211,7 +211,7 @@ Partial Public Class FrmSalesReportSalesManWise
                     AdvRecIssueStr = AdvRecIssueStr & SearchCondn
                 End If
             End If
-            If (UCase(Trim(compcode)) = "SRR61" Or UCase(Trim(compcode)) = "SRR62" Or UCase(Trim(compcode)) = "SRR63" Or UCase(Trim(compcode)) = "SRRA5") And Trim(PYTranDB) <> "" Then
+            If (UCase(Trim(compcode)) = "SRR61" Or UCase(Trim(compcode)) = "SRR62" Or UCase(Trim(compcode)) = "SRR63" Or UCase(Trim(compcode)) = "SRRA5") And Trim(PYTranDB) <> "" And I = 0 Then
                 ' For these codes, when PYTranDB is set, its SALES rows in the same date range are
                 ' added with the same sign rules and filters.
                 AdvRecIssueStr = AdvRecIssueStr & " union all select (Select top 1 OperName from " & MAINDB & ".Dbo.Operator where Oper_Code=T.SalesMan) SalMan,(select top 1 Division from " & MAINDB & ".Dbo.Division where DivisionCode=(Select top 1 DivisionCode from " & MAINDB & ".Dbo.SubProduct where SubCode=T.SubCode)) Division,T.SalesMan,T.SubCode,0 Sno,T.TCusCode,(SELECT TOP 1 CUSNAME FROM " & MAINDB & ".DBO.CUSTOMER WHERE CUSCODE=T.TCUSCODE) PARTYNAME,RDate,TaxPer,(case when RecIss='I' then Discount else -Discount end) Discount,Branch,RecIssno,YearControl,RefNo,EntryPoint,Metal,(select Top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=T.SubCode) ItemName,TagId,(case when reciss='I' then Pieces else -Pieces end)  Pieces,(case when reciss='I' then Weight else -Weight end) Weight,(case when reciss='I' then NetWeight else -NetWeight end) NetWeight,Rate,' ' StoneCalc,(case when RecIss='I' then isnull(Amount,0)-isnull(DiamondAmt,0)-isnull(StoneAmt,0) else (isnull(Amount,0)-isnull(DiamondAmt,0)-isnull(StoneAmt,0))*-1 end) Amount,(case when RecIss='I' then isnull(Tax,0)-isnull(DiamondTax,0)-isnull(StoneTax,0) else (isnull(Tax,0)-isnull(DiamondTax,0)-isnull(StoneTax,0)) *-1 end) Tax,(case when reciss='I' then (isnull(Amount,0)-isnull(DiamondAmt,0)-isnull(StoneAmt,0))+(isnull(Tax,0)-isnull(DiamondTax,0)-isnull(StoneTax,0)) else ((isnull(Amount,0)-isnull(DiamondAmt,0)-isnull(StoneAmt,0))+(isnull(Tax,0)-isnull(DiamondTax,0)-isnull(StoneTax,0)))*-1 end)  Total,BillType,RecIss,Purity,(case when RecIss='I' then Wastage else -Wastage end) Wastage,(case when RecIss='I' then MakCharge else -MakCharge end) MakCharge,(case when RecIss='I' then HM else -HM end) HM,(case when RecIss='I' then Others else -Others end) Others,(case when RecIss='I' then WasFix else -WasFix end) WasFix,(case when RecIss='I' then WasGm else -WasGm end) WasGm,(case when RecIss='I' then WasPcs else -WasPcs end) WasPcs,(case when RecIss='I' then WasPer else -WasPer end) WasPer,(case when RecIss='I' then McFix else -McFix end) McFix,(case when RecIss='I' then McGm else -McGm end) McGm,(case when RecIss='I' then McPcs else -McPcs end) McPcs,(case when RecIss='I' then McPer else -McPer end) McPer,(case when RecIss='I' then HmFix else -HMFix end) HMFix,(case when RecIss='I' then HMGm else -HMGm end) HMGm,(case when RecIss='I' then HMPcs else -HMPcs end) HMPcs,(case when RecIss='I' then HMPer else -HMPer end) HMPer,GRate,SRate,OpenCloseSet,Null StockQty,Null StockValue from " & PYTranDB & ".Dbo.SALES T where Rdate Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y' "
@@ -297,7 +297,7 @@ Partial Public Class FrmSalesReportSalesManWise
             End If
             AdvRecIssueStr = AdvRecIssueStr & SearchCondn
 
-            If (UCase(Trim(compcode)) = "SRR61" Or UCase(Trim(compcode)) = "SRR62" Or UCase(Trim(compcode)) = "SRR63" Or UCase(Trim(compcode)) = "SRRA5") And Trim(PYTranDB) <> "" Then
+            If (UCase(Trim(compcode)) = "SRR61" Or UCase(Trim(compcode)) = "SRR62" Or UCase(Trim(compcode)) = "SRR63" Or UCase(Trim(compcode)) = "SRRA5") And Trim(PYTranDB) <> "" And I = 0 Then
                 ' The same addition applies to SALESSTONE in PYTranDB, with the stone rules above.
                 AdvRecIssueStr = AdvRecIssueStr & " union all Select (Select top 1 OperName from " & MAINDB & ".Dbo.Operator where Oper_Code=T.SalesMan) SalMan,(select top 1 Division from " & MAINDB & ".Dbo.Division where DivisionCode=(Select top 1 DivisionCode from " & MAINDB & ".Dbo.SubProduct where SubCode=T.SubCode)) Division,T.SalesMan,T.SubCode,0 Sno,T.TCusCode,(SELECT TOP 1 CUSNAME FROM " & MAINDB & ".DBO.CUSTOMER WHERE CUSCODE=T.TCUSCODE) PARTYNAME,RDate,TaxPer,(case when RecIss='I' then Discount else -Discount end) Discount,Branch,RecIssno,YearControl,RefNo,EntryPoint,Metal,(select Top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=T.stoneSubCode) ItemName,TagId,(case when RecIss='I' then Pieces else -Pieces end) Pieces,(case when RecIss='I' then GrsWeight else -GrsWeight end)  Weight,(case when RecIss='I' then GrsWeight else -GrsWeight end)  NetWeight,Rate,StoneCalc,(case when RecIss='I' then Amount else -Amount end) Amount,(case when RecIss='I' then Tax else -Tax end) Tax,(case when RecIss='I' then Total else -Total end) Total,BillType,RecIss,Purity,(case when RecIss='I' then Wastage else -Wastage end) Wastage,(case when RecIss='I' then MakCharge else -MakCharge end) MakCharge,(case when RecIss='I' then HM else -HM end) HM,(case when RecIss='I' then Others else -Others end) Others,(case when RecIss='I' then WasFix else -WasFix end) WasFix,(case when RecIss='I' then WasGm else -WasGm end) WasGm,(case when RecIss='I' then WasPcs else -WasPcs end) WasPcs,(case when RecIss='I' then WasPer else -WasPer end) WasPer,(case when RecIss='I' then McFix else -McFix end) McFix,(case when RecIss='I' then McGm else -McGm end) McGm,(case when RecIss='I' then McPcs else -McPcs end) McPcs,(case when RecIss='I' then McPer else -McPer end) McPer,(case when RecIss='I' then HmFix else -HMFix end) HMFix,(case when RecIss='I' then HMGm else -HMGm end) HMGm,(case when RecIss='I' then HMPcs else -HMPcs end) HMPcs,(case when RecIss='I' then HMPer else -HMPer end) HMPer,GRate,SRate,OpenCloseSet,Null StockQty,Null StockValue from " & PYTranDB & ".Dbo.SALESSTONE T where Rdate Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(T.De,'')<>'Y'  "
                 AdvRecIssueStr = AdvRecIssueStr & " and BillType in('SA','SR','OD','CR') "
@@ -592,7 +592,7 @@ Partial Public Class FrmSalesReportSalesManWise
                     AdvRecIssueStr = AdvRecIssueStr & " union all"
                     AdvRecIssueStr = AdvRecIssueStr & " select 999 Sno,999 Rno,'TOTAL' SalMan,Null SalesMan,'' Metal,sum(TagPcs) TagPcs,sum(TagWt) TagWt,sum(TCommAmt) TCommAmt,"
                     AdvRecIssueStr = "" & AdvRecIssueStr & " sum(HomePCs) HomePCs,sum(HomeWt) HomeWt,sum(HCommAmt) HCommAmt,sum(CommAmt),999 Sno1 from SKSalComRep" & Trim(Node_ID) & ""
-                    AdvRecIssueStr = AdvRecIssueStr & " Order by Rno,Metal,SalMan,SalesMan,Sno1"
+                    AdvRecIssueStr = AdvRecIssueStr & " Order by Rno,Metal,Sno1,SalMan,SalesMan"
                 Else
                     AdvRecIssueStr = "select 4 Sno,0 Rno,SalMan,SalesMan,Metal,TagPcs,TagWt,TCommAmt,HomePCs,HomeWt,HCommAmt,CommAmt,3 Sno1 from SKSalComRep" & Trim(Node_ID) & ""
                     AdvRecIssueStr = AdvRecIssueStr & " union all"
@@ -741,8 +741,9 @@ Partial Public Class FrmSalesReportSalesManWise
             Msf.Cols(22).Visible = False
             Msf.Cols(23).Visible = False
             Msf.Cols(24).Visible = False
-            ' Without stock, the StockQty column is hidden.
+            ' Without stock, the StockQty and StockValue columns are hidden.
             Msf.Cols(25).Visible = False
+            Msf.Cols(26).Visible = False
         Else
             Msf.Cols(5).Width = 270
             Msf.Cols(6).Width = 75
@@ -770,6 +771,8 @@ Partial Public Class FrmSalesReportSalesManWise
             Msf.Cols(23).Visible = False
             Msf.Cols(24).Visible = False
             Msf.Cols(25).Width = 95
+            Msf.Cols(25).Visible = True
+            Msf.Cols(26).Visible = True
         End If
         '---------------------------------------------------------
         Do While Rs.Read
