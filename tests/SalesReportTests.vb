@@ -215,6 +215,38 @@ Public Class SalesReportTests
     End Sub
 
     <Fact>
+    Public Sub SalesManWiseBranchBreakUpDatesEveryItemSoldOnTheDay()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Item(n) : Item(n + 1)
+        Dim day As New Date(2026, 5, 14)
+        Sale(n, n, day, 1, 2, 10000)
+        Sale(n + 1, n + 1, day, 1, 3, 15000)
+        conset.HeadOffice = True
+        Try
+            Dim screen As FrmSalesReportSalesManWise = OpenSalesManWise(f)
+            screen.DtpFrDate.Value = day : screen.DtpToDate.Value = day
+            screen.CboBranch.Items.Add("BR" & n & "`" & n).Checked = True
+            screen.CboBranch.Items.Add("BR" & (n + 1) & "`" & (n + 1)).Checked = True
+            screen.ChkBranch.Checked = True : screen.ChkDate.Checked = True
+            Using New Boxes
+                screen.CmdView.PerformClick()
+            End Using
+            ' Under each item's line, a line for the day it was sold.
+            For Each code As Integer In {n, n + 1}
+                Dim dated As Integer = 0
+                For r As Integer = 1 To screen.Msf.Rows.Count - 1
+                    If CStr(screen.Msf(r, 3) & "") = CStr(code) And CStr(screen.Msf(r, 18) & "").StartsWith("14/05/2026") Then dated += 1
+                Next
+                Assert.Equal(1, dated)
+            Next
+            screen.Close()
+        Finally
+            conset.HeadOffice = False
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SalesManWiseAsksForTheSavingsCodeFirst()
         Dim f As MainForm = StartTests.MainWindow()
         If CInt(Scalar("DDDDDMAIN", "select count(*) from ParamControl where ParamCode='SAVINGSCODE'")) > 0 Then Return
