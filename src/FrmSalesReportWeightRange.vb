@@ -79,6 +79,8 @@ Public Class FrmSalesReportWeightRange
 
             Dim gradientBrush As System.Drawing.Drawing2D.LinearGradientBrush = New Drawing2D.LinearGradientBrush(.DisplayRectangle, BeginColor, EndColor, Drawing2D.LinearGradientMode.Vertical)
             imgGraphics.FillRectangle(gradientBrush, .DisplayRectangle)
+            gradientBrush.Dispose()
+            imgGraphics.Dispose()
             .BackgroundImage = MainImage
             ' Image is cleared so the gradient background is not covered.
             .Image = Nothing
