@@ -87,6 +87,7 @@ Partial Public Class FrmSalesReportWithStock
         oConStk.ConnectionString = conset.TranStr
 
         oConStk.Open()
+        oConStk.Dispose()
 
         Dim j As Integer = 0
         Dim SctDB() As String
