@@ -434,7 +434,10 @@ Partial Public Class FrmSalesReportWithStock
         ' SELECT ... INTO needs the target not to exist, so SKCLEAR runs first on the same name.
         ' Work tables carry the Node_ID suffix, so different Node_ID values use separate tables.
         Call SKCLEAR("SKSALESREP" & Trim(Node_ID), TranCon)
-        Call SKCREATE(a2, TranCon)
+        If SKCREATE(a2, TranCon) = False Then
+            MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "P.Anand")
+            Exit Sub
+        End If
         If DtpStock.Checked = True Then
             If ChkNilSales.Checked = True Then
                 ' Nil-sales mode. Every sales row is first stamped with Sno 999999 and kept only
