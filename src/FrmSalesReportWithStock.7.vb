@@ -551,6 +551,7 @@ Partial Public Class FrmSalesReportWithStock
                         .Item(.Row, 0) = 1 : .Item(.Row, 3) = Val(DtpTemp.Item("SubCode") & "") : .Item(.Row, 5) = Trim(DtpTemp.Item("ItemName") & "")
                         .Item(.Row, 19) = 1 : .Item(.Row, 23) = 0 : .Item(.Row, 24) = 0
                         subcode = Val(DtpTemp.Item("SubCode") & "")
+                        KDATE = "xxxx"
                     End If
                 End If
                 If ChkDate.Checked = True Then
