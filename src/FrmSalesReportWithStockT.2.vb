@@ -68,6 +68,8 @@ Partial Public Class FrmSalesReportWithStockT
             Dim br As New Drawing2D.LinearGradientBrush(.DisplayRectangle, color1, _
                 color2, Drawing2D.LinearGradientMode.Vertical)
             g.FillRectangle(br, .DisplayRectangle)
+            br.Dispose()
+            g.Dispose()
             .BackgroundImage = bmp
             .Image = Nothing
         End With
