@@ -176,6 +176,7 @@ Partial Public Class FrmSalesReportWithStockT
         Dim CPCON As New SqlConnection
         CPCON.ConnectionString = conset.TranStr
         CPCON.Open()
+        CPCON.Dispose()
 
         Dim NOfDate As Integer = 0
         Dim StockDate() As String
