@@ -973,6 +973,7 @@ Partial Public Class FrmSalesReportWithStockT
                         .Rows(.Row)(23) = Trim(DtTemp.Item("Sno") & "")
                         .Rows(.Row)(24) = Trim(DtTemp.Item("Rno") & "")
                     Loop
+                    DtTemp.Close()
                 End If
             End If
         End With
@@ -1123,6 +1124,7 @@ Partial Public Class FrmSalesReportWithStockT
                     .Rows(.Row)(27) = Val(DtTemp.Item("Ranges") & "")
                     .Rows(.Row)(28) = Trim(DtTemp.Item("RangeName") & "")
                 Loop
+                DtTemp.Close()
             End With
         End If
         With MsfReport
