@@ -267,6 +267,7 @@ Partial Public Class FrmSalesReports
         SKCLEAR("SKHUIDRep" & Trim(Node_ID), RepTranCon)
         If SKCREATE(unionstr, TranCon) = False Then
             MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "K.Ramesh")
+            cn.Dispose()
             Exit Sub
         End If
         With Msf
@@ -577,6 +578,7 @@ Partial Public Class FrmSalesReports
                         .SetCellStyle(.Row, i, SBStyle7)
                     Next
                     LstBr = UCase(Trim("" & Str1("BranchName") & ""))
+                    LstMetal = "XXXXXX"
                     .AllowMerging = AllowMergingEnum.Free
                     .Rows(.Row).AllowMerging = True
                     .Rows(.Row).TextAlign = TextAlignEnum.CenterCenter
@@ -893,6 +895,7 @@ Partial Public Class FrmSalesReports
                             .SetCellStyle(.Row, i, SBStyle7)
                         Next
                         LstBr = UCase(Trim("" & Str1("BranchName") & ""))
+                        LstMetal = "XXXXXX"
                         .AllowMerging = AllowMergingEnum.Free
                         .Rows(.Row).AllowMerging = True
                         .Rows(.Row).TextAlign = TextAlignEnum.CenterCenter
@@ -1082,5 +1085,6 @@ Partial Public Class FrmSalesReports
             .Refresh()
             .Focus()
         End With
+        cn.Dispose()
     End Sub
 End Class
