@@ -141,7 +141,6 @@ Public Class FrmSalesReturnDetail
             Qry &= " order by Rno,RDate,Metal,Sno"
             Dim con As New SqlClient.SqlConnection
             con.ConnectionString = TranStr
-            con.Open()
 
             Dim da As New SqlDataAdapter(Qry, con)
             Dim ds As New DataSet
