@@ -554,6 +554,7 @@ Partial Public Class FrmSalesSectionWise
                     ' The stored name is upper-cased and trimmed to match the comparison above, so
                     ' names that differ only by case or spaces share one heading.
                     LBranch = UCase(Trim("" & Dr!BranchName & ""))
+                    LMet = "XXXXXX" : LSec = "XXXXXX" : LStk = "..xxxx..df"
                     .AllowMerging = C1.Win.C1FlexGrid.AllowMergingEnum.Free
                     .Rows(.Row).AllowMerging = True
                     .Rows(.Row).TextAlign = C1.Win.C1FlexGrid.TextAlignEnum.CenterCenter
@@ -946,6 +947,7 @@ Partial Public Class FrmSalesSectionWise
             .Focus()
 
         End With
+        Cn.Dispose()
     End Sub
 
 End Class

@@ -104,6 +104,30 @@ Public Class SalesReportTests
         screen.Close()
     End Sub
 
+    <Fact>
+    Public Sub SectionWiseHeadsEachBranchWithItsMetalThoughTheBranchBeforeEndedOnIt()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Item(n) : Item(n + 1)
+        Dim day As New Date(2026, 8, 21)
+        Sale(n, n, day, 1, 2, 10000)
+        Sale(n + 1, n + 1, day, 1, 3, 15000)
+        f.Picture1.Visible = False : f.VISIBLES()
+        Dim screen As FrmSalesSectionWise = Global.OBVITO.My.MyProject.Forms.FrmSalesSectionWise
+        screen.Show()
+        screen.DtpFrDate.Value = day : screen.DtpToDate.Value = day
+        screen.CboBranch.Text = ""
+        screen.ChkBranchBreakUp.Checked = True
+        screen.CmdView.PerformClick()
+        ' Both branches sell gold: each branch heading is followed by the gold heading.
+        For Each b As Integer In {n, n + 1}
+            Dim head As List(Of Integer) = RowsWith(screen.Msf, 0, "BR" & b)
+            Assert.NotEmpty(head)
+            Assert.Equal("GOLD", CStr(screen.Msf(head(0) + 1, 0)))
+        Next
+        screen.Close()
+    End Sub
+
     ' ---- FrmSalesSectionWiseSummary ------------------------------------------------------------
 
     <Fact>
