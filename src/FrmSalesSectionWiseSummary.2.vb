@@ -48,6 +48,7 @@ Partial Public Class FrmSalesSectionWiseSummary
         CurServer = ""
         CN.ConnectionString = conset.TranStr
         CN.Open()
+        CN.Close()
         Dim ServerCount As Integer
         Dim Server(100) As String
         ServerCount = 0
