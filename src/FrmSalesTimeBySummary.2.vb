@@ -50,6 +50,7 @@ Partial Public Class FrmSalesTimeBySummary
         Dim SSQL As String = ""
         CMN.ConnectionString = TranStr
         CMN.Open()
+        CMN.Close()
 
         SNO = 0
         Dim Sr(100) As String
@@ -382,6 +383,7 @@ Partial Public Class FrmSalesTimeBySummary
                         .SetCellStyle(.Row, I, STYLE3)
                     Next I
                     BranCo = UCase(Trim("" & DR.Item("BranchName") & ""))
+                    MetalCo = "XXXXXX"
                     .AllowMerging = AllowMergingEnum.Free
                     .Rows(.Row).AllowMerging = True
                     .Rows(.Row).TextAlign = TextAlignEnum.CenterCenter
