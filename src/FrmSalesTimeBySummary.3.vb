@@ -63,9 +63,14 @@ Partial Public Class FrmSalesTimeBySummary
             Str = ""
             Str1 = ""
             If Trim(CboBranch.Text) <> "" Then
-                ' The branch text must contain a backtick. Only the part before it is printed as
+                ' When the branch text contains a backtick, only the part before it is printed as
                 ' the branch name.
-                Str1 = Trim(Mid(CboBranch.Text, 1, InStr(Trim(CboBranch.Text), "`") - 1))
+                Dim Pos As Integer = InStr(Trim(CboBranch.Text), "`")
+                If Pos > 0 Then
+                    Str1 = Trim(Mid(Trim(CboBranch.Text), 1, Pos - 1))
+                Else
+                    Str1 = Trim(CboBranch.Text)
+                End If
             Else
                 Str1 = "ALL BRANCH"
             End If
