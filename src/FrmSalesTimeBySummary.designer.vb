@@ -570,7 +570,7 @@ Partial Class FrmSalesTimeBySummary
         'DtpFrDate
         '
         Me.DtpFrDate.CalendarTitleForeColor = System.Drawing.SystemColors.Window
-        Me.DtpFrDate.CustomFormat = "dd/MMM/yyyy   hh:MM  tt"
+        Me.DtpFrDate.CustomFormat = "dd/MMM/yyyy   hh:mm  tt"
         Me.DtpFrDate.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.DtpFrDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
         Me.DtpFrDate.Location = New System.Drawing.Point(289, 45)
@@ -1283,7 +1283,7 @@ Partial Class FrmSalesTimeBySummary
         'DtpToDate
         '
         Me.DtpToDate.CalendarTitleForeColor = System.Drawing.SystemColors.Window
-        Me.DtpToDate.CustomFormat = "dd/MMM/yyyy   hh:MM  tt"
+        Me.DtpToDate.CustomFormat = "dd/MMM/yyyy   hh:mm  tt"
         Me.DtpToDate.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.DtpToDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
         Me.DtpToDate.Location = New System.Drawing.Point(573, 45)
