@@ -112,8 +112,8 @@ Partial Public Class FrmSavClosing
         cmd.ExecuteNonQuery()
         cSavtranRead = cmd.ExecuteReader()
         Dim TempGoldRate As Double = 0
-        ' Only the first matching row is printed. If no row matches, no receipt is written, but
-        ' the print step below still runs.
+        ' Only the first matching row is printed. If no row matches, no receipt is written and
+        ' nothing is printed.
         If cSavtranRead.Read() Then
             FileOpen(1, SKCurDir & "\sksavClose.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
             ' The receipt number printed is the RecIssNo read from Print.txt, not a value from the
@@ -489,7 +489,11 @@ Partial Public Class FrmSavClosing
                 PrintLine(1, Chr(15))
             End If
             FileClose(1)
+        Else
+            cSavtranRead.Close()
+            Exit Sub
         End If
+        cSavtranRead.Close()
         ' The batch file is written only when it does not exist, so an existing copy is reused
         ' unchanged. It types the receipt straight to Prn so that the escape codes reach the
         ' printer as raw bytes.
