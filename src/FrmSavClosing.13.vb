@@ -104,6 +104,7 @@ Partial Public Class FrmSavClosing
                 DA.SelectCommand.Parameters.AddWithValue("@SavNo", Trim(CboSavNo.Text))
                 Dim Das As New DataSet
                 DA.Fill(Das, "SKSavTranl" & Node_ID)
+                MyCon.Dispose()
                 With DataProduct
                     .DataSource = Nothing
                     .DataSource = Das.Tables("SKSavTranl" & Node_ID)
