@@ -295,11 +295,17 @@ PART:
                     tra.Rollback()
 
                 End If
+                If mconn IsNot Nothing Then mconn.Close()
+                If tconn IsNot Nothing Then tconn.Close()
                 Err.Description = ""
-                GoTo uptoid
+                Resume uptoid
             Else
-                ttra.Rollback()
-                tra.Rollback()
+                If cond = 1 Then
+                    ttra.Rollback()
+                    tra.Rollback()
+                End If
+                If mconn IsNot Nothing Then mconn.Close()
+                If tconn IsNot Nothing Then tconn.Close()
                 Err.Description = ""
                 Exit Sub
             End If
@@ -309,6 +315,8 @@ PART:
         ' commits succeed.
         ttra.Commit()
         tra.Commit()
+        mconn.Close()
+        tconn.Close()
 
         ClosingMem = True
         MsgBox("SavingsNo : " & Trim(CbocSavNo), MsgBoxStyle.Information Or MsgBoxStyle.MsgBoxSetForeground, "J.Doe")
