@@ -162,7 +162,7 @@ Partial Public Class FrmSavClosing
                 If FixedScheme = "Y" Then
                     ' A fixed scheme accepts only an instalment that exactly equals the carried
                     ' amount plus the difference and exists as a live FixedAmount row.
-                    rs = SKDATA("select * from FixedAmount where schemecode=" & Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) & _
+                    rs = SKDATA("select * from FixedAmount where schemecode=" & Val(Mid(CboChangeScheme.Text, InStr(Trim(CboChangeScheme.Text), "`") + 1)) & _
                     " and Ins_Amount=" & Val(Val(TxtcAmount.Text) + Val(TxtDiff.Text)) & " and isnull(de,'')<>'Y'", MainCon)
                     If rs.Read Then
                     Else
@@ -172,6 +172,7 @@ Partial Public Class FrmSavClosing
             Else
                 MsgBox("Please Fill Scheme")
                 CboChangeScheme.Focus()
+                Exit Sub
             End If
             '''This For Change Gold And Silver Rate
             TxtGRate.Text = bullion(Format(DtpRecDate.Value, "dd/MMM/yyyy"), Val(SKPARAMCONTROL("SAVINGGOLDRATEPURITY", "PARAMDOUBLE")), "G")

@@ -554,6 +554,23 @@ Public Class SavingsTests
     End Sub
 
     <Fact>
+    Public Sub ClosingChangeNeedsTheSchemeToChangeTo()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 10), 1000D, 2)
+        Dim screen As FrmSavClosing = OpenClosing(f, "SAVINGS CLOSING")
+        Try
+            screen.CboSavNo.Text = acc.SavNo
+            TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "CboSavNo_KeyDown", screen.CboSavNo, Keys.Enter))
+            screen.CboChangeScheme.SelectedIndex = -1
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.Yes, Sub() TaggingTests.Key(screen, "TxtCRemarks_KeyDown", screen.TxtCRemarks, Keys.Enter))
+            Assert.Equal({"Please Fill Scheme"}, seen.ToArray())
+            Assert.Equal("N", MuaScreens.Scalar(conset.TRANDB, "select closed from SavMaster where SavNo=@v", P("@v", acc.SavNo)))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ClosingEstimateIsSavedAndTheClosingTakesItBack()
         Dim f As MainForm = StartTests.MainWindow()
         Dim acc As New Account(New Date(2026, 4, 4), 1200D, 2)
