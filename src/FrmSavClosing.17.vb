@@ -23,7 +23,7 @@ Partial Public Class FrmSavClosing
                 ' already closed is taken out of the list and nothing more is loaded.
                 rsCode = SKDATA("select * from SavMaster where Savno='" & Replace(Trim(CboSavNo.Text), "'", "''") & "' and SchemeCode=" & Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) & " and isnull(closed,'')='Y' ", TranCon)
                 If rsCode.Read Then
-                    CboSavNo.Items.RemoveAt(CboSavNo.SelectedIndex)
+                    If CboSavNo.SelectedIndex >= 0 Then CboSavNo.Items.RemoveAt(CboSavNo.SelectedIndex)
                     CboSavNo.Focus() : Exit Sub
                 End If
                 ' Both values are reset first, so a missing Scheme row leaves them blank. A blank
@@ -74,6 +74,7 @@ Partial Public Class FrmSavClosing
                 Dim adaptertemp As New SqlClient.SqlDataAdapter(sSql, connection)
                 Dim dstemp As New DataSet
                 adaptertemp.Fill(dstemp, "SKSavTranl" & Node_ID)
+                connection.Dispose()
                 With DataProduct
                     ' The grid is unbound before the new table is bound so that its columns are
                     ' built again.
