@@ -541,6 +541,23 @@ Public Class SavingsTests
     End Sub
 
     <Fact>
+    Public Sub ClosingPutsBackABonusIncreaseThatIsNotAllowed()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 8), 1000D, 3)
+        Dim screen As FrmSavClosing = OpenClosing(f, "SAVINGS CLOSING")
+        Try
+            screen.CboSavNo.Text = acc.SavNo
+            TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "CboSavNo_KeyDown", screen.CboSavNo, Keys.Enter))
+            screen.TxtBonusAmt.Text = "500"
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.No, Sub() TaggingTests.Invoke(screen, "TxtBonusAmt_Leave", screen.TxtBonusAmt, EventArgs.Empty))
+            Assert.Equal({"Bonus Amount Not Allow Increase Are You Allow"}, seen.ToArray())
+            Assert.Equal("3000.00", screen.TxtTotalAmt.Text)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ClosingRefusesASavingsNumberThatIsNotOpen()
         Dim f As MainForm = StartTests.MainWindow()
         Dim screen As FrmSavClosing = OpenClosing(f, "SAVINGS CLOSING")
