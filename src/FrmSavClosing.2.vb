@@ -53,6 +53,7 @@ Partial Public Class FrmSavClosing
                 ' empty instead of holding the previous scheme's values.
                 Txtmonths.Text = ""
                 TxtAmount.Text = ""
+                txtinterest.Text = ""
                 SchemeYear = ""
                 SchemeWC = ""
                 If objBankRs.Read Then
