@@ -116,6 +116,8 @@ Partial Public Class FrmSavClosing
             PrintLine(1, "")
             FileClose(1)
         End If
+        reccc.Close()
+        PCon.Connection.Close()
         ' The batch is created only when missing, so an existing SKSav.Bat is reused unchanged.
         If Dir(SKCurDir & "\SKSav.Bat", FileAttribute.Normal) = "" Then
             FileOpen(1, SKCurDir & "\SKSav.Bat", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
