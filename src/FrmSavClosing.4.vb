@@ -129,7 +129,11 @@ Partial Public Class FrmSavClosing
                 ' list, and the key press ends there.
                 tr = conset.SKDATA("select * from SavMaster where Savno='" & SavNoKey & "' and SchemeCode=" & Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) & " and isnull(closed,'')='Y' ", BranchTranCon)
                 If tr.Read Then
-                    CboSavNo.Items.RemoveAt(CboSavNo.SelectedIndex)
+                    If CboSavNo.SelectedIndex >= 0 Then
+                        CboSavNo.Items.RemoveAt(CboSavNo.SelectedIndex)
+                    ElseIf CboSavNo.FindStringExact(Trim(CboSavNo.Text)) >= 0 Then
+                        CboSavNo.Items.RemoveAt(CboSavNo.FindStringExact(Trim(CboSavNo.Text)))
+                    End If
                     CboSavNo.Focus()
                     Exit Sub
                 End If
@@ -308,6 +312,7 @@ ChEck:
                     .RowsDefaultCellStyle.BackColor = Color.PowderBlue
                     .Refresh()
                 End With
+                cn.Close()
                 TxtBonusAmt.Text = ""
                 BonusAmt = Val(TxtBonusAmt.Text)
                 TxtNo_Ins.Text = ""
@@ -437,7 +442,8 @@ ChEck:
                     If Not tr("WeightCash") Is DBNull.Value Then
                         SchemeWC = tr("WeightCash")
                     End If
-                    ' A master with no maturity date is given JDate plus 11 months, so joining on
+                    ' A master with no maturity date but a join date is given JDate plus 11
+                    ' months, so joining on
                     ' the 15th of a month gives the 15th of the month eleven months later.
                     If Not tr("MaturityDate") Is DBNull.Value Then
                         MaturityDate = Format(tr("MaturityDate"), "dd/MMM/yyyy")
@@ -448,8 +454,8 @@ ChEck:
                     If Not tr("Months") Is DBNull.Value Then
                         SavMonth = tr("Months")
                     End If
-                    DtpDateTime = Format(tr("JDate"), "dd/MMM/yyyy")
-                    If Trim(MaturityDate) = "" Then
+                    If Not tr("JDate") Is DBNull.Value Then DtpDateTime = Format(tr("JDate"), "dd/MMM/yyyy")
+                    If Trim(MaturityDate) = "" And Trim(JDate) <> "" Then
                         MaturityDate = Format(DateAdd(DateInterval.Month, 11, DtpDateTime), "dd/MMM/yyyy")
                     End If
                     ' With RestrictInterest, the interest periods run SavMonth months at a time
@@ -460,6 +466,7 @@ ChEck:
                             If Val(SavMonth) = 0 Then
                                 SavMonth = SavMonth1
                             End If
+                            If Val(SavMonth) = 0 Or Trim(JDate) = "" Then RestrictInterest = False
                         End If
                     End If
                 End If
@@ -505,9 +512,7 @@ CurRate:
                         End If
                     ElseIf Trim(UCase(compcode)) = "SRRB8" Then
                         If Trim(MaturityDate) <> "" Then
-                            If Trim(MAturityDate1) = "" Then
-                                MAturityDate1 = MaturityDate
-                            End If
+                            MAturityDate1 = MaturityDate
                             If DtpRecDate.Value < MAturityDate1 Then
                                 If MsgBox("Amount Wise Calculation", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "R.Prakash") = MsgBoxResult.Yes Then
                                     chkdraw = True
@@ -537,8 +542,8 @@ ankk:
                                 ' SavMonth 12 and an instalment two months after joining, the
                                 ' boundary is twelve months after joining, and a closing at
                                 ' fourteen months counts days only up to month twelve. SavMonth
-                                ' must be above zero, or the boundary never moves and the loop
-                                ' does not end.
+                                ' is above zero and JDate is set here: without them the interest
+                                ' is not restricted.
                                 SCount = SavMonth
                                 LenJDate = JDate
                                 Do
@@ -554,7 +559,7 @@ ankk:
                             Else
                                 ' The maturity date caps the days when the receipt date is past
                                 ' it. An empty maturity date occurs only when no master row was
-                                ' read.
+                                ' read or the row has neither a maturity nor a join date.
                                 If Trim(MaturityDate) = "" Then
                                     Tcmd = New SqlClient.SqlCommand("select floor(datediff(day,'" & Format(tr("recdate"), "dd/MMM/yyyy") & "','" & Format(DtpRecDate.Value, "dd/MMM/yyyy") & "')) as re from code", MainCon)
                                 Else
@@ -770,7 +775,7 @@ ankk1:
                 If Trim(UCase(compcode)) = "SRRA4" Or Trim(UCase(compcode)) = "SRRE8" Or Trim(UCase(compcode)) = "SRRH0" Or Trim(UCase(compcode)) = "SRRI0" Or Trim(UCase(compcode)) = "SRRC8" Then
                     If Trim(UCase(cSchemeWC)) = "W" Then
                         'weight cash
-                        If Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) = 8 Or Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) = 9 Or Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) = 10 Then
+                        If (Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) = 8 Or Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) = 9 Or Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) = 10) And Trim(JDate) <> "" Then
                             LMDate = JDate
                             LDMDate = Format(DtpRecDate.Value, "dd/MMM/yyyy")
                             nodays = DateDiff(DateInterval.Day, LMDate, LDMDate)
@@ -831,9 +836,7 @@ ankk1:
                     If DiffAmtSave Then
                         If Trim(UCase(compcode)) = "SRRB8" Then
                             If Trim(MaturityDate) <> "" Then
-                                If Trim(MAturityDate1) = "" Then
-                                    MAturityDate1 = MaturityDate
-                                End If
+                                MAturityDate1 = MaturityDate
                                 If DtpRecDate.Value < MAturityDate1 Then
                                     If MsgBox("Amount Wise Calculation", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "R.Prakash") = MsgBoxResult.Yes Then
                                         chkdraw = True
@@ -1214,6 +1217,7 @@ PrintAgn:
                     .Refresh()
                 End With
 
+                cn.Close()
                 TxtBonusAmt.Text = ""
                 BonusAmt = Val(TxtBonusAmt.Text)
                 Txtmonths.Text = ""

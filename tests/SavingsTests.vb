@@ -521,6 +521,21 @@ Public Class SavingsTests
     End Sub
 
     <Fact>
+    Public Sub ClosingTakesUpAnAccountWithoutAJoinDate()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 11), 1000D, 3)
+        Exec(conset.TRANDB, "update SavMaster set Jdate=null where SavNo=@v", P("@v", acc.SavNo))
+        Dim screen As FrmSavClosing = OpenClosing(f, "SAVINGS CLOSING")
+        Try
+            screen.CboSavNo.Text = acc.SavNo
+            TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "CboSavNo_KeyDown", screen.CboSavNo, Keys.Enter))
+            Assert.Equal("3000.00", screen.TxtAmount.Text)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ClosingRefusesAUserWithoutTheClosingRight()
         Dim f As MainForm = StartTests.MainWindow()
         Dim acc As New Account(New Date(2026, 4, 6), 1000D, 2)
