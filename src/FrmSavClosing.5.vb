@@ -57,15 +57,18 @@ Partial Public Class FrmSavClosing
                         If Not Trim(DtRd1.Item("Dates") & "") = "" Then
                             DtpRecDate.Value = Format(DtRd1.Item("Dates"), "dd/MMM/yyyy")
                         Else
+                            DtRd1.Close()
                             MsgBox("Date Session Failed", MsgBoxStyle.OkOnly)
                             Me.Close()
                             Return
                         End If
                     Else
+                        DtRd1.Close()
                         MsgBox("Date Session Failed", MsgBoxStyle.OkOnly)
                         Me.Close()
                         Return
                     End If
+                    DtRd1.Close()
                 End If
             End If
             ' A logged-in user code above zero is required before any access check runs.
@@ -95,7 +98,9 @@ Partial Public Class FrmSavClosing
                     If DtRd.Read Then
                         lblUserCode.Text = Val(DtRd.Item("Oper_Code") & "")
                         lblUserName.Text = Trim(DtRd.Item("OperName") & "")
+                        DtRd.Close()
                     Else
+                        DtRd.Close()
                         MsgBox("Invalid Staff", MsgBoxStyle.OkOnly)
                         Exit Sub
                     End If
