@@ -52,7 +52,7 @@ Partial Public Class FrmSavClosing
                 ' The scheme code is the number after the first backtick in the scheme text.
                 ' Without a backtick, Val reads from the start of the text.
                 RDR = SKDATA("select * from Scheme where schemecode=" & Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)), MainCon)
-                Txtmonths.Text = "" : TxtAmount.Text = ""
+                Txtmonths.Text = "" : TxtAmount.Text = "" : txtinterest.Text = ""
                 SchemeYear = "" : SchemeWC = ""
                 If RDR.Read Then
                     If Not RDR!No_Ins Is DBNull.Value Then Txtmonths.Text = RDR!No_Ins
@@ -296,16 +296,18 @@ lb1:
                 If Not RDR!MaturityDate Is DBNull.Value Then MaturityDate = Format(RDR!MaturityDate, "dd/MMM/yyyy")
                 If Not RDR!JDate Is DBNull.Value Then JDate = Format(RDR!JDate, "dd/MMM/yyyy")
                 If Not RDR!Months Is DBNull.Value Then SavMonth = RDR!Months
-                Dim JoinDate As Date : JoinDate = Format(RDR!JDate, "dd/MMM/yyyy")
+                Dim JoinDate As Date : If Not RDR!JDate Is DBNull.Value Then JoinDate = Format(RDR!JDate, "dd/MMM/yyyy")
                 ' Without a maturity date, maturity is 11 months after joining. For example, a
                 ' join date of 15/Jan gives 15/Dec.
-                If Trim(MaturityDate) = "" Then MaturityDate = Format(DateAdd(DateInterval.Month, 11, JoinDate), "dd/MMM/yyyy")
+                If Trim(MaturityDate) = "" And Not Trim(JDate) = "" Then MaturityDate = Format(DateAdd(DateInterval.Month, 11, JoinDate), "dd/MMM/yyyy")
                 If Not RDR!RestrictInterest Is DBNull.Value Then
                     If UCase(Trim(RDR!RestrictInterest)) = "Y" Then
                         RestrictInterest = True
                         ' Restricted interest with no month count on the savings record falls back
-                        ' to the scheme's number of instalments.
+                        ' to the scheme's number of instalments. With neither, or no join date, the
+                        ' interest is not restricted.
                         If Val(SavMonth) = 0 Then SavMonth = SavMonth1
+                        If Val(SavMonth) = 0 Or Trim(JDate) = "" Then RestrictInterest = False
                     End If
                 End If
             End If
@@ -336,7 +338,7 @@ lb1:
                         End If
                     ElseIf UCase(Trim(compcode)) = "SRRB8" Then
                         If Not Trim(MaturityDate) = "" Then
-                            If Trim(MAturityDate1) = "" Then MAturityDate1 = CDate(MaturityDate)
+                            MAturityDate1 = CDate(MaturityDate)
                             If DtpRecDate.Value < MAturityDate1 Then
                                 If MsgBox("Amount Wise Calculation", vbQuestion + vbYesNo + vbDefaultButton2, "M.Arun") = vbYes Then
                                     I = True : GoTo Skip1
@@ -567,7 +569,7 @@ lb13:
             ' shown from the days since joining.
             If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Then
                 If UCase(Trim(cSchemeWC)) = "W" Then
-                    If Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) = 8 Or Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) = 9 Or Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) = 10 Then
+                    If (Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) = 8 Or Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) = 9 Or Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) = 10) And Trim(JDate) <> "" Then
                         Dim MonDt As Date : MonDt = JDate
                         Dim RecDt As Date : RecDt = Format(DtpRecDate.Value, "dd/MMM/yyyy")
                         Dim DtDiff As Long, Mon As Integer
@@ -619,7 +621,7 @@ lb13:
             ElseIf DiffAmtSave Then
                 If UCase(Trim(compcode)) = "SRRB8" Then
                     If Not Trim(MaturityDate) = "" Then
-                        If Trim(MAturityDate1) = "" Then MAturityDate1 = CDate(MaturityDate)
+                        MAturityDate1 = CDate(MaturityDate)
                         ' SRRB8 asks again before maturity. Yes keeps the difference empty.
                         If DtpRecDate.Value < MAturityDate1 Then
                             If MsgBox("Amount Wise Calculation", vbQuestion + vbYesNo + vbDefaultButton2, "M.Arun") = vbYes Then
