@@ -278,6 +278,8 @@ Partial Public Class FrmSavClosing
                 If rs1.Read Then
                     FixedBonusAmt = Val(rs1("Bonus_Amount") & "")
                 End If
+                rs1.Close()
+                cmd2.Connection.Close()
             End If
 1:
             ' Each part is rounded to two decimals before adding, so the total matches the per-row
