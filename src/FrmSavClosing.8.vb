@@ -33,6 +33,7 @@ Partial Public Class FrmSavClosing
         cnSav = New System.Data.SqlClient.SqlConnection
         cnSav.ConnectionString = MainStr
         cnSav.Open()
+        cnSav.Dispose()
         Call SKCLEAR("SKSavTranCV" & Node_ID, RepTranCon)
         ' SELECT INTO creates the table and fails if it already exists. The Node_ID suffix keeps
         ' each workstation's copy separate. Rows with de set to 'Y' are left out, and a null de
