@@ -113,6 +113,8 @@ Partial Public Class FrmSavClosing
                     TranCmd.CommandText = "update " & BACKDB & ".Dbo.savmaster set Transfered='',CSallowWt=" & Val(ADJT) & " where savno='" & Trim(.Item("savNo", .CurrentRow.Index).Value).Replace("'", "''") & "'"
                     TranCmd.ExecuteNonQuery()
                     MainTran.Commit()
+                    MainCon.Close()
+                    TranCon.Close()
                     MsgBox("UpDate Sucess")
                     ' Reloads the list so the edited value shows.
                     CmdView_Click(CmdView, SKClick)
@@ -122,6 +124,8 @@ Partial Public Class FrmSavClosing
 ErrLoop:
                     If cond = 1 Then MainTran.Rollback()
                     If Err.Description <> "" Then MsgBox(Err.Description)
+                    If Not MainCon Is Nothing Then MainCon.Close()
+                    TranCon.Close()
                 End With
             End If
             Exit Sub
@@ -183,12 +187,16 @@ ErrLoop:
                     TranCmd.CommandText = "update " & BACKDB & ".Dbo.savmaster set Transfered='',CWasPer=" & Val(ADJT) & " where savno='" & Trim(.Item("savNo", .CurrentRow.Index).Value).Replace("'", "''") & "'"
                     TranCmd.ExecuteNonQuery()
                     MainTran.Commit()
+                    MainCon.Close()
+                    TranCon.Close()
                     MsgBox("UpDate Sucess")
                     CmdView_Click(CmdView, SKClick)
                     Exit Sub
 ErrLoop1:
                     If cond = 1 Then MainTran.Rollback()
                     If Err.Description <> "" Then MsgBox(Err.Description)
+                    If Not MainCon Is Nothing Then MainCon.Close()
+                    TranCon.Close()
                 End With
             End If
             Exit Sub
@@ -291,13 +299,18 @@ ErrLoop1:
                     ' These are two separate commits: first the savings changes on TranCon, then
                     ' the SMS rows on MainCon.
                     MainTran.Commit()
+                    cond = 0
                     MainConTran.Commit()
+                    MainCon.Close()
+                    TranCon.Close()
                     MsgBox("Recall Sucess")
                     CmdView_Click(CmdView, SKClick)
                     Exit Sub
 ErrLoop2:
                     If cond = 1 Then MainTran.Rollback()
                     If Err.Description <> "" Then MsgBox(Err.Description)
+                    If Not MainCon Is Nothing Then MainCon.Close()
+                    TranCon.Close()
                 End With
             End If
         End If
