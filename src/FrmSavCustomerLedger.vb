@@ -156,8 +156,8 @@ Public Class FrmSavCustomerLedger
                 Do Until ShowView(strdb) = True
                     ' The next name is compcode followed by the numbers at characters 6-7 and 8-9
                     ' of the current name, each reduced by one. For example, 14 and 15 become 13
-                    ' and 14. Val drops leading zeros, so 09 becomes 8, not 08.
-                    strdb = compcode & Val(Mid(strdb, 6, 2)) - 1 & Val(Mid(strdb, 8, 2)) - 1
+                    ' and 14. Each part keeps two digits, so 09 becomes 08.
+                    strdb = compcode & Format(Val(Mid(strdb, 6, 2)) - 1, "00") & Format(Val(Mid(strdb, 8, 2)) - 1, "00")
                     RsTemp = SKDATA("Select Name from Master.dbo.SysDataBases with (nolock) where Name='" & Trim(strdb) & "'", MainCon)
                     If RsTemp.Read = True Then
                         RsTemp.Close()
@@ -344,7 +344,7 @@ Public Class FrmSavCustomerLedger
         Dim PhotoFile As String
         RsTemp = Nothing
         If e.KeyCode = Keys.Enter Then
-            If Trim(cusflx.SelectedItems(0).SubItems(1).Text) <> "" And Val(cusflx.SelectedItems(0).SubItems(6).Text) > 0 Then
+            If cusflx.SelectedItems.Count > 0 AndAlso (Trim(cusflx.SelectedItems(0).SubItems(1).Text) <> "" And Val(cusflx.SelectedItems(0).SubItems(6).Text) > 0) Then
                 With LstAdd
                     .Items.Clear() : .Clear() : PICTPATH = SKPARAMCONTROL("PICTUREPATH", "PARAMTEXT")
                     RsTemp = SKDATA("select * from Customer where cuscode=" & Val(cusflx.SelectedItems(0).SubItems(6).Text), MainCon)
@@ -525,6 +525,7 @@ Public Class FrmSavCustomerLedger
             " order by RecDate,No_Ins", TranConn)
             Dim ds As New DataSet()
             da.Fill(ds, "SKSavTranl" & Node_ID)
+            TranConn.Close()
             With DataProduct
                 .DataSource = Nothing
                 .DataSource = ds.Tables("SKSavTranl" & Node_ID)

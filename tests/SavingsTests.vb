@@ -121,6 +121,19 @@ Public Class SavingsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub LedgerNameListTakesEnterBeforeARowIsChosen()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 6, 6), 1000D, 1)
+        Dim screen As FrmSavCustomerLedger = OpenLedger(f)
+        Try
+            screen.TxtName.Text = acc.CusName
+            Assert.Null(Record.Exception(Sub() TaggingTests.Key(screen, "cusflx_KeyDown", screen.cusflx, Keys.Enter)))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
     ' ---- Savings daily transaction report (MnuSavingsDailyTransaction) ----
 
     <Fact>
