@@ -175,6 +175,7 @@ ErrHand:
         SKSchemeFixDataAdapter = New SqlDataAdapter(StrSchemeFixData, SKSchemeFixCon)
         SKSchemeFixDs = New DataSet
         SKSchemeFixDataAdapter.Fill(SKSchemeFixDs, "SKSchemeFix" & Node_ID)
+        SKSchemeFixCon.Close()
         Dim SalesHead As DataGridViewCellStyle
         SalesHead = DataProduct.ColumnHeadersDefaultCellStyle()
         SalesHead.Alignment = DataGridViewContentAlignment.TopLeft
@@ -260,7 +261,7 @@ ErrHand:
 
     Private Sub save()
         If MsgBox("Do You Want Save", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "R.MOHAN") = MsgBoxResult.Yes Then
-            On Error GoTo 0
+            On Error GoTo SaveErr
             Dim Rssk As SqlDataReader
             Rssk = SKDATA("select * from code", HeadMainCon)
             If Not Rssk.IsClosed Then Rssk.Close()
@@ -300,7 +301,7 @@ ErrHand:
                     Skcmd.ExecuteNonQuery()
                 Next i
             End With
-0:
+SaveErr:
             If Trim(Err.Description) <> "" Then
                 MsgBox(Err.Description)
                 tr.Rollback()
@@ -311,6 +312,7 @@ ErrHand:
                 ' the schemes and empties the grid.
                 Call CmdAdd_Click(CmdAdd, E1)
             End If
+            BonusCon.Close()
         Else
             MsgBox("No Record Save")
         End If
