@@ -16,12 +16,8 @@ Partial Public Class FrmSavNameWiseReport
         Dim RLine As String = ""
         camt = 0 'Current Page Total
         CWt = 0
-        CTotAmt = 0 'Running Page Total
-        CTotWt = 0
         DAmt = 0
         DWt = 0
-        DTotAmt = 0
-        DTotWt = 0
         ' The cover-letter strings are all drawn with TxtFont, set here to Bamini 14. They rely on
         ' this font to print as intended.
         TxtFont.Font = New System.Drawing.Font("Bamini", 14)
@@ -156,6 +152,10 @@ Partial Public Class FrmSavNameWiseReport
                     If Trim(.Items(Currow).SubItems(9).Text) = "ZZZZZ" Then
                         StrSavNoP = Trim(.Items(Currow).SubItems(1).Text)
                         PagNo = 0
+                        CTotAmt = 0 'Running Page Total
+                        CTotWt = 0
+                        DTotAmt = 0
+                        DTotWt = 0
                     End If
                     ' PagNo counts statement pages only. Address-only pages never reach this
                     ' branch and carry no page number.
@@ -553,6 +553,8 @@ Partial Public Class FrmSavNameWiseReport
                             Str = Str & Space(10) & Microsoft.VisualBasic.RSet(Format(Val(DAmt), "0.00"), 14)
                             Str = Str & Space(1) & Microsoft.VisualBasic.RSet(Format(Val(DWt), "0.000"), 10)
                             Str = Str & Space(1) & Microsoft.VisualBasic.LSet(" ", 12)
+                            e.Graphics.DrawString(Str, TxtAmount.Font, Brushes.Black, 0, (LineCount * 20))
+                            LineCount += 1
                             camt = 0
                             CWt = 0
                             DAmt = 0
@@ -585,6 +587,8 @@ Partial Public Class FrmSavNameWiseReport
                     Str = Str & Space(10) & Microsoft.VisualBasic.RSet(Format(Val(DAmt), "0.00"), 14)
                     Str = Str & Space(1) & Microsoft.VisualBasic.RSet(Format(Val(DWt), "0.000"), 10)
                     Str = Str & Space(1) & Microsoft.VisualBasic.LSet(" ", 12)
+                    e.Graphics.DrawString(Str, TxtAmount.Font, Brushes.Black, 0, (LineCount * 20))
+                    LineCount += 1
 
                     camt = 0
                     CWt = 0
