@@ -83,6 +83,7 @@ Partial Public Class FrmSavNameWiseReport
             If SchMast.Read = False Then
                 CheckFD = True
             End If
+            SchMast.Close()
             If CheckFD = True Then
                 CmdStr = " and savno in(Select SavNo from " & TRANDB & ".dbo.SavMaster where isnull(closed,'')<>'Y') "
                 CmdStr = ""
@@ -128,11 +129,11 @@ Partial Public Class FrmSavNameWiseReport
                 ' Amount due minus amount paid, for open accounts that are not deleted. For
                 ' example, 3 calendar months since JDate counts as 3+1 = 4 months. At 1000 a month
                 ' that is 4000 due, and with 2500 paid the pending amount is 1500.
-                TmpVal = "select M.SavNo,((datediff(m,M.Jdate,'" & Now.ToString("dd/MMM/yyyy") & "')+1)*max(M.Amount))-Sum(D.Amount) Amount,(select top 1 Amount from " & TRANDB & ".dbo.SavMaster where Schemecode=M.Schemecode and SavNo=M.SavNo and isnull(de,'')<>'Y' ) Ins_Amt into SKSavTranPD" & Node_ID & " from " & TRANDB & ".Dbo.SavMaster M Left Join SKSavTranPD1" & Node_ID & " D on isnull(D.SavNo,'')=isnull(M.SavNo,'') " & _
+                TmpVal = "select M.SavNo,((datediff(m,M.Jdate,'" & Now.ToString("dd/MMM/yyyy") & "')+1)*max(M.Amount))-isnull(Sum(D.Amount),0) Amount,(select top 1 Amount from " & TRANDB & ".dbo.SavMaster where Schemecode=M.Schemecode and SavNo=M.SavNo and isnull(de,'')<>'Y' ) Ins_Amt into SKSavTranPD" & Node_ID & " from " & TRANDB & ".Dbo.SavMaster M Left Join SKSavTranPD1" & Node_ID & " D on isnull(D.SavNo,'')=isnull(M.SavNo,'') " & _
                           "where isnull(M.De,'')<>'Y' and isnull(M.Closed,'')<>'Y' group by M.savno,D.SavNo,M.Schemecode,M.JDate "
                 SKCREATE(TmpVal, MainCon)
-                ' An account with no receipts gets a null sum from the left join. This update
-                ' turns that null into 0.
+                ' An account with no receipts gets a null sum from the left join, counted as 0
+                ' paid. This update turns any remaining null amount into 0.
                 SKCREATE("Update SKSavTranPD" & Node_ID & " Set Amount= 0 where isnull(amount,0)= 0 ", MainCon)
                 Dim FilterText As String = Trim(CboFilter.Text)
                 ' A filter column must be chosen before any list is built.
@@ -384,6 +385,7 @@ Partial Public Class FrmSavNameWiseReport
             If SchMast.Read = False Then
                 CheckFD = True
             End If
+            SchMast.Close()
             If CheckFD = True Then
                 CmdStr = " and savno in(Select SavNo from " & TRANDB & ".dbo.SavMaster where isnull(closed,'')<>'Y') "
                 CmdStr = ""
@@ -398,7 +400,7 @@ Partial Public Class FrmSavNameWiseReport
                           "select SUM(CASE WHEN RECISS='R' THEN AMOUNT ELSE -AMOUNT END) AMOUNT,SAVNO,(select top 1 Ins_Amount from Scheme where Schemecode=D.Schemecode) Ins_Amt from " & TRANDB & ".Dbo.SavTranl D where  isnull(de,'')<>'Y' " & CmdStr & " Group by SchemeCode,SavNo"
                 SKCREATE(TmpVal, MainCon)
                 SKCLEAR("SKSavTranPD" & Node_ID, MainCon)
-                TmpVal = "select M.SavNo,((datediff(m,M.Jdate,'" & Now.ToString("dd/MMM/yyyy") & "')+1)*max(M.Amount))-Sum(D.Amount) Amount,(select top 1 Amount from " & TRANDB & ".dbo.SavMaster where Schemecode=M.Schemecode and SavNo=M.SavNo and isnull(de,'')<>'Y' ) Ins_Amt into SKSavTranPD" & Node_ID & " from " & TRANDB & ".Dbo.SavMaster M Left Join SKSavTranPD1" & Node_ID & " D on isnull(D.SavNo,'')=isnull(M.SavNo,'') " & _
+                TmpVal = "select M.SavNo,((datediff(m,M.Jdate,'" & Now.ToString("dd/MMM/yyyy") & "')+1)*max(M.Amount))-isnull(Sum(D.Amount),0) Amount,(select top 1 Amount from " & TRANDB & ".dbo.SavMaster where Schemecode=M.Schemecode and SavNo=M.SavNo and isnull(de,'')<>'Y' ) Ins_Amt into SKSavTranPD" & Node_ID & " from " & TRANDB & ".Dbo.SavMaster M Left Join SKSavTranPD1" & Node_ID & " D on isnull(D.SavNo,'')=isnull(M.SavNo,'') " & _
                           "where isnull(M.De,'')<>'Y' and isnull(M.Closed,'')<>'Y' group by M.savno,D.SavNo,M.Schemecode,M.JDate "
                 SKCREATE(TmpVal, MainCon)
                 SKCREATE("Update SKSavTranPD" & Node_ID & " Set Amount= 0 where isnull(amount,0)= 0 ", MainCon)

@@ -1020,6 +1020,27 @@ Public Class SavingsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub NameWisePendingCountsAnUnpaidAccountAsFullyDue()
+        Dim f As MainForm = StartTests.MainWindow()
+        ' Joined three months ago at 1000 a month and never paid: 4000 due, 4 instalments pending.
+        Dim acc As New Account(Date.Today.AddMonths(-3), 1000D, 0)
+        Exec(conset.MAINDB, "update Scheme set FixedScheme='Y' where schemecode=@s", P("@s", acc.Scheme))
+        Dim screen As FrmSavNameWiseReport = Global.OBVITO.My.MyProject.Forms.FrmSavNameWiseReport
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            TaggingTests.Key(screen, "CboScheme_KeyDown", screen.CboScheme, Keys.F1)
+            Check(screen.CboScheme, acc.Scheme)
+            TaggingTests.Key(screen, "CboFilter_KeyDown", screen.CboFilter, Keys.F1)
+            screen.CboFilter.SelectedItem = screen.CboFilter.Items.Cast(Of Object).First(Function(i) String.Equals(CStr(i), "City", StringComparison.OrdinalIgnoreCase))
+            screen.TxtPendingMonths.Text = "1" : screen.TxtPendTo.Text = "99"
+            TaggingTests.Key(screen, "LstSavName_KeyDown", screen.LstSavName, Keys.Enter)
+            Assert.Contains(screen.LstSavNo.Items.Cast(Of ListViewItem), Function(i) Trim(Mid(i.Text, 1, Math.Max(InStr(i.Text, "`") - 1, 0))) = acc.SavNo)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
     ' ---- Savings closed report (MnuSavingsClosed) ----
 
     <Fact>
