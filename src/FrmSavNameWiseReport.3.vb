@@ -36,7 +36,7 @@ Partial Public Class FrmSavNameWiseReport
             Or UCase(Trim(compcode)) = UCase(Trim("SRRAJ")) Or UCase(Trim(compcode)) = UCase(Trim("SRRAS")) Or UCase(Trim(compcode)) = UCase(Trim("SRR99")) _
             Or UCase(Trim(compcode)) = UCase(Trim("SRRAA")) Or UCase(Trim(compcode)) = UCase(Trim("SRR09")) Or UCase(Trim(compcode)) = UCase(Trim("SRR13")) _
             Or UCase(Trim(compcode)) = UCase(Trim("SRR14")) Or UCase(Trim(compcode)) = UCase(Trim("SRR15")) Or UCase(Trim(compcode)) = UCase(Trim("SRR16")) _
-            Or UCase(Trim(compcode)) = UCase(Trim("SRR17")) Or UCase(Trim(compcode)) = UCase(Trim("SRR18")) Or UCase(Trim(compcode)) = UCase(Trim("SRR19")) _
+            Or UCase(Trim(compcode)) = UCase(Trim("SRR17")) Or UCase(Trim(compcode)) = UCase(Trim("SRR19")) _
             Or UCase(Trim(compcode)) = UCase(Trim("SRR20")) Or UCase(Trim(compcode)) = UCase(Trim("SRR21")) Or UCase(Trim(compcode)) = UCase(Trim("SRR22")) _
             Or UCase(Trim(compcode)) = UCase(Trim("SRR23")) Or UCase(Trim(compcode)) = UCase(Trim("SRR72")) Or UCase(Trim(compcode)) = UCase(Trim("SRRAT")) Then
                 ' F1 lists the branches in the MULTYBRANCHCODE parameter, or only DefaultBranch
