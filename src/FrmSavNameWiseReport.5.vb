@@ -138,10 +138,12 @@ Partial Public Class FrmSavNameWiseReport
             Next
             If Trim(SvTcusCode) <> "" Then
                 Conset.SKCREATE(SvTcusCode, Conset.TranCon)
-                ' The account join goes on the current-year queries only. The previous-year
-                ' queries used for the comparison are not narrowed by account.
+                ' The account join goes on all four queries, so the previous-year
+                ' queries used for the comparison are narrowed by account as well.
                 SAVCommonQ = SAVCommonQ & " inner Join SKTCuscode" & Trim(Conset.Node_ID) & " S1 on S1.SavNos=S.SavNo "
                 SavCommonQP = SavCommonQP & " inner join SKTCuscode" & Trim(Conset.Node_ID) & "  S1 on S1.SavNos=S.SavNo "
+                SavCommonSKTP = SavCommonSKTP & " inner join SKTCuscode" & Trim(Conset.Node_ID) & " S1 on S1.SavNos=S.SavNo "
+                SavCommonSKTPL = SavCommonSKTPL & " inner join SKTCuscode" & Trim(Conset.Node_ID) & " S1 on S1.SavNos=S.SavNo "
             End If
         End With
 
@@ -210,7 +212,7 @@ Partial Public Class FrmSavNameWiseReport
             End If
         End If
 
-        ' The member filter from LstSavName is applied to the current-year queries only.
+        ' The member filter from LstSavName is applied to all four queries.
         TCusCode = ""
         With LstSavName
             For LoopIdx = 0 To .Items.Count - 1
@@ -230,6 +232,8 @@ Partial Public Class FrmSavNameWiseReport
                     TCusCode = Mid(RTrim(TCusCode), 1, Len(RTrim(TCusCode)) - 1)
                     SAVCommonQ = SAVCommonQ & " and TCusCode in(" & Trim(TCusCode) & ") "
                     SavCommonQP = SavCommonQP & " and TCusCode in(" & Trim(TCusCode) & ") "
+                    SavCommonSKTP = SavCommonSKTP & " and TCusCode in(" & Trim(TCusCode) & ") "
+                    SavCommonSKTPL = SavCommonSKTPL & " and TCusCode in(" & Trim(TCusCode) & ") "
                 Else
                 End If
             End If
@@ -868,10 +872,10 @@ ChkPreYearAbstruct:
                 .Clear()
                 .Columns.Add("CusNo", 1, HorizontalAlignment.Left)
                 .Columns.Add("SavNo", 120, HorizontalAlignment.Left)
-                .Columns.Add("PreYearAmt", 150, HorizontalAlignment.Right)
                 .Columns.Add("CurYearAmt", 150, HorizontalAlignment.Right)
-                .Columns.Add("PreYearWt", 150, HorizontalAlignment.Right)
+                .Columns.Add("PreYearAmt", 150, HorizontalAlignment.Right)
                 .Columns.Add("CurYearWt", 150, HorizontalAlignment.Right)
+                .Columns.Add("PreYearWt", 150, HorizontalAlignment.Right)
                 R = 0
 
                 Do While Savings.Read
