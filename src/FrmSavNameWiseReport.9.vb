@@ -437,6 +437,7 @@ Partial Public Class FrmSavNameWiseReport
 
                 R = R + 1
             End While
+            DReader.Close()
             ' The last day has no later date change to trigger its Closing line, so it is written
             ' here after the loop.
             If Val(ClosingBalAmt) <> 0 Or Val(ClosingBalWt) <> 0 Or Val(OpenAmtW7s) <> 0 Or Val(OpenWtW7s) <> 0 Then
