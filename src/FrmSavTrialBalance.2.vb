@@ -137,12 +137,12 @@ Partial Public Class FrmSavTrialBalance
             End If
             ' The grid fills {0} with the page number and {1} with the page count.
             Footer = " " & vbTab & Footer & vbCrLf & "  Page {0} of {1}"
-            Dim s As New Font("Times New Roman (Western)", 8, FontStyle.Regular)
-            Dim f As New Font("Times New Roman (Western)", 10, FontStyle.Regular)
+            Using s As New Font("Times New Roman (Western)", 8, FontStyle.Regular), f As New Font("Times New Roman (Western)", 10, FontStyle.Regular)
             MsfReport.PrintParameters.HeaderFont = f
             MsfReport.PrintParameters.FooterFont = s
             ' The flags are distinct bits, so adding them gives the same value as Or.
             MsfReport.PrintGrid("TRAILBALANCE", PrintGridFlags.ExtendLastCol + PrintGridFlags.FitToPageWidth + PrintGridFlags.ShowPageSetupDialog + PrintGridFlags.ShowPreviewDialog, Header, Footer)
+            End Using
             ReSetMsfReport(0)
         ElseIf e.KeyCode = Keys.F4 Then
 
@@ -152,10 +152,10 @@ Partial Public Class FrmSavTrialBalance
                 .Filter = "(*.xls)|*.xls"
                 If .ShowDialog() = Windows.Forms.DialogResult.OK Then
                     FILENAME = .FileName
-                    ' The dialog is disposed only on OK. On cancel FILENAME stays empty and the
+                    ' On cancel FILENAME stays empty and the
                     ' check below reports it.
-                    .Dispose()
                 End If
+                .Dispose()
             End With
             If Trim(FILENAME) = "" Then MsgBox("InValid File") : Exit Sub
             MsfReport.SaveExcel(FILENAME, "TRIAL BALANCE", FileFlags.IncludeFixedCells)
