@@ -278,6 +278,7 @@ ErrHandler:
         ' statement reaches this point with no error set.
         If Trim(Err.Description) <> "" Then
             Trans.Rollback()
+            backcon.Close()
             MsgBox(Err.Description)
             Exit Sub
         Else
