@@ -129,7 +129,6 @@ allbranch1:
         SqlConn = New SqlConnection
         SqlQuery = ""
         SqlConn.ConnectionString = MainStr
-        SqlConn.Open()
         mysqlcommand = New SqlDataAdapter
         ' The empty database part resolves to the current database of the MainStr connection, and
         ' only branches of the current company are read.
@@ -341,9 +340,8 @@ allbranch1:
                     mChkFlg = True
 
 
-                    ' SavTranL is read only for the control account, and both its opening part and
-                    ' its period part sit on this path. Ticking between-date-only therefore leaves
-                    ' out its period movement as well.
+                    ' SavTranL is read only for the control account. Its opening part sits on this
+                    ' path; its period part is read whether or not opening balances are included.
                     If chkbetweendateonly.Checked = False Then
                         If Trim(mSQuery) <> "" Then mSQuery = mSQuery & " union all "
 
@@ -360,7 +358,8 @@ allbranch1:
                         mSQuery = mSQuery & " group by d.cuscode,d.schemecode,d.savno,d.branch"
                         SKCREATE("Insert into SKSavTri" & Node_ID & " " & mSQuery, TranCon)
                         mSQuery = ""
-                        ' mSQuery was just emptied, so this period query is built fresh and needs
+                    End If
+                        ' mSQuery is empty here, so this period query is built fresh and needs
                         ' no union prefix.
                         If ChkSchemeBreakUp.Checked = True Then
                             mSQuery = mSQuery & " select d.savno,(select CusName from " & MAINDB & ".dbo.customer where cuscode =d.cuscode)+cast(d.schemecode as varchar(40)) CusName,d.cuscode,1 as Sno,Recdate Rdate,Refno,'' BillNo,yearcontrol,RecIssNo,isnull(d.Branch,'') Branch,'' IssBranch,'' ProName,'' SubProName,'' CString,"
@@ -375,7 +374,6 @@ allbranch1:
                         SKCREATE("Insert into SKSavTri" & Node_ID & " " & mSQuery, TranCon)
                         mSQuery = ""
                         mChkFlg = True
-                    End If
                 End If
             End If
 
@@ -449,8 +447,8 @@ allbranch1:
                 SKCREATE("Insert into SKSavTri" & Node_ID & " " & mSQuery, TranCon)
                 mSQuery = ""
                 mChkFlg = True
-                ' DepositTranL, like SavTranL, is read only when opening balances are included,
-                ' for both its opening rows and its period rows.
+                ' DepositTranL, like SavTranL, gives its opening rows only when opening balances
+                ' are included, and its period rows always.
                 If chkbetweendateonly.Checked = False Then
                     If Trim(mSQuery) <> "" Then mSQuery = mSQuery & " union all "
                     If ChkSchemeBreakUp.Checked = True Then
@@ -469,6 +467,7 @@ allbranch1:
 
                     SKCREATE("Insert into SKSavTri" & Node_ID & " " & mSQuery, TranCon)
                     mSQuery = ""
+                End If
                     If ChkSchemeBreakUp.Checked = True Then
                         mSQuery = mSQuery & " select d.Depositno,(select CusName from " & MAINDB & ".dbo.customer where cuscode =d.cuscode)+cast(d.schemecode as varchar(40)) CusName,d.cuscode,1 as Sno,Recdate Rdate,Refno,'' BillNo,yearcontrol,RecIssNo,isnull(d.Branch,'') Branch,'' IssBranch,'' ProName,'' SubProName,'' CString,"
                     Else
@@ -482,7 +481,6 @@ allbranch1:
                     SKCREATE("Insert into SKSavTri" & Node_ID & " " & mSQuery, TranCon)
                     mSQuery = ""
                     mChkFlg = True
-                End If
             End If
 
             ' The loan code is required whenever loans are on, and it is checked per branch like
@@ -540,24 +538,20 @@ allbranch1:
                     mChkFlg = True
                 End If
 
-                ' These LoanTranL rows are dated inside the period but are stored as Sno 0
-                ' 'Opening Balance' on the from-date. The transaction view therefore counts them
-                ' under the opening columns, and they are read only when opening balances are
-                ' included.
-                If chkbetweendateonly.Checked = False Then
-                    If Trim(mSQuery) <> "" Then mSQuery = mSQuery & " union all "
-                    mSQuery = mSQuery & "select d.loanno,(select CusName from " & MAINDB & ".dbo.customer where cuscode =d.cuscode) CusName,d.cuscode,0 as Sno,'" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' Rdate,0.00000 RefNo,' ' BillNo,'' yearcontrol,'' RecIssNo,d.Branch,' ' IssBranch,' ' ProName,'Opening Balance' SubProName,' ' CString,isnull((sum(case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end)),0) Amount,"
-                    mSQuery = mSQuery & "0 Weight "
-                    If mChkFlg = False Then
-                        mSQuery = mSQuery & " into SKSavTri" & Node_ID
-                    End If
-                    mSQuery = mSQuery & " from " & sBranchname & "LoanTranL D where Recdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(d.de,'')<>'Y' and cuscode=" & Val(LoanCode) & " " & mprojectSring
-                    mSQuery = mSQuery & " group by d.cuscode,d.loanno,d.branch"
-                    SKCREATE("Insert into SKSavTri" & Node_ID & " " & mSQuery, TranCon)
-                    mSQuery = ""
-                    mChkFlg = True
-
+                ' These LoanTranL rows are dated inside the period and are stored as Sno 1 rows on
+                ' their own dates. The transaction view therefore counts them under the period
+                ' columns, and they are read whether or not opening balances are included.
+                If Trim(mSQuery) <> "" Then mSQuery = mSQuery & " Union All "
+                mSQuery = mSQuery & " select d.loanno,(select CusName from " & MAINDB & ".dbo.customer where cuscode =d.cuscode) CusName,d.cuscode,1 as Sno,Recdate Rdate,Refno,'' BillNo,yearcontrol,RecIssNo,isnull(d.Branch,'') Branch,'' IssBranch,'' ProName,'' SubProName,'' CString,isnull((sum(case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end)),0) Amount,"
+                mSQuery = mSQuery & "0 Weight "
+                If mChkFlg = False Then
+                    mSQuery = mSQuery & " into SKSavTri" & Node_ID
                 End If
+                mSQuery = mSQuery & " from " & sBranchname & "LoanTranL D where Recdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(d.de,'')<>'Y' and cuscode=" & Val(LoanCode) & " " & mprojectSring
+                mSQuery = mSQuery & " group by Recdate,RecIss,Refno,yearcontrol,RecIssNo,isnull(d.Branch,''),d.cuscode,d.loanno"
+                SKCREATE("Insert into SKSavTri" & Node_ID & " " & mSQuery, TranCon)
+                mSQuery = ""
+                mChkFlg = True
             End If
             If chkbetweendateonly.Checked = False Then
                 If Trim(mSQuery) <> "" Then mSQuery = mSQuery & " union all "
@@ -609,6 +603,7 @@ allbranch1:
         ' column-count mismatch.
         If SKCREATE1("Alter Table SKSavTri" & Trim(Node_ID) & " Add AcSubGroup varchar(50),AcSubLedGroup varchar(50)", TranCon) = False Then
             MsgBox("Generate Error Kindly ReTry")
+            FileClose(1)
             Exit Sub
         End If
         ' The group columns are copied from AcHeadMaster by account code. Rows with no head-master
@@ -616,13 +611,13 @@ allbranch1:
         ' head-master rows, the update takes one of them in no set order.
         If SKCREATE1("update SKSavTri" & Trim(Node_ID) & " set AcSubGroup=B.AcSubGroup,AcSubLedGroup=B.AcSubLedGroup from SKSavTri" & Trim(Node_ID) & " a, AcHeadMaster b where a.cuscode=b.cuscode", TranCon) = False Then
             MsgBox("Generate Error Kindly ReTry")
+            FileClose(1)
             Exit Sub
         End If
         ' The final query reads the work table through this connection, so TranStr must reach the
         ' same database in which the table was created.
         TranSaccobr = New SqlConnection
         TranSaccobr.ConnectionString = TranStr
-        TranSaccobr.Open()
         ' Branch breakup lists each account per branch, with a pink '...' heading row before each
         ' branch and a branch total after it.
         If ChkSavBreakUp.Checked = True Then
