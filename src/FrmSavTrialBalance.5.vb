@@ -50,6 +50,8 @@ Partial Public Class FrmSavTrialBalance
             ' every button fades from white down to FoColor.
             DrawBrush = New System.Drawing.Drawing2D.LinearGradientBrush(.DisplayRectangle, ButtonBorderColor, FoColor, System.Drawing.Drawing2D.LinearGradientMode.Vertical)
             g.FillRectangle(DrawBrush, .DisplayRectangle)
+            DrawBrush.Dispose()
+            g.Dispose()
             .BackgroundImage = BitmapImage
             ' Cleared so a foreground image cannot cover the gradient.
             .Image = Nothing
