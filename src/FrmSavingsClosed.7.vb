@@ -141,7 +141,7 @@ Partial Public Class FrmSavingsClosed
         ElseIf Trim(TCusCode) = "0" Then
             str = str & " "
         Else
-            If Mid(Trim(TCusCode), Len(Trim(TCusCode)), 1) = "," Then TCusCode = Mid(RTrim(TCusCode), 1, Len(RTrim(TCusCode)) - 1) : str = str & " and Cell in(" & Trim(TCusCode) & ") " Else str = str & " "
+            If Mid(Trim(TCusCode), Len(Trim(TCusCode)), 1) = "," Then TCusCode = Mid(RTrim(TCusCode), 1, Len(RTrim(TCusCode)) - 1) : str = str & " and isnull(Cell,'') in(" & Trim(TCusCode) & ") " Else str = str & " "
         End If
 
         str = str & " Order By Name"
@@ -214,7 +214,7 @@ Partial Public Class FrmSavingsClosed
         ElseIf Trim(TCusCode) = "0" Then
             str = str & " "
         Else
-            If Mid(Trim(TCusCode), Len(Trim(TCusCode)), 1) = "," Then TCusCode = Mid(RTrim(TCusCode), 1, Len(RTrim(TCusCode)) - 1) : str = str & " and Cell in(" & Trim(TCusCode) & ") " Else str = str & " "
+            If Mid(Trim(TCusCode), Len(Trim(TCusCode)), 1) = "," Then TCusCode = Mid(RTrim(TCusCode), 1, Len(RTrim(TCusCode)) - 1) : str = str & " and isnull(Cell,'') in(" & Trim(TCusCode) & ") " Else str = str & " "
         End If
 
         TCusCode = ""
@@ -232,7 +232,7 @@ Partial Public Class FrmSavingsClosed
         Else
             ' Area and Cell filters combine with AND, so a city appears only if some customer
             ' matches both.
-            If Mid(Trim(TCusCode), Len(Trim(TCusCode)), 1) = "," Then TCusCode = Mid(RTrim(TCusCode), 1, Len(RTrim(TCusCode)) - 1) : str = str & " and Area in(" & Trim(TCusCode) & ") " Else str = str & " "
+            If Mid(Trim(TCusCode), Len(Trim(TCusCode)), 1) = "," Then TCusCode = Mid(RTrim(TCusCode), 1, Len(RTrim(TCusCode)) - 1) : str = str & " and isnull(Area,'') in(" & Trim(TCusCode) & ") " Else str = str & " "
         End If
 
         str = str & " Order By Name"

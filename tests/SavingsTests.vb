@@ -1074,4 +1074,26 @@ Public Class SavingsTests
             screen.Close()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub SavingsClosedBlankMobileListsTheAreaAndCityOfCustomersWithoutOne()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 12), 1000D, 1)
+        Exec(conset.MAINDB, "update Customer set Cell=null,Area=@a,City=@c where cuscode=@k", P("@a", "VAREA" & acc.Scheme), P("@c", "VCITY" & acc.Scheme), P("@k", acc.CusCode))
+        Dim screen As FrmSavingsClosed = Global.OBVITO.My.MyProject.Forms.FrmSavingsClosed
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            Check(screen.CboScheme, acc.Scheme)
+            TaggingTests.Key(screen, "LstCell_KeyDown", screen.LstCell, Keys.F1)
+            For Each item As ListViewItem In screen.LstCell.Items
+                item.Checked = Trim(item.Text) = "`0"
+            Next
+            TaggingTests.Key(screen, "LstCell_KeyDown", screen.LstCell, Keys.Enter)
+            Assert.Contains(screen.LstArea.Items.Cast(Of ListViewItem), Function(i) i.Text.StartsWith("VAREA" & acc.Scheme))
+            TaggingTests.Key(screen, "LstArea_KeyDown", screen.LstArea, Keys.Enter)
+            Assert.Contains(screen.LstCity.Items.Cast(Of ListViewItem), Function(i) i.Text.StartsWith("VCITY" & acc.Scheme))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
 End Class
