@@ -38,7 +38,7 @@ Partial Public Class FrmSeperating
                 STR = STR + " union all select sum(case when RecIss='R' then Weight Else -Weight end) Weight,Subcode from " & TRANDB & ".Dbo.DPurchase D where isnull(de,'')<>'Y' and RecIss='I' and Flag='D' and EntryPoint='SMITH ISSUE'  and isnull(BillType,'')='OLD' "
                 STR = STR + " group by subCode "
                 If SKCREATE(STR, BackCon) = False Then
-                    MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Anand") : Exit Sub
+                    MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Anand") : cn.Close() : .Visible = False : Exit Sub
                 End If
                 STR = "Select 0 Sno,SubShName Item,SubProName Description,ProCode,(select top 1 Purity from StockType where StockTypeCode="
                 STR = STR + "(Select top 1 StockTypeCode from stockgroup where StockGroupCode="
@@ -47,13 +47,14 @@ Partial Public Class FrmSeperating
                 ' Weight, SubCode, Category and MetalType. The column widths below and the Enter
                 ' handler depend on these positions. Purity is found by walking Product to
                 ' ProductGroup to StockGroup to StockType.
-                STR = STR + "(Select top 1 ProductGroupCode from Product where Procode=D.ProCode))))Purity,(Select sum(Weight) from " & BACKDB & ".Dbo.SKOldSumCh" + Trim(Node_ID) + " where Procode=D.SubCode) Weight,SubCode,(Select top 1 Category from " & MAINDB & ".Dbo.Product where Procode=(Select top 1 ProCode from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode)) Category,(Select top 1 MetalType from " & MAINDB & ".Dbo.Product where Procode=(Select top 1 ProCode from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode)) MetalType  From SubProduct D where isnull(Active,'')<>'N' and Procode in(select Procode from " & MAINDB & ".Dbo.Product where Metal=(select top 1 MetalCode from " & MAINDB & ".dbo.Metal where MetalName=@MetalName))  order by Item"
+                STR = STR + "(Select top 1 ProductGroupCode from Product where Procode=D.ProCode))))Purity,(Select sum(Weight) from " & BACKDB & ".Dbo.SKOldSumCh" + Trim(Node_ID) + " where SubCode=D.SubCode) Weight,SubCode,(Select top 1 Category from " & MAINDB & ".Dbo.Product where Procode=(Select top 1 ProCode from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode)) Category,(Select top 1 MetalType from " & MAINDB & ".Dbo.Product where Procode=(Select top 1 ProCode from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode)) MetalType  From SubProduct D where isnull(Active,'')<>'N' and Procode in(select Procode from " & MAINDB & ".Dbo.Product where Metal=(select top 1 MetalCode from " & MAINDB & ".dbo.Metal where MetalName=@MetalName))  order by Item"
                 da = New SqlDataAdapter(STR, cn)
                 ' The metal name is passed as a parameter, so quotes in the combo text cannot
                 ' break the query.
                 da.SelectCommand.Parameters.AddWithValue("@MetalName", Trim(CboMetal.Text))
                 ds = New DataSet
                 da.Fill(ds, "SKOldItems" + Node_ID)
+                cn.Close()
                 .DataSource = Nothing
                 .DataSource = ds.Tables("SKOldItems" + Node_ID)
                 .Cols(0).Width = 30
@@ -200,12 +201,14 @@ Partial Public Class FrmSeperating
             If MainForm.RSS.Read Then
 
             End If
+            MainForm.RSS.Close()
             MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & "", MainCon)
             If MainForm.StrSql.Connection.State Then
                 MainForm.StrSql.Connection.Close()
             End If
             MainForm.StrSql.Connection.Open()
             MainForm.RSS = MainForm.StrSql.ExecuteReader
+            MainForm.RSS.Close()
             MsfPu.Focus()
             Exit Sub
         ElseIf e.KeyCode = Keys.F1 Then

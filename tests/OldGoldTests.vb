@@ -320,6 +320,41 @@ Public Class OldGoldTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The old item list of the separating screen, opened by a double click on the item column of
+    ''' the entry grid (or of the transfer grid): the kept weight it lists for an item whose sub
+    ''' code is not its product code.
+    ''' </summary>
+    Private Shared Function KeptWeightListed(ByVal f As MainForm, ByVal transfer As Boolean) As String
+        Dim no As Long = UniqueCode() Mod 1000000000L
+        Exec("DDDDDMAIN", "insert into Product (Procode,ProName,Metal,Active) values (@n,@p,'G','Y')", P("@n", no), P("@p", "PR" & no))
+        Exec("DDDDDMAIN", "insert into SubProduct (SubCode,Procode,SubShName,SubProName,Active) values (@s,@n,@p,@p,'Y')", P("@s", no + 1), P("@n", no), P("@p", "KI" & no))
+        Separate(f, no, no + 1)
+        Dim screen As FrmSeperating = Global.OBVITO.My.MyProject.Forms.FrmSeperating
+        OpenAsMenu(f, screen)
+        screen.CboMetal.Text = "GOLD"
+        Dim g As C1.Win.C1FlexGrid.C1FlexGrid = If(transfer, screen.MsfTransfer, screen.MsfSeperate)
+        g.Col = 1
+        Raise(screen, If(transfer, "MsfTransfer", "MsfSeperate") & "_MouseDoubleClick", g, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))
+        Dim shown As String = "not listed"
+        With If(transfer, screen.MsfTransferProduct, screen.MsfSaProduct)
+            For r As Integer = 1 To .Rows.Count - 1
+                If Val(.Item(r, "SubCode") & "") = no + 1 Then shown = Format(Val(.Item(r, "Weight") & ""), "0.000")
+            Next
+        End With
+        screen.Close()
+        Return shown
+    End Function
+
+    <Fact>
+    Public Sub SeparatingTransferListShowsTheKeptWeightOfTheItem()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            Assert.Equal("5.000", KeptWeightListed(f, True))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub SeparatingIsRefusedWithoutAMetal()
         Using d As New Dialogs(DialogResult.Yes)
