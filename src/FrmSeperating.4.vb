@@ -217,6 +217,7 @@ SkipHOBranch:
             .Cols(9).Visible = False
             .Cols(10).Visible = False
             .Cols(11).Visible = False
+            cnn.Close()
         End With
         With MsfOI
             ' For this company code, other issues start unselected. For all others they start
@@ -261,6 +262,7 @@ SkipHOBranch:
             .Cols(10).Visible = False
             .Cols(11).Visible = False
             .Cols(12).Width = 100
+            cnn.Close()
         End With
         ' Old weight is the sum of the five total boxes, and non-numeric text counts as 0. For
         ' example, 12.500 + 3.300 + 1.000 + 0.200 + 0 gives 17.000.
