@@ -62,7 +62,6 @@ Partial Public Class FrmSeperating
                     SSQL = SSQL & " order by Rno1,RDate,RecIssNo"
                     Cmd = New SqlConnection
                     Cmd.ConnectionString = TranStr
-                    Cmd.Open()
                     adp = New SqlDataAdapter(SSQL, Cmd)
                     ds = New DataSet
                     adp.Fill(ds, "SKPurDetailsM" & Node_ID)
@@ -138,7 +137,6 @@ Partial Public Class FrmSeperating
                     SSQL = SSQL & " order by Rno1,RDate,RecIssNo"
                     Cmd = New SqlConnection
                     Cmd.ConnectionString = TranStr
-                    Cmd.Open()
                     adp = New SqlDataAdapter(SSQL, Cmd)
                     ds = New DataSet
                     adp.Fill(ds, "SKPurDetailsM" & Node_ID)
@@ -200,6 +198,7 @@ Partial Public Class FrmSeperating
                     ' the metal currently chosen.
                     dbRd = SKDATA("Select * from metal where MetalName='" & Replace(Trim(CboMetal.Text), "'", "''") & "'", MainCon)
                     If dbRd.Read Then MetalCode = Trim(dbRd("MetalCode") & "")
+                    dbRd.Close()
                     ' Value is net weight times the gold or silver rate, rounded to a whole
                     ' number. For any code other than "G" or "S", column 10 keeps its earlier
                     ' value.
