@@ -53,6 +53,8 @@ Partial Public Class FrmSeperating
                 StrOld = StrOld & " group by subCode "
                 If SKCREATE(StrOld, BackCon) = False Then
                     MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "M.Devan")
+                    tCon.Close()
+                    MsfSaProduct.Visible = False
                     Exit Sub
                 End If
                 ' Column order here is relied on by the widths below and by the Enter copy: 0 Sno,
@@ -63,7 +65,7 @@ Partial Public Class FrmSeperating
                 StrOld = StrOld & "(Select top 1 StockTypeCode from stockgroup where StockGroupCode="
                 StrOld = StrOld & "(Select top 1 StockGroupCode from ProductGroup where ProductGroupCode="
                 StrOld = StrOld & "(Select top 1 ProductGroupCode from Product where Procode=D.ProCode))))Purity," &
-                    "(Select sum(Weight) from " & BACKDB & ".Dbo.SKOldSumCh" & Trim(Node_ID) & " where Procode=D.SubCode) Weight,SubCode," &
+                    "(Select sum(Weight) from " & BACKDB & ".Dbo.SKOldSumCh" & Trim(Node_ID) & " where SubCode=D.SubCode) Weight,SubCode," &
                     "(Select top 1 Category from " & MAINDB & ".Dbo.Product where Procode=(Select top 1 ProCode from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode)) Category," &
                     "(Select top 1 MetalType from " & MAINDB & ".Dbo.Product where Procode=(Select top 1 ProCode from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode)) MetalType " &
                     " From SubProduct D where isnull(Active,'')<>'N' and Procode in(select Procode from " & MAINDB & ".Dbo.Product where Metal=(select top 1 MetalCode from " & MAINDB & ".dbo.Metal where MetalName=@MetalName))  order by Item"
@@ -73,6 +75,7 @@ Partial Public Class FrmSeperating
                 daOld.SelectCommand.Parameters.AddWithValue("@MetalName", Trim(CboMetal.Text))
                 dsOld = New DataSet
                 daOld.Fill(dsOld, "SKOldItems" & Node_ID)
+                tCon.Close()
                 .DataSource = Nothing
                 .DataSource = dsOld.Tables("SKOldItems" & Node_ID)
                 .Cols(0).Width = 30
@@ -185,6 +188,7 @@ Partial Public Class FrmSeperating
             da = New SqlDataAdapter(Str, Cn)
             ds = New DataSet
             da.Fill(ds, "SKMeltS" & Node_ID)
+            Cn.Close()
             .DataSource = Nothing
             .DataSource = ds.Tables("SKMeltS" & Node_ID)
             .Cols(0).Width = 100
@@ -269,7 +273,7 @@ Partial Public Class FrmSeperating
                         For I = .Row To .Rows.Count - 1
                             ' This must keep the dd/MM/yyyy form to match the style-103 text in
                             ' column 1.
-                            If Trim(.Item(I, 1) & "") = Format(BillDate, "dd/MM/yyyy") Then
+                            If Trim(.Item(I, 1) & "") = BillDate.ToString("dd'/'MM'/'yyyy") Then
                                 .Row = I
                                 .Col = 1
                                 .Focus()

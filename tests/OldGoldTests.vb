@@ -347,6 +347,15 @@ Public Class OldGoldTests
     End Function
 
     <Fact>
+    Public Sub SeparatingItemListShowsTheKeptWeightOfTheItem()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            Assert.Equal("5.000", KeptWeightListed(f, False))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SeparatingTransferListShowsTheKeptWeightOfTheItem()
         Using d As New Dialogs(DialogResult.Yes)
             Dim f As MainForm = StartTests.MainWindow()
