@@ -163,6 +163,7 @@ Partial Public Class FrmSeperating
             .Cols(9).Visible = False
             .Cols(10).Visible = False
             .Cols(11).Visible = False
+            con.Close()
         End With
          
         'Fill Other Issues
@@ -195,6 +196,7 @@ Partial Public Class FrmSeperating
             .Cols(10).Visible = False
             .Cols(11).Visible = False
             .Cols(12).Width = 100
+            con.Close()
         End With
 
         ' SUM with no matching rows still returns one NULL row, so TxtOthers shows 0.000 rather
