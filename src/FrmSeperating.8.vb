@@ -28,7 +28,7 @@ Partial Public Class FrmSeperating
             If SkCon = 6 Then
 
                 If EntMode = 1 Then
-                    On Error GoTo 0
+                    On Error GoTo DelErr
                     Dim DR As SqlDataReader
                     Dim SyncSta As Double
                     ' TxtRecIssNo starts from BControl.AssemblyNo on TranCon and is replaced by
@@ -116,15 +116,17 @@ Partial Public Class FrmSeperating
                     SqlCmd.ExecuteNonQuery()
                     SqlCmd.CommandText = "UpDate [" & HOServer & "]." & HeadTranDB & ".Dbo.OthIssue Set Br" & Val(Trim(Mid(CboBranchS.Text, InStr(Trim(CboBranchS.Text), "`") + 1))) & "='',MelNo='',MelRefNo=0 where MelNo=@BillNos AND MelRefNo=" & Val(MsfShow.Item(MsfShow.Row, "RefNo") & "") & " and isnull(billtype,'') in ('OI') and RecIss='I'"
                     If HeadOffice = False Then SqlCmd.ExecuteNonQuery()
-0:
+DelErr:
                     ' The commit happens only when Err holds no description. Otherwise the
                     ' transaction is rolled back and the message is shown.
                     If Trim(Err.Description) <> "" Then
                         If i = 1 Then SqlTran.Rollback()
+                        If SqlCon IsNot Nothing Then SqlCon.Close()
                         MsgBox(Err.Description)
                         Exit Sub
                     Else
                         SqlTran.Commit()
+                        SqlCon.Close()
                         MsgBox("Delete Success")
                         FormLoaded = False
                         RadioNew.Focus()
@@ -155,6 +157,7 @@ Partial Public Class FrmSeperating
             ' select list above.
             Adapter.Fill(Ds, "SKMeltS" & Node_ID) : .DataSource = Nothing : .DataSource = Ds.Tables("SKMeltS" & Node_ID) : .Cols(0).Width = 100 : .Cols(0).TextAlign = TextAlignEnum.LeftCenter : .Cols(1).Width = 100 : .Cols(2).Visible = False : .Cols(3).Visible = False : .Cols(4).Visible = False : .Cols(5).Visible = False : .Cols(6).Visible = False : .Refresh() : ViewShowTF = True : .Focus()
         End With
+        SQLCon.Close()
     End Sub
 
     Private Sub SkTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SkTimer.Tick
