@@ -18,8 +18,8 @@ Partial Public Class FrmSeperating
 
             ' The new database name keeps the first five characters and adds one to each of the
             ' two-digit numbers at positions 6-7 and 8-9, e.g. "ABCDE1213" gives "ABCDE1314". The
-            ' numbers are not zero-padded, so "0809" becomes "910".
-            sTranDBNew = Mid(Trim(TRANDB), 1, 5) + CStr(Val(Mid(Trim(TRANDB), 6, 2)) + 1) + CStr(Val(Mid(Trim(TRANDB), 8, 2)) + 1)
+            ' numbers keep two digits, so "0809" becomes "0910".
+            sTranDBNew = Mid(Trim(TRANDB), 1, 5) + Format(Val(Mid(Trim(TRANDB), 6, 2)) + 1, "00") + Format(Val(Mid(Trim(TRANDB), 8, 2)) + 1, "00")
 
             ' The carry-forward stops here unless that database is listed in master's
             ' SysDatabases.
@@ -75,6 +75,7 @@ Partial Public Class FrmSeperating
 ErrPart:
                 If Trim(Err.Description) <> "" Then
                     sTran.Rollback()
+                    sqlConnection1.Close()
                     MsgBox(Err.Description)
                     Exit Sub
                 Else
@@ -172,6 +173,7 @@ ErrPart:
                     End If
                     dsOthSearch = New DataSet
                     daOthSearch.Fill(dsOthSearch, "SKPurDetailsM" & Node_ID)
+                    cnOthSearch.Close()
                     .DataSource = Nothing
                     .DataSource = dsOthSearch.Tables("SKPurDetailsM" & Node_ID)
                     ' These indexes follow the column order of the select above, so the two must
