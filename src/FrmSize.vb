@@ -46,7 +46,6 @@ Public Class FrmSize
         With Msf
             Cn1 = New SqlConnection
             Cn1.ConnectionString = MainStr
-            Cn1.Open()
             StrSql = ""
             ' Save reads cells by the aliases SizeName, Code, AscBy and Active, so renaming them
             ' breaks saving. Column 0 is a placeholder that is filled with serial numbers below,
@@ -209,7 +208,8 @@ Public Class FrmSize
         Dim ExcelWAppName As Object
         With sfd
             .Filter = "(*.xls)|*.xls"
-            If .ShowDialog = Windows.Forms.DialogResult.OK Then DesPath = .FileName : .Dispose()
+            If .ShowDialog = Windows.Forms.DialogResult.OK Then DesPath = .FileName
+            .Dispose()
         End With
         ' Cancelling the dialog leaves DesPath empty, which leads here.
         If Trim(DesPath) = "" Then
@@ -235,7 +235,7 @@ Public Class FrmSize
     End Sub
     Private Sub Save()
         Dim convert As Integer
-        Dim LopI As Integer, lopk As Integer
+        Dim LopI As Integer, lopk As Integer, lopj As Integer
         Dim ScCn As SqlConnection
         Dim sTrans As SqlTransaction
         Dim objcmd As SqlCommand
@@ -252,6 +252,11 @@ Public Class FrmSize
                 ' office at all. A saved row may keep its own name, so the second query excludes
                 ' its own SizeCode.
                 If Val(.Item(LopI, "Code") & "") = 0 Then
+                    For lopj = 1 To LopI - 1
+                        If Val(.Item(lopj, "Code") & "") = 0 And Trim(.Item(lopj, "SizeName") & "") <> "" And UCase(Trim(.Item(lopj, "SizeName") & "")) = UCase(Trim(.Item(LopI, "SizeName") & "")) Then
+                            MsgBox("This SizeName [" & Trim(.Item(LopI, "SizeName") & "") & "] Already Exist", MsgBoxStyle.Information, "LANVALIO") : Exit Sub
+                        End If
+                    Next
                     DRRead = SKDATA("Select * from SizeMaster where SizeName='" & Replace(Trim(.Item(LopI, "SizeName") & ""), "'", "''") & "'", HeadMainCon)
                     If DRRead.Read Then
                         If DRRead.IsClosed = False Then DRRead.Close()
@@ -274,7 +279,7 @@ Public Class FrmSize
                 If Trim(.Item(LopI, "Active") & "") = "" Then .Item(LopI, "Active") = "Y" Else .Item(LopI, "Active") = UCase(Trim(.Item(LopI, "Active") & ""))
             Next
         End With
-        On Error GoTo 0
+        On Error GoTo Errodr
         convert = 0
         ScCn = New SqlConnection(HeadMainStr)
         ScCn.Open()
@@ -356,18 +361,20 @@ Public Class FrmSize
             Next
         End With
 
-' Reached after all rows are written. Both transactions commit together, and only then is Saved
+' Reached after all rows are written, or on an error. Both transactions commit together, and only then is Saved
 ' set, which the Save button and the closing prompt rely on.
 Errodr:
         If Not Trim(Err.Description) = "" Then
             ' When an error is recorded, both transactions roll back and Saved stays False.
-            MsgBox(Err.Description, MsgBoxStyle.Critical, "LANVALIO Warning") : sTrans.Rollback()
-            If HeadOffice = False Then HOSTRANS.Rollback()
+            MsgBox(Err.Description, MsgBoxStyle.Critical, "LANVALIO Warning") : If Not sTrans Is Nothing Then sTrans.Rollback()
+            If HeadOffice = False And Not HOSTRANS Is Nothing Then HOSTRANS.Rollback()
         Else
             sTrans.Commit()
             If HeadOffice = False Then HOSTRANS.Commit()
             Saved = True
         End If
+        ScCn.Close()
+        If Not HOSCCON Is Nothing Then HOSCCON.Close()
     End Sub
     Private Sub SetSizeParams(ByVal Cmd As SqlCommand, ByVal SizeName As String, ByVal Active As String)
         Cmd.Parameters.Clear()
@@ -423,7 +430,6 @@ L1:     MsgBox(Err.Description)
         With Msf
             Cn1 = New SqlConnection
             Cn1.ConnectionString = MainStr
-            Cn1.Open()
             StrSql = ""
             StrSql = "Select 0 SNo,SizeName SizeName,SizeCode Code,SizeValue AscBy,Active From SizeMaster "
             If ChkActive.Checked = True Then StrSql = StrSql & " where isnull(Active,'')<>'N' "

@@ -349,6 +349,28 @@ Public Class MasterTests
     End Sub
 
     <Fact>
+    Public Sub SizeMasterRefusesTwoNewSizesOfOneName()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim name As String = "SIZE " & Unique()
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmSize)
+            Dim screen As FrmSize = Global.OBVITO.My.MyProject.Forms.FrmSize
+            Click(screen, "cmdAdd")
+            screen.Msf.Item(screen.Msf.Rows.Count - 1, "SizeName") = name
+            Click(screen, "cmdAdd")
+            screen.Msf.Item(screen.Msf.Rows.Count - 1, "SizeName") = name
+            Using box As New Answers("OK", "No")
+                Click(screen, "cmdSave")
+                Assert.Equal({"This SizeName [" & name & "] Already Exist"}, box.Shown.ToArray())
+                screen.Close()
+            End Using
+            Assert.Equal(0, CInt(Scalar("DDDDDMAIN", "select count(*) from SizeMaster where SizeName=@n", P("@n", name))))
+        Finally
+            Exec("DDDDDMAIN", "delete from SizeMaster where SizeName=@n", P("@n", name))
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub BankMasterAddsRenamesAndDeletesABank()
         Dim f As MainForm = StartTests.MainWindow()
         Dim name As String = "CITY UNION " & Unique()
