@@ -318,7 +318,6 @@ Partial Public Class FrmSmithBalance
 
         Dim Cn As New SqlConnection
         Cn.ConnectionString = TranStr
-        Cn.Open()
         Dim Da As New SqlDataAdapter(Str, Cn)
         ' All three parameters are added whether or not the clause using them was appended to the
         ' query.
