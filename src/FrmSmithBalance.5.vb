@@ -112,7 +112,7 @@ Partial Public Class FrmSmithBalance
         End If
         ' The ledger combo text carries the account code after a backtick, and Val takes the
         ' number from there. Without a backtick, InStr returns 0 and the whole text goes to Val.
-        If Trim(CmbLedger.Text) <> "ALL" Then prostr = prostr & " and d.cuscode=" & Val(Trim(Mid(CmbLedger.Text, InStr(Trim(CmbLedger.Text), "`") + 1))) & " "
+        If Trim(CmbLedger.Text) <> "ALL" And Trim(CmbLedger.Text) <> "" Then prostr = prostr & " and d.cuscode=" & Val(Trim(Mid(CmbLedger.Text, InStr(Trim(CmbLedger.Text), "`") + 1))) & " "
         If Trim(CboMetal.Text) <> "" Then prostr = prostr & " and isnull(D.Metal,'') in (Select Top 1 MetalCode from " & MAINDB & ".Dbo.Metal where MetalName='" & Replace(Trim(CboMetal.Text), "'", "''") & "') "
         ' The transaction type code is likewise taken from after the backtick in the combo text.
         If Trim(CboTranType.Text) <> "" Then prostr = prostr & " and isnull(D.TranType,'') in ('" & Replace(Trim(Mid(CboTranType.Text, InStr(CboTranType.Text, "`") + 1)), "'", "''") & "') "
@@ -145,7 +145,7 @@ Partial Public Class FrmSmithBalance
         Else
             prostr = prostr & " and d.cuscode in(select distinct cuscode from " & MAINDB & ".Dbo.Customer where Category in('" & Replace(Trim(CboType.Text), "'", "''") & "')) "
         End If
-        If Trim(CmbLedger.Text) <> "ALL" Then prostr = prostr & " and d.cuscode=" & Val(Trim(Mid(CmbLedger.Text, InStr(Trim(CmbLedger.Text), "`") + 1))) & " "
+        If Trim(CmbLedger.Text) <> "ALL" And Trim(CmbLedger.Text) <> "" Then prostr = prostr & " and d.cuscode=" & Val(Trim(Mid(CmbLedger.Text, InStr(Trim(CmbLedger.Text), "`") + 1))) & " "
         If Trim(CboMetal.Text) <> "" Then prostr = prostr & " and isnull(D.Metal,'') in (Select Top 1 MetalCode from " & MAINDB & ".Dbo.Metal where MetalName='" & Replace(Trim(CboMetal.Text), "'", "''") & "') "
         If Trim(CboTranType.Text) <> "" Then prostr = prostr & " and isnull(D.TranType,'') in ('" & Replace(Trim(Mid(CboTranType.Text, InStr(CboTranType.Text, "`") + 1)), "'", "''") & "') "
         If Trim(proname2) <> "" Then prostr = prostr & " and d.projectcode in(" & Trim(proname2) & ") "
@@ -175,7 +175,7 @@ Partial Public Class FrmSmithBalance
         Else
             prostr = prostr & " and d.cuscode in(select distinct cuscode from " & MAINDB & ".Dbo.Customer where Category in('" & Replace(Trim(CboType.Text), "'", "''") & "')) "
         End If
-        If Trim(CmbLedger.Text) <> "ALL" Then prostr = prostr & " and d.cuscode=" & Val(Trim(Mid(CmbLedger.Text, InStr(Trim(CmbLedger.Text), "`") + 1))) & " "
+        If Trim(CmbLedger.Text) <> "ALL" And Trim(CmbLedger.Text) <> "" Then prostr = prostr & " and d.cuscode=" & Val(Trim(Mid(CmbLedger.Text, InStr(Trim(CmbLedger.Text), "`") + 1))) & " "
         If Trim(CboTranType.Text) <> "" Then prostr = prostr & " and isnull(D.TranType,'') in ('" & Replace(Trim(Mid(CboTranType.Text, InStr(CboTranType.Text, "`") + 1)), "'", "''") & "') "
         ' The same extra filter is appended to each of the five parts, so they must all expose a
         ' projectcode column.
@@ -299,7 +299,7 @@ Partial Public Class FrmSmithBalance
                 prostr = prostr & " union all "
                 ' Sno 1 is the metal heading row. It shows the metal name, or 'OTHERS' when the
                 ' metal code has no entry in Metal. Its figures are NULL.
-                prostr = prostr & " Select top 1 1 Sno,isnull((select MetalOrder from " & MAINDB & ".Dbo.Metal where Metalcode=D.Metal),999) MetalOrder,Metal,Null Category,Null EntryDate,isnull((select Top 1 MetalName from " & MAINDB & ".Dbo.metal where metalcode=D.Metal),'OTHERS') CusName,0 CusCode,Null OP_PureWt,Null OP_Amt,Null RQty,Null R_GrsWt,Null R_PureWt,Null R_Amt,Null I_GrsWt,Null I_PureWt,Null I_Amt,Null Clo_PureWt,Null Clo_Amt   from  " & RepTranDB & ".Dbo.SKLed" & Trim(Node_ID) & "  D inner join " & MAINDB & ".Dbo.customer c on c.cuscode=d.cuscode where isnull(Trantype,'') not in('AP','RE')  group by Metal,category"
+                prostr = prostr & " Select 1 Sno,isnull((select MetalOrder from " & MAINDB & ".Dbo.Metal where Metalcode=D.Metal),999) MetalOrder,Metal,Null Category,Null EntryDate,isnull((select Top 1 MetalName from " & MAINDB & ".Dbo.metal where metalcode=D.Metal),'OTHERS') CusName,0 CusCode,Null OP_PureWt,Null OP_Amt,Null RQty,Null R_GrsWt,Null R_PureWt,Null R_Amt,Null I_GrsWt,Null I_PureWt,Null I_Amt,Null Clo_PureWt,Null Clo_Amt   from  " & RepTranDB & ".Dbo.SKLed" & Trim(Node_ID) & "  D inner join " & MAINDB & ".Dbo.customer c on c.cuscode=d.cuscode where isnull(Trantype,'') not in('AP','RE')  group by Metal"
                 prostr = prostr & " union all "
                 ' Sno 5 is the BALANCE row: the same sums as the account lines, but over all
                 ' accounts of the metal.
@@ -428,6 +428,7 @@ Partial Public Class FrmSmithBalance
                 ' would fail otherwise.
                 If SKCREATE(viewstr, TranCon) = False Then
                     MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Mohan")
+                    cn.Close()
                     Exit Sub
                 End If
                 prostr = prostr & " union all "
@@ -819,10 +820,11 @@ Partial Public Class FrmSmithBalance
             prostr = prostr & " union all "
             prostr = prostr & " Select 70 Sno,isnull((select MetalOrder from " & MAINDB & ".Dbo.Metal where Metalcode=D.Metal),999) MetalOrder,Metal,'XAC' ,Null CusName,0 CusCode,Null OP_PureWt,Null OP_Amt,Null R_GrsWt,Null R_PureWt,Null R_Amt,Null I_GrsWt,Null I_PureWt,Null I_Amt,Null Clo_PureWt,Null Clo_Amt   from  " & RepTranDB & ".Dbo.SKLed" & Trim(Node_ID) & "  D inner join " & MAINDB & ".Dbo.customer c on c.cuscode=d.cuscode where isnull(Trantype,'')  not in('AP','RE') and isnull(d.categorycode,'') not in('CASHP','','GST3P')   and isnull(D.Categorycode,'')  not in('SMSMS','SMSLO')  and sno=1  group by Metal"
         End If
-        ' Extra closing summary for SRRAL and SRRAM, appended to whichever query was built above.
-        ' It has 18 columns, matching the four-company layout.
+        ' Extra closing summary for SRRAL and SRRAM, appended to the four-company query built
+        ' above. It has 18 columns, matching the four-company layout, so it is not added in
+        ' category-wise mode.
         If UCase(Trim(compcode)) = "SRRAL" Or UCase(Trim(compcode)) = "SRRAM" Then
-            If ChkClosing.Checked = True Then
+            If ChkClosing.Checked = True And ChkCategoryWise.Checked = False Then
                 prostr = prostr & " union all  "
                 ' Category prefixed with a long run of 'X' so that this block sorts after the 'XA'
                 ' sections. The two Sno 298 rows are blank spacer lines.
@@ -864,6 +866,7 @@ Partial Public Class FrmSmithBalance
         ' T-SQL does not allow ORDER BY in a derived table without TOP.
         If SKCREATE("Select * into " & RepTranDB & ".Dbo.SmithSRR" & Trim(Node_ID) & " from (" & prostr & ") as b where ISNULL(cuscode,0)<>0 ", TranCon) = False Then
             MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Mohan")
+            cn.Close()
             Exit Sub
         End If
         ' The final sort decides the layout: category (including the 'XA', 'X' and 'Z' prefixes),
@@ -874,6 +877,7 @@ Partial Public Class FrmSmithBalance
         ds = New DataSet
         ' The table name carries the node id; this DataSet is new on every run anyway.
         da.Fill(ds, "SKLedView" & Node_ID)
+        cn.Close()
         ' All layout and styling below assume the column order of whichever query was run.
         With Msf
             .DataSource = Nothing

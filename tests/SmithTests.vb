@@ -513,6 +513,29 @@ Public Class SmithTests
     End Sub
 
     <Fact>
+    Public Sub SmithBalanceWithNoLedgerChosenCountsTheOpeningBalance()
+        Using d As New Dialogs()
+            Dim f As MainForm = StartTests.MainWindow()
+            Dim code As Long = UniqueCode()
+            NewGoldSmith(code)
+            Exec("DDDDD2627", "insert into OpeningBal (cuscode,metal,Weight,Pureweight,RecIss,projectcode,de) values (@c,'G',2.5,2.5,'R',4,'N')", P("@c", code))
+            Dim balance As FrmSmithBalance = Global.OBVITO.My.MyProject.Forms.FrmSmithBalance
+            OpenAsMenu(f, balance)
+            balance.CmbLedger.Text = ""
+            balance.DtpFrDate.Value = New Date(2026, 4, 1) : balance.DtpToDate.Value = New Date(2027, 3, 31)
+            balance.CmdSpecial.PerformClick()
+            Dim shown As String = "not listed"
+            With balance.Msf
+                For r As Integer = 1 To .Rows.Count - 1
+                    If Val(.Item(r, "CusCode") & "") = code Then shown = Format(Val(.Item(r, "Clo_PureWt") & ""), "0.000")
+                Next
+            End With
+            Assert.Equal("2.500", shown)
+            balance.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub OpeningBalanceSmithSavesAndReplacesTheSmithsOpening()
         Using d As New Dialogs(DialogResult.Yes, DialogResult.Yes)
             Dim f As MainForm = StartTests.MainWindow()
