@@ -51,6 +51,7 @@ Partial Public Class FrmSmithConversion
         Else
             MsgBox("Date Session Failed")
         End If
+        If DR.IsClosed = False Then DR.Close()
         CboMetal = FillComboBoxNormal(CboMetal, "Select MetalName Name from Metal where isnull(Active,'')<>'N' Order by Name", MainCon, "")
         ' Only active branches of the current company are listed, with the branch code as the
         ' second column.
@@ -112,9 +113,8 @@ Partial Public Class FrmSmithConversion
 
         tot()
         CmbParty.Text = ""
-        ' This query has no Active filter, so it replaces the list built in Load with every metal,
-        ' inactive ones included.
-        CboMetal = FillComboBoxNormal(CboMetal, "Select MetalName Name from Metal Order by Name", MainCon, "")
+        ' This query keeps the same Active filter as Load, so only active metals are listed.
+        CboMetal = FillComboBoxNormal(CboMetal, "Select MetalName Name from Metal where isnull(Active,'')<>'N' Order by Name", MainCon, "")
         Dim DR As SqlClient.SqlDataReader
         ' Proposes max(SalesNo) from Category plus one, e.g. 57 gives 58; a NULL maximum or an
         ' empty table leaves 0, so numbering starts at 1.
