@@ -509,6 +509,13 @@ StartSave:
 ' This label is also reached when no error occurred. An empty Err.Description is what marks
 ' success and leads to the commit.
 alert:
+            ' After the commit only the form reset and the print file remain. A failure there
+            ' closes the print file if it was opened and reports the error without a rollback.
+            If Trantype2 >= 2 Then
+                If Trantype2 = 3 Then FileClose(1)
+                MsgBox(Err.Description)
+                Exit Sub
+            End If
             If Not Trim(Err.Description) = "" Then
                 If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = vbYes Then
                     ' A rollback is only needed once the transaction has begun. The retry restarts
@@ -520,9 +527,9 @@ alert:
                     ' The description is cleared so the next pass through alert reports success
                     ' unless a new error is raised.
                     Err.Description = ""
-                    GoTo StartSave
+                    Resume StartSave
                 Else
-                    TRANS.Rollback()
+                    If Trantype2 = 1 Then TRANS.Rollback()
                     Err.Description = ""
                 End If
             Else
@@ -530,6 +537,7 @@ alert:
                 ' The commit happens only after the counter update and all three inserts have
                 ' succeeded.
                 TRANS.Commit()
+                Trantype2 = 2
                 MsgBox("Amount To Weight Conversion Over : " & DPurIssNo, MsgBoxStyle.Information Or MsgBoxStyle.MsgBoxSetForeground, "J.Doe")
 
                 CmdAdd.Focus()
@@ -539,6 +547,7 @@ alert:
                 ' OpenMode.Output overwrites Print.txt on every save, so it only ever holds the
                 ' latest voucher.
                 FileOpen(1, SKCurDir & "\Print.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+                Trantype2 = 3
                 ' Labels are padded to 12 characters so the colons line up, for example "RefNo"
                 ' plus 7 spaces.
                 PrintLine(1, "RefNo" & Space(7) & ":" & Val(RefNo))
