@@ -17,7 +17,6 @@ Partial Public Class FrmSmithConversion
             dbcon.Close()
         End If
         dbcon.ConnectionString = conset.MainStr
-        dbcon.Open()
         ' The scratch table is named per Node_ID so each node has its own. SELECT INTO creates it,
         ' so any earlier copy must be cleared first.
         conset.SKCLEAR("SKWtCash" & Node_ID, conset.TranCon)
