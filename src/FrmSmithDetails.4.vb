@@ -63,6 +63,7 @@ Partial Public Class FrmSmithDetails
             End With
         Else
             MsgBox("Invalid Customer ID")
+            TxtCusCode.Text = ""
         End If
         If Val(TxtCusCode.Text) <= 0 Then
             MsgBox("Invalid Customer")
@@ -71,7 +72,6 @@ Partial Public Class FrmSmithDetails
             MainCon = New SqlConnection
             Dim temporary As String = ""
             MainCon.ConnectionString = TranStr
-            MainCon.Open()
             With MSF
                 .Visible = True
                 ' Clearing and cutting to one row makes every click rebuild the grid from nothing.
@@ -490,8 +490,8 @@ Partial Public Class FrmSmithDetails
                     ' only while ChkSettle is unchecked.
                     GSub = GSub & " where Rdate <'" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and isnull(d.de,'')<>'Y' " & IIf(ChkSettle.Checked = True, "", " and isnull(D.Settlement,'')<>'Y' ")
                     GSub = GSub & SubMetCode
-                    If Trim(CmbLedger.Text) <> "ALL" Then
-                        ' Unlike the period sections, this filter is added even when the ledger
+                    If Trim(CmbLedger.Text) <> "ALL" And Trim(CmbLedger.Text) <> "" Then
+                        ' As in the period sections, this filter is left out when the ledger
                         ' text is blank. The party code is whatever follows the backtick in
                         ' SelectedValue.
                         GSub = GSub & " and d.cuscode=" & Val(Trim(Mid(CmbLedger.SelectedValue, InStr(Trim(CmbLedger.SelectedValue), "`") + 1))) & " "
@@ -532,7 +532,7 @@ Partial Public Class FrmSmithDetails
                         GSub = GSub & arrtabl(Cu) & "DpurchaseL D where Rdate <='" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(de,'')<>'Y' "
                         ' Condstr brings the same branch and party limits into the inner query.
                         GSub = GSub & Condstr
-                        If Trim(CmbLedger.Text) <> "ALL" Then
+                        If Trim(CmbLedger.Text) <> "ALL" And Trim(CmbLedger.Text) <> "" Then
                             GSub = GSub & " and cuscode=" & Val(Trim(Mid(CmbLedger.SelectedValue, InStr(Trim(CmbLedger.SelectedValue), "`") + 1))) & " "
                         End If
                         If Trim(CboMetal.Text) <> "" Then
@@ -550,7 +550,7 @@ Partial Public Class FrmSmithDetails
                         ' other openings it is stamped with the from-date and Sno 0.
                         GSub = GSub & " where d.Rdate <='" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(d.de,'')<>'Y' " & IIf(ChkSettle.Checked = True, "", " and isnull(D.Settlement,'')<>'Y' ")
                         GSub = GSub & SubMetCode
-                        If Trim(CmbLedger.Text) <> "ALL" Then
+                        If Trim(CmbLedger.Text) <> "ALL" And Trim(CmbLedger.Text) <> "" Then
                             GSub = GSub & " and d.cuscode=" & Val(Trim(Mid(CmbLedger.SelectedValue, InStr(Trim(CmbLedger.SelectedValue), "`") + 1))) & " "
                         End If
                         If Trim(CboMetal.Text) <> "" Then
@@ -583,7 +583,7 @@ Partial Public Class FrmSmithDetails
                     GSub = GSub & arrtabl(Cu) & "acheadmaster a on a.cuscode=d.cuscode "
                     GSub = GSub & " where isnull(d.Cuscode,0)<>0 " & " and isnull(d.de,'')<>'Y' " & IIf(ChkSettle.Checked = True, "", " and isnull(D.Settlement,'')<>'Y' ")
                     GSub = GSub & SubMetCode
-                    If Trim(CmbLedger.Text) <> "ALL" Then
+                    If Trim(CmbLedger.Text) <> "ALL" And Trim(CmbLedger.Text) <> "" Then
                         GSub = GSub & " and d.cuscode=" & Val(Trim(Mid(CmbLedger.SelectedValue, InStr(Trim(CmbLedger.SelectedValue), "`") + 1))) & " "
                     End If
                     If Trim(CboMetal.Text) <> "" Then
@@ -612,7 +612,7 @@ Partial Public Class FrmSmithDetails
                     GSub = GSub & arrtabl(Cu) & "Collection D inner join " & arrtabl(Cu) & "acheadmaster a on a.cuscode=d.cuscode "
                     GSub = GSub & " where Rdate <'" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "'  and isnull(d.de,'')<>'Y' " & IIf(ChkSettle.Checked = True, "", " and isnull(D.Settlement,'')<>'Y' ")
                     GSub = GSub & SubMetCode
-                    If Trim(CmbLedger.Text) <> "ALL" Then
+                    If Trim(CmbLedger.Text) <> "ALL" And Trim(CmbLedger.Text) <> "" Then
                         GSub = GSub & " and d.cuscode=" & Val(Trim(Mid(CmbLedger.SelectedValue, InStr(Trim(CmbLedger.SelectedValue), "`") + 1))) & " "
                     End If
                     If Trim(CboTranType.Text) <> "" Then
@@ -633,7 +633,7 @@ Partial Public Class FrmSmithDetails
                         GSub = GSub & "0 Weight "
                         GSub = GSub & " from " & arrtabl(Cu) & "LoanTran D  inner join " & arrtabl(Cu) & "acheadmaster a on a.cuscode=d.cuscode where Recdate <'" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "'  and isnull(d.de,'')<>'Y' "
                         GSub = GSub & SubMetCode
-                        If Trim(CmbLedger.Text) <> "ALL" Then
+                        If Trim(CmbLedger.Text) <> "ALL" And Trim(CmbLedger.Text) <> "" Then
                             GSub = GSub & " and d.cuscode=" & Val(Trim(Mid(CmbLedger.SelectedValue, InStr(Trim(CmbLedger.SelectedValue), "`") + 1))) & " "
                         End If
                         If Trim(temporary) <> "" Then
@@ -653,7 +653,7 @@ Partial Public Class FrmSmithDetails
                             ' Savings rows count only with Projectcode 1.
                             GSub = GSub & " from " & arrtabl(Cu) & "SavTran D  inner join " & arrtabl(Cu) & "acheadmaster a on a.cuscode=d.cuscode where isnull(D.Projectcode,0)=1 and Recdate <'" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "'  and isnull(d.de,'')<>'Y' "
                             GSub = GSub & SubMetCode
-                            If Trim(CmbLedger.Text) <> "ALL" Then
+                            If Trim(CmbLedger.Text) <> "ALL" And Trim(CmbLedger.Text) <> "" Then
                                 GSub = GSub & " and d.cuscode=" & Val(Trim(Mid(CmbLedger.SelectedValue, InStr(Trim(CmbLedger.SelectedValue), "`") + 1))) & " "
                             End If
                             If Trim(temporary) <> "" Then
@@ -669,7 +669,7 @@ Partial Public Class FrmSmithDetails
                             GSub = GSub & "isnull((sum(case when RecIss='R' then isnull(Weight,0) else -isnull(Weight,0) end)),0) Weight "
                             GSub = GSub & " from " & arrtabl(Cu) & "FinanceTran D  inner join " & arrtabl(Cu) & "acheadmaster a on a.cuscode=d.cuscode where Recdate <'" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "'  and isnull(d.de,'')<>'Y' "
                             GSub = GSub & SubMetCode
-                            If Trim(CmbLedger.Text) <> "ALL" Then
+                            If Trim(CmbLedger.Text) <> "ALL" And Trim(CmbLedger.Text) <> "" Then
                                 GSub = GSub & " and d.cuscode=" & Val(Trim(Mid(CmbLedger.SelectedValue, InStr(Trim(CmbLedger.SelectedValue), "`") + 1))) & " "
                             End If
                             If Trim(temporary) <> "" Then
@@ -686,7 +686,7 @@ Partial Public Class FrmSmithDetails
                         ' Deposit openings give 0 weight.
                         GSub = GSub & "0 from " & arrtabl(Cu) & "DepositTran D  inner join " & arrtabl(Cu) & "acheadmaster a on a.cuscode=d.cuscode where Recdate <'" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "'  and isnull(d.de,'')<>'Y' "
                         GSub = GSub & SubMetCode
-                        If Trim(CmbLedger.Text) <> "ALL" Then
+                        If Trim(CmbLedger.Text) <> "ALL" And Trim(CmbLedger.Text) <> "" Then
                             GSub = GSub & " and d.cuscode=" & Val(Trim(Mid(CmbLedger.SelectedValue, InStr(Trim(CmbLedger.SelectedValue), "`") + 1))) & " "
                         End If
                         If Trim(temporary) <> "" Then
@@ -727,7 +727,7 @@ Partial Public Class FrmSmithDetails
                                 If Trim(temporary) <> "" Then
                                     GSub = GSub & " and d.projectcode in(" & Trim(temporary) & ") "
                                 End If
-                                GSub = GSub & " and d.cuscode=" & Cusdeposit & " group by a.cuscode,d.cuscode,a.cusname"
+                                GSub = GSub & " and d.cuscode=" & CusSav & " group by a.cuscode,d.cuscode,a.cusname"
                             End If
                         End If
 
@@ -1120,6 +1120,7 @@ Partial Public Class FrmSmithDetails
                                     TotMetWt = 0
                                     TotCusWt = 0
                                 End If
+                                TotMetWt = 0 : TotCusWt = 0
                             End If
 
                             .Rows.Count = .Rows.Count + 1
@@ -1157,6 +1158,7 @@ Partial Public Class FrmSmithDetails
                                 End If
                                 CusTotGWt = 0 : TotCusGWt = 0
                             End If
+                            CusTotGWt = 0 : TotCusGWt = 0
                         End If
                         IIam = 0 : IIwt = 0 : RRam = 0 : RRwt = 0
 

@@ -845,4 +845,28 @@ Public Class SmithTests
             screen.Close()
         End Using
     End Sub
+
+    <Fact>
+    Public Sub SmithDetailsIsRefusedForAnUnknownSmithAfterAKnownOne()
+        Using d As New Dialogs()
+            Dim f As MainForm = StartTests.MainWindow()
+            Dim code As Long = UniqueCode()
+            NewGoldSmith(code)
+            Exec("DDDDDMAIN", "update Customer set Oper_ShName=@i where CusCode=@c", P("@i", "S" & code), P("@c", code))
+            Dim screen As FrmSmithDetails = Global.OBVITO.My.MyProject.Forms.FrmSmithDetails
+            OpenAsMenu(f, screen)
+            For Each item As ListViewItem In screen.CboBranch.Items
+                item.Checked = True
+            Next
+            screen.TxtCusID.Text = "S" & code
+            screen.CmdView.PerformClick()
+            d.Texts.Clear()
+            ' The code of the smith shown before does not let an unknown ID through.
+            screen.TxtCusID.Text = "NOBODY" & UniqueCode()
+            screen.CmdView.PerformClick()
+            Assert.Contains("Invalid Customer ID", d.Texts)
+            Assert.Contains("Invalid Customer", d.Texts)
+            screen.Close()
+        End Using
+    End Sub
 End Class
