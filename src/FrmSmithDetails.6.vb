@@ -69,10 +69,14 @@ Partial Public Class FrmSmithDetails
                 MainForm.Strsql.ExecuteNonQuery()
                 MainForm.RSS = MainForm.Strsql.ExecuteReader
                 If MainForm.RSS.Read = False Then
+                    MainForm.RSS.Close()
+                    MainForm.Strsql.Connection.Close()
                     MsgBox("Party Name Invalid")
                     CmbLedger.Focus()
                     Exit Sub
                 Else
+                    MainForm.RSS.Close()
+                    MainForm.Strsql.Connection.Close()
                     TxtCusID.Text = ""
                     ' DealerSeal comes from the transaction database's AcHeadMaster; Top 1 picks
                     ' one when a code has several rows.
@@ -147,6 +151,8 @@ Partial Public Class FrmSmithDetails
                             If Trim(B) <> "" Then .Items.Add(Trim(B))
                             r = r + 1
                         Loop
+                        MainForm.RSS.Close()
+                        MainForm.Strsql.Connection.Close()
                         ' No customer row was found for a code that exists in AcHeadMaster.
                         If r = 0 Then MsgBox("Party Name Invalid")
                     End With
