@@ -45,9 +45,9 @@ Partial Public Class FrmSmithIssue
             .Item(.Row, 1) = "Item" : .Cols(1).Width = 100 : .Cols(1).Editor = CboSASubName
             .Item(.Row, 2) = "Weight" : .Cols(2).Width = 80
             .Item(.Row, 3) = "LessWt" : .Cols(3).Width = 75
-            .Item(.Row, 4) = "NetWt" : .Cols(3).Width = 75
-            .Item(.Row, 5) = "Purity" : .Cols(3).Width = 75
-            .Item(.Row, 6) = "PureWeight" : .Cols(4).Width = 80
+            .Item(.Row, 4) = "NetWt" : .Cols(4).Width = 75
+            .Item(.Row, 5) = "Purity" : .Cols(5).Width = 75
+            .Item(.Row, 6) = "PureWeight" : .Cols(6).Width = 80
             ' Columns 7, 9, 10, 11 and 12 hold codes and amounts for the row. Only columns 7 and 9
             ' are hidden here.
             .Item(.Row, 7) = "ProCode" : .Cols(7).Visible = False
@@ -159,6 +159,7 @@ Partial Public Class FrmSmithIssue
         With MsfSeperate
             If e.KeyCode = Keys.Enter Then
                 ' Keeps Enter off the header row.
+                If .Rows.Count < 2 Then Exit Sub
                 If .Row <= 0 Then .Row = 1
                 If .Col = .Cols.Count - 1 Then
                     ' A new row is added only from the last row, and only once its pure weight is
@@ -207,7 +208,7 @@ Partial Public Class FrmSmithIssue
             ElseIf e.KeyCode = Keys.Delete Then
                 With MsfSeperate
                     ' Removes the current row. The serial numbers are not renumbered here.
-                    .Rows.Remove(.Row)
+                    If .Row > 0 And .Row < .Rows.Count Then .Rows.Remove(.Row)
                     CalC()
                 End With
             ElseIf e.KeyCode = Keys.F3 Then

@@ -536,6 +536,22 @@ Public Class SmithTests
     End Sub
 
     <Fact>
+    Public Sub SmithIssueKeepsTheHeaderWhenDeleteIsPressedOnAnEmptyMetalGrid()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            Dim screen As FrmSmithIssue = OpenSmithIssue(f)
+            ' Delete on the one line, Delete again on the empty grid, then Enter.
+            Raise(screen, "MsfSeperate_KeyDown", screen.MsfSeperate, New KeyEventArgs(Keys.Delete))
+            Raise(screen, "MsfSeperate_KeyDown", screen.MsfSeperate, New KeyEventArgs(Keys.Delete))
+            Raise(screen, "MsfSeperate_KeyDown", screen.MsfSeperate, New KeyEventArgs(Keys.Enter))
+            Assert.Equal(1, screen.MsfSeperate.Rows.Count)
+            Assert.Equal("SNo", CStr(screen.MsfSeperate.Item(0, 0)))
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub OpeningBalanceSmithSavesAndReplacesTheSmithsOpening()
         Using d As New Dialogs(DialogResult.Yes, DialogResult.Yes)
             Dim f As MainForm = StartTests.MainWindow()
