@@ -112,7 +112,7 @@ Partial Public Class FrmSmithIssue
         ElseIf UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" _
             Or UCase(Trim(compcode)) = "SRRC8" Or UCase(Trim(compcode)) = "SRR83" Then
             CmpName = "BRIGHTSTONE GOLD HOUSE"
-            PrintLine(1, Chr(27) & "! " & Space(CInt(Format((21 - Len(Trim(CmpName))) / 2, "0"))) & CmpName & Chr(27) & "!" & Chr(2))
+            PrintLine(1, Chr(27) & "! " & Space(Math.Max(0, CInt(Format((21 - Len(Trim(CmpName))) / 2, "0")))) & CmpName & Chr(27) & "!" & Chr(2))
             CmpName = "------------------------------------------"
             PrintLine(1, Chr(15) & CmpName)
             CmpName = "ISSUE VOUCHER"
@@ -220,6 +220,7 @@ Partial Public Class FrmSmithIssue
                 CmpName = CmpName & Space(1) & RSet(IIf(Val(PrnRead.Item("ConWeight") & "") = 0, "", Format(Val(PrnRead.Item("ConWeight") & ""), "0.000")), 8)
                 ' The issue weight is the sum of gross Weight, not PureWeight.
                 pureweight = Val(pureweight) + Val(PrnRead.Item("Weight") & "")
+                TotQty = Val(TotQty) + Val(PrnRead.Item("Pieces") & "")
             Else
                 CmpName = "Description   Qty   Weight Purity  Pure.Wt"
                 ' In non-M vouchers, a row with zero weight is an amount row. Its name defaults to
