@@ -35,7 +35,6 @@ Partial Public Class FrmSmithIssue
             .Visible = True
             Dim ConSS As New SqlConnection
             ConSS.ConnectionString = TranStr
-            ConSS.Open()
             Dim strSs As String
             strSs = ""
 
