@@ -58,7 +58,6 @@ Partial Public Class FrmSmithIssue
 
 
             Dim MySqlConn As New SqlConnection(conset.TranStr)
-            MySqlConn.Open()
             ' First source is tagged stock. A row is taken only if it has no Idate or OIdate and
             ' is not flagged De = 'Y'.
             SqlStr = "Select P.Metal Metals,P.ShName,S.SubProName,T.* from [" & conset.HOServer & "]." & conset.STOCKDB & ".Dbo.Taged T inner join " & conset.MAINDB & ".DBO.Product P on P.Procode=T.Procode left Outer Join " & conset.MAINDB & ".DBO.SubProduct S on S.Procode=T.Procode and S.Subcode=T.Subcode where T.tagid='" & TagNo & "' and isnull(Idate,'')=''  and isnull(OIdate,'')='' and isnull(T.De,'')<>'Y' "
@@ -103,7 +102,7 @@ again:
                     TxtTagNo.SelectionLength = Len(TxtTagNo.Text)
                     TxtTagNo.Focus()
                     MsfTagNonTag.Row = MsfTagNonTag.Row
-                    MsfSaAmount.Col = 1
+                    MsfTagNonTag.Col = 1
                     MsfTagNonTag.Focus()
                     Exit Sub
                 End If
@@ -112,7 +111,7 @@ again:
             ' More than one row is rejected only for tagged stock. The other sources may return
             ' several receipt rows, and row 0 is used.
             If rStk.Rows.Count > 1 And TypeTagNonTag = 0 Then MsgBox("Multy Record Found") : TxtTagNo.Focus() : Exit Sub
-            If UCase(Trim(rStk.Rows(I)("Metals") & "")) <> UCase(Trim(Metals)) Then MsgBox("MisMatch Metal") : MsfTagNonTag.Row = MsfTagNonTag.Row : MsfSaAmount.Col = 1 : MsfTagNonTag.Focus() : Exit Sub
+            If UCase(Trim(rStk.Rows(I)("Metals") & "")) <> UCase(Trim(Metals)) Then MsgBox("MisMatch Metal") : MsfTagNonTag.Row = MsfTagNonTag.Row : MsfTagNonTag.Col = 1 : MsfTagNonTag.Focus() : Exit Sub
 
             I = 0
             ' Each field writes an empty cell when the column is NULL, so no stale value stays
@@ -160,13 +159,15 @@ again:
             MsfTagNonTag(MsfTagNonTag.Row, 12) = Val(Trim(rStk.Rows(I)("SubCode") & ""))
 
             ProCode = 0
-            RsCategory = conset.SKDATA("select top 1 Procode from SubProduct D where subcode =" & rStk.Rows(I)("SubCode") & "", conset.MainCon)
-            If RsCategory.Read = True Then
-                ProCode = Val(RsCategory("Procode") & "")
-            Else
+            If rStk.Rows(I)("SubCode") IsNot DBNull.Value Then
+                RsCategory = conset.SKDATA("select top 1 Procode from SubProduct D where subcode =" & rStk.Rows(I)("SubCode") & "", conset.MainCon)
+                If RsCategory.Read = True Then
+                    ProCode = Val(RsCategory("Procode") & "")
+                Else
 
+                End If
+                RsCategory.Close()
             End If
-            RsCategory.Close()
             If rStk.Rows(I)("SubCode") IsNot DBNull.Value Then
                 Dim Str As String = ""
                 Str = ""
