@@ -3,7 +3,7 @@ Partial Public Class FrmSmithIssue
 
     Private Sub MsfTagNonTag_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MsfTagNonTag.KeyDown
         With MsfTagNonTag
-            If e.KeyCode = Keys.Enter Then
+            If e.KeyCode = Keys.Enter And .Col <> 1 Then
                 If .Col = .Cols.Count - 1 Then
                     ' A new row is added only from the last row, and only once its metal due is
                     ' above zero, so blank rows do not pile up.
@@ -96,6 +96,7 @@ Partial Public Class FrmSmithIssue
         End With
         Exit Sub
 err:
+        MsgBox(Err.Description)
         ' Closing on error frees file number 1 for the next print.
         FileClose(1)
     End Sub
