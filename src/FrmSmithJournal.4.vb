@@ -17,7 +17,6 @@ Partial Public Class FrmSmithJournal
         Strsql = New SqlClient.SqlConnection
         If Strsql.State <> ConnectionState.Closed Then Strsql.Close()
         Strsql.ConnectionString = RepTranStr
-        Strsql.Open()
         ' SELECT ... INTO creates the table and fails if it already exists, so this node's copy is
         ' cleared first.
         Call SKCLEAR("SMITHJOURNAL" & Node_ID, RepTranCon)
@@ -81,7 +80,7 @@ Partial Public Class FrmSmithJournal
         If e.KeyCode = Keys.Delete And RadioModify.Checked = True Then
             If MsgBox("Do You Confirm Delete", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 With DataProduct
-                    If UCase(Trim(.Item("De", .CurrentRow.Index).Value)) = "Y" Then
+                    If UCase(Trim(Convert.ToString(.Item("De", .CurrentRow.Index).Value))) = "Y" Then
                         MsgBox("Already Delete")
                         Exit Sub
                     End If
@@ -132,6 +131,7 @@ Partial Public Class FrmSmithJournal
                 ' The party is valid only if AcHeadMaster has a row for the code.
                 My.Forms.MainForm.RSS = My.Forms.MainForm.StrSql.ExecuteReader
                 chk = My.Forms.MainForm.RSS.Read
+                My.Forms.MainForm.RSS.Close()
                 If chk = False Then
                     MsgBox("Party Name Invalid")
                     CmbTransferParty.Focus()
@@ -172,7 +172,7 @@ Partial Public Class FrmSmithJournal
         ElseIf e.KeyCode = Keys.F1 Then
             ' F1 loads categories whose name contains SMITH, VENDOR, DEALER or CUSTOMER.
             CboCategory = FillComboBoxNormal(CboCategory, "Select distinct Category Name from Customer where (Category like '%SMITH%' or Category like '%VENDOR%' or Category like '%DEALER%' or Category like '%CUSTOMER%') order by Name", MainCon, "")
-            If CboCategory.Items.Count > 0 Then CboCashCounter.Text = CboCategory.Items(0)
+            If CboCategory.Items.Count > 0 Then CboCategory.Text = CboCategory.Items(0)
         End If
     End Sub
 

@@ -361,6 +361,23 @@ Public Class SmithTests
     End Sub
 
     <Fact>
+    Public Sub SmithJournalF1ListsTheCategoriesIntoTheCategoryBox()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            Dim screen As FrmSmithJournal = Global.OBVITO.My.MyProject.Forms.FrmSmithJournal
+            OpenAsMenu(f, screen)
+            NewSmith(UniqueCode())
+            Dim counter As String = screen.CboCashCounter.Text
+            Raise(screen, "CboCategory_KeyDown", screen.CboCategory, New KeyEventArgs(Keys.F1))
+            ' The first category is chosen in the category box; the cash counter stays as it was.
+            Assert.Equal(CStr(screen.CboCategory.Items(0)), screen.CboCategory.Text)
+            Assert.Equal(counter, screen.CboCashCounter.Text)
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SmithConversionTurnsTheSmithsWeightIntoCash()
         Using d As New Dialogs(DialogResult.Yes)
             Dim f As MainForm = StartTests.MainWindow()
