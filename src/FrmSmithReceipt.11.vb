@@ -55,7 +55,6 @@ Partial Public Class FrmSmithReceipt
             Dim ConView As New SqlConnection
             Dim SqlCmd As SqlDataAdapter, GridView As DataSet
             ConView.ConnectionString = conset.TranStr
-            ConView.Open()
             Dim SQLQuery As String = ""
             SQLQuery = "Select RecIssNo BillNo,convert(varchar,RDate,103) Dates,(select top 1 CusName from " & conset.MAINDB & ".Dbo.Customer where cuscode=D.CusCode) Smith,BillNo BillNos,RDate,YearControl,Branch,RefNo,CusCode,LotNo,(select top 1 MetalName from " & conset.MAINDB & ".Dbo.Metal where MetalCode=isnull(D.Metal,'')) MetalName,(select top 1 Branch from " & conset.MAINDB & ".Dbo.Branch where BranchCode=D.Branch) BranchName From DPurchase D "
             ' A null de is read as '' and so is still listed.
