@@ -175,6 +175,7 @@ Partial Public Class FrmSmithReceipt
             MainForm.StrSqlT.ExecuteNonQuery()
         End If
         TRANS.Commit()
+        K = 0
         MainForm.RSS = SKDATA("SET XACT_ABORT OFF", TranCon)
 
         MsgBox("Delete Succss")
@@ -183,7 +184,7 @@ Partial Public Class FrmSmithReceipt
         Call RadioNew_Click(RadioNew, e)
         Exit Sub
 ErrHand:
-        ' When K is 0, no transaction was started, so only the error message is shown.
+        ' When K is 0, no transaction is pending, so only the error message is shown.
         If K > 0 Then
             TRANS.Rollback()
             MainForm.RSS = SKDATA("SET XACT_ABORT OFF", TranCon)
