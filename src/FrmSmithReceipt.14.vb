@@ -173,7 +173,6 @@ Partial Public Class FrmSmithReceipt
             .Visible = False
             Dim ConSrc As New SqlConnection
             ConSrc.ConnectionString = MainStr
-            ConSrc.Open()
             Dim SqlSrc As String = ""
             Dim DaFilters As SqlDataAdapter
             Dim DsFil As DataSet
@@ -188,7 +187,6 @@ Partial Public Class FrmSmithReceipt
             DaFilters.SelectCommand.Parameters.AddWithValue("@MetalName", Trim(CboMetal.Text))
             DsFil = New DataSet
             DaFilters.Fill(DsFil, "SKFilters" & Node_ID)
-            ConSrc.Close()
             .DataSource = Nothing
             .DataSource = DsFil.Tables("SKFilters" & Node_ID)
             .Cols(0).Width = 40
