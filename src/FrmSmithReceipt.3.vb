@@ -32,7 +32,8 @@ Partial Public Class FrmSmithReceipt
         Else
             MsgBox("Date Session Failed")
         End If
-        CboMetal = FillComboBoxNormal(CboMetal, "Select MetalName Name from Metal Order by Name", MainCon, "")
+        If Not RdAcc.IsClosed Then RdAcc.Close()
+        CboMetal = FillComboBoxNormal(CboMetal, "Select MetalName Name from Metal where isnull(Active,'')<>'N' Order by Name", MainCon, "")
         TxtRecIssNo.Text = 0
         Dim RdRec As SqlDataReader
         RdRec = SKDATA("Select SuspIssNo from BControl", TranCon)
