@@ -32,7 +32,6 @@ Partial Public Class FrmSmithReceipt
 
                 Dim Sql As String
                 Dim sConn As New SqlConnection(MainStr)
-                sConn.Open()
                 Sql = ""
                 Sql = "Select 0 SNo,SubShName Product,SubProName Description,SubCode From SubProduct "
                 ' The party code is the number after the backtick in CmbParty. Only products with
@@ -78,9 +77,8 @@ Partial Public Class FrmSmithReceipt
 
                 Dim Sql As String
                 Dim sConn As New SqlConnection(TranStr)
-                sConn.Open()
                 Sql = ""
-                Sql = "Select 0 SNo,'' Sele,convert(varchar,RDate,103) OrderDate,OrderNo,RecIssno BillNo,StoneLine,(select top 1 SubSHName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) Product,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) Description,SubCode,Pieces,Weight,LessWeight DustWt,NetWeight,Remarks Work,convert(varchar,SDueDate,103) DueDates,SDueDate,(select top 1 Category from " & MAINDB & ".Dbo.Product where Procode=(select top 1 Procode from " & MAINDB & ".Dbo.SubProduct where SubCode=D.ProCode)) Category,Metal,Procode,RefNo,YearControl,Branch,RDate From JewelOrder D "
+                Sql = "Select 0 SNo,'' Sele,convert(varchar,RDate,103) OrderDate,OrderNo,RecIssno BillNo,StoneLine,(select top 1 SubSHName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) Product,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) Description,SubCode,Pieces,Weight,LessWeight DustWt,NetWeight,Remarks Work,convert(varchar,SDueDate,103) DueDates,SDueDate,(select top 1 Category from " & MAINDB & ".Dbo.Product where Procode=(select top 1 Procode from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode)) Category,Metal,Procode,RefNo,YearControl,Branch,RDate From JewelOrder D "
                 ' Lists only active JO orders for this smith and metal that have been issued
                 ' (SIDate set) but not yet received (SRDate empty).
                 Sql = Sql + " where isnull(OrderNo,'') Like 'JO%' and  isnull(de,'')<>'Y' and Metal=(select Top 1 Metals from AcHeadMaster where CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ") and SmithCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and isnull(SRDate,'')='' and isnull(SIDate,'')<>'' "
@@ -232,7 +230,7 @@ Partial Public Class FrmSmithReceipt
                 If Val(j) < Val(Msf.Item(Msf.Row, 5) & "") Or Val(x) <> Val(Msf.Item(Msf.Row, 2) & "") Then
                     .Rows.Count = .Rows.Count + 1
                     .Row = .Rows.Count - 1
-                    .Item(MsfDetails.Row, 1) = IntLineSet
+                    .Item(MsfDetails.Row, 1) = Val(Msf.Item(Msf.Row, 21) & "")
                     .Col = 2
                     .Focus()
                 Else

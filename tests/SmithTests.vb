@@ -258,6 +258,33 @@ Public Class SmithTests
     End Sub
 
     <Fact>
+    Public Sub SmithReceiptLinksANewDetailRowToTheChosenLine()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            Dim screen As FrmSmithReceipt = OpenSmithReceipt(f)
+            ' Two lines (F3 twice), then the first chosen again: 2 pieces, 2.000 g.
+            Raise(screen, "Msf_KeyDown", screen.Msf, New KeyEventArgs(Keys.F3))
+            Raise(screen, "Msf_KeyDown", screen.Msf, New KeyEventArgs(Keys.F3))
+            With screen.Msf
+                .Row = 1
+                .Item(1, 2) = 2 : .Item(1, 5) = "2.000"
+            End With
+            ' Its detail row holds one piece of 1.000 g, so Enter adds another detail row to it.
+            With screen.MsfDetails
+                .Row = 1 : .Col = .Cols.Count - 1
+                .Item(1, 3) = "1.000" : .Item(1, 4) = 1 : .Item(1, 5) = "1.000"
+            End With
+            Raise(screen, "MsfDetails_KeyDown", screen.MsfDetails, New KeyEventArgs(Keys.Enter))
+            With screen.MsfDetails
+                Assert.Equal(4, .Rows.Count)
+                Assert.Equal(Val(screen.Msf.Item(1, 21) & ""), Val(.Item(3, 1) & ""))
+            End With
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SmithReturnIsRefusedForAPartyThatIsNotAnAccount()
         Using d As New Dialogs(DialogResult.Yes)
             Dim f As MainForm = StartTests.MainWindow()
