@@ -46,7 +46,7 @@ Partial Public Class FrmSmithReceipt
 
                         ' Adds column 7 percent of column 5, rounded to 2 decimals. For example,
                         ' 92 and 10.000 add 9.20.
-                        .Item(i, 13) = Format(Val(.Item(i, 13)) + Val(Format(Val(Val(.Item(i, 7) & "") * Val(.Item(i, 5) & "")) / 100, "0.00")), "0.00")
+                        .Item(i, 13) = Format(Val(.Item(i, 13)) + Val(Format(Val(Val(.Item(i, 7) & "") * Val(.Item(i, 5) & "")) / 100, "0.00")), "0.000")
 
                     End If
 

@@ -258,6 +258,29 @@ Public Class SmithTests
     End Sub
 
     <Fact>
+    Public Sub SmithReceiptAddsTheWastagePercentToTheFixedWastageInGrams()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            Dim screen As FrmSmithReceipt = OpenSmithReceipt(f)
+            With screen.Msf
+                .Rows.Count = 2 : .Row = 1
+                .Item(1, 2) = 1 : .Item(1, 5) = "1.000" : .Item(1, 21) = 1
+            End With
+            ' One piece of 1.000 g: a fixed wastage of 0.004 g plus 10 % of the weight.
+            With screen.MsfDetails
+                .Rows.Count = 2 : .Row = 1 : .Col = .Cols.Count - 1
+                .Item(1, 1) = 1 : .Item(1, 3) = "1.000" : .Item(1, 4) = 1 : .Item(1, 5) = "1.000"
+                .Item(1, 7) = "10" : .Item(1, 8) = "0.004"
+            End With
+            Raise(screen, "MsfDetails_KeyDown", screen.MsfDetails, New KeyEventArgs(Keys.Enter))
+            Assert.Equal("0.104", CStr(screen.MsfDetails.Item(1, 13)))
+            Assert.Equal("0.104", CStr(screen.Msf.Item(1, 6)))
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SmithReceiptLinksANewDetailRowToTheChosenLine()
         Using d As New Dialogs(DialogResult.Yes)
             Dim f As MainForm = StartTests.MainWindow()
