@@ -154,6 +154,7 @@ Partial Public Class FrmSmithReceipt
             TxtHMfix.Visible = True
             CboWas.Focus()
         End If
+        RsWas.Close()
     End Sub
 
     Private Sub cmdSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSave.Click
