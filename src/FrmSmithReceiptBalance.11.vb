@@ -35,9 +35,8 @@ Partial Public Class FrmSmithReceiptBalance
                     FrmMsgBox.ShowDialog()
                     If Trim(MsgReturn) = "" Then MsgBox("Invalid Date") : Exit Sub
                     Dim D As Date = Trim(MsgReturn)
-                    ' The date search starts at the current row, so matching rows above it are
-                    ' never found.
-                    For A = .Row To .Rows.Count - 1
+                    ' The date search scans every data row from row 1.
+                    For A = 1 To .Rows.Count - 1
                         If Format(.Item(A, "RDate"), "dd/MMM/yyyy") = Format(D, "dd/MMM/yyyy") Then
                             .Row = A : .Col = 1
                             .Focus()
@@ -83,6 +82,7 @@ Partial Public Class FrmSmithReceiptBalance
             DaShow = New SqlDataAdapter(StrQuery, ConnStr)
             DsShow = New DataSet
             DaShow.Fill(DsShow, "SKSMRecS" & Node_ID)
+            ConnStr.Dispose()
             .DataSource = Nothing
             .DataSource = DsShow.Tables("SKSMRecS" & Node_ID)
             .Cols(0).Width = 100
