@@ -163,7 +163,6 @@ Partial Public Class FrmSmithReceiptBalance
 
             MsfCn = New SqlConnection
             MsfCn.ConnectionString = MainStr
-            MsfCn.Open()
 
             Dim b As String = ""
             b = ""
@@ -176,7 +175,6 @@ Partial Public Class FrmSmithReceiptBalance
             MsfDa = New SqlDataAdapter(b, MsfCn)
             MsfDs = New DataSet
             MsfDa.Fill(MsfDs, "SKSalProduct" & Node_ID)
-            MsfCn.Close()
             MsfSaAmount.DataSource = Nothing
             MsfSaAmount.DataSource = MsfDs.Tables("SKSalProduct" & Node_ID)
             MsfSaAmount.Cols.Item(0).Width = 40
