@@ -69,6 +69,7 @@ Partial Public Class FrmSmithReceiptBalance
             Dim Mda As SqlDataAdapter
             Mda = New SqlDataAdapter
             Dim Loopcount As Integer = 0
+            Dim Delaycount As Integer = 0
 ' Each pass fills Mdt from the current sSql. When it is empty, Loopcount picks the next source: 0
 ' means NonTaged, 1 means NonTagStone, 2 means TagStone, and 3 means the tag is invalid.
 BackScreen:
@@ -96,7 +97,7 @@ BackScreen:
                     "P.ProName,S.SubProName,T.* from [" & conset.HOServer & "]." & STOCKDB & ".Dbo.NonTaged T inner join " & MAINDB & ".DBO.Product P on P.Procode=T.Procode left Outer Join " & MAINDB & ".DBO.SubProduct S on S.Procode=T.Procode and S.Subcode=T.Subcode " & _
                   "where T.tagid='" & TagNoSql & "' and isnull(T.De,'')<>'Y' and TagId=(Select TagId from " &
                    "[" & conset.HOServer & "]." & STOCKDB & ".Dbo.NonTaged T inner join " & MAINDB & ".DBO.Product P on P.Procode=T.Procode left Outer Join " &
-                     "" & MAINDB & ".DBO.SubProduct S on S.Procode=T.Procode and S.Subcode=T.Subcode where T.tagid='" & TagNoSql & "' and isnull(T.De,'')<>'Y' group by P.ShName,P.Metal Metals,TagId having sum(Case when RecIss='R' then t.Pieces else -t.Pieces end)>0) and T.RecIss='R' Order By T.RDate"
+                     "" & MAINDB & ".DBO.SubProduct S on S.Procode=T.Procode and S.Subcode=T.Subcode where T.tagid='" & TagNoSql & "' and isnull(T.De,'')<>'Y' group by TagId having sum(Case when RecIss='R' then t.Pieces else -t.Pieces end)>0) and T.RecIss='R' Order By T.RDate"
                     GoTo BackScreen
 
                 ElseIf Loopcount = 1 Then
@@ -126,8 +127,9 @@ BackScreen:
                     TxtTagNo.SelectionLength = Len(TxtTagNo.Text)
                     TxtTagNo.Focus()
                     MsfTagNonTag.Row = MsfTagNonTag.Row
-                    MsfSaAmount.Col = 1
+                    MsfTagNonTag.Col = 1
                     MsfTagNonTag.Focus()
+                    Mcon.Close()
                     Exit Sub
                 End If
 
@@ -136,6 +138,7 @@ BackScreen:
                 ' the first row is used.
                 MsgBox("Multy Record Found")
                 TxtTagNo.Focus()
+                Mcon.Close()
                 Exit Sub
             End If
             Dim ColVersor As Long
@@ -144,8 +147,9 @@ BackScreen:
             If UCase(Trim(Mdt.Rows(ColVersor)("Metals") & "")) <> UCase(Trim(Mid(Trim(CboMetal.Text), 1, 1))) Then
                 MsgBox("MisMatch Metal")
                 MsfTagNonTag.Row = MsfTagNonTag.Row
-                MsfSaAmount.Col = 1
+                MsfTagNonTag.Col = 1
                 MsfTagNonTag.Focus()
+                Mcon.Close()
                 Exit Sub
             End If
             ColVersor = 0
@@ -275,9 +279,9 @@ Errs:
                 ' Yes waits in a counting loop, then reruns the current sSql. No ends handling
                 ' without a message.
                 If MsgBox(Err.Description & "  Are You Retry", MsgBoxStyle.YesNo) = vbYes Then
-                    Loopcount = 0
+                    Delaycount = 0
                     For i1 = 0 To 90000000
-                        Loopcount = Loopcount + 1
+                        Delaycount = Delaycount + 1
                     Next
                     GoTo BackScreen
                 Else
@@ -285,15 +289,16 @@ Errs:
                 End If
             ElseIf Err.Description = "The SelectCommand property has not been initialized before calling 'Fill'." Then
                 ' An uninitialised SelectCommand is retried the same way, without asking.
-                Loopcount = 0
+                Delaycount = 0
                 For i1 = 0 To 90000000
-                    Loopcount = Loopcount + 1
+                    Delaycount = Delaycount + 1
                 Next
                 GoTo BackScreen
             End If
             ' Any other error is only shown to the user.
             If Trim(Err.Description) <> "" Then MsgBox(Err.Description)
 Lline1:
+            Mcon.Close()
         End If
     End Sub
 End Class

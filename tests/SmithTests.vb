@@ -391,6 +391,32 @@ Public Class SmithTests
         End Using
     End Sub
 
+    ''' <summary>A gold product and sub-product of the test's own, named PR(no) and NB(no).</summary>
+    Private Shared Sub NewGoldProduct(ByVal no As Long)
+        Exec("DDDDDMAIN", "insert into Product (Procode,ProName,ShName,Metal,Active) values (@n,@p,@p,'G','Y')", P("@n", no), P("@p", "PR" & no))
+        Exec("DDDDDMAIN", "insert into SubProduct (SubCode,Procode,SubShName,SubProName,Active) values (@n,@n,@s,@s,'Y')", P("@n", no), P("@s", "NB" & no))
+    End Sub
+
+    <Fact>
+    Public Sub SmithReceiptAgainstBalanceTakesUntaggedStockByItsNumber()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            Dim no As Long = UniqueCode() Mod 1000000000L
+            NewGoldProduct(no)
+            Exec("DDDDD2627", "insert into NonTaged (de,tagid,SubCode,Procode,RDate,RecIss,Pieces,GrsWeight,NetWeight,Branch) values ('N',@t,@n,@n,'2026-04-01','R',2,6.5,6.5,1)", P("@t", "NB" & no), P("@n", no))
+            Dim screen As FrmSmithReceiptBalance = Global.OBVITO.My.MyProject.Forms.FrmSmithReceiptBalance
+            OpenAsMenu(f, screen)
+            screen.CboMetal.Text = "GOLD"
+            With screen.MsfTagNonTag
+                .Rows.Count = 2 : .Row = 1
+                screen.TxtTagNo.Text = "NB" & no
+                Raise(screen, "TxtTagNo_KeyDown", screen.TxtTagNo, New KeyEventArgs(Keys.Enter))
+                Assert.Equal("PR" & no & "|2|6.500", .Item(1, 3) & "|" & .Item(1, 4) & "|" & .Item(1, 5))
+            End With
+            screen.Close()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub SmithJournalIsRefusedWithoutATransferParty()
         Using d As New Dialogs(DialogResult.Yes)
