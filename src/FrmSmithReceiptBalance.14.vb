@@ -3,7 +3,7 @@ Partial Public Class FrmSmithReceiptBalance
 
     Private Sub MsfTagNonTag_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MsfTagNonTag.KeyDown
         With MsfTagNonTag
-            If e.KeyCode = Keys.Enter Then
+            If e.KeyCode = Keys.Enter And .Col <> 1 Then
                 If .Col = .Cols.Count - 1 Then
                     ' A new row is added only from the last row and only once its fine weight is
                     ' above zero, so empty rows don't pile up.

@@ -454,6 +454,26 @@ Public Class SmithTests
     End Sub
 
     <Fact>
+    Public Sub SmithReceiptAgainstBalanceLooksUpTheTagEnteredInTheGrid()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            Dim no As Long = UniqueCode() Mod 1000000000L
+            NewGoldProduct(no)
+            Exec("DDDDD2627", "insert into Taged (TagId,Procode,SubCode,Branch,Pieces,GrsWeight,LessWeight,NetWeight,RDate,de) values (@t,@n,@n,1,1,10.5,0.5,10,'2026-04-01','N')", P("@t", "TB" & no), P("@n", no))
+            Dim screen As FrmSmithReceiptBalance = Global.OBVITO.My.MyProject.Forms.FrmSmithReceiptBalance
+            OpenAsMenu(f, screen)
+            screen.CboMetal.Text = "GOLD"
+            With screen.MsfTagNonTag
+                .Rows.Count = 2 : .Row = 1 : .Col = 1
+                .Item(1, 1) = "TB" & no
+                Raise(screen, "MsfTagNonTag_KeyDown", screen.MsfTagNonTag, New KeyEventArgs(Keys.Enter))
+                Assert.Equal("PR" & no & "|1|10.500|10.000", .Item(1, 3) & "|" & .Item(1, 4) & "|" & .Item(1, 5) & "|" & .Item(1, 7))
+            End With
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SmithConversionTurnsTheSmithsWeightIntoCash()
         Using d As New Dialogs(DialogResult.Yes)
             Dim f As MainForm = StartTests.MainWindow()
