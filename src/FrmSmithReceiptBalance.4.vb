@@ -53,7 +53,7 @@ Partial Public Class FrmSmithReceiptBalance
             DtpBillDate.Focus()
             Exit Sub
         End If
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
+        If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then
             MsgBox("Invalid Party Name")
             Exit Sub
         End If
@@ -108,8 +108,8 @@ EndMYStr:
         If MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()
         TRANS = TranCon.BeginTransaction
         K = 1
-        MainForm.StrSql = New SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
-        MainForm.StrSql.Connection.Open()
+        MainForm.StrSql = New SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl with (UPDLOCK)", TranCon)
+        MainForm.StrSql.Transaction = TRANS
         MainForm.StrSql.ExecuteNonQuery()
         MainForm.RSS = MainForm.StrSql.ExecuteReader
         RETURNNO = 1
@@ -137,6 +137,7 @@ EndMYStr:
             MainForm.StrSqlT.CommandText = "Update Bcontrol set SuspRecNo=SuspRecNo,RefNo=RefNo" : MainForm.StrSqlT.ExecuteNonQuery()
             OPENWEIGHT = MsfShow.Item(MsfShow.Row, "RefNo")
             RETURNNO = MsfShow.Item(MsfShow.Row, "BillNo")
+            YEARCODE1 = Trim(MsfShow.Item(MsfShow.Row, "YearControl") & "")
             MainForm.StrSqlT.Parameters("@OldBillNo").Value = Trim(MsfShow.Item(MsfShow.Row, "BillNos") & "")
             MainForm.StrSqlT.Parameters("@OldYearControl").Value = Trim(MsfShow.Item(MsfShow.Row, "YearControl") & "")
             MainForm.StrSqlT.CommandText = "Update DPurchase set de='Y',DelReason='EDIT',Transfered='',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DeStaff=" & Val(lblUserCode.Text) & " where BillNo=@OldBillNo and RefNo=" & Val(MsfShow.Item(MsfShow.Row, "RefNo") & "") & " and RecIssNo=" & Val(MsfShow.Item(MsfShow.Row, "BillNo") & "") & " and YearControl=@OldYearControl and RDate='" & Format(MsfShow.Item(MsfShow.Row, "RDate"), "dd/MMM/yyyy") & "'  and Branch=" & Val(MsfShow.Item(MsfShow.Row, "Branch") & "") & " and isnull(de,'')<>'Y' " : MainForm.StrSqlT.ExecuteNonQuery()
@@ -150,7 +151,7 @@ EndMYStr:
                 If Val(.Item(I, 2) & "") > 0 And .Rows(I).Visible = True Then
                     MainForm.StrSqlT.Parameters("@ChqNo").Value = Trim(.Item(I, 3) & "")
                     StrColumn = "CusCode,"
-                    StrInsert = CDbl(Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))) & ","
+                    StrInsert = CDbl(Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))) & ","
                     StrColumn = StrColumn & "RDate,"
                     StrInsert = StrInsert & "'" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "',"
 
@@ -242,7 +243,7 @@ EndMYStr:
                     StrInsert = StrInsert & "'" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "',"
 
                     StrColumn = StrColumn & "AgainstCusCode,"
-                    StrInsert = StrInsert & CDbl(Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))) & ","
+                    StrInsert = StrInsert & CDbl(Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))) & ","
                     StrColumn = StrColumn & "BillDate,"
                     StrInsert = StrInsert & "'" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "',"
                     StrColumn = StrColumn & "BillNo,"
@@ -332,7 +333,7 @@ EndMYStr:
             If UCase(Trim(CboConvertType.Text)) = "CASH TO WEIGHT" Then
 
                 StrColumn = "CusCode,"
-                StrInsert = CDbl(Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))) & ","
+                StrInsert = CDbl(Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))) & ","
                 StrColumn = StrColumn & "RDate,"
                 StrInsert = StrInsert & "'" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "',"
                 StrColumn = StrColumn & "BillDate,"
@@ -411,7 +412,7 @@ EndMYStr:
                 MainForm.StrSqlT.CommandText = "insert into DPurchase(" & StrColumn & ") values (" & StrInsert & ")" : MainForm.StrSqlT.ExecuteNonQuery()
 
                 StrColumn = "CusCode,"
-                StrInsert = CDbl(Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))) & ","
+                StrInsert = CDbl(Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))) & ","
                 StrColumn = StrColumn & "RDate,"
                 StrInsert = StrInsert & "'" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "',"
                 StrColumn = StrColumn & "BillDate,"
@@ -566,7 +567,7 @@ EndMYStr:
             Else
 
                 StrColumn = "CusCode,"
-                StrInsert = CDbl(Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))) & ","
+                StrInsert = CDbl(Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))) & ","
                 StrColumn = StrColumn & "RDate,"
                 StrInsert = StrInsert & "'" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "',"
                 StrColumn = StrColumn & "BillDate,"
@@ -645,7 +646,7 @@ EndMYStr:
                 MainForm.StrSqlT.CommandText = "insert into DPurchase(" & StrColumn & ") values (" & StrInsert & ")" : MainForm.StrSqlT.ExecuteNonQuery()
 
                 StrColumn = "CusCode,"
-                StrInsert = CDbl(Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))) & ","
+                StrInsert = CDbl(Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))) & ","
                 StrColumn = StrColumn & "RDate,"
                 StrInsert = StrInsert & "'" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "',"
                 StrColumn = StrColumn & "BillDate,"
@@ -664,13 +665,13 @@ EndMYStr:
                 StrColumn = StrColumn & "TranType,"
                 StrInsert = StrInsert & "'MF',"
                 StrColumn = StrColumn & "Weight,"
-                StrInsert = StrInsert & Format(Val(TxtIssuePureWt.Text), "0.00") & ","
+                StrInsert = StrInsert & Format(Val(TxtIssuePureWt.Text), "0.000") & ","
                 StrColumn = StrColumn & "LessWeight,"
                 StrInsert = StrInsert & "0" & ","
                 StrColumn = StrColumn & "NetWeight,"
-                StrInsert = StrInsert & Format(Val(TxtIssuePureWt.Text), "0.00") & ","
+                StrInsert = StrInsert & Format(Val(TxtIssuePureWt.Text), "0.000") & ","
                 StrColumn = StrColumn & "PureWeight,"
-                StrInsert = StrInsert & Format(Val(TxtIssuePureWt.Text), "0.00") & ","
+                StrInsert = StrInsert & Format(Val(TxtIssuePureWt.Text), "0.000") & ","
                 StrColumn = StrColumn & "Wastage,"
                 StrInsert = StrInsert & "0" & ","
 
@@ -742,14 +743,14 @@ EndMYStr:
                 StrColumn = StrColumn & "Pieces,"
                 StrInsert = StrInsert & "0" & ","
                 StrColumn = StrColumn & "Weight,"
-                StrInsert = StrInsert & Format(Val(TxtIssuePureWt.Text), "0.00") & ","
+                StrInsert = StrInsert & Format(Val(TxtIssuePureWt.Text), "0.000") & ","
 
                 StrColumn = StrColumn & "LessWeight,"
                 StrInsert = StrInsert & "0" & ","
                 StrColumn = StrColumn & "NetWeight,"
-                StrInsert = StrInsert & Format(Val(TxtIssuePureWt.Text), "0.00") & ","
+                StrInsert = StrInsert & Format(Val(TxtIssuePureWt.Text), "0.000") & ","
                 StrColumn = StrColumn & "PureWeight,"
-                StrInsert = StrInsert & Format(Val(TxtIssuePureWt.Text), "0.00") & ","
+                StrInsert = StrInsert & Format(Val(TxtIssuePureWt.Text), "0.000") & ","
                 StrColumn = StrColumn & "Wastage,"
                 StrInsert = StrInsert & "0" & ","
 
@@ -805,13 +806,13 @@ EndMYStr:
         End If
         With MsfTagNonTag
             For I = 1 To .Rows.Count - 1
-                If Val(.Item(I, 9) & "") > 0 Or Val(.Item(I, 11) & "") Then
+                If Val(.Item(I, 9) & "") > 0 Or Val(.Item(I, 11) & "") > 0 Then
                     MainForm.StrSqlT.Parameters("@TagID").Value = Trim(.Item(I, 1) & "")
                     MainForm.StrSqlT.Parameters("@Category").Value = Trim(.Item(I, 18) & "")
                     MainForm.StrSqlT.Parameters("@Metal").Value = Trim(.Item(I, 20) & "")
 
                     StrColumn = "CusCode,"
-                    StrInsert = CDbl(Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))) & ","
+                    StrInsert = CDbl(Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))) & ","
                     StrColumn = StrColumn & "RDate,"
                     StrInsert = StrInsert & "'" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "',"
 
@@ -907,7 +908,7 @@ EndMYStr:
                     StrInsert = StrInsert & "'" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "',"
 
                     StrColumn = StrColumn & "AgainstCusCode,"
-                    StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                    StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                     StrColumn = StrColumn & "BillDate,"
                     StrInsert = StrInsert & "'" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "',"
                     StrColumn = StrColumn & "BillNo,"
@@ -1000,7 +1001,7 @@ EndMYStr:
             For I = 1 To .Rows.Count - 1
                 If Val(.Item(I, 4) & "") > 0 And .Rows(I).Visible = True Then
                     StrColumn = "CusCode,"
-                    StrInsert = CDbl(Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))) & ","
+                    StrInsert = CDbl(Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))) & ","
                     StrColumn = StrColumn & "RDate,"
                     StrInsert = StrInsert & "'" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "',"
 
@@ -1096,7 +1097,7 @@ EndMYStr:
                     StrInsert = StrInsert & "'" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "',"
 
                     StrColumn = StrColumn & "AgainstCusCode,"
-                    StrInsert = StrInsert & CDbl(Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))) & ","
+                    StrInsert = StrInsert & CDbl(Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))) & ","
                     StrColumn = StrColumn & "BillDate,"
                     StrInsert = StrInsert & "'" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "',"
                     StrColumn = StrColumn & "BillNo,"
@@ -1189,9 +1190,9 @@ ERR1:
         If Trim(Err.Description) <> "" Then
             If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 If K = 1 Then TRANS.Rollback() : MainForm.RSS = SKDATA("SET XACT_ABORT OFF", TranCon)
-                Err.Description = "" : GoTo EndMYStr
+                Err.Description = "" : Resume EndMYStr
             Else
-                TRANS.Rollback()
+                If K = 1 Then TRANS.Rollback()
                 MainForm.RSS = SKDATA("SET XACT_ABORT OFF", TranCon)
                 Err.Description = "" : Exit Sub
             End If

@@ -356,6 +356,32 @@ Public Class SmithTests
     End Sub
 
     <Fact>
+    Public Sub SmithReceiptAgainstBalanceConvertsThePureWeightToCashToTheMilligram()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            TransferAccount()
+            Exec("DDDDDMAIN", "if not exists (select * from PARAMCONTROL where ParamCode='JOURNALACCODE') insert into PARAMCONTROL (ParamCode,ParamLong) values ('JOURNALACCODE',999000003)")
+            Dim screen As FrmSmithReceiptBalance = Global.OBVITO.My.MyProject.Forms.FrmSmithReceiptBalance
+            OpenAsMenu(f, screen)
+            Dim code As Long = UniqueCode()
+            screen.CboMetal.Text = "GOLD"
+            screen.CmbParty.Text = NewGoldSmith(code)
+            screen.CboConvertType.Text = "Weight To Cash"
+            screen.TxtRate.Text = "6000"
+            With screen.MsfSeperate
+                .Rows.Count = 2
+                .Item(1, 1) = "OLD" : .Item(1, 2) = "1.347" : .Item(1, 3) = "91.60" : .Item(1, 4) = "1.234" : .Item(1, 5) = 1
+            End With
+            screen.cmdSave.PerformClick()
+            ' The smith's weight-to-cash line carries the pure weight as entered, to three places.
+            Dim t As DataTable = Rows("DDDDD2627", "select PureWeight from DPurchase where EntryPoint='SMITH RECEIPT BALANCE' and CusCode=@c and ConvertString='WR' and PureWeight<>0 and isnull(de,'')<>'Y'", P("@c", code))
+            Assert.Equal({1.234D}, t.Rows.Cast(Of DataRow).Select(Function(r) CDec(r("PureWeight"))).ToArray())
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SmithJournalMovesWeightFromOneSmithToAnother()
         Using d As New Dialogs(DialogResult.Yes)
             Dim f As MainForm = StartTests.MainWindow()
