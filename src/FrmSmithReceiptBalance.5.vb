@@ -215,6 +215,7 @@ Partial Public Class FrmSmithReceiptBalance
                 Da.SelectCommand.Parameters.AddWithValue("@MetalName", Trim(CboMetal.Text))
                 ds = New DataSet
                 Da.Fill(ds, "SKOldItems" & Node_ID)
+                Con.Close()
                 .DataSource = Nothing
                 .DataSource = ds.Tables("SKOldItems" & Node_ID)
                 .Cols(0).Width = 30
@@ -268,10 +269,10 @@ Partial Public Class FrmSmithReceiptBalance
         If Trim(CboSASubName.Text) <> "" And MsfSaProduct.Visible = True Then
             With MsfSaProduct
                 Dim i As Integer
-                For i = 0 To .Rows.Count - 1
+                For i = 1 To .Rows.Count - 1
                     On Error Resume Next
                     ' Case-insensitive prefix match on the short name column. The first matching
-                    ' row, counting from the header, is selected.
+                    ' row, counting from the first data row, is selected.
                     If UCase(CboSASubName.Text) = UCase(Mid(Trim(.Item(i, 1) & ""), 1, Len(CboSASubName.Text))) Then
                         .Row = i
                         .Col = 1
