@@ -61,7 +61,7 @@ Partial Public Class FrmSmithReceiptBalance
                 TxtOpWeight.Text = ""
                 ' Opening balance for project 4 only: receipts count positive and issues negative.
                 ' Val gives 0 if the text after the backtick is not a number.
-                MainForm.StrSql = New SqlCommand("select SUM(case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) Amount,Sum(case when RecIss='R' then isnull(Pureweight,0) else -isnull(Pureweight,0) end) Weight  from OpeningBal where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and projectcode=4 and " & _
+                MainForm.StrSql = New SqlCommand("select SUM(case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) Amount,Sum(case when RecIss='R' then isnull(Pureweight,0) else -isnull(Pureweight,0) end) Weight  from OpeningBal where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & " and projectcode=4 and " & _
             "isnull(de,'')<>'Y' ", TranCon)
                 ' State is nonzero for any state other than Closed, so a connection left open is
                 ' closed before it is reopened.
@@ -85,12 +85,12 @@ Partial Public Class FrmSmithReceiptBalance
                 ' issue of amount 500 and weight 2.5 gives +500 and -2.500. Rows dated on the bill
                 ' date are included.
                 BillQry = "select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount,Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -round(isnull(Pureweight,0)/" & Val(DealerCode) & ",3) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(DealerCode) & ",3) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(DealerCode) & ",3) END)    else 0 End) Weight " & _
-                        " from DPurchase where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & "   and isnull(de,'')<>'Y'  and RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' "
+                        " from DPurchase where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & "   and isnull(de,'')<>'Y'  and RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' "
 
                 ' UNION ALL keeps both result rows even when the purchase and collection sums are
                 ' equal; UNION would merge them into one.
                 BillQry = BillQry & " union all select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount,Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -round(isnull(Pureweight,0)/" & Val(DealerCode) & ",3) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(DealerCode) & ",3) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(DealerCode) & ",3) END)    else 0 End) Weight " & _
-                         " from Collection where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & "   and isnull(de,'')<>'Y'  and RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "'"
+                         " from Collection where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & "   and isnull(de,'')<>'Y'  and RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "'"
 
                 MainForm.StrSql = New SqlCommand(BillQry, TranCon)
                 If MainForm.StrSql.Connection.State Then MainForm.StrSql.Connection.Close()
@@ -103,11 +103,13 @@ Partial Public Class FrmSmithReceiptBalance
                     If MainForm.RSS.Item("Weight") Is DBNull.Value = False Then TxtOpWeight.Text = Format(Val(TxtOpWeight.Text) + Val(Format(MainForm.RSS.Item("Weight"), "0.000")), "0.000")
                     If MainForm.RSS.Item("Amount") Is DBNull.Value = False Then TxtOpAmt.Text = Format(Val(TxtOpAmt.Text) + Val(Format(MainForm.RSS.Item("Amount"), "0.00")), "0.00")
                 End While
+                MainForm.RSS.Close()
+                MainForm.StrSql.Connection.Close()
 
 
                 ' The address comes from the main connection, not the transaction connection used
                 ' for the balances.
-                MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
+                MainForm.StrSql = New SqlCommand("select * from Customer where cuscode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
                 If MainForm.StrSql.Connection.State Then MainForm.StrSql.Connection.Close()
                 MainForm.StrSql.Connection.Open()
                 MainForm.RSS = MainForm.StrSql.ExecuteReader
@@ -185,6 +187,8 @@ Partial Public Class FrmSmithReceiptBalance
 
                         CountItem += 1
                     End While
+                    MainForm.RSS.Close()
+                    MainForm.StrSql.Connection.Close()
                     ' With no customer row the party is rejected, but the balance boxes keep the
                     ' totals already filled in.
                     If CountItem = 0 Then
