@@ -86,6 +86,8 @@ Partial Public Class FrmSmithReceiptBalance
             SqlDataAdapter = New SqlDataAdapter(SqlString, SqlConnect)
             DtSet = New DataSet
             SqlDataAdapter.Fill(DtSet, "SKSMRecS" & Node_ID)
+            SqlConnect.Close()
+            SqlConnect.Dispose()
             .DataSource = Nothing
             .DataSource = DtSet.Tables("SKSMRecS" & Node_ID)
             .Cols(0).Width = 100
@@ -172,7 +174,7 @@ Partial Public Class FrmSmithReceiptBalance
                 .Row = .Rows.Count - 1
                 .Item(.Row, 0) = .Row
                 .Item(.Row, 1) = Trim(Dc("TagID") & "")
-                .Item(.Row, 3) = Format(Val(Dc("AcNAme") & ""), "0.00")
+                .Item(.Row, 3) = Trim(Dc("AcNAme") & "")
                 .Item(.Row, 4) = Trim(Dc("Pieces") & "")
                 .Item(.Row, 5) = Format(Val(Dc("GrsWeight") & ""), "0.000")
                 .Item(.Row, 6) = Format(Val(Dc("LessWeight") & ""), "0.000")
