@@ -21,6 +21,7 @@ ErrPrint:
         ' Errors, including those from RecPrint, land here; closing file 1 lets the next print
         ' reopen it.
         FileClose(1)
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
     End Sub
 
 End Class
