@@ -70,6 +70,7 @@ Partial Public Class FrmSmithReturn
         adap = New SqlClient.SqlDataAdapter(SqlStr, cn)
         SKSM = New DataSet
         adap.Fill(SKSM, "SKSMRecS" & Node_ID)
+        cn.Close() : cn.Dispose()
         With MsfShow
             .DataSource = Nothing
             .DataSource = SKSM.Tables("SKSMRecS" & Node_ID)
