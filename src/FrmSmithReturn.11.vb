@@ -161,6 +161,7 @@ Partial Public Class FrmSmithReturn
             Dim da As New SqlDataAdapter(Selstr, cn)
             Dim das As New DataSet
             da.Fill(das, "SKSMRecS" & Node_ID)
+            cn.Dispose()
             .DataSource = Nothing
             .DataSource = das.Tables("SKSMRecS" & Node_ID)
             .Cols(0).Width = 100
