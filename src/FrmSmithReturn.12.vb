@@ -68,13 +68,14 @@ Partial Public Class FrmSmithReturn
         ' Commit happens only after both updates; an error in either jumps to Err_Handle and rolls
         ' back both.
         TRANS.Commit()
+        M = 0
         MsgBox("Delete Succss")
         RadioNew.Focus()
         ' After a delete the form is put back into New mode.
         RadioNew_Click(RadioNew, e)
         Exit Sub
 Err_Handle:
-        ' Rollback runs only when the transaction was started.
+        ' Rollback runs only when the transaction was started and not yet committed.
         If M > 0 Then TRANS.Rollback()
         MsgBox(Err.Description)
     End Sub
