@@ -21,7 +21,7 @@ Partial Public Class FrmSmithReturn
     Private Sub FrmSmithReturn_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
     End Sub
 
-    Private Sub FrmSmithReturn_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FrmSmithReturn_FormClosing(sender As Object, e As FormClosingEventArgs)
         Me.Width = 1250
         Me.Height = 650
         ' Metals with a NULL Active value count as active; only 'N' is excluded.
@@ -60,7 +60,7 @@ Partial Public Class FrmSmithReturn
         TxtRemarks.Text = ""
         CmbParty.Text = ""
         LstAddress.Items.Clear()
-        CboMetal = conset.FillComboBoxNormal(CboMetal, "Select MetalName Name from Metal Order by Name", MainCon, "")
+        CboMetal = conset.FillComboBoxNormal(CboMetal, "Select MetalName Name from Metal where isnull(Active,'')<>'N' Order by Name", MainCon, "")
         ' If Category has no rows or its max is NULL, the number stays 0 and becomes 1. A max of
         ' 57 gives 58.
         TxtRecIssNo.Text = 0
