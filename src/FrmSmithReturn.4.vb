@@ -164,11 +164,12 @@ DelLine:
                 ' The smith code is Val of the text after the backtick in CmbParty, so "Name `12"
                 ' gives 12. With no backtick, the whole text goes to Val. Only active products
                 ' with a wastage row for that smith that is not marked deleted are listed.
-                str = str & " where isnull(Active,'')<>'N' and SubCode in(Select subcode from SmithHMMCWastage where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ")"
+                str = str & " where isnull(Active,'')<>'N' and SubCode in(Select subcode from SmithHMMCWastage where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ")"
                 str = str & " order by SubShName"
                 da = New SqlDataAdapter(str, cn)
                 ds = New DataSet
                 da.Fill(ds, "SKSalProduct" & Node_ID)
+                cn.Close()
                 .DataSource = Nothing
                 .DataSource = ds.Tables("SKSalProduct" & Node_ID)
                 .Cols(0).Width = 40
