@@ -63,9 +63,9 @@ Partial Public Class FrmSmithReturn
                 .Focus()
 
             ElseIf e.KeyCode = Keys.Delete Or (e.KeyCode = Keys.D And e.Modifiers = Keys.Alt) Then
-                ' Totals are not recalculated here, so they still include the removed row until
-                ' FillDetails runs again.
+                ' Totals are recalculated once the row is removed.
                 .Rows.Remove(.Row)
+                FillDetails()
             ElseIf e.KeyCode = Keys.Escape Then
                 Msf.Row = Msf.Row
                 Msf.Col = 13

@@ -231,6 +231,30 @@ Public Class SmithTests
         End Using
     End Sub
     <Fact>
+    Public Sub SmithReturnTakesADeletedDetailLineOutOfTheItemsMakingCharge()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            Dim screen As FrmSmithReturn = Global.OBVITO.My.MyProject.Forms.FrmSmithReturn
+            OpenAsMenu(f, screen)
+            screen.Msf.Rows.Count = 2 : screen.Msf.Item(1, 21) = 1 : screen.Msf.Row = 1
+            With screen.MsfDetails
+                .Rows.Count = 3
+                For r As Integer = 1 To 2
+                    .Item(r, 1) = 1 : .Item(r, 3) = 5 : .Item(r, 5) = 5 : .Item(r, 9) = 10
+                Next
+                ' Making charge at 10 a gram on each 5 g line.
+                .Row = 1 : .Col = 6
+                Raise(screen, "MsfDetails_KeyDown", screen.MsfDetails, New KeyEventArgs(Keys.Enter))
+                Assert.Equal("100.00", CStr(screen.Msf.Item(1, 12)))
+                .Row = 2
+                Raise(screen, "MsfDetails_KeyDown", screen.MsfDetails, New KeyEventArgs(Keys.Delete))
+                Assert.Equal("50.00", CStr(screen.Msf.Item(1, 12)))
+            End With
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SmithReceiptIsRefusedWithoutTheRightToAdd()
         Using d As New Dialogs(DialogResult.Yes)
             Dim f As MainForm = StartTests.MainWindow()
