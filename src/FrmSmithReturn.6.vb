@@ -10,7 +10,7 @@ Partial Public Class FrmSmithReturn
             ' The smith code is whatever follows the first backtick in the party text, e.g.
             ' "RAMU`105" gives 105. Text with no backtick or a non-numeric tail gives 0 and stops
             ' here.
-            SmithCode = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
+            SmithCode = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1)))
             If Val(SmithCode) = 0 Then MsgBox("Invalid Smith") : Exit Sub
             ' Matches the current detail row's weight (column 3, rounded to 3 decimals) against
             ' the FromWeight–ToWeight range, for the sub-item in column 16 of Msf. Rows flagged
@@ -111,12 +111,14 @@ Partial Public Class FrmSmithReturn
                 Else
                     CboWas.Text = "NO" : TxtWasFix.Visible = True
                 End If
+                Rsflx.Close()
             Else
                 ' With no matching range, the empty fixed boxes are shown and focus goes to the
                 ' wastage mode for manual entry. The grid columns are left unchanged.
                 TxtWasFix.Visible = True
                 TxtMCfix.Visible = True
                 TxtHMfix.Visible = True
+                Rsflx.Close()
                 CboWas.Focus()
             End If
 
