@@ -36,7 +36,7 @@ Partial Public Class FrmSmithReturn
         If DtpBillDate.Value > MainForm.DtpServerDate.Value Then MsgBox("Not Accept Future Date ") : DtpBillDate.Focus() : Exit Sub
         ' The party code is the number after the backtick in the combo text, so "Name`123" gives
         ' 123. Text without a backtick or a code gives 0 and is rejected.
-        If Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Invalid Party Name") : Exit Sub
+        If Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) = 0 Then MsgBox("Invalid Party Name") : Exit Sub
 
         Dim CYES As Boolean = False
         With Msf
@@ -105,9 +105,8 @@ ReDo:
             TRANS = TranCon.BeginTransaction
             ER = 1
 
-            MainForm.StrSql = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
-            ' MainCon was closed above, so it is reopened to read the counters.
-            MainForm.StrSql.Connection.Open()
+            MainForm.StrSql = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl with (UPDLOCK)", TranCon)
+            MainForm.StrSql.Transaction = TRANS
             MainForm.StrSql.ExecuteNonQuery()
             MainForm.RSS = MainForm.StrSql.ExecuteReader
 
@@ -141,6 +140,7 @@ ReDo:
                 ' still point at that return here.
                 RefNo = MsfShow.Item(MsfShow.Row, "RefNo")
                 SmitRet = MsfShow.Item(MsfShow.Row, "BillNo")
+                yearcode = Trim(MsfShow.Item(MsfShow.Row, "YearControl") & "")
                 MainForm.StrSqlT.Parameters.Clear()
                 MainForm.StrSqlT.Parameters.AddWithValue("@BillNos", Trim(MsfShow.Item(MsfShow.Row, "BillNos") & ""))
                 MainForm.StrSqlT.Parameters.AddWithValue("@YearControl", Trim(MsfShow.Item(MsfShow.Row, "YearControl") & ""))
@@ -165,7 +165,7 @@ ReDo:
                     ' Each insert adds the same parameter names again, so the collection is
                     ' emptied first.
                     MainForm.StrSqlT.Parameters.Clear()
-                    StrColumn = "CusCode," : StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                    StrColumn = "CusCode," : StrInsert = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                     StrColumn = StrColumn & "RDate," : StrInsert = StrInsert & "'" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "',"
                     StrColumn = StrColumn & "AgainstCusCode," : StrInsert = StrInsert & Val(.Item(K, 19) & "") & ","
 
@@ -239,7 +239,7 @@ ReDo:
                     StrColumn = "CusCode," : StrInsert = Val(.Item(K, 19) & "") & ","
                     StrColumn = StrColumn & "RDate," : StrInsert = StrInsert & "'" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "',"
 
-                    StrColumn = StrColumn & "AgainstCusCode," : StrInsert = StrInsert & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                    StrColumn = StrColumn & "AgainstCusCode," : StrInsert = StrInsert & Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
 
                     StrColumn = StrColumn & "BillDate," : StrInsert = StrInsert & "'" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "',"
 
@@ -290,12 +290,13 @@ ReDo:
                     MainForm.StrSqlT.CommandText = "insert into DPurchase(" & StrColumn & ") values (" & StrInsert & ")"
                     MainForm.StrSqlT.ExecuteNonQuery()
 
+                    CRDRCODE = Val(.Item(K, 19) & "")
                     For jj As Integer = 1 To MsfDetails.Rows.Count - 1
                         ' A detail line is written only if it belongs to item row K and has pieces
                         ' (column 4) or stock (column 3) above zero.
                         If (Val(MsfDetails.Item(jj, 4) & "") > 0 Or Val(MsfDetails.Item(jj, 3) & "") > 0) And Val(MsfDetails.Item(jj, 1) & "") = K Then
                             MainForm.StrSqlT.Parameters.Clear()
-                            StrColumn = "CusCode," : StrInsert = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & ","
+                            StrColumn = "CusCode," : StrInsert = Val(Trim(Mid(Trim(CmbParty.Text), InStr(Trim(CmbParty.Text), "`") + 1))) & ","
                             StrColumn = StrColumn & "RDate," : StrInsert = StrInsert & "'" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "',"
                             StrColumn = StrColumn & "Intlineset," : StrInsert = StrInsert & Val(K) & ","
 
@@ -373,9 +374,9 @@ EE:
                 ' A retry repeats everything from ReDo: connections, counter read, edit deletions
                 ' and all inserts. The transaction of the failed attempt is rolled back first, so
                 ' no half-written return survives.
-                GoTo ReDo
+                Resume ReDo
             Else
-                TRANS.Rollback()
+                If ER = 1 Then TRANS.Rollback()
                 Err.Description = ""
                 Exit Sub
             End If

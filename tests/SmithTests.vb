@@ -355,6 +355,35 @@ Public Class SmithTests
         End Using
     End Sub
     <Fact>
+    Public Sub SmithReturnPostsItsDetailLinesAgainstThePurchaseAccount()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            Dim code As Long = UniqueCode()
+            Dim no As Long = code Mod 1000000000L
+            Exec("DDDDDMAIN", "insert into Category (Categorycode,Category,CategoryName,PurchaseCode,Active) values (@c,@c,@c,999000004,'Y')", P("@c", "R" & no))
+            Exec("DDDDDMAIN", "insert into Product (Procode,ProName,Metal,Active,Category) values (@n,@p,'G','Y',@c)", P("@n", no), P("@p", "PR" & no), P("@c", "R" & no))
+            Exec("DDDDDMAIN", "insert into SubProduct (SubCode,Procode,SubShName,SubProName,Active) values (@n,@n,@s,@s,'Y')", P("@n", no), P("@s", "RS" & no))
+            Dim screen As FrmSmithReturn = Global.OBVITO.My.MyProject.Forms.FrmSmithReturn
+            OpenAsMenu(f, screen)
+            screen.CmbParty.Text = NewSmith(code)
+            screen.TxtRemarks.Text = "R" & code
+            With screen.Msf
+                .Rows.Count = 2
+                .Item(1, 2) = 1 : .Item(1, 3) = 4.25 : .Item(1, 5) = 4.25 : .Item(1, 8) = 91.6 : .Item(1, 11) = 3.893 : .Item(1, 16) = no
+            End With
+            With screen.MsfDetails
+                .Rows.Count = 2
+                .Item(1, 1) = 1 : .Item(1, 3) = 4.25 : .Item(1, 4) = 1 : .Item(1, 5) = 4.25
+            End With
+            screen.cmdSave.PerformClick()
+            Dim t As DataTable = Rows("DDDDD2627", "select CRDRCode,AgainstCusCode from SusTrans where Remarks=@r and EntryPoint='SMITH RETUEN'", P("@r", "R" & code))
+            Assert.Equal("999000004|999000004", CLng(t.Rows(0)("CRDRCode")) & "|" & CLng(t.Rows(0)("AgainstCusCode")))
+            screen.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SmithReceiptAgainstBalanceRefusesACashLineWithoutAnAccount()
         Using d As New Dialogs(DialogResult.Yes)
             Dim f As MainForm = StartTests.MainWindow()
