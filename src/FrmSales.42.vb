@@ -686,7 +686,7 @@ Partial Public Class FrmSales
         For TabLine = 0 To dtGrid.RowCount - 2
             If UCase(Trim(dtGrid("RecIss", TabLine).Value & "")) = "R" Then
                 PurchaseAmt = Val(PurchaseAmt) + Val(Trim(dtGrid("Amounts", TabLine).Value & ""))
-            ElseIf UCase(Trim(ItemArr(0))) = "ORDER" And UCase(Trim(dtGrid("RecIss", TabLine).Value & "")) = "I" Then
+            ElseIf UCase(Trim(LSet(Trim(dtGrid("Details", TabLine).Value & ""), 7))) = "ORDER" And UCase(Trim(dtGrid("RecIss", TabLine).Value & "")) = "I" Then
             Else
                 NoAdvance = Val(NoAdvance) + Val(Trim(dtGrid("Amounts", TabLine).Value & ""))
             End If
