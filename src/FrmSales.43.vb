@@ -69,6 +69,7 @@ Partial Public Class FrmSales
             ' This rule prints only when the customer was found.
             PrintLine(1, "----------------------------------------------")
         End If
+        dr.Close()
 
         ' Row 0's BillType picks the title and column headings. PUR and EXR both print PURCHASE
         ' ESTIMATE. Any other value, including blank, gets NEW ITEM with Pcs/Weight/M.C columns.
@@ -537,7 +538,7 @@ Partial Public Class FrmSales
             For RowNo = 0 To .RowCount - 2
                 If (UCase(Trim(.Item("RecIss", RowNo).Value & "")) = "R") Then
                     TmpSAmt = Val(TmpSAmt) + Val(Trim(.Item("Amounts", RowNo).Value & ""))
-                ElseIf UCase(Trim(ProcRec(0))) = "ORDER" And UCase(Trim(.Item("RecIss", RowNo).Value & "")) = "I" Then
+                ElseIf UCase(Trim(Mid(Trim(.Item("Details", RowNo).Value & ""), 1, 7))) = "ORDER" And UCase(Trim(.Item("RecIss", RowNo).Value & "")) = "I" Then
                 Else
                     TmpSAmt1 = Val(TmpSAmt1) + Val(Trim(.Item("Amounts", RowNo).Value & ""))
                 End If
