@@ -278,7 +278,7 @@ Partial Public Class FrmSavClosing
                 ' A savings number already closed under this scheme is removed from the list, and
                 ' focus stays here for another choice.
                 If ORdrSav.Read Then
-                    CmbCSavNo.Items.RemoveAt(CmbCSavNo.SelectedIndex)
+                    If CmbCSavNo.SelectedIndex >= 0 Then CmbCSavNo.Items.RemoveAt(CmbCSavNo.SelectedIndex)
                     CmbCSavNo.Focus()
                     NewSavings = True
 

@@ -641,6 +641,21 @@ Public Class SavingsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ClosingChangeTakesATypedNumberOfAClosedAccount()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 7), 1000D, 1)
+        Exec(conset.TRANDB, "update SavMaster set closed='Y' where SavNo=@v", P("@v", acc.SavNo))
+        Dim screen As FrmSavClosing = OpenClosing(f, "SAVINGS CLOSING")
+        Try
+            Pick(screen.CboChangeScheme, acc.SchemeName & "`" & acc.Scheme)
+            screen.CmbCSavNo.Text = acc.SavNo
+            Assert.Null(Record.Exception(Sub() TaggingTests.Key(screen, "CmbCSavNo_KeyDown", screen.CmbCSavNo, Keys.Enter)))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
     ' ---- Gift issue against savings (MnuGiftIssues) ----
 
     <Fact>
