@@ -114,7 +114,6 @@ Partial Public Class FrmSavingsClosed
 
                         Dim cnview As New SqlConnection
                         cnview.ConnectionString = TranStr
-                        cnview.Open()
                         Dim dsview As DataSet
                         Dim daview As SqlDataAdapter
                         Dim Str As String
