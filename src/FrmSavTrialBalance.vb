@@ -230,13 +230,13 @@ Partial Public Class FrmSavTrialBalance
                                     If i = 1 Then
                                         strPrn = strPrn & LSet(.Columns(i).Text, 20)
                                     ElseIf i = 2 Then
-                                        strPrn = strPrn & LSet(.Columns(i).Text, 12)
+                                        strPrn = strPrn & RSet(.Columns(i).Text, 14)
                                     ElseIf i = 3 Then
-                                        strPrn = strPrn & LSet(.Columns(i).Text, 12)
+                                        strPrn = strPrn & RSet(.Columns(i).Text, 14)
                                     ElseIf i = 4 Then
-                                        strPrn = strPrn & LSet(.Columns(i).Text, 12)
+                                        strPrn = strPrn & RSet(.Columns(i).Text, 14)
                                     ElseIf i = 5 Then
-                                        strPrn = strPrn & LSet(.Columns(i).Text, 12)
+                                        strPrn = strPrn & RSet(.Columns(i).Text, 14)
                                     End If
                                 Next
                                 PrintLine(1, "--------------------------------------------------------------------------------")
