@@ -168,9 +168,8 @@ Partial Public Class FrmSmithBalance
             If (UCase(Trim(InputBox("Enter the Password").ToString))) = "<YEAR_END_PASSWORD>" Then
                 ' The target database name is derived from TRANDB: the first five characters are
                 ' kept, and the two-digit numbers at positions 6-7 and 8-9 are each increased by
-                ' one. For example, "ABCDE2425" becomes "ABCDE2526". Val drops leading zeros, so
-                ' "0809" gives "910", not "0910".
-                Dim tadb As String = Mid(Trim(TRANDB), 1, 5) & (Val(Microsoft.VisualBasic.Mid(Trim(TRANDB), 6, 2)) + 1) & (Val(Microsoft.VisualBasic.Mid(Trim(TRANDB), 8, 2)) + 1)
+                ' one. For example, "ABCDE2425" becomes "ABCDE2526", and "0809" gives "0910".
+                Dim tadb As String = Mid(Trim(TRANDB), 1, 5) & Format(Val(Microsoft.VisualBasic.Mid(Trim(TRANDB), 6, 2)) + 1, "00") & Format(Val(Microsoft.VisualBasic.Mid(Trim(TRANDB), 8, 2)) + 1, "00")
                 ' Stops before any update or insert if next year's database is not registered on
                 ' the server.
                 Dim RSTR As SqlDataReader = SKDATA("Select * from Master.Dbo.SysDatabases where name='" & Trim(tadb) & "'", MainCon)
@@ -209,7 +208,6 @@ Partial Public Class FrmSmithBalance
 
                 Dim StrDayRecCon As New SqlConnection
                 StrDayRecCon.ConnectionString = conset.RepTranStr
-                StrDayRecCon.Open()
                 Dim Cmdbld As New SqlCommandBuilder
                 Dim Da As New SqlDataAdapter
                 Dim Dt As New DataTable
