@@ -250,6 +250,7 @@ Partial Public Class FrmSmithReceiptBalance
             If Trim(SSQL) <> "" Then PrintLine(1, Chr(15) & SSQL)
 
         Loop
+        DR_GTemp.Close()
         SSQL = "------------------------------------------"
         PrintLine(1, Chr(15) & SSQL)
 
