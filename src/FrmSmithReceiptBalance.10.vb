@@ -124,7 +124,7 @@ Partial Public Class FrmSmithReceiptBalance
                 PrintLine(1, Chr(27) & Chr(14) & HName & Chr(27) & Chr(18))
                 PrintLine(1, "")
                 If CHECK("Rdate") IsNot DBNull.Value Then HName = Format(CHECK("Rdate"), "dd/MMM/yyyy")
-                LSet(HName = IIf(Trim(HName) = "", "", Format(CHECK("rdate"), "dd/MMM/yyyy")), 12)
+                HName = LSet(IIf(Trim(HName) = "", "", Format(CHECK("rdate"), "dd/MMM/yyyy")), 12)
 
                 If CHECK("uptime") IsNot DBNull.Value Then Adquery = Format(CHECK("updated"), "dd/MMM/yyyy") & "  " & Format(CHECK("uptime"), "HH:mm")
                 LSet(Adquery = IIf(Trim(Adquery) = "", "", Trim(Adquery)), 12)
@@ -258,6 +258,7 @@ Partial Public Class FrmSmithReceiptBalance
             End If
             If Val(CHECK("Wastage") & "") <> 0 Then
                 HName = LSet("Wastage :", 18)
+                Adquery = ""
                 If CHECK("WasPer") IsNot DBNull.Value Then Adquery = IIf(CHECK("WasPer") = 0, "", Format(CHECK("WasPer"), "0.00") & "  %")
                 If Trim(Adquery) = "" Then
                     If CHECK("WasPcs") IsNot DBNull.Value Then Adquery = IIf(CHECK("WasPcs") = 0, "", Format(CHECK("WasPcs"), "0.000") & " /P")
@@ -282,6 +283,7 @@ Partial Public Class FrmSmithReceiptBalance
             ' piece, fixed, per gram.
             If Val(CHECK("MakCharge") & "") <> 0 Then
                 HName = LSet("Mak  : ", 21)
+                Adquery = ""
                 If CHECK("McPer") IsNot DBNull.Value Then Adquery = IIf(CHECK("McPer") = 0, "", Format(CHECK("McPer"), "0.00") & "  %")
                 If Trim(Adquery) = "" Then
                     If CHECK("McPcs") IsNot DBNull.Value Then Adquery = IIf(CHECK("McPcs") = 0, "", Format(CHECK("McPcs"), "0.00") & " /P")
@@ -303,6 +305,7 @@ Partial Public Class FrmSmithReceiptBalance
             End If
             If Val(CHECK("Hallmark") & "") <> 0 Then
                 HName = LSet("Hallmark :" & Trim(Adquery), 21)
+                Adquery = ""
                 If CHECK("HMPer") IsNot DBNull.Value Then Adquery = IIf(CHECK("HMPer") = 0, "", Format(CHECK("HMPer"), "0.00") & "  %")
                 If Trim(Adquery) = "" Then
                     If CHECK("HMPcs") IsNot DBNull.Value Then Adquery = IIf(CHECK("HMPcs") = 0, "", Format(CHECK("HMPcs"), "0.00") & " /P")
