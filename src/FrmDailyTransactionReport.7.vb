@@ -131,9 +131,8 @@ Partial Public Class FrmDailyTransactionReport
                 ' Derives the next year's database name. It keeps the first 5 characters and adds
                 ' 1 to each of the two-digit numbers at positions 6-7 and 8-9. In VB, + binds
                 ' tighter than &, so each addition happens before the joining. Example:
-                ' "ABCDE2324" gives "ABCDE2425". Val drops leading zeros, so "0809" would become
-                ' "910", not "0910".
-                Str = Mid(Trim(TRANDB), 1, 5) & Val(Mid(Trim(TRANDB), 6, 2)) + 1 & Val(Mid(Trim(TRANDB), 8, 2)) + 1
+                ' "ABCDE2324" gives "ABCDE2425", and "0809" gives "0910".
+                Str = Mid(Trim(TRANDB), 1, 5) & Format(Val(Mid(Trim(TRANDB), 6, 2)) + 1, "00") & Format(Val(Mid(Trim(TRANDB), 8, 2)) + 1, "00")
                 Dim Rsdb As SqlClient.SqlDataReader = SKDATA("Select * from Master.Dbo.SysDatabases where name='" + Trim(Str) + "'", MainCon)
                 ' Stops before any update or insert unless that database is listed in
                 ' Master.Dbo.SysDatabases.

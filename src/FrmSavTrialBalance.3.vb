@@ -19,9 +19,9 @@ Partial Public Class FrmSavTrialBalance
             Exit Sub
         End If
         ' Target database name: the first 5 characters of TRANDB, then characters 6-7 plus one,
-        ' then characters 8-9 plus one. For example, "ABCDE2324" gives "ABCDE2425". The numbers
-        ' are appended without padding, so "ABCDE0809" gives "ABCDE910".
-        SysDb = Mid(Trim(TRANDB), 1, 5) & (Val(Mid(Trim(TRANDB), 6, 2)) + 1) & (Val(Mid(Trim(TRANDB), 8, 2)) + 1)
+        ' then characters 8-9 plus one. For example, "ABCDE2324" gives "ABCDE2425", and
+        ' "ABCDE0809" gives "ABCDE0910".
+        SysDb = Mid(Trim(TRANDB), 1, 5) & Format(Val(Mid(Trim(TRANDB), 6, 2)) + 1, "00") & Format(Val(Mid(Trim(TRANDB), 8, 2)) + 1, "00")
         ' Stops before any write unless the derived name is listed in master's SysDatabases.
         DrSysDb = SKDATA("Select * from Master.Dbo.SysDatabases where name='" & Trim(SysDb) & "'", MainCon)
         If DrSysDb.Read = False Then
@@ -226,7 +226,7 @@ Partial Public Class FrmSavTrialBalance
             Exit Sub
         End If
 
-        SysDb = Mid(Trim(TRANDB), 1, 5) & (Val(Mid(Trim(TRANDB), 6, 2)) + 1) & (Val(Mid(Trim(TRANDB), 8, 2)) + 1)
+        SysDb = Mid(Trim(TRANDB), 1, 5) & Format(Val(Mid(Trim(TRANDB), 6, 2)) + 1, "00") & Format(Val(Mid(Trim(TRANDB), 8, 2)) + 1, "00")
         DrSysDb = SKDATA("Select * from Master.Dbo.SysDatabases where name='" & Trim(SysDb) & "'", MainCon)
         If DrSysDb.Read = False Then
             MsgBox("This " & SysDb & " Not Exist")

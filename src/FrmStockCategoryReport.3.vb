@@ -110,9 +110,9 @@ Partial Public Class FrmStockCategoryReport
                     Dim TBranch As Integer
                     Dim tranYear As Integer
                     ' The next-year database name keeps the first five characters of TRANDB and
-                    ' adds 1 to each two-digit part, so "XXXXX2324" gives "XXXXX2425". Val drops
-                    ' leading zeros, so a part "08" becomes "9", not "09".
-                    Newdatabase = Mid(Trim(TRANDB), 1, 5) & Val(Mid(Trim(TRANDB), 6, 2)) + 1 & Val(Mid(Trim(TRANDB), 8, 2)) + 1
+                    ' adds 1 to each two-digit part, so "XXXXX2324" gives "XXXXX2425"
+                    ' and "XXXXX0809" gives "XXXXX0910".
+                    Newdatabase = Mid(Trim(TRANDB), 1, 5) & Format(Val(Mid(Trim(TRANDB), 6, 2)) + 1, "00") & Format(Val(Mid(Trim(TRANDB), 8, 2)) + 1, "00")
                     rsTransfer = SKDATA("Select * from Master.Dbo.SysDatabases where name='" & Trim(Newdatabase) & "'", MainCon)
                     If Not rsTransfer.Read Then
                         MsgBox("This " & Newdatabase & " Not Exist", MsgBoxStyle.OkOnly)
