@@ -103,7 +103,6 @@ Partial Public Class FrmSalesGP
         With MSF
             Dim SqlCon As New SqlConnection
             SqlCon.ConnectionString = MainStr
-            SqlCon.Open()
             Dim StrSql As String = ""
             Dim TaxLive As Boolean = False
             Dim CmbCode As String = ""
