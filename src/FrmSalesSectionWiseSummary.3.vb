@@ -59,8 +59,8 @@ Partial Public Class FrmSalesSectionWiseSummary
             Dim BranchHead As String = ""
             If Trim(CboBranch.Text) <> "" Then
                 ' Only the text before the first backtick goes in the heading, e.g. "MAIN`01"
-                ' prints as "MAIN".
-                BranchHead = Trim(Mid(CboBranch.Text, 1, InStr(Trim(CboBranch.Text), "`") - 1))
+                ' prints as "MAIN"; text without a backtick prints whole.
+                BranchHead = Trim(Mid(Trim(CboBranch.Text), 1, InStr(Trim(CboBranch.Text) & "`", "`") - 1))
             Else
                 BranchHead = "ALL BRANCH"
             End If
