@@ -113,8 +113,8 @@ Partial Public Class FrmSectionWiseStockSummary
                 Dim tit As String = "", varCo As String = ""
                 If Trim(CboBranch.Text) <> "" Then
                     ' Only the text before the first backtick in the branch entry goes into the
-                    ' title.
-                    varCo = Trim(Mid(CboBranch.Text, 1, InStr(Trim(CboBranch.Text), "`") - 1))
+                    ' title; text without a backtick goes in whole.
+                    varCo = Trim(Mid(Trim(CboBranch.Text), 1, InStr(Trim(CboBranch.Text) & "`", "`") - 1))
                 Else
                     varCo = "ALL BRANCH"
                 End If
