@@ -71,11 +71,12 @@ Partial Public Class FrmSalesReportSalesManWise
                 Catch ex As Exception
                     MsgBox(ex.Message)
                     Exit Sub
+                Finally
+                    mail.Dispose()
+                    SmtpMail.Dispose()
                 End Try
-                ' After a successful send, the End statement that follows closes the whole
-                ' application, not only this form.
                 MsgBox("Finished")
-                End
+                Me.Close()
             End If
         End If
     End Sub

@@ -84,9 +84,12 @@ Partial Public Class FrmSalesReportWithStock
                 ' then skipped.
                 MsgBox(ex.Message)
                 Exit Sub
+            Finally
+                mail.Dispose()
+                sc.Dispose()
             End Try
             MsgBox("Finished")
-            End
+            Me.Close()
         End If
     End Sub
     Private Sub CboDepartment_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboDepartment.Enter

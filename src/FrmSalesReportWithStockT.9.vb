@@ -477,6 +477,7 @@ Partial Public Class FrmSalesReportWithStockT
                     MyObjectGrid.Item(MyObjectGrid.Row, 19) = 1
                     MyObjectGrid.Item(MyObjectGrid.Row, 23) = 0 : MyObjectGrid.Item(MyObjectGrid.Row, 24) = 0
                     StrDet1 = Val("" & RS!SubCode & "")
+                    StrDate = "xxxx"
                 End If
 
             End If

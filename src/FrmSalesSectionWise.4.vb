@@ -10,7 +10,7 @@ Partial Public Class FrmSalesSectionWise
             Dim tit2 As String = ""
             If Trim(CboBranch.Text) <> "" Then
                 ' The branch text is a name followed by a backtick, and only the name is kept.
-                tit2 = Trim(Mid(CboBranch.Text, 1, InStr(Trim(CboBranch.Text), "`") - 1))
+                tit2 = Trim(Mid(Trim(CboBranch.Text), 1, InStr(Trim(CboBranch.Text) & "`", "`") - 1))
             Else
                 tit2 = "ALL BRANCH"
             End If

@@ -87,7 +87,7 @@ Partial Public Class FrmStockSummary
                 Dim PrnStr As String = ""
                 Dim BranchStr As String = ""
                 If Trim(CboBranch.Text) <> "" Then
-                    BranchStr = Trim(Mid$(CboBranch.Text, 1, InStr(Trim(CboBranch.Text), "`") - 1))
+                    BranchStr = Trim(Mid$(Trim(CboBranch.Text), 1, InStr(Trim(CboBranch.Text) & "`", "`") - 1))
                 Else
                     BranchStr = "ALL BRANCH"
                 End If
