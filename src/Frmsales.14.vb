@@ -64,9 +64,8 @@ Partial Public Class FrmSales
                     TxtGSTNo.Text = Trim(rs("GstNos") & "")
 
                     TxtLastVisitDate.Text = ""
-                    ' The date comes from LastVisitTime, but the time part is the current clock
-                    ' time, not the stored one.
-                    If Trim(rs("LastVisitTime") & "") <> "" Then TxtLastVisitDate.Text = Format(rs("LastVisitTime"), "dd/MMM/yyyy") & " " & Now.ToString("hh:mm tt")
+                    ' The date and time both come from the stored LastVisitTime.
+                    If Trim(rs("LastVisitTime") & "") <> "" Then TxtLastVisitDate.Text = Format(rs("LastVisitTime"), "dd/MMM/yyyy hh:mm tt")
 
                     TxtCo.Text = rs("cof") & ""
                     TxtDoorNo.Text = rs("doorno") & ""

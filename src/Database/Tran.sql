@@ -2956,6 +2956,7 @@ CREATE TABLE NonTaged (
     Rno int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     NetWt decimal(20,3) NULL,
     PurRate decimal(20,2) NULL,
+    WholeSale3 decimal(20,2) NULL,
     SalesMan int NULL,
     uptime varchar(20) NULL,
     Br1 varchar(1) NULL,
