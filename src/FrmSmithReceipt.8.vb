@@ -163,8 +163,8 @@ L0:
 
             TRANS = TranCon.BeginTransaction()
             sect = 1
-            MainForm.StrSql = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
-            MainForm.StrSql.Connection.Open()
+            MainForm.StrSql = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl with (UPDLOCK)", TranCon)
+            MainForm.StrSql.Transaction = TRANS
             MainForm.StrSql.ExecuteNonQuery()
             MainForm.RSS = MainForm.StrSql.ExecuteReader
             nParameter = 1
