@@ -556,6 +556,7 @@ L0:
                     End If
 
                     Dim AD As Integer = 0
+                    LaCCode = Val(.Item(K, 19) & "")
                     For AD = 1 To MsfDetails.Rows.Count - 1
                         If (Val(MsfDetails.Item(AD, 4) & "") > 0 Or Val(MsfDetails.Item(AD, 3) & "") > 0) And Val(MsfDetails.Item(AD, 1) & "") = K Then
                             StrColumn = "CusCode,"

@@ -196,6 +196,34 @@ Public Class SmithTests
         End Using
     End Sub
     <Fact>
+    Public Sub SmithReceiptPostsItsDetailLinesAgainstThePurchaseAccount()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            AllowCounts("MnuSmithReceipt", 1)
+            Dim code As Long = UniqueCode()
+            Dim no As Long = code Mod 1000000000L
+            Exec("DDDDDMAIN", "insert into Category (Categorycode,Category,CategoryName,PurchaseCode,Active) values (@c,@c,@c,999000005,'Y')", P("@c", "C" & no))
+            Exec("DDDDDMAIN", "insert into Product (Procode,ProName,Metal,Active,Category) values (@n,@p,'G','Y',@c)", P("@n", no), P("@p", "PC" & no), P("@c", "C" & no))
+            Exec("DDDDDMAIN", "insert into SubProduct (SubCode,Procode,SubShName,SubProName,Active) values (@n,@n,@s,@s,'Y')", P("@n", no), P("@s", "CS" & no))
+            Dim screen As FrmSmithReceipt = OpenSmithReceipt(f)
+            screen.CmbParty.Text = NewGoldSmith(code)
+            screen.TxtRemarks.Text = "T" & code
+            With screen.Msf
+                .Rows.Count = 2
+                .Item(1, 2) = 1 : .Item(1, 3) = 4.25 : .Item(1, 5) = 4.25 : .Item(1, 8) = 91.6 : .Item(1, 11) = 3.893 : .Item(1, 16) = no
+            End With
+            With screen.MsfDetails
+                .Rows.Count = 2
+                .Item(1, 1) = 1 : .Item(1, 3) = 4.25 : .Item(1, 4) = 1 : .Item(1, 5) = 4.25
+            End With
+            screen.cmdSave.PerformClick()
+            Dim t As DataTable = Rows("DDDDD2627", "select CRDRCode,AgainstCusCode from SusTrans where Remarks=@r and EntryPoint='SMITH RECEIPT'", P("@r", "T" & code))
+            Assert.Equal("999000005|999000005", CLng(t.Rows(0)("CRDRCode")) & "|" & CLng(t.Rows(0)("AgainstCusCode")))
+            screen.Close()
+        End Using
+    End Sub
+    <Fact>
     Public Sub SmithReturnSavesTheItemsReturnedToTheSmith()
         Using d As New Dialogs(DialogResult.Yes)
             Dim f As MainForm = StartTests.MainWindow()
