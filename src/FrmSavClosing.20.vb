@@ -12,8 +12,8 @@ Partial Public Class FrmSavClosing
         RetAmt = 0 : TotIns = 0 : ActInst = 0
         FixedDraw = False : FireStgeCus = False
         BlankDraw = 0 : RecIns = 0
-        ' JDate must hold a parsable date, or this conversion throws.
-        dtAct = JDate : DrawIns = 0
+        ' An account without a join date leaves dtAct unset.
+        DrawIns = 0 : If Trim(JDate) <> "" Then dtAct = JDate
         FixedDraw = False
 
         ' The scheme code is the number after the backtick, so "GOLD`12" gives 12. The query takes

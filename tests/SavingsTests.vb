@@ -511,6 +511,22 @@ Public Class SavingsTests
     End Function
 
     <Fact>
+    Public Sub ClosingTakesUpADrawSchemeAccountWithoutAJoinDate()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 13), 1000D, 3)
+        Exec(conset.MAINDB, "update Scheme set DrawScheme='Y' where schemecode=@s", P("@s", acc.Scheme))
+        Exec(conset.TRANDB, "update SavMaster set Jdate=null where SavNo=@v", P("@v", acc.SavNo))
+        Dim screen As FrmSavClosing = OpenClosing(f, "SAVINGS CLOSING")
+        Try
+            screen.CboSavNo.Text = acc.SavNo
+            TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "CboSavNo_KeyDown", screen.CboSavNo, Keys.Enter))
+            Assert.Equal("3000.00", screen.TxtAmount.Text)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ClosingClosesTheAccountWithItsClosingEntry()
         Dim f As MainForm = StartTests.MainWindow()
         Dim acc As New Account(New Date(2026, 4, 3), 1000D, 3)
