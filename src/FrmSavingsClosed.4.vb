@@ -133,7 +133,7 @@ L1:
             AdjSavNo = AdjSavNo & " "
         ElseIf Microsoft.VisualBasic.Mid(Microsoft.VisualBasic.Trim(TCusCode), Len(Microsoft.VisualBasic.Trim(TCusCode)), 1) = "," Then
             TCusCode = Mid(RTrim(TCusCode), 1, Len(RTrim(TCusCode)) - 1)
-            AdjSavNo = AdjSavNo & " and Cell in(" & Microsoft.VisualBasic.Trim(TCusCode) & ") "
+            AdjSavNo = AdjSavNo & " and isnull(Cell,'') in(" & Microsoft.VisualBasic.Trim(TCusCode) & ") "
         Else
             AdjSavNo = AdjSavNo & " "
         End If
@@ -155,7 +155,7 @@ L1:
             AdjSavNo = AdjSavNo & " "
         ElseIf Microsoft.VisualBasic.Mid(Microsoft.VisualBasic.Trim(TCusCode), Len(Microsoft.VisualBasic.Trim(TCusCode)), 1) = "," Then
             TCusCode = Mid(RTrim(TCusCode), 1, Len(RTrim(TCusCode)) - 1)
-            AdjSavNo = AdjSavNo & " and Area in(" & Trim(TCusCode) & ") "
+            AdjSavNo = AdjSavNo & " and isnull(Area,'') in(" & Trim(TCusCode) & ") "
         Else
             AdjSavNo = AdjSavNo & " "
         End If
@@ -177,7 +177,7 @@ L1:
             AdjSavNo = AdjSavNo & " "
         ElseIf Microsoft.VisualBasic.Mid(Microsoft.VisualBasic.Trim(TCusCode), Len(Microsoft.VisualBasic.Trim(TCusCode)), 1) = "," Then
             TCusCode = Mid(RTrim(TCusCode), 1, Len(RTrim(TCusCode)) - 1)
-            AdjSavNo = AdjSavNo & " and City in(" & Trim(TCusCode) & ") "
+            AdjSavNo = AdjSavNo & " and isnull(City,'') in(" & Trim(TCusCode) & ") "
         Else
             AdjSavNo = AdjSavNo & " "
         End If

@@ -1075,6 +1075,36 @@ Public Class SavingsTests
     ' ---- Savings closed report (MnuSavingsClosed) ----
 
     <Fact>
+    Public Sub SavingsClosedBlankMobileTakesTheAccountsOfCustomersWithoutOne()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 14), 1000D, 3)
+        Exec(conset.TRANDB, "update SavMaster set closed='Y',closeddate='2026-08-18',CAmount=3000,CTotAmount=3000,CBranch=1 where SavNo=@v", P("@v", acc.SavNo))
+        Exec(conset.MAINDB, "update Customer set Cell=null where cuscode=@k", P("@k", acc.CusCode))
+        Dim screen As FrmSavingsClosed = Global.OBVITO.My.MyProject.Forms.FrmSavingsClosed
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            screen.DtpFrDate.Value = New Date(2026, 8, 18) : screen.DtpToDate.Value = New Date(2026, 8, 18)
+            Check(screen.CboScheme, acc.Scheme)
+            Check(screen.CboBranch, 1)
+            TaggingTests.Key(screen, "LstCell_KeyDown", screen.LstCell, Keys.F1)
+            For Each item As ListViewItem In screen.LstCell.Items
+                item.Checked = Trim(item.Text) = "`0"
+            Next
+            TaggingTests.Answering(Function(t) DialogResult.No, Sub() screen.CmdOk.PerformClick())
+            Dim g As C1.Win.C1FlexGrid.C1FlexGrid = screen.MSF
+            Dim found As Boolean = False
+            For r As Integer = 1 To g.Rows.Count - 1
+                For c As Integer = 0 To g.Cols.Count - 1
+                    If Trim(g.Item(r, c) & "") = acc.SavNo Then found = True
+                Next
+            Next
+            Assert.True(found)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SavingsClosedListsTheAccountsClosedInTheRange()
         Dim f As MainForm = StartTests.MainWindow()
         Dim acc As New Account(New Date(2026, 4, 9), 1000D, 3)
