@@ -702,9 +702,9 @@ L1:
                     MainForm.RSS = SKDATA("SET XACT_ABORT OFF", TranCon)
                 End If
                 Err.Description = ""
-                GoTo L0
+                Resume L0
             Else
-                TRANS.Rollback()
+                If sect = 1 Then TRANS.Rollback()
                 MainForm.RSS = SKDATA("SET XACT_ABORT OFF", TranCon)
                 Err.Description = ""
                 Exit Sub
