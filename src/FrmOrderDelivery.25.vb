@@ -3,6 +3,11 @@ Partial Public Class FrmOrderDelivery
 
     Private Sub MsfSR_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MsfSR.KeyDown
         If e.KeyCode = Keys.Delete Then
+            For K As Integer = LstPurStone.Items.Count - 1 To 0 Step -1
+                If LstPurStone.Items.Item(K).SubItems(22).Text = Trim(MsfSR.Item(MsfSR.Row, 1) & "") And LstPurStone.Items.Item(K).SubItems(36).Text = Trim(MsfSR.Item(MsfSR.Row, 59) & "") Then
+                    LstPurStone.Items.RemoveAt(K)
+                End If
+            Next
             MsfSR.Rows.Remove(MsfSR.Row)
         ElseIf e.KeyCode = Keys.Escape Then
             TxtEstNos.Focus()

@@ -205,6 +205,35 @@ Public Class EstimateTests
         screen.Close()
     End Sub
 
+    ''' <summary>
+    ''' A sales-return row dropped with Delete takes its stones (the returned bill's SalesStone
+    ''' rows, listed in LstPurStone) out with it.
+    ''' </summary>
+    <Fact>
+    Public Sub ASalesReturnRowDeletedTakesItsStonesOut()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim tag As String = GoldTag(n)
+        Dim sold As Date = BillDate().AddDays(-10)
+        Exec(conset.TRANDB, "insert into Sales (RecIss,RDate,de,SubCode,TagId,BillType,Branch,RecIssNo,RefNo,StoneLine,Pieces,Weight,NetWeight,Rate,Amount,Tax,Total,BillNo,TCusCode) values ('I',@d,'N',@n,@t,'SA',1,@n,@n,1,1,5,5,6000,30000,900,30900,@b,0)", P("@d", sold), P("@n", n), P("@t", tag), P("@b", CStr(n)))
+        Exec(conset.TRANDB, "insert into SalesStone (BillNo,RefNo,RDate,RecIss,StoneLine,StoneProCode,TagId,RecIssNo,Pieces,GrsWeight,Amount,Total,de) values (@b,@n,@d,'I',1,@s,@t,@n,1,0.5,300,300,'N')", P("@b", CStr(n)), P("@n", n), P("@d", sold), P("@s", n + 1), P("@t", tag))
+        Dim screen As FrmEstimate = OpenEstimate(f)
+        screen.DtpSRFrDate.Value = sold.AddDays(-1)
+        screen.DtpSRToDate.Value = sold.AddDays(1)
+        screen.TxtSRBillNo.Text = CStr(n)
+        Run(screen, "cmdSR_Click", screen.cmdSR, EventArgs.Empty)
+        screen.MsfSRDetails.Row = screen.MsfSRDetails.Rows.Count - 1
+        Run(screen, "MsfSRDetails_KeyDown", screen.MsfSRDetails, New KeyEventArgs(Keys.Space))
+        Run(screen, "MsfSRDetails_KeyDown", screen.MsfSRDetails, Enter())
+        Assert.Single(screen.LstPurStone.Items)
+        Dim rows As Integer = screen.MsfSR.Rows.Count
+        screen.MsfSR.Row = rows - 1
+        Run(screen, "MsfSR_KeyDown", screen.MsfSR, New KeyEventArgs(Keys.Delete))
+        Assert.Equal(rows - 1, screen.MsfSR.Rows.Count)
+        Assert.Empty(screen.LstPurStone.Items)
+        screen.Close()
+    End Sub
+
     <Fact>
     Public Sub AStoneOfAProductWithoutACategoryIsAddedToTheSale()
         Dim f As MainForm = StartTests.MainWindow()
