@@ -91,13 +91,16 @@ alert:
         If Not Trim(Err.Description) = "" Then
             MsgBox(Err.Description)
             If Trantype2 = 1 Then TRANS.Rollback()
+            If Trantype2 = 3 Then FileClose(1)
             Err.Clear()
         Else
             TRANS.Commit()
+            Trantype2 = 2
             MsgBox("Weight To Amount Conversion Over : " & DPurIssNo, MsgBoxStyle.Information Or MsgBoxStyle.MsgBoxSetForeground, "J.Doe")
             CmdAdd.Focus()
             RadioNew_Click(RadioNew, SKClick)
             FileOpen(1, SKCurDir & "\Print.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+            Trantype2 = 3
             PrintLine(1, "RefNo" & Space(7) & ":" & Val(RefNo))
             PrintLine(1, "RecIssNo" & Space(4) & ":" & Val(DPurIssNo))
             PrintLine(1, "BillType" & Space(4) & ":" & "R")

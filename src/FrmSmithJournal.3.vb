@@ -353,6 +353,13 @@ Start:
 ' Reached both by a jump on error and by falling through after the second insert. An empty
 ' Err.Description means every step succeeded, so only that path commits.
 Errhand:
+            ' After the commit only the form reset and the print file remain. A failure there
+            ' closes the print file if it was opened and reports the error without a rollback.
+            If llCount >= 2 Then
+                If llCount = 3 Then FileClose(1)
+                MsgBox(Err.Description)
+                Exit Sub
+            End If
             If Trim(Err.Description) <> "" Then
                 If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     ' llCount is 1 only after BeginTransaction has run, so there is a transaction
@@ -363,13 +370,14 @@ Errhand:
                     Err.Description = ""
                     ' A retry reruns everything from Start, including re-reading BControl, so the
                     ' journal and reference numbers are taken again after the rollback.
-                    GoTo Start
+                    Resume Start
                 Else
                     If llCount = 1 Then TRANS.Rollback()
                     Err.Description = ""
                 End If
             Else
                 TRANS.Commit()
+                llCount = 2
                 ' The message and the print file come after Commit, so they report numbers that
                 ' are already stored.
                 MsgBox("Smith Journal No : " & CDNo, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "M.Example")
@@ -382,6 +390,7 @@ Errhand:
                 ' OpenMode.Output replaces Print.txt on every save, so the file holds only the
                 ' latest journal.
                 FileOpen(1, SKCurDir & "\Print.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
+                llCount = 3
                 PrintLine(1, "RefNo" & Space(7) & ":" & Val(RefNo))
                 PrintLine(1, "RecIssNo" & Space(4) & ":" & Val(CDNo))
                 ' The bill type is always printed as R, whatever the convert type.
