@@ -94,7 +94,7 @@ Partial Public Class FrmSmithIssue
             MsgBox("Date Session Failed")
         End If
         RdAcc.Close()
-        CboMetal = FillComboBoxNormal(CboMetal, "Select MetalName Name from Metal Order by Name", MainCon, "")
+        CboMetal = FillComboBoxNormal(CboMetal, "Select MetalName Name from Metal where isnull(Active,'')<>'N' Order by Name", MainCon, "")
         TxtRecIssNo.Text = 0
         Dim rs As SqlDataReader = SKDATA("Select max(SuspRecNo) EstNo from BControl", TranCon)
         If rs.Read Then

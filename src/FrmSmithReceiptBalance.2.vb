@@ -44,7 +44,7 @@ Partial Public Class FrmSmithReceiptBalance
         TxtRemarks.Text = ""
         CmbParty.Text = ""
         LstAddress.Items.Clear()
-        CboMetal = FillComboBoxNormal(CboMetal, "Select MetalName Name from Metal Order by Name", MainCon, "")
+        CboMetal = FillComboBoxNormal(CboMetal, "Select MetalName Name from Metal where isnull(Active,'')<>'N' Order by Name", MainCon, "")
 
         TxtRecIssNo.Text = 0
         ' The next receipt number is the highest SuspRecNo in BControl plus one. For example, a

@@ -642,6 +642,35 @@ Public Class SmithTests
         Return screen
     End Function
 
+    ''' <summary>
+    ''' The smith issue and the receipt against balance list only active metals once New has run,
+    ''' as their opening lists do.
+    ''' </summary>
+    <Fact>
+    Public Sub SmithIssueAndReceiptBalanceListOnlyActiveMetals()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            Dim name As String = "OLD METAL " & UniqueCode()
+            Exec("DDDDDMAIN", "insert into Metal (MetalName,Active) values (@n,'N')", P("@n", name))
+            Try
+                Dim issue As FrmSmithIssue = OpenSmithIssue(f)
+                Assert.Contains("GOLD", issue.CboMetal.Items.Cast(Of String)())
+                Assert.DoesNotContain(name, issue.CboMetal.Items.Cast(Of String)())
+                issue.Close()
+                f.Picture1.Visible = False
+                f.VISIBLES()
+                Dim balance As FrmSmithReceiptBalance = Global.OBVITO.My.MyProject.Forms.FrmSmithReceiptBalance
+                If balance.Visible = False Then balance.Show() Else balance.WindowState = FormWindowState.Normal : balance.BringToFront()
+                Assert.Contains("GOLD", balance.CboMetal.Items.Cast(Of String)())
+                Assert.DoesNotContain(name, balance.CboMetal.Items.Cast(Of String)())
+                balance.Close()
+            Finally
+                Exec("DDDDDMAIN", "delete from Metal where MetalName=@n", P("@n", name))
+            End Try
+        End Using
+    End Sub
+
     ''' <summary>Issues old metal and cash to a smith of the test's own; returns the smith's code.</summary>
     Protected Shared Function IssueToSmith(ByVal f As MainForm, ByVal subCode As Long, Optional ByVal code As Long = 0) As Long
         Dim screen As FrmSmithIssue = OpenSmithIssue(f)
