@@ -673,7 +673,7 @@ Partial Public Class FrmSalesReportWithStock
                         a2 = a2 & " union all"
                         a2 = a2 & " select 999 Sno,999 Rno,'TOTAL' SalMan,Null SalesMan,'' Metal,sum(TagPcs) TagPcs,sum(TagWt) TagWt,sum(TCommAmt) TCommAmt,"
                         a2 = a2 & " sum(HomePCs) HomePCs,sum(HomeWt) HomeWt,sum(HCommAmt) HCommAmt,sum(CommAmt),999 Sno1 from SKSalComRep" & Trim(Node_ID)
-                        a2 = a2 & " Order by Rno,Metal,SalMan,SalesMan,Sno1"
+                        a2 = a2 & " Order by Rno,Metal,Sno1,SalMan,SalesMan"
                     Else
                         ' "No" lists rows with a per-salesman total (Sno 1, blank metal) and ends
                         ' with a grand total.

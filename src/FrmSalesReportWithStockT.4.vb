@@ -894,7 +894,7 @@ Partial Public Class FrmSalesReportWithStockT
                         FnYear = FnYear & " union all"
                         FnYear = FnYear & " select 999 Sno,999 Rno,'TOTAL' SalMan,Null SalesMan,'' Metal,sum(TagPcs) TagPcs,sum(TagWt) TagWt,sum(TCommAmt) TCommAmt,"
                         FnYear = FnYear & " sum(HomePCs) HomePCs,sum(HomeWt) HomeWt,sum(HCommAmt) HCommAmt,sum(CommAmt),999 Sno1 from SKSalComRep" & Trim(Node_ID)
-                        FnYear = FnYear & " Order by Rno,Metal,SalMan,SalesMan,Sno1"
+                        FnYear = FnYear & " Order by Rno,Metal,Sno1,SalMan,SalesMan"
                     Else
                         ' Sno1 3 for detail and 4 for the salesman subtotal put each subtotal
                         ' after that salesman's metal lines, because Sno1 is ordered before
