@@ -337,7 +337,7 @@ Public Class FrmSalesPurchaseWasCompare
             End If
             Str = "Update Taged set PMaking=isnull(T.NetWeight,0)*isnull(T.PMCGM,0) from Taged T with (nolock) inner Join Sales D with (nolock) on D.TagId=T.TagId and D.RefNo=T.IRefNo and D.RDate=T.IDate and D.Branch=T.IBranch "
             ' The PMaking=0 guard keeps the percentage result when both rates are set.
-            Str = Str & " where isnull(T.de,'')<>'Y' and isnull(T.PMaking,0)=0 and isnull(T.PMCGM,0)<>0 and D.reciss='I' and ISNULL(D.de,'')<>'Y' and D.RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
+            Str = Str & " where isnull(T.de,'')<>'Y' and (isnull(T.PMaking,0)=0 or isnull(T.PMCPer,0)=0) and isnull(T.PMCGM,0)<>0 and D.reciss='I' and ISNULL(D.de,'')<>'Y' and D.RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
             Str = Str & " and isnull(D.BillType,'')<>'BI' "
             If Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) > 0 Then Str = Str & " and D.Branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))
             If Trim(CboMetal.Text) <> "" Then Str = Str & " and D.Metal=(select top 1 MetalCode from " & MAINDB & ".Dbo.Metal where MetalName='" & Replace(Trim(CboMetal.Text), "'", "''") & "')"
@@ -353,7 +353,7 @@ Public Class FrmSalesPurchaseWasCompare
             End If
             Str = "Update Taged set PMaking=isnull(T.Pieces,0)*isnull(T.PMCPcs,0) from Taged T with (nolock) inner Join Sales D with (nolock) on D.TagId=T.TagId and D.RefNo=T.IRefNo and D.RDate=T.IDate and D.Branch=T.IBranch "
             ' Per-piece making, e.g. 3 pieces × PMCPcs 150 = 450.
-            Str = Str & " where isnull(T.de,'')<>'Y' and isnull(T.PMaking,0)=0 and isnull(T.PMCPcs,0)<>0 and D.reciss='I' and ISNULL(D.de,'')<>'Y' and D.RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
+            Str = Str & " where isnull(T.de,'')<>'Y' and (isnull(T.PMaking,0)=0 or (isnull(T.PMCPer,0)=0 and isnull(T.PMCGM,0)=0)) and isnull(T.PMCPcs,0)<>0 and D.reciss='I' and ISNULL(D.de,'')<>'Y' and D.RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
             Str = Str & " and isnull(D.BillType,'')<>'BI' "
             If Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) > 0 Then Str = Str & " and D.Branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))
             If Trim(CboMetal.Text) <> "" Then Str = Str & " and D.Metal=(select top 1 MetalCode from " & MAINDB & ".Dbo.Metal where MetalName='" & Replace(Trim(CboMetal.Text), "'", "''") & "')"
@@ -367,8 +367,9 @@ Public Class FrmSalesPurchaseWasCompare
                 MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "A.Example") : Exit Sub
             End If
             Str = "Update Taged set PMaking=isnull(T.PMCFix,0) from Taged T with (nolock) inner Join Sales D with (nolock) on D.TagId=T.TagId and D.RefNo=T.IRefNo and D.RDate=T.IDate and D.Branch=T.IBranch "
-            ' Fixed making is the last fallback, applied only where PMaking is still zero.
-            Str = Str & " where isnull(T.de,'')<>'Y' and isnull(T.PMaking,0)=0 and isnull(T.PMCFix,0)<>0 and D.reciss='I' and ISNULL(D.de,'')<>'Y' and D.RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
+            ' Fixed making is the last fallback, used only when no percentage, gram or piece rate
+            ' gave a value.
+            Str = Str & " where isnull(T.de,'')<>'Y' and (isnull(T.PMaking,0)=0 or (isnull(T.PMCPer,0)=0 and isnull(T.PMCGM,0)=0 and isnull(T.PMCPcs,0)=0)) and isnull(T.PMCFix,0)<>0 and D.reciss='I' and ISNULL(D.de,'')<>'Y' and D.RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
             Str = Str & " and isnull(D.BillType,'')<>'BI' "
             If Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) > 0 Then Str = Str & " and D.Branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))
             If Trim(CboMetal.Text) <> "" Then Str = Str & " and D.Metal=(select top 1 MetalCode from " & MAINDB & ".Dbo.Metal where MetalName='" & Replace(Trim(CboMetal.Text), "'", "''") & "')"
@@ -383,8 +384,8 @@ Public Class FrmSalesPurchaseWasCompare
             End If
             '------------------------------HM Charge Calculation Here------------
             Str = "Update Taged set PHM=isnull(T.NetWeight,0)*isnull(T.PHMPer,0)*0.01 from Taged T with (nolock) inner Join Sales D with (nolock) on D.TagId=T.TagId and D.RefNo=T.IRefNo and D.RDate=T.IDate and D.Branch=T.IBranch "
-            ' Hallmark follows the same order. The percentage step overwrites, and the gram, piece
-            ' and fixed steps fill only where PHM is zero.
+            ' Hallmark follows the same order. Each step replaces the value when no higher-priority
+            ' rate is set.
             Str = Str & " where isnull(T.de,'')<>'Y' and isnull(T.PHMPer,0)<>0 and D.reciss='I' and ISNULL(D.de,'')<>'Y' and D.RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
             Str = Str & " and isnull(D.BillType,'')<>'BI' "
             If Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) > 0 Then Str = Str & " and D.Branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))
@@ -400,7 +401,7 @@ Public Class FrmSalesPurchaseWasCompare
             End If
             Str = "Update Taged set PHM=isnull(T.NetWeight,0)*isnull(T.PHMGM,0) from Taged T with (nolock) inner Join Sales D with (nolock) on D.TagId=T.TagId and D.RefNo=T.IRefNo and D.RDate=T.IDate and D.Branch=T.IBranch "
             ' Per-gram hallmark, e.g. 10 g × PHMGM 2 = 20.
-            Str = Str & " where isnull(T.de,'')<>'Y' and isnull(T.PHM,0)=0 and isnull(T.PHMGM,0)<>0 and D.reciss='I' and ISNULL(D.de,'')<>'Y' and D.RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
+            Str = Str & " where isnull(T.de,'')<>'Y' and (isnull(T.PHM,0)=0 or isnull(T.PHMPer,0)=0) and isnull(T.PHMGM,0)<>0 and D.reciss='I' and ISNULL(D.de,'')<>'Y' and D.RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
             Str = Str & " and isnull(D.BillType,'')<>'BI' "
             If Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) > 0 Then Str = Str & " and D.Branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))
             If Trim(CboMetal.Text) <> "" Then Str = Str & " and D.Metal=(select top 1 MetalCode from " & MAINDB & ".Dbo.Metal where MetalName='" & Replace(Trim(CboMetal.Text), "'", "''") & "')"
@@ -415,7 +416,7 @@ Public Class FrmSalesPurchaseWasCompare
             End If
             Str = "Update Taged set PHM=isnull(T.Pieces,0)*isnull(T.PHMPcs,0) from Taged T with (nolock) inner Join Sales D with (nolock) on D.TagId=T.TagId and D.RefNo=T.IRefNo and D.RDate=T.IDate and D.Branch=T.IBranch "
             ' Per-piece hallmark, e.g. 2 pieces × PHMPcs 45 = 90.
-            Str = Str & " where isnull(T.de,'')<>'Y' and isnull(T.PHM,0)=0 and isnull(T.PHMPcs,0)<>0 and D.reciss='I' and ISNULL(D.de,'')<>'Y' and D.RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
+            Str = Str & " where isnull(T.de,'')<>'Y' and (isnull(T.PHM,0)=0 or (isnull(T.PHMPer,0)=0 and isnull(T.PHMGM,0)=0)) and isnull(T.PHMPcs,0)<>0 and D.reciss='I' and ISNULL(D.de,'')<>'Y' and D.RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
             Str = Str & " and isnull(D.BillType,'')<>'BI' "
             If Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) > 0 Then Str = Str & " and D.Branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))
             If Trim(CboMetal.Text) <> "" Then Str = Str & " and D.Metal=(select top 1 MetalCode from " & MAINDB & ".Dbo.Metal where MetalName='" & Replace(Trim(CboMetal.Text), "'", "''") & "')"
@@ -427,7 +428,7 @@ Public Class FrmSalesPurchaseWasCompare
                 MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "A.Example") : Exit Sub
             End If
             Str = "Update Taged set PHM=isnull(T.PHMFix,0) from Taged T with (nolock) inner Join Sales D with (nolock) on D.TagId=T.TagId and D.RefNo=T.IRefNo and D.RDate=T.IDate and D.Branch=T.IBranch "
-            Str = Str & " where isnull(T.de,'')<>'Y' and isnull(T.PHM,0)=0 and isnull(T.PHMFix,0)<>0 and D.reciss='I' and ISNULL(D.de,'')<>'Y' and D.RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
+            Str = Str & " where isnull(T.de,'')<>'Y' and (isnull(T.PHM,0)=0 or (isnull(T.PHMPer,0)=0 and isnull(T.PHMGM,0)=0 and isnull(T.PHMPcs,0)=0)) and isnull(T.PHMFix,0)<>0 and D.reciss='I' and ISNULL(D.de,'')<>'Y' and D.RDate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
             Str = Str & " and isnull(D.BillType,'')<>'BI' "
             If Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) > 0 Then Str = Str & " and D.Branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))
             If Trim(CboMetal.Text) <> "" Then Str = Str & " and D.Metal=(select top 1 MetalCode from " & MAINDB & ".Dbo.Metal where MetalName='" & Replace(Trim(CboMetal.Text), "'", "''") & "')"
