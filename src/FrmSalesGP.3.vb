@@ -257,7 +257,7 @@ Partial Public Class FrmSalesGP
 
         End If
 
-        ' This reads the report table through AdoCon, which is opened on TranStr. The tables
+        ' This reads the report table through AdoCon, which is set to TranStr. The tables
         ' themselves were built through ConSet.TranCon, so both must reach the same database.
         DaSalMan = New SqlDataAdapter(Strsql, AdoCon)
         DsSalMan = New DataSet
