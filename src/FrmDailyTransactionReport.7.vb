@@ -129,8 +129,7 @@ Partial Public Class FrmDailyTransactionReport
             If UCase(Trim(InputBox("Enter the Password"))) = "SKYEAR" Then
                 Dim Str As String
                 ' Derives the next year's database name. It keeps the first 5 characters and adds
-                ' 1 to each of the two-digit numbers at positions 6-7 and 8-9. In VB, + binds
-                ' tighter than &, so each addition happens before the joining. Example:
+                ' 1 to each of the two-digit numbers at positions 6-7 and 8-9. Example:
                 ' "ABCDE2324" gives "ABCDE2425", and "0809" gives "0910".
                 Str = Mid(Trim(TRANDB), 1, 5) & Format(Val(Mid(Trim(TRANDB), 6, 2)) + 1, "00") & Format(Val(Mid(Trim(TRANDB), 8, 2)) + 1, "00")
                 Dim Rsdb As SqlClient.SqlDataReader = SKDATA("Select * from Master.Dbo.SysDatabases where name='" + Trim(Str) + "'", MainCon)
