@@ -64,8 +64,8 @@ Partial Public Class FrmSmithConversion
             ' The Save button is disabled before saving to stop a second click, and this method
             ' does not re-enable it.
             CmdSave.Enabled = False
-            ' Any runtime error from here jumps to alert. That handler either rolls back and
-            ' restarts at StartSave or rolls back and stops.
+            ' Any runtime error from here jumps to alert. Before the commit, that handler either
+            ' rolls back and restarts at StartSave or rolls back and stops.
             On Error GoTo alert
 StartSave:
 

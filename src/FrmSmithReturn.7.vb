@@ -92,8 +92,6 @@ ReDo:
             ' run another command.
             If MainForm.RSS.IsClosed = False Then MainForm.RSS.Close()
             MainForm.StrSql = New SqlCommand("select * from " & TRANDB & ".Dbo.BControl", MainCon)
-            ' SqlConnection.Open throws on a connection that is already open. Closing first lets
-            ' Open below work on every pass, including retries.
             If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then MainForm.StrSql.Connection.Close()
             MainForm.StrSqlT = New SqlCommand("select * from SusTrans where 1=2", TranCon)
             If MainForm.StrSqlT.Connection.State <> ConnectionState.Closed Then MainForm.StrSqlT.Connection.Close()
