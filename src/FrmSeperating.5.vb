@@ -84,7 +84,6 @@ Partial Public Class FrmSeperating
                     .Cols(10).Visible = False
                     .Cols(11).Visible = False
                     .Cols(12).Visible = False
-                    Cmd.Close()
                 End With
             End If
         End With
@@ -155,7 +154,6 @@ Partial Public Class FrmSeperating
                     .Cols(10).Visible = False
                     .Cols(11).Visible = False
                     .Cols(12).Visible = False
-                    Cmd.Close()
                 End With
             End If
         End With

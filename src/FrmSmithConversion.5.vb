@@ -12,11 +12,6 @@ Partial Public Class FrmSmithConversion
     End Sub
     Private Sub Views()
         Dim TransferAccode As Double = Val(conset.SKPARAMCONTROL("DTRANSFERACCODE", "ParamLong"))
-        Dim dbcon As New SqlConnection
-        If dbcon.State Then
-            dbcon.Close()
-        End If
-        dbcon.ConnectionString = conset.MainStr
         ' The scratch table is named per Node_ID so each node has its own. SELECT INTO creates it,
         ' so any earlier copy must be cleared first.
         conset.SKCLEAR("SKWtCash" & Node_ID, conset.TranCon)

@@ -28,7 +28,6 @@ Partial Public Class FrmSmithDetails
         Dim CusTotGWt As Double = 0, TotCusGWt As Double = 0
         Dim IIam As Double = 0, IIwt As Double = 0, RRam As Double = 0, RRwt As Double = 0
         Dim TotCRamt As Double = 0, TotCIamt As Double = 0, TotCRWt As Double = 0, TotCIwt As Double = 0
-        Dim MainCon As SqlConnection
         ' The party is found by Oper_ShName, with quotes doubled for the SQL literal. Deleted rows
         ' (de = 'Y') never match, and the category must contain SMITH, VENDOR or DEALER anywhere
         ' in its text. Only the first matching row is read.
@@ -69,9 +68,7 @@ Partial Public Class FrmSmithDetails
             MsgBox("Invalid Customer")
         Else ' display
             Dim GfMessage As String = ""
-            MainCon = New SqlConnection
             Dim temporary As String = ""
-            MainCon.ConnectionString = TranStr
             With MSF
                 .Visible = True
                 ' Clearing and cutting to one row makes every click rebuild the grid from nothing.
@@ -1117,8 +1114,6 @@ Partial Public Class FrmSmithDetails
                                         .Item(.Row, 10) = ""
                                     End If
                                     CurRec = CurRec + 1
-                                    TotMetWt = 0
-                                    TotCusWt = 0
                                 End If
                                 TotMetWt = 0 : TotCusWt = 0
                             End If
@@ -1156,7 +1151,6 @@ Partial Public Class FrmSmithDetails
                                     .Item(.Row, 9) = Format(Val(Val(CusTotGWt) - Val(TotCusGWt)) * -1, "0.000")
                                     .Item(.Row, 10) = ""
                                 End If
-                                CusTotGWt = 0 : TotCusGWt = 0
                             End If
                             CusTotGWt = 0 : TotCusGWt = 0
                         End If

@@ -9,14 +9,10 @@ Partial Public Class FrmSmithJournal
         Call Views()
     End Sub
     Private Sub Views()
-        Dim Strsql As SqlClient.SqlConnection
         Dim ADOR As SqlClient.SqlDataAdapter
         Dim ADODS As DataSet
         Dim tempAcc As Double
         tempAcc = Val(SKPARAMCONTROL("DTRANSFERACCODE", "ParamLong"))
-        Strsql = New SqlClient.SqlConnection
-        If Strsql.State <> ConnectionState.Closed Then Strsql.Close()
-        Strsql.ConnectionString = RepTranStr
         ' SELECT ... INTO creates the table and fails if it already exists, so this node's copy is
         ' cleared first.
         Call SKCLEAR("SMITHJOURNAL" & Node_ID, RepTranCon)
