@@ -21,7 +21,7 @@ Partial Public Class FrmSavClosing
             ' Only an increase above the loaded BonusAmt needs approval. An equal or lower bonus
             ' skips to the total at the end.
             If Val(TxtBonusAmt.Text) > Val(BonusAmt) Then
-                ' No is the default button, so pressing Enter keeps the bonus unchanged.
+                ' No is the default button, so pressing Enter puts the bonus back to BonusAmt.
                 If MsgBox("Bonus Amount Not Allow Increase Are You Allow", vbYesNo + vbDefaultButton2, "S.Solsatro") = vbYes Then
                     MsgReturn = ""
                     MsgMessage = "Enter Password"
