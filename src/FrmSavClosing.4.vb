@@ -443,8 +443,8 @@ ChEck:
                         SchemeWC = tr("WeightCash")
                     End If
                     ' A master with no maturity date but a join date is given JDate plus 11
-                    ' months, so joining on
-                    ' the 15th of a month gives the 15th of the month eleven months later.
+                    ' months, so joining on the 15th of a month gives the 15th of the month
+                    ' eleven months later.
                     If Not tr("MaturityDate") Is DBNull.Value Then
                         MaturityDate = Format(tr("MaturityDate"), "dd/MMM/yyyy")
                     End If

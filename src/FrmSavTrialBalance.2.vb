@@ -152,8 +152,7 @@ Partial Public Class FrmSavTrialBalance
                 .Filter = "(*.xls)|*.xls"
                 If .ShowDialog() = Windows.Forms.DialogResult.OK Then
                     FILENAME = .FileName
-                    ' On cancel FILENAME stays empty and the
-                    ' check below reports it.
+                    ' On cancel FILENAME stays empty and the check below reports it.
                 End If
                 .Dispose()
             End With
