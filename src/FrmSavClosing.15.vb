@@ -296,7 +296,7 @@ PART:
 
                 End If
                 If mconn IsNot Nothing Then mconn.Close()
-                If tconn IsNot Nothing Then tconn.Close()
+                tconn.Close()
                 Err.Description = ""
                 Resume uptoid
             Else
@@ -305,7 +305,7 @@ PART:
                     tra.Rollback()
                 End If
                 If mconn IsNot Nothing Then mconn.Close()
-                If tconn IsNot Nothing Then tconn.Close()
+                tconn.Close()
                 Err.Description = ""
                 Exit Sub
             End If
