@@ -40,14 +40,16 @@ run() {
   wait "$pid" || true
 }
 # With arguments, the runner gets them once. Without, each test class runs in a Mono of its own,
-# so that such a crash costs that class alone; a class left without results runs once more.
+# so that such a crash costs that class alone; a class left without results, or whose Xvfb gave
+# no display, runs once more.
 if [ $# -gt 0 ]; then
   run results "$@"
 else
   for c in $(sed -n 's/^Public Class \(.*Tests\)\r\?$/\1/p' tests/*.vb); do
     run "$c" -class "OBVITO.Tests.$c"
-    if [ ! -s "tests/results/$c.xml" ]; then
-      echo "$c: no results (Mono ended or crashed before writing them); running it once more"
+    if [ ! -s "tests/results/$c.xml" ] || grep -qs 'Could not open display' "tests/results/$c.log"; then
+      echo "$c: no results, or no display from Xvfb; running it once more"
+      rm -f "tests/results/$c.xml"
       run "$c" -class "OBVITO.Tests.$c"
       [ -s "tests/results/$c.xml" ] || lost="${lost:-} $c"
     fi
