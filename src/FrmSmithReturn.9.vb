@@ -89,6 +89,7 @@ Partial Public Class FrmSmithReturn
                     If Not MainForm.RSS("Weight") Is System.DBNull.Value Then TxtOpWeight.Text = Format(Val(TxtOpWeight.Text) + Val(Format(MainForm.RSS!Weight, "0.000")), "0.000")
                     If Not MainForm.RSS("Amount") Is System.DBNull.Value Then TxtOpAmt.Text = Format(Val(TxtOpAmt.Text) + Val(Format(MainForm.RSS!Amount, "0.00")), "0.00")
                 End If
+                MainForm.RSS.Close()
 
 
                 ' This query runs on MainCon against Customer, not through TranCon like the
@@ -167,6 +168,8 @@ Partial Public Class FrmSmithReturn
                         If Not Trim(addressLine) = "" Then .Items.Add(Trim(addressLine))
                         r = r + 1
                     Loop
+                    MainForm.RSS.Close()
+                    MainForm.StrSql.Connection.Close()
                     ' No customer row means the code did not resolve. The opening boxes keep their
                     ' figures and focus does not move on.
                     If r = 0 Then
