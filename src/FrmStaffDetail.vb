@@ -155,9 +155,10 @@ Public Class FrmStaffDetail
 
             Else
                 MsgBox("Invalid Staff ID")
+                TxtCusCode.Text = ""
             End If
             ' Val of an empty TxtCusCode is 0, so a report is refused until a lookup has set a
-            ' positive CusCode. TxtCusCode is written only on a match above.
+            ' positive CusCode. TxtCusCode is set on a match above and cleared on a miss.
             If Val(TxtCusCode.Text) <= 0 Then
                 MsgBox("Invalid Staff")
                 Exit Sub
@@ -273,10 +274,10 @@ Public Class FrmStaffDetail
             Query = "select Null YearControl,Null Branch, Null RefNo,Null Remarks,Null RecIss,Null RecIssNo,(select top 1 (case when ISNUMERIC(Oper_ShName) = 1 then cast(floor(oper_shname) as decimal(20,5)) else 9999999999 end) "
             Query = Query & " from " & MAINDB & ".Dbo.Customer where CusCode=D.CusCode) CusID,(select top 1 Oper_ShName from " & MAINDB & ".Dbo.Customer where CusCode=D.CusCode) CustID,(select top 1 CusName from " & MAINDB & ".Dbo.Customer where CusCode=D.CusCode) CusName,"
             ' The opening row is the sum of all entries dated before the from-date. Only RecIss
-            ' 'I' adds; every other value, including null, subtracts. When there are no earlier
+            ' 'R' subtracts; every other value, including null, adds. When there are no earlier
             ' entries, GROUP BY returns no row, so the list starts directly with the period
             ' entries.
-            Query = Query & " (select top 1 Cell from " & MAINDB & ".Dbo.Customer where CusCode=D.CusCode) Cell,MIN(RDate) BillDate,Null BillNo,'Opening Balance' Particulars,CusCode,sum(Case when RecIss='I' then Amount else -Amount end) Amount,0 Sno"
+            Query = Query & " (select top 1 Cell from " & MAINDB & ".Dbo.Customer where CusCode=D.CusCode) Cell,MIN(RDate) BillDate,Null BillNo,'Opening Balance' Particulars,CusCode,sum(Case when upper(ltrim(rtrim(RecIss)))='R' then -Amount else Amount end) Amount,0 Sno"
             ' The dates go into the SQL as dd/MMM/yyyy text. The opening balance takes entries
             ' strictly before the from-date; BETWEEN below includes both end dates.
             Query = Query & " from Outstanding D  where isnull(de,'')<>'Y'  and RDate<'" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "'  and cuscode =" & Val(TxtCusCode.Text) & " group by CusCode"
@@ -292,9 +293,10 @@ Public Class FrmStaffDetail
             RsS = SKDATA(Query, TranCon)
             r = 0
             Dim StrB As String = ""
+            .Rows.Count = 1
             Do While RsS.Read = True
                 ' Headings are built only when the first record arrives. With no records, the grid
-                ' keeps whatever it showed before, and only the TOTAL row below is appended, with
+                ' keeps only its first row, and only the TOTAL row below is appended, with
                 ' GrsBal and Dr at zero.
                 If r = 0 Then
                     .Rows.Count = 1
@@ -552,6 +554,7 @@ Public Class FrmStaffDetail
             .Rows(.Row).Style = WooRowBorder
             .Rows(.Row).HeightDisplay = 30
             .Refresh()
+            Cn1.Close()
             ' Focus moves to the grid because the print and export keys are handled only in
             ' Msf_KeyDown.
             .Focus()
