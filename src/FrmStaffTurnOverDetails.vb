@@ -136,12 +136,11 @@ Public Class FrmStaffTurnOverDetails
                 ch = Trim((da("TinNo") & "")) : If Trim(ch) <> "" Then .Items.Add(ch)
                 ch = Trim((da("PanNo") & "")) : If Trim(ch) <> "" Then .Items.Add(ch)
                 ch = Trim((da("GstNos") & "")) : If Trim(ch) <> "" Then .Items.Add(ch)
-                ' TxtCusCode is not cleared when the lookup fails, so the check below sees the
-                ' code left by the last successful lookup, if any.
+                ' TxtCusCode is cleared when the lookup fails, so no earlier code is reused.
                 TxtCusCode.Text = Val((da("CusCode") & ""))
             End With
         Else
-            MsgBox("Invalid Staff ID")
+            MsgBox("Invalid Staff ID") : TxtCusCode.Text = ""
         End If
         If Val(TxtCusCode.Text) <= 0 Then
             MsgBox("Invalid Staff") : Exit Sub
@@ -264,7 +263,7 @@ Public Class FrmStaffTurnOverDetails
             ' The SELECT INTO runs on TranCon but names BACKDB explicitly. The read below uses the
             ' bare table name on BackCon.
             If Not SKCREATE(Maker, TranCon) Then
-                MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "M.Arun") : Exit Sub
+                MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "M.Arun") : Sc.Close() : Exit Sub
             End If
             If Not ChkSummary.Checked Then
                 ' In detail mode SubProName is aliased as EntryPoint, so the Particulars column
@@ -277,8 +276,8 @@ Public Class FrmStaffTurnOverDetails
                 Maker = Maker & "(select top 1 OperName from " & MainDB & ".Dbo.Operator where Oper_Code=D." & Cname & ") CusName,(select top 1 Cell from " & MainDB & ".Dbo.Operator where "
                 Maker = Maker & "Oper_Code=D." & Cname & ") Cell,COUNT(BillNo) Nos,SUM(Weight) Weight,SUM(Amount) Amount from SKStaffTOSum" & Trim(Node_ID) & " D group by BillNo,RDate,EntryPoint,YearControl,Branch,RefNo,RecIssNo," & Cname & " Order by CustID"
             End If
-            ' With no matching rows the heading block is never rebuilt, and the total row is
-            ' appended to whatever the grid already holds.
+            ' With no matching rows the heading block is never built, the grid is cleared and
+            ' only the total row is shown.
             da = SKDATA(Maker, BackCon) : r = 0 : Dim CusAdd As String = ""
             While da.Read
                 If r = 0 Then
@@ -391,22 +390,24 @@ Public Class FrmStaffTurnOverDetails
                 .Item(.Row, 14) = Val((da("Branch") & ""))
                 ' Totals add the formatted cell text, not the reader values, so they sum rounded
                 ' figures. Weights 1.2346 and 2.0014 show as 1.235 and 2.001, GNos becomes 3.236,
-                ' and the total row prints 3.24. Here GNos carries weight and GSNet carries
+                ' and the total row prints 3.236. Here GNos carries weight and GSNet carries
                 ' amount.
                 GNos = GNos + Val(.Item(.Row, 3) & "")
                 GSNet = GSNet + Val(.Item(.Row, 4) & "")
                 r = r + 1
             End While
+            If r = 0 Then .Rows.Count = 1 : .Rows.Fixed = 1
             Gra = 0 : .Rows.Count = .Rows.Count + 1 : .Row = .Rows.Count - 1
             .Item(.Row, 2) = "TOTAL"
-            ' The total weight is formatted with two decimals while rows show three. A zero total
+            ' The total weight is formatted with three decimals like the rows. A zero total
             ' shows blank.
-            .Item(.Row, 3) = IIf(Val(GNos) <> 0, Format(Val(GNos), "0.00"), "")
+            .Item(.Row, 3) = IIf(Val(GNos) <> 0, Format(Val(GNos), "0.000"), "")
             .Item(.Row, 4) = IIf(Val(GSNet) <> 0, Format(Val(GSNet), "0.00"), "")
             For I = 0 To .Cols.Count - 1
                 .SetCellStyle(.Row, I, Font1)
             Next
             .Rows(.Row).Style = Style : .Rows(.Row).HeightDisplay = 30 : .Refresh() : .Focus() : End With
+        Sc.Close()
 
     End Sub
     Private Sub Msf_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Msf.KeyDown
