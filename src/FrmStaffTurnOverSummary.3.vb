@@ -98,7 +98,7 @@ Partial Public Class FrmStaffTurnOverSummary
                             StrEStimate = StrEStimate & Mid(Trim(TRANDB), Len(Trim(TRANDB)) - 3) & ".Dbo."
                         End If
                     End If
-                    On Error GoTo 0
+                    On Error Resume Next
                     Dim Tgcon As SqlConnection = Nothing
                     Tgcon = New SqlConnection(TranStr)
                     Tgcon.Open()
@@ -233,6 +233,7 @@ Partial Public Class FrmStaffTurnOverSummary
                     Else
                         Tgtran.Commit() : MsgBox("Saved", MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "R.Anand")
                     End If
+                    If Tgcon IsNot Nothing Then Tgcon.Dispose()
                 Else
                     MsgBox("Invalid Sales Incentive Selection")
                 End If
