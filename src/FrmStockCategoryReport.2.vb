@@ -14,7 +14,7 @@ Partial Public Class FrmStockCategoryReport
         If UCase(Trim(compcode)) = "SRRH0" Then
             If CboBranch.Items.Count >= 1 Then CboBranch.Text = CboBranch.Items(0)
         Else
-            If CboBranch.Items.Count >= 1 Then CboBranch.Text = CboBranch.Items(1)
+            If CboBranch.Items.Count >= 2 Then CboBranch.Text = CboBranch.Items(1)
         End If
 
     End Sub
