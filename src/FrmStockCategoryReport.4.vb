@@ -333,7 +333,7 @@ Partial Public Class FrmStockCategoryReport
             StrSql = StrSql & " order by Rno,MetalOrder,Sno,RDate," & StrProduct & ""
         End If
         Dim Repcon As New SqlConnection
-        Repcon.ConnectionString = RepTranStr : Repcon.Open()
+        Repcon.ConnectionString = RepTranStr
         Dim Ds As New DataSet
         Dim Da As New SqlDataAdapter(StrSql, Repcon)
         ' The table name carries Node_ID, matching the work table naming.
