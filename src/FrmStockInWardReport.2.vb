@@ -24,6 +24,7 @@ Partial Public Class FrmStockInWardReport
                     TxtBalPcs.Text = Val(TxtLotPcs.Text) - Val(TxtPlusPcs.Text)
                     TxtBalWt.Text = Val(TxtLotWt.Text) - Val(TxtPlusWt.Text)
                 End If
+                dr.Close()
             End If
             ' Focus moves on whether or not the lot was found.
             TxtNode_Id.Focus()
