@@ -270,7 +270,6 @@ Partial Public Class FrmStockInWardReport
         End If
         Dim RepCon As New SqlConnection
         RepCon.ConnectionString = RepTranStr
-        RepCon.Open()
         ' Only Sno 0 rows reach the grid and the total, so stone rows stay in the working table
         ' but are not listed. Rno 0 on data rows and Rno 999 on the total make the total sort
         ' last.
