@@ -123,7 +123,6 @@ Partial Public Class FrmStockInWardReport
         Str = "Select * from SKColsPrint" + Trim(Node_ID) + Trim(ComputerID) + "  Order by sno,Details"
         conSales = New SqlConnection
         conSales.ConnectionString = RepTranStr
-        conSales.Open()
         DataSalView.Visible = False
         DataColl.Visible = False
 
@@ -181,6 +180,7 @@ Partial Public Class FrmStockInWardReport
                 SEstNo &= Val(Trim(Data1("SEstNo") & ""))
             End If
         Loop
+        Data1.Close()
 
         ' Item rows get Sno 0 and stone rows get Sno 1. Ordering by RecIss, StoneLine, Sno
         ' therefore puts stone rows after the item row with the same StoneLine. The INTO on this
@@ -251,9 +251,9 @@ Partial Public Class FrmStockInWardReport
         ' For these codes, issue rows stay itemised and receipt rows are summed into one line per
         ' group. A Stoneline of 999999999 sorts that summed line after the detail rows.
         If UCase(Trim(compcode)) = "SRRD0" Or UCase(Trim(compcode)) = "SRRB4" Or UCase(Trim(compcode)) = "SRRB5" Or UCase(Trim(compcode)) = "SRRR0" Then
-            Str = "Select * from SKSalsPrint1" + Trim(Node_ID) + Trim(ComputerID) + " C  where isnull(reciss,'')<>'R' "
+            Str = "Select * into SKSalsPrint" + Trim(Node_ID) + Trim(ComputerID) + " from SKSalsPrint1" + Trim(Node_ID) + Trim(ComputerID) + " C  where isnull(reciss,'')<>'R' "
             Str = Str + " union all"
-            Str = Str + " Select PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff,MetalName,BillRemarks,RecIssNo,sum(Amtbeforedisc) Amtbeforedisc,sum(taxbeforedisc) taxbeforedisc,RDate,Null StockType,KaratName,TagTypeName,"
+            Str = Str + " Select LRNo,LRDate,VehicleNo,PONo,TransportName,PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff,MetalName,BillRemarks,RecIssNo,sum(Amtbeforedisc) Amtbeforedisc,sum(taxbeforedisc) taxbeforedisc,RDate,Null StockType,KaratName,TagTypeName,"
             Str = Str + "sum(PSWt) PSWt,Null SalesSHName,TaxType,999999999 Stoneline,RecIss,0 Sno,Null StoneCalc,DiaStone,serno,Null ItemName,"
             Str = Str + "Null HSNCode,Null TagId,sum(Pieces) Pieces,sum(Weight) Weight,sum(NetWeight) NetWeight,0 Rate,"
             Str = Str + "sum(Amount) Amount,sum(Tax) Tax,sum(Total) Total,sum(DiaWtCt) DiaWtCt,sum(StnWt) StnWt,sum(DiamondAmt) DiamondAmt,sum(StoneAmt) StoneAmt,"
@@ -263,8 +263,15 @@ Partial Public Class FrmStockInWardReport
             Str = Str + ",Salutation,PartyNAme,DoorNo,Add1,Add2,Add3,Area,City,PinCode,GstNos,PanNo,Phone,Cell,sum(TCSPer) TCSPer,sum(TCS) TCS,TaxPer,sum(IGST) IGST,sum(CGST) CGST,sum(SGST) SGST"
             Str = Str + " from SKSalsPrint1" + Trim(Node_ID) + Trim(ComputerID) + " C where isnull(reciss,'')='R' "
             Str = Str + " group by MetalName,BillRemarks,RecIssNo,RDate,KaratName,TagTypeName,TaxType,RecIss,DiaStone,SerNo,GRate,SRate,TCusCode,Metal"
-            Str = Str + ",TaxPer ,Salutation,PartyNAme,DoorNo,Add1,Add2,Add3,Area,City,PinCode,GstNos,PanNo,Phone,Cell,PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff"
+            Str = Str + ",TaxPer ,Salutation,PartyNAme,DoorNo,Add1,Add2,Add3,Area,City,PinCode,GstNos,PanNo,Phone,Cell,PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff,LRNo,LRDate,VehicleNo,PONo,TransportName"
             Str = Str & " Order by C.RecIss,StoneLine,Sno "
+
+            If SKCREATE(Str, RepTranCon) = False Then
+                MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "S.Solsatro")
+                Exit Sub
+            End If
+
+            Str = "Select * from SKSalsPrint" + Trim(Node_ID) + Trim(ComputerID) + " C Order by C.RecIss,StoneLine,Sno,ItemName "
         Else
             If MsgBox("Summary", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "S.Dalrevia") = MsgBoxResult.Yes Then
                 ' Summary mode groups issue rows by StockType, shown as ItemName, with Rate
@@ -320,7 +327,6 @@ Partial Public Class FrmStockInWardReport
 
         conSales = New SqlConnection
         conSales.ConnectionString = RepTranStr
-        conSales.Open()
         SAdp = New SqlDataAdapter(Str, conSales)
         c2ds = New DataSet
         SAdp.Fill(c2ds, "SKOnlSalView" + Trim(Node_ID) + Trim(ComputerID))
@@ -387,6 +393,7 @@ Partial Public Class FrmStockInWardReport
         If Data1.Read = True Then
             If Val(Data1("SerNo") & "") > 0 Then PrnBillNo = Val(Data1("SerNo") & "")
         End If
+        Data1.Close()
 
         ' MsfS holds the non-receipt rows and MsfP the receipt rows. Their row counts later decide
         ' whether each section prints.
@@ -437,6 +444,7 @@ Partial Public Class FrmStockInWardReport
         If Data1.Read = True Then
             PrintHead = "CREDIT SALES"
         End If
+        Data1.Close()
 
         Str = "select sum(Amount) Amounts,RecIss,flag Flags,(Select flagdetail from " & MAINDB & ".Dbo.Flag where flag=c.flag COLLATE Latin1_General_CI_AI) Details from collection C where refno=" & Val(PRefNo) & " and RecIssNo=" & Val(PBillNo) & " and yearcontrol='" & Replace(Trim(YCont), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & Billdate.ToString("dd/MMM/yyyy") & "' and flag in('LS','RO') group By RecIss,Flag Order by Details "
         Data1 = SKDATA(Str, TranCon)
@@ -455,6 +463,7 @@ Partial Public Class FrmStockInWardReport
                 End If
             End If
         Loop
+        Data1.Close()
 
         Str = "select refno from " + CTable + " C where refno=" + "" & Val(PRefNo) & " and RecIssNo=" & Val(PBillNo) & " and yearcontrol='" & Replace(Trim(YCont), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & Billdate.ToString("dd/MMM/yyyy") + "' "
         Str = Str & " and reciss='I' "
@@ -507,11 +516,10 @@ Partial Public Class FrmStockInWardReport
                 MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "S.Solsatro")
                 Exit Sub
             End If
-            ' Ten sets of ColPr columns are added, one set per collection line. SKSalsPrint is
-            ' created fresh by SELECT INTO on each run, so these columns do not exist yet and the
-            ' ALTER can add them. A bill with more than ten collection rows would make the update
-            ' below name a column ColPr11 that was never added.
-            For i = 1 To 10
+            ' At least ten sets of ColPr columns are added, one set per collection line, and more
+            ' when the bill has more lines. SKSalsPrint is created fresh by SELECT INTO on each
+            ' run, so these columns do not exist yet and the ALTER can add them.
+            For i = 1 To Math.Max(10, MsfC.RowCount - 1)
                 If SKCREATE("Alter Table SKSalsPrint" & Trim(Node_ID) & Trim(ComputerID) & " Add ColPr" & i & "RecIss Varchar(20),ColPr" & i & "Details Text,ColPr" & i & "Amt Decimal(15,2)", RepTranCon) = False Then
                     MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "S.Solsatro")
                     Exit Sub
