@@ -30,6 +30,7 @@ Partial Public Class FrmStockOutWardReport
                     TxtBalPcs.Text = Val(TxtLotPcs.Text) - Val(TxtPlusPcs.Text)
                     TxtBalWt.Text = Val(TxtLotWt.Text) - Val(TxtPlusWt.Text)
                 End If
+                drLot.Close()
             End If
             ' Focus moves on even when no lookup ran.
             TxtNode_Id.Focus()
