@@ -271,7 +271,6 @@ Partial Public Class FrmStockOutWardReport
         Dim Cnt As Integer
         RepCnt = New SqlClient.SqlConnection
         RepCnt.ConnectionString = RepTranStr
-        RepCnt.Open()
 
         ' Only rows with Sno 0 reach the grid, so stone rows (Sno 1) are stored in the work tables
         ' but left out of both the listed rows and the TOTAL line.
