@@ -63,6 +63,7 @@ Public Class FrmStoneMaster
         If HoCon = False Then
             MsgBox("Head Office Not Set")
             Me.Close()
+            Exit Sub
         End If
         ' These texts must stay PIECES, CARAT and GRAM. Save keeps only their first letter, and
         ' the load query maps P, C and G back to them.
@@ -93,7 +94,6 @@ Public Class FrmStoneMaster
             With Msf
                 Dim sqlconn As New SqlClient.SqlConnection
                 sqlconn.ConnectionString = MainStr
-                sqlconn.Open()
                 sqlstr = ""
                 ' Column order is 0 SNo, 1 Stone, 2 Code, 3 From, 4 To, 5 Rate, 6 CalcType, 7
                 ' RefNo, 8 SubCode. The Cols indexes below and the named Item lookups in Save
@@ -468,7 +468,7 @@ Public Class FrmStoneMaster
         Dim RefNo As Double = 0
         Dim TrDr As SqlClient.SqlDataReader
         Dim YearControl As String = ""
-        ' RefNo is read from the head-office BControl before the transaction starts. Each saved
+        ' RefNo is read from the head-office BControl, and again inside the transaction. Each saved
         ' slab takes the next number and the last one is written back at commit. For example,
         ' RefNo 120 and three slab rows give refs 121, 122 and 123, and BControl is left at 123.
         TrDr = SKDATA("Select * from " & HeadTranDB & ".Dbo.BControl", HeadMainCon)
@@ -510,6 +510,18 @@ Public Class FrmStoneMaster
             MyTrans = MyCon.BeginTransaction
             MyCmd.Transaction = MyTrans
         End If
+        ' The BControl row is locked inside HoTrans and RefNo is read again, so another save waits
+        ' here until this one commits.
+        TrCmd.CommandText = "Update " & HeadTranDB & ".Dbo.Bcontrol set RefNo=RefNo"
+        TrCmd.ExecuteNonQuery()
+        TrCmd.CommandText = "Select RefNo from " & HeadTranDB & ".Dbo.BControl"
+        TrDr = TrCmd.ExecuteReader()
+        If TrDr.Read Then
+            If TrDr("RefNo") IsNot DBNull.Value Then
+                RefNo = TrDr("RefNo")
+            End If
+        End If
+        TrDr.Close()
         ' Writing the unchanged RefNo inside HoTrans holds the BControl row lock until commit or
         ' rollback.
         TrCmd.CommandText = "Update " & HeadTranDB & ".Dbo.Bcontrol set RefNo=" & RefNo
@@ -647,8 +659,10 @@ NewLine0:
 DelErr:
         If Trim(Err.Description) <> "" Then
             MsgBox(Err.Description, MsgBoxStyle.Critical, "LANVALIO Warning")
-            HoTrans.Rollback()
-            If HeadOffice = False Then
+            If HoTrans IsNot Nothing AndAlso HoTrans.Connection IsNot Nothing Then
+                HoTrans.Rollback()
+            End If
+            If HeadOffice = False AndAlso MyTrans IsNot Nothing AndAlso MyTrans.Connection IsNot Nothing Then
                 MyTrans.Rollback()
             End If
         Else
@@ -661,6 +675,8 @@ DelErr:
             End If
             Saved = True
         End If
+        If trcon IsNot Nothing Then trcon.Close()
+        If MyCon IsNot Nothing Then MyCon.Close()
     End Sub
 
     ''' <summary>
@@ -708,6 +724,7 @@ LOne:
         If HoCon = False Then
             MsgBox("Head Office Not Set")
             Me.Close()
+            Exit Sub
         End If
         With Msf
             Dim sqlstr As String = ""
@@ -723,7 +740,6 @@ LOne:
             End If
             Dim sqlconn As New SqlClient.SqlConnection
             sqlconn.ConnectionString = MainStr
-            sqlconn.Open()
             sqlstr = ""
             sqlstr = "Select 0 SNo,(select top 1 SubProName from SubProduct where Subcode=D.Subcode) Stone,Rno Code,FromWeight [From],ToWeight [To],Rate,(case when isnull(CalcType,'')='P' then 'PIECES' when isnull(CalcType,'')='C' then 'CARAT' when isnull(CalcType,'')='G' then 'GRAM' else 'PIECES' end) CalcType,RefNo,SubCode from CentRateMaster D where isnull(de,'')<>'Y' "
             sqlstr = sqlstr + " and isnull(subCode,0)=(select subCode from SubProduct where SubProName='" & Trim(TxtStone.Text).Replace("'", "''") & "') "
@@ -839,7 +855,6 @@ LOne:
         With MsfView
             Dim sqlconn As New SqlClient.SqlConnection
             sqlconn.ConnectionString = MainStr
-            sqlconn.Open()
             Dim sqlstr As String = ""
             sqlstr = ""
             sqlstr = "Select 0 Sno,SubProName Stone,SubCode,(select top 1 ProName from Product where ProCode=D.ProCode) ProductSubGroup,ProCode,"
@@ -903,6 +918,7 @@ LOne:
         If HoCon = False Then
             MsgBox("Head Office Not Set")
             Me.Close()
+            Exit Sub
         End If
         EntMode = 3
         Procode = 0
@@ -940,6 +956,7 @@ LOne:
         If HoCon = False Then
             MsgBox("Head Office Not Set")
             Me.Close()
+            Exit Sub
         End If
         With FrameView
             .Width = 1120
