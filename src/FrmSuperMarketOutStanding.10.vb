@@ -22,7 +22,6 @@ Partial Public Class FrmSuperMarketOutStanding
         ' TranCon and MainCon.
         Dim Mycon As New SqlConnection
         Mycon.ConnectionString = TranStr
-        Mycon.Open()
         Dim Da As SqlDataAdapter
         Dim DS As DataSet
         Dim Qry As String = ""
