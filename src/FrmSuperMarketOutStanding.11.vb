@@ -25,6 +25,7 @@ Partial Public Class FrmSuperMarketOutStanding
                 .Item(.Row, 0) = .Row
                 .Item(.Row, 1) = Trim(rs("Name") & "")
             Loop
+            rs.Close()
             ' Month columns and totals are built only when at least one name row exists; otherwise
             ' only the header row is shown.
             If .Rows.Count > 1 Then
@@ -41,6 +42,7 @@ Partial Public Class FrmSuperMarketOutStanding
                     .Cols.Count = .Cols.Count + 1 : .Col = .Cols.Count - 1
                     .Item(0, .Col) = Trim(rs("Name") & "")
                 Loop
+                rs.Close()
                 'Create Table for the Year
                 Dim i, j As Integer : i = 0 : j = 0
                 ' Receipts count positive and issues negative, e.g. R 500 and I 200 in one month
@@ -58,6 +60,7 @@ Partial Public Class FrmSuperMarketOutStanding
                         Next
                     Next
                 Loop
+                rs.Close()
                 'TOTAL SECTION
                 .Cols.Count = .Cols.Count + 1
                 .Rows.Count = .Rows.Count + 1
