@@ -14,10 +14,6 @@ Partial Public Class FrmSuperMarketOutStanding
             TxtTotCr.Text = "" : TxtTotDr.Text = "" : TxtTotBal.Text = ""
             TxtCr.Text = "" : TxtDr.Text = "" : TxtBal.Text = ""
             If (Trim(CboTranNo.Text) <> "" And Trim(CboTranNo.Text) <> "NONE") Then
-                Dim Con As New SqlConnection
-                If Con.State Then Con.Close()
-                Con.ConnectionString = conset.MainStr
-                Con.Open()
                 Rs = SKDATA("Select getdate() from Bcontrol", conset.TranCon)
                 Rs.Close()
 
