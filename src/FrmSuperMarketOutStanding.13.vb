@@ -18,12 +18,6 @@ Partial Public Class FrmSuperMarketOutStanding
         ' "B12`345". Blank text or "NONE" means no bill is chosen.
         If Trim(CboTranNo.Text) <> "" And Trim(CboTranNo.Text) <> "NONE" Then
             Dim dr As SqlClient.SqlDataReader
-            Dim cn As New SqlClient.SqlConnection
-            If cn.State Then
-                cn.Close()
-            End If
-            cn.ConnectionString = MainStr
-            cn.Open()
 
             dr = SKDATA("Select getdate() from Bcontrol", TranCon)
             dr.Close()
