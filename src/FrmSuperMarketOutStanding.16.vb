@@ -68,8 +68,8 @@ Partial Public Class FrmSuperMarketOutStanding
                 TxtCardDet.Focus()
             End If
         ElseIf e.KeyCode = Keys.F1 Then
-            ' F1 does not total the grid first; the discount comes off whatever TxtAmount holds
-            ' now.
+            ' F1 totals the grid first, so the discount comes off the grid total only once.
+            calc2()
             TxtAmount.Text = Val(TxtAmount.Text) - Val(TxtDiscount.Text)
             With LstAdd
                 ' Clear also removes the columns, so they are rebuilt each time and the list holds
@@ -98,6 +98,7 @@ Partial Public Class FrmSuperMarketOutStanding
                             ans = Reader("ParamLong")
                         End If
                     End If
+                    Reader.Close()
                     ' A missing row, a null ParamLong or zero all mean the account is not
                     ' configured, and no row is added.
                     If Val(ans) = 0 Then
@@ -128,6 +129,7 @@ Partial Public Class FrmSuperMarketOutStanding
                             ans = Reader("ParamLong")
                         End If
                     End If
+                    Reader.Close()
                     If Val(ans) = 0 Then
                         MsgBox("Please Fill ParamControl Set CREDIT CARD Account Code")
                         TxtBal.Focus()
@@ -159,6 +161,7 @@ Partial Public Class FrmSuperMarketOutStanding
                             ans = Reader("ParamLong")
                         End If
                     End If
+                    Reader.Close()
                     If Val(ans) = 0 Then
                         MsgBox("Please Fill ParamControl Set BANK Account Code")
                         TxtBal.Focus()
@@ -187,6 +190,7 @@ Partial Public Class FrmSuperMarketOutStanding
                             ans = Reader("ParamLong")
                         End If
                     End If
+                    Reader.Close()
                     If Val(ans) = 0 Then
                         MsgBox("Please Fill ParamControl Set BANK Account Code")
                         TxtBal.Focus()
