@@ -95,6 +95,7 @@ Partial Public Class FrmSuperMarketOutStanding
             rs = SKDATA("Select * from Dpurchase S where refno=" & Val(billno) & " and RecIssNo=" & Val(billissue) & " and yearcontrol='" & Replace(Trim(yearcontrol), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & (Dt2.ToString("dd/MMM/yyyy")) & "' and isnull(BillType,'')='CR'", TranCon)
             If rs.Read Then
                 main = "CREDIT BILL"
+                rs.Close()
             Else
                 rs.Close()
                 main = "CASH BILL"
@@ -187,6 +188,7 @@ Partial Public Class FrmSuperMarketOutStanding
                 .Rows.Count = .Rows.Count + 1
                 .Item(.Rows.Count - 1, 1) = strarr(0) : .Item(.Rows.Count - 1, 2) = strarr(1) : .Item(.Rows.Count - 1, 3) = strarr(2) : .Item(.Rows.Count - 1, 4) = strarr(3) : .Item(.Rows.Count - 1, 5) = strarr(4)
             End While
+            rs.Close()
             i = i + 1
             ' Only the item count, piece total and net total are placed in the grid. The labels in
             ' strarr(2) and strarr(4) are not shown.
