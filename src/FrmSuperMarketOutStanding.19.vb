@@ -41,6 +41,8 @@ Partial Public Class FrmSuperMarketOutStanding
                     FileClose(1)
                     DrRet.Close()
                     ViewShowTravels()
+                Else
+                    DrRet.Close()
                 End If
             Else
                 DrRet = SKDATA("Select top 1 RefNo,RecIssNo,YearControl,RDate from DPurchase with (nolock) where  isnull(de,'')<>'Y' and BillNo='" & Replace(Trim(.Item(.Row, 7)), "'", "''") & "' and Rdate='" & Replace(Trim(.Item(.Row, 0)), "'", "''") & "'", TranCon)
@@ -79,6 +81,7 @@ Partial Public Class FrmSuperMarketOutStanding
                         SalesTable = "Sales"
                         ViewShowS()
                     Else
+                        DrRet.Close()
                         DrRet = SKDATA("Select top 1 RefNo,RecIssNo,YearControl,RDate from SalesTmp with (nolock) where isnull(de,'')<>'Y' and  BillNo='" & Replace(Trim(.Item(.Row, 7)), "'", "''") & "' and Rdate='" & Replace(Trim(.Item(.Row, 0)), "'", "''") & "'", TranCon)
                         If DrRet.Read = True Then
                             Dim J As Integer = 1
@@ -94,6 +97,7 @@ Partial Public Class FrmSuperMarketOutStanding
                             SalesTable = "SalesTmp"
                             ViewShowS()
                         Else
+                            DrRet.Close()
                             DrRet = SKDATA("Select top 1 RefNo,RecIssNo,YearControl,RDate from SalesReturn with (nolock) where  isnull(de,'')<>'Y' and BillNo='" & Replace(Trim(.Item(.Row, 7)), "'", "''") & "' and Rdate='" & Replace(Trim(.Item(.Row, 0)), "'", "''") & "'", TranCon)
                             If DrRet.Read = True Then
                                 Dim J As Integer = 1
@@ -106,6 +110,8 @@ Partial Public Class FrmSuperMarketOutStanding
                                 FileClose(1)
                                 DrRet.Close()
                                 ViewShowSR()
+                            Else
+                                DrRet.Close()
                             End If
 
                         End If
