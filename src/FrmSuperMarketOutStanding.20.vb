@@ -305,7 +305,7 @@ Partial Public Class FrmSuperMarketOutStanding
                 End If
 
                 Recipetst = RSet(Recipetst, 14)
-                If Val(PrintAmt(0)) <> 0 Then
+                If PrintAmt(0) <> "" Then
                     C1FlexGrid2.Rows.Count = C1FlexGrid2.Rows.Count + 1
                     C1FlexGrid2(C1FlexGrid2.Rows.Count - 1, 1) = PrintAmt(0)
                 End If
@@ -329,7 +329,7 @@ Partial Public Class FrmSuperMarketOutStanding
             If Val(Recipetst) <> 0 Then
 
                 Recipetst = RSet(Recipetst, 14)
-                If Val(PrintAmt(0)) <> 0 Then
+                If PrintAmt(0) <> "" Then
                     C1FlexGrid2.Rows.Count = C1FlexGrid2.Rows.Count + 1
                     C1FlexGrid2(C1FlexGrid2.Rows.Count - 1, 1) = PrintAmt(0)
                 End If
