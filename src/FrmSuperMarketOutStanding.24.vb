@@ -479,6 +479,7 @@ Partial Public Class FrmSuperMarketOutStanding
             End If
 
         End While
+        reader.Close()
         ' A blank row separates the charges from the footer.
         C1FlexGrid2.Rows.Count += 1
         ' Only the first matching bill is read again, here for the operator name through upstaff.
@@ -506,6 +507,7 @@ Partial Public Class FrmSuperMarketOutStanding
 
         End If
 
+        reader.Close()
         Exit Sub
 ErrHandler:
         MsgBox(Err.Description)
@@ -513,6 +515,7 @@ ErrHandler:
         ' A failure inside the read loop can leave file number 1 open, so the handler passes it to
         ' SKFileClose.
         conset.SKFileClose(1)
+        If Not reader Is Nothing AndAlso Not reader.IsClosed Then reader.Close()
     End Sub
 
 End Class
