@@ -269,7 +269,7 @@ Partial Public Class FrmSuperMarketOutStanding
         ElseIf UCase(Trim(CompCode)) = "SRR11" Then
             STitle = "GSTIN : 00AAAAA0004A1Z4"
 
-        ElseIf UCase(Trim(CompCode)) = "AEJ12" Or UCase(Trim(CompCode)) = "SRRG0" Or UCase(Trim(CompCode)) = "MMMMM" Or UCase(Trim(CompCode)) = "IIIII" Or UCase(Trim(CompCode)) = "RRRRR" Or UCase(Trim(CompCode)) = "JJJJJ" Or UCase(Trim(CompCode)) = "NNNNN" Or UCase(Trim(CompCode)) = "SRRQ0" Then
+        ElseIf UCase(Trim(CompCode)) = "AEJ12" Or UCase(Trim(CompCode)) = "SRRG0" Or UCase(Trim(CompCode)) = "MMMMM" Or UCase(Trim(CompCode)) = "NNNNN" Or UCase(Trim(CompCode)) = "SRRQ0" Then
             STitle = "GSTIN : 00AAAAA0005A1Z5"
 
         ElseIf UCase(Trim(CompCode)) = "SRRC7" Or UCase(Trim(CompCode)) = "SRRD4" Then
@@ -316,6 +316,7 @@ Partial Public Class FrmSuperMarketOutStanding
         ' line ends with no name.
         If rs4.Read Then
 
+            Afont.Dispose()
             Afont = New Font("Lucida Console", 12, FontStyle.Bold)
 
             STitle = "Mr/Ms : " & rs4!Cusname & ""
@@ -325,6 +326,7 @@ Partial Public Class FrmSuperMarketOutStanding
 
             e.Graphics.DrawString(STitle, Afont, Brushes.Black, LMSpace + 350, SNo * 20 + TMSpace)
 
+            Afont.Dispose()
             Afont = New Font("Lucida Console", 9, FontStyle.Bold)
 
             STitle = Trim(rs4!Cof & "")
@@ -371,12 +373,14 @@ Partial Public Class FrmSuperMarketOutStanding
             End If
 
         End If
+        rs4.Close()
         ' Always moves two rows past the last customer line, however many address lines were
         ' printed.
         SNo = SNo + 2
         e.Graphics.DrawLine(Pens.Gray, LMSpace - 27, (SNo * 20 + TMSpace), 760, (SNo * 20 + TMSpace))
         SNo = SNo + 1
 
+        Afont.Dispose()
         Afont = New Font("Lucida Console", 9, FontStyle.Bold)
 
         Dim t As Double
@@ -384,8 +388,10 @@ Partial Public Class FrmSuperMarketOutStanding
         t1 = 0
         STitle = "OUTSTANDING RECEIPT"
 
+        Afont.Dispose()
         Afont = New Font("Lucida Console", 12, FontStyle.Bold)
         e.Graphics.DrawString(STitle, Afont, Brushes.Black, LMSpace + 250, SNo * 20 + TMSpace)
+        Afont.Dispose()
         Afont = New Font("Lucida Console", 9, FontStyle.Bold)
 
         SNo = SNo + 2
@@ -395,6 +401,7 @@ Partial Public Class FrmSuperMarketOutStanding
         STitle = "Received with thanks from " & Cust
         SNo = SNo + 1
 
+        Afont.Dispose()
         Afont = New Font("BebasNeue-Bold", 9, FontStyle.Regular)
 
         e.Graphics.DrawString(STitle, Afont, Brushes.Black, LMSpace + 5, SNo * 20 + TMSpace)
@@ -470,6 +477,7 @@ Partial Public Class FrmSuperMarketOutStanding
             End If
         End If
 jmp:
+        If Not Rs.IsClosed Then Rs.Close()
         STitle = "Receipt"
         Dim DisAmt As Double
         Dim Disc As Double
@@ -494,6 +502,7 @@ jmp:
             STitle = "Rs. " & Format(Val(RecAmt), "0.00")
 
             SNo = SNo + 2
+            Afont.Dispose()
             Afont = New Font("BebasNeue-Bold", 12, FontStyle.Bold)
 
             e.Graphics.DrawString(STitle, Afont, Brushes.Black, LMSpace + 5, SNo * 20 + TMSpace)
@@ -506,6 +515,7 @@ jmp:
             End If
 
             SNo = SNo + 2
+            Afont.Dispose()
             Afont = New Font("BebasNeue-Bold", 9, FontStyle.Regular)
 
             e.Graphics.DrawString("(" & STitle & ")", Afont, Brushes.Black, LMSpace + 5, SNo * 20 + TMSpace)
@@ -529,6 +539,7 @@ jmp:
             ' spaces.
             STitle = ColAr(0) & " " & ColAr(6) & " " & ColAr(7)
             SNo = SNo + 1
+            Afont.Dispose()
             Afont = New Font("Lucida Console", 9, FontStyle.Regular)
             e.Graphics.DrawString(STitle, Afont, Brushes.Black, LMSpace + 5, SNo * 20 + TMSpace)
             SNo = SNo + 1
@@ -538,12 +549,14 @@ jmp:
             If RecType = "CHEQUE" Then
                 STitle = "Cheques Are Subjected To Realization"
                 SNo = SNo + 1
+                Afont.Dispose()
                 Afont = New Font("BebasNeue-Bold", 9, FontStyle.Bold)
 
                 e.Graphics.DrawString(STitle, Afont, Brushes.Black, LMSpace + 5, SNo * 20 + TMSpace)
 
             End If
 
+            Afont.Dispose()
             Afont = New Font("Lucida Console", 9, FontStyle.Regular)
 
             SNo = SNo + 2
@@ -573,6 +586,8 @@ jmp:
             MsgBox("Invalid Entry")
             Rs.Close()
             FileClose(1)
+            Afont.Dispose() : Bfont.Dispose() : qfont.Dispose() : Sfont.Dispose() : Nfont.Dispose() : Hfont.Dispose()
+            Bfont1.Dispose() : Bfont2.Dispose() : Lfont.Dispose() : Sbfont.Dispose() : Tfont.Dispose()
             Exit Sub
         End If
 
@@ -619,6 +634,7 @@ jmp:
 
 
         End While
+        Rs.Close()
 
         SNo = SNo + 1
 
@@ -674,6 +690,8 @@ jmp:
 
         ' No continuation page is ever requested, so everything drawn must fit on this one page.
         e.HasMorePages = False
+        Afont.Dispose() : Bfont.Dispose() : qfont.Dispose() : Sfont.Dispose() : Nfont.Dispose() : Hfont.Dispose()
+        Bfont1.Dispose() : Bfont2.Dispose() : Lfont.Dispose() : Sbfont.Dispose() : Tfont.Dispose()
     End Sub
 
 
