@@ -151,6 +151,7 @@ Partial Public Class FrmSuperMarketOutStanding
                 Area = New RectangleF(PrintLeft + 5 + 100, (YSi + 37) * 15 + interss, 475, 25)
                 e.Graphics.DrawString(DisplayStr, BoldFont10, Brushes.Black, Area, StrFormat)
 
+                boldShortName.Dispose()
                 boldShortName = New Font("Lucida Console", 9, FontStyle.Bold)
 
                 DisplayStr = Trim(rs2("Cof") & "")
@@ -226,6 +227,7 @@ Partial Public Class FrmSuperMarketOutStanding
             Else
                 YSi = 4
             End If
+            rs2.Close()
             ' This keeps the divider and title at a fixed height however short the address is. A
             ' name alone leaves YSi at -2, which is raised to 4.
             If YSi < 4 Then YSi = 4
@@ -281,6 +283,7 @@ Partial Public Class FrmSuperMarketOutStanding
             e.Graphics.DrawString(DisplayStr, BoldFont11, Brushes.Black, Area, StrFormat)
 
             YSi = YSi + 2
+            boldShortName.Dispose()
             boldShortName = New Font("Lucida Console", 9, FontStyle.Bold)
             e.Graphics.DrawLine(Pens.Gray, PrintLeft + 0, YSi * 15 + interss, 790, YSi * 15 + interss)
             e.Graphics.DrawLine(Pens.Gray, PrintLeft + 0, (YSi + 37) * 15 + interss, 790, (YSi + 37) * 15 + interss)
@@ -319,6 +322,7 @@ Partial Public Class FrmSuperMarketOutStanding
                 Area = New RectangleF(PrintLeft + 5, YSi * YrDataCnt + interss, 475, 25)
                 e.Graphics.DrawString(DisplayStr, BoldFont10, Brushes.Black, Area, StrFormat)
 
+                boldShortName.Dispose()
                 boldShortName = New Font("Lucida Console", 9, FontStyle.Bold)
 
                 DisplayStr = Trim(rs2("Cof") & "")
@@ -381,6 +385,7 @@ Partial Public Class FrmSuperMarketOutStanding
                 ' With no customer, this skips the rows that four address lines would take.
                 YSi = YSi + 4
             End If
+            rs2.Close()
             ' This is the same minimum for the single-copy layout: the title block never starts
             ' above row 7, that is y = 7 * 20 + 10 = 150.
             If YSi < 7 Then YSi = 7
@@ -420,6 +425,7 @@ Partial Public Class FrmSuperMarketOutStanding
             curTransType = "CARD"
             CurChqNo = Trim(rs1("ChqNo") & "")
             TRemarks = Trim(rs1("AcName") & "") & " " & Trim(rs1("Remarks") & "")
+            rs1.Close()
         Else
             rs1.Close()
 
@@ -428,6 +434,7 @@ Partial Public Class FrmSuperMarketOutStanding
                 curTransType = "CHEQUE"
                 CurChqNo = Trim(rs1("ChqNo") & "")
                 TRemarks = Trim(rs1("AcName") & "") & " " & Trim(rs1("Remarks") & "")
+                rs1.Close()
             Else
                 rs1.Close()
 
@@ -436,6 +443,7 @@ Partial Public Class FrmSuperMarketOutStanding
                     curTransType = "ONLINE"
                     CurChqNo = Trim(rs1("ChqNo") & "")
                     TRemarks = Trim(rs1("AcName") & "") & " " & Trim(rs1("Remarks") & "")
+                    rs1.Close()
                 Else
                     rs1.Close()
 
@@ -608,6 +616,7 @@ again:
             End If
             ' The bill table is made of fixed-width padded strings, so it needs a fixed-pitch font
             ' like Lucida Console for the columns to line up.
+            boldShortName.Dispose()
             boldShortName = New Font("Lucida Console", 9, FontStyle.Regular)
 
             YSi = YSi + 1
@@ -649,6 +658,7 @@ again:
             MsgBox("Invalid Entry")
             rs1.Close()
             FileClose(1)
+            DisposePrintObjects(BlackPen, MainBrush, StrFormat, StrFormatD, StrFormatc, RegFont6, BoldFont6, RegFont8, BoldFont8, RegFont9, BoldFont9, RegFont10, BoldFont10, RegFont11, BoldFont11, RegFont12, BoldFont12, RegFont14, BoldFont14, boldFontTR, boldShortName)
             Exit Sub
         End If
         rs1.Close()
@@ -693,6 +703,7 @@ again:
                 e.Graphics.DrawString(DisplayStr, boldShortName, Brushes.Black, PrintLeft + 5, (YSi + 37) * 15 + interss)
             End If
         Loop
+        rs1.Close()
         e.Graphics.DrawLine(Pens.Gray, PrintLeft + 10 - 27, YSi * YrDataCnt + interss + 15, 585, YSi * YrDataCnt + interss + 15)
         If UCase(Trim(compcode)) = "SRRD0" Or UCase(Trim(compcode)) = "SRRB4" Or UCase(Trim(compcode)) = "SRRB5" Or UCase(Trim(compcode)) = "SRRR0" Then
             e.Graphics.DrawLine(Pens.Gray, PrintLeft + 10 - 27, (YSi + 37) * 15 + interss + 15, 585, (YSi + 37) * 15 + interss + 15)
@@ -761,6 +772,13 @@ again:
         ' The receipt is always one page. In the two-copy layout the second copy starts 37 rows
         ' down, so the first copy, bill list included, must fit above that row.
         e.HasMorePages = False
+        DisposePrintObjects(BlackPen, MainBrush, StrFormat, StrFormatD, StrFormatc, RegFont6, BoldFont6, RegFont8, BoldFont8, RegFont9, BoldFont9, RegFont10, BoldFont10, RegFont11, BoldFont11, RegFont12, BoldFont12, RegFont14, BoldFont14, boldFontTR, boldShortName)
+    End Sub
+
+    Private Shared Sub DisposePrintObjects(ByVal ParamArray items() As IDisposable)
+        For Each item As IDisposable In items
+            If item IsNot Nothing Then item.Dispose()
+        Next
     End Sub
 
 
