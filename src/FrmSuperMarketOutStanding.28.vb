@@ -97,6 +97,7 @@ Partial Public Class FrmSuperMarketOutStanding
             Loop
             TxtTotBal.Text = Format(Val(TxtTotCr.Text) - Val(TxtTotDr.Text), "0.00")
         End With
+        DtTemp.Close()
         Rno = 0
 
         ' The work table name ends in Node_ID, so each workstation clears and recreates its own
@@ -207,6 +208,7 @@ Partial Public Class FrmSuperMarketOutStanding
             Loop
             TxtTotBal.Text = Format(Val(TxtTotCr.Text) - Val(TxtTotDr.Text), "0.00")
         End With
+        DtTemp.Close()
 
         ' If no project matches, a message is shown and the rest of the fill still runs.
         cboProject = conset.FillComboBox(cboProject, "select ProjectName Name,ProjectCode Code from Project  where projectCode=" & SeleProjectCodeS & "", conset.MainCon, "")
@@ -235,6 +237,7 @@ Partial Public Class FrmSuperMarketOutStanding
                     Next
                 End With
             Loop
+            DtTemp.Close()
             calc1() : calc2()
             Msf.Visible = True
         End If
