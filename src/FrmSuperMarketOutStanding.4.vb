@@ -115,6 +115,7 @@ Partial Public Class FrmSuperMarketOutStanding
                 End While
                 TxtTotBal.Text = Format(Val(TxtTotCr.Text) - Val(TxtTotDr.Text), "0.00")
             End With
+            DrSet.Close()
             Dim StrField As String
             Dim StrData As String
             StrField = ""
@@ -231,6 +232,7 @@ Partial Public Class FrmSuperMarketOutStanding
                 End While
                 TxtTotBal.Text = Format(Val(TxtTotCr.Text) - Val(TxtTotDr.Text), "0.00")
             End With
+            DrSet.Close()
 
             cboProject = FillComboBox(cboProject, _
             "select ProjectName Name,ProjectCode Code from Project  where projectCode=" & SeleProjectCodeS & "", MainCon, "")
