@@ -3,7 +3,7 @@ Partial Public Class FrmSuperMarketOutStanding
 
     Private Sub LstAdd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         Dim ro As Integer = 0
-        With LstName
+        With LstAdd
             If e.KeyCode = Keys.Delete And .SelectedItems.Count > 0 Then
                 .SelectedItems(0).Remove()
 
