@@ -111,12 +111,15 @@ Partial Public Class FrmSuperMarketOutStanding
                         DateSes = Format(rsOpenDate!Dates, "dd/MMM/yyyy")
                     Else
                         MsgBox("Date Session Failed")
+                        If Not rsOpenDate.IsClosed Then rsOpenDate.Close()
                         Return
                     End If
                 Else
                     MsgBox("Date Session Failed")
+                    If Not rsOpenDate.IsClosed Then rsOpenDate.Close()
                     Return
                 End If
+                If Not rsOpenDate.IsClosed Then rsOpenDate.Close()
 
                 If Not Format(DtpTranDate.Value, "dd/MMM/yyyy") = DateSes Then
 
@@ -1375,17 +1378,20 @@ ErrHand:
 
                     End If
                     Err.Description = ""
-                    GoTo Retry
+                    If SaveOk <> 2 Then Resume Retry
                 Else
                     Err.Description = ""
-                    TRANS.Rollback()
-                    If UCase(Trim(compcode)) = "GIRIS" Or UCase(Trim(compcode)) = "YERCD" Or UCase(Trim(compcode)) = "SRR59" Or UCase(Trim(compcode)) = "SRR60" Or UCase(Trim(compcode)) = "SRR73" Or UCase(Trim(compcode)) = "SRR50" Or UCase(Trim(compcode)) = "SRR75" Or UCase(Trim(compcode)) = "SRR49" Or UCase(Trim(compcode)) = "SRR68" Or UCase(Trim(compcode)) = "HEADS" Then
-                        ADOMainCon.RollbackTrans()
+                    If SaveOk = 1 Then
+                        TRANS.Rollback()
+                        If UCase(Trim(compcode)) = "GIRIS" Or UCase(Trim(compcode)) = "YERCD" Or UCase(Trim(compcode)) = "SRR59" Or UCase(Trim(compcode)) = "SRR60" Or UCase(Trim(compcode)) = "SRR73" Or UCase(Trim(compcode)) = "SRR50" Or UCase(Trim(compcode)) = "SRR75" Or UCase(Trim(compcode)) = "SRR49" Or UCase(Trim(compcode)) = "SRR68" Or UCase(Trim(compcode)) = "HEADS" Then
+                            ADOMainCon.RollbackTrans()
+                        End If
                     End If
                 End If
 
             Else
                 TRANS.Commit()
+                SaveOk = 2
                 If UCase(Trim(compcode)) = "GIRIS" Or UCase(Trim(compcode)) = "YERCD" Or UCase(Trim(compcode)) = "SRR59" Or UCase(Trim(compcode)) = "SRR60" Or UCase(Trim(compcode)) = "SRR73" Or UCase(Trim(compcode)) = "SRR50" Or UCase(Trim(compcode)) = "SRR75" Or UCase(Trim(compcode)) = "SRR49" Or UCase(Trim(compcode)) = "SRR68" Or UCase(Trim(compcode)) = "HEADS" Then
                     ADOMainCon.CommitTrans()
                 End If
