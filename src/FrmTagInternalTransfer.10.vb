@@ -321,10 +321,17 @@ Partial Public Class FrmTagInternalTransfer
 
     End Sub
 
+    Private Declare Function DestroyWindow Lib "user32" (ByVal hWnd As Integer) As Boolean
+
     Private Sub cmdCloseCamara_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCloseCamara.Click
         Dim c As Integer
-        ' Only the driver is disconnected. The display is then switched back to the still picture.
+        ' The driver is disconnected and the capture window destroyed. The display is then switched
+        ' back to the still picture.
         c = SendMessage(hCap, WM_CAP_DRIVER_DISCONNECT, 0, 0)
+        If hCap <> 0 Then
+            DestroyWindow(hCap)
+            hCap = 0
+        End If
         PhotoPicture.Visible = True
         PhotoPicture1.Visible = False
         PhotoPicture.Refresh()
