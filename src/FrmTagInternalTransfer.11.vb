@@ -85,6 +85,7 @@ Partial Public Class FrmTagInternalTransfer
                 MsgBox("Date Session Failed")
                 DateValid = False
                 Me.Close()
+                Rs.Close() : Exit Sub
             Else
                 DtpDate.Value = Format(Rs("Dates"), "dd/MMM/yyyy")
                 DateValid = True
@@ -92,6 +93,7 @@ Partial Public Class FrmTagInternalTransfer
         Else
             MsgBox("Date Session Failed")
             Me.Close()
+            Rs.Close() : Exit Sub
         End If
         ' Records which list was last loaded: RE for regular lots.
         Flag = "RE"
@@ -101,11 +103,7 @@ Partial Public Class FrmTagInternalTransfer
         Rs = SKDATA("update Lot set Completed='Y',Transfered='' where isnull(Piece,0)<=isnull(cpiece,0) and isnull(amount,0)<=isnull(camount,0) and isnull(completed,'')<>'Y'  and isnull(de,'')<>'Y' and isnull(Grsweight,0)<=isnull(cgrsweight,0) and  isnull(stnwt,0)<=isnull(cstnwt,0) and  isnull(diawt,0)<=isnull(cdiawt,0) and  isnull(stnamount,0)<=isnull(stncamount,0)  and  isnull(diaamount,0)<=isnull(diacamount,0)", TranCon)
         Rs.Close()
 
-        Dim Cn As SqlClient.SqlConnection, Da As SqlClient.SqlDataAdapter, Ds As DataSet
-
-        Cn = New SqlClient.SqlConnection
-        Cn.ConnectionString = MainStr
-        Cn.Open()
+        Dim Da As SqlClient.SqlDataAdapter, Ds As DataSet
 
         ' Regular lots only: bills starting with ME and lots of type PART are left out. The inner
         ' join to Product also drops any lot without a matching product.
@@ -162,6 +160,7 @@ Partial Public Class FrmTagInternalTransfer
                 MsgBox("Date Session Failed")
                 DateValid = False
                 Me.Close()
+                Rs.Close() : Exit Sub
             Else
                 DtpDate.Value = Format(Rs("Dates"), "dd/MMM/yyyy")
                 DateValid = True
@@ -169,6 +168,7 @@ Partial Public Class FrmTagInternalTransfer
         Else
             MsgBox("Date Session Failed")
             Me.Close()
+            Rs.Close() : Exit Sub
         End If
         ' AS marks the melt and part list.
         Flag = "AS"
@@ -176,11 +176,7 @@ Partial Public Class FrmTagInternalTransfer
         Rs = SKDATA("update Lot set Completed='Y',Transfered='' where isnull(Piece,0)<=isnull(cpiece,0) and isnull(amount,0)<=isnull(camount,0) and isnull(completed,'')<>'Y'  and isnull(de,'')<>'Y' and isnull(Grsweight,0)<=isnull(cgrsweight,0) and  isnull(stnwt,0)<=isnull(cstnwt,0) and  isnull(diawt,0)<=isnull(cdiawt,0) and  isnull(stnamount,0)<=isnull(stncamount,0)  and  isnull(diaamount,0)<=isnull(diacamount,0)", TranCon)
         Rs.Close()
 
-        Dim Cn As SqlClient.SqlConnection, Da As SqlClient.SqlDataAdapter, Ds As DataSet
-
-        Cn = New SqlClient.SqlConnection
-        Cn.ConnectionString = MainStr
-        Cn.Open()
+        Dim Da As SqlClient.SqlDataAdapter, Ds As DataSet
 
         ' Melt and part lots: bills starting with ME or BType Part. There is no product join, so
         ' Proname and SubProName come back as null columns. MetalCode is added as the third
