@@ -16,7 +16,6 @@ Partial Public Class FrmTagInternalTransfer
         Dim Tbs As String = TRANDB & ".Dbo."
         Dim MSingleM As String
         Conn.ConnectionString = TranStr
-        Conn.Open()
         SqlStr = ""
         SKCLEAR("SKTAGRep" & Trim(Node_ID), RepTranCon)
         SqlStr = "select RDate,TagId,"
