@@ -92,6 +92,7 @@ Partial Public Class FrmTagInternalTransfer
                 ' File number 1 is hard-coded and the file is opened for Output, so each print
                 ' overwrites StkReport.txt. Opening fails if file number 1 is already open.
                 FileOpen(1, conset.SKCurDir & "\StkReport.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+                Try
                 SalesReportText = "PLUS REPORT"
                 PrintLine(1, Chr(27) & "!" & " " & Trim(SalesReportText) & Chr(27) & "!" & Chr(1))
                 SalesReportText = "Date: " & Format(DtpDate.Value, "dd/MM/yyyy") & " - " & Format(DtpDate.Value, "dd/MM/yyyy") & " : " & Date.Now.ToLongTimeString
@@ -162,6 +163,7 @@ Partial Public Class FrmTagInternalTransfer
                         PrintLine(1, SalesReportText)
                         GrsTotal = 0 : NTTotal = 0
                     End If
+                    If .Rows.Count > 1 Then
                     Arr(0) = LSet(Trim(.Item(I, "TagId")), 20)
                     Arr(1) = RSet(Format(Val(Trim(.Item(I, "Pieces") & "")), "0.0"), 10)
                     Arr(2) = RSet(Format(Val(Trim(.Item(I, "GrsWeight") & "")), "0.000"), 14)
@@ -169,11 +171,14 @@ Partial Public Class FrmTagInternalTransfer
                     PrintLine(1, Chr(27) & "!" & Chr(14) & Arr(0) & Arr(1) & Arr(2))
                     SalesReportText = "----------------------------------------------"
                     PrintLine(1, SalesReportText)
+                    End If
                 End With
                 PrintLine(1, " ")
                 PrintLine(1, " ")
                 PrintLine(1, Chr(27) & "i")
-                FileClose(1)
+                Finally
+                    FileClose(1)
+                End Try
                 ' The batch file is written only if it is missing. An existing one is run
                 ' unchanged, even if SKCurDir has since changed.
                 If Dir(conset.SKCurDir & "\StkReport40.Bat", vbNormal) = "" Then
