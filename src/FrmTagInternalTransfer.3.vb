@@ -49,13 +49,13 @@ Partial Public Class FrmTagInternalTransfer
             Else
                 MsgBox("Date Session Failed")
                 DateValid = False
-                ' Close does not leave this handler, so the remaining setup still runs after the
-                ' message.
                 Me.Close()
+                Exit Sub
             End If
         Else
             MsgBox("Date Session Failed")
             Me.Close()
+            Exit Sub
         End If
 
         lblUserName.Text = frmSKSUNMAIN.LBLUSERNAME.Text
@@ -158,7 +158,6 @@ Partial Public Class FrmTagInternalTransfer
         Dim db11Tbl As New DataTable
         Dim SC As New SqlClient.SqlConnection
         SC.ConnectionString = MainStr
-        SC.Open()
 
         StrBranchDataTransfer11 = ""
         db11Tbl = New DataTable
