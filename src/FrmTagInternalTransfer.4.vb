@@ -22,7 +22,7 @@ Partial Public Class FrmTagInternalTransfer
         SkCon = MsgBox("Do You Want Save", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "K.ANAND")
         If SkCon = MsgBoxResult.Yes Then
             Err1 = 0
-            On Error GoTo 0
+            On Error GoTo ErrHand
             cn1 = New SqlConnection(conset.MainStr)
             cn2 = New SqlConnection(conset.TranStr)
             cn1.Open()
@@ -30,7 +30,8 @@ Partial Public Class FrmTagInternalTransfer
             cmdMainDB = New SqlCommand("Select * from sysobjects", cn1)
             sqlread = cmdMainDB.ExecuteReader
             If Not sqlread.IsClosed Then sqlread.Close()
-            cmdTranDB = New SqlCommand("select * from Bcontrol", cn2)
+            tran2 = cn2.BeginTransaction
+            cmdTranDB = New SqlCommand("select * from Bcontrol with (updlock)", cn2, tran2)
             Sqlread1 = cmdTranDB.ExecuteReader
             I = 1
             Invno = 1
@@ -42,7 +43,6 @@ Partial Public Class FrmTagInternalTransfer
             End If
             If Not Sqlread1.IsClosed Then Sqlread1.Close()
             tran1 = cn1.BeginTransaction
-            tran2 = cn2.BeginTransaction
             Err1 = 1
             cmdMainDB.Transaction = tran1
             cmdTranDB.Transaction = tran2
@@ -119,7 +119,7 @@ Partial Public Class FrmTagInternalTransfer
             StrColumn = "Insert into TagStone Select * from " & conset.RepTranDB & ".Dbo.SKTagTransferTagStone" & Trim(conset.Node_ID) & " where isnull(De,'')<>'Y' and isnull(IDate,'')='' "
             cmdTranDB.CommandText = StrColumn
             cmdTranDB.ExecuteNonQuery()
-0:
+ErrHand:
             If Trim(Err.Description) = "" Then GoTo NoErrHand
             MsgBox(Err.Description)
 Last:
@@ -127,10 +127,15 @@ Last:
                 tran2.Rollback()
                 tran1.Rollback()
             End If
+            If cn1 IsNot Nothing Then cn1.Close()
+            If cn2 IsNot Nothing Then cn2.Close()
             Exit Sub
 NoErrHand:
             tran1.Commit()
             tran2.Commit()
+            Err1 = 0
+            cn1.Close()
+            cn2.Close()
             If MsgBox("Internal Transfer Success, Are You BarCode Print", MsgBoxStyle.Information + MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, "K.Anand") = MsgBoxResult.Yes Then
                 For J = 1 To MsfTransfer.Rows.Count - 1
                     If Trim(MsfTransfer.Item(J, 1) & "") <> "" Then
