@@ -12,9 +12,6 @@ Partial Public Class FrmTagInternalTransfer
             ' touched.
             dr = conset.SKDATA("update Lot set Completed='Y',Transfered='' where isnull(Piece,0)<=isnull(cpiece,0) and isnull(amount,0)<=isnull(camount,0) and isnull(completed,'')<>'Y'  and isnull(de,'')<>'Y' and isnull(Grsweight,0)<=isnull(cgrsweight,0) and  isnull(stnwt,0)<=isnull(cstnwt,0) and  isnull(diawt,0)<=isnull(cdiawt,0) and  isnull(stnamount,0)<=isnull(stncamount,0)  and  isnull(diaamount,0)<=isnull(diacamount,0)", conset.TranCon)
             dr.Close()
-            Dim oLotNoCon As New SqlConnection
-            oLotNoCon.ConnectionString = conset.MainStr
-            oLotNoCon.Open()
             ' Runs after the update, so lots closed just now drop out of the list. The inner join
             ' hides lots whose product code is missing from Product. A counter, branch or tag type
             ' with no match shows as ''.
