@@ -80,7 +80,7 @@ Partial Public Class FrmTagInternalTransfer
 
                     If Val(.Item("ProCode", n).Value) <> 0 Then
                         CboProName = FillComboBox1(CboProName, "select Proname Name,Procode Code from Product where isnull(active,'')<>'N' and ProCode=" & Val(.Item("ProCode", n).Value), MainCon, "", 1)
-                        CboProName.Text = (CboProName.Items(0))
+                        If CboProName.Items.Count > 0 Then CboProName.Text = (CboProName.Items(0))
                         BooProName = True
                     End If
 
@@ -110,6 +110,7 @@ Partial Public Class FrmTagInternalTransfer
                     If readerPcs.Read Then
                         TxtPcs.Text = Val(readerPcs.Item("pieces") & "")
                     End If
+                    readerPcs.Close()
 
                     ' With neither product nor sub-product code, the sub-product list widens to
                     ' every product of the row's metal. Single quotes in the metal code are
