@@ -306,7 +306,7 @@ Partial Public Class FrmTagInternalTransfer
     End Sub
 
     Private Sub CboLot_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles CboLot.KeyPress
-        If StrPass = False Then e.Handled = False
+        If StrPass = False Then e.Handled = True
     End Sub
 
     Private Sub CboLot_Leave(sender As Object, e As System.EventArgs) Handles CboLot.Leave
