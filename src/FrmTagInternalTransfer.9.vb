@@ -49,7 +49,6 @@ Partial Public Class FrmTagInternalTransfer
             SqlStr = "select Distinct TagID from Estimate E where EstNo=" & Val(BillNo) & " and isnull(RefNo,0)=0 and EstDate='" & Format(DtpDate.Value, "dd/MMM/yyyy") & "' and RecIss='I' "
             Con = New SqlConnection
             Con.ConnectionString = TranStr
-            Con.Open()
             Dn = New SqlDataAdapter(SqlStr, Con)
             Ds = New DataSet
             Dn.Fill(Ds, "SKTagedBV" + Node_ID)
@@ -151,7 +150,7 @@ Partial Public Class FrmTagInternalTransfer
                 End If
                 If Val(RsTemp.Item("ProCode") & "") > 0 Then
                     CboProName = FillComboBox1(CboProName, "select Proname Name,Procode Code from Product where isnull(active,'')<>'N' and ProCode=" & Val(RsTemp.Item("ProCode") & ""), MainCon, "", 1)
-                    CboProName.Text = CboProName.Items.Item(0)
+                    If CboProName.Items.Count > 0 Then CboProName.Text = CboProName.Items.Item(0)
                 End If
                 If Val(RsTemp.Item("Subcode") & "") > 0 Then
                     CboSubProName = FillComboBox1(CboSubProName, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and Subcode=" & Val(RsTemp.Item("Subcode") & ""), MainCon, "", 1)
