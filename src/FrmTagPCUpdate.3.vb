@@ -209,7 +209,7 @@ Partial Public Class FrmTagPCUpdate
             ' A purity of zero, a negative purity or non-numeric text (Val gives 0) asks for
             ' confirmation. Answering No keeps focus here and leaves the rate unfilled.
             If Val(TxtPurityLot.Text) <= 0 Then
-                If MsgBox("Invalid Purity. Are You Allow", MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, "M.Rajan") = MsgBoxResult.No Then Exit Sub
+                If MsgBox("Invalid Purity. Are You Allow", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "M.Rajan") = MsgBoxResult.No Then Exit Sub
             End If
             If UCase(Trim(MsfTaged.Item(MsfTaged.Row, 29) & "")) = "G" Then
                 ' Column 29 holds the metal code, compared after trimming and upper-casing, so "g"
