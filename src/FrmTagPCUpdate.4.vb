@@ -17,6 +17,7 @@ Partial Public Class FrmTagPCUpdate
                     Dim CsVal As Double, OtVal As Double, HmVal As Double, AdVal As Double
                     Dim Rg As String, WsAdParam As String, RpAdParam As String, HmAdParam As String, NewRate As Double
                     Dim BasePPC As Double = 0
+                    Dim SalesOk As Boolean = True
                     OtVal = 0
                     HmVal = 0
                     CsVal = 0
@@ -127,22 +128,28 @@ Partial Public Class FrmTagPCUpdate
                                 If UCase(Trim(.Item(j, 28) & "")) <> "Y" Then
                                     If Rg = "P" Then
                                         If conset.SKCREATE("UpDate Sales Set Transfered='',PC=isnull(Pieces,0)*" & Format(Val(NewRate), "0.00") & " where TagId='" & Replace(Trim(.Item(j, 10) & ""), "'", "''") & "' ", conset.TranCon) = False Then
+                                            SalesOk = False
                                         End If
                                         ' The second Sales table lives in a database named "SRRG0"
                                         ' followed by four characters of TRANDB, taken from
                                         ' position 6.
                                         If conset.SKCREATE("UpDate SRRG0" & Mid(conset.TRANDB, 6, 4) & ".Dbo.Sales Set Transfered='',PC=isnull(Pieces,0)*" & Format(Val(NewRate), "0.00") & " where TagId='" & Replace(Trim(.Item(j, 10) & ""), "'", "''") & "' ", conset.TranCon) = False Then
+                                            SalesOk = False
                                         End If
                                     Else
                                         If conset.SKCREATE("UpDate Sales Set Transfered='',PC=isnull(Weight,0)*" & Format(Val(NewRate), "0.00") & " where TagId='" & Replace(Trim(.Item(j, 10) & ""), "'", "''") & "' ", conset.TranCon) = False Then
+                                            SalesOk = False
                                         End If
                                         If conset.SKCREATE("UpDate SRRG0" & Mid(conset.TRANDB, 6, 4) & ".Dbo.Sales Set Transfered='',PC=isnull(Weight,0)*" & Format(Val(NewRate), "0.00") & " where TagId='" & Replace(Trim(.Item(j, 10) & ""), "'", "''") & "' ", conset.TranCon) = False Then
+                                            SalesOk = False
                                         End If
                                     End If
                                 Else
                                     If conset.SKCREATE("UpDate Sales Set Transfered='',PC=" & Format(Val(CsVal), "0.00") & " where TagId='" & Replace(Trim(.Item(j, 10) & ""), "'", "''") & "' ", conset.TranCon) = False Then
+                                        SalesOk = False
                                     End If
                                     If conset.SKCREATE("UpDate SRRG0" & Mid(conset.TRANDB, 6, 4) & ".Dbo.Sales Set Transfered='',PC=" & Format(Val(CsVal), "0.00") & " where TagId='" & Replace(Trim(.Item(j, 10) & ""), "'", "''") & "' ", conset.TranCon) = False Then
+                                        SalesOk = False
                                     End If
                                 End If
                                 'sales table
@@ -150,19 +157,25 @@ Partial Public Class FrmTagPCUpdate
                                 If UCase(Trim(.Item(j, 28) & "")) <> "Y" Then
                                     If Rg = "P" Then
                                         If conset.SKCREATE("UpDate Sales Set Transfered='',PC=isnull(Pieces,0)*" & Format(Val(NewRate), "0.00") & " where TagId='" & Replace(Trim(.Item(j, 10) & ""), "'", "''") & "' ", conset.TranCon) = False Then
+                                            SalesOk = False
                                         End If
                                         If conset.SKCREATE("UpDate IIIII" & Mid(conset.TRANDB, 6, 4) & ".Dbo.Sales Set Transfered='',PC=isnull(Pieces,0)*" & Format(Val(NewRate), "0.00") & " where TagId='" & Replace(Trim(.Item(j, 10) & ""), "'", "''") & "' ", conset.TranCon) = False Then
+                                            SalesOk = False
                                         End If
                                     Else
                                         If conset.SKCREATE("UpDate Sales Set Transfered='',PC=isnull(Weight,0)*" & Format(Val(NewRate), "0.00") & " where TagId='" & Replace(Trim(.Item(j, 10) & ""), "'", "''") & "' ", conset.TranCon) = False Then
+                                            SalesOk = False
                                         End If
                                         If conset.SKCREATE("UpDate IIIII" & Mid(conset.TRANDB, 6, 4) & ".Dbo.Sales Set Transfered='',PC=isnull(Weight,0)*" & Format(Val(NewRate), "0.00") & " where TagId='" & Replace(Trim(.Item(j, 10) & ""), "'", "''") & "' ", conset.TranCon) = False Then
+                                            SalesOk = False
                                         End If
                                     End If
                                 Else
                                     If conset.SKCREATE("UpDate Sales Set Transfered='',PC=" & Format(Val(CsVal), "0.00") & " where TagId='" & Replace(Trim(.Item(j, 10) & ""), "'", "''") & "' ", conset.TranCon) = False Then
+                                        SalesOk = False
                                     End If
                                     If conset.SKCREATE("UpDate IIIII" & Mid(conset.TRANDB, 6, 4) & ".Dbo.Sales Set Transfered='',PC=" & Format(Val(CsVal), "0.00") & " where TagId='" & Replace(Trim(.Item(j, 10) & ""), "'", "''") & "' ", conset.TranCon) = False Then
+                                        SalesOk = False
                                     End If
                                 End If
                             Else
@@ -171,27 +184,38 @@ Partial Public Class FrmTagPCUpdate
                                 If UCase(Trim(.Item(j, 28) & "")) <> "Y" Then
                                     If Rg = "P" Then
                                         If conset.SKCREATE("UpDate [" & conset.HOServer & "]." & conset.STOCKDB & ".Dbo.Sales Set Transfered='',PC=isnull(Pieces,0)*" & Format(Val(NewRate), "0.00") & " where TagId='" & Replace(Trim(.Item(j, 10) & ""), "'", "''") & "' ", conset.TranCon) = False Then
+                                            SalesOk = False
                                         End If
                                         If conset.SKCREATE("UpDate Sales Set Transfered='',PC=isnull(Pieces,0)*" & Format(Val(NewRate), "0.00") & " where TagId='" & Replace(Trim(.Item(j, 10) & ""), "'", "''") & "' ", conset.TranCon) = False Then
+                                            SalesOk = False
                                         End If
                                     Else
                                         If conset.SKCREATE("UpDate [" & conset.HOServer & "]." & conset.STOCKDB & ".Dbo.Sales Set Transfered='',PC=isnull(Weight,0)*" & Format(Val(NewRate), "0.00") & " where TagId='" & Replace(Trim(.Item(j, 10) & ""), "'", "''") & "' ", conset.TranCon) = False Then
+                                            SalesOk = False
                                         End If
                                         If conset.SKCREATE("UpDate Sales Set Transfered='',PC=isnull(Weight,0)*" & Format(Val(NewRate), "0.00") & " where TagId='" & Replace(Trim(.Item(j, 10) & ""), "'", "''") & "' ", conset.TranCon) = False Then
+                                            SalesOk = False
                                         End If
                                     End If
                                 Else
                                     If conset.SKCREATE("UpDate [" & conset.HOServer & "]." & conset.STOCKDB & ".Dbo.Sales Set Transfered='',PC=" & Format(Val(CsVal), "0.00") & " where TagId='" & Replace(Trim(.Item(j, 10) & ""), "'", "''") & "' ", conset.TranCon) = False Then
+                                        SalesOk = False
                                     End If
                                     If conset.SKCREATE("UpDate Sales Set Transfered='',PC=" & Format(Val(CsVal), "0.00") & " where TagId='" & Replace(Trim(.Item(j, 10) & ""), "'", "''") & "' ", conset.TranCon) = False Then
+                                        SalesOk = False
                                     End If
                                 End If
                             End If
                             'sales table
                         End If
-                        ' "S" depends only on the stock-table update. The Sales update results do
-                        ' not change it.
-                        .Item(j, 1) = "S"
+                        ' "S" needs the stock-table update and every Sales update to succeed. A
+                        ' failed Sales update marks the row "F".
+                        If SalesOk Then
+                            .Item(j, 1) = "S"
+                        Else
+                            .Item(j, 1) = "F"
+                            MsgBox("Error At Line " & j & " TagID : " & Trim(.Item(j, 10) & ""))
+                        End If
                     End If
                 End If
             Next
