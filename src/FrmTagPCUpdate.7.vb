@@ -204,6 +204,7 @@ Partial Public Class FrmTagPCUpdate
                 .Item(.Row, 28) = UCase(Trim(rsTag!Taged & ""))
                 .Item(.Row, 29) = UCase(Trim(rsTag!Metal & ""))
             Loop
+            rsTag.Close()
             .AutoSizeCols()
         End With
         ' Called only after the grid is fully loaded, so it sees the rows from this query.
