@@ -62,7 +62,6 @@ Partial Public Class FrmTagPCUpdate
                     Dim dCmd As SqlDataAdapter
                     Dim dDs As DataSet
                     Cn.ConnectionString = TranStr
-                    Cn.Open()
                     dCmd = New SqlDataAdapter(SSQL, Cn)
                     dCmd.SelectCommand.Parameters.AddWithValue("@YearControl", Trim(.Item(.Row, 9) & ""))
                     dDs = New DataSet
