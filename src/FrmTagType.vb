@@ -54,6 +54,7 @@ Public Class FrmTagType
         If HoCon = False Then
             MsgBox("Head Office Not Set")
             Me.Close()
+            Exit Sub
         End If
 
         With Msf
@@ -63,7 +64,6 @@ Public Class FrmTagType
             Dim Ds As DataSet
             Dim I As Integer
             Con.ConnectionString = MainStr
-            Con.Open()
             Cmd = ""
             ' Save and Delete read the cells by these column aliases, so renaming any of them
             ' breaks saving. SNo is filled in below as a serial number.
@@ -271,7 +271,8 @@ Public Class FrmTagType
     ''' commit, and callers read that flag.
     ''' </summary>
     Private Sub Save()
-        Dim J, K As Integer
+        Dim J, K, L As Integer
+        Dim NewCode(Msf.Rows.Count) As Integer
         HoConChk()
         If HoCon = False Then
             MsgBox("Head Office Not Set")
@@ -284,6 +285,12 @@ Public Class FrmTagType
                 ' A new row (code 0) clashes with any existing type of that name. A saved row
                 ' clashes only with a different code, so keeping its own name is allowed.
                 If Val(.Item(J, "Code") & "") = 0 Then
+                    For L = 1 To J - 1
+                        If Val(.Item(L, "Code") & "") = 0 And UCase(Trim(.Item(L, "TagType") & "")) <> "" And UCase(Trim(.Item(L, "TagType") & "")) = UCase(Trim(.Item(J, "TagType") & "")) Then
+                            MsgBox("This TagType [" & Trim(.Item(J, "TagType") & "") & "] Already Exist", MsgBoxStyle.Information, "LANVALIO")
+                            Exit Sub
+                        End If
+                    Next
                     Dim HoRs As SqlClient.SqlDataReader
                     HoRs = SKDATA("Select * from TagType where Type='" & Replace(Trim(.Item(J, "TagType") & ""), "'", "''") & "'", HeadMainCon)
                     If HoRs.Read = True Then
@@ -393,6 +400,7 @@ Public Class FrmTagType
                     Cmd.CommandText = "insert into TagType (" & StrColumn & ") values (" & StrInsert & ")"
                     SetTagTypeParams(Cmd, J)
                     Cmd.ExecuteNonQuery()
+                    NewCode(J) = K
                     If HeadOffice = False Then
                         Bcmd.CommandText = "insert into TagType (" & StrColumn & ") values (" & StrInsert & ")"
                         SetTagTypeParams(Bcmd, J)
@@ -407,13 +415,18 @@ Public Class FrmTagType
 ErrLine:
         If Trim(Err.Description) <> "" Then
             MsgBox(Err.Description, MsgBoxStyle.Critical, "LANVALIO Warning")
-            tran.Rollback()
-            If HeadOffice = False Then Btran.Rollback()
+            If Not tran Is Nothing Then tran.Rollback()
+            If HeadOffice = False AndAlso Not Btran Is Nothing Then Btran.Rollback()
         Else
             tran.Commit()
             If HeadOffice = False Then Btran.Commit()
+            For J = 1 To Msf.Rows.Count - 1
+                If NewCode(J) <> 0 Then Msf.Item(J, "Code") = NewCode(J)
+            Next
             Saved = True
         End If
+        If Not Con Is Nothing Then Con.Close()
+        If Not Bcon Is Nothing Then Bcon.Close()
     End Sub
 
     ''' <summary>
@@ -475,6 +488,7 @@ L1:
         If HoCon = False Then
             MsgBox("Head Office Not Set")
             Me.Close()
+            Exit Sub
         End If
 
         With Msf
@@ -484,7 +498,6 @@ L1:
             Dim Ds As DataSet
             Dim I As Integer
             Con.ConnectionString = MainStr
-            Con.Open()
             Cmd = ""
             Cmd = "Select 0 SNo,Type TagType,TagTypeCode Code,TagTypeOrder AscBy,Active From TagType "
             If ChkActive.Checked = True Then
