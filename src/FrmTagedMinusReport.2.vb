@@ -240,6 +240,7 @@ Partial Public Class FrmTagedMinusReport
         Dim CmdStr As String = ""
         Con.ConnectionString = TranStr
         Con.Open()
+        Con.Close()
         Dim Cnt As Integer = 0
         Dim TableArr(100) As String
         Cnt = 0
