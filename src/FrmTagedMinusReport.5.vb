@@ -152,10 +152,9 @@ Partial Public Class FrmTagedMinusReport
                 If i = 1 Then
                     Str = Str & "sum(case when floor(isnull(GrsWeight,0))<=" & Val(.Item(i, 0)) & " then Pieces else 0 end) [Range " & Val(.Item(i, 0)) & "],"
                 Else
-                    ' The lower bound here is previous + 1 rather than + 0.001. For whole-number
-                    ' bounds both pick the same floored weights, so the TOTAL columns line up with
-                    ' the rows above.
-                    Str = Str & "sum(case when floor(isnull(GrsWeight,0)) between " & Val(.Item(i - 1, 0)) + 1 & " and " & Val(.Item(i, 0)) & " then Pieces else 0 end) [Range " & Val(.Item(i, 0)) & "],"
+                    ' The lower bound here is previous + 0.001, the same as in the rows above, so
+                    ' the TOTAL columns line up with the rows above.
+                    Str = Str & "sum(case when floor(isnull(GrsWeight,0)) between " & Val(.Item(i - 1, 0)) + 0.001 & " and " & Val(.Item(i, 0)) & " then Pieces else 0 end) [Range " & Val(.Item(i, 0)) & "],"
                 End If
             Next
             Str = Str & "sum(case when floor(isnull(GrsWeight,0))>" & Val(.Item(i - 1, 0)) & " then Pieces else 0 end) [" & Val(.Item(i - 1, 0)) & " and Above],1 Rno,Null cuscode "
