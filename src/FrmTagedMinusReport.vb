@@ -175,6 +175,8 @@ Partial Public Class FrmTagedMinusReport
             End If
             LG = New Drawing2D.LinearGradientBrush(.DisplayRectangle, Color1, Color2, Drawing2D.LinearGradientMode.Vertical)
             grafx.FillRectangle(LG, .DisplayRectangle)
+            LG.Dispose()
+            grafx.Dispose()
             .BackgroundImage = imageButton
             ' The image is cleared so only the gradient background shows.
             .Image = Nothing
@@ -217,6 +219,7 @@ Partial Public Class FrmTagedMinusReport
                     TxtPlusPcs.Text = RcdLot.Item("CPiece")
                     TxtPlusWt.Text = RcdLot.Item("CGrsWeight")
                 End If
+                RcdLot.Close()
             End If
             ' Focus moves on whether or not a lot was found.
             TxtNode_Id.Focus()
