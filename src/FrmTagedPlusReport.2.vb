@@ -1149,6 +1149,7 @@ TypChkdFnd:
         ' S creates the SKTAGPLUS table for this node with SELECT ... INTO, and SELECT ... INTO
         ' fails if the table already exists. The same table name goes to SKCLEAR before S runs.
         ' The name carries Node_ID, so each node writes its own table.
+        Con.Dispose()
         SKCLEAR("SKTAGPLUS" & Trim(Node_ID), RepTranCon)
         SKCREATE(S, TranCon)
         ' This runs only after S has filled the work table.
