@@ -11,7 +11,6 @@ Partial Public Class FrmTagedPlusReport
         Dim ts As String
         ts = conset.TRANDB & ".Dbo."
         ConnectionString.ConnectionString = conset.TranStr
-        ConnectionString.Open()
         Dim selectstring As String = ""
         conset.SKCLEAR("SKTAGRep" & Trim(conset.Node_ID), conset.RepTranCon)
 
