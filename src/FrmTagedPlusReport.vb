@@ -28,6 +28,7 @@ Partial Public Class FrmTagedPlusReport
                     TxtBalPcs.Text = Val(TxtLotPcs.Text) - Val(TxtPlusPcs.Text)
                     TxtBalWt.Text = Val(TxtLotWt.Text) - Val(TxtPlusWt.Text)
                 End If
+                Rs.Close()
             End If
             ' Focus moves on whether or not a lot was found.
             TxtNode_Id.Focus()
