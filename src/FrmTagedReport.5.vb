@@ -144,8 +144,9 @@ Partial Public Class FrmTagedReport
             If J = 1 Then
                 Str += "sum(case when floor(isnull(GrsWeight,0))<=" & Val(RMsf.Item(J, 0)) & " then Pieces else 0 end) [Range " & Val(RMsf.Item(J, 0)) & "],"
             Else
-                ' With limits 5 and 10, this gives "between 6 and 10" on floored weights.
-                Str += "sum(case when floor(isnull(GrsWeight,0)) between " & Val(RMsf.Item(J - 1, 0)) + 1 & " and " & Val(RMsf.Item(J, 0)) & " then Pieces else 0 end) [Range " & Val(RMsf.Item(J, 0)) & "],"
+                ' With limits 5 and 10, this gives "between 5.001 and 10", which holds floored
+                ' weights 6 to 10.
+                Str += "sum(case when floor(isnull(GrsWeight,0)) between " & Val(RMsf.Item(J - 1, 0)) + 0.001 & " and " & Val(RMsf.Item(J, 0)) & " then Pieces else 0 end) [Range " & Val(RMsf.Item(J, 0)) & "],"
             End If
         Next
         Str += "sum(case when floor(isnull(GrsWeight,0))>" & Val(RMsf.Item(J - 1, 0)) & " then Pieces else 0 end) [" & Val(RMsf.Item(J - 1, 0)) & " and Above],1 Rno,Null cuscode "
