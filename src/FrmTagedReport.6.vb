@@ -17,7 +17,6 @@ Partial Public Class FrmTagedReport
         Dim dsDToreg As DataSet
         Dim dbName As String = conset.TRANDB & ".Dbo."
         dbConn.ConnectionString = conset.TranStr
-        dbConn.Open()
         Dim TempBl As Boolean
         Dim TempStr As String = ""
         Dim AnaFlg As Boolean
@@ -155,16 +154,16 @@ Partial Public Class FrmTagedReport
                 ' of the next branch.
                 If ChkBranchWise.Checked = True Then
                     TempStr = TempStr & " union all"
-                    TempStr = TempStr & " Select -1 Sno,Null Dates,BranchName TagId,Null HUID,Null SizeName,BranchName,Null SubProName,Null Party,"
+                    TempStr = TempStr & " Select -1 Sno,Null Dates,Null AgeDays,BranchName TagId,Null HUID,Null SizeName,Null SizeValue,Null Seal,BranchName,Null SubProName,Null Party,"
                     TempStr = TempStr & " Null Pieces,Null GrsWeight,Null NetWeight,Null DiaPcs,"
                     TempStr = TempStr & " Null DiaWtCt,Null WasPer,Null WasGm,Null McGm,Null McFix,Null Amount,Null RDate,Null Branch,Null subCode,Null Maker,"
-                    TempStr = TempStr & " Null ProName,Null SName,Null PictPath,Null PWastage,Null PWas,Null PMaking,Null PMak,Null PHallmark,Null PHM,Null OrderRepairNo,Null StockDate,Null StkAge,Null PluDate,Null PluAge from " & conset.RepTranDB & ".Dbo.SKTAGRep" & Trim(conset.Node_ID) & " D with (nolock) "
+                    TempStr = TempStr & " Null ProName,Null SName,Null PictPath,Null OrderRepairNo,Null PWastage,Null PWas,Null PMaking,Null PMC,Null PHallmark,Null PHM,Null PC,Null PPurity,Null PRate,Null Prg,Null PurRate,Null StockDate,Null StkAge,Null PluDate,Null PluAge,Null StnWt,Null StoneAmt from " & conset.RepTranDB & ".Dbo.SKTAGRep" & Trim(conset.Node_ID) & " D with (nolock) "
                     TempStr = TempStr & " group by BranchName"
                     TempStr = TempStr & " union all"
-                    TempStr = TempStr & " Select 9998 Sno,Null Dates,'TOTAL' TagId,Null HUID,Null SizeName," & IIf(ChkBranchWise.Checked = True, "BranchName", "Null") & " BranchName,'GRAND TOTAL'  SubProName,Null Party,"
+                    TempStr = TempStr & " Select 9998 Sno,Null Dates,Null AgeDays,'TOTAL' TagId,Null HUID,Null SizeName,Null SizeValue,Null Seal," & IIf(ChkBranchWise.Checked = True, "BranchName", "Null") & " BranchName,'GRAND TOTAL'  SubProName,Null Party,"
                     TempStr = TempStr & " cast((Case when isnull(sum(Pieces),0)<>0 then sum(Pieces) end) as int) Pieces,(Case when isnull(sum(GrsWeight),0)<>0 then sum(GrsWeight) end) GrsWeight,(Case when isnull(sum(NetWeight),0)<>0 then sum(NetWeight) end) NetWeight,(Case when isnull(sum(DiamondPcs),0)<>0 then sum(DiamondPcs) end) DiaPcs,"
                     TempStr = TempStr & " (Case when isnull(sum(DiaWtCt),0)<>0 then sum(DiaWtCt) end) DiaWtCt,Null WasPer,Null WasGm,Null McGm,Null McFix,(Case when isnull(sum(Amount),0)<>0 then sum(Amount) end) Amount,"
-                    TempStr = TempStr & " Null RDate,Null Branch,Null subCode,Null Maker,'ZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZ' ProName,'ZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZ' SName,Null PictPath,Null PWastage,Null PWas,Null PMaking,Null PMak,Null PHallmark,Null PHM,Null OrderRepairNo,Null StockDate,Null StkAge,Null PluDate,Null PluAge from " & conset.RepTranDB & ".Dbo.SKTAGRep" & Trim(conset.Node_ID) & "  with (nolock) "
+                    TempStr = TempStr & " Null RDate,Null Branch,Null subCode,Null Maker,'ZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZ' ProName,'ZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZ' SName,Null PictPath,Null OrderRepairNo,Null PWastage,Null PWas,Null PMaking,Null PMC,Null PHallmark,Null PHM,Null PC,Null PPurity,Null PRate,Null Prg,Null PurRate,Null StockDate,Null StkAge,Null PluDate,Null PluAge,(Case when isnull(sum(StnWt),0)<>0 then sum(StnWt) end) StnWt,(Case when isnull(sum(StoneAmt),0)<>0 then sum(StoneAmt) end) StoneAmt from " & conset.RepTranDB & ".Dbo.SKTAGRep" & Trim(conset.Node_ID) & "  with (nolock) "
                     TempStr = TempStr & " group by BranchName "
                     TempStr = TempStr & " Order by BranchName,ProName,SName,Sno,RDate,Party,GrsWeight "
                 Else
