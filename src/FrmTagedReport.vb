@@ -186,6 +186,8 @@ Partial Public Class FrmTagedReport
             End If
             Dim Brush As New LinearGradientBrush(.DisplayRectangle, C1, c2, LinearGradientMode.Vertical)
             gr.FillRectangle(Brush, .DisplayRectangle)
+            Brush.Dispose()
+            gr.Dispose()
             .BackgroundImage = Bmp
             .Image = Nothing
         End With
@@ -239,6 +241,7 @@ Partial Public Class FrmTagedReport
                     TxtBalPcs.Text = Val(TxtLotPcs.Text) - Val(TxtPlusPcs.Text)
                     TxtBalWt.Text = Val(TxtLotWt.Text) - Val(TxtPlusWt.Text)
                 End If
+                Rs.Close()
             End If
             ' Focus moves on to the hallmark ID whether or not the lot was found.
             TxtNode_Id.Focus()
