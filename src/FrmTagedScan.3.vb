@@ -215,7 +215,6 @@ Partial Public Class FrmTagedScan
         Dim DS As DataSet
         CN = New SqlClient.SqlConnection
         CN.ConnectionString = TranStr
-        CN.Open()
         DA = New SqlClient.SqlDataAdapter(SqlStr, CN)
         DS = New DataSet
         ' The table name here must match the one read back when the grid is bound.
