@@ -173,6 +173,8 @@ Partial Public Class FrmTagedScan
                 StrPass = False
                 TxtOper_Pass.Focus()
             End If
+            MainForm.RSS.Close()
+            MainForm.StrSql.Connection.Close()
         ElseIf e.KeyCode = Keys.Escape Then
             StrPass = False
             Panel1.Enabled = False
@@ -227,6 +229,8 @@ Partial Public Class FrmTagedScan
                 lblUserCode.Text = ""
                 TxtOper_Pass.Focus()
             End If
+            MainForm.RSS.Close()
+            MainForm.StrSql.Connection.Close()
 
         End If
     End Sub
@@ -254,9 +258,9 @@ Partial Public Class FrmTagedScan
                 ' neither blank nor ALL.
                 If Not (Trim(cboMetal.Text) = "" Or Trim(cboMetal.Text) = "ALL") Then
                     If InStr(Trim(cboMetal.Text), "`") > 0 Then
-                        ' Single quotes in the metal name are doubled because the name is placed
+                        ' Single quotes in the metal code are doubled because the code is placed
                         ' inside a quoted SQL literal.
-                        strSqlQry = strSqlQry & " and StockGroupCode in(Select StockGroupCode from StockGroup where isnull(Active,'')<>'N' and isnull(StockTypeCode,0) in(select StockTypeCode from StockType where Metal_Code=(select top 1 Metal_Code from Metal where MetalName='" & Replace(Trim(Mid(cboMetal.Text, InStr(Trim(cboMetal.Text), "`") + 1)), "'", "''") & "'))) "
+                        strSqlQry = strSqlQry & " and StockGroupCode in(Select StockGroupCode from StockGroup where isnull(Active,'')<>'N' and isnull(StockTypeCode,0) in(select StockTypeCode from StockType where Metal_Code=(select top 1 Metal_Code from Metal where MetalCode='" & Replace(Trim(Mid(cboMetal.Text, InStr(Trim(cboMetal.Text), "`") + 1)), "'", "''") & "'))) "
                     End If
                 End If
             End If
