@@ -90,7 +90,7 @@ Partial Public Class FrmTagedScan
                         Exit Sub
                     End If
                 Next
-                On Error GoTo 0
+                On Error GoTo TranErr
                 Dim TxRead As SqlDataReader
                 Dim SqlTransaction As SqlTransaction
                 Dim SqlCommand As SqlCommand
@@ -109,19 +109,28 @@ Partial Public Class FrmTagedScan
                 ' Only tags that have no IDate, have no tray yet and whose de is not 'Y' are
                 ' moved. The time has no zero padding, so 9h 5m 7s is stored as "9:5:7".
                 SqlCommand.CommandText = "update Taged Set Transfered='',TrayNo=" & Val(TxtTrayNo.Text) & ",TrayUpStaff=" & Val(lblUserCode.Text) & ",TrayUpDate='" & Now.ToString("dd/MMM/yyyy") & "',TrayUpTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where TagId=@TagId and isnull(IDate,'')='' and isnull(TrayNo,0)=0 and isnull(de,'')<>'Y' "
-                SqlCommand.ExecuteNonQuery()
+                Dim Moved As Integer = SqlCommand.ExecuteNonQuery()
                 ' Stones get the same tray, staff, stamp and conditions as their tag, inside the
-                ' same transaction.
+                ' same transaction. A stone tag has rows in TagStone only.
                 SqlCommand.CommandText = "update TagStone Set Transfered='',TrayNo=" & Val(TxtTrayNo.Text) & ",TrayUpStaff=" & Val(lblUserCode.Text) & ",TrayUpDate='" & Now.ToString("dd/MMM/yyyy") & "',TrayUpTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where TagId=@TagId and isnull(IDate,'')='' and isnull(TrayNo,0)=0 and isnull(de,'')<>'Y' "
-                SqlCommand.ExecuteNonQuery()
-0:              If Trim(Err.Description) <> "" Then
+                If Moved + SqlCommand.ExecuteNonQuery() = 0 Then
+                    SqlTransaction.Rollback()
+                    SqlConnection.Dispose()
+                    MsgBox("Invalid TagNo")
+                    TxtTagNo.Focus()
+                    Exit Sub
+                End If
+TranErr:        If Trim(Err.Description) <> "" Then
                     If J = 1 Then SqlTransaction.Rollback()
+                    If Not SqlConnection Is Nothing Then SqlConnection.Dispose()
                     MsgBox(Err.Description)
                     TxtStWt.Focus()
                     Exit Sub
                 End If
                 ' The grid row is added only after the commit.
                 SqlTransaction.Commit()
+                J = 0
+                SqlConnection.Dispose()
                 .Rows.Count = .Rows.Count + 1
                 .Row = .Rows.Count - 1
                 ' Column 0 holds the row index as a serial number.
@@ -134,10 +143,10 @@ Partial Public Class FrmTagedScan
                 .Item(.Row, 6) = Trim(TxtDiaWt.Text)
                 .Item(.Row, 7) = Trim(TxtStnPcs.Text)
                 .Item(.Row, 8) = Trim(TxtStWt.Text)
-                ' The name is the text before the backtick. Without a backtick the length becomes
-                ' -1 and Mid raises an error.
-                .Item(.Row, 9) = Trim(Mid(CboProduct.Text, 1, InStr(Trim(CboProduct.Text), "`") - 1))
-                .Item(.Row, 10) = Trim(Mid(CboProductSubGroup.Text, 1, InStr(Trim(CboProductSubGroup.Text), "`") - 1))
+                ' The name is the text before the backtick, or the whole text when there is no
+                ' backtick.
+                .Item(.Row, 9) = Trim(Split(CboProduct.Text, "`")(0))
+                .Item(.Row, 10) = Trim(Split(CboProductSubGroup.Text, "`")(0))
                 .Item(.Row, 11) = Trim(TxtPictName.Text)
                 Calc()
                 .TopRow = .Row
