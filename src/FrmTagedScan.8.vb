@@ -6,7 +6,7 @@ Partial Public Class FrmTagedScan
             If Trim(cboMetal.Text) <> "" And Trim(cboMetal.Text) <> "ALL" Then
                 ' Metal code is the text after the first backtick; with no backtick InStr gives 0,
                 ' so the whole text is used. Quotes are doubled for the SQL literal.
-                CboStockGroup = FillComboBox(CboStockGroup, "select StockGroup Name,StockGroupCode Code from StockGroup where isnull(active,'')<>'N' and stocktypecode in(select StockTypeCode from StockType where Metal_Code in(select Metal_Code from Metal where MetalCode='" & Replace(Trim(Mid(cboMetal.Text, InStr(Trim(cboMetal.Text), "`") + 1)), "'", "''") & "')) order by StockGroup", MainCon, "")
+                CboStockGroup = FillComboBox(CboStockGroup, "select StockGroup Name,StockGroupCode Code from StockGroup where isnull(active,'')<>'N' and stocktypecode in(select StockTypeCode from StockType where Metal_Code in(select Metal_Code from Metal where MetalCode='" & Replace(Trim(Mid(Trim(cboMetal.Text), InStr(Trim(cboMetal.Text), "`") + 1)), "'", "''") & "')) order by StockGroup", MainCon, "")
 
             Else
                 ' Blank or ALL lists every group not marked N; null active counts as active.
