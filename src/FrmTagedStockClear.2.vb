@@ -164,6 +164,8 @@ Partial Public Class FrmTagedStockClear
             End If
             Dim lgbrush As Drawing2D.LinearGradientBrush = New Drawing2D.LinearGradientBrush(.DisplayRectangle, C1, C2, Drawing2D.LinearGradientMode.Vertical)
             G.FillRectangle(lgbrush, .DisplayRectangle)
+            lgbrush.Dispose()
+            G.Dispose()
             ' The gradient is used as the background image, and any foreground image is removed so
             ' it does not cover it.
             .BackgroundImage = B
@@ -203,6 +205,7 @@ Partial Public Class FrmTagedStockClear
                     TxtPlusPcs.Text = rs!CPiece
                     TxtPlusWt.Text = rs!CGrsWeight
                 End If
+                rs.Close()
             End If
 
             ' Focus moves on whether or not the lot returned anything.
@@ -226,6 +229,7 @@ Partial Public Class FrmTagedStockClear
             If rs.Read Then
                 Me.LblOperator.Text = Trim(rs!OperName & "")
             End If
+            rs.Close()
             ' The default photo is loaded before the tag's own photo is looked up, so it stays on
             ' screen whenever that lookup fails or finds nothing.
             PhotoPicture.Load(conset.SKCurDir & "\" & "lantalor.jpg")
