@@ -686,6 +686,7 @@ Partial Public Class FrmTagedStockClear
             End If
             Str = Str & " group by IYearControl,IBranch,IRefNo,IType,isnull(T.DealerTagId,''),T.Maker,recissno,salesman,RDate,De,TagId,OpenCloseSet,OrderRepairNo,IDate,LotNo,ProCode,SubCode,TagType,SizeCode,Branch,PictPath"
         Next
+        CurrentConnection.Close()
         ' The work table is named with Node_ID so each node keeps its own copy. It is cleared
         ' before the statement that creates it with SELECT INTO runs.
         Call SKCLEAR("SKTAGMINUS" & Trim(Node_ID) & "", RepTranCon)
