@@ -263,7 +263,7 @@ PrintOver1:
                     Ct = 0
                     AllRefNo = ""
                     IsTra = 0
-                    On Error GoTo 0
+                    On Error GoTo DelErr
                     YearCon = ""
                     SqlConn = New SqlConnection(conSet.TranStr)
                     SqlConn.Open()
@@ -306,7 +306,7 @@ PrintOver1:
                             End If
                         Next
                     End With
-0:
+DelErr:
                     If Trim(Err.Description) <> "" Then
                         MsgBox(Err.Description, MsgBoxStyle.OkOnly)
                         If IsTra = 1 Then
@@ -316,9 +316,13 @@ PrintOver1:
                         ' The grid is reloaded through CmdView_Click so the deleted tags no longer
                         ' appear.
                         SqTrans.Commit()
+                        IsTra = 0
                         MsgBox("UpDate Success", MsgBoxStyle.OkOnly)
                         CmdView_Click(CmdView, conSet.SKClick)
                     End If
+                    If Not SqTrans Is Nothing Then SqTrans.Dispose()
+                    If Not SqlComm Is Nothing Then SqlComm.Dispose()
+                    If Not SqlConn Is Nothing Then SqlConn.Dispose()
                 End If
             End If
         End If
