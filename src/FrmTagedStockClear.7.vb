@@ -177,7 +177,7 @@ Partial Public Class FrmTagedStockClear
                 If i = 1 Then
                     StrSql = StrSql & "sum(case when floor(isnull(GrsWeight,0))<=" & Val(.Item(i, 0)) & " then Pieces else 0 end) [Range " & Val(.Item(i, 0)) & "],"
                 Else
-                    StrSql = StrSql & "sum(case when floor(isnull(GrsWeight,0)) between " & Val(.Item(i - 1, 0)) + 1 & " and " & Val(.Item(i, 0)) & " then Pieces else 0 end) [Range " & Val(.Item(i, 0)) & "],"
+                    StrSql = StrSql & "sum(case when floor(isnull(GrsWeight,0)) between " & Val(.Item(i - 1, 0)) + 0.001 & " and " & Val(.Item(i, 0)) & " then Pieces else 0 end) [Range " & Val(.Item(i, 0)) & "],"
                 End If
             Next i
             StrSql = StrSql & "sum(case when floor(isnull(GrsWeight,0))>" & Val(.Item(i - 1, 0)) & " then Pieces else 0 end) [" & Val(.Item(i - 1, 0)) & " and Above],1 Rno,Null cuscode "
