@@ -28,6 +28,7 @@ Partial Public Class FrmTesting
         Else
             MsgBox("Date Session Failed")
         End If
+        Rs.Close()
 
         ' This clears the grid after the date is settled, so every new entry starts from a
         ' header-only grid.
@@ -128,7 +129,6 @@ Partial Public Class FrmTesting
             .Visible = True
             Dim Cn As New SqlClient.SqlConnection
             Cn.ConnectionString = TranStr
-            Cn.Open()
 
             Dim Str As String = ""
 
