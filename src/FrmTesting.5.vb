@@ -44,6 +44,7 @@ Partial Public Class FrmTesting
             ' Only the first Read matters: one matching row is enough to return True, and no match
             ' leaves False.
             If CMD.Read = True Then ChkDatas = True
+            CMD.Close()
         End With
     End Function
 
@@ -254,7 +255,6 @@ Partial Public Class FrmTesting
 
                 Dim sid As New SqlConnection
                 sid.ConnectionString = MainStr
-                sid.Open()
                 Dim STR As String = ""
 
 
@@ -301,7 +301,6 @@ Partial Public Class FrmTesting
 
                 Dim sid As New SqlConnection
                 sid.ConnectionString = MainStr
-                sid.Open()
                 Dim STR As String = ""
 
 
@@ -345,7 +344,6 @@ Partial Public Class FrmTesting
 
                 Dim sid As New SqlConnection
                 sid.ConnectionString = MainStr
-                sid.Open()
                 Dim STR As String = ""
 
 
