@@ -97,6 +97,7 @@ Partial Public Class FrmTreeViewReports
         ' before the statement runs.
         SKCLEAR("SKSalSecSum" & Trim(Node_ID), RepTranCon)
         SKCREATE(TStr, TranCon)
+        TCon.Close()
 
         With MsfReport
             Dim fontName As New System.Drawing.Font("Times New Roman", 10, System.Drawing.FontStyle.Bold)
@@ -272,6 +273,10 @@ Partial Public Class FrmTreeViewReports
             Pink.BackColor = Color.Pink
             Dim BranchHead As CellStyle
             Dim GroupHead As CellStyle
+            BranchHead = MsfReport.Styles.Add("BranchHead")
+            BranchHead.Font = fontName2
+            GroupHead = MsfReport.Styles.Add("GroupHead")
+            GroupHead.Font = fontName1
             ' These seed values differ from any name read so far, so the first record opens a
             ' heading at every level.
             Dim MetalTotal As String = "XXXXXX"
@@ -359,6 +364,7 @@ Partial Public Class FrmTreeViewReports
                     MsfReport.Item(MsfReport.Row, 5) = UCase(Trim(SalTran!BranchName & ""))
                     MsfReport.SetCellStyle(MsfReport.Row, 0, BranchHead) : MsfReport.SetCellStyle(MsfReport.Row, 1, BranchHead) : MsfReport.SetCellStyle(MsfReport.Row, 2, BranchHead) : MsfReport.SetCellStyle(MsfReport.Row, 3, BranchHead)
                     BranchTotal = UCase(Trim(SalTran!BranchName & ""))
+                    MetalTotal = "XXXXXX" : SectionTotal = "XXXXXX" : StockGroupTotal = "..xxxx..df"
                     MsfReport.AllowMerging = AllowMergingEnum.Free
                     MsfReport.Rows(MsfReport.Row).AllowMerging = True
                     MsfReport.Rows(MsfReport.Row).TextAlign = TextAlignEnum.CenterCenter
@@ -421,6 +427,7 @@ Partial Public Class FrmTreeViewReports
                     MsfReport.Item(MsfReport.Row, 5) = UCase(Trim(SalTran!Metal & ""))
                     MsfReport.SetCellStyle(MsfReport.Row, 0, GroupHead) : MsfReport.SetCellStyle(MsfReport.Row, 1, GroupHead) : MsfReport.SetCellStyle(MsfReport.Row, 2, GroupHead) : MsfReport.SetCellStyle(MsfReport.Row, 3, GroupHead)
                     MetalTotal = UCase(Trim(SalTran!Metal & ""))
+                    SectionTotal = "XXXXXX" : StockGroupTotal = "..xxxx..df"
                     MsfReport.AllowMerging = AllowMergingEnum.Free
                     MsfReport.Rows(MsfReport.Row).AllowMerging = True
                     MsfReport.Rows(MsfReport.Row).TextAlign = TextAlignEnum.CenterCenter
@@ -466,6 +473,7 @@ Partial Public Class FrmTreeViewReports
                     MsfReport.Item(MsfReport.Row, 5) = UCase(Trim(SalTran!SectionName & ""))
                     MsfReport.SetCellStyle(MsfReport.Row, 0, GroupHead) : MsfReport.SetCellStyle(MsfReport.Row, 1, GroupHead) : MsfReport.SetCellStyle(MsfReport.Row, 2, GroupHead) : MsfReport.SetCellStyle(MsfReport.Row, 3, GroupHead)
                     SectionTotal = UCase(Trim(SalTran!SectionName & ""))
+                    StockGroupTotal = "..xxxx..df"
                     MsfReport.AllowMerging = AllowMergingEnum.Free
                     MsfReport.Rows(MsfReport.Row).AllowMerging = True
                     MsfReport.Rows(MsfReport.Row).TextAlign = TextAlignEnum.CenterCenter
