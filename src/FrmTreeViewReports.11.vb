@@ -98,6 +98,8 @@ Partial Public Class FrmTreeViewReports
         ' already exists. The Node_ID suffix gives each node its own copy of the table.
         SKCLEAR("SKSalSecSum" & Trim(conset.Node_ID), RepTranCon)
         SKCREATE(strsql, TranCon)
+        cn.Close()
+        cn.Dispose()
 
         Dim Bold As C1.Win.C1FlexGrid.CellStyle
         Dim CLeft As C1.Win.C1FlexGrid.CellStyle
@@ -166,6 +168,14 @@ Partial Public Class FrmTreeViewReports
         Orange = Nothing
         Orange = MsfReport.Styles.Add("Orange")
         Orange.BackColor = Color.Red
+
+        BranchHead = Nothing
+        BranchHead = MsfReport.Styles.Add("BranchHead")
+        BranchHead.Font = F12
+
+        GroupHead = Nothing
+        GroupHead = MsfReport.Styles.Add("GroupHead")
+        GroupHead.Font = F10
 
         Dim StyleTitle As C1.Win.C1FlexGrid.CellStyle = MsfReport.Styles.Add("test")
         StyleTitle = MsfReport.Styles.Add("b")
@@ -470,6 +480,9 @@ Partial Public Class FrmTreeViewReports
                 ' Names are compared uppercased and trimmed, so differences in case or padding do
                 ' not start a new group. A NULL name becomes "" through the & "".
                 Credit = UCase(Trim(Dr!BranchName & ""))
+                Apdiv = "XXXXXX"
+                Apcd = "XXXXXX"
+                tmmst = "..xxxx..df"
                 MsfReport.AllowMerging = C1.Win.C1FlexGrid.AllowMergingEnum.Free
 
                 MsfReport.Rows(MsfReport.Row).AllowMerging = True
@@ -550,6 +563,8 @@ Partial Public Class FrmTreeViewReports
                 MsfReport.SetCellStyle(MsfReport.Row, 2, GroupHead)
                 MsfReport.SetCellStyle(MsfReport.Row, 3, GroupHead)
                 Apdiv = UCase(Trim(Dr!Metal & ""))
+                Apcd = "XXXXXX"
+                tmmst = "..xxxx..df"
                 MsfReport.AllowMerging = C1.Win.C1FlexGrid.AllowMergingEnum.Free
 
                 MsfReport.Rows(MsfReport.Row).AllowMerging = True
@@ -610,6 +625,7 @@ Partial Public Class FrmTreeViewReports
                 MsfReport.SetCellStyle(MsfReport.Row, 2, GroupHead)
                 MsfReport.SetCellStyle(MsfReport.Row, 3, GroupHead)
                 Apcd = UCase(Trim(Dr!SectionName & ""))
+                tmmst = "..xxxx..df"
                 MsfReport.AllowMerging = C1.Win.C1FlexGrid.AllowMergingEnum.Free
 
                 MsfReport.Rows(MsfReport.Row).AllowMerging = True
