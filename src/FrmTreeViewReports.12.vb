@@ -24,6 +24,7 @@ Partial Public Class FrmTreeViewReports
         Dim Strsql1 As String = ""
         ConTran.ConnectionString = conset.TranStr
         ConTran.Open()
+        ConTran.Close()
         Dim Tagst As Integer = 0
         Dim TagTable(100) As String
         Tagst = 0
@@ -167,6 +168,8 @@ Partial Public Class FrmTreeViewReports
             Orange.BackColor = Color.Red
 
             Dim CSBranch As C1.Win.C1FlexGrid.CellStyle = Nothing
+            CSBranch = MsfReport.Styles.Add("BranchHead")
+            CSBranch.Font = Font14Bold
 
             Dim CS_Test As C1.Win.C1FlexGrid.CellStyle
             CS_Test = MsfReport.Styles.Add("test")
@@ -363,6 +366,7 @@ Partial Public Class FrmTreeViewReports
                     .Item(.Row, 0) = UCase(Trim("" & Rsdat("BranchName") & "")) : .Item(.Row, 1) = UCase(Trim("" & Rsdat("BranchName") & "")) : .Item(.Row, 2) = UCase(Trim("" & Rsdat("BranchName") & "")) : .Item(.Row, 3) = UCase(Trim("" & Rsdat("BranchName") & "")) : .Item(.Row, 4) = UCase(Trim("" & Rsdat("BranchName") & "")) : .Item(.Row, 5) = UCase(Trim("" & Rsdat("BranchName") & ""))
                     .SetCellStyle(.Row, 0, CSBranch) : .SetCellStyle(.Row, 1, CSBranch) : .SetCellStyle(.Row, 2, CSBranch) : .SetCellStyle(.Row, 3, CSBranch)
                     CBRNAME = UCase(Trim("" & Rsdat("BranchName") & ""))
+                    bphname = "XXXXXX" : GHNAME = "XXXXXX" : ThNAME = "..xxxx..df"
                     .AllowMerging = AllowMergingEnum.Free
                     .Rows(.Row).AllowMerging = True
                     .Rows(.Row).TextAlign = TextAlignEnum.CenterCenter
@@ -402,6 +406,7 @@ Partial Public Class FrmTreeViewReports
                     .Item(.Row, 0) = UCase(Trim("" & Rsdat("Metal") & "")) : .Item(.Row, 1) = UCase(Trim("" & Rsdat("Metal") & "")) : .Item(.Row, 2) = UCase(Trim("" & Rsdat("Metal") & "")) : .Item(.Row, 3) = UCase(Trim("" & Rsdat("Metal") & "")) : .Item(.Row, 4) = UCase(Trim("" & Rsdat("Metal") & "")) : .Item(.Row, 5) = UCase(Trim("" & Rsdat("Metal") & ""))
                     .SetCellStyle(.Row, 0, CSSVan) : .SetCellStyle(.Row, 1, CSSVan) : .SetCellStyle(.Row, 2, CSSVan) : .SetCellStyle(.Row, 3, CSSVan)
                     bphname = UCase(Trim("" & Rsdat("Metal") & ""))
+                    GHNAME = "XXXXXX" : ThNAME = "..xxxx..df"
                     .AllowMerging = AllowMergingEnum.Free
                     .Rows(.Row).AllowMerging = True
                     .Rows(.Row).TextAlign = TextAlignEnum.CenterCenter
@@ -431,6 +436,7 @@ Partial Public Class FrmTreeViewReports
                     .Item(.Row, 0) = UCase(Trim("" & Rsdat("SectionName") & "")) : .Item(.Row, 1) = UCase(Trim("" & Rsdat("SectionName") & "")) : .Item(.Row, 2) = UCase(Trim("" & Rsdat("SectionName") & "")) : .Item(.Row, 3) = UCase(Trim("" & Rsdat("SectionName") & "")) : .Item(.Row, 4) = UCase(Trim("" & Rsdat("SectionName") & "")) : .Item(.Row, 5) = UCase(Trim("" & Rsdat("SectionName") & ""))
                     .SetCellStyle(.Row, 0, CSSVan) : .SetCellStyle(.Row, 1, CSSVan) : .SetCellStyle(.Row, 2, CSSVan) : .SetCellStyle(.Row, 3, CSSVan)
                     GHNAME = UCase(Trim("" & Rsdat("SectionName") & ""))
+                    ThNAME = "..xxxx..df"
                     .AllowMerging = AllowMergingEnum.Free
                     .Rows(.Row).AllowMerging = True
                     .Rows(.Row).TextAlign = TextAlignEnum.CenterCenter
