@@ -125,6 +125,7 @@ Partial Public Class FrmTreeViewReports
         ' exists. The table is cleared through RepTranCon but created and read through TranCon.
         SKCLEAR("SKSalSecSum" & Trim(Node_ID), RepTranCon)
         SKCREATE(strsql, TranCon)
+        SqlConn.Close()
 
         With MsfReport
 
@@ -183,6 +184,10 @@ Partial Public Class FrmTreeViewReports
 
             Dim MsfBranch As CellStyle
             Dim MsfHead As CellStyle
+            MsfBranch = MsfReport.Styles.Add("BranchHead")
+            MsfBranch.Font = TreecardFont12
+            MsfHead = MsfReport.Styles.Add("GroupHead")
+            MsfHead.Font = TreecardFont10
 
             Dim TableHead As CellStyle = Nothing
             TableHead = MsfReport.Styles.Add("test")
@@ -477,6 +482,7 @@ Partial Public Class FrmTreeViewReports
                     .SetCellStyle(.Row, 2, MsfBranch)
                     .SetCellStyle(.Row, 3, MsfBranch)
                     PreBranch = UCase(Trim(RSTAB!BranchName & ""))
+                    PreMetal = "XXXXXX" : PreSection = "XXXXXX" : MthStockGroup = "..xxxx..df"
 
                     .AllowMerging = AllowMergingEnum.Free
                     .Rows(.Row).AllowMerging = True
@@ -555,6 +561,7 @@ Partial Public Class FrmTreeViewReports
                     .SetCellStyle(.Row, 2, MsfHead)
                     .SetCellStyle(.Row, 3, MsfHead)
                     PreMetal = UCase(Trim(RSTAB!Metal & ""))
+                    PreSection = "XXXXXX" : MthStockGroup = "..xxxx..df"
 
                     .AllowMerging = AllowMergingEnum.Free
                     .Rows(.Row).AllowMerging = True
@@ -615,6 +622,7 @@ Partial Public Class FrmTreeViewReports
                     .SetCellStyle(.Row, 2, MsfHead)
                     .SetCellStyle(.Row, 3, MsfHead)
                     PreSection = UCase(Trim(RSTAB!SectionName & ""))
+                    MthStockGroup = "..xxxx..df"
 
                     .AllowMerging = AllowMergingEnum.Free
                     .Rows(.Row).AllowMerging = True
@@ -687,6 +695,7 @@ Partial Public Class FrmTreeViewReports
                 BraNetWt = Val(BraNetWt) + Val(.Item(.Row, 5) & "")
 
             Loop
+            RSTAB.Close()
             ' Group total
             If Val(GroupGrsWt) <> 0 Or Val(GroupNetWt) <> 0 Or Val(GroupQty) <> 0 Then
                 ' The last open block has no later change to close it, so its totals are flushed
