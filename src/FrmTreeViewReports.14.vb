@@ -28,6 +28,7 @@ Partial Public Class FrmTreeViewReports
         Dim StrSql As String = ""
         Con1.ConnectionString = TranStr
         Con1.Open()
+        Con1.Close()
         Dim Cnt1 As Integer = 0, k As Integer
         Dim QryWhere(100) As String
         Cnt1 = 0
@@ -49,7 +50,7 @@ Partial Public Class FrmTreeViewReports
             StrSql = StrSql & "(select top 1 SubShName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) SubProductName,"
             ' Only the k = 0 select carries INTO. SQL Server creates the table from the whole
             ' union all result, so INTO must stay on the first select and on no other.
-            StrSql = StrSql & "SubCode,sum(Pieces) Qty,sum(Weight) GrossWt,sum(NetWeight) NetWt " & IIf(k = 0, " into  " & RepTranDB & ".Dbo.SKSalSecSum" & Trim(Node_ID) & " ", "") & " from sales D "
+            StrSql = StrSql & "SubCode,sum(Pieces) Qty,sum(Weight) GrossWt,sum(NetWeight) NetWt " & IIf(k = 0, " into  " & RepTranDB & ".Dbo.SKSalSecSum" & Trim(Node_ID) & " ", "") & " from " & QryWhere(k) & "sales D "
             ' Only rows with RecIss = 'I' are summed, and a NULL de is kept like any value other
             ' than 'Y'. The month is written as a name so day and month cannot be swapped, and
             ' Between includes both end dates.
@@ -289,6 +290,10 @@ Partial Public Class FrmTreeViewReports
             Dim GName As String = "..xxxx..df"
             Dim MyBrStyle As C1.Win.C1FlexGrid.CellStyle
             Dim MyGrpStyle As C1.Win.C1FlexGrid.CellStyle
+            MyBrStyle = MsfReport.Styles.Add("BranchHead")
+            MyBrStyle.Font = Fs14
+            MyGrpStyle = MsfReport.Styles.Add("GroupHead")
+            MyGrpStyle.Font = Fs12
             ' TotG* feeds Grand Total, Gsize* Group Total (stock group), GS* Section Total, Gst*
             ' Metal Total and TotGS* Branch Total.
             Dim TotGQty As Double = 0, TotGWt As Double = 0, TotGNWt As Double = 0
@@ -331,6 +336,7 @@ Partial Public Class FrmTreeViewReports
                     .Item(.Row, 0) = UCase(Trim(Rsgrp!BranchName & "")) : .Item(.Row, 1) = UCase(Trim(Rsgrp!BranchName & "")) : .Item(.Row, 2) = UCase(Trim(Rsgrp!BranchName & "")) : .Item(.Row, 3) = UCase(Trim(Rsgrp!BranchName & "")) : .Item(.Row, 4) = UCase(Trim(Rsgrp!BranchName & "")) : .Item(.Row, 5) = UCase(Trim(Rsgrp!BranchName & ""))
                     .SetCellStyle(.Row, 0, MyBrStyle) : .SetCellStyle(.Row, 1, MyBrStyle) : .SetCellStyle(.Row, 2, MyBrStyle) : .SetCellStyle(.Row, 3, MyBrStyle)
                     BrName = UCase(Trim(Rsgrp!BranchName & ""))
+                    MetName = "XXXXXX" : SecName = "XXXXXX" : GName = "..xxxx..df"
                     .AllowMerging = C1.Win.C1FlexGrid.AllowMergingEnum.Free
                     .Rows(.Row).AllowMerging = True
                     .Rows(.Row).TextAlign = C1.Win.C1FlexGrid.TextAlignEnum.CenterCenter
@@ -361,6 +367,7 @@ Partial Public Class FrmTreeViewReports
                     .Item(.Row, 0) = UCase(Trim(Rsgrp!Metal & "")) : .Item(.Row, 1) = UCase(Trim(Rsgrp!Metal & "")) : .Item(.Row, 2) = UCase(Trim(Rsgrp!Metal & "")) : .Item(.Row, 3) = UCase(Trim(Rsgrp!Metal & "")) : .Item(.Row, 4) = UCase(Trim(Rsgrp!Metal & "")) : .Item(.Row, 5) = UCase(Trim(Rsgrp!Metal & ""))
                     .SetCellStyle(.Row, 0, MyGrpStyle) : .SetCellStyle(.Row, 1, MyGrpStyle) : .SetCellStyle(.Row, 2, MyGrpStyle) : .SetCellStyle(.Row, 3, MyGrpStyle)
                     MetName = UCase(Trim(Rsgrp!Metal & ""))
+                    SecName = "XXXXXX" : GName = "..xxxx..df"
                     .AllowMerging = C1.Win.C1FlexGrid.AllowMergingEnum.Free
                     .Rows(.Row).AllowMerging = True
                     .Rows(.Row).TextAlign = C1.Win.C1FlexGrid.TextAlignEnum.CenterCenter
@@ -385,6 +392,7 @@ Partial Public Class FrmTreeViewReports
                     .Item(.Row, 0) = UCase(Trim(Rsgrp!SectionName & "")) : .Item(.Row, 1) = UCase(Trim(Rsgrp!SectionName & "")) : .Item(.Row, 2) = UCase(Trim(Rsgrp!SectionName & "")) : .Item(.Row, 3) = UCase(Trim(Rsgrp!SectionName & "")) : .Item(.Row, 4) = UCase(Trim(Rsgrp!SectionName & "")) : .Item(.Row, 5) = UCase(Trim(Rsgrp!SectionName & ""))
                     .SetCellStyle(.Row, 0, MyGrpStyle) : .SetCellStyle(.Row, 1, MyGrpStyle) : .SetCellStyle(.Row, 2, MyGrpStyle) : .SetCellStyle(.Row, 3, MyGrpStyle)
                     SecName = UCase(Trim(Rsgrp!SectionName & ""))
+                    GName = "..xxxx..df"
                     .AllowMerging = C1.Win.C1FlexGrid.AllowMergingEnum.Free
                     .Rows(.Row).AllowMerging = True
                     .Rows(.Row).TextAlign = C1.Win.C1FlexGrid.TextAlignEnum.CenterCenter
