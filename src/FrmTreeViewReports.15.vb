@@ -112,6 +112,7 @@ Partial Public Class FrmTreeViewReports
         ' the create runs. The Node_ID suffix gives each node its own work table.
         SKCLEAR("SKSalSecSum" & Trim(conset.Node_ID), RepTranCon)
         SKCREATE(MsStr1, conset.TranCon)
+        CnSelect.Close()
         With MsfReport
             Dim ft, ftb, fth As Font
             ft = New Font("Times New Roman", 10, FontStyle.Bold)
@@ -367,6 +368,10 @@ Partial Public Class FrmTreeViewReports
             csf2.BackColor = Color.Pink
 
             Dim csf3 As CellStyle
+            csf1 = MsfReport.Styles.Add("BranchHead")
+            csf1.Font = fth
+            csf3 = MsfReport.Styles.Add("GroupHead")
+            csf3.Font = ftb
 
             ' These starting values match no real name, so the first record always writes a
             ' branch, metal, section and stock-group heading. A real name equal to one of them
@@ -472,6 +477,7 @@ Partial Public Class FrmTreeViewReports
                     ' Breaks compare trimmed, upper-cased branch names. Two branch codes with the
                     ' same name fall under one heading and one total.
                     SGrpName = UCase(Trim(DrSummary.Item("BranchName") & "")) : .AllowMerging = 1
+                    SSecName = "XXXXXX" : SSubGrpName = "XXXXXX" : SStockGrp = "..xxxx..df"
                     .Rows(.Row).AllowMerging = True
                     .Rows(.Row).TextAlign = TextAlignEnum.CenterCenter
                     .Rows(.Row).HeightDisplay = 30
@@ -543,6 +549,7 @@ Partial Public Class FrmTreeViewReports
                     .SetCellStyle(.Row, 2, csf3)
                     .SetCellStyle(.Row, 3, csf3)
                     SSecName = UCase(Trim(DrSummary.Item("Metal") & ""))
+                    SSubGrpName = "XXXXXX" : SStockGrp = "..xxxx..df"
                     .AllowMerging = 1
                     .Rows(.Row).AllowMerging = True
                     .Rows(.Row).TextAlign = TextAlignEnum.CenterCenter
@@ -598,6 +605,7 @@ Partial Public Class FrmTreeViewReports
                     .SetCellStyle(.Row, 2, csf3)
                     .SetCellStyle(.Row, 3, csf3)
                     SSubGrpName = UCase(Trim(DrSummary.Item("SectionName") & ""))
+                    SStockGrp = "..xxxx..df"
                     .AllowMerging = 1
                     .Rows(.Row).AllowMerging = True
                     .Rows(.Row).TextAlign = TextAlignEnum.CenterCenter
