@@ -40,7 +40,6 @@ Partial Public Class FrmTreeViewReports
         ProductList.Nodes.Clear()
         Dim MainConnection As New SqlClient.SqlConnection
         MainConnection.ConnectionString = MainStr
-        MainConnection.Open()
         Dim Cmd As New SqlClient.SqlCommand
         Dim n As Integer
         Dim RootNode As New TreeNode()
@@ -91,8 +90,7 @@ Partial Public Class FrmTreeViewReports
                 Dim t As Integer
                 Dtstocktype = New DataTable
                 ' One query runs for every parent row at every level. The number of round trips
-                ' therefore grows with the size of the catalogue, all over the one open
-                ' connection.
+                ' therefore grows with the size of the catalogue.
                 DastockType = New SqlClient.SqlDataAdapter("Select distinct StockType Name,StockTypeCode Code from StockType with (nolock) where Metal_Code=" & Val(DtMetal.Rows(n).Item("Code") & "") & " and  isnull(Active,'')<>'N' Order by Name", MainConnection)
                 CmdstockType = New SqlClient.SqlCommandBuilder(DastockType)
                 DastockType.Fill(Dtstocktype)
