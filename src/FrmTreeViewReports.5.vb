@@ -226,7 +226,7 @@ Partial Public Class FrmTreeViewReports
         MsfReport.Cols(7).Width = 50
         MsfReport.SetCellStyle(MsfReport.Row, 7, COLRT)
 
-        MsfReport.Rows.Fixed = 6
+        MsfReport.Rows.Fixed = 4
 
         COLBR = Nothing
         COLBR = MsfReport.Styles.Add("Yellow")
@@ -326,8 +326,8 @@ Partial Public Class FrmTreeViewReports
             If Val(dt("MCGM") & "") <> 0 Then
                 MsfReport(MsfReport.Row, 5) = Format(Val(dt("MCGM") & ""), "0.00")
             End If
-            If Val(dt("MCFix") & "") <> 0 Then
-                MsfReport(MsfReport.Row, 6) = Format(Val(dt("MCFix") & ""), "0.00")
+            If Val(dt("MCPcs") & "") <> 0 Then
+                MsfReport(MsfReport.Row, 6) = Format(Val(dt("MCPcs") & ""), "0.00")
             End If
 
             If Val(dt("Purity") & "") <> 0 Then
@@ -335,6 +335,7 @@ Partial Public Class FrmTreeViewReports
             End If
 
         End While
+        dt.Close()
         MsfReport.Refresh()
         MsfReport.Focus()
         End With
