@@ -60,7 +60,7 @@ Partial Public Class FrmTreeViewReports
             ' example, 5 pieces received and 2 issued give Qty 3. Gross and net weight are netted
             ' the same way.
             EstSql = EstSql + "SubCode,sum(Case when RecIss='R' then Pieces else -Pieces end) Qty,sum(Case when RecIss='R' then GrsWeight else -GrsWeight end) GrossWt,sum(Case when RecIss='R' then NetWeight else -NetWeight end) NetWt " _
-                            & IIf(I = 0, " into  " + RepTranDB + ".Dbo.SKSalSecSum" + Trim(Node_ID) + " ", "") & " from NonTaged D "
+                            & IIf(I = 0, " into  " + RepTranDB + ".Dbo.SKSalSecSum" + Trim(Node_ID) + " ", "") & " from " & EstCondt(I) & "NonTaged D "
 
             ' Rows with de = 'Y' are excluded, and a null de counts as not 'Y'. BETWEEN includes
             ' both the from and to dates. Both dates are sent as dd/MMM/yyyy text.
@@ -127,6 +127,7 @@ Partial Public Class FrmTreeViewReports
         ' exists.
         SKCLEAR("SKSalSecSum" + Trim(Node_ID), RepTranCon)
         SKCREATE(EstSql, TranCon)
+        CON.Close()
 
         With MsfReport
             Dim btf As New Font("Times New Roman", 10, FontStyle.Bold)
@@ -414,6 +415,10 @@ Partial Public Class FrmTreeViewReports
 
             Dim BranchBack As C1.Win.C1FlexGrid.CellStyle
             Dim HeadBack As C1.Win.C1FlexGrid.CellStyle
+            BranchBack = MsfReport.Styles.Add("BranchHead")
+            BranchBack.Font = font2f
+            HeadBack = MsfReport.Styles.Add("GroupHead")
+            HeadBack.Font = font1f
 
             While RDR.Read()
                 ' A branch change closes the open totals from the innermost outward: group,
@@ -533,6 +538,9 @@ Partial Public Class FrmTreeViewReports
                     .SetCellStyle(.Row, 3, BranchBack)
 
                     GBranchName = UCase(Trim(RDR("BranchName") & ""))
+                    GMetalName = "XXXXXX"
+                    GSectionName = "XXXXXX"
+                    GStockGroup = "..xxxx..df"
 
                     .AllowMerging = C1.Win.C1FlexGrid.AllowMergingEnum.Free
                     .Rows(.Row).AllowMerging = True
@@ -628,6 +636,8 @@ Partial Public Class FrmTreeViewReports
                     .SetCellStyle(.Row, 2, HeadBack)
                     .SetCellStyle(.Row, 3, HeadBack)
                     GMetalName = UCase(Trim(RDR("Metal") & ""))
+                    GSectionName = "XXXXXX"
+                    GStockGroup = "..xxxx..df"
 
                     .AllowMerging = C1.Win.C1FlexGrid.AllowMergingEnum.Free
                     .Rows(.Row).AllowMerging = True
@@ -701,6 +711,7 @@ Partial Public Class FrmTreeViewReports
                     .SetCellStyle(.Row, 3, HeadBack)
 
                     GSectionName = UCase(Trim(RDR("SectionName") & ""))
+                    GStockGroup = "..xxxx..df"
 
                     .AllowMerging = C1.Win.C1FlexGrid.AllowMergingEnum.Free
                     .Rows(.Row).AllowMerging = True
