@@ -118,6 +118,7 @@ Partial Public Class FrmTreeViewReports
         ' SKCREATE runs on TranCon, so in the first pass the unqualified NonTaged table is read
         ' from that connection's database.
         CONSET.SKCREATE(Qry, CONSET.TranCon)
+        CrRcpTransaction.Close()
 
         '----------------CODE TO CREATE ADDRESS FOR MSFLEXGRID-----------------
         With MsfReport
@@ -512,6 +513,9 @@ Partial Public Class FrmTreeViewReports
                     ' The stored key is the upper-cased, trimmed name, matching how the next
                     ' record is compared.
                     DiffBranch = UCase(Trim(ItmReader!BranchName & ""))
+                    DiffMetal = "XXXXXX"
+                    DiffSection = "XXXXXX"
+                    DiffGroup = "..xxxx..df"
                     .AllowMerging = AllowMergingEnum.Free
                     .Rows(.Row).AllowMerging = True
                     .Rows(.Row).TextAlign = TextAlignEnum.CenterCenter
@@ -591,6 +595,8 @@ Partial Public Class FrmTreeViewReports
                     .SetCellStyle(.Row, 2, substyle)
                     .SetCellStyle(.Row, 3, substyle)
                     DiffMetal = UCase(Trim(ItmReader!Metal & ""))
+                    DiffSection = "XXXXXX"
+                    DiffGroup = "..xxxx..df"
                     .AllowMerging = AllowMergingEnum.Free
                     .Rows(.Row).AllowMerging = True
                     .Rows(.Row).TextAlign = TextAlignEnum.CenterCenter
@@ -650,6 +656,7 @@ Partial Public Class FrmTreeViewReports
                     .SetCellStyle(.Row, 2, substyle)
                     .SetCellStyle(.Row, 3, substyle)
                     DiffSection = UCase(Trim(ItmReader!SectionName & ""))
+                    DiffGroup = "..xxxx..df"
                     .AllowMerging = AllowMergingEnum.Free
                     .Rows(.Row).AllowMerging = True
                     .Rows(.Row).TextAlign = TextAlignEnum.CenterCenter
