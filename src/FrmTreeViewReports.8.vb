@@ -27,6 +27,7 @@ Partial Public Class FrmTreeViewReports
         Dim tem As String = ""
         sqlcon.ConnectionString = conset.TranStr
         sqlcon.Open()
+        sqlcon.Dispose()
         Dim K As Integer = 0
         Dim TestArr(100) As String
         K = 0
@@ -164,6 +165,8 @@ Partial Public Class FrmTreeViewReports
             ORANGE = MsfReport.Styles.Add("Orange")
             ORANGE.BackColor = Color.Red
             Dim BRANCHSTYLE As C1.Win.C1FlexGrid.CellStyle
+            BRANCHSTYLE = MsfReport.Styles.Add("BranchHead")
+            BRANCHSTYLE.Font = FHead
             Dim style1 As C1.Win.C1FlexGrid.CellStyle
             style1 = MsfReport.Styles.Add("test")
             style1 = MsfReport.Styles.Add("b")
@@ -359,6 +362,7 @@ Partial Public Class FrmTreeViewReports
                     .Item(.Row, 4) = UCase(Trim(SSQL.Item("BranchName") & "")) : .Item(.Row, 5) = UCase(Trim(SSQL.Item("BranchName") & ""))
                     .SetCellStyle(.Row, 0, BRANCHSTYLE) : .SetCellStyle(.Row, 1, BRANCHSTYLE) : .SetCellStyle(.Row, 2, BRANCHSTYLE) : .SetCellStyle(.Row, 3, BRANCHSTYLE)
                     PrvSubCat = UCase(Trim(SSQL.Item("BranchName") & ""))
+                    PrvMetal = "XXXXXX"
 
                     MsfReport.AllowMerging = C1.Win.C1FlexGrid.AllowMergingEnum.Free
                     .Rows(.Row).AllowMerging = True
@@ -422,6 +426,7 @@ Partial Public Class FrmTreeViewReports
                     .Item(.Row, 0) = UCase(Trim(SSQL.Item("Metal") & "")) : .Item(.Row, 1) = UCase(Trim(SSQL.Item("Metal") & "")) : .Item(.Row, 2) = UCase(Trim(SSQL.Item("Metal") & "")) : .Item(.Row, 3) = UCase(Trim(SSQL.Item("Metal") & "")) : .Item(.Row, 4) = UCase(Trim(SSQL.Item("Metal") & "")) : .Item(.Row, 5) = UCase(Trim(SSQL.Item("Metal") & ""))
                     .SetCellStyle(.Row, 0, STR3) : .SetCellStyle(.Row, 1, STR3) : .SetCellStyle(.Row, 2, STR3) : .SetCellStyle(.Row, 3, STR3)
                     PrvMetal = UCase(Trim(SSQL.Item("Metal") & ""))
+                    PrvSection = "XXXXXX"
                     MsfReport.AllowMerging = C1.Win.C1FlexGrid.AllowMergingEnum.Free
                     .Rows(.Row).AllowMerging = True
                     .Rows(.Row).TextAlign = C1.Win.C1FlexGrid.TextAlignEnum.CenterCenter
@@ -467,6 +472,7 @@ Partial Public Class FrmTreeViewReports
                     .Item(.Row, 0) = UCase(Trim(SSQL.Item("SectionName") & "")) : .Item(.Row, 1) = UCase(Trim(SSQL.Item("SectionName") & "")) : .Item(.Row, 2) = UCase(Trim(SSQL.Item("SectionName") & "")) : .Item(.Row, 3) = UCase(Trim(SSQL.Item("SectionName") & "")) : .Item(.Row, 4) = UCase(Trim(SSQL.Item("SectionName") & "")) : .Item(.Row, 5) = UCase(Trim(SSQL.Item("SectionName") & ""))
                     .SetCellStyle(.Row, 0, STR3) : .SetCellStyle(.Row, 1, STR3) : .SetCellStyle(.Row, 2, STR3) : .SetCellStyle(.Row, 3, STR3)
                     PrvSection = UCase(Trim(SSQL.Item("SectionName") & ""))
+                    PrvStockgrp = "..xxxx..df"
                     MsfReport.AllowMerging = C1.Win.C1FlexGrid.AllowMergingEnum.Free
                     .Rows(.Row).AllowMerging = True
                     .Rows(.Row).TextAlign = C1.Win.C1FlexGrid.TextAlignEnum.CenterCenter
