@@ -29,6 +29,7 @@ Partial Public Class FrmTreeViewReports
         Dim bsstr As String = ""
         BSCon.ConnectionString = TranStr
         BSCon.Open()
+        BSCon.Close()
         Dim TableCnt As Integer = 0
         Dim VTable(100) As String
         TableCnt = 0
@@ -50,7 +51,7 @@ Partial Public Class FrmTreeViewReports
             ' Only the first SELECT carries the INTO clause, because with UNION ALL SQL Server
             ' takes INTO from the first query alone. The whole union then fills one table in
             ' RepTranDB, named SKSalSecSum followed by Node_ID.
-            bsstr = bsstr & "SubCode,sum(Pieces) Qty,sum(GrsWeight) GrossWt,sum(NetWeight) NetWt " & IIf(iCount = 0, " into  " & RepTranDB & ".Dbo.SKSalSecSum" & Trim(Node_ID) & " ", "") & " from Taged D "
+            bsstr = bsstr & "SubCode,sum(Pieces) Qty,sum(GrsWeight) GrossWt,sum(NetWeight) NetWt " & IIf(iCount = 0, " into  " & RepTranDB & ".Dbo.SKSalSecSum" & Trim(Node_ID) & " ", "") & " from " & VTable(iCount) & "Taged D "
             ' This keeps tags in stock as of the To date: received on or before it, and either
             ' never issued (IDate NULL or empty) or issued after it. Rows with de = 'Y' are
             ' dropped, and a NULL de is kept. Only the To date bounds the rows.
@@ -337,6 +338,10 @@ Partial Public Class FrmTreeViewReports
 
             Dim StyBranchHead As C1.Win.C1FlexGrid.CellStyle
             Dim StyGroupHead As C1.Win.C1FlexGrid.CellStyle
+            StyBranchHead = MsfReport.Styles.Add("BranchHead")
+            StyBranchHead.Font = Fhead2
+            StyGroupHead = MsfReport.Styles.Add("GroupHead")
+            StyGroupHead.Font = Fhead1
 
             ' These sentinel values make the first record open every heading level. vTagNo holds
             ' the current SectionName.
@@ -476,6 +481,9 @@ Partial Public Class FrmTreeViewReports
 
 
                     vBranch = UCase(Trim(Rs1!BranchName & ""))
+                    vMetal = "XXXXXX"
+                    vTagNo = "XXXXXX"
+                    vSubGroup = "..xxxx..df"
                     .AllowMerging = C1.Win.C1FlexGrid.AllowMergingEnum.Free
 
                     .Rows(.Row).AllowMerging = True
@@ -575,6 +583,8 @@ Partial Public Class FrmTreeViewReports
                     .SetCellStyle(.Row, 3, StyGroupHead)
 
                     vMetal = UCase(Trim(Rs1!Metal & ""))
+                    vTagNo = "XXXXXX"
+                    vSubGroup = "..xxxx..df"
                     .AllowMerging = C1.Win.C1FlexGrid.AllowMergingEnum.Free
                     .Rows(.Row).AllowMerging = True
                     .Rows(.Row).TextAlign = C1.Win.C1FlexGrid.TextAlignEnum.CenterCenter
@@ -649,6 +659,7 @@ Partial Public Class FrmTreeViewReports
                     .SetCellStyle(.Row, 3, StyGroupHead)
 
                     vTagNo = UCase(Trim(Rs1!SectionName & ""))
+                    vSubGroup = "..xxxx..df"
                     .AllowMerging = C1.Win.C1FlexGrid.AllowMergingEnum.Free
                     .Rows(.Row).AllowMerging = True
                     .Rows(.Row).TextAlign = C1.Win.C1FlexGrid.TextAlignEnum.CenterCenter
