@@ -100,6 +100,7 @@ Public Class FrmUserAuthentication
                     ErrDesc = ""
                     ScanSubItems(LoadMainMenu)
                     If ScanMenu = False And Trim(ErrDesc) <> "" Then
+                        MsgBox(ErrDesc, MsgBoxStyle.Exclamation)
                     End If
                 End If
             Next
@@ -315,7 +316,7 @@ ERR1:
                     ProductList.Nodes(MainMnuID).Nodes(SubMenuID).Nodes(SubMnuId).Nodes(SubMnuId1).Nodes(SubMnuId2).Nodes(SubMnuId3).Nodes(SubMnuId4).Tag = CurrentItem.Tag
                     ProductList.Nodes(MainMnuID).Nodes(SubMenuID).Nodes(SubMnuId).Nodes(SubMnuId1).Nodes(SubMnuId2).Nodes(SubMnuId3).Nodes(SubMnuId4).Name = "STOCKGROUP"
                     ProductList.Nodes(MainMnuID).Nodes(SubMenuID).Nodes(SubMnuId).Nodes(SubMnuId1).Nodes(SubMnuId2).Nodes(SubMnuId3).Nodes(SubMnuId4).ForeColor = Color.DarkGoldenrod
-                    ScanSubMenuItems4(CurrentItem)
+                    ScanDeeperItems(CurrentItem, ProductList.Nodes(MainMnuID).Nodes(SubMenuID).Nodes(SubMnuId).Nodes(SubMnuId1).Nodes(SubMnuId2).Nodes(SubMnuId3).Nodes(SubMnuId4))
                 Else
                     SubMnuId4 = SubMnuId4 + 1
                     ProductList.Nodes(MainMnuID).Nodes(SubMenuID).Nodes(SubMnuId).Nodes(SubMnuId1).Nodes(SubMnuId2).Nodes(SubMnuId3).Nodes.Add(New TreeNode(CurrentItem.Text))
@@ -332,6 +333,20 @@ ERR1:
 ERR1:
         ErrDesc = Err.Description
         ScanMenu = False
+    End Sub
+    'level7 and deeper
+    Private Sub ScanDeeperItems(ByVal menuItem As System.Windows.Forms.MenuItem, ByVal parentNode As TreeNode)
+        For Each CurrentItem As System.Windows.Forms.MenuItem In menuItem.MenuItems
+            MenuID = MenuID + 1
+            If CurrentItem.Visible = True Then
+                Dim ChildNode As New TreeNode(CurrentItem.Text)
+                ChildNode.Tag = CurrentItem.Tag
+                ChildNode.Name = "STOCKGROUP"
+                ChildNode.ForeColor = Color.DarkGoldenrod
+                parentNode.Nodes.Add(ChildNode)
+                If CurrentItem.IsParent Then ScanDeeperItems(CurrentItem, ChildNode)
+            End If
+        Next
     End Sub
 
 
