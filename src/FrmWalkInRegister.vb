@@ -88,7 +88,7 @@ Public Class FrmWalkInRegister
         ' Metal names plus a single 'SCHEME' row. The chosen text is saved in the VisitType
         ' column.
         CboMetal = conset.FillComboBoxNormal(CboMetal, "Select MetalName Name from Metal union Select Top 1 'SCHEME' Name from Metal Order by Name", MainCon, "")
-        CboMetalV = conset.FillComboBoxNormal(CboMetal, "Select MetalName Name from Metal union Select Top 1 'SCHEME' Name from Metal Order by Name", MainCon, "ALL")
+        CboMetalV = conset.FillComboBoxNormal(CboMetalV, "Select MetalName Name from Metal union Select Top 1 'SCHEME' Name from Metal Order by Name", MainCon, "ALL")
         ' Branch and cash counter are limited to this workstation's Node_ID. Their combo text is
         ' later split at a backtick, and the part after it is used as the code.
         CboBranch = conset.FillComboBox(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter where node_id='" & Trim(Node_ID) & "' and isnull(active,'')<>'N')", MainCon, "")
@@ -170,6 +170,7 @@ Public Class FrmWalkInRegister
         If RadioNew.Checked = True Then
             If MsgBox("Do You Want Save", MsgBoxStyle.YesNo, "S.Solsatro") = MsgBoxResult.No Then MsgBox("No Record Save", MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro") : Exit Sub
         ElseIf RadioModify.Checked = True Then
+            If Msf.Row < Msf.Rows.Fixed OrElse Val(Msf.Item(Msf.Row, "Sno") & "") <> 0 Then MsgBox("Invalid Entry") : Exit Sub
             If MsgBox("Do You Want Modify Changes", MsgBoxStyle.YesNo, "S.Solsatro") = MsgBoxResult.No Then MsgBox("No Record Changes", MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "S.Solsatro") : Exit Sub
         Else
             Exit Sub
@@ -364,9 +365,10 @@ ErrGen:
         If Trim(Err.Description) <> "" Then
             If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 ' Retrying starts again from the lock wait and reads a fresh RefNo.
-                Err.Description = "" : GoTo L2
+                Err.Description = "" : If Ctr = 1 Then MainSales.Rollback()
+                GoTo L2
             Else
-                Err.Description = "" : MainSales.Rollback()
+                Err.Description = "" : If Ctr = 1 Then MainSales.Rollback()
             End If
         Else
             ' Only the commit makes the entry and the lock release visible to other workstations.
@@ -489,7 +491,6 @@ ErrGen:
         Dim Qry As String = ""
         Dim SqlCon As SqlConnection = New SqlConnection
         SqlCon.ConnectionString = RepTranStr
-        SqlCon.Open()
         ' Each workstation works in its own SKWalkIn<Node_ID> table, which is emptied before it is
         ' refilled.
         SKCLEAR("SKWalkIn" & Node_ID, RepTranCon)
@@ -570,9 +571,9 @@ ErrGen:
             .Cols(9).Width = 270
             Dim I As Integer = 0
             .Rows(0).HeightDisplay = 30
-            ' Column 0 gets a running number. The range stops short of the last three summary
+            ' Column 0 gets a running number. The range stops short of the four summary
             ' rows.
-            For I = 1 To .Rows.Count - 4
+            For I = 1 To .Rows.Count - 5
                 .Item(I, 0) = I
                 .Rows(I).HeightDisplay = 25
             Next
@@ -759,6 +760,7 @@ ErrGen:
     ''' </summary>
     Private Sub CmdDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdDelete.Click
         If RadioShow.Checked = True Then MsgBox("You have selected Show Option") : Exit Sub
+        If Msf.Row < Msf.Rows.Fixed OrElse Val(Msf.Item(Msf.Row, "Sno") & "") <> 0 Then MsgBox("Invalid Entry") : Exit Sub
         ' No is the default button.
         If MsgBox("Are You Confirm Delete", MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "S.Solsatro") = MsgBoxResult.Yes Then
             ' This runs as a separate statement and is not part of any save transaction.
