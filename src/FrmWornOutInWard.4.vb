@@ -29,6 +29,7 @@ Partial Public Class FrmWornOutInWard
                     TxtBalPcs.Text = Val(TxtLotPcs.Text) - Val(TxtPlusPcs.Text)
                     TxtBalWt.Text = Val(TxtLotWt.Text) - Val(TxtPlusWt.Text)
                 End If
+                sdr.Close()
             End If
             ' Focus moves on whether or not a lot was found.
             TxtNode_Id.Focus()
