@@ -191,13 +191,12 @@ Partial Public Class FrmWornOutInWard
             End If
 
         End If
-        ' Nothing in this method closes RepCon after the fill.
+        ' RepCon is not opened here: the adapter's Fill opens it and closes it again.
         Dim RepCon As SqlConnection
         Dim MyCommand As SqlClient.SqlDataAdapter
         Dim MyDataSet As DataSet
         RepCon = New SqlConnection
         RepCon.ConnectionString = conset.RepTranStr
-        RepCon.Open()
         ' Every row carries Sno 0 from stage one, so this filter keeps them all. Data rows get Rno
         ' 0 and the total row gets 999, so the total always sorts last.
         SSQL = "select 0 Sno,Convert(varchar,RDate,103) Dates,RecIssNo VoucherNo,FromBranch,ToBranch,isnull(ItemName,'') +  ' ' + isnull(TagTypeName,'') COLLATE SQL_Latin1_General_CP1_CI_AS Particulars,Pieces,Weight GrsWeight,NetWeight,LessWeight,StnWt,DiamondPcs DiaPcs,DiaWtCt DiaCt,cast(Rate as decimal(15,2)) Rate,Total,StoneAmt,DiamondAmt,Branch,TransBranch,RDate,YearControl,RecIssNo,RefNo,YearControl BRecdYearControl,RefNo BRecdRefNo,RDate LRDate,RecISsNo BRecdRecIssNo,0 Rno,Sele,DealerSeal from SKWOInPrint" & Trim(conset.Node_ID) & Trim(conset.ComputerID) & " where Sno=0 "
