@@ -93,7 +93,6 @@ Partial Public Class FrmWornOutInWard
         End If
         Dim SqlCon As New SqlConnection
         SqlCon.ConnectionString = TranStr
-        SqlCon.Open()
         With MsfSales
             Dim FlaggridAdapter As New SqlClient.SqlDataAdapter(SqlStr, SqlCon)
             Dim FlaggridDataSet As New DataSet
