@@ -126,7 +126,6 @@ Partial Public Class FrmWornOutInWard
         SqlStr = "Select * from SKColsPrint" & Trim(conset.Node_ID) & Trim(conset.ComputerID) & "  Order by sno,Details"
         Dim SKcn1 As New SqlConnection
         SKcn1.ConnectionString = conset.RepTranStr
-        SKcn1.Open()
         DataSalView.Visible = False : DataColl.Visible = False
         SKDa = New SqlDataAdapter(SqlStr, SKcn1)
         Ds1 = New DataSet()
@@ -262,9 +261,9 @@ Partial Public Class FrmWornOutInWard
         ' and received rows collapse into one line per group. Stoneline 999999999 makes that line
         ' sort after the received detail it stands for.
         If UCase(Trim(conset.compcode)) = "SRRD0" Or UCase(Trim(conset.compcode)) = "SRRB4" Or UCase(Trim(conset.compcode)) = "SRRB5" Or UCase(Trim(conset.compcode)) = "SRRR0" Then
-            SqlStr = "Select * from SKSalsPrint1" + Trim(conset.Node_ID) + Trim(conset.ComputerID) + " C  where isnull(reciss,'')<>'R' "
+            SqlStr = "Select * into SKSalsPrint" + Trim(conset.Node_ID) + Trim(conset.ComputerID) + " from SKSalsPrint1" + Trim(conset.Node_ID) + Trim(conset.ComputerID) + " C  where isnull(reciss,'')<>'R' "
             SqlStr = SqlStr + " union all"
-            SqlStr = SqlStr + " Select PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff,MetalName,BillRemarks,RecIssNo,sum(Amtbeforedisc) Amtbeforedisc,sum(taxbeforedisc) taxbeforedisc,RDate,Null StockType,KaratName,TagTypeName,"
+            SqlStr = SqlStr + " Select LRNo,LRDate,VehicleNo,PONo,TransportName,PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff,MetalName,BillRemarks,RecIssNo,sum(Amtbeforedisc) Amtbeforedisc,sum(taxbeforedisc) taxbeforedisc,RDate,Null StockType,KaratName,TagTypeName,"
             SqlStr = SqlStr + "sum(PSWt) PSWt,Null SalesSHName,TaxType,999999999 Stoneline,RecIss,0 Sno,Null StoneCalc,DiaStone,serno,Null ItemName,"
             SqlStr = SqlStr + "Null HSNCode,Null TagId,sum(Pieces) Pieces,sum(Weight) Weight,sum(NetWeight) NetWeight,0 Rate,"
             SqlStr = SqlStr + "sum(Amount) Amount,sum(Tax) Tax,sum(Total) Total,sum(DiaWtCt) DiaWtCt,sum(StnWt) StnWt,sum(DiamondAmt) DiamondAmt,sum(StoneAmt) StoneAmt,"
@@ -274,8 +273,15 @@ Partial Public Class FrmWornOutInWard
             SqlStr = SqlStr + ",Salutation,PartyNAme,DoorNo,Add1,Add2,Add3,Area,City,PinCode,GstNos,PanNo,Phone,Cell,sum(TCSPer) TCSPer,sum(TCS) TCS,TaxPer,sum(IGST) IGST,sum(CGST) CGST,sum(SGST) SGST"
             SqlStr = SqlStr + " from SKSalsPrint1" + Trim(conset.Node_ID) + Trim(conset.ComputerID) + " C where isnull(reciss,'')='R' "
             SqlStr = SqlStr + " group by MetalName,BillRemarks,RecIssNo,RDate,KaratName,TagTypeName,TaxType,RecIss,DiaStone,SerNo,GRate,SRate,TCusCode,Metal"
-            SqlStr = SqlStr + ",TaxPer ,Salutation,PartyNAme,DoorNo,Add1,Add2,Add3,Area,City,PinCode,GstNos,PanNo,Phone,Cell,PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff"
+            SqlStr = SqlStr + ",TaxPer ,Salutation,PartyNAme,DoorNo,Add1,Add2,Add3,Area,City,PinCode,GstNos,PanNo,Phone,Cell,PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff,LRNo,LRDate,VehicleNo,PONo,TransportName"
             SqlStr = SqlStr + " Order by C.RecIss,StoneLine,Sno "
+
+            If conset.SKCREATE(SqlStr, conset.RepTranCon) = False Then
+                MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Mohan")
+                Exit Sub
+            End If
+
+            SqlStr = "Select * from SKSalsPrint" + Trim(conset.Node_ID) + Trim(conset.ComputerID) + " C Order by C.RecIss,StoneLine,Sno,ItemName "
         ElseIf MsgBox("Summary", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "R.Mohan") = MsgBoxResult.Yes Then
             SqlStr = " Select LRNo,LRDate,VehicleNo,PONo,TransportName,PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff,MetalName,BillRemarks,RecIssNo,sum(Amtbeforedisc) Amtbeforedisc,sum(taxbeforedisc) taxbeforedisc,RDate,Null StockType,KaratName,TagTypeName," _
                    & "sum(PSWt) PSWt,Null SalesSHName,TaxType,999999999 Stoneline,RecIss,Sno,Null StoneCalc,DiaStone,serno,StockType ItemName," _
@@ -327,7 +333,6 @@ Partial Public Class FrmWornOutInWard
 
         Dim SKcn As New SqlConnection
         SKcn.ConnectionString = conset.RepTranStr
-        SKcn.Open()
         SKDa1 = New SqlDataAdapter(SqlStr, SKcn)
         Ds3 = New DataSet()
         SKDa1.Fill(Ds3, ("SKOnlSalView" + Trim(conset.Node_ID) + Trim(conset.ComputerID)))
