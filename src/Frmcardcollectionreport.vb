@@ -328,7 +328,6 @@ Public Class FrmCardCollectionReport
             StrQry = StrQry & " order by BankNames,EntryPoint,sno,BillNo"
             Dim cn As New SqlConnection
             cn.ConnectionString = RepTranStr
-            cn.Open()
             Dim da As New SqlDataAdapter(StrQry, cn)
             Dim ds As New DataSet
             da.Fill(ds, "SKPurDetails" & Node_ID)
@@ -529,7 +528,7 @@ Public Class FrmCardCollectionReport
                 Dim NewChqNo As String = ""
                 ' Header and total rows carry Null keys, so this test limits the edit to detail
                 ' rows.
-                If Trim(.Item(.Row, "BillNos") & "") <> "" And Val(.Item(.Row, "BillNo") & "") <> 1 And Trim(.Item(.Row, "YearControl") & "") <> "" And Trim(.Item(.Row, "RDate") & "") <> "" And Val(.Item(.Row, "Branch") & "") <> 0 Then
+                If Trim(.Item(.Row, "BillNos") & "") <> "" And Val(.Item(.Row, "BillNo") & "") <> 0 And Trim(.Item(.Row, "YearControl") & "") <> "" And Trim(.Item(.Row, "RDate") & "") <> "" And Val(.Item(.Row, "Branch") & "") <> 0 Then
                     NewChqNo = Trim(InputBox("Enter The Cheque/Card Number", "R.Mohan", Trim(.Item(.Row, "CardNo") & "")))
                     If Trim(NewChqNo) = "" Then
                         MsgBox("Invalid Cheque/Card Number")
