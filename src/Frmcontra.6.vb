@@ -22,9 +22,9 @@ Partial Public Class FrmContra
                 ' lookup does not return exactly one item, loading stops with only the header row.
                 If .Rows.Count = 1 Then
                     CboBank = FillComboBox1(CboBank, "select CUSNAME NAME,CusCode CODE from Customer where CusCode=" & Val(SS("AgainstCusCode") & ""), MainCon, "", 1)
-                    If CboBank.Items.Count = 1 Then CboBank.Text = CboBank.Items(0) Else MsgBox("Invalid Account Details") : Exit Sub
+                    If CboBank.Items.Count = 1 Then CboBank.Text = CboBank.Items(0) Else MsgBox("Invalid Account Details") : SS.Close() : Exit Sub
                     CboCashCounter = FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and CashcounterCode='" & Replace(Trim(SS("CashCounterCode") & ""), "'", "''") & "'", MainCon, "")
-                    If CboCashCounter.Items.Count = 1 Then CboCashCounter.Text = CboCashCounter.Items(0) Else MsgBox("Invalid CashCounter Details") : Exit Sub
+                    If CboCashCounter.Items.Count = 1 Then CboCashCounter.Text = CboCashCounter.Items(0) Else MsgBox("Invalid CashCounter Details") : SS.Close() : Exit Sub
                     DtpDate.Value = Format(SS("RDate"), "dd/MMM/yyyy")
                 End If
                 With Msf
@@ -127,7 +127,7 @@ Partial Public Class FrmContra
                 ' follows the current row.
                 If .Visible = True Then Exit Sub
                 .Visible = True
-                SKCon.ConnectionString = MainStr : SKCon.Open()
+                SKCon.ConnectionString = MainStr
                 Dim SKCmd As SqlClient.SqlDataAdapter, SKDs As DataSet, I As Integer
                 SQLQuery = ""
                 SQLQuery = "Select 0 SNo,Oper_SHName StaffName,OperName Description,Oper_Code,CusCode From Operator where isnull(de,'')<>'Y' "
