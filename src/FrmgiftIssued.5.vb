@@ -43,8 +43,10 @@ Partial Public Class FrmGiftIssued
                 If CmbSubProduct.Items.Count > 0 Then CmbSubProduct.Text = CmbSubProduct.Items(0)
                 CmbSubProduct_KeyDown(CmbSubProduct, e)
                 TxtPieces.Focus()
+                rs.Close()
                 Exit Sub
             End While
+            rs.Close()
             If n = 0 Then
                 StrNonTag = "Y"
                 n = n + 1
@@ -62,8 +64,10 @@ Partial Public Class FrmGiftIssued
                     If CmbSubProduct.Items.Count > 0 Then CmbSubProduct.Text = CmbSubProduct.Items(0)
                     CmbSubProduct_KeyDown(CmbSubProduct, e)
                     TxtPieces.Focus()
+                    rs.Close()
                     Exit Sub
                 End While
+                rs.Close()
                 MsgBox("Invalid Gift Product")
             End If
         ElseIf e.KeyCode = Keys.Escape Then
