@@ -124,6 +124,7 @@ Partial Public Class FrmSales
                     TxtPanNo_KeyDown(TxtPanNo, e)
                     Exit Sub
                 End If
+                rs.Close()
             Else
                 TxtCusID.Text = ""
                 TxtCell.Text = ""
