@@ -771,13 +771,13 @@ Partial Public Class FrmSales
         PrintLine(1, "----------------------------------------------")
         PrintLine(1, "")
 
-        ' DataColl holds the payments. Receipt rows are summed into TPScharAmt and all others into
-        ' TRecPRnAmt.
+        ' DataColl holds the payments. Receipt rows are summed into TPScharAmt, ORDER issue rows
+        ' into neither, and all others into TRecPRnAmt.
         With DataColl
             For j = 0 To .RowCount - 2
                 If UCase(Trim(.Item("RecIss", j).Value & "")) = "R" Then
                     TPScharAmt = Val(TPScharAmt) + Val(Trim(.Item("Amounts", j).Value & ""))
-                ElseIf UCase(Trim(Str(0))) = "ORDER" And UCase(Trim(.Item("RecIss", j).Value & "")) = "I" Then
+                ElseIf UCase(Trim(LSet(Trim(.Item("Details", j).Value & ""), 7))) = "ORDER" And UCase(Trim(.Item("RecIss", j).Value & "")) = "I" Then
                 Else
                     TRecPRnAmt = Val(TRecPRnAmt) + Val(Trim(.Item("Amounts", j).Value & ""))
                 End If
