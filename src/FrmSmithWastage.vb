@@ -85,6 +85,7 @@ Public Class FrmSmithWastage
         If HoCon = False Then
             MsgBox("Head Office Not Set")
             Me.Close()
+            Exit Sub
         End If
 
         CboSize = FillComboBoxNormal(CboSize, "Select SizeName Name from SizeMaster where isnull(Active,'')<>'N' Order by Name", MainCon, "")
@@ -96,7 +97,6 @@ Public Class FrmSmithWastage
         With Msf
             Cnt = New SqlClient.SqlConnection
             Cnt.ConnectionString = MainStr
-            Cnt.Open()
 
             ' The order of these columns fixes the grid indices used in Msf_KeyDown: 0 SNo, 1
             ' SubProName, 2 Code, 3 From, 4 To, 5 Rate, 6-9 wastage, 10-13 making charge, 14-17
@@ -477,7 +477,6 @@ Public Class FrmSmithWastage
         Dim Cnt As SqlConnection
         Cnt = New SqlConnection
         Cnt.ConnectionString = HeadMainStr
-        Cnt.Open()
         Dim StrQuery As String = ""
         Bdt = New Data.DataTable
         daf = New SqlDataAdapter("Select * from branch Order by BranchCode", Cnt)
@@ -584,6 +583,16 @@ Public Class FrmSmithWastage
             cmd.Transaction = trn
         End If
 
+        ' The BControl row is locked inside the transaction and RefNo is read again, so another
+        ' save waits here until this one commits.
+        cmdH.CommandText = "Update " & HeadTranDB & ".Dbo.Bcontrol set RefNo=RefNo"
+        cmdH.ExecuteNonQuery()
+        cmdH.CommandText = "Select RefNo from " & HeadTranDB & ".Dbo.BControl"
+        drH = cmdH.ExecuteReader
+        If drH.Read = True Then
+            If Not drH!RefNo Is System.DBNull.Value Then RefNo = drH!RefNo
+        End If
+        drH.Close()
         ' Writing the unchanged RefNo inside the transaction locks the BControl row until commit
         ' or rollback.
         cmdH.CommandText = "Update " & HeadTranDB & ".Dbo.Bcontrol set RefNo=" & RefNo
@@ -722,10 +731,12 @@ Public Class FrmSmithWastage
 LL:
         If Trim(Err.Description) <> "" Then
             MsgBox(Err.Description, MsgBoxStyle.Critical, "LANVALIO Warning")
-            trnH.Rollback()
-            If HeadOffice = False Then
+            If trnH IsNot Nothing AndAlso trnH.Connection IsNot Nothing Then trnH.Rollback()
+            If HeadOffice = False AndAlso trn IsNot Nothing AndAlso trn.Connection IsNot Nothing Then
                 trn.Rollback()
             End If
+            If cntH IsNot Nothing Then cntH.Close()
+            If cntB IsNot Nothing Then cntB.Close()
             Exit Sub
         Else
 HH:
@@ -738,6 +749,8 @@ HH:
             If HeadOffice = False Then
                 trn.Commit()
             End If
+            cntH.Close()
+            If cntB IsNot Nothing Then cntB.Close()
             ' Save is disabled before RadioNew_Click runs, so that call does not prompt to save
             ' again.
             cmdSave.Enabled = False
@@ -799,6 +812,7 @@ LL:
         If HoCon = False Then
             MsgBox("Head Office Not Set")
             Me.Close()
+            Exit Sub
         End If
 
         Dim DR As SqlDataReader
@@ -828,7 +842,6 @@ LL:
             Dim StrQuery As String = ""
             Cnt = New SqlClient.SqlConnection
             Cnt.ConnectionString = MainStr
-            Cnt.Open()
 
             StrQuery = "Select 0 SNo,(select top 1 SubProName from SubProduct where Subcode=D.Subcode) SubProName,Rno Code,FromWeight [From],ToWeight [To],Rate,WasPer,WasGm,WasFix,WasPcs,MCPer,McGm,McFix,MCPcs,HMPer,HMGm,HMFix,HMPcs,Purity,RatePlusPer [BRP%],RefNo,ProCode from SmithHMMCWastage D where isnull(de,'')<>'Y' "
             StrQuery += " and isnull(SubCode,0)=(select SubCode from SubProduct where SubProName='" & Replace(Trim(CboProductGroup.Text), "'", "''") & "') "
@@ -987,7 +1000,6 @@ LL:
             Dim i As Integer = 0
             Cnt = New SqlClient.SqlConnection
             Cnt.ConnectionString = MainStr
-            Cnt.Open()
 
             StrQuery = "Select 0 Sno,SubProName ProductName,SubCode,(select top 1 ProName from Product where ProCode=D.ProCode) ProductSubGroup,ProCode,"
             StrQuery += "(Select top 1 StockGroup from stockgroup where StockGroupCode=(Select top 1 StockGroupCode from ProductGroup where ProductGroupCode=(select top 1 ProductGroupCode from Product where ProCode=D.ProCode)))StockGroup,"
@@ -1058,6 +1070,7 @@ LL:
         If HoCon = False Then
             MsgBox("Head Office Not Set")
             Me.Close()
+            Exit Sub
         End If
 
         With FrameView
@@ -1092,6 +1105,7 @@ LL:
         If HoCon = False Then
             MsgBox("Head Office Not Set")
             Me.Close()
+            Exit Sub
         End If
 
         With FrameView
@@ -1264,7 +1278,6 @@ LL:
                 Dim StrQuery As String = ""
                 Cnt = New SqlClient.SqlConnection
                 Cnt.ConnectionString = MainStr
-                Cnt.Open()
 
                 StrQuery = ""
                 StrQuery = "Select 0 SNo,Oper_SHName Smith,CusName SmithName,CusCode From Customer "
@@ -1321,7 +1334,7 @@ LL:
                 .Focus()
             ElseIf e.KeyCode = Keys.Enter Then
                 If .Rows.Count <= 1 Then Exit Sub
-                CboProductGroup.Text = .Item(.Row, 2) & "`" & Val(.Item(.Row, 3) & "")
+                CboProductGroup.Text = .Item(.Row, 2) & ""
                 CboProductGroup_KeyDown(CboProductGroup, e)
                 .Visible = False
             End If
@@ -1351,7 +1364,6 @@ LL:
                 Dim StrQuery As String = ""
                 Cnt = New SqlClient.SqlConnection
                 Cnt.ConnectionString = MainStr
-                Cnt.Open()
 
                 StrQuery = ""
                 StrQuery = "Select 0 SNo,SubSHName ProductName,SubProName Description,SubCode From SubProduct "
