@@ -396,6 +396,7 @@ Public Class FrmStaffSummary
 
 
         Msf.Focus()
+        Conn.Close()
 
     End Sub
 
