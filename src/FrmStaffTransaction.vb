@@ -357,6 +357,7 @@ Public Class FrmStaffTransaction
             ' KeyDown.
             .Focus()
         End With
+        Con.Close()
     End Sub
 
     Private Sub Msf_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Msf.KeyDown
