@@ -121,7 +121,6 @@ Partial Public Class FrmStockOutWardReport
         SqlStr = "Select * from SKColsPrint" & Trim(conset.Node_ID) & Trim(conset.ComputerID) & "  Order by sno,Details"
         cn = New SqlConnection
         cn.ConnectionString = RepTranStr
-        cn.Open()
 
         DataSalView.Visible = False
         DataColl.Visible = False
@@ -177,6 +176,7 @@ Partial Public Class FrmStockOutWardReport
                 CRSALESEST = CRSALESEST & Val(Trim(DtRe("SEstNo") & ""))
             End If
         End While
+        DtRe.Close()
 
 
         ' Item rows get Sno 0 and stone rows Sno 1. The final Order by C.RecIss, StoneLine, Sno
@@ -254,9 +254,9 @@ Partial Public Class FrmStockOutWardReport
         End If
         ' Only these four company codes skip the Summary question.
         If UCase(Trim(compcode)) = "SRRD0" Or UCase(Trim(compcode)) = "SRRB4" Or UCase(Trim(compcode)) = "SRRB5" Or UCase(Trim(compcode)) = "SRRR0" Then
-            SqlStr = "Select * from SKSalsPrint1" & Trim(conset.Node_ID) & Trim(conset.ComputerID) & " C  where isnull(reciss,'')<>'R' "
+            SqlStr = "Select * into SKSalsPrint" & Trim(conset.Node_ID) & Trim(conset.ComputerID) & " from SKSalsPrint1" & Trim(conset.Node_ID) & Trim(conset.ComputerID) & " C  where isnull(reciss,'')<>'R' "
             SqlStr = SqlStr & " union all"
-            SqlStr = SqlStr & " Select PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff,MetalName,BillRemarks,RecIssNo,sum(Amtbeforedisc) Amtbeforedisc,sum(taxbeforedisc) taxbeforedisc,RDate,Null StockType,KaratName,TagTypeName,"
+            SqlStr = SqlStr & " Select LRNo,LRDate,VehicleNo,PONo,TransportName,PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff,MetalName,BillRemarks,RecIssNo,sum(Amtbeforedisc) Amtbeforedisc,sum(taxbeforedisc) taxbeforedisc,RDate,Null StockType,KaratName,TagTypeName,"
             SqlStr = SqlStr & "sum(PSWt) PSWt,Null SalesSHName,TaxType,999999999 Stoneline,RecIss,0 Sno,Null StoneCalc,DiaStone,serno,Null ItemName,"
             SqlStr = SqlStr & "Null HSNCode,Null TagId,sum(Pieces) Pieces,sum(Weight) Weight,sum(NetWeight) NetWeight,0 Rate,"
             SqlStr = SqlStr & "sum(Amount) Amount,sum(Tax) Tax,sum(Total) Total,sum(DiaWtCt) DiaWtCt,sum(StnWt) StnWt,sum(DiamondAmt) DiamondAmt,sum(StoneAmt) StoneAmt,"
@@ -266,8 +266,13 @@ Partial Public Class FrmStockOutWardReport
             SqlStr = SqlStr & ",Salutation,PartyNAme,DoorNo,Add1,Add2,Add3,Area,City,PinCode,GstNos,PanNo,Phone,Cell,sum(TCSPer) TCSPer,sum(TCS) TCS,TaxPer,sum(IGST) IGST,sum(CGST) CGST,sum(SGST) SGST"
             SqlStr = SqlStr & " from SKSalsPrint1" & Trim(conset.Node_ID) & Trim(conset.ComputerID) & " C where isnull(reciss,'')='R' "
             SqlStr = SqlStr & " group by MetalName,BillRemarks,RecIssNo,RDate,KaratName,TagTypeName,TaxType,RecIss,DiaStone,SerNo,GRate,SRate,TCusCode,Metal"
-            SqlStr = SqlStr & ",TaxPer ,Salutation,PartyNAme,DoorNo,Add1,Add2,Add3,Area,City,PinCode,GstNos,PanNo,Phone,Cell,PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff"
+            SqlStr = SqlStr & ",TaxPer ,Salutation,PartyNAme,DoorNo,Add1,Add2,Add3,Area,City,PinCode,GstNos,PanNo,Phone,Cell,PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff,LRNo,LRDate,VehicleNo,PONo,TransportName"
             SqlStr = SqlStr & " Order by C.RecIss,StoneLine,Sno "
+            If SKCREATE(SqlStr, RepTranCon) = False Then
+                MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "S.Solsatro")
+                Exit Sub
+            End If
+            SqlStr = "Select * from SKSalsPrint" & Trim(conset.Node_ID) & Trim(conset.ComputerID) & " C Order by C.RecIss,StoneLine,Sno,ItemName "
         Else
             ' Yes keeps only non-receipt rows. They are grouped by StockType, which then shows as
             ' ItemName, and by HSNCode and Sno, so items and stones stay in separate groups.
@@ -327,7 +332,6 @@ Partial Public Class FrmStockOutWardReport
         Dim cnr As SqlConnection
         cnr = New SqlConnection
         cnr.ConnectionString = RepTranStr
-        cnr.Open()
 
         da = New SqlDataAdapter(SqlStr, cnr)
         ds = New DataSet
@@ -402,6 +406,7 @@ Partial Public Class FrmStockOutWardReport
                 PrnBillNo = Val(DtRe("SerNo") & "")
             End If
         End If
+        DtRe.Close()
 
         ' MsfS holds the non-receipt rows and MsfP the receipt rows. Their row counts decide which
         ' sections print.
@@ -451,6 +456,7 @@ Partial Public Class FrmStockOutWardReport
         If DtRe.Read = True Then
             PrintHead = "CREDIT SALES"
         End If
+        DtRe.Close()
 
         SqlStr = "select sum(Amount) Amounts,RecIss,flag Flags,(Select flagdetail from " & MAINDB & ".Dbo.Flag where flag=c.flag COLLATE Latin1_General_CI_AI) Details from collection C where refno=" & Val(RefNo) & " and RecIssNo=" & Val(BillNo) & " and yearcontrol='" & Trim(Recno) & "' and isnull(de,'')<>'Y' and rdate='" & billDte.ToString("dd/MMM/yyyy") & "' and flag in('LS','RO') group By RecIss,Flag Order by Details "
 
@@ -471,6 +477,7 @@ Partial Public Class FrmStockOutWardReport
             End If
 
         End While
+        DtRe.Close()
 
         SqlStr = "select refno from " & Fld1 & " C where refno=" & Val(RefNo) & " and RecIssNo=" & Val(BillNo) & " and yearcontrol='" & Trim(Recno) & "' and isnull(de,'')<>'Y' and rdate='" & billDte.ToString("dd/MMM/yyyy") & "' "
         SqlStr = SqlStr & " and reciss='I' "
@@ -541,9 +548,9 @@ Partial Public Class FrmStockOutWardReport
                 Exit Sub
             End If
 
-            ' Line n of the collection grid is written into set n below, so these ten sets bound
-            ' how many collection lines the voucher can carry.
-            For X = 1 To 10
+            ' Line n of the collection grid is written into set n below, so at least ten sets
+            ' are added, and more when the voucher has more collection lines.
+            For X = 1 To Math.Max(10, MsfC.RowCount - 1)
                 If SKCREATE("Alter Table SKSalsPrint" & Trim(conset.Node_ID) & Trim(conset.ComputerID) & " Add ColPr" & X & "RecIss Varchar(20),ColPr" & X & "Details Text,ColPr" & X & "Amt Decimal(15,2)", RepTranCon) = False Then
                     MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "S.Solsatro")
                     Exit Sub
