@@ -115,10 +115,12 @@ Partial Public Class FrmStockCategoryReport
                     Newdatabase = Mid(Trim(TRANDB), 1, 5) & Format(Val(Mid(Trim(TRANDB), 6, 2)) + 1, "00") & Format(Val(Mid(Trim(TRANDB), 8, 2)) + 1, "00")
                     rsTransfer = SKDATA("Select * from Master.Dbo.SysDatabases where name='" & Trim(Newdatabase) & "'", MainCon)
                     If Not rsTransfer.Read Then
+                        rsTransfer.Close()
                         MsgBox("This " & Newdatabase & " Not Exist", MsgBoxStyle.OkOnly)
                         ' Early exits also go through L0 so the form is not left disabled.
                         GoTo L0
                     End If
+                    rsTransfer.Close()
                     Dim paramSt As String = ""
 
                     TBranch = 0
@@ -202,6 +204,7 @@ Partial Public Class FrmStockCategoryReport
 
 
 L0:
+                    If Err.Number <> 0 Then MsgBox("Process Failed: " & Err.Description, MsgBoxStyle.Critical)
                     ' Each cleanup step is still tried even if an earlier one raises an error.
                     On Error Resume Next
                     Me.Enabled = True
