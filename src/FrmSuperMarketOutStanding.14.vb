@@ -88,6 +88,7 @@ Partial Public Class FrmSuperMarketOutStanding
             ' date. For example, 01/Jan to 31/Jan gives 30.
             Msf.Item(Msf.Row, 2) = DateDiff(DateInterval.Day, PCBillDt, DtpTranDate.Value)
         Loop
+        Rs.Close()
         Dim ssql1 As String
         ssql1 = ""
         ' The table name ends with Node_ID so each workstation has its own copy. It is emptied and
@@ -203,6 +204,7 @@ Partial Public Class FrmSuperMarketOutStanding
         With LstName
             .Items.Clear()
             .Clear()
+            Rs.Close()
             ' DealerSeal comes from the first AcHeadMaster row for the same CusCode.
             Rs = SKDATA("select *,(select Top 1 DealerSeal from " & TRANDB & ".Dbo.AcHeadMaster where CusCode=D.CusCode) DealerSeal from Customer d where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))), MainCon)
             r = 0
