@@ -101,6 +101,7 @@ Partial Public Class FrmSuperMarketOutStanding
                         Amount = Amount - Val(.Item(I, 6))
                     End If
                 Next
+                Call Calc2()
                 Exit Sub
             ElseIf e.KeyCode = Keys.C And e.Modifiers = Keys.Alt Then
                 Dim vreason As String = "", Str As String
