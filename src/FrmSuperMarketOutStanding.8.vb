@@ -136,11 +136,13 @@ Partial Public Class FrmSuperMarketOutStanding
         rd1 = SKDATA("Select * from Collection S where refno=" & Val(bt1) & " and RecIssNo=" & Val(st1) & " and yearcontrol='" & Replace(Trim(yCnt), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & adate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='R'", TranCon)
         If rd1.Read Then
             payMode = "CARD"
+            rd1.Close()
         Else
             rd1.Close()
             rd1 = SKDATA("Select * from Collection S where refno=" & Val(bt1) & " and RecIssNo=" & Val(st1) & " and yearcontrol='" & Replace(Trim(yCnt), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & adate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='Q'", TranCon)
             If rd1.Read Then
                 payMode = "CHEQUE"
+                rd1.Close()
             Else
                 rd1.Close()
                 payMode = "CASH"
@@ -238,6 +240,7 @@ Partial Public Class FrmSuperMarketOutStanding
             lbTable = ""
             PrintLine(1, WorkArray(0) & WorkArray(1) & WorkArray(2) & WorkArray(3))
         Loop
+        rd1.Close()
 
 
         lbTable = "----------------------------------------------"
