@@ -405,8 +405,9 @@ Partial Public Class FrmSuperMarketOutStanding
                     " and node_id='" & Trim(DataView("Node_Id", DataView.CurrentRow.Index).Value) & "' and isnull(bckup,'')='Y'"
             RsData = SKDATA(MySql, conset.TranCon)
             If RsData.Read = True Then
-                MsgBox("Not Allow Date Change") : Exit Sub
+                RsData.Close() : MsgBox("Not Allow Date Change") : Exit Sub
             End If
+            RsData.Close()
             If MsgBox("Confirm Date Change", MsgBoxStyle.YesNo, "M.Raman") = MsgBoxResult.Yes Then
                 Dim Flag As Boolean = False : Dim ChaReason As String = ""
                 ChaReason = InputBox("Change Reason", "M.Raman", "")
@@ -446,6 +447,7 @@ Partial Public Class FrmSuperMarketOutStanding
             If RsData.Read = True Then
                 MsgBox("Not Allow Delete") : RsData.Close() : Exit Sub
             End If
+            RsData.Close()
             If MsgBox("Confirm Delete", MsgBoxStyle.YesNo, "M.Raman") = MsgBoxResult.Yes Then
                 Dim DayCheck As String = ""
                 RsData = SKDATA("Select Max(CurDate) Dates from DateSession where projectcode=1", conset.TranCon)
@@ -453,11 +455,12 @@ Partial Public Class FrmSuperMarketOutStanding
                     If Not Trim(RsData("Dates") & "") = "" Then
                         DayCheck = Format(RsData("Dates"), "dd/MMM/yyyy")
                     Else
-                        MsgBox("Date Session Failed") : Exit Sub
+                        RsData.Close() : MsgBox("Date Session Failed") : Exit Sub
                     End If
                 Else
-                    MsgBox("Date Session Failed") : Exit Sub
+                    RsData.Close() : MsgBox("Date Session Failed") : Exit Sub
                 End If
+                RsData.Close()
                 If Not Format(DataView("RDate", DataView.CurrentRow.Index).Value, "dd/MMM/yyyy") = DayCheck Then
                     If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Or UCase(Trim(compcode)) = "SRR83" Or UCase(Trim(compcode)) = "SRRL0" Then
                         MsgMessage = "Enter the Password for Previous Date Delete" : MsgTitle = "M.Raman"
@@ -508,8 +511,9 @@ Partial Public Class FrmSuperMarketOutStanding
                      " and node_id='" & Trim(DataView("Node_Id", DataView.CurrentRow.Index).Value) & "' and isnull(bckup,'')='Y'"
             RsData = SKDATA(MySql, conset.TranCon)
             If RsData.Read = True Then
-                MsgBox("Not Allow Edit") : Exit Sub
+                RsData.Close() : MsgBox("Not Allow Edit") : Exit Sub
             End If
+            RsData.Close()
             If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Or UCase(Trim(compcode)) = "SRR83" Or UCase(Trim(compcode)) = "SRRL0" Then
                 MsgMessage = "Enter the Password" : MsgTitle = "M.Raman"
                 FrmMsgBox.TxtInput.PasswordChar = "*"
@@ -557,6 +561,7 @@ Partial Public Class FrmSuperMarketOutStanding
                 If Not Val(RsData("Others") & "") = 0 Then TxtOthers.Text = Format(Val(RsData("Others") & ""), "0.00")
                 CboOthers.Text = Trim(RsData("OtherAcName") & "") & "`" & Val(Trim(RsData("OthersAcCode") & ""))
             End If
+            RsData.Close()
             DtpTranDate.Checked = True
             MySql = "Select top 1 CashCounterReport,BillDate,CusCode,(Select top 1 BankName from " & MAINDB & ".Dbo.BankMaster with (nolock) where BankAcCode=D.Cuscode and isnull(Active,'')<>'N') CusName  from Collection D where isnull(de,'')<>'Y' and RecIssNo=" & ERecIssNo & " and RefNo=" & ERefNo & " and YearControl='" & EYearControl & "' and RDate='" & ERDate & "' and Branch=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & " and flag in('C','Q','R','O')  "
             RsData = SKDATA(MySql, conset.TranCon)
@@ -567,6 +572,7 @@ Partial Public Class FrmSuperMarketOutStanding
                     CboColl.Text = "PETTYCASH"
                 End If
             End If
+            RsData.Close()
             EAmount = Val(TxtAmount.Text)
             TxtAmount.Focus()
             DataV = Nothing
