@@ -107,12 +107,7 @@ Public Class FrmTagHistory
             Exit Sub
         End If
 
-        Dim CnTran As New SqlConnection
-
         Dim Cmd1 As String = ""
-
-        CnTran.ConnectionString = TranStr
-        CnTran.Open()
 
         With Msf
 
@@ -442,19 +437,19 @@ Public Class FrmTagHistory
                     ' SusTrans is then matched on RefNo, BillNo, Intlineset and SubCode, and rows
                     ' whose de is 'Y' are left out on both sides. Each charge column repeats this
                     ' same join with a different selected field.
-                    Cmd1 = Cmd1 & "(Select Top 1 Purity from SusTrans S inner Join (select top 1 SubCode,LotNo,RefNo,BillNo,Intlineset from lot where lotno=d.lotno and intlineset=d.lotintlineset and ISNULL(de,'')<>'Y') as L on S.RefNo=L.RefNo where isnull(S.de,'')<>'Y' and S.BillNo=L.BillNo and L.Intlineset=S.Intlineset and S.SubCode=L.SubCode) Purity,"
-                    Cmd1 = Cmd1 & "(Select Top 1 McPcs from SusTrans S inner Join (select top 1 SubCode,LotNo,RefNo,BillNo,Intlineset from lot where lotno=d.lotno and intlineset=d.lotintlineset and ISNULL(de,'')<>'Y') as L on S.RefNo=L.RefNo where isnull(S.de,'')<>'Y' and S.BillNo=L.BillNo and L.Intlineset=S.Intlineset and S.SubCode=L.SubCode) McPcs,"
-                    Cmd1 = Cmd1 & "(Select Top 1 McFix from SusTrans S inner Join (select top 1 SubCode,LotNo,RefNo,BillNo,Intlineset from lot where lotno=d.lotno and intlineset=d.lotintlineset and ISNULL(de,'')<>'Y') as L on S.RefNo=L.RefNo where isnull(S.de,'')<>'Y' and S.BillNo=L.BillNo and L.Intlineset=S.Intlineset and S.SubCode=L.SubCode) McFix,"
-                    Cmd1 = Cmd1 & "(Select Top 1 McGm from SusTrans S inner Join (select top 1 SubCode,LotNo,RefNo,BillNo,Intlineset from lot where lotno=d.lotno and intlineset=d.lotintlineset and ISNULL(de,'')<>'Y') as L on S.RefNo=L.RefNo where isnull(S.de,'')<>'Y' and S.BillNo=L.BillNo and L.Intlineset=S.Intlineset and S.SubCode=L.SubCode) McGm,"
-                    Cmd1 = Cmd1 & "(Select Top 1 McPer from SusTrans S inner Join (select top 1 SubCode,LotNo,RefNo,BillNo,Intlineset from lot where lotno=d.lotno and intlineset=d.lotintlineset and ISNULL(de,'')<>'Y') as L on S.RefNo=L.RefNo where isnull(S.de,'')<>'Y' and S.BillNo=L.BillNo and L.Intlineset=S.Intlineset and S.SubCode=L.SubCode) McPer,"
-                    Cmd1 = Cmd1 & "(Select Top 1 HMPcs from SusTrans S inner Join (select top 1 SubCode,LotNo,RefNo,BillNo,Intlineset from lot where lotno=d.lotno and intlineset=d.lotintlineset and ISNULL(de,'')<>'Y') as L on S.RefNo=L.RefNo where isnull(S.de,'')<>'Y' and S.BillNo=L.BillNo and L.Intlineset=S.Intlineset and S.SubCode=L.SubCode) HMPcs,"
-                    Cmd1 = Cmd1 & "(Select Top 1 HMFix from SusTrans S inner Join (select top 1 SubCode,LotNo,RefNo,BillNo,Intlineset from lot where lotno=d.lotno and intlineset=d.lotintlineset and ISNULL(de,'')<>'Y') as L on S.RefNo=L.RefNo where isnull(S.de,'')<>'Y' and S.BillNo=L.BillNo and L.Intlineset=S.Intlineset and S.SubCode=L.SubCode) HMFix,"
-                    Cmd1 = Cmd1 & "(Select Top 1 HMGm from SusTrans S inner Join (select top 1 SubCode,LotNo,RefNo,BillNo,Intlineset from lot where lotno=d.lotno and intlineset=d.lotintlineset and ISNULL(de,'')<>'Y') as L on S.RefNo=L.RefNo where isnull(S.de,'')<>'Y' and S.BillNo=L.BillNo and L.Intlineset=S.Intlineset and S.SubCode=L.SubCode) HMGm,"
-                    Cmd1 = Cmd1 & "(Select Top 1 HMPer from SusTrans S inner Join (select top 1 SubCode,LotNo,RefNo,BillNo,Intlineset from lot where lotno=d.lotno and intlineset=d.lotintlineset and ISNULL(de,'')<>'Y') as L on S.RefNo=L.RefNo where isnull(S.de,'')<>'Y' and S.BillNo=L.BillNo and L.Intlineset=S.Intlineset and S.SubCode=L.SubCode) HMPer,"
-                    Cmd1 = Cmd1 & "(Select Top 1 WasPcs from SusTrans S inner Join (select top 1 SubCode,LotNo,RefNo,BillNo,Intlineset from lot where lotno=d.lotno and intlineset=d.lotintlineset and ISNULL(de,'')<>'Y') as L on S.RefNo=L.RefNo where isnull(S.de,'')<>'Y' and S.BillNo=L.BillNo and L.Intlineset=S.Intlineset and S.SubCode=L.SubCode) WasPcs,"
-                    Cmd1 = Cmd1 & "(Select Top 1 WasFix from SusTrans S inner Join (select top 1 SubCode,LotNo,RefNo,BillNo,Intlineset from lot where lotno=d.lotno and intlineset=d.lotintlineset and ISNULL(de,'')<>'Y') as L on S.RefNo=L.RefNo where isnull(S.de,'')<>'Y' and S.BillNo=L.BillNo and L.Intlineset=S.Intlineset and S.SubCode=L.SubCode) WasFix,"
-                    Cmd1 = Cmd1 & "(Select Top 1 WasGm from SusTrans S inner Join (select top 1 SubCode,LotNo,RefNo,BillNo,Intlineset from lot where lotno=d.lotno and intlineset=d.lotintlineset and ISNULL(de,'')<>'Y') as L on S.RefNo=L.RefNo where isnull(S.de,'')<>'Y' and S.BillNo=L.BillNo and L.Intlineset=S.Intlineset and S.SubCode=L.SubCode) WasGm,"
-                    Cmd1 = Cmd1 & "(Select Top 1 WasPer from SusTrans S inner Join (select top 1 SubCode,LotNo,RefNo,BillNo,Intlineset from lot where lotno=d.lotno and intlineset=d.lotintlineset and ISNULL(de,'')<>'Y') as L on S.RefNo=L.RefNo where isnull(S.de,'')<>'Y' and S.BillNo=L.BillNo and L.Intlineset=S.Intlineset and S.SubCode=L.SubCode) WasPer,"
+                    Cmd1 = Cmd1 & "(Select Top 1 Purity from " & sDatabase(zz) & "SusTrans S inner Join (select top 1 SubCode,LotNo,RefNo,BillNo,Intlineset from " & sDatabase(zz) & "lot where lotno=d.lotno and intlineset=d.lotintlineset and ISNULL(de,'')<>'Y') as L on S.RefNo=L.RefNo where isnull(S.de,'')<>'Y' and S.BillNo=L.BillNo and L.Intlineset=S.Intlineset and S.SubCode=L.SubCode) Purity,"
+                    Cmd1 = Cmd1 & "(Select Top 1 McPcs from " & sDatabase(zz) & "SusTrans S inner Join (select top 1 SubCode,LotNo,RefNo,BillNo,Intlineset from " & sDatabase(zz) & "lot where lotno=d.lotno and intlineset=d.lotintlineset and ISNULL(de,'')<>'Y') as L on S.RefNo=L.RefNo where isnull(S.de,'')<>'Y' and S.BillNo=L.BillNo and L.Intlineset=S.Intlineset and S.SubCode=L.SubCode) McPcs,"
+                    Cmd1 = Cmd1 & "(Select Top 1 McFix from " & sDatabase(zz) & "SusTrans S inner Join (select top 1 SubCode,LotNo,RefNo,BillNo,Intlineset from " & sDatabase(zz) & "lot where lotno=d.lotno and intlineset=d.lotintlineset and ISNULL(de,'')<>'Y') as L on S.RefNo=L.RefNo where isnull(S.de,'')<>'Y' and S.BillNo=L.BillNo and L.Intlineset=S.Intlineset and S.SubCode=L.SubCode) McFix,"
+                    Cmd1 = Cmd1 & "(Select Top 1 McGm from " & sDatabase(zz) & "SusTrans S inner Join (select top 1 SubCode,LotNo,RefNo,BillNo,Intlineset from " & sDatabase(zz) & "lot where lotno=d.lotno and intlineset=d.lotintlineset and ISNULL(de,'')<>'Y') as L on S.RefNo=L.RefNo where isnull(S.de,'')<>'Y' and S.BillNo=L.BillNo and L.Intlineset=S.Intlineset and S.SubCode=L.SubCode) McGm,"
+                    Cmd1 = Cmd1 & "(Select Top 1 McPer from " & sDatabase(zz) & "SusTrans S inner Join (select top 1 SubCode,LotNo,RefNo,BillNo,Intlineset from " & sDatabase(zz) & "lot where lotno=d.lotno and intlineset=d.lotintlineset and ISNULL(de,'')<>'Y') as L on S.RefNo=L.RefNo where isnull(S.de,'')<>'Y' and S.BillNo=L.BillNo and L.Intlineset=S.Intlineset and S.SubCode=L.SubCode) McPer,"
+                    Cmd1 = Cmd1 & "(Select Top 1 HMPcs from " & sDatabase(zz) & "SusTrans S inner Join (select top 1 SubCode,LotNo,RefNo,BillNo,Intlineset from " & sDatabase(zz) & "lot where lotno=d.lotno and intlineset=d.lotintlineset and ISNULL(de,'')<>'Y') as L on S.RefNo=L.RefNo where isnull(S.de,'')<>'Y' and S.BillNo=L.BillNo and L.Intlineset=S.Intlineset and S.SubCode=L.SubCode) HMPcs,"
+                    Cmd1 = Cmd1 & "(Select Top 1 HMFix from " & sDatabase(zz) & "SusTrans S inner Join (select top 1 SubCode,LotNo,RefNo,BillNo,Intlineset from " & sDatabase(zz) & "lot where lotno=d.lotno and intlineset=d.lotintlineset and ISNULL(de,'')<>'Y') as L on S.RefNo=L.RefNo where isnull(S.de,'')<>'Y' and S.BillNo=L.BillNo and L.Intlineset=S.Intlineset and S.SubCode=L.SubCode) HMFix,"
+                    Cmd1 = Cmd1 & "(Select Top 1 HMGm from " & sDatabase(zz) & "SusTrans S inner Join (select top 1 SubCode,LotNo,RefNo,BillNo,Intlineset from " & sDatabase(zz) & "lot where lotno=d.lotno and intlineset=d.lotintlineset and ISNULL(de,'')<>'Y') as L on S.RefNo=L.RefNo where isnull(S.de,'')<>'Y' and S.BillNo=L.BillNo and L.Intlineset=S.Intlineset and S.SubCode=L.SubCode) HMGm,"
+                    Cmd1 = Cmd1 & "(Select Top 1 HMPer from " & sDatabase(zz) & "SusTrans S inner Join (select top 1 SubCode,LotNo,RefNo,BillNo,Intlineset from " & sDatabase(zz) & "lot where lotno=d.lotno and intlineset=d.lotintlineset and ISNULL(de,'')<>'Y') as L on S.RefNo=L.RefNo where isnull(S.de,'')<>'Y' and S.BillNo=L.BillNo and L.Intlineset=S.Intlineset and S.SubCode=L.SubCode) HMPer,"
+                    Cmd1 = Cmd1 & "(Select Top 1 WasPcs from " & sDatabase(zz) & "SusTrans S inner Join (select top 1 SubCode,LotNo,RefNo,BillNo,Intlineset from " & sDatabase(zz) & "lot where lotno=d.lotno and intlineset=d.lotintlineset and ISNULL(de,'')<>'Y') as L on S.RefNo=L.RefNo where isnull(S.de,'')<>'Y' and S.BillNo=L.BillNo and L.Intlineset=S.Intlineset and S.SubCode=L.SubCode) WasPcs,"
+                    Cmd1 = Cmd1 & "(Select Top 1 WasFix from " & sDatabase(zz) & "SusTrans S inner Join (select top 1 SubCode,LotNo,RefNo,BillNo,Intlineset from " & sDatabase(zz) & "lot where lotno=d.lotno and intlineset=d.lotintlineset and ISNULL(de,'')<>'Y') as L on S.RefNo=L.RefNo where isnull(S.de,'')<>'Y' and S.BillNo=L.BillNo and L.Intlineset=S.Intlineset and S.SubCode=L.SubCode) WasFix,"
+                    Cmd1 = Cmd1 & "(Select Top 1 WasGm from " & sDatabase(zz) & "SusTrans S inner Join (select top 1 SubCode,LotNo,RefNo,BillNo,Intlineset from " & sDatabase(zz) & "lot where lotno=d.lotno and intlineset=d.lotintlineset and ISNULL(de,'')<>'Y') as L on S.RefNo=L.RefNo where isnull(S.de,'')<>'Y' and S.BillNo=L.BillNo and L.Intlineset=S.Intlineset and S.SubCode=L.SubCode) WasGm,"
+                    Cmd1 = Cmd1 & "(Select Top 1 WasPer from " & sDatabase(zz) & "SusTrans S inner Join (select top 1 SubCode,LotNo,RefNo,BillNo,Intlineset from " & sDatabase(zz) & "lot where lotno=d.lotno and intlineset=d.lotintlineset and ISNULL(de,'')<>'Y') as L on S.RefNo=L.RefNo where isnull(S.de,'')<>'Y' and S.BillNo=L.BillNo and L.Intlineset=S.Intlineset and S.SubCode=L.SubCode) WasPer,"
                 End If
                 Cmd1 = Cmd1 & "(select top  1 Branch from " & MAINDB & ".Dbo.Branch where BranchCode=D.Branch) BranchName " & _
                               ",(select top  1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) ProductName " & _
@@ -517,6 +512,7 @@ Public Class FrmTagHistory
             ' a UNION ALL.
             Cmd1 = Cmd1 & " Order by RDate,De "
 
+            Dt1.Close()
             Dt1 = SKDATA(Cmd1, TranCon)
 
             r = 0
@@ -705,6 +701,7 @@ Public Class FrmTagHistory
                 r = r + 1
 
             Loop
+            Dt1.Close()
 
             .Refresh()
 
