@@ -119,6 +119,7 @@ Partial Public Class FrmTagedMinusReport
 
             Dim Rs As SqlDataReader
             Rs = SKDATA(SSQL, TranCon)
+            Rs.Close()
             Dim da As SqlDataAdapter
             Dim ds As DataSet
             Dim TranCn As New SqlConnection
