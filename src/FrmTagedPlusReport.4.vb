@@ -73,10 +73,10 @@ Partial Public Class FrmTagedPlusReport
                 If Trim(CenterAlignHead) <> "" Then CenterAlignHead += ", "
                 CenterAlignHead = " " & vbTab + CenterAlignHead + vbCrLf + "  Page {0} of {1}"
                 Dim ft1 As Font
-                ft1 = New Font("Times New Roman (Western)", 8, FontStyle.Regular)
+                ft1 = New Font("Times New Roman", 8, FontStyle.Regular)
                 Msf.PrintParameters.FooterFont = ft1
                 Dim f As Font
-                f = New Font("Times New Roman (Western)", 10, FontStyle.Regular)
+                f = New Font("Times New Roman", 10, FontStyle.Regular)
                 Msf.PrintParameters.HeaderFont = f
                 Msf.PrintGrid("TAGPLUSREPORT", C1.Win.C1FlexGrid.PrintGridFlags.FitToPage + C1.Win.C1FlexGrid.PrintGridFlags.ExtendLastCol + C1.Win.C1FlexGrid.PrintGridFlags.ShowPageSetupDialog + C1.Win.C1FlexGrid.PrintGridFlags.ShowPreviewDialog, strHead, CenterAlignHead)
 
