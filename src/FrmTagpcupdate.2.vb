@@ -145,7 +145,7 @@ Partial Public Class FrmTagPCUpdate
             ElseIf e.KeyCode = Keys.Delete Then
                 ' Removes only the row from the grid. CalcLot runs next so the totals match the
                 ' rows that are left.
-                .Rows.Remove(.Row)
+                If .Row >= .Rows.Fixed Then .Rows.Remove(.Row)
                 Call CalcLot()
             ElseIf e.KeyCode = Keys.P And e.Modifiers = Keys.Control Then
                 Dim Str_Title, str_datas, Cname, reptname As String
