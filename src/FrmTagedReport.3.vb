@@ -185,7 +185,7 @@ Partial Public Class FrmTagedReport
                 Exit Sub
             End If
             With Msf
-                DNT = SKDATA("Select * from Taged where TagId='" & Replace(Trim(.Item(.Row, "TagID")), "'", "''") & "' and Procode=" & Val(.Item(.Row, "ProCode")) & " and SubCode=" & Val(Trim(.Item(.Row, "SubCode"))) & " and Branch=" & Val(Trim(.Item(.Row, "Branch"))) & " and isnull(de,'')<>'Y' and isnull(IDate,'')<>'' ", TranCon)
+                DNT = SKDATA("Select * from Taged where TagId='" & Replace(Trim(.Item(.Row, "TagID")), "'", "''") & "' and Procode=" & Val(.Item(.Row, "ProCode")) & " and SubCode=" & Val(Trim(.Item(.Row, "SubCode"))) & " and Branch=" & Val(Trim(.Item(.Row, "Branch"))) & " and isnull(de,'')<>'Y' and isnull(IDate,'')='' ", TranCon)
                 If DNT.Read Then
                 Else
                     DNT = SKDATA("Select * from Taged where TagId='" & Replace(Trim(.Item(.Row, "TagID")), "'", "''") & "' and Procode=" & Val(.Item(.Row, "ProCode")) & " and SubCode=" & Val(Trim(.Item(.Row, "SubCode"))) & " and Branch=" & Val(Trim(.Item(.Row, "Branch"))) & " and isnull(de,'')<>'Y' order by IDate", TranCon)
