@@ -167,7 +167,7 @@ Partial Public Class FrmTagedReport
             End With
         ElseIf e.KeyCode = Keys.Delete Then
             With MsfRange
-                .RemoveItem(.Row)
+                If .Row > 0 Then .RemoveItem(.Row)
             End With
         End If
     End Sub

@@ -264,7 +264,7 @@ Partial Public Class FrmTagedStockClear
             MsfRange.Clear() : MsfRange.Rows.Count = 1
             MsfRange.Item(0, 0) = "RANGE VALUE"
         ElseIf e.KeyCode = Keys.Delete Then
-            MsfRange.RemoveItem(MsfRange.Row)
+            If MsfRange.Row > 0 Then MsfRange.RemoveItem(MsfRange.Row)
         End If
     End Sub
 
