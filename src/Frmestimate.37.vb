@@ -486,7 +486,7 @@ Partial Public Class FrmEstimate
                     ' When the stored net weight differs from gross less LessWeight, the computed
                     ' figure is printed beside the description. For example, gross 10.000, less
                     ' 0.500 and net 9.200 shows 9.500.
-                    If Val(Format(Val(GridVw("NetWeight", ItemLoop).Value & ""), "0.000")) <> Val(Val(GridVw("GrsWeight", ItemLoop).Value & "") - Val(GridVw("LessWeight", ItemLoop).Value & "")) Then
+                    If Val(Format(Val(GridVw("NetWeight", ItemLoop).Value & ""), "0.000")) <> Val(Format(Val(GridVw("GrsWeight", ItemLoop).Value & "") - Val(GridVw("LessWeight", ItemLoop).Value & ""), "0.000")) Then
                         ' The description falls back from Remarks to ItemName to StockType.
                         SubDesc(0) = LSet(IIf(Trim(Remarks) = "", IIf(Trim(GridVw.Item("ItemName", ItemLoop).Value & "") = "", GridVw.Item("StockType", ItemLoop).Value & "", GridVw.Item("ItemName", ItemLoop).Value & ""), Remarks), 21) & RSet(Format(Val(GridVw.Item("GrsWeight", ItemLoop).Value & "") - Val(GridVw.Item("LessWeight", ItemLoop).Value & ""), "0.000"), 8)
                     Else
