@@ -55,7 +55,7 @@ Partial Public Class FrmEstimate
             PrintLine(1, Chr(27) & "! " & Space(2) & "WORN_OUT ESTIMATE" & Chr(27) & "!" & Chr(2))
             PrintLine(1, "")
             PrintLine(1, "DATE : " & Format(GridVw("EstDate", 0).Value, "dd/MMM/yyyy") & Space(9) & "TIME   : " & GridVw("UpTime", 0).Value)
-            PrintLine(1, "RATE : GOLD : " & LSet(Format(GridVw("GRATE", 0).Value, "0.00"), 11) & "  SILVER : " & Format(Val(GridVw("SRATE", 0).Value), "0.00"))
+            PrintLine(1, "RATE : GOLD : " & LSet(Format(GridVw("GRate", 0).Value, "0.00"), 11) & "  SILVER : " & Format(Val(GridVw("SRate", 0).Value), "0.00"))
             PrintLine(1, "----------------------------------------------")
             PrintLine(1, "DESC/WT                        PURITY   AMOUNT")
             PrintLine(1, "----------------------------------------------")
@@ -63,7 +63,7 @@ Partial Public Class FrmEstimate
             PrintLine(1, Chr(27) & "! " & Space(2) & "SALES RETURN ESTIMATE" & Chr(27) & "!" & Chr(2))
             PrintLine(1, "")
             PrintLine(1, "DATE : " & Format(GridVw("EstDate", 0).Value, "dd/MMM/yyyy") & Space(9) & "TIME   : " & GridVw("UpTime", 0).Value)
-            PrintLine(1, "RATE : GOLD : " & LSet(Format(GridVw("GRATE", 0).Value, "0.00"), 11) & "  SILVER : " & Format(Val(GridVw("SRATE", 0).Value), "0.00"))
+            PrintLine(1, "RATE : GOLD : " & LSet(Format(GridVw("GRate", 0).Value, "0.00"), 11) & "  SILVER : " & Format(Val(GridVw("SRate", 0).Value), "0.00"))
             PrintLine(1, "----------------------------------------------")
             PrintLine(1, "DESC/WT                        PURITY   AMOUNT")
             PrintLine(1, "----------------------------------------------")
@@ -71,7 +71,7 @@ Partial Public Class FrmEstimate
             PrintLine(1, Chr(27) & "! " & Space(2) & "PURCHASE ESTIMATE" & Chr(27) & "!" & Chr(2))
             PrintLine(1, "")
             PrintLine(1, "DATE : " & Format(GridVw("EstDate", 0).Value, "dd/MMM/yyyy") & Space(9) & "TIME   : " & GridVw("UpTime", 0).Value)
-            PrintLine(1, "RATE : GOLD : " & LSet(Format(GridVw("GRATE", 0).Value, "0.00"), 11) & "  SILVER : " & Format(Val(GridVw("SRATE", 0).Value), "0.00"))
+            PrintLine(1, "RATE : GOLD : " & LSet(Format(GridVw("GRate", 0).Value, "0.00"), 11) & "  SILVER : " & Format(Val(GridVw("SRate", 0).Value), "0.00"))
             PrintLine(1, "----------------------------------------------")
             PrintLine(1, "DESC/WT                        PURITY   AMOUNT")
             PrintLine(1, "----------------------------------------------")
@@ -79,7 +79,7 @@ Partial Public Class FrmEstimate
             PrintLine(1, Chr(27) & "! " & Space(2) & "PURCHASE ESTIMATE" & Chr(27) & "!" & Chr(2))
             PrintLine(1, "")
             PrintLine(1, "DATE : " & Format(GridVw("EstDate", 0).Value, "dd/MMM/yyyy") & Space(9) & "TIME   : " & GridVw("UpTime", 0).Value)
-            PrintLine(1, "RATE : GOLD : " & LSet(Format(GridVw("GRATE", 0).Value, "0.00"), 11) & "  SILVER : " & Format(Val(GridVw("SRATE", 0).Value), "0.00"))
+            PrintLine(1, "RATE : GOLD : " & LSet(Format(GridVw("GRate", 0).Value, "0.00"), 11) & "  SILVER : " & Format(Val(GridVw("SRate", 0).Value), "0.00"))
             PrintLine(1, "----------------------------------------------")
             PrintLine(1, "DESC/WT                        PURITY   AMOUNT")
             PrintLine(1, "----------------------------------------------")
@@ -90,7 +90,7 @@ Partial Public Class FrmEstimate
             PrintLine(1, Space(Format(17 - Len(Trim(head1)) / 2, "0")) & Chr(27) & "! " & Trim(head1) & Chr(27) & "!" & Chr(2))
             PrintLine(1, "")
             PrintLine(1, "DATE : " & Format(GridVw("EstDate", 0).Value, "dd/MMM/yyyy") & Space(9) & "TIME   : " & GridVw("UpTime", 0).Value)
-            PrintLine(1, "RATE : GOLD : " & LSet(Format(GridVw("GRATE", 0).Value, "0.00"), 11) & "  SILVER : " & Format(Val(GridVw("SRATE", 0).Value), "0.00"))
+            PrintLine(1, "RATE : GOLD : " & LSet(Format(GridVw("GRate", 0).Value, "0.00"), 11) & "  SILVER : " & Format(Val(GridVw("SRate", 0).Value), "0.00"))
             PrintLine(1, "----------------------------------------------")
             PrintLine(1, "DESC/WT               WAST  MC/HM/OTH   AMOUNT")
             PrintLine(1, "----------------------------------------------")
@@ -151,7 +151,7 @@ Partial Public Class FrmEstimate
                     End If
                     ' A row without a TagId is labelled "[H]" plus the vendor name.
                     PfNm = Trim(GridVw.Item("TagId", ItemLoop).Value & "")
-                    HUIDNo = Trim(GridVw.Item("DealerTagId", ItemLoop).Value & "")
+                    HUIDNo = Trim(GridVw.Item("DealerTagID", ItemLoop).Value & "")
                     ' The PSWt of the group's metal row is kept for the "[PS]" line of the
                     ' subtotal.
                     ClTotalMC = Val(GridVw("PSWt", ItemLoop).Value & "")
@@ -169,12 +169,12 @@ Partial Public Class FrmEstimate
                     ClTotalAmount = ClTotalAmount + Val(GridVw.Item("GrsWeight", ItemLoop).Value & "")
                     ClTotalWt = ClTotalWt + Val(GridVw.Item("NetWeight", ItemLoop).Value & "")
                     PrintLine(1, SubDesc(0) & SubDesc(1))
-                    If Val(GridVw("LESSWEIGHT", ItemLoop).Value & "") > 0 Then
+                    If Val(GridVw("LessWeight", ItemLoop).Value & "") > 0 Then
                         SubDesc(0) = LSet("Grs.Wt", 9)
                         SubDesc(1) = RSet(IIf(Val(GridVw.Item("GrsWeight", ItemLoop).Value & "") = 0, "", Format(Val(GridVw.Item("GrsWeight", ItemLoop).Value & ""), "0.000")), 9)
                         PrintLine(1, SubDesc(0) & SubDesc(1))
                         SubDesc(0) = LSet("LessWt", 9)
-                        SubDesc(1) = RSet(IIf(Val(GridVw.Item("LESSWEIGHT", ItemLoop).Value & "") = 0, "", Format(Val(GridVw.Item("LESSWEIGHT", ItemLoop).Value & ""), "0.000")), 9)
+                        SubDesc(1) = RSet(IIf(Val(GridVw.Item("LessWeight", ItemLoop).Value & "") = 0, "", Format(Val(GridVw.Item("LessWeight", ItemLoop).Value & ""), "0.000")), 9)
                         PrintLine(1, SubDesc(0) & SubDesc(1))
                         SubDesc(0) = LSet("Net.Wt", 9)
                         SubDesc(1) = RSet(IIf(Val(GridVw.Item("NetWeight", ItemLoop).Value & "") = 0, "", Format(Val(GridVw.Item("NetWeight", ItemLoop).Value & ""), "0.000")), 9)
@@ -190,8 +190,8 @@ Partial Public Class FrmEstimate
                     End If
                     If UCase(Trim(conset.compcode)) = "SRRAQ" Or UCase(Trim(conset.compcode)) = "SRRAR" Or UCase(Trim(conset.compcode)) = "SRRA0" Then
                         If PrnWasPer = True Then
-                            If Val(GridVw.Item("WasPer", ItemLoop).Value & "") <> 0 Then
-                                SubDesc(2) = RSet(Val(GridVw.Item("WasPer", ItemLoop).Value & "") & "%", 8)
+                            If Val(GridVw.Item("Wasper", ItemLoop).Value & "") <> 0 Then
+                                SubDesc(2) = RSet(Val(GridVw.Item("Wasper", ItemLoop).Value & "") & "%", 8)
                             Else
                                 SubDesc(2) = RSet(IIf(Val(GridVw.Item("Wastage", ItemLoop).Value & "") = 0, "", Format(Val(GridVw.Item("Wastage", ItemLoop).Value & ""), "0.000")), 8)
                             End If
@@ -202,8 +202,8 @@ Partial Public Class FrmEstimate
                         ' SRRV0 shows wastage as a percentage when WasPer is set, otherwise as a
                         ' weight.
                         If UCase(Trim(conset.compcode)) = "SRRV0" Then
-                            If Val(GridVw.Item("WasPer", ItemLoop).Value & "") <> 0 Then
-                                SubDesc(2) = RSet(Val(GridVw.Item("WasPer", ItemLoop).Value & "") & "%", 8)
+                            If Val(GridVw.Item("Wasper", ItemLoop).Value & "") <> 0 Then
+                                SubDesc(2) = RSet(Val(GridVw.Item("Wasper", ItemLoop).Value & "") & "%", 8)
                             Else
                                 SubDesc(2) = RSet(IIf(Val(GridVw.Item("Wastage", ItemLoop).Value & "") = 0, "", Format(Val(GridVw.Item("Wastage", ItemLoop).Value & ""), "0.000")), 8)
                             End If
@@ -217,24 +217,24 @@ Partial Public Class FrmEstimate
                     ' SRRAQ, SRRAR and SRRA0 codes.
                     PfAmnt = PfAmnt + Val(Format((Val(GridVw.Item("Wastage", ItemLoop).Value & "") * Val(GridVw.Item("Rate", ItemLoop).Value & "")), "0"))
 
-                    SubDesc(3) = RSet(IIf(Val(GridVw.Item("Making", ItemLoop).Value & "") + Val(GridVw.Item("HM", ItemLoop).Value & "") + Val(GridVw.Item("OTHERS", ItemLoop).Value & "") = 0, "", Format((Val(GridVw.Item("Making", ItemLoop).Value & "") + Val(GridVw.Item("HM", ItemLoop).Value & "") + Val(GridVw.Item("OTHERS", ItemLoop).Value & "")), "0")), 8)
+                    SubDesc(3) = RSet(IIf(Val(GridVw.Item("Making", ItemLoop).Value & "") + Val(GridVw.Item("HM", ItemLoop).Value & "") + Val(GridVw.Item("Others", ItemLoop).Value & "") = 0, "", Format((Val(GridVw.Item("Making", ItemLoop).Value & "") + Val(GridVw.Item("HM", ItemLoop).Value & "") + Val(GridVw.Item("Others", ItemLoop).Value & "")), "0")), 8)
 
                     PfAmnt = PfAmnt + Val(Format(Val(GridVw.Item("Making", ItemLoop).Value & ""), "0"))
                     SubDesc(3) = LSet("", 11)
                     ' The first non-zero of MCPCS, MCGM, MCFIX and MCPER, in that order, gives the
                     ' rate shown beside making. With making at 0 the column stays blank.
                     If Val(GridVw.Item("Making", ItemLoop).Value & "") <> 0 Then
-                        If Val(GridVw.Item("MCPCS", ItemLoop).Value & "") <> 0 Then
-                            SubDesc(3) = RSet("@" & Format(Val(GridVw.Item("MCPCS", ItemLoop).Value & ""), "0.00"), 11)
-                        ElseIf Val(GridVw.Item("MCGM", ItemLoop).Value & "") <> 0 Then
-                            SubDesc(3) = RSet("@" & Format(Val(GridVw.Item("MCGM", ItemLoop).Value & ""), "0.00"), 11)
-                        ElseIf Val(GridVw.Item("MCFIX", ItemLoop).Value & "") <> 0 Then
-                            SubDesc(3) = RSet("@" & Format(Val(GridVw.Item("MCFIX", ItemLoop).Value & ""), "0.00"), 11)
-                        ElseIf Val(GridVw.Item("MCPER", ItemLoop).Value & "") <> 0 Then
-                            SubDesc(3) = RSet("@" & Format(Val(GridVw.Item("MCPER", ItemLoop).Value & ""), "0.00") & "%", 11)
+                        If Val(GridVw.Item("MCpcs", ItemLoop).Value & "") <> 0 Then
+                            SubDesc(3) = RSet("@" & Format(Val(GridVw.Item("MCpcs", ItemLoop).Value & ""), "0.00"), 11)
+                        ElseIf Val(GridVw.Item("MCgm", ItemLoop).Value & "") <> 0 Then
+                            SubDesc(3) = RSet("@" & Format(Val(GridVw.Item("MCgm", ItemLoop).Value & ""), "0.00"), 11)
+                        ElseIf Val(GridVw.Item("MCfix", ItemLoop).Value & "") <> 0 Then
+                            SubDesc(3) = RSet("@" & Format(Val(GridVw.Item("MCfix", ItemLoop).Value & ""), "0.00"), 11)
+                        ElseIf Val(GridVw.Item("MCper", ItemLoop).Value & "") <> 0 Then
+                            SubDesc(3) = RSet("@" & Format(Val(GridVw.Item("MCper", ItemLoop).Value & ""), "0.00") & "%", 11)
                         End If
                     End If
-                    SubDesc(4) = RSet(IIf(Val(GridVw.Item("Amount", ItemLoop).Value & "") - Val(GridVw.Item("StoneAmt", ItemLoop).Value & "") - Val(GridVw.Item("DiamondAmt", ItemLoop).Value & "") - Val(GridVw.Item("Making", ItemLoop).Value & "") - Val(GridVw.Item("HM", ItemLoop).Value & "") - Val(GridVw.Item("OTHERS", ItemLoop).Value & "") = 0, "", Format(Val(GridVw.Item("Amount", ItemLoop).Value & "") - Val(GridVw.Item("StoneAmt", ItemLoop).Value & "") - Val(GridVw.Item("DiamondAmt", ItemLoop).Value & "") - Val(GridVw.Item("Making", ItemLoop).Value & "") - Val(GridVw.Item("HM", ItemLoop).Value & "") - Val(GridVw.Item("OTHERS", ItemLoop).Value & ""), "0.00")), 11)
+                    SubDesc(4) = RSet(IIf(Val(GridVw.Item("Amount", ItemLoop).Value & "") - Val(GridVw.Item("StoneAmt", ItemLoop).Value & "") - Val(GridVw.Item("DiamondAmt", ItemLoop).Value & "") - Val(GridVw.Item("Making", ItemLoop).Value & "") - Val(GridVw.Item("HM", ItemLoop).Value & "") - Val(GridVw.Item("Others", ItemLoop).Value & "") = 0, "", Format(Val(GridVw.Item("Amount", ItemLoop).Value & "") - Val(GridVw.Item("StoneAmt", ItemLoop).Value & "") - Val(GridVw.Item("DiamondAmt", ItemLoop).Value & "") - Val(GridVw.Item("Making", ItemLoop).Value & "") - Val(GridVw.Item("HM", ItemLoop).Value & "") - Val(GridVw.Item("Others", ItemLoop).Value & ""), "0.00")), 11)
                     PrintLine(1, SubDesc(0) & SubDesc(1) & SubDesc(2) & SubDesc(3))
                     If Val(GridVw("HM", ItemLoop).Value & "") <> 0 Then
                         ' These codes print the hallmark charge on its own. Other codes also show
@@ -248,18 +248,18 @@ Partial Public Class FrmEstimate
                             PrintLine(1, SubDesc(0) & SubDesc(1) & SubDesc(2) & SubDesc(4))
                         Else
                             SubDesc(0) = LSet("Hallmark", 9)
-                            If Val(GridVw("HMPCS", ItemLoop).Value & "") <> 0 Then
+                            If Val(GridVw("HMpcs", ItemLoop).Value & "") <> 0 Then
                                 SubDesc(1) = RSet("PER PCS", 9)
-                                SubDesc(2) = RSet(IIf(Val(GridVw("HMPCS", ItemLoop).Value & "") = 0, "", Format(Val(GridVw("HMPCS", ItemLoop).Value & ""), "0.00")), 8)
-                            ElseIf Val(GridVw("HMGM", ItemLoop).Value & "") <> 0 Then
+                                SubDesc(2) = RSet(IIf(Val(GridVw("HMpcs", ItemLoop).Value & "") = 0, "", Format(Val(GridVw("HMpcs", ItemLoop).Value & ""), "0.00")), 8)
+                            ElseIf Val(GridVw("HMgm", ItemLoop).Value & "") <> 0 Then
                                 SubDesc(1) = RSet("PER GM", 9)
-                                SubDesc(2) = RSet(IIf(Val(GridVw("HMGM", ItemLoop).Value & "") = 0, "", Format(Val(GridVw("HMGM", ItemLoop).Value & ""), "0.00")), 8)
-                            ElseIf Val(GridVw("HMFIX", ItemLoop).Value & "") <> 0 Then
+                                SubDesc(2) = RSet(IIf(Val(GridVw("HMgm", ItemLoop).Value & "") = 0, "", Format(Val(GridVw("HMgm", ItemLoop).Value & ""), "0.00")), 8)
+                            ElseIf Val(GridVw("HMfix", ItemLoop).Value & "") <> 0 Then
                                 SubDesc(1) = RSet("FIX", 9)
                                 SubDesc(2) = ""
-                            ElseIf Val(GridVw("HMPER", ItemLoop).Value & "") <> 0 Then
+                            ElseIf Val(GridVw("HMper", ItemLoop).Value & "") <> 0 Then
                                 SubDesc(1) = RSet("HM %", 9)
-                                SubDesc(2) = RSet(IIf(Val(GridVw("HMPER", ItemLoop).Value & "") = 0, "", Format(Val(GridVw("HMPER", ItemLoop).Value & ""), "0.00")), 8)
+                                SubDesc(2) = RSet(IIf(Val(GridVw("HMper", ItemLoop).Value & "") = 0, "", Format(Val(GridVw("HMper", ItemLoop).Value & ""), "0.00")), 8)
                             Else
                                 SubDesc(1) = RSet("", 9)
                                 SubDesc(2) = RSet("", 9)
@@ -269,12 +269,12 @@ Partial Public Class FrmEstimate
                             PrintLine(1, SubDesc(0) & SubDesc(1) & SubDesc(2) & SubDesc(4))
                         End If
                     End If
-                    If Val(GridVw.Item("OTHERS", ItemLoop).Value & "") <> 0 Then
+                    If Val(GridVw.Item("Others", ItemLoop).Value & "") <> 0 Then
                         SubDesc(0) = LSet("OTHERS", 9)
                         SubDesc(1) = RSet("", 9)
                         SubDesc(2) = RSet("", 9)
 
-                        SubDesc(4) = RSet(IIf(Val(GridVw("OTHERS", ItemLoop).Value & "") = 0, "", Format(Val(GridVw("OTHERS", ItemLoop).Value & ""), "0.00")), 11)
+                        SubDesc(4) = RSet(IIf(Val(GridVw("Others", ItemLoop).Value & "") = 0, "", Format(Val(GridVw("Others", ItemLoop).Value & ""), "0.00")), 11)
                         PrintLine(1, SubDesc(0) & SubDesc(1) & SubDesc(2) & SubDesc(4))
                     End If
                     ' This figure, not the one built earlier for the same row, is what the group
@@ -292,7 +292,7 @@ Partial Public Class FrmEstimate
                     Else
                         ' Pieces are shown when non-zero, otherwise stone weight with a "G"
                         ' prefix. For example, 0 pieces and 0.35 gives "G0.350".
-                        SubDesc(1) = RSet(IIf(Val(GridVw.Item("Pieces", ItemLoop).Value & "") = 0, IIf(Val(GridVw.Item("stnwt", ItemLoop).Value & "") = 0, "", "G" & Format(Val(GridVw.Item("stnwt", ItemLoop).Value & ""), "0.000")), Format(Val(GridVw.Item("Pieces", ItemLoop).Value & ""), "0.0")), 9)
+                        SubDesc(1) = RSet(IIf(Val(GridVw.Item("Pieces", ItemLoop).Value & "") = 0, IIf(Val(GridVw.Item("StnWt", ItemLoop).Value & "") = 0, "", "G" & Format(Val(GridVw.Item("StnWt", ItemLoop).Value & ""), "0.000")), Format(Val(GridVw.Item("Pieces", ItemLoop).Value & ""), "0.0")), 9)
                         SubDesc(2) = RSet(IIf(Val(GridVw.Item("Rate", ItemLoop).Value & "") = 0, "", Format(Val(GridVw.Item("Rate", ItemLoop).Value & ""), "0")), 8)
                     End If
 
@@ -310,7 +310,7 @@ Partial Public Class FrmEstimate
                     PrintLine(1, LSet(IIf(Val(GridVw.Item("Pieces", ItemLoop).Value & "") = 0, "", "Pcs " & Val(GridVw.Item("Pieces", ItemLoop).Value & "") & " ") & IIf(Val(GridVw.Item("DiaWtCt", ItemLoop).Value & "") = 0, "", "Ct " & Format(Val(GridVw.Item("DiaWtCt", ItemLoop).Value & ""), "0.000")), 18) & RSet(IIf(Val(GridVw.Item("Rate", ItemLoop).Value & "") = 0, "", Format(Val(GridVw.Item("Rate", ItemLoop).Value & ""), "0")), 8))
                 ElseIf Trim(GridVw.Item("StoneCalc", ItemLoop).Value & "") = "G" Then
                     SubDesc(0) = LSet(GridVw.Item("ItemName", ItemLoop).Value & "", 9)
-                    SubDesc(1) = RSet(IIf(Val(GridVw.Item("stnwt", ItemLoop).Value & "") = 0, "", "G" & Format(Val(GridVw.Item("stnwt", ItemLoop).Value & ""), "0.000")), 9)
+                    SubDesc(1) = RSet(IIf(Val(GridVw.Item("StnWt", ItemLoop).Value & "") = 0, "", "G" & Format(Val(GridVw.Item("StnWt", ItemLoop).Value & ""), "0.000")), 9)
                     SubDesc(2) = RSet(IIf(Val(GridVw.Item("Rate", ItemLoop).Value & "") = 0, "", Format(Val(GridVw.Item("Rate", ItemLoop).Value & ""), "0")), 8)
                     SubDesc(4) = RSet(IIf(Val(GridVw.Item("Amount", ItemLoop).Value & "") = 0, "", Format(Val(GridVw.Item("Amount", ItemLoop).Value & ""), "0.00")), 11)
                     PrintLine(1, SubDesc(0) & SubDesc(1) & SubDesc(2) & SubDesc(4))
@@ -516,13 +516,13 @@ Partial Public Class FrmEstimate
                     ' 0. Other codes prefer WasPer as a percentage.
                     If UCase(Trim(conset.compcode)) = "SRR69" Or UCase(Trim(conset.compcode)) = "SRR70" Or UCase(Trim(conset.compcode)) = "SRR87" Or UCase(Trim(conset.compcode)) = "SRR88" Or UCase(Trim(conset.compcode)) = "SRRV0" Or UCase(Trim(conset.compcode)) = "SRR11" Or UCase(Trim(conset.compcode)) = "SRRAQ" Or UCase(Trim(conset.compcode)) = "SRRAR" Or UCase(Trim(conset.compcode)) = "SRRA0" Or UCase(Trim(conset.compcode)) = "SRILJ" Or UCase(Trim(conset.compcode)) = "BBBBB" Or UCase(Trim(conset.compcode)) = "DDDDD" Then
                         SubDesc(2) = RSet(IIf(Val(GridVw.Item("Wastage", ItemLoop).Value & "") = 0, "", Format(Val(GridVw.Item("Wastage", ItemLoop).Value & ""), "0.000")), 9)
-                        If Trim(SubDesc(2)) = "" Then SubDesc(2) = RSet(IIf(Val(GridVw.Item("LESSWEIGHT", ItemLoop).Value & "") = 0, "", Format(Val(GridVw.Item("LESSWEIGHT", ItemLoop).Value & ""), "0.000")), 9)
-                    ElseIf Val(GridVw.Item("WasPer", ItemLoop).Value & "") <> 0 Then
-                        SubDesc(2) = RSet(GridVw.Item("WasPer", ItemLoop).Value & "%", 9)
+                        If Trim(SubDesc(2)) = "" Then SubDesc(2) = RSet(IIf(Val(GridVw.Item("LessWeight", ItemLoop).Value & "") = 0, "", Format(Val(GridVw.Item("LessWeight", ItemLoop).Value & ""), "0.000")), 9)
+                    ElseIf Val(GridVw.Item("Wasper", ItemLoop).Value & "") <> 0 Then
+                        SubDesc(2) = RSet(GridVw.Item("Wasper", ItemLoop).Value & "%", 9)
                     Else
                         SubDesc(2) = RSet(IIf(Val(GridVw.Item("Wastage", ItemLoop).Value & "") = 0, "", Format(Val(GridVw.Item("Wastage", ItemLoop).Value & ""), "0.000")), 9)
                     End If
-                    SubDesc(3) = RSet(IIf(Val(GridVw.Item("Making", ItemLoop).Value & "") + Val(GridVw.Item("HM", ItemLoop).Value & "") + Val(GridVw.Item("OTHERS", ItemLoop).Value & "") = 0, "", Format((Val(GridVw.Item("Making", ItemLoop).Value & "") + Val(GridVw.Item("HM", ItemLoop).Value & "") + Val(GridVw.Item("OTHERS", ItemLoop).Value & "")), "0")), 8)
+                    SubDesc(3) = RSet(IIf(Val(GridVw.Item("Making", ItemLoop).Value & "") + Val(GridVw.Item("HM", ItemLoop).Value & "") + Val(GridVw.Item("Others", ItemLoop).Value & "") = 0, "", Format((Val(GridVw.Item("Making", ItemLoop).Value & "") + Val(GridVw.Item("HM", ItemLoop).Value & "") + Val(GridVw.Item("Others", ItemLoop).Value & "")), "0")), 8)
                     ' The third column carries net weight.
                     SubDesc(3) = RSet(IIf(Val(GridVw.Item("NetWeight", ItemLoop).Value & "") = 0, "", Format(Val(GridVw.Item("NetWeight", ItemLoop).Value & ""), "0.000")), 8)
                     SubDesc(4) = RSet("@" & GridVw.Item("Rate", ItemLoop).Value & "", 11)

@@ -389,4 +389,23 @@ Public Class EstimateTests
         Assert.Equal("", screen.LstSt.Items(0).SubItems(15).Text)
         screen.Close()
     End Sub
+
+    <Fact>
+    Public Sub AnEstimatePrintedAtItsSaveShowsItsLineAndItsStone()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim tag As String = GoldTag(n)
+        Dim screen As FrmEstimate = OpenEstimate(f)
+        EnterTag(screen, tag)
+        screen.MsfSA.Item(1, 97) = "ADMIN"
+        Run(screen, "MsfSalEstimate_KeyDown", screen.MsfSA, Enter())
+        ' Yes to the save and Yes to its print: the printed view holds the line and its stone.
+        Using a As New Answers("Yes", "Yes", "OK")
+            Run(screen, "MsfSalEstimate_KeyDown", screen.MsfSA, New KeyEventArgs(Keys.Escape))
+            Run(screen, "MsfPU_KeyDown", screen.MsfPU, New KeyEventArgs(Keys.Escape))
+            Assert.Equal(2, a.Shown.Count)
+        End Using
+        Assert.Equal(2, screen.DataSalView.Rows.Cast(Of DataGridViewRow)().Count(Function(r) CStr(r.Cells("TagId").Value & "") = tag))
+        screen.Close()
+    End Sub
 End Class
