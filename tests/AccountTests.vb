@@ -1269,4 +1269,32 @@ Public Class AccountTests
             Exec("DDDDDMAIN", "delete from Branch where BranchCode=@c", P("@c", code))
         End Try
     End Sub
+
+    <Fact>
+    Public Sub OutstandingReceiptTakesTheDiscountOffOnceWhenF1FollowsEnter()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        OwingParty(code)
+        Dim cashAdded As Boolean = NeedParam("CASHCODE", 1)
+        Try
+            Dim screen As FrmSuperMarketOutStanding = Global.OBVITO.My.MyProject.Forms.FrmSuperMarketOutStanding
+            OpenAsMenu(f, screen)
+            Run(screen, "CmdAdd_Click", screen.CmdAdd, EventArgs.Empty)
+            screen.CboColl.Text = "CASH"
+            screen.CmbParty.Text = "ZZ PARTY " & code & "`" & code
+            Run(screen, "CmbParty_KeyDown", screen.CmbParty, Enter())
+            screen.Msf.Row = 1
+            Run(screen, "Msf_KeyDown", screen.Msf, Enter())
+            ' A discount of 100 on the bill of 1000: Enter, then F1 puts 900 in the payment list.
+            screen.TxtDiscount.Text = "100"
+            Run(screen, "TxtDiscount_KeyDown", screen.TxtDiscount, Enter())
+            Run(screen, "TxtDiscount_KeyDown", screen.TxtDiscount, New KeyEventArgs(Keys.F1))
+            Assert.Equal(1, screen.LstAdd.Items.Count)
+            Assert.Equal(900.0, Val(screen.LstAdd.Items(0).SubItems(2).Text))
+            screen.Close()
+        Finally
+            DropOwingParty(code)
+            DropParam("CASHCODE", cashAdded)
+        End Try
+    End Sub
 End Class

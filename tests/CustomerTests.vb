@@ -750,4 +750,83 @@ Public Class CustomerTests
         Assert.Single(RowsWith(screen.Msf, 1, "TOTAL"))
         screen.Close()
     End Sub
+
+    ' ---- FrmStaffDetail --------------------------------------------------------------------------
+
+    <Fact>
+    Public Sub StaffDetailOfAStaffMemberWithoutEntriesKeepsNoRowsOfTheOneShownBefore()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim day As New Date(2026, 6, 9)
+        For Each c As Integer In {n, n + 1}
+            Exec("DDDDDMAIN", "insert into Customer (cuscode,CusName,Category,Oper_ShName,de) values (@n,@c,'STAFF',@i,'N')", P("@n", c), P("@c", "STAFF" & c), P("@i", "ST" & c))
+        Next
+        Due(n, n, day, "I", 500)
+        ' As MnuStaffDetail_Click opens it.
+        Dim screen As FrmStaffDetail = Global.OBVITO.My.MyProject.Forms.FrmStaffDetail
+        OpenAsMenu(f, screen)
+        Try
+            screen.DtpFrDate.Value = day : screen.DtpToDate.Value = day.AddDays(5)
+            screen.TxtCusID.Text = "ST" & n
+            screen.CmdView.PerformClick()
+            Assert.Single(RowsWith(screen.Msf, 6, "SALES"))
+            ' The next staff member has no entries: the first one's bill is not shown under him.
+            screen.TxtCusID.Text = "ST" & (n + 1)
+            screen.CmdView.PerformClick()
+            Assert.Empty(RowsWith(screen.Msf, 6, "SALES"))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    ' ---- FrmStaffTurnOverDetails ---------------------------------------------------------------
+
+    <Fact>
+    Public Sub StaffTurnOverDetailIsRefusedForAnUnknownStaffIDAfterAKnownOne()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Exec("DDDDDMAIN", "insert into Customer (cuscode,CusName,Category,Oper_ShName,de) values (@n,@c,'STAFF',@i,'N')", P("@n", n), P("@c", "STAFF" & n), P("@i", "ST" & n))
+        ' As MnuStaffTurnOverDetail_Click opens it.
+        Dim screen As FrmStaffTurnOverDetails = Global.OBVITO.My.MyProject.Forms.FrmStaffTurnOverDetails
+        OpenAsMenu(f, screen)
+        Try
+            Using a As New Answers("OK")
+                screen.TxtCusID.Text = "ST" & n
+                screen.CmdView.PerformClick()
+                Assert.Empty(a.Shown)
+                ' The code of the staff member shown before does not let an unknown ID through.
+                screen.TxtCusID.Text = "NOBODY" & n
+                screen.CmdView.PerformClick()
+                Assert.Contains("Invalid Staff ID", a.Shown)
+                Assert.Contains("Invalid Staff", a.Shown)
+            End Using
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WalkInRegisterModifyOnASummaryRowWritesNoEntry()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        Dim screen As FrmWalkInRegister = Global.OBVITO.My.MyProject.Forms.FrmWalkInRegister
+        OpenAsMenu(f, screen)
+        screen.RadioModify.Checked = True
+        Run(screen, "RadioModify_Click", screen.RadioModify, EventArgs.Empty)
+        ' The first summary line (Total-Family) is picked, with the entry fields filled.
+        Dim summary As Integer = -1
+        For r As Integer = 1 To screen.Msf.Rows.Count - 1
+            If Val(screen.Msf(r, "Sno") & "") = 990 Then summary = r
+        Next
+        Assert.True(summary > 0)
+        screen.Msf.Row = summary
+        screen.CboMetal.Text = "GOLD" : screen.CboVisitType.Text = "FAMILY" : screen.CboPurchased.Text = "YES"
+        screen.TxtNos.Text = "2" : screen.CboRemarks.Text = "W" & n
+        Using a As New Answers("Yes", "No")
+            screen.cmdSave.PerformClick()
+            Assert.Contains("Invalid Entry", a.Shown)
+        End Using
+        Assert.Equal(0, CInt(Scalar(Tran, "select count(*) from WalkInRegister where Remarks=@r", P("@r", "W" & n))))
+        screen.Close()
+    End Sub
 End Class

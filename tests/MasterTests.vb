@@ -727,4 +727,30 @@ Public Class MasterTests
             Exec("DDDDDMAIN", "delete from HMMCWastage where SubCode=@c; delete from SubProduct where SubCode=@c; delete from Product where ProCode=@c", P("@c", code))
         End Try
     End Sub
+
+    <Fact>
+    Public Sub TagTypeMasterSavesANewTypeAndThenItsEditInOneSitting()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim name As String = "TAGTYPE " & Unique()
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmTagType)
+            Dim screen As FrmTagType = Global.OBVITO.My.MyProject.Forms.FrmTagType
+            Click(screen, "cmdAdd")
+            Dim r As Integer = screen.Msf.Rows.Count - 1
+            screen.Msf.Item(r, "TagType") = name
+            Using box As New Answers("OK", "No")
+                Click(screen, "cmdSave")
+                ' The saved row now carries its code, so the second save updates it.
+                screen.Msf.Item(r, "AscBy") = 5
+                Click(screen, "cmdSave")
+                Assert.Empty(box.Shown)
+                screen.Close()
+            End Using
+            Dim t As DataTable = Rows("DDDDDMAIN", "select * from TagType where Type=@n", P("@n", name))
+            Assert.Equal(1, t.Rows.Count)
+            Assert.Equal(5, CInt(t.Rows(0)("TagTypeOrder")))
+        Finally
+            Exec("DDDDDMAIN", "delete from TagType where Type=@n", P("@n", name))
+        End Try
+    End Sub
 End Class

@@ -1134,4 +1134,36 @@ Public Class SmithTests
             screen.Close()
         End Using
     End Sub
+
+    <Fact>
+    Public Sub SmithWastageMasterSavesAProductPickedFromTheSearchList()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            Dim code As Long = UniqueCode()
+            Dim no As Long = code Mod 1000000000L
+            NewProductAndSize(code)
+            ' The product lies under a gold stock type, so the smith's product search lists it.
+            Exec("DDDDDMAIN", "insert into StockType (StockTypeCode,Metal_Code,StockType,Active) values (@n,1,@s,'Y')", P("@n", no), P("@s", "WST" & no))
+            Exec("DDDDDMAIN", "insert into StockGroup (StockTypeCode,StockGroupCode,Active,StockGroup) values (@n,@n,'Y',@s)", P("@n", no), P("@s", "WSG" & no))
+            Exec("DDDDDMAIN", "insert into ProductGroup (StockGroupCode,Productgroupcode,Active,ProductGroup) values (@n,@n,'Y',@s)", P("@n", no), P("@s", "WPG" & no))
+            Exec("DDDDDMAIN", "insert into Product (Procode,ProName,ProductGroupCode,Active) values (@n,@s,@n,'Y')", P("@n", no), P("@s", "WPR" & no))
+            Exec("DDDDDMAIN", "update SubProduct set ProCode=@n where SubCode=@n", P("@n", no))
+            Dim screen As FrmSmithWastage = Global.OBVITO.My.MyProject.Forms.FrmSmithWastage
+            OpenAsMenu(f, screen)
+            screen.CmbParty.Text = NewGoldSmith(code)
+            ' Typed into the product search and taken from its list with Enter.
+            Raise(screen, "TxtSubProName_Enter", screen.TxtSubProName, EventArgs.Empty)
+            screen.TxtSubProName.Text = "WAS" & code
+            screen.MsfPFilters.Row = 1
+            Raise(screen, "TxtSubProName_KeyDown", screen.TxtSubProName, New KeyEventArgs(Keys.Enter))
+            screen.CboSize.Text = "SZ" & code
+            screen.cmdAdd.PerformClick()
+            With screen.Msf
+                .Item(.Rows.Count - 1, "From") = "0" : .Item(.Rows.Count - 1, "To") = "50" : .Item(.Rows.Count - 1, "WasPer") = "4.5"
+            End With
+            screen.cmdSave.PerformClick()
+            Assert.Equal(1, CInt(Scalar("DDDDDMAIN", "select count(distinct RefNo) from SmithHMMCWastage where CusCode=@c and SubCode=@s and isnull(de,'')<>'Y'", P("@c", code), P("@s", no))))
+            screen.Close()
+        End Using
+    End Sub
 End Class

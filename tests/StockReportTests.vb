@@ -550,4 +550,201 @@ Public Class StockReportTests
         Assert.Equal({1.0, 2.0, 1.0, 2.0}, {CDbl(g.Item(1, "OpPcs")), CDbl(g.Item(1, "RPcs")), CDbl(g.Item(1, "IPcs")), CDbl(g.Item(1, "BalPcs"))})
         Assert.False(g.Cols("BalWt").Visible)
     End Sub
+    <Fact>
+    Public Sub StockInwardReceiptPrintCarriesEveryCollectionLinePastTheTenth()
+        Dim Code As Integer = Masters(Base + 180)
+        Exec("DDDDD2627", "insert into InWardTrans (RDate,Branch,TransBranch,SubCode,ProCode,Metal,Pieces,Weight,NetWeight,RecIss,RecIssNo,RefNo,YearControl,de) values ('2026-05-10',@b,@b,@b,@b,'G',3,12,11,'I',@b,@b,'2627','')", New SqlParameter("@b", Code))
+        For q As Integer = 1 To 11
+            Exec("DDDDD2627", "insert into Collection (Flag,rdate,RecIss,de,Amount,RecIssNo,refno,yearcontrol,Branch,ChqNo) values ('Q','2026-05-10','R','',10,@b,@b,'2627',@b,@q)", New SqlParameter("@b", Code), New SqlParameter("@q", "Q" & q))
+        Next
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim s As FrmStockInWardReport = Global.OBVITO.My.MyProject.Forms.FrmStockInWardReport
+        s.Show()
+        Try
+            s.CboBranch.Text = "BR" & Code & "`" & Code
+            s.DtpFrDate.Value = #5/1/2026# : s.DtpToDate.Value = #5/31/2026#
+            Answering(Sub() s.CmdView.PerformClick())
+            s.Msf.Row = 1
+            ' No print dialog (as for a batch print); this machine has no printer to print on.
+            GetType(FrmStockInWardReport).GetField("MultyPrint", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(s, True)
+            Dim Seen As List(Of String) = Answering(Sub()
+                                                        Try
+                                                            Run(s, "Msf_KeyDown", s.Msf, New KeyEventArgs(Keys.D))
+                                                        Catch ex As Printing.InvalidPrinterException
+                                                        End Try
+                                                    End Sub)
+            Assert.DoesNotContain(Seen, Function(m) m.Contains("Create Error"))
+            ' The eleventh cheque line (received, so negated) is in the receipt's print table.
+            Assert.Equal(-10D, CDec(Scalar(conset.RepTranDB, "select ColPr11Amt from SKSalsPrint" & Trim(conset.Node_ID) & Trim(conset.ComputerID))))
+        Finally
+            s.Close()
+        End Try
+    End Sub
+    <Fact>
+    Public Sub StockInwardReceiptPrintOfTheFourSummingCompaniesBuildsItsPrintTable()
+        Dim Code As Integer = Masters(Base + 190)
+        Exec("DDDDD2627", "insert into InWardTrans (RDate,Branch,TransBranch,SubCode,ProCode,Metal,Pieces,Weight,NetWeight,RecIss,RecIssNo,RefNo,YearControl,de) values ('2026-05-10',@b,@b,@b,@b,'G',3,12,11,'I',@b,@b,'2627','')", New SqlParameter("@b", Code))
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim s As FrmStockInWardReport = Global.OBVITO.My.MyProject.Forms.FrmStockInWardReport
+        s.Show()
+        Dim Company As String = conset.compcode
+        ' The copies box and the print dialog are cancelled.
+        Dim Cancel As New Timer With {.Interval = 200}
+        AddHandler Cancel.Tick, Sub()
+                                    For Each d As Form In Application.OpenForms
+                                        If d.Visible AndAlso d.Modal AndAlso Not d.GetType.Name.Contains("MessageBox") Then
+                                            d.DialogResult = DialogResult.Cancel : d.Close()
+                                            Exit For
+                                        End If
+                                    Next
+                                End Sub
+        Try
+            s.CboBranch.Text = "BR" & Code & "`" & Code
+            s.DtpFrDate.Value = #5/1/2026# : s.DtpToDate.Value = #5/31/2026#
+            Answering(Sub() s.CmdView.PerformClick())
+            s.Msf.Row = 1
+            conset.compcode = "SRRD0"
+            Cancel.Start()
+            Assert.Empty(Answering(Sub() Run(s, "Msf_KeyDown", s.Msf, New KeyEventArgs(Keys.D))))
+            Assert.Equal(12D, CDec(Scalar(conset.RepTranDB, "select sum(Weight) from SKSalsPrint" & Trim(conset.Node_ID) & Trim(conset.ComputerID))))
+        Finally
+            Cancel.Dispose()
+            conset.compcode = Company
+            s.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub StockDetailRangeWiseTotalCountsThePiecesOfEachRangeAsTheDetailRows()
+        Dim Code As Integer = StockOfMay(Base + 200)
+        Tag(Code, Code, #5/7/2026#, Nothing, 3, 6.2, 6)
+        Dim f As MainForm = StartTests.MainWindow()
+        f.Picture1.Visible = False : f.VISIBLES()
+        Dim s As FrmTagedReport = Global.OBVITO.My.MyProject.Forms.FrmTagedReport
+        s.Show()
+        Try
+            For Each it As ListViewItem In s.CboBranch.Items
+                it.Checked = it.Text.EndsWith("`" & Code)
+            Next
+            s.DtpToDate.Value = #5/31/2026#
+            ' Ranges up to 5.5 g and up to 10 g: the 6.2 g tag falls in the second.
+            s.ChkRange.Checked = True
+            s.MsfRange.Rows.Count = 3
+            s.MsfRange.Item(1, 0) = 5.5
+            s.MsfRange.Item(2, 0) = 10
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
+            Dim Detail As Integer = -1, Total As Integer = -1
+            For r As Integer = 1 To s.Msf.Rows.Count - 1
+                If CStr(s.Msf.Item(r, "SubProName") & "") = "SP" & Code Then Detail = r
+                If Val(s.Msf.Item(r, "Rno") & "") = 1 Then Total = r
+            Next
+            Assert.Equal(3, CInt(s.Msf.Item(Detail, "Range 10")))
+            Assert.Equal(3, CInt(s.Msf.Item(Total, "Range 10")))
+            Assert.Equal(2, CInt(s.Msf.Item(Total, "Range 5.5")))
+        Finally
+            s.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub StockDetailBranchWiseShowsTheBranchHeadingAndTotal()
+        Dim Code As Integer = StockOfMay(Base + 210)
+        Dim f As MainForm = StartTests.MainWindow()
+        f.Picture1.Visible = False : f.VISIBLES()
+        Dim s As FrmTagedReport = Global.OBVITO.My.MyProject.Forms.FrmTagedReport
+        s.Show()
+        Try
+            For Each it As ListViewItem In s.CboBranch.Items
+                it.Checked = it.Text.EndsWith("`" & Code)
+            Next
+            s.DtpToDate.Value = #5/31/2026#
+            s.ChkBranchWise.Checked = True
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
+            Assert.Equal({"K" & Code & "-0505-2"}, TagsListed(s.Msf).ToArray)
+            ' The branch's heading and its total of the one tag held.
+            Dim Heading As Integer = -1, Total As Integer = -1
+            For r As Integer = 1 To s.Msf.Rows.Count - 1
+                If Val(s.Msf.Item(r, "Sno") & "") = -1 Then Heading = r
+                If Val(s.Msf.Item(r, "Sno") & "") = 9998 Then Total = r
+            Next
+            Assert.Equal("BR" & Code, CStr(s.Msf.Item(Heading, "TagId")))
+            Assert.Equal(2, CInt(s.Msf.Item(Total, "Pieces")))
+            Assert.Equal(5.5, CDbl(s.Msf.Item(Total, "GrsWeight")), 3)
+        Finally
+            s.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub StockDetailDeleteOnAnEmptyRangeListKeepsItsHeading()
+        Dim f As MainForm = StartTests.MainWindow()
+        f.Picture1.Visible = False : f.VISIBLES()
+        Dim s As FrmTagedReport = Global.OBVITO.My.MyProject.Forms.FrmTagedReport
+        s.Show()
+        Try
+            s.MsfRange.Rows.Count = 1
+            s.MsfRange.Item(0, 0) = "RANGE VALUE"
+            TaggingTests.Key(s, "MsfRange_KeyDown", s.MsfRange, Keys.Delete)
+            Assert.Equal(1, s.MsfRange.Rows.Count)
+            Assert.Equal("RANGE VALUE", CStr(s.MsfRange.Item(0, 0)))
+        Finally
+            s.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TreeViewStockSummaryHeadsEachBranchWithItsMetal()
+        Dim Code As Integer = Masters(Base + 220)
+        Masters(Base + 221)
+        ' The same product held in two branches: the second branch opens its own metal heading.
+        Tag(Code, Code, #5/5/2026#, Nothing, 2, 5.5, 5)
+        Tag(Base + 221, Code, #5/5/2026#, Nothing, 1, 3, 3)
+        Dim f As MainForm = StartTests.MainWindow()
+        f.Picture1.Visible = False : f.VISIBLES()
+        Dim s As FrmTreeViewReports = Global.OBVITO.My.MyProject.Forms.FrmTreeViewReports
+        s.Show()
+        Try
+            s.RadioStockSummary.Checked = True
+            s.CboBranch.Text = "ALL"
+            GetType(FrmTreeViewReports).GetField("NodeTable", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(s, "PRODUCT")
+            GetType(FrmTreeViewReports).GetField("NodeCodes", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(s, Code)
+            s.DtpFrDate.Value = #5/1/2026# : s.DtpToDate.Value = #5/31/2026#
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
+            Dim r As Integer = -1
+            For i As Integer = 0 To s.MsfReport.Rows.Count - 1
+                If CStr(s.MsfReport.Item(i, 0) & "") = "BR" & (Base + 221) Then r = i
+            Next
+            Assert.True(r > 0)
+            Assert.Equal("GOLD", s.MsfReport.Item(r + 1, 0))
+            Assert.Equal("SP" & Code, s.MsfReport.Item(r + 4, 1))
+        Finally
+            s.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TreeViewSmithWastageShowsTheMakingChargePerPiece()
+        Dim Code As Integer = Masters(Base + 230)
+        Exec("DDDDDMAIN", "insert into Customer (CusCode,CusName,de,Category) values (@c,@n,'N','SMITH')", New SqlParameter("@c", Code), New SqlParameter("@n", "SM" & Code))
+        Exec("DDDDDMAIN", "insert into SmithHMMCWastage (CusCode,SubCode,FromWeight,ToWeight,McFix,MCPcs,de) values (@c,@c,1,5,75,150,'')", New SqlParameter("@c", Code))
+        Dim f As MainForm = StartTests.MainWindow()
+        f.Picture1.Visible = False : f.VISIBLES()
+        Dim s As FrmTreeViewReports = Global.OBVITO.My.MyProject.Forms.FrmTreeViewReports
+        s.Show()
+        Try
+            s.RadioSmithWastage.Checked = True
+            For Each it As String In s.CboSmith.Items
+                If it.EndsWith("`" & Code) Then s.CboSmith.Text = it
+            Next
+            Assert.Empty(Answering(Sub() s.CmdView.PerformClick()))
+            Dim g As C1.Win.C1FlexGrid.C1FlexGrid = s.MsfReport
+            Dim Last As Integer = g.Rows.Count - 1
+            Assert.Equal("1.000", g.Item(Last, 0))
+            ' The column headed MCPcs shows the making charge per piece, not the fixed one.
+            Assert.Equal("MCPcs", g.Item(3, 6))
+            Assert.Equal("150.00", g.Item(Last, 6))
+        Finally
+            s.Close()
+        End Try
+    End Sub
 End Class

@@ -702,4 +702,91 @@ Public Class TaggingTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub InternalTransferLoadsATagWhoseProductIsNoLongerActive()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = NewCode()
+        NewProduct(code, "ITOLD" & code)
+        Dim tag As String = "IO" & code
+        NewTag(tag, code, 4.5D, 4.25D)
+        Exec(conset.TRANDB, "update Taged set LotNo=0 where TagId=@t", P("@t", tag))
+        Exec(conset.MAINDB, "update Product set Active='N' where Procode=@c", P("@c", code))
+        main.Picture1.Visible = False
+        Dim Forms = Global.OBVITO.My.MyProject.Forms
+        If Not Forms.FrmTagInternalTransfer.Visible Then Forms.FrmTagInternalTransfer.Show() Else Forms.FrmTagInternalTransfer.WindowState = FormWindowState.Normal
+        Dim f As FrmTagInternalTransfer = Forms.FrmTagInternalTransfer
+        Try
+            f.CmdAdd.PerformClick()
+            f.TxtTagNo.Text = tag
+            Answering(Function(t) DialogResult.OK, Sub() Key(f, "TxtTagNo_KeyDown", f.TxtTagNo, Keys.Enter))
+            Assert.Equal(4.5, Val(f.TxtGrsWt.Text))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    ' ---- FrmTagPCUpdate: tag purchase cost ----
+
+    <Fact>
+    Public Sub TagPurchaseCostDeleteOnTheEmptyGridKeepsItsHeader()
+        Dim main As MainForm = StartTests.MainWindow()
+        main.MnuTagPurchaseCost_Click(main.MnuTagPurchaseCost, EventArgs.Empty)
+        Dim f As FrmTagPCUpdate = Global.OBVITO.My.MyProject.Forms.FrmTagPCUpdate
+        Try
+            Assert.True(f.Visible)
+            Key(f, "MsfTaged_KeyDown", f.MsfTaged, Keys.Delete)
+            Assert.Equal(1, f.MsfTaged.Rows.Count)
+            Assert.Equal("TagID", CStr(f.MsfTaged.Item(0, 10)))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub StockCheckStockGroupEnterListsTheProductGroupsOfTheChosenMetal()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = NewCode()
+        Exec(conset.MAINDB, "insert into StockType (StockTypeCode,Metal_Code,StockType,Active) values (@c,1,@n,'Y')", P("@c", code), P("@n", "STSCAN" & code))
+        Exec(conset.MAINDB, "insert into StockGroup (StockGroupCode,StockTypeCode,StockGroup,Active) values (@c,@c,@n,'Y')", P("@c", code), P("@n", "SGSCAN" & code))
+        Exec(conset.MAINDB, "insert into ProductGroup (Productgroupcode,StockGroupCode,ProductGroup,Active) values (@c,@c,@n,'Y')", P("@c", code), P("@n", "PGSCAN" & code))
+        Dim Forms = Global.OBVITO.My.MyProject.Forms
+        Forms.FrmTagedScan.Show()
+        Dim f As FrmTagedScan = Forms.FrmTagedScan
+        Try
+            ' GOLD as its list offers it (name`code), and no stock group.
+            f.cboMetal.Text = LSet("GOLD", 100) & "`G"
+            f.CboStockGroup.Text = ""
+            Key(f, "CboStockGroup_KeyDown", f.CboStockGroup, Keys.Enter)
+            Dim listed As New List(Of String)
+            For Each it As Object In f.CboProductGroup.Items
+                listed.Add(Trim(Split(CStr(it), "`")(0)))
+            Next
+            Assert.Contains("PGSCAN" & code, listed)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub StockCheckStoneWeightEnterRefusesATagNotInStock()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = NewCode()
+        Dim Forms = Global.OBVITO.My.MyProject.Forms
+        Forms.FrmTagedScan.Show()
+        Dim f As FrmTagedScan = Forms.FrmTagedScan
+        Try
+            Dim rows As Integer = f.MsfAdd.Rows.Count
+            f.TxtTrayNo.Text = CStr(code Mod 1000000 + 1)
+            f.TxtTagNo.Text = "SN" & code
+            f.CboProduct.Text = "SCANTEST SUB`" & code
+            f.CboProductSubGroup.Text = "SCANTEST`" & code
+            ' Enter in the stone weight box with a tag that no stock row holds.
+            Dim seen As List(Of String) = Answering(Function(t) DialogResult.OK, Sub() Key(f, "TxtStWt_KeyDown", f.TxtStWt, Keys.Enter))
+            Assert.Equal({"Invalid TagNo"}, seen.ToArray())
+            Assert.Equal(rows, f.MsfAdd.Rows.Count)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
 End Class
