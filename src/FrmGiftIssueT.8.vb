@@ -60,8 +60,10 @@ ReadAgain:
                 ' The same Enter key event is passed on to the sub-product handler.
                 CmbSubProduct_KeyDown(CmbSubProduct, e)
                 TxtPieces.Focus()
+                RS.Close()
                 GoTo Ok2
             Loop
+            RS.Close()
             ' n limits the non-tagged lookup to one pass. If that also returns nothing, the user
             ' sees "Invalid Gift Product".
             If n = 0 Then
