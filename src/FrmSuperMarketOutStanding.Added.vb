@@ -441,12 +441,14 @@ Partial Public Class FrmSuperMarketOutStanding
         rep = SKReader(CLs(0), TranCon, "@RefNo", Val(BalW), "@No", Val(Ho), "@YearControl", YearCtl, "@RDate", RecDate.Date)
         If rep.Read = True Then
             SettleBy = "CARD"
+            rep.Close()
         Else
             rep.Close()
             CLs(0) = "Select * from Collection S where refno=@RefNo and RecIssNo=@No and yearcontrol=@YearControl and isnull(de,'')<>'Y' and rdate=@RDate and isnull(Flag,'')='Q'"
             rep = SKReader(CLs(0), TranCon, "@RefNo", Val(BalW), "@No", Val(Ho), "@YearControl", YearCtl, "@RDate", RecDate.Date)
             If rep.Read = True Then
                 SettleBy = "CHEQUE"
+                rep.Close()
             Else
                 rep.Close()
                 SettleBy = "CASH"
@@ -533,6 +535,7 @@ Partial Public Class FrmSuperMarketOutStanding
             BookV = ""
             PrintLine(1, Chr(27) & "!" & Chr(14) & X(0) & X(1) & X(2) & X(3) & Chr(27) & "!" & Chr(1))
         Loop
+        rep.Close()
         BookV = "----------------------------------------------"
         PrintLine(1, BookV)
         X(0) = LSet("", 5)
