@@ -19,7 +19,6 @@ Partial Public Class FrmTagedStockClear
         Dim strSql As String = ""
         Dim TRANDB As String = conset.TRANDB & ".Dbo."
         CN2.ConnectionString = conset.TranStr
-        CN2.Open()
 
         strSql = ""
         ' SELECT … INTO fails when the target table already exists, so the per-node report table
