@@ -179,6 +179,7 @@ Partial Public Class FrmTagPCUpdate
                     .Item(.Row, 29) = UCase(Trim(ReadPP("Metal") & ""))
                 End With
             End While
+            ReadPP.Close()
 
             ' The tag text is cleared only when rows were added, so a mistyped tag stays in the
             ' box for correction.

@@ -30,6 +30,7 @@ Partial Public Class FrmTagedPlusReport
             ' Only the first row is read. The union is sorted by RDate descending, so the operator
             ' of the latest matching record across the four tables is shown.
             If DRS.Read Then LblOperator.Text = Trim(DRS("OperName") & "")
+            DRS.Close()
             ' The default image is loaded before the file check, so it stays shown if the later
             ' load fails and the error is skipped.
             PhotoPicture.Load(SKCurDir & "\sksun.jpg")
