@@ -36,6 +36,7 @@ Public Class FrmLinkSizeMaster
         If HoCon = False Then
             MsgBox("Head Office Not Set")
             Me.Close()
+            Exit Sub
         End If
         ' Product names come from the local database but are looked up by name in head office.
         Me.CboProduct = conset.FillComboBoxNormal(Me.CboProduct, "Select ProName Name from Product where isnull(Active,'')<>'N' Order by Name", conset.MainCon, "")

@@ -47,6 +47,7 @@ Public Class FrmSalesRateSettings
         If HoCon = False Then
             MsgBox("Head Office Not Set")
             Me.Close()
+            Exit Sub
         End If
         With Msf
             Dim SqlCon As New SqlConnection

@@ -42,7 +42,7 @@ Public Class FrmSize
     Private Sub FrmSize_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim StrSql As String, Cn1 As SqlConnection, DaRead As SqlDataAdapter, Ds As DataSet, LopI As Integer
         Me.Width = 600 : Me.Height = 300
-        SkTimer.Enabled = True : Call HoConChk() : If HoCon = False Then MsgBox("Head Office Not Set") : Me.Close()
+        SkTimer.Enabled = True : Call HoConChk() : If HoCon = False Then MsgBox("Head Office Not Set") : Me.Close() : Exit Sub
         With Msf
             Cn1 = New SqlConnection
             Cn1.ConnectionString = MainStr
@@ -426,7 +426,7 @@ L1:     MsgBox(Err.Description)
     ''' </summary>
     Private Sub cmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdView.Click
         Dim StrSql As String, Cn1 As SqlConnection, DaRead As SqlDataAdapter, Ds As DataSet, LopI As Integer
-        Call HoConChk() : If HoCon = False Then MsgBox("Head Office Not Set") : Me.Close()
+        Call HoConChk() : If HoCon = False Then MsgBox("Head Office Not Set") : Me.Close() : Exit Sub
         With Msf
             Cn1 = New SqlConnection
             Cn1.ConnectionString = MainStr
