@@ -239,7 +239,7 @@ Partial Public Class FrmTagedMinusReport
             End With
         ElseIf e.KeyCode = Keys.Delete Then
             With MsfRange
-                .RemoveItem(.Row)
+                If .Row > 0 Then .RemoveItem(.Row)
             End With
         End If
     End Sub
