@@ -497,10 +497,10 @@ Partial Public Class FrmJewelleryBranchReceiptsTaged
                 MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Kannan")
                 Exit Sub
             End If
-            ' Ten slots of RecIss, Details and Amt are added. The loop below writes collection row
-            ' i into slot i+1 on every row of the print table, so at most ten collection lines
-            ' fit. An eleventh would name ColPr11, the update would fail and printing would stop.
-            For i = 1 To 10
+            ' At least ten slots of RecIss, Details and Amt are added, and more when the bill has
+            ' more collection lines. The loop below writes collection row i into slot i+1 on every
+            ' row of the print table.
+            For i = 1 To Math.Max(10, MsfC.RowCount - 1)
                 If SKCREATE("Alter Table SKSalsPrint" & Trim(Node_ID) & Trim(ComputerID) & " Add ColPr" & i & "RecIss Varchar(20),ColPr" & i & "Details Text,ColPr" & i & "Amt Decimal(15,2)", RepTranCon) = False Then
                     MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Kannan")
                     Exit Sub

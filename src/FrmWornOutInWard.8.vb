@@ -540,11 +540,10 @@ Partial Public Class FrmWornOutInWard
                 MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Mohan")
                 Exit Sub
             End If
-            ' Ten groups of ColPr columns (RecIss, Details, Amt) are added so the report can show
-            ' up to ten payment lines on each row. The table is rebuilt on every run, so the
-            ' columns never exist beforehand. An eleventh payment line would name a missing column
-            ' at 502, so that update fails and the routine exits.
-            For j = 1 To 10
+            ' At least ten groups of ColPr columns (RecIss, Details, Amt) are added, and more when
+            ' the bill has more payment lines, so the report can show each payment line on each
+            ' row. The table is rebuilt on every run, so the columns never exist beforehand.
+            For j = 1 To Math.Max(10, MsfC.RowCount - 1)
                 If conset.SKCREATE("Alter Table SKSalsPrint" + Trim(conset.Node_ID) + Trim(conset.ComputerID) + " Add ColPr" & j & "RecIss Varchar(20),ColPr" & j & "Details Text,ColPr" & j & "Amt Decimal(15,2)", conset.RepTranCon) = False Then
                     MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Mohan")
                     Exit Sub
