@@ -135,7 +135,8 @@ Partial Public Class FrmDailyTransactionReport
                 Dim Rsdb As SqlClient.SqlDataReader = SKDATA("Select * from Master.Dbo.SysDatabases where name='" + Trim(Str) + "'", MainCon)
                 ' Stops before any update or insert unless that database is listed in
                 ' Master.Dbo.SysDatabases.
-                If Rsdb.Read = False Then MsgBox("This " + Str + " Not Exist") : Exit Sub
+                If Rsdb.Read = False Then Rsdb.Close() : MsgBox("This " + Str + " Not Exist") : Exit Sub
+                Rsdb.Close()
                 Dim Project As Integer = 0
                 Dim Branch As Integer = 0
                 ' Project is fixed at 4 and Branch comes from DefaultBranch. Both end up in the

@@ -25,9 +25,11 @@ Partial Public Class FrmSavTrialBalance
         ' Stops before any write unless the derived name is listed in master's SysDatabases.
         DrSysDb = SKDATA("Select * from Master.Dbo.SysDatabases where name='" & Trim(SysDb) & "'", MainCon)
         If DrSysDb.Read = False Then
+            DrSysDb.Close()
             MsgBox("This " & SysDb & " Not Exist")
             Exit Sub
         End If
+        DrSysDb.Close()
         ProjectCode = 0
         BranchCode = 0
         ' More than one checked branch or project is rejected. None checked leaves the code at 0,
@@ -229,9 +231,11 @@ Partial Public Class FrmSavTrialBalance
         SysDb = Mid(Trim(TRANDB), 1, 5) & Format(Val(Mid(Trim(TRANDB), 6, 2)) + 1, "00") & Format(Val(Mid(Trim(TRANDB), 8, 2)) + 1, "00")
         DrSysDb = SKDATA("Select * from Master.Dbo.SysDatabases where name='" & Trim(SysDb) & "'", MainCon)
         If DrSysDb.Read = False Then
+            DrSysDb.Close()
             MsgBox("This " & SysDb & " Not Exist")
             Exit Sub
         End If
+        DrSysDb.Close()
         ' The same column list is used for the insert and the select, so both OutStanding tables
         ' must have these columns.
         OutStandingStr = FetchCol("OutStanding", "", TranCon, 1)

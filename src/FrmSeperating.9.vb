@@ -25,9 +25,11 @@ Partial Public Class FrmSeperating
             ' SysDatabases.
             SkDataRs = SKDATA("Select * from Master.Dbo.SysDatabases where name='" & Trim(sTranDBNew) & "'", MainCon)
             If Not SkDataRs.Read() Then
+                SkDataRs.Close()
                 MsgBox("This " + sTranDBNew + " Not Exist")
                 Exit Sub
             Else
+                SkDataRs.Close()
                 'Table Name And Columns Add
                 ssql = FetchCol("Melting", "", TranCon, 1)
                 ssql1 = FetchCol("MeltingTrans", "", TranCon, 1)

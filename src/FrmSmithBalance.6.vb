@@ -174,9 +174,11 @@ Partial Public Class FrmSmithBalance
                 ' the server.
                 Dim RSTR As SqlDataReader = SKDATA("Select * from Master.Dbo.SysDatabases where name='" & Trim(tadb) & "'", MainCon)
                 If RSTR.Read = False Then
+                    RSTR.Close()
                     MsgBox("This " & tadb & " Not Exist")
                     Exit Sub
                 End If
+                RSTR.Close()
                 Dim i As Integer = 0
                 Dim Branch As Integer = 0
                 Branch = DefaultBranch
