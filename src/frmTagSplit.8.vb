@@ -79,9 +79,10 @@ Partial Public Class frmTagSplit
             Else
                 MsgBox("Date Session Failed") : DateValid = False
                 Me.Close()
+                dr.Close() : Exit Sub
             End If
         Else
-            MsgBox("Date Session Failed") : Me.Close()
+            MsgBox("Date Session Failed") : Me.Close() : dr.Close() : Exit Sub
         End If
         ' Records that the regular lot list is the one loaded.
         Flag = "RE"
@@ -140,9 +141,10 @@ Partial Public Class frmTagSplit
             Else
                 MsgBox("Date Session Failed") : DateValid = False
                 Me.Close()
+                dr.Close() : Exit Sub
             End If
         Else
-            MsgBox("Date Session Failed") : Me.Close()
+            MsgBox("Date Session Failed") : Me.Close() : dr.Close() : Exit Sub
         End If
         ' Records that the ME/Part lot list is the one loaded.
         Flag = "AS"

@@ -690,10 +690,12 @@ ERR1:
                 MsgBox("Date Session Failed")
                 DateValid = False
                 Me.Close()
+                DsDate.Close() : Exit Sub
             End If
         Else
             MsgBox("Date Session Failed")
             Me.Close()
+            DsDate.Close() : Exit Sub
         End If
         DsDate.Close()
         ' Records which lot list is showing: RE here, AS from Button2.

@@ -18,10 +18,12 @@ Partial Class frmTaged
                 MsgBox("Date Session Failed")
                 DateValid = False
                 Me.Close()
+                Exit Sub
             End If
         Else
             MsgBox("Date Session Failed")
             Me.Close()
+            Exit Sub
         End If
         Flag = "AS"
         Dim Sqlcon As New SqlConnection

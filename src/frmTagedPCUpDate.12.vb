@@ -152,10 +152,12 @@ Partial Public Class frmTagedPCUpDate
                 MsgBox("Date Session Failed")
                 DateValid = False
                 Me.Close()
+                DsDate.Close() : Exit Sub
             End If
         Else
             MsgBox("Date Session Failed")
             Me.Close()
+            DsDate.Close() : Exit Sub
         End If
         DsDate.Close()
         ' Records which lot list is showing: RE here, AS from Button2.
@@ -225,10 +227,12 @@ Partial Public Class frmTagedPCUpDate
                 MsgBox("Date Session Failed")
                 DateValid = False
                 Me.Close()
+                Exit Sub
             End If
         Else
             MsgBox("Date Session Failed")
             Me.Close()
+            Exit Sub
         End If
         Flag = "AS"
         Dim Sqlcon As New SqlConnection
