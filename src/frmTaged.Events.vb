@@ -442,7 +442,7 @@ Partial Class frmTaged
                     TxtPcs.Text = Val(Reader.Item("pieces") & "")
                 End If
                 CboProName = SKFillCombo1(CboProName, "select Proname Name,Procode Code from Product where isnull(active,'')<>'N' and ProCode=@ProCode", MainCon, "", 1, "@ProCode", Val(Reader.Item("ProCode") & ""))
-                CboProName.Text = CboProName.Items(0)
+                If CboProName.Items.Count > 0 Then CboProName.Text = CboProName.Items(0)
             End If
             If CboSize.Items.Count < 0 Then
                 CboSize = SKFillComboNormal(CboSize, "select SizeName Name from SizeMaster where isnull(active,'')<>'N' and isnull(SizeCode,0) in(Select SizeCode from LinkSize where isnull(Active,'')<>'N' and Isnull(SizeCode,0)>0 and ProCode=@ProCode union Select SizeCode from SizeMaster where isnull(Active,'')<>'N' and Isnull(SizeName,'')='NONE') order by SizeName", MainCon, "", "@ProCode", Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))))
@@ -650,7 +650,7 @@ Partial Class frmTaged
                     End If
                     If Val(.Item("Procode", Ros).Value) <> 0 Then
                         CboProName = SKFillCombo1(CboProName, "select Proname Name,Procode Code from Product where isnull(active,'')<>'N' and ProCode=@ProCode", MainCon, "", 1, "@ProCode", Val(.Item("Procode", Ros).Value))
-                        CboProName.Text = CStr(CboProName.Items.Item(0))
+                        If CboProName.Items.Count > 0 Then CboProName.Text = CStr(CboProName.Items.Item(0))
                         BooProName = True
                     End If
                     If Val(.Item("Subcode", Ros).Value) <> 0 Then

@@ -50,7 +50,7 @@ Partial Public Class frmTagedPCUpDate
             End If
             If Val(tagRs("ProCode") & "") > 0 Then
                 CboProName = FillComboBox1(CboProName, "select Proname Name,Procode Code from Product where isnull(active,'')<>'N' and ProCode=" & Val(tagRs("ProCode") & ""), MainCon, "", 1)
-                CboProName.Text = CboProName.Items(0)
+                If CboProName.Items.Count > 0 Then CboProName.Text = CboProName.Items(0)
             End If
             If Val(tagRs("Subcode") & "") > 0 Then
                 CboSubProName = FillComboBox1(CboSubProName, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and Subcode=" & Val(tagRs("Subcode") & ""), MainCon, "", 1)

@@ -94,7 +94,7 @@ Partial Public Class frmTagedPCUpDate
                     End If
                     If Val(.Item("ProCode", Ros).Value) <> 0 Then
                         CboProName = FillComboBox1(CboProName, "select Proname Name,Procode Code from Product where isnull(active,'')<>'N' and ProCode=" & Val(.Item("ProCode", Ros).Value), MainCon, "", 1)
-                        CboProName.Text = CStr(CboProName.Items.Item(0))
+                        If CboProName.Items.Count > 0 Then CboProName.Text = CStr(CboProName.Items.Item(0))
                         BooProName = True
                     End If
                     If Val(.Item("Subcode", Ros).Value) <> 0 Then

@@ -97,7 +97,7 @@ Partial Public Class frmTagedPCUpDate
                     TxtPcs.Text = Val(Reader.Item("pieces") & "")
                 End If
                 CboProName = FillComboBox1(CboProName, "select Proname Name,Procode Code from Product where isnull(active,'')<>'N' and ProCode=" & Val(Reader.Item("ProCode") & "") & "", MainCon, "", 1)
-                CboProName.Text = CboProName.Items(0)
+                If CboProName.Items.Count > 0 Then CboProName.Text = CboProName.Items(0)
             End If
             If CboSize.Items.Count < 0 Then
                 CboSize = FillComboBoxNormal(CboSize, "select SizeName Name from SizeMaster where isnull(active,'')<>'N' and isnull(SizeCode,0) in(Select SizeCode from LinkSize where isnull(Active,'')<>'N' and Isnull(SizeCode,0)>0 and ProCode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) & " union Select SizeCode from SizeMaster where isnull(Active,'')<>'N' and Isnull(SizeName,'')='NONE') order by SizeName", MainCon, "")
