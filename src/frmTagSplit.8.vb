@@ -65,7 +65,6 @@ Partial Public Class frmTagSplit
     End Sub
 
     Private Sub cmdLot_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLot.Click
-        Dim cn As SqlConnection
         Dim da As SqlDataAdapter
         Dim ds As DataSet
         ' The working date is the latest session date for project 4. With no row or an empty date,
@@ -92,7 +91,6 @@ Partial Public Class frmTagSplit
         ' touched.
         dr = SKDATA("update Lot set Completed='Y' where isnull(Piece,0)<=isnull(cpiece,0) and isnull(amount,0)<=isnull(camount,0) and isnull(completed,'')<>'Y'  and isnull(de,'')<>'Y' and isnull(Grsweight,0)<=isnull(cgrsweight,0) and  isnull(stnwt,0)<=isnull(cstnwt,0) and  isnull(diawt,0)<=isnull(cdiawt,0) and  isnull(stnamount,0)<=isnull(stncamount,0)  and  isnull(diaamount,0)<=isnull(diacamount,0)", TranCon)
         dr.Close()
-        cn = New SqlConnection : cn.ConnectionString = MainStr : cn.Open()
         ' Lists regular open lots. A lot shows if pieces are still outstanding or at least 0.5
         ' gross weight is left. For example, GrsWeight 10.2 and CGrsWeight 9.8 leave 0.4, so with
         ' equal pieces the lot is hidden. Lots whose BillNo starts with ME or whose BType is PART
@@ -131,7 +129,6 @@ Partial Public Class frmTagSplit
         Next
     End Sub
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Dim cn As SqlConnection
         Dim da As SqlDataAdapter
         Dim ds As DataSet
         Dim dr As SqlDataReader = SKDATA("Select Max(CurDate) Dates from DateSession where ProjectCode=4", TranCon)
@@ -150,7 +147,6 @@ Partial Public Class frmTagSplit
         Flag = "AS"
         dr = SKDATA("update Lot set Completed='Y' where isnull(Piece,0)<=isnull(cpiece,0) and isnull(amount,0)<=isnull(camount,0) and isnull(completed,'')<>'Y'  and isnull(de,'')<>'Y' and isnull(Grsweight,0)<=isnull(cgrsweight,0) and  isnull(stnwt,0)<=isnull(cstnwt,0) and  isnull(diawt,0)<=isnull(cdiawt,0) and  isnull(stnamount,0)<=isnull(stncamount,0)  and  isnull(diaamount,0)<=isnull(diacamount,0)", TranCon)
         dr.Close()
-        cn = New SqlConnection : cn.ConnectionString = MainStr : cn.Open()
         ' The inverse of the regular list: only lots with an ME bill or Part type. Product is not
         ' joined, so Proname and SubProName come back as Null. They are kept as columns so the
         ' positions below stay fixed.

@@ -700,11 +700,8 @@ ERR1:
         DsDate.Close()
         ' Records which lot list is showing: RE here, AS from Button2.
         Flag = "RE"
-        Dim Sqlcon As New SqlConnection
         Dim Sqldada As SqlDataAdapter
         Dim DsGrid As DataSet
-        Sqlcon.ConnectionString = conset.MainStr
-        Sqlcon.Open()
         ' A lot is listed when it is not completed, not deleted, and still has pieces left or at
         ' least 0.5 gross weight left. For example, with pieces 10 of 10 done and gross 20.3
         ' against 19.9 done, 0.4 remains and the lot is hidden. Melted (BillNo starting with ME)

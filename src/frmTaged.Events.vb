@@ -26,11 +26,8 @@ Partial Class frmTaged
             Exit Sub
         End If
         Flag = "AS"
-        Dim Sqlcon As New SqlConnection
         Dim Sqldada As SqlDataAdapter
         Dim DsGrid As DataSet
-        Sqlcon.ConnectionString = conset.MainStr
-        Sqlcon.Open()
         ' This is the complement of cmdLot's list: the same open-lot test, but only melted (BillNo
         ' starting with ME) or Part lots. Proname and SubProName are selected as Null, so the
         ' product columns stay present but empty.

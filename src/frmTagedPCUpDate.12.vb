@@ -162,11 +162,8 @@ Partial Public Class frmTagedPCUpDate
         DsDate.Close()
         ' Records which lot list is showing: RE here, AS from Button2.
         Flag = "RE"
-        Dim Sqlcon As New SqlConnection
         Dim Sqldada As SqlDataAdapter
         Dim DsGrid As DataSet
-        Sqlcon.ConnectionString = conset.MainStr
-        Sqlcon.Open()
         ' A lot is listed when it is not completed, not deleted, and still has pieces left or at
         ' least 0.5 gross weight left. For example, with pieces 10 of 10 done and gross 20.3
         ' against 19.9 done, 0.4 remains and the lot is hidden. Melted (BillNo starting with ME)
@@ -235,11 +232,8 @@ Partial Public Class frmTagedPCUpDate
             Exit Sub
         End If
         Flag = "AS"
-        Dim Sqlcon As New SqlConnection
         Dim Sqldada As SqlDataAdapter
         Dim DsGrid As DataSet
-        Sqlcon.ConnectionString = conset.MainStr
-        Sqlcon.Open()
         ' This is the complement of cmdLot's list: the same open-lot test, but only melted (BillNo
         ' starting with ME) or Part lots. Proname and SubProName are selected as Null, so the
         ' product columns stay present but empty.
