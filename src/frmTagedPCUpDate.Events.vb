@@ -83,7 +83,7 @@ REMOVE_ADDITIONAL:
                     ' Restarts the scan after each removal, since RemoveAt shifts later rows up
                     ' and the For bound was fixed at entry. Pressing Enter again therefore
                     ' replaces the charge line rather than adding a second one.
-                    For i As Integer = 1 To .Items.Count - 1
+                    For i As Integer = 0 To .Items.Count - 1
                         ' Column 9 of each row holds the subcode.
                         If Val(.Items.Item(i).SubItems(9).Text) = Val(IGIChargesSubCode) Then
                             .Items.RemoveAt(i)
