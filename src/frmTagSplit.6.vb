@@ -87,8 +87,8 @@ Partial Public Class frmTagSplit
                         .Items(.Items.Count - 1).SubItems.Add(9).Text = "T"
                     End If
                 Else
-                    ' With no product row, this column gets the subcode number instead of a metal.
-                    .Items(.Items.Count - 1).SubItems.Add(9).Text = Val(Mid(CboStSubcode.Text, InStr(Trim(CboStSubcode.Text), "`") + 1))
+                    ' With no product row, the line is likewise stored as "T".
+                    .Items(.Items.Count - 1).SubItems.Add(9).Text = "T"
                 End If
 
                 .Items(.Items.Count - 1).SubItems.Add(10).Text = Val(Mid(CboStTagType.Text, InStr(Trim(CboStTagType.Text), "`") + 1))

@@ -1177,7 +1177,7 @@ REMOVE_ADDITIONAL:
                 Else
                     .Items(.Items.Count - 1).SubItems.Add(9).Text = "T"
                 End If
-            Else : .Items(.Items.Count - 1).SubItems.Add(9).Text = Val(Mid(CboStSubcode.Text, InStr(Trim(CboStSubcode.Text), "`") + 1))
+            Else : .Items(.Items.Count - 1).SubItems.Add(9).Text = "T"
             End If
             .Items(.Items.Count - 1).SubItems.Add(10).Text = Val(Mid(CboStTagType.Text, InStr(Trim(CboStTagType.Text), "`") + 1))
             .Items(.Items.Count - 1).SubItems.Add(11).Text = Val(Mid(CboStSize.Text, InStr(Trim(CboStSize.Text), "`") + 1))
