@@ -221,6 +221,7 @@ Partial Public Class FrmTagInternalTransfer
 ' Each pass runs the query now in st. The first table that returns a row is the one printed, and
 ' later tables are not searched.
 TagWorn:
+            If Not Rs Is Nothing Then Rs.Close()
             Rs = SKReader(st, TranCon, "@TagId", Trim(TxtBarTagNo.Text))
             If Rs.Read Then GoTo PRINT_TAG
 
@@ -263,6 +264,7 @@ TagWorn:
             End If
 
             ' Exit Sub keeps the not-found path from falling into the label code below.
+            Rs.Close()
             Exit Sub
 PRINT_TAG:
             ' The label layout depends on compcode. A code in neither this test nor the list below
@@ -399,10 +401,13 @@ PRINT_TAG:
 
             End If
 
+            Rs.Close()
             Exit Sub
-' Any error in the lookup or the printing ends here. The description is cleared and nothing is
-' shown to the user.
+' Any error in the lookup or the printing ends here. The description is shown to the user and
+' then cleared.
 ERR1:
+            MsgBox(Err.Description)
+            If Not Rs Is Nothing Then Rs.Close()
             Err.Description = ""
         End If
     End Sub
