@@ -244,6 +244,7 @@ Public Class FrmSize
         Dim HOSTRANS As SqlTransaction
         Dim DRRead As SqlDataReader
         Dim dRead As SqlDataReader
+        Dim NewCode(Msf.Rows.Count) As Integer
         Call HoConChk()
         If HoCon = False Then MsgBox("Head Office Not Set") : Exit Sub
         With Msf
@@ -352,6 +353,7 @@ Public Class FrmSize
                     objcmd.CommandText = "insert into SizeMaster (" & StrColumn & ") values (" & StrInsert & ")"
                     SetSizeParams(objcmd, UCase(Trim(.Item(lopk, "SizeName") & "")), UCase(Trim(.Item(lopk, "Active") & "")))
                     objcmd.ExecuteNonQuery()
+                    NewCode(lopk) = convert
                     If HeadOffice = False Then
                         HOCMD.CommandText = "insert into SizeMaster (" & StrColumn & ") values (" & StrInsert & ")"
                         SetSizeParams(HOCMD, UCase(Trim(.Item(lopk, "SizeName") & "")), UCase(Trim(.Item(lopk, "Active") & "")))
@@ -371,6 +373,9 @@ Errodr:
         Else
             sTrans.Commit()
             If HeadOffice = False Then HOSTRANS.Commit()
+            For lopk = 1 To Msf.Rows.Count - 1
+                If NewCode(lopk) <> 0 Then Msf.Item(lopk, "Code") = NewCode(lopk)
+            Next
             Saved = True
         End If
         ScCn.Close()

@@ -753,4 +753,30 @@ Public Class MasterTests
             Exec("DDDDDMAIN", "delete from TagType where Type=@n", P("@n", name))
         End Try
     End Sub
+
+    <Fact>
+    Public Sub SizeMasterSavesANewSizeAndThenItsEditInOneSitting()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim name As String = "SIZE " & Unique()
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmSize)
+            Dim screen As FrmSize = Global.OBVITO.My.MyProject.Forms.FrmSize
+            Click(screen, "cmdAdd")
+            Dim r As Integer = screen.Msf.Rows.Count - 1
+            screen.Msf.Item(r, "SizeName") = name
+            Using box As New Answers("OK", "No")
+                Click(screen, "cmdSave")
+                ' The saved row now carries its code, so the second save updates it.
+                screen.Msf.Item(r, "AscBy") = 5
+                Click(screen, "cmdSave")
+                Assert.Empty(box.Shown)
+                screen.Close()
+            End Using
+            Dim t As DataTable = Rows("DDDDDMAIN", "select * from SizeMaster where SizeName=@n", P("@n", name))
+            Assert.Equal(1, t.Rows.Count)
+            Assert.Equal(5, CInt(t.Rows(0)("SizeValue")))
+        Finally
+            Exec("DDDDDMAIN", "delete from SizeMaster where SizeName=@n", P("@n", name))
+        End Try
+    End Sub
 End Class
