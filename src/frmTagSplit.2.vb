@@ -52,12 +52,13 @@ Partial Public Class frmTagSplit
             Else
                 MsgBox("Date Session Failed")
                 DateValid = False
-                ' There is no Exit Sub here, so the rest of Load still runs after Close is called.
                 Me.Close()
+                Exit Sub
             End If
         Else
             MsgBox("Date Session Failed")
             Me.Close()
+            Exit Sub
         End If
 
         lblUserName.Text = frmSKSUNMAIN.LBLUSERNAME.Text

@@ -167,7 +167,7 @@ Partial Public Class frmTaged
                 End If
                 If Val(Adors("Counter") & "") > 0 Then CboPCounter = FillComboBox(CboPCounter, "select counter Name,CounterCode Code from PCounter with (nolock) where counterCode=" & Val(Adors("Counter") & ""), MainCon, "") : CboPCounter.Text = CboPCounter.Items(0)
 
-                If Val(Adors("ProCode") & "") > 0 Then CboProName = FillComboBox1(CboProName, "select Proname Name,Procode Code from Product with (nolock) where isnull(active,'')<>'N' and ProCode=" & Val(Adors("ProCode") & ""), MainCon, "", 1) : CboProName.Text = CboProName.Items(0)
+                If Val(Adors("ProCode") & "") > 0 Then CboProName = FillComboBox1(CboProName, "select Proname Name,Procode Code from Product with (nolock) where isnull(active,'')<>'N' and ProCode=" & Val(Adors("ProCode") & ""), MainCon, "", 1) : If CboProName.Items.Count > 0 Then CboProName.Text = CboProName.Items(0)
                 If Val(Adors("Subcode") & "") > 0 Then CboSubProName = FillComboBox1(CboSubProName, "select SubProName Name,Subcode Code from SubProduct with (nolock) where isnull(active,'')<>'N' and Subcode=" & Val(Adors("Subcode") & ""), MainCon, "", 1) : CboSubProName.Text = CboSubProName.Items(0)
                 If Val(Adors("TagType") & "") > 0 Then CboTagType = FillComboBox1(CboTagType, "select Type Name,TagTypecode Code from Tagtype with (nolock) where TagTypeCode=" & Val(Adors("TagType") & ""), MainCon, "", 1) : CboTagType.Text = CboTagType.Items(0)
 

@@ -108,7 +108,7 @@ Partial Public Class frmTaged
             End If
             If Val(SkTagCon!ProCode & "") > 0 Then
                 CboProName = FillComboBox1(CboProName, "select Proname Name,Procode Code from Product with (nolock) where isnull(active,'')<>'N' and ProCode=" & Val(SkTagCon!ProCode & ""), MainCon, "", 1)
-                CboProName.Text = CboProName.Items(0)
+                If CboProName.Items.Count > 0 Then CboProName.Text = CboProName.Items(0)
             End If
             If Val(SkTagCon!Subcode & "") > 0 Then
                 CboSubProName = FillComboBox1(CboSubProName, "select SubProName Name,Subcode Code from SubProduct with (nolock) where isnull(active,'')<>'N' and Subcode=" & Val(SkTagCon!Subcode & ""), MainCon, "", 1)
