@@ -128,10 +128,8 @@ Partial Public Class FrmDailyTransactionReport
         ElseIf e.KeyCode = Keys.T Then
             If UCase(Trim(InputBox("Enter the Password"))) = "SKYEAR" Then
                 Dim Str As String
-                ' Derives the next year's database name. It keeps the first 5 characters and adds
-                ' 1 to each of the two-digit numbers at positions 6-7 and 8-9. Example:
-                ' "ABCDE2324" gives "ABCDE2425", and "0809" gives "0910".
-                Str = Mid(Trim(TRANDB), 1, 5) & Format(Val(Mid(Trim(TRANDB), 6, 2)) + 1, "00") & Format(Val(Mid(Trim(TRANDB), 8, 2)) + 1, "00")
+                ' The next year's database name, e.g. "ABCDE2324" gives "ABCDE2425".
+                Str = NextYearTranDB()
                 Dim Rsdb As SqlClient.SqlDataReader = SKDATA("Select * from Master.Dbo.SysDatabases where name='" + Trim(Str) + "'", MainCon)
                 ' Stops before any update or insert unless that database is listed in
                 ' Master.Dbo.SysDatabases.

@@ -588,11 +588,8 @@ Partial Public Class FrmFinalAc
                 ' spaces do not matter.
                 PPword = UCase(Trim(InputBox("Enter the Password")))
                 If PPword = "SKYEAR" Then
-                    ' The next-year database name is built from the current one: the first 5
-                    ' characters are kept, and the two-digit parts at positions 6-7 and 8-9 are
-                    ' each raised by one. For example, "TRANS2324" becomes "TRANS" & 24 & 25 =
-                    ' "TRANS2425", and "0809" gives "0910".
-                    Dim TrDb As String = Mid(Trim(TRANDB), 1, 5) & Format(Val(Mid(Trim(TRANDB), 6, 2)) + 1, "00") & Format(Val(Mid(Trim(TRANDB), 8, 2)) + 1, "00")
+                    ' The next-year database name, e.g. "TRANS2324" gives "TRANS2425".
+                    Dim TrDb As String = NextYearTranDB()
                     Dim Drcheck As SqlDataReader
                     ' The transfer runs only when the next-year database is listed in master's
                     ' SysDatabases. Otherwise it stops here, before anything is updated or

@@ -18,10 +18,8 @@ Partial Public Class FrmSavTrialBalance
             MsgBox("Invalid Password")
             Exit Sub
         End If
-        ' Target database name: the first 5 characters of TRANDB, then characters 6-7 plus one,
-        ' then characters 8-9 plus one. For example, "ABCDE2324" gives "ABCDE2425", and
-        ' "ABCDE0809" gives "ABCDE0910".
-        SysDb = Mid(Trim(TRANDB), 1, 5) & Format(Val(Mid(Trim(TRANDB), 6, 2)) + 1, "00") & Format(Val(Mid(Trim(TRANDB), 8, 2)) + 1, "00")
+        ' Target database name: next year's, e.g. "ABCDE2324" gives "ABCDE2425".
+        SysDb = NextYearTranDB()
         ' Stops before any write unless the derived name is listed in master's SysDatabases.
         DrSysDb = SKDATA("Select * from Master.Dbo.SysDatabases where name='" & Trim(SysDb) & "'", MainCon)
         If DrSysDb.Read = False Then
@@ -228,7 +226,7 @@ Partial Public Class FrmSavTrialBalance
             Exit Sub
         End If
 
-        SysDb = Mid(Trim(TRANDB), 1, 5) & Format(Val(Mid(Trim(TRANDB), 6, 2)) + 1, "00") & Format(Val(Mid(Trim(TRANDB), 8, 2)) + 1, "00")
+        SysDb = NextYearTranDB()
         DrSysDb = SKDATA("Select * from Master.Dbo.SysDatabases where name='" & Trim(SysDb) & "'", MainCon)
         If DrSysDb.Read = False Then
             DrSysDb.Close()

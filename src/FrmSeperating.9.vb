@@ -16,10 +16,8 @@ Partial Public Class FrmSeperating
             Dim sqlConnection1 As New SqlClient.SqlConnection
             Dim sTran As SqlClient.SqlTransaction
 
-            ' The new database name keeps the first five characters and adds one to each of the
-            ' two-digit numbers at positions 6-7 and 8-9, e.g. "ABCDE1213" gives "ABCDE1314". The
-            ' numbers keep two digits, so "0809" becomes "0910".
-            sTranDBNew = Mid(Trim(TRANDB), 1, 5) + Format(Val(Mid(Trim(TRANDB), 6, 2)) + 1, "00") + Format(Val(Mid(Trim(TRANDB), 8, 2)) + 1, "00")
+            ' The new database name is next year's, e.g. "ABCDE1213" gives "ABCDE1314".
+            sTranDBNew = NextYearTranDB()
 
             ' The carry-forward stops here unless that database is listed in master's
             ' SysDatabases.

@@ -166,10 +166,8 @@ Partial Public Class FrmSmithBalance
             xlBk.Visible = True
         ElseIf e.KeyCode = Keys.T Then
             If (UCase(Trim(InputBox("Enter the Password").ToString))) = "<YEAR_END_PASSWORD>" Then
-                ' The target database name is derived from TRANDB: the first five characters are
-                ' kept, and the two-digit numbers at positions 6-7 and 8-9 are each increased by
-                ' one. For example, "ABCDE2425" becomes "ABCDE2526", and "0809" gives "0910".
-                Dim tadb As String = Mid(Trim(TRANDB), 1, 5) & Format(Val(Microsoft.VisualBasic.Mid(Trim(TRANDB), 6, 2)) + 1, "00") & Format(Val(Microsoft.VisualBasic.Mid(Trim(TRANDB), 8, 2)) + 1, "00")
+                ' The target database name is next year's, e.g. "ABCDE2425" gives "ABCDE2526".
+                Dim tadb As String = NextYearTranDB()
                 ' Stops before any update or insert if next year's database is not registered on
                 ' the server.
                 Dim RSTR As SqlDataReader = SKDATA("Select * from Master.Dbo.SysDatabases where name='" & Trim(tadb) & "'", MainCon)

@@ -109,10 +109,8 @@ Partial Public Class FrmStockCategoryReport
                     Dim rsTransfer As SqlClient.SqlDataReader
                     Dim TBranch As Integer
                     Dim tranYear As Integer
-                    ' The next-year database name keeps the first five characters of TRANDB and
-                    ' adds 1 to each two-digit part, so "XXXXX2324" gives "XXXXX2425"
-                    ' and "XXXXX0809" gives "XXXXX0910".
-                    Newdatabase = Mid(Trim(TRANDB), 1, 5) & Format(Val(Mid(Trim(TRANDB), 6, 2)) + 1, "00") & Format(Val(Mid(Trim(TRANDB), 8, 2)) + 1, "00")
+                    ' The next-year database name, e.g. "XXXXX2324" gives "XXXXX2425".
+                    Newdatabase = NextYearTranDB()
                     rsTransfer = SKDATA("Select * from Master.Dbo.SysDatabases where name='" & Trim(Newdatabase) & "'", MainCon)
                     If Not rsTransfer.Read Then
                         rsTransfer.Close()

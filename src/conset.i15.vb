@@ -29,6 +29,15 @@ Partial Module conset
         If Not e.HasMorePages Then Row = 0
     End Sub
 
+    ''' <summary>
+    ''' The next financial year's transaction database name: the first 5 characters of TRANDB,
+    ''' then its two-digit years at positions 6-7 and 8-9 each raised by one and kept two digits
+    ''' wide, e.g. "ABCDE2324" gives "ABCDE2425" and "ABCDE0809" gives "ABCDE0910".
+    ''' </summary>
+    Public Function NextYearTranDB() As String
+        Return Mid(Trim(TRANDB), 1, 5) & Format(Val(Mid(Trim(TRANDB), 6, 2)) + 1, "00") & Format(Val(Mid(Trim(TRANDB), 8, 2)) + 1, "00")
+    End Function
+
     ''' <summary>Disposes each of the items that is not Nothing, in the order given.</summary>
     Public Sub DisposeAll(ByVal ParamArray Items() As IDisposable)
         For Each Item As IDisposable In Items
