@@ -92,11 +92,7 @@ Partial Public Class FrmSalesReport
 
         End If
 
-        Dim SqlConnectionobj As New SqlClient.SqlConnection
         Dim sno1 As String = ""
-        SqlConnectionobj.ConnectionString = conset.TranStr
-        SqlConnectionobj.Open()
-        SqlConnectionobj.Dispose()
 
         Dim Count, EstCount As Integer
         Count = 0

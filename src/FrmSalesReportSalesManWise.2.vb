@@ -7,7 +7,7 @@ Partial Public Class FrmSalesReportSalesManWise
         Dim Str As String = "", I As Integer
         Dim APrvSal As String = ""
         Dim StrOCloseSet As String = "", J As Integer = 0
-        Dim MainStock As String, Estimate As String, SelCon As SqlClient.SqlConnection, BilType As String
+        Dim MainStock As String, Estimate As String, BilType As String
         Dim Fromdate As Date, ToDate As Date, LotAdd As Boolean = False
         Dim sqltrat As String = ""
         Dim TraStr() As String
@@ -75,10 +75,6 @@ Partial Public Class FrmSalesReportSalesManWise
                 Estimate = Estimate & Mid(Trim(TRANDB), Len(Trim(TRANDB)) - 3) & ".Dbo."
             End If
         End If
-        SelCon = New SqlClient.SqlConnection
-        SelCon.ConnectionString = TranStr
-        SelCon.Open()
-        SelCon.Dispose()
         J = 0
 
         ' Slot 0 stays empty, so the first pass reads tables by bare name. Slot 1 holds the

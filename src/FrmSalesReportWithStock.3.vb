@@ -83,12 +83,6 @@ Partial Public Class FrmSalesReportWithStock
                 SelectStr1 = SelectStr1 & Mid(Trim(conset.TRANDB), Len(Trim(conset.TRANDB)) - 3) & ".Dbo."
             End If
         End If
-        Dim oConStk As New SqlConnection
-        oConStk.ConnectionString = conset.TranStr
-
-        oConStk.Open()
-        oConStk.Dispose()
-
         Dim j As Integer = 0
         Dim SctDB() As String
         ReDim SctDB(100)

@@ -173,11 +173,6 @@ Partial Public Class FrmSalesReportWithStockT
         MetalCond = ""
 
 
-        Dim CPCON As New SqlConnection
-        CPCON.ConnectionString = conset.TranStr
-        CPCON.Open()
-        CPCON.Dispose()
-
         Dim NOfDate As Integer = 0
         Dim StockDate() As String
         ReDim StockDate(100)

@@ -9,7 +9,6 @@ Partial Public Class FrmSalesReports
             Exit Sub
         End If
         Dim esData As String = ""
-        Dim cn As SqlConnection
         Dim TempStr As String
         Dim i As Integer
         Dim Totqty As Double
@@ -93,9 +92,6 @@ Partial Public Class FrmSalesReports
         Else
         End If
         '*************************************************************************
-        cn = New SqlClient.SqlConnection
-        cn.ConnectionString = TranStr
-        cn.Open()
         Dim SrNoDb As Integer
         SrNoDb = 0
 
@@ -267,7 +263,6 @@ Partial Public Class FrmSalesReports
         SKCLEAR("SKHUIDRep" & Trim(Node_ID), RepTranCon)
         If SKCREATE(unionstr, TranCon) = False Then
             MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "K.Ramesh")
-            cn.Dispose()
             Exit Sub
         End If
         With Msf
@@ -1085,6 +1080,5 @@ Partial Public Class FrmSalesReports
             .Refresh()
             .Focus()
         End With
-        cn.Dispose()
     End Sub
 End Class

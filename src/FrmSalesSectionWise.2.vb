@@ -10,7 +10,6 @@ Partial Public Class FrmSalesSectionWise
     ''' headings and bill lines, plus totals for permitted users.
     ''' </summary>
     Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
-        Dim Cn As SqlConnection
         Dim EstDb As String = ""
         Dim sql As String
         Dim Dr As SqlDataReader
@@ -90,10 +89,7 @@ Partial Public Class FrmSalesSectionWise
             Acc = True
         End If
 
-        Cn = New SqlConnection
         Sql = ""
-        Cn.ConnectionString = CONSET.TranStr
-        Cn.Open()
 
         Dim Vuj As Integer
 
@@ -947,7 +943,6 @@ Partial Public Class FrmSalesSectionWise
             .Focus()
 
         End With
-        Cn.Dispose()
     End Sub
 
 End Class

@@ -41,14 +41,9 @@ Partial Public Class FrmSalesSectionWiseSummary
         ' SALESREPTOTAL right, only headings and product lines are written.
         If SKAccess("SALESREPTOTAL", Val(Trim(frmSKSUNMAIN.lblusercode.Text))) = True Then TransferComp = True
 
-        Dim CN As SqlConnection
-        CN = New SqlConnection()
         Dim CurServer As String
         Dim SSQL As String
         CurServer = ""
-        CN.ConnectionString = conset.TranStr
-        CN.Open()
-        CN.Close()
         Dim ServerCount As Integer
         Dim Server(100) As String
         ServerCount = 0
