@@ -684,14 +684,14 @@ Partial Public Class FrmSales
         ' In the collection grid, received rows sum into PurchaseAmt and all other rows into
         ' NoAdvance, which is used for the order balance.
         For TabLine = 0 To dtGrid.RowCount - 2
+            ItemArr(0) = LSet(Trim(dtGrid("Details", TabLine).Value & ""), 7)
             If UCase(Trim(dtGrid("RecIss", TabLine).Value & "")) = "R" Then
                 PurchaseAmt = Val(PurchaseAmt) + Val(Trim(dtGrid("Amounts", TabLine).Value & ""))
-            ElseIf UCase(Trim(LSet(Trim(dtGrid("Details", TabLine).Value & ""), 7))) = "ORDER" And UCase(Trim(dtGrid("RecIss", TabLine).Value & "")) = "I" Then
+            ElseIf UCase(Trim(ItemArr(0))) = "ORDER" And UCase(Trim(dtGrid("RecIss", TabLine).Value & "")) = "I" Then
             Else
                 NoAdvance = Val(NoAdvance) + Val(Trim(dtGrid("Amounts", TabLine).Value & ""))
             End If
             PrnBillNo = Trim(dtGrid(0, 0).Value & "")
-            ItemArr(0) = LSet(Trim(dtGrid("Details", TabLine).Value & ""), 7)
             If UCase(Trim(dtGrid("RecIss", TabLine).Value & "")) = "R" Then
                 ' Received amounts print negated; a received 2000 shows as -2000.00. A received
                 ' CASH row is relabelled TO PAY.

@@ -536,17 +536,17 @@ Partial Public Class FrmSales
         PrintLine(1, "")
         With DataColl
             For RowNo = 0 To .RowCount - 2
-                If (UCase(Trim(.Item("RecIss", RowNo).Value & "")) = "R") Then
-                    TmpSAmt = Val(TmpSAmt) + Val(Trim(.Item("Amounts", RowNo).Value & ""))
-                ElseIf UCase(Trim(Mid(Trim(.Item("Details", RowNo).Value & ""), 1, 7))) = "ORDER" And UCase(Trim(.Item("RecIss", RowNo).Value & "")) = "I" Then
-                Else
-                    TmpSAmt1 = Val(TmpSAmt1) + Val(Trim(.Item("Amounts", RowNo).Value & ""))
-                End If
-                a = Trim(.Item(0, 0).Value & "")
                 ' Details is cut to 7 characters here. "PURCHASE" therefore arrives as "PURCHAS",
                 ' and the check below compares against that shortened form. Lengthening this field
                 ' means changing that comparison as well.
                 ProcRec(0) = LSet(Trim(.Item("Details", RowNo).Value & ""), 7)
+                If (UCase(Trim(.Item("RecIss", RowNo).Value & "")) = "R") Then
+                    TmpSAmt = Val(TmpSAmt) + Val(Trim(.Item("Amounts", RowNo).Value & ""))
+                ElseIf UCase(Trim(ProcRec(0))) = "ORDER" And UCase(Trim(.Item("RecIss", RowNo).Value & "")) = "I" Then
+                Else
+                    TmpSAmt1 = Val(TmpSAmt1) + Val(Trim(.Item("Amounts", RowNo).Value & ""))
+                End If
+                a = Trim(.Item(0, 0).Value & "")
                 ' On receipt rows, CASH is relabelled TO PAY and the amount is printed negated:
                 ' 500 prints as "-500.00". A zero amount prints as blank rather than 0.00.
                 If UCase(Trim(.Item("RecIss", RowNo).Value & "")) = "R" Then

@@ -351,18 +351,18 @@ l_Bill:
                 Dim TcoTotal As Double = 0
                 Dim AdvTotal As Double = 0
                 For cntRow = 0 To .RowCount - 2
+                    ' Details is cut to 7 characters, so "PURCHASE" becomes "PURCHAS". The prefix
+                    ' test below depends on that width.
+                    PrnLine(0) = LSet(Trim(.Item("Details", cntRow).Value & ""), 7)
                     If UCase(Trim(.Item("RecIss", cntRow).Value & "")) = "R" Then
                         TcoTotal = Val(TcoTotal) + Val(Trim(.Item("Amounts", cntRow).Value & ""))
                         GoTo DDnext
                     Else
-                        If UCase(Trim(LSet(Trim(.Item("Details", cntRow).Value & ""), 7))) = "ORDER" And UCase(Trim(.Item("RecIss", cntRow).Value & "")) = "I" Then GoTo DDnext
+                        If UCase(Trim(PrnLine(0))) = "ORDER" And UCase(Trim(.Item("RecIss", cntRow).Value & "")) = "I" Then GoTo DDnext
                         AdvTotal = Val(AdvTotal) + Val(Trim(.Item("Amounts", cntRow).Value & ""))
                     End If
 DDnext:
                     S_ord = (Trim(.Item(0, 0).Value & ""))
-                    ' Details is cut to 7 characters, so "PURCHASE" becomes "PURCHAS". The prefix
-                    ' test below depends on that width.
-                    PrnLine(0) = LSet(Trim(.Item("Details", cntRow).Value & ""), 7)
                     If UCase(Trim(.Item("RecIss", cntRow).Value & "")) = "R" Then
                         ' A cash receipt is printed as "TO PAY".
                         If UCase(Trim(PrnLine(0))) = "CASH" Then PrnLine(0) = LSet("TO PAY", 7)
