@@ -497,9 +497,7 @@ Partial Public Class FrmSales
         ' Everything fits on one page, so the print job ends after this page.
         e.HasMorePages = False
 
-        For Each ObjDraw As IDisposable In New IDisposable() {Bold04, Bold65, Bold08, Bold09, Bold10, Bold11, Bold18, Bold19, Bold20, Bold21, Bold12, Bold13, Bold14, Bold15, Bold16, Bold17, Bold1455, Bold63, BoldReg12, Bold67, BoldReg14, Bold62, B18Brush, PenBill}
-            ObjDraw.Dispose()
-        Next
+        DisposeAll(Bold04, Bold65, Bold08, Bold09, Bold10, Bold11, Bold18, Bold19, Bold20, Bold21, Bold12, Bold13, Bold14, Bold15, Bold16, Bold17, Bold1455, Bold63, BoldReg12, Bold67, BoldReg14, Bold62, B18Brush, PenBill)
 
     End Sub
 
