@@ -186,10 +186,7 @@ Partial Public Class FrmSales
         ' The subquery must match at most one active cash counter for this node, or SQL Server
         ' raises an error. No match leaves the branch list empty.
         CboBranch = FillComboBox(CboBranch, "select Branch Name,BranchCode Code from Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter with (nolock) where node_id='" + Trim(Node_ID) + "' and isnull(active,'')<>'N')", MainCon, "")
-        If BranchFromCombo And CboBranch.Items.Count > 0 Then
-            Dim BranchItem As String = CboBranch.Items(0).ToString()
-            StockBranch = Val(Trim(Mid(BranchItem, InStr(Trim(BranchItem), "`") + 1)))
-        End If
+        If BranchFromCombo And CboBranch.Items.Count > 0 Then StockBranch = CodePart(CboBranch.Items(0).ToString())
 
         CboBranchV = FillComboBox(CboBranchV, "select Branch Name,BranchCode Code from Branch with (nolock) where isnull(Active,'')<>'N' and branchcode=(select branchcode from cashcounter with (nolock) where node_id='" + Trim(Node_ID) + "' and isnull(active,'')<>'N')", MainCon, "")
         If CboBranchV.Items.Count > 0 Then
