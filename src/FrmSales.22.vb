@@ -308,11 +308,8 @@ Partial Public Class FrmSales
                     Exit Sub
                 End If
 
-                Dim ConnTran As New SqlConnection
                 Dim SqlStr As String
                 SqlStr = ""
-                ConnTran.ConnectionString = TranStr
-                ConnTran.Open()
                 Dim Font1 As New Font("Times New Roman", 12, FontStyle.Regular)
                 Dim Font2 As New Font("Times New Roman", 12, FontStyle.Bold)
                 Dim Font3 As New Font("Times New Roman", 14, FontStyle.Bold)
@@ -445,7 +442,6 @@ Partial Public Class FrmSales
                 SqlStr = SqlStr & " group by EntryPoint,YearControl,Branch,RefNo,RecIssNo,TCusCode,RDate,BillNo"
                 If SKCREATE(SqlStr, conset.BackCon) = False Then
                     MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "A.Ravi")
-                    ConnTran.Close()
                     Exit Sub
                 End If
                 ' SalesMan holds TCusCode, so these subqueries fetch the customer's ID, name and
@@ -665,7 +661,6 @@ Partial Public Class FrmSales
 
                 .Refresh()
                 .Focus()
-                ConnTran.Close()
             End With
         ElseIf e.KeyCode = Keys.Escape Then
             ' Escape only hides the grid. The customer fields keep their values.
