@@ -45,12 +45,8 @@ Partial Public Class FrmSalesTimeBySummary
         If SKAccess("SALESREPTOTAL", Val(Trim(frmSKSUNMAIN.lblusercode.Text))) Then FlgSaleTot = True
 
 
-        Dim CMN As New SqlClient.SqlConnection
         Dim SNO As Integer = 0
         Dim SSQL As String = ""
-        CMN.ConnectionString = TranStr
-        CMN.Open()
-        CMN.Close()
 
         SNO = 0
         Dim Sr(100) As String

@@ -16,7 +16,6 @@ Partial Public Class FrmSavClosing
     End Sub
 
     Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
-        Dim cnSav As SqlConnection
         Dim adp As SqlDataAdapter
         Dim ds As DataSet
         Dim Coll As DataGridViewCellStyle
@@ -30,10 +29,6 @@ Partial Public Class FrmSavClosing
             Exit Sub
         End If
         savCode = Val(strVal)
-        cnSav = New System.Data.SqlClient.SqlConnection
-        cnSav.ConnectionString = MainStr
-        cnSav.Open()
-        cnSav.Dispose()
         Call SKCLEAR("SKSavTranCV" & Node_ID, RepTranCon)
         ' SELECT INTO creates the table and fails if it already exists. The Node_ID suffix keeps
         ' each workstation's copy separate. Rows with de set to 'Y' are left out, and a null de
