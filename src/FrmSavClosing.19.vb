@@ -109,19 +109,14 @@ Partial Public Class FrmSavClosing
                             MsgBox("Invalid Password")
                         End If
                     End If
-' Reached after a wrong password or a locked scheme. The bonus goes back to BonusAmt and the
+                End If
+' Reached after No, a wrong password or a locked scheme. The bonus goes back to BonusAmt and the
 ' total is recalculated from it.
 SKIPBONUSCHK:
-                    TxtBonusAmt.Text = BonusAmt
-                    TxtTotalAmt.Text = Format(Val(TxtAmount.Text) + Val(TxtBonusAmt.Text), "0.00")
-                    TxtBonusAmt.Focus()
-                    Exit Sub
-                Else
-                    TxtBonusAmt.Text = BonusAmt
-                    TxtTotalAmt.Text = Format(Val(TxtAmount.Text) + Val(TxtBonusAmt.Text), "0.00")
-                    TxtBonusAmt.Focus()
-                    Exit Sub
-                End If
+                TxtBonusAmt.Text = BonusAmt
+                TxtTotalAmt.Text = Format(Val(TxtAmount.Text) + Val(TxtBonusAmt.Text), "0.00")
+                TxtBonusAmt.Focus()
+                Exit Sub
 
             End If
 
