@@ -160,15 +160,6 @@ again:
 
             ProCode = 0
             If rStk.Rows(I)("SubCode") IsNot DBNull.Value Then
-                RsCategory = conset.SKDATA("select top 1 Procode from SubProduct D where subcode =" & rStk.Rows(I)("SubCode") & "", conset.MainCon)
-                If RsCategory.Read = True Then
-                    ProCode = Val(RsCategory("Procode") & "")
-                Else
-
-                End If
-                RsCategory.Close()
-            End If
-            If rStk.Rows(I)("SubCode") IsNot DBNull.Value Then
                 Dim Str As String = ""
                 Str = ""
                 ' Walks Product → ProductGroup → StockGroup → StockType → Metal, taking the top 1
