@@ -21,36 +21,6 @@ Partial Public Class FrmSmithReturn
     Private Sub FrmSmithReturn_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
     End Sub
 
-    Private Sub FrmSmithReturn_FormClosing(sender As Object, e As FormClosingEventArgs)
-        Me.Width = 1250
-        Me.Height = 650
-        ' Metals with a NULL Active value count as active; only 'N' is excluded.
-        CboMetal = conset.FillComboBoxNormal(CboMetal, "Select MetalName Name from Metal where isnull(Active,'')<>'N' Order by Name", MainCon, "")
-        CboBranch = conset.FillComboBox(CboBranch, "select Branch Name,BranchCode Code from .dbo.Branch with (nolock) where isnull(Active,'')<>'N' and CompCode='" & Trim(compcode) & "'", MainCon, "")
-        CboCashCounter = conset.FillComboBox(CboCashCounter, "select CashCounter Name,CashcounterCode Code from CashCounter where isnull(Active,'')<>'N' and node_id='" & Trim(Node_ID) & "'", MainCon, "")
-        ' The first branch is selected by default. An empty list stops loading before the party
-        ' list and timer are set up.
-        If CboBranch.Items.Count > 0 Then
-            CboBranch.Text = CboBranch.Items(0)
-        Else
-            MsgBox("Branch Name Empty")
-            Me.Close()
-            Exit Sub
-        End If
-        If CboCashCounter.Items.Count > 0 Then
-            CboCashCounter.Text = CboCashCounter.Items(0)
-        Else
-            MsgBox("CashCounter Empty")
-            Me.Close()
-            Exit Sub
-        End If
-        ' Only customers whose Category contains SMITH are listed, and rows marked de = 'Y' in
-        ' either table are left out.
-        CmbParty = conset.FillComboBox1(CmbParty, "select B.CUSNAME Name,A.CusCode Code from AcHeadMaster  A INNER JOIN " & MAINDB & ".dbo.customer B ON B.cuscode =a.cuscode  where isnull(A.de,'')<>'Y' AND ISNULL(B.DE,'')<>'Y' and isnull(B.Category,'') like '%SMITH%' Order By B.CusName", TranCon, "", 1)
-        SkTimer.Enabled = True
-        RadioNew.PerformClick()
-    End Sub
-
     Private Sub RadioNew_Click(sender As Object, e As EventArgs) Handles RadioNew.Click
         EntMode = 1
         TxtRate.Text = ""
