@@ -164,11 +164,7 @@ Public Class FrmStaffDetail
                 Exit Sub
             End If
             StrW = ""
-            Dim Cn1 As New SqlConnection
             Dim Query As String = ""
-
-            Cn1.ConnectionString = TranStr
-            Cn1.Open()
 
             FntRegular = New Font("Times New Roman", 12, FontStyle.Regular)
             FntBold = New Font("Times New Roman", 12, FontStyle.Bold)
@@ -554,7 +550,6 @@ Public Class FrmStaffDetail
             .Rows(.Row).Style = WooRowBorder
             .Rows(.Row).HeightDisplay = 30
             .Refresh()
-            Cn1.Close()
             ' Focus moves to the grid because the print and export keys are handled only in
             ' Msf_KeyDown.
             .Focus()

@@ -62,10 +62,7 @@ Public Class FrmStaffSummary
     Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
         Dim RsRep As SqlDataReader
         Dim MyConSet As String = ""
-        Dim Conn As New SqlConnection
         Dim SqlStr As String = ""
-        Conn.ConnectionString = TranStr
-        Conn.Open()
         With Msf
             Dim FontReg As New Font("Times New Roman", 12, FontStyle.Regular)
             Dim FontB As New Font("Times New Roman", 12, FontStyle.Bold)
@@ -396,7 +393,6 @@ Public Class FrmStaffSummary
 
 
         Msf.Focus()
-        Conn.Close()
 
     End Sub
 

@@ -67,10 +67,7 @@ Public Class FrmStaffTransaction
     Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
         Dim i As Integer
         Dim StrBottomLine As String = ""
-        Dim Con As New SqlConnection
         Dim StrSet As String = ""
-        Con.ConnectionString = TranStr
-        Con.Open()
         With Msf
             Dim Font1 As New Font("Times New Roman", 12, FontStyle.Regular)
             Dim Font2 As New Font("Times New Roman", 12, FontStyle.Bold)
@@ -357,7 +354,6 @@ Public Class FrmStaffTransaction
             ' KeyDown.
             .Focus()
         End With
-        Con.Close()
     End Sub
 
     Private Sub Msf_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Msf.KeyDown

@@ -147,8 +147,7 @@ Public Class FrmStaffTurnOverDetails
         End If
 
         Dim GsInt As Integer = 13
-        Dim TranSaleTable As String = "", Sc As New SqlClient.SqlConnection, ProCondi As String = ""
-        Sc.ConnectionString = TranStr : Sc.Open()
+        Dim TranSaleTable As String = "", ProCondi As String = ""
 
         With Msf
             Dim Font12 As New Font("Times New Roman", 12, FontStyle.Regular)
@@ -263,7 +262,7 @@ Public Class FrmStaffTurnOverDetails
             ' The SELECT INTO runs on TranCon but names BACKDB explicitly. The read below uses the
             ' bare table name on BackCon.
             If Not SKCREATE(Maker, TranCon) Then
-                MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "M.Arun") : Sc.Close() : Exit Sub
+                MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "M.Arun") : Exit Sub
             End If
             If Not ChkSummary.Checked Then
                 ' In detail mode SubProName is aliased as EntryPoint, so the Particulars column
@@ -407,7 +406,6 @@ Public Class FrmStaffTurnOverDetails
                 .SetCellStyle(.Row, I, Font1)
             Next
             .Rows(.Row).Style = Style : .Rows(.Row).HeightDisplay = 30 : .Refresh() : .Focus() : End With
-        Sc.Close()
 
     End Sub
     Private Sub Msf_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Msf.KeyDown
