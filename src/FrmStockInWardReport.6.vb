@@ -265,13 +265,6 @@ Partial Public Class FrmStockInWardReport
             Str = Str + " group by MetalName,BillRemarks,RecIssNo,RDate,KaratName,TagTypeName,TaxType,RecIss,DiaStone,SerNo,GRate,SRate,TCusCode,Metal"
             Str = Str + ",TaxPer ,Salutation,PartyNAme,DoorNo,Add1,Add2,Add3,Area,City,PinCode,GstNos,PanNo,Phone,Cell,PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff,LRNo,LRDate,VehicleNo,PONo,TransportName"
             Str = Str & " Order by C.RecIss,StoneLine,Sno "
-
-            If SKCREATE(Str, RepTranCon) = False Then
-                MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "S.Solsatro")
-                Exit Sub
-            End If
-
-            Str = "Select * from SKSalsPrint" + Trim(Node_ID) + Trim(ComputerID) + " C Order by C.RecIss,StoneLine,Sno,ItemName "
         Else
             If MsgBox("Summary", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "S.Dalrevia") = MsgBoxResult.Yes Then
                 ' Summary mode groups issue rows by StockType, shown as ItemName, with Rate
@@ -290,13 +283,6 @@ Partial Public Class FrmStockInWardReport
                 Str = Str + " group by HSNCode,Sno,MetalName,StockType,BillRemarks,RecIssNo,RDate,KaratName,TagTypeName,TaxType,RecIss,DiaStone,SerNo,GRate,SRate,TCusCode,Metal"
                 Str = Str + ",TaxPer ,Salutation,PartyNAme,DoorNo,Add1,Add2,Add3,Area,City,PinCode,GstNos,PanNo,Phone,Cell,PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff,LRNo,LRDate,VehicleNo,PONo,TransportName,(Case when isnull(C.SubCode,0) in(1520) then C.SubCode else 0 end)"
                 Str = Str & " Order by C.RecIss,Sno "
-
-                If SKCREATE(Str, RepTranCon) = False Then
-                    MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "S.Solsatro")
-                    Exit Sub
-                End If
-
-                Str = "Select * from SKSalsPrint" + Trim(Node_ID) + Trim(ComputerID) + " C Order by C.RecIss,StoneLine,Sno,ItemName "
             Else
                 ' Detail mode copies receipt rows unchanged and groups issue rows by ItemName with
                 ' Rate 0. Because the first part is Select *, the second column list must follow
@@ -315,15 +301,14 @@ Partial Public Class FrmStockInWardReport
                 Str = Str + " group by HSNCode,Sno,MetalName,ItemName,BillRemarks,RecIssNo,RDate,KaratName,TagTypeName,TaxType,RecIss,DiaStone,SerNo,GRate,SRate,TCusCode,Metal"
                 Str = Str + ",TaxPer ,Salutation,PartyNAme,DoorNo,Add1,Add2,Add3,Area,City,PinCode,GstNos,PanNo,Phone,Cell,PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff,LRNo,LRDate,VehicleNo,PONo,TransportName"
                 Str = Str & " Order by C.RecIss,StoneLine,Sno "
-
-                If SKCREATE(Str, RepTranCon) = False Then
-                    MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "S.Solsatro")
-                    Exit Sub
-                End If
-
-                Str = "Select * from SKSalsPrint" + Trim(Node_ID) + Trim(ComputerID) + " C Order by C.RecIss,StoneLine,Sno,ItemName "
             End If
         End If
+
+        If SKCREATE(Str, RepTranCon) = False Then
+            MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "S.Solsatro")
+            Exit Sub
+        End If
+        Str = "Select * from SKSalsPrint" + Trim(Node_ID) + Trim(ComputerID) + " C Order by C.RecIss,StoneLine,Sno,ItemName "
 
         conSales = New SqlConnection
         conSales.ConnectionString = RepTranStr

@@ -268,11 +268,6 @@ Partial Public Class FrmStockOutWardReport
             SqlStr = SqlStr & " group by MetalName,BillRemarks,RecIssNo,RDate,KaratName,TagTypeName,TaxType,RecIss,DiaStone,SerNo,GRate,SRate,TCusCode,Metal"
             SqlStr = SqlStr & ",TaxPer ,Salutation,PartyNAme,DoorNo,Add1,Add2,Add3,Area,City,PinCode,GstNos,PanNo,Phone,Cell,PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff,LRNo,LRDate,VehicleNo,PONo,TransportName"
             SqlStr = SqlStr & " Order by C.RecIss,StoneLine,Sno "
-            If SKCREATE(SqlStr, RepTranCon) = False Then
-                MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "S.Solsatro")
-                Exit Sub
-            End If
-            SqlStr = "Select * from SKSalsPrint" & Trim(conset.Node_ID) & Trim(conset.ComputerID) & " C Order by C.RecIss,StoneLine,Sno,ItemName "
         Else
             ' Yes keeps only non-receipt rows. They are grouped by StockType, which then shows as
             ' ItemName, and by HSNCode and Sno, so items and stones stay in separate groups.
@@ -294,11 +289,6 @@ Partial Public Class FrmStockOutWardReport
                 SqlStr = SqlStr & " group by HSNCode,Sno,MetalName,StockType,BillRemarks,RecIssNo,RDate,KaratName,TagTypeName,TaxType,RecIss,DiaStone,SerNo,GRate,SRate,TCusCode,Metal"
                 SqlStr = SqlStr & ",TaxPer ,Salutation,PartyNAme,DoorNo,Add1,Add2,Add3,Area,City,PinCode,GstNos,PanNo,Phone,Cell,PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff,LRNo,LRDate,VehicleNo,PONo,TransportName,(Case when isnull(C.SubCode,0) in(1520) then C.SubCode else 0 end)"
                 SqlStr = SqlStr & " Order by C.RecIss,Sno "
-                If SKCREATE(SqlStr, RepTranCon) = False Then
-                    MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "S.Solsatro")
-                    Exit Sub
-                End If
-                SqlStr = "Select * from SKSalsPrint" & Trim(conset.Node_ID) & Trim(conset.ComputerID) & " C Order by C.RecIss,StoneLine,Sno,ItemName "
             Else
                 ' No keeps receipt rows line by line and groups issue rows by ItemName, HSNCode
                 ' and Sno.
@@ -318,16 +308,17 @@ Partial Public Class FrmStockOutWardReport
                 SqlStr = SqlStr & " group by HSNCode,Sno,MetalName,ItemName,BillRemarks,RecIssNo,RDate,KaratName,TagTypeName,TaxType,RecIss,DiaStone,SerNo,GRate,SRate,TCusCode,Metal"
                 SqlStr = SqlStr & ",TaxPer ,Salutation,PartyNAme,DoorNo,Add1,Add2,Add3,Area,City,PinCode,GstNos,PanNo,Phone,Cell,PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff,LRNo,LRDate,VehicleNo,PONo,TransportName"
                 SqlStr = SqlStr & " Order by C.RecIss,StoneLine,Sno "
-                If SKCREATE(SqlStr, RepTranCon) = False Then
-                    MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "S.Solsatro")
-                    Exit Sub
-                End If
-                SqlStr = "Select * from SKSalsPrint" & Trim(conset.Node_ID) & Trim(conset.ComputerID) & " C Order by C.RecIss,StoneLine,Sno,ItemName "
             End If
 
 
 
         End If
+
+        If SKCREATE(SqlStr, RepTranCon) = False Then
+            MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "S.Solsatro")
+            Exit Sub
+        End If
+        SqlStr = "Select * from SKSalsPrint" & Trim(conset.Node_ID) & Trim(conset.ComputerID) & " C Order by C.RecIss,StoneLine,Sno,ItemName "
 
         Dim cnr As SqlConnection
         cnr = New SqlConnection
