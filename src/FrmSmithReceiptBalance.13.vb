@@ -69,7 +69,6 @@ Partial Public Class FrmSmithReceiptBalance
             Dim Mda As SqlDataAdapter
             Mda = New SqlDataAdapter
             Dim Loopcount As Integer = 0
-            Dim Delaycount As Integer = 0
 ' Each pass fills Mdt from the current sSql. When it is empty, Loopcount picks the next source: 0
 ' means NonTaged, 1 means NonTagStone, 2 means TagStone, and 3 means the tag is invalid.
 BackScreen:
@@ -279,9 +278,7 @@ Errs:
                 ' Yes waits in a counting loop, then reruns the current sSql. No ends handling
                 ' without a message.
                 If MsgBox(Err.Description & "  Are You Retry", MsgBoxStyle.YesNo) = vbYes Then
-                    Delaycount = 0
                     For i1 = 0 To 90000000
-                        Delaycount = Delaycount + 1
                     Next
                     GoTo BackScreen
                 Else
@@ -289,9 +286,7 @@ Errs:
                 End If
             ElseIf Err.Description = "The SelectCommand property has not been initialized before calling 'Fill'." Then
                 ' An uninitialised SelectCommand is retried the same way, without asking.
-                Delaycount = 0
                 For i1 = 0 To 90000000
-                    Delaycount = Delaycount + 1
                 Next
                 GoTo BackScreen
             End If
