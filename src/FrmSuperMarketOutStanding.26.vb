@@ -658,7 +658,7 @@ again:
             MsgBox("Invalid Entry")
             rs1.Close()
             FileClose(1)
-            DisposePrintObjects(BlackPen, MainBrush, StrFormat, StrFormatD, StrFormatc, RegFont6, BoldFont6, RegFont8, BoldFont8, RegFont9, BoldFont9, RegFont10, BoldFont10, RegFont11, BoldFont11, RegFont12, BoldFont12, RegFont14, BoldFont14, boldFontTR, boldShortName)
+            DisposeAll(BlackPen, MainBrush, StrFormat, StrFormatD, StrFormatc, RegFont6, BoldFont6, RegFont8, BoldFont8, RegFont9, BoldFont9, RegFont10, BoldFont10, RegFont11, BoldFont11, RegFont12, BoldFont12, RegFont14, BoldFont14, boldFontTR, boldShortName)
             Exit Sub
         End If
         rs1.Close()
@@ -772,13 +772,7 @@ again:
         ' The receipt is always one page. In the two-copy layout the second copy starts 37 rows
         ' down, so the first copy, bill list included, must fit above that row.
         e.HasMorePages = False
-        DisposePrintObjects(BlackPen, MainBrush, StrFormat, StrFormatD, StrFormatc, RegFont6, BoldFont6, RegFont8, BoldFont8, RegFont9, BoldFont9, RegFont10, BoldFont10, RegFont11, BoldFont11, RegFont12, BoldFont12, RegFont14, BoldFont14, boldFontTR, boldShortName)
-    End Sub
-
-    Private Shared Sub DisposePrintObjects(ByVal ParamArray items() As IDisposable)
-        For Each item As IDisposable In items
-            If item IsNot Nothing Then item.Dispose()
-        Next
+        DisposeAll(BlackPen, MainBrush, StrFormat, StrFormatD, StrFormatc, RegFont6, BoldFont6, RegFont8, BoldFont8, RegFont9, BoldFont9, RegFont10, BoldFont10, RegFont11, BoldFont11, RegFont12, BoldFont12, RegFont14, BoldFont14, boldFontTR, boldShortName)
     End Sub
 
 
