@@ -150,7 +150,6 @@ Partial Public Class FrmTagedMinusReport
                 ESTDB = ESTDB & Mid(Trim(TRANDB), Len(Trim(TRANDB)) - 3) & ".Dbo."
             End If
         End If
-        Dim Con As SqlConnection
         Dim StrBr As String = ""
         Dim StrTBr As String = ""
         Dim StrIBr As String = ""
@@ -236,11 +235,7 @@ Partial Public Class FrmTagedMinusReport
             .Top = 0 : .Left = 0
             .Refresh()
         End With
-        Con = New SqlClient.SqlConnection
         Dim CmdStr As String = ""
-        Con.ConnectionString = TranStr
-        Con.Open()
-        Con.Close()
         Dim Cnt As Integer = 0
         Dim TableArr(100) As String
         Cnt = 0

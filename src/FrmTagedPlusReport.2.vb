@@ -3,7 +3,6 @@ Partial Public Class FrmTagedPlusReport
     Inherits System.Windows.Forms.Form
 
     Private Sub CmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdView.Click
-        Dim Con As SqlClient.SqlConnection
         Dim Gen As Integer
         Dim EstDB As String = ""
         Dim SubproStr As String = ""
@@ -297,10 +296,7 @@ TypChkdFnd:
             .Top = 0 : .Left = 0
             .Refresh()
         End With
-        Con = New SqlClient.SqlConnection
         S = ""
-        Con.ConnectionString = TranStr
-        Con.Open()
         Gen = 0
         ' Only indices 0 and 1 are used, one for each pass.
         Dim arrstr(100) As String
@@ -1149,7 +1145,6 @@ TypChkdFnd:
         ' S creates the SKTAGPLUS table for this node with SELECT ... INTO, and SELECT ... INTO
         ' fails if the table already exists. The same table name goes to SKCLEAR before S runs.
         ' The name carries Node_ID, so each node writes its own table.
-        Con.Dispose()
         SKCLEAR("SKTAGPLUS" & Trim(Node_ID), RepTranCon)
         SKCREATE(S, TranCon)
         ' This runs only after S has filled the work table.
