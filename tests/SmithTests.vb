@@ -658,10 +658,8 @@ Public Class SmithTests
                 Assert.Contains("GOLD", issue.CboMetal.Items.Cast(Of String)())
                 Assert.DoesNotContain(name, issue.CboMetal.Items.Cast(Of String)())
                 issue.Close()
-                f.Picture1.Visible = False
-                f.VISIBLES()
                 Dim balance As FrmSmithReceiptBalance = Global.OBVITO.My.MyProject.Forms.FrmSmithReceiptBalance
-                If balance.Visible = False Then balance.Show() Else balance.WindowState = FormWindowState.Normal : balance.BringToFront()
+                OpenAsMenu(f, balance)
                 Assert.Contains("GOLD", balance.CboMetal.Items.Cast(Of String)())
                 Assert.DoesNotContain(name, balance.CboMetal.Items.Cast(Of String)())
                 balance.Close()
