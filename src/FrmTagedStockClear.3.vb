@@ -274,10 +274,7 @@ Partial Public Class FrmTagedStockClear
             .Left = 0
             .Refresh()
         End With
-        Dim CurrentConnection As New SqlConnection
         Str = ""
-        CurrentConnection.ConnectionString = TranStr
-        CurrentConnection.Open()
         Dim No_Of_Server As Integer = 0
         ' Index 0 is the main database with an empty prefix, so table names resolve in the
         ' connection's own database. Index 1 holds the estimate server prefix when one is
@@ -686,7 +683,6 @@ Partial Public Class FrmTagedStockClear
             End If
             Str = Str & " group by IYearControl,IBranch,IRefNo,IType,isnull(T.DealerTagId,''),T.Maker,recissno,salesman,RDate,De,TagId,OpenCloseSet,OrderRepairNo,IDate,LotNo,ProCode,SubCode,TagType,SizeCode,Branch,PictPath"
         Next
-        CurrentConnection.Close()
         ' The work table is named with Node_ID so each node keeps its own copy. It is cleared
         ' before the statement that creates it with SELECT INTO runs.
         Call SKCLEAR("SKTAGMINUS" & Trim(Node_ID) & "", RepTranCon)

@@ -19,10 +19,7 @@ Partial Public Class FrmTreeViewReports
         End If
 
         Dim TUnion As Integer
-        Dim TCon As New SqlConnection
         Dim TStr As String = ""
-        TCon.ConnectionString = TranStr
-        TCon.Open()
         Dim Tempno As Integer = 0
         Dim ESJoin(100) As String
         Tempno = 0
@@ -97,7 +94,6 @@ Partial Public Class FrmTreeViewReports
         ' before the statement runs.
         SKCLEAR("SKSalSecSum" & Trim(Node_ID), RepTranCon)
         SKCREATE(TStr, TranCon)
-        TCon.Close()
 
         With MsfReport
             Dim fontName As New System.Drawing.Font("Times New Roman", 10, System.Drawing.FontStyle.Bold)

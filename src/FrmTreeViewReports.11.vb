@@ -22,10 +22,7 @@ Partial Public Class FrmTreeViewReports
                 RepTranserver = RepTranserver & Mid(Trim(conset.TRANDB), Len(Trim(conset.TRANDB)) - 3) & ".Dbo."
             End If
         End If
-        Dim cn As New SqlConnection
         Dim strsql As String = ""
-        cn.ConnectionString = conset.TranStr
-        cn.Open()
         Dim nar As Integer = 0
         Dim ii As Integer
         Dim tab(100) As String
@@ -98,8 +95,6 @@ Partial Public Class FrmTreeViewReports
         ' already exists. The Node_ID suffix gives each node its own copy of the table.
         SKCLEAR("SKSalSecSum" & Trim(conset.Node_ID), RepTranCon)
         SKCREATE(strsql, TranCon)
-        cn.Close()
-        cn.Dispose()
 
         Dim Bold As C1.Win.C1FlexGrid.CellStyle
         Dim CLeft As C1.Win.C1FlexGrid.CellStyle

@@ -20,11 +20,7 @@ Partial Public Class FrmTreeViewReports
                 EstimateDB = EstimateDB & Mid(Trim(conset.TRANDB), Len(Trim(conset.TRANDB)) - 3) & ".Dbo."
             End If
         End If
-        Dim ConTran As New SqlClient.SqlConnection
         Dim Strsql1 As String = ""
-        ConTran.ConnectionString = conset.TranStr
-        ConTran.Open()
-        ConTran.Close()
         Dim Tagst As Integer = 0
         Dim TagTable(100) As String
         Tagst = 0

@@ -21,13 +21,8 @@ Partial Public Class FrmTreeViewReports
         End If
 
 
-        Dim SqlConn As New SqlConnection
         Dim strsql As String = ""
         Dim TabCos() As String
-
-        SqlConn.ConnectionString = TranStr
-        SqlConn.Open()
-
 
         Dim NoOfTrans As Integer = 0
 
@@ -125,7 +120,6 @@ Partial Public Class FrmTreeViewReports
         ' exists. The table is cleared through RepTranCon but created and read through TranCon.
         SKCLEAR("SKSalSecSum" & Trim(Node_ID), RepTranCon)
         SKCREATE(strsql, TranCon)
-        SqlConn.Close()
 
         With MsfReport
 

@@ -24,11 +24,7 @@ Partial Public Class FrmTreeViewReports
                 QryDB = QryDB & Mid(Trim(TRANDB), Len(Trim(TRANDB)) - 3) & ".Dbo."
             End If
         End If
-        Dim Con1 As New SqlConnection
         Dim StrSql As String = ""
-        Con1.ConnectionString = TranStr
-        Con1.Open()
-        Con1.Close()
         Dim Cnt1 As Integer = 0, k As Integer
         Dim QryWhere(100) As String
         Cnt1 = 0

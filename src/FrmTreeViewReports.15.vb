@@ -24,10 +24,7 @@ Partial Public Class FrmTreeViewReports
                 MsStr = MsStr + Mid(Trim(conset.TRANDB), Len(Trim(conset.TRANDB)) - 3) & ".Dbo."
             End If
         End If
-        Dim CnSelect As New SqlConnection
         Dim MsStr1 As String = ""
-        CnSelect.ConnectionString = conset.TranStr
-        CnSelect.Open()
         Dim J, K As Integer
         J = 0
         Dim DbTemp(100) As String
@@ -112,7 +109,6 @@ Partial Public Class FrmTreeViewReports
         ' the create runs. The Node_ID suffix gives each node its own work table.
         SKCLEAR("SKSalSecSum" & Trim(conset.Node_ID), RepTranCon)
         SKCREATE(MsStr1, conset.TranCon)
-        CnSelect.Close()
         With MsfReport
             Dim ft, ftb, fth As Font
             ft = New Font("Times New Roman", 10, FontStyle.Bold)

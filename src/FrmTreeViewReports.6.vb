@@ -25,12 +25,8 @@ Partial Public Class FrmTreeViewReports
             End If
         End If
 
-        Dim CON As New SqlClient.SqlConnection
         Dim RDR As SqlClient.SqlDataReader
         Dim EstSql As String = ""
-
-        CON.ConnectionString = TranStr
-        CON.Open()
 
         Dim CCon As Integer = 0
         Dim EstCondt(100) As String
@@ -127,7 +123,6 @@ Partial Public Class FrmTreeViewReports
         ' exists.
         SKCLEAR("SKSalSecSum" + Trim(Node_ID), RepTranCon)
         SKCREATE(EstSql, TranCon)
-        CON.Close()
 
         With MsfReport
             Dim btf As New Font("Times New Roman", 10, FontStyle.Bold)

@@ -25,10 +25,7 @@ Partial Public Class FrmTreeViewReports
             End If
         End If
 
-        Dim CrRcpTransaction As New SqlClient.SqlConnection
         Dim Qry As String = ""
-        CrRcpTransaction.ConnectionString = conset.TranStr
-        CrRcpTransaction.Open()
         Dim RpCount As Integer = 0
         ' Vfp_Rtn(cnt) is the table prefix for each pass: empty for the local table, DBTrial for
         ' the second.
@@ -118,7 +115,6 @@ Partial Public Class FrmTreeViewReports
         ' SKCREATE runs on TranCon, so in the first pass the unqualified NonTaged table is read
         ' from that connection's database.
         CONSET.SKCREATE(Qry, CONSET.TranCon)
-        CrRcpTransaction.Close()
 
         '----------------CODE TO CREATE ADDRESS FOR MSFLEXGRID-----------------
         With MsfReport

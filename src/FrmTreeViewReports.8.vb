@@ -23,11 +23,7 @@ Partial Public Class FrmTreeViewReports
                 estcode = estcode & Mid(Trim(conset.TRANDB), Len(Trim(conset.TRANDB)) - 3) & ".Dbo."
             End If
         End If
-        Dim sqlcon As New SqlConnection
         Dim tem As String = ""
-        sqlcon.ConnectionString = conset.TranStr
-        sqlcon.Open()
-        sqlcon.Dispose()
         Dim K As Integer = 0
         Dim TestArr(100) As String
         K = 0

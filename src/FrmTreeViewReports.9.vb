@@ -24,12 +24,8 @@ Partial Public Class FrmTreeViewReports
                 EstServerName = EstServerName & Mid(Trim(TRANDB), Len(Trim(TRANDB)) - 3) & ".Dbo."
             End If
         End If
-        Dim BSCon As New SqlConnection
 
         Dim bsstr As String = ""
-        BSCon.ConnectionString = TranStr
-        BSCon.Open()
-        BSCon.Close()
         Dim TableCnt As Integer = 0
         Dim VTable(100) As String
         TableCnt = 0
