@@ -275,13 +275,6 @@ Partial Public Class FrmWornOutInWard
             SqlStr = SqlStr + " group by MetalName,BillRemarks,RecIssNo,RDate,KaratName,TagTypeName,TaxType,RecIss,DiaStone,SerNo,GRate,SRate,TCusCode,Metal"
             SqlStr = SqlStr + ",TaxPer ,Salutation,PartyNAme,DoorNo,Add1,Add2,Add3,Area,City,PinCode,GstNos,PanNo,Phone,Cell,PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff,LRNo,LRDate,VehicleNo,PONo,TransportName"
             SqlStr = SqlStr + " Order by C.RecIss,StoneLine,Sno "
-
-            If conset.SKCREATE(SqlStr, conset.RepTranCon) = False Then
-                MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Mohan")
-                Exit Sub
-            End If
-
-            SqlStr = "Select * from SKSalsPrint" + Trim(conset.Node_ID) + Trim(conset.ComputerID) + " C Order by C.RecIss,StoneLine,Sno,ItemName "
         ElseIf MsgBox("Summary", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "R.Mohan") = MsgBoxResult.Yes Then
             SqlStr = " Select LRNo,LRDate,VehicleNo,PONo,TransportName,PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff,MetalName,BillRemarks,RecIssNo,sum(Amtbeforedisc) Amtbeforedisc,sum(taxbeforedisc) taxbeforedisc,RDate,Null StockType,KaratName,TagTypeName," _
                    & "sum(PSWt) PSWt,Null SalesSHName,TaxType,999999999 Stoneline,RecIss,Sno,Null StoneCalc,DiaStone,serno,StockType ItemName," _
@@ -295,14 +288,6 @@ Partial Public Class FrmWornOutInWard
             SqlStr = SqlStr + " group by HSNCode,Sno,MetalName,StockType,BillRemarks,RecIssNo,RDate,KaratName,TagTypeName,TaxType,RecIss,DiaStone,SerNo,GRate,SRate,TCusCode,Metal"
             SqlStr = SqlStr + ",TaxPer ,Salutation,PartyNAme,DoorNo,Add1,Add2,Add3,Area,City,PinCode,GstNos,PanNo,Phone,Cell,PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff,LRNo,LRDate,VehicleNo,PONo,TransportName,(Case when isnull(C.SubCode,0) in(1520) then C.SubCode else 0 end)"
             SqlStr = SqlStr + " Order by C.RecIss,Sno "
-
-            If conset.SKCREATE(SqlStr, conset.RepTranCon) = False Then
-                MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Mohan")
-                Exit Sub
-            End If
-
-            SqlStr = "Select * from SKSalsPrint" + Trim(conset.Node_ID) + Trim(conset.ComputerID) + " C Order by C.RecIss,StoneLine,Sno,ItemName "
-
         Else
             ' Detail: received rows are copied unchanged. Issued rows are grouped per item name
             ' with Rate zeroed, so lines with different rates merge into one.
@@ -320,15 +305,13 @@ Partial Public Class FrmWornOutInWard
             SqlStr = SqlStr + " group by HSNCode,Sno,MetalName,ItemName,BillRemarks,RecIssNo,RDate,KaratName,TagTypeName,TaxType,RecIss,DiaStone,SerNo,GRate,SRate,TCusCode,Metal"
             SqlStr = SqlStr + ",TaxPer ,Salutation,PartyNAme,DoorNo,Add1,Add2,Add3,Area,City,PinCode,GstNos,PanNo,Phone,Cell,PrnHead,SR,Ex,Sal,Pur,PrnDiscount,RndOff,LRNo,LRDate,VehicleNo,PONo,TransportName"
             SqlStr = SqlStr + " Order by C.RecIss,StoneLine,Sno "
-
-            If conset.SKCREATE(SqlStr, conset.RepTranCon) = False Then
-                MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Mohan")
-                Exit Sub
-            End If
-
-            SqlStr = "Select * from SKSalsPrint" + Trim(conset.Node_ID) + Trim(conset.ComputerID) + " C Order by C.RecIss,StoneLine,Sno,ItemName "
-
         End If
+        ' Each choice above builds SKSalsPrint from SKSalsPrint1; the view reads it back sorted.
+        If conset.SKCREATE(SqlStr, conset.RepTranCon) = False Then
+            MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.Critical, "R.Mohan")
+            Exit Sub
+        End If
+        SqlStr = "Select * from SKSalsPrint" + Trim(conset.Node_ID) + Trim(conset.ComputerID) + " C Order by C.RecIss,StoneLine,Sno,ItemName "
 
 
         Dim SKcn As New SqlConnection
