@@ -775,16 +775,16 @@ Partial Public Class FrmSales
         ' into neither, and all others into TRecPRnAmt.
         With DataColl
             For j = 0 To .RowCount - 2
+                ' Details is cut or padded to 7 columns. That is why the purchase test below
+                ' compares against "PURCHAS" and not the full word.
+                Str(0) = LSet(Trim(.Item("Details", j).Value & ""), 7)
                 If UCase(Trim(.Item("RecIss", j).Value & "")) = "R" Then
                     TPScharAmt = Val(TPScharAmt) + Val(Trim(.Item("Amounts", j).Value & ""))
-                ElseIf UCase(Trim(LSet(Trim(.Item("Details", j).Value & ""), 7))) = "ORDER" And UCase(Trim(.Item("RecIss", j).Value & "")) = "I" Then
+                ElseIf UCase(Trim(Str(0))) = "ORDER" And UCase(Trim(.Item("RecIss", j).Value & "")) = "I" Then
                 Else
                     TRecPRnAmt = Val(TRecPRnAmt) + Val(Trim(.Item("Amounts", j).Value & ""))
                 End If
                 RecName = Trim(.Item(0, 0).Value & "")
-                ' Details is cut or padded to 7 columns. That is why the purchase test below
-                ' compares against "PURCHAS" and not the full word.
-                Str(0) = LSet(Trim(.Item("Details", j).Value & ""), 7)
                 If UCase(Trim(.Item("RecIss", j).Value & "")) = "R" Then
                     ' A receipt row shows its amount with the sign flipped, and a CASH receipt is
                     ' labelled TO PAY.
