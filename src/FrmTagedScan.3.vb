@@ -21,7 +21,7 @@ Partial Public Class FrmTagedScan
         ' is placed inside a SQL string literal.
         If Trim(cboMetal.Text) <> "" And Trim(cboMetal.Text) <> "ALL" Then
             If InStr(Trim(cboMetal.Text), "`") > 0 Then
-                SqlStr = SqlStr & " and t.Procode in(select Procode from " & MAINDB & ".Dbo.Product where Metal='" & Replace(Trim(Mid(Trim(cboMetal.Text), InStr(Trim(cboMetal.Text), "`") + 1)), "'", "''") & "')"
+                SqlStr = SqlStr & " and t.Procode in(select Procode from " & MAINDB & ".Dbo.Product where Metal='" & Replace(SKPickCode(cboMetal.Text), "'", "''") & "')"
             End If
         End If
 
@@ -65,7 +65,7 @@ Partial Public Class FrmTagedScan
         ' would be added for tags the metal rows leave out.
         If Trim(cboMetal.Text) <> "" And Trim(cboMetal.Text) <> "ALL" Then
             If InStr(Trim(cboMetal.Text), "`") > 0 Then
-                SqlStr = SqlStr & " and t.Procode in(select Procode from " & MAINDB & ".Dbo.Product where Metal='" & Replace(Trim(Mid(Trim(cboMetal.Text), InStr(Trim(cboMetal.Text), "`") + 1)), "'", "''") & "')"
+                SqlStr = SqlStr & " and t.Procode in(select Procode from " & MAINDB & ".Dbo.Product where Metal='" & Replace(SKPickCode(cboMetal.Text), "'", "''") & "')"
             End If
         End If
 
@@ -103,7 +103,7 @@ Partial Public Class FrmTagedScan
         SqlStr = SqlStr & " union all Select RDate,De,TagId,0 Pieces,0 GrsWeight,0 NetWeight,0 LessWeight,0 RateId,OpenCloseSet,0 StnWtCt,sum(isnull(DiaStnWtCt,0)) DiaWtCt,0 StnWtGm,sum(isnull(DiaStnWtGm,0)) DiaWtGm,0 StonePcs,sum(isnull(Pieces,0)) DiamondPcs,0 StoneAmt,sum(isnull(Amount,0)) DiamondAmt,OrderRepairNo,0 StnWt,sum(isnull(DiaStnWt,0)) DiaWt,IDate,LotNo,0 Rno,Procode,SubCode,TagType,SizeCode,Branch,PictPath from TagStone T where isnull(DiaStone,'')='D' and isnull(T.De,'')<>'Y'  and isnull(T.IDate,'')='' "
         If Trim(cboMetal.Text) <> "" And Trim(cboMetal.Text) <> "ALL" Then
             If InStr(Trim(cboMetal.Text), "`") > 0 Then
-                SqlStr = SqlStr & " and t.Procode in(select Procode from " & MAINDB & ".Dbo.Product where Metal='" & Replace(Trim(Mid(Trim(cboMetal.Text), InStr(Trim(cboMetal.Text), "`") + 1)), "'", "''") & "')"
+                SqlStr = SqlStr & " and t.Procode in(select Procode from " & MAINDB & ".Dbo.Product where Metal='" & Replace(SKPickCode(cboMetal.Text), "'", "''") & "')"
             End If
         End If
 

@@ -260,7 +260,7 @@ Partial Public Class FrmTagedScan
                     If InStr(Trim(cboMetal.Text), "`") > 0 Then
                         ' Single quotes in the metal code are doubled because the code is placed
                         ' inside a quoted SQL literal.
-                        strSqlQry = strSqlQry & " and StockGroupCode in(Select StockGroupCode from StockGroup where isnull(Active,'')<>'N' and isnull(StockTypeCode,0) in(select StockTypeCode from StockType where Metal_Code=(select top 1 Metal_Code from Metal where MetalCode='" & Replace(Trim(Mid(Trim(cboMetal.Text), InStr(Trim(cboMetal.Text), "`") + 1)), "'", "''") & "'))) "
+                        strSqlQry = strSqlQry & " and StockGroupCode in(Select StockGroupCode from StockGroup where isnull(Active,'')<>'N' and isnull(StockTypeCode,0) in(select StockTypeCode from StockType where Metal_Code=(select top 1 Metal_Code from Metal where MetalCode='" & Replace(SKPickCode(cboMetal.Text), "'", "''") & "'))) "
                     End If
                 End If
             End If
@@ -343,7 +343,7 @@ Partial Public Class FrmTagedScan
                     Else
                         If Not (Trim(cboMetal.Text) = "" Or Trim(cboMetal.Text) = "ALL") Then
                             If InStr(Trim(cboMetal.Text), "`") > 0 Then
-                                strSqlQry = strSqlQry & " and Procode in(select Procode from " & MAINDB & ".Dbo.Product where Metal='" & Replace(Trim(Mid(Trim(cboMetal.Text), InStr(Trim(cboMetal.Text), "`") + 1)), "'", "''") & "')"
+                                strSqlQry = strSqlQry & " and Procode in(select Procode from " & MAINDB & ".Dbo.Product where Metal='" & Replace(SKPickCode(cboMetal.Text), "'", "''") & "')"
                             End If
                         End If
                     End If

@@ -27,7 +27,7 @@ Partial Public Class FrmTagedScan
                 If InStr(Trim(cboMetal.Text), "`") > 0 Then
                     ' The metal is matched by code, so apostrophes are doubled to keep the quoted
                     ' literal intact.
-                    strSql = strSql & " and Procode in(select Procode from " & MAINDB & ".Dbo.Product where Metal='" & Replace(Trim(Mid(Trim(cboMetal.Text), InStr(Trim(cboMetal.Text), "`") + 1)), "'", "''") & "')"
+                    strSql = strSql & " and Procode in(select Procode from " & MAINDB & ".Dbo.Product where Metal='" & Replace(SKPickCode(cboMetal.Text), "'", "''") & "')"
                 End If
             End If
             ' Enter loads the product list for the chosen filter and moves focus on to it.
@@ -48,7 +48,7 @@ Partial Public Class FrmTagedScan
                     ' This walks from the metal code to Metal_Code, then StockType, StockGroup and
                     ' ProductGroup, and skips inactive stock and product groups. If metal codes
                     ' repeat, top 1 picks one of them.
-                    strSql1 = strSql1 & " and ProductGroupCode in(select Productgroupcode from " & MAINDB & ".Dbo.ProductGroup where isnull(Active,'')<>'N' and StockGroupCode in(Select StockGroupCode from StockGroup where isnull(Active,'')<>'N' and isnull(StockTypeCode,0) in(select StockTypeCode from StockType where Metal_Code=(select top 1 Metal_Code from Metal where MetalCode='" & Replace(Trim(Mid(Trim(cboMetal.Text), InStr(Trim(cboMetal.Text), "`") + 1)), "'", "''") & "')))) "
+                    strSql1 = strSql1 & " and ProductGroupCode in(select Productgroupcode from " & MAINDB & ".Dbo.ProductGroup where isnull(Active,'')<>'N' and StockGroupCode in(Select StockGroupCode from StockGroup where isnull(Active,'')<>'N' and isnull(StockTypeCode,0) in(select StockTypeCode from StockType where Metal_Code=(select top 1 Metal_Code from Metal where MetalCode='" & Replace(SKPickCode(cboMetal.Text), "'", "''") & "')))) "
                 End If
             End If
             CboProductSubGroup = FillComboBox(CboProductSubGroup, "select ProName Name,Procode Code from Product where isnull(active,'')<>'N' " & strSql1 & " order by Name", MainCon, "")

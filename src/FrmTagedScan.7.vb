@@ -312,7 +312,7 @@ Partial Public Class FrmTagedScan
                     If InStr(Trim(cboMetal.Text), "`") > 0 Then
                         ' Top 1 keeps the subquery to a single value if several metals share the
                         ' code.
-                        Str = Str & " and ProductGroupCode in(select Productgroupcode from " & MAINDB & ".Dbo.ProductGroup where isnull(Active,'')<>'N' and StockGroupCode in(Select StockGroupCode from StockGroup where isnull(Active,'')<>'N' and isnull(StockTypeCode,0) in(select StockTypeCode from StockType where Metal_Code=(select top 1 Metal_Code from Metal where MetalCode='" & Replace(Trim(Mid(Trim(cboMetal.Text), InStr(Trim(cboMetal.Text), "`") + 1)), "'", "''") & "')))) "
+                        Str = Str & " and ProductGroupCode in(select Productgroupcode from " & MAINDB & ".Dbo.ProductGroup where isnull(Active,'')<>'N' and StockGroupCode in(Select StockGroupCode from StockGroup where isnull(Active,'')<>'N' and isnull(StockTypeCode,0) in(select StockTypeCode from StockType where Metal_Code=(select top 1 Metal_Code from Metal where MetalCode='" & Replace(SKPickCode(cboMetal.Text), "'", "''") & "')))) "
                     End If
                 End If
             End If
@@ -327,7 +327,7 @@ Partial Public Class FrmTagedScan
                 End If
             ElseIf Trim(cboMetal.Text) <> "" And Trim(cboMetal.Text) <> "ALL" Then
                 If InStr(Trim(cboMetal.Text), "`") > 0 Then
-                    StrD = StrD & " and StockGroupCode in(Select StockGroupCode from StockGroup where isnull(Active,'')<>'N' and isnull(StockTypeCode,0) in(select StockTypeCode from StockType where Metal_Code=(select top 1 Metal_Code from Metal where MetalCode='" & Replace(Trim(Mid(Trim(cboMetal.Text), InStr(Trim(cboMetal.Text), "`") + 1)), "'", "''") & "'))) "
+                    StrD = StrD & " and StockGroupCode in(Select StockGroupCode from StockGroup where isnull(Active,'')<>'N' and isnull(StockTypeCode,0) in(select StockTypeCode from StockType where Metal_Code=(select top 1 Metal_Code from Metal where MetalCode='" & Replace(SKPickCode(cboMetal.Text), "'", "''") & "'))) "
                 End If
             End If
             ' F1 refills the product group list using the same stock-group or metal rule, then F4
