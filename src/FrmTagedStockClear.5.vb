@@ -320,9 +320,7 @@ DelErr:
                         MsgBox("UpDate Success", MsgBoxStyle.OkOnly)
                         CmdView_Click(CmdView, conSet.SKClick)
                     End If
-                    If Not SqTrans Is Nothing Then SqTrans.Dispose()
-                    If Not SqlComm Is Nothing Then SqlComm.Dispose()
-                    If Not SqlConn Is Nothing Then SqlConn.Dispose()
+                    conSet.DisposeAll(SqTrans, SqlComm, SqlConn)
                 End If
             End If
         End If
