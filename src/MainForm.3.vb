@@ -7,7 +7,6 @@ Partial Public Class MainForm
     ''' The balloon shows for 5000 ms on every activation, but only while the tray icon is visible.
     ''' </summary>
     Private Sub mainform_Activated(sender As Object, e As System.EventArgs) Handles Me.Activated
-        Dim BallonFont As New Font("Arial", 14)
         If LANVALIOMessages.Visible = True Then LANVALIOMessages.ShowBalloonTip(5000)
     End Sub
 
