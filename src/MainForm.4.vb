@@ -43,10 +43,12 @@ Partial Public Class MainForm
 			' already been incremented.
 			If RdView.Read = False Then
 				MsgBox("Connection Faliure")
+				If RdView.IsClosed = False Then RdView.Close()
 				Exit Sub
 			Else
 				If RdView("CurDate") IsNot DBNull.Value Then ServerDate = Format(RdView("CurDate"), "dd/MMM/yyyy")
 			End If
+			If RdView.IsClosed = False Then RdView.Close()
 			DtpServerDate.Value = Format(ServerDate, "dd/MMM/yyyy")
 			DtpFrDate.Value = Format(ServerDate, "dd/MMM/yyyy")
 		End If
@@ -107,6 +109,7 @@ Partial Public Class MainForm
 				End If
 				Dim j As Integer
 				Dim CPath As Boolean
+				Dim Mycon As SqlConnection = Nothing
 				CPath = False
 				With CboDatabase
 					' Any error jumps to errHand. The remaining checked databases are then skipped
@@ -120,7 +123,6 @@ Partial Public Class MainForm
 						End If
 						Dim fpath, CurDateStr As String
 						Dim CurDt As Date
-						Dim Mycon As SqlConnection
 						Dim myCom As SqlCommand
 						CurDt = Format(Now.ToString("dd/MMM/yyyy"), "")
 						For j = 0 To .Items.Count - 1
@@ -181,6 +183,7 @@ Partial Public Class MainForm
 					End If
 					Exit Sub
 errHand:
+					If Mycon IsNot Nothing AndAlso Mycon.State <> 0 Then Mycon.Close()
 					MsgBox(Err.Description)
 				End With
 			End If
@@ -240,6 +243,7 @@ errHand:
 			NotifyMenu.MenuItems.Add(ShowItem)
 			LANVALIOMessages.ContextMenu = NotifyMenu
 		End If
+		If RdServerDate.IsClosed = False Then RdServerDate.Close()
 
 		Me.WindowState = FormWindowState.Maximized
 		Dim OpenForm As Form
@@ -287,13 +291,13 @@ Jump:
 			SKCREATE("update Taged set procode=b.procode from Taged a with (nolock)," & MAINDB & ".dbo.subproduct b with (nolock) " & _
 			 " where a.subcode = b.subcode  and a.procode<>b.procode", TranCon)
 
-			SKCREATE("update TagStone set procode=b.procode from Taged a with (nolock)," & MAINDB & ".dbo.subproduct b with (nolock) " & _
+			SKCREATE("update TagStone set procode=b.procode from TagStone a with (nolock)," & MAINDB & ".dbo.subproduct b with (nolock) " & _
 			 " where a.subcode = b.subcode  and a.procode<>b.procode", TranCon)
 
 			SKCREATE("update NonTaged set procode=b.procode from NonTaged a with (nolock)," & MAINDB & ".dbo.subproduct b with (nolock) " & _
 			 " where a.subcode = b.subcode  and a.procode<>b.procode", TranCon)
 
-			SKCREATE("update NonTagStone set procode=b.procode from NonTaged a with (nolock)," & MAINDB & ".dbo.subproduct b with (nolock) " & _
+			SKCREATE("update NonTagStone set procode=b.procode from NonTagStone a with (nolock)," & MAINDB & ".dbo.subproduct b with (nolock) " & _
 			 " where a.subcode = b.subcode  and a.procode<>b.procode", TranCon)
 		End If
 	End Sub
