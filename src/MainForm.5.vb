@@ -95,7 +95,7 @@ Partial Public Class MainForm
             LblProcess.Refresh()
             My.Computer.Network.DownloadFile(DownLoadURL, DownLoadFrom & "\" & DownLoadFile)
 
-            Shell(DownLoadFrom & "\WinRaR.exe x " & DownLoadFrom & "\" & DownLoadFile & " " & DownLoadFrom & "\", vbNormalFocus, True)
+            Shell("""" & DownLoadFrom & "\WinRaR.exe"" x """ & DownLoadFrom & "\" & DownLoadFile & """ """ & DownLoadFrom & "\""", vbNormalFocus, True)
 
             LblProcess.Text = ""
             LblProcess.Refresh()
@@ -110,7 +110,11 @@ Partial Public Class MainForm
             DownLoadFrom = DownLoadFrom & "\OBVITO.Exe"
 
             If Not System.IO.File.Exists(DownLoadFrom) Then
-                MsgBox("No File Found " & DownLoadFrom & "\OBVITO.Exe")
+                MsgBox("No File Found " & DownLoadFrom)
+                LblProcess.Visible = False
+                LblProcess.Text = ""
+                LblProcess.Refresh()
+                Exit Sub
             End If
             If System.IO.File.Exists(OutFile) Then
                 System.IO.File.Delete(OutFile)
@@ -129,7 +133,7 @@ Partial Public Class MainForm
             DownLoadFile = "SKDATASETUP.rar"
             DownLoadFrom = AppPath
 
-            Shell(DownLoadFrom & "\WinRaR.exe x " & DownLoadFrom & "\SKDATASETUP.rar " & DownLoadFrom & "\", vbNormalFocus, True)
+            Shell("""" & DownLoadFrom & "\WinRaR.exe"" x """ & DownLoadFrom & "\SKDATASETUP.rar"" """ & DownLoadFrom & "\""", vbNormalFocus, True)
 
             LblProcess.Text = ""
             LblProcess.Refresh()
@@ -255,7 +259,11 @@ Partial Public Class MainForm
             DownLoadFrom = DownLoadFrom & "\OBVITO.Exe"
 
             If Not System.IO.File.Exists(DownLoadFrom) Then
-                MsgBox("No File Found " & DownLoadFrom & "\OBVITO.Exe")
+                MsgBox("No File Found " & DownLoadFrom)
+                LblProcess.Visible = False
+                LblProcess.Text = ""
+                LblProcess.Refresh()
+                Exit Sub
             End If
             If System.IO.File.Exists(OutFile) Then
                 System.IO.File.Delete(OutFile)
