@@ -14,13 +14,7 @@ Partial Public Class TransactionRecFrm
 
         TransferChkCode = Val(SKPARAMCONTROL("DTRANSFERACCODE", "ParamLong"))
 
-        Dim Mdbcon As SqlConnection
-        Mdbcon = New SqlConnection
         Dim StrCommand As String
-
-        If Mdbcon.State Then Mdbcon.Close()
-        Mdbcon.ConnectionString = MainStr
-        Mdbcon.Open()
 
         Msf.Visible = False
 
