@@ -33,7 +33,6 @@ Partial Public Class TransactionRecFrm
                 Dim cn As SqlConnection
                 cn = New SqlConnection
                 cn.ConnectionString = conset.TranStr
-                cn.Open()
                 Dt = New DataTable
                 Adp = New SqlDataAdapter("Select * from Estimate where  isnull(de,'')<>'Y' and EstNo=" & Val(Estno) & " and isnull(RefNo,0)=0 and EstDate='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "' and " & _
                                          "RecIss='I' and isnull(TagID,'')<>'' ", cn)
@@ -143,7 +142,6 @@ ExitTagNo:
                 Dim StrSql As String
                 Dim cn As SqlConnection
                 cn = New SqlConnection(conset.TranStr)
-                cn.Open()
                 If EntMode = 2 Then
                     StrSql = "Select P.ProName,S.SubProName,T.* from " & StrEstimate & "Taged T inner join " & MAINDB & ".DBO.Product P on P.Procode=T.Procode left Outer Join " & MAINDB & ".DBO.SubProduct S on S.Procode=T.Procode and S.Subcode=T.Subcode where T.tagid='" & Replace(Trim(TxtTagNo.Text), "'", "''") & "' and isnull(Idate,'')=''  and isnull(OIdate,'')='' and isnull(T.De,'')<>'Y'  and T.Branch=" & StockBranch & ""
                     StrSql = StrSql & " union all Select P.ProName,S.SubProName,T.* from " & StrEstimate & "Taged T inner join " & MAINDB & ".DBO.Product P on P.Procode=T.Procode left Outer Join " & MAINDB & ".DBO.SubProduct S on S.Procode=T.Procode and S.Subcode=T.Subcode where T.tagid='" & Replace(Trim(TxtTagNo.Text), "'", "''") & "' and Irefno=" & Val(Val(MSFView.Item(MSFView.Row, "RefNo") & "")) & " and RecIssNo=" & Val(MSFView.Item(MSFView.Row, "RecIssNo") & "") & " and IYearControl='" & Replace(Trim(MSFView.Item(MSFView.Row, "YearControl") & ""), "'", "''") & "' and IDate='" & Format(MSFView.Item(MSFView.Row, "RDate"), "dd/MMM/yyyy") & "' and IBranch=" & Val(MSFView.Item(MSFView.Row, "Branch") & "") & " and isnull(OIdate,'')='' and isnull(T.De,'')<>'Y'  and T.Branch=" & StockBranch & ""
@@ -297,7 +295,7 @@ Ontagchg:
                     LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(31).Text = 0
                     LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(32).Text = 0
                     LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(33).Text = 0
-                    If UCase(Trim(tblData.Item("DiaStone"))) = "D" Then
+                    If UCase(Trim(tblData.Item("DiaStone") & "")) = "D" Then
                         LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(34).Text = 0
                         LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(35).Text = Format(Val(tblData.Item("GrsWeight") & ""), "0.000")
                         LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(36).Text = 0
@@ -309,12 +307,12 @@ Ontagchg:
                         LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(37).Text = 0
                     End If
                     LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(38).Text = Val(tblData.Item("Tax") & "")
-                    If UCase(Trim(tblData.Item("DiaStone"))) = "" Then
+                    If UCase(Trim(tblData.Item("DiaStone") & "")) = "" Then
                         LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(39).Text = "T"
                     Else
-                        LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(39).Text = UCase(Trim(tblData.Item("DiaStone")))
+                        LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(39).Text = UCase(Trim(tblData.Item("DiaStone") & ""))
                     End If
-                    If UCase(Trim(tblData.Item("DiaStone"))) = "D" Then
+                    If UCase(Trim(tblData.Item("DiaStone") & "")) = "D" Then
                         LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(40).Text = 0
                         LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(41).Text = Val(LstSt.Items(LstSt.Items.Count - 1).SubItems(14).Text)
                     Else
@@ -323,7 +321,7 @@ Ontagchg:
                     End If
                     LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(42).Text = Trim(Mid(CboTrantype.Text, InStr(CboTrantype.Text, "`") + 1))
                     LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(43).Text = "R"
-                    If UCase(Trim(tblData.Item("DiaStone"))) = "D" Then
+                    If UCase(Trim(tblData.Item("DiaStone") & "")) = "D" Then
                         If Val(tblData.Item("GrsWeight") & "") <> 0 Then
                             If UCase(Trim(tblData.Item("PCG") & "")) = "C" Then
                                 LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(44).Text = Format(Val(tblData.Item("DiaStnWtCT") & ""), "0.000")
@@ -373,7 +371,7 @@ Ontagchg:
                     LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(50).Text = ""
                     LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(51).Text = ""
                     LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(52).Text = ""
-                    If UCase(Trim(tblData.Item("DiaStone"))) = "D" Then
+                    If UCase(Trim(tblData.Item("DiaStone") & "")) = "D" Then
                         LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(53).Text = 0
                         LstSt.Items(LstSt.Items.Count - 1).SubItems.Add(54).Text = Val(tblData.Item("Pieces") & "")
                     Else
