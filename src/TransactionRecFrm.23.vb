@@ -150,6 +150,7 @@ Partial Public Class TransactionRecFrm
                 .Item(.Row, 27) = Format(Val(Rs("PRate") & ""), "0.00")
             End With
         Loop
+        Rs.Close()
         With MsfTaged
             .AutoSizeCols()
         End With
