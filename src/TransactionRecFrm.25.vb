@@ -189,7 +189,6 @@ Partial Public Class TransactionRecFrm
         Str = Str & " Order by Intlineset "
         ConPur = New SqlConnection
         ConPur.ConnectionString = TranStr
-        ConPur.Open()
         DAPur = New SqlDataAdapter(Str, ConPur)
         ' The year goes in as a parameter, so its text needs no quoting.
         DAPur.SelectCommand.Parameters.AddWithValue("@YearControl", Trim(MsfTaged.Item(MsfTaged.Row, 9) & ""))
