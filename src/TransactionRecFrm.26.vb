@@ -151,6 +151,7 @@ Partial Public Class TransactionRecFrm
                     .Item(.Row, 26) = Format(Val(RsTemp("PPurity") & ""), "0.00")
                     .Item(.Row, 27) = Format(Val(RsTemp("PRate") & ""), "0.00")
                 Loop
+                RsTemp.Close()
                 ' Clearing and refocusing the box lets the next tag be scanned at once.
                 TxtTagNoLot.Text = ""
                 TxtTagNoLot.Focus()
