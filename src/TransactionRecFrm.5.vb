@@ -33,7 +33,7 @@ Partial Public Class TransactionRecFrm
                 Exit Sub
             End If
             ' Purity is stored as a percentage, so 91.6 becomes 0.916.
-            If MainForm.RSS("purity") Is DBNull.Value = False Then
+            If MainForm.RSS("purity") Is DBNull.Value = False AndAlso Val(MainForm.RSS("purity") & "") <> 0 Then
                 INT_PURITY = MainForm.RSS("purity") / 100
             End If
             ' Credit days from the first query are shown only in entry mode 1.
