@@ -8,6 +8,7 @@ Partial Module conset
 
         strini = ""
         Metal = Replace(Metal, "'", "''")
+        Dim Inserted As Boolean = False
 
 NewBull:
 
@@ -45,7 +46,7 @@ NewBull:
             strsql = "select gr,Rno from " & Trim(MAINDB) & ".dbo.Bullion with (nolock) where  isnull(de,'')<>'Y' and purity=" & Val(Purity) & " and metal='" & Trim(Metal) & "' order by rno desc"
             strini = strsql
             Ro = SKDATA(strsql, MainCon)
-            If Ro.Read Then
+            If Not Inserted AndAlso Ro.Read Then
 
                 ' The gr value is copied into the statement text before SKCREATE is given MainCon.
                 strsql = "Insert Into " & Trim(MAINDB) & ".Dbo.Bullion (Metal,IDate,GR,Purity,UpDated,UpTime,UpStaff)" _
@@ -57,10 +58,13 @@ NewBull:
                 ' The fallback copies the newest rate for this metal and purity to idate, tagged
                 ' AUTO, then re-queries so the next pass finds it. With no row at all, the rate
                 ' stays 0 and nothing is inserted.
+                Inserted = True
                 GoTo NewBull
             End If
         End If
 
+        If Ro IsNot Nothing Then Ro.Close()
+        Cmd.Connection.Close()
         Exit Function
 
     End Function
@@ -93,12 +97,14 @@ NewBull:
             ' newest IDate first, and with none the result is 0.
             strsql = "select " & ResultCol & ",IDate,Rno from " & Trim(MAINDB) & ".dbo.MarketRate with (nolock) where isnull(de,'')<>'Y' and StockTypeCode=" & Val(StockTypeCode) & " and idate<='" & idate.ToString("dd/MMM/yyyy") & "' order by IDate Desc, Rno desc"
             strini = strsql
+            Ro.Close()
             Ro = SKDATA(strsql, MainCon)
             If Ro.Read Then
                 bullionJewel = Val(Ro.Item(Result) & "")
             End If
         End If
 
+        If Ro IsNot Nothing Then Ro.Close()
         Exit Function
 
     End Function
@@ -111,6 +117,7 @@ NewBull:
 
         strini = ""
         DOP = Replace(DOP, "'", "''")
+        Dim Inserted As Boolean = False
 
 NewDOPRate:
         strsql = "select Rate,Rno from " & Trim(MAINDB) & ".dbo.DOPRateMaster with (nolock) where isnull(de,'')<>'Y' and DOP='" & Trim(DOP) & "' and idate='" & idate.ToString("dd/MMM/yyyy") & "' order by rno desc"
@@ -131,7 +138,7 @@ NewDOPRate:
 
             strini = strsql
             Ro = SKDATA(strsql, MainCon)
-            If Ro.Read Then
+            If Not Inserted AndAlso Ro.Read Then
 
                 strsql = "Insert Into " & Trim(MAINDB) & ".Dbo.DOPRateMaster (DOP,IDate,Rate,UpDated,UpTime,UpStaff)" _
                          & " values ('" & Trim(DOP) & "','" & idate.ToString("dd/MMM/yyyy") & "'," & Ro.Item("rate") _
@@ -140,11 +147,14 @@ NewDOPRate:
                 SKCREATE(strsql, MainCon)
                 ' This is the same carry-forward as bullion: the newest rate for this DOP is saved
                 ' under idate, then read again.
+                Inserted = True
                 GoTo NewDOPRate
             End If
 
         End If
 
+        If Ro IsNot Nothing Then Ro.Close()
+        Cmd.Connection.Close()
         Exit Function
 
     End Function
@@ -158,6 +168,7 @@ NewDOPRate:
         strini = ""
         Metal = Replace(Metal, "'", "''")
         StrUpTime = Replace(StrUpTime, "'", "''")
+        Dim Inserted As Boolean = False
 
 NewBull:
         strsql = "select gr,Rno from " & Trim(MAINDB) & ".dbo.Bullion with (nolock) where  isnull(de,'')<>'Y' and purity=" & Val(Purity) & " and metal='" & Trim(Metal) & "' and idate='" & idate.ToString("dd/MMM/yyyy") & "' and UpTime<='" & StrUpTime & "' order by rno desc"
@@ -192,7 +203,7 @@ NewBull:
             strini = strsql
 
             Ro = SKDATA(strsql, MainCon)
-            If Ro.Read Then
+            If Not Inserted AndAlso Ro.Read Then
 
                 strsql = "Insert Into " & Trim(MAINDB) & ".Dbo.Bullion (Metal,IDate,GR,Purity,UpDated,UpTime,UpStaff)" _
                          & " values ('" & Trim(Metal) & "','" & idate.ToString("dd/MMM/yyyy") & "'," & Ro.Item("gr") & "," _
@@ -200,11 +211,14 @@ NewBull:
 
                 strini = strsql
                 SKCREATE(strsql, MainCon)
+                Inserted = True
                 GoTo NewBull
             End If
 
         End If
 
+        If Ro IsNot Nothing Then Ro.Close()
+        Cmd.Connection.Close()
         Exit Function
 
     End Function
