@@ -206,9 +206,11 @@ ExitErrH:
         ' An error with a blank description skips the prompt and returns at once.
         If Trim(Err.Description) <> "" Then
             If MsgBox(Err.Description & " Are You Retry", vbYesNo) = vbYes Then
-                GoTo ErrH
+                Resume ErrH
             End If
         End If
+        If Not rsT Is Nothing AndAlso rsT.IsClosed = False Then rsT.Close()
+        If MainCon.State <> ConnectionState.Closed Then MainCon.Close()
         ' If the failure came before strVal was first set, Nothing is returned rather than "".
         SKPARAMCONTROL = strVal
     End Function
