@@ -30,6 +30,7 @@ Partial Module conset
         SSQL.Connection.Open()
         SSQL.ExecuteNonQuery()
         SKCLEARINDEX = Nothing
+        If SSQL.Connection.State <> ConnectionState.Closed Then SSQL.Connection.Close()
     End Function
     Public Function SKCREATE(ByVal STRSTR As String, ByVal STRDATA As SqlConnection) As Boolean
         Dim DSTR As String = ""
@@ -64,6 +65,7 @@ TIME1:
                 Exit Try
             End If
         End Try
+        If STRDATA IsNot Nothing AndAlso STRDATA.State <> ConnectionState.Closed Then STRDATA.Close()
         SKCREATE = False
     End Function
     ''' <summary>
@@ -83,6 +85,7 @@ TIME1:
         Catch ex As Exception
             Exit Try
         End Try
+        If STRDATA IsNot Nothing AndAlso STRDATA.State <> ConnectionState.Closed Then STRDATA.Close()
         SKCREATE1 = False
     End Function
 End Module

@@ -56,7 +56,7 @@ ER1:
                 Con.Close()
                 Return True
             Catch ex As Exception
-                If Trim(ex.Message) = "" OrElse MsgBox(ex.Message & " Are You Retry", MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Return False
+                If Trim(ex.Message) = "" OrElse MsgBox(ex.Message & " Are You Retry", MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Con.Close() : Return False
                 Cmd.CommandTimeout = IIf(Mid(Trim(ex.Message), 1, 15) = "Timeout expired", 720, Con.ConnectionTimeout)
             End Try
         Loop
