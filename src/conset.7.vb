@@ -98,7 +98,7 @@ Partial Module conset
                 ' LSet pads or cuts the name to exactly 100 characters, so the backtick is always
                 ' character 101 and the code starts at 102; "Gold" with code "G1" becomes "Gold",
                 ' 96 spaces, then "`G1".
-                .Items.Add(LSet(IIf(rsMetal.Item("MetalName") & "" = "", "", Trim(rsMetal.Item("MetalName"))), 100) & "`" & IIf(rsMetal.Item("MetalCode") & "" = "", "", rsMetal.Item("MetalCode")))
+                .Items.Add(LSet(IIf(rsMetal.Item("MetalName") & "" = "", "", Trim(rsMetal.Item("MetalName") & "")), 100) & "`" & IIf(rsMetal.Item("MetalCode") & "" = "", "", rsMetal.Item("MetalCode")))
                 i = i + 1
             Loop
             If rsMetal.IsClosed = False Then rsMetal.Close()
@@ -116,7 +116,7 @@ Partial Module conset
             rsMetal = SKDATA("select CategoryName as MetalName,CategoryCode as MetalCode from .dbo.Category " & " with (nolock) where isnull(Active,'')<>'N' " & "order by CategoryName", MainCon)
             i = 0
             Do While rsMetal.Read
-                .Items.Add(LSet(IIf(rsMetal.Item("MetalName") & "" = "", "", Trim(rsMetal.Item("MetalName"))), 100) & "`" & IIf(rsMetal.Item("MetalCode") & "" = "", "", rsMetal.Item("MetalCode")))
+                .Items.Add(LSet(IIf(rsMetal.Item("MetalName") & "" = "", "", Trim(rsMetal.Item("MetalName") & "")), 100) & "`" & IIf(rsMetal.Item("MetalCode") & "" = "", "", rsMetal.Item("MetalCode")))
                 i = i + 1
             Loop
             If rsMetal.IsClosed = False Then rsMetal.Close()
@@ -134,7 +134,7 @@ Partial Module conset
                 ' Unlike Metal and Category, the name is not padded and the code goes through Val,
                 ' so "0042" gives "name`42" and a non-numeric code gives 0. No Active filter is
                 ' applied here.
-                .Items.Add(IIf(rsMetal.Item("MetalName") & "" = "", "", Trim(rsMetal.Item("MetalName"))) & "`" & Val(IIf(rsMetal.Item("MetalCode") & "" = "", "", rsMetal.Item("MetalCode"))))
+                .Items.Add(IIf(rsMetal.Item("MetalName") & "" = "", "", Trim(rsMetal.Item("MetalName") & "")) & "`" & Val(IIf(rsMetal.Item("MetalCode") & "" = "", "", rsMetal.Item("MetalCode"))))
                 i = i + 1
             Loop
             If rsMetal.IsClosed = False Then rsMetal.Close()
@@ -252,7 +252,7 @@ Partial Module conset
             Do While rsMetal.Read
                 ' Unlike FillComboBox, null-Name rows are not skipped here and the control's Text
                 ' is not cleared.
-                .Items.Add(LSet(IIf(rsMetal.Item("Name") & "" = "", "", Trim(rsMetal.Item("Name"))), 100) & "`" & IIf(rsMetal.Item("Code") & "" = "", "", rsMetal.Item("Code")))
+                .Items.Add(LSet(IIf(rsMetal.Item("Name") & "" = "", "", Trim(rsMetal.Item("Name") & "")), 100) & "`" & IIf(rsMetal.Item("Code") & "" = "", "", rsMetal.Item("Code")))
                 i = i + 1
             Loop
             If rsMetal.IsClosed = False Then rsMetal.Close()
