@@ -76,8 +76,8 @@ Partial Module conset
             Do While dr.Read()
                 If dr.Item("Name") IsNot DBNull.Value Then
                     .Items.Add(LSet(IIf(Trim(dr("Name") & "") = "", "", Trim(dr("Name"))), 100) & "`" & IIf(dr("Code") & "" = "", "", dr("Code")))
+                    If Val(dr("Sno") & "") = Rno Then .Items(.Items.Count - 1).Checked = True
                 End If
-                If Val(dr("Sno") & "") = Rno Then .Items(.Items.Count - 1).Checked = True
                 I = I + 1
             Loop
             If Not (dr.IsClosed) Then dr.Close()
@@ -100,7 +100,7 @@ Partial Module conset
             dr = conset.SKDATA(STRSTR, STRDATA)
             I = 0
             Do While dr.Read()
-                .Items.Add(IIf(dr("Name") & "" = "", "", Trim(dr("Name"))))
+                .Items.Add(IIf(dr("Name") & "" = "", "", Trim(dr("Name") & "")))
                 I = I + 1
             Loop
             If Not (dr.IsClosed) Then dr.Close()
@@ -115,6 +115,7 @@ Partial Module conset
         If DR.Read() Then
             GetRecord = True
         End If
+        If Not (DR.IsClosed) Then DR.Close()
     End Function
 
     Public Function AreaBox(ByVal combo As ComboBox) As ComboBox
