@@ -56,7 +56,6 @@ Partial Public Class frmDiamondStoneRateMaster
         Dim adpP As SqlClient.SqlDataAdapter
         Dim ds As DataSet
         dt.ConnectionString = conset.RepTranStr
-        dt.Open()
         ' Detail rows get Sno 10 and each product gets one header row with Sno 0. Ordering by
         ' ProName and then Sno puts each header directly above its sub-products. The header
         ' repeats ProName as SubProName so the name shows in that column.
