@@ -237,6 +237,7 @@ Partial Public Class frmDiamondStoneRateMaster
                     Next
                 End With
             End If
+            If Trim(procode) = "" Then Exit Sub
             Dim Qty1 As String
             If LstSubProduct.GetItemChecked(0) = True Then
                 ' Unqualified subcode here, d.subcode below; both go into the same FillDatas
@@ -284,8 +285,8 @@ Partial Public Class frmDiamondStoneRateMaster
             Else
                 If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Then
                     Dim str As String = ""
-                    str = "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('T') "
-                    str = str & " union all select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('D') and subcode in(" & Trim(SKPARAMCONTROL("DIAMONDSUBCODES", "ParamText")) & ") "
+                    str = "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('T') and Procode in(" & Trim(procode) & ") " & Productfilter & " "
+                    str = str & " union all select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('D') and subcode in(" & Trim(SKPARAMCONTROL("DIAMONDSUBCODES", "ParamText")) & ") and Procode in(" & Trim(procode) & ") " & Productfilter & " "
                     str = str & " order by SubProName"
                     LstSubProduct = FillCheckedListBox(LstSubProduct, str, MainCon, "ALL")
                 Else
