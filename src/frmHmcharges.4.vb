@@ -43,7 +43,6 @@ Partial Public Class frmHmcharges
         End If
         Dim sqlConn As New SqlConnection
         sqlConn.ConnectionString = RepTranStr
-        sqlConn.Open()
         ' Detail rows get Sno 10 and each product gets one header row with Sno 0. Ordering by
         ' ProName then Sno puts the header directly above its slabs.
         str = "select 10 Sno,ProName,SubProName,BranchName,SizeName,FromWeight,ToWeight,Wastage,Was,Making,MC,Hallmark,HM,Rno,CusCode,"
@@ -71,7 +70,7 @@ Partial Public Class frmHmcharges
             For Ap = 13 To .Cols.Count - 2
                 .Cols(Ap).Visible = False
             Next
-            .Cols(22).Visible = True
+            .Cols(22).Visible = False
             Dim font8H As New Font("BebasNeue-Bold", 12, FontStyle.Bold)
             Dim font8R As New Font("BebasNeue-Bold", 11, FontStyle.Bold)
             Dim font8S As New Font("BebasNeue-Bold", 11, FontStyle.Regular)
