@@ -39,6 +39,7 @@ Partial Public Class frmHmcharges
                 tmr.Tag = ""
                 sender.Tag = tmr
                 AddHandler tmr.Tick, AddressOf tmr_Tick
+                tmr.Start()
             Else
                 ' Stop then Start restarts the one-second interval, so it is timed from the latest
                 ' key.
