@@ -26,7 +26,6 @@ Partial Public Class frmHmcharges
         BrName = New DataTable
         BR = New SqlConnection
         BR.ConnectionString = conset.HeadMainStr
-        BR.Open()
         ' mBckup is a SET fragment placed ahead of de='Y' in the soft deletes, hence the trailing
         ' comma. It clears BCKUP and one BR column for each branch with a non-zero code. Codes 0,
         ' 1 and 3 give "BCKUP='',BR1='',BR3='',".
@@ -121,6 +120,7 @@ Partial Public Class frmHmcharges
         StrSql2.CommandTimeout = 720
         rss = StrSql2.ExecuteReader
         If Not rss.IsClosed Then rss.Close()
+        BCH.Close()
         ' From here on, any runtime error jumps to L1, which offers to roll back and restart from
         ' L0.
         On Error GoTo L1
@@ -376,6 +376,7 @@ L0:
                                                                     StrSql2.CommandText = "update NonTaged set WasPer=" & Val(TxtWasPer.Text) & ",WasFix=" & Val(TxtWasFix.Text) & ",WasPcs=" & Val(TxtWasPcs.Text) & ",WasGm=" & Val(TxtWasgm.Text) & ",MCPer=" & Val(TxtMCper.Text) & ",MCFix=" & Val(TxtMCfix.Text) & ",MCPcs=" & Val(TxtMCpcs.Text) & ",MCGm=" & Val(TxtMCgm.Text) & ",HMPer=" & Val(TxtHMper.Text) & ",HMFix=" & Val(TxtHMfix.Text) & ",HMPcs=" & Val(TxtHMpcs.Text) & ",HMGm=" & Val(TxtHMgm.Text) & ",Edi='Y',Edistaff=@staff,Edidated='" & Now.ToString("dd/MMM/yyyy") & "',Editime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where branch=" & Val(Trim(Mid(LstBranch.Items(K).SubItems(0).Text, InStr(Trim(LstBranch.Items(K).SubItems(0).Text), "`") + 1))) & " and isnull(sizecode,0)=" & Val(Trim(Mid(LstSize.Items(sz), InStr(Trim(LstSize.Items(sz)), "`") + 1))) & " and SubCode=" & Val(Trim(Mid(LstSubProduct.Items(n).SubItems(0).Text, InStr(Trim(LstSubProduct.Items(n).SubItems(0).Text), "`") + 1))) & " and NetWeight between " & Val(TxtFrWt.Text) & " and " & Val(TxtToWt.Text) & " and isnull(TagType,0)=" & Val(Trim(Mid(LstTagType.Items(X), InStr(Trim(LstTagType.Items(X)), "`") + 1))) & " and isnull(RecIss,'')='R' "
                                                                     StrSql2.ExecuteNonQuery()
                                                                 End If
+                                                                BStr.Close()
 
                                                             End If
                                                         End If
@@ -402,7 +403,7 @@ L1:
                     TRANS.Rollback()
                 End If
                 Err.Description = ""
-                GoTo L0
+                Resume L0
             End If
             TRANS.Rollback()
             Err.Description = ""

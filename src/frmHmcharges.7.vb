@@ -90,7 +90,6 @@ Partial Public Class frmHmcharges
 
         Dim conBr As New SqlConnection
         conBr.ConnectionString = conset.HeadMainStr
-        conBr.Open()
         Dim CopyBranch As String
 
         ' Builds the start of the SET list for the master update. It blanks BCKUP plus one
@@ -385,7 +384,7 @@ L1:
                 ' Clearing the description is required. Otherwise the next pass through L1 would
                 ' still see the old error and never commit.
                 Err.Description = ""
-                GoTo Retry
+                Resume Retry
             Else
                 If StartTrans = 1 Then TRANS.Rollback()
                 Err.Description = ""
