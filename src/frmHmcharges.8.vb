@@ -112,9 +112,9 @@ Partial Public Class frmHmcharges
             If ChkSize.Checked = True Then
                 LstSize = conset.FillCheckedListBox(LstSize, "select SizeName Name,SizeCode Code from SizeMaster with (nolock) where isnull(Active,'')<>'N' and Isnull(SizeName,'')='NONE' order by SizeName", conset.MainCon, "ALL")
             Else
-                ' Val reads only up to the first comma, so a procode of "5,7" gives 5 and only
-                ' sizes linked to the first checked product load, plus the NONE size.
-                LstSize = conset.FillCheckedListBox(LstSize, "select SizeName Name,SizeCode Code from SizeMaster with (nolock) where isnull(active,'')<>'N' and isnull(SizeCode,0) in(Select SizeCode from LinkSize with (nolock) where isnull(Active,'')<>'N' and Isnull(SizeCode,0)>0 and ProCode in(" & Val(procode) & ") union Select SizeCode from SizeMaster with (nolock) where isnull(Active,'')<>'N' and Isnull(SizeName,'')='NONE') order by SizeName", conset.MainCon, "ALL")
+                ' Sizes linked to any checked product load, plus the NONE size. With no product
+                ' code, 0 is used.
+                LstSize = conset.FillCheckedListBox(LstSize, "select SizeName Name,SizeCode Code from SizeMaster with (nolock) where isnull(active,'')<>'N' and isnull(SizeCode,0) in(Select SizeCode from LinkSize with (nolock) where isnull(Active,'')<>'N' and Isnull(SizeCode,0)>0 and ProCode in(" & IIf(Trim(procode) = "", "0", Trim(procode)) & ") union Select SizeCode from SizeMaster with (nolock) where isnull(Active,'')<>'N' and Isnull(SizeName,'')='NONE') order by SizeName", conset.MainCon, "ALL")
             End If
 
             ' Two items or fewer means ALL plus at most one size. ALL is checked and the Enter
