@@ -328,7 +328,7 @@ Partial Public Class frmLot
         ElseIf e.KeyCode = Keys.Escape Then
             ' With a single branch there is nothing to choose, so the branch handler runs
             ' directly.
-            If CboBranch.Items.Count = 1 Then CboBranch_KeyDown(CboBranch, e) Else CboBranch.Focus()
+            If CboBranch.Items.Count = 1 Then CboBranch_KeyDown(CboBranch, E1) Else CboBranch.Focus()
         End If
     End Sub
 
