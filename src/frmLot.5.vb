@@ -71,8 +71,8 @@ Partial Public Class frmLot
                 End If
                 ' The leading spaces are (20 - name length) / 2, rounded. For example, a
                 ' 10-character name gets 5 spaces. A name longer than 21 characters gives a
-                ' negative count, and Space rejects it.
-                PrintLine(1, Chr(27) + "!" + " " + Space(CInt(Format((20 - Len(Trim(CName))) / 2, "0"))) & Trim(CName) & Chr(27) + "!" + Chr(2))
+                ' negative count, which is taken as no spaces.
+                PrintLine(1, Chr(27) + "!" + " " + Space(Math.Max(0, CInt(Format((20 - Len(Trim(CName))) / 2, "0")))) & Trim(CName) & Chr(27) + "!" + Chr(2))
                 PrintLine(1, "----------------------------------------------")
                 CName = " LOT DETAILS "
                 ' Division binds first here, so this is 17 - (11 / 2) = 11.5 for "LOT DETAILS",
@@ -108,6 +108,7 @@ Partial Public Class frmLot
             TotAmount = Val(TotAmount) + Val(Reader("Amount") & "")
             r = r + 1
         Loop
+        Reader.Close()
         If r > 0 Then
             PrintLine(1, "----------------------------------------------")
             RecAry(1) = LSet("TOTAL", 20)
