@@ -322,12 +322,15 @@ prevalid1:
         ' repeats.
         rsData = SKDATA("Select * from SMSTable where Mobile ='" & SqlQuote(Trim(TxtCellNo)) & "' and Message like '" & SqlQuote(SendMessages) & "%' and insertDate='" & SqlQuote(InsertDate) & "' and isnull(Send,'')<>'Y' and PortNo='" & SqlQuote(Trim(PortID)) & "' ", MainCon)
         If rsData.Read = True Then
+            rsData.Close()
             MsgBox("Invalid Code") : GoTo prevalid1
         End If
+        rsData.Close()
         ' Passes only when a sent row for this mobile, date and port holds exactly prefix + typed
         ' OTP + suffix; otherwise the prompt repeats until a match or blank input.
         rsData = SKDATA("Select * from SMSTable where Mobile ='" & SqlQuote(Trim(TxtCellNo)) & "' and insertDate='" & SqlQuote(InsertDate) & "' and isnull(Send,'')='Y' and PortNo='" & SqlQuote(Trim(PortID)) & "' and Message='" & SqlQuote(SendMessages) & SqlQuote(Trim(StrOTP)) & SqlQuote(SendMessages1) & "'", MainCon)
-        If rsData.Read = True Then OTPPass = True : Exit Sub
+        If rsData.Read = True Then rsData.Close() : OTPPass = True : Exit Sub
+        rsData.Close()
         MsgBox("Invalid Code") : GoTo prevalid1
     End Sub
 
