@@ -34,11 +34,11 @@ Partial Public Class frmLot
         ' string is compared to the number 6.
         If SkCon = 6 Then
             If EntMode = 1 Then
-                On Error GoTo 0
+                On Error GoTo SaveErr
                 ' TranFlag becomes 1 only after BeginTransaction, so the commit and rollback steps
                 ' run only when a transaction exists.
                 TranFlag = 0
-                On Error GoTo 0
+                On Error GoTo SaveErr
 20:                 DATrd = conset.SKDATA("Select * from Bcontrol", conset.TranCon)
 30:                 tLotNo = 1
 40:                 If DATrd.Read Then
@@ -210,13 +210,13 @@ GetNewBillNo:
 910:                    DACmd.CommandText = "insert into Lot(" & StrColumn & ") values (" & StrInsert & ")"
 920:                    DACmd.ExecuteNonQuery()
                 Next i
-0:
+SaveErr:
 40010:          If Trim(Err.Description) <> "" Then
                     MsgBox(Err.Description)
 40020:              If TranFlag = 1 Then ADOTran.Rollback()
 40030:          Else
 40040:              If TranFlag = 1 Then
-40050:                  ADOTran.Commit()
+40050:                  ADOTran.Commit() : TranFlag = 0
 40060:                  If MsgBox("Saved LotNo : " & tLotNo & vbNewLine & vbNewLine & "Do Yow Want Print", CInt(MsgBoxStyle.MsgBoxSetForeground Or MsgBoxStyle.YesNo Or MsgBoxStyle.Information), "S.Solsatro") = MsgBoxResult.Yes Then
 40070:                      FileOpen(1, SKCurDir & "\SupSalPrint.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
 40080:                      PrintLine(1, "RefNo" & Space(7) & ":0")
@@ -231,6 +231,7 @@ GetNewBillNo:
 40160:                  CmdAdd_Click(CmdAdd, CType(SKClick, System.EventArgs))
 40170:              End If
 40180:          End If
+                If Not Conn Is Nothing Then Conn.Close()
             End If
         End If
     End Sub
