@@ -40,6 +40,7 @@ Partial Public Class FrmOutstandingsTransferReceived
                     TxtBalPcs.Text = Val(TxtLotPcs.Text) - Val(TxtPlusPcs.Text)
                     TxtBalWt.Text = Val(TxtLotWt.Text) - Val(TxtPlusWt.Text)
                 End If
+                Rs.Close()
             End If
             ' Focus moves on even when no lot was found.
             TxtNode_Id.Focus()
