@@ -87,16 +87,16 @@ Partial Public Class frmSavNewSavings
                             recondel = "Update SavWtDetails set Transfered='',SavNo='0' + SavNo,De='Y',DeStaff=" & Val(lblUsercode.Text) & ",DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where Savno='" & SavNoSql & "'"
                             Call SKCREATE(recondel, BackCon)
                             If schflg = True Then ' seperate scheme no for each scheme
-                                OpenIt = SKDATA("Select * from Scheme where schemecode=" & schno & " and  currentno=" & Val(Mid(Trim(TxtRecNo.Text), 1, InStr(Trim(TxtRecNo.Text), "/") - 1)) & "", MainCon)
+                                OpenIt = SKDATA("Select * from Scheme where schemecode=" & schno & " and  currentno=" & Val(Trim(TxtRecNo.Text)) & "", MainCon)
                                 If OpenIt.Read Then
-                                    recondel = "Update Scheme set currentno= " & Val(Mid(Trim(TxtRecNo.Text), 1, InStr(Trim(TxtRecNo.Text), "/") - 1)) - 1 & " where Schemecode=" & schno & ""
+                                    recondel = "Update Scheme set currentno= " & Val(Trim(TxtRecNo.Text)) - 1 & " where Schemecode=" & schno & ""
                                     SKCREATE(recondel, MainCon)
                                 End If
                                 OpenIt.Close()
                             Else
-                                OpenIt = SKDATA("Select * from Scheme where currentno=" & Val(Mid(Trim(TxtRecNo.Text), 1, InStr(Trim(TxtRecNo.Text), "/") - 1)) & "", MainCon)
+                                OpenIt = SKDATA("Select * from Scheme where currentno=" & Val(Trim(TxtRecNo.Text)) & "", MainCon)
                                 If OpenIt.Read Then
-                                    recondel = "Update Scheme set currentno= " & Val(Mid(Trim(TxtRecNo.Text), 1, InStr(Trim(TxtRecNo.Text), "/") - 1)) - 1 & ""
+                                    recondel = "Update Scheme set currentno= " & Val(Trim(TxtRecNo.Text)) - 1 & ""
                                     SKCREATE(recondel, MainCon)
                                 End If
                                 OpenIt.Close()
