@@ -18,12 +18,16 @@ Partial Public Class frmSavNewSavings
         If Trim(UCase(compcode)) = "SRRA4" Or Trim(UCase(compcode)) = "SRRE8" Or Trim(UCase(compcode)) = "SRRH0" Or Trim(UCase(compcode)) = "SRRI0" Or Trim(UCase(compcode)) = "SRRC8" Or Trim(UCase(compcode)) = "SRR83" Then
             Dim frmSource As New AForge.Video.DirectShow.VideoCaptureDeviceForm()
             If frmSource.ShowDialog() = DialogResult.OK Then
+                If Camera IsNot Nothing Then
+                    RemoveHandler Camera.NewFrame, AddressOf captured
+                    Camera.Stop()
+                End If
                 Camera = frmSource.VideoDevice
                 AddHandler Camera.NewFrame, AddressOf captured
                 Camera.Start()
             End If
         Else
-            hCap = capCreateCaptureWindow("Take a Camera Shot", &H50000000, 0, 0, CInt(VB6.PixelsToTwipsX(PhotoPicture1.Width)), CInt(VB6.PixelsToTwipsY(PhotoPicture1.Height)), PhotoPicture1.Handle.ToInt32(), 0)
+            hCap = capCreateCaptureWindow("Take a Camera Shot", &H50000000, 0, 0, CInt(PhotoPicture1.Width), CInt(PhotoPicture1.Height), PhotoPicture1.Handle.ToInt32(), 0)
 
             ' A zero handle means no capture window was created, so no messages are sent.
             If Not hCap = 0 Then
@@ -40,6 +44,13 @@ Partial Public Class frmSavNewSavings
     Private Sub cmdCloseCamara_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCloseCamara.Click
         Dim Result As Integer
         Result = SendMessage(hCap, 1035, 0, 0)
+        SendMessage(hCap, &H10, 0, 0)
+        hCap = 0
+        If Camera IsNot Nothing Then
+            RemoveHandler Camera.NewFrame, AddressOf captured
+            Camera.Stop()
+            Camera = Nothing
+        End If
         PhotoPicture.Visible = True
         PhotoPicture1.Visible = False
         PhotoPicture.Refresh()
@@ -51,6 +62,7 @@ Partial Public Class frmSavNewSavings
         If Trim(UCase(compcode)) = "SRRA4" Or Trim(UCase(compcode)) = "SRRE8" Or Trim(UCase(compcode)) = "SRRH0" Or Trim(UCase(compcode)) = "SRRI0" Or Trim(UCase(compcode)) = "SRRC8" Or Trim(UCase(compcode)) = "SRR83" Then
             ' Camera is only set once a device has been chosen in cmdCamara_Click, so Snap needs
             ' that to have happened first.
+            If Camera Is Nothing Then Exit Sub
             Camera.Stop()
             PhotoPicture1.Image.Save(SKCurDir & "\" & Node_ID & ".jpg")
             PhotoPicture.Load(SKCurDir & "/" & Node_ID & ".jpg")
