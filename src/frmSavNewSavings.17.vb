@@ -80,7 +80,7 @@ Partial Public Class frmSavNewSavings
             PrintLine(1, Chr(18) & Space(5) & LSet(Rs!recissno, 15) & Space(21) & Format(Rs!recdate, "dd/MMM/yyyy"))
             PrintLine(1, "")
             PrintLine(1, "")
-            If UCase(Trim(compcode)) = "SRR95" Or UCase(Trim(compcode)) = "SRR96" Or UCase(Trim(compcode)) = "SRR97" Or UCase(Trim(compcode)) = "SRRAJ" Or UCase(Trim(compcode)) = "SRRAS" Or UCase(Trim(compcode)) = "SRR99" Or UCase(Trim(compcode)) = "SRRAA" Or UCase(Trim(compcode)) = "SRR09" Then
+            If UCase(Trim(compcode)) = "SRR95" Or UCase(Trim(compcode)) = "SRR96" Or UCase(Trim(compcode)) = "SRR97" Or UCase(Trim(compcode)) = "SRRAJ" Or UCase(Trim(compcode)) = "SRRAS" Or UCase(Trim(compcode)) = "SRR09" Then
                 PrintLine(1, Chr(14) & Space(7) & "SAMPLE TEXTILES" & Chr(18))
                 PrintLine(1, Space(9) & "12/34 MAIN ROAD, SAMPLE CITY-1")
                 PrintLine(1, Space(7) & "TIN : 00000000000 CST : 0000000/01.01.91")
@@ -138,6 +138,8 @@ Partial Public Class frmSavNewSavings
             ' Form feed, which ejects the page.
             PrintLine(1, Chr(12))
             FileClose(1)
+        Else
+            GoTo ErrHand
         End If
 
         ' The batch file is written only when it is missing, so an existing one is used as it is.
@@ -153,10 +155,12 @@ Partial Public Class frmSavNewSavings
 ' Normal completion also reaches this label with Err.Number 0, and then nothing is shown. Error 55
 ' (file already open) closes channel 1 without a message.
 ErrHand:
+        If Not Rs Is Nothing Then Rs.Close()
         If Err.Number = 55 Then
             FileClose(1)
         ElseIf Err.Description <> "" Then
             MsgBox(Err.Description)
+            FileClose(1)
         End If
 
     End Sub
