@@ -33,9 +33,9 @@ Partial Public Class frmSavNewSavings
                 Con.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path & ";Jet OLEDB:Database Password=" & Pass & ";"
                 Con.Open()
                 Dt1 = New DataTable
-                ' The typed text must contain a backtick, and only the part before it is used as
-                ' the account number. For example, "N105`500" queries acno N105.
-                Ada1 = New OleDb.OleDbDataAdapter("select * from Transact where acno='" & Replace(Trim(Mid(Trim(CboMacSavNo.Text), 1, InStr(Trim(CboMacSavNo.Text), "`", CompareMethod.Text) - 1)), "'", "''") & "' ", Con)
+                ' Only the part before the first backtick is used as the account number, and text
+                ' without one is used whole. For example, "N105`500" queries acno N105.
+                Ada1 = New OleDb.OleDbDataAdapter("select * from Transact where acno='" & Replace(Trim(Mid(Trim(CboMacSavNo.Text), 1, InStr(Trim(CboMacSavNo.Text) & "`", "`", CompareMethod.Text) - 1)), "'", "''") & "' ", Con)
                 cmd1 = New OleDb.OleDbCommandBuilder(Ada1)
                 Ada1.Fill(Dt1) : R = 0
                 While R < Dt1.Rows.Count
@@ -286,16 +286,15 @@ Partial Public Class frmSavNewSavings
         PhotoSignature.Visible = False
         PhotoSignature1.Visible = True
         ' The preview box is enlarged to 625 by 500 pixels at the top-left while the camera runs.
-        ' Closing the camera only toggles visibility back.
+        ' Closing the camera does not restore this size.
         PhotoSignature1.Width = 625
         PhotoSignature1.Height = 500
         PhotoSignature1.Top = 0
         PhotoSignature1.Left = 0
         PhotoSignature.Refresh()
         PhotoSignature1.Refresh()
-        ' The size is passed in twips. At 96 dpi that is 15 twips per pixel, so 625 by 500 pixels
-        ' becomes 9375 by 7500.
-        hCap = capCreateCaptureWindow("Take a Camera Shot", &H50000000, 0, 0, VB6.PixelsToTwipsX(PhotoSignature1.Width), VB6.PixelsToTwipsY(PhotoSignature1.Height), PhotoSignature1.Handle.ToInt32, 0)
+        ' The size is passed in pixels, 625 by 500.
+        hCap = capCreateCaptureWindow("Take a Camera Shot", &H50000000, 0, 0, PhotoSignature1.Width, PhotoSignature1.Height, PhotoSignature1.Handle.ToInt32, 0)
         ' A zero handle means no capture window was created, so no messages are sent to it.
         If hCap <> 0 Then
             SendMessage(hCap, 1034, 0, 0)
@@ -322,6 +321,8 @@ Partial Public Class frmSavNewSavings
     Private Sub cmdSignCloseCamara_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSignCloseCamara.Click
         Dim Result As Integer
         Result = SendMessage(hCap, 1035, 0, 0)
+        SendMessage(hCap, &H10, 0, 0)
+        hCap = 0
         PhotoSignature.Visible = True
         PhotoSignature1.Visible = False
         PhotoSignature.Refresh()
