@@ -127,6 +127,7 @@ ReEnter:
                 Else
                     MsgBox("Please Fill Scheme")
                     CboScheme.Focus()
+                    Exit Sub
                 End If
 
                 TxtGRate.Text = bullion(Format(DtpRecDate.Value, "dd/MMM/yyyy"), Val(SKPARAMCONTROL("SAVINGGOLDRATEPURITY", "PARAMDOUBLE")), "G")
