@@ -31,9 +31,18 @@ Partial Public Class frmSavNewSavings
     ''' </summary>
     Private Sub captured(ByVal sender As Object, ByVal EventArgs As NewFrameEventArgs)
 
-        bmp = CType(EventArgs.Frame.Clone(), Bitmap)
-        PhotoPicture1.Image = CType(EventArgs.Frame.Clone(), Bitmap)
+        Dim still As Bitmap = CType(EventArgs.Frame.Clone(), Bitmap)
+        Dim preview As Bitmap = CType(EventArgs.Frame.Clone(), Bitmap)
+        Me.BeginInvoke(New Action(Of Bitmap, Bitmap)(AddressOf ShowFrame), still, preview)
 
+    End Sub
+
+    Private Sub ShowFrame(ByVal still As Bitmap, ByVal preview As Bitmap)
+        If bmp IsNot Nothing Then bmp.Dispose()
+        bmp = still
+        Dim oldImage As Image = PhotoPicture1.Image
+        PhotoPicture1.Image = preview
+        If oldImage IsNot Nothing Then oldImage.Dispose()
     End Sub
 
     Public Sub New()
