@@ -136,9 +136,9 @@ Partial Public Class frmSavNewSavings
                         ' 30 characters are cut.
                         tmp13 = LSet(rsBillDet!cusname & "", 30)
                         tmp19 = RSet(rsBillDet!amount, 12)
-                        tmp16 = LSet(rsBillDet!cashCountercode, 15)
-                        tmp22 = LSet(rsBillDet!UPSTAFF, 20)
-                        tmp23 = LSet(rsBillDet!node_id, 20)
+                        tmp16 = LSet(rsBillDet!cashCountercode & "", 15)
+                        tmp22 = LSet(rsBillDet!UPSTAFF & "", 20)
+                        tmp23 = LSet(rsBillDet!node_id & "", 20)
                         tmp25 = LSet(rsBillDet!schemename & "", 30)
                         PrintLine(1, "Rec No : " & tmp10 & " Date : " & tmp11)
                         PrintLine(1, "")
@@ -190,8 +190,8 @@ Partial Public Class frmSavNewSavings
                         If Not rsBillDet!totwt Is DBNull.Value Then
                             tmp27 = rsBillDet!totwt
                         End If
-                        ' tmp27 is also a Double, so "0.000" and the width of 10 are undone. A
-                        ' total weight of 12.5 prints as "12.5", not "12.500".
+                        ' tmp27 is also a Double, so "0.000" and the width of 10 are undone here.
+                        ' Both are applied again where the total weight is printed.
                         tmp27 = LSet(Format(tmp27, "0.000"), 10)
                         tmp20 = "" : ff = ""
                         If Not rsBillDet!chqdate Is DBNull.Value Then
@@ -216,7 +216,7 @@ Partial Public Class frmSavNewSavings
                         ' total, a blank line is printed, so the receipt keeps the same number of
                         ' lines.
                         If Val(tmp26) <> 0 Then
-                            PrintLine(1, "Rate:" & Rs & " Wt:" & Format(tmp26, "0.000") & " Tot: " & tmp27)
+                            PrintLine(1, "Rate:" & Rs & " Wt:" & Format(tmp26, "0.000") & " Tot: " & LSet(Format(tmp27, "0.000"), 10))
                         Else
                             If Val(Trim(rsBillDet!TotAmt & "")) <> 0 Then
                                 PrintLine(1, "Total : " & Format(Val(Trim(rsBillDet!TotAmt & "")), "0"))
@@ -229,9 +229,7 @@ Partial Public Class frmSavNewSavings
                         PrintLine(1, ff & tmp20)
                         PrintLine(1, "---------------------------------------")
 
-                        ' "hh" is the 12-hour clock with no AM/PM marker, so 14:05:09 prints as
-                        ' 02:05:09.
-                        PrintLine(1, Format(rsBillDet!UpTime, "hh:mm:ss") & " " & rsBillDet!cashcountercode & "-" & Trim(rsBillDet!Pname & ""))
+                        PrintLine(1, Format(rsBillDet!UpTime, "HH:mm:ss") & " " & rsBillDet!cashcountercode & "-" & Trim(rsBillDet!Pname & ""))
                         PrintLine(1, bno)
                     ElseIf UCase(Trim(compcode)) = "SRRA7" Then
                         PrintLine(1, Chr(27) + Chr(18))
@@ -422,7 +420,7 @@ Partial Public Class frmSavNewSavings
 
                                 PrintLine(1, "Rate   : " & Rs)
                                 PrintLine(1, "Weight : " & Format(tmp26, "0.000"))
-                                PrintLine(1, "Total  : " & tmp27)
+                                PrintLine(1, "Total  : " & LSet(Format(tmp27, "0.000"), 10))
                             End If
                             ' Trim undoes the 60-character padding, so an empty remark prints no
                             ' line.
@@ -454,7 +452,7 @@ Partial Public Class frmSavNewSavings
                             ' A null UpTime becomes "" here, so the time is left out and the line
                             ' starts with a space.
                             If Trim(rsBillDet!UpTime & "") <> "" Then
-                                PrintLine(1, Format(rsBillDet!UpTime, "hh:mm:ss") & " " & (rsBillDet!cashcountercode & "") & "-" & Trim(rsBillDet!Pname & ""))
+                                PrintLine(1, Format(rsBillDet!UpTime, "HH:mm:ss") & " " & (rsBillDet!cashcountercode & "") & "-" & Trim(rsBillDet!Pname & ""))
                             Else
                                 PrintLine(1, " " & (rsBillDet!cashcountercode & "") & "-" & Trim(rsBillDet!Pname & ""))
                             End If
@@ -506,7 +504,7 @@ Partial Public Class frmSavNewSavings
                             If Val(tmp26) <> 0 Then
                                 PrintLine(1, "Rate   : " & Rs)
                                 PrintLine(1, "Weight : " & Format(tmp26, "0.000"))
-                                PrintLine(1, "Total  : " & tmp27)
+                                PrintLine(1, "Total  : " & LSet(Format(tmp27, "0.000"), 10))
                             End If
                             If Trim(bno) <> "" Then PrintLine(1, "Remark : " & bno)
                             PrintLine(1, "---------------------------------------")
@@ -532,7 +530,7 @@ Partial Public Class frmSavNewSavings
                             PrintLine(1, "---------------------------------------")
 
                             If Trim(rsBillDet!UpTime & "") <> "" Then
-                                PrintLine(1, Format(rsBillDet!UpTime, "hh:mm:ss") & " " & (rsBillDet!cashcountercode & "") & "-" & Trim(rsBillDet!Pname & ""))
+                                PrintLine(1, Format(rsBillDet!UpTime, "HH:mm:ss") & " " & (rsBillDet!cashcountercode & "") & "-" & Trim(rsBillDet!Pname & ""))
                             Else
                                 PrintLine(1, " " & (rsBillDet!cashcountercode & "") & "-" & Trim(rsBillDet!Pname & ""))
                             End If
@@ -610,7 +608,7 @@ Partial Public Class frmSavNewSavings
                             End If
                             bno = LSet(bno, 60)
                             If Val(tmp26) <> 0 Then
-                                PrintLine(1, "Rate:" & Rs & " Wt:" & Format(tmp26, "0.000") & " Tot: " & tmp27)
+                                PrintLine(1, "Rate:" & Rs & " Wt:" & Format(tmp26, "0.000") & " Tot: " & LSet(Format(tmp27, "0.000"), 10))
                             Else
                                 If Val(Trim(rsBillDet!TotAmt & "")) <> 0 Then
                                     PrintLine(1, "Total : " & Format(Val(Trim(rsBillDet!TotAmt & "")), "0"))
@@ -622,7 +620,7 @@ Partial Public Class frmSavNewSavings
                             PrintLine(1, ff & tmp20)
                             PrintLine(1, "---------------------------------------")
                             If Trim(rsBillDet!UpTime & "") <> "" Then
-                                PrintLine(1, Format(rsBillDet!UpTime, "hh:mm:ss") & " " & (rsBillDet!cashcountercode & "") & "-" & Trim(rsBillDet!Pname & ""))
+                                PrintLine(1, Format(rsBillDet!UpTime, "HH:mm:ss") & " " & (rsBillDet!cashcountercode & "") & "-" & Trim(rsBillDet!Pname & ""))
                             Else
                                 PrintLine(1, " " & (rsBillDet!cashcountercode & "") & "-" & Trim(rsBillDet!Pname & ""))
                             End If
@@ -667,9 +665,9 @@ Partial Public Class frmSavNewSavings
                     FileClose(1)
 
                 Else
+                    PrintLine(1, Chr(27) & Chr(64))
                     ' ESC C n sets the page length in lines for the second layout.
                     PrintLine(1, Chr(27) & "C" & Chr(17))
-                    PrintLine(1, Chr(64))
 
                     ' Unlike the matching list in the first layout, SRR11 is absent here because
                     ' this layout prints it in its own branch below.
@@ -693,9 +691,9 @@ Partial Public Class frmSavNewSavings
                         tmp17 = LSet(rsBillDet!AMOUNT, 12)
                         tmp13 = LSet(rsBillDet!cusname & "", 30)
                         tmp19 = RSet(rsBillDet!amount, 12)
-                        tmp16 = LSet(rsBillDet!cashCountercode, 15)
-                        tmp22 = LSet(rsBillDet!UPSTAFF, 20)
-                        tmp23 = LSet(rsBillDet!node_id, 20)
+                        tmp16 = LSet(rsBillDet!cashCountercode & "", 15)
+                        tmp22 = LSet(rsBillDet!UPSTAFF & "", 20)
+                        tmp23 = LSet(rsBillDet!node_id & "", 20)
                         tmp25 = LSet(rsBillDet!schemename & "", 30)
                         PrintLine(1, "Rec No : " & tmp10 & " Date : " & tmp11)
                         PrintLine(1, "")
@@ -752,7 +750,7 @@ Partial Public Class frmSavNewSavings
 
 
                         If Val(tmp26) <> 0 Then
-                            PrintLine(1, "Rate:" & Rs & " Wt:" & Format(tmp26, "0.000") & " Tot: " & tmp27)
+                            PrintLine(1, "Rate:" & Rs & " Wt:" & Format(tmp26, "0.000") & " Tot: " & LSet(Format(tmp27, "0.000"), 10))
                         Else
                             If Val(Trim(rsBillDet!TotAmt & "")) <> 0 Then
                                 PrintLine(1, "Total : " & Format(Val(Trim(rsBillDet!TotAmt & "")), "0"))
@@ -763,7 +761,7 @@ Partial Public Class frmSavNewSavings
                         PrintLine(1, ff & tmp20)
                         PrintLine(1, "---------------------------------------")
 
-                        PrintLine(1, Format(rsBillDet!UpTime, "hh:mm:ss") & " " & rsBillDet!cashcountercode & "-" & Trim(rsBillDet!Pname & ""))
+                        PrintLine(1, Format(rsBillDet!UpTime, "HH:mm:ss") & " " & rsBillDet!cashcountercode & "-" & Trim(rsBillDet!Pname & ""))
                         PrintLine(1, bno)
                     ElseIf UCase(Trim(compcode)) = "SRR11" Then
                         ' ESC SO prints the rest of this line double-width, so the 17 characters,
@@ -831,7 +829,7 @@ Partial Public Class frmSavNewSavings
                         If Val(tmp26) <> 0 Then
                             PrintLine(1, "Rate   : " & Rs)
                             PrintLine(1, "Weight : " & Format(tmp26, "0.000"))
-                            PrintLine(1, "Total  : " & tmp27)
+                            PrintLine(1, "Total  : " & LSet(Format(tmp27, "0.000"), 10))
                         End If
                         If Trim(bno) <> "" Then PrintLine(1, "Remark : " & bno)
                         PrintLine(1, "---------------------------------------")
@@ -856,7 +854,7 @@ Partial Public Class frmSavNewSavings
                         PrintLine(1, "---------------------------------------")
 
                         If Trim(rsBillDet!UpTime & "") <> "" Then
-                            PrintLine(1, Format(rsBillDet!UpTime, "hh:mm:ss") & " " & (rsBillDet!cashcountercode & "") & "-" & Trim(rsBillDet!Pname & ""))
+                            PrintLine(1, Format(rsBillDet!UpTime, "HH:mm:ss") & " " & (rsBillDet!cashcountercode & "") & "-" & Trim(rsBillDet!Pname & ""))
                         Else
                             PrintLine(1, " " & (rsBillDet!cashcountercode & "") & "-" & Trim(rsBillDet!Pname & ""))
                         End If
@@ -950,7 +948,7 @@ Partial Public Class frmSavNewSavings
                         End If
                         bno = LSet(bno, 60)
                         If Val(tmp26) <> 0 Then
-                            PrintLine(1, Chr(27) & "GRate:" & Rs & " Wt:" & Format(tmp26, "0.000") & " Tot: " & tmp27 & Chr(27) & "H")
+                            PrintLine(1, Chr(27) & "GRate:" & Rs & " Wt:" & Format(tmp26, "0.000") & " Tot: " & LSet(Format(tmp27, "0.000"), 10) & Chr(27) & "H")
                         Else
                             If Val(Trim(rsBillDet!TotAmt & "")) <> 0 Then
                                 PrintLine(1, Chr(27) & "GTotal : " & Format(Val(Trim(rsBillDet!TotAmt & "")), "0") & Chr(27) & "H")
@@ -960,9 +958,9 @@ Partial Public Class frmSavNewSavings
                         End If
                         PrintLine(1, Chr(27) & "G" & ff & tmp20 & Chr(27) & "H")
                         If Trim(rsBillDet!UpTime & "") <> "" Then
-                            PrintLine(1, Chr(27) & "G" & Format(rsBillDet!UpTime, "hh:mm:ss") & " " & (rsBillDet!cashcountercode & "") & "-" & Trim(rsBillDet!Pname & "") & Chr(27) & Chr(87) & Chr(0))
+                            PrintLine(1, Chr(27) & "G" & Format(rsBillDet!UpTime, "HH:mm:ss") & " " & (rsBillDet!cashcountercode & "") & "-" & Trim(rsBillDet!Pname & "") & Chr(27) & "H")
                         Else
-                            PrintLine(1, Chr(27) & "G " & (rsBillDet!cashcountercode & "") & "-" & Trim(rsBillDet!Pname & "") & Chr(27) & Chr(87) & Chr(0))
+                            PrintLine(1, Chr(27) & "G " & (rsBillDet!cashcountercode & "") & "-" & Trim(rsBillDet!Pname & "") & Chr(27) & "H")
                         End If
                         PrintLine(1, bno)
                     End If
@@ -997,6 +995,7 @@ Partial Public Class frmSavNewSavings
                 End If
             End If
 
+            If Not rsBillDet.HasRows Then Exit Do
             ' The batch file is written only when it does not exist. An existing SKSav.Bat is
             ' reused as it is, so a changed SKCurDir or command takes effect only after that file
             ' is deleted.
