@@ -83,7 +83,7 @@ Partial Public Class frmSavNewSavings
                 MsgBox("Invalid SavingsNo")
                 Exit Sub
             End If
-            If Trim(TxtGRate.Text) = "" Then
+            If Trim(TxtGroupTmp.Text) = "" Then
                 MsgBox("Invalid Group")
                 Exit Sub
             End If
@@ -376,7 +376,7 @@ Partial Public Class frmSavNewSavings
         If KeyCode = System.Windows.Forms.Keys.Enter Then
             ' The split must add up to the amount exactly. Otherwise focus goes back to the card
             ' field.
-            If Val(Val(TxtCash.Text) + Val(TxtCheque.Text) + Val(TxtCreditCard.Text) + Val(TxtAdvance.Text)) = Val(TxtAmount.Text) Then
+            If Math.Round(Val(Val(TxtCash.Text) + Val(TxtCheque.Text) + Val(TxtCreditCard.Text) + Val(TxtAdvance.Text)), 2) = Math.Round(Val(TxtAmount.Text), 2) Then
                 ' These company codes go straight on through the remarks handler and skip the ID
                 ' proof field.
                 If UCase(Trim(compcode)) = "SRR95" Or UCase(Trim(compcode)) = "SRR96" Or UCase(Trim(compcode)) = "SRR97" Or UCase(Trim(compcode)) = "SRRAJ" Or UCase(Trim(compcode)) = "SRRAS" Or UCase(Trim(compcode)) = "SRR99" Or UCase(Trim(compcode)) = "SRRAA" Or UCase(Trim(compcode)) = "SRR09" Or UCase(Trim(compcode)) = "SRR13" Or UCase(Trim(compcode)) = "SRR14" Or UCase(Trim(compcode)) = "SRR15" Or UCase(Trim(compcode)) = "SRR16" Or UCase(Trim(compcode)) = "SRR17" Or UCase(Trim(compcode)) = "SRR18" Or UCase(Trim(compcode)) = "SRR19" Or UCase(Trim(compcode)) = "SRR20" Or UCase(Trim(compcode)) = "SRR21" Or UCase(Trim(compcode)) = "SRR22" Or UCase(Trim(compcode)) = "SRR23" Or UCase(Trim(compcode)) = "SRR72" Or UCase(Trim(compcode)) = "SRRAT" Then
