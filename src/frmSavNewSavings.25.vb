@@ -89,6 +89,7 @@ Partial Public Class frmSavNewSavings
                             CJVFlag = sRdR!Flag & ""
                             CreditCardCode = Val(sRdR!Code & "")
                         Loop
+                        sRdR.Close()
                     End If
                     ' If the bank has no commission account, the CREDITCARDCHARGESACCODE parameter
                     ' is used instead. The row is refused when neither gives a non-zero code.
