@@ -105,6 +105,7 @@ Partial Public Class frmSavNewSavings
                 ' Negative when DtpRecDate is before the bill's first receipt date.
                 .Item(.Row, 2) = DateDiff(DateInterval.Day, ItmDate, DtpRecDate.Value)
             Loop
+            AdvRes.Close()
             ' Credit is empty on fresh rows, so this sets TxtAdvance to 0.
             Call calcAdv()
         End With
@@ -135,8 +136,8 @@ Partial Public Class frmSavNewSavings
                     .Item(.Row, 6) = ""
                     Call calcAdv()
                 Else
-                    Call calcAdv()
                     .Item(.Row, 6) = Format(Val(.Item(.Row, 5) & ""), "0.00")
+                    Call calcAdv()
                 End If
             ElseIf e.KeyCode = Keys.Escape Then
                 ' Escape and the keypad Multiply key both recompute the total, hide the grid and
@@ -293,8 +294,10 @@ Partial Public Class frmSavNewSavings
         If RsCus.Read Then
             SelCus = Trim(RsCus("CusName") & "")
         Else
+            RsCus.Close()
             MsgBox("Invalid Customer") : Exit Sub
         End If
+        RsCus.Close()
 
         With FrmFingerReaderUpDate
             .LblAction.Text = "Insert"
