@@ -18,10 +18,12 @@ Partial Public Class frmSavNewSavings
                         ' referral already blocks another.
                         If Val(rs.Item("Cnt") & "") >= 25 Then
                             MsgBox("This Introducer Savings No Already 25 Finished", MsgBoxStyle.OkOnly)
+                            rs.Close()
                             Exit Sub
                         End If
                     Else
                         MsgBox("Invalid Introducer Savings No", MsgBoxStyle.OkOnly)
+                        rs.Close()
                         Exit Sub
                     End If
                 Else
@@ -31,9 +33,11 @@ Partial Public Class frmSavNewSavings
                     If rs.Read Then
                     Else
                         MsgBox("Invalid Introducer Savings No", MsgBoxStyle.OkOnly)
+                        rs.Close()
                         Exit Sub
                     End If
                 End If
+                rs.Close()
 
             End If
             ' A blank introducer skips the checks; a failed check exits first, so focus stays
