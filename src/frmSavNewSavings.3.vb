@@ -178,6 +178,7 @@ Partial Public Class frmSavNewSavings
                 TxtOper_Pass.Focus()
 
             End If
+            MainForm.RSS.Close()
             Exit Sub
         End If
 
