@@ -129,13 +129,18 @@ Partial Public Class frmSavNewSavings
             If Trim(_RsTemp("Dates") & "") <> "" Then
                 DtpRecDate.Value = Format(_RsTemp("Dates"), "dd/MMM/yyyy")
             Else
+                _RsTemp.Close()
                 MsgBox("Date Session Failed")
                 Me.Close()
+                Exit Sub
             End If
         Else
+            _RsTemp.Close()
             MsgBox("Date Session Failed")
             Me.Close()
+            Exit Sub
         End If
+        _RsTemp.Close()
         ChkGift.Checked = False
         ChkNewCustomer.Checked = True
         TxtCloseSavNo.Text = ""
