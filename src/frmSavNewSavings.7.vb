@@ -21,6 +21,7 @@ Partial Public Class frmSavNewSavings
                     tcuscode = Col("cuscode")
                     TSaV = TSaV + 1
                 Loop
+                If Not Col.IsClosed Then Col.Close()
                 ' The cursor moves on to the amount only when exactly one row matches and its
                 ' customer code is not zero.
                 If TSaV = 0 Then
@@ -87,6 +88,7 @@ Partial Public Class frmSavNewSavings
             If Con.Read = True Then
                 Per = 1
             End If
+            If Not Con.IsClosed Then Con.Close()
             ' A scheme flagged SeperateNo='Y' numbers on its own, using the max for that scheme.
             ' Every other scheme shares one sequence, the max over all schemes that are not
             ' flagged.
@@ -108,6 +110,7 @@ Partial Public Class frmSavNewSavings
             If Con.Read = True Then
                 Per = 1
             End If
+            If Not Con.IsClosed Then Con.Close()
             If Per = 1 Then
                 Con = SKDATA("Select max(CurrentNo) CurrentNo from Scheme where schemecode=" & Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)), MainCon)
             Else
