@@ -22,7 +22,7 @@ Partial Public Class frmSavNewSavings
                 ' add up to the amount exactly. For example, an amount of 5000 with cash 3000 and
                 ' cheque 2000 passes, while cash 2999.5 fails. Blank or non-numeric boxes count as
                 ' 0 through Val.
-                If Val(Val(TxtCash.Text) + Val(TxtCheque.Text) + Val(TxtCreditCard.Text) + Val(TxtAdvance.Text) + Val(TxtGTotal.Text)) <> Val(TxtAmount.Text) Then
+                If Math.Round(Val(Val(TxtCash.Text) + Val(TxtCheque.Text) + Val(TxtCreditCard.Text) + Val(TxtAdvance.Text) + Val(TxtGTotal.Text)), 2) <> Math.Round(Val(TxtAmount.Text), 2) Then
                     MsgBox("Amount : " & Val(TxtAmount.Text) & " Not Tally Collection Amt : " & Val(Val(TxtCash.Text) + Val(TxtCheque.Text) + Val(TxtCreditCard.Text) + Val(TxtAdvance.Text) + Val(TxtGTotal.Text)), MsgBoxStyle.Critical, "P.Anand")
                     Exit Sub
                 End If
@@ -273,7 +273,7 @@ Partial Public Class frmSavNewSavings
             If SavingsAuto = True Then
                 ' For auto-conversion, maturity is the receipt date plus TxtMaturityDays days.
                 DtpMaturity.Value = DateAdd(DateInterval.Day, Val(TxtMaturityDays.Text), DtpRecDate.Value)
-                lblMaturityDates.Text = "Maturity On" & vbCrLf & Format(DtpRecDate.Value, "dd/MMM/yyyy")
+                lblMaturityDates.Text = "Maturity On" & vbCrLf & Format(DtpMaturity.Value, "dd/MMM/yyyy")
             End If
 
             Dim Lst As System.Windows.Forms.ListView
@@ -381,7 +381,7 @@ Partial Public Class frmSavNewSavings
             End If
 
             For sm = 1 To MsfAdvance.Rows.Count - 1
-                If Val(MsfAdvance.Item(MsfAdvance.Row, 11) & "") <> Val(Trim(Mid(LstAll.SelectedItems(0).Text, InStr(Trim(LstAll.SelectedItems(0).Text), "`") + 1))) Then
+                If Val(MsfAdvance.Item(sm, 11) & "") <> Val(Trim(Mid(LstAll.SelectedItems(0).Text, InStr(Trim(LstAll.SelectedItems(0).Text), "`") + 1))) Then
                     MsgBox("Advance Fill Mismatch Customer")
                     Exit Sub
                 End If
@@ -564,6 +564,9 @@ Partial Public Class frmSavNewSavings
                         If Rs.Read Then
                             Lst.Items(Lst.Items.Count - 1).SubItems.Add(21).Text = Val(Rs("Bonus_Amount") & "")
                             Lst.Items(Lst.Items.Count - 1).SubItems.Add(22).Text = 0
+                        Else
+                            Lst.Items(Lst.Items.Count - 1).SubItems.Add(21).Text = 0
+                            Lst.Items(Lst.Items.Count - 1).SubItems.Add(22).Text = 0
                         End If
                     Else
                         '                                 Bounosam
@@ -742,6 +745,9 @@ Partial Public Class frmSavNewSavings
                     Rs = SKDATA("Select * from FixedAmount where SchemeCode=" & Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) & " and Ins_Amount=" & Val(TxtAmount.Text) & " and No_Ins=" & Val(TxtNo_Ins.Text) & " and isnull(de,'')<>'Y'", MainCon)
                     If Rs.Read Then
                         Lst.Items(Lst.Items.Count - 1).SubItems.Add(21).Text = Val(Rs("Bonus_Amount") & "")
+                        Lst.Items(Lst.Items.Count - 1).SubItems.Add(22).Text = 0
+                    Else
+                        Lst.Items(Lst.Items.Count - 1).SubItems.Add(21).Text = 0
                         Lst.Items(Lst.Items.Count - 1).SubItems.Add(22).Text = 0
                     End If
                 Else
