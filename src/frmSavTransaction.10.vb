@@ -33,7 +33,7 @@ Partial Public Class frmSavTransaction
                     ' These companies also mark the matching StaffCommission row, keyed by BillNo
                     ' and RDate instead of SavNo and RecDate.
                     If UCase(Trim(compcode)) = "SRRAQ" Or UCase(Trim(compcode)) = "SRRAR" Or UCase(Trim(compcode)) = "SRRA0" Then
-                        If SKCREATE("Update StaffCommission set Transfered='',DelReason='" & Trim(delReason) & "',De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DeStaff=" & Val(lblUserCode.Text) & " where BillNo='" & SqlText(.Item("SavNo", .CurrentRow.Index).Value) & "' and RefNo=" & Val(.Item("RefNo", .CurrentRow.Index).Value) & " and RecIssNo=" & Val(.Item("RecIssNo", .CurrentRow.Index).Value) & " and YearControl='" & SqlText(.Item("YearControl", .CurrentRow.Index).Value) & "' and RDate='" & Format(.Item("RecDate", .CurrentRow.Index).Value, "dd/MMM/yyyy") & "'  and Branch=" & Val(.Item("Branch", .CurrentRow.Index).Value) & "", TranCon) Then MsgBox("Fail Kindly Retry") : Exit Sub
+                        If Not SKCREATE("Update StaffCommission set Transfered='',DelReason='" & Trim(delReason) & "',De='Y',DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "',DeStaff=" & Val(lblUserCode.Text) & " where BillNo='" & SqlText(.Item("SavNo", .CurrentRow.Index).Value) & "' and RefNo=" & Val(.Item("RefNo", .CurrentRow.Index).Value) & " and RecIssNo=" & Val(.Item("RecIssNo", .CurrentRow.Index).Value) & " and YearControl='" & SqlText(.Item("YearControl", .CurrentRow.Index).Value) & "' and RDate='" & Format(.Item("RecDate", .CurrentRow.Index).Value, "dd/MMM/yyyy") & "'  and Branch=" & Val(.Item("Branch", .CurrentRow.Index).Value) & "", TranCon) Then MsgBox("Fail Kindly Retry") : Exit Sub
                     End If
 
                     ' Rows are marked with De='Y' and not removed. Each table uses the same
@@ -59,7 +59,7 @@ Partial Public Class frmSavTransaction
                                         ' INSERTTIME is not zero-padded: 9 hours, 5 minutes and 3
                                         ' seconds is stored as "9:5:3".
                                         StrColumn = "Message"
-                                        strMessage = "'Savings DELETE SavNo : " & SqlText(.Item("SavNo", .CurrentRow.Index).Value) & "' Receipt No : " & Val(.Item("RecIssNo", .CurrentRow.Index).Value) & " Date : " & Format(.Item("RecDate", .CurrentRow.Index).Value, "dd/MMM/yyyy") & " Branch : " & Val(.Item("Branch", .CurrentRow.Index).Value) & " By " & Replace(Trim(lblUserName.Text), "'", "''") & "' "
+                                        strMessage = "'Savings DELETE SavNo : " & SqlText(.Item("SavNo", .CurrentRow.Index).Value) & " Receipt No : " & Val(.Item("RecIssNo", .CurrentRow.Index).Value) & " Date : " & Format(.Item("RecDate", .CurrentRow.Index).Value, "dd/MMM/yyyy") & " Branch : " & Val(.Item("Branch", .CurrentRow.Index).Value) & " By " & Replace(Trim(lblUserName.Text), "'", "''") & "' "
                                         StrColumn = StrColumn & ",INSERTDATE"
                                         strMessage = strMessage & ",'" & Now.ToString("dd/MMM/yyyy") & "'"
                                         StrColumn = StrColumn & ",INSERTTIME"
@@ -84,7 +84,7 @@ Partial Public Class frmSavTransaction
                                         '-----------------------------------------SMS------------------------------------
                                         strMessage = ""
                                         StrColumn = "Message"
-                                        strMessage = "'Savings DELETE SavNo : " & SqlText(.Item("SavNo", .CurrentRow.Index).Value) & "' Receipt No : " & Val(.Item("RecIssNo", .CurrentRow.Index).Value) & " Date : " & Format(.Item("RecDate", .CurrentRow.Index).Value, "dd/MMM/yyyy") & " Branch : " & Val(.Item("Branch", .CurrentRow.Index).Value) & " By " & Replace(Trim(lblUserName.Text), "'", "''") & "' "
+                                        strMessage = "'Savings DELETE SavNo : " & SqlText(.Item("SavNo", .CurrentRow.Index).Value) & " Receipt No : " & Val(.Item("RecIssNo", .CurrentRow.Index).Value) & " Date : " & Format(.Item("RecDate", .CurrentRow.Index).Value, "dd/MMM/yyyy") & " Branch : " & Val(.Item("Branch", .CurrentRow.Index).Value) & " By " & Replace(Trim(lblUserName.Text), "'", "''") & "' "
                                         StrColumn = StrColumn & ",INSERTDATE"
                                         strMessage = strMessage & ",'" & Now.ToString("dd/MMM/yyyy") & "'"
                                         StrColumn = StrColumn & ",INSERTTIME"
