@@ -61,7 +61,7 @@ Partial Public Class frmSavTransaction
             ' The combo text is expected as "name`code": the code follows the backtick and the
             ' name precedes it.
             agcode = Val(Mid(CboFind.Text, InStr(CboFind.Text, "`") + 1))
-            AgName = Trim(Mid(CboFind.Text, 1, InStr(CboFind.Text, "`") - 1))
+            If InStr(CboFind.Text, "`") > 0 Then AgName = Trim(Mid(CboFind.Text, 1, InStr(CboFind.Text, "`") - 1))
             If Val(agcode) > 0 And Trim(AgName) <> "" Then
                 PanelFind.Visible = False
                 ' Only these two companies export through the Jet database below; all others use
