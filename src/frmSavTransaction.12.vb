@@ -44,7 +44,6 @@ Partial Public Class frmSavTransaction
         Namtchit = Replace(Namtchit, Trim(pass), "CHIT_DB_PASSWORD")
 
         conn.ConnectionString = Namtchit
-        conn.Open()
 
         ' Rates are taken for the receipt date at the purity set in ParamControl and written to
         ' every scheme of the matching metal below.
@@ -109,9 +108,9 @@ Partial Public Class frmSavTransaction
         ' The SELECT INTO below creates this table, so it must not exist when that runs.
         SKCLEAR("SKSavTranH" & Node_ID, RepTranCon)
 
-        ' When ParamDate's month differs from the receipt date's month, all CellData marks go back
+        ' When ParamDate's month or year differs from the receipt date's, all CellData marks go back
         ' to N, so every member is sent again once a month.
-        dt1 = SKDATA("Select * from ParamControl where ParamCode='SAVCELLDATALASTUPDATED' and month(ParamDate)=month('" & Format(DtpRecDate.Value, "dd/MMM/yyyy") & "') ", MainCon)
+        dt1 = SKDATA("Select * from ParamControl where ParamCode='SAVCELLDATALASTUPDATED' and month(ParamDate)=month('" & Format(DtpRecDate.Value, "dd/MMM/yyyy") & "') and year(ParamDate)=year('" & Format(DtpRecDate.Value, "dd/MMM/yyyy") & "') ", MainCon)
         If dt1.Read = False Then
             If SKCREATE("Update SavMaster Set CellData='N' ", TranCon) = False Then
                 MsgBox("Data Updation Fail")
