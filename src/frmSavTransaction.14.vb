@@ -198,6 +198,11 @@ vdr:
                                     Savagentnm = Trim(TidReader.Item("AgentName"))
                                 End If
                             End If
+                            ' Earlier live rows for the same account in this list take the
+                            ' instalment numbers before this one.
+                            For Counter = 0 To .Items.Count - 1
+                                If .Items(Counter).SubItems(1).Text = UCase(Trim(Details)) And .Items(Counter).SubItems(19).Text = "N" Then Tc = Tc + 1
+                            Next
                             .Items.Add(.Items.Count + 1)
                             ' Each SubItems.Add argument is only the initial text and is replaced
                             ' at once by .Text. Index 0 is the item's own text, so the subitem
@@ -290,6 +295,8 @@ vdr:
         End With
         cond = 0
         On Error GoTo lineskip
+        If TradCon IsNot Nothing Then TradCon.Close()
+        TranCon.Close()
         TradCon = New SqlConnection(conset.MainStr)
         TranCon = New SqlConnection(conset.TranStr)
         TradCon.Open()
@@ -335,7 +342,7 @@ lineloop:
             ANSWER = MsgBox("Another Processing Going Do You Want Retry", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "M.ARUN")
             If ANSWER = vbYes Then GoTo lineloop
             MsgBox("Sorry this Record Not Save")
-            Exit Sub
+            GoTo lineend
         End If
         SqlTran = TradCon.BeginTransaction
         SqlTran1 = TranCon.BeginTransaction
@@ -344,8 +351,15 @@ lineloop:
         Sqlcom1.Transaction = SqlTran1
         ' The lock is taken inside the transaction on the transaction database, so a rollback also
         ' releases it. On the normal path it is cleared at the end together with the new RefNo.
-        Sqlcom1.CommandText = "Update Bcontrol set Lok='Y'"
-        Sqlcom1.ExecuteNonQuery()
+        Sqlcom1.CommandText = "Update Bcontrol set Lok='Y' where isnull(Lok,'')<>'Y'"
+        If Sqlcom1.ExecuteNonQuery() = 0 Then
+            SqlTran1.Rollback()
+            SqlTran.Rollback()
+            cond = 0
+            GoTo lineloop
+        End If
+        Sqlcom1.CommandText = "Select RefNo from BControl"
+        NewRefno = Val(Sqlcom1.ExecuteScalar() & "")
         Tid = NewRefno + 1
         TotNos = 0
         Counter = 0
@@ -523,7 +537,8 @@ lineskip:
                     SqlTran.Rollback()
                 End If
                 Err.Description = ""
-                GoTo vdr
+                cond = 0
+                Resume vdr
             End If
             If cond = 1 Then
                 SqlTran1.Rollback()
@@ -571,7 +586,9 @@ lineok:
         End With
         CboSavNo.Focus()
 lineend:
-        ' Closes the device database connection after success or a declined retry.
+        ' Closes the device and SQL connections after success, a declined retry or a lock refusal.
         If Con.State <> 0 Then Con.Close()
+        If TradCon IsNot Nothing Then TradCon.Close()
+        TranCon.Close()
     End Sub
 End Class
