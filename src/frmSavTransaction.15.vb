@@ -150,24 +150,28 @@ Partial Public Class frmSavTransaction
                                     ChitCal = ChitCal * Val((Val(DateDiff(DateInterval.Month, JoinDate, DtpRecDate.Value))) + 1)
                                     If Val(Readsaving("Amount") & "") + Val(TxtAmount.Text) > Val(ChitCal) Then
                                         MsgBox("Amount Exceed " & Val(Readsaving("Amount") & "") + Val(TxtAmount.Text) & " Allow Only " & Val(ChitCal) - Val(Readsaving("Amount") & ""))
+                                        Readsaving.Close()
                                         TxtAmount.Focus()
                                         Exit Sub
                                     End If
                                 End If
+                                Readsaving.Close()
                             Else
-                                JoinDate = "01/" & Format(DtpRecDate.Value, "MMM") & "/" & Format(DtpRecDate.Value, "yyyy")
+                                Dim MonthStartDate As Date = "01/" & Format(DtpRecDate.Value, "MMM") & "/" & Format(DtpRecDate.Value, "yyyy")
                                 Dim RestrinctionEndDate As Date
-                                RestrinctionEndDate = DateAdd(DateInterval.Month, 1, JoinDate)
+                                RestrinctionEndDate = DateAdd(DateInterval.Month, 1, MonthStartDate)
                                 RestrinctionEndDate = DateAdd(DateInterval.Day, -1, RestrinctionEndDate)
                                 Dim Readsaving As SqlDataReader = Nothing
-                                Readsaving = SKDATA("select isnull(sum(isnull(Amount,0)),0) Amount,isnull(sum(isnull(Weight,0)),0) Weight,isnull(count(*),0) NoIns from  " & RepTranDB & ".Dbo.SKSavTran" & Node_ID & " where Cuscode=" & savCode & " and savno='" & Replace(Trim(CboSavNo.Text), "'", "''") & "' and schemecode=" & Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) & " and Recdate between '" & Format(JoinDate, "dd/MMM/yyyy") & "' and '" & Format(RestrinctionEndDate, "dd/MMM/yyyy") & "' ", TranCon)
+                                Readsaving = SKDATA("select isnull(sum(isnull(Amount,0)),0) Amount,isnull(sum(isnull(Weight,0)),0) Weight,isnull(count(*),0) NoIns from  " & RepTranDB & ".Dbo.SKSavTran" & Node_ID & " where Cuscode=" & savCode & " and savno='" & Replace(Trim(CboSavNo.Text), "'", "''") & "' and schemecode=" & Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) & " and Recdate between '" & Format(MonthStartDate, "dd/MMM/yyyy") & "' and '" & Format(RestrinctionEndDate, "dd/MMM/yyyy") & "' ", TranCon)
                                 If Readsaving.Read Then
                                     If Val(Readsaving("Amount") & "") + Val(TxtAmount.Text) > Val(ChitCal) Then
                                         MsgBox("Amount Exceed " & Val(Readsaving("Amount") & "") + Val(TxtAmount.Text) & " Allow Only " & Val(ChitCal) - Val(Readsaving("Amount") & ""))
+                                        Readsaving.Close()
                                         TxtAmount.Focus()
                                         Exit Sub
                                     End If
                                 End If
+                                Readsaving.Close()
                             End If
                         End If
                     End If
@@ -187,6 +191,7 @@ ExitProcess:
                 SchemeMetal = ReadScheme("Metal")
             End If
         End If
+        ReadScheme.Close()
         If UCase(Trim(SchemeWC)) = "W" Then
             If UCase(Trim(SchemeMetal)) = "G" And Val(TxtGRate.Text) <= 0 Then
                 MsgBox("Please GoldRate Fix")
