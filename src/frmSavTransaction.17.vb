@@ -196,10 +196,16 @@ Again:
                                         SqlSqll = "select * INTO  " & RepTranDB & ".Dbo.SKSavTran" & Node_ID & " from savtran where  isnull(de,'')<>'Y' and savno='" & Trim(cellspath) & "' and schemecode=" & Val(SavSchemecode) & _
                                         " union all select * from savtranl where  isnull(de,'')<>'Y' and savno='" & Trim(cellspath) & "' and schemecode=" & Val(SavSchemecode) & ""
                                         SKCREATE(SqlSqll, TranCon)
+                                        ' Rows already listed from this file for the same account and month
+                                        ' count towards the cap.
+                                        Dim ListedAmt As Double = 0
+                                        For Each CapItem As ListViewItem In .Items
+                                            If CapItem.SubItems(1).Text = UCase(Trim(cellspath)) AndAlso CDate(CapItem.SubItems(16).Text) >= JoinDate AndAlso CDate(CapItem.SubItems(16).Text) <= MonDate Then ListedAmt = ListedAmt + Val(CapItem.SubItems(2).Text)
+                                        Next
                                         Rs = SKDATA("select isnull(sum(isnull(Amount,0)),0) Amount,isnull(sum(isnull(Weight,0)),0) Weight,isnull(count(*),0) NoIns from  " & RepTranDB & ".Dbo.SKSavTran" & Node_ID & " where Cuscode=" & savCode & " and savno='" & Trim(cellspath) & "' and schemecode=" & Val(SavSchemecode) & _
                                         " and Recdate between '" & Format(JoinDate, "dd/MMM/yyyy") & "' and '" & Format(MonDate, "dd/MMM/yyyy") & "' ", TranCon)
                                         If Rs.Read = True Then
-                                            If Val(Rs.Item("Amount") & "") + Val(Mcamount) > Val(Restrict_CollectAmt) Then
+                                            If Val(Rs.Item("Amount") & "") + ListedAmt + Val(Mcamount) > Val(Restrict_CollectAmt) Then
                                                 Continue While
                                             End If
                                         End If
@@ -222,7 +228,7 @@ Again:
                         Exit Sub
                     End If
                     Rs = SKDATA("select (Select AgentName from " & MAINDB & ".dbo.AgentMaster where Agentcode=s.agentcode) AgentName,*,(select isnull(count(*),0) from SavTran where Cuscode=" & savCode & " and Savno='" & Trim(cellspath) & "' and isnull(de,'')<>'Y')+(select isnull(count(*),0) from SavTranL where Cuscode=" & savCode & " and Savno='" & Trim(cellspath) & "' and isnull(de,'')<>'Y')  No_Ins from savmaster S where savno='" & Trim(cellspath) & "'", TranCon)
-                    InstallNos = 1 : SavSchemecode = 2 : tempipass = "C" : tempfpass = "" : cltcuscode = 0
+                    InstallNos = 1 : SavSchemecode = 2 : tempipass = "C" : tempfpass = "" : cltcuscode = 0 : tcuscode = 0
                     If Rs.Read Then
                         If Rs.Item("No_Ins") IsNot DBNull.Value Then InstallNos = Val(Rs.Item("No_Ins")) + 1
                         If Rs.Item("CusCode") IsNot DBNull.Value Then tcuscode = Val((Rs.Item("CusCode")))
@@ -232,6 +238,11 @@ Again:
                         If Rs.Item("AgentName") IsNot DBNull.Value Then tempcuscode = Trim(Rs.Item("AgentName"))
                         If Rs.Item("AgentCode") IsNot DBNull.Value Then cltcuscode = Trim(Rs.Item("AgentCode"))
                     End If
+                    ' Rows already listed from this file for the same account take the
+                    ' instalment numbers before this one.
+                    For Each InsItem As ListViewItem In .Items
+                        If InsItem.SubItems(1).Text = UCase(Trim(cellspath)) Then InstallNos = InstallNos + 1
+                    Next
                     .Items.Add(CStr(.Items.Count + 1))
                     .Items(.Items.Count - 1).SubItems.Add(CStr(0)).Text = UCase(Trim(cellspath))
                     .Items(.Items.Count - 1).SubItems.Add(CStr(1)).Text = Format(Val(Mcamount), "0.00")
@@ -345,13 +356,13 @@ installcopy:
                     If UCase(Trim(tempcuscode)) = "" Then tempcuscode = "CELL DATA"
                     .Items(.Items.Count - 1).SubItems.Add(CStr(19)).Text = UCase(Trim(tempcuscode))
                     .Items(.Items.Count - 1).SubItems.Add(CStr(20)).Text = CStr(Val((Rs.Item("introducercode") & "")))
-                    .Items(.Items.Count - 1).SubItems.Add(CStr(21)).Text = Format(Rs.Item("collecttime"), "hh:mm:ss")
+                    .Items(.Items.Count - 1).SubItems.Add(CStr(21)).Text = Format(Rs.Item("collecttime"), "HH:mm:ss")
                     .Items(.Items.Count - 1).SubItems.Add(CStr(22)).Text = " "
                     .Items(.Items.Count - 1).SubItems.Add(CStr(23)).Text = " "
                     .Items(.Items.Count - 1).SubItems(23).Text = Trim(Rs.Item("cusname") & "")
                     RsCus = SKDATA("select * from Customer with (nolock) where cuscode=" & Val(Rs.Item("customercode") & "") & " and isnull(sms,'')<>'N'", MainCon)
                     While RsCus.Read
-                        .Items(.Items.Count - 1).SubItems(24).Text = Trim(Rs.Item("cell") & "")
+                        .Items(.Items.Count - 1).SubItems(24).Text = Trim(RsCus.Item("cell") & "")
                     End While
                     .Items(.Items.Count - 1).SubItems.Add(CStr(24)).Text = ""
                     .Items(.Items.Count - 1).SubItems.Add(CStr(25)).Text = ""
@@ -402,7 +413,7 @@ installcopy:
             Cnt = Cnt + 1 : If Cnt >= 1000 Then
                 RetryStr = CStr(MsgBox("Another Processing Going Do You Want Retry", vbQuestion + vbYesNo, "Support Team"))
                 If Val(RetryStr) <> vbYes Then
-                    MsgBox("Sorry this Record Not Save") : Exit Sub
+                    MsgBox("Sorry this Record Not Save") : SaveCon.Close() : ConfigCon.Close() : CellCon.Close() : Exit Sub
                 Else
                     Continue While
                 End If
@@ -414,6 +425,8 @@ installcopy:
         cond = 1
         MainCommand.Transaction = Trans : Tran1Comand.Transaction = Trans1
         Tran1Comand.CommandText = "Update Bcontrol set Lok='Y'" : Tran1Comand.ExecuteNonQuery()
+        ' RefNo is read again once the lock is held.
+        Tran1Comand.CommandText = "Select RefNo from BControl" : RefNo = Val(Tran1Comand.ExecuteScalar() & "")
         If CellData = True Then
             MainCommand.CommandText = "Update SaveNew set Transfer=Transfer"
             MainCommand.ExecuteNonQuery()
@@ -562,7 +575,9 @@ Trap:
             If MsgBox(Err.Description & "Are You Continue", vbYesNo) = vbYes Then
                 If cond = 1 Then Trans1.Rollback() : Trans.Rollback()
                 Err.Description = ""
-                GoTo Again
+                SaveCon.Close() : ConfigCon.Close()
+                Me.LstView.Items.Clear()
+                cond = 0 : Resume Again
             Else
                 If cond = 1 Then Trans1.Rollback() : Trans.Rollback()
                 Err.Description = ""
@@ -610,6 +625,7 @@ Trap:
             CboSavNo.Focus()
         End If
         If Con.State <> ConnectionState.Closed Then Con.Close()
+        SaveCon.Close() : ConfigCon.Close() : CellCon.Close()
     End Sub
 
     Private Shared Function SqlText(ByVal value As String) As String
