@@ -316,6 +316,12 @@ Partial Public Class frmSavTransaction
                                                 JoinDate = "01/" & Format(ControlDate, "MMM") & "/" & Format(ControlDate, "yyyy")
                                                 Dim NewDate As Date = DateAdd(DateInterval.Month, 1, JoinDate)
                                                 NewDate = DateAdd(DateInterval.Day, -1, NewDate)
+                                                ' Rows already listed from this file for the same
+                                                ' account and month count towards the cap.
+                                                Dim ListedAmt As Double = 0
+                                                For Each CapItem As ListViewItem In .Items
+                                                    If CapItem.SubItems(1).Text = UCase(Trim(ST)) AndAlso CDate(CapItem.SubItems(16).Text) >= CDate(JoinDate) AndAlso CDate(CapItem.SubItems(16).Text) <= NewDate Then ListedAmt = ListedAmt + Val(CapItem.SubItems(2).Text)
+                                                Next
                                                 ' The per-node table name keeps nodes apart. It is
                                                 ' cleared first because SELECT INTO creates the
                                                 ' table and fails if it already exists. It holds
@@ -331,7 +337,7 @@ Partial Public Class frmSavTransaction
                                                     ' month and a new 1500 gives 5500, so the line is
                                                     ' skipped silently. A total exactly equal to the cap
                                                     ' is allowed.
-                                                    If Val(Rs!Amount & "") + Val(SavAmount) > Val(Amt) Then
+                                                    If Val(Rs!Amount & "") + ListedAmt + Val(SavAmount) > Val(Amt) Then
                                                         GoTo NextLine
                                                     End If
                                                 End If
@@ -365,7 +371,8 @@ Partial Public Class frmSavTransaction
                                 Exit Sub
                             End If
                             ' The instalment number is the count of non-deleted SavTran and
-                            ' SavTranL rows for the ledger code and account, plus one.
+                            ' SavTranL rows for the ledger code and account, plus one, plus the
+                            ' rows already listed from this file for the same account.
                             Rs = SKDATA("select (Select AgentName from " & MAINDB & ".dbo.AgentMaster where Agentcode=s.agentcode) AgentName,*,(select isnull(count(*),0) from SavTran where Cuscode=" & savCode & " and Savno='" & Trim(ST) & "' and isnull(de,'')<>'Y')+(select isnull(count(*),0) from SavTranL where Cuscode=" & savCode & " and Savno='" & Trim(ST) & "' and isnull(de,'')<>'Y')  No_Ins from savmaster S where savno='" & Trim(ST) & "'", TranCon)
 
                             ' These defaults apply when the savings master row is missing:
@@ -375,6 +382,7 @@ Partial Public Class frmSavTransaction
                             Dim WCash As String = "C"
                             Dim tMetal As String = ""
                             Dim AgentCode As Double = 0
+                            tcuscode = 0
                             If Rs.Read = True Then
                                 If Not Rs!No_Ins Is DBNull.Value Then NoIn = Val(Rs!No_Ins) + 1
                                 If Not Rs!CusCode Is DBNull.Value Then tcuscode = Val(Rs!CusCode)
@@ -384,6 +392,9 @@ Partial Public Class frmSavTransaction
                                 If Not Rs!AgentName Is DBNull.Value Then AgentName = Trim(Rs!AgentName)
                                 If Not Rs!AgentCode Is DBNull.Value Then AgentCode = Trim(Rs!AgentCode)
                             End If
+                            For Each InsItem As ListViewItem In .Items
+                                If InsItem.SubItems(1).Text = UCase(Trim(ST)) Then NoIn = NoIn + 1
+                            Next
 
                             ' The number passed to SubItems.Add is only a placeholder; position
                             ' comes from the order of Add calls, with SubItems(0) the row number.
@@ -523,7 +534,7 @@ LblCellData:
                         If UCase(Trim(AgentName)) = "" Then AgentName = "CELL DATA"
                         .Items(.Items.Count - 1).SubItems.Add(19).Text = UCase(Trim(AgentName))
                         .Items(.Items.Count - 1).SubItems.Add(20).Text = Val(Rs!introducercode & "")
-                        .Items(.Items.Count - 1).SubItems.Add(21).Text = Format(Rs!collecttime, "hh:mm:ss")
+                        .Items(.Items.Count - 1).SubItems.Add(21).Text = Format(Rs!collecttime, "HH:mm:ss")
                         .Items(.Items.Count - 1).SubItems.Add(22).Text = " "
                         .Items(.Items.Count - 1).SubItems.Add(23).Text = " "
                         .Items(.Items.Count - 1).SubItems(23).Text = Trim(Rs!cusname & "")
@@ -602,8 +613,20 @@ Begin1:
                 cmd1.Transaction = Tr1
                 cmd2.Transaction = Tr2
                 ' The lock is set inside Tr2, so a rollback releases it as well.
-                cmd2.CommandText = "Update Bcontrol set Lok='Y'"
-                cmd2.ExecuteNonQuery()
+                cmd2.CommandText = "Update Bcontrol set Lok='Y' where isnull(Lok,'')<>'Y'"
+                If cmd2.ExecuteNonQuery() = 0 Then
+                    Tr2.Rollback()
+                    Tr1.Rollback()
+                    Cond = 0
+                    GoTo Begin1
+                End If
+                ' RefNo is read again once the lock is held.
+                cmd2.CommandText = "Select RefNo from BControl"
+                RsOp = cmd2.ExecuteReader
+                If RsOp.Read = True Then
+                    If Not RsOp!RefNo Is DBNull.Value Then NewID = RsOp!RefNo
+                End If
+                If RsOp.IsClosed = False Then RsOp.Close()
 
                 ' This no-op update runs inside Tr1, so SaveNew is held under Tr1 until commit or
                 ' rollback.
@@ -935,6 +958,9 @@ Err_SMSSend:
                     End If
 
                 End If
+                Cond = 0
+                If Not Con1 Is Nothing Then Con1.Close()
+                CsCon.Close()
                 ' The listed rows are discarded after posting or rollback. The column set is
                 ' rebuilt at the start of the next pass.
                 cls()
@@ -975,6 +1001,7 @@ Err_SMSSend:
             End If
             If CellData = True Then Exit Do
         Loop
+        If CellCon.State Then CellCon.Close()
         SKFileClose(22)
     End Sub
 
