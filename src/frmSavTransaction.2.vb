@@ -128,7 +128,11 @@ Partial Public Class frmSavTransaction
         Dim st As String
         TopLeft = SKPARAMCONTROL("SAVINGSTRANPASSBOOKTOPLEFT", "PARAMTEXT") ' saving transaction passbook rowno
         If Trim(TopLeft) <> "" Then
-            TxtTop.Text = Mid(Trim(TopLeft), 1, InStr(Trim(TopLeft), ",", CompareMethod.Text) - 1)
+            If InStr(Trim(TopLeft), ",", CompareMethod.Text) > 0 Then
+                TxtTop.Text = Mid(Trim(TopLeft), 1, InStr(Trim(TopLeft), ",", CompareMethod.Text) - 1)
+            Else
+                TxtTop.Text = Trim(TopLeft)
+            End If
             TopLeft = Mid(Trim(TopLeft), InStr(Trim(TopLeft), ",", CompareMethod.Text) + 1)
         End If
 
