@@ -81,7 +81,7 @@ Partial Public Class frmSavTransaction
                 cmdTmp = New SqlClient.SqlCommand(SqlStr, TranCon)
                 cmdTmp.Parameters.AddWithValue("@RecIss", Trim(recno))
                 cmdTmp.Parameters.AddWithValue("@YearControl", Trim(yearcontrol))
-                cmdTmp.Parameters.AddWithValue("@RecDate", recdate.ToString("dd/MMM/yyyy"))
+                cmdTmp.Parameters.AddWithValue("@RecDate", recdate.ToString("dd/MMM/yyyy", System.Globalization.CultureInfo.InvariantCulture))
                 ' Opening a connection that is already open throws, so any open state is closed
                 ' first.
                 If cmdTmp.Connection.State <> ConnectionState.Closed Then
@@ -150,6 +150,8 @@ Partial Public Class frmSavTransaction
                     PrintLine(1, Chr(12))
                     FileClose(1)
 
+                Else
+                    Exit Do
                 End If
                 ' The batch is written only when absent. An existing SKSav.Bat is run unchanged.
                 If Dir(SKCurDir & "\SKSav.Bat", FileAttribute.Normal) = "" Then
