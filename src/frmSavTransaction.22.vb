@@ -88,9 +88,9 @@ L11:
                         NoIns = LSet(BillSeek.Item("AMOUNT"), 12)
                         CusName = LSet(BillSeek.Item("cusname") & "", 30)
                         ChqNo = RSet(BillSeek.Item("amount"), 12)
-                        chqdate = LSet(BillSeek.Item("cashCountercode"), 15)
-                        Str = LSet(BillSeek.Item("UPSTAFF"), 20)
-                        REF = LSet(BillSeek.Item("node_id"), 20)
+                        chqdate = LSet(BillSeek.Item("cashCountercode") & "", 15)
+                        Str = LSet(BillSeek.Item("UPSTAFF") & "", 20)
+                        REF = LSet(BillSeek.Item("node_id") & "", 20)
                         Schemename = LSet(BillSeek.Item("schemename") & "", 30)
                         PrintLine(1, "Rec No : " & Recid & " Date : " & RecDt)
                         PrintLine(1, "")
@@ -141,7 +141,7 @@ L11:
                         End If
                         PrintLine(1, Str & str1)
                         PrintLine(1, "---------------------------------------")
-                        PrintLine(1, Format(BillSeek.Item("UpTime"), "hh:mm:ss") & " " & BillSeek.Item("cashcountercode") & "-" & Trim(BillSeek.Item("Pname") & ""))
+                        PrintLine(1, Format(BillSeek.Item("UpTime"), "HH:mm:ss") & " " & BillSeek.Item("cashcountercode") & "-" & Trim(BillSeek.Item("Pname") & ""))
                         PrintLine(1, remark)
                         GoTo L2
                     ElseIf UCase(Trim(compcode)) = "SRRA7" Then
@@ -356,7 +356,7 @@ L11:
                         End If
                         PrintLine(1, "---------------------------------------")
                         If Not Trim(BillSeek.Item("UpTime") & "") = "" Then
-                            PrintLine(1, Format(BillSeek.Item("UpTime"), "hh:mm:ss") & " " & BillSeek.Item("cashcountercode") & "" & "-" & Trim(BillSeek.Item("Pname") & ""))
+                            PrintLine(1, Format(BillSeek.Item("UpTime"), "HH:mm:ss") & " " & BillSeek.Item("cashcountercode") & "" & "-" & Trim(BillSeek.Item("Pname") & ""))
                         Else
                             PrintLine(1, " " & BillSeek.Item("cashcountercode") & "" & "-" & Trim(BillSeek.Item("Pname") & ""))
                         End If
@@ -413,7 +413,7 @@ L11:
                         End If
                         PrintLine(1, "---------------------------------------")
                         If Not Trim(BillSeek.Item("UpTime") & "") = "" Then
-                            PrintLine(1, Format(BillSeek.Item("UpTime"), "hh:mm:ss") & " " & BillSeek.Item("cashcountercode") & "" & "-" & Trim(BillSeek.Item("Pname") & ""))
+                            PrintLine(1, Format(BillSeek.Item("UpTime"), "HH:mm:ss") & " " & BillSeek.Item("cashcountercode") & "" & "-" & Trim(BillSeek.Item("Pname") & ""))
                         Else
                             PrintLine(1, " " & BillSeek.Item("cashcountercode") & "" & "-" & Trim(BillSeek.Item("Pname") & ""))
                         End If
@@ -495,7 +495,7 @@ L11:
                             PrintLine(1, "---------------------------------------")
                         End If
                         If Not Trim(BillSeek.Item("UpTime") & "") = "" Then
-                            PrintLine(1, Format(BillSeek.Item("UpTime"), "hh:mm:ss") & " " & BillSeek.Item("cashcountercode") & "" & "-" & Trim(BillSeek.Item("Pname") & ""))
+                            PrintLine(1, Format(BillSeek.Item("UpTime"), "HH:mm:ss") & " " & BillSeek.Item("cashcountercode") & "" & "-" & Trim(BillSeek.Item("Pname") & ""))
                         Else
                             PrintLine(1, " " & BillSeek.Item("cashcountercode") & "" & "-" & Trim(BillSeek.Item("Pname") & ""))
                         End If
@@ -548,9 +548,9 @@ L2:
                         NoIns = LSet(BillSeek.Item("AMOUNT"), 12)
                         CusName = LSet(BillSeek.Item("cusname") & "", 30)
                         ChqNo = RSet(BillSeek.Item("amount"), 12)
-                        chqdate = LSet(BillSeek.Item("cashCountercode"), 15)
-                        Str = LSet(BillSeek.Item("UPSTAFF"), 20)
-                        REF = LSet(BillSeek.Item("node_id"), 20)
+                        chqdate = LSet(BillSeek.Item("cashCountercode") & "", 15)
+                        Str = LSet(BillSeek.Item("UPSTAFF") & "", 20)
+                        REF = LSet(BillSeek.Item("node_id") & "", 20)
                         Schemename = LSet(BillSeek.Item("schemename") & "", 30)
                         PrintLine(1, "Rec No : " & Recid & " Date : " & RecDt)
                         PrintLine(1, "")
@@ -601,7 +601,7 @@ L2:
                         End If
                         PrintLine(1, Str & str1)
                         PrintLine(1, "---------------------------------------")
-                        PrintLine(1, Format(BillSeek.Item("UpTime"), "hh:mm:ss") & " " & BillSeek.Item("cashcountercode") & "-" & Trim(BillSeek.Item("Pname") & ""))
+                        PrintLine(1, Format(BillSeek.Item("UpTime"), "HH:mm:ss") & " " & BillSeek.Item("cashcountercode") & "-" & Trim(BillSeek.Item("Pname") & ""))
                         PrintLine(1, remark)
                         GoTo L5
                     ElseIf UCase(Trim(compcode)) = "SRR11" Then
@@ -674,7 +674,7 @@ L2:
                         End If
                         PrintLine(1, "---------------------------------------")
                         If Not Trim(BillSeek.Item("UpTime") & "") = "" Then
-                            PrintLine(1, Format(BillSeek.Item("UpTime"), "hh:mm:ss") & " " & BillSeek.Item("cashcountercode") & "" & "-" & Trim(BillSeek.Item("Pname") & ""))
+                            PrintLine(1, Format(BillSeek.Item("UpTime"), "HH:mm:ss") & " " & BillSeek.Item("cashcountercode") & "" & "-" & Trim(BillSeek.Item("Pname") & ""))
                         Else
                             PrintLine(1, " " & BillSeek.Item("cashcountercode") & "" & "-" & Trim(BillSeek.Item("Pname") & ""))
                         End If
@@ -759,9 +759,9 @@ L2:
                     End If
                     PrintLine(1, Chr(27) & "G" & Str & str1 & Chr(27) & "H")
                     If Not Trim(BillSeek.Item("UpTime") & "") = "" Then
-                        PrintLine(1, Chr(27) & "G" & Format(BillSeek.Item("UpTime"), "hh:mm:ss") & " " & BillSeek.Item("cashcountercode") & "" & "-" & Trim(BillSeek.Item("Pname") & "") & Chr(27) & "W" & Chr(0))
+                        PrintLine(1, Chr(27) & "G" & Format(BillSeek.Item("UpTime"), "HH:mm:ss") & " " & BillSeek.Item("cashcountercode") & "" & "-" & Trim(BillSeek.Item("Pname") & "") & Chr(27) & "H")
                     Else
-                        PrintLine(1, Chr(27) & "G " & BillSeek.Item("cashcountercode") & "" & "-" & Trim(BillSeek.Item("Pname") & "") & Chr(27) & "W" & Chr(0))
+                        PrintLine(1, Chr(27) & "G " & BillSeek.Item("cashcountercode") & "" & "-" & Trim(BillSeek.Item("Pname") & "") & Chr(27) & "H")
                     End If
                     PrintLine(1, remark)
 L5:
@@ -787,6 +787,8 @@ L5:
                     PrintLine(1, Chr(27) & "i")
                     FileClose(1)
                 End If
+            Else
+                GoTo L8
             End If
             If Dir(SKCurDir & "\SKSav.Bat") = "" Then
                 FileOpen(1, SKCurDir & "\" & "SKSav.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
@@ -796,6 +798,7 @@ L5:
             End If
             Shell("""" & SKCurDir & "\" & "SKSav.Bat""", AppWinStyle.MinimizedFocus)
 L8:
+            If Not BillSeek Is Nothing Then BillSeek.Close()
             If Err.Number = 55 Then
                 FileClose(1)
                 GoTo PrintAgain
