@@ -66,7 +66,7 @@ Partial Public Class frmSavTransaction
                         strValue = MyData.Item("pictpath")
                         ' Dir returns "" for a missing file, so a stored name with no file behind
                         ' it falls back to sksun.jpg like a null one.
-                        If Not Dir(PICTPATH & "\" & strValue) = "" Then
+                        If Trim(strValue) <> "" AndAlso Not Dir(PICTPATH & "\" & strValue) = "" Then
                             PhotoPicture.Load(PICTPATH & "/" & strValue)
                         Else
                             PhotoPicture.Load(SKCurDir & "\sksun.jpg")
@@ -94,7 +94,7 @@ Partial Public Class frmSavTransaction
         Dim MyData As SqlDataReader = Nothing
         Dim strValue As String
         Dim Add As String = ""
-        If e.KeyCode = Keys.Enter Then
+        If e.KeyCode = Keys.Enter AndAlso cusflx.SelectedItems.Count > 0 Then
             If Not Trim(cusflx.SelectedItems(0).SubItems(1).Text) = "" And Val(cusflx.SelectedItems(0).SubItems(6).Text) > 0 Then
                 With LstAdd
                     .Items.Clear()
@@ -134,7 +134,7 @@ Partial Public Class frmSavTransaction
                         strValue = ""
                         If Not MyData.Item("pictpath") Is System.DBNull.Value Then
                             strValue = MyData.Item("pictpath")
-                            If Not Dir(PICTPATH & "\" & strValue) = "" Then
+                            If Trim(strValue) <> "" AndAlso Not Dir(PICTPATH & "\" & strValue) = "" Then
                                 PhotoPicture.Load(PICTPATH & "/" & strValue)
                             Else
                                 PhotoPicture.Load(SKCurDir & "\sksun.jpg")
