@@ -24,6 +24,7 @@ Partial Public Class frmSavTransaction
                 If Trim(SQLStr) <> "" Then SQLStr += vbCrLf
                 SQLStr += Trim(MyRs.Item("FlagDetails") & "") & " : " & Val(MyRs.Item("Amount") & "")
             Loop
+            MyRs.Close()
             ' When nothing matches, no message is shown.
             If Trim(SQLStr) <> "" Then MsgBox(SQLStr)
         End With
