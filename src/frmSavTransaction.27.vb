@@ -254,9 +254,9 @@ lblOTP:
 
     Private Sub TxtCash_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtCash.KeyDown
         If (e.KeyCode = Keys.Enter) Then
-            ' Moving on needs the four parts to equal the amount exactly. Otherwise focus returns
-            ' to the card field.
-            If Val(Val(TxtCash.Text) + Val(TxtCheque.Text) + Val(TxtCreditCard.Text) + Val(TxtAdvance.Text)) = Val(TxtAmount.Text) Then
+            ' Moving on needs the four parts to equal the amount to the paisa. Otherwise focus
+            ' returns to the card field.
+            If Math.Round(Val(Val(TxtCash.Text) + Val(TxtCheque.Text) + Val(TxtCreditCard.Text) + Val(TxtAdvance.Text)) - Val(TxtAmount.Text), 2) = 0 Then
                 ' For the listed company codes, Enter runs the remarks key handler directly
                 ' instead of just focusing remarks.
                 If UCase(Trim(compcode)) = "SRR95" Or UCase(Trim(compcode)) = "SRR96" Or UCase(Trim(compcode)) = "SRR97" Or UCase(Trim(compcode)) = "SRRAJ" Or UCase(Trim(compcode)) = "SRRAS" Or UCase(Trim(compcode)) = "SRR99" Or UCase(Trim(compcode)) = "SRRAA" Or UCase(Trim(compcode)) = "SRR09" Or UCase(Trim(compcode)) = "SRR13" Or UCase(Trim(compcode)) = "SRR14" Or UCase(Trim(compcode)) = "SRR15" Or UCase(Trim(compcode)) = "SRR16" Or UCase(Trim(compcode)) = "SRR17" Or UCase(Trim(compcode)) = "SRR18" Or UCase(Trim(compcode)) = "SRR19" Or UCase(Trim(compcode)) = "SRR20" Or UCase(Trim(compcode)) = "SRR21" Or UCase(Trim(compcode)) = "SRR22" Or UCase(Trim(compcode)) = "SRR23" Or UCase(Trim(compcode)) = "SRR72" Or UCase(Trim(compcode)) = "SRRAT" Then
