@@ -129,8 +129,8 @@ Partial Public Class frmSavTransaction
                     calcAdv()
                     Exit Sub
                 Else
-                    calcAdv()
                     .Item(.Row, 6) = Format(Val(.Item(.Row, 5) & ""), "0.00")
+                    calcAdv()
                     Exit Sub
                 End If
 
