@@ -281,7 +281,7 @@ Partial Public Class frmSavTransaction
             ' Cash, cheque, card and advance must add up to the amount exactly, and this tally
             ' runs only for non-negative amounts. Example: an amount of 1000 passes with 600 cash
             ' and 400 card, and fails with 600 and 300.
-            If Val(Val(Me.TxtCash.Text) + Val(Me.TxtCheque.Text) + Val(Me.TxtCreditCard.Text) + Val(Me.TxtAdvance.Text)) <> Val(Me.TxtAmount.Text) Then
+            If CDec(Val(Me.TxtCash.Text)) + CDec(Val(Me.TxtCheque.Text)) + CDec(Val(Me.TxtCreditCard.Text)) + CDec(Val(Me.TxtAdvance.Text)) <> CDec(Val(Me.TxtAmount.Text)) Then
                 MsgBox("Amount : " & Val(Me.TxtAmount.Text) & " Not Tally Collection Amt : " & Val(Val(Me.TxtCash.Text) + Val(Me.TxtCheque.Text) + Val(Me.TxtCreditCard.Text) + Val(Me.TxtAdvance.Text)), MsgBoxStyle.Critical, "S.Solsatro")
                 Exit Sub
             End If
@@ -428,7 +428,7 @@ Partial Public Class frmSavTransaction
                 Dim i As Integer
                 With Me.MsfAdvance
                     For i = 1 To .Rows.Count - 1
-                        If Val(.Item(.Row, 11) & "") <> Val(tcuscode) Then
+                        If Val(.Item(i, 11) & "") <> Val(tcuscode) Then
                             MsgBox("Advance Fill Mismatch Customer")
                             Exit Sub
                         End If
@@ -590,14 +590,14 @@ Partial Public Class frmSavTransaction
             ErrMessage = SKPARAMCONTROL("SAVINGSCODE", "ParamLong")
             If Val(ErrMessage) = 0 Then
                 MsgBox("Please Set SAVINGSCODE in ParamControl")
-                .Clear()
+                .Items.RemoveAt(.Items.Count - 1)
                 Exit Sub
             End If
 
             .Items(.Items.Count - 1).SubItems.Add(12).Text = Val(ErrMessage)
 
             ' Money order posts to the cash account, as cash does.
-            If Me.RadioCash.Checked = True Or Me.RadioMO.Checked = True Then
+            If Me.RadioCash.Checked = True Or Me.RadioMO.Checked = True Or Not (Me.RadioCheque.Checked Or Me.RadioDD.Checked Or Me.RadioCredit.Checked Or Me.RadioOnline.Checked) Then
                 ErrMessage = ""
                 ''''080220
                 If Val(Me.TxtAmount.Text) < 0 Then
@@ -680,7 +680,7 @@ Partial Public Class frmSavTransaction
                     ErrMessage = conset.SKPARAMCONTROL("SAVINGSCREDITCARDBANKCHARGESACCODE", "ParamLong")
                     If Val(ErrMessage) = 0 Then
                         MsgBox("Please Set SAVINGSCREDITCARDBANKCHARGESACCODE in ParamControl")
-                        .Clear()
+                        .Items.RemoveAt(.Items.Count - 1)
                         Exit Sub
                     End If
 
@@ -713,7 +713,7 @@ Partial Public Class frmSavTransaction
                 .Items(.Items.Count - 1).SubItems.Add(21).Text = ""
             Else
                 .Items(.Items.Count - 1).SubItems.Add(19).Text = Val(Me.TxtManualRecNo.Text)
-                .Items(.Items.Count - 1).SubItems.Add(20).Text = Trim(Mid(Me.CboManualAgentName.Text, 1, InStr(Me.CboManualAgentName.Text, "`") - 1))
+                .Items(.Items.Count - 1).SubItems.Add(20).Text = Trim(Mid(Me.CboManualAgentName.Text, 1, Math.Max(InStr(Me.CboManualAgentName.Text, "`") - 1, 0)))
                 .Items(.Items.Count - 1).SubItems.Add(21).Text = Val(Mid(Me.CboManualAgentName.Text, InStr(Me.CboManualAgentName.Text, "`") + 1))
             End If
 
@@ -726,7 +726,7 @@ Partial Public Class frmSavTransaction
                     ' the slot made by Add(20) and index 22 the one made by Add(21), so they fill
                     ' agent name and agent code. For these codes that happens even with no manual
                     ' receipt number, since the same codes are exempt from that check earlier.
-                    .Items(.Items.Count - 1).SubItems(21).Text = Trim(Mid(Me.CboManualAgentName.Text, 1, InStr(Me.CboManualAgentName.Text, "`") - 1))
+                    .Items(.Items.Count - 1).SubItems(21).Text = Trim(Mid(Me.CboManualAgentName.Text, 1, Math.Max(InStr(Me.CboManualAgentName.Text, "`") - 1, 0)))
                     .Items(.Items.Count - 1).SubItems(22).Text = Val(Mid(Me.CboManualAgentName.Text, InStr(Me.CboManualAgentName.Text, "`") + 1))
 
 
