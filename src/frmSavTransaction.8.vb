@@ -179,7 +179,7 @@ Partial Public Class frmSavTransaction
                                     strval = rset!pictpath
                                     ' Dir returns an empty string when the file is missing, so the
                                     ' default picture is used instead.
-                                    If Dir(PICTPATH & "\" & strval) <> "" Then
+                                    If Trim(strval) <> "" AndAlso Dir(PICTPATH & "\" & strval) <> "" Then
                                         PhotoPicture.Load(PICTPATH & "/" & strval & "")
                                     Else
                                         PhotoPicture.Load(SKCurDir & "\lantalor.jpg")
@@ -221,7 +221,6 @@ Partial Public Class frmSavTransaction
                             End If
                             Dim oConn As New SqlConnection
                             oConn.ConnectionString = TranStr
-                            oConn.Open()
                             Dim DataAdapter As SqlClient.SqlDataAdapter
                             Dim DataSet As DataSet
                             Dim i As Integer
