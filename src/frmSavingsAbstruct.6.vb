@@ -17,6 +17,7 @@ Partial Public Class frmSavingsAbstruct
         Dim I, J, K As Integer
         Dim SchSno As Integer
         Dim RR As Integer
+        Dim BrCodes As String = ""
 
         Dim OP, SH, AG, CL, RN, TOT, SHOP, SHOPW, AGENT, AGENTW As Double
         Dim mSTOTOP, mBTOT, mRTOT As Double
@@ -103,7 +104,7 @@ Partial Public Class frmSavingsAbstruct
             ' amount are left out.
             ssql = "select S.RecIssNo,(select Top 1 CusName from " & MAINDB & ".dbo.Customer where Cuscode=S.TCuscode)Name,RecIss,Amount,Schemecode,Branch,Weight,RecDate,CusCode,S.TCusCode,S.SavNo,S.Flag,S.No_Ins,S.ChqNo,S.Remarks,isnull(S.AgentCode,0) AgentCode from savtran S where isnull(de,'')<>'Y' and recdate<='" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(S.AdjtFlag,'')<>'T' and isnull(S.Amount,0)>0 "
             tSqlRecd = "select S.RecIssNo,(select Top 1 CusName from " & MAINDB & ".dbo.Customer where Cuscode=S.TCuscode)Name,RecIss,Amount,Schemecode,Branch,Weight,RecDate,CusCode,S.TCusCode,S.SavNo,S.Flag,S.No_Ins,S.ChqNo,S.Remarks,isnull(S.AgentCode,0) AgentCode from savtranl S where isnull(de,'')<>'Y'  and recdate<='" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(S.AdjtFlag,'')<>'T' and isnull(S.Amount,0)>0 "
-        ElseIf Trim(TCusCode) = "0" Then
+        ElseIf Trim(TCusCode) = "0," Then
             ssql = "select S.RecIssNo,(select Top 1 CusName from " & MAINDB & ".dbo.Customer where Cuscode=S.TCuscode)Name,RecIss,Amount,Schemecode,Branch,Weight,RecDate,CusCode,S.TCusCode,S.SavNo,S.Flag,S.No_Ins,S.ChqNo,S.Remarks,isnull(S.AgentCode,0) AgentCode from SavTran S where isnull(de,'')<>'Y' and recdate<='" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(S.AdjtFlag,'')<>'T' and isnull(S.Amount,0)>0 "
             tSqlRecd = "select S.RecIssNo,(select Top 1 CusName from " & MAINDB & ".dbo.Customer where Cuscode=S.TCuscode)Name,RecIss,Amount,Schemecode,Branch,Weight,RecDate,CusCode,S.TCusCode,S.SavNo,S.Flag,S.No_Ins,S.ChqNo,S.Remarks,isnull(S.AgentCode,0) AgentCode from SavTranl S where isnull(de,'')<>'Y' and recdate<='" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and isnull(S.AdjtFlag,'')<>'T' and isnull(S.Amount,0)>0 "
         Else
@@ -134,10 +135,11 @@ Partial Public Class frmSavingsAbstruct
         End With
 
         If Trim(TCusCode) = "" Then
-        ElseIf Trim(TCusCode) = "0" Then
+        ElseIf Trim(TCusCode) = "0," Then
         Else
             If Mid(Trim(TCusCode), Len(Trim(TCusCode)), 1) = "," Then
                 TCusCode = Mid(RTrim(TCusCode), 1, Len(RTrim(TCusCode)) - 1)
+                BrCodes = Trim(TCusCode)
                 If ChkBranchSavingsOnly.Checked = True Then
                     ' With ChkBranchSavingsOnly ticked, the branch filter goes on the account's
                     ' savmaster row. It then narrows both the savno subquery and the SKSavMastAB
@@ -167,7 +169,7 @@ Partial Public Class frmSavingsAbstruct
         End With
 
         If Trim(TCusCode) = "" Then
-        ElseIf Trim(TCusCode) = "0" Then
+        ElseIf Trim(TCusCode) = "0," Then
         Else
             If Mid(Trim(TCusCode), Len(Trim(TCusCode)), 1) = "," Then
                 TCusCode = Mid(RTrim(TCusCode), 1, Len(RTrim(TCusCode)) - 1)
@@ -479,7 +481,7 @@ Partial Public Class frmSavingsAbstruct
             ssql = "select count(*) cnt,isnull(AgentCode,0) AgentCode,sum(case when reciss='R' then Amount else 0 end) Amount,Branch,(Select top 1 Branch from " & MAINDB & ".Dbo.Branch where BranchCode=T.Branch) BranchName,(Select top 1 AgentName from " & MAINDB & ".Dbo.AgentMaster where AgentCode=isnull(t.AgentCode,0)) AgentName from   " & RepTranDB & ".Dbo.SKSavTranAB" & Node_ID & " T "
             ssql = ssql & " inner join " & MAINDB & ".dbo.scheme S on S.Schemecode=T.Schemecode where t.recdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' and cuscode=" & savCode
             ssql = ssql & " and isnull(AgentCode,0)<>0 "
-            ssql = ssql & " and t.branch=1 "
+            If BrCodes <> "" Then ssql = ssql & " and t.branch in(" & BrCodes & ") "
             ssql = ssql & " group by Branch,isnull(AgentCode,0) order by BranchName,AgentName "
 
             Mrs = SKDATA(ssql, TranCon)
