@@ -31,7 +31,7 @@ Partial Public Class frmSavingsDailyTransaction
                 ' An empty or "0" code list means no scheme filter, so every open account counts.
                 If Trim(TCusCode) = "" Then
                     tempCode = "select CusName Name,CusCode Code from Customer where isnull(de,'')<>'Y' and cuscode in(select distinct cuscode from " & TranDb & ".dbo.savmaster where isnull(de,'')<>'Y' and savno in(select SavNo from  " & RepTranDB & ".Dbo.SKSavTranPD" & Node_ID & " group by savno having isnull(closed,'')<>'Y') "
-                ElseIf Trim(TCusCode) = "0" Then
+                ElseIf Trim(TCusCode) = "0," Then
                     tempCode = "select CusName Name,CusCode Code from Customer where isnull(de,'')<>'Y' and cuscode in(select distinct cuscode from " & TranDb & ".dbo.savmaster where isnull(de,'')<>'Y' and savno in(select SavNo from  " & RepTranDB & ".Dbo.SKSavTranPD" & Node_ID & " group by savno having isnull(closed,'')<>'Y') "
                 Else
                     ' The list always ends with a comma. Strip it before it goes into IN(), so
