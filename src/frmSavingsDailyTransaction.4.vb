@@ -118,7 +118,7 @@ Partial Public Class frmSavingsDailyTransaction
             SchemeCode_Col_L = "select S.RecIssno,(select Top 1 CusName from " & MAINDB & ".dbo.Customer where Cuscode=S.TCuscode)Name,RecIss,Amount,Schemecode,Branch,Weight,RecDate,CusCode,S.TCusCode,S.SavNo,S.Flag,S.No_Ins,S.ChqNo,S.Remarks,S.UpDated,S.UpTime,S.ColFlag from savtranl S where isnull(de,'')<>'Y'  and recdate<='" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
 
         Else
-            If Trim(TCusCode) = "0" Then
+            If Trim(TCusCode) = "0," Then
                 SchemeCode = "select S.RecIssno,(select Top 1 CusName from " & MAINDB & ".dbo.Customer where Cuscode=S.TCuscode)Name,RecIss,Amount,Schemecode,Branch,Weight,RecDate,CusCode,S.TCusCode,S.SavNo,S.Flag,S.No_Ins,S.ChqNo,S.Remarks,S.UpDated,S.UpTime from SavTran S where isnull(de,'')<>'Y' and recdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
                 SchemeCode_L = "select S.RecIssno,(select Top 1 CusName from " & MAINDB & ".dbo.Customer where Cuscode=S.TCuscode)Name,RecIss,Amount,Schemecode,Branch,Weight,RecDate,CusCode,S.TCusCode,S.SavNo,S.Flag,S.No_Ins,S.ChqNo,S.Remarks,S.UpDated,S.UpTime from SavTranl S where isnull(de,'')<>'Y' and recdate between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
 
@@ -167,7 +167,7 @@ Partial Public Class frmSavingsDailyTransaction
         Next
 
         If Trim(TCusCode) = "" Then
-        ElseIf Trim(TCusCode) = "0" Then
+        ElseIf Trim(TCusCode) = "0," Then
         Else
             If Mid(Trim(TCusCode), Len(Trim(TCusCode)), 1) = "," Then
                 TCusCode = Mid(RTrim(TCusCode), 1, Len(RTrim(TCusCode)) - 1)
@@ -246,6 +246,7 @@ Partial Public Class frmSavingsDailyTransaction
 
         End If
         sdr = conset.SKDATA(SchemeCode, TranCon)
+        sdr.Close()
 
         Dim SNCount As Double
         Dim snGrandCount As Double
@@ -426,6 +427,7 @@ Partial Public Class frmSavingsDailyTransaction
                 SchemeCode = ""
                 R = R + 1
             End While
+            sdr.Close()
             ' Writes the last scheme's TOTAL, since the break above fires only when the next
             ' scheme starts.
             If Val(SCount) <> 0 Or Val(syGrandCount) <> 0 Or Val(Sycredit) <> 0 Or Val(syGrandCredit) <> 0 Or Val(SNCount) <> 0 Or Val(snGrandCount) <> 0 Or Val(syGrandNetAmount) <> 0 Then
@@ -485,6 +487,7 @@ Partial Public Class frmSavingsDailyTransaction
                 SchemeCode = Format(Val(sdr("Weight") & ""), "0.000")
                 syGrandNetAmount = syGrandNetAmount + Val(SchemeCode)
             End While
+            sdr.Close()
             If Val(SCount) <> 0 Or Val(syGrandCount) <> 0 Or Val(Sycredit) <> 0 Or Val(syGrandCredit) <> 0 Or Val(SNCount) <> 0 Or Val(snGrandCount) <> 0 Or Val(syGrandNetAmount) <> 0 Then
                 .Rows.Count = .Rows.Count + 1
                 .Row = .Rows.Count - 1
@@ -560,6 +563,7 @@ Partial Public Class frmSavingsDailyTransaction
                 syGrandNetAmount = syGrandNetAmount + Val(SchemeCode)
 
             End While
+            sdr.Close()
             If Val(SCount) <> 0 Or Val(syGrandCount) <> 0 Or Val(Sycredit) <> 0 Or Val(syGrandCredit) <> 0 Or Val(SNCount) <> 0 Or Val(snGrandCount) <> 0 Or Val(syGrandNetAmount) <> 0 Then
                 .Rows.Count = .Rows.Count + 1
                 .Row = .Rows.Count - 1
