@@ -31,12 +31,12 @@ Partial Public Class frmSavingsDailyTransaction
             PrintLine(1, Chr(17) & str)
             PrintLine(1, "-----------------------------------------------------------------------------------------------")
             LineCount = LineCount + 3
-            For i = 0 To .Rows.Count - 1
+            For i = 1 To .Rows.Count - 1
                 ' A row whose first cell trims to "TOTAL" (any case) gets a separator both before
                 ' and after it.
                 If UCase(Trim(.Item(i, 0))) = "TOTAL" Then
                     PrintLine(1, "-----------------------------------------------------------------------------------------------")
-                    LineCount = LineCount + 3
+                    LineCount = LineCount + 1
                 End If
                 str = ""
                 ' LSet and RSet pad or cut each cell to its width, so longer text is truncated.
@@ -61,7 +61,7 @@ Partial Public Class frmSavingsDailyTransaction
                     str = str & LSet(.Item(0, 0), 11)
                     str = str & Space(1) & LSet(.Item(0, 1), 14)
                     str = str & Space(1) & LSet(.Item(0, 2), 10)
-                    str = str & Space(1) & LSet(.Item(0, 3), 10)
+                    str = str & Space(1) & RSet(.Item(0, 3), 10)
                     str = str & Space(1) & RSet(.Item(0, 4), 10)
                     str = str & Space(1) & RSet(.Item(0, 5), 10)
                     str = str & Space(1) & RSet(.Item(0, 6), 14)
@@ -74,7 +74,7 @@ Partial Public Class frmSavingsDailyTransaction
 
                 If UCase(Trim(.Item(i, 0))) = "TOTAL" Then
                     PrintLine(1, "-----------------------------------------------------------------------------------------------")
-                    LineCount = LineCount + 3
+                    LineCount = LineCount + 1
                 End If
             Next
             PrintLine(1, "-----------------------------------------------------------------------------------------------")
