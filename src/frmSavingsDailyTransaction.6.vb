@@ -34,6 +34,7 @@ Partial Public Class frmSavingsDailyTransaction
                     If Trim(sSql) <> "" Then sSql += vbCrLf
                     sSql += Trim(RecTemp.Item("FlagDetails") & "") & " : " & Val(RecTemp.Item("Amount") & "")
                 Loop
+                RecTemp.Close()
                 ' If nothing matches, no message box is shown.
                 If Trim(sSql) <> "" Then MsgBox(sSql)
             End If
