@@ -9,7 +9,6 @@ Partial Public Class frmTagSplit
         Dim MainBranch As String = conset.TRANDB & ".Dbo."
 
         Con.ConnectionString = TranStr
-        Con.Open()
 
         Dim Str As String = ""
 
