@@ -18,10 +18,6 @@ Partial Public Class frmTagSplit
             ' connection unless multiple active result sets are enabled.
             DrCore.Close()
 
-            Dim ConLot As New SqlConnection
-            ConLot.ConnectionString = MainStr
-            ConLot.Open()
-
             ' Lists only lots that are neither completed nor deleted, ordered by lot, product and
             ' tag type. The inner join to Product leaves out lots whose product code has no match.
             Dim da1 As New SqlDataAdapter("select L.LotNo,convert(varchar, Idate, 103) LotDate,MetalCode,Proname,SubProName,isnull(Piece,0) Piece,isnull(GrsWeight,0)GrsWeight,isnull(NetWeight,0)NetWeight,isnull((select counter from " & MAINDB & ".dbo.PCounter where Countercode=L.Counter),'') CounterName,isnull(Amount,0)Amount,isnull((select Branch from " & MAINDB & ".dbo.Branch where Branchcode=L.Branch),'') BranchName,isnull(CPiece,0)CPiece,isnull(CGrsWeight,0)CGrsWeight,isnull(CNetWeight,0)CNetWeight,isnull(CAmount,0)CAmount,isnull(Completed,'')Completed,L.Rno,isnull(L.Branch,0)Branch,isnull(Counter,0)Counter,isnull(L.Procode,0)Procode,isnull(L.Subcode,0)Subcode,isnull((select Type from " & MAINDB & ".dbo.TagType where TagtypeCode=isnull(L.TagType,0)),'') TagTypeName,L.TagType,isnull(stnGrsWeight,0)stnGrsWeight,isnull(stnNetWeight,0)stnNetWeight,isnull(stnAmount,0)stnAmount,isnull(diaGrsWeight,0)diaGrsWeight,isnull(diaNetWeight,0)diaNetWeight,isnull(diaAmount,0)diaAmount,isnull(stnCGrsWeight,0)stnCGrsWeight,isnull(stnCNetWeight,0)stnCNetWeight,isnull(stnCAmount,0)stnCAmount,isnull(diaCGrsWeight,0)diaCGrsWeight,isnull(diaCNetWeight,0)diaCNetWeight,isnull(diaCAmount,0)diaCAmount,intLineSet,Maker,L.IssBranch from Lot L inner join " & MAINDB & ".dbo.Product P on p.procode=l.procode left outer join " & MAINDB & ".dbo.SubProduct S on S.Procode=P.Procode and S.Subcode=L.Subcode where isnull(completed,'')<>'Y' and isnull(L.de,'')<>'Y' order by Lotno,Proname,TagTypeName", TranCon)
@@ -112,6 +108,7 @@ Partial Public Class frmTagSplit
                     ' A null Maker becomes cuscode 0. If no customer matches, the combo stays
                     ' empty and no designer is preselected.
                     CboDesiner = FillComboBox1(CboDesiner, "Select CusName Name,CusCode Code from Customer where cuscode =" & Val(DrTemp!Maker & ""), MainCon, "", 1)
+                    DrTemp.Close()
                     If CboDesiner.Items.Count > 0 Then CboDesiner.Text = CboDesiner.Items(0)
 
                     ' The next field depends on BooBranch: branch selection when it is False,
@@ -131,6 +128,7 @@ Partial Public Class frmTagSplit
                         SqlStr = "select L.PRG,L.Piece,L.PurRate,L.SalRate,L.CusCode,L.LotNo,convert(varchar, Idate, 103) LotDate,Proname,SubProName,isnull(Piece,0) Piece,isnull(GrsWeight,0)GrsWeight,isnull(NetWeight,0)NetWeight,isnull((select counter from " & MAINDB & ".dbo.PCounter where Countercode=L.Counter),'') CounterName,isnull(Amount,0)Amount,isnull((select Branch from " & MAINDB & ".dbo.Branch where Branchcode=L.Branch),'') BranchName,isnull(CPiece,0)CPiece,isnull(CGrsWeight,0)CGrsWeight,isnull(CNetWeight,0)CNetWeight,isnull(CAmount,0)CAmount,isnull(Completed,'')Completed,L.Rno,isnull(L.Branch,0)Branch,isnull(Counter,0)Counter,isnull(L.Procode,0)Procode,isnull(L.Subcode,0)Subcode,Maker,OrderNo,StoneLine from Lot L inner join " & MAINDB & ".dbo.Product P on p.procode=l.procode left outer join " & MAINDB & ".dbo.SubProduct S on S.Procode=P.Procode and S.Subcode=L.Subcode where L.intlineset=" & Val(lblRno.Text) & " and lotno=" & Val(CboLot.Text) & " and isnull(L.de,'')<>'Y' and isnull(BillNo,'') not like 'ME%' and isnull(BType,'')<>'PART' "
                         SqlStr = SqlStr & " union all select L.PRG,L.Piece,L.PurRate,L.SalRate,L.CusCode,L.LotNo,convert(varchar, Idate, 103) LotDate,Null Proname,Null SubProName,isnull(Piece,0) Piece,isnull(GrsWeight,0)GrsWeight,isnull(NetWeight,0)NetWeight,isnull((select counter from " & MAINDB & ".dbo.PCounter where Countercode=L.Counter),'') CounterName,isnull(Amount,0)Amount,isnull((select Branch from " & MAINDB & ".dbo.Branch where Branchcode=L.Branch),'') BranchName,isnull(CPiece,0)CPiece,isnull(CGrsWeight,0)CGrsWeight,isnull(CNetWeight,0)CNetWeight,isnull(CAmount,0)CAmount,isnull(Completed,'')Completed,L.Rno,isnull(L.Branch,0)Branch,isnull(Counter,0)Counter,isnull(L.Procode,0)Procode,isnull(L.Subcode,0)Subcode,Maker,OrderNo,StoneLine from Lot L  where L.intlineset=" & Val(lblRno.Text) & " and lotno=" & Val(CboLot.Text) & " and isnull(L.de,'')<>'Y'  and (isnull(BillNo,'')  like 'ME%' or BType='Part') order by Lotno,Proname"
                     End If
+                    DrTemp.Close()
                     DrTemp = SKDATA(SqlStr, TranCon)
                     If DrTemp.Read Then
                         TxtLotPcs.Text = DrTemp!Piece
@@ -148,6 +146,7 @@ Partial Public Class frmTagSplit
 
                         ' The totals are filled in before the warning, so the user sees the full
                         ' and tagged figures of the used-up lot.
+                        DrTemp.Close()
                         MsgBox("Lot Over")
                         ' Only these company codes go on to TagPlusRep. Every other company starts
                         ' the next lot through the cmdLot click handler.
@@ -157,6 +156,7 @@ Partial Public Class frmTagSplit
                             cmdLot_Click(cmdLot, SKClick)
                         End If
                     Else
+                        DrTemp.Close()
                         MsgBox("Lot not Found")
                     End If
                 End If
