@@ -154,11 +154,10 @@ Partial Public Class frmTagSplit
             .Visible = True
             Dim OrCon As New SqlConnection
             OrCon.ConnectionString = TranStr
-            OrCon.Open()
             Dim i As Integer
             strquery = ""
             strquery = "Select 0 SNo,'' Sele,convert(varchar,RDate,103) OrderDate,OrderNo,RecIssno BillNo,StoneLine,(select top 1 SubSHName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) Product,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) " & _
-                             "Description,SubCode,Pieces,Weight,LessWeight DustWt,NetWeight,Remarks Work,convert(varchar,SDueDate,103) DueDates,SDueDate,(select top 1 Category from " & MAINDB & ".Dbo.Product where Procode=(select top 1 Procode from " & MAINDB & ".Dbo.SubProduct where SubCode=D.ProCode)) Category,Metal,Procode,RefNo,YearControl,Branch,RDate From JewelOrder D "
+                             "Description,SubCode,Pieces,Weight,LessWeight DustWt,NetWeight,Remarks Work,convert(varchar,SDueDate,103) DueDates,SDueDate,(select top 1 Category from " & MAINDB & ".Dbo.Product where Procode=(select top 1 Procode from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode)) Category,Metal,Procode,RefNo,YearControl,Branch,RDate From JewelOrder D "
             ' Only orders numbered from JO are listed, not flagged Y in de and with no SRDate.
             strquery = strquery & " where isnull(OrderNo,'') Like 'JO%' and  isnull(de,'')<>'Y' and isnull(SRDate,'')='' "
             ' For the company codes listed here the SIDate filter is skipped; every other company
