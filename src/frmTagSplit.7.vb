@@ -49,6 +49,7 @@ Partial Public Class frmTagSplit
                         ' and the weight stays as entered.
                         MsgBox("Product MisMatch")
                     End If
+                    MDataReader.Close()
                 Else
                 End If
             Else
@@ -107,11 +108,13 @@ Partial Public Class frmTagSplit
             If MainForm.RSS.Read Then
                 lblUserName.Text = MainForm.RSS.Item("OperName")
                 lblUserCode.Text = MainForm.RSS.Item("Oper_Code")
+                MainForm.RSS.Close()
                 StrPass = True
                 ' The lot combo is enabled only after an operator row matches.
                 CboLot.Enabled = True
                 CboLot.Focus()
             Else
+                MainForm.RSS.Close()
                 MsgBox("Invalid Password")
                 lblUserName.Text = ""
                 lblUserCode.Text = ""
@@ -174,8 +177,10 @@ Partial Public Class frmTagSplit
             If MainForm.RSS.Read Then
                 lblUserName.Text = MainForm.RSS.Item("OperName")
                 lblUserCode.Text = MainForm.RSS.Item("Oper_Code")
+                MainForm.RSS.Close()
                 CboLot.Focus()
             Else
+                MainForm.RSS.Close()
                 MsgBox("Invalid Password")
                 lblUserName.Text = ""
                 lblUserCode.Text = ""
