@@ -239,7 +239,7 @@ Partial Public Class frmTagSplit
             Dim LockInt As Integer
             Dim PersonName As String
             LockInt = 0
-            On Error GoTo 0
+            On Error GoTo DelErr
             PersonName = ""
             Dim UpCon As New SqlConnection(MainStr)
             Dim InCon As New SqlConnection(TranStr)
@@ -301,16 +301,21 @@ Partial Public Class frmTagSplit
             TmpCommand1.CommandText = "update JewelOrder set " & StrBranchDataTransfer11 & "Transfered='',TagID='' where TagId=@TagId and isnull(DeliveryDate,'')='' and isnull(de,'')<>'Y' "
             TmpCommand1.ExecuteNonQuery()
 
-0:
+DelErr:
             If Trim(Err.Description) <> "" Then
                 MsgBox(Err.Description)
                 If LockInt = 1 Then
                     InTran.Rollback()
                     UpTran.Rollback()
                 End If
+                UpCon.Close()
+                InCon.Close()
             Else
                 UpTran.Commit()
                 InTran.Commit()
+                On Error GoTo 0
+                UpCon.Close()
+                InCon.Close()
                 ' After both commits, the form is reset and the first lot in the list is loaded
                 ' again.
                 CmdAdd_Click(CmdAdd, SKClick)
