@@ -11,7 +11,6 @@ Partial Public Class frmTaged
         Dim Dt As DataSet
         Dim BSr As String = TRANDB & ".Dbo."
         Con.ConnectionString = TranStr
-        Con.Open()
         Dim Str As String = ""
         SKCLEAR("SKTAGRep" + Trim(Node_ID), RepTranCon)
         Str = "select RDate,TagId,"
