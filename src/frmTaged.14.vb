@@ -342,6 +342,8 @@ AlldelErr:
                         SalTran.Rollback()
                         SqlTran.Rollback()
                     End If
+                    If SalCon IsNot Nothing Then SalCon.Close()
+                    If SqlCon IsNot Nothing Then SqlCon.Close()
                     Exit Sub
                 Else
 
@@ -349,6 +351,9 @@ AlldelErr:
                     ' add-button handler then runs to refresh the form.
                     SqlTran.Commit()
                     SalTran.Commit()
+                    On Error GoTo 0
+                    SalCon.Close()
+                    SqlCon.Close()
                     MsgBox("Delete Over")
                     CmdAdd_Click(CmdAdd, SKClick)
 
