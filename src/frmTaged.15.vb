@@ -66,7 +66,7 @@ Partial Public Class frmTaged
                 If SkCon = 6 Then
                     Dim Vflag As Integer
                     Vflag = 0
-                    On Error GoTo 0
+                    On Error GoTo ErrHandler
 
 
                     BSTR = ""
@@ -148,7 +148,7 @@ Partial Public Class frmTaged
                                                   "and isnull(Flag,'')='RE' and isnull(RecIss,'')='R' "
                     bcmd.ExecuteNonQuery()
 
-0:
+ErrHandler:
                     ' A non-empty Err.Description means a step failed. Both connections are then
                     ' rolled back, so neither table keeps a partial delete.
                     If Trim(Err.Description) <> "" Then
@@ -160,6 +160,7 @@ Partial Public Class frmTaged
                     Else
                         Trans.Commit()
                         Ttrans.Commit()
+                        On Error GoTo 0
                         ' Resets the entry form, then selects the first lot and replays its
                         ' KeyDown so the list reloads.
                         CmdAdd_Click(CmdAdd, SKClick)
@@ -168,6 +169,8 @@ Partial Public Class frmTaged
                         End If
                         CboLot_KeyDown(CboLot, E1)
                     End If
+                    If Tcon IsNot Nothing Then Tcon.Close()
+                    If Con IsNot Nothing Then Con.Close()
                 End If
             End With
         End If
