@@ -133,6 +133,7 @@ Partial Public Class frmTaged
                     Else
                         MsgBox("Product MisMatch")
                     End If
+                    oDS.Close()
                 Else
 
                 End If
@@ -176,10 +177,12 @@ Partial Public Class frmTaged
                 If MainForm.RSS.Read Then
                     lblUserName.Text = MainForm.RSS("OperName")
                     lblUserCode.Text = MainForm.RSS("Oper_Code")
+                    MainForm.RSS.Close()
                     StrPass = True
                     CboLot.Enabled = True
                     CboLot.Focus()
                 Else
+                    MainForm.RSS.Close()
                     MsgBox("Invalid Password")
                     lblUserName.Text = ""
                     lblUserCode.Text = ""
@@ -223,7 +226,11 @@ Partial Public Class frmTaged
             End If
             Dim Brush As New Drawing2D.LinearGradientBrush(.DisplayRectangle, Color1, Color2, Drawing2D.LinearGradientMode.Vertical)
             Graphic.FillRectangle(Brush, .DisplayRectangle)
+            Brush.Dispose()
+            Graphic.Dispose()
+            Dim OldImage As Image = .BackgroundImage
             .BackgroundImage = G
+            If OldImage IsNot Nothing Then OldImage.Dispose()
             .Image = Nothing
         End With
     End Sub
@@ -275,8 +282,10 @@ Partial Public Class frmTaged
             If MainForm.RSS.Read Then
                 lblUserName.Text = MainForm.RSS("OperName")
                 lblUserCode.Text = MainForm.RSS("Oper_Code")
+                MainForm.RSS.Close()
                 CboLot.Focus()
             Else
+                MainForm.RSS.Close()
                 MsgBox("Invalid Password")
                 lblUserName.Text = ""
                 lblUserCode.Text = ""
