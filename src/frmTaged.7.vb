@@ -348,7 +348,7 @@ Partial Public Class frmTaged
                 Else
                     ' This is checked only when no sale is found, so a sold tag is always reported
                     ' as sold.
-                    Adors = SKDATA("Select * from Taged where Tagid='" & Replace(Trim(TxtTagNo.Text), "'", "''") & "' and isnull(OIdate,'')<>'' and isnull(de,'')<>'Y' Order by IDate Desc", TranCon)
+                    Adors = SKDATA("Select * from Taged where Tagid='" & Replace(Trim(TxtTagNo.Text), "'", "''") & "' and isnull(OIdate,'')<>'' and isnull(de,'')<>'Y' Order by OIDate Desc", TranCon)
                     If Adors.Read Then
                         MsgBox("This TagNo Already Approval Issue At " & Format(Adors("OIDate"), "dd/MMM/yyyy") & " BillNo : " & Val(Adors("RecIssNo") & ""))
                     Else
