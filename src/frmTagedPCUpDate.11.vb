@@ -259,6 +259,7 @@ Partial Public Class frmTagedPCUpDate
 #End Region
 
 #Region " Camara Photo "
+    Private Declare Function DestroyWindow Lib "user32" (ByVal hWnd As Integer) As Integer
 
     Private Sub cmdCamara_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdCamara.Click
         PhotoPicture.Visible = False
@@ -271,7 +272,7 @@ Partial Public Class frmTagedPCUpDate
         PhotoPicture1.Refresh()
         ' &H50000000 is WS_CHILD or'd with WS_VISIBLE, so the capture window is drawn inside
         ' PhotoPicture1. A handle of 0 means creation failed, and no messages are then sent.
-        hCap = capCreateCaptureWindow("Take a Camera Shot", &H50000000, 0, 0, PixelsToTwipsX(PhotoPicture1.Width), PixelsToTwipsY(PhotoPicture1.Height), PhotoPicture1.Handle.ToInt32(), 0)
+        hCap = capCreateCaptureWindow("Take a Camera Shot", &H50000000, 0, 0, PhotoPicture1.Width, PhotoPicture1.Height, PhotoPicture1.Handle.ToInt32(), 0)
         If hCap <> 0 Then
             SendMessage(hCap, WM_CAP_DRIVER_CONNECT, 0, Nothing)
             ' The preview rate is in milliseconds. 66 ms gives about 15 frames a second (1000
@@ -285,6 +286,8 @@ Partial Public Class frmTagedPCUpDate
         ' Disconnecting the driver hands the camera back, so the next camera click can connect
         ' again.
         CloseCam = SendMessage(hCap, WM_CAP_DRIVER_DISCONNECT, 0, Nothing)
+        If hCap <> 0 Then DestroyWindow(hCap)
+        hCap = 0
         PhotoPicture.Visible = True
         PhotoPicture1.Visible = False
         PhotoPicture.Refresh()
@@ -292,13 +295,17 @@ Partial Public Class frmTagedPCUpDate
     End Sub
     Private Sub cmdSnap_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSnap.Click
         Dim Web As New SKWEBCAMARA.SKWEBCAMClass
+        ' A snap that saves nothing (no capture window) leaves the file as it was, or missing; the
+        ' file's time tells a new shot from an older photo.
+        Dim Shot As Date = Nothing
+        If Dir(SKCurDir & "\" & Node_ID & ".jpg") <> "" Then Shot = FileDateTime(SKCurDir & "\" & Node_ID & ".jpg")
         ' Preview is paused while the frame is saved, then resumed.
         SendMessage(hCap, WM_CAP_SET_PREVIEW, 0, Nothing)
         ' The photo is stored as <SKCurDir>\<Node_ID>.jpg. Each snap or file pick on the same
         ' node overwrites the last one. The load below names it with the same case.
         Web.SKWeb(hCap, WM_SAVEDIB, 0, SKCurDir & "\" & Node_ID & ".jpg")
         SendMessage(hCap, WM_CAP_SET_PREVIEW, True, Nothing)
-        PhotoPicture.Load(SKCurDir & "/" & Node_ID & ".jpg")
+        If Dir(SKCurDir & "\" & Node_ID & ".jpg") <> "" AndAlso FileDateTime(SKCurDir & "\" & Node_ID & ".jpg") <> Shot Then PhotoPicture.Load(SKCurDir & "/" & Node_ID & ".jpg")
         ' Closing the camera after the snap shows the saved photo in PhotoPicture in place of
         ' the live preview.
         cmdCloseCamara_Click(cmdCloseCamara, e)
