@@ -12,7 +12,9 @@ Partial Public Class frmTagedPCUpDate
                 ' Only a tag that is not marked deleted (de not 'Y') and has no IDate counts as a
                 ' duplicate print; other tags print with no password.
                 Dim s As SqlClient.SqlDataReader = SKDATA("Select (Select Top 1 Metal from " & MAINDB & ".Dbo.Product where ProCode=(select Top 1 ProCode from " & MAINDB & ".dbo.Subproduct where subcode=t.subcode)) Metals, * from TagedPC T where isnull(de,'')<>'Y' and isnull(IDate,'')='' and TagId='" & Replace(Trim(TxtBarTagNo.Text), "'", "''") & "'", TranCon)
-                If s.Read Then
+                Dim Found As Boolean = s.Read
+                s.Close()
+                If Found Then
                     MsgMessage = "Enter the Password for Dublicate Tag Print"
                     MsgTitle = "Jewel Manager"
                     FrmMsgBox.TxtInput.PasswordChar = "*"
