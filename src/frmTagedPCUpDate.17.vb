@@ -16,7 +16,6 @@ Partial Public Class frmTagedPCUpDate
         Dim ds As DataSet
         Dim mDbname As String = TRANDB & ".Dbo."
         Con.ConnectionString = TranStr
-        Con.Open()
         Dim Mhead As String = ""
         SKCLEAR("SKTAGRep" & Trim(Node_ID), RepTranCon)
         Mhead = "select RDate,TagId,"
