@@ -1083,6 +1083,8 @@ Partial Public Class frmTagedPCUpDate
                             MsgBox("Generate Error Kindly ReTry")
                             MyTran.Rollback()
                             mTran.Rollback()
+                            mCon.Close()
+                            SqlCon.Close()
                             Exit Sub
 
                         End If
@@ -1103,6 +1105,8 @@ Partial Public Class frmTagedPCUpDate
                                 MyTran.Rollback()
                                 mTran.Rollback()
                                 MsgBox("Invalid TagNo", MsgBoxStyle.Critical, "S.Solsatro")
+                                mCon.Close()
+                                SqlCon.Close()
                                 Exit Sub
                             End If
 
@@ -1260,6 +1264,8 @@ Partial Public Class frmTagedPCUpDate
                                                         MyTran.Rollback()
                                                         mTran.Rollback()
                                                         MsgBox("Alpha Numeric Tag Generate Failure, Kindly ReTry.")
+                                                        mCon.Close()
+                                                        SqlCon.Close()
                                                         Exit Sub
                                                     End If
 
@@ -1857,9 +1863,14 @@ ErrLine:
                     mTran.Rollback()
                     MyTran.Rollback()
                 End If
+                If mCon IsNot Nothing Then mCon.Close()
+                If SqlCon IsNot Nothing Then SqlCon.Close()
             Else
                 MyTran.Commit()
                 mTran.Commit()
+                On Error GoTo 0
+                mCon.Close()
+                SqlCon.Close()
                 MsgBox("Saved TagNo  " & StrAvail, MsgBoxStyle.Information, "S.Solsatro")
 
                 Dim rsOpenDate As SqlDataReader
@@ -1879,7 +1890,7 @@ ErrLine:
                         MsgBox("Date Session Failed")
                         Me.Close()
                     End If
-
+                    rsOpenDate.Close()
                 End If
 
                 CmdAdd_Click(CmdAdd, SKClick)
