@@ -134,6 +134,7 @@ Partial Public Class frmTagedPCUpDate
                     Else
                         MsgBox("Product MisMatch")
                     End If
+                    RSC.Close()
                 Else
                 End If
             Else
@@ -191,6 +192,7 @@ Partial Public Class frmTagedPCUpDate
                     StrPass = False
                     TxtOper_Pass.Focus()
                 End If
+                MainForm.RSS.Close()
             End If
         ElseIf e.KeyCode = Keys.Escape Then
             StrPass = False
@@ -235,7 +237,11 @@ Partial Public Class frmTagedPCUpDate
             rect = .DisplayRectangle
             gBrush = New Drawing2D.LinearGradientBrush(rect, c1, c2, Drawing2D.LinearGradientMode.Vertical)
             myGraphics.FillRectangle(gBrush, rect)
+            gBrush.Dispose()
+            myGraphics.Dispose()
+            Dim OldImage As Image = .BackgroundImage
             .BackgroundImage = myBMP
+            If OldImage IsNot Nothing Then OldImage.Dispose()
             .Image = Nothing
         End With
     End Sub
@@ -297,6 +303,7 @@ Partial Public Class frmTagedPCUpDate
                 CboLot.Enabled = False
                 TxtOper_Pass.Focus()
             End If
+            MainForm.RSS.Close()
         End If
     End Sub
 
