@@ -89,7 +89,7 @@ Partial Public Class FrmTagedScan
                 End If
                 If Val(DR!Subcode & "") > 0 Then
                     Me.CboProduct = FillComboBox1(Me.CboProduct, "select SubProName Name,Subcode Code from SubProduct where Subcode=" & Val(DR!Subcode & ""), MainCon, "", 1)
-                    Me.CboProduct.Text = CboProduct.Items(0)
+                    If Me.CboProduct.Items.Count > 0 Then Me.CboProduct.Text = CboProduct.Items(0)
                 End If
                 Me.TxtRateId.Text = Trim(DR("rateid") & "")
                 Me.TxtPieces.Text = Trim(DR("pieces") & "")
