@@ -37,7 +37,7 @@ Partial Public Class FrmTesting
         SkTimer.Enabled = True
         ' This runs after the lists are filled, so RadioNew's Click handler sees the loaded combo
         ' boxes.
-        RadioNew.PerformClick()
+        RadioNew_Click(RadioNew, SKClick)
     End Sub
 
     Public Sub New()
@@ -168,6 +168,7 @@ Partial Public Class FrmTesting
         If rs.Read Then
             MetalCode = Trim(rs("MetalCode") & "")
         End If
+        rs.Close()
         If Trim(MetalCode) = "" Then
             MsgBox("Invalid Metal")
             Exit Sub
