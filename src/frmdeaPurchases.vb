@@ -46,6 +46,7 @@ Partial Public Class FrmDeaPurchase
             DayBegin = Format(rsBank("ServerDates"), "HHmmss")
         Else
             MsgBox("Generate Error Kindly ReTry")
+            rsBank.Close()
             Exit Sub
         End If
         rsBank.Close()
@@ -83,9 +84,11 @@ ReTry:
 
                 Cnt = 1
 
-                MainForm.StrSql = New SqlCommand("Select GetDate() ServerDates,* from " & TRANDB & ".Dbo.BControl", MainCon)
-                MainForm.StrSql.Connection.Open()
+                ' Lok is set first, so a second save waits here until this one commits.
+                MainForm.StrSql = New SqlCommand("Update Bcontrol set Lok='Y'", TranCon)
+                MainForm.StrSql.Transaction = TRANS
                 MainForm.StrSql.ExecuteNonQuery()
+                MainForm.StrSql.CommandText = "Select GetDate() ServerDates,* from " & TRANDB & ".Dbo.BControl"
                 MainForm.RSS = MainForm.StrSql.ExecuteReader
                 RecIssNo = 1
                 IRefNo = 1
@@ -1096,9 +1099,9 @@ ERR1:
                 If MsgBox(Err.Description & "Are You Continue", vbYesNo) = vbYes Then
                     If Cnt = 1 Then TRANS.Rollback()
                     Err.Description = ""
-                    GoTo ReTry
+                    Resume ReTry
                 Else
-                    TRANS.Rollback()
+                    If Cnt = 1 Then TRANS.Rollback()
 
                     Err.Description = ""
                 End If
