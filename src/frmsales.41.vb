@@ -296,6 +296,8 @@ Partial Public Class FrmSales
             EmpDetl(6) = LSet("Total", 7)
             EmpDetl(7) = RSet(IIf(Val(PrnTotal) = 0, "", Format(Val(PrnTotal), "0.00")), 11)
             F2 = EmpDetl(0) & " " & EmpDetl(1) & " " & EmpDetl(2) & " " & EmpDetl(3) & " " & EmpDetl(4) & " " & EmpDetl(5) & " " & EmpDetl(6) & " " & EmpDetl(7)
+            J = J + 1
+            PrintLine(1, Chr(27) & Chr(18) & Space(62) & EmpDetl(6) & EmpDetl(7))
             If J >= 17 Then
                 PrintLine(1, Chr(12))
                 CompanyHead()
@@ -416,7 +418,7 @@ Partial Public Class FrmSales
                         DisAmt = Val(DisAmt) + Val(Trim(.Rows(yy).Cells("Amounts").Value & ""))
                     Else
 
-                        If UCase(Trim(EmpDetl(0))) = "ORDER" And UCase(Trim(.Rows(yy).Cells("RecIss").Value & "")) = "I" Then
+                        If UCase(Trim(LSet(Trim(.Rows(yy).Cells("Details").Value & ""), 7))) = "ORDER" And UCase(Trim(.Rows(yy).Cells("RecIss").Value & "")) = "I" Then
                         Else
                             IssAmt = Val(IssAmt) + Val(Trim(.Rows(yy).Cells("Amounts").Value & ""))
                         End If
