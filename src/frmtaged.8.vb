@@ -34,7 +34,9 @@ Partial Public Class frmTaged
                     Dim SSql As String = "Select (Select Top 1 Metal from " & MAINDB & ".Dbo.Product with (nolock) where ProCode=(select Top 1 ProCode from " & MAINDB & ".dbo.SubProduct with (nolock) where subcode=t.subcode)) Metals, * from Taged T where isnull(de,'')<>'Y' and isnull(IDate,'')='' and TagId='" & Replace(Trim(TxtBarTagNo.Text), "'", "''") & "'"
                     Dim Dr As SqlClient.SqlDataReader
                     Dr = SKDATA(SSql, TranCon)
-                    If Dr.Read Then
+                    Dim TagFound As Boolean = Dr.Read
+                    Dr.Close()
+                    If TagFound Then
                         MsgMessage = "Enter the Password for Dublicate Tag Print"
                         MsgTitle = "S.Solsatro"
                         FrmMsgBox.TxtInput.PasswordChar = "*"
@@ -94,8 +96,9 @@ Partial Public Class frmTaged
                                 Next
                             Next
                             TxtBarTagNo.Text = ""
-                            ' A part-filled sticker row is flushed only while handling the last
-                            ' grid row, so that row must be selected for it to print.
+                        End If
+                            ' A part-filled sticker row is flushed while handling the last
+                            ' grid row, whether or not that row is selected.
                             If ChkMultySticker.Checked = True And I = .Rows.Count - 1 Then
                                 If PrintCol > 0 Then
 
@@ -115,8 +118,6 @@ Partial Public Class frmTaged
                                 End If
 
                             End If
-
-                        End If
                     Next
                 End With
             Case Keys.Delete
