@@ -23,6 +23,7 @@ Partial Module conset
             Exit Function
         End If
 
+        Dim oldPrs As Process() = Process.GetProcessesByName("EXCEL")
         Dim xlApp As Object
         xlApp = StartExcel()
         If xlApp Is Nothing Then
@@ -149,7 +150,7 @@ Sp:
 
                         Next
                         If z3 > 0 Then
-                            If Trim(Msf(Msf.Rows.Count - 2, v1) & "") = Trim(f1) Then
+                            If Msf.Rows.Count >= 2 AndAlso Trim(Msf(Msf.Rows.Count - 2, v1) & "") = Trim(f1) Then
                                 xlApp.Range(xlApp.Cells(z3, v1 + 1), xlApp.Cells(Msf.Rows.Count, v1 + 1)).Merge()
                                 xlApp.Cells(z3, v1 + 1).VerticalAlignment = -4108
                             End If
@@ -228,7 +229,7 @@ Sp:
                     Next
 
                     If z3 > 0 Then
-                        If Trim(xlApp.Cells(l + 1, x - 1).value & "") = Trim(f1) Then
+                        If x > 1 AndAlso Trim(xlApp.Cells(l + 1, x - 1).value & "") = Trim(f1) Then
                             xlApp.Range(xlApp.Cells(l + 1, z3), xlApp.Cells(l + 1, x)).Merge()
                             xlApp.Cells(l + 1, z3).HorizontalAlignment = -4108
                         End If
@@ -242,7 +243,8 @@ Sp:
                 Next l
 
                 i = pth
-                xlApp.ActiveCell.Worksheet.SaveAs(i)
+                ' 56 is Excel's xlExcel8, the format of an .xls file.
+                If LCase(Path.GetExtension(i)) = ".xls" Then xlApp.ActiveCell.Worksheet.SaveAs(i, 56) Else xlApp.ActiveCell.Worksheet.SaveAs(i)
 
                 Marshal.ReleaseComObject(xlApp)
 
@@ -253,12 +255,13 @@ Sp:
             Catch ex As Exception
                 MsgBox(ex.Message)
             End Try
-            ' Every process named EXCEL is ended, including ones this method did not start.
+            ' The EXCEL processes that were running before this method started are left alone.
             Dim prs As Process() = Process.GetProcessesByName("EXCEL")
 
             For Each prs1 As Process In prs
-                prs1.Kill()
+                If Not Array.Exists(oldPrs, Function(o) o.Id = prs1.Id) Then prs1.Kill()
             Next
+            If Not flg Then Return flg
 
             Dim ExcelApp As Object
             ExcelApp = StartExcel()
@@ -266,7 +269,7 @@ Sp:
                 MsgBox("It appears that Excel is not installed on this machine. This " & "operation requires MS Excel to be installed on this " & "machine.", MsgBoxStyle.Critical)
             Else
 
-                ' The saved file is reopened in a new visible instance even if the export failed.
+                ' The saved file is reopened in a new visible instance.
                 ExcelApp.Workbooks.Open(pth)
                 ExcelApp.Visible = True
 

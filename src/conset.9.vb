@@ -307,7 +307,7 @@ ER1:
             For c = 0 To Lst.Columns.Count - 1
                 xlApp.Columns(c + 1).AutoFit()
             Next
-            xlApp.ActiveCell.Worksheet.SaveAs(pth)
+            If LCase(IO.Path.GetExtension(pth)) = ".xls" Then xlApp.ActiveCell.Worksheet.SaveAs(pth, 56) Else xlApp.ActiveCell.Worksheet.SaveAs(pth)
             xlApp.Workbooks.Open(pth)
             xlApp.Visible = True
             Return True

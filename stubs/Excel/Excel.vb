@@ -98,7 +98,7 @@ Namespace ExcelStandIn
         End Sub
 
         ''' <summary>Would save the workbook; the stand-in writes no file.</summary>
-        Public Sub SaveAs(ByVal FileName As String)
+        Public Sub SaveAs(ByVal FileName As String, Optional ByVal FileFormat As Object = Nothing)
         End Sub
 
         Friend Function Cells(ByVal Row As Integer, ByVal Column As Integer) As Range
