@@ -116,7 +116,7 @@ Partial Public Class TransactionRecFrm
                 ' In edit mode the rows of the entry being edited are left out of the totals, so
                 ' the grid shows each bill's position before that entry. The date match compares
                 ' upper-cased dd/MMM/yyyy text, so ERDate must be in that form.
-                If Val(DRec!RefNo & "") = Val(ERefno) And Val(DRec!RecIssNo & "") = Val(ERecIssNo) And UCase(Format(DRec!RDate, "dd/MMM/yyyy")) = UCase(Trim(ERDate)) Then
+                If Val(DRec!RefNo & "") = Val(ERefno) And Val(DRec!RecIssNo & "") = Val(ERecIssNo) And UCase(Format(DRec!RDate, "dd/MMM/yyyy")) = UCase(Trim(ERDate)) And UCase(Trim(DRec!YearControl & "")) = UCase(Trim(EYearControl)) And Val(DRec!Branch & "") = Val(EBranch) Then
 
                 Else
                     ' RecIss 'R' counts as a receipt, column 4 and TextBox25. Any other value
@@ -336,7 +336,7 @@ Partial Public Class TransactionRecFrm
             ' others positive. It matches on bill number only, so every grid row for that bill
             ' gets the value. If the entry has several rows for one bill, the last one read is
             ' what stays.
-            StrQue = "Select * from OutStanding with (nolock) where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and RefNo=" & Val(ERefno) & " and RecIssNo=" & Val(ERecIssNo) & " and RDate='" & Replace(Trim(ERDate), "'", "''") & "' and isnull(Billno,'')<>'' and isnull(de,'')<>'Y' Order by BillNo,RDate"
+            StrQue = "Select * from OutStanding with (nolock) where isnull(de,'')<>'Y' and CusCode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & " and RefNo=" & Val(ERefno) & " and RecIssNo=" & Val(ERecIssNo) & " and YearControl='" & Replace(Trim(EYearControl), "'", "''") & "' and RDate='" & Replace(Trim(ERDate), "'", "''") & "' and Branch=" & Val(EBranch) & " and isnull(Billno,'')<>'' and isnull(de,'')<>'Y' Order by BillNo,RDate"
             DRec = conset.SKDATA(StrQue, conset.TranCon)
 
             Dim StrSearchRow As Integer
