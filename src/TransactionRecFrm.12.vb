@@ -289,7 +289,7 @@ Partial Public Class TransactionRecFrm
                 PrintLine(1, "Details              Wt/Amt     Touch      Wt/Amt")
                 PrintLine(1, "-------------------------------------------------")
             End If
-            If Not dr.Item("proname") Is DBNull.Value Then Bline = Trim(dr.Item("proname"))
+            Bline = Trim(dr.Item("proname") & "")
             ' Product names longer than 15 characters are cut to fit the Details column.
             Bline = LSet(IIf(Trim(Bline) = "", "", Trim(Bline)), 15)
             If Not dr.Item("Rate") Is DBNull.Value Then Touch = IIf(dr.Item("Rate") = 0, "", Format(dr.Item("Rate"), "0.00"))

@@ -185,7 +185,7 @@ Partial Public Class TransactionRecFrm
             End If
             ' LSet pads or cuts the product name to 12 characters, so longer names lose their
             ' tail.
-            If IsDBNull(reader("proname")) = False Then Sdate = Trim(reader.Item("proname"))
+            Sdate = Trim(reader.Item("proname") & "")
 
             Sdate = LSet(IIf(Trim(Sdate) = "", "", Trim(Sdate)), 12)
 

@@ -181,9 +181,7 @@ Partial Public Class TransactionRecFrm
                 PrintLine(1, "----------------------------------------------")
             End If
 
-            If Rs1!proname Is System.DBNull.Value = False Then
-                EP = Trim(Rs1!proname)
-            End If
+            EP = Trim(Rs1!proname & "")
 
             ' Names longer than 12 characters are cut by LSet, so the columns to the right stay
             ' aligned.

@@ -206,9 +206,7 @@ Partial Public Class TransactionRecFrm
                 PrintLine(1, "------------------------------------------------------------------")
             End If
 
-            If Not Rs1.Item("proname") Is DBNull.Value Then
-                TDate = Trim(Rs1.Item("proname"))
-            End If
+            TDate = Trim(Rs1.Item("proname") & "")
             TDate = LSet(IIf(Trim(TDate) = "", "", Trim(TDate)), 32)
             If Not Rs1.Item("Rate") Is DBNull.Value Then
                 ' A zero rate prints as a blank column rather than 0.00.

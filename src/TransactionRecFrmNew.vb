@@ -130,7 +130,7 @@ Partial Public Class TransactionRecFrm
                 PrintLine(1, "------------------------------------------------------------------")
             End If
 
-            If rs.Item("proname") Is DBNull.Value = False Then Vat = Trim(rs.Item("proname"))
+            Vat = Trim(rs.Item("proname") & "")
             Vat = LSet(IIf(Trim(Vat) = "", "", Trim(Vat)), 32)
 
             If rs.Item("Rate") Is DBNull.Value = False Then Itemcode = IIf(rs.Item("Rate") = 0, "", Format(rs.Item("Rate"), "0.00"))
