@@ -443,6 +443,7 @@ Partial Public Class TransactionRecFrm
                 ' The making charge basis follows the same order: McPer, McPcs, Mcfix, then
                 ' McGM. These are shown with two decimals, not three.
                 Bline = LSet("Mak  : ", 21)
+                WtTxt = ""
 
                 If Not dr.Item("McPer") Is DBNull.Value Then WtTxt = IIf(dr.Item("McPer") = 0, "", Format(dr.Item("McPer"), "0.00") & "  %")
                 If Trim(WtTxt) = "" Then

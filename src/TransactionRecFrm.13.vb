@@ -359,6 +359,7 @@ Partial Public Class TransactionRecFrm
 
             If Val(reader("MakCharge") & "") <> 0 Then
                 Sdate = LSet("Mak  : ", 21)
+                amthead = ""
 
                 ' The basis shown is the first nonzero of McPer, McPcs, Mcfix and McGM, marked
                 ' with "%", "/P", "/F" or "/G".

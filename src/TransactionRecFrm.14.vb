@@ -406,6 +406,7 @@ Partial Public Class TransactionRecFrm
             ' "12.50 /P".
             If Val(Rs1!MakCharge & "") <> 0 Then
                 EP = LSet("Mak  : ", 21)
+                EP1 = ""
 
                 If Rs1!McPer Is System.DBNull.Value = False Then
                     EP1 = IIf(Rs1!McPer = 0, "", (Format(Rs1!McPer, "0.00") + "  %"))

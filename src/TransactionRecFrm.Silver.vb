@@ -399,6 +399,7 @@ Partial Public Class TransactionRecFrm
             ' then per gram.
             If Val(Rs1.Item("MakCharge") & "") <> 0 Then
                 TDate = LSet("Mak  : ", 38)
+                Str = ""
                 If Not Rs1.Item("McPer") Is DBNull.Value Then
                     Str = IIf(Rs1.Item("McPer") = 0, "", Format(Rs1.Item("McPer"), "0.00") & "  %")
                 End If

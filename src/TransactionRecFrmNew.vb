@@ -247,6 +247,7 @@ Partial Public Class TransactionRecFrm
 
             If Val(CStr(rs.Item("MakCharge") & "")) <> 0 Then
                 Vat = LSet("Mak  : ", 38)
+                Narr = ""
 
                 If rs.Item("McPer") Is DBNull.Value = False Then Narr = IIf(rs.Item("McPer") = 0, "", Format(rs.Item("McPer"), "0.00") & "  %")
                 If Trim(Narr) = "" Then If rs.Item("McPcs") Is DBNull.Value = False Then Narr = IIf(rs.Item("McPcs") = 0, "", Format(rs.Item("McPcs"), "0.00") & " /P")
