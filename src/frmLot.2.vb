@@ -23,6 +23,7 @@ Partial Public Class frmLot
             MsgBox("Date Session Failed")
             Me.Close()
         End If
+        If Not Rs.IsClosed Then Rs.Close()
         CboProName = FillComboBox1(CboProName, "select Proname Name,Procode Code from Product with (nolock) where isnull(Active,'')<>'N' " & Productfilter & " Order by Name", MainCon, "", 1)
         ' When DEFAULTBRANCHCODE is non-zero, that branch is listed first (Rno 1) ahead of all
         ' others (Rno 2). When it is zero, branches are listed alphabetically.
@@ -197,7 +198,8 @@ Partial Public Class frmLot
                 Rs = SKDATA("select * from Product with (nolock) where isnull(active,'')<>'N' and isnull(PCounter,0)=" & Val(Trim(Mid(CboPCounter.Text, InStr(Trim(CboPCounter.Text), "`") + 1))) & " and Procode=" & Val(Trim(Mid(CboProName.Text, InStr(Trim(CboProName.Text), "`") + 1))) & "", MainCon)
                 ' A product and counter mismatch can be accepted. The prompt defaults to No, so
                 ' pressing Enter keeps focus on the counter.
-                If Rs.Read = False Then If MsgBox("Product and Counter MisMatch Are You Allow", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "R.Anand") = MsgBoxResult.No Then CboPCounter.Focus() : Exit Sub
+                If Rs.Read = False Then If MsgBox("Product and Counter MisMatch Are You Allow", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "R.Anand") = MsgBoxResult.No Then Rs.Close() : CboPCounter.Focus() : Exit Sub
+                If Not Rs.IsClosed Then Rs.Close()
             End If
             TxtRateId.Focus()
         ElseIf e.KeyCode = Keys.F1 Then

@@ -18,6 +18,7 @@ Partial Public Class frmLot
             ' no product row is found.
             Metal = UCase(Trim(rs!Metal & ""))
         End If
+        If Not rs.IsClosed Then rs.Close()
         With LstAdd
             For i As Integer = 0 To .Items.Count - 1
                 ' Under that offset, SubItems(23) is the product-name column written by Add(22),
