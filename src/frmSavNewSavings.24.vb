@@ -189,7 +189,7 @@ Partial Public Class frmSavNewSavings
                     ' blank charge stores 0.00.
                     If InStr(Trim(TxtBankCharge.Text), "%") > 0 Then
                         .Items(.Items.Count - 1).SubItems.Add(5).Text = Val(Trim(Mid(Trim(TxtBankCharge.Text), 1, InStr(Trim(TxtBankCharge.Text), "%") - 1)))
-                        .Items(.Items.Count - 1).SubItems.Add(6).Text = Format(Val(Val(TxtChqAmt.Text) * Val(Trim(Mid(Trim(TxtBankCharge.Text), 1, InStr(Trim(TxtBankCharge.Text), "%") - 1)))) / 100, "0.00")
+                        .Items(.Items.Count - 1).SubItems.Add(6).Text = Format(Val(Math.Abs(Val(TxtChqAmt.Text)) * Val(Trim(Mid(Trim(TxtBankCharge.Text), 1, InStr(Trim(TxtBankCharge.Text), "%") - 1)))) / 100, "0.00")
                     Else
                         .Items(.Items.Count - 1).SubItems.Add(5).Text = 0
                         .Items(.Items.Count - 1).SubItems.Add(6).Text = Format(Val(TxtBankCharge.Text), "0.00")
