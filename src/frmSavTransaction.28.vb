@@ -225,11 +225,11 @@ Partial Public Class frmSavTransaction
                     LvColl.Items(LvColl.Items.Count - 1).SubItems.Add(4).Text = Format(DtpChqDate.Value, "dd/MMM/yyyy")
                     If InStr(Trim(TxtBankCharge.Text), "%") > 0 Then
                         LvColl.Items(LvColl.Items.Count - 1).SubItems.Add(5).Text = Val(Trim(Mid(Trim(TxtBankCharge.Text), 1, InStr(Trim(TxtBankCharge.Text), "%") - 1)))
-                        ' A percentage charge is worked out on the typed amount. For example,
+                        ' A percentage charge is worked out on the typed amount without its sign. For example,
                         ' 10000 at "1.5%" stores 1.5 in the percent column and 150.00 as the
                         ' charge. Without a "%" the text is taken as a flat charge and the percent
                         ' column is 0.
-                        LvColl.Items(LvColl.Items.Count - 1).SubItems.Add(6).Text = Format(Val(Val(TxtChqAmt.Text) * Val(Trim(Mid(Trim(TxtBankCharge.Text), 1, InStr(Trim(TxtBankCharge.Text), "%") - 1)))) / 100, "0.00")
+                        LvColl.Items(LvColl.Items.Count - 1).SubItems.Add(6).Text = Format(Val(Math.Abs(Val(TxtChqAmt.Text)) * Val(Trim(Mid(Trim(TxtBankCharge.Text), 1, InStr(Trim(TxtBankCharge.Text), "%") - 1)))) / 100, "0.00")
                     Else
                         LvColl.Items(LvColl.Items.Count - 1).SubItems.Add(5).Text = 0
                         LvColl.Items(LvColl.Items.Count - 1).SubItems.Add(6).Text = Format(Val(TxtBankCharge.Text), "0.00")
