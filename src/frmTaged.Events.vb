@@ -1179,6 +1179,7 @@ REMOVE_ADDITIONAL:
                 End If
             Else : .Items(.Items.Count - 1).SubItems.Add(9).Text = "T"
             End If
+            rs_Rs.Close()
             .Items(.Items.Count - 1).SubItems.Add(10).Text = Val(Mid(CboStTagType.Text, InStr(Trim(CboStTagType.Text), "`") + 1))
             .Items(.Items.Count - 1).SubItems.Add(11).Text = Val(Mid(CboStSize.Text, InStr(Trim(CboStSize.Text), "`") + 1))
             ' C-mode weight is stored divided by 5. Every other mode, and a zero weight, stores
@@ -1573,11 +1574,10 @@ REMOVE_ADDITIONAL:
             .Visible = True
             Dim OrCon As New SqlConnection
             OrCon.ConnectionString = TranStr
-            OrCon.Open()
             Dim i As Integer
             strquery = ""
             strquery = "Select 0 SNo,'' Sele,convert(varchar,RDate,103) OrderDate,OrderNo,RecIssno BillNo,StoneLine,(select top 1 SubSHName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) Product,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) " & _
-                             "Description,SubCode,Pieces,Weight,LessWeight DustWt,NetWeight,Remarks Work,convert(varchar,SDueDate,103) DueDates,SDueDate,(select top 1 Category from " & MAINDB & ".Dbo.Product where Procode=(select top 1 Procode from " & MAINDB & ".Dbo.SubProduct where SubCode=D.ProCode)) Category,Metal,Procode,RefNo,YearControl,Branch,RDate From JewelOrder D "
+                             "Description,SubCode,Pieces,Weight,LessWeight DustWt,NetWeight,Remarks Work,convert(varchar,SDueDate,103) DueDates,SDueDate,(select top 1 Category from " & MAINDB & ".Dbo.Product where Procode=(select top 1 Procode from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode)) Category,Metal,Procode,RefNo,YearControl,Branch,RDate From JewelOrder D "
             ' Only orders numbered from JO are listed, not flagged Y in de and with no SRDate.
             strquery = strquery & " where isnull(OrderNo,'') Like 'JO%' and  isnull(de,'')<>'Y' and isnull(SRDate,'')='' "
             ' For the company codes listed here the SIDate filter is skipped; every other company
