@@ -54,7 +54,6 @@ Partial Public Class frmTaged
                     Dim StrFilter As String = " Select 0 Rno,convert(varchar,RDate,103) PlusDate,TagID,(Select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) SubProName,sum(Pieces) Pieces,sum(GrsWeight) GrsWeight,RateID,(Select top 1 CusName from " & MAINDB & ".Dbo.Customer where CusCode=D.Maker) VendorName,Branch,RDate,SubCode,RefNo,LotNo,LotIntLineSet from NonTaged D where RecIss='R' and Tagid='" & Replace(Trim(TxtTagNo.Text), "'", "''") & "' and isnull(de,'')<>'Y' and isnull(Flag,'')='RE' and isnull(Branch,0)=" & Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1))) & "" &
                    " group by TagID,SubCode,RateID,Maker,Branch,RDate,SubCode,RefNo,LotNo,LotIntLineSet Order by RDate,RefNo,LotNo,LotIntLineSet "
                     Dim ObjPCommand As New SqlConnection(TranStr)
-                    ObjPCommand.Open()
                     Dim Objtend As New SqlDataAdapter(StrFilter, ObjPCommand)
                     Dim TenDataSet As New DataSet
                     Objtend.Fill(TenDataSet, "SKNonTagPRep" & Node_ID)
@@ -112,7 +111,7 @@ Partial Public Class frmTaged
             End If
             If Val(SkTagCon!Subcode & "") > 0 Then
                 CboSubProName = FillComboBox1(CboSubProName, "select SubProName Name,Subcode Code from SubProduct with (nolock) where isnull(active,'')<>'N' and Subcode=" & Val(SkTagCon!Subcode & ""), MainCon, "", 1)
-                CboSubProName.Text = CboSubProName.Items(0)
+                If CboSubProName.Items.Count > 0 Then CboSubProName.Text = CboSubProName.Items(0)
             End If
             If Val(SkTagCon!TagType & "") > 0 Then
                 CboTagType = FillComboBox1(CboTagType, "select Type Name,TagTypecode Code from Tagtype with (nolock) where TagTypeCode=" & Val(SkTagCon!TagType & ""), MainCon, "", 1)
@@ -323,7 +322,7 @@ Partial Public Class frmTaged
         If SkCon = vbYes Then
             Dim i As Integer
             i = 0
-            On Error GoTo 0
+            On Error GoTo ErrDelete
             StrCon = ""
             'Retrive Master Connection Source Information
             Dim MainCon1 As SqlConnection
@@ -387,16 +386,21 @@ Partial Public Class frmTaged
             ' Clears the tag number from undelivered, undeleted orders that point at this tag.
             ObjTranCommand.CommandText = "update JewelOrder set " & StrBranchDataTransfer11 & "Transfered='',TagID='' where TagId='" & Replace(Trim(TxtTagNo.Text), "'", "''") & "' and isnull(DeliveryDate,'')='' and isnull(de,'')<>'Y' "
             ObjTranCommand.ExecuteNonQuery()
-0:          If Trim(Err.Description) <> "" Then
+ErrDelete:  If Trim(Err.Description) <> "" Then
                 MsgBox(Err.Description)
                 If i = 1 Then
                     tTransTran1.Rollback()
                     tTransMainTran1.Rollback()
                 End If
+                MainCon1.Close()
+                TranCon1.Close()
                 Exit Sub
             End If
             tTransMainTran1.Commit()
             tTransTran1.Commit()
+            On Error GoTo 0
+            MainCon1.Close()
+            TranCon1.Close()
             ' After the commit the form is reset and the first lot, if any, is reloaded. The Count
             ' check avoids Items(0) on an empty list.
             CmdAdd_Click(CmdAdd, SKClick)
