@@ -162,7 +162,6 @@ Partial Public Class frmTagSplit
         ' TranCon.
         Dim Con As New SqlConnection
         Con.ConnectionString = MainStr
-        Con.Open()
         StrBranchDataTransfer11 = ""
         Dt = New DataTable
         Da = New SqlDataAdapter("Select * from branch Order by BranchCode", Con)
