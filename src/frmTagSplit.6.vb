@@ -90,6 +90,7 @@ Partial Public Class frmTagSplit
                     ' With no product row, the line is likewise stored as "T".
                     .Items(.Items.Count - 1).SubItems.Add(9).Text = "T"
                 End If
+                RSTAG.Close()
 
                 .Items(.Items.Count - 1).SubItems.Add(10).Text = Val(Mid(CboStTagType.Text, InStr(Trim(CboStTagType.Text), "`") + 1))
                 .Items(.Items.Count - 1).SubItems.Add(11).Text = Val(Mid(CboStSize.Text, InStr(Trim(CboStSize.Text), "`") + 1))
