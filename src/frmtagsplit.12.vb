@@ -88,6 +88,7 @@ Partial Public Class frmTagSplit
                 ' File number 1 must be free here. OpenMode.Output replaces any earlier
                 ' StkReport.txt.
                 FileOpen(1, conset.SKCurDir & "\StkReport.txt", OpenMode.Output, OpenAccess.Write, OpenShare.Default, Len(1))
+                Try
                 Header = "PLUS REPORT"
                 ' Escape sequences go into the file as raw bytes, so it must reach the printer
                 ' unchanged, as the batch file's type-to-Prn does.
@@ -181,7 +182,9 @@ Partial Public Class frmTagSplit
                 PrintLine(1, " ")
                 PrintLine(1, " ")
                 PrintLine(1, Chr(27) & "i")
+                Finally
                 FileClose(1)
+                End Try
                 ' The batch file is written only when absent. An existing one keeps whatever path
                 ' it was created with.
                 If Dir(conset.SKCurDir & "\StkReport40.Bat") = "" Then
