@@ -97,6 +97,7 @@ Partial Public Class frmTaged
                 PrnStr = New String(5) {}
                 LstSubPro = ""
                 FileOpen(1, SKCurDir & "\StkReport.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+                Try
                 PrnName = "PLUS REPORT"
                 PrintLine(1, Chr(27) & "! " & Trim(PrnName) & Chr(27) & "!" & Chr(1))
                 PrnName = "Date: " & Format(DtpDate.Value, "dd/MM/yyyy") & " - " & Format(DtpDate.Value, "dd/MM/yyyy") & " : " & Now.ToLongTimeString
@@ -173,7 +174,9 @@ Partial Public Class frmTaged
                 PrintLine(1, " ")
                 PrintLine(1, Chr(27) & "i")
 
-                FileClose(1)
+                Finally
+                    FileClose(1)
+                End Try
                 If Dir$(SKCurDir & "\StkReport40.Bat") = "" Then
                     FileOpen(1, SKCurDir & "\StkReport40.Bat", OpenMode.Output, OpenAccess.Write, , Len(1))
                     PrintLine(1, "type """ & SKCurDir & "\StkReport.txt"">Prn")
