@@ -533,7 +533,7 @@ ERR1:
                 Else
                     ' This is checked only when no sale is found, so a sold tag is always reported
                     ' as sold.
-                    Adors = SKReader("Select * from Taged where Tagid=@Tagid and isnull(OIdate,'')<>'' and isnull(de,'')<>'Y' Order by IDate Desc", TranCon, "@Tagid", Trim(TxtTagNo.Text))
+                    Adors = SKReader("Select * from Taged where Tagid=@Tagid and isnull(OIdate,'')<>'' and isnull(de,'')<>'Y' Order by OIDate Desc", TranCon, "@Tagid", Trim(TxtTagNo.Text))
                     If Adors.Read Then
                         MsgBox("This TagNo Already Approval Issue At " & Format(Adors("OIDate"), "dd/MMM/yyyy") & " BillNo : " & Val(Adors("RecIssNo") & ""))
                     Else
