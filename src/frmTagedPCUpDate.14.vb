@@ -222,7 +222,7 @@ Partial Public Class frmTagedPCUpDate
 
         Skcon = MsgBox("Do You Want Delete Record", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "S.SOLSATRO")
         If Skcon = vbYes Then
-            On Error GoTo 0
+            On Error GoTo ErrDel
             Dim Yrctrl1 As String = ""
             Dim Scon As New SqlConnection(MainStr)
             Dim TScon As New SqlConnection(TranStr)
@@ -267,17 +267,22 @@ Partial Public Class frmTagedPCUpDate
             TCmd07.CommandText = "update NonTagStonePC set " & StrBranchDataTransfer11 & "Transfered='',De='Y',DeStaff=" & Val(lblUserCode.Text) & ",DeDated='" & Now.ToString("dd/MMM/yyyy") & "',DeTime='" & Now.Hour & ":" & Now.Minute & ":" & Now.Second & "' where TagId=@TagId and isnull(idate,'')='' and isnull(de,'')<>'Y' and isnull(LotNo,0)=" & Val(CboLot.Text) & " and isnull(Lotintlineset,0)=" & Val(lblRno.Text) & " and Rno=" & Val(ERno)
             TCmd07.ExecuteNonQuery()
 
-0:
+ErrDel:
             If VB.Trim(Err.Description) <> "" Then
                 MsgBox(Err.Description)
                 If i = 1 Then
                     TTRAN1.Rollback()
                     Tran.Rollback()
                 End If
+                Scon.Close()
+                TScon.Close()
                 Exit Sub
             Else
                 Tran.Commit()
                 TTRAN1.Commit()
+                On Error GoTo 0
+                Scon.Close()
+                TScon.Close()
                 CmdAdd_Click(CmdAdd, SKClick)
                 If CboLot.Items.Count > 0 Then
                     CboLot.Text = CboLot.Items(0)
