@@ -59,11 +59,11 @@ Partial Public Class frmTagedPCUpDate
                 ' PrintGrid replaces {0} with the page number and {1} with the page count.
                 STRFOOTER = " " + vbTab + STRFOOTER + vbCrLf + "  Page {0} of {1}"
 
-                Dim ft As New System.Drawing.Font("Times New Roman (Western)", 8, FontStyle.Regular)
+                Dim ft As New System.Drawing.Font("Times New Roman", 8, FontStyle.Regular)
                 With Msf.PrintParameters
                     .FooterFont = ft
                 End With
-                Dim ft1 As New System.Drawing.Font("Times New Roman (Western)", 10, FontStyle.Regular)
+                Dim ft1 As New System.Drawing.Font("Times New Roman", 10, FontStyle.Regular)
                 With Msf.PrintParameters
                     .HeaderFont = ft1
                 End With
@@ -79,6 +79,7 @@ Partial Public Class frmTagedPCUpDate
                 ' File number 1 is fixed, so no other file may be open on that number while the
                 ' report is written.
                 FileOpen(1, conset.SKCurDir & "\StkReport.txt", OpenMode.Output, OpenAccess.Write, , Len(1))
+                Try
                 RetStr = "PLUS REPORT"
                 ' ESC ! sequences switch the printer's print mode ahead of the text on that line.
                 PrintLine(1, "" & Chr(27) & "!" & " " & Trim(RetStr) & "" & Chr(27) & "!" & Chr(1) & "")
@@ -155,6 +156,7 @@ Partial Public Class frmTagedPCUpDate
                     End If
                     ' This prints the row the loop skipped, the last grid row. It comes after the
                     ' final total and is not counted in it.
+                    If Bar < .Rows.Count Then
                     Arr(0) = LSet(Trim(.Item(Bar, "TagId")), 20)
                     Arr(1) = RSet(Format(Val(Trim(.Item(Bar, "Pieces") & "")), "0.0"), 10)
                     Arr(2) = RSet(Format(Val(Trim(.Item(Bar, "GrsWeight") & "")), "0.000"), 14)
@@ -162,11 +164,14 @@ Partial Public Class frmTagedPCUpDate
                     PrintLine(1, "" & Chr(27) & "!" & Chr(14) & Arr(0) & Arr(1) & Arr(2))
                     RetStr = "----------------------------------------------"
                     PrintLine(1, RetStr)
+                    End If
                 End With
                 PrintLine(1, " ")
                 PrintLine(1, " ")
                 PrintLine(1, "" & Chr(27) + "i") 'Cut Page 
-                FileClose(1)
+                Finally
+                    FileClose(1)
+                End Try
                 ' The batch file is written only when it does not exist yet. An existing file is
                 ' run as it stands, and its contents are never refreshed here.
                 If Dir(conset.SKCurDir & "\StkReport40.Bat", FileAttribute.Normal) = "" Then
