@@ -25,6 +25,15 @@ Partial Public Class TransactionRecFrm
         CboTrantype.Text = CboTrantype.Items(0)
         CboRecIss.Items.Clear() : CboRecIss.Items.AddRange(New Object() {"RECEIPT", "ISSUE"}) : CboRecIss.Text = "RECEIPT"
         CboTaxType.Items.Clear() : CboTaxType.Items.AddRange(New Object() {"LOCAL GST", "OTHERSTATE", "EXEMPTED"}) : CboTaxType.Text = "LOCAL GST"
+        StrEstimate = SKPARAMCONTROL("ESTIMATECODE", "ParamText")
+        If Trim(StrEstimate) <> "" Then
+            StrEstimate = StrEstimate & Mid(Trim(TRANDB), Len(Trim(TRANDB)) - 3) + ".Dbo."
+        Else
+            StrEstimate = TRANDB + ".Dbo."
+        End If
+        If Trim(SKPARAMCONTROL("ESTIMATESERVER", "ParamText")) <> "" Then
+            StrEstimate = "[" & SKPARAMCONTROL("ESTIMATESERVER", "ParamText") & "]." & StrEstimate
+        End If
         CmdAdd.PerformClick()
     End Sub
 
