@@ -59,7 +59,7 @@ Partial Public Class FrmOutStandingReports
                 e.Graphics.DrawString(ToDrawString, DesignFont, Brushes.Black, 50, 250, StringFormat.GenericTypographic)
                 ToDrawString = LSet(Trim(oRs1.Item("BArea") & ""), 60)
                 e.Graphics.DrawString(ToDrawString, DesignFont, Brushes.Black, 300, 250, StringFormat.GenericTypographic)
-                ToDrawString = LSet(Format(oRs1.Item("UpTime"), "hh:mm:ss"), 15)
+                ToDrawString = LSet(Format(oRs1.Item("UpTime"), "HH:mm:ss"), 15)
                 e.Graphics.DrawString(ToDrawString, DesignFont, Brushes.Black, 653, 250, StringFormat.GenericTypographic)
                 ToDrawString = LSet(Trim(oRs1.Item("City") & "") & "-" & Trim(oRs1.Item("Pincode") & ""), 60)
                 e.Graphics.DrawString(ToDrawString, DesignFont, Brushes.Black, 50, 273, StringFormat.GenericTypographic)
