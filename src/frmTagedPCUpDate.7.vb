@@ -155,6 +155,7 @@ Partial Public Class frmTagedPCUpDate
                 End If
             Else : .Items(.Items.Count - 1).SubItems.Add(9).Text = "T"
             End If
+            rs_Rs.Close()
             .Items(.Items.Count - 1).SubItems.Add(10).Text = Val(Mid(CboStTagType.Text, InStr(Trim(CboStTagType.Text), "`") + 1))
             .Items(.Items.Count - 1).SubItems.Add(11).Text = Val(Mid(CboStSize.Text, InStr(Trim(CboStSize.Text), "`") + 1))
             ' C-mode weight is stored divided by 5. Every other mode, and a zero weight, stores
