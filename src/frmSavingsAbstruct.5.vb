@@ -36,12 +36,12 @@ Partial Public Class frmSavingsAbstruct
         PrintLine(1, Chr(17) & PrnLine)
         PrintLine(1, "-----------------------------------------------------------------------------------------------")
         LineCount = LineCount + 3
-        For intCount = 0 To FlxGrd.Rows.Count - 1
+        For intCount = 1 To FlxGrd.Rows.Count - 1
             ' A row whose first column reads TOTAL, ignoring case and surrounding spaces, gets a
             ' rule above it here and another below it after it is printed.
             If UCase(Trim(FlxGrd(intCount, 0))) = "TOTAL" Then
                 PrintLine(1, "-----------------------------------------------------------------------------------------------")
-                LineCount = LineCount + 3
+                LineCount = LineCount + 1
             End If
             PrnLine = ""
             PrnLine = PrnLine & VB.LSet(FlxGrd(intCount, 0), 11)
@@ -64,7 +64,7 @@ Partial Public Class frmSavingsAbstruct
                 PrnLine = PrnLine & VB.LSet(FlxGrd(0, 0), 11)
                 PrnLine = PrnLine & Space(1) & VB.LSet(FlxGrd(0, 1), 14)
                 PrnLine = PrnLine & Space(1) & VB.LSet(FlxGrd(0, 2), 10)
-                PrnLine = PrnLine & Space(1) & VB.LSet(FlxGrd(0, 3), 10)
+                PrnLine = PrnLine & Space(1) & VB.RSet(FlxGrd(0, 3), 10)
                 PrnLine = PrnLine & Space(1) & VB.RSet(FlxGrd(0, 4), 10)
                 PrnLine = PrnLine & Space(1) & VB.RSet(FlxGrd(0, 5), 10)
                 PrnLine = PrnLine & Space(1) & VB.RSet(FlxGrd(0, 6), 14)
@@ -76,7 +76,7 @@ Partial Public Class frmSavingsAbstruct
             End If
             If UCase(Trim(FlxGrd(intCount, 0))) = "TOTAL" Then
                 PrintLine(1, "-----------------------------------------------------------------------------------------------")
-                LineCount = LineCount + 3
+                LineCount = LineCount + 1
             End If
         Next
 
