@@ -112,6 +112,7 @@ Partial Public Class FrmWornOutInWard
                         TotNet = 0
                     End If
                     '*************
+                    If I < .Rows.Count Then
                     TotalCal(0) = LSet(Trim(.Item(I, "TagId")), 20)
                     TotalCal(1) = RSet(Format(Val(Trim(.Item(I, "Pieces") & "")), "0.0"), 10)
                     TotalCal(2) = RSet(Format(Val(Trim(.Item(I, "GrsWeight") & "")), "0.000"), 14)
@@ -120,6 +121,7 @@ Partial Public Class FrmWornOutInWard
                     End If
                     PrintLine(1, Chr(27) + "!" + Chr(14) + TotalCal(0) + TotalCal(1) + TotalCal(2))
                     StrProName = "----------------------------------------------" : PrintLine(1, StrProName)
+                    End If
                 End With
 
                 PrintLine(1, " ") : PrintLine(1, " ") : PrintLine(1, Chr(27) & Chr(105))
@@ -218,7 +220,7 @@ Partial Public Class FrmWornOutInWard
                 Else
                     MsgBox("Date Session Failed") : Exit Sub
                 End If
-                If DtpTranDate.Value > DateSessionDate Then
+                If DtpTranDate.Value.Date > DateSessionDate Then
                     MsgBox("Not Accept Future Date ")
                     DtpTranDate.Focus() : Exit Sub
                 End If
@@ -296,10 +298,14 @@ Partial Public Class FrmWornOutInWard
                 Trans = TranConn.BeginTransaction
                 contr = 1
                 TranCmd.Transaction = Trans
+                ' Setting Lok first holds the BControl row lock until Commit, so concurrent posts
+                ' read and take their numbers one at a time.
+                TranCmd.CommandText = "Update Bcontrol set Lok='Y'"
+                TranCmd.ExecuteNonQuery()
 
                 contr = 1
                 If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then MainForm.StrSql.Connection.Close()
-                MainForm.StrSql = New SqlCommand("Select GetDate() ServerDates,* from " & TRANDB & ".Dbo.BControl", MainCon)
+                MainForm.StrSql = New SqlCommand("Select GetDate() ServerDates,* from " & TRANDB & ".Dbo.BControl with (nolock)", MainCon)
                 MainForm.StrSql.Connection.Open() : MainForm.StrSql.ExecuteNonQuery()
                 MainForm.RSS = MainForm.StrSql.ExecuteReader()
                 RecIssID = 1 : newRefno = 1 : YearControl = ""
@@ -366,7 +372,7 @@ Partial Public Class FrmWornOutInWard
                     StrColumn = StrColumn & "InvDate,"
                     StrInsert = StrInsert & "'" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "',"
                     StrColumn = StrColumn & "InvoiceNo,"
-                    StrInsert = StrInsert & "'" & Replace(Trim(RsTemp.Item("InvoiceNo")), "'", "''") & "',"
+                    StrInsert = StrInsert & "'" & Replace(Trim(RsTemp.Item("InvoiceNo") & ""), "'", "''") & "',"
                     StrColumn = StrColumn & "TaxType,"
                     StrInsert = StrInsert & "'" & Replace(Trim(RsTemp.Item("TaxType") & ""), "'", "''") & "',"
                     StrColumn = StrColumn & "Bullion,"
@@ -586,11 +592,13 @@ Partial Public Class FrmWornOutInWard
                 TranCmd.CommandText = "UpDate " & TranServer & "." & TranDbName & ".Dbo.DPurchase Set Transfered='',BRecdRefno=" & Val(newRefno) & ",BRecdRecIssNo=" & Val(RecIssID) & ",BRecdYearControl='" & Trim(YearControl) & "',BRecdDate='" & Format(DtpTranDate.Value, "dd/MMM/yyyy") & "',BRecdBranch=" & Val(DefaultBranch) & ",BRecdBillno='" & billNo & "' where isnull(de,'')<>'Y' and RefNo=" & Val(Msf.Item(Msf.Row, "RefNo") & "") & " and RecIssNo=" & Val(Msf.Item(Msf.Row, "RecIssNo") & "") & " and YearControl='" & Replace(Trim(Msf.Item(Msf.Row, "YearControl") & ""), "'", "''") & "' and RDate='" & Format(Msf.Item(Msf.Row, "RDate"), "dd/MMM/yyyy") & "' and isnull(Entrypoint,'')='PURCHASE DETAILS'"
                 TranCmd.ExecuteNonQuery()
                 Trans.Commit()
+                TranConn.Close()
 ' ERR1 is also reached by falling through after Commit. Err.Description is then empty, so the
 ' success branch runs.
 ERR1:
                 If Not Trim(Err.Description) = "" Then
                     If Not Trans Is Nothing Then Trans.Rollback()
+                    If Not TranConn Is Nothing Then TranConn.Close()
                     MsgBox(Err.Description & vbCrLf & "Failed. Kindly ReTry")
                 Else
                     MsgBox("Receipt No : " & RecIssID, MsgBoxStyle.MsgBoxSetForeground + MsgBoxStyle.Information, "A.Kannan")
