@@ -120,7 +120,6 @@ Public Class FrmRepairWODelivered
         Dim MainCon As New SqlClient.SqlConnection
 
         MainCon.ConnectionString = RepTranStr
-        MainCon.Open()
 
 
         ' Keeps Msf_RowColChange from running customer lookups while the grid is being rebound
@@ -453,12 +452,12 @@ Public Class FrmRepairWODelivered
                 End If
                 ' DELIVERED turns red, SMITH yellow and READY green. BOOKING keeps the default
                 ' style.
-                If UCase(Trim(.Item(ii, 4) & "")) = "DELIVERED" Then
-                    .SetCellStyle(ii, 4, CRoseStyle)
-                ElseIf UCase(Trim(.Item(ii, 4) & "")) = "SMITH" Then
-                    .SetCellStyle(ii, 4, CyellowStyle)
-                ElseIf UCase(Trim(.Item(ii, 4) & "")) = "READY" Then
-                    .SetCellStyle(ii, 4, CGreenStyle)
+                If UCase(Trim(.Item(ii, "Status") & "")) = "DELIVERED" Then
+                    .SetCellStyle(ii, .Cols("Status").Index, CRoseStyle)
+                ElseIf UCase(Trim(.Item(ii, "Status") & "")) = "SMITH" Then
+                    .SetCellStyle(ii, .Cols("Status").Index, CyellowStyle)
+                ElseIf UCase(Trim(.Item(ii, "Status") & "")) = "READY" Then
+                    .SetCellStyle(ii, .Cols("Status").Index, CGreenStyle)
                 End If
                 ' Fills the Null S.No column with the row's position, 1 to n.
                 .Item(ii, 0) = ii
