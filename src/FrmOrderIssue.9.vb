@@ -214,6 +214,8 @@ Partial Public Class FrmOrderIssue
             PrnStr(6) = LSet("Total", 7)
             PrnStr(7) = RSet(IIf(Val(PrnTotal) = 0, "", Format(Val(PrnTotal), "0.00")), 11)
             TStr = PrnStr(0) & " " & PrnStr(1) & " " & PrnStr(2) & " " & PrnStr(3) & " " & PrnStr(4) & " " & PrnStr(5) & " " & PrnStr(6) & " " & PrnStr(7)
+            i = i + 1
+            PrintLine(1, Chr(27) & Chr(18) & Space(62) & PrnStr(6) & PrnStr(7))
             If i >= 17 Then
                 PrintLine(1, Chr(12))
                 CompanyHead()
@@ -223,6 +225,7 @@ Partial Public Class FrmOrderIssue
         PrnStr(6) = LSet("", 7)
         PrnStr(7) = RSet("-----------", 11)
         i = i + 1
+        PrintLine(1, Chr(27) & Chr(18) & Space(62) & PrnStr(6) & PrnStr(7))
         TStr = PrnStr(0) & " " & PrnStr(1) & " " & PrnStr(2) & " " & PrnStr(3)
         PrnStr(0) = LSet("", 4)
         PrnStr(1) = LSet("", 24)
@@ -234,6 +237,7 @@ Partial Public Class FrmOrderIssue
         PrnStr(7) = RSet(IIf((Val(PrnTotal) + Val(PrnRndOff) - Val(PrnDiscount)) = 0, "", Format((Val(PrnTotal) + Val(PrnRndOff) - Val(PrnDiscount)), "0.00")), 11)
         TStr = PrnStr(0) & " " & PrnStr(1) & " " & PrnStr(2) & " " & PrnStr(3) & " " & PrnStr(4) & " " & PrnStr(5) & " " & PrnStr(6) & " " & PrnStr(7)
         i = i + 1
+        PrintLine(1, Chr(27) & Chr(18) & Space(62) & PrnStr(6) & PrnStr(7))
         If Not PURCHASE Then
             If Not Val(a2) = 0 Then
                 PrnStr(0) = LSet("", 4)
@@ -288,6 +292,7 @@ Partial Public Class FrmOrderIssue
                 PrnStr(6) = LSet("", 7)
                 PrnStr(7) = RSet("-----------", 11)
                 i = i + 1
+                PrintLine(1, Chr(27) & Chr(18) & Space(62) & PrnStr(6) & PrnStr(7))
             End If
             Dim b1, b2 As Double
             b1 = 0
@@ -335,6 +340,7 @@ Partial Public Class FrmOrderIssue
                     i = i + 1
                     PrnStr(0) = LSet("Balance", 7)
                     PrnStr(1) = RSet(Format(Val(PrnTotal) - Val(b2), "0.00"), 11)
+                    PrintLine(1, Chr(27) & Chr(18) & Space(62) & PrnStr(0) & PrnStr(1))
                 End If
             End With
         End If
