@@ -191,6 +191,8 @@ Partial Public Class FrmOrderSmithReceipt
             ColPos(6) = LSet("Total", 7)
             ColPos(7) = RSet(IIf(Val(PrnTotal) = 0, "", Format(Val(PrnTotal), "0.00")), 11)
             PrnRemark = ColPos(0) & " " & ColPos(1) & " " & ColPos(2) & " " & ColPos(3) & " " & ColPos(4) & " " & ColPos(5) & " " & ColPos(6) & " " & ColPos(7)
+            I = I + 1
+            PrintLine(1, Chr(27) & Chr(18) & Space(62) & ColPos(6) & ColPos(7))
             If I >= 17 Then
                 PrintLine(1, Chr(12))
                 CompanyHead()
@@ -308,6 +310,7 @@ Partial Public Class FrmOrderSmithReceipt
                     I = I + 1
                     ColPos(0) = LSet("Balance", 7)
                     ColPos(1) = RSet(Format(Val(PrnTotal) - Val(TotalRec), "0.00"), 11)
+                    PrintLine(1, Chr(27) & Chr(18) & ColPos(0) & ColPos(1))
                 End If
             End With
         Else
