@@ -248,6 +248,8 @@ Partial Public Class FrmOtherIssue
             PrnStr(6) = LSet("Total", 7)
             PrnStr(7) = RSet(IIf(Val(PrnTotal) = 0, "", Format(Val(PrnTotal), "0.00")), 11)
             tmpStr = PrnStr(0) & " " & PrnStr(1) & " " & PrnStr(2) & " " & PrnStr(3) & " " & PrnStr(4) & " " & PrnStr(5) & " " & PrnStr(6) & " " & PrnStr(7)
+            cnt = cnt + 1
+            PrintLine(1, Chr(27) & Chr(18) & Space(62) & PrnStr(6) & PrnStr(7))
             If cnt >= 17 Then
                 PrintLine(1, Chr(12))
                 CompanyHead()
