@@ -238,6 +238,8 @@ jump2:
             Prnstr(6) = LSet("Total", 7)
             Prnstr(7) = RSet(IIf(Val(PrnTotal) = 0, "", Format(Val(PrnTotal), "0.00")), 11)
             StrPrnLine = Prnstr(0) & " " & Prnstr(1) & " " & Prnstr(2) & " " & Prnstr(3) & " " & Prnstr(4) & " " & Prnstr(5) & " " & Prnstr(6) & " " & Prnstr(7)
+            I = I + 1
+            PrintLine(1, Chr(27) & Chr(18) & Space(28) & Prnstr(6) & Prnstr(7))
             If I >= 17 Then
                 I = 0
             End If
