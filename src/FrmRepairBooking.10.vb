@@ -272,6 +272,8 @@ Partial Public Class FrmRepairBooking
             Columnvalue(7) = RSet(IIf(Val(PrnTotal) = 0, "", Format(Val(PrnTotal), "0.00")), 11)
 
             strprtLine = Columnvalue(0) & " " & Columnvalue(1) & " " & Columnvalue(2) & " " & Columnvalue(3) & " " & Columnvalue(4) & " " & Columnvalue(5) & " " & Columnvalue(6) & " " & Columnvalue(7)
+            ItemCount = ItemCount + 1
+            PrintLine(1, Chr(27) & Chr(18) & Space(62) & Columnvalue(6) & Columnvalue(7))
             If ItemCount >= 17 Then
                 PrintLine(1, Chr(12))
                 CompanyHead()
@@ -282,6 +284,7 @@ Partial Public Class FrmRepairBooking
         Columnvalue(6) = LSet("", 7)
         Columnvalue(7) = RSet("-----------", 11)
         ItemCount = ItemCount + 1
+        PrintLine(1, Chr(27) & Chr(18) & Space(62) & Columnvalue(6) & Columnvalue(7))
         strprtLine = Columnvalue(0) & " " & Columnvalue(1) & " " & Columnvalue(2) & " " & Columnvalue(3)
 
         Columnvalue(0) = LSet("", 4)
@@ -295,6 +298,7 @@ Partial Public Class FrmRepairBooking
 
         strprtLine = Columnvalue(0) & " " & Columnvalue(1) & " " & Columnvalue(2) & " " & Columnvalue(3) & " " & Columnvalue(4) & " " & Columnvalue(5) & " " & Columnvalue(6) & " " & Columnvalue(7)
         ItemCount = ItemCount + 1
+        PrintLine(1, Chr(27) & Chr(18) & Space(62) & Columnvalue(6) & Columnvalue(7))
         If Not PURCHASE = True Then
 
             If Val(PrnPurchase) <> 0 Then
@@ -356,6 +360,7 @@ Partial Public Class FrmRepairBooking
                 Columnvalue(6) = LSet("", 7)
                 Columnvalue(7) = RSet("-----------", 11)
                 ItemCount = ItemCount + 1
+                PrintLine(1, Chr(27) & Chr(18) & Space(62) & Columnvalue(6) & Columnvalue(7))
 
             End If
 
@@ -368,7 +373,7 @@ Partial Public Class FrmRepairBooking
                     If UCase(Trim(.Item("RecIss", i).Value & "")) = "R" Then
                         PnAccountBal = Val(PnAccountBal) + Val(Trim(.Item("Amounts", i).Value & ""))
                     Else
-                        If UCase(Trim(Columnvalue(0))) = "ORDER" And UCase(Trim(.Item("RecIss", i).Value & "")) = "I" Then
+                        If UCase(Trim(LSet(Trim(.Item("Details", i).Value & ""), 7))) = "ORDER" And UCase(Trim(.Item("RecIss", i).Value & "")) = "I" Then
                         Else
                             PnPurchase = Val(PnPurchase) + Val(Trim(.Item("Amounts", i).Value & ""))
                         End If
@@ -409,6 +414,7 @@ Partial Public Class FrmRepairBooking
                     ItemCount = ItemCount + 1
                     Columnvalue(0) = LSet("Balance", 7)
                     Columnvalue(1) = RSet(Format(Val(PrnTotal) - Val(PnPurchase), "0.00"), 11)
+                    PrintLine(1, Chr(27) & Chr(18) & Space(62) & Columnvalue(0) & Columnvalue(1))
                 End If
             End With
 
