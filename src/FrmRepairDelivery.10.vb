@@ -248,6 +248,8 @@ Partial Public Class FrmRepairDelivery
             sS(6) = LSet("Total", 7)
             sS(7) = RSet(IIf(Val(PrnTotal) = 0, "", Format(Val(PrnTotal), "0.00")), 11)
             s = sS(0) & " " & sS(1) & " " & sS(2) & " " & sS(3) & " " & sS(4) & " " & sS(5) & " " & sS(6) & " " & sS(7)
+            i = i + 1
+            PrintLine(1, Chr(27) & Chr(18) & Space(62) & sS(6) & sS(7))
             If i >= 17 Then
                 PrintLine(1, Chr(12))
                 CompanyHead()
@@ -386,6 +388,7 @@ Partial Public Class FrmRepairDelivery
                     i = i + 1
                     sS(0) = LSet("Balance", 7)
                     sS(1) = RSet(Format(Val(PrnTotal) - Val(stt), "0.00"), 11)
+                    PrintLine(1, Chr(27) & Chr(18) & sS(0) & sS(1))
                 End If
             End With
         Else
