@@ -283,6 +283,7 @@ NxtLoop:
                     mItemCount = mItemCount + 1
                     mBodies(0) = LSet("Balance", 7)
                     mBodies(1) = RSet(Format(Val(PrnTotal) - Val(mTot8), "0.00"), 11)
+                    PrintLine(1, Chr(27) & Chr(18) & Space(18) & mBodies(0) & mBodies(1))
                 End If
             End With
         Else
