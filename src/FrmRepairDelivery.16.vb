@@ -227,6 +227,8 @@ Partial Public Class FrmRepairDelivery
             PrintField(6) = LSet("Total", 7)
             PrintField(7) = RSet(IIf(Val(PrnTotal) = 0, "", Format(Val(PrnTotal), "0.00")), 11)
             TmpLine = PrintField(0) & " " & PrintField(1) & " " & PrintField(2) & " " & PrintField(3) & " " & PrintField(4) & " " & PrintField(5) & " " & PrintField(6) & " " & PrintField(7)
+            i = i + 1
+            PrintLine(1, Chr(27) & Chr(18) & Space(62) & PrintField(6) & PrintField(7))
             If i >= 17 Then
                 PrintLine(1, Chr(12))
                 CompanyHead()
@@ -328,7 +330,7 @@ Partial Public Class FrmRepairDelivery
                     ' count.
                     If UCase(Trim(.Item("RecIss", sno).Value & "")) = "R" Then
                         BalamtCredit = Val(BalamtCredit) + Val(Trim(.Item("Amounts", sno).Value & ""))
-                    ElseIf UCase(Trim(PrintField(0))) = "ORDER" And UCase(Trim(.Item("RecIss", sno).Value & "")) = "I" Then
+                    ElseIf UCase(Trim(LSet(Trim(.Item("Details", sno).Value & ""), 7))) = "ORDER" And UCase(Trim(.Item("RecIss", sno).Value & "")) = "I" Then
                     Else
                         BalamtDebit = Val(BalamtDebit) + Val(Trim(.Item("Amounts", sno).Value & ""))
 
@@ -370,6 +372,7 @@ Node:
                     i = i + 1
                     PrintField(0) = LSet("Balance", 7)
                     PrintField(1) = RSet(Format(Val(PrnTotal) - Val(BalamtDebit), "0.00"), 11)
+                    PrintLine(1, Chr(27) & Chr(18) & PrintField(0) & PrintField(1))
                 End If
             End With
         Else
