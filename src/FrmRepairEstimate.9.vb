@@ -216,6 +216,8 @@ Partial Public Class FrmRepairEstimate
             ItemDetails(6) = LSet("Total", 7)
             ItemDetails(7) = RSet(IIf(Val(PrnTotal) = 0, "", Format(Val(PrnTotal), "0.00")), 11)
             Det = ItemDetails(0) & " " & ItemDetails(1) & " " & ItemDetails(2) & " " & ItemDetails(3) & " " & ItemDetails(4) & " " & ItemDetails(5) & " " & ItemDetails(6) & " " & ItemDetails(7)
+            I = I + 1
+            PrintLine(1, Chr(27) & Chr(18) & Space(62) & ItemDetails(6) & ItemDetails(7))
             If (I >= 17) Then
                 PrintLine(1, vbFormFeed)
                 CompanyHead()
@@ -307,7 +309,7 @@ Partial Public Class FrmRepairEstimate
                     If UCase(Trim(.Item("RecIss", W).Value & "")) = "R" Then
                         TOTREC = Val(TOTREC) + Val(Trim(.Item("Amounts", W).Value & ""))
                     Else
-                        If UCase(Trim(ItemDetails(0))) = "ORDER" And UCase(Trim(.Item("RecIss", W).Value & "")) = "I" Then
+                        If UCase(Trim(LSet(Trim(.Item("Details", W).Value & ""), 7))) = "ORDER" And UCase(Trim(.Item("RecIss", W).Value & "")) = "I" Then
                         Else
                             TOTISS = Val(TOTISS) + Val(Trim(.Item("Amounts", W).Value & ""))
                         End If
@@ -343,6 +345,7 @@ Partial Public Class FrmRepairEstimate
                     I = I + 1
                     ItemDetails(0) = LSet("Balance", 7)
                     ItemDetails(1) = RSet(Format(Val(PrnTotal) - Val(TOTISS), "0.00"), 11)
+                    PrintLine(1, Chr(27) & Chr(18) & ItemDetails(0) & ItemDetails(1))
                 End If
             End With
         End If
