@@ -254,6 +254,7 @@ Partial Public Class FrmRepairEstimate
                     Cnt = Cnt + 1
                     Prn(0) = LSet("Balance", 7)
                     Prn(1) = RSet(Format(Val(PrnTotal) - Val(TotAdvance), "0.00"), 11)
+                    PrintLine(1, Chr(27) & Chr(18) & Space(18) & Prn(0) & Prn(1))
                 End If
             End With
         Else
