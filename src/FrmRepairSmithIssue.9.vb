@@ -209,6 +209,8 @@ Partial Public Class FrmRepairSmithIssue
             StrTemp(6) = LSet("Total", 7)
             StrTemp(7) = RSet(IIf(Val(PrnTotal) = 0, "", Format(Val(PrnTotal), "0.00")), 11)
             Billno = StrTemp(0) & " " & StrTemp(1) & " " & StrTemp(2) & " " & StrTemp(3) & " " & StrTemp(4) & " " & StrTemp(5) & " " & StrTemp(6) & " " & StrTemp(7)
+            i = i + 1
+            PrintLine(1, Chr(27) & Chr(18) & Space(62) & StrTemp(6) & StrTemp(7))
             If i >= TotalLine Then
                 PrintLine(1, Chr(12))
                 CompanyHead()
@@ -218,6 +220,7 @@ Partial Public Class FrmRepairSmithIssue
         StrTemp(6) = LSet("", 7)
         StrTemp(7) = RSet("-----------", 11)
         i = i + 1
+        PrintLine(1, Chr(27) & Chr(18) & Space(62) & StrTemp(6) & StrTemp(7))
         Billno = StrTemp(0) & " " & StrTemp(1) & " " & StrTemp(2) & " " & StrTemp(3)
         StrTemp(0) = LSet("", 4)
         StrTemp(1) = LSet("", 24)
@@ -229,6 +232,7 @@ Partial Public Class FrmRepairSmithIssue
         StrTemp(7) = RSet(IIf((Val(PrnTotal) + Val(PrnRndOff)) - Val(PrnDiscount) = 0, "", Format((Val(PrnTotal) + Val(PrnRndOff)) - Val(PrnDiscount), "0.00")), 11)
         Billno = StrTemp(0) & " " & StrTemp(1) & " " & StrTemp(2) & " " & StrTemp(3) & " " & StrTemp(4) & " " & StrTemp(5) & " " & StrTemp(6) & " " & StrTemp(7)
         i = i + 1
+        PrintLine(1, Chr(27) & Chr(18) & Space(62) & StrTemp(6) & StrTemp(7))
         ' Purchase offset and payment lines are printed only on a sales slip.
         If PURCHASE = False Then
             If Val(TotTotal) <> 0 Then
@@ -284,6 +288,7 @@ Partial Public Class FrmRepairSmithIssue
                 StrTemp(6) = LSet("", 7)
                 StrTemp(7) = RSet("-----------", 11)
                 i = i + 1
+                PrintLine(1, Chr(27) & Chr(18) & Space(62) & StrTemp(6) & StrTemp(7))
             End If
             Dim TotAmount As Double
             Dim TotAmounts As Double
@@ -336,6 +341,7 @@ Partial Public Class FrmRepairSmithIssue
                     i = i + 1
                     StrTemp(0) = LSet("Balance", 7)
                     StrTemp(1) = RSet(Format(Val(PrnTotal) - Val(TotAmounts), "0.00"), 11)
+                    PrintLine(1, Chr(27) & Chr(18) & Space(62) & StrTemp(0) & StrTemp(1))
                 End If
             End With
         Else
