@@ -175,6 +175,8 @@ Partial Public Class FrmRepairSmithIssueMulty
             strdata(0) = LSet("", 4) : strdata(1) = LSet("", 24) : strdata(2) = RSet("", 7) : strdata(3) = RSet("", 14) : strdata(4) = RSet("", 10) : strdata(5) = RSet("", 10)
             strdata(6) = LSet("Total", 7) : strdata(7) = RSet(IIf(Val(PrnTotal) = 0, "", Format(Val(PrnTotal), "0.00")), 11)
             Cnprn = strdata(0) & " " & strdata(1) & " " & strdata(2) & " " & strdata(3) & " " & strdata(4) & " " & strdata(5) & " " & strdata(6) & " " & strdata(7)
+            i = i + 1
+            PrintLine(1, Chr(27) & Chr(18) & Space(62) & strdata(6) & strdata(7))
             If i >= 17 Then
                 PrintLine(1, Chr(12))
                 CompanyHead()
@@ -182,10 +184,12 @@ Partial Public Class FrmRepairSmithIssueMulty
             End If
         End If
         strdata(6) = LSet("", 7) : strdata(7) = RSet("-----------", 11) : i = i + 1
+        PrintLine(1, Chr(27) & Chr(18) & Space(62) & strdata(6) & strdata(7))
         Cnprn = strdata(0) & " " & strdata(1) & " " & strdata(2) & " " & strdata(3)
         strdata(0) = LSet("", 4) : strdata(1) = LSet("", 24) : strdata(2) = RSet("", 7) : strdata(3) = RSet("", 14) : strdata(4) = RSet("", 10) : strdata(5) = RSet("", 10)
         strdata(6) = LSet("", 7) : strdata(7) = RSet(IIf((Val(PrnTotal) + Val(PrnRndOff)) - Val(PrnDiscount) = 0, "", Format((Val(PrnTotal) + Val(PrnRndOff)) - Val(PrnDiscount), "0.00")), 11)
         Cnprn = strdata(0) & " " & strdata(1) & " " & strdata(2) & " " & strdata(3) & " " & strdata(4) & " " & strdata(5) & " " & strdata(6) & " " & strdata(7) : i = i + 1
+        PrintLine(1, Chr(27) & Chr(18) & Space(62) & strdata(6) & strdata(7))
         '-------- Sale
         If PURCHASE = False Then
             If Val(PrnSalAmount) <> 0 Then
@@ -222,6 +226,7 @@ Partial Public Class FrmRepairSmithIssueMulty
                 PrintLine(1, Chr(27) & Chr(18) & Space(62) & strdata(6) & strdata(7))
             Else
                 strdata(6) = LSet("", 7) : strdata(7) = RSet("-----------", 11) : i = i + 1
+                PrintLine(1, Chr(27) & Chr(18) & Space(62) & strdata(6) & strdata(7))
             End If
             Dim PrnCollectedAmt As Double = 0, PrnRecAmt As Double = 0
             With DataColl
@@ -269,6 +274,7 @@ Partial Public Class FrmRepairSmithIssueMulty
                 If Val(PrnTotal) - Val(PrnRecAmt) <> 0 Then
                     i = i + 1
                     strdata(0) = LSet("Balance", 7) : strdata(1) = RSet(Format(Val(PrnTotal) - Val(PrnRecAmt), "0.00"), 11)
+                    PrintLine(1, Chr(27) & Chr(18) & Space(62) & strdata(0) & strdata(1))
                 End If
             End With
         End If
