@@ -296,6 +296,7 @@ Partial Public Class FrmRepairSmithReceipt
                     i = i + 1
                     StrLn(0) = LSet("Balance", 7)       'DETAIL
                     StrLn(1) = RSet(Format(Val(PrnTotal) - Val(AdvaceOrd), "0.00"), 11)       'AMOUNT
+                    PrintLine(1, Chr(27) & Chr(18) & StrLn(0) & StrLn(1))
                 End If
             End With
         End If
