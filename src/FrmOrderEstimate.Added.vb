@@ -2252,7 +2252,7 @@ first_point:
             If UCase(Trim(ms2.Item("RecIss", i).Value & "")) = "R" Then
                 sLineNo = Val(sLineNo) + Val(Trim(ms2.Item("Amounts", i).Value & ""))
             Else
-                If UCase(Trim(pavalue(0))) = "ORDER" And UCase(Trim(ms2.Item("RecIss", i).Value & "")) = "I" Then
+                If UCase(Trim(LSet(Trim(ms2.Item("Details", i).Value & ""), 7))) = "ORDER" And UCase(Trim(ms2.Item("RecIss", i).Value & "")) = "I" Then
 
                 Else
                     TagUp = Val(TagUp) + Val(Trim(ms2.Item("Amounts", i).Value & ""))
