@@ -727,7 +727,7 @@ ErrDesc:
         PhotoPicture.Refresh()
         PhotoPicture1.Refresh()
         If hCap <> 0 Then DestroyWindow(hCap)
-        hCap = capCreateCaptureWindow("Take a Camera Shot", WS_VISIBLE Or WS_CHILD, 0, 0, CInt(VB6.PixelsToTwipsX(PhotoPicture1.Width)), CInt(VB6.PixelsToTwipsY(PhotoPicture1.Height)), PhotoPicture1.Handle.ToInt32(), 0)
+        hCap = capCreateCaptureWindow("Take a Camera Shot", WS_VISIBLE Or WS_CHILD, 0, 0, PhotoPicture1.Width, PhotoPicture1.Height, PhotoPicture1.Handle.ToInt32(), 0)
         If hCap <> 0 Then
             SendMessage(hCap, WM_CAP_DRIVER_CONNECT, 0, 0)
             SendMessage(hCap, WM_CAP_SET_PREVIEWRATE, 66, 0)
@@ -738,6 +738,8 @@ ErrDesc:
     Private Sub cmdCloseCamara_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCloseCamara.Click
         Dim Ret As Integer
         Ret = SendMessage(hCap, WM_CAP_DRIVER_DISCONNECT, 0, 0)
+        SendMessage(hCap, &H10, 0, 0)
+        hCap = 0
         PhotoPicture.Visible = True
         PhotoPicture1.Visible = False
         PhotoPicture.Refresh()
@@ -746,10 +748,13 @@ ErrDesc:
 
     Private Sub cmdSnap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSnap.Click
         Dim obj As New SKWEBCAMARA.SKWEBCAM
+        ' A snap that saves nothing leaves the file as it was, or missing; its time tells a new shot.
+        Dim Shot As Date = Nothing
+        If Dir(SKCurDir & "\" & Node_ID & "SpDr.jpg") <> "" Then Shot = FileDateTime(SKCurDir & "\" & Node_ID & "SpDr.jpg")
         SendMessage(hCap, WM_CAP_SET_PREVIEW, False, 0)
         obj.SKWeb(hCap, WM_CAP_FILE_SAVEDIB, 0, SKCurDir & "\" & Node_ID & "SpDr.jpg")
         SendMessage(hCap, WM_CAP_SET_PREVIEW, True, 0)
-        PhotoPicture.Load(SKCurDir & "/" & Node_ID & "SpDr.jpg")
+        If Dir(SKCurDir & "\" & Node_ID & "SpDr.jpg") <> "" AndAlso FileDateTime(SKCurDir & "\" & Node_ID & "SpDr.jpg") <> Shot Then PhotoPicture.Load(SKCurDir & "/" & Node_ID & "SpDr.jpg")
         cmdCloseCamara_Click(cmdCloseCamara, e)
         Me.Msf.Focus()
     End Sub
