@@ -309,7 +309,7 @@ Partial Public Class FrmTagInternalTransfer
         PhotoPicture.Refresh()
         PhotoPicture1.Refresh()
         'Capture video from Web Cam 
-        hCap = capCreateCaptureWindow("Take a Camera Shot", WS_VISIBLE + WS_CHILD, 0, 0, Microsoft.VisualBasic.Compatibility.VB6.Support.PixelsToTwipsX(PhotoPicture1.Width), Microsoft.VisualBasic.Compatibility.VB6.Support.PixelsToTwipsY(PhotoPicture1.Height), PhotoPicture1.Handle.ToInt32, 0)
+        hCap = capCreateCaptureWindow("Take a Camera Shot", WS_VISIBLE + WS_CHILD, 0, 0, PhotoPicture1.Width, PhotoPicture1.Height, PhotoPicture1.Handle.ToInt32, 0)
         ' A zero handle means no capture window was created, so connecting and previewing are
         ' skipped.
         If hCap <> 0 Then
@@ -343,13 +343,17 @@ Partial Public Class FrmTagInternalTransfer
         Dim objSKWEBCAM As SKWEBCAMARA.SKWEBCAM
         Dim a As Long
         objSKWEBCAM = New SKWEBCAMARA.SKWEBCAM
+        ' A snap that saves nothing (no capture window) leaves the file as it was, or missing; the
+        ' file's time tells a new shot from an older photo.
+        Dim Shot As Date = Nothing
+        If Dir(SKCurDir & "\" & Node_ID & ".jpg") <> "" Then Shot = FileDateTime(SKCurDir & "\" & Node_ID & ".jpg")
 
         ' Preview is stopped while the frame is saved, then restarted.
         a = SendMessage(hCap, WM_CAP_SET_PREVIEW, 0, 0)
         ' The shot is saved as Node_ID.jpg in SKCurDir and loaded below under the same name.
         objSKWEBCAM.SKWeb(hCap, 1049, 0, SKCurDir & "\" & Node_ID & ".jpg")
         a = SendMessage(hCap, WM_CAP_SET_PREVIEW, True, 0)
-        PhotoPicture.Load(SKCurDir & "/" & Node_ID & ".jpg")
+        If Dir(SKCurDir & "\" & Node_ID & ".jpg") <> "" AndAlso FileDateTime(SKCurDir & "\" & Node_ID & ".jpg") <> Shot Then PhotoPicture.Load(SKCurDir & "/" & Node_ID & ".jpg")
         ' Closing the camera switches the display back to PhotoPicture, which now shows the shot.
         cmdCloseCamara_Click(cmdCloseCamara, e)
         TxtRemarks.Focus()
