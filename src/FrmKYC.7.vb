@@ -47,7 +47,7 @@ Partial Public Class FrmKYC
 
         ' The capture window is a child of PhotoPicture1, so the preview draws inside it. The box
         ' must be sized and shown before this call.
-        hCap = capCreateCaptureWindow("Take a Camera Shot", WS_VISIBLE Or WS_CHILD, 0, 0, VB6.PixelsToTwipsX(PhotoPicture1.Width), VB6.PixelsToTwipsY(PhotoPicture1.Height), PhotoPicture1.Handle.ToInt32, 0)
+        hCap = capCreateCaptureWindow("Take a Camera Shot", WS_VISIBLE Or WS_CHILD, 0, 0, PhotoPicture1.Width, PhotoPicture1.Height, PhotoPicture1.Handle.ToInt32, 0)
 
         ' A zero handle means the capture window was not created, so no driver messages are sent.
         If hCap <> 0 Then
