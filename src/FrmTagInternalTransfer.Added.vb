@@ -155,7 +155,7 @@ Partial Public Class FrmTagInternalTransfer
             cn = New SqlConnection
             cn.ConnectionString = TranStr
             Dim strSqlQuery As String = ""
-            strSqlQuery = "Select 0 SNo,'' Sele,convert(varchar,RDate,103) OrderDate,OrderNo,RecIssno BillNo,StoneLine,(select top 1 SubSHName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) Product,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) Description,SubCode,Pieces,Weight,LessWeight DustWt,NetWeight,Remarks Work,convert(varchar,SDueDate,103) DueDates,SDueDate,(select top 1 Category from " & MAINDB & ".Dbo.Product where Procode=(select top 1 Procode from " & MAINDB & ".Dbo.SubProduct where SubCode=D.ProCode)) Category,Metal,Procode,RefNo,YearControl,Branch,RDate From " & StrDB & ".Dbo.JewelOrder D "
+            strSqlQuery = "Select 0 SNo,'' Sele,convert(varchar,RDate,103) OrderDate,OrderNo,RecIssno BillNo,StoneLine,(select top 1 SubSHName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) Product,(select top 1 SubProName from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode) Description,SubCode,Pieces,Weight,LessWeight DustWt,NetWeight,Remarks Work,convert(varchar,SDueDate,103) DueDates,SDueDate,(select top 1 Category from " & MAINDB & ".Dbo.Product where Procode=(select top 1 Procode from " & MAINDB & ".Dbo.SubProduct where SubCode=D.SubCode)) Category,Metal,Procode,RefNo,YearControl,Branch,RDate From " & StrDB & ".Dbo.JewelOrder D "
             ' Only the listed company codes skip the SIDate filter; every other company sees only
             ' orders whose SIDate is filled. SubCode is the number after the first backtick in the
             ' combo text, and Val gives 0 when that text is not numeric.
