@@ -188,7 +188,7 @@ Partial Public Class FrmKYC
                 StrColumn = StrColumn & "KYCNo,"
                 StrColumn = StrColumn & "PictPath"
 
-                On Error GoTo 0
+                On Error GoTo SaveErr
                 Dim CMDCODES As SqlClient.SqlCommand
                 CMDCODES = New SqlClient.SqlCommand("Select * from code", MainCon)
                 Dim DR As SqlClient.SqlDataReader
@@ -305,10 +305,10 @@ FINDSKS1:
                         Next
                     End If
                 End With
-0:
+SaveErr:
                 If Trim(Err.Description) <> "" Then
                     MsgBox(Err.Description)
-                    TRANS.Rollback()
+                    If TRANS IsNot Nothing AndAlso TRANS.Connection IsNot Nothing Then TRANS.Rollback()
                 Else
                     TRANS.Commit()
                     TxtKYCNo.Text = Trim(SNOs)
