@@ -161,9 +161,9 @@ Partial Public Class FrmSales
                 If InStr(Trim(TxtBankCharge.Text), "%") > 0 Then
                     LstBank.Items(LstBank.Items.Count - 1).SubItems.Add(5).Text = Val(Trim(Mid(Trim(TxtBankCharge.Text), 1, InStr(Trim(TxtBankCharge.Text), "%") - 1)))
                     ' The percentage charge is the entered amount times the percent over 100. For
-                    ' example, 10000 at 1.5% gives 150.00. The signed amount is used, so -1000 at
-                    ' 2% gives -20.00.
-                    LstBank.Items(LstBank.Items.Count - 1).SubItems.Add(6).Text = Format(Val(Val(TxtChqAmt.Text) * Val(Trim(Mid(Trim(TxtBankCharge.Text), 1, InStr(Trim(TxtBankCharge.Text), "%") - 1)))) / 100, "0.00")
+                    ' example, 10000 at 1.5% gives 150.00. The amount without its sign is used, so -1000
+                    ' at 2% gives 20.00, as a flat charge is stored for an R row.
+                    LstBank.Items(LstBank.Items.Count - 1).SubItems.Add(6).Text = Format(Val(Math.Abs(Val(TxtChqAmt.Text)) * Val(Trim(Mid(Trim(TxtBankCharge.Text), 1, InStr(Trim(TxtBankCharge.Text), "%") - 1)))) / 100, "0.00")
                 Else
                     ' A flat charge records 0 in the percent column.
                     LstBank.Items(LstBank.Items.Count - 1).SubItems.Add(5).Text = 0
