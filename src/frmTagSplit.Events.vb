@@ -774,6 +774,8 @@ Partial Class frmTagSplit
         ' Disconnecting the driver hands the camera back, so the next camera click can connect
         ' again.
         CloseCam = SendMessage(hCap, WM_CAP_DRIVER_DISCONNECT, 0, Nothing)
+        SendMessage(hCap, &H10, 0, 0)
+        hCap = 0
         PhotoPicture.Visible = True
         PhotoPicture1.Visible = False
         PhotoPicture.Refresh()
@@ -844,7 +846,7 @@ Partial Class frmTagSplit
         PhotoPicture1.Refresh()
         ' &H50000000 is WS_CHILD or'd with WS_VISIBLE, so the capture window is drawn inside
         ' PhotoPicture1. A handle of 0 means creation failed, and no messages are then sent.
-        hCap = capCreateCaptureWindow("Take a Camera Shot", &H50000000, 0, 0, PixelsToTwipsX(PhotoPicture1.Width), PixelsToTwipsY(PhotoPicture1.Height), PhotoPicture1.Handle.ToInt32(), 0)
+        hCap = capCreateCaptureWindow("Take a Camera Shot", &H50000000, 0, 0, PhotoPicture1.Width, PhotoPicture1.Height, PhotoPicture1.Handle.ToInt32(), 0)
         If hCap <> 0 Then
             SendMessage(hCap, WM_CAP_DRIVER_CONNECT, 0, Nothing)
             ' The preview rate is in milliseconds. 66 ms gives about 15 frames a second (1000
@@ -856,13 +858,16 @@ Partial Class frmTagSplit
 
     Private Sub cmdSnap_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSnap.Click
         Dim Web As New SKWEBCAMARA.SKWEBCAMClass
+        ' A snap that saves nothing leaves the file as it was, or missing; its time tells a new shot.
+        Dim Shot As Date = Nothing
+        If Dir(SKCurDir & "\" & Node_ID & ".jpg") <> "" Then Shot = FileDateTime(SKCurDir & "\" & Node_ID & ".jpg")
         ' Preview is paused while the frame is saved, then resumed.
         SendMessage(hCap, WM_CAP_SET_PREVIEW, 0, Nothing)
         ' The photo is stored as <SKCurDir>\<Node_ID>.jpg. Each snap or file pick on the same
         ' node overwrites the last one. The load below names it with the same case.
         Web.SKWeb(hCap, WM_SAVEDIB, 0, SKCurDir & "\" & Node_ID & ".jpg")
         SendMessage(hCap, WM_CAP_SET_PREVIEW, True, Nothing)
-        PhotoPicture.Load(SKCurDir & "/" & Node_ID & ".jpg")
+        If Dir(SKCurDir & "\" & Node_ID & ".jpg") <> "" AndAlso FileDateTime(SKCurDir & "\" & Node_ID & ".jpg") <> Shot Then PhotoPicture.Load(SKCurDir & "/" & Node_ID & ".jpg")
         ' Closing the camera after the snap shows the saved photo in PhotoPicture in place of
         ' the live preview.
         cmdCloseCamara_Click(cmdCloseCamara, e)
