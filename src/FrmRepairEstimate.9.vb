@@ -228,6 +228,7 @@ Partial Public Class FrmRepairEstimate
         ItemDetails(6) = LSet("", 7)
         ItemDetails(7) = RSet("-----------", 11)
         I = I + 1
+        PrintLine(1, Chr(27) & Chr(18) & Space(62) & ItemDetails(6) & ItemDetails(7))
         Det = ItemDetails(0) & " " & ItemDetails(1) & " " & ItemDetails(2) & " " & ItemDetails(3)
         ItemDetails(0) = LSet("", 4)
         ItemDetails(1) = LSet("", 24)
@@ -239,6 +240,7 @@ Partial Public Class FrmRepairEstimate
         ItemDetails(7) = RSet(IIf(Val(PrnTotal) + Val(PrnRndOff) - Val(PrnDiscount) = 0, "", Format(Val(PrnTotal) + Val(PrnRndOff) - Val(PrnDiscount), "0.00")), 11)
         Det = ItemDetails(0) & " " & ItemDetails(1) & " " & ItemDetails(2) & " " & ItemDetails(3) & " " & ItemDetails(4) & " " & ItemDetails(5) & " " & ItemDetails(6) & " " & ItemDetails(7)
         I = I + 1
+        PrintLine(1, Chr(27) & Chr(18) & Space(62) & ItemDetails(6) & ItemDetails(7))
 
         If PURCHASE = False Then
             ' The old-gold block prints only when received rows carried a nonzero Total. It adds
@@ -299,6 +301,7 @@ Partial Public Class FrmRepairEstimate
                 ItemDetails(6) = LSet("", 7)
                 ItemDetails(7) = RSet("-----------", 11)
                 I = I + 1
+                PrintLine(1, Chr(27) & Chr(18) & Space(62) & ItemDetails(6) & ItemDetails(7))
             End If
             Dim TOTREC As Double
             Dim TOTISS As Double
