@@ -263,6 +263,7 @@ Partial Public Class FrmRepairDelivery
         sS(7) = RSet("-----------", 11)
 
         i = i + 1
+        PrintLine(1, Chr(27) & Chr(18) & Space(62) & sS(6) & sS(7))
         s = sS(0) & " " & sS(1) & " " & sS(2) & " " & sS(3)
 
 
@@ -277,6 +278,7 @@ Partial Public Class FrmRepairDelivery
 
         s = sS(0) & " " & sS(1) & " " & sS(2) & " " & sS(3) & " " & sS(4) & " " & sS(5) & " " & sS(6) & " " & sS(7)
         i = i + 1
+        PrintLine(1, Chr(27) & Chr(18) & Space(62) & sS(6) & sS(7))
         If PURCHASE = False Then
             If Not Val(Y0) = 0 Then
 
@@ -339,6 +341,7 @@ Partial Public Class FrmRepairDelivery
                 sS(7) = RSet("-----------", 11)
 
                 i = i + 1
+                PrintLine(1, Chr(27) & Chr(18) & Space(62) & sS(6) & sS(7))
             End If
             ' stk sums received collection amounts and stt sums the rest. stt is what the balance
             ' below is taken from.
