@@ -239,6 +239,7 @@ Partial Public Class FrmRepairDelivery
         PrintField(7) = RSet("-----------", 11)
 
         i += 1
+        PrintLine(1, Chr(27) & Chr(18) & Space(62) & PrintField(6) & PrintField(7))
         TmpLine = PrintField(0) & " " & PrintField(1) & " " & PrintField(2) & " " & PrintField(3)
 
 
@@ -254,6 +255,7 @@ Partial Public Class FrmRepairDelivery
 
 
         i += 1
+        PrintLine(1, Chr(27) & Chr(18) & Space(62) & PrintField(6) & PrintField(7))
         ' The purchase deduction, advances and balance are handled only for sales prints.
         If PURCHASE = False Then
 
@@ -318,6 +320,7 @@ Partial Public Class FrmRepairDelivery
                 PrintField(6) = LSet("", 7)
                 PrintField(7) = RSet("-----------", 11)
                 i += 1
+                PrintLine(1, Chr(27) & Chr(18) & Space(62) & PrintField(6) & PrintField(7))
             End If
 
 
