@@ -202,6 +202,7 @@ Partial Public Class FrmOrderSmithReceipt
         ColPos(6) = LSet("", 7)
         ColPos(7) = RSet("-----------", 11)
         I = I + 1
+        PrintLine(1, Chr(27) & Chr(18) & Space(62) & ColPos(6) & ColPos(7))
         PrnRemark = ColPos(0) & " " & ColPos(1) & " " & ColPos(2) & " " & ColPos(3)
         ColPos(0) = LSet("", 4)
         ColPos(1) = LSet("", 24)
@@ -213,6 +214,7 @@ Partial Public Class FrmOrderSmithReceipt
         ColPos(7) = RSet(IIf(Val(PrnTotal) + Val(PrnRndOff) - Val(PrnDiscount) = 0, "", Format(Val(PrnTotal) + Val(PrnRndOff) - Val(PrnDiscount), "0.00")), 11)
         PrnRemark = ColPos(0) & " " & ColPos(1) & " " & ColPos(2) & " " & ColPos(3) & " " & ColPos(4) & " " & ColPos(5) & " " & ColPos(6) & " " & ColPos(7)
         I = I + 1
+        PrintLine(1, Chr(27) & Chr(18) & Space(62) & ColPos(6) & ColPos(7))
         If PURCHASE = False Then
             If Val(L) <> 0 Then
                 ColPos(0) = LSet("", 4)
@@ -267,6 +269,7 @@ Partial Public Class FrmOrderSmithReceipt
                 ColPos(6) = LSet("", 7)
                 ColPos(7) = RSet("-----------", 11)
                 I = I + 1
+                PrintLine(1, Chr(27) & Chr(18) & Space(62) & ColPos(6) & ColPos(7))
             End If
             Dim TotalAmount As Double, TotalRec As Double
             With DataColl
