@@ -185,6 +185,7 @@ Partial Public Class FrmRepairSmithReceipt
         StrLn(6) = LSet("", 7)         'AMOUNT
         StrLn(7) = RSet("-----------", 11)              'AMOUNT
         i = i + 1
+        PrintLine(1, "" & Chr(27) & Chr(18) & "" & Space(62) & StrLn(6) & StrLn(7))
         Line = StrLn(0) & " " & StrLn(1) & " " & StrLn(2) & " " & StrLn(3)
         StrLn(0) = LSet("", 4)              'SN
         StrLn(1) = LSet("", 24)              'ITEM
@@ -197,6 +198,7 @@ Partial Public Class FrmRepairSmithReceipt
         Line = StrLn(0) & " " & StrLn(1) & " " & StrLn(2) & " " & StrLn(3) & " " & StrLn(4) & " " & StrLn(5) & " " & StrLn(6) & " " & StrLn(7)
 
         i = i + 1
+        PrintLine(1, "" & Chr(27) & Chr(18) & "" & Space(62) & StrLn(6) & StrLn(7))
         If PURCHASE = False Then
             If Val(PrevAmt) <> 0 Then
                 StrLn(0) = LSet("", 4)              'SN 
@@ -250,6 +252,7 @@ Partial Public Class FrmRepairSmithReceipt
                 StrLn(6) = LSet("", 7)         'AMOUNT
                 StrLn(7) = RSet("-----------", 11)              'AMOUNT
                 i = i + 1
+                PrintLine(1, "" & Chr(27) & Chr(18) & "" & Space(62) & StrLn(6) & StrLn(7))
             End If
 
             '********************** For Bill Details *********************************
