@@ -159,6 +159,7 @@ Partial Public Class FrmRepairEstimate
         Prn(6) = LSet("", 33)
         Prn(7) = RSet("--------------", 11)
         Cnt = Cnt + 1
+        PrintLine(1, Prn(6) & Prn(7))
         br = Prn(0) & " " & Prn(1) & " " & Prn(2) & " " & Prn(3)
 
         Prn(0) = LSet("", 4)
@@ -171,6 +172,7 @@ Partial Public Class FrmRepairEstimate
         Prn(7) = RSet(IIf(Val(PrnTotal) + Val(PrnRndOff) - Val(PrnDiscount) = 0, "", Format(Val(PrnTotal) + Val(PrnRndOff) - Val(PrnDiscount), "0.00")), 11)
         br = Prn(0) & " " & Prn(1) & " " & Prn(2) & " " & Prn(3) & " " & Prn(4) & " " & Prn(5) & " " & Prn(6) & " " & Prn(7)
         Cnt = Cnt + 1
+        PrintLine(1, Chr(27) & Chr(18) & Space(62) & Prn(6) & Prn(7))
         If Not PURCHASE Then
             If Not Val(PurTotal) = 0 Then
                 Prn(0) = LSet("", 4)
@@ -208,6 +210,7 @@ Partial Public Class FrmRepairEstimate
                 Prn(6) = LSet("", 7)
                 Prn(7) = RSet("-----------", 11)
                 Cnt = Cnt + 1
+                PrintLine(1, Chr(27) & Chr(18) & Space(62) & Prn(6) & Prn(7))
             End If
             Dim TotEsti As Double = 0
             Dim TotAdvance As Double = 0
