@@ -182,6 +182,7 @@ loop1:
         mBodies(6) = LSet("", 33)
         mBodies(7) = RSet("--------------", 11)
         mItemCount = mItemCount + 1
+        PrintLine(1, mBodies(6) & mBodies(7))
         mPrintStr = mBodies(0) & " " & mBodies(1) & " " & mBodies(2) & " " & mBodies(3)
 
         mBodies(0) = LSet("", 4)
@@ -194,6 +195,7 @@ loop1:
         mBodies(7) = RSet(IIf(Val(PrnTotal) + Val(PrnRndOff) - Val(PrnDiscount) = 0, "", Format(Val(PrnTotal) + Val(PrnRndOff) - Val(PrnDiscount), "0.00")), 11)
         mPrintStr = mBodies(0) & " " & mBodies(1) & " " & mBodies(2) & " " & mBodies(3) & " " & mBodies(4) & " " & mBodies(5) & " " & mBodies(6) & " " & mBodies(7)
         mItemCount = mItemCount + 1
+        PrintLine(1, Chr(27) & Chr(18) & Space(62) & mBodies(6) & mBodies(7))
 
         ' The purchase offset and collections section is printed only for bills that are not
         ' purchases.
@@ -239,6 +241,7 @@ loop1:
                 mBodies(6) = LSet("", 7)
                 mBodies(7) = RSet("-----------", 11)
                 mItemCount = mItemCount + 1
+                PrintLine(1, Chr(27) & Chr(18) & Space(62) & mBodies(6) & mBodies(7))
             End If
             Dim mTot7 As Double, mTot8 As Double
             mTot7 = 0
