@@ -10,9 +10,6 @@ Partial Public Class frmTaged
    Private Sub CboLot_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CboLot.KeyDown
         Dim qrylot As String
         If e.KeyCode = Keys.F1 Then
-            Dim ConFormList As New SqlClient.SqlConnection
-            ConFormList.ConnectionString = MainStr
-            ConFormList.Open()
             ' Lists every lot not marked Completed or deleted. Missing counts and weights become 0
             ' and missing names become ''. The inner join drops lots with no Product row, while
             ' the left join keeps lots without a SubProduct.
