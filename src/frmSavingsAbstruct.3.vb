@@ -128,7 +128,7 @@ Partial Public Class frmSavingsAbstruct
                 ' qualify.
                 If Trim(TCusCode) = "" Then
                     ItemVal = "select CusName Name,CusCode Code from Customer where isnull(de,'')<>'Y' and cuscode in(select distinct cuscode from " & TranDB & ".dbo.savmaster where isnull(de,'')<>'Y' and savno in(select SavNo from  " & RepTranDB & ".Dbo.SKSavTranPD" & Node_ID & " group by savno having isnull(closed,'')<>'Y') "
-                ElseIf Trim(TCusCode) = "0" Then
+                ElseIf Trim(TCusCode) = "0," Then
                     ItemVal = "select CusName Name,CusCode Code from Customer where isnull(de,'')<>'Y' and cuscode in(select distinct cuscode from " & TranDB & ".dbo.savmaster where isnull(de,'')<>'Y' and savno in(select SavNo from  " & RepTranDB & ".Dbo.SKSavTranPD" & Node_ID & " group by savno having isnull(closed,'')<>'Y') "
                 ElseIf Mid(Trim(TCusCode), Len(Trim(TCusCode)), 1) = "," Then
                     TCusCode = Mid(RTrim(TCusCode), 1, Len(RTrim(TCusCode)) - 1)
