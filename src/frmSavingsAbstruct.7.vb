@@ -81,7 +81,7 @@ Partial Public Class frmSavingsAbstruct
                 ' An empty list leaves every scheme in. Otherwise the trailing comma is dropped:
                 ' "3,7," becomes "3,7".
                 If Trim(TCusCode) = "" Then
-                ElseIf Trim(TCusCode) = "0" Then
+                ElseIf Trim(TCusCode) = "0," Then
                 Else
                     If Mid(Trim(TCusCode), Len(Trim(TCusCode)), 1) = "," Then
                         TCusCode = Mid(RTrim(TCusCode), 1, Len(RTrim(TCusCode)) - 1)
@@ -102,7 +102,7 @@ Partial Public Class frmSavingsAbstruct
                     Next
                 End With
                 If Trim(TCusCode) = "" Then
-                ElseIf Trim(TCusCode) = "0" Then
+                ElseIf Trim(TCusCode) = "0," Then
                 Else
                     If Mid(Trim(TCusCode), Len(Trim(TCusCode)), 1) = "," Then
                         TCusCode = Mid(RTrim(TCusCode), 1, Len(RTrim(TCusCode)) - 1)
@@ -120,7 +120,7 @@ Partial Public Class frmSavingsAbstruct
                     Next
                 End With
                 If Trim(TCusCode) = "" Then
-                ElseIf Trim(TCusCode) = "0" Then
+                ElseIf Trim(TCusCode) = "0," Then
                 Else
                     If Mid(Trim(TCusCode), Len(Trim(TCusCode)), 1) = "," Then
                         TCusCode = Mid(RTrim(TCusCode), 1, Len(RTrim(TCusCode)) - 1)
@@ -347,7 +347,7 @@ Partial Public Class frmSavingsAbstruct
                 ' StaffName is the Operator whose code matches UpStaff.
                 castr = castr & "Schemecode,Branch,NULL Weight,CusCode,(select top 1 AgentName From " & MAINDB & ".Dbo.AgentMaster where AgentCode=S.AgentCode) AgentName,(Select Top 1 Oper_ShName from " & MAINDB & ".Dbo.Customer where CusCode=(select top 1 CusCode From " & MAINDB & ".Dbo.AgentMaster where AgentCode=S.AgentCode)) AgentShName,(select top 1 OperName From " & MAINDB & ".Dbo.Operator where Oper_Code=S.UpStaff) StaffName,AgentCode,UpStaff from SavMaster S  where isnull(de,'') <>'Y' and JDate Between '" & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "' and '" & Format(DtpToDate.Value, "dd/MMM/yyyy") & "' "
                 If Trim(TCusCode) = "" Then
-                ElseIf Trim(TCusCode) = "0" Then
+                ElseIf Trim(TCusCode) = "0," Then
                 Else
                     If Mid(Trim(TCusCode), Len(Trim(TCusCode)), 1) = "," Then
                         TCusCode = Mid(RTrim(TCusCode), 1, Len(RTrim(TCusCode)) - 1)
@@ -368,7 +368,7 @@ Partial Public Class frmSavingsAbstruct
                     Next
                 End With
                 If Trim(TCusCode) = "" Then
-                ElseIf Trim(TCusCode) = "0" Then
+                ElseIf Trim(TCusCode) = "0," Then
                 Else
                     If Mid(Trim(TCusCode), Len(Trim(TCusCode)), 1) = "," Then
                         TCusCode = Mid(RTrim(TCusCode), 1, Len(RTrim(TCusCode)) - 1)
@@ -387,7 +387,7 @@ Partial Public Class frmSavingsAbstruct
                     Next
                 End With
                 If Trim(TCusCode) = "" Then
-                ElseIf Trim(TCusCode) = "0" Then
+                ElseIf Trim(TCusCode) = "0," Then
                 Else
                     If Mid(Trim(TCusCode), Len(Trim(TCusCode)), 1) = "," Then
                         TCusCode = Mid(RTrim(TCusCode), 1, Len(RTrim(TCusCode)) - 1)
