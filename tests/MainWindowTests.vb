@@ -172,4 +172,26 @@ Public Class MainWindowTests
             Return ""
         End Try
     End Function
+
+    ''' <summary>
+    ''' MnuClear's Product UpDate gives the stones of TagStone and NonTagStone the product of their
+    ''' own sub-product, as it does the tags.
+    ''' </summary>
+    <Fact>
+    Public Sub ProductUpDateRealignsTheStonesProducts()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim u As Integer = Unique()
+        Exec("DDDDDMAIN", "insert into SubProduct (SubCode,Procode,SubProName) values (@u,@u,'CLRSTONE')", P("@u", u))
+        Exec("DDDDD2627", "insert into TagStone (TagId,SubCode,Procode) values (@t,@u,@u+1); insert into NonTagStone (TagId,SubCode,Procode) values (@t,@u,@u+1)", P("@t", "CLR" & u), P("@u", u))
+        Try
+            Using New Answers("No", "Yes", "No")
+                f.MnuClear.PerformClick()
+            End Using
+            Assert.Equal(u, CInt(Scalar("DDDDD2627", "select Procode from TagStone where TagId=@t", P("@t", "CLR" & u))))
+            Assert.Equal(u, CInt(Scalar("DDDDD2627", "select Procode from NonTagStone where TagId=@t", P("@t", "CLR" & u))))
+        Finally
+            Exec("DDDDD2627", "delete from TagStone where TagId=@t; delete from NonTagStone where TagId=@t", P("@t", "CLR" & u))
+            Exec("DDDDDMAIN", "delete from SubProduct where SubCode=@u", P("@u", u))
+        End Try
+    End Sub
 End Class

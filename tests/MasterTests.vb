@@ -779,4 +779,32 @@ Public Class MasterTests
             Exec("DDDDDMAIN", "delete from SizeMaster where SizeName=@n", P("@n", name))
         End Try
     End Sub
+    <Fact>
+    Public Sub WastageMasterListsTheSizesOfEveryCheckedProduct()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim c1 As Integer = Unique()
+        Dim c2 As Integer = c1 + 1
+        Exec("DDDDDMAIN", "insert into Product (ProCode,ProName,Active) values (@a,@n,'Y'),(@b,@m,'Y'); insert into SubProduct (SubCode,Procode,SubProName,Active) values (@a,@a,@n,'Y'),(@b,@b,@m,'Y'); insert into SizeMaster (SizeCode,SizeName,active) values (@a,@n,'Y'),(@b,@m,'Y'); insert into LinkSize (ProCode,SizeCode,Active) values (@a,@a,'Y'),(@b,@b,'Y')",
+             P("@a", c1), P("@b", c2), P("@n", "HMSZ A " & c1), P("@m", "HMSZ B " & c1))
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.frmHmcharges)
+            Dim screen As frmHmcharges = Global.OBVITO.My.MyProject.Forms.frmHmcharges
+            screen.LstProduct = conset.FillCheckedListBox(screen.LstProduct, "select ProName Name,ProCode Code from Product where ProCode in (" & c1 & "," & c2 & ")", conset.MainCon, "ALL")
+            For i As Integer = 1 To screen.LstProduct.Items.Count - 1
+                screen.LstProduct.SetItemChecked(i, True)
+            Next
+            screen.LstSubProduct = conset.FillListView(screen.LstSubProduct, 410, "select SubProName Name,SubCode Code from SubProduct where SubCode in (" & c1 & "," & c2 & ")", conset.MainCon, "ALL")
+            screen.LstSubProduct.Items(0).Checked = True
+            screen.ChkSize.Checked = False
+            Using New Answers("OK")
+                Run(screen, "LstSubProduct_KeyDown", screen.LstSubProduct, Enter())
+            End Using
+            Dim sizes As String() = screen.LstSize.Items.Cast(Of String).ToArray()
+            Assert.Contains(sizes, Function(t) t.EndsWith("`" & c1))
+            Assert.Contains(sizes, Function(t) t.EndsWith("`" & c2))
+            screen.Close()
+        Finally
+            Exec("DDDDDMAIN", "delete from LinkSize where SizeCode in (@a,@b); delete from SizeMaster where SizeCode in (@a,@b); delete from SubProduct where SubCode in (@a,@b); delete from Product where ProCode in (@a,@b)", P("@a", c1), P("@b", c2))
+        End Try
+    End Sub
 End Class

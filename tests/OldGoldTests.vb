@@ -525,4 +525,60 @@ Public Class OldGoldTests
             screen.Close()
         End Using
     End Sub
+
+    <Fact>
+    Public Sub WornOutInwardPostsABranchPurchaseOnTheWorkingDay()
+        Using d As New Dialogs(DialogResult.No)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            Dim no As Long = UniqueCode() Mod 1000000000L
+            Dim branch As Integer = CInt(no Mod 1000000L) + 2000000
+            Dim day As Date = CDate(Scalar("DDDDD2627", "select max(CurDate) from DateSession where ProjectCode=4"))
+            ' Another branch (its books are this server's) sent a purchase here, with no invoice
+            ' number; the receiving account is the one its dealer seal names.
+            Exec("DDDDDMAIN", "insert into Branch (BranchCode,Branch,compcode,active,ServerName) values (@b,@n,'DDDDD','Y',@s); insert into Customer (CusCode,CusName,Oper_Shname,de) values (@c,@n,@o,'N')",
+                 P("@b", branch), P("@n", "ZZ WO " & no), P("@s", conset.server), P("@c", no), P("@o", "BI1-" & branch))
+            Exec("DDDDD2627", "insert into DPurchase (de,RDate,BillNo,RecIssNo,RefNo,YearControl,Branch,TransBranch,EntryPoint,Flag,RecIss,CusCode,AgainstCusCode,Pieces,Weight,NetWeight) values ('N',@d,@bn,@n,@n,'2627',@b,1,'PURCHASE DETAILS','D','I',1,@n,1,5,5)",
+                 P("@d", day), P("@bn", "WOB" & no), P("@n", no), P("@b", branch))
+            Dim screen As FrmWornOutInWard = Global.OBVITO.My.MyProject.Forms.FrmWornOutInWard
+            Try
+                f.Picture1.Visible = False
+                f.VISIBLES()
+                If screen.Visible = False Then screen.Show() Else screen.WindowState = FormWindowState.Normal : screen.BringToFront()
+                ' The branch's purchase as the special view lists it (its columns that F3 reads).
+                Dim view As New DataTable
+                For Each c As String In {"Branch", "DealerSeal", "RefNo", "RecIssNo", "YearControl", "RDate"}
+                    view.Columns.Add(c, If(c = "RDate", GetType(Date), GetType(Object)))
+                Next
+                view.Rows.Add(branch, "BI1-" & branch, no, no, "2627", day)
+                screen.Msf.DataSource = view
+                screen.Msf.Row = 1
+                ' The post closes the main window's shared command first, which an earlier screen has set.
+                If f.StrSql Is Nothing Then f.StrSql = New SqlCommand("select 1", conset.MainCon)
+                ' The working day, picked at ten in the morning; F3 and the password post it.
+                screen.DtpTranDate.Value = day.AddHours(10)
+                Dim t As New Timer With {.Interval = 200}
+                AddHandler t.Tick, Sub()
+                                       Dim box As FrmMsgBox = Global.OBVITO.My.MyProject.Forms.FrmMsgBox
+                                       If box.Visible Then
+                                           t.Stop()
+                                           box.TxtInput.Text = "021"
+                                           Run(box, "TxtInput_KeyDown", box.TxtInput, Enter())
+                                       End If
+                                   End Sub
+                t.Start()
+                Raise(screen, "Msf_KeyDown", screen.Msf, New KeyEventArgs(Keys.F3))
+                t.Dispose()
+                Assert.True(d.Texts.Exists(Function(m) m.StartsWith("Receipt No : ")), String.Join("|", d.Texts))
+                Dim got As DataTable = Rows("DDDDD2627", "select InvoiceNo,RDate,Weight from DPurchase where CusCode=@c and EntryPoint='WORNOUT INWARD'", P("@c", no))
+                Assert.Equal(1, got.Rows.Count)
+                Assert.Equal({"", day.ToString("yyyy-MM-dd")}, {CStr(got.Rows(0)("InvoiceNo")), CDate(got.Rows(0)("RDate")).ToString("yyyy-MM-dd")})
+                Assert.Equal(5D, CDec(got.Rows(0)("Weight")))
+                Assert.NotEqual(0D, CDec(Scalar("DDDDD2627", "select isnull(BRecdRefno,0) from DPurchase where BillNo=@b", P("@b", "WOB" & no))))
+            Finally
+                screen.Close()
+                Exec("DDDDDMAIN", "delete from Branch where BranchCode=@b; delete from Customer where CusCode=@c", P("@b", branch), P("@c", no))
+            End Try
+        End Using
+    End Sub
 End Class

@@ -206,4 +206,21 @@ Public Class PurchaseTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub OrnamentReceiptTakesALineFromAStockTagNumber()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = TaggingTests.NewCode()
+        NewSupplier(code)
+        TaggingTests.NewTag("OR" & code, code, 8.25D, 8D)
+        Dim f As TransactionRecFrm = Global.OBVITO.My.MyProject.Forms.TransactionRecFrm
+        OpenAsMenu(main, f)
+        Try
+            f.TxtTagNo.Text = "or" & code
+            TaggingTests.Key(f, "TxtTagNo_KeyDown", f.TxtTagNo, Keys.Enter)
+            Assert.Equal({"ORN" & code & "`" & code, "1", "8.250", "8.000"}, {f.CmbProduct.Text, f.TxtPieces.Text, f.TxtWeight.Text, f.TxtNetWt.Text})
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
 End Class

@@ -1157,4 +1157,99 @@ Public Class SavingsTests
             screen.Close()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub NewSavingsTakesTheFirstInstalmentOfAFixedSchemeWithoutABonusRow()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim cus As Long
+        Dim scheme As Integer = NewScheme(1500D, cus)
+        Exec(conset.MAINDB, "update Scheme set FixedScheme='Y' where schemecode=@s", P("@s", scheme))
+        Dim screen As frmSavNewSavings = OpenNewSavings(f, cus)
+        Try
+            EnterNewSavings(screen, scheme, "1500")
+            TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "TxtNo_Ins_KeyDown", screen.TxtNo_Ins, Keys.Enter))
+            ' No FixedAmount row gives the scheme's amount a bonus: the receipt is posted with none.
+            Dim tr As DataTable = MuaScreens.Rows(conset.TRANDB, "select RecIss,Amount,BonusAmt,RecDate from SavTran where SavNo=@v order by RecIss desc", P("@v", "1/V" & scheme & "-1"))
+            Assert.Equal(2, tr.Rows.Count)
+            Assert.Equal(1500D, CDec(tr.Rows(0)("Amount"))) : Assert.Equal(0D, CDec(tr.Rows(0)("BonusAmt")))
+            Assert.Equal(screen.DtpRecDate.Value.Date, CDate(tr.Rows(0)("RecDate")).Date)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub NewSavingsTakesACashAndCardSplitWithPaise()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim cus As Long
+        Dim scheme As Integer = NewScheme(300.3D, cus)
+        Dim screen As frmSavNewSavings = OpenNewSavings(f, cus)
+        Try
+            EnterNewSavings(screen, scheme, "300.30")
+            ' 100.10 in cash and a card row of 200.20 (amount in sub-item 2, charge in 7).
+            screen.TxtCash.Text = "100.10"
+            Dim card As ListViewItem = screen.LstCreditCard.Items.Add("1")
+            For i As Integer = 1 To 11 : card.SubItems.Add("") : Next
+            card.SubItems(2).Text = "200.20" : card.SubItems(7).Text = "0"
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "TxtNo_Ins_KeyDown", screen.TxtNo_Ins, Keys.Enter))
+            Assert.DoesNotContain(seen, Function(t) t.Contains("Not Tally"))
+            Assert.Equal(300.3D, CDec(MuaScreens.Scalar(conset.TRANDB, "select Amount from SavMaster where SavNo=@v", P("@v", "1/V" & scheme & "-1"))))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TransactionAdvanceTakenWithEnterCountsInTheAdvanceTotal()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 3, 4), 1000D, 1)
+        Exec(conset.TRANDB, "insert into OutStanding (BillNo,CusCode,RDate,BillDate,RecIss,Amount,Flag,de) values (@b,@c,'2026-06-01','2026-06-01','R',750,'AD','N')", P("@b", "VADV" & acc.Scheme), P("@c", acc.CusCode))
+        Dim screen As frmSavTransaction = Global.OBVITO.My.MyProject.Forms.frmSavTransaction
+        MuaScreens.OpenAsMenu(f, screen)
+        Try
+            screen.CboSavNo.Text = acc.SavNo
+            screen.CboSavNo_KeyDown(screen.CboSavNo, New KeyEventArgs(Keys.Enter))
+            TaggingTests.Invoke(screen, "TxtAdvance_DoubleClick", screen.TxtAdvance, EventArgs.Empty)
+            screen.MsfAdvance.Row = 1
+            TaggingTests.Key(screen, "MsfAdvance_KeyDown", screen.MsfAdvance, Keys.Enter)
+            Assert.Equal("750.00", screen.MsfAdvance.Item(1, 6))
+            Assert.Equal("750", screen.TxtAdvance.Text)
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub NewAbstractListsTheAgentCollectionsOfTheCheckedBranch()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 9, 15), 1000D, 0)
+        ' A branch other than 1, an agent, and the agent's receipt booked at that branch.
+        Dim other As Integer = acc.Scheme
+        Exec(conset.MAINDB, "insert into Branch (BranchCode,Branch,compcode,active) values (@b,@n,'DDDDD','Y'); insert into AgentMaster (AgentCode,AgentName,de) values (@b,@a,'N')", P("@b", other), P("@n", "ZZ BRANCH " & other), P("@a", "ZZ AGENT " & other))
+        Exec(conset.TRANDB, "insert into SavTran (SavNo,schemecode,RecDate,Amount,Weight,RecIss,CusCode,TCuscode,Branch,RecIssNo,RefNo,No_Ins,Remarks,Flag,de,UpDated,UpTime,AgentCode) values (@v,@s,'2026-09-15',1000,0,'R',@k,@c,@b,800001,800001,1,'','C','N','2026-09-15','10:00:00',@b)",
+             P("@v", acc.SavNo), P("@s", acc.Scheme), P("@k", acc.SavCode), P("@c", acc.CusCode), P("@b", other))
+        f.Picture1.Visible = False
+        f.VISIBLES()
+        conset.HeadOffice = True
+        Dim screen As frmSavingsAbstruct = Global.OBVITO.My.MyProject.Forms.frmSavingsAbstruct
+        screen.Show()
+        Try
+            Check(screen.CboScheme, acc.Scheme)
+            Check(screen.CboBranch, other)
+            screen.DtpFrDate.Value = New Date(2026, 9, 1)
+            screen.DtpToDate.Value = New Date(2026, 9, 30)
+            screen.ChkNew.Checked = True
+            screen.ChkAbstruct.Checked = True
+            TaggingTests.Answering(Function(t) DialogResult.No, Sub() screen.CmdOk.PerformClick())
+            ' The agent list under the total names the checked branch's agent with his receipt.
+            Dim g As C1.Win.C1FlexGrid.C1FlexGrid = screen.MsfReport
+            Dim row As Integer = FindRow(g, 11, "ZZ AGENT " & other)
+            Assert.True(row > 0)
+            Assert.Equal({"1", "1000"}, {Trim(g.Item(row, 14) & ""), Trim(g.Item(row, 15) & "")})
+        Finally
+            screen.Close()
+            conset.HeadOffice = False
+            Exec(conset.MAINDB, "delete from Branch where BranchCode=@b; delete from AgentMaster where AgentCode=@b", P("@b", other))
+        End Try
+    End Sub
 End Class

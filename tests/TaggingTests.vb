@@ -789,4 +789,87 @@ Public Class TaggingTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub LotSlipPrintsACompanyNameLongerThanItsHeading()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = NewCode()
+        NewProduct(code, "LOTPRN" & code)
+        Dim Forms = Global.OBVITO.My.MyProject.Forms
+        Forms.frmLot.Show()
+        Dim f As frmLot = Forms.frmLot
+        Dim com As String = conset.COM
+        conset.COM = "SRI LAKSHMI NARAYANA JEWELLERS"
+        Try
+            Invoke(f, "CmdAdd_Click", f.CmdAdd, EventArgs.Empty)
+            f.CboProName.Text = "LOTPRN" & code & "`" & code
+            f.CboSubProName.Text = "LOTPRN" & code & " SUB`" & code
+            f.CboBranch.Text = "MAIN BRANCH`1"
+            f.CboDesiner.Text = "SUPPLIER`" & code
+            f.CboTypeLot.Text = "PIECE"
+            f.TxtPieces.Text = "2" : f.TxtGrossWt.Text = "4.5" : f.TxtNetWt.Text = "4.5"
+            Key(f, "TxtPc_KeyDown", f.TxtPc, Keys.Enter)
+            IO.File.Delete(conset.SKCurDir & "/EstPrint.txt")
+            Dim texts As List(Of String) = Answering(Function(t) If(t.Contains("Do You Want Save") Or t.Contains("Want Print"), DialogResult.Yes, DialogResult.No),
+                                                     Sub() Key(f, "CboDesiner_KeyDown", f.CboDesiner, Keys.Escape))
+            Assert.Contains(texts, Function(t) t.Contains("Saved LotNo"))
+            Assert.Contains("SRI LAKSHMI NARAYANA JEWELLERS", IO.File.ReadAllText(conset.SKCurDir & "/EstPrint.txt"))
+        Finally
+            conset.COM = com
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub BarcodeDeleteTakesATagWhoseSubProductIsNoLongerActive()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = NewCode()
+        Dim lot As Integer = NewLotToTag(code, "TAGDEL" & code)
+        Dim f As frmTaged = OpenBarcodeGeneration(main)
+        Try
+            TagFromLot(f, lot, code, "1", "4.5")
+            Exec(conset.MAINDB, "update SubProduct set Active='N' where SubCode=@c", P("@c", code))
+            ' The branches other tests add have no BR<n> column in these databases: only branch 1 is flagged.
+            GetType(frmTaged).GetField("StrBranchDataTransfer11", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, "BR1='',")
+            ' The delete's password dialog (FrmMsgBox), answered as Enter in it does.
+            Dim t As New Timer With {.Interval = 200}
+            AddHandler t.Tick, Sub()
+                                   Dim box As FrmMsgBox = Global.OBVITO.My.MyProject.Forms.FrmMsgBox
+                                   If box.Visible Then t.Stop() : box.TxtInput.Text = "123*" : Key(box, "TxtInput_KeyDown", box.TxtInput, Keys.Enter)
+                               End Sub
+            t.Start()
+            f.TxtTagNo.Text = "T" & code & "-100001"
+            Using a As New Answers("Yes", "OK")
+                f.CmdDelete.PerformClick()
+                Assert.Equal({"Do You Want Delete Record"}, a.Shown.ToArray())
+            End Using
+            t.Dispose()
+            Assert.Equal("Y", CStr(Scalar(conset.TRANDB, "select de from Taged where LotNo=@l", P("@l", lot))))
+            Assert.Equal(0D, CDec(Scalar(conset.TRANDB, "select CPiece from Lot where LotNo=@l", P("@l", lot))))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub StockCheckScanTakesATagWhoseSubProductHasNoRow()
+        Dim main As MainForm = StartTests.MainWindow()
+        Dim code As Integer = NewCode()
+        ' The product alone: no SubProduct row has the tag's sub-product code.
+        Exec(conset.MAINDB, "insert into Product (Procode,ProName,Metal,Active) values (@c,@n,'GOLD','Y')", P("@c", code), P("@n", "SCANNOSUB" & code))
+        Dim tag As String = "SX" & code
+        NewTag(tag, code, 2.5D, 2.25D)
+        Dim tray As Integer = code Mod 1000000 + 1
+        Dim Forms = Global.OBVITO.My.MyProject.Forms
+        Forms.FrmTagedScan.Show()
+        Dim f As FrmTagedScan = Forms.FrmTagedScan
+        Try
+            f.TxtTrayNo.Text = CStr(tray)
+            f.TxtTagNo.Text = tag
+            Dim seen As List(Of String) = Answering(Function(t) DialogResult.OK, Sub() Key(f, "TxtTagNo_KeyDown", f.TxtTagNo, Keys.Enter))
+            Assert.Empty(seen)
+            Assert.Equal(CDec(tray), CDec(Scalar(conset.TRANDB, "select TrayNo from Taged where TagId=@t", P("@t", tag))))
+        Finally
+            f.Close()
+        End Try
+    End Sub
 End Class
