@@ -405,7 +405,7 @@ L1:
                 Err.Description = ""
                 Resume L0
             End If
-            TRANS.Rollback()
+            If BwareSave = 1 Then TRANS.Rollback()
             Err.Description = ""
         Else
             'End Transaction
