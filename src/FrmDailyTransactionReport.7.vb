@@ -130,11 +130,9 @@ Partial Public Class FrmDailyTransactionReport
                 Dim Str As String
                 ' The next year's database name, e.g. "ABCDE2324" gives "ABCDE2425".
                 Str = NextYearTranDB()
-                Dim Rsdb As SqlClient.SqlDataReader = SKDATA("Select * from Master.Dbo.SysDatabases where name='" + Trim(Str) + "'", MainCon)
                 ' Stops before any update or insert unless that database is listed in
                 ' Master.Dbo.SysDatabases.
-                If Rsdb.Read = False Then Rsdb.Close() : MsgBox("This " + Str + " Not Exist") : Exit Sub
-                Rsdb.Close()
+                If Not GetRecord("Select * from Master.Dbo.SysDatabases where name='" + Trim(Str) + "'", MainCon) Then MsgBox("This " + Str + " Not Exist") : Exit Sub
                 Dim Project As Integer = 0
                 Dim Branch As Integer = 0
                 ' Project is fixed at 4 and Branch comes from DefaultBranch. Both end up in the
