@@ -34,7 +34,6 @@ Partial Public Class frmLot
         ' string is compared to the number 6.
         If SkCon = 6 Then
             If EntMode = 1 Then
-                On Error GoTo SaveErr
                 ' TranFlag becomes 1 only after BeginTransaction, so the commit and rollback steps
                 ' run only when a transaction exists.
                 TranFlag = 0
