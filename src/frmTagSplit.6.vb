@@ -78,16 +78,11 @@ Partial Public Class frmTagSplit
                 ' The product's Metal decides the column that Calc tests for "D" to split diamonds
                 ' from stones.
                 RSTAG = SKDATA("select * from Product Where procode=" & Val(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1)), MainCon)
-                If RSTAG.Read = True Then
-                    If RSTAG.Item("Metal") IsNot DBNull.Value Then
-                        .Items(.Items.Count - 1).SubItems.Add(9).Text = UCase(Trim(RSTAG.Item("Metal")))
-                    Else
-                        ' A product row with a null Metal is stored as "T", so Calc counts it as a
-                        ' stone.
-                        .Items(.Items.Count - 1).SubItems.Add(9).Text = "T"
-                    End If
+                If RSTAG.Read = True AndAlso RSTAG.Item("Metal") IsNot DBNull.Value Then
+                    .Items(.Items.Count - 1).SubItems.Add(9).Text = UCase(Trim(RSTAG.Item("Metal")))
                 Else
-                    ' With no product row, the line is likewise stored as "T".
+                    ' A product row with a null Metal, or no product row, is stored as "T", so
+                    ' Calc counts it as a stone.
                     .Items(.Items.Count - 1).SubItems.Add(9).Text = "T"
                 End If
                 RSTAG.Close()
