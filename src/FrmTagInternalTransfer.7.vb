@@ -202,12 +202,8 @@ Partial Public Class FrmTagInternalTransfer
                 .Items.Item(.Items.Count - 1).SubItems.Add(7).Text = Val(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))
                 .Items.Item(.Items.Count - 1).SubItems.Add(8).Text = Val(Mid(CboStSubcode.Text, InStr(Trim(CboStSubcode.Text), "`") + 1))
                 RsTemp = SKDATA("select * from Product Where procode=" & Val(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1)), MainCon)
-                If RsTemp.Read Then
-                    If RsTemp!Metal IsNot System.DBNull.Value Then
-                        .Items.Item(.Items.Count - 1).SubItems.Add(9).Text = UCase(Trim(RsTemp!Metal))
-                    Else
-                        .Items.Item(.Items.Count - 1).SubItems.Add(9).Text = "T"
-                    End If
+                If RsTemp.Read AndAlso RsTemp!Metal IsNot System.DBNull.Value Then
+                    .Items.Item(.Items.Count - 1).SubItems.Add(9).Text = UCase(Trim(RsTemp!Metal))
                 Else
                     .Items.Item(.Items.Count - 1).SubItems.Add(9).Text = "T"
                 End If
