@@ -310,8 +310,6 @@ Partial Public Class FrmStockInWardReport
         End If
         Str = "Select * from SKSalsPrint" + Trim(Node_ID) + Trim(ComputerID) + " C Order by C.RecIss,StoneLine,Sno,ItemName "
 
-        conSales = New SqlConnection
-        conSales.ConnectionString = RepTranStr
         SAdp = New SqlDataAdapter(Str, conSales)
         c2ds = New DataSet
         SAdp.Fill(c2ds, "SKOnlSalView" + Trim(Node_ID) + Trim(ComputerID))
