@@ -295,7 +295,6 @@ Public Class FrmStaffDetail
                 ' keeps only its first row, and only the TOTAL row below is appended, with
                 ' GrsBal and Dr at zero.
                 If r = 0 Then
-                    .Rows.Count = 1
                     .Cols.Count = 15
                     .Row = .Rows.Count - 1
                     Col1 = 0
