@@ -414,18 +414,18 @@ Partial Public Class FrmSales
 
                 ' DataColl is also read only up to RowCount - 2.
                 For yy = 0 To .RowCount - 2
+                    EmpDetl(0) = LSet(Trim(.Rows(yy).Cells("Details").Value & ""), 7)
                     If UCase(Trim(.Rows(yy).Cells("RecIss").Value & "")) = "R" Then
                         DisAmt = Val(DisAmt) + Val(Trim(.Rows(yy).Cells("Amounts").Value & ""))
                     Else
 
-                        If UCase(Trim(LSet(Trim(.Rows(yy).Cells("Details").Value & ""), 7))) = "ORDER" And UCase(Trim(.Rows(yy).Cells("RecIss").Value & "")) = "I" Then
+                        If UCase(Trim(EmpDetl(0))) = "ORDER" And UCase(Trim(.Rows(yy).Cells("RecIss").Value & "")) = "I" Then
                         Else
                             IssAmt = Val(IssAmt) + Val(Trim(.Rows(yy).Cells("Amounts").Value & ""))
                         End If
                     End If
                     F2 = Trim(.Rows(0).Cells(0).Value & "")
 
-                    EmpDetl(0) = LSet(Trim(.Rows(yy).Cells("Details").Value & ""), 7)
                     If UCase(Trim(.Rows(yy).Cells("RecIss").Value & "")) = "R" Then
                         ' Receipt collections print negated, so 2000 shows as "-2000.00".
                         EmpDetl(1) = RSet(IIf(Val(Trim(.Rows(yy).Cells("Amounts").Value & "")) = 0, "", Format(Val(Trim(.Rows(yy).Cells("Amounts").Value & "")) * -1, "0.00")), 11)
