@@ -190,9 +190,6 @@ Partial Public Class frmSavNewSavings
                         If Not rsBillDet!totwt Is DBNull.Value Then
                             tmp27 = rsBillDet!totwt
                         End If
-                        ' tmp27 is also a Double, so "0.000" and the width of 10 are undone here.
-                        ' Both are applied again where the total weight is printed.
-                        tmp27 = LSet(Format(tmp27, "0.000"), 10)
                         tmp20 = "" : ff = ""
                         If Not rsBillDet!chqdate Is DBNull.Value Then
                             tmp20 = Format(rsBillDet!chqdate, "dd/MMM/yy")
@@ -397,7 +394,6 @@ Partial Public Class frmSavNewSavings
                             If Not rsBillDet!totwt Is DBNull.Value Then
                                 tmp27 = rsBillDet!totwt
                             End If
-                            tmp27 = LSet(Format(tmp27, "0.000"), 10)
 
                             tmp20 = ""
                             ff = ""
@@ -482,7 +478,6 @@ Partial Public Class frmSavNewSavings
                             If Not rsBillDet!totwt Is DBNull.Value Then
                                 tmp27 = rsBillDet!totwt
                             End If
-                            tmp27 = LSet(Format(tmp27, "0.000"), 10)
 
                             tmp20 = ""
                             ff = ""
@@ -591,7 +586,6 @@ Partial Public Class frmSavNewSavings
                             If Not rsBillDet!totwt Is DBNull.Value Then
                                 tmp27 = rsBillDet!totwt
                             End If
-                            tmp27 = LSet(Format(tmp27, "0.000"), 10)
                             tmp20 = ""
                             ff = ""
                             bno = ""
@@ -731,7 +725,6 @@ Partial Public Class frmSavNewSavings
                         If Not rsBillDet!totwt Is DBNull.Value Then
                             tmp27 = rsBillDet!totwt
                         End If
-                        tmp27 = LSet(Format(tmp27, "0.000"), 10)
                         tmp20 = "" : ff = ""
                         If Not rsBillDet!chqdate Is DBNull.Value Then
                             tmp20 = Format(rsBillDet!chqdate, "dd/MMM/yy")
@@ -808,7 +801,6 @@ Partial Public Class frmSavNewSavings
                         If Not rsBillDet!totwt Is DBNull.Value Then
                             tmp27 = rsBillDet!totwt
                         End If
-                        tmp27 = LSet(Format(tmp27, "0.000"), 10)
 
                         tmp20 = ""
                         ff = ""
@@ -931,7 +923,6 @@ Partial Public Class frmSavNewSavings
                         If Not rsBillDet!totwt Is DBNull.Value Then
                             tmp27 = rsBillDet!totwt
                         End If
-                        tmp27 = LSet(Format(tmp27, "0.000"), 10)
                         tmp20 = ""
                         ff = ""
                         bno = ""
