@@ -330,9 +330,6 @@ vdr:
 lineloop:
         SqlReader = conset.SKDATA("Select * from BControl where isnull(Lok,'')<>'Y'", conset.TranCon)
         If SqlReader.Read Then
-            If SqlReader.Item("RefNo") IsNot DBNull.Value Then
-                NewRefno = SqlReader.Item("RefNo")
-            End If
             StrYear = IIf(SqlReader.Item("YearControl") & "" = "", "", SqlReader.Item("YearControl"))
             If Not SqlReader.IsClosed Then SqlReader.Close()
         Else
