@@ -586,8 +586,7 @@ jmp:
             MsgBox("Invalid Entry")
             Rs.Close()
             FileClose(1)
-            Afont.Dispose() : Bfont.Dispose() : qfont.Dispose() : Sfont.Dispose() : Nfont.Dispose() : Hfont.Dispose()
-            Bfont1.Dispose() : Bfont2.Dispose() : Lfont.Dispose() : Sbfont.Dispose() : Tfont.Dispose()
+            DisposeAll(Afont, Bfont, qfont, Sfont, Nfont, Hfont, Bfont1, Bfont2, Lfont, Sbfont, Tfont)
             Exit Sub
         End If
 
@@ -690,8 +689,7 @@ jmp:
 
         ' No continuation page is ever requested, so everything drawn must fit on this one page.
         e.HasMorePages = False
-        Afont.Dispose() : Bfont.Dispose() : qfont.Dispose() : Sfont.Dispose() : Nfont.Dispose() : Hfont.Dispose()
-        Bfont1.Dispose() : Bfont2.Dispose() : Lfont.Dispose() : Sbfont.Dispose() : Tfont.Dispose()
+        DisposeAll(Afont, Bfont, qfont, Sfont, Nfont, Hfont, Bfont1, Bfont2, Lfont, Sbfont, Tfont)
     End Sub
 
 
