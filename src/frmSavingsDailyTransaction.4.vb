@@ -246,7 +246,7 @@ Partial Public Class frmSavingsDailyTransaction
 
         End If
         sdr = conset.SKDATA(SchemeCode, TranCon)
-        sdr.Close()
+        If sdr IsNot Nothing Then sdr.Close()
 
         Dim SNCount As Double
         Dim snGrandCount As Double
