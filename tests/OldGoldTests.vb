@@ -542,9 +542,7 @@ Public Class OldGoldTests
                  P("@d", day), P("@bn", "WOB" & no), P("@n", no), P("@b", branch))
             Dim screen As FrmWornOutInWard = Global.OBVITO.My.MyProject.Forms.FrmWornOutInWard
             Try
-                f.Picture1.Visible = False
-                f.VISIBLES()
-                If screen.Visible = False Then screen.Show() Else screen.WindowState = FormWindowState.Normal : screen.BringToFront()
+                OpenAsMenu(f, screen)
                 ' The branch's purchase as the special view lists it (its columns that F3 reads).
                 Dim view As New DataTable
                 For Each c As String In {"Branch", "DealerSeal", "RefNo", "RecIssNo", "YearControl", "RDate"}
