@@ -489,8 +489,6 @@ ErrGen:
         ' Holds off FillShow while the grid is being rebound.
         ViewShowTF = False
         Dim Qry As String = ""
-        Dim SqlCon As SqlConnection = New SqlConnection
-        SqlCon.ConnectionString = RepTranStr
         ' Each workstation works in its own SKWalkIn<Node_ID> table, which is emptied before it is
         ' refilled.
         SKCLEAR("SKWalkIn" & Node_ID, RepTranCon)
