@@ -102,7 +102,6 @@ Partial Public Class FrmWornOutInWard
             .DataSource = FlaggridDataSet.Tables("SKSalP" & Node_ID)
             .Refresh()
         End With
-        SqlCon.Close()
 
         If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         SKPrintB.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
