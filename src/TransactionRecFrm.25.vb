@@ -213,7 +213,6 @@ Partial Public Class TransactionRecFrm
         MsfPur.Cols(27).Visible = False
         MsfPur.Cols(28).Visible = False
         MsfPur.AutoSizeCols()
-        ConPur.Close()
         MsfPur = Nothing
         MsfTag = Nothing
     End Sub
