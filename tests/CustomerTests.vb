@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports System.Linq
 Imports OBVITO
 
-' Customer, staff & CRM (area C): each screen opened as its menu handler opens it, behind the
+' Customer, staff & CRM: each screen opened as its menu handler opens it, behind the
 ' licence check (StartTests.MainWindow), against the shared databases. Each test writes rows with
 ' its own numbers (a branch, staff or customer of its own) and reads back only those.
 Public Class CustomerTests

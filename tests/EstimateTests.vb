@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports OBVITO
 Imports Xunit
 
-' Estimates and order estimates (area 11): FrmEstimate and FrmOrderEstimate opened as their menu
+' Estimates and order estimates: FrmEstimate and FrmOrderEstimate opened as their menu
 ' handlers open them, behind the licence check (StartTests.MainWindow), each test on rows of its
 ' own numbers.
 Public Class EstimateTests

@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 Imports OBVITO
 
-' Orders & repairs (area R): each screen opened as its menu handler opens it, behind the licence
+' Orders & repairs: each screen opened as its menu handler opens it, behind the licence
 ' check (StartTests.MainWindow), against the shared databases. Each test writes rows with its own
 ' numbers and reads back only those.
 Public Class OrderRepairTests

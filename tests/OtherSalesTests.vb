@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports OBVITO
 Imports Xunit
 
-' Other sales documents (issue 10): each screen opened as its menu handler opens it, behind the
+' Other sales documents: each screen opened as its menu handler opens it, behind the
 ' licence check (StartTests.MainWindow), on the test's own rows.
 Public Class OtherSalesTests
 

@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 Imports OBVITO
 
-' Area P (purchase): the screens opened as their menu handlers open them, behind the licence check
+' Purchase: the screens opened as their menu handlers open them, behind the licence check
 ' (StartTests.MainWindow), against the shared databases, with the helpers of TaggingTests.
 Public Class PurchaseTests
 

@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 Imports OBVITO
 
-' Sales & MIS reports (area SR): each screen opened as its menu handler opens it, behind the
+' Sales & MIS reports: each screen opened as its menu handler opens it, behind the
 ' licence check (StartTests.MainWindow), against the shared databases. Each test writes its own
 ' masters and sales under numbers no other test uses (a branch of its own) and reads back only
 ' those.

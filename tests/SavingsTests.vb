@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 Imports OBVITO
 
-' Area V, savings schemes and gifts: each screen opened as its menu handler opens it, behind the
+' Savings schemes and gifts: each screen opened as its menu handler opens it, behind the
 ' licence check (StartTests.MainWindow), against the shared databases DDDDD*. Every test makes its
 ' own scheme, customer and savings account with unique codes and reads back only its own rows.
 Public Class SavingsTests

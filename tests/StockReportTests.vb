@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 Imports OBVITO
 
-' The stock reports (area K) behind the licence check: each screen is opened as its menu handler
+' The stock reports behind the licence check: each screen is opened as its menu handler
 ' opens it, on tags of a branch and masters made for the test alone (codes from a per-run base),
 ' so other tests' rows do not count.
 Public Class StockReportTests

@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 Imports OBVITO
 
-' Area T (tagging, stock movement and branch transfer): the screens opened as their menu
+' Tagging, stock movement and branch transfer: the screens opened as their menu
 ' handlers open them, behind the licence check (StartTests.MainWindow), against the shared
 ' databases. Each test makes its own products, tags and lots with codes of its own.
 Public Class TaggingTests
