@@ -1049,7 +1049,7 @@ CREATE TABLE WalkInRegister (
 )
 GO
 
--- Area i17 (masters): the designation and gift coupon masters' tables, which the database
+-- The designation and gift coupon masters' tables, which the database
 -- transfer copies and no other SQL names.
 if not exists (select name from sysobjects where name='Designation' and type='U')
 CREATE TABLE Designation (

@@ -1109,7 +1109,7 @@ if not exists (select * from SecurityMast where Oper_Code=1 and controlcode='SAV
 insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('SAVTRANCOLLTYPE',1,'Y','Y','Y')
 GO
 
--- The main window (area i20): the Add, Edit, Delete and View counts (SKAllowCnt) that the menu
+-- The main window: the Add, Edit, Delete and View counts (SKAllowCnt) that the menu
 -- handlers hand their screens; a screen refuses to add, edit, delete or view with a count of 0.
 update SecurityMast set AddCnt=1,EditCnt=1,DeleteCnt=1,ViewCnt=1 where Oper_Code=1 and AddCnt is null
  and controlcode in ('MnuSales','MnuSmithReceipt','MnuSmithIssueBalanceReceipt','MnuBarcodeGeneration','MnuBarcodeSplit','MnuBarcodeInternalTransfer','MnuTagPurchaseCost')

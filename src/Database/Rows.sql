@@ -82,7 +82,7 @@ if not exists (select * from $(TRANDB).dbo.DateSession where ProjectCode=1)
 insert into $(TRANDB).dbo.DateSession (ProjectCode,CurDate) values (1,'$(FRDATE)')
 GO
 
--- Area i13 (savings): the company's branch is served by this server; the savings closing
+-- The company's branch is served by this server; the savings closing
 -- connects to the server its account's branch names.
 update Branch set ServerName='$(SERVER)' where compcode='$(COMPCODE)' and isnull(ServerName,'')=''
 GO

@@ -5665,7 +5665,7 @@ CREATE TABLE WalkInRegister (
 )
 GO
 
--- Area i13 (savings schemes and gifts): the bonus columns the savings screens' instalment views
+-- The bonus columns the savings screens' instalment views
 -- read from SavTran and SavTranL (which keep the same columns, for their union).
 if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='SavTran' and COLUMN_NAME='BonusAmt')
 ALTER TABLE SavTran ADD BonusAmt decimal(20,2) NULL, BonusDetails varchar(500) NULL
@@ -5674,13 +5674,13 @@ if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='SavTra
 ALTER TABLE SavTranL ADD BonusAmt decimal(20,2) NULL, BonusDetails varchar(500) NULL
 GO
 
--- Area i15 (tagging, purchase and branch transfer): the untagged stock keeps the stock time,
+-- The untagged stock keeps the stock time,
 -- branch and company as the tags do; barcode generation lists and writes them.
 if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='NonTaged' and COLUMN_NAME='StockTime')
 ALTER TABLE NonTaged ADD StockTime varchar(20) NULL, StockBranch int NULL, StockCompCode varchar(50) NULL
 GO
 
--- Estimates and order estimates (area 11): columns that the estimate's tag lookup reads from the
+-- Estimates: the columns that the estimate's tag lookup reads from the
 -- tag's stones, as it reads them from the tag.
 if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='TagStone' and COLUMN_NAME='Certificate')
 ALTER TABLE TagStone ADD Certificate varchar(100) NULL, PurRate decimal(20,2) NULL
@@ -5693,7 +5693,7 @@ ALTER TABLE EstSales ADD BillDate datetime NULL, CDiscPer decimal(20,3) NULL, Ce
 GO
 if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='EstSalesStone' and COLUMN_NAME='BillDate')
 ALTER TABLE EstSalesStone ADD BillDate datetime NULL, Categorycode varchar(50) NULL, CDiscPer decimal(20,3) NULL, Certificate varchar(100) NULL, Counter int NULL, CusCode decimal(20,0) NULL, DiamondTax decimal(20,2) NULL, DiamondWt decimal(20,3) NULL, DiaStnWtGm decimal(20,3) NULL, DiscRemarks varchar(500) NULL, DueDate datetime NULL, edi varchar(1) NULL, EntryPoint varchar(100) NULL, Home varchar(100) NULL, Maker int NULL, PC decimal(20,2) NULL, ProjectCode int NULL, PureWeight decimal(20,3) NULL, RateId decimal(20,2) NULL, Release varchar(100) NULL, SalesCode int NULL, SizeCode int NULL, STaxCode int NULL, StoneProCode int NULL, StoneTax decimal(20,2) NULL, StoneWt decimal(20,3) NULL, StSizeCode int NULL, StTagType int NULL, TagNo int NULL, TotalBeforeDisc decimal(20,2) NULL, updated datetime NULL
--- Sales bill (area S): the Sales columns that the bill's sales return (FillSR) reads back from
+-- The sales bill: the Sales columns that the bill's sales return (FillSR) reads back from
 -- the line it returns, and the JewelOrder columns that its Show lists bookings by (and
 -- JewelOrderEst, which the repair estimate fills with JewelOrder's columns), added to tables
 -- that lack them.
@@ -5752,8 +5752,8 @@ if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='JewelO
 ALTER TABLE JewelOrderEst ADD RefSalesMan int NULL
 GO
 
--- Area 14 (smith and old gold): the columns that the separating screen's lines, the assembling
--- screen, the smith issue print and the smith details read and that the first schema lacks.
+-- Smith and old gold: the columns that the separating screen's lines, the assembling
+-- screen, the smith issue print and the smith details read and that the tables above lack.
 if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='MeltingTrans' and COLUMN_NAME='NetWeight')
 ALTER TABLE MeltingTrans ADD LessWeight decimal(20,3) NULL, NetWeight decimal(20,3) NULL, PureWeight decimal(20,3) NULL, Amount decimal(20,2) NULL
 GO
@@ -5770,7 +5770,7 @@ if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='Collec
 ALTER TABLE Collection ADD Settlement varchar(1) NULL
 GO
 
--- Area 10 (other sales documents): the complimentary issue's and receipt's rows, as
+-- The complimentary issue's and receipt's rows, as
 -- FrmComplementoryIssue and FrmComplementoryReceipt write them (the GiftTrans columns, with the
 -- tag's kind, and the issue a receipt is against).
 if not exists (select name from syscolumns where id=object_id('ComplementTrans') and name='Pieces')
@@ -5789,7 +5789,7 @@ ALTER TABLE DeliveryChallan ADD ChqNo varchar(50) NULL, Chqdate datetime NULL, I
     RecIssType varchar(100) NULL
 GO
 
--- Area 14 (smith and old gold), continued: the opening's category, which the smith balance
+-- Smith and old gold, continued: the opening's category, which the smith balance
 -- (FrmSmithBalance) groups the opening rows by.
 if not exists (select * from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='OpeningBal' and COLUMN_NAME='CategoryCode')
 ALTER TABLE OpeningBal ADD CategoryCode varchar(50) NULL
