@@ -356,7 +356,7 @@ Public Class SavingsTests
     Private Shared Function OpenNewSavings(ByVal f As MainForm, ByVal cusCode As Long) As frmSavNewSavings
         conset.ReturnText = cusCode
         Dim screen As frmSavNewSavings = Global.OBVITO.My.MyProject.Forms.frmSavNewSavings
-        MuaScreens.OpenAsMenu(f, screen)
+        TestSupport.OpenAsMenu(f, screen)
         conset.ReturnText = 0
         Return screen
     End Function
@@ -382,13 +382,13 @@ Public Class SavingsTests
             Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "TxtNo_Ins_KeyDown", screen.TxtNo_Ins, Keys.Enter))
             Dim savNo As String = "1/V" & scheme & "-1"
             Assert.Contains("SavingsNo : " & savNo, seen)
-            Dim m As DataTable = MuaScreens.Rows(conset.TRANDB, "select * from SavMaster where SavNo=@v", P("@v", savNo))
+            Dim m As DataTable = TestSupport.Rows(conset.TRANDB, "select * from SavMaster where SavNo=@v", P("@v", savNo))
             Assert.Equal(1, m.Rows.Count)
             Assert.Equal(CDec(cus), CDec(m.Rows(0)("Cuscode")))
             Assert.Equal(2000D, CDec(m.Rows(0)("Amount")))
-            Assert.Equal(1, CInt(MuaScreens.Scalar(conset.BACKDB, "select count(*) from SavMaster where SavNo=@v", P("@v", savNo))))
+            Assert.Equal(1, CInt(TestSupport.Scalar(conset.BACKDB, "select count(*) from SavMaster where SavNo=@v", P("@v", savNo))))
             ' The first instalment: the receipt on the savings code, its cash side on the cash code.
-            Dim tr As DataTable = MuaScreens.Rows(conset.TRANDB, "select RecIss,CusCode,TCusCode,Amount,No_Ins,RecIssNo from SavTran where SavNo=@v order by RecIss desc", P("@v", savNo))
+            Dim tr As DataTable = TestSupport.Rows(conset.TRANDB, "select RecIss,CusCode,TCusCode,Amount,No_Ins,RecIssNo from SavTran where SavNo=@v order by RecIss desc", P("@v", savNo))
             Assert.Equal(2, tr.Rows.Count)
             Assert.Equal("R", tr.Rows(0)("RecIss")) : Assert.Equal(9101D, CDec(tr.Rows(0)("CusCode"))) : Assert.Equal(CDec(cus), CDec(tr.Rows(0)("TCusCode")))
             Assert.Equal(2000D, CDec(tr.Rows(0)("Amount"))) : Assert.Equal(1, CInt(tr.Rows(0)("No_Ins")))
@@ -410,7 +410,7 @@ Public Class SavingsTests
             screen.TxtCash.Text = "900"
             Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "TxtNo_Ins_KeyDown", screen.TxtNo_Ins, Keys.Enter))
             Assert.Equal({"Amount : 1000 Not Tally Collection Amt : 900"}, seen.ToArray())
-            Assert.Equal(0, CInt(MuaScreens.Scalar(conset.TRANDB, "select count(*) from SavMaster where SchemeCode=@s", P("@s", scheme))))
+            Assert.Equal(0, CInt(TestSupport.Scalar(conset.TRANDB, "select count(*) from SavMaster where SchemeCode=@s", P("@s", scheme))))
         Finally
             screen.Close()
         End Try
@@ -419,19 +419,19 @@ Public Class SavingsTests
     <Fact>
     Public Sub NewSavingsNewButtonEntersACustomerWhomTheAccountTakes()
         Dim f As MainForm = StartTests.MainWindow()
-        Dim n As Integer = MuaScreens.Unique()
+        Dim n As Integer = TestSupport.Unique()
         Dim screen As frmSavNewSavings = OpenNewSavings(f, 0)
         Dim kyc As FrmKYC = Global.OBVITO.My.MyProject.Forms.FrmKYC
         ' The customer entry adds only with the customers' picture folder (PICTUREPATH) set.
         Exec(conset.MAINDB, "insert into PARAMCONTROL (paramcode,paramtext) values ('PICTUREPATH',@p)", P("@p", AppDomain.CurrentDomain.BaseDirectory & "photos"))
         Try
-            MuaScreens.Run(screen, "cmdNewAddress_Click", screen.cmdNewAddress, EventArgs.Empty)
+            TestSupport.Run(screen, "cmdNewAddress_Click", screen.cmdNewAddress, EventArgs.Empty)
             Exec(conset.MAINDB, "delete from PARAMCONTROL where paramcode='PICTUREPATH'")
             Assert.True(kyc.Visible)
             kyc.CboSalutation.Text = "Mr" : kyc.TxtName.Text = "SAVER" & n : kyc.TxtAddress1.Text = "EAST STREET"
             kyc.TxtCellNo.Text = "9200" & n : kyc.CboCategory.Text = "CUSTOMER"
             Using New Answers("Yes", "No")
-                MuaScreens.Run(kyc, "CmdSave_Click", kyc.CmdSave, EventArgs.Empty)
+                TestSupport.Run(kyc, "CmdSave_Click", kyc.CmdSave, EventArgs.Empty)
             End Using
             ' The new customer comes back to the account, as one picked from its list.
             Assert.Equal("SAVER" & n, screen.cusflx.Columns(0).Text)
@@ -460,16 +460,16 @@ Public Class SavingsTests
         Dim cash As Integer = Code("SAVCASHCODE", 9104) : Code("SAVBANKCODE", 9105)
         Dim acc As New Account(New Date(2026, 3, 1), 1500D, 1)
         Dim screen As frmSavTransaction = Global.OBVITO.My.MyProject.Forms.frmSavTransaction
-        MuaScreens.OpenAsMenu(f, screen)
+        TestSupport.OpenAsMenu(f, screen)
         Try
             Dim seen As List(Of String) = PayInstalment(screen, acc.SavNo, "1500")
             Assert.Single(seen.Where(Function(m) m.StartsWith("Receipt No : ")))
             Assert.Equal("", screen.CboSavNo.Text)
             PayInstalment(screen, acc.SavNo, "1500")
-            Dim rows As DataTable = MuaScreens.Rows(conset.TRANDB, "select No_Ins,RecIssNo from SavTran where SavNo=@v and RecIss='R' and CusCode=@c order by No_Ins", P("@v", acc.SavNo), P("@c", acc.SavCode))
+            Dim rows As DataTable = TestSupport.Rows(conset.TRANDB, "select No_Ins,RecIssNo from SavTran where SavNo=@v and RecIss='R' and CusCode=@c order by No_Ins", P("@v", acc.SavNo), P("@c", acc.SavCode))
             Assert.Equal({1, 2, 3}, rows.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("No_Ins"))).ToArray())
             ' Each receipt's cash side.
-            Assert.Equal(3000D, CDec(MuaScreens.Scalar(conset.TRANDB, "select sum(Amount) from SavTran where SavNo=@v and RecIss='I' and CusCode=@k", P("@v", acc.SavNo), P("@k", cash))))
+            Assert.Equal(3000D, CDec(TestSupport.Scalar(conset.TRANDB, "select sum(Amount) from SavTran where SavNo=@v and RecIss='I' and CusCode=@k", P("@v", acc.SavNo), P("@k", cash))))
         Finally
             screen.Close()
         End Try
@@ -490,12 +490,12 @@ Public Class SavingsTests
         Dim acc As New Account(New Date(2026, 3, 2), 1000D, 2)
         Exec(conset.TRANDB, "update SavMaster set closed='Y',closeddate='2026-06-30' where SavNo=@v", P("@v", acc.SavNo))
         Dim screen As frmSavTransaction = Global.OBVITO.My.MyProject.Forms.frmSavTransaction
-        MuaScreens.OpenAsMenu(f, screen)
+        TestSupport.OpenAsMenu(f, screen)
         Try
             screen.CboSavNo.Text = acc.SavNo
             Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CboSavNo_KeyDown(screen.CboSavNo, New KeyEventArgs(Keys.Enter)))
             Assert.Equal({"This Savings No " & acc.SavNo & " Closed On 30/Jun/2026"}, seen.ToArray())
-            Assert.Equal(2, CInt(MuaScreens.Scalar(conset.TRANDB, "select count(*) from SavTran where SavNo=@v", P("@v", acc.SavNo))))
+            Assert.Equal(2, CInt(TestSupport.Scalar(conset.TRANDB, "select count(*) from SavTran where SavNo=@v", P("@v", acc.SavNo))))
         Finally
             screen.Close()
         End Try
@@ -505,7 +505,7 @@ Public Class SavingsTests
 
     Private Shared Function OpenClosing(ByVal f As MainForm, ByVal caption As String) As FrmSavClosing
         Dim screen As FrmSavClosing = Global.OBVITO.My.MyProject.Forms.FrmSavClosing
-        MuaScreens.OpenAsMenu(f, screen)
+        TestSupport.OpenAsMenu(f, screen)
         screen.LblTrans.Text = caption
         Return screen
     End Function
@@ -537,11 +537,11 @@ Public Class SavingsTests
             TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "CboSavNo_KeyDown", screen.CboSavNo, Keys.Enter))
             Assert.Equal("3000.00", screen.TxtAmount.Text)
             Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.Yes, Sub() TaggingTests.Key(screen, "TxtRemarks_KeyDown", screen.TxtRemarks, Keys.Enter))
-            Dim m As DataTable = MuaScreens.Rows(conset.TRANDB, "select closed,CRecIssNo,CAmount from SavMaster where SavNo=@v", P("@v", acc.SavNo))
+            Dim m As DataTable = TestSupport.Rows(conset.TRANDB, "select closed,CRecIssNo,CAmount from SavMaster where SavNo=@v", P("@v", acc.SavNo))
             Assert.Equal("Y", m.Rows(0)("closed"))
             Assert.Equal(3000D, CDec(m.Rows(0)("CAmount")))
             Assert.Contains("Closed No : " & m.Rows(0)("CRecIssNo"), seen)
-            Dim c As DataTable = MuaScreens.Rows(conset.TRANDB, "select Amount,RecIssNo from SavTran where SavNo=@v and RecIss='I' and CusCode=@k and Remarks='Savings Closed'", P("@v", acc.SavNo), P("@k", acc.SavCode))
+            Dim c As DataTable = TestSupport.Rows(conset.TRANDB, "select Amount,RecIssNo from SavTran where SavNo=@v and RecIss='I' and CusCode=@k and Remarks='Savings Closed'", P("@v", acc.SavNo), P("@k", acc.SavCode))
             Assert.Equal(1, c.Rows.Count)
             Assert.Equal(3000D, CDec(c.Rows(0)("Amount")))
         Finally
@@ -577,7 +577,7 @@ Public Class SavingsTests
             f.lblUserCode.Text = CStr(TaggingTests.NewCode())
             Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.Yes, Sub() TaggingTests.Key(screen, "TxtRemarks_KeyDown", screen.TxtRemarks, Keys.Enter))
             Assert.Equal({"Access Not Allow"}, seen.ToArray())
-            Assert.Equal("N", MuaScreens.Scalar(conset.TRANDB, "select closed from SavMaster where SavNo=@v", P("@v", acc.SavNo)))
+            Assert.Equal("N", TestSupport.Scalar(conset.TRANDB, "select closed from SavMaster where SavNo=@v", P("@v", acc.SavNo)))
         Finally
             f.lblUserCode.Text = user
             screen.Close()
@@ -625,7 +625,7 @@ Public Class SavingsTests
             screen.CboChangeScheme.SelectedIndex = -1
             Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.Yes, Sub() TaggingTests.Key(screen, "TxtCRemarks_KeyDown", screen.TxtCRemarks, Keys.Enter))
             Assert.Equal({"Please Fill Scheme"}, seen.ToArray())
-            Assert.Equal("N", MuaScreens.Scalar(conset.TRANDB, "select closed from SavMaster where SavNo=@v", P("@v", acc.SavNo)))
+            Assert.Equal("N", TestSupport.Scalar(conset.TRANDB, "select closed from SavMaster where SavNo=@v", P("@v", acc.SavNo)))
         Finally
             screen.Close()
         End Try
@@ -640,11 +640,11 @@ Public Class SavingsTests
             screen.CboSavNo.Text = acc.SavNo
             TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "CboSavNo_KeyDown", screen.CboSavNo, Keys.Enter))
             Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "TxtRemarks_KeyDown", screen.TxtRemarks, Keys.Enter))
-            Dim est As DataTable = MuaScreens.Rows(conset.TRANDB, "select RecIssNo,RecDate,Amount from EstSavTran where savno=@v and cuscode=@k", P("@v", acc.SavNo), P("@k", acc.SavCode))
+            Dim est As DataTable = TestSupport.Rows(conset.TRANDB, "select RecIssNo,RecDate,Amount from EstSavTran where savno=@v and cuscode=@k", P("@v", acc.SavNo), P("@k", acc.SavCode))
             Assert.Equal(1, est.Rows.Count)
             Assert.Equal(2400D, CDec(est.Rows(0)("Amount")))
             Assert.Contains("Estimate No : " & est.Rows(0)("RecIssNo"), seen)
-            Assert.Equal("N", MuaScreens.Scalar(conset.TRANDB, "select closed from SavMaster where SavNo=@v", P("@v", acc.SavNo)))
+            Assert.Equal("N", TestSupport.Scalar(conset.TRANDB, "select closed from SavMaster where SavNo=@v", P("@v", acc.SavNo)))
             ' The closing screen takes the estimate back by its number.
             screen.LblTrans.Text = "SAVINGS CLOSING"
             screen.DtpRecDate.Value = CDate(est.Rows(0)("RecDate"))
@@ -686,7 +686,7 @@ Public Class SavingsTests
         Dim tag As String = "VG" & n
         Exec(conset.TRANDB, "insert into Taged (TagId,Procode,SubCode,Pieces,GrsWeight,RateID,Branch,de) values (@t,@n,@n,1,2.5,0,1,'N')", P("@t", tag), P("@n", n))
         Dim screen As FrmGiftIssued = Global.OBVITO.My.MyProject.Forms.FrmGiftIssued
-        MuaScreens.OpenAsMenu(f, screen)
+        TestSupport.OpenAsMenu(f, screen)
         Try
             screen.CboSavNo.Text = acc.SavNo
             TaggingTests.Key(screen, "CboSavNo_KeyDown", screen.CboSavNo, Keys.Enter)
@@ -699,13 +699,13 @@ Public Class SavingsTests
             TaggingTests.Key(screen, "TxtAmount_KeyDown", screen.TxtAmount, Keys.Enter)
             Assert.Equal(1, screen.LstGift.Items.Count)
             Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.Yes, Sub() TaggingTests.Key(screen, "TxtTagNo_KeyDown", screen.TxtTagNo, Keys.Escape))
-            Dim g As DataTable = MuaScreens.Rows(conset.TRANDB, "select RecIssNo,TagId,Amount,CusCode from GiftTrans where Savno=@v", P("@v", acc.SavNo))
+            Dim g As DataTable = TestSupport.Rows(conset.TRANDB, "select RecIssNo,TagId,Amount,CusCode from GiftTrans where Savno=@v", P("@v", acc.SavNo))
             Assert.Equal(1, g.Rows.Count)
             Assert.Equal(tag, g.Rows(0)("TagId"))
             Assert.Equal(300D, CDec(g.Rows(0)("Amount")))
             Assert.Contains("Issue No : " & g.Rows(0)("RecIssNo"), seen)
-            Assert.False(IsDBNull(MuaScreens.Scalar(conset.TRANDB, "select IDate from Taged where TagId=@t", P("@t", tag))))
-            Assert.False(IsDBNull(MuaScreens.Scalar(conset.TRANDB, "select GiftIssueDate from SavMaster where SavNo=@v", P("@v", acc.SavNo))))
+            Assert.False(IsDBNull(TestSupport.Scalar(conset.TRANDB, "select IDate from Taged where TagId=@t", P("@t", tag))))
+            Assert.False(IsDBNull(TestSupport.Scalar(conset.TRANDB, "select GiftIssueDate from SavMaster where SavNo=@v", P("@v", acc.SavNo))))
         Finally
             screen.Close()
         End Try
@@ -721,7 +721,7 @@ Public Class SavingsTests
         Exec(conset.MAINDB, "insert into GiftFixMaster (schemecode,Fr_Amount,To_Amount,GiftValue,de) values (@s,0,100000,500,'N')", P("@s", acc.Scheme))
         Exec(conset.TRANDB, "insert into Taged (TagId,Procode,SubCode,Pieces,GrsWeight,RateID,Branch,de) values (@t,@n,@n,1,0,0,1,'N')", P("@t", "VG" & n), P("@n", n))
         Dim screen As FrmGiftIssued = Global.OBVITO.My.MyProject.Forms.FrmGiftIssued
-        MuaScreens.OpenAsMenu(f, screen)
+        TestSupport.OpenAsMenu(f, screen)
         Try
             screen.CboSavNo.Text = acc.SavNo
             TaggingTests.Key(screen, "CboSavNo_KeyDown", screen.CboSavNo, Keys.Enter)
@@ -742,14 +742,14 @@ Public Class SavingsTests
     Public Sub SchemeMasterSavesANewScheme()
         Dim f As MainForm = StartTests.MainWindow()
         Dim screen As frmSavScheme = Global.OBVITO.My.MyProject.Forms.frmSavScheme
-        MuaScreens.OpenAsMenu(f, screen)
+        TestSupport.OpenAsMenu(f, screen)
         Dim name As String = "VSCHEME MADE " & TaggingTests.NewCode()
         Try
             screen.TxtSchemeName.Text = name
             screen.TxtNoIns.Text = "11" : screen.TxtInsAmount.Text = "2500" : screen.TxtYearControl.Text = "MADE"
             screen.CboWeightCash.Text = "WEIGHT`W"
             Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CmdSave.PerformClick())
-            Dim s As DataTable = MuaScreens.Rows(conset.MAINDB, "select schemecode,No_Ins,Ins_Amount,WeightCash,Active from Scheme where SchemeName=@n", P("@n", name))
+            Dim s As DataTable = TestSupport.Rows(conset.MAINDB, "select schemecode,No_Ins,Ins_Amount,WeightCash,Active from Scheme where SchemeName=@n", P("@n", name))
             Assert.Equal(1, s.Rows.Count)
             Assert.Equal({"Scheme Code : " & s.Rows(0)("schemecode")}, seen.ToArray())
             Assert.Equal(11, CInt(s.Rows(0)("No_Ins"))) : Assert.Equal(2500D, CDec(s.Rows(0)("Ins_Amount")))
@@ -764,13 +764,13 @@ Public Class SavingsTests
     Public Sub SchemeMasterRefusesASchemeWithoutAName()
         Dim f As MainForm = StartTests.MainWindow()
         Dim screen As frmSavScheme = Global.OBVITO.My.MyProject.Forms.frmSavScheme
-        MuaScreens.OpenAsMenu(f, screen)
+        TestSupport.OpenAsMenu(f, screen)
         Try
-            Dim before As Integer = CInt(MuaScreens.Scalar(conset.MAINDB, "select count(*) from Scheme where isnull(SchemeName,'')=''"))
+            Dim before As Integer = CInt(TestSupport.Scalar(conset.MAINDB, "select count(*) from Scheme where isnull(SchemeName,'')=''"))
             screen.TxtNoIns.Text = "11"
             Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CmdSave.PerformClick())
             Assert.Equal({"Please Fill SchemeName"}, seen.ToArray())
-            Assert.Equal(before, CInt(MuaScreens.Scalar(conset.MAINDB, "select count(*) from Scheme where isnull(SchemeName,'')=''")))
+            Assert.Equal(before, CInt(TestSupport.Scalar(conset.MAINDB, "select count(*) from Scheme where isnull(SchemeName,'')=''")))
         Finally
             screen.Close()
         End Try
@@ -783,18 +783,18 @@ Public Class SavingsTests
         Dim f As MainForm = StartTests.MainWindow()
         Dim acc As New Account(New Date(2026, 4, 7), 1000D, 1)
         Dim screen As FrmGiftMaster = Global.OBVITO.My.MyProject.Forms.FrmGiftMaster
-        MuaScreens.OpenAsMenu(f, screen)
+        TestSupport.OpenAsMenu(f, screen)
         Try
             Pick(screen.CboScheme, acc.SchemeName & "`" & acc.Scheme)
             screen.TxtFrAmount.Text = "500" : screen.TxtToAmount.Text = "1500" : screen.TxtGiftValue.Text = "250"
             screen.CmdSave.PerformClick()
-            Assert.Equal(250D, CDec(MuaScreens.Scalar(conset.MAINDB, "select GiftValue from GiftFixMaster where schemecode=@s and Fr_Amount=500 and To_Amount=1500 and de='N'", P("@s", acc.Scheme))))
+            Assert.Equal(250D, CDec(TestSupport.Scalar(conset.MAINDB, "select GiftValue from GiftFixMaster where schemecode=@s and Fr_Amount=500 and To_Amount=1500 and de='N'", P("@s", acc.Scheme))))
             Assert.Equal(2, screen.Msf.Rows.Count)
             ' Refused: a range that ends below its start.
             screen.TxtFrAmount.Text = "2000" : screen.TxtToAmount.Text = "1000" : screen.TxtGiftValue.Text = "100"
             Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CmdSave.PerformClick())
             Assert.Equal({"Invalid Amount Range"}, seen.ToArray())
-            Assert.Equal(1, CInt(MuaScreens.Scalar(conset.MAINDB, "select count(*) from GiftFixMaster where schemecode=@s", P("@s", acc.Scheme))))
+            Assert.Equal(1, CInt(TestSupport.Scalar(conset.MAINDB, "select count(*) from GiftFixMaster where schemecode=@s", P("@s", acc.Scheme))))
         Finally
             screen.Close()
         End Try
@@ -805,13 +805,13 @@ Public Class SavingsTests
         Dim f As MainForm = StartTests.MainWindow()
         Dim acc As New Account(New Date(2026, 4, 8), 1000D, 1)
         Dim screen As FrmDrawDenomination = Global.OBVITO.My.MyProject.Forms.FrmDrawDenomination
-        MuaScreens.OpenAsMenu(f, screen)
+        TestSupport.OpenAsMenu(f, screen)
         Try
             Pick(screen.CboScheme, acc.SchemeName & "`" & acc.Scheme)
             screen.DtpDrawDate.Value = New Date(2026, 12, 1)
             screen.TxtInsAmount.Text = "1000" : screen.TxtNoIns.Text = "11" : screen.TxtDrawAmount.Text = "12000"
             screen.CmdSave.PerformClick()
-            Dim d As DataTable = MuaScreens.Rows(conset.MAINDB, "select DrawDate,Ins_Amount,No_Ins,Draw_Amount from DrawFixMaster where schemecode=@s and de='N'", P("@s", acc.Scheme))
+            Dim d As DataTable = TestSupport.Rows(conset.MAINDB, "select DrawDate,Ins_Amount,No_Ins,Draw_Amount from DrawFixMaster where schemecode=@s and de='N'", P("@s", acc.Scheme))
             Assert.Equal(1, d.Rows.Count)
             Assert.Equal(New Date(2026, 12, 1), CDate(d.Rows(0)("DrawDate")))
             Assert.Equal(12000D, CDec(d.Rows(0)("Draw_Amount")))
@@ -840,7 +840,7 @@ Public Class SavingsTests
         Dim f As MainForm = StartTests.MainWindow()
         Dim acc As New Account(New Date(2026, 5, 9), 1000D, 2)   ' paid May and June
         Dim screen As FrmSavPendingDueReport = Global.OBVITO.My.MyProject.Forms.FrmSavPendingDueReport
-        MuaScreens.OpenAsMenu(f, screen)
+        TestSupport.OpenAsMenu(f, screen)
         Try
             Assert.Equal({"No Records Found"}, View(screen, acc.SchemeName & "`" & acc.Scheme, New Date(2026, 5, 10), New Date(2026, 9, 30)).ToArray())
             Assert.Empty(View(screen, "", New Date(2026, 5, 9), New Date(2026, 9, 30)))
@@ -861,7 +861,7 @@ Public Class SavingsTests
         Dim given As New Account(New Date(2026, 5, 11), 1000D, 3)
         Exec(conset.TRANDB, "insert into GiftTrans (Savno,SchemeCode,TranDate,RecIss,de) values (@v,@s,'2026-08-01','I','N')", P("@v", given.SavNo), P("@s", given.Scheme))
         Dim screen As FrmSavPendingGiftIssueReport = Global.OBVITO.My.MyProject.Forms.FrmSavPendingGiftIssueReport
-        MuaScreens.OpenAsMenu(f, screen)
+        TestSupport.OpenAsMenu(f, screen)
         Try
             Assert.Equal({"No Records Found"}, View(screen, given.SchemeName & "`" & given.Scheme, New Date(2026, 5, 11), New Date(2026, 5, 11)).ToArray())
             Assert.Empty(View(screen, "ALL", New Date(2026, 5, 11), New Date(2026, 5, 11)))
@@ -880,7 +880,7 @@ Public Class SavingsTests
         Dim acc As New Account(New Date(2026, 5, 12), 1200D, 3)
         Exec(conset.TRANDB, "update SavTran set Weight=0.2 where SavNo=@v", P("@v", acc.SavNo))
         Dim screen As FrmSavWeightReport = Global.OBVITO.My.MyProject.Forms.FrmSavWeightReport
-        MuaScreens.OpenAsMenu(f, screen)
+        TestSupport.OpenAsMenu(f, screen)
         Try
             Assert.Equal({"No Records Found"}, View(screen, acc.SchemeName & "`" & acc.Scheme, New Date(2026, 9, 1), New Date(2026, 9, 30)).ToArray())
             Assert.Empty(View(screen, acc.SchemeName & "`" & acc.Scheme, New Date(2026, 6, 1), New Date(2026, 7, 31)))   ' June and July only
@@ -901,7 +901,7 @@ Public Class SavingsTests
         Dim acc As New Account(New Date(2026, 5, 13), 700D, 2)
         Exec(conset.TRANDB, "update SavTran set ChitCollectorID=77 where SavNo=@v", P("@v", acc.SavNo))
         Dim screen As FrmChitCollectorReport = Global.OBVITO.My.MyProject.Forms.FrmChitCollectorReport
-        MuaScreens.OpenAsMenu(f, screen)
+        TestSupport.OpenAsMenu(f, screen)
         Try
             Assert.Equal({"No Records Found"}, View(screen, acc.SchemeName & "`" & acc.Scheme, New Date(2026, 9, 1), New Date(2026, 9, 30)).ToArray())
             Assert.Empty(View(screen, acc.SchemeName & "`" & acc.Scheme, New Date(2026, 5, 1), New Date(2026, 6, 30)))
@@ -922,7 +922,7 @@ Public Class SavingsTests
         Dim f As MainForm = StartTests.MainWindow()
         Dim acc As New Account(New Date(2026, 5, 14), 1000D, 2)
         Dim screen As FrmSavTranEdit = Global.OBVITO.My.MyProject.Forms.FrmSavTranEdit
-        MuaScreens.OpenAsMenu(f, screen)
+        TestSupport.OpenAsMenu(f, screen)
         Try
             screen.TxtSavNo.Text = acc.SavNo
             TaggingTests.Key(screen, "TxtSavNo_KeyDown", screen.TxtSavNo, Keys.Enter)
@@ -933,7 +933,7 @@ Public Class SavingsTests
             Assert.Equal({"Invalid Amount"}, TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CmdSave.PerformClick()).ToArray())
             screen.TxtAmount.Text = "1250"
             Assert.Equal({"Edit Success"}, TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CmdSave.PerformClick()).ToArray())
-            Assert.Equal(1250D, CDec(MuaScreens.Scalar(conset.TRANDB, "select Amount from SavTran where SavNo=@v and No_Ins=2 and edi='Y'", P("@v", acc.SavNo))))
+            Assert.Equal(1250D, CDec(TestSupport.Scalar(conset.TRANDB, "select Amount from SavTran where SavNo=@v and No_Ins=2 and edi='Y'", P("@v", acc.SavNo))))
         Finally
             screen.Close()
         End Try
@@ -954,13 +954,13 @@ Public Class SavingsTests
         Exec(conset.TRANDB, "update SavMaster set closed='Y',closeddate='2026-07-01' where SavNo=@v", P("@v", acc.SavNo))
         Exec(conset.TRANDB, "insert into Collection (SavNo,Flag,RDate,RecIssNo,RefNo,Branch,YearControl,Node_Id,Amount,updated,de) values (@v,'CH','2026-07-02',4321,8765,1,'2627','0001',2000,'2026-07-02','N')", P("@v", acc.SavNo))
         Dim screen As FrmSavingsOnlineAccept = Global.OBVITO.My.MyProject.Forms.FrmSavingsOnlineAccept
-        MuaScreens.OpenAsMenu(f, screen)
+        TestSupport.OpenAsMenu(f, screen)
         Try
             Assert.Equal({"No Records Found"}, View(screen, "", New Date(2026, 7, 3), New Date(2026, 7, 3)).ToArray())
             View(screen, "", New Date(2026, 7, 2), New Date(2026, 7, 2))
             screen.Msf.Row = FindRow(screen.Msf, 1, acc.SavNo)
             TaggingTests.Answering(Function(t) DialogResult.OK, Sub() screen.CmdAccept.PerformClick())
-            Dim m As DataTable = MuaScreens.Rows(conset.TRANDB, "select OnLineAdjt,OnRefNo,OnRecIssNo from SavMaster where SavNo=@v", P("@v", acc.SavNo))
+            Dim m As DataTable = TestSupport.Rows(conset.TRANDB, "select OnLineAdjt,OnRefNo,OnRecIssNo from SavMaster where SavNo=@v", P("@v", acc.SavNo))
             Assert.Equal("Y", m.Rows(0)("OnLineAdjt"))
             Assert.Equal(8765, CInt(m.Rows(0)("OnRefNo"))) : Assert.Equal(4321, CInt(m.Rows(0)("OnRecIssNo")))
             Assert.Equal(-1, FindRow(screen.Msf, 1, acc.SavNo))
@@ -1038,7 +1038,7 @@ Public Class SavingsTests
         Dim acc As New Account(New Date(2026, 5, 16), 1000D, 1)
         Exec(conset.MAINDB, "update Customer set City=@c where cuscode=@k", P("@c", "VCITY" & acc.Scheme), P("@k", acc.CusCode))
         Dim screen As FrmSavNameWiseReport = Global.OBVITO.My.MyProject.Forms.FrmSavNameWiseReport
-        MuaScreens.OpenAsMenu(f, screen)
+        TestSupport.OpenAsMenu(f, screen)
         Try
             Assert.Equal({"Invalid Selection"}, TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "CboFilter_KeyDown", screen.CboFilter, Keys.Enter)).ToArray())
             TaggingTests.Key(screen, "CboFilter_KeyDown", screen.CboFilter, Keys.F1)
@@ -1058,7 +1058,7 @@ Public Class SavingsTests
         Dim acc As New Account(Date.Today.AddMonths(-3), 1000D, 0)
         Exec(conset.MAINDB, "update Scheme set FixedScheme='Y' where schemecode=@s", P("@s", acc.Scheme))
         Dim screen As FrmSavNameWiseReport = Global.OBVITO.My.MyProject.Forms.FrmSavNameWiseReport
-        MuaScreens.OpenAsMenu(f, screen)
+        TestSupport.OpenAsMenu(f, screen)
         Try
             TaggingTests.Key(screen, "CboScheme_KeyDown", screen.CboScheme, Keys.F1)
             Check(screen.CboScheme, acc.Scheme)
@@ -1081,7 +1081,7 @@ Public Class SavingsTests
         Exec(conset.TRANDB, "update SavMaster set closed='Y',closeddate='2026-08-18',CAmount=3000,CTotAmount=3000,CBranch=1 where SavNo=@v", P("@v", acc.SavNo))
         Exec(conset.MAINDB, "update Customer set Cell=null where cuscode=@k", P("@k", acc.CusCode))
         Dim screen As FrmSavingsClosed = Global.OBVITO.My.MyProject.Forms.FrmSavingsClosed
-        MuaScreens.OpenAsMenu(f, screen)
+        TestSupport.OpenAsMenu(f, screen)
         Try
             screen.DtpFrDate.Value = New Date(2026, 8, 18) : screen.DtpToDate.Value = New Date(2026, 8, 18)
             Check(screen.CboScheme, acc.Scheme)
@@ -1110,7 +1110,7 @@ Public Class SavingsTests
         Dim acc As New Account(New Date(2026, 4, 9), 1000D, 3)
         Exec(conset.TRANDB, "update SavMaster set closed='Y',closeddate='2026-08-17',CAmount=3000,CTotAmount=3000,CBranch=1 where SavNo=@v", P("@v", acc.SavNo))
         Dim screen As FrmSavingsClosed = Global.OBVITO.My.MyProject.Forms.FrmSavingsClosed
-        MuaScreens.OpenAsMenu(f, screen)
+        TestSupport.OpenAsMenu(f, screen)
         Try
             screen.DtpFrDate.Value = New Date(2026, 8, 17) : screen.DtpToDate.Value = New Date(2026, 8, 17)
             For Each item As ListViewItem In screen.CboBranch.Items
@@ -1142,7 +1142,7 @@ Public Class SavingsTests
         Dim acc As New Account(New Date(2026, 4, 12), 1000D, 1)
         Exec(conset.MAINDB, "update Customer set Cell=null,Area=@a,City=@c where cuscode=@k", P("@a", "VAREA" & acc.Scheme), P("@c", "VCITY" & acc.Scheme), P("@k", acc.CusCode))
         Dim screen As FrmSavingsClosed = Global.OBVITO.My.MyProject.Forms.FrmSavingsClosed
-        MuaScreens.OpenAsMenu(f, screen)
+        TestSupport.OpenAsMenu(f, screen)
         Try
             Check(screen.CboScheme, acc.Scheme)
             TaggingTests.Key(screen, "LstCell_KeyDown", screen.LstCell, Keys.F1)
@@ -1169,7 +1169,7 @@ Public Class SavingsTests
             EnterNewSavings(screen, scheme, "1500")
             TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "TxtNo_Ins_KeyDown", screen.TxtNo_Ins, Keys.Enter))
             ' No FixedAmount row gives the scheme's amount a bonus: the receipt is posted with none.
-            Dim tr As DataTable = MuaScreens.Rows(conset.TRANDB, "select RecIss,Amount,BonusAmt,RecDate from SavTran where SavNo=@v order by RecIss desc", P("@v", "1/V" & scheme & "-1"))
+            Dim tr As DataTable = TestSupport.Rows(conset.TRANDB, "select RecIss,Amount,BonusAmt,RecDate from SavTran where SavNo=@v order by RecIss desc", P("@v", "1/V" & scheme & "-1"))
             Assert.Equal(2, tr.Rows.Count)
             Assert.Equal(1500D, CDec(tr.Rows(0)("Amount"))) : Assert.Equal(0D, CDec(tr.Rows(0)("BonusAmt")))
             Assert.Equal(screen.DtpRecDate.Value.Date, CDate(tr.Rows(0)("RecDate")).Date)
@@ -1193,7 +1193,7 @@ Public Class SavingsTests
             card.SubItems(2).Text = "200.20" : card.SubItems(7).Text = "0"
             Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "TxtNo_Ins_KeyDown", screen.TxtNo_Ins, Keys.Enter))
             Assert.DoesNotContain(seen, Function(t) t.Contains("Not Tally"))
-            Assert.Equal(300.3D, CDec(MuaScreens.Scalar(conset.TRANDB, "select Amount from SavMaster where SavNo=@v", P("@v", "1/V" & scheme & "-1"))))
+            Assert.Equal(300.3D, CDec(TestSupport.Scalar(conset.TRANDB, "select Amount from SavMaster where SavNo=@v", P("@v", "1/V" & scheme & "-1"))))
         Finally
             screen.Close()
         End Try
@@ -1205,7 +1205,7 @@ Public Class SavingsTests
         Dim acc As New Account(New Date(2026, 3, 4), 1000D, 1)
         Exec(conset.TRANDB, "insert into OutStanding (BillNo,CusCode,RDate,BillDate,RecIss,Amount,Flag,de) values (@b,@c,'2026-06-01','2026-06-01','R',750,'AD','N')", P("@b", "VADV" & acc.Scheme), P("@c", acc.CusCode))
         Dim screen As frmSavTransaction = Global.OBVITO.My.MyProject.Forms.frmSavTransaction
-        MuaScreens.OpenAsMenu(f, screen)
+        TestSupport.OpenAsMenu(f, screen)
         Try
             screen.CboSavNo.Text = acc.SavNo
             screen.CboSavNo_KeyDown(screen.CboSavNo, New KeyEventArgs(Keys.Enter))

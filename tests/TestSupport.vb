@@ -4,10 +4,10 @@ Imports System.Linq
 Imports OBVITO
 
 ''' <summary>
-''' What the masters, utilities and accounts tests share: SQL against the shared databases,
+''' What the tests share: SQL against the shared databases,
 ''' calling a screen's own handlers, and answering the message boxes the screens show.
 ''' </summary>
-Friend Module MuaScreens
+Friend Module TestSupport
     Private Const Server As String = "Data Source=127.0.0.1,14330;User ID=sa;Password=obvito;Initial Catalog="
 
     Public Function Exec(ByVal db As String, ByVal sql As String, ParamArray params() As SqlParameter) As Integer
