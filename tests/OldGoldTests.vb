@@ -4,7 +4,7 @@ Imports OBVITO
 ' Old gold and refining screens (testing of melted lots, worn-out inward), opened as their menu
 ' handlers open them, behind the licence check (StartTests.MainWindow).
 Public Class OldGoldTests
-    Inherits GoScreens
+    Inherits SmithAndOldGoldBase
 
     ''' <summary>FrmTesting as MnuTesting_Click opens it.</summary>
     Private Shared Function OpenTesting(ByVal f As MainForm) As FrmTesting

@@ -48,9 +48,9 @@ End Class
 ''' <summary>
 ''' What the smith and old-gold tests share: SQL against the shared databases, the rows a test
 ''' owns, and calling a screen's own handlers. (A base class, so the names do not clash with
-''' other parts' test modules.)
+''' those of the module TestSupport.)
 ''' </summary>
-Public MustInherit Class GoScreens
+Public MustInherit Class SmithAndOldGoldBase
 
     ''' <summary>Calls a screen's own (private) handler as its event would.</summary>
     Protected Shared Sub Raise(ByVal screen As Object, ByVal handler As String, ByVal sender As Object, ByVal e As EventArgs)
@@ -109,7 +109,7 @@ End Class
 ' Smith (goldsmith) issue and receipt screens, opened as their menu handlers open them, behind the
 ' licence check (StartTests.MainWindow).
 Public Class SmithTests
-    Inherits GoScreens
+    Inherits SmithAndOldGoldBase
 
     ''' <summary>FrmSmithReceipt as MnuSmithReceipt_Click opens it, with the user's rights.</summary>
     Private Shared Function OpenSmithReceipt(ByVal f As MainForm) As FrmSmithReceipt
