@@ -51,9 +51,9 @@ Public Class FreshDatabases
     End Sub
 End Class
 
-' The program's own start-up reads return their rows from freshly created databases. Module
-' conset does not compile yet, so each test sends the same SQL text as the program, through the
-' same client (Mono's System.Data.SqlClient), to the SQL Server replacement.
+' The program's own start-up reads return their rows from freshly created databases. Each test
+' sends the same SQL text as the program, through the same client (Mono's System.Data.SqlClient),
+' to the SQL Server replacement.
 Public Class SchemaTests
     Implements IClassFixture(Of FreshDatabases)
 

@@ -416,8 +416,7 @@ Public Class SmithTests
         Using d As New Dialogs(DialogResult.Yes)
             Dim f As MainForm = StartTests.MainWindow()
             CashCounterNamed()
-            ' The screen has no menu handler yet (MnuSmithReceiptBalanceReceipt); it opens as the
-            ' other smith screens do.
+            ' As MnuSmithReceiptBalanceReceipt_Click opens it.
             f.Picture1.Visible = False
             f.VISIBLES()
             Dim screen As FrmSmithReceiptBalance = Global.OBVITO.My.MyProject.Forms.FrmSmithReceiptBalance

@@ -226,7 +226,7 @@ Public Class StartTests
     <Fact>
     Public Sub AJoinedMenuItemOpensItsScreen()
         Dim f As MainForm = MainWindow()
-        ' One of the items that had a screen but no handler.
+        ' An item whose handler shows its screen as the menu's others do.
         f.MnuOldItemSummary.PerformClick()
         Dim screen As FrmOldItemSummary = Global.OBVITO.My.MyProject.Forms.FrmOldItemSummary
         Assert.True(screen.Visible)
