@@ -10,7 +10,7 @@ Public Class CustomerTests
     ''' <summary>A sale (RecIss I) or sales return (R, bill type SR) of gold by a staff member in branch n.</summary>
     Private Shared Sub Sale(ByVal n As Integer, ByVal staff As Integer, ByVal bill As Integer, ByVal day As Date, ByVal pcs As Double, ByVal wt As Double, ByVal total As Double,
                             Optional ByVal recIss As String = "I")
-        Exec("DDDDD2627", "insert into Sales (RecIss,RDate,Branch,Pieces,Weight,NetWeight,Amount,Total,RecIssNo,BillNo,BillType,Metal,SalesMan,YearControl) " &
+        Exec(Tran, "insert into Sales (RecIss,RDate,Branch,Pieces,Weight,NetWeight,Amount,Total,RecIssNo,BillNo,BillType,Metal,SalesMan,YearControl) " &
              "values (@ri,@d,@n,@p,@w,@w,@t,@t,@b,@bn,@bt,'G',@s,'2627')",
              P("@ri", recIss), P("@d", day), P("@n", n), P("@p", pcs), P("@w", wt), P("@t", total), P("@b", bill), P("@bn", "B" & bill),
              P("@bt", If(recIss = "R", "SR", "SA")), P("@s", staff))
