@@ -64,8 +64,8 @@ Public Class AdodbTests
         Dim Con = OpenConnection()
         Assert.Equal(1, Con.State)
         Con.BeginTrans()
-        Dim Next1 As Integer = IssueNo(Con) + 1
-        Con.Execute("Update Cashcounter set OutStandTransferIssueNo=" & Next1 & "  where cashcountercode='C1'")
+        Dim NextNo As Integer = IssueNo(Con) + 1
+        Con.Execute("Update Cashcounter set OutStandTransferIssueNo=" & NextNo & "  where cashcountercode='C1'")
         Assert.Equal(8, CInt(IssueNo(Con)))
         Con.RollbackTrans()
         Assert.Equal(7, CInt(IssueNo(Con)))
