@@ -7,7 +7,7 @@ Imports OBVITO
 ' licence check: the start is set up as the program sets it up, without MainForm.Load.
 Public Class StartTests
 
-    Private Const Master As String = "Data Source=127.0.0.1,14330;User ID=sa;Password=obvito;Initial Catalog="
+    Private Const Server As String = "Data Source=127.0.0.1,14330;User ID=sa;Password=obvito;Initial Catalog="
 
     ''' <summary>
     ''' What the start sets up before the main window: the settings in the program's folder (the
@@ -132,7 +132,7 @@ Public Class StartTests
     Public Sub MenuVisibleHidesTheItemsTheUserHasNoRightsTo()
         Dim f As MainForm = NewMainForm()
         Assert.True(Start(""))
-        Using con As New SqlConnection(Master & "DDDDDMAIN")
+        Using con As New SqlConnection(Server & "DDDDDMAIN")
             con.Open()
             Dim cmd As New SqlCommand("delete from SecurityMast where Oper_Code=77", con)
             cmd.ExecuteNonQuery()
@@ -149,7 +149,7 @@ Public Class StartTests
             Assert.True(f.MnuReport.Visible)          ' "y " counts as Y
             Assert.False(f.MnuSalesReports.Visible)   ' but its items have no rows
         Finally
-            Using con As New SqlConnection(Master & "DDDDDMAIN")
+            Using con As New SqlConnection(Server & "DDDDDMAIN")
                 con.Open()
                 Call New SqlCommand("delete from SecurityMast where Oper_Code=77", con).ExecuteNonQuery()
             End Using
