@@ -278,7 +278,7 @@ Public Class CustomerTests
             Exec(Tran, "insert into Sales (RecIss,RDate,Branch,Pieces,Weight,NetWeight,Total,RecIssNo,RefNo,BillNo,TCusCode,Metal,BillType,EntryPoint,YearControl,de) " &
                  "values ('I',@d,1,1,@w,@w,@t,@b,@b,@bn,@n,'G','SA','SALES','2627','N')", P("@d", b(1)), P("@w", b(2)), P("@t", b(3)), P("@b", b(0)), P("@bn", "B" & b(0)), P("@n", n))
         Next
-        ' As MnuCustomerTurnOverDetail_Click (MainForm.14) opens it.
+        ' As MnuCustomerTurnOverDetail_Click opens it.
         Dim screen As FrmCustomerTurnOverDetail = Global.OBVITO.My.MyProject.Forms.FrmCustomerTurnOverDetail
         OpenAsMenu(f, screen)
         conset.ReturnSet4 = ""
@@ -514,7 +514,7 @@ Public Class CustomerTests
             Exec(Tran, "insert into Sales (RecIss,RDate,Branch,Pieces,Weight,Amount,Total,RecIssNo,RefNo,BillNo,SerNo,TCusCode,Metal,BillType,YearControl,de) values ('I',@d,1,1,5,30000,30900,@b,@b,@bn,@b,@n,'G','SA','2627','N')",
                  P("@d", day), P("@b", bill), P("@bn", "B" & bill), P("@n", n))
         Next
-        ' As MnuCustomerVisitReport_Click (MainForm.14) opens it.
+        ' As MnuCustomerVisitReport_Click opens it.
         Dim screen As FrmCustomerVisitReport = Global.OBVITO.My.MyProject.Forms.FrmCustomerVisitReport
         OpenAsMenu(f, screen)
         Try
