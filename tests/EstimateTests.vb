@@ -1,6 +1,5 @@
 Imports System.Data.SqlClient
 Imports OBVITO
-Imports Xunit
 
 ' Estimates and order estimates: FrmEstimate and FrmOrderEstimate opened as their menu
 ' handlers open them, behind the licence check (StartTests.MainWindow), each test on rows of its

@@ -1,6 +1,5 @@
 Imports System.Data.SqlClient
 Imports OBVITO
-Imports Xunit
 
 ' Other sales documents: each screen opened as its menu handler opens it, behind the
 ' licence check (StartTests.MainWindow), on the test's own rows.
