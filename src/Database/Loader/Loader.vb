@@ -1,8 +1,9 @@
 ' The schema loader that src/Database/load.sh runs. It reads the program's own settings files
 ' (jewellers.txt: company code; YEAR.TXT: the financial year) the way MainForm.Load reads them,
 ' names the databases from them, creates the ones the server lacks, and runs Main.sql on MAIN,
-' Tran.sql on TRAN and BACK, and Rows.sql (the rows a new installation starts with). Every
-' script creates only what is missing, so running the loader again changes nothing.
+' Tran.sql on TRAN and BACK, Rows.sql (the rows a new installation starts with) and Rights.sql
+' (the first user's rights) on MAIN. Every script creates only what is missing, so running the
+' loader again changes nothing.
 ' Usage: SchemaLoader <Database folder> <settings folder> [server,port] [user] [password]
 Module Loader
 
