@@ -224,7 +224,7 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub AJoinedMenuItemOpensItsScreen()
+    Public Sub OldItemSummaryMenuItemOpensItsScreenInTheMainWindow()
         Dim f As MainForm = MainWindow()
         ' An item whose handler shows its screen as the menu's others do.
         f.MnuOldItemSummary.PerformClick()
