@@ -28,7 +28,7 @@ Public Module TdsParams
             Case &H26, &H68, &H6D, &H6E, &H6F, &H24
                 r.U8() ' max length
                 Dim len = r.U8()
-                Dim k = Select1(type)
+                Dim k = NullableKind(type)
                 If len = 0 Then Return New SqlVar With {.Kind = k}
                 Dim v As Object
                 Select Case type
@@ -106,7 +106,7 @@ Public Module TdsParams
         End Select
     End Function
 
-    Private Function Select1(type As Byte) As Kind
+    Private Function NullableKind(type As Byte) As Kind
         Select Case type
             Case &H26, &H68 : Return Kind.Int
             Case &H6D, &H6E : Return Kind.Num
