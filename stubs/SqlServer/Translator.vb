@@ -874,10 +874,10 @@ Public Class Translator
             If k = Kind.Str OrElse TypeOf e Is StringLiteral Then Return "CAST(" & AsDate(e) & " AS " & CastType(dt) & ")"
             Return "CAST(" & Emit(e) & " AS " & CastType(dt) & ")"
         End If
-        Dim target2 = CastType(dt)
+        Dim targetType = CastType(dt)
         ' SQL Server cuts the fraction off when it makes an integer; MariaDB would round it.
-        If target2 = "SIGNED" AndAlso k <> Kind.Int Then Return "CAST(TRUNCATE(" & Emit(e) & ", 0) AS SIGNED)"
-        Return "CAST(" & Emit(e) & " AS " & target2 & ")"
+        If targetType = "SIGNED" AndAlso k <> Kind.Int Then Return "CAST(TRUNCATE(" & Emit(e) & ", 0) AS SIGNED)"
+        Return "CAST(" & Emit(e) & " AS " & targetType & ")"
     End Function
 
     Private Function Binary(b As BinaryExpression) As String
@@ -1165,15 +1165,15 @@ Public Class Translator
     ''' <summary>The FROM-clause table that an UPDATE or DELETE target names (by alias or by table name).</summary>
     Private Function FindTarget(refs As IList(Of TableReference), target As NamedTableReference) As NamedTableReference
         Dim name = target.SchemaObject.BaseIdentifier.Value
-        Dim single1 = target.SchemaObject.Identifiers.Count = 1
+        Dim unqualified = target.SchemaObject.Identifiers.Count = 1
         Dim found As NamedTableReference = Nothing
         Dim visit As Action(Of TableReference) = Nothing
         visit = Sub(r)
                     If found IsNot Nothing Then Return
                     If TypeOf r Is NamedTableReference Then
                         Dim t = CType(r, NamedTableReference)
-                        If single1 AndAlso t.Alias IsNot Nothing AndAlso String.Equals(t.Alias.Value, name, StringComparison.OrdinalIgnoreCase) Then found = t : Return
-                        If t.Alias Is Nothing OrElse Not single1 Then
+                        If unqualified AndAlso t.Alias IsNot Nothing AndAlso String.Equals(t.Alias.Value, name, StringComparison.OrdinalIgnoreCase) Then found = t : Return
+                        If t.Alias Is Nothing OrElse Not unqualified Then
                             If String.Equals(t.SchemaObject.BaseIdentifier.Value, name, StringComparison.OrdinalIgnoreCase) Then found = t
                         End If
                     ElseIf TypeOf r Is JoinTableReference Then
@@ -1186,7 +1186,7 @@ Public Class Translator
         For Each r In refs
             visit(r)
         Next
-        If found Is Nothing AndAlso single1 Then
+        If found Is Nothing AndAlso unqualified Then
             ' The one reference to the same table, even under an alias, is the target.
             Dim same As New List(Of NamedTableReference)
             Dim collect As Action(Of TableReference) = Nothing
