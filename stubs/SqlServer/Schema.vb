@@ -147,7 +147,7 @@ Public Class SchemaCache
         Dim cols As List(Of ColInfo) = Nothing
         If _tables.TryGetValue(key, cols) Then Return cols
         cols = New List(Of ColInfo)
-        Using c As New MySqlCommand("SELECT COLUMN_NAME, DATA_TYPE, EXTRA, COLUMN_TYPE FROM information_schema.COLUMNS WHERE TABLE_SCHEMA=@db AND TABLE_NAME=@t ORDER BY ORDINAL_POSITION", _s.My)
+        Using c As New MySqlCommand("SELECT COLUMN_NAME, DATA_TYPE, EXTRA, COLUMN_TYPE FROM information_schema.COLUMNS WHERE TABLE_SCHEMA=@db AND TABLE_NAME=@t ORDER BY ORDINAL_POSITION", _s.Connection)
             c.Parameters.AddWithValue("@db", db.ToLowerInvariant())
             c.Parameters.AddWithValue("@t", table.ToLowerInvariant())
             Using r = c.ExecuteReader()

@@ -35,7 +35,7 @@ Public Class Session
     Private ReadOnly _client As TcpClient
     Private _tds As TdsStream
     Private _w As TdsWriter
-    Public My As MySqlConnection
+    Public Connection As MySqlConnection
     Public CurrentDb As String = "master"
     Private _loginDb As String = "master"
     Private _inTran As Boolean
@@ -92,9 +92,9 @@ Public Class Session
             Console.Error.WriteLine("session: " & ex.ToString())
         Finally
             Try
-                If My IsNot Nothing Then
+                If Connection IsNot Nothing Then
                     If _inTran Then Exec("ROLLBACK")
-                    My.Dispose()
+                    Connection.Dispose()
                 End If
             Catch
             End Try
@@ -186,12 +186,12 @@ Public Class Session
         End If
         If db = "" Then db = "master"
         Try
-            My = New MySqlConnection(Program.MariaDb)
-            My.Open()
+            Connection = New MySqlConnection(Program.MariaDb)
+            Connection.Open()
             Exec("SET NAMES utf8mb4 COLLATE utf8mb4_unicode_ci")
             Exec("SET SESSION sql_mode='NO_ENGINE_SUBSTITUTION,NO_BACKSLASH_ESCAPES'")
             Exec("SET SESSION TRANSACTION ISOLATION LEVEL READ UNCOMMITTED")
-            My.ChangeDatabase(db.ToLowerInvariant())
+            Connection.ChangeDatabase(db.ToLowerInvariant())
         Catch ex As MySqlException
             _w.ErrorToken(4060, 1, 11, $"Cannot open database ""{db}"" requested by the login. The login failed.", Program.ServerName, 1)
             _w.ErrorToken(18456, 1, 14, $"Login failed for user '{user}'.", Program.ServerName, 1)
@@ -213,19 +213,19 @@ Public Class Session
     End Function
 
     Private Sub ResetSession(skipTran As Boolean)
-        If My Is Nothing Then Return
+        If Connection Is Nothing Then Return
         If _inTran AndAlso Not skipTran Then
             Exec("ROLLBACK")
             _inTran = False
         End If
         If Not String.Equals(CurrentDb, _loginDb, StringComparison.OrdinalIgnoreCase) Then
-            My.ChangeDatabase(_loginDb.ToLowerInvariant())
+            Connection.ChangeDatabase(_loginDb.ToLowerInvariant())
             CurrentDb = _loginDb
         End If
     End Sub
 
     Public Sub Exec(sql As String)
-        Using c As New MySqlCommand(sql, My)
+        Using c As New MySqlCommand(sql, Connection)
             c.ExecuteNonQuery()
         End Using
     End Sub
@@ -451,7 +451,7 @@ Public Class Session
             Case TypeOf st Is UseStatement
                 Dim db = CType(st, UseStatement).DatabaseName.Value
                 Try
-                    My.ChangeDatabase(db.ToLowerInvariant())
+                    Connection.ChangeDatabase(db.ToLowerInvariant())
                 Catch ex As MySqlException
                     Throw New TsqlException(911, $"Database '{db}' does not exist. Make sure that the name is entered correctly.")
                 End Try
@@ -502,7 +502,7 @@ Public Class Session
 
     Public Function Scalar(sql As String, vars As Dictionary(Of String, SqlVar)) As Object
         If Program.Trace Then Console.Error.WriteLine("scalar: " & sql)
-        Using c As New MySqlCommand(sql, My)
+        Using c As New MySqlCommand(sql, Connection)
             AddParams(c, vars)
             Dim v = c.ExecuteScalar()
             Return If(TypeOf v Is DBNull, Nothing, v)
@@ -516,7 +516,7 @@ Public Class Session
 
     Private Sub RunMaria(sql As String, vars As Dictionary(Of String, SqlVar), cmdKind As Integer, counts As Boolean)
         If Program.Trace Then Console.Error.WriteLine("maria: " & sql)
-        Using c As New MySqlCommand(sql, My)
+        Using c As New MySqlCommand(sql, Connection)
             c.CommandTimeout = 0
             AddParams(c, vars)
             _running = c
