@@ -80,7 +80,7 @@ Public Class Session
                     Case PktTransMgr : TransMgr(data)
                     Case PktAttention
                         _attention = False
-                        _w.Done(&HFD, DoneAttn, 0, 0)
+                        _w.Done(&HFD, DoneAttn, CmdOther, 0)
                         _w.EndMessage()
                     Case Else
                         Exit Do
@@ -180,7 +180,7 @@ Public Class Session
         Dim db = Field(r, 68)
         If Not String.Equals(user, Program.User, StringComparison.OrdinalIgnoreCase) OrElse password <> Program.Password Then
             _w.ErrorToken(18456, 1, 14, $"Login failed for user '{user}'.", Program.ServerName, 1)
-            _w.Done(&HFD, DoneError, 0, 0)
+            _w.Done(&HFD, DoneError, CmdOther, 0)
             _w.EndMessage()
             Return False
         End If
@@ -195,7 +195,7 @@ Public Class Session
         Catch ex As MySqlException
             _w.ErrorToken(4060, 1, 11, $"Cannot open database ""{db}"" requested by the login. The login failed.", Program.ServerName, 1)
             _w.ErrorToken(18456, 1, 14, $"Login failed for user '{user}'.", Program.ServerName, 1)
-            _w.Done(&HFD, DoneError, 0, 0)
+            _w.Done(&HFD, DoneError, CmdOther, 0)
             _w.EndMessage()
             Return False
         End Try
@@ -206,7 +206,7 @@ Public Class Session
         _w.EnvChange(2, "us_english", "")
         _w.LoginAck("Microsoft SQL Server")
         _w.EnvChange(4, packetSize.ToString(), "4096")
-        _w.Done(&HFD, DoneFinal, 0, 0)
+        _w.Done(&HFD, DoneFinal, CmdOther, 0)
         _w.EndMessage()
         _tds.PacketSize = packetSize
         Return True
@@ -254,10 +254,10 @@ Public Class Session
                 Case Else
                     ' DTC requests: nothing to do here.
             End Select
-            _w.Done(&HFD, DoneFinal, 0, 0)
+            _w.Done(&HFD, DoneFinal, CmdOther, 0)
         Catch ex As MySqlException
             SendError(ex)
-            _w.Done(&HFD, DoneError, 0, 0)
+            _w.Done(&HFD, DoneError, CmdOther, 0)
         End Try
         _w.EndMessage()
     End Sub
@@ -355,7 +355,7 @@ Public Class Session
         ElseIf _pending Then
             _w.Done(&HFD, _pendStatus Or errFlag, _pendCmd, _pendCount)
         Else
-            _w.Done(&HFD, errFlag, 0, 0)
+            _w.Done(&HFD, errFlag, CmdOther, 0)
         End If
         _pending = False
         _w.EndMessage()
@@ -400,7 +400,7 @@ Public Class Session
                 Catch ex As MySqlException When Not _attention AndAlso StatementLevel.Contains(ErrorMap.FromMySql(ex).Number)
                     ' As on SQL Server, these errors end the statement and the batch goes on.
                     SendError(ex)
-                    StatementDone(DoneError, 0, 0)
+                    StatementDone(DoneError, CmdOther, 0)
                     _failed = True
                 End Try
             Next
@@ -461,7 +461,7 @@ Public Class Session
                 _w.EnvChange(1, db, old)
             Case TypeOf st Is BackupDatabaseStatement
                 Backup.Run(CType(st, BackupDatabaseStatement), Me, vars)
-                StatementDone(0, 0, 0)
+                StatementDone(0, CmdOther, 0)
             Case TypeOf st Is PredicateSetStatement, TypeOf st Is SetRowCountStatement, TypeOf st Is SetTransactionIsolationLevelStatement,
                  TypeOf st Is PrintStatement, TypeOf st Is SetOnOffStatement, TypeOf st Is SetCommandStatement
                 ' Session options: MariaDB's behaviour already matches the client's defaults.
