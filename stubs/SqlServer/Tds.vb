@@ -74,7 +74,7 @@ Public Class TdsStream
 
     Public Sub WritePacket(type As Byte, data As Byte(), offset As Integer, count As Integer, last As Boolean)
         Dim len = count + 8
-        Dim header As Byte() = {type, CByte(If(last, 1, 0)), CByte(len >> 8), CByte(len And &HFF), 0, 0, _packetId, 0}
+        Dim header As Byte() = {type, CByte(If(last, StatusEom, 0)), CByte(len >> 8), CByte(len And &HFF), 0, 0, _packetId, 0}
         _packetId = CByte((_packetId + 1) And &HFF)
         _s.Write(header, 0, 8)
         _s.Write(data, offset, count)
