@@ -432,7 +432,7 @@ Public Class TdsReader
     Public Function BVarChar() As String
         Return UniChars(U8())
     End Function
-    ''' <summary>Skips ALL_HEADERS; returns the transaction descriptor if one is there.</summary>
+    ''' <summary>Skips ALL_HEADERS (which hold the transaction descriptor) if they are there.</summary>
     Public Sub SkipAllHeaders()
         If Data.Length < 4 Then Return
         Dim total = BinaryPrimitives.ReadInt32LittleEndian(Data.AsSpan(Pos))
