@@ -390,8 +390,7 @@ Public Class Session
             If Text.RegularExpressions.Regex.IsMatch(sql, "^\s*(create|alter)\s+view\s+[^\s(]*\.[^\s(]*\.", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
                 Throw New TsqlException(166, "'CREATE/ALTER VIEW' does not allow specifying the database name as a prefix to the object name.", 15)
             End If
-            Dim near = NearText(sql, e.Offset)
-            Throw New TsqlException(102, $"Incorrect syntax near '{near}'.", 15)
+            Throw New TsqlException(102, $"Incorrect syntax near '{NearText(sql, e.Offset)}'.", 15)
         End If
         For Each b In script.Batches
             For Each st In b.Statements
