@@ -42,8 +42,7 @@ Public Module Program
         listener.Start()
         Console.WriteLine($"SQL Server replacement listening on 127.0.0.1:{port}")
         Do
-            Dim client = listener.AcceptTcpClient()
-            Dim s As New Session(client)
+            Dim s As New Session(listener.AcceptTcpClient())
             Dim t As New Thread(AddressOf s.Run) With {.IsBackground = True}
             t.Start()
         Loop
