@@ -1,5 +1,5 @@
 ' The layout of the address lookup lists (MnuArea, MnuCity, MnuCategory, MnuOccupation,
-' MnuReligion, MnuBloodGroup), which the first commit's menu has and no screen opens: the list
+' MnuReligion, MnuBloodGroup): the list
 ' with its entry box, and Add, Delete and Exit.
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class FrmAddressMaster

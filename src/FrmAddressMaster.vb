@@ -1,9 +1,9 @@
 Imports System.Data.SqlClient
 ' The address lookup lists of the General Master menu (MnuArea, MnuCity, MnuCategory,
-' MnuOccupation, MnuReligion, MnuBloodGroup), which the first commit's menu has and no screen
-' opens: MainForm sets LookupName, the column of Params, before it shows this screen. The list
-' is what conset's list helpers and areacitycate fill into the customer screens; Add puts a new
-' name in Params, Delete marks its rows Active 'N', which those lists leave out.
+' MnuOccupation, MnuReligion, MnuBloodGroup): MainForm sets LookupName, the column of Params, before
+' it shows this screen. The list is what conset's list helpers and areacitycate fill into the
+' customer screens; Add puts a new name in Params, Delete marks its rows Active 'N', which those
+' lists leave out.
 Public Class FrmAddressMaster
     Public LookupName As String = "Area"
 

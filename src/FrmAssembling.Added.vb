@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-' The member of FrmAssembling that the first commit lacks: the save that cmdSave_Click calls once
+' The save of FrmAssembling that cmdSave_Click calls once
 ' its checks pass. Old items kept at separating are issued to the smith with part-sold tags (and,
 ' without barcodes, transfers back to old stock and untagged pieces) to be assembled. It writes
 ' what the screen's own show, modify and old-item list read: MeltingTrans issue lines (Flag

@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
-' The complimentary issue screen's start, buttons, totals and save, which were missing: written
-' from what TxtTagNo_KeyDown, TxtAmount_KeyDown and LstGift_KeyDown read and call, the way the
+' The complimentary issue screen's start, buttons, totals and save, as TxtTagNo_KeyDown,
+' TxtAmount_KeyDown and LstGift_KeyDown read and call them, the way the
 ' sibling gift issue screen (FrmGiftIssueT) does the same. The save writes ComplementTrans, which
 ' the bill check, the view, FrmComplementoryReport and FrmComplementoryReceipt read back.
 Partial Public Class FrmComplementoryIssue

@@ -1,8 +1,8 @@
 Imports System.Data.SqlClient
-' The complimentary receipt (MnuComplementoryReceipt), which src opens and nobody declared: the
-' gifts of a complimentary issue received back. It lists the live rows of the issue (ComplementTrans,
-' RecIss 'I', as FrmComplementoryIssue writes them) and saves them again as one receipt (RecIss 'R')
-' against that issue (AgainstNo), which FrmComplementoryReport counts as received.
+' The complimentary receipt (MnuComplementoryReceipt): the gifts of a complimentary issue received
+' back. It lists the live rows of the issue (ComplementTrans, RecIss 'I', as FrmComplementoryIssue
+' writes them) and saves them again as one receipt (RecIss 'R') against that issue (AgainstNo),
+' which FrmComplementoryReport counts as received.
 Public Class FrmComplementoryReceipt
 
     Private Sub FrmComplementoryReceipt_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

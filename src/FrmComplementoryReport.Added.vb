@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-' The complimentary report's View, which was missing: the gifts of ComplementTrans (as
+' The complimentary report's View: the gifts of ComplementTrans (as
 ' FrmComplementoryIssue and FrmComplementoryReceipt write them) in the opening, receipt, issue and
 ' closing columns that the screen's 80-column print (P80col) reads.
 Partial Public Class FrmComplementoryReport

@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
-' The dealer sale screen's start, party and product lists, which were missing: written from what
-' cmdAdd_Click, FillAdd, SAVE and the voucher view read, the way the delivery challan and the
+' The dealer sale screen's start, party and product lists, as cmdAdd_Click, FillAdd, SAVE and the
+' voucher view read them, the way the delivery challan and the
 ' other dealer screens fill the same boxes.
 Partial Public Class FrmDeaSales
     Inherits System.Windows.Forms.Form

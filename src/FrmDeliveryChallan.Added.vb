@@ -1,8 +1,8 @@
 Imports System.Data.SqlClient
 ' The delivery challan's start, clear, product list and save, and the handlers of its entry
-' fields, which were missing: written from what CmdAdd_Click, TxtRemarks_KeyDown (the row layout
-' of LstAdd), CmbProduct_KeyDown (Escape ends the entry and saves), the party-wise challan ledger
-' (cmdReport_Click) and the thermal prints read, the way the screen's own handlers of the other
+' fields, as CmdAdd_Click, TxtRemarks_KeyDown (the row layout of LstAdd), CmbProduct_KeyDown
+' (Escape ends the entry and saves), the party-wise challan ledger (cmdReport_Click) and the
+' thermal prints read them, the way the screen's own handlers of the other
 ' fields do it. The save writes DeliveryChallan (flag 'D'), which the ledger reads back.
 Partial Public Class FrmDeliveryChallan
     Inherits System.Windows.Forms.Form

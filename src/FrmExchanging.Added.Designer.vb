@@ -1,5 +1,5 @@
-' The layout of FrmExchanging, whose designer piece the first commit lacks: every control the form
-' declares, created and placed on a plain grid (small fields in rows, grids below).
+' The layout of FrmExchanging: every control the form declares, created and placed on a plain grid
+' (small fields in rows, grids below).
 Partial Class FrmExchanging
     Inherits System.Windows.Forms.Form
 

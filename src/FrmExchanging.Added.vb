@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-' The members of FrmExchanging that the first commit lacks: the save that the exchanged amount's
+' More members of FrmExchanging: the save that the exchanged amount's
 ' Enter and the Save button call, and the handlers of the fields between the melted lot and that
 ' amount. A tested melted lot goes to the exchanger (a party of category EXCHANGER) and comes back
 ' as old metal of another purity and an amount. The save writes what the screen's show, its

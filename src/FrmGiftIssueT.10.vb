@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
-' The gift issue screen's start, new-entry and selection handlers, which were missing: written from
-' what SaveTran, CboScheme_KeyDown, CboSavNo_KeyDown and CmdView_Click read, the way the sibling
+' The gift issue screen's start, new-entry and selection handlers, as SaveTran, CboScheme_KeyDown,
+' CboSavNo_KeyDown and CmdView_Click read them, the way the sibling
 ' savings screens (frmSavNewSavings, FrmSavClosing, frmSavTransaction) do the same.
 Partial Public Class FrmGiftIssueT
     Inherits System.Windows.Forms.Form

@@ -1,5 +1,5 @@
-' The layout of the old item master (MnuOldItem), which the first commit opens and does not have:
-' the item's short name, name, metal and purity, whether it is in use, and the list of items.
+' The layout of the old item master (MnuOldItem): the item's short name, name, metal and purity,
+' whether it is in use, and the list of items.
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class FrmOldItem
     Inherits System.Windows.Forms.Form

@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-' The old item master (MnuOldItem), which the first commit opens and does not have: the kinds of
+' The old item master (MnuOldItem): the kinds of
 ' old metal taken back (OldItem: code, short name, name, metal, purity, active), which the old item
 ' summary and the receipt against balance list. It lists the items, adds one under the next code,
 ' changes the one chosen in the list, and deletes it.

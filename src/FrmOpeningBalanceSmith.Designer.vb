@@ -1,6 +1,5 @@
-' The layout of the smith opening balance screen (MnuOpeningStockSmith), which the first commit opens
-' and does not have: the metal, the smith, the opening amount and pure weight each with its side,
-' and the list of the smiths' opening balances.
+' The layout of the smith opening balance screen (MnuOpeningStockSmith): the metal, the smith, the
+' opening amount and pure weight each with its side, and the list of the smiths' opening balances.
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class FrmOpeningBalanceSmith
     Inherits System.Windows.Forms.Form

@@ -1,8 +1,8 @@
 Imports System.Data.SqlClient
-' The smith opening balance screen (MnuOpeningStockSmith), which the first commit opens and does
-' not have: a smith's opening amount and pure weight, each received (R) or issued (I), kept in
-' OpeningBal under ProjectCode 4, where the smith screens' balances read it (receipts add, issues
-' subtract). Saving a smith's opening replaces the one before; the list shows every smith's.
+' The smith opening balance screen (MnuOpeningStockSmith): a smith's opening amount and pure weight,
+' each received (R) or issued (I), kept in OpeningBal under ProjectCode 4, where the smith screens'
+' balances read it (receipts add, issues subtract). Saving a smith's opening replaces the one
+' before; the list shows every smith's.
 Public Class FrmOpeningBalanceSmith
 
     Public Sub New()

@@ -1,8 +1,8 @@
 Imports System.Data.SqlClient
-' The other issue's routines and handlers that its code calls and nobody wrote: FillValidate (as
-' the sales bill has it), FillSR (as the order delivery has it), TxtStaffName_KeyDown (as the order
-' delivery has it), and, written from their callers, the cash counter and estimate-number keys,
-' the AEJ12 text slip and the save.
+' The other issue's routines and handlers that its code calls: FillValidate (as the sales bill has
+' it), FillSR (as the order delivery has it), TxtStaffName_KeyDown (as the order delivery has it),
+' and, as their callers use them, the cash counter and estimate-number keys, the AEJ12 text slip
+' and the save.
 Partial Public Class FrmOtherIssue
     Inherits System.Windows.Forms.Form
 

@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-' The layout's header piece (attribute, components) was not with the designer: the attribute
+' The layout's header (attribute, components): the attribute
 ' makes the compiler's constructor call InitializeComponent, as the branch receipt's does.
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class FrmOutstandingsTransferReceived

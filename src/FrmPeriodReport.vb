@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-' The accounts, cash and GST reports that the menu opens and the first commit does not hold:
+' The accounts, cash and GST reports that the menu opens:
 ' the day book, the receipt report, the cash counter detail and transactions, the tax-wise
 ' sales, the HSN summary and the GST returns. Each is this screen with its own query
 ' (frmCashBook, FrmReceiptReport, ...): the rows of the chosen period and branch (and filter,

@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-' The shop repair receipt (MnuShopRepairReceipt), which src opens and nobody declared: a shop
+' The shop repair receipt (MnuShopRepairReceipt): a shop
 ' repair received back. The shop repair menu item opens the other issue as a REPAIR SHOP issue,
 ' whose save writes OthIssue and OthIssueStone rows with BillType RS (RecIss 'I'), takes the tags
 ' out of Taged under its RefNo and writes an issue row in NonTaged for stock without a tag. This

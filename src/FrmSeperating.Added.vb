@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-' The members of FrmSeperating that the first commit lacks: the start (lists filled, the grids
+' More members of FrmSeperating: the start (lists filled, the grids
 ' loaded through cls once the form is loaded), the metal's handlers, the read-only totals, the
 ' totals themselves (Calc) and the save, as its sibling FrmAssembling has them. Separating takes
 ' the old metal bought in sales bills, sales returns, other issues and part-sold tags, and parts it

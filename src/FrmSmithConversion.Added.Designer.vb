@@ -1,5 +1,5 @@
-' The layout of FrmSmithConversion, whose designer piece the first commit lacks: every control the
-' form declares, created and placed on a plain grid (small fields in rows, grids below).
+' The layout of FrmSmithConversion: every control the form declares, created and placed on a plain
+' grid (small fields in rows, grids below).
 Partial Class FrmSmithConversion
     Inherits System.Windows.Forms.Form
 

@@ -1,9 +1,8 @@
 Imports System.Data.SqlClient
-' The member of FrmSmithConversion that the first commit lacks: the weight-to-cash save that Button1
-' calls. It mirrors CashToWeight: the same three DPurchase rows under one DPurIssNo (the smith's
-' amount, the smith's weight, and the transfer account's weight and amount), each on the other
-' side (RecIss), so the smith's amount balance rises by the amount and the weight balance falls by
-' the weight, as calc shows them.
+' The weight-to-cash save of FrmSmithConversion that Button1 calls. It mirrors CashToWeight: the
+' same three DPurchase rows under one DPurIssNo (the smith's amount, the smith's weight, and the
+' transfer account's weight and amount), each on the other side (RecIss), so the smith's amount
+' balance rises by the amount and the weight balance falls by the weight, as calc shows them.
 Partial Public Class FrmSmithConversion
     Inherits System.Windows.Forms.Form
 

@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
 Imports C1.Win.C1FlexGrid
-' The members of FrmSmithIssue that the first commit lacks. The screen is the issue side of
+' More members of FrmSmithIssue. The screen is the issue side of
 ' FrmSmithReceiptBalance (the same grids and fields), so these are that screen's members turned to
 ' the issue: the start and New, the totals (CalC), the lists behind the grids, the show list and
 ' the save. The save writes what this screen's own print, show, modify and delete read back, and

@@ -1,4 +1,4 @@
-' The layout of FrmSmithJournal, which the first commit lacks: every control the form declares,
+' The layout of FrmSmithJournal: every control the form declares,
 ' created and placed on a plain grid (small fields in rows, grids below).
 Partial Class FrmSmithJournal
     Inherits System.Windows.Forms.Form

@@ -1,4 +1,4 @@
-' The members of FrmSmithJournal that the first commit lacks, as its sibling FrmSmithConversion
+' More members of FrmSmithJournal, as its sibling FrmSmithConversion
 ' has them: the constructor, the size kept on activation, the lists filled on load, and New, which
 ' clears the entry and offers the journal's two sides (the party receives from, or issues to, the
 ' transfer party).

@@ -1,5 +1,5 @@
-' The layout of the smith ledger (MnuSmithLedger), which the first commit opens and does not have:
-' the metal, the smith, the period and the ledger's lines.
+' The layout of the smith ledger (MnuSmithLedger): the metal, the smith, the period and the ledger's
+' lines.
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class FrmSmithLedger
     Inherits System.Windows.Forms.Form

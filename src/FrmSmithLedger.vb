@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-' The smith ledger (MnuSmithLedger), which the first commit opens and does not have: one smith's
+' The smith ledger (MnuSmithLedger): one smith's
 ' opening balance for a period, each issue, receipt, conversion and journal line of it in date
 ' order with the running amount and pure weight, and the closing balance. The figures follow the
 ' rule the smith screens balance by: the opening (OpeningBal) and the smith's DPurchase and

@@ -1,6 +1,5 @@
-' The layout of FrmSmithReturn, whose designer piece the first commit lacks: every control the form
-' declares, created and placed on a plain grid (small fields in rows, grids and lists below);
-' the code shows, hides and fills them as it did.
+' The layout of FrmSmithReturn: every control the form declares, created and placed on a plain
+' grid (small fields in rows, grids and lists below); the code shows, hides and fills them.
 Partial Class FrmSmithReturn
     Inherits System.Windows.Forms.Form
 

@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Partial Public Class FrmSuperMarketOutStanding
     Inherits System.Windows.Forms.Form
 
-    ' Controls the layout creates and no piece declared, as the outstanding transfer declares them.
+    ' Controls the layout creates, declared as the outstanding transfer declares them.
     Private components As System.ComponentModel.IContainer
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
     Friend WithEvents CusflxE As System.Windows.Forms.ListView

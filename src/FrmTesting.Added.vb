@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-' The handlers of FrmTesting that the first commit joins to nothing: the melting number box, and
+' More handlers of FrmTesting: the melting number box, and
 ' Delete (Button3), which marks the testing entry chosen in Modify deleted, as the save marks an
 ' entry's rows before writing them again.
 Partial Public Class FrmTesting

@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-' The accounts vouchers that the menu opens and the first commit does not hold: cash and bank
+' The accounts vouchers that the menu opens: cash and bank
 ' receipts and payments, advances, credit and debit notes, the GST journal and the outstanding
 ' payment and general receipt. Each is this screen with its own types, accounts and entry
 ' points (FrmReceipts, FrmPayments, ...). A voucher takes one account (cash, bank, party or

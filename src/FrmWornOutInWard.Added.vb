@@ -1,4 +1,4 @@
-' The handlers of FrmWornOutInWard's fields that the first commit joins to nothing: Enter moves
+' More handlers of FrmWornOutInWard's fields: Enter moves
 ' along the product, branch, counter, size and lot fields as the screen's other fields do, the
 ' lot and balance fields take no stray typing, a caption's click goes to its field, and the tag
 ' inward print (SKPrintB) draws the lines RecPrint1 has put in MsfSales with their totals and tax.

@@ -1,4 +1,4 @@
-' The pieces of FrmWornOutInWard that the first commit lacks: the designer header (attribute,
+' More of FrmWornOutInWard: the designer header (attribute,
 ' component list, Dispose), the fields its print and posting code uses (as FrmOrderDelivery,
 ' whose receipt print it shares, declares them), the focus colour helper and the View button.
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _

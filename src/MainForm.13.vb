@@ -105,8 +105,8 @@ Partial Public Class MainForm
     Private Sub SRRMessages_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SRRMessages.Click
         SKNotificationShows()
     End Sub
-    ' Menu items that no screen of the program serves, empty as the first commit leaves
-    ' MnuOperatorLogRelease and the menu MnuRepairReport.
+    ' Menu items that no screen of the program serves, empty as MnuOperatorLogRelease and the menu
+    ' MnuRepairReport are.
     Public Sub MnuCustomer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuCustomer.Click
     End Sub
     Public Sub MnuFinancialYear_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuFinancialYear.Click

@@ -1,5 +1,5 @@
 ' RepBranchIssueReport: the report viewer that FrmMainReport and FrmJewelleryPurchaseOrder open
-' (a plain stand-in for the report renderer the program used). The callers build the report's
+' (a plain grid viewer). The callers build the report's
 ' work tables in the report database, fill the heading labels and set BranchIssueFilter (module
 ' conset), then call CmdReport_Click; the viewer shows each part of that report as a grid.
 Imports System.Data.SqlClient

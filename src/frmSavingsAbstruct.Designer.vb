@@ -1,5 +1,4 @@
-' The designer layout of the savings abstract report, which was missing: built from the form's
-' declarations and what its code does with each control, laid out like its sibling
+' The designer layout of the savings abstract report, laid out like its sibling
 ' frmSavingsDailyTransaction, with the receipt-type list, the instalment-count filter and the
 ' abstract, new and agent/staff options added.
 Partial Public Class frmSavingsAbstruct

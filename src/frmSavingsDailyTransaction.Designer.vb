@@ -1,5 +1,4 @@
-' The designer layout of the savings daily transaction report, which was missing: built from the
-' form's declarations and what its code does with each control, laid out like the sibling report
+' The designer layout of the savings daily transaction report, laid out like the sibling report
 ' FrmSavingsClosed (scheme and branch lists at the top, the report grid below them, the dates,
 ' options and buttons along the bottom).
 Partial Public Class frmSavingsDailyTransaction
