@@ -531,12 +531,12 @@ Partial Public Class FrmSmithIssue
             MsgBox("No Record Found")
             Exit Sub
         End If
-        Dim TransferCode As Double = CDbl(Val(conset.SKPARAMCONTROL("DTRANSFERACCODE", "ParamLong")))
+        Dim TransferCode As Double = Val(conset.SKPARAMCONTROL("DTRANSFERACCODE", "ParamLong"))
         If Val(TransferCode) = 0 Then
             MsgBox("Please Set DTRANSFERACCODE in ParamControl")
             Exit Sub
         End If
-        Dim Smith As Double = CDbl(Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))))
+        Dim Smith As Double = Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1)))
         If Smith = 0 Then
             MsgBox("Invalid Party Name")
             Exit Sub

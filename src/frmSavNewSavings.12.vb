@@ -27,7 +27,7 @@ Partial Public Class frmSavNewSavings
                 Camera.Start()
             End If
         Else
-            hCap = capCreateCaptureWindow("Take a Camera Shot", &H50000000, 0, 0, CInt(PhotoPicture1.Width), CInt(PhotoPicture1.Height), PhotoPicture1.Handle.ToInt32(), 0)
+            hCap = capCreateCaptureWindow("Take a Camera Shot", &H50000000, 0, 0, PhotoPicture1.Width, PhotoPicture1.Height, PhotoPicture1.Handle.ToInt32(), 0)
 
             ' A zero handle means no capture window was created, so no messages are sent.
             If Not hCap = 0 Then
