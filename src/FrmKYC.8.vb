@@ -14,7 +14,7 @@ Partial Public Class FrmKYC
     ' The name the customer's photo is saved under.
     Dim PictSavname As String
     ' The camera: saving a frame to a file, and the preview turned off while it is taken and on again.
-    Const WM_CAP_SAVEDIB As Integer = WM_CAP_START + 25
+    Const WM_CAP_SAVEDIB As Integer = WM_CAP_FILE_SAVEDIB
     Const CAPTUREMODE As Integer = 0
     Const PREVIEWMODE As Integer = -1
 

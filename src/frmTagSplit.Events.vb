@@ -832,8 +832,8 @@ Partial Class frmTagSplit
 
     End Sub
 
-    ''' <summary>avicap32: save the captured frame as a DIB file (WM_CAP_START + 25).</summary>
-    Const WM_SAVEDIB As Integer = &H400 + 25
+    ''' <summary>avicap32: save the captured frame as a DIB file.</summary>
+    Const WM_SAVEDIB As Integer = WM_CAP_FILE_SAVEDIB
 
     Private Sub cmdCamara_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdCamara.Click
         PhotoPicture.Visible = False

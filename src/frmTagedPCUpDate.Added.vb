@@ -10,8 +10,8 @@ Partial Public Class frmTagedPCUpDate
 
     ' The operator password as typed, built up key by key by TxtOper_Pass_KeyDown.
     Dim Str_Names As String = ""
-    ' avicap32: save the captured frame as a DIB file (WM_CAP_START + 25).
-    Const WM_SAVEDIB As Integer = &H400 + 25
+    ' avicap32: save the captured frame as a DIB file.
+    Const WM_SAVEDIB As Integer = WM_CAP_FILE_SAVEDIB
 
     ''' <summary>A new tag entry: the entry fields and the stone list are cleared.</summary>
     Private Sub lblnew_Click(ByVal sender As Object, ByVal e As EventArgs) Handles lblnew.Click
