@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
 
-' What the dealer purchase screen calls that came without it: its start, the party and line entry
+' What the dealer purchase screen calls: its start, the party and line entry
 ' (a sub-product with its style, size, pieces and weight onto Msf in the columns SAVE and the
 ' edit view use) and Calc, the totals and the party's weight balance.
 Partial Public Class FrmDeaPurchase

@@ -1,6 +1,6 @@
-' The layout of the dealer purchase screen, which came without one: the entry (Frame1) with
-' its header, line fields, lines grid and buttons, and the view (FrameView) over it; written
-' from the controls its code declares and uses.
+' The layout of the dealer purchase screen: the entry (Frame1) with its header, line fields,
+' lines grid and buttons, and the view (FrameView) over it, with the controls its code declares
+' and uses.
 Partial Public Class FrmDeaPurchase
     Inherits System.Windows.Forms.Form
 

@@ -1,4 +1,4 @@
-' FrmDiscountMaster: the handlers it did not come with, as its twin FrmIncentiveMasterS has
+' FrmDiscountMaster: more handlers, as its twin FrmIncentiveMasterS has
 ' them (the tag type list, the hidden diamond-piece boxes, Exit), the Enter keys of its other
 ' lists and boxes in the screen's order, and View.
 Partial Public Class FrmDiscountMaster

@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-' Members that FrmEstimate calls and did not come with, taken from its sibling screens (the sales
+' Members that FrmEstimate calls, as its sibling screens have them (the sales
 ' bill, the order estimate, the other issue and the order delivery), which share its grids and
 ' fields.
 Partial Public Class FrmEstimate

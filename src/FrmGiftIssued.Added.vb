@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 Imports VB = Microsoft.VisualBasic
-' Members of the gift issue screen that came without them, copied from the gift issue screen
-' FrmGiftIssueT, which has the same controls.
+' Members of the gift issue screen, as the gift issue screen FrmGiftIssueT, which has the same
+' controls, has them.
 Partial Public Class FrmGiftIssued
     Inherits System.Windows.Forms.Form
 

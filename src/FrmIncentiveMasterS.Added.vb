@@ -1,4 +1,4 @@
-' FrmIncentiveMasterS: the handlers it did not come with: Save (as Enter on the value does),
+' FrmIncentiveMasterS: more handlers: Save (as Enter on the value does),
 ' View, Report (the listed incentives with their stock, through the screen's own Stocks), and the
 ' Enter keys of its boxes in the screen's order, as its twin FrmDiscountMaster has them.
 Partial Public Class FrmIncentiveMasterS

@@ -1,5 +1,5 @@
-' The controls of the branch marking screen, whose layout (InitializeComponent and its parts)
-' came without them: all but twelve are the sales screen's (FrmSales), declared here for this
+' The controls of the branch marking screen that its layout (InitializeComponent and its parts)
+' creates: all but twelve are the sales screen's (FrmSales), declared here for this
 ' class as its layout creates them.
 Partial Class FrmJewelleryBranchIssueT
     Inherits System.Windows.Forms.Form

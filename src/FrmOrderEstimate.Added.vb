@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-' Members that FrmOrderEstimate calls and did not come with, taken from its sibling screens (the
+' Members that FrmOrderEstimate calls, as its sibling screens have them (the
 ' estimate, the order delivery and the other issue), which share its grids and lists.
 Partial Public Class FrmOrderEstimate
     Inherits System.Windows.Forms.Form

@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
 
-' Handlers and routines the internal transfer screen calls that came without it. The order list
+' Handlers and routines the internal transfer screen calls. The order list
 ' (OrderNos) is the purchase-cost tagging screen's, the tag-label print (TxtBarTagNo_KeyDown) the
 ' worn-out inward screen's; the stone-entry steps follow the delivery challan's; the transfer line
 ' (CboSubProductTo_KeyDown) fills MsfTransfer in the layout CmdAdd_Click gives it and save reads.

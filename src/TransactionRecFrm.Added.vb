@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
 
-' Members the ornament receipt screen calls that came without it: its start, the colour codes,
+' Members the ornament receipt screen calls: its start, the colour codes,
 ' the entry-field clear, the product list, the key steps of a line that the screen's own code
 ' calls by name, the view FrmSmithDetails drills into, and the save, which writes what the
 ' screen's report (cmdReport_Click), its prints and its outstanding list (FillDetails) read back:

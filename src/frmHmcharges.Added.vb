@@ -1,5 +1,4 @@
-' frmHmcharges: what the wastage master did not come with, from its sibling
-' frmDiamondStoneRateMaster: the constructor, Load (the charge bases), the buttons, and the Enter
+' frmHmcharges: more of the wastage master, as its sibling frmDiamondStoneRateMaster has them: the constructor, Load (the charge bases), the buttons, and the Enter
 ' keys of the weight and wastage boxes.
 Partial Public Class frmHmcharges
     Public Sub New()

@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
 
-' Routines and handlers the barcode split screen calls that came without it: the charge-type
+' Routines and handlers the barcode split screen calls: the charge-type
 ' steps, the tag-label print, the new-entry and clear steps and the tag lookup, as the barcode
 ' generation screen (frmTaged) has them, and the split grid and the save of each split row.
 Partial Public Class frmTagSplit

@@ -1,4 +1,4 @@
-' The layout of the barcode split screen, which came without one: the barcode generation screen's
+' The layout of the barcode split screen: the barcode generation screen's
 ' (frmTaged), less the controls this screen does not declare, with the split grid and the new tag
 ' numbers (Panel4) in their place; the wastage boxes, whose frame it lacks, sit on Panel1.
 Partial Class frmTagSplit

@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 
-' Routines and handlers the barcode generation screen calls that came without it, taken from
-' its sibling screens: the lot, lot list, charge-type, add, new-entry and clear steps from the
+' Routines and handlers the barcode generation screen calls, as its sibling screens have them:
+' the lot, lot list, charge-type, add, new-entry and clear steps from the
 ' purchase-cost tagging screen (frmTagedPCUpDate), the tag-label print from the worn-out inward screen (FrmWornOutInWard) and
 ' the pieces-change updates from the internal transfer screen (FrmTagInternalTransfer).
 Partial Public Class frmTaged

@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
 
-' Members the purchase-cost tagging screen calls that came without it: its new-entry and exit
+' Members the purchase-cost tagging screen calls: its new-entry and exit
 ' steps as the tagging screens have them, the tag-label print of the worn-out inward screen
 ' (FrmWornOutInWard) and the pieces-change updates of the internal transfer screen
 ' (FrmTagInternalTransfer), with the stone ones (TagStonePCUpDate, NonTagStonePCUpDate) on this
