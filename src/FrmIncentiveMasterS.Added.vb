@@ -22,12 +22,12 @@ Partial Public Class FrmIncentiveMasterS
         MsfReport.Top = 5
         Call FillDatas(True)
         Call Stocks("")
-        Dim okk As String = "Select R.BranchName,R.ProductGroup,R.SubProductName,R.IncType,R.Amount,isnull(sum(S.Pieces),0) Pieces,isnull(sum(S.GrsWeight),0) GrsWeight,isnull(sum(S.NetWeight),0) NetWeight"
-        okk += " from SKReOrdDat" & Trim(Node_ID) & " R inner join " & MAINDB & ".Dbo.IncentiveMaster D on D.Rno=R.Rno"
-        okk += " left outer join SKTAGCHPLUSS1" & Trim(Node_ID) & " S on isnull(S.Branch,0)=isnull(D.Branch,0) and ((isnull(D.SubCode,0)<>0 and S.SubCode=D.SubCode) or (isnull(D.SubCode,0)=0 and S.ProCode=D.ProCode))"
-        okk += " group by R.Rno,R.BranchName,R.ProductGroup,R.SubProductName,R.IncType,R.Amount order by R.BranchName,R.ProductGroup,R.SubProductName"
+        Dim ReportSql As String = "Select R.BranchName,R.ProductGroup,R.SubProductName,R.IncType,R.Amount,isnull(sum(S.Pieces),0) Pieces,isnull(sum(S.GrsWeight),0) GrsWeight,isnull(sum(S.NetWeight),0) NetWeight"
+        ReportSql += " from SKReOrdDat" & Trim(Node_ID) & " R inner join " & MAINDB & ".Dbo.IncentiveMaster D on D.Rno=R.Rno"
+        ReportSql += " left outer join SKTAGCHPLUSS1" & Trim(Node_ID) & " S on isnull(S.Branch,0)=isnull(D.Branch,0) and ((isnull(D.SubCode,0)<>0 and S.SubCode=D.SubCode) or (isnull(D.SubCode,0)=0 and S.ProCode=D.ProCode))"
+        ReportSql += " group by R.Rno,R.BranchName,R.ProductGroup,R.SubProductName,R.IncType,R.Amount order by R.BranchName,R.ProductGroup,R.SubProductName"
         Dim ConR As New SqlClient.SqlConnection(RepTranStr)
-        Dim ada As New SqlClient.SqlDataAdapter(okk, ConR)
+        Dim ada As New SqlClient.SqlDataAdapter(ReportSql, ConR)
         Dim ds As New DataSet
         ada.Fill(ds, "SKINCREP" & Node_ID)
         MsfReport.DataSource = Nothing
