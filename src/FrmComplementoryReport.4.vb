@@ -1,5 +1,5 @@
-' The complementory report's branch, date, grid and timer handlers, which it lacked; written as
-' its near copy FrmStockSummary has them.
+' The complementory report's branch, date, grid and timer handlers, as its near copy
+' FrmStockSummary has them.
 Partial Public Class FrmComplementoryReport
     Inherits System.Windows.Forms.Form
 

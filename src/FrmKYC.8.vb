@@ -1,5 +1,5 @@
-' The KYC screen's fields, helpers and save button that its code uses but the screen lacked;
-' declared as the sibling screens declare them (FrmAssembling, FrmProduct, CategoryWisePurchaseReport).
+' The KYC screen's fields, helpers and save button that its code uses, declared as the sibling
+' screens declare them (FrmAssembling, FrmProduct, CategoryWisePurchaseReport).
 Partial Public Class FrmKYC
     Inherits System.Windows.Forms.Form
 

@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
-' The main report's stock summary step, which CmdView calls but the screen lacked; written as its
-' sibling steps (Stock, StockInward, StockOutward) read the tagged and non-tagged stock.
+' The main report's stock summary step, which CmdView calls, reading as its sibling steps (Stock,
+' StockInward, StockOutward) read the tagged and non-tagged stock.
 Partial Public Class FrmMainReport
     Inherits System.Windows.Forms.Form
 

@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-' The control events of FrmOrderEstimate that nothing handled, joined as its sibling screens
+' The control events of FrmOrderEstimate, handled as its sibling screens
 ' (the order delivery, the sales bill, the estimate, the other issue) handle them.
 Partial Public Class FrmOrderEstimate
     Inherits System.Windows.Forms.Form

@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-' The other issue's control events that nothing handled: its controls are the sales bill's, so
+' The other issue's control events: its controls are the sales bill's, so
 ' these are the sales bill's handlers of the same events (FrmSales).
 Partial Public Class FrmOtherIssue
     Inherits System.Windows.Forms.Form

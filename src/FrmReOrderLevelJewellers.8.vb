@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-' The screen's buttons and entry handlers, which it lacked: the levels are saved into ReOrder as
+' The screen's buttons and entry handlers: the levels are saved into ReOrder as
 ' its list (FillDatas) and delete key (Msf_KeyDown) read them, and the report compares them with
 ' the stock that Stocks builds (SKTAGCHPLUSS1), in the layout its drill-down
 ' (MsfReport_MouseDoubleClick) reads: column 1 the sub-product, 6 the size, and for each branch

@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-' The handlers the screen's controls lacked, as its sibling screens handle the same controls.
+' More handlers of the screen's controls, as its sibling screens handle the same controls.
 Partial Public Class FrmSalesGP
     Inherits System.Windows.Forms.Form
 

@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
-' The sales report's view, which the screen lacked (its View button had no handler); written as
-' its later versions FrmSalesReportSalesManWise and FrmSalesReportWithStock fill the same grid.
+' The sales report's view (its View button), filling the grid as its later versions
+' FrmSalesReportSalesManWise and FrmSalesReportWithStock fill the same grid.
 Partial Public Class FrmSalesReport
     Inherits System.Windows.Forms.Form
 

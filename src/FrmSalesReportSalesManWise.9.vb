@@ -1,5 +1,5 @@
-' The screen's load, activation, exit and tag-type handlers, which it lacked; written as its
-' sibling FrmSalesReportWithStock (the same filter panel) has them.
+' The screen's load, activation, exit and tag-type handlers, as its sibling FrmSalesReportWithStock
+' (the same filter panel) has them.
 Partial Public Class FrmSalesReportSalesManWise
     Inherits System.Windows.Forms.Form
 

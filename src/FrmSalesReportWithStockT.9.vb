@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
-' The branch break-up of the sales report with stock, which its view calls but the screen lacked;
-' the same report as FrmSalesReportSalesManWise builds it, with this screen's metal, product and
-' sub-product lists (several may be ticked) in place of single choices.
+' The branch break-up of the sales report with stock, which its view calls: the same report as
+' FrmSalesReportSalesManWise builds it, with this screen's metal, product and sub-product lists
+' (several may be ticked) in place of single choices.
 Partial Public Class FrmSalesReportWithStockT
     Inherits System.Windows.Forms.Form
 

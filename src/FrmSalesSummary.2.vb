@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-' The sales summary's view and the handlers its filter panel lacked, written as its near copy
+' The sales summary's view and the handlers of its filter panel, as its near copy
 ' FrmSalesTimeBySummary and the section-wise sales screens have them.
 Partial Public Class FrmSalesSummary
     Inherits System.Windows.Forms.Form

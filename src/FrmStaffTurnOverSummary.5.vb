@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
 ' The staff turnover summary's view, which the screen calls (VIEW, Enter on the branch list and
-' the chart) but lacked; written as its sibling FrmStaffTurnOverDetails builds its staff sales.
+' the chart), built as its sibling FrmStaffTurnOverDetails builds its staff sales.
 Partial Public Class FrmStaffTurnOverSummary
     Inherits System.Windows.Forms.Form
 

@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-' The screen's start, exit and View, which it lacked; written as its siblings (FrmStockSummary,
+' The screen's start, exit and View, as its siblings (FrmStockSummary,
 ' FrmStockStatement) start, and as its own detail view (Msf_MouseDoubleClick) and year-end
 ' carry-forward (Msf_KeyDown, T) read the work table SKTAGSTK21 that View builds.
 Partial Public Class FrmStockCategoryReport

@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-' The handlers the screen's controls lacked, as its sibling FrmStockInWardReport (and the other
+' More handlers of the screen's controls, as its sibling FrmStockInWardReport (and the other
 ' stock screens of the same layout) handle the same controls; the entry boxes it keeps hidden
 ' take the focus colours and pass Enter on, as theirs do.
 Partial Public Class FrmStockOutWardReport

@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
 
-' The control events of the screen that nothing handled: the handlers of its sibling screens
+' The control events of the screen: the handlers of its sibling screens
 ' where they have one for the same control, else the focus colours, Enter to the next field and
 ' the figures' key filter that its other fields have.
 Partial Class FrmTagInternalTransfer

@@ -1,8 +1,8 @@
 Imports System.Data.SqlClient
-' What the plain reports of the reports and utilities area share (the stock check list, the
-' purchase plus and minus, and the sales reports that had no class): their branch and dates as
-' the sibling reports start them, their rows into the grid with a TOTAL row, and the print
-' (Ctrl+P) and Excel (F4) keys that the siblings give their grids.
+' What the plain report screens share (the stock check list, the purchase plus and minus, and the
+' plain sales reports): their branch and dates as the sibling reports start them, their rows into
+' the grid with a TOTAL row, and the print (Ctrl+P) and Excel (F4) keys that the siblings give
+' their grids.
 Partial Module conset
 
     ''' <summary>

@@ -1,6 +1,6 @@
 Imports VB = Microsoft.VisualBasic
 Imports C1.Win.C1FlexGrid
-' The abstract report's helpers and handlers that were missing, written the way its sibling
+' The abstract report's helpers and handlers, the way its sibling
 ' frmSavingsDailyTransaction has them.
 Partial Public Class frmSavingsAbstruct
     Inherits System.Windows.Forms.Form
