@@ -2,7 +2,7 @@ Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Menu items whose screens are in the program but had no handler. Each opens its screen the
+    ''' Menu items whose screens are in the program. Each opens its screen the
     ''' way the other menu handlers do: hide Picture1, VISIBLES, then show or bring forward the
     ''' default instance.
     ''' </summary>
