@@ -1,4 +1,0 @@
-Partial Class FrmRepairDelivery
-    Inherits System.Windows.Forms.Form
-
-End Class

@@ -1,3 +1,0 @@
-Partial Public Class FrmSales
-    Inherits System.Windows.Forms.Form
-End Class
