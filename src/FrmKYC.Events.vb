@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 ''' <summary>
 ''' The KYC screen's handlers of the customer's own fields and the personal details group, as its
-''' other fields have them (FrmKYC.4): the focus colour on Enter and Leave, Enter on to the next
+''' other fields have them (FrmKYC.PersonalAddressAndWorkFields): the focus colour on Enter and Leave, Enter on to the next
 ''' field, F1 lists, names typed in capitals; in view the name or mobile lists the customers to
 ''' pick; the persons of the family entered into ChildBirth, which the save writes to
 ''' CustomerDetails.

@@ -3,7 +3,7 @@
 ' instead makes the class whose ProgId attribute (or, lacking one, whose full name) is the ProgId,
 ' looking through the calling assembly and every .dll and .exe in the program's folder. This class
 ' is found that way because the OBVITO build copies Excel.dll beside the program. Its namespace is
-' not "Excel", which would clash with the file alias "Imports Excel = ..." in FrmWornOutInWard.5.
+' not "Excel", which would clash with the file alias "Imports Excel = ..." in FrmWornOutInWard.SplReport.
 ' It only lets the code run: Workbooks.Open and Visible show nothing, SaveAs writes nothing; the
 ' sheets keep the cell values written to them, because the coloured export (conset
 ' FlexGridToExcelColor) reads them back.
