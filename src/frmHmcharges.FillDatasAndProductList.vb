@@ -70,7 +70,6 @@ Partial Public Class frmHmcharges
             For Ap = 13 To .Cols.Count - 2
                 .Cols(Ap).Visible = False
             Next
-            .Cols(22).Visible = False
             Dim font8H As New Font("BebasNeue-Bold", 12, FontStyle.Bold)
             Dim font8R As New Font("BebasNeue-Bold", 11, FontStyle.Bold)
             Dim font8S As New Font("BebasNeue-Bold", 11, FontStyle.Regular)
