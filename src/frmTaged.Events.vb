@@ -1171,12 +1171,8 @@ REMOVE_ADDITIONAL:
             .Items(.Items.Count - 1).SubItems.Add(7).Text = Val(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1))
             .Items(.Items.Count - 1).SubItems.Add(8).Text = Val(Mid(CboStSubcode.Text, InStr(Trim(CboStSubcode.Text), "`") + 1))
             rs_Rs = SKReader("select * from Product Where procode=@Procode", MainCon, "@Procode", Val(Mid(CboStProcode.Text, InStr(Trim(CboStProcode.Text), "`") + 1)))
-            If rs_Rs.Read Then
-                If Not rs_Rs("Metal") Is DBNull.Value Then
-                    .Items(.Items.Count - 1).SubItems.Add(9).Text = UCase(Trim(rs_Rs("Metal")))
-                Else
-                    .Items(.Items.Count - 1).SubItems.Add(9).Text = "T"
-                End If
+            If rs_Rs.Read AndAlso Not rs_Rs("Metal") Is DBNull.Value Then
+                .Items(.Items.Count - 1).SubItems.Add(9).Text = UCase(Trim(rs_Rs("Metal")))
             Else : .Items(.Items.Count - 1).SubItems.Add(9).Text = "T"
             End If
             rs_Rs.Close()
