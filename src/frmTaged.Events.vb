@@ -1519,9 +1519,6 @@ REMOVE_ADDITIONAL:
 
     End Sub
 
-    ''' <summary>avicap32: save the captured frame as a DIB file.</summary>
-    Const WM_SAVEDIB As Integer = WM_CAP_FILE_SAVEDIB
-
     Private Sub cmdCamara_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdCamara.Click
         PhotoPicture.Visible = False
         PhotoPicture1.Visible = True
@@ -1552,7 +1549,7 @@ REMOVE_ADDITIONAL:
         SendMessage(hCap, WM_CAP_SET_PREVIEW, 0, Nothing)
         ' The photo is stored as <SKCurDir>\<Node_ID>.jpg. Each snap or file pick on the same
         ' node overwrites the last one. The load below names it with the same case.
-        Web.SKWeb(hCap, WM_SAVEDIB, 0, SKCurDir & "\" & Node_ID & ".jpg")
+        Web.SKWeb(hCap, WM_CAP_FILE_SAVEDIB, 0, SKCurDir & "\" & Node_ID & ".jpg")
         SendMessage(hCap, WM_CAP_SET_PREVIEW, True, Nothing)
         If Dir(SKCurDir & "\" & Node_ID & ".jpg") <> "" AndAlso FileDateTime(SKCurDir & "\" & Node_ID & ".jpg") <> Shot Then PhotoPicture.Load(SKCurDir & "/" & Node_ID & ".jpg")
         ' Closing the camera after the snap shows the saved photo in PhotoPicture in place of
