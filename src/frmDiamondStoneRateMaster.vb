@@ -270,28 +270,16 @@ Partial Public Class frmDiamondStoneRateMaster
                     End If
                 Next
             End With
-            If LstProduct.GetItemChecked(0) = True Then
-                If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Then
-                    Dim str As String = ""
-                    ' union all keeps 'T' sub products of the chosen products and adds only the
-                    ' 'D' ones named in DIAMONDSUBCODES.
-                    str = "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('T') and Procode in(" & Trim(procode) & ") " & Productfilter & " "
-                    str = str & " union all select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('D') and subcode in(" & Trim(SKPARAMCONTROL("DIAMONDSUBCODES", "ParamText")) & ") and Procode in(" & Trim(procode) & ") " & Productfilter & " "
-                    str = str & " order by SubProName"
-                    LstSubProduct = FillCheckedListBox(LstSubProduct, str, MainCon, "ALL")
-                Else
-                    LstSubProduct = FillCheckedListBox(LstSubProduct, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and Procode in(" & Trim(procode) & ") " & Productfilter & " and isnull(metal,'') in ('D','T') order by SubProName", MainCon, "ALL")
-                End If
+            If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Then
+                Dim str As String = ""
+                ' union all keeps 'T' sub products of the chosen products and adds only the
+                ' 'D' ones named in DIAMONDSUBCODES.
+                str = "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('T') and Procode in(" & Trim(procode) & ") " & Productfilter & " "
+                str = str & " union all select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('D') and subcode in(" & Trim(SKPARAMCONTROL("DIAMONDSUBCODES", "ParamText")) & ") and Procode in(" & Trim(procode) & ") " & Productfilter & " "
+                str = str & " order by SubProName"
+                LstSubProduct = FillCheckedListBox(LstSubProduct, str, MainCon, "ALL")
             Else
-                If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Then
-                    Dim str As String = ""
-                    str = "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('T') and Procode in(" & Trim(procode) & ") " & Productfilter & " "
-                    str = str & " union all select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and isnull(metal,'') in ('D') and subcode in(" & Trim(SKPARAMCONTROL("DIAMONDSUBCODES", "ParamText")) & ") and Procode in(" & Trim(procode) & ") " & Productfilter & " "
-                    str = str & " order by SubProName"
-                    LstSubProduct = FillCheckedListBox(LstSubProduct, str, MainCon, "ALL")
-                Else
-                    LstSubProduct = FillCheckedListBox(LstSubProduct, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and Procode in(" & Trim(procode) & ") " & Productfilter & " and isnull(metal,'') in ('D','T') order by SubProName", MainCon, "ALL")
-                End If
+                LstSubProduct = FillCheckedListBox(LstSubProduct, "select SubProName Name,Subcode Code from SubProduct where isnull(active,'')<>'N' and Procode in(" & Trim(procode) & ") " & Productfilter & " and isnull(metal,'') in ('D','T') order by SubProName", MainCon, "ALL")
             End If
         End If
     End Sub
