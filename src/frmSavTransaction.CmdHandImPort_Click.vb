@@ -304,13 +304,9 @@ vdr:
         j = 0
         NewRefno = 0
         StrYear = ""
-        ' RefNo stays 0 when null and YearControl becomes "" when blank. Both are read again under
-        ' the lock below.
+        ' YearControl becomes "" when blank; RefNo is read under the lock below.
         SqlReader = conset.SKDATA("Select * from BControl", conset.TranCon)
         If SqlReader.Read Then
-            If SqlReader.Item("RefNo") IsNot DBNull.Value Then
-                NewRefno = SqlReader.Item("RefNo")
-            End If
             StrYear = IIf(SqlReader.Item("YearControl") & "" = "", "", SqlReader.Item("YearControl"))
         End If
         If Not SqlReader.IsClosed Then SqlReader.Close()

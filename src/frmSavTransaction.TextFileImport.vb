@@ -390,7 +390,6 @@ installcopy:
         BillNo = 0 : RefNo = 0 : YearControl = ""
         BRs = SKDATA("Select * from BControl", TranCon)
         If BRs.Read() = True Then
-            If Not BRs.Item("RefNo") Is DBNull.Value Then RefNo = BRs.Item("RefNo")
             YearControl = IIf(BRs.Item("YearControl") & "" = "", "", BRs.Item("YearControl"))
         End If
         If BRs.IsClosed = False Then BRs.Close()
@@ -404,7 +403,6 @@ installcopy:
         While (1)
             BRs = SKDATA("Select * from BControl where isnull(Lok,'')<>'Y'", TranCon)
             If BRs.Read() = True Then
-                If Not BRs.Item("RefNo") Is DBNull.Value Then RefNo = BRs.Item("RefNo")
                 YearControl = IIf(BRs.Item("YearControl") & "" = "", "", BRs.Item("YearControl"))
                 If BRs.IsClosed = False Then BRs.Close()
                 Exit While
