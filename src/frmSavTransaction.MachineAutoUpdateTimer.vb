@@ -320,7 +320,7 @@ Partial Public Class frmSavTransaction
                                                 ' account and month count towards the cap.
                                                 Dim ListedAmt As Double = 0
                                                 For Each CapItem As ListViewItem In .Items
-                                                    If CapItem.SubItems(1).Text = UCase(Trim(ST)) AndAlso CDate(CapItem.SubItems(16).Text) >= CDate(JoinDate) AndAlso CDate(CapItem.SubItems(16).Text) <= NewDate Then ListedAmt = ListedAmt + Val(CapItem.SubItems(2).Text)
+                                                    If CapItem.SubItems(1).Text = UCase(Trim(ST)) AndAlso CDate(CapItem.SubItems(16).Text) >= JoinDate AndAlso CDate(CapItem.SubItems(16).Text) <= NewDate Then ListedAmt = ListedAmt + Val(CapItem.SubItems(2).Text)
                                                 Next
                                                 ' The per-node table name keeps nodes apart. It is
                                                 ' cleared first because SELECT INTO creates the
