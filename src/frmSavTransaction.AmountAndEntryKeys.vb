@@ -97,16 +97,16 @@ Partial Public Class frmSavTransaction
                                     ' The first of the receipt month goes into MonthStartDate, and the
                                     ' form-level JoinDate keeps the account's join date.
                                     Dim MonthStartDate As Date = "01" & "/" & Format(DtpRecDate.Value, "MMM") & "/" & Format(DtpRecDate.Value, "yyyy")
-                                    Dim JoinDate1 As Date
+                                    Dim MonthEndDate As Date
                                     ' Adding a month and stepping back a day gives the month's
                                     ' last day; February gives the 28th or 29th.
-                                    JoinDate1 = DateAdd(DateInterval.Month, 1, MonthStartDate)
-                                    JoinDate1 = DateAdd(DateInterval.Day, -1, JoinDate1)
+                                    MonthEndDate = DateAdd(DateInterval.Month, 1, MonthStartDate)
+                                    MonthEndDate = DateAdd(DateInterval.Day, -1, MonthEndDate)
 
                                     Dim AmtStr As String
                                     ' Only instalments inside the receipt month count against the
                                     ' monthly limit here.
-                                    AmtStr = "select isnull(sum(isnull(Amount,0)),0) Amount,isnull(sum(isnull(Weight,0)),0) Weight,isnull(count(*),0) NoIns from  " & RepTranDB & ".Dbo.SKSavTran" & Node_ID & " where Cuscode=" & savCode & " and savno='" & Replace(Trim(CboSavNo.Text), "'", "''") & "' and schemecode=" & Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) & " and Recdate between '" & Format(MonthStartDate, "dd/MMM/yyyy") & "' and '" & Format(JoinDate1, "dd/MMM/yyyy") & "' "
+                                    AmtStr = "select isnull(sum(isnull(Amount,0)),0) Amount,isnull(sum(isnull(Weight,0)),0) Weight,isnull(count(*),0) NoIns from  " & RepTranDB & ".Dbo.SKSavTran" & Node_ID & " where Cuscode=" & savCode & " and savno='" & Replace(Trim(CboSavNo.Text), "'", "''") & "' and schemecode=" & Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) & " and Recdate between '" & Format(MonthStartDate, "dd/MMM/yyyy") & "' and '" & Format(MonthEndDate, "dd/MMM/yyyy") & "' "
 
                                     Dim DRTran As SqlDataReader
                                     DRTran = SKDATA(AmtStr, TranCon)
