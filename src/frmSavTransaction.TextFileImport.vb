@@ -5,7 +5,7 @@ Partial Public Class frmSavTransaction
 
     Private Sub cmdtxtfileimport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdtxtfileimport.Click
         Dim ConfigCon As New SqlConnection, CellCon As New SqlConnection, cellspath As String, Rs As SqlDataReader
-        Dim SaveCon As SqlConnection
+        Dim SaveCon As New SqlConnection
         Dim Trans As SqlTransaction, Trans1 As SqlTransaction
         Dim cellConStr As String = "", tempcuscode As String = "", snono As String
         Dim TotAmount As Double = 0
