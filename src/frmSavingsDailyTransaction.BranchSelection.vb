@@ -28,7 +28,7 @@ Partial Public Class frmSavingsDailyTransaction
                 ' deleted. UNION merges pairs that appear in both tables.
                 tempCode = "select Max(RecDate) RecDate,SAVNO into  " & RepTranDB & ".Dbo.SKSavTranPD" & Node_ID & " from " & TranDb & ".dbo.savtran WHERE ISNULL(de,'')<>'Y' GROUP BY SAVNO union select Max(RecDate) as RecDate,SAVNO from " & TranDb & ".dbo.savtranl WHERE ISNULL(de,'')<>'Y' GROUP BY SAVNO"
 
-                ' An empty or "0" code list means no scheme filter, so every open account counts.
+                ' An empty or "0," code list means no scheme filter, so every open account counts.
                 If Trim(TCusCode) = "" Then
                     tempCode = "select CusName Name,CusCode Code from Customer where isnull(de,'')<>'Y' and cuscode in(select distinct cuscode from " & TranDb & ".dbo.savmaster where isnull(de,'')<>'Y' and savno in(select SavNo from  " & RepTranDB & ".Dbo.SKSavTranPD" & Node_ID & " group by savno having isnull(closed,'')<>'Y') "
                 ElseIf Trim(TCusCode) = "0," Then
