@@ -307,6 +307,7 @@ ER1:
             For c = 0 To Lst.Columns.Count - 1
                 xlApp.Columns(c + 1).AutoFit()
             Next
+            ' 56 is Excel's xlExcel8, the format of an .xls file.
             If LCase(IO.Path.GetExtension(pth)) = ".xls" Then xlApp.ActiveCell.Worksheet.SaveAs(pth, 56) Else xlApp.ActiveCell.Worksheet.SaveAs(pth)
             xlApp.Workbooks.Open(pth)
             xlApp.Visible = True
