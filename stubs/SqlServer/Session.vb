@@ -460,7 +460,7 @@ Public Class Session
                 _w.EnvChange(1, db, old)
             Case TypeOf st Is BackupDatabaseStatement
                 Backup.Run(CType(st, BackupDatabaseStatement), Me, vars)
-                StatementDone(0, CmdOther, 0)
+                StatementDone(DoneFinal, CmdOther, 0)
             Case TypeOf st Is PredicateSetStatement, TypeOf st Is SetRowCountStatement, TypeOf st Is SetTransactionIsolationLevelStatement,
                  TypeOf st Is PrintStatement, TypeOf st Is SetOnOffStatement, TypeOf st Is SetCommandStatement
                 ' Session options: MariaDB's behaviour already matches the client's defaults.
@@ -551,7 +551,7 @@ Public Class Session
                     If counts Then
                         StatementDone(DoneCount, cmdKind, Math.Max(rdr.RecordsAffected, 0))
                     Else
-                        StatementDone(0, cmdKind, 0)
+                        StatementDone(DoneFinal, cmdKind, 0)
                     End If
                 End If
             End Using
