@@ -45,7 +45,6 @@ Partial Public Class FrmTagInternalTransfer
             tran1 = cn1.BeginTransaction
             Err1 = 1
             cmdMainDB.Transaction = tran1
-            cmdTranDB.Transaction = tran2
             cmdTranDB.CommandText = "update BControl set RefNo=" & Val(I) & ",InternalStkIssNo=" & Invno
             cmdTranDB.ExecuteNonQuery()
             cmdTranDB.CommandTimeout = 720
