@@ -239,21 +239,6 @@ Public Class MasterTests
         End Try
     End Sub
 
-    ''' <summary>Answers the next password dialog (FrmMsgBox) with the text, as Enter in it does.</summary>
-    Private Shared Function Password(ByVal text As String) As Timer
-        Dim t As New Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               Dim box As FrmMsgBox = Global.OBVITO.My.MyProject.Forms.FrmMsgBox
-                               If box.Visible Then
-                                   t.Stop()
-                                   box.TxtInput.Text = text
-                                   Run(box, "TxtInput_KeyDown", box.TxtInput, Enter())
-                               End If
-                           End Sub
-        t.Start()
-        Return t
-    End Function
-
     <Fact>
     Public Sub DiamondStoneRateMasterPlusRaisesTheChargesOfTheRateAndTheStockBehindItsPassword()
         Dim f As MainForm = StartTests.MainWindow()

@@ -555,18 +555,9 @@ Public Class OldGoldTests
                 If f.StrSql Is Nothing Then f.StrSql = New SqlCommand("select 1", conset.MainCon)
                 ' The working day, picked at ten in the morning; F3 and the password post it.
                 screen.DtpTranDate.Value = day.AddHours(10)
-                Dim t As New Timer With {.Interval = 200}
-                AddHandler t.Tick, Sub()
-                                       Dim box As FrmMsgBox = Global.OBVITO.My.MyProject.Forms.FrmMsgBox
-                                       If box.Visible Then
-                                           t.Stop()
-                                           box.TxtInput.Text = "021"
-                                           Run(box, "TxtInput_KeyDown", box.TxtInput, Enter())
-                                       End If
-                                   End Sub
-                t.Start()
-                Raise(screen, "Msf_KeyDown", screen.Msf, New KeyEventArgs(Keys.F3))
-                t.Dispose()
+                Using Password("021")
+                    Raise(screen, "Msf_KeyDown", screen.Msf, New KeyEventArgs(Keys.F3))
+                End Using
                 Assert.True(d.Texts.Exists(Function(m) m.StartsWith("Receipt No : ")), String.Join("|", d.Texts))
                 Dim got As DataTable = Rows("DDDDD2627", "select InvoiceNo,RDate,Weight from DPurchase where CusCode=@c and EntryPoint='WORNOUT INWARD'", P("@c", no))
                 Assert.Equal(1, got.Rows.Count)

@@ -831,18 +831,11 @@ Public Class TaggingTests
             ' The branches other tests add have no BR<n> column in these databases: only branch 1 is flagged.
             GetType(frmTaged).GetField("StrBranchDataTransfer11", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, "BR1='',")
             ' The delete's password dialog (FrmMsgBox), answered as Enter in it does.
-            Dim t As New Timer With {.Interval = 200}
-            AddHandler t.Tick, Sub()
-                                   Dim box As FrmMsgBox = Global.OBVITO.My.MyProject.Forms.FrmMsgBox
-                                   If box.Visible Then t.Stop() : box.TxtInput.Text = "123*" : Key(box, "TxtInput_KeyDown", box.TxtInput, Keys.Enter)
-                               End Sub
-            t.Start()
             f.TxtTagNo.Text = "T" & code & "-100001"
-            Using a As New Answers("Yes", "OK")
+            Using a As New Answers("Yes", "OK"), pass As Timer = Password("123*")
                 f.CmdDelete.PerformClick()
                 Assert.Equal({"Do You Want Delete Record"}, a.Shown.ToArray())
             End Using
-            t.Dispose()
             Assert.Equal("Y", CStr(Scalar(conset.TRANDB, "select de from Taged where LotNo=@l", P("@l", lot))))
             Assert.Equal(0D, CDec(Scalar(conset.TRANDB, "select CPiece from Lot where LotNo=@l", P("@l", lot))))
         Finally

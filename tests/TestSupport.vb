@@ -77,6 +77,21 @@ Friend Module TestSupport
         Return New KeyEventArgs(Keys.Enter)
     End Function
 
+    ''' <summary>Answers the next password dialog (FrmMsgBox) with the text, as Enter in it does.</summary>
+    Public Function Password(ByVal text As String) As Timer
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               Dim box As FrmMsgBox = Global.OBVITO.My.MyProject.Forms.FrmMsgBox
+                               If box.Visible Then
+                                   t.Stop()
+                                   box.TxtInput.Text = text
+                                   Run(box, "TxtInput_KeyDown", box.TxtInput, Enter())
+                               End If
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
     ''' <summary>
     ''' Answers each message box that opens with the next of the given buttons (the last one
     ''' again when they run out) and keeps the messages' captions and texts. Dispose stops it.
