@@ -8,10 +8,8 @@ Public Class OldGoldTests
 
     ''' <summary>FrmTesting as MnuTesting_Click opens it.</summary>
     Private Shared Function OpenTesting(ByVal f As MainForm) As FrmTesting
-        f.Picture1.Visible = False
-        f.VISIBLES()
         Dim screen As FrmTesting = Global.OBVITO.My.MyProject.Forms.FrmTesting
-        If screen.Visible = False Then screen.Show() Else screen.WindowState = FormWindowState.Normal : screen.BringToFront()
+        OpenAsMenu(f, screen)
         Return screen
     End Function
 
@@ -78,10 +76,8 @@ Public Class OldGoldTests
             Dim no As Long = UniqueCode() Mod 1000000000L
             Exec("DDDDD2627", "insert into DPurchase (de,RDate,BillNo,RecIssNo,RefNo,YearControl,Branch,TransBranch,EntryPoint,Flag,RecIss,Pieces,Weight,NetWeight,LessWeight) values ('N','2026-05-17',@b,@n,@n,'2627',1,1,'WORNOUT INWARD','D','R',2,12.5,12.25,0.25)", P("@b", "WO" & no), P("@n", no))
             ' As MnuWornOutInWard_Click opens it.
-            f.Picture1.Visible = False
-            f.VISIBLES()
             Dim screen As FrmWornOutInWard = Global.OBVITO.My.MyProject.Forms.FrmWornOutInWard
-            If screen.Visible = False Then screen.Show() Else screen.WindowState = FormWindowState.Normal : screen.BringToFront()
+            OpenAsMenu(f, screen)
             screen.DtpFrDate.Value = New Date(2026, 5, 17)
             screen.DtpToDate.Value = New Date(2026, 5, 17)
             ' Worn-out inward entries (not the special purchase ones), line by line.

@@ -55,9 +55,8 @@ Public Class OrderRepairTests
         Scalar("DDDDD2627", "insert into JewelOrder (OrderNo,RecIssNo,BillNo,RDate,Metal,Weight,Pieces,Amount,Total,RecIss,StoneLine,TCusCode,Branch) values (@o,@n,@o,@d,'GOLD',4.5,1,700,700,'R',1,0,1)",
              P("@o", "JR" & no), P("@n", no), P("@d", day))
         ' As MnuRepairReportAll_Click opens it.
-        f.Picture1.Visible = False : f.VISIBLES()
         Dim screen As FrmRepairReport = Global.OBVITO.My.MyProject.Forms.FrmRepairReport
-        screen.Show()
+        OpenAsMenu(f, screen)
         screen.DtpFrDate.Value = day : screen.DtpToDate.Value = day
         screen.RadioWODelivered.Checked = True
         Using boxes As New Answers("OK")

@@ -113,10 +113,8 @@ Public Class SmithTests
 
     ''' <summary>FrmSmithReceipt as MnuSmithReceipt_Click opens it, with the user's rights.</summary>
     Private Shared Function OpenSmithReceipt(ByVal f As MainForm) As FrmSmithReceipt
-        f.Picture1.Visible = False
-        f.VISIBLES()
         Dim screen As FrmSmithReceipt = Global.OBVITO.My.MyProject.Forms.FrmSmithReceipt
-        If screen.Visible = False Then screen.Show() Else screen.WindowState = FormWindowState.Normal : screen.BringToFront()
+        OpenAsMenu(f, screen)
         screen.AddCnt = Val(conset.SKAllowCnt("MnuSmithReceipt", Val(f.lblUserCode.Text), "AddCnt"))
         screen.EditCnt = Val(conset.SKAllowCnt("MnuSmithReceipt", Val(f.lblUserCode.Text), "EditCnt"))
         screen.DeleteCnt = Val(conset.SKAllowCnt("MnuSmithReceipt", Val(f.lblUserCode.Text), "DeleteCnt"))
@@ -229,10 +227,8 @@ Public Class SmithTests
             Dim f As MainForm = StartTests.MainWindow()
             CashCounterNamed()
             ' As MnuSmithReturn_Click opens it.
-            f.Picture1.Visible = False
-            f.VISIBLES()
             Dim screen As FrmSmithReturn = Global.OBVITO.My.MyProject.Forms.FrmSmithReturn
-            If screen.Visible = False Then screen.Show() Else screen.WindowState = FormWindowState.Normal : screen.BringToFront()
+            OpenAsMenu(f, screen)
             Dim code As Long = UniqueCode()
             Dim subCode As Long = code Mod 100000000L
             Dim before As Integer = CInt(Val(Scalar("DDDDD2627", "select isnull(SuspRetNo,0) from BControl") & ""))
@@ -364,10 +360,8 @@ Public Class SmithTests
         Using d As New Dialogs(DialogResult.Yes)
             Dim f As MainForm = StartTests.MainWindow()
             CashCounterNamed()
-            f.Picture1.Visible = False
-            f.VISIBLES()
             Dim screen As FrmSmithReturn = Global.OBVITO.My.MyProject.Forms.FrmSmithReturn
-            If screen.Visible = False Then screen.Show() Else screen.WindowState = FormWindowState.Normal : screen.BringToFront()
+            OpenAsMenu(f, screen)
             Dim code As Long = UniqueCode()
             ' A name typed without choosing an account from the list carries no code.
             screen.CmbParty.Text = "SMITH " & code
@@ -417,10 +411,8 @@ Public Class SmithTests
             Dim f As MainForm = StartTests.MainWindow()
             CashCounterNamed()
             ' As MnuSmithReceiptBalanceReceipt_Click opens it.
-            f.Picture1.Visible = False
-            f.VISIBLES()
             Dim screen As FrmSmithReceiptBalance = Global.OBVITO.My.MyProject.Forms.FrmSmithReceiptBalance
-            If screen.Visible = False Then screen.Show() Else screen.WindowState = FormWindowState.Normal : screen.BringToFront()
+            OpenAsMenu(f, screen)
             Dim code As Long = UniqueCode()
             screen.CmbParty.Text = NewSmith(code)
             With screen.MsfAmount
