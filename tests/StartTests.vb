@@ -7,8 +7,6 @@ Imports OBVITO
 ' licence check: the start is set up as the program sets it up, without MainForm.Load.
 Public Class StartTests
 
-    Private Const Server As String = "Data Source=127.0.0.1,14330;User ID=sa;Password=obvito;Initial Catalog="
-
     ''' <summary>
     ''' What the start sets up before the main window: the settings in the program's folder (the
     ''' tests' output folder holds the shipped ones, SKID names the workstation), the connections
@@ -132,13 +130,8 @@ Public Class StartTests
     Public Sub MenuVisibleHidesTheItemsTheUserHasNoRightsTo()
         Dim f As MainForm = NewMainForm()
         Assert.True(Start(""))
-        Using con As New SqlConnection(Server & "DDDDDMAIN")
-            con.Open()
-            Dim cmd As New SqlCommand("delete from SecurityMast where Oper_Code=77", con)
-            cmd.ExecuteNonQuery()
-            cmd.CommandText = "insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('MnuTransaction',77,'Y','Y','Y'),('MnuSales',77,'Y','Y','Y'),('MnuEstimate',77,'Y','Y','N'),('MnuReport',77,'Y','Y','y ')"
-            cmd.ExecuteNonQuery()
-        End Using
+        Exec("DDDDDMAIN", "delete from SecurityMast where Oper_Code=77")
+        Exec("DDDDDMAIN", "insert into SecurityMast (controlcode,Oper_Code,active,Access,visible) values ('MnuTransaction',77,'Y','Y','Y'),('MnuSales',77,'Y','Y','Y'),('MnuEstimate',77,'Y','Y','N'),('MnuReport',77,'Y','Y','y ')")
         Try
             conset.MenuVisible(77)
             Assert.True(f.MnuTransaction.Visible)
@@ -149,10 +142,7 @@ Public Class StartTests
             Assert.True(f.MnuReport.Visible)          ' "y " counts as Y
             Assert.False(f.MnuSalesReports.Visible)   ' but its items have no rows
         Finally
-            Using con As New SqlConnection(Server & "DDDDDMAIN")
-                con.Open()
-                Call New SqlCommand("delete from SecurityMast where Oper_Code=77", con).ExecuteNonQuery()
-            End Using
+            Exec("DDDDDMAIN", "delete from SecurityMast where Oper_Code=77")
         End Try
     End Sub
 

@@ -6,16 +6,11 @@ Imports OBVITO
 ' so other tests' rows do not count.
 Public Class StockReportTests
 
-    Private Const Server As String = "Data Source=127.0.0.1,14330;User ID=sa;Password=obvito;Initial Catalog="
     Private Shared ReadOnly Base As Integer = FreeCode()
 
     ''' <summary>A code above every branch, stock type, stock group, product group, product, section and sub-product code.</summary>
     Private Shared Function FreeCode() As Integer
-        Using con As New SqlConnection(Server & "DDDDDMAIN")
-            con.Open()
-            Dim sql As String = "select max(c) from (select max(BranchCode) c from Branch union all select max(StockTypeCode) from StockType union all select max(StockGroupCode) from StockGroup union all select max(Productgroupcode) from ProductGroup union all select max(Procode) from Product union all select max(SubCode) from SubProduct union all select max(Sectioncode) from SectionMaster union all select 700000) x"
-            Return CInt(New SqlCommand(sql, con).ExecuteScalar()) + 100
-        End Using
+        Return CInt(Scalar("DDDDDMAIN", "select max(c) from (select max(BranchCode) c from Branch union all select max(StockTypeCode) from StockType union all select max(StockGroupCode) from StockGroup union all select max(Productgroupcode) from ProductGroup union all select max(Procode) from Product union all select max(SubCode) from SubProduct union all select max(Sectioncode) from SectionMaster union all select 700000) x")) + 100
     End Function
 
     ''' <summary>
