@@ -46,9 +46,8 @@ Friend Class Dialogs
 End Class
 
 ''' <summary>
-''' What the smith and old-gold tests share: SQL against the shared databases, the rows a test
-''' owns, and calling a screen's own handlers. (A base class, so the names do not clash with
-''' those of the module TestSupport.)
+''' What the smith and old-gold tests share: the rows a test owns and calling a screen's own
+''' handlers.
 ''' </summary>
 Public MustInherit Class SmithAndOldGoldBase
 
