@@ -787,7 +787,7 @@ Public Class OrderRepairTests
     <Fact>
     Public Sub ShopRepairIsIssuedAndReceivedBack()
         Dim f As MainForm = StartTests.MainWindow()
-        Dim n As Integer = TestSupport.Unique()
+        Dim n As Integer = Unique()
         Dim tag As String = OtherSalesTests.TaggedItem(n, CDate(Scalar(conset.TRANDB, "select max(CurDate) from DateSession where ProjectCode=4")))
         Dim s As FrmOtherIssue = Global.OBVITO.My.MyProject.Forms.FrmOtherIssue
         Using New Answers("OK")
