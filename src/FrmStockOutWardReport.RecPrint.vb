@@ -320,11 +320,7 @@ Partial Public Class FrmStockOutWardReport
         End If
         SqlStr = "Select * from SKSalsPrint" & Trim(conset.Node_ID) & Trim(conset.ComputerID) & " C Order by C.RecIss,StoneLine,Sno,ItemName "
 
-        Dim cnr As SqlConnection
-        cnr = New SqlConnection
-        cnr.ConnectionString = RepTranStr
-
-        da = New SqlDataAdapter(SqlStr, cnr)
+        da = New SqlDataAdapter(SqlStr, cn)
         ds = New DataSet
         da.Fill(ds, "SKOnlSalView" & Trim(conset.Node_ID) & Trim(conset.ComputerID))
         With DataSalView.ColumnHeadersDefaultCellStyle
@@ -403,7 +399,7 @@ Partial Public Class FrmStockOutWardReport
         ' sections print.
         SqlStr = "Select * from " & "SKSalsPrint" & Trim(conset.Node_ID) & Trim(conset.ComputerID) & " C where isnull(RecIss,'')<>'R' Order by C.RecIss,StoneLine,Sno "
         Dim da2 As SqlDataAdapter
-        da2 = New SqlDataAdapter(SqlStr, cnr)
+        da2 = New SqlDataAdapter(SqlStr, cn)
         Dim ds2 As DataSet
         ds2 = New DataSet
         da2.Fill(ds2, "SKOnlSalViewS" & Trim(conset.Node_ID) & Trim(conset.ComputerID))
@@ -414,7 +410,7 @@ Partial Public Class FrmStockOutWardReport
         End With
         SqlStr = "Select * from " & "SKSalsPrint" & Trim(conset.Node_ID) & Trim(conset.ComputerID) & " C where isnull(RecIss,'')='R' Order by C.RecIss,StoneLine,Sno "
         Dim da3 As SqlDataAdapter
-        da3 = New SqlDataAdapter(SqlStr, cnr)
+        da3 = New SqlDataAdapter(SqlStr, cn)
         Dim ds3 As DataSet
         ds3 = New DataSet
         da3.Fill(ds3, "SKOnlSalViewP" & Trim(conset.Node_ID) & Trim(conset.ComputerID))
