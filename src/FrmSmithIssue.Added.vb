@@ -532,7 +532,7 @@ Partial Public Class FrmSmithIssue
             Exit Sub
         End If
         Dim TransferCode As Double = Val(conset.SKPARAMCONTROL("DTRANSFERACCODE", "ParamLong"))
-        If Val(TransferCode) = 0 Then
+        If TransferCode = 0 Then
             MsgBox("Please Set DTRANSFERACCODE in ParamControl")
             Exit Sub
         End If
