@@ -122,29 +122,29 @@ Partial Public Class FrmIncentiveMasterS
 
             Dim ConR As New SqlClient.SqlConnection
             ConR.ConnectionString = conset.RepTranStr
-            Dim okk As String = ""
+            Dim FillSql As String = ""
             ' Clears this node's work table before it is rebuilt below.
             conset.SKCLEAR("SKReOrdDat" & Trim(conset.Node_ID), conset.RepTranCon)
 
-            okk = "Select 0 SNo,"
+            FillSql = "Select 0 SNo,"
             ' Product-based entries are keyed by ProCode. Otherwise they are keyed by SubCode, so
             ' the group and name lookups go through SubProduct.
             If chkProductBaseIncentive.Checked = True Then
-                okk += "(Select Top 1 ProductGroup from ProductGroup where ProductGroupCode=(Select Top 1 ProductGroupCode from Product where ProCode=D.ProCode)) ProductGroup,"
-                okk += "(Select Top 1 ProName from Product where ProCode=D.ProCode) SubProductName,"
+                FillSql += "(Select Top 1 ProductGroup from ProductGroup where ProductGroupCode=(Select Top 1 ProductGroupCode from Product where ProCode=D.ProCode)) ProductGroup,"
+                FillSql += "(Select Top 1 ProName from Product where ProCode=D.ProCode) SubProductName,"
             Else
-                okk += "(Select Top 1 ProductGroup from ProductGroup where ProductGroupCode=(Select Top 1 ProductGroupCode from Product where ProCode=(Select Top 1 Procode from SubProduct where SubCode=D.SubCode))) ProductGroup,"
-                okk += "(Select Top 1 SubProName from SubProduct where SubCode=D.SubCode) SubProductName,"
+                FillSql += "(Select Top 1 ProductGroup from ProductGroup where ProductGroupCode=(Select Top 1 ProductGroupCode from Product where ProCode=(Select Top 1 Procode from SubProduct where SubCode=D.SubCode))) ProductGroup,"
+                FillSql += "(Select Top 1 SubProName from SubProduct where SubCode=D.SubCode) SubProductName,"
             End If
             ' These columns are always Null here, so in the totals row FromWeight and ToWeight
             ' always sum to 0 (isnull turns each term into 0*0).
-            okk += "Null SizeName,Null Ranges,Null RangeValue,Null MinPcs,Null MaxPcs,Null FromWeight,Null ToWeight,"
-            okk += "(select top 1 Branch from .dbo.Branch with (nolock) where BranchCode=D.Branch) BranchName,Null Designer,Branch,Rno,RefNo,SubCode,Null SizeCode,Null CRDRCode,'' Sele,Amount,IncType "
+            FillSql += "Null SizeName,Null Ranges,Null RangeValue,Null MinPcs,Null MaxPcs,Null FromWeight,Null ToWeight,"
+            FillSql += "(select top 1 Branch from .dbo.Branch with (nolock) where BranchCode=D.Branch) BranchName,Null Designer,Branch,Rno,RefNo,SubCode,Null SizeCode,Null CRDRCode,'' Sele,Amount,IncType "
             ' The work table is named per Node_ID so each workstation gets its own copy. SELECT
             ' ... INTO fails if the table already exists, which is why SKCLEAR runs first.
-            okk += " into " & conset.RepTranDB & ".Dbo.SKReOrdDat" & Trim(conset.Node_ID)
+            FillSql += " into " & conset.RepTranDB & ".Dbo.SKReOrdDat" & Trim(conset.Node_ID)
             ' A Null in de counts as not deleted. Only rows marked 'Y' are excluded.
-            okk += " from IncentiveMaster D where ISNULL(de,'')<>'Y' "
+            FillSql += " from IncentiveMaster D where ISNULL(de,'')<>'Y' "
 
             Dim StockGroup As String = ""
 
@@ -180,7 +180,7 @@ Partial Public Class FrmIncentiveMasterS
                     Else
                         If Trim(StockGroup) <> "" Then ST += " and D.SubCode in(Select SubCode from " & conset.MAINDB & ".Dbo.SubProduct where ProCode in(Select Procode From " & conset.MAINDB & ".Dbo.Product where ProductGroupCode in (Select ProductGroupCode from " & conset.MAINDB & ".Dbo.ProductGroup where isnull(active,'')<>'N'  and isnull(StockGroupCode,0) in (" & StockGroup & ")) and isnull(active,'')<>'N')) "
                     End If
-                    okk += ST
+                    FillSql += ST
                 End If
 
                 ' ALL checked, or nothing checked, both mean no product group filter.
@@ -197,9 +197,9 @@ Partial Public Class FrmIncentiveMasterS
                         Next
                         If Trim(tm) = "" Then MsgBox("Please Select Any Product") : Exit Sub
                         If chkProductBaseIncentive.Checked = True Then
-                            okk += " and ProCode in(Select ProCode from Product where ProductGroupCode in(" & Trim(tm) & ") and isnull(Active,'')<>'N')  "
+                            FillSql += " and ProCode in(Select ProCode from Product where ProductGroupCode in(" & Trim(tm) & ") and isnull(Active,'')<>'N')  "
                         Else
-                            okk += " and SubCode in(Select SubCode from SubProduct where ProCode in(Select ProCode from Product where ProductGroupCode in(" & Trim(tm) & ") and isnull(Active,'')<>'N') and isnull(active,'')<>'N') "
+                            FillSql += " and SubCode in(Select SubCode from SubProduct where ProCode in(Select ProCode from Product where ProductGroupCode in(" & Trim(tm) & ") and isnull(Active,'')<>'N') and isnull(active,'')<>'N') "
                         End If
                     End If
                 End If
@@ -218,9 +218,9 @@ Partial Public Class FrmIncentiveMasterS
                     Next
                     If Trim(tm) = "" Then MsgBox("Please Select Any Product") : Exit Sub
                     If chkProductBaseIncentive.Checked = True Then
-                        okk += " and ProCode in(" & Trim(tm) & ") "
+                        FillSql += " and ProCode in(" & Trim(tm) & ") "
                     Else
-                        okk += " and SubCode in(Select SubCode from SubProduct where ProCode in(" & Trim(tm) & ") and isnull(active,'')<>'N') "
+                        FillSql += " and SubCode in(Select SubCode from SubProduct where ProCode in(" & Trim(tm) & ") and isnull(active,'')<>'N') "
                     End If
                 End If
 
@@ -243,7 +243,7 @@ Partial Public Class FrmIncentiveMasterS
                                 End If
                             Next
                             If Trim(tm) = "" Then MsgBox("Please Select Any Product") : Exit Sub
-                            okk += " and SubCode in(" & Trim(tm) & ") "
+                            FillSql += " and SubCode in(" & Trim(tm) & ") "
                         End If
                     End If
                 End If
@@ -264,7 +264,7 @@ Partial Public Class FrmIncentiveMasterS
                         If Trim(tm) = "" Then MsgBox("Please Select Any Product") : Exit Sub
                         ' A Null branch compares as 0, so it matches only when a branch with code
                         ' 0 is checked.
-                        okk += " and isnull(D.Branch,0) in(" & Trim(tm) & ") "
+                        FillSql += " and isnull(D.Branch,0) in(" & Trim(tm) & ") "
                     End If
                 End If
 
@@ -280,27 +280,27 @@ Partial Public Class FrmIncentiveMasterS
                         End If
                     Next
                     If Trim(Size) <> "" Then Size = " and D.SizeCode in(" & Trim(Size) & ") "
-                    okk += Size
+                    FillSql += Size
                 End If
             End If
 
 
-            okk += " order by BranchName,ProductGroup,SubProductName,FromWeight "
+            FillSql += " order by BranchName,ProductGroup,SubProductName,FromWeight "
 
             ' The select reads the main database but writes into RepTranDB, so it runs on MainCon.
             ' The read back below uses a RepTranStr connection.
-            If conset.SKCREATE(okk, conset.MainCon) = False Then MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.OkOnly, "J.Doe") : Exit Sub
+            If conset.SKCREATE(FillSql, conset.MainCon) = False Then MsgBox("Create Error. Kindly ReTry", MsgBoxStyle.OkOnly, "J.Doe") : Exit Sub
 
-            okk = "Select Sno,ProductGroup,SubProductName,SizeName,Ranges,RangeValue,IncType,Amount,FromWeight,ToWeight,BranchName,Designer,Branch,Rno,RefNo,SubCode,SizeCode,CRDRCode,Sele from SKReOrdDat" & Trim(conset.Node_ID)
-            okk += " Union all "
+            FillSql = "Select Sno,ProductGroup,SubProductName,SizeName,Ranges,RangeValue,IncType,Amount,FromWeight,ToWeight,BranchName,Designer,Branch,Rno,RefNo,SubCode,SizeCode,CRDRCode,Sele from SKReOrdDat" & Trim(conset.Node_ID)
+            FillSql += " Union all "
             ' The totals row has to list the same columns, in the same order, as the select above
             ' for UNION ALL to line up.
-            okk += " select 999 Sno,Null ProductGroup,'TOTAL' SubProductName,Null SizeName,Null Ranges,Null RangeValue,Null IncType,sum(Amount) Amount,sum(isnull(MinPcs,0)*isnull(RangeValue,0)) FromWeight,sum(isnull(MaxPcs,0)*isnull(RangeValue,0)) ToWeight,Null BranchName,Null Designer,Null Branch,Null Rno,Null RefNo,Null SubCode,Null SizeCode,Null CRDRCode,' ' Sele from skreorddat" & Trim(conset.Node_ID)
+            FillSql += " select 999 Sno,Null ProductGroup,'TOTAL' SubProductName,Null SizeName,Null Ranges,Null RangeValue,Null IncType,sum(Amount) Amount,sum(isnull(MinPcs,0)*isnull(RangeValue,0)) FromWeight,sum(isnull(MaxPcs,0)*isnull(RangeValue,0)) ToWeight,Null BranchName,Null Designer,Null Branch,Null Rno,Null RefNo,Null SubCode,Null SizeCode,Null CRDRCode,' ' Sele from skreorddat" & Trim(conset.Node_ID)
             ' Data rows all have Sno 0 and the totals row has 999, so sorting on Sno first keeps
             ' TOTAL as the last row. The ORDER BY on the SELECT INTO does not decide the grid
             ' order.
-            okk += " order by Sno,BranchName,ProductGroup,SubProductName,FromWeight "
-            Dim ada As New SqlClient.SqlDataAdapter(okk, ConR)
+            FillSql += " order by Sno,BranchName,ProductGroup,SubProductName,FromWeight "
+            Dim ada As New SqlClient.SqlDataAdapter(FillSql, ConR)
             Dim ds As New DataSet
             ada.Fill(ds, "SKROLV" & conset.Node_ID)
 
