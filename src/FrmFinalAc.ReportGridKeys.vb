@@ -590,17 +590,13 @@ Partial Public Class FrmFinalAc
                 If PPword = "SKYEAR" Then
                     ' The next-year database name, e.g. "TRANS2324" gives "TRANS2425".
                     Dim TrDb As String = NextYearTranDB()
-                    Dim Drcheck As SqlDataReader
                     ' The transfer runs only when the next-year database is listed in master's
                     ' SysDatabases. Otherwise it stops here, before anything is updated or
                     ' inserted.
-                    Drcheck = SKDATA("Select * from Master.Dbo.SysDatabases where name='" & Trim(TrDb) & "'", MainCon)
-                    If Drcheck.Read = False Then
-                        Drcheck.Close()
+                    If Not GetRecord("Select * from Master.Dbo.SysDatabases where name='" & Trim(TrDb) & "'", MainCon) Then
                         MsgBox("This " & TrDb & " Not Exist")
                         Exit Sub
                     End If
-                    Drcheck.Close()
                     Dim PrjCode As Integer = 0
                     Dim BraCode As Integer = 0
                     ' Exactly one branch and one project must be checked. More than one stops

@@ -6,7 +6,6 @@ Partial Public Class FrmSavTrialBalance
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         Dim SysDb As String
-        Dim DrSysDb As SqlClient.SqlDataReader
         Dim TXTFIELDSTR As String
         Dim TXTFIELDVALUE As String
         Dim BranchCode As Integer
@@ -21,13 +20,10 @@ Partial Public Class FrmSavTrialBalance
         ' Target database name: next year's, e.g. "ABCDE2324" gives "ABCDE2425".
         SysDb = NextYearTranDB()
         ' Stops before any write unless the derived name is listed in master's SysDatabases.
-        DrSysDb = SKDATA("Select * from Master.Dbo.SysDatabases where name='" & Trim(SysDb) & "'", MainCon)
-        If DrSysDb.Read = False Then
-            DrSysDb.Close()
+        If Not GetRecord("Select * from Master.Dbo.SysDatabases where name='" & Trim(SysDb) & "'", MainCon) Then
             MsgBox("This " & SysDb & " Not Exist")
             Exit Sub
         End If
-        DrSysDb.Close()
         ProjectCode = 0
         BranchCode = 0
         ' More than one checked branch or project is rejected. None checked leaves the code at 0,
@@ -213,7 +209,6 @@ Partial Public Class FrmSavTrialBalance
     ''' </summary>
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
         Dim SysDb As String
-        Dim DrSysDb As SqlClient.SqlDataReader
 
         Dim OutStandingStr As String
         Dim DrOutstanding As SqlClient.SqlDataReader
@@ -227,13 +222,10 @@ Partial Public Class FrmSavTrialBalance
         End If
 
         SysDb = NextYearTranDB()
-        DrSysDb = SKDATA("Select * from Master.Dbo.SysDatabases where name='" & Trim(SysDb) & "'", MainCon)
-        If DrSysDb.Read = False Then
-            DrSysDb.Close()
+        If Not GetRecord("Select * from Master.Dbo.SysDatabases where name='" & Trim(SysDb) & "'", MainCon) Then
             MsgBox("This " & SysDb & " Not Exist")
             Exit Sub
         End If
-        DrSysDb.Close()
         ' The same column list is used for the insert and the select, so both OutStanding tables
         ' must have these columns.
         OutStandingStr = FetchCol("OutStanding", "", TranCon, 1)

@@ -11,7 +11,7 @@ Partial Public Class FrmSeperating
     Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles Button2.Click
         If UCase(Trim(InputBox("Enter the Password"))) = "YEAR_END_PASSWORD" Then
             Dim ssql, ssql1, sTranDBNew As String
-            Dim SkDataRs, SkDataRs1 As SqlClient.SqlDataReader
+            Dim SkDataRs1 As SqlClient.SqlDataReader
             Dim SkDataCmd As SqlClient.SqlCommand
             Dim sqlConnection1 As New SqlClient.SqlConnection
             Dim sTran As SqlClient.SqlTransaction
@@ -21,13 +21,10 @@ Partial Public Class FrmSeperating
 
             ' The carry-forward stops here unless that database is listed in master's
             ' SysDatabases.
-            SkDataRs = SKDATA("Select * from Master.Dbo.SysDatabases where name='" & Trim(sTranDBNew) & "'", MainCon)
-            If Not SkDataRs.Read() Then
-                SkDataRs.Close()
+            If Not GetRecord("Select * from Master.Dbo.SysDatabases where name='" & Trim(sTranDBNew) & "'", MainCon) Then
                 MsgBox("This " + sTranDBNew + " Not Exist")
                 Exit Sub
             Else
-                SkDataRs.Close()
                 'Table Name And Columns Add
                 ssql = FetchCol("Melting", "", TranCon, 1)
                 ssql1 = FetchCol("MeltingTrans", "", TranCon, 1)

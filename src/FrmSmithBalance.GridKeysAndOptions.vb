@@ -170,13 +170,10 @@ Partial Public Class FrmSmithBalance
                 Dim tadb As String = NextYearTranDB()
                 ' Stops before any update or insert if next year's database is not registered on
                 ' the server.
-                Dim RSTR As SqlDataReader = SKDATA("Select * from Master.Dbo.SysDatabases where name='" & Trim(tadb) & "'", MainCon)
-                If RSTR.Read = False Then
-                    RSTR.Close()
+                If Not GetRecord("Select * from Master.Dbo.SysDatabases where name='" & Trim(tadb) & "'", MainCon) Then
                     MsgBox("This " & tadb & " Not Exist")
                     Exit Sub
                 End If
-                RSTR.Close()
                 Dim i As Integer = 0
                 Dim Branch As Integer = 0
                 Branch = DefaultBranch

@@ -106,19 +106,15 @@ Partial Public Class FrmStockCategoryReport
                     Me.Enabled = False
                     FrmEnableForm = Me
                     Dim Newdatabase As String
-                    Dim rsTransfer As SqlClient.SqlDataReader
                     Dim TBranch As Integer
                     Dim tranYear As Integer
                     ' The next-year database name, e.g. "XXXXX2324" gives "XXXXX2425".
                     Newdatabase = NextYearTranDB()
-                    rsTransfer = SKDATA("Select * from Master.Dbo.SysDatabases where name='" & Trim(Newdatabase) & "'", MainCon)
-                    If Not rsTransfer.Read Then
-                        rsTransfer.Close()
+                    If Not GetRecord("Select * from Master.Dbo.SysDatabases where name='" & Trim(Newdatabase) & "'", MainCon) Then
                         MsgBox("This " & Newdatabase & " Not Exist", MsgBoxStyle.OkOnly)
                         ' Early exits also go through L0 so the form is not left disabled.
                         GoTo L0
                     End If
-                    rsTransfer.Close()
                     Dim paramSt As String = ""
 
                     TBranch = 0
