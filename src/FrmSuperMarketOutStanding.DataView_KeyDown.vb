@@ -403,11 +403,7 @@ Partial Public Class FrmSuperMarketOutStanding
                      Trim(DataView("YearControl", DataView.CurrentRow.Index).Value) & "' and RDate='" & Format(DataView("RDate", DataView.CurrentRow.Index).Value, "dd/MMM/yyyy") & "'" & _
                     " and cashcountercode='" & Trim(DataView("CashCounterCode", DataView.CurrentRow.Index).Value) & "'" & _
                     " and node_id='" & Trim(DataView("Node_Id", DataView.CurrentRow.Index).Value) & "' and isnull(bckup,'')='Y'"
-            RsData = SKDATA(MySql, conset.TranCon)
-            If RsData.Read = True Then
-                RsData.Close() : MsgBox("Not Allow Date Change") : Exit Sub
-            End If
-            RsData.Close()
+            If GetRecord(MySql, conset.TranCon) Then MsgBox("Not Allow Date Change") : Exit Sub
             If MsgBox("Confirm Date Change", MsgBoxStyle.YesNo, "M.Raman") = MsgBoxResult.Yes Then
                 Dim Flag As Boolean = False : Dim ChaReason As String = ""
                 ChaReason = InputBox("Change Reason", "M.Raman", "")
@@ -443,11 +439,7 @@ Partial Public Class FrmSuperMarketOutStanding
                      Trim(DataView("YearControl", DataView.CurrentRow.Index).Value) & "' and RDate='" & Format(DataView("RDate", DataView.CurrentRow.Index).Value, "dd/MMM/yyyy") & "'" & _
                     " and cashcountercode='" & Trim(DataView("CashCounterCode", DataView.CurrentRow.Index).Value) & "'" & _
                     " and node_id='" & Trim(DataView("Node_Id", DataView.CurrentRow.Index).Value) & "' and isnull(bckup,'')='Y'"
-            RsData = SKDATA(MySql, conset.TranCon)
-            If RsData.Read = True Then
-                MsgBox("Not Allow Delete") : RsData.Close() : Exit Sub
-            End If
-            RsData.Close()
+            If GetRecord(MySql, conset.TranCon) Then MsgBox("Not Allow Delete") : Exit Sub
             If MsgBox("Confirm Delete", MsgBoxStyle.YesNo, "M.Raman") = MsgBoxResult.Yes Then
                 Dim DayCheck As String = ""
                 RsData = SKDATA("Select Max(CurDate) Dates from DateSession where projectcode=1", conset.TranCon)
@@ -509,11 +501,7 @@ Partial Public Class FrmSuperMarketOutStanding
                       Trim(DataView("YearControl", DataView.CurrentRow.Index).Value) & "' and RDate='" & Format(DataView("RDate", DataView.CurrentRow.Index).Value, "dd/MMM/yyyy") & "'" & _
                      " and cashcountercode='" & Trim(DataView("CashCounterCode", DataView.CurrentRow.Index).Value) & "'" & _
                      " and node_id='" & Trim(DataView("Node_Id", DataView.CurrentRow.Index).Value) & "' and isnull(bckup,'')='Y'"
-            RsData = SKDATA(MySql, conset.TranCon)
-            If RsData.Read = True Then
-                RsData.Close() : MsgBox("Not Allow Edit") : Exit Sub
-            End If
-            RsData.Close()
+            If GetRecord(MySql, conset.TranCon) Then MsgBox("Not Allow Edit") : Exit Sub
             If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Or UCase(Trim(compcode)) = "SRR83" Or UCase(Trim(compcode)) = "SRRL0" Then
                 MsgMessage = "Enter the Password" : MsgTitle = "M.Raman"
                 FrmMsgBox.TxtInput.PasswordChar = "*"

@@ -133,20 +133,12 @@ Partial Public Class FrmSuperMarketOutStanding
 
         ' The payment mode is checked in order: a collection row flagged R gives CARD, then Q
         ' gives CHEQUE, and anything else prints as CASH.
-        rd1 = SKDATA("Select * from Collection S where refno=" & Val(bt1) & " and RecIssNo=" & Val(st1) & " and yearcontrol='" & Replace(Trim(yCnt), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & adate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='R'", TranCon)
-        If rd1.Read Then
+        If GetRecord("Select * from Collection S where refno=" & Val(bt1) & " and RecIssNo=" & Val(st1) & " and yearcontrol='" & Replace(Trim(yCnt), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & adate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='R'", TranCon) Then
             payMode = "CARD"
-            rd1.Close()
+        ElseIf GetRecord("Select * from Collection S where refno=" & Val(bt1) & " and RecIssNo=" & Val(st1) & " and yearcontrol='" & Replace(Trim(yCnt), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & adate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='Q'", TranCon) Then
+            payMode = "CHEQUE"
         Else
-            rd1.Close()
-            rd1 = SKDATA("Select * from Collection S where refno=" & Val(bt1) & " and RecIssNo=" & Val(st1) & " and yearcontrol='" & Replace(Trim(yCnt), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & adate.ToString("dd/MMM/yyyy") & "' and isnull(Flag,'')='Q'", TranCon)
-            If rd1.Read Then
-                payMode = "CHEQUE"
-                rd1.Close()
-            Else
-                rd1.Close()
-                payMode = "CASH"
-            End If
+            payMode = "CASH"
         End If
 
         lbTable = "Receipt"
