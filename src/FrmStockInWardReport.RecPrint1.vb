@@ -74,12 +74,9 @@ Partial Public Class FrmStockInWardReport
 
         Loop
         rs2.Close()
-        IGST = False
         sqlStr2 = "select * from InWardTrans D where isnull(De,'')<>'Y' and isnull(adjflag,'')<>'A' and refno=" & Val(MyBinNo) & " and RecIssNo=" & Val(refno) & " and RecIss='" & Replace(Trim(CostID), "'", "''") & "' and yearcontrol='" & Replace(Trim(YearCon), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & Fdate.ToString("dd/MMM/yyyy") & "' and isnull(TaxType,'')='OTHERSTATE' "
-        rs2 = conset.SKDATA(sqlStr2, conset.TranCon)
         ' A single OTHERSTATE line marks the whole receipt as interstate.
-        If rs2.Read Then IGST = True
-        rs2.Close()
+        IGST = GetRecord(sqlStr2, conset.TranCon)
 
         If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         SKPrintB.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName

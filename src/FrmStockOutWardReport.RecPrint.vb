@@ -439,11 +439,7 @@ Partial Public Class FrmStockOutWardReport
         ' The heading stays "OUTWARD" unless some collection row carries the CR flag.
         PrintHead = "OUTWARD"
         SqlStr = "select * from collection C where refno=" & Val(RefNo) & " and RecIssNo=" & Val(BillNo) & " and yearcontrol='" & Trim(Recno) & "' and isnull(de,'')<>'Y' and rdate='" & billDte.ToString("dd/MMM/yyyy") & "' and flag in('CR') "
-        DtRe = SKDATA(SqlStr, TranCon)
-        If DtRe.Read = True Then
-            PrintHead = "CREDIT SALES"
-        End If
-        DtRe.Close()
+        If GetRecord(SqlStr, TranCon) Then PrintHead = "CREDIT SALES"
 
         SqlStr = "select sum(Amount) Amounts,RecIss,flag Flags,(Select flagdetail from " & MAINDB & ".Dbo.Flag where flag=c.flag COLLATE Latin1_General_CI_AI) Details from collection C where refno=" & Val(RefNo) & " and RecIssNo=" & Val(BillNo) & " and yearcontrol='" & Trim(Recno) & "' and isnull(de,'')<>'Y' and rdate='" & billDte.ToString("dd/MMM/yyyy") & "' and flag in('LS','RO') group By RecIss,Flag Order by Details "
 

@@ -77,13 +77,9 @@ Partial Public Class FrmStockOutWardReport
             TaxArray(i) = LSet(Val(CStr(Dreader.Item("TaxPer") & "")), 4) & " % " & RSet(Format(Val(CStr(Dreader.Item("Amount") & "")), "0.00"), 13) & " " & RSet(Format(Val(CStr(Dreader.Item("Tax") & "")), "0.00"), 11) & " " & RSet(Format(Val(CStr(Dreader.Item("TaxPer") & "")) / 2, "") & " %", 6) & " " & RSet(Format(Val(CStr(Dreader.Item("Tax") & "")) / 2, "0.00"), 11) & " " & RSet(Format(Val(CStr(Dreader.Item("TaxPer") & "")) / 2, "") & " %", 6) & " " & RSet(Format(Val(CStr(Dreader.Item("Tax") & "")) / 2, "0.00"), 11)
         End While
         Dreader.Close()
-        IGST = False
         SqlStr = "select * from OutWardTrans D where isnull(De,'')<>'Y' and isnull(adjflag,'')<>'A' and refno=" & Val(Searchrefno) & " and RecIssNo=" & Val(TmpRecIssNo) & " and RecIss='" & Replace(Trim(TmpRecIss), "'", "''") & "' and yearcontrol='" & Replace(Trim(TmpyearCont), "'", "''") & "' and isnull(de,'')<>'Y' and rdate='" & Rdate.ToString("dd/MMM/yyyy") & "' and isnull(TaxType,'')='OTHERSTATE' "
-        Dreader = SKDATA(SqlStr, TranCon)
-
         ' A single OTHERSTATE row is enough to mark the whole voucher as IGST.
-        If Dreader.Read Then IGST = True
-        Dreader.Close()
+        IGST = GetRecord(SqlStr, TranCon)
         If SKPrintDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         SKPrintB.PrinterSettings.PrinterName = SKPrintDialog.PrinterSettings.PrinterName
 
