@@ -2247,12 +2247,13 @@ first_point:
 
         ms2 = DataColl
         For i = 0 To ms2.RowCount - 2
+            pavalue(0) = LSet(Trim(ms2.Item("Details", i).Value & ""), 7)
 
 
             If UCase(Trim(ms2.Item("RecIss", i).Value & "")) = "R" Then
                 sLineNo = Val(sLineNo) + Val(Trim(ms2.Item("Amounts", i).Value & ""))
             Else
-                If UCase(Trim(LSet(Trim(ms2.Item("Details", i).Value & ""), 7))) = "ORDER" And UCase(Trim(ms2.Item("RecIss", i).Value & "")) = "I" Then
+                If UCase(Trim(pavalue(0))) = "ORDER" And UCase(Trim(ms2.Item("RecIss", i).Value & "")) = "I" Then
 
                 Else
                     TagUp = Val(TagUp) + Val(Trim(ms2.Item("Amounts", i).Value & ""))
@@ -2262,7 +2263,6 @@ first_point:
             End If
 
             ss1 = Trim(ms2.Item(0, 0).Value & "")
-            pavalue(0) = LSet(Trim(ms2.Item("Details", i).Value & ""), 7)
 
             If UCase(Trim(ms2.Item("RecIss", i).Value & "")) = "R" Then
                 If UCase(Trim(pavalue(0))) = "CASH" Then

@@ -370,10 +370,11 @@ Partial Public Class FrmRepairBooking
             With DataColl
                 ' As in the item loop, RowCount - 2 leaves out the last DataColl row.
                 For i = 0 To .RowCount - 2
+                    Columnvalue(0) = LSet(Trim(.Item("Details", i).Value & ""), 7)
                     If UCase(Trim(.Item("RecIss", i).Value & "")) = "R" Then
                         PnAccountBal = Val(PnAccountBal) + Val(Trim(.Item("Amounts", i).Value & ""))
                     Else
-                        If UCase(Trim(LSet(Trim(.Item("Details", i).Value & ""), 7))) = "ORDER" And UCase(Trim(.Item("RecIss", i).Value & "")) = "I" Then
+                        If UCase(Trim(Columnvalue(0))) = "ORDER" And UCase(Trim(.Item("RecIss", i).Value & "")) = "I" Then
                         Else
                             PnPurchase = Val(PnPurchase) + Val(Trim(.Item("Amounts", i).Value & ""))
                         End If
@@ -381,7 +382,6 @@ Partial Public Class FrmRepairBooking
 
                     strprtLine = Trim(.Item(0, 0).Value & "")
 
-                    Columnvalue(0) = LSet(Trim(.Item("Details", i).Value & ""), 7)
                     If UCase(Trim(.Item("RecIss", i).Value & "")) = "R" Then
 
                         ' Received amounts print negated, so 500 shows as -500.00. They are still

@@ -328,18 +328,18 @@ Partial Public Class FrmRepairDelivery
             Dim BalamtDebit As Double = 0
             With DataColl
                 For sno = 0 To (.RowCount - 2)
+                    PrintField(0) = LSet(Trim(.Item("Details", sno).Value & ""), 7)
                     ' Received collection rows count as credit, and all others as debit. Debit and
                     ' credit are both summed before the skip checks below, so hidden rows still
                     ' count.
                     If UCase(Trim(.Item("RecIss", sno).Value & "")) = "R" Then
                         BalamtCredit = Val(BalamtCredit) + Val(Trim(.Item("Amounts", sno).Value & ""))
-                    ElseIf UCase(Trim(LSet(Trim(.Item("Details", sno).Value & ""), 7))) = "ORDER" And UCase(Trim(.Item("RecIss", sno).Value & "")) = "I" Then
+                    ElseIf UCase(Trim(PrintField(0))) = "ORDER" And UCase(Trim(.Item("RecIss", sno).Value & "")) = "I" Then
                     Else
                         BalamtDebit = Val(BalamtDebit) + Val(Trim(.Item("Amounts", sno).Value & ""))
 
                     End If
                     TmpLine = Trim(.Item(0, 0).Value & "")
-                    PrintField(0) = LSet(Trim(.Item("Details", sno).Value & ""), 7)
 
                     If UCase(Trim(.Item("RecIss", sno).Value & "")) = "R" Then
                         ' Received amounts print negated, so 500 shows as -500.00.

@@ -309,16 +309,16 @@ Partial Public Class FrmRepairEstimate
             TOTISS = 0
             With DataColl
                 For W = 0 To .RowCount - 2
+                    ItemDetails(0) = LSet(Trim(.Item("Details", W).Value & ""), 7)
                     If UCase(Trim(.Item("RecIss", W).Value & "")) = "R" Then
                         TOTREC = Val(TOTREC) + Val(Trim(.Item("Amounts", W).Value & ""))
                     Else
-                        If UCase(Trim(LSet(Trim(.Item("Details", W).Value & ""), 7))) = "ORDER" And UCase(Trim(.Item("RecIss", W).Value & "")) = "I" Then
+                        If UCase(Trim(ItemDetails(0))) = "ORDER" And UCase(Trim(.Item("RecIss", W).Value & "")) = "I" Then
                         Else
                             TOTISS = Val(TOTISS) + Val(Trim(.Item("Amounts", W).Value & ""))
                         End If
                     End If
                     Det = Trim(.Item(0, 0).Value & "")
-                    ItemDetails(0) = LSet(Trim(.Item("Details", W).Value & ""), 7)
                     If UCase(Trim(.Item("RecIss", W).Value & "")) = "R" Then
                         ' Received amounts print negated, so 500 shows as -500.00, and zero shows
                         ' blank.
