@@ -86,3 +86,32 @@ GO
 -- connects to the server its account's branch names.
 update Branch set ServerName='$(SERVER)' where compcode='$(COMPCODE)' and isnull(ServerName,'')=''
 GO
+
+-- The passwords that the screens ask for before a guarded step (delete, edit, previous date,
+-- year end, ...). A screen compares the word typed, case and outer spaces aside, with its
+-- setting here; the settings screen (FrmParamControl) changes them.
+if not exists (select * from PARAMCONTROL where ParamCode='SUPERVISORPASSWORD')
+insert into PARAMCONTROL (ParamCode,ParamText) values ('SUPERVISORPASSWORD','VRUS2021')
+if not exists (select * from PARAMCONTROL where ParamCode='SUPERVISORPASSWORD2')
+insert into PARAMCONTROL (ParamCode,ParamText) values ('SUPERVISORPASSWORD2','SHAS*')
+if not exists (select * from PARAMCONTROL where ParamCode='SUPERVISORPASSWORD3')
+insert into PARAMCONTROL (ParamCode,ParamText) values ('SUPERVISORPASSWORD3','SVMJ')
+if not exists (select * from PARAMCONTROL where ParamCode='SUPERVISORPASSWORD4')
+insert into PARAMCONTROL (ParamCode,ParamText) values ('SUPERVISORPASSWORD4','1*2*3*')
+if not exists (select * from PARAMCONTROL where ParamCode='EDITPASSWORD')
+insert into PARAMCONTROL (ParamCode,ParamText) values ('EDITPASSWORD','123*')
+if not exists (select * from PARAMCONTROL where ParamCode='PREVDATEPASSWORD')
+insert into PARAMCONTROL (ParamCode,ParamText) values ('PREVDATEPASSWORD','HONEW')
+if not exists (select * from PARAMCONTROL where ParamCode='PREVDATEDELETEPASSWORD')
+insert into PARAMCONTROL (ParamCode,ParamText) values ('PREVDATEDELETEPASSWORD','<PREVIOUS_DATE_PASSWORD>')
+if not exists (select * from PARAMCONTROL where ParamCode='YEARENDPASSWORD')
+insert into PARAMCONTROL (ParamCode,ParamText) values ('YEARENDPASSWORD','SKYEAR')
+if not exists (select * from PARAMCONTROL where ParamCode='SPECIALRATEPASSWORD')
+insert into PARAMCONTROL (ParamCode,ParamText) values ('SPECIALRATEPASSWORD','SPL')
+if not exists (select * from PARAMCONTROL where ParamCode='AUTHORISEPASSWORD')
+insert into PARAMCONTROL (ParamCode,ParamText) values ('AUTHORISEPASSWORD','CHANGE_ME')
+if not exists (select * from PARAMCONTROL where ParamCode='DUPLICATEPRINTPASSWORD')
+insert into PARAMCONTROL (ParamCode,ParamText) values ('DUPLICATEPRINTPASSWORD','YOUR_PASSWORD')
+if not exists (select * from PARAMCONTROL where ParamCode='OVERRIDEPASSWORD')
+insert into PARAMCONTROL (ParamCode,ParamText) values ('OVERRIDEPASSWORD','PASSWORD_PLACEHOLDER')
+GO
