@@ -587,7 +587,7 @@ Partial Public Class FrmFinalAc
                 ' The input is trimmed and upper-cased before comparison, so case and surrounding
                 ' spaces do not matter.
                 PPword = UCase(Trim(InputBox("Enter the Password")))
-                If PPword = "SKYEAR" Then
+                If PPword = UCase(SKPARAMCONTROL("YEARENDPASSWORD", "PARAMTEXT")) Then
                     ' The next-year database name, e.g. "TRANS2324" gives "TRANS2425".
                     Dim TrDb As String = NextYearTranDB()
                     ' The transfer runs only when the next-year database is listed in master's
