@@ -115,3 +115,27 @@ insert into PARAMCONTROL (ParamCode,ParamText) values ('DUPLICATEPRINTPASSWORD',
 if not exists (select * from PARAMCONTROL where ParamCode='OVERRIDEPASSWORD')
 insert into PARAMCONTROL (ParamCode,ParamText) values ('OVERRIDEPASSWORD','PASSWORD_PLACEHOLDER')
 GO
+
+-- The passwords of the outstandings, the transaction delete, the daily report, the staff
+-- turnover summary and the main window's release menu.
+if not exists (select * from PARAMCONTROL where ParamCode='BULKDELETEPASSWORD')
+insert into PARAMCONTROL (ParamCode,ParamText) values ('BULKDELETEPASSWORD','SKF3DEL')
+if not exists (select * from PARAMCONTROL where ParamCode='RENUMBERPASSWORD')
+insert into PARAMCONTROL (ParamCode,ParamText) values ('RENUMBERPASSWORD','SKF11RES')
+if not exists (select * from PARAMCONTROL where ParamCode='TRANSFERAMOUNTEDITPASSWORD')
+insert into PARAMCONTROL (ParamCode,ParamText) values ('TRANSFERAMOUNTEDITPASSWORD','<EDIT-PASSWORD>')
+if not exists (select * from PARAMCONTROL where ParamCode='OUTSTANDINGEDITPASSWORD')
+insert into PARAMCONTROL (ParamCode,ParamText) values ('OUTSTANDINGEDITPASSWORD','<EDIT_PASSWORD>')
+if not exists (select * from PARAMCONTROL where ParamCode='OUTSTANDINGAMOUNTEDITPASSWORD')
+insert into PARAMCONTROL (ParamCode,ParamText) values ('OUTSTANDINGAMOUNTEDITPASSWORD','<AMOUNT_EDIT_PASSWORD>')
+if not exists (select * from PARAMCONTROL where ParamCode='OUTSTANDINGDELETEEDITPASSWORD')
+insert into PARAMCONTROL (ParamCode,ParamText) values ('OUTSTANDINGDELETEEDITPASSWORD','<DELETE_EDIT_PASSWORD>')
+if not exists (select * from PARAMCONTROL where ParamCode='OUTSTANDINGPREVDATEDELETEPASSWORD')
+insert into PARAMCONTROL (ParamCode,ParamText) values ('OUTSTANDINGPREVDATEDELETEPASSWORD','<PREVIOUS_DATE_DELETE_PASSWORD>')
+if not exists (select * from PARAMCONTROL where ParamCode='TURNOVERSALESRETURNPASSWORD')
+insert into PARAMCONTROL (ParamCode,ParamText) values ('TURNOVERSALESRETURNPASSWORD','SRRSR')
+if not exists (select * from PARAMCONTROL where ParamCode='RELEASEPASSWORD')
+insert into PARAMCONTROL (ParamCode,ParamText) values ('RELEASEPASSWORD','UPDR')
+if not exists (select * from PARAMCONTROL where ParamCode='RELEASEPASSWORD2')
+insert into PARAMCONTROL (ParamCode,ParamText) values ('RELEASEPASSWORD2','SMVR2021')
+GO
