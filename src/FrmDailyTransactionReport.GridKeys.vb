@@ -126,7 +126,7 @@ Partial Public Class FrmDailyTransactionReport
             'Make it visible...
             app.Visible = True
         ElseIf e.KeyCode = Keys.T Then
-            If UCase(Trim(InputBox("Enter the Password"))) = "SKYEAR" Then
+            If UCase(Trim(InputBox("Enter the Password"))) = UCase(SKPARAMCONTROL("YEARENDPASSWORD", "PARAMTEXT")) Then
                 Dim Str As String
                 ' The next year's database name, e.g. "ABCDE2324" gives "ABCDE2425".
                 Str = NextYearTranDB()

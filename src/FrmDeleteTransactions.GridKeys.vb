@@ -129,7 +129,7 @@ Partial Public Class FrmDeleteTransactions
             ' their input.
             FrmMsgBox.TxtInput.PasswordChar = ""
             ' The password check ignores case and surrounding spaces.
-            If UCase(Trim(conset.MsgReturn)) <> "SKF3DEL" Then
+            If UCase(Trim(conset.MsgReturn)) <> UCase(conset.SKPARAMCONTROL("BULKDELETEPASSWORD", "PARAMTEXT")) Then
                 MsgBox("Invalid Password")
                 Exit Sub
             End If
@@ -150,7 +150,7 @@ Partial Public Class FrmDeleteTransactions
             conset.MsgShow = "3"
             FrmMsgBox.ShowDialog()
             FrmMsgBox.TxtInput.PasswordChar = ""
-            If UCase(Trim(conset.MsgReturn)) <> "SKF11RES" Then
+            If UCase(Trim(conset.MsgReturn)) <> UCase(conset.SKPARAMCONTROL("RENUMBERPASSWORD", "PARAMTEXT")) Then
                 MsgBox("Invalid Password")
                 Exit Sub
             End If

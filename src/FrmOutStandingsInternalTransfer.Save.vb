@@ -111,7 +111,7 @@ Partial Public Class FrmOutStandingsInternalTransfer
                     MsgShow = "3"
                     FrmMsgBox.ShowDialog()
                     FrmMsgBox.TxtInput.PasswordChar = vbNullChar
-                    If Not UCase(Trim(MsgReturn)) = "<EDIT-PASSWORD>" Then
+                    If Not UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("TRANSFERAMOUNTEDITPASSWORD", "PARAMTEXT")) Then
                         MsgBox("Invalid Password")
                         Exit Sub
                     End If

@@ -69,7 +69,7 @@ Partial Public Class FrmOutStandingsTransfer
                         MsgShow = "3"
                         FrmMsgBox.ShowDialog()
                         FrmMsgBox.TxtInput.PasswordChar = ""
-                        If UCase(Trim(MsgReturn)) = "CHANGE_ME" Then
+                        If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("AUTHORISEPASSWORD", "PARAMTEXT")) Then
                         Else
                             MsgBox("Invalid Password")
                             Exit Sub

@@ -234,7 +234,7 @@ Partial Public Class FrmStaffTurnOverSummary
         ' Only unchecking asks for the password. Setting Checked back to True raises this event
         ' again, but with Checked true, so there is no second prompt.
         If ChkSR.Checked = False Then
-            If UCase(Trim(InputBox("Enter the Password"))) <> "SRRSR" Then
+            If UCase(Trim(InputBox("Enter the Password"))) <> UCase(SKPARAMCONTROL("TURNOVERSALESRETURNPASSWORD", "PARAMTEXT")) Then
                 ChkSR.Checked = True
                 MsgBox("Invalid Password")
                 Exit Sub

@@ -80,7 +80,7 @@ Partial Public Class FrmStaffTurnOverSummary
                     ' PasswordChar is cleared after the dialog because FrmMsgBox is shared, and
                     ' later prompts must show plain text.
                     FrmMsgBox.TxtInput.PasswordChar = "*" : FrmMsgBox.TxtInput.Text = "" : MsgShow = "3" : FrmMsgBox.ShowDialog() : FrmMsgBox.TxtInput.PasswordChar = ""
-                    If UCase(Trim(MsgReturn)) <> "SKYEAR" Then MsgBox("Invalid Password") : Exit Sub
+                    If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("YEARENDPASSWORD", "PARAMTEXT")) Then MsgBox("Invalid Password") : Exit Sub
 
                     Dim StrEStimate As String, StrEStimate1 As String
                     StrEStimate = "" : StrEStimate = "" : StrEStimate1 = ""

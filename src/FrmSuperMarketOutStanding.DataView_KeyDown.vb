@@ -461,7 +461,7 @@ Partial Public Class FrmSuperMarketOutStanding
                         MsgShow = "3"
                         FrmMsgBox.ShowDialog()
                         FrmMsgBox.TxtInput.PasswordChar = vbNullChar
-                        If Not UCase(Trim(MsgReturn)) = "<PREVIOUS_DATE_DELETE_PASSWORD>" Then MsgBox("Invalid Password") : Exit Sub
+                        If Not UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("OUTSTANDINGPREVDATEDELETEPASSWORD", "PARAMTEXT")) Then MsgBox("Invalid Password") : Exit Sub
                     End If
                 Else
                     If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Or UCase(Trim(compcode)) = "SRR83" Or UCase(Trim(compcode)) = "SRRL0" Then
@@ -471,7 +471,7 @@ Partial Public Class FrmSuperMarketOutStanding
                         MsgShow = "3"
                         FrmMsgBox.ShowDialog()
                         FrmMsgBox.TxtInput.PasswordChar = vbNullChar
-                        If Not UCase(Trim(MsgReturn)) = "<DELETE_EDIT_PASSWORD>" Then MsgBox("Invalid Password") : Exit Sub
+                        If Not UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("OUTSTANDINGDELETEEDITPASSWORD", "PARAMTEXT")) Then MsgBox("Invalid Password") : Exit Sub
                     End If
                 End If
                 Dim Flag As Boolean = False : Dim DelReason As String = ""
@@ -509,7 +509,7 @@ Partial Public Class FrmSuperMarketOutStanding
                 MsgShow = "3"
                 FrmMsgBox.ShowDialog()
                 FrmMsgBox.TxtInput.PasswordChar = vbNullChar
-                If Not UCase(Trim(MsgReturn)) = "<DELETE_EDIT_PASSWORD>" Then MsgBox("Invalid Password") : Exit Sub
+                If Not UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("OUTSTANDINGDELETEEDITPASSWORD", "PARAMTEXT")) Then MsgBox("Invalid Password") : Exit Sub
             End If
 
             Dim DataV As DataGridView = DataView

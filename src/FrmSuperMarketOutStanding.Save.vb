@@ -131,7 +131,7 @@ Partial Public Class FrmSuperMarketOutStanding
                         MsgShow = "3"
                         FrmMsgBox.ShowDialog()
                         FrmMsgBox.TxtInput.PasswordChar = ""
-                        If UCase(Trim(MsgReturn)) <> "<PREVIOUS_DATE_PASSWORD>" Then
+                        If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("PREVDATEDELETEPASSWORD", "PARAMTEXT")) Then
                             MsgBox("Invalid Password")
                             Exit Sub
                         End If
@@ -148,7 +148,7 @@ Partial Public Class FrmSuperMarketOutStanding
                         MsgShow = "3"
                         FrmMsgBox.ShowDialog()
                         FrmMsgBox.TxtInput.PasswordChar = ""
-                        If UCase(Trim(MsgReturn)) <> "<EDIT_PASSWORD>" Then
+                        If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("OUTSTANDINGEDITPASSWORD", "PARAMTEXT")) Then
                             MsgBox("Invalid Password")
                             Exit Sub
                         End If
@@ -171,7 +171,7 @@ Partial Public Class FrmSuperMarketOutStanding
                         MsgShow = "3"
                         FrmMsgBox.ShowDialog()
                         FrmMsgBox.TxtInput.PasswordChar = ""
-                        If UCase(Trim(MsgReturn)) = "<AMOUNT_EDIT_PASSWORD>" Then
+                        If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("OUTSTANDINGAMOUNTEDITPASSWORD", "PARAMTEXT")) Then
 
 
                         Else

@@ -19,14 +19,14 @@ Partial Public Class MainForm
 
                 ' The password is trimmed and compared case-insensitively, and the expected word
                 ' depends on the company code. A mismatch exits before any database write.
-                If (UCase(Trim(conset.MsgReturn))) <> "SMVR2021" Then
+                If (UCase(Trim(conset.MsgReturn))) <> UCase(conset.SKPARAMCONTROL("RELEASEPASSWORD2", "PARAMTEXT")) Then
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If
             Else
 
 
-                If (UCase(Trim(conset.MsgReturn))) <> "UPDR" Then
+                If (UCase(Trim(conset.MsgReturn))) <> UCase(conset.SKPARAMCONTROL("RELEASEPASSWORD", "PARAMTEXT")) Then
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If
