@@ -2,7 +2,7 @@ Imports System.Linq
 Imports OBVITO
 
 ' The utilities: the year-end purge screen's posting of the non-tagged stock, the working date,
-' the master import's password, the back-up,
+' the master import's password, the transaction delete's reset password, the back-up,
 ' approvals, the sign-in log and the side buttons, through the screens as their
 ' menu handlers open them, behind the licence check.
 Public Class UtilityTests
@@ -112,6 +112,32 @@ Public Class UtilityTests
             End Using
             Assert.True(screen.cmdStart.Enabled)
         Finally
+            screen.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The delete screen's number reset (F11) asks for the word of its setting RENUMBERPASSWORD: once
+    ''' the setting is changed, the new word reaches the confirmation and the old one is refused.
+    ''' </summary>
+    <Fact>
+    Public Sub DeleteTransactionsResetTakesTheWordOfItsSetting()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As FrmDeleteTransactions = Global.OBVITO.My.MyProject.Forms.FrmDeleteTransactions
+        OpenAsMenu(f, screen)
+        Dim old As Object = Scalar(conset.MAINDB, "select ParamText from PARAMCONTROL where ParamCode='RENUMBERPASSWORD'")
+        Exec(conset.MAINDB, "update PARAMCONTROL set ParamText='NEWRESET' where ParamCode='RENUMBERPASSWORD'")
+        Try
+            Using a As New Answers("No"), pass As Timer = Password("SKF11RES")
+                Run(screen, "Msf_KeyDown", screen.Msf, New KeyEventArgs(Keys.F11))
+                Assert.Equal({"Invalid Password"}, a.Shown)
+            End Using
+            Using a As New Answers("No"), pass As Timer = Password("newreset")
+                Run(screen, "Msf_KeyDown", screen.Msf, New KeyEventArgs(Keys.F11))
+                Assert.Equal({"Are You Confirm ReSet"}, a.Shown)
+            End Using
+        Finally
+            Exec(conset.MAINDB, "update PARAMCONTROL set ParamText=@t where ParamCode='RENUMBERPASSWORD'", P("@t", old))
             screen.Close()
         End Try
     End Sub
