@@ -45,13 +45,13 @@ Partial Public Class FrmSavClosing
             If RsCur.Read Then
                 MsgBox("This Savings Already Called in Billing. Kindly Check") : Exit Sub
             End If
-            ' These company codes are asked for a fixed password. All others need the SK17 right
+            ' These company codes are asked for a password. All others need the SK17 right
             ' of the signed-in user.
             If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Or UCase(Trim(compcode)) = "SRR83" Then
                 ' PasswordChar is cleared after the dialog so later uses of FrmMsgBox show typed
                 ' text.
                 MsgMessage = "Enter Password for Weight Change" : MsgTitle = "M.Arun" : FrmMsgBox.TxtInput.PasswordChar = "*" : FrmMsgBox.TxtInput.Text = "" : MsgShow = "3" : FrmMsgBox.ShowDialog() : FrmMsgBox.TxtInput.PasswordChar = ""
-                If UCase(Trim(MsgReturn)) <> "<PASSWORD>" Then
+                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("SAVCLOSEADJUSTPASSWORD", "PARAMTEXT")) Then
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If
@@ -142,7 +142,7 @@ ErrLoop:
             End If
             If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Or UCase(Trim(compcode)) = "SRR83" Then
                 MsgMessage = "Enter Password for Wastage %" : MsgTitle = "M.Arun" : FrmMsgBox.TxtInput.PasswordChar = "*" : FrmMsgBox.TxtInput.Text = "" : MsgShow = "3" : FrmMsgBox.ShowDialog() : FrmMsgBox.TxtInput.PasswordChar = ""
-                If UCase(Trim(MsgReturn)) <> "<PASSWORD>" Then
+                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("SAVCLOSEADJUSTPASSWORD", "PARAMTEXT")) Then
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If

@@ -77,7 +77,7 @@ Partial Public Class FrmSavClosing
                         TxtTotalAmt.Text = Format(Val(TxtAmount.Text) + Val(TxtBonusAmt.Text), "0.00")
                         Exit Sub
                     ElseIf UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Or UCase(Trim(compcode)) = "SRR83" Then
-                        If UCase(Trim(MsgReturn)) = "YOUR_SUPERVISOR_PASSWORD_A" Then
+                        If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("SAVBONUSPASSWORD", "PARAMTEXT")) Then
                             If UCase(Trim(compcode)) = "ANNAI" Or UCase(Trim(compcode)) = "KOVIL" Or UCase(Trim(compcode)) = "CPRPP" Or UCase(Trim(compcode)) = "CPRVK" Or UCase(Trim(compcode)) = "CPRPK" Or UCase(Trim(compcode)) = "CPRRP" Or UCase(Trim(compcode)) = "CPRSK" Or UCase(Trim(compcode)) = "CPRSY" Or UCase(Trim(compcode)) = "CPRER" Or UCase(Trim(compcode)) = "CPRSV" Or UCase(Trim(compcode)) = "CPRTC" Or UCase(Trim(compcode)) = "CPRSG" Or UCase(Trim(compcode)) = "CPRCO" Then
                                 If Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) <> 5 Then
                                     MsgBox("Bonus Change Locked. Kindly Contact Your Administrator")
@@ -90,7 +90,7 @@ Partial Public Class FrmSavClosing
                             MsgBox("Invalid Password")
                         End If
                     Else
-                        If UCase(Trim(MsgReturn)) = "YOUR_SUPERVISOR_PASSWORD_B" Then
+                        If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("SAVBONUSPASSWORD2", "PARAMTEXT")) Then
                             ' For these company codes a correct password allows the change only
                             ' when the scheme number after the backtick is 5. Otherwise the bonus
                             ' is put back.

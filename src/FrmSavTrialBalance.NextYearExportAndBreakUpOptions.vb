@@ -13,7 +13,7 @@ Partial Public Class FrmSavTrialBalance
 
         ' Input is trimmed and upper-cased before the comparison, so case and surrounding spaces
         ' do not matter.
-        If UCase(Trim(InputBox("Enter the Password"))) <> "SKYEAR" Then
+        If UCase(Trim(InputBox("Enter the Password"))) <> UCase(SKPARAMCONTROL("YEARENDPASSWORD", "PARAMTEXT")) Then
             MsgBox("Invalid Password")
             Exit Sub
         End If
@@ -216,7 +216,7 @@ Partial Public Class FrmSavTrialBalance
         Dim CmdOutStanding As SqlClient.SqlCommand
         Dim Trans As SqlClient.SqlTransaction
 
-        If UCase(Trim(InputBox("Enter the Password"))) <> "SKYEAR" Then
+        If UCase(Trim(InputBox("Enter the Password"))) <> UCase(SKPARAMCONTROL("YEARENDPASSWORD", "PARAMTEXT")) Then
             MsgBox("Invalid Password")
             Exit Sub
         End If

@@ -167,7 +167,7 @@ Partial Public Class frmSavNewSavings
             FrmMsgBox.TxtInput.PasswordChar = ""
             ' The input is trimmed and upper-cased before comparing, so case and surrounding
             ' spaces do not matter.
-            If UCase(Trim(MsgReturn)) = "NEWBRANCH1382" Then
+            If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("CUSTOMERPWDRESETPASSWORD", "PARAMTEXT")) Then
                 Dim Ab As New SqlClient.SqlCommandBuilder
                 Dim Adapter As New SqlClient.SqlDataAdapter
                 Dim Dt As New DataTable

@@ -188,7 +188,7 @@ Partial Public Class frmSavNewSavings
                     MsgShow = "3"
                     My.Forms.FrmMsgBox.ShowDialog()
                     My.Forms.FrmMsgBox.TxtInput.PasswordChar = ""
-                    If UCase(Trim(MsgReturn)) = "EDITPRE" Then
+                    If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("SAVPREVYEAREDITPASSWORD", "PARAMTEXT")) Then
 
                     Else
                         MsgBox("Invalid Password")
@@ -224,7 +224,7 @@ Partial Public Class frmSavNewSavings
                 ' The three companies in the next test get 12 months on scheme 2 and Txtmonths
                 ' months otherwise. Every other case, including that first company with more
                 ' months, adds TxtMaturityDays days.
-                If UCase(Trim(MsgReturn)) = "EDITS" Then
+                If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("SAVEDITPASSWORD", "PARAMTEXT")) Then
                     lblMaturityDates.Text = "Maturity On"
                     If Val(Txtmonths.Text) <= 1 And UCase(Trim(compcode)) = "SRR52" Then
                         ' DateAdd by months clamps to the month end, so a join on the 31st can

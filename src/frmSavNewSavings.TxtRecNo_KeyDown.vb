@@ -16,7 +16,7 @@ Partial Public Class frmSavNewSavings
                 MsgShow = "3"
                 FrmMsgBox.ShowDialog()
                 FrmMsgBox.TxtInput.PasswordChar = ChrW(0)
-                If UCase(Trim(MsgReturn)) <> "VRUS2021" Then
+                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("SUPERVISORPASSWORD", "PARAMTEXT")) Then
                     MsgBox("Invalid Password") : Exit Sub
                 End If
                 REASON = InputBox("Enter the Reason")
@@ -55,7 +55,7 @@ Partial Public Class frmSavNewSavings
                 MsgShow = "3"
                 FrmMsgBox.ShowDialog()
                 FrmMsgBox.TxtInput.PasswordChar = ChrW(0)
-                If UCase(Trim(MsgReturn)) <> UCase("SKDEL") Then
+                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("SAVDELETEPASSWORD", "PARAMTEXT")) Then
                     MsgBox("Invalid Password") : Exit Sub
                 End If
                 REASON = InputBox("Enter the Reason")

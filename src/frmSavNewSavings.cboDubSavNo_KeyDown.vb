@@ -55,7 +55,7 @@ Partial Public Class frmSavNewSavings
                 ' The shared input box is switched back to plain text after the dialog, so later
                 ' prompts on FrmMsgBox do not show asterisks.
                 MsgMessage = "Enter Password for Duplicate Print" : MsgTitle = "M.Arun" : FrmMsgBox.TxtInput.PasswordChar = "*" : FrmMsgBox.TxtInput.Text = "" : MsgShow = "3" : FrmMsgBox.ShowDialog() : FrmMsgBox.TxtInput.PasswordChar = Chr(0)
-                If UCase(Trim(MsgReturn)) <> "YOUR_PASSWORD" Then MsgBox("Invalid Password") : Exit Sub
+                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("DUPLICATEPRINTPASSWORD", "PARAMTEXT")) Then MsgBox("Invalid Password") : Exit Sub
             End If
             Dim strSql As String = ""
             Dim Rs As SqlDataReader = Nothing
@@ -86,7 +86,7 @@ Partial Public Class frmSavNewSavings
         ElseIf e.KeyCode = Keys.F2 Then
             If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Or UCase(Trim(compcode)) = "SRR83" Then
                 MsgMessage = "Enter Password for Duplicate Print" : MsgTitle = "M.Arun" : FrmMsgBox.TxtInput.PasswordChar = "*" : FrmMsgBox.TxtInput.Text = "" : MsgShow = "3" : FrmMsgBox.ShowDialog() : FrmMsgBox.TxtInput.PasswordChar = Chr(0)
-                If UCase(Trim(MsgReturn)) <> "YOUR_PASSWORD" Then MsgBox("Invalid Password") : Exit Sub
+                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("DUPLICATEPRINTPASSWORD", "PARAMTEXT")) Then MsgBox("Invalid Password") : Exit Sub
             End If
             Dim strSql As String = ""
             ' A cancelled InputBox returns an empty string, which is rejected here before anything
@@ -188,7 +188,7 @@ Partial Public Class frmSavNewSavings
         ElseIf e.KeyCode = Keys.F6 Then
             If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Or UCase(Trim(compcode)) = "SRR83" Then
                 MsgMessage = "Enter Password for Duplicate Print" : MsgTitle = "M.Arun" : FrmMsgBox.TxtInput.PasswordChar = "*" : FrmMsgBox.TxtInput.Text = "" : MsgShow = "3" : FrmMsgBox.ShowDialog() : FrmMsgBox.TxtInput.PasswordChar = Chr(0)
-                If UCase(Trim(MsgReturn)) <> "YOUR_PASSWORD" Then MsgBox("Invalid Password") : Exit Sub
+                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("DUPLICATEPRINTPASSWORD", "PARAMTEXT")) Then MsgBox("Invalid Password") : Exit Sub
             End If
             If MsgBox("Do You Want Confrim Maturity Date Release", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 ' Unlike the duplicate reason, this update touches only the current SavMaster, not
@@ -202,7 +202,7 @@ Partial Public Class frmSavNewSavings
         ElseIf e.KeyCode = Keys.F7 Then
             If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Or UCase(Trim(compcode)) = "SRR83" Then
                 MsgMessage = "Enter Password for Duplicate Print" : MsgTitle = "M.Arun" : FrmMsgBox.TxtInput.PasswordChar = "*" : FrmMsgBox.TxtInput.Text = "" : MsgShow = "3" : FrmMsgBox.ShowDialog() : FrmMsgBox.TxtInput.PasswordChar = Chr(0)
-                If UCase(Trim(MsgReturn)) <> "YOUR_PASSWORD" Then MsgBox("Invalid Password") : Exit Sub
+                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("DUPLICATEPRINTPASSWORD", "PARAMTEXT")) Then MsgBox("Invalid Password") : Exit Sub
             End If
             If MsgBox("Do You Want Confrim AgentCode Update", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 ' The agent code is the number after the backtick in the combo text, so "Name`12"
@@ -220,7 +220,7 @@ Partial Public Class frmSavNewSavings
         ElseIf e.KeyCode = Keys.F8 Then
             If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Or UCase(Trim(compcode)) = "SRR83" Then
                 MsgMessage = "Enter Password for Duplicate Print" : MsgTitle = "M.Arun" : FrmMsgBox.TxtInput.PasswordChar = "*" : FrmMsgBox.TxtInput.Text = "" : MsgShow = "3" : FrmMsgBox.ShowDialog() : FrmMsgBox.TxtInput.PasswordChar = Chr(0)
-                If UCase(Trim(MsgReturn)) <> "YOUR_PASSWORD" Then MsgBox("Invalid Password") : Exit Sub
+                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("DUPLICATEPRINTPASSWORD", "PARAMTEXT")) Then MsgBox("Invalid Password") : Exit Sub
             End If
             If Trim(cboDubSavNo.Text) <> "" Then
                 ' OkCancel (1) plus AbortRetryIgnore (2) adds up to 3, which is the YesNoCancel
@@ -244,7 +244,7 @@ Partial Public Class frmSavNewSavings
         ElseIf e.KeyCode = Keys.Enter Then
             If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Or UCase(Trim(compcode)) = "SRR83" Then
                 MsgMessage = "Enter Password for Duplicate Print" : MsgTitle = "M.Arun" : FrmMsgBox.TxtInput.PasswordChar = "*" : FrmMsgBox.TxtInput.Text = "" : MsgShow = "3" : FrmMsgBox.ShowDialog() : FrmMsgBox.TxtInput.PasswordChar = Chr(0)
-                If UCase(Trim(MsgReturn)) <> "YOUR_PASSWORD" Then MsgBox("Invalid Password") : Exit Sub
+                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("DUPLICATEPRINTPASSWORD", "PARAMTEXT")) Then MsgBox("Invalid Password") : Exit Sub
             End If
             Dim strSql As String = ""
             If Trim(cboDubSavNo.Text) = "" Then Exit Sub

@@ -89,7 +89,7 @@ Partial Public Class frmSavTransaction
                             MsgShow = "3"
                             FrmMsgBox.ShowDialog()
                             FrmMsgBox.TxtInput.PasswordChar = ""
-                            If UCase(Trim(MsgReturn)) <> "PASSWORD_PLACEHOLDER" Then
+                            If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("OVERRIDEPASSWORD", "PARAMTEXT")) Then
                                 MsgBox("Invalid Password")
                                 TxtAmount.Text = 0
                                 CboSavNo.Focus()

@@ -94,7 +94,7 @@ Partial Public Class frmSavTransaction
                             ' MsgReturn and is compared trimmed and upper-cased.
                             MsgMessage = "Enter the Password for Previous Date Delete" : MsgTitle = "S.Solsatro" : FrmMsgBox.TxtInput.PasswordChar = "*" : FrmMsgBox.TxtInput.Text = ""
                             MsgShow = "3" : FrmMsgBox.ShowDialog() : FrmMsgBox.TxtInput.PasswordChar = Chr(0)
-                            If UCase(Trim(MsgReturn)) <> "HONEW" Then
+                            If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("PREVDATEPASSWORD", "PARAMTEXT")) Then
                                 MsgBox("Invalid Password") : Exit Sub
                             End If
                         End If
@@ -102,7 +102,7 @@ Partial Public Class frmSavTransaction
                         If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Or UCase(Trim(compcode)) = "SRR83" Or UCase(Trim(compcode)) = "SRRL0" Then
                             MsgMessage = "Enter the Password for Delete" : MsgTitle = "S.Solsatro" : FrmMsgBox.TxtInput.PasswordChar = "*" : FrmMsgBox.TxtInput.Text = ""
                             MsgShow = "3" : FrmMsgBox.ShowDialog() : FrmMsgBox.TxtInput.PasswordChar = Chr(0)
-                            If UCase(Trim(MsgReturn)) <> "VRUS2021" Then
+                            If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("SUPERVISORPASSWORD", "PARAMTEXT")) Then
                                 MsgBox("Invalid Password") : Exit Sub
                             End If
                         End If
@@ -309,7 +309,7 @@ Partial Public Class frmSavTransaction
                     If SkCon = vbYes Then
                         MsgMessage = "Enter Rate Change Password" : MsgTitle = "S.Solsatro" : FrmMsgBox.TxtInput.PasswordChar = "*" : FrmMsgBox.TxtInput.Text = ""
                         MsgShow = "3" : FrmMsgBox.ShowDialog() : FrmMsgBox.TxtInput.PasswordChar = Chr(0)
-                        If UCase(Trim(MsgReturn)) <> "VRUS2021" Then
+                        If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("SUPERVISORPASSWORD", "PARAMTEXT")) Then
                             MsgBox("Invalid Password") : Exit Sub
                         End If
                         Dim Reason As String

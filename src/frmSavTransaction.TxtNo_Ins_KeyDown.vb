@@ -361,7 +361,7 @@ Partial Public Class frmSavTransaction
                         ' Masking is turned off again so later uses of FrmMsgBox show plain text.
                         FrmMsgBox.TxtInput.PasswordChar = ""
 
-                        If UCase(Trim(MsgReturn)) <> "YOUR_PASSWORD" Then
+                        If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("DUPLICATEPRINTPASSWORD", "PARAMTEXT")) Then
                             MsgBox("Invalid Password")
                             Me.TxtAmount.Text = 0
                             Me.CboSavNo.Focus()
