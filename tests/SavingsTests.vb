@@ -596,6 +596,25 @@ Public Class SavingsTests
             Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.No, Sub() TaggingTests.Invoke(screen, "TxtBonusAmt_Leave", screen.TxtBonusAmt, EventArgs.Empty))
             Assert.Equal({"Bonus Amount Not Allow Increase Are You Allow"}, seen.ToArray())
             Assert.Equal("3000.00", screen.TxtTotalAmt.Text)
+            ' The increase takes the password its setting holds, and no longer the word it held.
+            Dim word As Object = TestSupport.Scalar(conset.MAINDB, "select ParamText from PARAMCONTROL where ParamCode='SAVBONUSPASSWORD2'")
+            Exec(conset.MAINDB, "update PARAMCONTROL set ParamText='BONUSUP' where ParamCode='SAVBONUSPASSWORD2'")
+            Try
+                screen.TxtBonusAmt.Text = "500"
+                Using Password(CStr(word))
+                    seen = TaggingTests.Answering(Function(t) DialogResult.Yes, Sub() TaggingTests.Invoke(screen, "TxtBonusAmt_Leave", screen.TxtBonusAmt, EventArgs.Empty))
+                End Using
+                Assert.Equal({"Bonus Amount Not Allow Increase Are You Allow", "Invalid Password"}, seen.ToArray())
+                Assert.Equal("3000.00", screen.TxtTotalAmt.Text)
+                screen.TxtBonusAmt.Text = "500"
+                Using Password("bonusup")
+                    seen = TaggingTests.Answering(Function(t) DialogResult.Yes, Sub() TaggingTests.Invoke(screen, "TxtBonusAmt_Leave", screen.TxtBonusAmt, EventArgs.Empty))
+                End Using
+                Assert.Equal({"Bonus Amount Not Allow Increase Are You Allow"}, seen.ToArray())
+                Assert.Equal("3500.00", screen.TxtTotalAmt.Text)
+            Finally
+                Exec(conset.MAINDB, "update PARAMCONTROL set ParamText=@w where ParamCode='SAVBONUSPASSWORD2'", P("@w", word))
+            End Try
         Finally
             screen.Close()
         End Try
