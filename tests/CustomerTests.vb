@@ -605,7 +605,7 @@ Public Class CustomerTests
         Try
             screen.CmdAdd.PerformClick()
             screen.CboSalutation.Text = "Mr" : screen.TxtName.Text = "KYC" & n : screen.TxtSo.Text = "RAMAN"
-            screen.TxtDoorNo.Text = "7" : screen.TxtAddress1.Text = "NORTH STREET" : screen.TxtCellNo.Text = "9000" & n
+            screen.TxtDoorNo.Text = "7" : screen.TxtAddress1.Text = "O'BRIEN STREET" : screen.TxtCellNo.Text = "9000" & n
             screen.CboCategory.Text = "CUSTOMER"
             ' A person of the family with no name is refused; with one, listed.
             Run(screen, "ChkCredit_KeyDown", screen.ChkCredit, Enter())
@@ -618,7 +618,7 @@ Public Class CustomerTests
             Run(screen, "CboOccupation_KeyDown", screen.CboOccupation, Enter())
             Assert.Equal(1, screen.ChildBirth.Items.Count)
             ' A birth date that is no date (31 February) leaves its column blank, the relation in its own.
-            screen.cbomember.Text = "SON" : screen.TxtChildName.Text = "Ravi" & n : screen.DtpChildDob.Text = "31-02-2001"
+            screen.cbomember.Text = "SON" : screen.TxtChildName.Text = "D'Cruz" & n : screen.DtpChildDob.Text = "31-02-2001"
             Run(screen, "CboOccupation_KeyDown", screen.CboOccupation, Enter())
             Assert.Equal({"", "SON"}, {screen.ChildBirth.Items(1).SubItems(2).Text, screen.ChildBirth.Items(1).SubItems(3).Text})
             ' The photo is picked through the file button: its name typed in the file dialog, then Open.
@@ -644,14 +644,15 @@ Public Class CustomerTests
             Using New Answers("Yes", "No")
                 Run(screen, "CmdSave_Click", screen.CmdSave, EventArgs.Empty)
             End Using
+            ' The address and the son's name are kept with their apostrophes.
             Dim cus As DataRow = Rows("DDDDDMAIN", "select cuscode,Cell,add1,KYCNo from Customer where CusName=@c", P("@c", "KYC" & n)).Rows.Cast(Of DataRow).Single()
             Dim code As Decimal = CDec(cus("cuscode"))
-            Assert.Equal({"9000" & n, "NORTH STREET"}, {cus("Cell"), cus("add1")})
+            Assert.Equal({"9000" & n, "O'BRIEN STREET"}, {cus("Cell"), cus("add1")})
             Assert.Equal(screen.TxtKYCNo.Text, CStr(cus("KYCNo")))
             Dim member As DataRow = Rows("DDDDDMAIN", "select Person,PersonName,DateOfBirth,Occupation from CustomerDetails where CusCode=@c and PersonName=@m", P("@c", code), P("@m", "LATHA" & n)).Rows.Cast(Of DataRow).Single()
             Assert.Equal({"WIFE", "LATHA" & n, "TEACHER"}, {member("Person"), member("PersonName"), member("Occupation")})
             Assert.Equal(New Date(1990, 3, 4), member("DateOfBirth"))
-            Assert.Equal("SON", Scalar("DDDDDMAIN", "select Person from CustomerDetails where CusCode=@c and PersonName=@m", P("@c", code), P("@m", "RAVI" & n)))
+            Assert.Equal("SON", Scalar("DDDDDMAIN", "select Person from CustomerDetails where CusCode=@c and PersonName=@m", P("@c", code), P("@m", "D'CRUZ" & n)))
 
             ' In view the name lists the customer; picked, they come back to be edited, family and all.
             screen.CmdView.PerformClick()
