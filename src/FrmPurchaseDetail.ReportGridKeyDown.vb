@@ -109,7 +109,7 @@ Partial Public Class FrmPurchaseDetail
                 ' The password mask is cleared because the same message form is reused elsewhere.
                 FrmMsgBox.TxtInput.PasswordChar = ""
                 ' Only the matching input continues. The empty branch is the pass path.
-                If UCase(Trim(MsgReturn)) = "SP" Then
+                If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("MELTINGUPDATEPASSWORD", "PARAMTEXT")) Then
                 Else
                     MsgBox("Invalid Password")
                     Exit Sub

@@ -123,7 +123,7 @@ Partial Public Class FrmPurchaseDetail
                 MsgShow = "3"
                 FrmMsgBox.ShowDialog()
                 FrmMsgBox.TxtInput.PasswordChar = Nothing
-                If Not UCase(Trim(MsgReturn)) = "VRUS2021" Then
+                If Not UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("SUPERVISORPASSWORD", "PARAMTEXT")) Then
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If
@@ -157,7 +157,7 @@ Partial Public Class FrmPurchaseDetail
                     MsgShow = "3"
                     FrmMsgBox.ShowDialog()
                     FrmMsgBox.TxtInput.PasswordChar = Nothing
-                    If Not UCase(Trim(MsgReturn)) = "HONEW" Then
+                    If Not UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("PREVDATEPASSWORD", "PARAMTEXT")) Then
                         MsgBox("Invalid Password")
                         Exit Sub
                     End If
@@ -173,7 +173,7 @@ Partial Public Class FrmPurchaseDetail
                     MsgShow = "3"
                     FrmMsgBox.ShowDialog()
                     FrmMsgBox.TxtInput.PasswordChar = Nothing
-                    If Not UCase(Trim(MsgReturn)) = "VRUS2021" Then
+                    If Not UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("SUPERVISORPASSWORD", "PARAMTEXT")) Then
                         MsgBox("Invalid Password")
                         Exit Sub
                     End If

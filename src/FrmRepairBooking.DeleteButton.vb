@@ -41,7 +41,7 @@ Partial Public Class FrmRepairBooking
           MsgShow = "3"
           FrmMsgBox.ShowDialog()
           FrmMsgBox.TxtInput.PasswordChar = ""
-          If UCase(Trim(MsgReturn)) <> "DELETE_PASSWORD" Then
+          If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("REPAIRDELETEPASSWORD", "PARAMTEXT")) Then
             MsgBox("Invalid Password")
             Exit Sub
           End If
@@ -55,7 +55,7 @@ Partial Public Class FrmRepairBooking
           MsgShow = "3"
           FrmMsgBox.ShowDialog()
           FrmMsgBox.TxtInput.PasswordChar = ""
-          If UCase(Trim(MsgReturn)) <> "PREVIOUS_DATE_PASSWORD" Then
+          If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("REPAIRBOOKINGPREVDATEPASSWORD", "PARAMTEXT")) Then
             MsgBox("Invalid Password")
             Exit Sub
           End If

@@ -31,14 +31,14 @@ Partial Public Class FrmRepairDelivery
                     FrmMsgBox.TxtInput.PasswordChar = "*" : FrmMsgBox.TxtInput.Text = "" : MsgShow = "3" : FrmMsgBox.ShowDialog() : FrmMsgBox.TxtInput.PasswordChar = ""
                     ' Input is trimmed and upper-cased before the comparison, so case and
                     ' surrounding spaces do not matter.
-                    If UCase(Trim(MsgReturn)) <> "PREVDATE_DELETE_PASSWORD" Then MsgBox("Invalid Password") : Exit Sub
+                    If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("REPAIRDELIVERYPREVDATEPASSWORD", "PARAMTEXT")) Then MsgBox("Invalid Password") : Exit Sub
                 End If
             Else
                 If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Or UCase(Trim(compcode)) = "SRR83" Or UCase(Trim(compcode)) = "SRRL0" Then
                     MsgMessage = "Enter the Password for Delete"
                     MsgTitle = "K.Mohan"
                     FrmMsgBox.TxtInput.PasswordChar = "*" : FrmMsgBox.TxtInput.Text = "" : MsgShow = "3" : FrmMsgBox.ShowDialog() : FrmMsgBox.TxtInput.PasswordChar = ""
-                    If UCase(Trim(MsgReturn)) <> "DELETE_PASSWORD" Then MsgBox("Invalid Password") : Exit Sub
+                    If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("REPAIRDELETEPASSWORD", "PARAMTEXT")) Then MsgBox("Invalid Password") : Exit Sub
                 End If
             End If
             '''''''''''''''''''''''''' 

@@ -36,7 +36,7 @@ Partial Public Class FrmRepairSmithIssue
                 MsgShow = "3"
                 FrmMsgBox.ShowDialog()
                 FrmMsgBox.TxtInput.PasswordChar = ""
-                If UCase(Trim(MsgReturn)) <> "PREVDATE_PASSWORD" Then
+                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("REPAIRSMITHISSUEPREVDATEPASSWORD", "PARAMTEXT")) Then
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If
@@ -50,7 +50,7 @@ Partial Public Class FrmRepairSmithIssue
                 MsgShow = "3"
                 FrmMsgBox.ShowDialog()
                 FrmMsgBox.TxtInput.PasswordChar = ""
-                If UCase(Trim(MsgReturn)) <> "DELETE_PASSWORD" Then
+                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("REPAIRDELETEPASSWORD", "PARAMTEXT")) Then
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If

@@ -34,7 +34,7 @@ Partial Public Class FrmRepairSmithIssueMulty
                 MsgShow = "3"
                 FrmMsgBox.ShowDialog()
                 FrmMsgBox.TxtInput.PasswordChar = Chr(0)
-                If UCase(Trim(MsgReturn)) <> "HONEW" Then
+                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("PREVDATEPASSWORD", "PARAMTEXT")) Then
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If
@@ -50,7 +50,7 @@ Partial Public Class FrmRepairSmithIssueMulty
                 FrmMsgBox.ShowDialog()
 
                 FrmMsgBox.TxtInput.PasswordChar = Chr(0)
-                If UCase(Trim(MsgReturn)) <> "VRUS2021" Then
+                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("SUPERVISORPASSWORD", "PARAMTEXT")) Then
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If

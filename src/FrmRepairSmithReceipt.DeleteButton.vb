@@ -32,7 +32,7 @@ Partial Public Class FrmRepairSmithReceipt
                 MsgShow = "3"
                 FrmMsgBox.ShowDialog()
                 FrmMsgBox.TxtInput.PasswordChar = Nothing
-                If UCase(Trim(MsgReturn)) <> "HONEW" Then
+                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("PREVDATEPASSWORD", "PARAMTEXT")) Then
                     MsgBox("Invalid Password") : Exit Sub
                 End If
             End If
@@ -45,7 +45,7 @@ Partial Public Class FrmRepairSmithReceipt
                 MsgShow = "3"
                 FrmMsgBox.ShowDialog()
                 FrmMsgBox.TxtInput.PasswordChar = Nothing
-                If UCase(Trim(MsgReturn)) <> "VRUS2021" Then
+                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("SUPERVISORPASSWORD", "PARAMTEXT")) Then
                     MsgBox("Invalid Password") : Exit Sub
                 End If
             End If

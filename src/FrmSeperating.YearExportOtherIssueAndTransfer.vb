@@ -9,7 +9,7 @@ Partial Public Class FrmSeperating
         cls()
     End Sub
     Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles Button2.Click
-        If UCase(Trim(InputBox("Enter the Password"))) = "YEAR_END_PASSWORD" Then
+        If UCase(Trim(InputBox("Enter the Password"))) = UCase(SKPARAMCONTROL("MELTINGYEARENDPASSWORD", "PARAMTEXT")) Then
             Dim ssql, ssql1, sTranDBNew As String
             Dim SkDataRs1 As SqlClient.SqlDataReader
             Dim SkDataCmd As SqlClient.SqlCommand

@@ -165,7 +165,7 @@ Partial Public Class FrmSmithBalance
             xlBk.Workbooks.Open(FileStr)
             xlBk.Visible = True
         ElseIf e.KeyCode = Keys.T Then
-            If (UCase(Trim(InputBox("Enter the Password").ToString))) = "<YEAR_END_PASSWORD>" Then
+            If (UCase(Trim(InputBox("Enter the Password").ToString))) = UCase(SKPARAMCONTROL("SMITHBALANCEYEARENDPASSWORD", "PARAMTEXT")) Then
                 ' The target database name is next year's, e.g. "ABCDE2425" gives "ABCDE2526".
                 Dim tadb As String = NextYearTranDB()
                 ' Stops before any update or insert if next year's database is not registered on

@@ -57,30 +57,30 @@ Partial Public Class FrmSmithIssue
                 FrmMsgBox.ShowDialog()
                 ' The dialog is shared, so its masking is cleared for later callers.
                 FrmMsgBox.TxtInput.PasswordChar = ""
-                ' The expected password depends on the company code group. Both sides are trimmed
-                ' and upper-cased, so case and surrounding spaces are ignored.
+                ' The expected password setting depends on the company code group. The typed word is
+                ' trimmed and both sides upper-cased, so case and surrounding spaces are ignored.
                 If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Or UCase(Trim(compcode)) = "SRR83" Or UCase(Trim(compcode)) = "SRRL0" Then
-                    If UCase(Trim(MsgReturn)) <> "HONEW" Then
+                    If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("PREVDATEPASSWORD", "PARAMTEXT")) Then
                         MsgBox("Invalid Password")
                         Exit Sub
                     End If
                 ElseIf UCase(Trim(compcode)) = "AEJ12" Or UCase(Trim(compcode)) = "SRRG0" Or UCase(Trim(compcode)) = "MMMMM" Or UCase(Trim(compcode)) = "IIIII" Or UCase(Trim(compcode)) = "RRRRR" Or UCase(Trim(compcode)) = "JJJJJ" Or UCase(Trim(compcode)) = "NNNNN" Then
-                    If UCase(Trim(MsgReturn)) <> "SRRSH" Then
+                    If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("SMITHISSUEPREVDATEPASSWORD", "PARAMTEXT")) Then
                         MsgBox("Invalid Password")
                         Exit Sub
                     End If
                 ElseIf UCase(Trim(compcode)) = "SRRC7" Or UCase(Trim(compcode)) = "SRRD4" Then
-                    If UCase(Trim(MsgReturn)) <> "SHAS*" Then
+                    If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("SUPERVISORPASSWORD2", "PARAMTEXT")) Then
                         MsgBox("Invalid Password")
                         Exit Sub
                     End If
                 ElseIf UCase(Trim(compcode)) = "SRRB8" Or UCase(Trim(compcode)) = "SRRC9" Then
-                    If UCase(Trim(MsgReturn)) <> "SVMJ" Then
+                    If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("SUPERVISORPASSWORD3", "PARAMTEXT")) Then
                         MsgBox("Invalid Password")
                         Exit Sub
                     End If
                 Else
-                    If UCase(Trim(MsgReturn)) <> "123*" Then
+                    If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("EDITPASSWORD", "PARAMTEXT")) Then
                         MsgBox("Invalid Password")
                         Exit Sub
                     End If
@@ -94,22 +94,22 @@ Partial Public Class FrmSmithIssue
                 FrmMsgBox.ShowDialog()
                 FrmMsgBox.TxtInput.PasswordChar = ""
                 If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Or UCase(Trim(compcode)) = "SRR83" Or UCase(Trim(compcode)) = "SRRL0" Then
-                    If UCase(Trim(MsgReturn)) <> "VRUS2021" Then
+                    If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("SUPERVISORPASSWORD", "PARAMTEXT")) Then
                         MsgBox("Invalid Password")
                         Exit Sub
                     End If
                 ElseIf UCase(Trim(compcode)) = "SRRC7" Or UCase(Trim(compcode)) = "SRRD4" Then
-                    If UCase(Trim(MsgReturn)) <> "SHAS*" Then
+                    If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("SUPERVISORPASSWORD2", "PARAMTEXT")) Then
                         MsgBox("Invalid Password")
                         Exit Sub
                     End If
                 ElseIf UCase(Trim(compcode)) = "SRRB8" Or UCase(Trim(compcode)) = "SRRC9" Then
-                    If UCase(Trim(MsgReturn)) <> "SVMJ" Then
+                    If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("SUPERVISORPASSWORD3", "PARAMTEXT")) Then
                         MsgBox("Invalid Password")
                         Exit Sub
                     End If
                 Else
-                    If UCase(Trim(MsgReturn)) <> "123*" Then
+                    If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("EDITPASSWORD", "PARAMTEXT")) Then
                         MsgBox("Invalid Password")
                         Exit Sub
                     End If

@@ -96,7 +96,7 @@ Partial Public Class FrmSmithReceipt
                 ' The mask is cleared after the dialog so later prompts from the shared message
                 ' box show plain text.
                 FrmMsgBox.TxtInput.PasswordChar = vbNullString
-                If UCase(Trim(MsgReturn)) = "123*" Then
+                If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("EDITPASSWORD", "PARAMTEXT")) Then
                     .Cols(6).AllowEditing = True
                 Else
                     MsgBox("Invalid Password")
