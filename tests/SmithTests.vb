@@ -305,6 +305,35 @@ Public Class SmithTests
     End Sub
 
     <Fact>
+    Public Sub SmithReceiptOpensTheMethodColumnToTheEditPasswordSetting()
+        Using d As New Dialogs()
+            Dim f As MainForm = StartTests.MainWindow()
+            Dim old As String = CStr(Scalar("DDDDDMAIN", "select ParamText from PARAMCONTROL where ParamCode='EDITPASSWORD'"))
+            Dim screen As FrmSmithReceipt = OpenSmithReceipt(f)
+            Try
+                Exec("DDDDDMAIN", "update PARAMCONTROL set ParamText='NEWEDIT' where ParamCode='EDITPASSWORD'")
+                With screen.MsfDetails
+                    .Rows.Count = 2 : .Row = 1 : .Col = 6
+                End With
+                ' The old word is refused once the setting has changed ...
+                Using Password(old)
+                    Raise(screen, "MsfDetails_MouseDoubleClick", screen.MsfDetails, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))
+                End Using
+                Assert.Contains("Invalid Password", d.Texts)
+                Assert.False(screen.MsfDetails.Cols(6).AllowEditing)
+                ' ... and the new one opens the column.
+                Using Password("newedit")
+                    Raise(screen, "MsfDetails_MouseDoubleClick", screen.MsfDetails, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))
+                End Using
+                Assert.True(screen.MsfDetails.Cols(6).AllowEditing)
+            Finally
+                Exec("DDDDDMAIN", "update PARAMCONTROL set ParamText=@p where ParamCode='EDITPASSWORD'", P("@p", old))
+                screen.Close()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SmithReceiptAddsTheWastagePercentToTheFixedWastageInGrams()
         Using d As New Dialogs(DialogResult.Yes)
             Dim f As MainForm = StartTests.MainWindow()
