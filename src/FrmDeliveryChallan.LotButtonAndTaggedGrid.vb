@@ -10,7 +10,7 @@ Partial Public Class FrmDeliveryChallan
         FrmMsgBox.TxtInput.Text = "" : MsgShow = "3" : FrmMsgBox.ShowDialog() : FrmMsgBox.TxtInput.PasswordChar = ""
         ' The entry is trimmed and upper-cased before comparing, so case and surrounding spaces do
         ' not matter.
-        If UCase(Trim(MsgReturn)) <> "YOUR_PASSWORD" Then MsgBox("Invalid Password") : Exit Sub
+        If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("DUPLICATEPRINTPASSWORD", "PARAMTEXT")) Then MsgBox("Invalid Password") : Exit Sub
 
         With FrameLot
             .Visible = True

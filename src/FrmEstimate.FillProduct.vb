@@ -92,7 +92,7 @@ Partial Public Class FrmEstimate
                 FrmMsgBox.TxtInput.PasswordChar = ""
                 ' The reply is trimmed and upper-cased before comparing, so case and surrounding
                 ' spaces do not matter. A wrong reply leaves before any panel content changes.
-                If UCase(Trim(conset.MsgReturn)) <> "<PASSWORD_1>" Then
+                If UCase(Trim(conset.MsgReturn)) <> UCase(conset.SKPARAMCONTROL("ESTIMATERATEMETHODPASSWORD", "PARAMTEXT")) Then
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If
@@ -107,12 +107,12 @@ Partial Public Class FrmEstimate
                 FrmMsgBox.TxtInput.PasswordChar = ""
                 ' Inside this group, two codes share one password and the other two share another.
                 If UCase(Trim(conset.compcode)) = "SRRC7" Or UCase(Trim(conset.compcode)) = "SRRD4" Then
-                    If UCase(Trim(conset.MsgReturn)) <> "<PASSWORD_2>" Then
+                    If UCase(Trim(conset.MsgReturn)) <> UCase(conset.SKPARAMCONTROL("ESTIMATERATEMETHODPASSWORD2", "PARAMTEXT")) Then
                         MsgBox("Invalid Password")
                         Exit Sub
                     End If
                 Else
-                    If UCase(Trim(conset.MsgReturn)) <> "<PASSWORD_3>" Then
+                    If UCase(Trim(conset.MsgReturn)) <> UCase(conset.SKPARAMCONTROL("ESTIMATERATEMETHODPASSWORD3", "PARAMTEXT")) Then
                         MsgBox("Invalid Password")
                         Exit Sub
                     End If
@@ -125,7 +125,7 @@ Partial Public Class FrmEstimate
                 conset.MsgShow = "3"
                 FrmMsgBox.ShowDialog()
                 FrmMsgBox.TxtInput.PasswordChar = ""
-                If UCase(Trim(conset.MsgReturn)) <> "<PASSWORD_4>" Then
+                If UCase(Trim(conset.MsgReturn)) <> UCase(conset.SKPARAMCONTROL("ESTIMATERATEMETHODPASSWORD4", "PARAMTEXT")) Then
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If

@@ -117,7 +117,7 @@ Partial Public Class FrmEstimate
                     ' FrmMsgBox is reused, so PasswordChar is cleared after the dialog closes to
                     ' keep later prompts unmasked.
                     FrmMsgBox.TxtInput.PasswordChar = "*" : FrmMsgBox.TxtInput.Text = "" : MsgShow = "3" : FrmMsgBox.ShowDialog() : FrmMsgBox.TxtInput.PasswordChar = ""
-                    If UCase(Trim(MsgReturn)) = "SPL" Then
+                    If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("SPECIALRATEPASSWORD", "PARAMTEXT")) Then
                     Else
                         MsgBox("Invalid Password")
                         Exit Sub

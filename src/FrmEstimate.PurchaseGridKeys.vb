@@ -38,7 +38,7 @@ Partial Public Class FrmEstimate
                         FrmMsgBox.TxtInput.PasswordChar = ""
                         ' The entry is trimmed and upper-cased before comparing. A wrong entry
                         ' leaves column 12 unchanged.
-                        If UCase(Trim(MsgReturn)) <> "<ROUND_OFF_PASSWORD>" Then MsgBox("Invalid Password") : Exit Sub
+                        If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("ESTIMATEROUNDOFFPASSWORD", "PARAMTEXT")) Then MsgBox("Invalid Password") : Exit Sub
                         .Item(.Row, 12) = Val(InputBox("Enter The Round Off Amount", , ""))
                     Else
                         .Item(.Row, 12) = Val(InputBox("Enter The Round Off Amount", , ""))

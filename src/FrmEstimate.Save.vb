@@ -185,7 +185,7 @@ Partial Public Class FrmEstimate
                 FrmMsgBox.TxtInput.PasswordChar = ""
                 ' The typed value is trimmed and upper-cased before it is compared, so case and
                 ' surrounding spaces do not matter.
-                If UCase(Trim(MsgReturn)) <> "YOUR_HOME_TAG_PASSWORD" Then
+                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("HOMETAGPASSWORD", "PARAMTEXT")) Then
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If

@@ -78,7 +78,7 @@ Partial Public Class FrmEstimate
                 FrmMsgBox.TxtInput.PasswordChar = ""
                 ' The reply is trimmed and uppercased before the compare, so case and outer spaces
                 ' do not matter.
-                If UCase(Trim(MsgReturn)) <> "RATE_PASSWORD_PLACEHOLDER" Then
+                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("RATEPASSWORD", "PARAMTEXT")) Then
                     MsgBox("Invalid Password") : Exit Sub
                 End If
             End If

@@ -18,7 +18,7 @@ Partial Public Class FrmEstimate
         ' text.
         FrmMsgBox.TxtInput.PasswordChar = ""
         ' Trim and UCase make the check ignore case and surrounding spaces.
-        If UCase(Trim(MsgReturn)) = "RESET_PASSWORD" Then
+        If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("ESTIMATERESETPASSWORD", "PARAMTEXT")) Then
         Else
             MsgBox("Invalid Password")
             Exit Sub
@@ -40,7 +40,7 @@ Partial Public Class FrmEstimate
                     MsgShow = "3"
                     FrmMsgBox.ShowDialog()
                     FrmMsgBox.TxtInput.PasswordChar = ""
-                    If UCase(Trim(MsgReturn)) = "RESET_OVERRIDE_PASSWORD" Then
+                    If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("ESTIMATERESETOVERRIDEPASSWORD", "PARAMTEXT")) Then
                     Else
                         MsgBox("Invalid Password")
                         Exit Sub
@@ -125,7 +125,7 @@ Partial Public Class FrmEstimate
                     MsgShow = "3"
                     FrmMsgBox.ShowDialog()
                     FrmMsgBox.TxtInput.PasswordChar = ""
-                    If UCase(Trim(MsgReturn)) = "SR_PASSWORD" Then
+                    If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("SALESRETURNPASSWORD", "PARAMTEXT")) Then
                     Else
                         MsgBox("Invalid Password")
                         Exit Sub
@@ -211,7 +211,7 @@ Partial Public Class FrmEstimate
                                 MsgShow = "3"
                                 FrmMsgBox.ShowDialog()
                                 FrmMsgBox.TxtInput.PasswordChar = ""
-                                If UCase(Trim(MsgReturn)) = "SR_PASSWORD" Then
+                                If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("SALESRETURNPASSWORD", "PARAMTEXT")) Then
                                 Else
                                     MsgBox("Invalid Password")
                                     Exit Sub

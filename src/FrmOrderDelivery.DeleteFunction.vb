@@ -27,7 +27,7 @@ Partial Public Class FrmOrderDelivery
                 MsgShow = "3"
                 FrmMsgBox.ShowDialog()
                 FrmMsgBox.TxtInput.PasswordChar = ""
-                If Not UCase(Trim(MsgReturn)) = "<PREVIOUS_DATE_PASSWORD>" Then
+                If Not UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("PREVDATEDELETEPASSWORD", "PARAMTEXT")) Then
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If
@@ -41,7 +41,7 @@ Partial Public Class FrmOrderDelivery
                 MsgShow = "3"
                 FrmMsgBox.ShowDialog()
                 FrmMsgBox.TxtInput.PasswordChar = ""
-                If Not UCase(Trim(MsgReturn)) = "<DELETE_PASSWORD>" Then
+                If Not UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("ORDERDELETEPASSWORD", "PARAMTEXT")) Then
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If

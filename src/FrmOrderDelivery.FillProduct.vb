@@ -95,7 +95,7 @@ Partial Public Class FrmOrderDelivery
 
                 ' The entry is trimmed and upper-cased before comparing, so it is accepted in any
                 ' letter case. A wrong entry leaves the panel hidden.
-                If UCase(Trim(conset.MsgReturn)) <> "RATE_PASSWORD_1" Then
+                If UCase(Trim(conset.MsgReturn)) <> UCase(conset.SKPARAMCONTROL("ORDERRATEMETHODPASSWORD", "PARAMTEXT")) Then
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If
@@ -107,7 +107,7 @@ Partial Public Class FrmOrderDelivery
                 conset.MsgShow = "3"
                 FrmMsgBox.ShowDialog()
                 FrmMsgBox.TxtInput.PasswordChar = ""
-                If UCase(Trim(conset.MsgReturn)) <> "RATE_PASSWORD_2" Then
+                If UCase(Trim(conset.MsgReturn)) <> UCase(conset.SKPARAMCONTROL("ORDERRATEMETHODPASSWORD2", "PARAMTEXT")) Then
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If
@@ -119,7 +119,7 @@ Partial Public Class FrmOrderDelivery
                 conset.MsgShow = "3"
                 FrmMsgBox.ShowDialog()
                 FrmMsgBox.TxtInput.PasswordChar = ""
-                If UCase(Trim(conset.MsgReturn)) <> "RATE_PASSWORD_3" Then
+                If UCase(Trim(conset.MsgReturn)) <> UCase(conset.SKPARAMCONTROL("ORDERRATEMETHODPASSWORD3", "PARAMTEXT")) Then
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If

@@ -80,7 +80,7 @@ Partial Public Class FrmOrderDelivery
                 FrmMsgBox.TxtInput.PasswordChar = ""
                 ' Only this one reply, trimmed and upper-cased, lets the item through. Any other
                 ' reply stops before anything is written.
-                If UCase(Trim(conset.MsgReturn)) = "SPL" Then
+                If UCase(Trim(conset.MsgReturn)) = UCase(conset.SKPARAMCONTROL("SPECIALRATEPASSWORD", "PARAMTEXT")) Then
 
 
                 Else

@@ -32,7 +32,7 @@ Partial Public Class FrmOrderDelivery
                         ' The dialog is shared, so the mask is cleared to keep later prompts
                         ' readable.
                         FrmMsgBox.TxtInput.PasswordChar = ""
-                        If UCase(Trim(MsgReturn)) <> "VRUS2021" Then
+                        If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("SUPERVISORPASSWORD", "PARAMTEXT")) Then
                             MsgBox("Invalid Password")
                             ' A wrong password leaves the existing round-off unchanged.
                             Exit Sub

@@ -208,7 +208,7 @@ Partial Public Class FrmOrderDelivery
                 FrmMsgBox.TxtInput.PasswordChar = ""
                 ' The reply is trimmed and upper-cased before the compare, so case and outer
                 ' spaces are ignored.
-                If UCase(Trim(MsgReturn)) <> "YOUR_RATE_PASSWORD" Then
+                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("ORDERRATEPASSWORD", "PARAMTEXT")) Then
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If

@@ -40,7 +40,7 @@ Partial Public Class FrmOrderDelivery
                     FrmMsgBox.ShowDialog()
                     ' FrmMsgBox is reused, so the mask is cleared for later prompts.
                     FrmMsgBox.TxtInput.PasswordChar = ""
-                    If UCase(Trim(MsgReturn)) <> "SR-OVERRIDE-PASSWORD" Then
+                    If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("SALESRETURNOVERRIDEPASSWORD", "PARAMTEXT")) Then
                         MsgBox("Invalid Password")
                         Exit Sub
                     End If
@@ -128,7 +128,7 @@ Partial Public Class FrmOrderDelivery
                                 MsgShow = "3"
                                 FrmMsgBox.ShowDialog()
                                 FrmMsgBox.TxtInput.PasswordChar = ""
-                                If UCase(Trim(MsgReturn)) <> "SR-OVERRIDE-PASSWORD" Then
+                                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("SALESRETURNOVERRIDEPASSWORD", "PARAMTEXT")) Then
                                     MsgBox("Invalid Password")
                                     Exit Sub
                                 End If

@@ -65,7 +65,7 @@ Partial Public Class FrmOrderEstimate
                 FrmMsgBox.TxtInput.PasswordChar = ""
                 ' Only the expected reply lets the line through, compared without regard to case.
                 ' Cancelling or any other text ends here.
-                If UCase(Trim(conset.MsgReturn)) = "SPL" Then
+                If UCase(Trim(conset.MsgReturn)) = UCase(conset.SKPARAMCONTROL("SPECIALRATEPASSWORD", "PARAMTEXT")) Then
                 Else
                     MsgBox("Invalid Password") : Exit Sub
                 End If

@@ -36,7 +36,7 @@ Partial Public Class FrmOrderEstimate
 
                         ' The entry is trimmed and upper-cased before the comparison. On a
                         ' mismatch the handler exits without touching the round-off cell.
-                        If UCase(Trim(MsgReturn)) <> "ROUNDOFF_PASSWORD" Then
+                        If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("ROUNDOFFPASSWORD", "PARAMTEXT")) Then
                             MsgBox("Invalid Password")
                             Exit Sub
                         End If

@@ -72,7 +72,7 @@ Partial Public Class FrmOtherIssue
                     FrmMsgBox.TxtInput.PasswordChar = ""
                     ' The typed input is trimmed and compared case-insensitively. A match falls
                     ' through and the line is added.
-                    If UCase(Trim(conset.MsgReturn)) = "SPL" Then
+                    If UCase(Trim(conset.MsgReturn)) = UCase(conset.SKPARAMCONTROL("SPECIALRATEPASSWORD", "PARAMTEXT")) Then
                     Else
                         MsgBox("Invalid Password") : Exit Sub
                     End If

@@ -40,7 +40,7 @@ Partial Public Class FrmSales
                 ' FrmMsgBox is a shared form, so the mask is cleared for the prompts that reuse
                 ' it.
                 FrmMsgBox.TxtInput.PasswordChar = ""
-                If UCase(Trim(MsgReturn)) <> "RATE_PASSWORD_PLACEHOLDER" Then
+                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("RATEPASSWORD", "PARAMTEXT")) Then
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If

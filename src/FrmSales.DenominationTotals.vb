@@ -452,7 +452,7 @@ Partial Public Class FrmSales
             MsgShow = "3"
             FrmMsgBox.ShowDialog()
             FrmMsgBox.TxtInput.PasswordChar = ""
-            If UCase(Trim(MsgReturn)) = "ADMIN_PASSWORD_PLACEHOLDER" Then
+            If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("PURCHASECOSTPASSWORD", "PARAMTEXT")) Then
                 Dim total As Double = 0
                 With MsfSA
                     .Cols(75).Visible = True

@@ -37,7 +37,7 @@ Partial Public Class FrmSales
                         ' The message form is shared, so the mask is cleared after the dialog.
                         ' Otherwise later prompts on that form would also hide their text.
                         FrmMsgBox.TxtInput.PasswordChar = ""
-                        If UCase(Trim(MsgReturn)) <> "ROUNDOFF_PASSWORD" Then
+                        If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("ROUNDOFFPASSWORD", "PARAMTEXT")) Then
                             MsgBox("Invalid Password")
                             Exit Sub
                         End If

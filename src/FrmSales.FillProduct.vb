@@ -72,7 +72,7 @@ Partial Public Class FrmSales
                 FrmMsgBox.TxtInput.PasswordChar = ""
                 ' The entry is trimmed and upper-cased before comparison, so case and surrounding
                 ' spaces do not matter. A wrong entry leaves before any field or panel is touched.
-                If UCase(Trim(MsgReturn)) <> "VRUS2021" Then
+                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("SUPERVISORPASSWORD", "PARAMTEXT")) Then
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If
@@ -84,7 +84,7 @@ Partial Public Class FrmSales
                 MsgShow = "3"
                 FrmMsgBox.ShowDialog()
                 FrmMsgBox.TxtInput.PasswordChar = ""
-                If UCase(Trim(MsgReturn)) <> "SHAS*" Then
+                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("SUPERVISORPASSWORD2", "PARAMTEXT")) Then
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If
@@ -96,7 +96,7 @@ Partial Public Class FrmSales
                 MsgShow = "3"
                 FrmMsgBox.ShowDialog()
                 FrmMsgBox.TxtInput.PasswordChar = ""
-                If UCase(Trim(MsgReturn)) <> "SVMJ" Then
+                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("SUPERVISORPASSWORD3", "PARAMTEXT")) Then
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If
@@ -108,7 +108,7 @@ Partial Public Class FrmSales
                 MsgShow = "3"
                 FrmMsgBox.ShowDialog()
                 FrmMsgBox.TxtInput.PasswordChar = ""
-                If UCase(Trim(MsgReturn)) <> "1*2*3*" Then
+                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("SUPERVISORPASSWORD4", "PARAMTEXT")) Then
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If

@@ -96,7 +96,7 @@ Partial Public Class FrmSales
                     My.Forms.FrmMsgBox.TxtInput.PasswordChar = ChrW(0)
                     ' The entry is upper-cased before the compare, so letter case in the password
                     ' does not matter.
-                    If UCase(Trim(conset.MsgReturn)) = "CHANGE_ME" Then
+                    If UCase(Trim(conset.MsgReturn)) = UCase(conset.SKPARAMCONTROL("AUTHORISEPASSWORD", "PARAMTEXT")) Then
                     Else
                         MsgBox("Invalid Password")
                         Exit Sub

@@ -52,7 +52,7 @@ Partial Public Class FrmSales
                     MsgShow = "3"
                     FrmMsgBox.ShowDialog()
                     FrmMsgBox.TxtInput.PasswordChar = vbNullChar
-                    If UCase(Trim(MsgReturn)) <> "VRUS2021" Then
+                    If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("SUPERVISORPASSWORD", "PARAMTEXT")) Then
                         MsgBox("Invalid Password")
                         Exit Sub
                     End If
@@ -153,7 +153,7 @@ Partial Public Class FrmSales
                                 MsgShow = "3"
                                 FrmMsgBox.ShowDialog()
                                 FrmMsgBox.TxtInput.PasswordChar = vbNullChar
-                                If UCase(Trim(MsgReturn)) <> "VRUS2021" Then
+                                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("SUPERVISORPASSWORD", "PARAMTEXT")) Then
                                     MsgBox("Invalid Password")
                                     Exit Sub
                                 End If

@@ -49,7 +49,7 @@ Partial Public Class FrmSales
             MsgShow = "3"
             FrmMsgBox.ShowDialog()
             FrmMsgBox.TxtInput.PasswordChar = ""
-            If UCase(Trim(MsgReturn)) <> "12" Then
+            If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("BILLAPPROVEPASSWORD", "PARAMTEXT")) Then
                 MsgBox("Invalid Password")
                 Exit Sub
             End If
@@ -195,7 +195,7 @@ ErrHand:
             MsgShow = "3"
             FrmMsgBox.ShowDialog()
             FrmMsgBox.TxtInput.PasswordChar = ""
-            If UCase(Trim(MsgReturn)) <> "CDC" Then
+            If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("DATECHANGEPASSWORD", "PARAMTEXT")) Then
                 MsgBox("Invalid Password")
                 Exit Sub
             End If

@@ -12,7 +12,7 @@ Partial Public Class TransactionRecFrm
         FrmMsgBox.TxtInput.PasswordChar = Chr(0)
         ' Input is trimmed and upper-cased before the compare, so case and surrounding spaces do
         ' not matter. Any mismatch returns before the lot panel is shown or the grid is touched.
-        If UCase(Trim(MsgReturn)) <> "ADMIN_PASSWORD" Then
+        If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("LOTPANELPASSWORD", "PARAMTEXT")) Then
             MsgBox("Invalid Password")
             Exit Sub
         End If
