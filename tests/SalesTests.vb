@@ -493,4 +493,30 @@ Public Class SalesTests
             End Using
         End Try
     End Sub
+
+    ''' <summary>
+    ''' F7 on the estimate time shows the bill's purchase-cost total after the password of its
+    ''' setting (PURCHASECOSTPASSWORD): a changed word is taken and the old one refused.
+    ''' </summary>
+    <Fact>
+    Public Sub CostTotalTakesThePasswordOfItsSetting()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim s As FrmSales = Bill(f)
+        Dim old As Object = Scalar(Main, "select ParamText from PARAMCONTROL where ParamCode='PURCHASECOSTPASSWORD'")
+        Try
+            Exec(Main, "update PARAMCONTROL set ParamText='NEWCOST' where ParamCode='PURCHASECOSTPASSWORD'")
+            Using a As New Answers("OK")
+                Password("newcost")
+                Run(s, "TxtEstTime_KeyDown", s.TxtEstTime, New KeyEventArgs(Keys.F7))
+                Password(CStr(old))
+                Run(s, "TxtEstTime_KeyDown", s.TxtEstTime, New KeyEventArgs(Keys.F7))
+                Assert.Equal(New String() {"Total : 0.00", "Invalid Password"}, a.Shown.ToArray())
+            End Using
+        Finally
+            Exec(Main, "update PARAMCONTROL set ParamText=@t where ParamCode='PURCHASECOSTPASSWORD'", P("@t", old))
+            Using New Answers("Yes")
+                s.Close()
+            End Using
+        End Try
+    End Sub
 End Class
