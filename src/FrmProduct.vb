@@ -672,7 +672,7 @@ ErrDesc:
             MsgShow = "3"
             FrmMsgBox.ShowDialog()
             FrmMsgBox.TxtInput.PasswordChar = ControlChars.NullChar
-            If UCase(Trim(MsgReturn)) = "CHANGEME" Then
+            If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("PRODUCTACTIVEPASSWORD", "PARAMTEXT")) Then
             Else
                 MsgBox("Invalid Password")
                 Exit Sub

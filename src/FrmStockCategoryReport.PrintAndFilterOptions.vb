@@ -93,7 +93,7 @@ Partial Public Class FrmStockCategoryReport
                 excelApp.Visible = True
             Case Keys.T
                 ' The password check ignores case and surrounding spaces.
-                If UCase(Trim(InputBox("Enter the Password"))) = "SKYEAR" Then
+                If UCase(Trim(InputBox("Enter the Password"))) = UCase(SKPARAMCONTROL("YEARENDPASSWORD", "PARAMTEXT")) Then
                     ' Any runtime error from here jumps to L0, so the form is always enabled again
                     ' and the wait form closed.
                     On Error GoTo L0

@@ -173,7 +173,7 @@ Partial Public Class FrmStockInWardReport
             conset.MsgShow = "3"
             FrmMsgBox.ShowDialog()
             FrmMsgBox.TxtInput.PasswordChar = ""
-            If UCase(Trim(conset.MsgReturn)) <> "021" Then
+            If UCase(Trim(conset.MsgReturn)) <> UCase(conset.SKPARAMCONTROL("BRANCHRECEIPTPASSWORD", "PARAMTEXT")) Then
                 MsgBox("Invalid Password")
                 Exit Sub
             End If

@@ -268,7 +268,7 @@ Partial Public Class FrmTagInternalTransfer
                         FrmMsgBox.TxtInput.PasswordChar = ControlChars.NullChar
                         ' The entry is trimmed and upper-cased before the compare, so case and
                         ' surrounding spaces do not matter.
-                        If UCase(Trim(MsgReturn)) <> "DUPLICATE_PRINT_PASSWORD" Then
+                        If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("TRANSFERTAGPRINTPASSWORD", "PARAMTEXT")) Then
                             MsgBox("Invalid Password")
                             Exit Sub
                         End If
@@ -292,7 +292,7 @@ Partial Public Class FrmTagInternalTransfer
                 MsgShow = "3"
                 FrmMsgBox.ShowDialog()
                 FrmMsgBox.TxtInput.PasswordChar = ControlChars.NullChar
-                If UCase(Trim(MsgReturn)) <> "DUPLICATE_PRINT_PASSWORD" Then
+                If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("TRANSFERTAGPRINTPASSWORD", "PARAMTEXT")) Then
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If

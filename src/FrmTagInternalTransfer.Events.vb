@@ -38,7 +38,7 @@ Partial Class FrmTagInternalTransfer
             ' closes.
             FrmMsgBox.TxtInput.PasswordChar = ""
             ' The empty Then branch lets a matching entry fall through to the reload below.
-            If UCase(Trim(MsgReturn)) = "123*" Then
+            If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("EDITPASSWORD", "PARAMTEXT")) Then
             Else
                 MsgBox("Invalid Password")
                 Exit Sub
@@ -263,7 +263,7 @@ Partial Class FrmTagInternalTransfer
             ' The message dialog is shared, so the mask is cleared for its next caller.
             FrmMsgBox.TxtInput.PasswordChar = ""
 
-            If UCase(Trim(MsgReturn)) <> "VRUS2021" Then
+            If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("SUPERVISORPASSWORD", "PARAMTEXT")) Then
                 MsgBox("Invalid Password")
                 Exit Sub
             End If

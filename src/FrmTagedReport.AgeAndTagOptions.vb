@@ -176,7 +176,7 @@ Partial Public Class FrmTagedReport
             FrmMsgBox.TxtInput.PasswordChar = ""
             ' The entry is trimmed and upper-cased before comparing, so case and surrounding
             ' spaces are ignored.
-            If UCase(Trim(MsgReturn)) <> "SKPCD" Then
+            If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("TAGPCDETAILSPASSWORD", "PARAMTEXT")) Then
                 ChkPCDetails.Checked = False
                 MsgBox("Invalid Password")
                 Exit Sub

@@ -151,7 +151,7 @@ Partial Public Class FrmTagedScan
             FrmMsgBox.TxtInput.PasswordChar = ""
             ' The input is trimmed and upper-cased before the comparison, so letter case and
             ' surrounding spaces are ignored.
-            If UCase(Trim(MsgReturn)) <> "RELEASE_PASSWORD" Then
+            If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("TAGRELEASEPASSWORD", "PARAMTEXT")) Then
                 MsgBox("Invalid Password")
                 Exit Sub
             End If

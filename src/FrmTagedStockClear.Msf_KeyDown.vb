@@ -246,7 +246,7 @@ PrintOver1:
                     FrmMsgBox.TxtInput.PasswordChar = Chr(0)
                     ' The entered password is trimmed and upper-cased before the comparison, so
                     ' case does not matter.
-                    If UCase(Trim(conSet.MsgReturn)) <> "PASSWORD_PLACEHOLDER" Then
+                    If UCase(Trim(conSet.MsgReturn)) <> UCase(conSet.SKPARAMCONTROL("OVERRIDEPASSWORD", "PARAMTEXT")) Then
                         MsgBox("Invalid Password", vbOKOnly)
                         Exit Sub
                     End If

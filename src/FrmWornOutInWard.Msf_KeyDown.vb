@@ -204,8 +204,8 @@ Partial Public Class FrmWornOutInWard
                 FrmMsgBox.ShowDialog()
                 ' The mask is cleared again so later uses of FrmMsgBox show typed text.
                 FrmMsgBox.TxtInput.PasswordChar = Chr(0)
-                ' The reply is trimmed and upper-cased before it is compared with the fixed code.
-                If Not UCase(Trim(MsgReturn)) = "021" Then
+                ' The reply is trimmed and upper-cased before it is compared with its setting.
+                If Not UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("BRANCHRECEIPTPASSWORD", "PARAMTEXT")) Then
                     MsgBox("Invalid Password") : Exit Sub
                 End If
                 ' This is the latest session date for project 4. A transaction date after it is

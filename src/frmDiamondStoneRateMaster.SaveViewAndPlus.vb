@@ -188,8 +188,8 @@ Partial Public Class frmDiamondStoneRateMaster
         FrmMsgBox.ShowDialog()
         FrmMsgBox.TxtInput.PasswordChar = ""
         If UCase(Trim(conset.compcode)) = "SRRH0" Or UCase(Trim(conset.compcode)) = "SRRA4" Or UCase(Trim(conset.compcode)) = "SRRE8" Or UCase(Trim(conset.compcode)) = "SRRI0" Or UCase(Trim(conset.compcode)) = "SRRC8" Then
-            If UCase(Trim(conset.MsgReturn)) <> "VRUS2021" Then MsgBox("Invalid Password") : Exit Sub
-        ElseIf UCase(Trim(conset.MsgReturn)) <> "WASPLU" Then
+            If UCase(Trim(conset.MsgReturn)) <> UCase(conset.SKPARAMCONTROL("SUPERVISORPASSWORD", "PARAMTEXT")) Then MsgBox("Invalid Password") : Exit Sub
+        ElseIf UCase(Trim(conset.MsgReturn)) <> UCase(conset.SKPARAMCONTROL("RATEPLUSPASSWORD", "PARAMTEXT")) Then
             MsgBox("Invalid Password") : Exit Sub
         End If
         If ChkMaster.Checked = False And ChkStock.Checked = False Then MsgBox("Invalid Selection Master and Stock") : Exit Sub

@@ -17,15 +17,15 @@ Partial Public Class frmHmcharges
         FrmMsgBox.ShowDialog()
         FrmMsgBox.TxtInput.PasswordChar = ""
         ' The password is compared trimmed and upper-cased, so case and surrounding spaces are
-        ' ignored. Which fixed password is accepted depends on the company code.
+        ' ignored. Which password setting is asked for depends on the company code.
         If UCase(Trim(conset.compcode)) = "SRRH0" Or UCase(Trim(conset.compcode)) = "SRRA4" Or UCase(Trim(conset.compcode)) = "SRRE8" Or UCase(Trim(conset.compcode)) = "SRRI0" Or UCase(Trim(conset.compcode)) = "SRRC8" Then
-            If UCase(Trim(conset.MsgReturn)) = "VRUS2021" Then
+            If UCase(Trim(conset.MsgReturn)) = UCase(conset.SKPARAMCONTROL("SUPERVISORPASSWORD", "PARAMTEXT")) Then
             Else
                 MsgBox("Invalid Password")
                 Exit Sub
             End If
         Else
-            If UCase(Trim(conset.MsgReturn)) = "WASPLU" Then
+            If UCase(Trim(conset.MsgReturn)) = UCase(conset.SKPARAMCONTROL("RATEPLUSPASSWORD", "PARAMTEXT")) Then
             Else
                 MsgBox("Invalid Password")
                 Exit Sub

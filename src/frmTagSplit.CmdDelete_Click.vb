@@ -15,7 +15,7 @@ Partial Public Class frmTagSplit
         FrmMsgBox.TxtInput.PasswordChar = ""
         ' The entry is trimmed and uppercased before the compare, so spaces and letter case are
         ' ignored.
-        If UCase(Trim(MsgReturn)) <> "123*" Then
+        If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("EDITPASSWORD", "PARAMTEXT")) Then
             MsgBox("Invalid Password")
             Exit Sub
         End If

@@ -254,7 +254,7 @@ Partial Public Class frmTagSplit
             FrmMsgBox.TxtInput.PasswordChar = ""
             ' The full branch list is loaded only when the dialog returns the expected entry.
             ' Anything else exits without changing the list.
-            If UCase(Trim(MsgReturn)) = "123*" Then
+            If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("EDITPASSWORD", "PARAMTEXT")) Then
             Else
                 MsgBox("Invalid Password")
                 Exit Sub

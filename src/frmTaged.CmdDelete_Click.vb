@@ -20,7 +20,7 @@ Partial Public Class frmTaged
         FrmMsgBox.TxtInput.PasswordChar = ""
         ' The input is trimmed and upper-cased before the compare, so case and surrounding spaces
         ' do not matter. A cancelled or empty entry fails.
-        If UCase(Trim(MsgReturn)) = "123*" Then
+        If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("EDITPASSWORD", "PARAMTEXT")) Then
         Else
             MsgBox("Invalid Password")
             Exit Sub

@@ -83,7 +83,7 @@ Partial Class frmTaged
             ' closes.
             FrmMsgBox.TxtInput.PasswordChar = ""
             ' The empty Then branch lets a matching entry fall through to the reload below.
-            If UCase(Trim(MsgReturn)) = "123*" Then
+            If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("EDITPASSWORD", "PARAMTEXT")) Then
             Else
                 MsgBox("Invalid Password")
                 Exit Sub
@@ -458,13 +458,13 @@ Partial Class frmTaged
             FrmMsgBox.ShowDialog()
             FrmMsgBox.TxtInput.PasswordChar = ""
             If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Or UCase(Trim(compcode)) = "SRR83" Then
-                If UCase(Trim(MsgReturn)) = "123*" Then
+                If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("EDITPASSWORD", "PARAMTEXT")) Then
                 Else
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If
             Else
-                If UCase(Trim(MsgReturn)) = "123*" Then
+                If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("EDITPASSWORD", "PARAMTEXT")) Then
                 Else
                     MsgBox("Invalid Password")
                     Exit Sub
@@ -810,7 +810,7 @@ Partial Class frmTaged
                         FrmMsgBox.TxtInput.PasswordChar = ""
                         ' The entry is trimmed and upper-cased before the comparison. Any mismatch
                         ' stops the edit before either table is touched.
-                        If UCase(Trim(conset.MsgReturn)) <> "SM1937" Then
+                        If UCase(Trim(conset.MsgReturn)) <> UCase(conset.SKPARAMCONTROL("TAGEDITPASSWORD", "PARAMTEXT")) Then
                             Dim Mst1 As String
                             Mst1 = "Invalid Password"
                             MsgBox(Mst1)
@@ -1045,7 +1045,7 @@ REMOVE_ADDITIONAL:
                         FrmMsgBox.TxtInput.PasswordChar = Chr(0)  '("")
                         ' The reply is trimmed and upper-cased before comparing, so case and
                         ' surrounding spaces do not matter.
-                        If UCase(Trim(MsgReturn)) <> "SM1937" Then
+                        If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("TAGEDITPASSWORD", "PARAMTEXT")) Then
                             MsgBox("Invalid Password")
                             Exit Sub
                         End If

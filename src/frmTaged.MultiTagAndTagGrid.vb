@@ -45,7 +45,7 @@ Partial Public Class frmTaged
                         FrmMsgBox.ShowDialog()
                         ' FrmMsgBox is shared, so the mask is cleared again for its later uses.
                         FrmMsgBox.TxtInput.PasswordChar = ""
-                        If Not UCase(Trim(MsgReturn)) = "PUR2024" Then
+                        If Not UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("TAGPRINTWASTAGEPASSWORD", "PARAMTEXT")) Then
                             MsgBox("Invalid Password")
                             Exit Sub
                         End If
@@ -76,7 +76,7 @@ Partial Public Class frmTaged
                     msgShow = "3"
                     FrmMsgBox.ShowDialog()
                     FrmMsgBox.TxtInput.PasswordChar = ""
-                    If Not UCase(Trim(MsgReturn)) = "PUR2024" Then
+                    If Not UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("TAGPRINTWASTAGEPASSWORD", "PARAMTEXT")) Then
                         MsgBox("Invalid Password")
                         Exit Sub
                     End If

@@ -100,7 +100,7 @@ Partial Public Class frmTaged
             MsgShow = "3"
             FrmMsgBox.ShowDialog()
             FrmMsgBox.TxtInput.PasswordChar = ""
-            If UCase(Trim(MsgReturn)) <> "PUR2024" Then
+            If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("TAGPRINTWASTAGEPASSWORD", "PARAMTEXT")) Then
                 MsgBox("Invalid Password")
                 Exit Sub
             End If
@@ -195,7 +195,7 @@ Partial Public Class frmTaged
             MsgShow = "3"
             FrmMsgBox.ShowDialog()
             FrmMsgBox.TxtInput.PasswordChar = ""
-            If UCase(Trim(MsgReturn)) = "123*" Then
+            If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("EDITPASSWORD", "PARAMTEXT")) Then
             Else
                 MsgBox("Invalid Password")
                 Exit Sub
@@ -265,7 +265,7 @@ Partial Public Class frmTaged
             MsgShow = "3"
             FrmMsgBox.ShowDialog()
             FrmMsgBox.TxtInput.PasswordChar = ""
-            If UCase(Trim(MsgReturn)) <> "1*2*3*" Then
+            If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("SUPERVISORPASSWORD4", "PARAMTEXT")) Then
                 MsgBox("Invalid Password")
                 Exit Sub
             End If

@@ -26,7 +26,7 @@ Partial Public Class frmTaged
                     ' would stay on for later prompts.
                     My.Forms.FrmMsgBox.TxtInput.PasswordChar = ""
                     ' Trim and UCase make the check ignore case and surrounding spaces.
-                    If UCase(Trim(MsgReturn)) <> "CHANGE_ME" Then
+                    If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("AUTHORISEPASSWORD", "PARAMTEXT")) Then
                         MsgBox("Invalid Password")
                         Exit Sub
                     End If
@@ -55,7 +55,7 @@ Partial Public Class frmTaged
                     MsgShow = "3"
                     My.Forms.FrmMsgBox.ShowDialog()
                     My.Forms.FrmMsgBox.TxtInput.PasswordChar = ""
-                    If UCase(Trim(MsgReturn)) <> "CHANGE_ME" Then
+                    If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("AUTHORISEPASSWORD", "PARAMTEXT")) Then
                         MsgBox("Invalid Password")
                         Exit Sub
                     End If

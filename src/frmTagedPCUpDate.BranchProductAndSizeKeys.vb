@@ -20,7 +20,7 @@ Partial Public Class frmTagedPCUpDate
             ' closes.
             FrmMsgBox.TxtInput.PasswordChar = ""
             ' The empty Then branch lets a matching entry fall through to the reload below.
-            If UCase(Trim(MsgReturn)) = "123*" Then
+            If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("EDITPASSWORD", "PARAMTEXT")) Then
             Else
                 MsgBox("Invalid Password")
                 Exit Sub
@@ -116,13 +116,13 @@ Partial Public Class frmTagedPCUpDate
             FrmMsgBox.ShowDialog()
             FrmMsgBox.TxtInput.PasswordChar = ""
             If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Or UCase(Trim(compcode)) = "SRR83" Then
-                If UCase(Trim(MsgReturn)) = "123*" Then
+                If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("EDITPASSWORD", "PARAMTEXT")) Then
                 Else
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If
             Else
-                If UCase(Trim(MsgReturn)) = "123*" Then
+                If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("EDITPASSWORD", "PARAMTEXT")) Then
                 Else
                     MsgBox("Invalid Password")
                     Exit Sub

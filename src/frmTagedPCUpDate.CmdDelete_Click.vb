@@ -11,7 +11,7 @@ Partial Public Class frmTagedPCUpDate
         MsgShow = "3"
         FrmMsgBox.ShowDialog()
         FrmMsgBox.TxtInput.PasswordChar = ""
-        If VB.UCase(VB.Trim(MsgReturn)) = "123*" Then
+        If VB.UCase(VB.Trim(MsgReturn)) = VB.UCase(SKPARAMCONTROL("EDITPASSWORD", "PARAMTEXT")) Then
         Else
             MsgBox("Invalid Password")
             Exit Sub

@@ -55,7 +55,7 @@ Partial Public Class frmTagedPCUpDate
                         FrmMsgBox.TxtInput.PasswordChar = ""
                         ' The entry is trimmed and upper-cased before the comparison. Any mismatch
                         ' stops the edit before either table is touched.
-                        If UCase(Trim(conset.MsgReturn)) <> "SM1937" Then
+                        If UCase(Trim(conset.MsgReturn)) <> UCase(conset.SKPARAMCONTROL("TAGEDITPASSWORD", "PARAMTEXT")) Then
                             Dim Mst1 As String
                             Mst1 = "Invalid Password"
                             MsgBox(Mst1)

@@ -25,7 +25,7 @@ Partial Public Class frmTagedPCUpDate
                     FrmMsgBox.TxtInput.PasswordChar = ""
                     ' The typed value is trimmed and upper-cased before comparing, so case and
                     ' surrounding spaces do not matter.
-                    If Not UCase(Trim(MsgReturn)) = "<DUPLICATE_TAG_PASSWORD>" Then
+                    If Not UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("DUPLICATETAGPRINTPASSWORD", "PARAMTEXT")) Then
                         MsgBox("Invalid Password")
                         Exit Sub
                     End If
@@ -45,7 +45,7 @@ Partial Public Class frmTagedPCUpDate
                 MsgShow = "3"
                 FrmMsgBox.ShowDialog()
                 FrmMsgBox.TxtInput.PasswordChar = ""
-                If Not UCase(Trim(MsgReturn)) = "<BULK_TAG_PASSWORD>" Then
+                If Not UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("BULKTAGPRINTPASSWORD", "PARAMTEXT")) Then
                     MsgBox("Invalid Password")
                     Exit Sub
                 End If

@@ -185,7 +185,7 @@ Partial Public Class frmTagedPCUpDate
                         FrmMsgBox.TxtInput.PasswordChar = Chr(0)  '("")
                         ' The reply is trimmed and upper-cased before comparing, so case and
                         ' surrounding spaces do not matter.
-                        If UCase(Trim(MsgReturn)) <> "SM1937" Then
+                        If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("TAGEDITPASSWORD", "PARAMTEXT")) Then
                             MsgBox("Invalid Password")
                             Exit Sub
                         End If

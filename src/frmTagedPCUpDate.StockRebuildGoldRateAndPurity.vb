@@ -103,7 +103,7 @@ Partial Public Class frmTagedPCUpDate
             ' The message dialog is shared, so the mask is cleared for its next caller.
             FrmMsgBox.TxtInput.PasswordChar = ""
 
-            If UCase(Trim(MsgReturn)) <> "VRUS2021" Then
+            If UCase(Trim(MsgReturn)) <> UCase(SKPARAMCONTROL("SUPERVISORPASSWORD", "PARAMTEXT")) Then
                 MsgBox("Invalid Password")
                 Exit Sub
             End If
@@ -200,7 +200,7 @@ Partial Public Class frmTagedPCUpDate
             FrmMsgBox.TxtInput.PasswordChar = ""
 
             ' F3 loads every active branch, but only after the password check.
-            If UCase(Trim(MsgReturn)) = "123*" Then
+            If UCase(Trim(MsgReturn)) = UCase(SKPARAMCONTROL("EDITPASSWORD", "PARAMTEXT")) Then
 
             Else
                 MsgBox("Invalid Password")
