@@ -246,6 +246,9 @@ Public Class MasterTests
         Exec("DDDDDMAIN", "insert into SubProduct (SubCode,Procode,SubProName,Active) values (@c,1,@n,'Y'); insert into Customer (CusCode,CusName) values (@c,@n); insert into TagType (TagTypeCode,Type,Active) values (@c,@n,'Y');" &
              " insert into HMMCWastage (CusCode,SubCode,Procode,Branch,SizeCode,TagType,FromWeight,ToWeight,WasPer,Mcgm,HMPer,de) values (@c,@c,1,1,0,@c,1,3,8,100,0,'N')", P("@c", code), P("@n", "DSP TEST " & code))
         Exec("DDDDD2627", "insert into Taged (TagId,Branch,SubCode,Procode,TagType,RDate,Pieces,GrsWeight,NetWeight,WasPer,MCGm) values (@t,1,@c,1,@c,@r,1,2,2,8,0)", P("@t", "DSP" & code), P("@c", code), P("@r", Now.Date))
+        ' The password is the setting RATEPLUSPASSWORD: a new word is taken and the old one refused.
+        Dim word As Object = Scalar("DDDDDMAIN", "select ParamText from ParamControl where ParamCode='RATEPLUSPASSWORD'")
+        Exec("DDDDDMAIN", "update ParamControl set ParamText='NEWPLUS' where ParamCode='RATEPLUSPASSWORD'")
         Try
             OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.frmDiamondStoneRateMaster)
             Dim screen As frmDiamondStoneRateMaster = Global.OBVITO.My.MyProject.Forms.frmDiamondStoneRateMaster
@@ -264,12 +267,12 @@ Public Class MasterTests
             screen.CboHMPlus.Text = "%" : screen.TxtHMPlus.Text = "5"
             screen.ChkMaster.Checked = True : screen.ChkStock.Checked = True
             Dim box As New Answers("OK")
-            Using pass As Timer = Password("NOT IT")
+            Using pass As Timer = Password("wasplu")
                 Click(screen, "CmdPlus")
             End Using
             box.Dispose()
             Assert.Equal({"Invalid Password"}, box.Shown.ToArray())
-            Using yes As New Answers("Yes", "OK"), pass As Timer = Password("wasplu")
+            Using yes As New Answers("Yes", "OK"), pass As Timer = Password("newplus")
                 Click(screen, "CmdPlus")
             End Using
             ' The hallmark charge, 0 in the rate, stays 0; so does the tag's making charge.
@@ -282,6 +285,7 @@ Public Class MasterTests
         Finally
             Exec("DDDDDMAIN", "delete from HMMCWastage where SubCode=@c; delete from SubProduct where SubCode=@c; delete from Customer where CusCode=@c; delete from TagType where TagTypeCode=@c", P("@c", code))
             Exec("DDDDD2627", "delete from Taged where SubCode=@c", P("@c", code))
+            Exec("DDDDDMAIN", "update ParamControl set ParamText=@w where ParamCode='RATEPLUSPASSWORD'", P("@w", word))
         End Try
     End Sub
 
