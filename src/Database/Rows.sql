@@ -138,6 +138,8 @@ if not exists (select * from PARAMCONTROL where ParamCode='RELEASEPASSWORD')
 insert into PARAMCONTROL (ParamCode,ParamText) values ('RELEASEPASSWORD','UPDR')
 if not exists (select * from PARAMCONTROL where ParamCode='RELEASEPASSWORD2')
 insert into PARAMCONTROL (ParamCode,ParamText) values ('RELEASEPASSWORD2','SMVR2021')
+GO
+
 -- The passwords of the savings screens (new account, transaction, closing).
 if not exists (select * from PARAMCONTROL where ParamCode='CUSTOMERPWDRESETPASSWORD')
 insert into PARAMCONTROL (ParamCode,ParamText) values ('CUSTOMERPWDRESETPASSWORD','NEWBRANCH1382')
@@ -155,6 +157,9 @@ if not exists (select * from PARAMCONTROL where ParamCode='SAVBONUSPASSWORD')
 insert into PARAMCONTROL (ParamCode,ParamText) values ('SAVBONUSPASSWORD','YOUR_SUPERVISOR_PASSWORD_A')
 if not exists (select * from PARAMCONTROL where ParamCode='SAVBONUSPASSWORD2')
 insert into PARAMCONTROL (ParamCode,ParamText) values ('SAVBONUSPASSWORD2','YOUR_SUPERVISOR_PASSWORD_B')
+GO
+
+-- The passwords of goldsmith issue and receipt, repairs, purchases and melting.
 if not exists (select * from PARAMCONTROL where ParamCode='MELTINGUPDATEPASSWORD')
 insert into PARAMCONTROL (ParamCode,ParamText) values ('MELTINGUPDATEPASSWORD','SP')
 if not exists (select * from PARAMCONTROL where ParamCode='REPAIRDELETEPASSWORD')
@@ -171,6 +176,8 @@ if not exists (select * from PARAMCONTROL where ParamCode='MELTINGYEARENDPASSWOR
 insert into PARAMCONTROL (ParamCode,ParamText) values ('MELTINGYEARENDPASSWORD','YEAR_END_PASSWORD')
 if not exists (select * from PARAMCONTROL where ParamCode='SMITHBALANCEYEARENDPASSWORD')
 insert into PARAMCONTROL (ParamCode,ParamText) values ('SMITHBALANCEYEARENDPASSWORD','<YEAR_END_PASSWORD>')
+GO
+
 -- The passwords of sales, estimates and orders.
 if not exists (select * from PARAMCONTROL where ParamCode='ESTIMATERATEMETHODPASSWORD')
 insert into PARAMCONTROL (ParamCode,ParamText) values ('ESTIMATERATEMETHODPASSWORD','<PASSWORD_1>')
@@ -214,6 +221,9 @@ if not exists (select * from PARAMCONTROL where ParamCode='DATECHANGEPASSWORD')
 insert into PARAMCONTROL (ParamCode,ParamText) values ('DATECHANGEPASSWORD','CDC')
 if not exists (select * from PARAMCONTROL where ParamCode='LOTPANELPASSWORD')
 insert into PARAMCONTROL (ParamCode,ParamText) values ('LOTPANELPASSWORD','ADMIN_PASSWORD')
+GO
+
+-- The passwords of tagging, stock and the rate masters.
 if not exists (select * from PARAMCONTROL where ParamCode='TAGEDITPASSWORD')
 insert into PARAMCONTROL (ParamCode,ParamText) values ('TAGEDITPASSWORD','SM1937')
 if not exists (select * from PARAMCONTROL where ParamCode='TAGPRINTWASTAGEPASSWORD')
