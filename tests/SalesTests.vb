@@ -506,10 +506,12 @@ Public Class SalesTests
         Try
             Exec(Main, "update PARAMCONTROL set ParamText='NEWCOST' where ParamCode='PURCHASECOSTPASSWORD'")
             Using a As New Answers("OK")
-                Password("newcost")
-                Run(s, "TxtEstTime_KeyDown", s.TxtEstTime, New KeyEventArgs(Keys.F7))
-                Password(CStr(old))
-                Run(s, "TxtEstTime_KeyDown", s.TxtEstTime, New KeyEventArgs(Keys.F7))
+                Using pass As Timer = Password("newcost")
+                    Run(s, "TxtEstTime_KeyDown", s.TxtEstTime, New KeyEventArgs(Keys.F7))
+                End Using
+                Using pass As Timer = Password(CStr(old))
+                    Run(s, "TxtEstTime_KeyDown", s.TxtEstTime, New KeyEventArgs(Keys.F7))
+                End Using
                 Assert.Equal(New String() {"Total : 0.00", "Invalid Password"}, a.Shown.ToArray())
             End Using
         Finally
