@@ -568,7 +568,7 @@ L0:
     End Sub
 
     ' The values of the text fields go into Save's statements as parameters, as name and value
-    ' pairs for SKParams: SaveParam keeps Value as the parameter Name and gives Name back for the
+    ' pairs for SKParams: SaveParam keeps Value under the parameter Name and gives Name back for the
     ' statement's text.
     Private SaveParams As New List(Of Object)
 
