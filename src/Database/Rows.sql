@@ -159,6 +159,14 @@ if not exists (select * from PARAMCONTROL where ParamCode='SAVBONUSPASSWORD2')
 insert into PARAMCONTROL (ParamCode,ParamText) values ('SAVBONUSPASSWORD2','YOUR_SUPERVISOR_PASSWORD_B')
 GO
 
+-- The user and password of the remote chit database that the savings transaction's cell
+-- database export writes to.
+if not exists (select * from PARAMCONTROL where ParamCode='SAVCELLDBUSER')
+insert into PARAMCONTROL (ParamCode,ParamText) values ('SAVCELLDBUSER','Solrera_chit')
+if not exists (select * from PARAMCONTROL where ParamCode='SAVCELLDBPASSWORD')
+insert into PARAMCONTROL (ParamCode,ParamText) values ('SAVCELLDBPASSWORD','CHIT_DB_PASSWORD')
+GO
+
 -- The passwords of goldsmith issue and receipt, repairs, purchases and melting.
 if not exists (select * from PARAMCONTROL where ParamCode='MELTINGUPDATEPASSWORD')
 insert into PARAMCONTROL (ParamCode,ParamText) values ('MELTINGUPDATEPASSWORD','SP')
