@@ -36,12 +36,13 @@ Partial Public Class frmSavTransaction
         Dim Namtchit As String
         conn = New SqlConnection
         ' The remote connection string is built from MainStr by swapping server, database, user
-        ' and password. A part whose text does not occur in MainStr stays as it was.
+        ' and password; the user and password are the SAVCELLDBUSER and SAVCELLDBPASSWORD
+        ' settings. A part whose text does not occur in MainStr stays as it was.
         Namtchit = MainStr
         Namtchit = Replace(Namtchit, Trim(server), "chit-server.example")
         Namtchit = Replace(Namtchit, compcode & "MAIN", "solrera_chit")
-        Namtchit = Replace(Namtchit, "=sa;", "=Solrera_chit;")
-        Namtchit = Replace(Namtchit, Trim(pass), "CHIT_DB_PASSWORD")
+        Namtchit = Replace(Namtchit, "=sa;", "=" & SKPARAMCONTROL("SAVCELLDBUSER", "PARAMTEXT") & ";")
+        Namtchit = Replace(Namtchit, Trim(pass), SKPARAMCONTROL("SAVCELLDBPASSWORD", "PARAMTEXT"))
 
         conn.ConnectionString = Namtchit
 
