@@ -27,9 +27,9 @@ Partial Public Class frmSavTransaction
     End Sub
 
     Private Sub CmdHandExport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdHandExport.Click
-        ' Only this company is offered the cell-database export first; answering No falls through
-        ' to the normal agent pick.
-        If UCase(Trim(compcode)) = "ANNAI" Then
+        ' Only this company is offered the cell-database export first, the one company
+        ' SavingsCellData runs for; answering No falls through to the normal agent pick.
+        If UCase(Trim(compcode)) = "SOLRERA" Then
             If MsgBox("Do You Want Export Cell Database", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 SavingsCellData()
                 Exit Sub

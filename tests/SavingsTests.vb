@@ -501,6 +501,23 @@ Public Class SavingsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub TransactionHandExportOffersTheCellDatabaseToItsCompany()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim screen As frmSavTransaction = Global.OBVITO.My.MyProject.Forms.frmSavTransaction
+        TestSupport.OpenAsMenu(f, screen)
+        Dim company As String = conset.compcode
+        Try
+            ' The cell database is that company's own; No goes on to the agent pick.
+            conset.compcode = "SOLRERA"
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.No, Sub() TaggingTests.Invoke(screen, "CmdHandExport_Click", screen.CmdHandExport, EventArgs.Empty))
+            Assert.Equal({"Do You Want Export Cell Database"}, seen.ToArray())
+        Finally
+            conset.compcode = company
+            screen.Close()
+        End Try
+    End Sub
+
     ' ---- Savings closing (MnuSavingsClosing) and its estimate (MnuEstSavClosing) ----
 
     Private Shared Function OpenClosing(ByVal f As MainForm, ByVal caption As String) As FrmSavClosing
