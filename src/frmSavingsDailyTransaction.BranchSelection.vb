@@ -27,6 +27,7 @@ Partial Public Class frmSavingsDailyTransaction
                 ' Latest RecDate per SAVNO across savtran and savtranl, ignoring rows marked
                 ' deleted. UNION merges pairs that appear in both tables.
                 tempCode = "select Max(RecDate) RecDate,SAVNO into  " & RepTranDB & ".Dbo.SKSavTranPD" & Node_ID & " from " & TranDb & ".dbo.savtran WHERE ISNULL(de,'')<>'Y' GROUP BY SAVNO union select Max(RecDate) as RecDate,SAVNO from " & TranDb & ".dbo.savtranl WHERE ISNULL(de,'')<>'Y' GROUP BY SAVNO"
+                Call ConSet.SKCREATE(tempCode, TranCon)
 
                 ' An empty or "0," code list means no scheme filter, so every open account counts.
                 If Trim(TCusCode) = "" Then

@@ -170,6 +170,25 @@ Public Class SavingsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub DailyTransactionBranchEnterFillsTheLatestReceiptOfEachAccount()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 8, 12), 2500D, 3)   ' receipts on 12 Aug, Sep, Oct
+        f.Picture1.Visible = False
+        f.VISIBLES()
+        conset.HeadOffice = True
+        Dim screen As frmSavingsDailyTransaction = Global.OBVITO.My.MyProject.Forms.frmSavingsDailyTransaction
+        screen.Show()
+        Try
+            ' Enter in the branch list remakes the work table of each account's last receipt.
+            TaggingTests.Key(screen, "CboBranch_KeyDown", screen.CboBranch, Keys.Enter)
+            Assert.Equal(New Date(2026, 10, 12), CDate(Scalar(conset.RepTranDB, "select RecDate from SKSavTranPD" & conset.Node_ID & " where SAVNO=@v", P("@v", acc.SavNo))))
+        Finally
+            screen.Close()
+            conset.HeadOffice = False
+        End Try
+    End Sub
+
     ' ---- Savings abstract report (MnuAbstructReport) ----
 
     <Fact>
