@@ -180,6 +180,8 @@ Partial Public Class FrmMelting
     Private Sub MsfSR_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MsfWastage.KeyDown
         Dim Row As Integer
         With MsfWastage
+            ' Only the sales returns bound by FillDatas have a Sele column; a new entry's grid has none.
+            If .DataSource Is Nothing Then Exit Sub
             Row = 0
             If e.KeyCode = Keys.Space Then
                 Row = .Row

@@ -316,6 +316,23 @@ Public Class OldGoldTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub MeltingWastageGridOfANewEntryTakesTheSelectionKeys()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            Dim melting As FrmMelting = Global.OBVITO.My.MyProject.Forms.FrmMelting
+            OpenAsMenu(f, melting)
+            ' A new entry's wastage grid has no Sele column for Space or Ctrl+A to mark.
+            melting.MsfWastage.Row = 1
+            Raise(melting, "MsfSR_KeyDown", melting.MsfWastage, New KeyEventArgs(Keys.Space))
+            Raise(melting, "MsfSR_KeyDown", melting.MsfWastage, New KeyEventArgs(Keys.A Or Keys.Control))
+            Assert.Equal("Wastage", CStr(melting.MsfWastage.Item(0, 1)))
+            Assert.Equal(2, melting.MsfWastage.Rows.Count)
+            melting.Close()
+        End Using
+    End Sub
+
     ''' <summary>
     ''' The old item list of the separating screen, opened by a double click on the item column of
     ''' the entry grid (or of the transfer grid): the kept weight it lists for an item whose sub
