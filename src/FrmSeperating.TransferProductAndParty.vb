@@ -189,6 +189,18 @@ Partial Public Class FrmSeperating
             MainForm.RSS = MainForm.StrSql.ExecuteReader
             If MainForm.RSS.Read Then
             End If
+            ' Issued pure weight of a converted purchase is divided by the party's purity as a
+            ' fraction (92 gives 0.92); a null purity reads as 100 and no AcHeadMaster row leaves 1.
+            MainForm.StrSql = New SqlCommand("select isnull(Purity,100) Purity from AcHeadMaster where cuscode=@CusCode", TranCon)
+            MainForm.StrSql.Parameters.AddWithValue("@CusCode", Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))))
+            If MainForm.StrSql.Connection.State Then
+                MainForm.StrSql.Connection.Close()
+            End If
+            MainForm.StrSql.Connection.Open()
+            drr = MainForm.StrSql.ExecuteReader
+            I = 1
+            If drr.Read Then I = drr.Item("Purity") / 100
+            drr.Close()
             MainForm.StrSql = New SqlCommand("select Sum(case isnull(ConvertString,'') when '' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WR' then (case when RecIss='I' then isnull(Amount,0) else -isnull(Amount,0) end) when 'WC' then (case when RecIss='R' then isnull(Amount,0) else -isnull(Amount,0) end) else 0 End) Amount" + _
                                                     ",Sum(case isnull(ConvertString,'') when 'WC' then (case when RecIss='R' then isnull(Pureweight,0) else -round(isnull(Pureweight,0)/" & Val(I) & ",3) end) when 'WR' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(I) & ",3) end) when 'CW' then (case when RecIss='R' then isnull(PureWeight,0) else -round(isnull(PureWeight,0)/" & Val(I) & ",3) END)    else 0 End) Weight " + _
                                                      " from DPurchase where cuscode=" & Val(Trim(Mid(CmbParty.Text, InStr(Trim(CmbParty.Text), "`") + 1))) & "   and isnull(de,'')<>'Y' ", TranCon)
