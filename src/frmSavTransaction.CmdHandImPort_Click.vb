@@ -5,7 +5,7 @@ Partial Public Class frmSavTransaction
     ''' <summary>
     ''' Imports unposted device collections and lists receipts for open accounts not yet in SavTran.
     ''' It then posts a receipt and an issue entry per row under the BControl lock, with one
-    ''' transaction per database, and marks the device rows posted.
+    ''' transaction per database, and marks those device rows posted.
     ''' </summary>
     Private Sub CmdHandImPort_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdHandImPort.Click
         Dim Sqlcom As SqlCommand
@@ -510,13 +510,6 @@ lineloop:
         ' Releases the lock and stores the last RefNo used, inside the same transaction.
         Sqlcom1.CommandText = ("Update Bcontrol set Lok='N',RefNo=" & NewRefno)
         Sqlcom1.ExecuteNonQuery()
-        Dt1 = New DataTable
-        ' Fill runs the update against the device database and marks every Transact row posted,
-        ' including rows filtered out or skipped above. It runs outside both SQL transactions and
-        ' before they commit.
-        Ada1 = New OleDb.OleDbDataAdapter("update Transact set Post=1", Con)
-        cmd1 = New OleDb.OleDbCommandBuilder(Ada1)
-        Ada1.Fill(Dt1)
 ' Reached both after an error and by falling through on success; an empty Err.Description means
 ' success. Yes rolls back, if the transactions were begun, and restarts from reading the device
 ' database. No rolls back and leaves.
@@ -544,6 +537,17 @@ lineok:
         ' The transaction database commits first, then the main database.
         SqlTran1.Commit()
         SqlTran.Commit()
+        ' Committed: an error from here on must not roll back.
+        cond = 0
+        ' Only the device rows listed and posted above are marked posted, by their receipt number,
+        ' and only once both transactions have committed. Rows filtered out or skipped (the new
+        ' accounts' N rows among them, which the new savings screen takes) stay unposted.
+        Dim PostCmd As New OleDb.OleDbCommand("update Transact set Post=1 where ReceiptNo=?", Con)
+        PostCmd.Parameters.AddWithValue("ReceiptNo", 0.0)
+        For Counter = 0 To LstView.Items.Count - 1
+            PostCmd.Parameters(0).Value = Val(LstView.Items(Counter).SubItems(18).Text)
+            PostCmd.ExecuteNonQuery()
+        Next
         ' The agent name shown is the one from the last row listed.
         MsgBox("Import Over for " & UCase(Trim(Savagentnm)) & " TotNos : " & TotNos & " Total Amount : " & TotAmount)
         cls()
