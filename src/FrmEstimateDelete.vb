@@ -13,6 +13,7 @@ Public Class FrmEstimateDelete
         ' business day's estimates are never removed.
         RsData = SKDATA("Select * from DateSession where ProjectCode=4 and CurDate>'" & Format(DtpDate.Value, "dd/MMM/yyyy") & "'", TranCon)
         If RsData.Read Then
+            RsData.Close()
             If UCase(Trim(compcode)) = "SRR83" Or UCase(Trim(compcode)) = "SRRG0" Or UCase(Trim(compcode)) = "MMMMM" Or UCase(Trim(compcode)) = "IIIII" Or UCase(Trim(compcode)) = "RRRRR" Or UCase(Trim(compcode)) = "JJJJJ" Or UCase(Trim(compcode)) = "NNNNN" Or UCase(Trim(compcode)) = "SRRQ0" Or UCase(Trim(compcode)) = "SRRE0" Or UCase(Trim(compcode)) = "DDDDD" Or UCase(Trim(compcode)) = "KKKKK" Then
                 If Trim(SKPARAMCONTROL("ESTIMATESERVER", "ParamText")) <> "" Then
                     DbNameCode = SKPARAMCONTROL("ESTIMATECODE", "ParamText")
@@ -42,6 +43,7 @@ Public Class FrmEstimateDelete
             End If
             MsgBox("Finished")
         Else
+            RsData.Close()
             MsgBox("Current Date Estimate Not Allow for Delete")
         End If
     End Sub
