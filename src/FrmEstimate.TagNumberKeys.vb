@@ -259,6 +259,8 @@ TaggedStone:
                 ' again.
                 On Error GoTo TAGERR
                 DS1.Fill(DT1)
+                ' Closed once filled; on a later pass Fill opens and closes it itself.
+                Rsdia.Close()
                 TST = "'"
                 If DT1.Rows.Count = 0 Then
                     If Sti = 0 Then
@@ -1133,6 +1135,7 @@ TAGERR:
             ' This is reached only when the loop ended through an error.
             If Trim(Err.Description) <> "" Then MsgBox(Err.Description)
 TagSkip:
+            Rsdia.Close()
         ElseIf e.KeyCode = Keys.Escape Then
             TabEstimate.SelectedIndex = 1
         End If
