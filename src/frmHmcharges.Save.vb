@@ -338,6 +338,7 @@ L0:
                                                                     DMyServer = ssd.Item("ServerName") & ""
                                                                     DMarkCode = ssd.Item("CompCode") & ""
                                                                 Else
+                                                                    TRANS.Rollback()
                                                                     MsgBox("Branch Office Not Exist")
                                                                     Exit Sub
                                                                 End If

@@ -718,6 +718,54 @@ Public Class MasterTests
     End Sub
 
     <Fact>
+    Public Sub WastageMasterWritesNothingWhenABranchLosesItsCompanyCodeBeforeTheStockSave()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        Dim comp As String = conset.compcode
+        ' The branch is listed with its server and company code; the code is gone by the save.
+        Exec("DDDDDMAIN", "insert into Product (ProCode,ProName,Active) values (@c,@n,'Y'); insert into SubProduct (SubCode,Procode,SubProName,Active) values (@c,@c,@n,'Y'); insert into Customer (CusCode,CusName) values (@c,@n); insert into TagType (TagTypeCode,Type,Active) values (@c,@n,'Y');" &
+             " insert into Branch (BranchCode,Branch,compcode,active,ServerName) values (@c,@n,'ZZ','Y',@s)", P("@c", code), P("@n", "HMB TEST " & code), P("@s", conset.server))
+        ' The save clears the flag column BR(code) of every branch; those the branches of tests lack
+        ' are added as the branch's own would be.
+        For Each b As DataRow In Rows("DDDDDMAIN", "select BranchCode from Branch where BranchCode<>0 and 'BR'+cast(BranchCode as varchar(20)) not in (select COLUMN_NAME from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='HMMCWastage')").Rows
+            Exec("DDDDDMAIN", "ALTER TABLE HMMCWastage ADD BR" & CLng(b("BranchCode")) & " varchar(1) NULL")
+        Next
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.frmHmcharges)
+            Dim screen As frmHmcharges = Global.OBVITO.My.MyProject.Forms.frmHmcharges
+            screen.LstParty = conset.FillCheckedListBox(screen.LstParty, "select CusName Name,CusCode Code from Customer where CusCode=" & code, conset.MainCon, "ALL PARTY")
+            screen.LstProduct = conset.FillCheckedListBox(screen.LstProduct, "select ProName Name,ProCode Code from Product where ProCode=" & code, conset.MainCon, "ALL")
+            screen.LstSubProduct = conset.FillListViewMulty(screen.LstSubProduct, 415, "select SubProName Name,SubCode Code,ProCode Code1 from SubProduct where SubCode=" & code, conset.MainCon, "ALL", "0", 0)
+            screen.LstSize = conset.FillCheckedListBox(screen.LstSize, "select 'NONE' Name,0 Code", conset.MainCon, "ALL")
+            screen.LstTagType = conset.FillCheckedListBox(screen.LstTagType, "select Type Name,TagTypeCode Code from TagType where TagTypeCode=" & code, conset.MainCon, "")
+            Run(screen, "LstBranch_KeyDown", screen.LstBranch, New KeyEventArgs(Keys.F1))
+            For Each l As CheckedListBox In {screen.LstParty, screen.LstProduct, screen.LstTagType}
+                Assert.True(CheckOnly(l, code))
+            Next
+            Assert.True(CheckOnly(screen.LstSubProduct, code))
+            Assert.True(CheckOnly(screen.LstSize, 0))
+            Assert.True(CheckOnly(screen.LstBranch, code))
+            Exec("DDDDDMAIN", "update Branch set compcode='' where BranchCode=@c", P("@c", code))
+            ' Only the company SRRH0 reprices the stock of its other branches.
+            conset.compcode = "SRRH0"
+            screen.ChkStockUpDate.Checked = True
+            screen.TxtFrWt.Text = "1" : screen.TxtToWt.Text = "3" : screen.TxtWasPer.Text = "8"
+            Dim box As New Answers("Yes", "OK")
+            Using box
+                Click(screen, "CmdSave")
+            End Using
+            Assert.Equal({"Do You Want Save", "Branch Office Not Exist"}, box.Shown.ToArray())
+            ' The rate written ahead of the branch is undone, not left in an open transaction.
+            Assert.Equal(0, CInt(Scalar("DDDDDMAIN", "select count(*) from HMMCWastage where SubCode=@c", P("@c", code))))
+            screen.Close()
+        Finally
+            conset.compcode = comp
+            Exec("DDDDDMAIN", "ALTER TABLE HMMCWastage DROP COLUMN BR" & code)
+            Exec("DDDDDMAIN", "delete from HMMCWastage where SubCode=@c; delete from Branch where BranchCode=@c; delete from TagType where TagTypeCode=@c; delete from Customer where CusCode=@c; delete from SubProduct where SubCode=@c; delete from Product where ProCode=@c", P("@c", code))
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub TagTypeMasterSavesANewTypeAndThenItsEditInOneSitting()
         Dim f As MainForm = StartTests.MainWindow()
         Dim name As String = "TAGTYPE " & Unique()
