@@ -402,13 +402,9 @@ Public Class MasterTests
         Dim n As Integer = Unique()
         Dim name As String = "ZZ SUB " & n
         Exec("DDDDDMAIN", "insert into Product (Procode,Active,Metal,ProName,Category) values (@n,'Y','G',@p,'G')", P("@n", n), P("@p", "ZZ PRO " & n))
-        ' The save clears a flag column BR(code) of every branch in SubProduct and Product; the
-        ' branches other tests make have none, so theirs are added as the branch's own would be.
-        For Each table As String In {"SubProduct", "Product"}
-            For Each b As DataRow In Rows("DDDDDMAIN", "select BranchCode from Branch where BranchCode<>0 and 'BR'+cast(BranchCode as varchar(20)) not in (select COLUMN_NAME from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME=@t)", P("@t", table)).Rows
-                Exec("DDDDDMAIN", "ALTER TABLE " & table & " ADD BR" & CLng(b("BranchCode")) & " varchar(1) NULL")
-            Next
-        Next
+        ' The save clears a flag column BR(code) of every branch in SubProduct and Product.
+        BranchFlagColumns("SubProduct")
+        BranchFlagColumns("Product")
         Try
             OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmProduct)
             Dim screen As FrmProduct = Global.OBVITO.My.MyProject.Forms.FrmProduct
@@ -725,11 +721,8 @@ Public Class MasterTests
         ' The branch is listed with its server and company code; the code is gone by the save.
         Exec("DDDDDMAIN", "insert into Product (ProCode,ProName,Active) values (@c,@n,'Y'); insert into SubProduct (SubCode,Procode,SubProName,Active) values (@c,@c,@n,'Y'); insert into Customer (CusCode,CusName) values (@c,@n); insert into TagType (TagTypeCode,Type,Active) values (@c,@n,'Y');" &
              " insert into Branch (BranchCode,Branch,compcode,active,ServerName) values (@c,@n,'ZZ','Y',@s)", P("@c", code), P("@n", "HMB TEST " & code), P("@s", conset.server))
-        ' The save clears the flag column BR(code) of every branch; those the branches of tests lack
-        ' are added as the branch's own would be.
-        For Each b As DataRow In Rows("DDDDDMAIN", "select BranchCode from Branch where BranchCode<>0 and 'BR'+cast(BranchCode as varchar(20)) not in (select COLUMN_NAME from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='HMMCWastage')").Rows
-            Exec("DDDDDMAIN", "ALTER TABLE HMMCWastage ADD BR" & CLng(b("BranchCode")) & " varchar(1) NULL")
-        Next
+        ' The save clears the flag column BR(code) of every branch.
+        BranchFlagColumns("HMMCWastage")
         Try
             OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.frmHmcharges)
             Dim screen As frmHmcharges = Global.OBVITO.My.MyProject.Forms.frmHmcharges

@@ -919,9 +919,7 @@ Public Class SmithTests
     ''' are added as the branch's own would be.
     ''' </summary>
     Private Shared Sub NewProductAndSize(ByVal no As Long)
-        For Each b As DataRow In Rows("DDDDDMAIN", "select BranchCode from Branch where BranchCode<>0 and 'BR'+cast(BranchCode as varchar(20)) not in (select COLUMN_NAME from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME='SmithHMMCWastage')").Rows
-            Exec("DDDDDMAIN", "ALTER TABLE SmithHMMCWastage ADD BR" & CLng(b("BranchCode")) & " varchar(1) NULL")
-        Next
+        BranchFlagColumns("SmithHMMCWastage")
         Exec("DDDDDMAIN", "insert into SubProduct (SubCode,SubProName,SubShName,ProCode,Active) values (@n,@p,@p,1,'Y')", P("@n", no Mod 1000000000L), P("@p", "WAS" & no))
         Exec("DDDDDMAIN", "insert into SizeMaster (SizeCode,SizeName,active) values (@n,@s,'Y')", P("@n", no Mod 1000000000L), P("@s", "SZ" & no))
     End Sub

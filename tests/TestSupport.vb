@@ -42,6 +42,16 @@ Friend Module TestSupport
         Return New SqlParameter(name, value)
     End Function
 
+    ''' <summary>
+    ''' Adds the flag column BR(code) to a table for each branch that lacks it. Saves that clear the
+    ''' column for every branch need it for the branches other tests make, as a branch's own has it.
+    ''' </summary>
+    Public Sub BranchFlagColumns(ByVal table As String)
+        For Each b As DataRow In Rows("DDDDDMAIN", "select BranchCode from Branch where BranchCode<>0 and 'BR'+cast(BranchCode as varchar(20)) not in (select COLUMN_NAME from INFORMATION_SCHEMA.COLUMNS where TABLE_NAME=@t)", P("@t", table)).Rows
+            Exec("DDDDDMAIN", "ALTER TABLE " & table & " ADD BR" & CLng(b("BranchCode")) & " varchar(1) NULL")
+        Next
+    End Sub
+
     ''' <summary>A number no other test run uses, for codes and names of the test's own rows.</summary>
     Public Function Unique() As Integer
         Return 700000 + CInt((DateTime.UtcNow.Ticks \ 10000) Mod 290000)
