@@ -668,7 +668,10 @@ Public Class FrmPartlySalesReport
                 PrintLine(1, "Date " & Format(DtpFrDate.Value, "dd/MMM/yyyy") & "  -  " & Format(DtpToDate.Value, "dd/MMM/yyyy"))
                 PrintLine(1, "----------------------------------------------")
                 ' Columns are looked up by the standard layout's aliases: ItemName, TagID,
-                ' TagWeight, SalesWt, DiffWt. Renaming them in that query breaks this printout.
+                ' TagWeight, SalesWt, DiffWt. The counter-grouped layout names the first three
+                ' Details, TagGrsWeight and GrsWeight, so those names are taken from the grid.
+                Dim ItemCol As String = "ItemName", TagWtCol As String = "TagWeight", SalesWtCol As String = "SalesWt"
+                If CType(GridPrint.DataSource, DataTable).Columns.Contains("Details") Then ItemCol = "Details" : TagWtCol = "TagGrsWeight" : SalesWtCol = "GrsWeight"
                 For RowIndex = 0 To GridPrint.Rows.Count - 1
                     If RowIndex = 0 Then
                         ' Widths 14 + 10 + 10 + 8 make a 42-character line, inside the 46-dash
@@ -680,23 +683,23 @@ Public Class FrmPartlySalesReport
                         PrintLine(1, SelectedFields(1) & SelectedFields(2) & SelectedFields(3) & SelectedFields(4))
                     ElseIf Val(GridPrint.Item(RowIndex, "Sno") & "") = 0 Then
                         PrintLine(1, "----------------------------------------------")
-                        SelectedFields(1) = LSet((Trim(GridPrint.Item(RowIndex, "ItemName") & "")), 40)
+                        SelectedFields(1) = LSet((Trim(GridPrint.Item(RowIndex, ItemCol) & "")), 40)
                         PrintLine(1, SelectedFields(1))
                         PrintLine(1, "----------------------------------------------")
                     ElseIf Val(GridPrint.Item(RowIndex, "Sno") & "") = 3 Or Val(GridPrint.Item(RowIndex, "Sno") & "") = 2 Then
                         PrintLine(1, "----------------------------------------------")
-                        SelectedFields(1) = LSet((Trim(GridPrint.Item(RowIndex, "ItemName") & "")), 14)
-                        SelectedFields(2) = RSet(Trim(GridPrint.Item(RowIndex, "TagWeight") & ""), 10)
-                        SelectedFields(3) = RSet(Trim(GridPrint.Item(RowIndex, "SalesWt") & ""), 10)
+                        SelectedFields(1) = LSet((Trim(GridPrint.Item(RowIndex, ItemCol) & "")), 14)
+                        SelectedFields(2) = RSet(Trim(GridPrint.Item(RowIndex, TagWtCol) & ""), 10)
+                        SelectedFields(3) = RSet(Trim(GridPrint.Item(RowIndex, SalesWtCol) & ""), 10)
                         SelectedFields(4) = RSet(Trim(GridPrint.Item(RowIndex, "DiffWt") & ""), 8)
                         PrintLine(1, SelectedFields(1) & SelectedFields(2) & SelectedFields(3) & SelectedFields(4))
                     Else
                         ' Detail rows print the item name alone on one line, then the tag id and
                         ' weights on the next.
-                        SelectedFields(0) = LSet((Trim(GridPrint.Item(RowIndex, "ItemName") & "")), 20)
+                        SelectedFields(0) = LSet((Trim(GridPrint.Item(RowIndex, ItemCol) & "")), 20)
                         SelectedFields(1) = RSet(Trim(GridPrint.Item(RowIndex, "TAGID") & ""), 14)
-                        SelectedFields(2) = RSet(Trim(GridPrint.Item(RowIndex, "TagWeight") & ""), 10)
-                        SelectedFields(3) = RSet(Trim(GridPrint.Item(RowIndex, "SalesWt") & ""), 10)
+                        SelectedFields(2) = RSet(Trim(GridPrint.Item(RowIndex, TagWtCol) & ""), 10)
+                        SelectedFields(3) = RSet(Trim(GridPrint.Item(RowIndex, SalesWtCol) & ""), 10)
                         SelectedFields(4) = RSet(Trim(GridPrint.Item(RowIndex, "DiffWt") & ""), 8)
                         PrintLine(1, SelectedFields(0))
                         PrintLine(1, SelectedFields(1) & SelectedFields(2) & SelectedFields(3) & SelectedFields(4))

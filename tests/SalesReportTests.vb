@@ -599,4 +599,27 @@ Public Class SalesReportTests
         Assert.Equal("WRONG RATE", g.Item(1, "Reason"))
         Assert.Equal(12000.0, CDbl(g.Item(2, "Amount")))
     End Sub
+
+    <Fact>
+    Public Sub PartlySalesTextPrintListsTheTagsOfTheCounterLayout()
+        Dim n As Integer = Unique()
+        Dim name As String = Item(n)
+        Sale(n, n, #5/12/2026#, 1, 8.25, 40000)
+        Exec("DDDDD2627", "update Sales set TagId=@t,TagGrsWeight=10.5,TagNetWeight=10.5 where Branch=@n", P("@t", "PT" & n), P("@n", n))
+        ' The company DDDDD reads the counter-grouped layout, whose columns are Details,
+        ' TagGrsWeight and GrsWeight, not the standard ItemName, TagWeight and SalesWt.
+        Dim screen As FrmPartlySalesReport = Global.OBVITO.My.MyProject.Forms.FrmPartlySalesReport
+        OpenAsMenu(StartTests.MainWindow(), screen)
+        screen.DtpFrDate.Value = #5/12/2026# : screen.DtpToDate.Value = #5/12/2026#
+        screen.CboBranch.Text = "BR" & n & "`" & n
+        Run(screen, "CmdView_Click", screen.CmdView, EventArgs.Empty)
+        IO.File.Delete(conset.SKCurDir & "/EstPrint.txt")
+        Using New Answers("No")
+            Run(screen, "Msf_KeyDown", screen.Msf, New KeyEventArgs(Keys.P Or Keys.Control))
+        End Using
+        Dim text As String = IO.File.ReadAllText(conset.SKCurDir & "/EstPrint.txt")
+        Assert.Contains(name, text)
+        Assert.Contains("10.500     8.250", text)
+        screen.Close()
+    End Sub
 End Class
