@@ -384,10 +384,12 @@ RTrySKDATA:
         Return Cmd.ExecuteReader
         Exit Function
 ER1:
-        ' Yes repeats the failing statement. No, or an error with no description, returns Nothing.
+        ' Yes repeats the failing statement. No, or an error with no description, hands the error
+        ' on to the caller.
         If Trim(Err.Description) <> "" Then
             If MsgBox(Err.Description & " Are You Retry ", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then Resume
         End If
+        Err.Raise(Err.Number, Err.Source, Err.Description)
     End Function
 
     Public Function SKDATA1(ByVal STRSTR As String, ByVal STRDATA As SqlClient.SqlConnection) As SqlClient.SqlDataReader

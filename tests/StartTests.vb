@@ -122,6 +122,10 @@ Public Class StartTests
         Dim rd As SqlDataReader = conset.SKDATA("select getdate() CurDate from .dbo.Code with (nolock)", conset.MainCon)
         Assert.True(rd.Read())
         rd.Close()
+        ' A statement that fails and is answered No at the retry prompt hands its error on.
+        Using New Answers("No")
+            Assert.Contains("NoSuchTable", Assert.ThrowsAny(Of Exception)(Function() conset.SKDATA("select * from NoSuchTable", conset.MainCon)).Message, StringComparison.OrdinalIgnoreCase)
+        End Using
         Assert.Equal(Date.Today, conset.ServerDate)
         Assert.Equal(New Date(2026, 4, 1), conset.frmSKSUNMAIN.DtpFinancialYearFrDate.Value.Date)
     End Sub
