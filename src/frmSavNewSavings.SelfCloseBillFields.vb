@@ -19,6 +19,7 @@ Partial Public Class frmSavNewSavings
             If UCase(Trim(compcode)) = "SRRA4" Or UCase(Trim(compcode)) = "SRRE8" Or UCase(Trim(compcode)) = "SRRH0" Or UCase(Trim(compcode)) = "SRRI0" Or UCase(Trim(compcode)) = "SRRC8" Then
                 If RD.Read Then
                     If Val(RD("Wt") & "") <= 0 Then
+                        RD.Close()
                         MsgBox("Invalid BillNo")
                         Exit Sub
                     End If
@@ -26,16 +27,19 @@ Partial Public Class frmSavNewSavings
                     ' needs at least 4 g of summed gross weight, and every other scheme needs 8 g.
                     If Val(Mid(CboScheme.Text, InStr(Trim(CboScheme.Text), "`") + 1)) = 17 Then
                         If Val(RD("Wt") & "") < 4 Then
+                            RD.Close()
                             MsgBox("Minimum Weight 4 Gm")
                             Exit Sub
                         End If
                     Else
                         If Val(RD("Wt") & "") < 8 Then
+                            RD.Close()
                             MsgBox("Minimum Weight 8 Gm")
                             Exit Sub
                         End If
                     End If
                 Else
+                    RD.Close()
                     MsgBox("Invalid BillNo")
                     Exit Sub
                 End If
@@ -84,6 +88,7 @@ Partial Public Class frmSavNewSavings
                 End With
                 R = R + 1
             End While
+            RD.Close()
             ' No matching metal or stone line means the bill number is rejected. The grid then
             ' keeps its earlier rows.
             If R = 0 Then

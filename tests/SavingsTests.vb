@@ -1049,6 +1049,31 @@ Public Class SavingsTests
     End Sub
 
     <Fact>
+    Public Sub NewSavingsRefusedBillLeavesTheSharedConnectionFree()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim cus As Long
+        NewScheme(1000D, cus)
+        Dim screen As frmSavNewSavings = OpenNewSavings(f, cus)
+        Dim comp As String = conset.compcode
+        Try
+            screen.LstAll.Items(0).Selected = True
+            screen.TxtBillNo.Text = "1"
+            ' The customer has no exchange bill: refused by the lines found (any company), and by
+            ' the weight check first (the companies that have it).
+            For Each company As String In New String() {comp, "SRRH0"}
+                conset.compcode = company
+                Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "TxtBillNo_KeyDown", screen.TxtBillNo, Keys.Enter))
+                Assert.Equal({"Invalid BillNo"}, seen.ToArray())
+                ' The next command on TranCon as it stands, as FrmDeaPurchase's view opens its reader.
+                Assert.Equal(1, CInt(New SqlCommand("select 1", conset.TranCon).ExecuteScalar()))
+            Next
+        Finally
+            conset.compcode = comp
+            screen.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ClosingSignsTheOperatorInByPassword()
         Dim f As MainForm = StartTests.MainWindow()
         Dim screen As FrmSavClosing = OpenClosing(f, "SAVINGS CLOSING")
