@@ -178,7 +178,7 @@ Partial Public Class FrmSavClosing
             TxtGRate.Text = bullion(Format(DtpRecDate.Value, "dd/MMM/yyyy"), Val(SKPARAMCONTROL("SAVINGGOLDRATEPURITY", "PARAMDOUBLE")), "G")
             TxtSRate.Text = bullion(Format(DtpRecDate.Value, "dd/MMM/yyyy"), Val(SKPARAMCONTROL("SAVINGSILVERRATEPURITY", "PARAMDOUBLE")), "S")
             '''Till Here
-            If UCase(Trim(SchemeWC)) = "W" Then
+            If UCase(Trim(SchemeWC)) = "W" Or UCase(Trim(cSchemeWC)) = "W" Then
                 If Val(TxtGRate.Text) <= 0 Then MsgBox("Please GoldRate Fix") : Exit Sub
                 If Val(TxtSRate.Text) <= 0 Then
                     MsgBox("Please SilverRate Fix") : Exit Sub

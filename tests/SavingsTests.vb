@@ -727,6 +727,30 @@ Public Class SavingsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ClosingChangeToAWeightSchemeNeedsTheDaysRates()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim acc As New Account(New Date(2026, 4, 14), 1000D, 2)
+        Dim weight As Integer = TaggingTests.NewCode()
+        Exec(conset.MAINDB, "insert into Scheme (schemecode,SchemeName,Active,No_Ins,WeightCash,Metal,Ins_Amount,YearControl) values (@s,@n,'Y',11,'W','G',1000,'2627')", P("@s", weight), P("@n", "VWEIGHT " & weight))
+        Dim screen As FrmSavClosing = OpenClosing(f, "SAVINGS CLOSING")
+        Try
+            screen.CboSavNo.Text = acc.SavNo
+            TaggingTests.Answering(Function(t) DialogResult.OK, Sub() TaggingTests.Key(screen, "CboSavNo_KeyDown", screen.CboSavNo, Keys.Enter))
+            ' A day with no gold or silver rate: the cash account goes into a gold weight scheme.
+            screen.DtpRecDate.Value = New Date(2026, 6, 23)
+            Pick(screen.CboChangeScheme, "VWEIGHT " & weight & "`" & weight)
+            Dim seen As List(Of String) = TaggingTests.Answering(Function(t) DialogResult.Yes, Sub() TaggingTests.Invoke(screen, "CboChangeScheme_Leave", screen.CboChangeScheme, EventArgs.Empty))
+            Assert.Equal({"Fill Gold Rate"}, seen.ToArray())
+            seen = TaggingTests.Answering(Function(t) DialogResult.Yes, Sub() TaggingTests.Key(screen, "TxtCRemarks_KeyDown", screen.TxtCRemarks, Keys.Enter))
+            Assert.Equal({"Please GoldRate Fix"}, seen.ToArray())
+            Assert.Equal("N", TestSupport.Scalar(conset.TRANDB, "select closed from SavMaster where SavNo=@v", P("@v", acc.SavNo)))
+            Assert.Equal(0, CInt(TestSupport.Scalar(conset.TRANDB, "select count(*) from SavMaster where SchemeCode=@s", P("@s", weight))))
+        Finally
+            screen.Close()
+        End Try
+    End Sub
+
     ' ---- Gift issue against savings (MnuGiftIssues) ----
 
     <Fact>
