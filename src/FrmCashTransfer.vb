@@ -345,21 +345,23 @@ ERR1:
 ErrGen:
         If Trim(Err.Description) <> "" Then
             ' Yes rolls back, if the transaction had begun, and retries the whole save. No rolls
-            ' back and stops.
+            ' back the same way and stops.
             If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 If m = 1 Then TRANS.Rollback()
                 Err.Description = ""
                 GoTo ERR1
             Else
-                TRANS.Rollback()
+                If m = 1 Then TRANS.Rollback()
                 Err.Description = ""
             End If
         Else
             TRANS.Commit()
+            Saved = True
             ' The number shown is the numeric TranNo, not the composite CT bill number.
             MsgBox("ReceiptNo : " & BillNo, MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, "T.Anand")
             cmdSave.Enabled = False
             ' A successful save resets the screen to a blank New entry.
+            RadioNew.Checked = True
             RadioNew_Click(RadioNew, conset.SKClick)
         End If
     End Sub

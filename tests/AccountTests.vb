@@ -1297,4 +1297,102 @@ Public Class AccountTests
             DropParam("CASHCODE", cashAdded)
         End Try
     End Sub
+
+    ''' <summary>Two cash counters of the test's own: one of this workstation's, one of another's.</summary>
+    Private Shared Sub Counters(ByVal code As Integer)
+        Exec("DDDDDMAIN", "insert into CashCounter (CashCounterCode,CashcounterName,Cashcounter,Active,Node_ID,BranchCode) values (@f,@fn,@fn,'Y',@node,1),(@t,@tn,@tn,'Y',@other,1)",
+             P("@f", "F" & code), P("@fn", "ZZ FROM " & code), P("@node", conset.Node_ID), P("@t", "G" & code), P("@tn", "ZZ TO " & code), P("@other", "X" & code))
+    End Sub
+
+    Private Shared Sub DropCounters(ByVal code As Integer)
+        Exec("DDDDD2627", "delete from CollTran where CashCounterCode=@f", P("@f", "F" & code))
+        Exec("DDDDDMAIN", "delete from CashCounter where CashCounterCode in(@f,@t)", P("@f", "F" & code), P("@t", "G" & code))
+    End Sub
+
+    Private Shared Sub Transfer(ByVal screen As FrmCashTransfer, ByVal code As Integer, ByVal amount As String)
+        Pick(screen.CboCashCounter, "`F" & code)
+        Pick(screen.CboToCashCounter, "`G" & code)
+        screen.TxtAmount.Text = amount
+    End Sub
+
+    <Fact>
+    Public Sub CashTransferModifiedThenANewOneAndOneSavedOnClose()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        Counters(code)
+        Try
+            Dim screen As FrmCashTransfer = Global.OBVITO.My.MyProject.Forms.FrmCashTransfer
+            OpenAsMenu(f, screen)
+            Transfer(screen, code, "1500")
+            Using New Answers("Yes", "OK")
+                Run(screen, "SAVE")
+            End Using
+            ' Modify: the transfer picked from the counter's list is saved again at 1750.
+            Pick(screen.CboCashCounter, "`F" & code)
+            Run(screen, "RadioModify_Click", screen.RadioModify, EventArgs.Empty)
+            Assert.Equal(2, screen.Msf.Rows.Count)
+            screen.Msf.Row = 1
+            Run(screen, "Msf_MouseDoubleClick", screen.Msf, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))
+            screen.TxtAmount.Text = "1750"
+            Using New Answers("Yes", "OK")
+                Run(screen, "SAVE")
+            End Using
+            Dim first As Integer = CInt(Scalar("DDDDD2627", "select RecIssNo from CollTran where CashCounterCode=@f and isnull(de,'')<>'Y'", P("@f", "F" & code)))
+            ' The next transfer typed is a new one, under numbers of its own.
+            Transfer(screen, code, "300")
+            Dim box As New Answers("Yes", "OK")
+            Using box
+                Run(screen, "SAVE")
+            End Using
+            Assert.Equal("Do You Want Save", box.Shown(0))
+            Dim t As DataTable = Rows("DDDDD2627", "select * from CollTran where CashCounterCode=@f and isnull(de,'')<>'Y' order by RecIssNo", P("@f", "F" & code))
+            Assert.Equal(2, t.Rows.Count)
+            Assert.Equal(first, CInt(t.Rows(0)("RecIssNo")))
+            Assert.Equal(1750D, CDec(t.Rows(0)("Amount")))
+            Assert.NotEqual(first, CInt(t.Rows(1)("RecIssNo")))
+            Assert.Equal(300D, CDec(t.Rows(1)("Amount")))
+            Assert.Equal("G" & code, CStr(t.Rows(1)("CashCounterCodeTo")))
+            ' Closed with a transfer typed and Yes to saving it: it is saved and the screen closes.
+            Transfer(screen, code, "400")
+            Using New Answers("Yes", "Yes", "OK")
+                screen.Close()
+            End Using
+            Assert.False(screen.Visible)
+            Assert.Equal(1, CInt(Scalar("DDDDD2627", "select count(*) from CollTran where CashCounterCode=@f and isnull(de,'')<>'Y' and Amount=400", P("@f", "F" & code))))
+        Finally
+            DropCounters(code)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CashTransferThatCannotReadItsNumbersStopsOnNo()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        Counters(code)
+        Dim tran As String = conset.TranStr
+        Try
+            Dim screen As FrmCashTransfer = Global.OBVITO.My.MyProject.Forms.FrmCashTransfer
+            OpenAsMenu(f, screen)
+            Transfer(screen, code, "250")
+            ' The save's own connection reaches a database without Bcontrol: the read fails before
+            ' the transaction begins, and No to going on ends the save.
+            Dim main As New SqlConnectionStringBuilder(tran)
+            main.InitialCatalog = conset.MAINDB
+            conset.TranStr = main.ConnectionString
+            Dim box As New Answers("Yes", "No")
+            Using box
+                Run(screen, "SAVE")
+            End Using
+            conset.TranStr = tran
+            Assert.Equal(2, box.Shown.Count)
+            Assert.EndsWith("Are You Continue", box.Shown(1))
+            Assert.Equal(0, CInt(Scalar("DDDDD2627", "select count(*) from CollTran where CashCounterCode=@f", P("@f", "F" & code))))
+            Using New Answers("No")
+                screen.Close()
+            End Using
+        Finally
+            conset.TranStr = tran
+            DropCounters(code)
+        End Try
+    End Sub
 End Class
