@@ -24,7 +24,9 @@ Partial Public Class FrmOutStandingReports
         MsfTrans.Visible = False
 
 
-        If ChkSummary.Checked = True Then
+        ' Range mode always takes the per-bill table below, as its day buckets read each bill's
+        ' No_Days, which the summary table leaves null.
+        If ChkSummary.Checked = True And ChkRange.Checked = False Then
             ' Amount nets issues against everything else. Issues of 10,000 and receipts of 4,000
             ' give IssAmt 10,000, RecdAmt 4,000 and Amount 6,000. A RecIss value other than 'I' or
             ' 'R' still lowers Amount but is not counted in RecdAmt.

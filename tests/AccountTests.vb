@@ -1395,4 +1395,38 @@ Public Class AccountTests
             DropCounters(code)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub OutstandingSummaryRangeDaysWiseAgesEachBill()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        OwingParty(code)
+        ' A second bill of 400, six days before the to-date; the first (1000) is sixty days old.
+        Exec("DDDDD2627", "insert into OutStanding (CusCode,Branch,BillNo,RecIss,Amount,RDate,BillDate,ProjectCode,RecIssNo,refno,yearcontrol,de,AgainstCusCode) values (@c,1,@b,'I',400,'2026-05-25','2026-05-25',4,2,2,'A','N',0)",
+             P("@c", code), P("@b", "OC" & code))
+        Try
+            Dim screen As FrmOutStandingReports = Global.OBVITO.My.MyProject.Forms.FrmOutStandingReports
+            OpenAsMenu(f, screen)
+            screen.CmbParty.Text = "ZZ PARTY " & code & "`" & code
+            screen.DtpToDate.Value = New Date(2026, 5, 31)
+            screen.ChkSummary.Checked = True
+            screen.ChkRange.Checked = True
+            For Each limit As String In {"30", "60"}
+                screen.TxtRange.Text = limit
+                Run(screen, "TxtRange_KeyDown", screen.TxtRange, Enter())
+            Next
+            ' No to the prompt: days-wise.
+            Using New Answers("No")
+                Run(screen, "CmdView_Click", screen.CmdView, EventArgs.Empty)
+            End Using
+            Dim r As Integer = RowOf(screen.MsfDetail, "CusName", "ZZ PARTY " & code)
+            Assert.Equal(1400.0, Val(screen.MsfDetail.Item(r, "Amount") & ""))
+            Assert.Equal(400.0, Val(screen.MsfDetail.Item(r, "Under 30") & ""))
+            Assert.Equal(0.0, Val(screen.MsfDetail.Item(r, "Under 60") & ""))
+            Assert.Equal(1000.0, Val(screen.MsfDetail.Item(r, "60 and Above") & ""))
+            screen.Close()
+        Finally
+            DropOwingParty(code)
+        End Try
+    End Sub
 End Class
