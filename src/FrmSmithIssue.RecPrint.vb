@@ -218,8 +218,8 @@ Partial Public Class FrmSmithIssue
                 CmpName = CmpName & Space(1) & RSet(IIf(Val(PrnRead.Item("Weight") & "") = 0, "", Format(Val(PrnRead.Item("Weight") & ""), "0.000")), 8)
                 CmpName = CmpName & Space(1) & RSet(IIf(Val(PrnRead.Item("Purity") & "") = 0, "", Format(Val(PrnRead.Item("Purity") & ""), "0.00")), 6)
                 CmpName = CmpName & Space(1) & RSet(IIf(Val(PrnRead.Item("ConWeight") & "") = 0, "", Format(Val(PrnRead.Item("ConWeight") & ""), "0.000")), 8)
-                ' The issue weight is the sum of gross Weight, not PureWeight.
-                pureweight = Val(pureweight) + Val(PrnRead.Item("Weight") & "")
+                ' The issue weight is the sum of PureWeight, the measure the opening balance is in.
+                pureweight = Val(pureweight) + Val(PrnRead.Item("PureWeight") & "")
                 TotQty = Val(TotQty) + Val(PrnRead.Item("Pieces") & "")
             Else
                 CmpName = "Description   Qty   Weight Purity  Pure.Wt"
@@ -235,7 +235,7 @@ Partial Public Class FrmSmithIssue
                     CmpName = CmpName & Space(1) & RSet(IIf(Val(PrnRead.Item("Weight") & "") = 0, "", Format(Val(PrnRead.Item("Weight") & ""), "0.000")), 8)
                     CmpName = CmpName & Space(1) & RSet(IIf(Val(PrnRead.Item("Purity") & "") = 0, "", Format(Val(PrnRead.Item("Purity") & ""), "0.00")), 6)
                     CmpName = CmpName & Space(1) & RSet(IIf(Val(PrnRead.Item("ConWeight") & "") = 0, "", Format(Val(PrnRead.Item("ConWeight") & ""), "0.000")), 8)
-                    pureweight = Val(pureweight) + Val(PrnRead.Item("Weight") & "")
+                    pureweight = Val(pureweight) + Val(PrnRead.Item("PureWeight") & "")
                 End If
             End If
             ' Totals take every row, including amount rows, which add 0 weight.
@@ -296,8 +296,8 @@ Partial Public Class FrmSmithIssue
         End If
         PrintLine(1, TypeStr(0) & TypeStr(1) & TypeStr(2))
         TypeStr(0) = LSet("Balance", 14)
-        ' Balance weight is opening minus issue. For example, 50.000 opening and items of 12.500
-        ' and 7.500 give 30.000.
+        ' Balance weight is opening minus issue, both pure. For example, 50.000 opening and items
+        ' of 12.500 and 7.500 pure give 30.000.
         TypeStr(1) = RSet(Format(Val(OpeWt) - Val(pureweight), "0.000"), 14)
         ' For an amount-only voucher, the balance amount is opening minus amounts, for example
         ' 10000 - 2500 = 7500.00. Otherwise the opening amount is carried over unchanged.

@@ -756,6 +756,39 @@ Public Class SmithTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The issue voucher printed from the show list takes the pure weight issued off the smith's
+    ''' opening, which is pure weight: 50.000 opening less 10.000 g at 91.60 (8.702 pure) leaves
+    ''' 41.298.
+    ''' </summary>
+    <Fact>
+    Public Sub SmithIssuePrintTakesThePureWeightIssuedOffTheOpening()
+        Using d As New Dialogs(DialogResult.Yes)
+            Dim f As MainForm = StartTests.MainWindow()
+            CashCounterNamed()
+            TransferAccount()
+            Dim code As Long = UniqueCode()
+            NewGoldSmith(code)
+            Exec("DDDDD2627", "insert into OpeningBal (cuscode,metal,Weight,Pureweight,RecIss,projectcode,de) values (@c,'G',50,50,'R',4,'N')", P("@c", code))
+            IssueToSmith(f, 777001, code)
+            Dim screen As FrmSmithIssue = OpenSmithIssue(f)
+            screen.RadioShow.PerformClick()
+            With screen.MsfShow
+                For r As Integer = 1 To .Rows.Count - 1
+                    If Val(.Item(r, "CusCode") & "") = code Then .Row = r
+                Next
+                Assert.Equal(CDbl(code), Val(.Item(.Row, "CusCode") & ""))
+            End With
+            IO.File.Delete(conset.SKCurDir & "/SupSales.txt")
+            screen.cmdPrint.PerformClick()
+            Dim shown As String() = IO.File.ReadAllLines(conset.SKCurDir & "/SupSales.txt").Select(Function(l) Left(l, 28)).ToArray()
+            Assert.Contains(LSet("Opening", 14) & RSet("50.000", 14), shown)
+            Assert.Contains(LSet("Issue", 14) & RSet("8.702", 14), shown)
+            Assert.Contains(LSet("Balance", 14) & RSet("41.298", 14), shown)
+            screen.Close()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub SmithIssueRefusesACashLineWithoutAnAccount()
         Using d As New Dialogs(DialogResult.Yes)
