@@ -6,7 +6,7 @@ Partial Public Class FrmRepairSmithIssueMulty
     ''' </summary>
     Private Sub DetailsPrint()
         Dim i As Integer
-        Dim PrnRecIssu, PrnSalAmount, PrnTaxAmount As Double, Remarks As String
+        Dim PrnRecIssu, PrnSalAmount, PrnTaxAmount, PrnWeight As Double, Remarks As String
         Dim Cnprn As String = "", strdata(10) As String
         Remarks = ""
         i = 0 : PrnRecIssu = 0 : PrnSalAmount = 0 : PrnTaxAmount = 0
@@ -47,10 +47,12 @@ Partial Public Class FrmRepairSmithIssueMulty
                         strdata(7) = RSet(IIf((Val(Trim(.Item("Amount", Cnt).Value & "")) + Val(Trim(.Item("Discount", Cnt).Value & ""))) = 0, "", Format((Val(Trim(.Item("Amount", Cnt).Value & "")) + Val(Trim(.Item("Discount", Cnt).Value & ""))), "0.00")), 11)
                         Cnprn = strdata(0) + strdata(1) + strdata(2) + strdata(3)
                         PrnDiscount += Val(Trim(.Item("Discount", Cnt).Value & ""))
-                        ' In the sale branch PrnAmount collects pieces and PrnTotal collects
-                        ' weight. Both feed the TOTAL line.
+                        ' In the sale branch PrnAmount collects pieces and PrnWeight collects
+                        ' weight, both for the TOTAL line. PrnTotal collects Total, the money the
+                        ' net and balance figures below work from.
                         PrnAmount = Val(PrnAmount) + Val(Trim(.Item("Pieces", Cnt).Value & ""))
-                        PrnTotal = Val(PrnTotal) + Val(Trim(.Item("Weight", Cnt).Value & ""))
+                        PrnWeight = Val(PrnWeight) + Val(Trim(.Item("Weight", Cnt).Value & ""))
+                        PrnTotal = Val(PrnTotal) + Val(Trim(.Item("Total", Cnt).Value & ""))
                         PrnTax = Val(PrnTax) + Val(Trim(.Item("Tax", Cnt).Value & ""))
                         i = i + 1
                         PrintLine(1, Chr(27) & Chr(18) & Cnprn)
@@ -144,7 +146,7 @@ Partial Public Class FrmRepairSmithIssueMulty
         ' Pieces print with one decimal and weight with three, e.g. 3 pieces and 12.5 print as "
         ' 3.0" and "   12.500".
         strdata(2) = RSet(Format(Val(PrnAmount), "0.0"), 7)
-        strdata(3) = RSet(Format(Val(PrnTotal), "0.000"), 9)
+        strdata(3) = RSet(Format(Val(IIf(PURCHASE, PrnTotal, PrnWeight)), "0.000"), 9)
         PrintLine(1, strdata(0) + strdata(1) + strdata(2) + strdata(3))
         PrintLine(1, "----------------------------------------")
         strdata(6) = LSet("Amount", 7) : strdata(7) = RSet(IIf(Val(PrnAmount) = 0, "", Format(Val(PrnAmount), "0.00")), 11)

@@ -353,6 +353,24 @@ Public Class OrderRepairTests
         Dim issueNo As Integer = CInt(Scalar("DDDDD2627", "select RecIssNo from JewelRepairSmith where OrderNo=@o and EntryPoint='REPAIR SMITH ISSUE MULTY' and RecIss='I' and CusCode=@s and Weight=3.3", P("@o", "JR" & no), P("@s", smith)))
         ' The weight received back goes out; the repair is with the new smith, no longer received.
         Assert.Equal(1, CInt(Scalar("DDDDD2627", "select count(*) from JewelOrder where OrderNo=@o and SmithCode=@s and SIRecIssNo=@i and SRDate is null", P("@o", "JR" & no), P("@s", smith), P("@i", issueNo))))
+        ' The reissue slip (RecPrint, the text slip): the TOTAL line shows the weight sent out, and
+        ' the net and balance figures are money, of which a reissue carries none.
+        Dim saved As DataTable = Rows("DDDDD2627", "select RefNo,RecIssNo,YearControl,RDate from JewelRepairSmith where OrderNo=@o and RecIssNo=@i and RecIss='I'", P("@o", "JR" & no), P("@i", issueNo))
+        FileOpen(1, conset.SKCurDir & "\SupSalPrint.txt", OpenMode.Output)
+        PrintLine(1, "RefNo       :" & saved.Rows(0)("RefNo"))
+        PrintLine(1, "RecIssNo    :" & issueNo)
+        PrintLine(1, "BillType    :I")
+        PrintLine(1, "YearControl :" & Trim(saved.Rows(0)("YearControl") & ""))
+        PrintLine(1, "BillDate    :" & Format(CDate(saved.Rows(0)("RDate")), "dd/MMM/yyyy"))
+        FileClose(1)
+        IO.File.Delete(conset.SKCurDir & "/SKBill.txt")
+        Using a As New Answers("No")
+            Run(screen, "RecPrint")
+        End Using
+        Dim text As String() = IO.File.ReadAllLines(conset.SKCurDir & "/SKBill.txt")
+        Assert.Contains(text, Function(l) l.StartsWith(Space(3) & LSet("TOTAL", 21)) And l.EndsWith(RSet("3.300", 9)))
+        Assert.DoesNotContain(text, Function(l) l.EndsWith("3.30"))
+        Assert.DoesNotContain(text, Function(l) l.Contains("Balance"))
         screen.Close()
     End Sub
 
