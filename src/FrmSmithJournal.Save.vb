@@ -78,9 +78,10 @@ Start:
             ' matches no rows and only runs a command on that open connection.
             TRANS = TranCon.BeginTransaction
             llCount = 1
-            MainForm.StrSql = New SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
-            If MainForm.StrSql.Connection.State <> ConnectionState.Closed Then MainForm.StrSql.Connection.Close()
-            MainForm.StrSql.Connection.Open()
+            ' The counters are read inside TRANS with an update lock, so a second workstation
+            ' saving at the same moment waits for this commit and takes the next numbers.
+            MainForm.StrSql = New SqlClient.SqlCommand("Select * from " & TRANDB & ".Dbo.BControl with (UPDLOCK)", TranCon)
+            MainForm.StrSql.Transaction = TRANS
             MainForm.StrSql.ExecuteNonQuery()
             MainForm.RSS = MainForm.StrSql.ExecuteReader
             Dim RefNo As Double
