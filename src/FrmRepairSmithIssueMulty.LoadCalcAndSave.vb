@@ -113,7 +113,13 @@ Partial Public Class FrmRepairSmithIssueMulty
         Dim FlxGrid As C1.Win.C1FlexGrid.C1FlexGrid = MsfSA
         I = 0
         Try
-            dbread1 = SKDATA("Select * from BControl", TranCon)
+            ' The counters are read inside trans with an update lock, so a second workstation
+            ' saving at the same moment waits for this commit and takes the next numbers.
+            BillCon = New SqlConnection(TranStr)
+            BillCon.Open()
+            trans = BillCon.BeginTransaction
+            I = 1
+            dbread1 = New SqlCommand("Select * from BControl with (UPDLOCK)", BillCon, trans).ExecuteReader
             TxtRecIssNo.Text = 0
             REFNO = 1
             If dbread1.Read Then
@@ -123,15 +129,11 @@ Partial Public Class FrmRepairSmithIssueMulty
             If dbread1.IsClosed = False Then dbread1.Close()
 
             YearCode = ""
-            BillCon = New SqlConnection(TranStr)
-            BillCon.Open()
             SqlCmd = New SqlCommand("select * from Bcontrol", BillCon)
+            SqlCmd.Transaction = trans
             dbread1 = SqlCmd.ExecuteReader
             If dbread1.Read = True Then YearCode = IIf(dbread1.Item("YearControl") & "" = "", "", dbread1.Item("YearControl"))
             If dbread1.IsClosed = False Then dbread1.Close()
-            trans = BillCon.BeginTransaction
-            I = 1
-            SqlCmd.Transaction = trans
             ' The next number no repair issue of this year uses yet.
             Do
                 TxtRecIssNo.Text = Val(TxtRecIssNo.Text) + 1

@@ -571,17 +571,19 @@ Partial Public Class FrmSmithIssue
         Dim RETURNNO As Long = 1, OPENWEIGHT As Double = 1, YEARCODE1 As String = ""
         Dim Branch As Integer = Val(Trim(Mid(CboBranch.Text, InStr(Trim(CboBranch.Text), "`") + 1)))
         On Error GoTo ERR1
-        Dim Rd As SqlDataReader = SKDATA("Select * from " & TRANDB & ".Dbo.BControl", MainCon)
+        If TranCon.State <> ConnectionState.Closed Then TranCon.Close()
+        TranCon.Open()
+        TRANS = TranCon.BeginTransaction
+        K = 1
+        ' The counters are read inside TRANS with an update lock, so a second workstation saving
+        ' at the same moment waits for this commit and takes the next numbers.
+        Dim Rd As SqlDataReader = New SqlCommand("Select * from " & TRANDB & ".Dbo.BControl with (UPDLOCK)", TranCon, TRANS).ExecuteReader
         If Rd.Read Then
             If Not Rd.Item("SuspRecNo") Is DBNull.Value Then RETURNNO = Rd.Item("SuspRecNo") + 1
             If Not Rd.Item("RefNo") Is DBNull.Value Then OPENWEIGHT = Rd.Item("RefNo") + 1
             YEARCODE1 = Rd.Item("YearControl") & ""
         End If
         Rd.Close()
-        If TranCon.State <> ConnectionState.Closed Then TranCon.Close()
-        TranCon.Open()
-        TRANS = TranCon.BeginTransaction
-        K = 1
         MainForm.StrSqlT = New SqlCommand("", TranCon, TRANS)
         With MainForm.StrSqlT.Parameters
             .AddWithValue("@Remarks", Trim(TxtRemarks.Text))
