@@ -11,6 +11,11 @@ Partial Public Class FrmReOrderLevelS
     ''' </summary>
     Private Sub Save()
         Dim CntDesigner, CntSize, CntTagType As Integer
+        ' Each row takes the first checked designer, size and tag type; none checked, or ALL
+        ' (item 0), stores 0.
+        If LstDesigner.CheckedIndices.Count > 0 Then CntDesigner = LstDesigner.CheckedIndices(0)
+        If LstSize.CheckedIndices.Count > 0 Then CntSize = LstSize.CheckedIndices(0)
+        If LstTagType.CheckedIndices.Count > 0 Then CntTagType = LstTagType.CheckedIndices(0)
         ' With no mode set, the save is treated as a new entry.
         If EntMode = 0 Then
             EntMode = 1
@@ -166,9 +171,8 @@ UpdateStk:
                                         StrColumn = StrColumn & "Branch,"
                                         StrInsert = StrInsert & Val(Trim(Mid(LstBranch.Items(cnt).Text, InStr(Trim(LstBranch.Items(cnt).Text), "`") + 1))) & ","
                                         StrColumn = StrColumn & "CRDRCode,"
-                                        ' CntDesigner, CntSize and CntTagType are never assigned
-                                        ' in this method, so these three columns always take item
-                                        ' 0 of their lists.
+                                        ' CntDesigner, CntSize and CntTagType hold the first
+                                        ' checked item of their lists, set at the top.
                                         StrInsert = StrInsert & Val(Trim(Mid(LstDesigner.Items(CntDesigner), InStr(Trim(LstDesigner.Items(CntDesigner)), "`") + 1))) & ","
                                         StrColumn = StrColumn & "SizeCode,"
                                         StrInsert = StrInsert & Val(Trim(Mid(LstSize.Items(CntSize), InStr(Trim(LstSize.Items(CntSize)), "`") + 1))) & ","

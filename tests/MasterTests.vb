@@ -837,4 +837,39 @@ Public Class MasterTests
             Exec("DDDDDMAIN", "delete from LinkSize where SizeCode in (@a,@b); delete from SizeMaster where SizeCode in (@a,@b); delete from SubProduct where SubCode in (@a,@b); delete from Product where ProCode in (@a,@b)", P("@a", c1), P("@b", c2))
         End Try
     End Sub
+    <Fact>
+    Public Sub ReOrderLevelSavesTheChosenDesignerSizeAndTagType()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        Exec("DDDDDMAIN", "insert into SubProduct (SubCode,Procode,SubProName,Active) values (@c,1,@n,'Y'); insert into Customer (CusCode,CusName,Category) values (@c,@n,'SMITH'); insert into SizeMaster (SizeCode,SizeName,active) values (@c,@n,'Y'); insert into TagType (TagTypeCode,Type,Active) values (@c,@n,'Y'); insert into ProductGroup (Productgroupcode,Active,ProductGroup) values (@c,'Y',@n)",
+             P("@c", code), P("@n", "REORD TEST " & code))
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmReOrderLevelS)
+            Dim screen As FrmReOrderLevelS = Global.OBVITO.My.MyProject.Forms.FrmReOrderLevelS
+            screen.LstSubProduct = conset.FillListView(screen.LstSubProduct, 550, "select SubProName Name,SubCode Code from SubProduct where SubCode=" & code, conset.MainCon, "ALL")
+            Assert.True(CheckOnly(screen.LstSubProduct, code))
+            Assert.True(CheckOnly(screen.LstBranch, 1))
+            screen.LstProductGroup = conset.FillListView(screen.LstProductGroup, 550, "select ProductGroup Name,ProductGroupCode Code from ProductGroup where ProductGroupCode=" & code, conset.MainCon, "ALL")
+            Assert.True(CheckOnly(screen.LstProductGroup, code))
+            For Each l As CheckedListBox In {screen.LstDesigner, screen.LstSize, screen.LstTagType}
+                Assert.True(CheckOnly(l, code))
+            Next
+            screen.TxtFrWt.Text = "1" : screen.TxtToWt.Text = "5"
+            screen.TxtMinPcs.Text = "2" : screen.TxtMaxPcs.Text = "6"
+            screen.TxtRange.Text = "7"
+            Dim box As New Answers("Yes", "OK")
+            Using box
+                Run(screen, "TxtRange_KeyDown", screen.TxtRange, Enter())
+            End Using
+            Assert.Equal({"Do You Want Save", "Saved"}, box.Shown.ToArray())
+            Dim t As DataTable = Rows("DDDDDMAIN", "select * from ReOrder where SubCode=@c and isnull(de,'')<>'Y'", P("@c", code))
+            Assert.Equal(1, t.Rows.Count)
+            Assert.Equal(code, CInt(t.Rows(0)("CRDRCode")))
+            Assert.Equal(code, CInt(t.Rows(0)("SizeCode")))
+            Assert.Equal(code, CInt(t.Rows(0)("TagType")))
+            screen.Close()
+        Finally
+            Exec("DDDDDMAIN", "delete from ReOrder where SubCode=@c; delete from TagType where TagTypeCode=@c; delete from SizeMaster where SizeCode=@c; delete from Customer where CusCode=@c; delete from SubProduct where SubCode=@c; delete from ProductGroup where ProductGroupCode=@c", P("@c", code))
+        End Try
+    End Sub
 End Class
