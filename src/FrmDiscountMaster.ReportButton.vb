@@ -348,23 +348,21 @@ Partial Public Class FrmDiscountMaster
                     SQl = SQl & PGroupFlag & " group by D.SubCode,isnull(D.SizeCode,0),FromWeight,ToWeight,D.Branch "
                     Dim Rsd4 As SqlClient.SqlDataReader
                     Rsd4 = SKDATA(SQl, TranCon)
-                    ' Only the first grouped row is read, so when a range has several weight bands
-                    ' or branches the later ones do not reach the grid. With no row the three
-                    ' cells stay blank.
-                    If Rsd4.Read Then
-                        MsfReport(MsfReport.Row, c) = Val(Rsd4.Item("Pieces") & "")
-                        MsfReport(MsfReport.Row, c + 1) = Val(Rsd4.Item("MinPcs") & "")
-                        MsfReport(MsfReport.Row, c + 2) = Val(Rsd4.Item("MaxPcs") & "")
-                        ' Below minimum turns red, below maximum turns yellow, and at or above
-                        ' maximum stays plain. Example: with min 2 and max 5, stock 1 is red, 3 is
-                        ' yellow and 5 is plain. A null stock sum becomes 0 through Val, so any
-                        ' positive minimum shows red.
-                        If Val(Rsd4.Item("MinPcs") & "") > Val(MsfReport(MsfReport.Row, c) & "") Then
-                            MsfReport.SetCellStyle(MsfReport.Row, c, RoseStyle)
-                        ElseIf Val(Rsd4.Item("MaxPcs") & "") > Val(MsfReport(MsfReport.Row, c) & "") Then
-                            MsfReport.SetCellStyle(MsfReport.Row, c, YStyle)
-                        End If
-
+                    ' Every grouped row (each weight band and branch of the range) is added into
+                    ' the three cells. With no row the three cells stay blank.
+                    While Rsd4.Read
+                        MsfReport(MsfReport.Row, c) = Val(MsfReport(MsfReport.Row, c) & "") + Val(Rsd4.Item("Pieces") & "")
+                        MsfReport(MsfReport.Row, c + 1) = Val(MsfReport(MsfReport.Row, c + 1) & "") + Val(Rsd4.Item("MinPcs") & "")
+                        MsfReport(MsfReport.Row, c + 2) = Val(MsfReport(MsfReport.Row, c + 2) & "") + Val(Rsd4.Item("MaxPcs") & "")
+                    End While
+                    ' Below minimum turns red, below maximum turns yellow, and at or above
+                    ' maximum stays plain. Example: with min 2 and max 5, stock 1 is red, 3 is
+                    ' yellow and 5 is plain. A null stock sum becomes 0 through Val, so any
+                    ' positive minimum shows red; blank cells (no row) stay plain.
+                    If Val(MsfReport(MsfReport.Row, c + 1) & "") > Val(MsfReport(MsfReport.Row, c) & "") Then
+                        MsfReport.SetCellStyle(MsfReport.Row, c, RoseStyle)
+                    ElseIf Val(MsfReport(MsfReport.Row, c + 2) & "") > Val(MsfReport(MsfReport.Row, c) & "") Then
+                        MsfReport.SetCellStyle(MsfReport.Row, c, YStyle)
                     End If
                     c = c + 2
                 Next

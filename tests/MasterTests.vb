@@ -872,4 +872,43 @@ Public Class MasterTests
             Exec("DDDDDMAIN", "delete from ReOrder where SubCode=@c; delete from TagType where TagTypeCode=@c; delete from SizeMaster where SizeCode=@c; delete from Customer where CusCode=@c; delete from SubProduct where SubCode=@c; delete from ProductGroup where ProductGroupCode=@c", P("@c", code))
         End Try
     End Sub
+
+    <Fact>
+    Public Sub DiscountMasterReportAddsTheLimitsOfEveryWeightBandOfARange()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        Dim name As String = "DISC REP " & code
+        ' One range of the sub-product in two weight bands, each with its own limits.
+        Exec("DDDDDMAIN", "insert into SubProduct (SubCode,Procode,SubProName,Active) values (@c,1,@n,'Y'); insert into DiscMaster (SubCode,Branch,SizeCode,Ranges,FromWeight,ToWeight,MinPcs,MaxPcs,de) values (@c,1,0,@c,1,2,2,5,'N'),(@c,1,0,@c,3,4,3,4,'N')",
+             P("@c", code), P("@n", name))
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmDiscountMaster)
+            Dim screen As FrmDiscountMaster = Global.OBVITO.My.MyProject.Forms.FrmDiscountMaster
+            screen.LstStockGroup.Items(0).Checked = True
+            screen.LstProductGroup = conset.FillListView(screen.LstProductGroup, 550, "select ProName Name,ProCode Code from Product where ProCode=1", conset.MainCon, "ALL")
+            screen.LstProductGroup.Items(0).Checked = True
+            screen.LstSubProduct = conset.FillListView(screen.LstSubProduct, 550, "select SubProName Name,SubCode Code from SubProduct where SubCode=" & code, conset.MainCon, "ALL")
+            Assert.True(CheckOnly(screen.LstSubProduct, code))
+            Assert.True(CheckOnly(screen.LstBranch, 1))
+            screen.ChkMinPcs.Checked = True : screen.ChkMaxPcs.Checked = True
+            Click(screen, "CmdReport")
+            Dim g As C1.Win.C1FlexGrid.C1FlexGrid = screen.MsfReport
+            Dim c As Integer = -1
+            For i As Integer = 3 To g.Cols.Count - 1 Step 3
+                If Val(g.Item(0, i) & "") = code Then c = i
+            Next
+            Assert.NotEqual(-1, c)
+            Dim r As Integer = -1
+            For i As Integer = 1 To g.Rows.Count - 1
+                If Trim(g.Item(i, 1) & "") = name Then r = i + 1
+            Next
+            ' The size row under the sub-product carries the figures.
+            Assert.NotEqual(-1, r)
+            Assert.Equal(5D, CDec(Val(g.Item(r, c + 1) & "")))
+            Assert.Equal(9D, CDec(Val(g.Item(r, c + 2) & "")))
+            screen.Close()
+        Finally
+            Exec("DDDDDMAIN", "delete from DiscMaster where SubCode=@c; delete from SubProduct where SubCode=@c", P("@c", code))
+        End Try
+    End Sub
 End Class
