@@ -227,8 +227,9 @@ Partial Public Class FrmReOrderLevelS
 
                             ' The left join keeps the reorder row even when no tag falls inside
                             ' the weight range. The sum is then null, and Val shows it as 0. Only
-                            ' tags with an empty IDate are counted.
-                            str = "Select sum(Pieces) Pieces,min(R.MinPcs) MinPcs,max(R.MaxPcs) MaxPcs from " & MAINDB & ".Dbo.ReOrder R Left Outer Join Taged D on D.SubCode=R.SubCode and D.GrsWeight Between R.FromWeight and R.ToWeight where isnull(R.De,'')<>'Y' and isnull(D.De,'')<>'Y' and isnull(D.IDate,'')='' and R.SubCode=" & Val(thisMSF(k, 2) & "") & " and isnull(R.Ranges,0)=" & Val(thisMSF(i, al) & "")
+                            ' tags with an empty IDate are counted, each against the level of its
+                            ' own branch.
+                            str = "Select sum(Pieces) Pieces,min(R.MinPcs) MinPcs,max(R.MaxPcs) MaxPcs from " & MAINDB & ".Dbo.ReOrder R Left Outer Join Taged D on D.SubCode=R.SubCode and isnull(D.Branch,0)=isnull(R.Branch,0) and D.GrsWeight Between R.FromWeight and R.ToWeight where isnull(R.De,'')<>'Y' and isnull(D.De,'')<>'Y' and isnull(D.IDate,'')='' and R.SubCode=" & Val(thisMSF(k, 2) & "") & " and isnull(R.Ranges,0)=" & Val(thisMSF(i, al) & "")
                             str = str & StrCriteria
 
                             LRs = SKDATA(str, TranCon)

@@ -911,4 +911,42 @@ Public Class MasterTests
             Exec("DDDDDMAIN", "delete from DiscMaster where SubCode=@c; delete from SubProduct where SubCode=@c", P("@c", code))
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ReOrderLevelReportCountsATagOnlyAgainstTheLevelOfItsBranch()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        Dim name As String = "REORD REP " & code
+        ' One level saved for two branches, and one tag in stock at branch 1.
+        Exec("DDDDDMAIN", "insert into ProductGroup (Productgroupcode,Active,ProductGroup) values (@c,'Y',@n); insert into Product (ProCode,ProName,ProductGroupCode,Active) values (@c,@n,@c,'Y'); insert into SubProduct (SubCode,Procode,SubProName,Active) values (@c,@c,@n,'Y');" &
+             " insert into ReOrder (SubCode,ProCode,Branch,Ranges,FromWeight,ToWeight,MinPcs,MaxPcs,de) values (@c,@c,1,@c,1,5,2,6,'N'),(@c,@c,@c,@c,1,5,2,6,'N')",
+             P("@c", code), P("@n", name))
+        Exec("DDDDD2627", "insert into Taged (TagId,Branch,SubCode,Procode,RDate,Pieces,GrsWeight,NetWeight,de) values (@t,1,@c,@c,@r,1,3,3,'')", P("@t", "ROR" & code), P("@c", code), P("@r", Now.Date))
+        Try
+            OpenAsMenu(f, Global.OBVITO.My.MyProject.Forms.FrmReOrderLevelS)
+            Dim screen As FrmReOrderLevelS = Global.OBVITO.My.MyProject.Forms.FrmReOrderLevelS
+            screen.LstProductGroup.Items(0).Checked = True
+            screen.LstSubProduct = conset.FillListView(screen.LstSubProduct, 550, "select SubProName Name,SubCode Code from SubProduct where SubCode=" & code, conset.MainCon, "ALL")
+            Assert.True(CheckOnly(screen.LstSubProduct, code))
+            screen.LstBranch.Items(0).Checked = True
+            Click(screen, "CmdReport")
+            Dim g As C1.Win.C1FlexGrid.C1FlexGrid = screen.MsfReport
+            Dim r As Integer = -1
+            For i As Integer = 0 To g.Rows.Count - 1
+                If Trim(g.Item(i, 1) & "") = name AndAlso Trim(g.Item(i, 0) & "") <> "*" Then r = i
+            Next
+            Assert.NotEqual(-1, r)
+            ' The range's block on the group row above: stock, then min and max.
+            Dim c As Integer = -1
+            For i As Integer = 3 To g.Cols.Count - 1 Step 3
+                If Val(g.Item(r - 1, i) & "") = code Then c = i
+            Next
+            Assert.NotEqual(-1, c)
+            Assert.Equal(1D, CDec(Val(g.Item(r, c) & "")))
+            screen.Close()
+        Finally
+            Exec("DDDDD2627", "delete from Taged where TagId=@t", P("@t", "ROR" & code))
+            Exec("DDDDDMAIN", "delete from ReOrder where SubCode=@c; delete from SubProduct where SubCode=@c; delete from Product where ProCode=@c; delete from ProductGroup where ProductGroupCode=@c", P("@c", code))
+        End Try
+    End Sub
 End Class
