@@ -349,7 +349,7 @@ ErrGen:
             If MsgBox(Err.Description & "Are You Continue", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 If m = 1 Then TRANS.Rollback()
                 Err.Description = ""
-                GoTo ERR1
+                Resume ERR1
             Else
                 If m = 1 Then TRANS.Rollback()
                 Err.Description = ""

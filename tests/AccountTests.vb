@@ -1365,7 +1365,7 @@ Public Class AccountTests
     End Sub
 
     <Fact>
-    Public Sub CashTransferThatCannotReadItsNumbersStopsOnNo()
+    Public Sub CashTransferThatCannotReadItsNumbersRetriesOnYesAndStopsOnNo()
         Dim f As MainForm = StartTests.MainWindow()
         Dim code As Integer = Unique()
         Counters(code)
@@ -1375,17 +1375,18 @@ Public Class AccountTests
             OpenAsMenu(f, screen)
             Transfer(screen, code, "250")
             ' The save's own connection reaches a database without Bcontrol: the read fails before
-            ' the transaction begins, and No to going on ends the save.
+            ' the transaction begins. Yes to going on retries and fails the same way; No ends the save.
             Dim main As New SqlConnectionStringBuilder(tran)
             main.InitialCatalog = conset.MAINDB
             conset.TranStr = main.ConnectionString
-            Dim box As New Answers("Yes", "No")
+            Dim box As New Answers("Yes", "Yes", "No")
             Using box
                 Run(screen, "SAVE")
             End Using
             conset.TranStr = tran
-            Assert.Equal(2, box.Shown.Count)
+            Assert.Equal(3, box.Shown.Count)
             Assert.EndsWith("Are You Continue", box.Shown(1))
+            Assert.EndsWith("Are You Continue", box.Shown(2))
             Assert.Equal(0, CInt(Scalar("DDDDD2627", "select count(*) from CollTran where CashCounterCode=@f", P("@f", "F" & code))))
             Using New Answers("No")
                 screen.Close()
