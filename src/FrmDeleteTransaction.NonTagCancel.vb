@@ -113,7 +113,8 @@ Partial Public Class FrmDeleteTransaction
         If AdoDel.State Then AdoDel.Close()
         AdoDel = SKADODBConnection(StrEstTranDB, StrEstServer)
         AdoDel.CommandTimeout = 320
-        ' AdoDel works on the estimate database and AdoTransDel on the main one. Each keeps its
+        ' AdoDel writes the balances into the estimate database; AdoTransDel runs the moves, the
+        ' estimate and head-office deletes and the flag updates from the main one. Each keeps its
         ' own transaction until the commits at the end.
         AdoDel.BeginTrans()
         StrDataBase = " " & StrDataBase & " "
@@ -127,8 +128,8 @@ Partial Public Class FrmDeleteTransaction
         Else
             ' The copy and the delete use the same filter (completed lots up to and including the
             ' bill date), so the delete removes what was copied.
-            If conset.SKCREATE("insert into Lot(" & Fields & ") select " & Fields & " from " & StrEstimate & "Lot where IDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' " & StrDataBase & " and isnull(Completed,'')='Y' ", conset.TranCon) = True Then
-                If conset.SKCREATE("Delete from " & StrEstimate & "Lot where IDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' " & StrDataBase & " and isnull(Completed,'')='Y' ", conset.TranCon) = True Then
+            If NonTagStep(AdoTransDel, "insert into Lot(" & Fields & ") select " & Fields & " from " & StrEstimate & "Lot where IDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' " & StrDataBase & " and isnull(Completed,'')='Y' ") = True Then
+                If NonTagStep(AdoTransDel, "Delete from " & StrEstimate & "Lot where IDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' " & StrDataBase & " and isnull(Completed,'')='Y' ") = True Then
                 Else
                     MsgBox("UpDate Failed")
                     CancelNonTagPosting(AdoTransDel, AdoDel)
@@ -144,11 +145,11 @@ Partial Public Class FrmDeleteTransaction
         ' Rows with ITYPE 'IP' are never moved or deleted. BckUp='Y' rows are balances written by
         ' an earlier run; they are not copied, but the delete below still removes them from the
         ' estimate database.
-        If conset.SKCREATE("insert into NonTaged(" & Fields & ") select " & Fields & " from " & StrEstimate & "NonTaged where RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' " & StrDataBase & " and isnull(ITYPE,'')<>'IP' and isnull(BckUp,'')<>'Y'", conset.TranCon) = True Then
-            If conset.SKCREATE("Delete from " & StrEstimate & "NonTaged where RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' " & StrDataBase & "  and isnull(ITYPE,'')<>'IP' ", conset.TranCon) = True Then
+        If NonTagStep(AdoTransDel, "insert into NonTaged(" & Fields & ") select " & Fields & " from " & StrEstimate & "NonTaged where RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' " & StrDataBase & " and isnull(ITYPE,'')<>'IP' and isnull(BckUp,'')<>'Y'") = True Then
+            If NonTagStep(AdoTransDel, "Delete from " & StrEstimate & "NonTaged where RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' " & StrDataBase & "  and isnull(ITYPE,'')<>'IP' ") = True Then
                 ' The same date range is also cleared from the head-office table, limited by
                 ' StrBranch.
-                If conset.SKCREATE("Delete from NonTaged where RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' " & StrDataBase & StrBranch & " and isnull(ITYPE,'')<>'IP' ", conset.HeadTranCon) = True Then
+                If NonTagStep(AdoTransDel, "Delete from [" & conset.HOServer & "]." & conset.HeadTranDB & ".Dbo.NonTaged where RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' " & StrDataBase & StrBranch & " and isnull(ITYPE,'')<>'IP' ") = True Then
                 Else
                     MsgBox("UpDate Failed")
                     CancelNonTagPosting(AdoTransDel, AdoDel)
@@ -165,9 +166,9 @@ Partial Public Class FrmDeleteTransaction
             Exit Sub
         End If
         Fields = FetchColADODB("NonTagStone", "", TRANDB, server, 1)
-        If conset.SKCREATE("insert into NonTagStone(" & Fields & ") select " & Fields & " from " & StrEstimate & "NonTagStone where RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' " & StrDataBase & "  and isnull(ITYPE,'')<>'IP'  and isnull(BckUp,'')<>'Y'", conset.TranCon) = True Then
-            If conset.SKCREATE("Delete from " & StrEstimate & "NonTagStone where RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' " & StrDataBase & "  and isnull(ITYPE,'')<>'IP' ", conset.TranCon) = True Then
-                If conset.SKCREATE("Delete from NonTagStone where RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' " & StrDataBase & StrBranch & " and isnull(ITYPE,'')<>'IP' ", conset.HeadTranCon) = True Then
+        If NonTagStep(AdoTransDel, "insert into NonTagStone(" & Fields & ") select " & Fields & " from " & StrEstimate & "NonTagStone where RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' " & StrDataBase & "  and isnull(ITYPE,'')<>'IP'  and isnull(BckUp,'')<>'Y'") = True Then
+            If NonTagStep(AdoTransDel, "Delete from " & StrEstimate & "NonTagStone where RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' " & StrDataBase & "  and isnull(ITYPE,'')<>'IP' ") = True Then
+                If NonTagStep(AdoTransDel, "Delete from [" & conset.HOServer & "]." & conset.HeadTranDB & ".Dbo.NonTagStone where RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' " & StrDataBase & StrBranch & " and isnull(ITYPE,'')<>'IP' ") = True Then
                 Else
                     MsgBox("UpDate Failed")
                     CancelNonTagPosting(AdoTransDel, AdoDel)
@@ -309,7 +310,7 @@ Partial Public Class FrmDeleteTransaction
         ' Stone groups are also kept when only the stone or diamond weight is non-zero.
         ST = ST & "having (isnull(sum(Case when RecIss='R' then t.Pieces else -t.Pieces end) ,0) <>0 or isnull(sum(Case when RecIss='R' then t.GrsWeight else -t.GrsWeight end) ,0) <>0 or isnull(sum(Case when RecIss='R' then t.StnWt else -t.StnWt end) ,0) <>0 or isnull(sum(Case when RecIss='R' then t.DiaWt else -t.DiaWt end) ,0) <>0)"
         AdoDel.Execute(ST)
-        ' The estimate side commits first, then the main-side flag updates.
+        ' The estimate side commits first, then the main side's moves, deletes and flag updates.
         AdoDel.CommitTrans()
         AdoTransDel.CommitTrans()
         AdoDel.Close()
@@ -327,4 +328,18 @@ Partial Public Class FrmDeleteTransaction
 			TransCon.Close()
 		End If
 	End Sub
+
+	''' <summary>
+	''' Runs one move or delete of the posting on Con, inside its transaction. False, after the
+	''' error's message, when it fails.
+	''' </summary>
+	Private Function NonTagStep(ByVal Con As ADODB.Connection, ByVal Sql As String) As Boolean
+		Try
+			Con.Execute(Sql)
+			Return True
+		Catch ex As Exception
+			MsgBox(ex.Message)
+			Return False
+		End Try
+	End Function
 End Class

@@ -56,6 +56,55 @@ Public Class UtilityTests
         End Try
     End Sub
     <Fact>
+    Public Sub EstimateNonTagMoveIsUndoneWhenALaterStepFails()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim code As Integer = Unique()
+        ' An estimate database (ESTIMATECODE plus the year) with the lots and the untagged stock but
+        ' no NonTagStone, so the third move fails after the lots and the stock have moved.
+        Dim est As String = "DDDDE" & Mid(conset.TRANDB, Len(conset.TRANDB) - 3)
+        Dim param As Object = Scalar("DDDDDMAIN", "select ParamText from ParamControl where ParamCode='ESTIMATECODE'")
+        Exec("master", "if exists (select * from Master.Dbo.SysDatabases where name='" & est & "') drop database " & est)
+        Exec("master", "create database " & est)
+        For Each t In {"Lot", "NonTaged"}
+            Exec(est, "select * into " & t & " from " & conset.TRANDB & ".dbo." & t & " where 1=2")
+        Next
+        Exec(est, "insert into Lot (BillNo,IDate,Completed,de) values (@b,'2020-01-01','Y','N'); insert into NonTaged (tagid,RDate,RecIss,Pieces,Branch,de) values (@b,'2020-01-01','R',3,2,'N')", P("@b", "EM" & code))
+        If param Is Nothing Then
+            Exec("DDDDDMAIN", "insert into ParamControl (ParamCode,ParamText) values ('ESTIMATECODE','DDDDE')")
+        Else
+            Exec("DDDDDMAIN", "update ParamControl set ParamText='DDDDE' where ParamCode='ESTIMATECODE'")
+        End If
+        Try
+            Dim screen As FrmDeleteTransaction = Global.OBVITO.My.MyProject.Forms.FrmDeleteTransaction
+            Using New Answers("OK")
+                OpenAsMenu(f, screen)
+            End Using
+            screen.CboBranch.Items.Add("ESTIMATE BRANCH`2")
+            screen.CboBranch.SelectedIndex = screen.CboBranch.Items.Count - 1
+            screen.DtpBillDate.Value = New Date(2020, 1, 1)
+            Using a As New Answers("No")
+                Run(screen, "CmdNonTag_Click", screen.CmdNonTag, EventArgs.Empty)
+                ' The stone move is the step that fails; the ones before it have run.
+                Assert.Contains(a.Shown, Function(m) m.IndexOf("nontagstone", StringComparison.OrdinalIgnoreCase) >= 0)
+                Assert.Equal("UpDate Failed", a.Shown.Last())
+            End Using
+            ' Nothing has moved: the estimate keeps its lot and stock, the main database has no copy.
+            Assert.Equal(1, CInt(Scalar(est, "select count(*) from Lot where BillNo=@b", P("@b", "EM" & code))))
+            Assert.Equal(1, CInt(Scalar(est, "select count(*) from NonTaged where tagid=@b", P("@b", "EM" & code))))
+            Assert.Equal(0, CInt(Scalar(conset.TRANDB, "select count(*) from Lot where BillNo=@b", P("@b", "EM" & code))))
+            screen.Close()
+        Finally
+            If param Is Nothing Then
+                Exec("DDDDDMAIN", "delete from ParamControl where ParamCode='ESTIMATECODE'")
+            Else
+                Exec("DDDDDMAIN", "update ParamControl set ParamText=@v where ParamCode='ESTIMATECODE'", P("@v", param))
+            End If
+            Exec(conset.TRANDB, "delete from Lot where BillNo=@b; delete from NonTaged where tagid=@b", P("@b", "EM" & code))
+            Exec("master", "drop database " & est)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub DateChangeMovesTheProjectsWorkingDate()
         Dim f As MainForm = StartTests.MainWindow()
         Dim Old As Date = CDate(Scalar(conset.TRANDB, "select max(CurDate) from DateSession where ProjectCode=4"))
