@@ -36,8 +36,9 @@ Partial Public Class FrmAssembling
         Str = Str & " where isnull(de,'')<>'Y' and BType in('PNT') "
         Str = Str & " Group By LotNo,RecIssNo,Metalcode,BillNo,IDate,YearControl,Branch,RefNo,maker,IssBranch "
 
-        ' Entries are listed newest first.
-        Str = Str & " order by RDate Desc, SettRecIssNo Desc"
+        ' Entries are listed newest first. A UNION sorts only by its output names, so the
+        ' number goes by its alias BillNo.
+        Str = Str & " order by RDate Desc, BillNo Desc"
         Views(Str)
     End Sub
 

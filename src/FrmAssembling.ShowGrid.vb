@@ -37,7 +37,7 @@ Partial Public Class FrmAssembling
             SQL = SQL & " where isnull(de,'')<>'Y' and BType in('PNT') "
             SQL = SQL & " Group By LotNo,RecIssNo,Metalcode,BillNo,IDate,YearControl,Branch,RefNo,maker,IssBranch "
             ' The newest date comes first, so the grid opens on the latest record.
-            SQL = SQL & " order by RDate Desc, SettRecIssNo Desc"
+            SQL = SQL & " order by RDate Desc, BillNo Desc"
             DAB = New SqlDataAdapter(SQL, cn)
             DSB = New DataSet
             Try
