@@ -22,6 +22,16 @@ Partial Public Class FrmDeliveryChallan
         FillList(CboTrantype, "PURCHASE`PU", "PURCHASE RETURN`PR", "SALES RETURN`SA")
         DtpFrDate.Value = Format(ServerDate, "dd/MMM/yyyy")
         DtpToDate.Value = Format(ServerDate, "dd/MMM/yyyy")
+        ' The database (and server) of the stock that the tag number's lookups read.
+        StrEstimate = SKPARAMCONTROL("ESTIMATECODE", "ParamText")
+        If Trim(StrEstimate) <> "" Then
+            StrEstimate = StrEstimate & Mid(Trim(TRANDB), Len(Trim(TRANDB)) - 3) + ".Dbo."
+        Else
+            StrEstimate = TRANDB + ".Dbo."
+        End If
+        If Trim(SKPARAMCONTROL("ESTIMATESERVER", "ParamText")) <> "" Then
+            StrEstimate = "[" & SKPARAMCONTROL("ESTIMATESERVER", "ParamText") & "]." & StrEstimate
+        End If
         CmdAdd.PerformClick()
     End Sub
 

@@ -197,7 +197,13 @@ HeadAgn:
                     MsgBox("Multy Record Found")
                     Exit Sub
                 ElseIf CHk > 1 Then
-
+                    ' A tag found only among the stones (NonTagStone, TagStone) has no item that
+                    ' this entry takes, so it is refused as an unknown tag is.
+                    MsgBox("TagNo is Not Valid One")
+                    TxtTagNo.SelectionStart = 0
+                    TxtTagNo.SelectionLength = Len(TxtTagNo.Text)
+                    TxtTagNo.Focus()
+                    Exit Sub
                 Else
                     Dim Ik As Long
                     Ik = 0

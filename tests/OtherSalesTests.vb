@@ -252,6 +252,34 @@ Public Class OtherSalesTests
         End Try
     End Sub
     <Fact>
+    Public Sub DeliveryChallanTagNumberTakesATaggedItemAndRefusesAStoneOnlyTag()
+        Dim f As MainForm = StartTests.MainWindow()
+        Dim n As Integer = Unique()
+        NewDealerAndProduct(n)
+        ' A tagged item in stock at branch 1, and a tag that only the untagged stones hold.
+        Exec(conset.TRANDB, "insert into Taged (TagId,Procode,SubCode,Branch,Pieces,GrsWeight,LessWeight,NetWeight,de) values (@t,@n,@n,1,1,12.5,0.5,12,'N')", P("@t", "DT" & n), P("@n", n))
+        Exec(conset.TRANDB, "insert into NonTagStone (TagId,Procode,SubCode,Branch,RecIss,Pieces,GrsWeight,RDate,de) values (@t,@n,@n,1,'R',2,0.4,'2026-04-01','N')", P("@t", "DS" & n), P("@n", n))
+        Dim screen As FrmDeliveryChallan = Global.OBVITO.My.MyProject.Forms.FrmDeliveryChallan
+        OpenAsMenu(f, screen)
+        Try
+            screen.TxtTagNo.Text = "DT" & n
+            Using a As New Answers("No")
+                Run(screen, "TxtTagNo_KeyDown", screen.TxtTagNo, Enter())
+                Assert.Empty(a.Shown)
+            End Using
+            Assert.Equal("PR" & n & "`" & n, screen.CmbProduct.Text)
+            Assert.Equal({"1", "12.500", "12.000"}, {screen.TxtPieces.Text, screen.TxtWeight.Text, screen.TxtNetWt.Text})
+            screen.TxtTagNo.Text = "DS" & n
+            Using a As New Answers("OK")
+                Run(screen, "TxtTagNo_KeyDown", screen.TxtTagNo, Enter())
+                Assert.Equal({"TagNo is Not Valid One"}, a.Shown)
+            End Using
+        Finally
+            screen.Close()
+            Exec(conset.TRANDB, "delete from Taged where TagId=@t; delete from NonTagStone where TagId=@s", P("@t", "DT" & n), P("@s", "DS" & n))
+        End Try
+    End Sub
+    <Fact>
     Public Sub DealerSaleVoucherIsSavedWithItsStockIssue()
         Dim f As MainForm = StartTests.MainWindow()
         Dim n As Integer = Unique()
