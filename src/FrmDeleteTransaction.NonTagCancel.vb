@@ -237,7 +237,7 @@ Partial Public Class FrmDeleteTransaction
         If UCase(Trim(compcode)) = "AEJ12" Or UCase(Trim(compcode)) = "SRRG0" Then
             ST = ST & "Maker"
         Else
-            ST = ST & "(select Top 1 Maker from " & server & "." & DCon1 & "NonTaged with (nolock) where isnull(de,'')<>'Y' and isnull(ITYPE,'')<>'IP' and RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "'"
+            ST = ST & "(select Top 1 Maker from [" & server & "]." & DCon1 & "NonTaged with (nolock) where isnull(de,'')<>'Y' and isnull(ITYPE,'')<>'IP' and RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "'"
             ST = ST & " and isnull(procode,0)=isnull(T.procode,0) and isnull(subcode,0)=isnull(T.subcode,0) and isnull(tagid,'')=isnull(T.tagid,'') and isnull(TagNo,0)=isnull(T.TagNo,0)"
             ST = ST & " and isnull(OrderRepairNo,'')=isnull(T.OrderRepairNo,'') and isnull(Counter,0)=isnull(T.Counter,0) and isnull(TagType,0)=isnull(T.TagType,0) and isnull(SizeCode,0)=isnull(T.SizeCode,0)"
             ST = ST & " and isnull(OpenCloseSet,'')=isnull(T.OpenCloseSet,'') and isnull(Certificate,'')=isnull(T.Certificate,'') and isnull(OrderNo,'')=isnull(T.OrderNo,'') and isnull(DealerTagId,'')=isnull(T.DealerTagId,'') "
@@ -246,10 +246,11 @@ Partial Public Class FrmDeleteTransaction
         ST = ST & ",0) Maker,"
         ST = ST & " 'R' RecIss,isnull(OrderNo,'') OrderNo,isnull(DealerTagId,'') DealerTagId,'Y' BckUp"
         ' The source is read through the server-qualified main database from the estimate
-        ' connection, so that name must resolve there. NOLOCK lets this statement see the
-        ' Transfered flags that AdoTransDel has set but not yet committed. Without it, the read
-        ' would wait on that transaction, which commits only at the end.
-        ST = ST & " from " & server & "." & DCon1 & "NonTaged T with (nolock) where isnull(T.De,'')<>'Y'  and isnull(ITYPE,'')<>'IP' and isnull(Transfered,'')='Y' and RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' group by isnull(procode,0),isnull(subcode,0),isnull(tagid,''),isnull(TagNo,0),isnull(OrderRepairNo,''),"
+        ' connection, so that name must resolve there; the server's name is bracketed, as a name
+        ' such as "127.0.0.1,14330" or HOST\INSTANCE is no plain identifier. NOLOCK lets this
+        ' statement see the Transfered flags that AdoTransDel has set but not yet committed.
+        ' Without it, the read would wait on that transaction, which commits only at the end.
+        ST = ST & " from [" & server & "]." & DCon1 & "NonTaged T with (nolock) where isnull(T.De,'')<>'Y'  and isnull(ITYPE,'')<>'IP' and isnull(Transfered,'')='Y' and RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' group by isnull(procode,0),isnull(subcode,0),isnull(tagid,''),isnull(TagNo,0),isnull(OrderRepairNo,''),"
         ST = ST & "isnull(Counter,0),isnull(TagType,0),"
         If UCase(Trim(compcode)) = "AEJ12" Or UCase(Trim(compcode)) = "SRRG0" Then
             ST = ST & "isnull(Maker,0),"
@@ -293,7 +294,7 @@ Partial Public Class FrmDeleteTransaction
         If UCase(Trim(compcode)) = "AEJ12" Or UCase(Trim(compcode)) = "SRRG0" Then
             ST = ST & "Maker"
         Else
-            ST = ST & "(select Top 1 Maker from " & server & "." & DCon1 & "NONTAGSTONE with (nolock) where isnull(de,'')<>'Y' and isnull(ITYPE,'')<>'IP' and RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "'"
+            ST = ST & "(select Top 1 Maker from [" & server & "]." & DCon1 & "NONTAGSTONE with (nolock) where isnull(de,'')<>'Y' and isnull(ITYPE,'')<>'IP' and RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "'"
             ST = ST & " and isnull(procode,0)=isnull(T.procode,0) and isnull(subcode,0)=isnull(T.subcode,0) and isnull(tagid,'')=isnull(T.tagid,'') and isnull(TagNo,0)=isnull(T.TagNo,0)"
             ST = ST & " and isnull(OrderRepairNo,'')=isnull(T.OrderRepairNo,'') and isnull(Counter,0)=isnull(T.Counter,0) and isnull(TagType,0)=isnull(T.TagType,0) and isnull(SizeCode,0)=isnull(T.SizeCode,0)"
             ST = ST & " and isnull(OpenCloseSet,'')=isnull(T.OpenCloseSet,'') and isnull(Certificate,'')=isnull(T.Certificate,'') and isnull(OrderNo,'')=isnull(T.OrderNo,'') and isnull(DealerTagId,'')=isnull(T.DealerTagId,'') and isnull(StoneProCode,0)=isnull(T.StoneProCode,0) and isnull(StoneSubCode,0)=isnull(T.StoneSubCode,0) and isnull(StTagType,0)=isnull(T.StTagType,0) and isnull(StSizeCode,0)=isnull(T.StSizeCode,0) "
@@ -301,7 +302,7 @@ Partial Public Class FrmDeleteTransaction
         End If
         ST = ST & ",0) Maker,"
         ST = ST & "'R' RecIss,isnull(OrderNo,'') OrderNo,isnull(DealerTagId,'') DealerTagId,'Y' BckUp,isnull(DiaStone,'') DiaStone,isnull(TagPre,'') TagPre,isnull(PCG,'') PCG "
-        ST = ST & " from " & server & "." & DCon1 & "NONTAGSTONE T with (nolock) where isnull(T.De,'')<>'Y'  and isnull(ITYPE,'')<>'IP' and isnull(Transfered,'')='Y' and RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' group by isnull(procode,0),isnull(subcode,0),isnull(tagid,''),isnull(TagNo,0),isnull(OrderRepairNo,''),isnull(StoneProCode,0),isnull(StoneSubCode,0),isnull(StTagType,0),isnull(StSizeCode,0),isnull(DiaStone,''),isnull(PCG,''),"
+        ST = ST & " from [" & server & "]." & DCon1 & "NONTAGSTONE T with (nolock) where isnull(T.De,'')<>'Y'  and isnull(ITYPE,'')<>'IP' and isnull(Transfered,'')='Y' and RDate<='" & Format(DtpBillDate.Value, "dd/MMM/yyyy") & "' group by isnull(procode,0),isnull(subcode,0),isnull(tagid,''),isnull(TagNo,0),isnull(OrderRepairNo,''),isnull(StoneProCode,0),isnull(StoneSubCode,0),isnull(StTagType,0),isnull(StSizeCode,0),isnull(DiaStone,''),isnull(PCG,''),"
         ST = ST & "isnull(Counter,0),isnull(TagType,0),"
         If UCase(Trim(compcode)) = "AEJ12" Or UCase(Trim(compcode)) = "SRRG0" Then
             ST = ST & "isnull(Maker,0),"

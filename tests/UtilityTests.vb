@@ -56,7 +56,7 @@ Public Class UtilityTests
         End Try
     End Sub
     <Fact>
-    Public Sub EstimateNonTagMoveIsUndoneWhenALaterStepFails()
+    Public Sub EstimateNonTagPostingMovesTheLotsOnlyWhenEveryStepRuns()
         Dim f As MainForm = StartTests.MainWindow()
         Dim code As Integer = Unique()
         ' An estimate database (ESTIMATECODE plus the year) with the lots and the untagged stock but
@@ -92,6 +92,15 @@ Public Class UtilityTests
             Assert.Equal(1, CInt(Scalar(est, "select count(*) from Lot where BillNo=@b", P("@b", "EM" & code))))
             Assert.Equal(1, CInt(Scalar(est, "select count(*) from NonTaged where tagid=@b", P("@b", "EM" & code))))
             Assert.Equal(0, CInt(Scalar(conset.TRANDB, "select count(*) from Lot where BillNo=@b", P("@b", "EM" & code))))
+            ' With its stones the estimate posts through to the end (the balances read the main
+            ' database by its server's name), and the lot is in the main database alone.
+            Exec(est, "select * into NonTagStone from " & conset.TRANDB & ".dbo.NonTagStone where 1=2")
+            Using a As New Answers("OK")
+                Run(screen, "CmdNonTag_Click", screen.CmdNonTag, EventArgs.Empty)
+                Assert.Equal({"NonTag Posting Over"}, a.Shown)
+            End Using
+            Assert.Equal(0, CInt(Scalar(est, "select count(*) from Lot where BillNo=@b", P("@b", "EM" & code))))
+            Assert.Equal(1, CInt(Scalar(conset.TRANDB, "select count(*) from Lot where BillNo=@b", P("@b", "EM" & code))))
             screen.Close()
         Finally
             If param Is Nothing Then
